@@ -221,4 +221,18 @@ Partial Public Module ModPVscout
         Return p_Stufe IsNot Nothing AndAlso p_Stufe.Items IsNot Nothing AndAlso p_Stufe.Count > 0
     End Function
 
+    ''' <summary>
+    ''' Geschrieben nach dem Aufrufer (GUI/Auslegung/UserManuelleNachverschaltung.10, GetWechselrichterTypCombo):
+    ''' der erste aktive Wechselrichter der Datenbank mit diesem Typ (eine Kopie, wie getWechselrichterAusDB),
+    ''' Nothing, wenn sie keinen führt.
+    ''' </summary>
+    Public Function getWechselrichter(ByVal p_Typ As String) As Galnelio.Artikel.Wechselrichter
+        Dim liste As List(Of PVscout.Artikel.Wechselrichter) = getWechselrichterDatabase()
+        If liste Is Nothing Then Return Nothing
+        For Each wr As PVscout.Artikel.Wechselrichter In liste
+            If wr IsNot Nothing AndAlso wr.Aktiv AndAlso wr.Typ = p_Typ Then Return CType(wr.Clone(), PVscout.Artikel.Wechselrichter)
+        Next
+        Return Nothing
+    End Function
+
 End Module

@@ -30,7 +30,7 @@ Namespace GUI.Auslegung
             listWR.Add(CType(tmp_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter))
 
 
-            Dim para_get_Verschaltungen As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getKombinationen = ModPVscout.getUebergabeParameter_VerschaltungMitFestenModulen(False)
+            Dim para_get_Verschaltungen As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getKombinationen = ModPVscout.UebergabeParamKombinationMehrereDaecher(False)
 
 
             ' The variant list is built from this one inverter only, so the storage check below
@@ -45,7 +45,7 @@ Namespace GUI.Auslegung
                 If CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_AuselgungsVariante.ContainsValue(Galnelio.Auslegung.Enum.AuslegungsVariante.Speicher) Then
 
 
-                    CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_getDCOptimierer = New Galnelio.Auslegung.Module.Suche.DCOptimierer(ModPVscout.DCOptimierer)
+                    CType(para_get_Verschaltungen.Uebergabe_getVerschaltungen, Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.UebergabeParameter_getVerschaltungen).m_getDCOptimierer = New Galnelio.Auslegung.Module.Suche.DCOptimierer(AddressOf ModPVscout.DCOptimierer)
 
 
                     If ModPVscout.g_projekt.Elektrik IsNot Nothing AndAlso ModPVscout.g_projekt.Elektrik.DCOptimiererTyp IsNot Nothing Then
@@ -105,17 +105,17 @@ Namespace GUI.Auslegung
         Private Sub setValueInModulanzahl(ByVal p_index As Integer)
 
 
-            Dim numStringAnModulabzweig As Galnelio.Controls.ListView.EmbeddedControl = Me.ListViewVerschaltung.GetEmbeddedControl(Anzahl_An_String.ToString & "_" & p_index.ToString)
+            Dim numStringAnModulabzweig As Galnelio.Controls.ListView.EmbeddedControl = Me.ListViewVerschaltung.GetEmbeddedControl(Steuerelement.Anzahl_An_String.ToString & "_" & p_index.ToString)
 
             If numStringAnModulabzweig.Control IsNot Nothing Then
 
 
-                Dim numStringProWechselrichter As Galnelio.Controls.ListView.EmbeddedControl = Me.ListViewVerschaltung.GetEmbeddedControl(Anzahl_An_String.ToString & "_" & p_index.ToString)
+                Dim numStringProWechselrichter As Galnelio.Controls.ListView.EmbeddedControl = Me.ListViewVerschaltung.GetEmbeddedControl(Steuerelement.Anzahl_An_String.ToString & "_" & p_index.ToString)
 
                 If TypeOf numStringProWechselrichter.Control Is NumericUpDown Then
 
 
-                    Dim mod_PU As Galnelio.Controls.ListView.EmbeddedControl = Me.ListViewVerschaltung.GetEmbeddedControl(Anzahl_An_String.ToString & "_" & p_index.ToString)
+                    Dim mod_PU As Galnelio.Controls.ListView.EmbeddedControl = Me.ListViewVerschaltung.GetEmbeddedControl(Steuerelement.Anzahl_An_String.ToString & "_" & p_index.ToString)
 
                     CType(mod_PU.Control, NumericUpDown).Value = 0
 
@@ -134,7 +134,7 @@ Namespace GUI.Auslegung
         Private Function GetWechselrichterHerstellerCombo(ByVal p_Index As Integer, ByVal pOriginalVerschaltung As Boolean) As ComboBox
             Call Me.hideErrorMsg(msg_SpeicherWechselrichter)
             Dim tmp_ComboBoxWR_Hersteller As Galnelio.Controls.ComboBox = New Galnelio.Controls.ComboBox
-            tmp_ComboBoxWR_Hersteller.Name = Wechselrichter.ToString & "_" & p_Index.ToString
+            tmp_ComboBoxWR_Hersteller.Name = Steuerelement.Wechselrichter.ToString & "_" & p_Index.ToString
             tmp_ComboBoxWR_Hersteller.DropDownStyle = ComboBoxStyle.DropDownList
             tmp_ComboBoxWR_Hersteller.Width = 250
             tmp_ComboBoxWR_Hersteller.Sorted = True
@@ -153,7 +153,7 @@ Namespace GUI.Auslegung
             ' Without storage in the project, the maker chooser and the apply button are locked.
             ' The message shows either way.
             If m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter.IstSpeicherWechselrichter OrElse (CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher IsNot Nothing AndAlso CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher.Count > 0) Then
-                If Not ModPVscout.SpeicherVorhanden() Then
+                If Not ModPVscout.istSpeicherImProjekt() Then
                     tmp_ComboBoxWR_Hersteller.Enabled = False
                     Me.btnUebernehmen.Enabled = False
                 End If
@@ -172,7 +172,7 @@ Namespace GUI.Auslegung
             Dim m_Wechselrichter As Galnelio.Artikel.Wechselrichter
             Dim ind As Integer
             tmp_ComboBoxWR_Type = New Galnelio.Controls.ComboBox
-            tmp_ComboBoxWR_Type.Name = Wechselrichter.ToString & "_" & p_Index.ToString
+            tmp_ComboBoxWR_Type.Name = Steuerelement.Wechselrichter.ToString & "_" & p_Index.ToString
             tmp_ComboBoxWR_Type.DropDownStyle = ComboBoxStyle.DropDownList
             tmp_ComboBoxWR_Type.Width = 250
             tmp_ComboBoxWR_Type.Sorted = True
@@ -200,7 +200,7 @@ Namespace GUI.Auslegung
             ' Same storage rule as for the maker combo, but here only the chooser is locked. The
             ' apply button and the message are left to the maker combo.
             If m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter.IstSpeicherWechselrichter OrElse (CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher IsNot Nothing AndAlso CType(m_AngepassteKombination.getVerschaltungen(False)(p_Index).Wechselrichter, Galnelio.Interface.Elektrik.IWechselrichter).KombinierbarePvSpeicher.Count > 0) Then
-                If Not ModPVscout.SpeicherVorhanden() Then
+                If Not ModPVscout.istSpeicherImProjekt() Then
                     tmp_ComboBoxWR_Type.Enabled = False
                 End If
             End If
@@ -213,7 +213,7 @@ Namespace GUI.Auslegung
 
             tmp_NumericUpDownAnzahl = New Galnelio.Controls.NumericUpDown
             tmp_NumericUpDownAnzahl.HorizontalAlignment = HorizontalAlignment.Right
-            tmp_NumericUpDownAnzahl.Name = Anzahl_An_Strang.ToString & "_" & p_Index.ToString
+            tmp_NumericUpDownAnzahl.Name = Steuerelement.Anzahl_An_Strang.ToString & "_" & p_Index.ToString
             ' This maximum is always replaced below. Each branch sets Maximum before Value,
             ' because a Value outside the range throws ArgumentOutOfRangeException.
             tmp_NumericUpDownAnzahl.Maximum = 20000
@@ -256,7 +256,7 @@ Namespace GUI.Auslegung
 
             tmp_NumericUpDownAnzahlModulAnString = New Galnelio.Controls.NumericUpDown
             tmp_NumericUpDownAnzahlModulAnString.HorizontalAlignment = HorizontalAlignment.Right
-            tmp_NumericUpDownAnzahlModulAnString.Name = Anzahl_An_String.ToString & "_" & p_Index.ToString
+            tmp_NumericUpDownAnzahlModulAnString.Name = Steuerelement.Anzahl_An_String.ToString & "_" & p_Index.ToString
             tmp_NumericUpDownAnzahlModulAnString.Maximum = 150
             tmp_NumericUpDownAnzahlModulAnString.Minimum = 0
             ' The allowed range is 0 to 150. A count outside it throws

@@ -37,7 +37,7 @@ Partial Public Class UserManuelleNachverschaltung
             Dim modulAnzahl As Integer = 0
 
             'neue Zeile erzeugen
-            Dim item As New ListViewItem((mppIndex + 1).ToString(Assembly_RM.Culture))
+            Dim item As New ListViewItem((mppIndex + 1).ToString(My.Resources.Culture))
             item.Tag = p_Verschaltung
             ' An empty subitem is added before each embedded control, so columns 1, 2 and 3 exist
             ' when controls are attached to them.
@@ -46,11 +46,11 @@ Partial Public Class UserManuelleNachverschaltung
             strangAnzahl = p_Verschaltung.GetAnzahlStränge(mppIndex)
 
             If MaxStringsBegrenzen() Then
-                rtlvMppTracker.AddEmbeddedControl(Me.ErstelleStrangControl(mppIndex, strangAnzahl, DirectCast(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).AuslegungsVariante, DirectCast(p_Verschaltung.Wechselrichter, Galnelio.[Interface].Elektrik.IWechselrichter).ListMPPTracker(mppIndex).MaxAnzahlStrings, Not (p_Verschaltung.Optimierer Is Nothing AndAlso p_Verschaltung.Mikrowechselrichter Is Nothing)), item, item.SubItems(1), 1, mppIndex)
+                rtlvMppTracker.AddEmbeddedControl(Me.getStrangAnMppNum(mppIndex, strangAnzahl, DirectCast(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).AuslegungsVariante, DirectCast(p_Verschaltung.Wechselrichter, Galnelio.[Interface].Elektrik.IWechselrichter).ListMPPTracker(mppIndex).MaxAnzahlStrings, Not (p_Verschaltung.Optimierer Is Nothing AndAlso p_Verschaltung.Mikrowechselrichter Is Nothing)), item, item.SubItems(1), 1, mppIndex)
             Else
                 ' Without a string limit, 99999 is passed instead of the tracker's
                 ' MaxAnzahlStrings.
-                rtlvMppTracker.AddEmbeddedControl(Me.ErstelleStrangControl(mppIndex, strangAnzahl, DirectCast(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).AuslegungsVariante, 99999, Not (p_Verschaltung.Optimierer Is Nothing AndAlso p_Verschaltung.Mikrowechselrichter Is Nothing)), item, item.SubItems(1), 1, mppIndex)
+                rtlvMppTracker.AddEmbeddedControl(Me.getStrangAnMppNum(mppIndex, strangAnzahl, DirectCast(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).AuslegungsVariante, 99999, Not (p_Verschaltung.Optimierer Is Nothing AndAlso p_Verschaltung.Mikrowechselrichter Is Nothing)), item, item.SubItems(1), 1, mppIndex)
             End If
 
             item.SubItems.Add(String.Empty)
@@ -60,7 +60,7 @@ Partial Public Class UserManuelleNachverschaltung
                 ' Zero strings divide by 1.
                 Dim teiler As Integer = CInt(IIf(p_Verschaltung.GetAnzahlStränge(mppIndex) <> 0, p_Verschaltung.GetAnzahlStränge(mppIndex), 1))
                 modulAnzahl = CInt(p_Verschaltung.Strangbelegung.GetAnzahlModule(False) / teiler)
-                rtlvMppTracker.AddEmbeddedControl(Me.AddTableColumn(mppIndex, modulAnzahl), item, item.SubItems(2), 2, mppIndex)
+                rtlvMppTracker.AddEmbeddedControl(Me.getModuleAnStrangNum(mppIndex, modulAnzahl), item, item.SubItems(2), 2, mppIndex)
             Else
                 Dim modulSumme As Integer = 0
                 Dim strangZähler As Integer = 0
@@ -77,12 +77,12 @@ Partial Public Class UserManuelleNachverschaltung
                 Next
 
                 modulAnzahl = CInt(modulSumme / IIf(strangZähler <> 0, strangZähler, 1))
-                rtlvMppTracker.AddEmbeddedControl(Me.AddTableColumn(mppIndex, modulAnzahl), item, item.SubItems(2), 2, mppIndex)
+                rtlvMppTracker.AddEmbeddedControl(Me.getModuleAnStrangNum(mppIndex, modulAnzahl), item, item.SubItems(2), 2, mppIndex)
             End If
 
             item.SubItems.Add(String.Empty)
 
-            If ZeigeDetailSpalte() Then
+            If ModPVscout.isErweiterteAnsicht() Then
                 rtlvMppTracker.AddEmbeddedControl(Me.ErstelleDetailControl(mppIndex, p_Verschaltung), item, item.SubItems(3), 3, mppIndex)
             End If
 
@@ -94,13 +94,13 @@ Partial Public Class UserManuelleNachverschaltung
                     ' Example: 400 × 12 modules × 2 strings = 9600, shown as "9.60 kWp" in the
                     ' current culture's format.
                     Dim leistung As Double = CDbl(PVModule.Nennleistung * modulAnzahl * strangAnzahl)
-                    item.SubItems.Add((leistung / 1000).ToString("0.00") & " " & GetTranslation("kWp"))
+                    item.SubItems.Add((leistung / 1000).ToString("0.00") & " " & CT("kWp"))
                 Else
                     item.SubItems.Add("-")
                 End If
 
             Catch ex As Exception
-                ErrWin(ex.Message & " " & ex.StackTrace)
+                UserMessages.showError(ex.Message & " " & ex.StackTrace)
             End Try
 
             rtlvMppTracker.Items.Add(item)

@@ -42,6 +42,73 @@ Namespace Galnelio.Auslegung
             Public Property Strom As Decimal
         End Class
 
+        ' Geschrieben nach dem Aufrufer (GUI/Auslegung/UserManuelleNachverschaltung.6, FuelleMppTrackerListView).
+
+        ''' <summary>Der Modulwechselrichter der Verschaltung: ihr Wechselrichter, wenn er einer ist, sonst Nothing.</summary>
+        Public ReadOnly Property Mikrowechselrichter As Global.PVscout.Artikel.Wechselrichter
+            Get
+                If Wechselrichter IsNot Nothing AndAlso Wechselrichter.IstModulWechselrichter Then Return Wechselrichter
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>Die Belegung der Stränge: je Anschlussklemme ihre Stränge mit ihren Modulen.</summary>
+        Public ReadOnly Property Strangbelegung As StrangBelegungen
+            Get
+                Return New StrangBelegungen(Me)
+            End Get
+        End Property
+
+        ''' <summary>Ein Strang: der MPP-Tracker, an dem er hängt, und seine Module.</summary>
+        Public Class Strang
+            Public Property MppTrackerIndex As Integer
+            Public ReadOnly Property [Module] As New List(Of Galnelio.Artikel.PVModul)
+        End Class
+
+        ''' <summary>Die Stränge der Verschaltung aus ihren Anschlussklemmen (AnzStrings Stränge zu AnzModuleProString Modulen).</summary>
+        Public Class StrangBelegungen
+            Public ReadOnly Property Stränge As Strang()
+
+            Public Sub New(ByVal p_Verschaltung As Verschaltung)
+                Dim liste As New List(Of Strang)
+                Dim klemmen As Galnelio.Auslegung.Anschlussklemme.DataList = p_Verschaltung.getAnschlussklemmen()
+                If klemmen IsNot Nothing AndAlso klemmen.ArrAnschlussklemmen IsNot Nothing Then
+                    For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In klemmen.ArrAnschlussklemmen
+                        If klemme Is Nothing Then Continue For
+                        Dim modul As Galnelio.Artikel.PVModul = TryCast(klemme.PVModul, Galnelio.Artikel.PVModul)
+                        If modul Is Nothing Then modul = p_Verschaltung.PVModul
+                        For i As Integer = 1 To klemme.AnzStrings
+                            Dim strang As New Strang With {.MppTrackerIndex = klemme.MPPT}
+                            For m As Integer = 1 To klemme.AnzModuleProString
+                                strang.[Module].Add(modul)
+                            Next
+                            liste.Add(strang)
+                        Next
+                    Next
+                End If
+                Stränge = liste.ToArray()
+            End Sub
+
+            ''' <summary>Der Strang p_Index hat Module.</summary>
+            Public Function IstStrangBelegt(ByVal p_Index As Integer) As Boolean
+                Return p_Index >= 0 AndAlso p_Index < Stränge.Length AndAlso Stränge(p_Index).[Module].Count > 0
+            End Function
+
+            Public Function GetModuleImStrang(ByVal p_Index As Integer) As List(Of Galnelio.Artikel.PVModul)
+                If p_Index < 0 OrElse p_Index >= Stränge.Length Then Return New List(Of Galnelio.Artikel.PVModul)
+                Return Stränge(p_Index).[Module]
+            End Function
+
+            ''' <summary>Alle Module in den Strängen (p_NurBelegte: nur die belegter Stränge, hier dieselben).</summary>
+            Public Function GetAnzahlModule(ByVal p_NurBelegte As Boolean) As Integer
+                Dim anzahl As Integer = 0
+                For Each s As Strang In Stränge
+                    anzahl += s.[Module].Count
+                Next
+                Return anzahl
+            End Function
+        End Class
+
     End Class
 
 End Namespace
