@@ -35,7 +35,7 @@ Partial Public Class UserAuslegung
     ''' True, wenn mehr als die Hälfte der Verschaltungen der Kombination einen Wechselrichter des
     ''' Herstellers Fronius hat (dann gilt die Strommeter-Warnung).
     ''' </summary>
-    Private Function FroniusWRDominiert(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data) As Boolean
+    Friend Shared Function FroniusWRDominiert(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data) As Boolean
         If p_Kombination Is Nothing Then Return False
         Dim verschaltungen As List(Of Galnelio.Auslegung.Verschaltung) = p_Kombination.getVerschaltungen(False)
         If verschaltungen Is Nothing OrElse verschaltungen.Count = 0 Then Return False

@@ -34,9 +34,9 @@ Partial Public Class UserManuelleNachverschaltung
             ' Integer division truncates the power: 12999 becomes 12, then it is shown with group
             ' separators.
             Me.Gesamtleistung.Text = (CType(m_AngepassteKombination.getLeistung(True), Long) \ 1000).ToString("N0", getCurrentCulture)
-            Me.SpezErtrag_kWh_kWp.Text = ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(m_AngepassteKombination, getEinstrahlungsHaeufigkeitenarray, getTemperatrurarray, getBerechnungsOptionen).ToString("F2", getCurrentCulture)
+            Me.SpezErtrag_kWh_kWp.Text = ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(m_AngepassteKombination, getEinstrahlungsHaeufigkeitenarray, getTemperatrurarray, getAbriegelungsfaktor).ToString("F2", getCurrentCulture)
             Me.ComboProjektleistung_kWh_pro_kW.Text = m_AngepassteKombination.getJahresertrag_kWh(True, True, 1).ToString("N0", getCurrentCulture)
-            Me.PR_.Text = ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(m_AngepassteKombination, getEinstrahlungsHaeufigkeitenarray, getTemperatrurarray, getBerechnungsOptionen).ToString("F2", getCurrentCulture)
+            Me.PR_.Text = ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(m_AngepassteKombination, getEinstrahlungsHaeufigkeitenarray, getTemperatrurarray, getAbriegelungsfaktor).ToString("F2", getCurrentCulture)
 
             ' With more than one roof the count is shown as a per-roof distribution; otherwise it
             ' is a single total.
@@ -61,9 +61,9 @@ Partial Public Class UserManuelleNachverschaltung
         ' and the Catch leaves all project labels with their old values.
         Try
             Me.Gesamtleistung_Projekt.Text = (CType(m_GewaehlteKombination.getLeistung(True), Long) \ 1000).ToString("N0", getCurrentCulture)
-            Me.SpezErtrag_kWh_kWp_Projekt.Text = ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(m_GewaehlteKombination, getEinstrahlungsHaeufigkeitenarray, getTemperatrurarray, getBerechnungsOptionen).ToString("F2", getCurrentCulture)
+            Me.SpezErtrag_kWh_kWp_Projekt.Text = ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(m_GewaehlteKombination, getEinstrahlungsHaeufigkeitenarray, getTemperatrurarray, getAbriegelungsfaktor).ToString("F2", getCurrentCulture)
             Me.ComboProjektleistung_kWh_pro_kW_Projekt.Text = m_GewaehlteKombination.getJahresertrag_kWh(True, True, 1).ToString("N0", getCurrentCulture)
-            Me.PR_Projekt.Text = ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(m_GewaehlteKombination, getEinstrahlungsHaeufigkeitenarray, getTemperatrurarray, getBerechnungsOptionen).ToString("F2", getCurrentCulture)
+            Me.PR_Projekt.Text = ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(m_GewaehlteKombination, getEinstrahlungsHaeufigkeitenarray, getTemperatrurarray, getAbriegelungsfaktor).ToString("F2", getCurrentCulture)
             Me.Anzahl_Projekt.Text = m_GewaehlteKombination.getModulAnzahlVerteilung(getDachInfoListe, "")
 
             ' This reads back the annual yield text written just above. A zero or negative yield
@@ -103,7 +103,7 @@ Partial Public Class UserManuelleNachverschaltung
                 ' neu erstellte WR-Karte ausgetauscht
                 Me.LV.RemoveEmbeddedControl(Me.LV.GetEmbeddedControl(CStr(item)).Control)
 
-                Me.LV.AddEmbeddedControl(New_ComboBox_LV_Wechselrichter(p_Hersteller, newWR, pOriginalVerschaltung), Me.LV.Items(newWR), Me.LV.Items(newWR).SubItems(4), 4, newWR)
+                Me.LV.AddEmbeddedControl(GetWechselrichterTypCombo(p_Hersteller, newWR, pOriginalVerschaltung), Me.LV.Items(newWR), Me.LV.Items(newWR).SubItems(4), 4, newWR)
 
             Catch ex As Exception
             End Try
@@ -251,14 +251,14 @@ Partial Public Class UserManuelleNachverschaltung
         Return CheckKobinationTechinsch(m_AngepassteKombination)
     End Function
 
-    Private Function CheckKobinationTechinsch(ByVal p_Kombination As Kombination.Data) As Boolean
+    Private Function CheckKobinationTechinsch(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data) As Boolean
 
         ' The status message is refreshed before the Nothing check, so it is updated even when no
         ' combination is given.
         If HatFroniusStromWarnung(p_Kombination) Then
-            ZeigeStatusMeldung(msg_FroniusStrom)
+            ZeigeMeldung(msg_FroniusStrom)
         Else
-            VersteckeStatusMeldung(msg_FroniusStrom)
+            EntferneMeldung(msg_FroniusStrom)
         End If
 
         ' A missing combination counts as technically valid.
@@ -266,7 +266,7 @@ Partial Public Class UserManuelleNachverschaltung
             Return True
         End If
 
-        Dim verschaltung As Verschaltung
+        Dim verschaltung As Galnelio.Auslegung.Verschaltung
 
         For Each verschaltung In p_Kombination.getVerschaltungen(False)
             If Not verschaltung.IsTechnischGueltig Then
@@ -294,7 +294,7 @@ Partial Public Class UserManuelleNachverschaltung
             ' The values are refreshed after the roof is redrawn and the difference is computed,
             ' so the labels match what is drawn.
             ZeigeAngepassteKombinationsWerteAn()
-            ChangeComboBoxAnzeigen(Me.Anzahl, s = String.Empty, True)
+            SetzeStatus(Me.Anzahl, s = String.Empty, True)
 
             If s <> String.Empty Then
                 Return False

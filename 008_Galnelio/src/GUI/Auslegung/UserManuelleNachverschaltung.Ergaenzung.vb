@@ -50,39 +50,6 @@ Partial Public Class UserManuelleNachverschaltung
     End Enum
 
     ''' <summary>
-    ''' Die Hersteller, die die Auswahl einer Zeile anbietet (Teil 10): die der Wechselrichter der Projekt-
-    ''' Kombination (p_OriginalVerschaltung), sonst die aller aktiven Wechselrichter der Datenbank.
-    ''' </summary>
-    Private Function GetWechselrichterHersteller(ByVal p_OriginalVerschaltung As Boolean) As List(Of String)
-        Dim hersteller As New List(Of String)
-        For Each wr As Galnelio.Artikel.Wechselrichter In angeboteneWechselrichter(p_OriginalVerschaltung)
-            If Not hersteller.Contains(wr.Hersteller) Then hersteller.Add(wr.Hersteller)
-        Next
-        Return hersteller
-    End Function
-
-    ''' <summary>Die angebotenen Wechselrichter dieses Herstellers (Teil 10).</summary>
-    Private Function GetWechselrichterTypen(ByVal p_Hersteller As String, ByVal p_OriginalVerschaltung As Boolean) As List(Of Galnelio.Artikel.Wechselrichter)
-        Return angeboteneWechselrichter(p_OriginalVerschaltung).FindAll(Function(wr) wr.Hersteller = p_Hersteller)
-    End Function
-
-    Private Function angeboteneWechselrichter(ByVal p_OriginalVerschaltung As Boolean) As List(Of Galnelio.Artikel.Wechselrichter)
-        Dim liste As New List(Of Galnelio.Artikel.Wechselrichter)
-        If p_OriginalVerschaltung Then
-            If m_GewaehlteKombination IsNot Nothing Then
-                For Each v As Galnelio.Auslegung.Verschaltung In m_GewaehlteKombination.getVerschaltungen(False)
-                    If v IsNot Nothing AndAlso v.Wechselrichter IsNot Nothing Then liste.Add(v.Wechselrichter)
-                Next
-            End If
-        ElseIf ModPVscout.getWechselrichterDatabase() IsNot Nothing Then
-            For Each wr As PVscout.Artikel.Wechselrichter In ModPVscout.getWechselrichterDatabase()
-                If wr IsNot Nothing AndAlso wr.Aktiv Then liste.Add(wr)
-            Next
-        End If
-        Return liste
-    End Function
-
-    ''' <summary>
     ''' Die Module je Strang eines MPP-Trackers wurden geändert (Teil 10 hängt es an das Feld der Zeile): die
     ''' Klemme des Trackers der gewählten Verschaltung bekommt die neue Anzahl, die Seite zeigt sie neu (wie
     ''' numStrangAnMppValueChanged für die Stränge).
@@ -116,6 +83,94 @@ Partial Public Class UserManuelleNachverschaltung
         If klemme IsNot Nothing Then feld.Text = klemme.getBeschreibung()
         Return feld
     End Function
+
+    ' Teil 8 nennt die Werte der Zusammenfassung (angepasste Kombination, mit _Projekt die des Projekts)
+    ' nach dem, was sie zeigen; die Felder dafür legt der Designer als lblAngepasst…/lblProjekt… an.
+    ' Die Gesamtleistung und den spezifischen Ertrag zeigt er nicht: sie sind hier in schlichter Form angelegt.
+
+    Private ReadOnly Property Anzahl As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblAngepasstAnzahlModule
+        End Get
+    End Property
+
+    Private ReadOnly Property Anzahl_Projekt As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblProjektAnzahlModule
+        End Get
+    End Property
+
+    Private ReadOnly Property PR_ As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblAngepasstPR
+        End Get
+    End Property
+
+    Private ReadOnly Property PR_Projekt As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblProjektPR
+        End Get
+    End Property
+
+    ''' <summary>Der Jahresertrag (getJahresertrag_kWh).</summary>
+    Private ReadOnly Property ComboProjektleistung_kWh_pro_kW As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblAngepasstErtrag
+        End Get
+    End Property
+
+    Private ReadOnly Property ComboProjektleistung_kWh_pro_kW_Projekt As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblProjektErtrag
+        End Get
+    End Property
+
+    ''' <summary>Die Anzahl der verschalteten Wechselrichter (AnzahlVerschalteterWechselrichter).</summary>
+    Private ReadOnly Property prozWRAusUberlast As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblAngepasstAnzahlWechselrichter
+        End Get
+    End Property
+
+    Private ReadOnly Property prozWRAusUberlast_Projekt As Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Get
+            Return lblProjektAnzahlWechselrichter
+        End Get
+    End Property
+
+    Private ReadOnly Gesamtleistung As New Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Private ReadOnly Gesamtleistung_Projekt As New Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Private ReadOnly SpezErtrag_kWh_kWp As New Galnelio.Controls.LabelDescriptionValueUnitLanguage
+    Private ReadOnly SpezErtrag_kWh_kWp_Projekt As New Galnelio.Controls.LabelDescriptionValueUnitLanguage
+
+    ' Teil 8 liest die Auswahlfelder der Zeilen unter den Namen, die Teil 10 ihnen gibt (Name_Zeile):
+    ' den Wechselrichter der Verschaltung, Stränge und Module je Strang eines Trackers; das Dach eines
+    ' Trackers heißt in Teil 11 nur nach seiner Zeile.
+    Private ReadOnly name_ID As String = Steuerelement.Wechselrichter.ToString & "_"
+    Private ReadOnly name_Strings As String = Steuerelement.Anzahl_An_Strang.ToString & "_"
+    Private ReadOnly name_Module As String = Steuerelement.Anzahl_An_String.ToString & "_"
+    Private ReadOnly name_Dach As String = String.Empty
+
+    ''' <summary>
+    ''' Ob checkKombinationGueltig (Teil 8) die Leistung nach einer Korrektur prüft: die Seite bietet keine
+    ''' Korrektur der Leistung an, also nein.
+    ''' </summary>
+    Private Function LeistungskorrekturPruefen() As Boolean
+        Return False
+    End Function
+
+    ''' <summary>Die Strommeter-Warnung gilt, wenn Fronius-Wechselrichter die Kombination dominieren (wie auf der Auslegungsseite).</summary>
+    Private Function HatFroniusStromWarnung(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data) As Boolean
+        Return UserAuslegung.FroniusWRDominiert(p_Kombination)
+    End Function
+
+    ''' <summary>
+    ''' Teil 8 zeichnet vor dem Vergleich der Modulanzahlen die gewählte Verschaltung neu; die Seite hat keine
+    ''' Dachzeichnung, sie zeigt die Verschaltung in der Liste ihrer MPP-Tracker.
+    ''' </summary>
+    Private Sub ZeichneDach(ByVal p_VerschaltungsIndex As Integer)
+        fillMppTrackerListView(p_VerschaltungsIndex)
+    End Sub
 
 End Class
 End Namespace

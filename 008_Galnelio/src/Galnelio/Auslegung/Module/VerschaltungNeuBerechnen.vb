@@ -10,10 +10,9 @@ Namespace Galnelio.Auslegung.[Module]
         End Sub
 
         ''' <summary>
-        ''' Die Verschaltung neu: eine Kopie der Prinzipverschaltung mit ihrem Zubehör, wenn jeder belegte
-        ''' MPP-Tracker die Grenzen des Wechselrichters bei den Auslegungstemperaturen einhält (Leerlaufspannung
-        ''' bei der tiefsten Temperatur unter UdcMax, MPP-Strom bei der höchsten unter Idc max, wie die Seite sie
-        ''' mit ModPVscout.getLeerlaufMitStatus/getMppStromStatus prüft); sonst Nothing (die Seite meldet dann
+        ''' Die Verschaltung neu: eine Kopie der Prinzipverschaltung mit ihrem Zubehör, wenn sie technisch gültig
+        ''' ist (Verschaltung.IsTechnischGueltig: jeder belegte MPP-Tracker hält die Grenzen des Wechselrichters
+        ''' bei den Auslegungstemperaturen ein); sonst Nothing (die Seite meldet dann
         ''' msg_KeineVerschaltung). Ohne Wechselrichter oder Module Nothing. Die Listen des Zubehörs und die
         ''' übrigen Werte nimmt der Aufruf mit, die Kopie behält das Zubehör der Verschaltung.
         ''' </summary>
@@ -26,12 +25,7 @@ Namespace Galnelio.Auslegung.[Module]
                                                             ByVal p_Cancel As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.AuslegungCancel) As Galnelio.Auslegung.Verschaltung
             If p_PrinzipVerschaltung Is Nothing OrElse p_PrinzipVerschaltung.Wechselrichter Is Nothing OrElse p_PrinzipVerschaltung.Wechselrichter.ListMPPTracker Is Nothing Then Return Nothing
             If p_PrinzipVerschaltung.getModuleAnzahl() <= 0 Then Return Nothing
-            Dim grenze As Decimal
-            For mppt As Integer = 0 To p_PrinzipVerschaltung.Wechselrichter.ListMPPTracker.Count - 1
-                If p_PrinzipVerschaltung.Strings(mppt) <= 0 Then Continue For
-                If Not Global.ModPVscout.getLeerlaufMitStatus(p_PrinzipVerschaltung, mppt, Global.ModPVscout.getMinTemperaturModulUoc_grad(), grenze).Item2 Then Return Nothing
-                If Not Global.ModPVscout.getMppStromStatus(p_PrinzipVerschaltung, mppt, Global.ModPVscout.getMaxTemperaturModul_grad(), grenze).Item2 Then Return Nothing
-            Next
+            If Not p_PrinzipVerschaltung.IsTechnischGueltig Then Return Nothing
             Return p_PrinzipVerschaltung.copy()
         End Function
 
