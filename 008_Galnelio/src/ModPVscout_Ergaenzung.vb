@@ -235,4 +235,26 @@ Partial Public Module ModPVscout
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' Geschrieben nach dem Aufrufer (GUI/Auslegung/UserPVGeneratorInfo, updateInfos): das Dach der Auslegung mit
+    ''' dieser ID aus getDachInfoListe (Nothing, wenn es keines gibt).
+    ''' </summary>
+    Public Function getDachInfo(ByVal p_DachID As Integer) As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo
+        If getDachInfoListe() Is Nothing Then Return Nothing
+        Return getDachInfoListe().Find(Function(d) d.DachID = p_DachID)
+    End Function
+
+    ''' <summary>
+    ''' Die Einstrahlung, bei der die Auslegung die Grenzwerte der Stränge rechnet (UserPVGeneratorInfo): die
+    ''' Kombinationssuche rechnet mit 1000 W/m² (UebergabeParamKombinationMehrereDaecher), die kleinste und die
+    ''' größte sind dieselbe.
+    ''' </summary>
+    Public Function getMinBestrahlungsstaerke() As Decimal?
+        Return 1000D
+    End Function
+
+    Public Function getMaxBestrahlungsstaerke() As Decimal?
+        Return 1000D
+    End Function
+
 End Module

@@ -29,7 +29,7 @@ Public Class UserPVGeneratorInfo
         Me.SuspendLayout()
 
         'Now get the module an display it.
-        Dim dach As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo = DatenGUI.AuslegungModule1.MehrereDaecher1.getDachInfo(ID)
+        Dim dach As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo = ModPVscout.getDachInfo(ID)
 
         ' Without an inverter and wiring, only the module count comes from the roof, and most
         ' other values are set to zero.
@@ -48,7 +48,7 @@ Public Class UserPVGeneratorInfo
             Me.labModultypWert.Text = Modul.Typ
             Me.labAnzahlModule.TextKeyValue = dach.verschaltungsInfo.ArrAnschlussklemmen.getMaxAnzahlModuleProString
             Me.labMaxStrangSpannung.TextKeyValue = Modul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad, ModPVscout.getMinBestrahlungsstaerke.Value, False) * dach.verschaltungsInfo.Wechselrichter.UdcMax_V
-            Me.labMinStrangspannung.TextKeyValue = Modul.getUoc_V(ModPVscout.getMaxTemperaturModul_grad, ModPVscout.getMinBestrahlungsstaerke.Value, False) * dach.verschaltungsInfo.Wechselrichter.MinUmpp_V
+            Me.labMinStrangspannung.TextKeyValue = Modul.getUoc_V(ModPVscout.getMaxTemperaturModul_grad, ModPVscout.getMinBestrahlungsstaerke.Value, False) * dach.verschaltungsInfo.Wechselrichter.UmppMin_V
             Me.labMaxStrangStrom.TextKeyValue = Modul.getIsc_A(ModPVscout.getMinTemperaturModulUoc_grad, ModPVscout.getMinBestrahlungsstaerke.Value, False)
 
             Me.labSpannungMPP.TextKeyValue = Modul.getUmpp_V(ModPVscout.getMinTemperaturModuluMpp_grad, ModPVscout.getMaxBestrahlungsstaerke.Value, False)
@@ -64,7 +64,7 @@ Public Class UserPVGeneratorInfo
 
             Me.labGeneratroflaeche.TextKeyValue = Modul.Flaeche_qm * dach.verschaltungsInfo.getModuleAnzahl * System.Decimal.Divide(Modul.ETA_STC_absolut, 100)
 
-            Me.labMaxWirkungsgrad.TextKeyValue = Math.Round(dach.verschaltungsInfo.Wechselrichter.WirkungsgradBestErreichterWert_proz, 2)
+            Me.labMaxWirkungsgrad.TextKeyValue = Math.Round(dach.verschaltungsInfo.Wechselrichter.WirkungsgradMax, 2)
 
             Me.labStromMPP.TextKeyValue = Modul.Impp_A
 

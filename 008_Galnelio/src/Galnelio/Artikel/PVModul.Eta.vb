@@ -7,7 +7,7 @@ Namespace Galnelio.Artikel
         ''' ohne ihn die Nennleistung durch die bei 1000 W/m² eingestrahlte Leistung auf der
         ''' Modulfläche; 0 ohne Fläche. Beispiel: 400 W auf 2 m² gibt 400 / 2000 = 0,2.
         ''' </summary>
-        Public ReadOnly Property ETA_STC_absolut As Decimal
+        Public ReadOnly Property ETA_STC_absolut As Decimal Implements Galnelio.Interface.Elektrik.IPVModul.ETA_STC_absolut
             Get
                 If Wirkungsgrad > 0 Then Return Wirkungsgrad / 100D
                 If Flaeche_qm <= 0 Then Return 0D

@@ -128,6 +128,24 @@ Namespace Galnelio.Auslegung
             End Get
         End Property
 
+        ' Geschrieben nach dem Aufrufer (GUI/Auslegung/UserPVGeneratorInfo, updateInfos).
+
+        ''' <summary>Die Verschaltung hat einen Wechselrichter und belegte Klemmen.</summary>
+        Public ReadOnly Property isWechselrichterUndVerschaltungVorhanden As Boolean
+            Get
+                Return Wechselrichter IsNot Nothing AndAlso getModuleAnzahl() > 0
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Die meisten Module je Strang am MPP-Tracker, deren Leerlaufspannung (p_Uoc_V je Modul) die größte
+        ''' Eingangsspannung des Wechselrichters nicht übersteigt (0 ohne Wechselrichter oder Spannung).
+        ''' </summary>
+        Public Function getMaxAnzahModulelProStrangAnMpptMitDCOptimizer(ByVal p_MPPT As Integer, ByVal p_Uoc_V As Decimal) As Integer
+            If Wechselrichter Is Nothing OrElse p_Uoc_V <= 0D Then Return 0
+            Return CInt(Math.Floor(Wechselrichter.UdcMax_V / p_Uoc_V))
+        End Function
+
     End Class
 
 End Namespace

@@ -3,7 +3,7 @@ Namespace Galnelio.Auslegung.Anschlussklemme
     ''' <summary>
     ''' Datensatz der Anschlussklemmen eines Wechselrichters für die Auslegung.
     ''' </summary>
-    Public Class DataList
+    Partial Public Class DataList
         Public Property ArrAnschlussklemmen As Data()
 
         ''' <summary>Summe der Module aller Klemmen (Stränge mal Module je Strang).</summary>

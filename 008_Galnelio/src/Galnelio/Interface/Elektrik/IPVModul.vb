@@ -12,6 +12,7 @@ Namespace Galnelio.Interface.Elektrik
         ReadOnly Property Impp_A As Decimal
         ReadOnly Property Nennleistung As Decimal
         ReadOnly Property Flaeche_qm As Decimal
+        ReadOnly Property ETA_STC_absolut As Decimal
         ReadOnly Property Typ As String
         ReadOnly Property Anschluss As Galnelio.Typ.Anschluss
         Function getUoc_V(ByVal p_Temperatur_grad As Decimal, ByVal p_Einstrahlung_W_pro_qm As Decimal, Optional ByVal p_Einstrahlungsabhaengig As Boolean = False) As Decimal
