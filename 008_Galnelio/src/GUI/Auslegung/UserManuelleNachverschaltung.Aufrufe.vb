@@ -40,8 +40,9 @@ Partial Public Class UserManuelleNachverschaltung
         Next
     End Sub
 
+    ''' <summary>Die Zeilen der MPP-Tracker der Verschaltung mit ihren Feldern für Stränge und Module je Strang (Teil 6).</summary>
     Private Sub fillMppTrackerListView(ByVal p_VerschaltungsIndex As Integer)
-        updateAnschlussklemmenAuswahl(aktuelleVerschaltung(p_VerschaltungsIndex))
+        FuelleMppTrackerListView(aktuelleVerschaltung(p_VerschaltungsIndex))
     End Sub
 
     ''' <summary>Eine Zeile je Anschlussklemme der Verschaltung: Tracker, Stränge x Module je Strang (Tag die Verschaltung).</summary>
@@ -145,14 +146,48 @@ Partial Public Class UserManuelleNachverschaltung
 
     ''' <summary>Nimmt die Stränge des MPP-Trackers p_Index aus der gewählten Verschaltung.</summary>
     Private Sub removeMppTracker(ByVal p_Index As Integer)
-        Dim v As Galnelio.Auslegung.Verschaltung = aktuelleVerschaltung(m_AktuelleGewählterVerschaltungsIndex)
+        Dim v As Galnelio.Auslegung.Verschaltung = eigeneVerschaltung()
         If v Is Nothing OrElse v.getAnschlussklemmen() Is Nothing OrElse v.getAnschlussklemmen().ArrAnschlussklemmen Is Nothing Then Exit Sub
         Dim klemmen As Galnelio.Auslegung.Anschlussklemme.Data() = v.getAnschlussklemmen().ArrAnschlussklemmen
         If p_Index >= 0 AndAlso p_Index < klemmen.Length AndAlso klemmen(p_Index) IsNot Nothing Then klemmen(p_Index).AnzStrings = 0
     End Sub
 
-    ''' <summary>Nach einer Änderung der Klemmen: die angepasste Kombination gilt als geändert und wird neu gezeigt.</summary>
+    ''' <summary>
+    ''' Die gewählte Verschaltung der angepassten Kombination als ihre eigene: die Kopie der Kombination (getKopie)
+    ''' teilt ihre Verschaltungen mit der des Projekts; vor der ersten Änderung tritt eine Kopie mit eigenen Klemmen
+    ''' an ihre Stelle, so bleibt die Kombination des Projekts, wie die Auslegung sie fand.
+    ''' </summary>
+    Private Function eigeneVerschaltung() As Galnelio.Auslegung.Verschaltung
+        Dim v As Galnelio.Auslegung.Verschaltung = aktuelleVerschaltung(m_AktuelleGewählterVerschaltungsIndex)
+        If v Is Nothing OrElse m_GewaehlteKombination Is Nothing OrElse Not m_GewaehlteKombination.getVerschaltungen(False).Contains(v) Then Return v
+        Dim neu As Galnelio.Auslegung.Verschaltung = v.copy()
+        If v.getAnschlussklemmen() IsNot Nothing AndAlso v.getAnschlussklemmen().ArrAnschlussklemmen IsNot Nothing Then
+            Dim klemmen As New Galnelio.Auslegung.Anschlussklemme.DataList
+            klemmen.ArrAnschlussklemmen = Array.ConvertAll(v.getAnschlussklemmen().ArrAnschlussklemmen,
+                Function(k) If(k Is Nothing, Nothing, New Galnelio.Auslegung.Anschlussklemme.Data With {
+                    .AnzModuleProString = k.AnzModuleProString, .AnzStrings = k.AnzStrings, .Ausrichtung = k.Ausrichtung, .Neigung = k.Neigung,
+                    .InterneVerschaltungsIndex = k.InterneVerschaltungsIndex, .MPPT = k.MPPT, .PVModul = k.PVModul, .ToolTippText = k.ToolTippText,
+                    .Spannungsabfall = k.Spannungsabfall, .Wirkwiederstand = k.Wirkwiederstand}))
+            neu.setAnschlussklemmen(klemmen)
+        End If
+        m_AngepassteKombination.getVerschaltungen(False)(m_AktuelleGewählterVerschaltungsIndex) = neu
+        Return neu
+    End Function
+
+    ''' <summary>
+    ''' Nach einer Änderung der Klemmen: die Klemmen der gewählten Verschaltung übernehmen Stränge und Module je
+    ''' Strang aus den Feldern ihrer Tracker-Zeilen (Teil 8: GetSettedAnzahlStrings/GetSettedAnzahlModule); die
+    ''' angepasste Kombination gilt als geändert und wird neu gezeigt.
+    ''' </summary>
     Private Sub updateAnschlussklemmen()
+        Dim v As Galnelio.Auslegung.Verschaltung = eigeneVerschaltung()
+        If v IsNot Nothing AndAlso v.getAnschlussklemmen() IsNot Nothing AndAlso v.getAnschlussklemmen().ArrAnschlussklemmen IsNot Nothing Then
+            For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In v.getAnschlussklemmen().ArrAnschlussklemmen
+                If klemme Is Nothing Then Continue For
+                If TypeOf Me.LVMpp.GetEmbeddedControl(name_Strings & klemme.MPPT).Control Is NumericUpDown Then klemme.AnzStrings = GetSettedAnzahlStrings(klemme.MPPT)
+                If TypeOf Me.LVMpp.GetEmbeddedControl(name_Module & klemme.MPPT).Control Is NumericUpDown Then klemme.AnzModuleProString = GetSettedAnzahlModule(klemme.MPPT)
+            Next
+        End If
         m_ÄnderungEigeneVerschaltung = True
         updateAnzeige()
     End Sub

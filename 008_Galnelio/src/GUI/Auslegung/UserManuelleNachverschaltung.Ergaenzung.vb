@@ -55,11 +55,6 @@ Partial Public Class UserManuelleNachverschaltung
     ''' numStrangAnMppValueChanged für die Stränge).
     ''' </summary>
     Private Sub numModuleAnStrangValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim changedIndex As Integer = 0
-        If Not setIndexVonName(DirectCast(sender, System.Windows.Forms.Control).Name, changedIndex) Then Exit Sub
-        Dim klemme As Galnelio.Auslegung.Anschlussklemme.Data = getModulfeld(getKlemmenIndex(changedIndex))
-        If klemme Is Nothing Then Exit Sub
-        klemme.AnzModuleProString = CInt(DirectCast(sender, System.Windows.Forms.NumericUpDown).Value)
         Me.updateAnschlussklemmen()
         fillMppTrackerListView(Me.m_AktuelleGewählterVerschaltungsIndex)
     End Sub
@@ -171,6 +166,88 @@ Partial Public Class UserManuelleNachverschaltung
     Private Sub ZeichneDach(ByVal p_VerschaltungsIndex As Integer)
         fillMppTrackerListView(p_VerschaltungsIndex)
     End Sub
+
+    ''' <summary>
+    ''' Die Seite mit ihren Feldern: der Designer legt nur die Felder einer anderen Fassung an (InitializeComponent);
+    ''' die Felder, mit denen die Teile der Seite arbeiten (.2/.3.Designer, .2), legt erzeugeSteuerelemente an.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        erzeugeSteuerelemente()
+    End Sub
+
+    ''' <summary>
+    ''' Die Felder der Nachverschaltung in schlichter Form: oben die Werte der Kombination des Projekts und der
+    ''' angepassten nebeneinander (splitNachverschalten), darunter die Verschaltungen, die gewählte Verschaltung,
+    ''' ihre MPP-Tracker und deren Werte mit den Knöpfen der Seite (pnlHauptVerschaltung/pnlVerschaltung).
+    ''' </summary>
+    Private Sub erzeugeSteuerelemente()
+        lblProjektAnzahlModule = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblProjektAnzahlModule"}
+        lblProjektAnzahlWechselrichter = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblProjektAnzahlWechselrichter"}
+        lblProjektPR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblProjektPR"}
+        lblProjektErtrag = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblProjektErtrag"}
+        lblProjektLeistungsverhaeltnis = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblProjektLeistungsverhaeltnis"}
+        lblProjektPhasenschieflast = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblProjektPhasenschieflast"}
+        lblAngepasstAnzahlModule = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblAngepasstAnzahlModule"}
+        lblAngepasstAnzahlWechselrichter = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblAngepasstAnzahlWechselrichter"}
+        lblAngepasstPR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblAngepasstPR"}
+        lblAngepasstErtrag = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblAngepasstErtrag"}
+        lblAngepasstLeistungsverhaeltnis = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblAngepasstLeistungsverhaeltnis"}
+        lblAngepasstPhasenschieflast = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblAngepasstPhasenschieflast"}
+        lblMPPIndex = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblMPPIndex"}
+        lblMppInfoLeerlaufspannung = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblMppInfoLeerlaufspannung"}
+        lblMppInfoSpannungMinTemp = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblMppInfoSpannungMinTemp"}
+        lblMppInfoSpannungMaxTemp = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblMppInfoSpannungMaxTemp"}
+        lblMppInfoStromMaxTemp = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblMppInfoStromMaxTemp"}
+        lblLeistungsverhaeltnisVerschaltung = New Galnelio.Controls.LabelDescriptionValueUnitLanguage With {.Name = "lblLeistungsverhaeltnisVerschaltung"}
+        lblGewaehlteVerschaltung = New Galnelio.Controls.LabelLanguage With {.Name = "lblGewaehlteVerschaltung", .Dock = DockStyle.Top}
+        lblAnzahlRestModule = New Galnelio.Controls.LabelLanguage With {.Name = "lblAnzahlRestModule"}
+        LabelDifferenzModultext2 = New Galnelio.Controls.LabelLanguage With {.Name = "LabelDifferenzModultext2"}
+        btnNew = New Galnelio.Controls.ButtonLanguage With {.Name = "btnNew"}
+        btnDelete = New Galnelio.Controls.ButtonLanguage With {.Name = "btnDelete"}
+        btnUebernehmen = New Galnelio.Controls.ButtonLanguage With {.Name = "btnUebernehmen"}
+        btnResetKombination = New Galnelio.Controls.ButtonLanguage With {.Name = "btnResetKombination"}
+        ' "<" heißt aufgeklappt (btnKlappProj_Click/btnKlappNV_Click)
+        btnKlappProj = New Galnelio.Controls.ButtonLanguage With {.Name = "btnKlappProj", .Text = "<"}
+        btnKlappNV = New Galnelio.Controls.ButtonLanguage With {.Name = "btnKlappNV", .Text = "<"}
+        lvVerschaltung = New Galnelio.Controls.ListView With {.Name = "lvVerschaltung", .Dock = DockStyle.Top, .Height = 160}
+        lvMppTracker = New Galnelio.Controls.ListView With {.Name = "lvMppTracker", .Dock = DockStyle.Fill}
+
+        grpKombinationInfoProjekt = New Galnelio.Controls.GroupBoxLanguage With {.Name = "grpKombinationInfoProjekt", .Dock = DockStyle.Fill}
+        grpKombinationInfoProjekt.Controls.Add(legeUntereinander(lblProjektAnzahlModule, lblProjektAnzahlWechselrichter, lblProjektLeistungsverhaeltnis, lblProjektErtrag, lblProjektPR, lblProjektPhasenschieflast))
+        grpKombinationInfoAngepasst = New Galnelio.Controls.GroupBoxLanguage With {.Name = "grpKombinationInfoAngepasst", .Dock = DockStyle.Fill}
+        grpKombinationInfoAngepasst.Controls.Add(legeUntereinander(lblAngepasstAnzahlModule, lblAngepasstAnzahlWechselrichter, lblAngepasstLeistungsverhaeltnis, lblAngepasstErtrag, lblAngepasstPR, lblAngepasstPhasenschieflast))
+        splitNachverschalten = New System.Windows.Forms.SplitContainer With {.Name = "splitNachverschalten", .Dock = DockStyle.Top, .Height = 170}
+        splitNachverschalten.Panel1.Controls.Add(grpKombinationInfoProjekt)
+        splitNachverschalten.Panel2.Controls.Add(grpKombinationInfoAngepasst)
+
+        Dim werte As System.Windows.Forms.FlowLayoutPanel = legeUntereinander(lblMPPIndex, lblMppInfoLeerlaufspannung, lblMppInfoSpannungMinTemp, lblMppInfoSpannungMaxTemp, lblMppInfoStromMaxTemp, lblLeistungsverhaeltnisVerschaltung)
+        werte.Dock = DockStyle.Right
+        werte.Width = 320
+        Dim knoepfe As New System.Windows.Forms.FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 36}
+        knoepfe.Controls.AddRange(New System.Windows.Forms.Control() {btnNew, btnDelete, btnUebernehmen, btnResetKombination, btnKlappProj, btnKlappNV, lblAnzahlRestModule, LabelDifferenzModultext2})
+
+        pnlVerschaltung = New System.Windows.Forms.Panel With {.Name = "pnlVerschaltung", .Dock = DockStyle.Fill, .AutoScroll = True}
+        pnlVerschaltung.Controls.Add(lvMppTracker)
+        pnlVerschaltung.Controls.Add(werte)
+        pnlVerschaltung.Controls.Add(lblGewaehlteVerschaltung)
+        pnlVerschaltung.Controls.Add(lvVerschaltung)
+        pnlVerschaltung.Controls.Add(knoepfe)
+        grpNachverschalten = New Galnelio.Controls.GroupBoxLanguage With {.Name = "grpNachverschalten", .Dock = DockStyle.Fill}
+        grpNachverschalten.Controls.Add(pnlVerschaltung)
+
+        pnlHauptVerschaltung = New System.Windows.Forms.Panel With {.Name = "pnlHauptVerschaltung", .Dock = DockStyle.Fill}
+        pnlHauptVerschaltung.Controls.Add(grpNachverschalten)
+        pnlHauptVerschaltung.Controls.Add(splitNachverschalten)
+        Me.Controls.Add(pnlHauptVerschaltung)
+        pnlHauptVerschaltung.BringToFront()
+    End Sub
+
+    Private Shared Function legeUntereinander(ByVal ParamArray p_Felder() As System.Windows.Forms.Control) As System.Windows.Forms.FlowLayoutPanel
+        Dim spalte As New System.Windows.Forms.FlowLayoutPanel With {.Dock = DockStyle.Fill, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown, .WrapContents = False}
+        spalte.Controls.AddRange(p_Felder)
+        Return spalte
+    End Function
 
 End Class
 End Namespace

@@ -111,20 +111,14 @@ Namespace Galnelio.Auslegung
 
         ''' <summary>
         ''' Geschrieben nach den Aufrufern (GUI/Auslegung/UserManuelleNachverschaltung.8, CheckKobinationTechinsch;
-        ''' Module.VerschaltungNeuBerechnen): jeder belegte MPP-Tracker hält die Grenzen des Wechselrichters bei den
-        ''' Auslegungstemperaturen ein (Leerlaufspannung bei der tiefsten unter UdcMax, MPP-Strom bei der höchsten
-        ''' unter Idc max, wie ModPVscout.getLeerlaufMitStatus/getMppStromStatus prüfen). Ohne Wechselrichter False.
+        ''' Module.VerschaltungNeuBerechnen): die technische Prüfung der Verschaltung, die die Auslegung nimmt
+        ''' (ModPVscout.checkVerschaltungTechnisch: Leerlaufspannung, MPP-Spannung und -Strom aller MPP-Tracker bei
+        ''' den Auslegungstemperaturen). Ohne Wechselrichter False.
         ''' </summary>
         Public ReadOnly Property IsTechnischGueltig As Boolean
             Get
                 If Wechselrichter Is Nothing OrElse Wechselrichter.ListMPPTracker Is Nothing Then Return False
-                Dim grenze As Decimal
-                For mppt As Integer = 0 To Wechselrichter.ListMPPTracker.Count - 1
-                    If Strings(mppt) <= 0 Then Continue For
-                    If Not Global.ModPVscout.getLeerlaufMitStatus(Me, mppt, Global.ModPVscout.getMinTemperaturModulUoc_grad(), grenze).Item2 Then Return False
-                    If Not Global.ModPVscout.getMppStromStatus(Me, mppt, Global.ModPVscout.getMaxTemperaturModul_grad(), grenze).Item2 Then Return False
-                Next
-                Return True
+                Return Global.ModPVscout.checkVerschaltungTechnisch(Me)
             End Get
         End Property
 

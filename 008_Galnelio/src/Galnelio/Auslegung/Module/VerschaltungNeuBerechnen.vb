@@ -11,8 +11,8 @@ Namespace Galnelio.Auslegung.[Module]
 
         ''' <summary>
         ''' Die Verschaltung neu: eine Kopie der Prinzipverschaltung mit ihrem Zubehör, wenn sie technisch gültig
-        ''' ist (Verschaltung.IsTechnischGueltig: jeder belegte MPP-Tracker hält die Grenzen des Wechselrichters
-        ''' bei den Auslegungstemperaturen ein); sonst Nothing (die Seite meldet dann
+        ''' ist (Verschaltung.IsTechnischGueltig: die Prüfung der Auslegung, ModPVscout.checkVerschaltungTechnisch,
+        ''' bei den Auslegungstemperaturen); sonst Nothing (die Seite meldet dann
         ''' msg_KeineVerschaltung). Ohne Wechselrichter oder Module Nothing. Die Listen des Zubehörs und die
         ''' übrigen Werte nimmt der Aufruf mit, die Kopie behält das Zubehör der Verschaltung.
         ''' </summary>
