@@ -32,7 +32,7 @@ Namespace Galnelio.PVscout
 
             ' Specific yield and nominal power are printed only when a combination is set.
             If m_Kombination IsNot Nothing Then
-                Dim iSpezErtrag As Decimal = CDec(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(m_Kombination, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), istGroessereAnlageAlsEinfamilienhaus()))
+                Dim iSpezErtrag As Decimal = CDec(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(m_Kombination, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()))
 
                 Dim iLeistung_Jahr_Nenn As Decimal = CDec(m_Kombination.getPNMgesamt(False))
 
@@ -43,7 +43,7 @@ Namespace Galnelio.PVscout
             Dim iLinesPrintedUntilNow As Integer = 0
 
             'Get Print Info
-            Dim myprintInfo As SSD.DruckdatenEigeneSeiten = DirectCast(getPrintInfo(), SSD.DruckdatenEigeneSeiten)
+            Dim myprintInfo As SSD.DruckdatenEigeneSeiten = DirectCast(getDruckdatenEigeneSeiten(), SSD.DruckdatenEigeneSeiten)
             ' A caption must exist at index 0 whenever a first picture exists.
             If myprintInfo IsNot Nothing AndAlso myprintInfo.Bilderliste IsNot Nothing AndAlso myprintInfo.Bilderliste.Count > 0 AndAlso myprintInfo.Bilderliste(0) IsNot Nothing Then
                 iLinesPrintedUntilNow = CInt(iLinesPrintedUntilNow + PrintEngine.writeInto(CDec(infoWidth / 2), p_printingArea, myprintInfo.Bilderliste(0), myprintInfo.Bildertextliste(0)))
@@ -63,7 +63,7 @@ Namespace Galnelio.PVscout
             As Boolean
 
 
-            If dz Is Nothing OrElse dz.Schienensystem Is Nothing OrElse Not dz.Schienensystem.istGeklemmt Then Return False
+            If dz Is Nothing OrElse dz.Gestell Is Nothing OrElse Not Global.GUI.PVGenerator.DachzeichnungAuflistungen.KlemmungKurzeSeite(dz.Gestell) Then Return False
 
             If dz.ListePVModule Is Nothing OrElse dz.ListePVModule.Count <= 1 OrElse _
                dz.ListeSchienen Is Nothing OrElse dz.ListeSchienen.Count <= 1 Then Return False
@@ -84,7 +84,7 @@ Namespace Galnelio.PVscout
 
         End Function
         Private Function ist_Schiene_hochkant(ByVal rail As Galnelio.Dachzeichnung.Data.Rail) As Boolean
-            Dim si As SizeF = rail.forceCalculation()
+            Dim si As SizeF = rail.RailSize
             ' A square size counts as not vertical, so a square rail under a landscape module
             ' triggers the warning.
             If si.Height > si.Width Then

@@ -152,6 +152,11 @@ Namespace Galnelio.Auslegung.Kombination
             End Get
         End Property
 
+        ''' <summary>Die Nennleistung der Anlage in kW (Pnenn in W / 1000), wie die Zusammenfassung des Ausdrucks sie druckt.</summary>
+        Public Function getPNMgesamt(ByVal p_gruppiert As Boolean) As Double
+            Return Pnenn(p_gruppiert) / 1000
+        End Function
+
         Public Function getAnzahlWR() As Integer
             Return getAnzahlWechselrichter()
         End Function
