@@ -12,7 +12,7 @@ Namespace Galnelio.PVscout
 
 
         Private Sub druckeVerschaltungPVGundDCFundWR(ByVal p_DruckeInRechteck As RectangleF, ByVal p_Verschaltung As Verschaltung)
-            Dim anzahlStraenge As Integer = p_Verschaltung.StrangGruppen.GesamtAnzahlStraenge
+            Dim anzahlStraenge As Integer = p_Verschaltung.Anschlussklemmen.AnzahlStraengeGesamt
             ' The inner switch is as wide as the outer switch is high.
             Dim widthInnenDCF As Single = m_HightDCF
             ' Both merge areas span the full height of the print rectangle.
@@ -91,10 +91,10 @@ Namespace Galnelio.PVscout
                 ' This adds one ID per string for groups with a non-zero ID. ListeNennerIds(index)
                 ' below needs at least as many entries as listStraenge, so every drawn string must
                 ' belong to such a group.
-                For indexGruppe As Integer = 0 To p_Verschaltung.StrangGruppen.ToArray().GetLength(0) - 1
-                    If p_Verschaltung.StrangGruppen IsNot Nothing AndAlso p_Verschaltung.StrangGruppen(indexGruppe) IsNot Nothing AndAlso p_Verschaltung.StrangGruppen(indexGruppe).ID <> 0 Then
-                        For indexStrang As Integer = 0 To p_Verschaltung.StrangGruppen(indexGruppe).AnzahlStraenge - 1
-                            ListeNennerIds.Add(p_Verschaltung.StrangGruppen(indexGruppe).ID)
+                For indexGruppe As Integer = 0 To p_Verschaltung.Anschlussklemmen.ToArray().GetLength(0) - 1
+                    If p_Verschaltung.Anschlussklemmen IsNot Nothing AndAlso p_Verschaltung.Anschlussklemmen(indexGruppe) IsNot Nothing AndAlso p_Verschaltung.Anschlussklemmen(indexGruppe).ID <> 0 Then
+                        For indexStrang As Integer = 0 To p_Verschaltung.Anschlussklemmen(indexGruppe).AnzahlStraenge - 1
+                            ListeNennerIds.Add(p_Verschaltung.Anschlussklemmen(indexGruppe).ID)
                         Next
                     End If
                 Next
@@ -149,14 +149,14 @@ Namespace Galnelio.PVscout
                 ' after the gap.
                 Dim anzahlAusgelassen As Integer = anzahlStraenge - anzahlAngezeigt
                 Dim zaehlerStraenge As Integer = 0
-                For indexGruppe As Integer = 0 To p_Verschaltung.StrangGruppen.ToArray().GetLength(0) - 1
-                    If p_Verschaltung.StrangGruppen IsNot Nothing AndAlso p_Verschaltung.StrangGruppen(indexGruppe) IsNot Nothing AndAlso p_Verschaltung.StrangGruppen(indexGruppe).ID <> 0 Then
+                For indexGruppe As Integer = 0 To p_Verschaltung.Anschlussklemmen.ToArray().GetLength(0) - 1
+                    If p_Verschaltung.Anschlussklemmen IsNot Nothing AndAlso p_Verschaltung.Anschlussklemmen(indexGruppe) IsNot Nothing AndAlso p_Verschaltung.Anschlussklemmen(indexGruppe).ID <> 0 Then
                         zaehlerStraenge += 1
                         If indexGruppe + 1 <= anzahlOben Then
-                            listeIds.Add(p_Verschaltung.StrangGruppen(indexGruppe).ID)
+                            listeIds.Add(p_Verschaltung.Anschlussklemmen(indexGruppe).ID)
                         End If
                         If zaehlerStraenge > anzahlStraenge - anzahlUnten Then
-                            listeIds.Add(p_Verschaltung.StrangGruppen(indexGruppe).ID)
+                            listeIds.Add(p_Verschaltung.Anschlussklemmen(indexGruppe).ID)
                         End If
                     End If
                 Next
@@ -189,8 +189,8 @@ Namespace Galnelio.PVscout
                 ZeichneWechselrichter(
                     FuereLeitungenZusammen(
                         ZeichenDCFreischalter(
-                            FuereLeitungenZusammen(p_punkteListe, rectangleZusammenfuehrung1, p_rectangleDCFinnen, p_Verschaltung.DCFreischalter.Typ.AnzahlAnschluesse * 2, -1, 0),
-                            p_rectangleDCFinnen, p_rectangleDCF, p_Verschaltung.DCFreischalter.Typ.AnzahlAnschluesse * 2),
+                            FuereLeitungenZusammen(p_punkteListe, rectangleZusammenfuehrung1, p_rectangleDCFinnen, p_Verschaltung.DCFreischalter.Freischalter.AnzahlEingaenge * 2, -1, 0),
+                            p_rectangleDCFinnen, p_rectangleDCF, p_Verschaltung.DCFreischalter.Freischalter.AnzahlEingaenge * 2),
                         rectangleZusammenfuehrung4, p_rectangleWR, p_Verschaltung.Wechselrichter.AnzahlAnschluesse * 2, -1, 0),
                     p_rectangleWR, p_Verschaltung.Wechselrichter.AnzahlAnschluesse * 2, legtAnDCFam_Wechselrichter_An, False)
             End If
