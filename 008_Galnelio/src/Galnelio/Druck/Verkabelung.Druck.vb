@@ -20,6 +20,10 @@ Namespace Galnelio
                 If liste Is Nothing OrElse liste.getKabelStreckenListen() Is Nothing Then Return New IStrecke() {}
                 Return liste.getKabelStreckenListen()
             End Function
+            ''' <summary>Die Strecken, die an dem Punkt mit dem Namen p_Start (PerepherieIndex.MV1.ToString() ...) beginnen, wie getStrecke.</summary>
+            Public Function GibStrecken(ByVal p_Start As String) As List(Of IStrecke)
+                Return New List(Of IStrecke)(getStrecke(New Galnelio.Typ.PerepherieIndex(p_Start)))
+            End Function
         End Class
 
         Public ReadOnly Property ModulverteilerKabelStrecke As ModulverteilerKabelStrecken

@@ -32,6 +32,12 @@ Partial Public Class Verschaltung
     Public Class GeneratorFeld
         Public Property AnzahlReihen As Integer
         Public Property ModuleProReihe As Integer
+        ''' <summary>Die parallelen Stränge des Felds (seine Reihen), wie der Ausdruck der Auslegung die Kabelstränge zählt.</summary>
+        Public ReadOnly Property AnzahlParallel As Integer
+            Get
+                Return AnzahlReihen
+            End Get
+        End Property
     End Class
 
     ''' <summary>Der PV-Generator der Verschaltung: ein Feld je Anschlussklemme.</summary>
@@ -45,6 +51,27 @@ Partial Public Class Verschaltung
         Default Public ReadOnly Property Item(ByVal p_index As Integer) As GeneratorFeld
             Get
                 Return Felder(p_index)
+            End Get
+        End Property
+        ''' <summary>Die Stranggruppen des Generators (aus PrintRangeAuslegung.9 geschrieben): seine Felder, je Anschlussklemme eines.</summary>
+        Public ReadOnly Property Straenge As GeneratorFeld()
+            Get
+                Return Felder
+            End Get
+        End Property
+        ''' <summary>Die Stranggruppe p_index (Nothing außerhalb der Felder).</summary>
+        Public Function GibStrang(ByVal p_index As Integer) As GeneratorFeld
+            If p_index < 0 OrElse p_index >= Felder.Length Then Return Nothing
+            Return Felder(p_index)
+        End Function
+        ''' <summary>Alle Stränge des Generators: die Reihen aller Felder.</summary>
+        Public ReadOnly Property AnzahlStraenge As Integer
+            Get
+                Dim summe As Integer = 0
+                For Each feld As GeneratorFeld In Felder
+                    If feld IsNot Nothing Then summe += feld.AnzahlReihen
+                Next
+                Return summe
             End Get
         End Property
     End Class

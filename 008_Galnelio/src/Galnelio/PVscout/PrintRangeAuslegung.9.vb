@@ -109,10 +109,10 @@ Namespace Galnelio.PVscout
 
             ' Any null link from the wiring to its route list leaves the count at 0, and it is
             ' still drawn.
-            If p_verschaltung IsNot Nothing AndAlso p_verschaltung.Verkabelung IsNot Nothing AndAlso p_verschaltung.Verkabelung.Kabelstrecken IsNot Nothing Then
+            If p_verschaltung IsNot Nothing AndAlso p_verschaltung.Verkabelung IsNot Nothing AndAlso p_verschaltung.Verkabelung.ModulverteilerKabelStrecke IsNot Nothing Then
                 ' Each element is cast to Artikel.KabelStrecke as the loop runs, so the MV1 route
                 ' list must hold only that type, or InvalidCastException is thrown.
-                For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.MV1.ToString()).ToArray(), IStrecke())
+                For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.ModulverteilerKabelStrecke.GibStrecken(PerepherieIndex.MV1.ToString()).ToArray(), IStrecke())
                     ' A connection lead counts only when its connector type is STECKER. Every
                     ' other route type counts once per route, whatever its connector.
                     If kurve.Streckentyp.Equals(Strecke.ANSCHLUSSLEITUNG) Then
@@ -204,10 +204,10 @@ Namespace Galnelio.PVscout
             Dim width As Single = m_AuslegungProcentModulverteiler2Modulverteiler1Width * m_AuslegungSchaltbildWidth
             Dim anzahlstraengeYStecWR As Integer = 0
 
-            If p_verschaltung IsNot Nothing AndAlso p_verschaltung.Verkabelung IsNot Nothing AndAlso p_verschaltung.Verkabelung.Kabelstrecken IsNot Nothing Then
+            If p_verschaltung IsNot Nothing AndAlso p_verschaltung.Verkabelung IsNot Nothing AndAlso p_verschaltung.Verkabelung.ModulverteilerKabelStrecke IsNot Nothing Then
                 ' Same counting rule as for the MV1 routes, applied to the routes stored under the
                 ' WR key.
-                For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.WR.ToString()).ToArray(), IStrecke())
+                For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.ModulverteilerKabelStrecke.GibStrecken(PerepherieIndex.WR.ToString()).ToArray(), IStrecke())
                     If kurve.Streckentyp.Equals(Strecke.ANSCHLUSSLEITUNG) Then
                         If kurve.Stecker.Equals(Stecker.STECKER) Then
                             anzahlstraengeYStecWR += 1
@@ -231,9 +231,9 @@ Namespace Galnelio.PVscout
             Dim width As Single = m_AuslegungProcentDCTrennschalterWechselrichterWidth * m_AuslegungSchaltbildWidth
             Dim anzahlStraengeMV As Integer = 0
 
-            If p_verschaltung IsNot Nothing AndAlso p_verschaltung.DCTrennschalter IsNot Nothing Then
+            If p_verschaltung IsNot Nothing AndAlso p_verschaltung.DCFreischalter IsNot Nothing Then
                 ' A missing DCTrennschalter leaves 0, and that 0 is still printed.
-                anzahlStraengeMV = p_verschaltung.DCTrennschalter.AnzahlAusgaenge
+                anzahlStraengeMV = p_verschaltung.DCFreischalter.AnzahlAusgaenge
             End If
 
             ZeichneAnzahlStraengeNachRechtsUntenAmLinierten(-width / 2, anzahlStraengeMV)
@@ -249,10 +249,10 @@ Namespace Galnelio.PVscout
             Dim width As Single = m_AuslegungProcentModulverteiler2Modulverteiler1Width * m_AuslegungSchaltbildWidth
             Dim anzahlStraengeMV As Integer = 0
 
-            If p_verschaltung IsNot Nothing AndAlso p_verschaltung.Verkabelung IsNot Nothing AndAlso p_verschaltung.Verkabelung.Kabelstrecken IsNot Nothing Then
+            If p_verschaltung IsNot Nothing AndAlso p_verschaltung.Verkabelung IsNot Nothing AndAlso p_verschaltung.Verkabelung.ModulverteilerKabelStrecke IsNot Nothing Then
                 ' Same counting rule as for the MV1 routes, applied to the routes stored under the
                 ' DCF key.
-                For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.Kabelstrecken.GibStrecken(PerepherieIndex.DCF.ToString()).ToArray(), IStrecke())
+                For Each kurve As Global.PVscout.Artikel.KabelStrecke In CType(p_verschaltung.Verkabelung.ModulverteilerKabelStrecke.GibStrecken(PerepherieIndex.DCF.ToString()).ToArray(), IStrecke())
                     If kurve.Streckentyp.Equals(Strecke.ANSCHLUSSLEITUNG) Then
                         If kurve.Stecker.Equals(Stecker.STECKER) Then
                             anzahlStraengeMV += 1

@@ -49,6 +49,14 @@ Partial Public Class PrintRangeAuslegung
         Return Me.transformRectangleF(p_rect, p_x, p_y)
     End Function
 
+    ''' <summary>
+    ''' Die Höhe eines Teils des Schaltbilds in mm: sein Anteil an der Höhe des Schaltbilds
+    ''' (aus PrintRangeAuslegung.9 geschrieben), wie berechneBreite_mm die Breite rechnet.
+    ''' </summary>
+    Private Function BerechneHoeheAusProzent(ByVal p_anteil As Single) As Single
+        Return p_anteil * Me.m_AuslegungSchaltbildHeight
+    End Function
+
     ''' <summary>Die Breite eines Teils des Schaltbilds in mm, wie berechneBreite_mm.</summary>
     Private Function berechneBreite(ByVal p_anteil As Single) As Single
         Return Me.berechneBreite_mm(p_anteil)

@@ -19,6 +19,17 @@ Namespace Galnelio.Stufe
             End Get
         End Property
 
+        ''' <summary>
+        ''' Die Kabelstränge, die aus der Stufe gehen (aus PrintRangeAuslegung.9 geschrieben): die
+        ''' Ausgänge des Artikels (StranganzahlMax_Ausgang) je Modulverteiler der Stufe; 0 ohne Artikel.
+        ''' </summary>
+        Public ReadOnly Property AnzahlAusgaenge() As Integer
+            Get
+                If m_Modulverteiler Is Nothing Then Return 0
+                Return Me.Anzahl * m_Modulverteiler.StranganzahlMax_Ausgang
+            End Get
+        End Property
+
         ''' <summary>Der Modulverteiler-Artikel der Stufe (Modulverteiler).</summary>
         Public ReadOnly Property Modulverteilerartikel() As Artikel.Modulverteiler
             Get
