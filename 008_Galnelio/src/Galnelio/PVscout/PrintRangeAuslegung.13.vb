@@ -43,8 +43,8 @@ Partial Public Class PrintRangeAuslegung
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("DCFreischalter"), .Bezeichnung, lWidth, "", 0)
             ' Each row's returned area is passed into the next call, so the call order here is the
             ' printed row order.
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Bemessungsstrom"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).Bemessungsstrom & " " & PrintEngine.getText("Ampere"), lWidth, "", 0)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Routeranzahl"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).RouterCount & " " & PrintEngine.getText("Stueck"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Bemessungsstrom"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).ImaxGesamt_A & " " & PrintEngine.getText("Ampere"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Routeranzahl"), CType(p_dcFreischalter.Artikel, Global.PVscout.Artikel.Freischalter).AnzMPPTracker & " " & PrintEngine.getText("Stueck"), lWidth, "", 0)
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Schaltvermoegen") & " " & PrintEngine.getText("Einheit"), CStr(.Schaltvermoegen), lWidth, "", 0)
 
             ' The connection row is printed only for the first entry in Anschluss.GetAll() that
@@ -118,7 +118,7 @@ Partial Public Class PrintRangeAuslegung
         With CType(p_modulverteiler.Artikel, Galnelio.Interface.Elektrik.IModulverteiler)
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Modulverteiler"), .Bezeichnung, lWidth, "", 0)
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Nennstrom"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).Nennstrom & " " & PrintEngine.getText("Ampere"), lWidth, "", 0)
-            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Eingang"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).Eingaenge & " " & PrintEngine.getText("Stueck"), lWidth, "", 0)
+            p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Eingang"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).anzahlEingaenge & " " & PrintEngine.getText("Stueck"), lWidth, "", 0)
             p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Kurzschlussstrom"), CType(p_modulverteiler.Artikel, Galnelio.Artikel.Modulverteiler).Kurzschlussstrom & " " & PrintEngine.getText("Ampere"), lWidth, "", 0)
 
             lMppMergeBankIterator = CType(Galnelio.Typ.Anschluss.GetAll(), Galnelio.Typ.Anschluss())
@@ -168,8 +168,8 @@ Partial Public Class PrintRangeAuslegung
 
             lMppMergeBankIterator = CType(Galnelio.Typ.Anschluss.GetAll(), Galnelio.Typ.Anschluss())
             For Each lMergeBank In lMppMergeBankIterator
-                If .Anschluss Is Nothing Then Exit For
-                If lMergeBank.Equals(.Anschluss) Then
+                If .Anschlussart Is Nothing Then Exit For
+                If lMergeBank.Equals(.Anschlussart) Then
                     p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("MergeBank"), lMergeBank.ToString, lWidth, "", 0)
                     Exit For
                 End If
@@ -180,8 +180,8 @@ Partial Public Class PrintRangeAuslegung
             If .Laenge <> "0" AndAlso Not String.IsNullOrEmpty(CStr(.Laenge)) AndAlso .Laenge < 999 Then
                 p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Laenge") & " " & PrintEngine.getText("Maximum"), CStr(.Laenge), lWidth, "", 0)
             End If
-            If .Querschnitt <> "0" AndAlso Not String.IsNullOrEmpty(CStr(.Querschnitt)) AndAlso .Querschnitt < 999 Then
-                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Querschnitt") & " " & PrintEngine.getText("Maximum"), CStr(.Querschnitt), lWidth, "", 0)
+            If .maxQuerschnitt_qmm <> "0" AndAlso Not String.IsNullOrEmpty(CStr(.maxQuerschnitt_qmm)) AndAlso .maxQuerschnitt_qmm < 999 Then
+                p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText("Querschnitt") & " " & PrintEngine.getText("Maximum"), CStr(.maxQuerschnitt_qmm), lWidth, "", 0)
             End If
         End With
 
