@@ -53,7 +53,7 @@ Namespace Galnelio.PVscout
 			End If
 
 			'Absicherung
-			absicherungText = "" & m_Projekt.Ts.Nvp.Absicherung.ToString() & ""
+			absicherungText = "" & m_Projekt.Ts.Hauptleitung.SicherungStufeNachZaehler.ToString() & ""
 			If Not m_Projekt.Ts.IstAktiv Then
 				absicherungText = String.Empty
 			End If
@@ -79,15 +79,15 @@ Namespace Galnelio.PVscout
 
 			' This row is printed only when inverter power is positive and Absicherungstyp is
 			' KEINESICHERUNG.
-			If m_Projekt.Ts IsNot Nothing AndAlso m_Projekt.Ts.Wechselrichterleistung(-1) > 0D AndAlso m_Projekt.Ts.Nvp.Absicherungstyp = Sicherungstyp.KEINESICHERUNG Then
+			If m_Projekt.Ts IsNot Nothing AndAlso m_Projekt.Ts.Wechselrichterleistung(-1) > 0D AndAlso m_Projekt.Ts.Hauptleitung.SicherungArtNachZaehler = Sicherungstyp.KEINESICHERUNG Then
 				druckeTabellenText(PrintEngine.GetText(""), m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x, m_CursorY, labelWidth, rowHeight, Alignment.LinksMitte, False)
 				druckeTabellenText(absicherungText, m_fontArial10Regular, VBVereinfacher.DrawStringAlignment.StringAlignmentNear, x + labelWidth, m_CursorY, CSng(widthIndented + offsetX), rowHeight, Alignment.LinksMitte, True)
 			End If
 
 			'Vorsicherung
-			vorsicherungText = PrintEngine.GetText("") & "" & m_Projekt.Ts.Nvp.Vorsicherung.ToString() & ""
-			If m_Projekt.Ts IsNot Nothing AndAlso m_Projekt.Ts.Nvp IsNot Nothing Then
-				If m_Projekt.Ts.Nvp.Vorsicherung <= 0D OrElse m_Projekt.Ts.Nvp.Vorsicherungstyp = Sicherungstyp.KEINESICHERUNG Then
+			vorsicherungText = PrintEngine.GetText("") & "" & m_Projekt.Ts.Hauptleitung.SicherungStufeVorZaehler.ToString() & ""
+			If m_Projekt.Ts IsNot Nothing AndAlso m_Projekt.Ts.Hauptleitung IsNot Nothing Then
+				If m_Projekt.Ts.Hauptleitung.SicherungStufeVorZaehler <= 0D OrElse m_Projekt.Ts.Hauptleitung.SicherungArtVorZaehler = Sicherungstyp.KEINESICHERUNG Then
 					vorsicherungText = String.Empty
 				End If
 			End If
@@ -98,7 +98,7 @@ Namespace Galnelio.PVscout
 			' Above the 250 limits this replaces any earlier fuse text, even one blanked for
 			' KEINESICHERUNG or Vorsicherung <= 0. Note that Vorsicherung uses > but Absicherung
 			' uses >=.
-			If m_Projekt.Ts.Nvp.Vorsicherung > 250D Or m_Projekt.Ts.Nvp.Absicherung >= 250D Then
+			If m_Projekt.Ts.Hauptleitung.SicherungStufeVorZaehler > 250D Or m_Projekt.Ts.Hauptleitung.SicherungStufeNachZaehler >= 250D Then
 				If absicherungText <> PrintEngine.GetText("") & "" Then
 					vorsicherungText = PrintEngine.GetText("") & ""
 				Else
