@@ -4,7 +4,7 @@ Imports IXRATEC.Artikel
 Imports Galnelio.Dachzeichnung
 Imports Galnelio.Statik
 
-Namespace IXRATEC
+Namespace Global
 Partial Public Class UserGestellsystemIXRATEC
   Inherits Galnelio.UserControl
   Implements IUserGestellsystemTyp
