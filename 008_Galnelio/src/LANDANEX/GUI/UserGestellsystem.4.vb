@@ -43,7 +43,7 @@ Partial Public Class UserGestellsystem
             comboAustaenderungsWinkel_Grad.Visible = True
             labEinheitAufstaenderungswinkel_Grad.Visible = True
         End If
-        SetGestellsystemtyp(datenDachzeichnung.EinstellungenInsel.Dacheindeckung, CType(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
+        initDachhaken(datenDachzeichnung.GetDacheindeckung(), CType(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
     End Sub
 
     ''' <summary>
@@ -53,7 +53,7 @@ Partial Public Class UserGestellsystem
     Private Sub setHolzSchraubenSichtbarUndOderAktiv()
         '==============================================
         Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = PVscout.Dachzeichnung.DatenDachzeichnung.Instance
-        Dim lDacheindeckung As Galnelio.Typ.Dacheindeckung = datenDachzeichnung.EinstellungenInsel.Dacheindeckung
+        Dim lDacheindeckung As Galnelio.Typ.Dacheindeckung = datenDachzeichnung.GetDacheindeckung()
         If lDacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
             ' Only trapezoidal sheet also disables the box; the other excluded coverings leave
             ' Enabled as it was.
