@@ -8,7 +8,7 @@ Partial Public Class TritonOstWestAufstaenderung
   Protected Sub setzeBodenschienen()
 
     ' platzieren der Rails an den Punkten
-    Call setzeBodenschienen(Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.VertikalAbstand, Me.RoofElemente, Skalierungsfaktor_Dachzeichnung, getL5_m, Oben_m, Unten_m, ModulfeldHoehe)
+    Call setzeBodenschienen(Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.VertikalAbstand_m(Me.ModulausrichtungHochkant), Me.RoofElemente, Me.Skalierungsfaktor, getL5_m, Oben_m, Unten_m, ModulfeldHoehe)
 
   End Sub
 
@@ -170,12 +170,12 @@ Partial Public Class TritonOstWestAufstaenderung
     If Not Me.TragprofileBündigeingelegt Then
       spannweiteSchienen_m = Me.Montagedaten.Profile.oberenTragprofilAbstand_mm / 1000
     End If
-    spannweiteSchienen_m = spannweiteSchienen_m - (Gestellsystem.VertikalAbstand(Not Me.TragprofileBündigeingelegt) / 2)
+    spannweiteSchienen_m = spannweiteSchienen_m - (Gestellsystem.VertikalAbstand_m(Not Me.TragprofileBündigeingelegt) / 2)
     Return spannweiteSchienen_m
   End Function
 
   Public Sub setzeModulklemmleisten()
-    Me.setzeModulklemmleisten(Me.Schienen, Me.ZusammenhaengendePvGeneratorEinheitenVonLinks, Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.horizontalAbstand, Me.RoofElemente, Skalierungsfaktor_Dachzeichnung)
+    Me.setzeModulklemmleisten(Me.Schienen, Me.ZusammenhaengendePvGeneratorEinheitenVonLinks, Gestellsystem.SchienenbreiteEindimensional_m, Gestellsystem.HorizontalAbstand_m(Me.ModulausrichtungHochkant), Me.RoofElemente, Me.Skalierungsfaktor)
   End Sub
 
   Public Sub setzeModulklemmleisten(ByRef Schienen As List(Of Galnelio.Dachzeichnung.Controls.Rail), _

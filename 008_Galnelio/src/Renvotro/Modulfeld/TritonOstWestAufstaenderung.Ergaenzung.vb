@@ -64,6 +64,47 @@ Namespace Renvotro.Modulfeld
         Private Sub windFaktorBestimmen()
         End Sub
 
+        ' Written from its callers (.2.vb), as the east-west Flex field has them: the field's height
+        ' is its greatest height; the roof's height, depth and width without overhang in mm come
+        ' from the roof elements.
+        Private ReadOnly Property ModulfeldHoehe As Double
+            Get
+                Return Me.MaximaleHoehe_m
+            End Get
+        End Property
+
+        Private Class Dachdaten
+            Public Dachhoehe_mm As Double
+            Public BemassungslaengeDachflaeche_mm As Double
+            Public BemassungRechtwinkligeDachbreiteohneUeberstand_mm As Double
+        End Class
+        Private ReadOnly Property Dach As Dachdaten
+            Get
+                Return New Dachdaten With {.Dachhoehe_mm = Me.RoofElemente.DachHoehe_mm,
+                                           .BemassungslaengeDachflaeche_mm = Me.RoofElemente.RoofBottom_mm - Me.RoofElemente.RoofTop_mm,
+                                           .BemassungRechtwinkligeDachbreiteohneUeberstand_mm = Me.RoofElemente.Roofright_mm - Me.RoofElemente.RoofLeft_mm}
+            End Get
+        End Property
+
+        ' Written from its caller getSpannweite_m (.2.vb): the stand's tilt is the system's; the
+        ' support and upper profile spacings and whether the profiles lie flush are held (0/False
+        ' until set).
+        Private Class Profildaten
+            Public Tragschienenabstand_mm As Double
+            Public oberenTragprofilAbstand_mm As Double
+        End Class
+        Private Class Montagedatendaten
+            Public Aufstaenderungswinkel As Decimal
+            Public Profile As New Profildaten
+        End Class
+        Private m_Profile As New Profildaten
+        Private ReadOnly Property Montagedaten As Montagedatendaten
+            Get
+                Return New Montagedatendaten With {.Aufstaenderungswinkel = Me.Gestellsystem.Aufstaenderungswinkel_Grad, .Profile = m_Profile}
+            End Get
+        End Property
+        Private Property TragprofileBündigeingelegt As Boolean
+
     End Class
 End Namespace
 
