@@ -74,6 +74,13 @@ Partial Public Class Projekt
     Public Property VerschattungBerechnet As Boolean
     Public Property g_gk As Boolean
 
+    ' Written from its caller (Renvotro TritonSuedAufstaenderung.5.vb EigengewichtProModulflaeche): the
+    ' project's roof covering with its area weight, held (0 until set).
+    Public Class Eindeckungsdaten
+        Public Property Flaechengewicht As Decimal
+    End Class
+    Public Property Dacheindeckung As New Eindeckungsdaten
+
     ' Written from its callers (UserStandort.2.vb saveGK): whether the site lies on an island or on the coast.
     Public Class Standortlage
         Public Property istAktiv As Boolean

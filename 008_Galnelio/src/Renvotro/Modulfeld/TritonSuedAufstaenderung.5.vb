@@ -152,7 +152,7 @@ Partial Public Class TritonSuedAufstaenderung
     Private Function KorrekturkoeffizientEinModul() As Double
         ' Linear in parapet height, reaching 1/0.85 ≈ 1.176 at 0.1 m and not clamped beyond it;
         ' e.g. 0.05 m gives 1 + 0.176 × 0.5 ≈ 1.088.
-        Return getKoeffizientOhneAttikaEinModul() + (getKoeffizientMitAttikaEinModul() - getKoeffizientOhneAttikaEinModul()) * Me.AttikaHoehe_m / 0.1
+        Return getKoeffizientOhneAttikaEinModul() + (getKoeffizientMitAttikaEinModul() - getKoeffizientOhneAttikaEinModul()) * Me.DatenZeichnung.AttikaHoehe_m / 0.1
     End Function
 #End Region
 
@@ -168,7 +168,7 @@ Partial Public Class TritonSuedAufstaenderung
 
     Private Function KorrekturkoeffizientGroesser16Module() As Double
         ' Both end values are 1.0, so this is 1 for any parapet height.
-        Return getKoeffizientOhneAttikaGroesser16Module() + (getKoeffizientMitAttikaGroesser16Module() - getKoeffizientOhneAttikaGroesser16Module()) * Me.AttikaHoehe_m / 0.1
+        Return getKoeffizientOhneAttikaGroesser16Module() + (getKoeffizientMitAttikaGroesser16Module() - getKoeffizientOhneAttikaGroesser16Module()) * Me.DatenZeichnung.AttikaHoehe_m / 0.1
     End Function
 #End Region
 

@@ -78,5 +78,35 @@ Namespace Renvotro.Modulfeld
             Return Me.Randbereiche.IstInRandbereich(Me.RoofElemente.RoofLeft_mm, Me.RoofElemente.Roofright_mm, Me.RoofElemente.RoofTop_mm, Me.RoofElemente.RoofBottom_mm, mitte)
         End Function
 
+        ' Written from its callers (.5.vb): the roof object is the field's drawing with its pitch;
+        ' its mean thickness and specific weight are held (0 until set).
+        Private Class Dachobjektdaten
+            Public Dachneigung As Double
+            Public Durchschnittsdicke As Double
+            Public Gewichtspezifisch As Double
+        End Class
+        Private m_DachObjekt As New Dachobjektdaten
+        Private ReadOnly Property DachObjekt As Dachobjektdaten
+            Get
+                m_DachObjekt.Dachneigung = Me.DatenZeichnung.Dachneigung
+                Return m_DachObjekt
+            End Get
+        End Property
+
+        ' Written from its caller RandabstandModulFeldKleinerAlsXMeter (.5.vb): the roof's ground
+        ' plan, its four edges in mm as the roof elements give them.
+        Private Class Grundrissdaten
+            Public Links_mm As Double
+            Public Rechts_mm As Double
+            Public Oben_mm As Double
+            Public Unten_mm As Double
+        End Class
+        Private ReadOnly Property Grundriss As Grundrissdaten
+            Get
+                Return New Grundrissdaten With {.Links_mm = Me.RoofElemente.RoofLeft_mm, .Rechts_mm = Me.RoofElemente.Roofright_mm,
+                                                .Oben_mm = Me.RoofElemente.RoofTop_mm, .Unten_mm = Me.RoofElemente.RoofBottom_mm}
+            End Get
+        End Property
+
     End Class
 End Namespace
