@@ -34,6 +34,10 @@ Partial Class RafterPoint
 
     Public Property ClipID As Object
 
+    ' Written from its caller (LANDANEX EinlegesystemZweilagig.3): a fastening point set at a fixed
+    ' place on a roof member; held (False until set).
+    Public Property Fixiert As Boolean
+
 
     ' Values under the names the drawing uses; they are the item's own.
 

@@ -28,14 +28,14 @@ Partial Public Class EinlegesystemZweilagig
                 Dim BefestigungsPunkt As RafterPoint
                 If Not DachKonstruktionenAusrichtungVertikal Then
                     'Grundschienenmitte
-                    Befestigungshoehe = New PointF(CSng(grundschiene.positionInCM.X + grundschiene.RailSize.Width * 0.5), CSng(CDbl(konstruktion.Bottom_cm(True)) + CDbl(Me.DatenZeichnung.getOverhang) * 0.5))
+                    Befestigungshoehe = New PointF(CSng(grundschiene.positionInCM.X + grundschiene.RailSize.Width * 0.5), CSng(CDbl(konstruktion.Bottom_cm(True)) + CDbl(Me.DatenZeichnung.Ueberstand) * 0.5))
                 Else
                     ' The point sits half an overhang to the right of the member's MaxX, at half
                     ' an overhang below the rail's top.
-                    Befestigungshoehe = New PointF(CSng(CDbl(konstruktion.right_cm) + CDbl(Me.DatenZeichnung.getOverhang) * 0.5), CSng(grundschiene.positionInCM.Y + CDbl(Me.DatenZeichnung.getOverhang) * 0.5))
+                    Befestigungshoehe = New PointF(CSng(CDbl(konstruktion.right_cm) + CDbl(Me.DatenZeichnung.Ueberstand) * 0.5), CSng(grundschiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Ueberstand) * 0.5))
                 End If
 
-                BefestigungsPunkt = New RafterPoint(Befestigungshoehe, mDach.Pos.Y, mDach, -1, 10)
+                BefestigungsPunkt = New RafterPoint(Befestigungshoehe, Me.RoofElemente.GetFactor, Me.RoofElemente, -1, 10)
                 BefestigungsPunkt.Fixiert = True
                 BefestigungsPunkte.Add(BefestigungsPunkt)
 
@@ -63,7 +63,7 @@ Partial Public Class EinlegesystemZweilagig
         PVModulListe = PvModule
         ' Both limits are divided by 1000 before the check, so a value of 500 is passed as 0.5.
         ' The module list goes through a local and is then assigned back to PvModule.
-        RoofElemente.UeberschrittenenKragarmPruefen(mUnterbau.Kraegerauskragung / 1000, mUnterbau.getTraegerUeberstand / 1000, PVModulListe, liste, BefestigungsPunkte, Me.RoofElemente, ausgabeDetails)
+        RoofElemente.UeberschrittenenKragarmPruefen(Me.Gestellsystem.Kraegerauskragung / 1000, Me.Gestellsystem.Ueberstand / 1000, PVModulListe, liste, BefestigungsPunkte, Me.RoofElemente, ausgabeDetails)
         PvModule = PVModulListe
     End Sub
 
@@ -124,7 +124,7 @@ Partial Public Class EinlegesystemZweilagig
                 End If
                 If Not (Not kp(0).hatRechtenNachbar) Then
                     ' Dachkonstruktion an der rechten Seite finden
-                    neueSeg2Kon = getDachkonstruktionLautPos(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), False, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    neueSeg2Kon = getDachkonstruktionLautPos(kp(0).Right_cm - CSng(Me.Gestellsystem.Mindestabstand / 100), False, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg2Kon IsNot Nothing Then
 
                         setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
@@ -147,7 +147,7 @@ Partial Public Class EinlegesystemZweilagig
                     setzeGrundTraegerSchienenFrei(kp(0).Left_cm, kp)
                 End If
                 If Not (Not kp(0).hatRechtenNachbar) Then
-                    setzeGrundTraegerSchienenFrei(kp(0).Right_cm - CSng(mUnterbau.Mindestabstand / 100), kp)
+                    setzeGrundTraegerSchienenFrei(kp(0).Right_cm - CSng(Me.Gestellsystem.Mindestabstand / 100), kp)
                 End If
             ElseIf Not getHorizontal AndAlso Not DachKonstruktionenAusrichtungVertikal Then
                 If Not (Not kp(0).hatOberenNachbar) Then
@@ -167,7 +167,7 @@ Partial Public Class EinlegesystemZweilagig
                     End If
                 End If
                 If Not (Not kp(0).hatUnterenNachbar) Then
-                    Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), False, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion)
+                    Dim neueSeg2Kon As Dachkonstruktion = getDachkonstruktionLautPos(kp(0).Bottom_cm - CSng(Me.Gestellsystem.Mindestabstand / 100), False, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion)
                     If neueSeg2Kon IsNot Nothing Then
                         setzeGrundSchienenParalellZurDk(neueSeg2Kon, kp)
 
@@ -185,7 +185,7 @@ Partial Public Class EinlegesystemZweilagig
                     setzeGrundTraegerSchienenFrei(kp(0).Top_cm, kp)
                 End If
                 If Not (Not kp(0).hatUnterenNachbar) Then
-                    setzeGrundTraegerSchienenFrei(kp(0).Bottom_cm - CSng(mUnterbau.Mindestabstand / 100), kp)
+                    setzeGrundTraegerSchienenFrei(kp(0).Bottom_cm - CSng(Me.Gestellsystem.Mindestabstand / 100), kp)
                 End If
 
             End If

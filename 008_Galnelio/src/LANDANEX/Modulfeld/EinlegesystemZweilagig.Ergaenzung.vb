@@ -129,6 +129,14 @@ Namespace LANDANEX.Modulfeld
                 Return p_Modul.Top_cm <= reihenverbindungLinks_cm AndAlso p_Modul.Bottom_cm >= reihenverbindungLinks_cm
             End Function
         End Class
+
+        ' Written from its caller UeberkragungKoriegieren (.3.vb): the field's module rails run
+        ' horizontally.
+        Private ReadOnly Property getHorizontal As Boolean
+            Get
+                Return Me.EinlegeSchienen.Count > 0 AndAlso Me.EinlegeSchienen(0).istHorizontal()
+            End Get
+        End Property
     End Class
 
 End Namespace
@@ -140,6 +148,10 @@ Namespace LANDANEX.Gestellsystem
         Public Property EinlegeschienenBreite As Decimal
         Public Property Ueberstand As Decimal
         Public Property Dachziegelueberstand_cm As Decimal
+        ' Written from the field's .3 (kragArmPruefen, UeberkragungKoriegieren): the carrier's
+        ' cantilever and the least distance to a roof member; held, 0 until set.
+        Public Property Kraegerauskragung As Decimal
+        Public Property Mindestabstand As Decimal
         Public Function getEinlegeschienenBreite(ByVal p_Dachtyp As Galnelio.Typ.Dachkonstruktion) As Decimal
             Return Me.EinlegeschienenBreite
         End Function

@@ -711,6 +711,13 @@ Namespace PVscout.Dachzeichnung
         Public Property hoeheRand_m As Double
         Public Property breiteRand_m As Double
         Public Property Ueberstand As Double
+        ' Written from its caller (LANDANEX EinlegesystemZweilagig.3 kragArmPruefen): whether the
+        ' cantilever check is on and whether the roof's purlin is reinforced; held (False until set).
+        Public Property KragarmPruefungAktiv As Boolean
+        Public Class Pfettendaten
+            Public Property IstVerstaerkt As Boolean
+        End Class
+        Public Property Pfette As New Pfettendaten
         Public Property Profilart As Object
         Public Property DachkonstruktionEingezeichnet As Boolean
         Public Property AusrichtungAutoAnpassen As Boolean
