@@ -32,8 +32,8 @@ Partial Public Class UserGestellsystemAuslastung
         ' Rail selections are kept only while the panel tab is active; on any other tab both stay
         ' Nothing and fillSchienen gets no preselection.
         If userRegisterkarten.AktiveRegisterkarte.ToUpper() = panelRegisterkarte.Name.ToUpper() Then
-            ausgewaehlteSchiene = DirectCast(SchieneUnten, Typ.Schienentyp)
-            ausgewaehlteSchieneOben = DirectCast(SchieneOben, Typ.Schienentyp)
+            ausgewaehlteSchiene = DirectCast(cbSchieneUnten.SelectedItem, Typ.Schienentyp)
+            ausgewaehlteSchieneOben = DirectCast(cbSchieneOben.SelectedItem, Typ.Schienentyp)
         End If
 
         ' ListView.Clear removes the columns as well as the items, so the columns are rebuilt
@@ -66,7 +66,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' With no module, or an unknown or missing frame, every clamp is listed and selection
         ' restore is skipped.
         If p_PVModul Is Nothing OrElse Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.Modulrahmen OrElse p_PVModul.Modulrahmen Is Nothing Then
-            Dim moeglicheKlemmen() As Typ.Klemmsystem = Typ.UserKlemmsystemHG.getMoeglicheKlemmen()
+            Dim moeglicheKlemmen() As Typ.Klemmsystem = Typ.Klemmsystem.getKlemmsysteme()
             For Each l_KS As Typ.Klemmsystem In moeglicheKlemmen
                 ListBoxKlemmen.Items.Add(l_KS)
             Next
@@ -74,14 +74,14 @@ Partial Public Class UserGestellsystemAuslastung
         End If
 
         If Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.Modulrahmen Then
-            Dim moeglicheKlemmenRahmen() As Typ.Klemmsystem = Typ.UserKlemmsystemHG.getMoeglicheKlemmen()
+            Dim moeglicheKlemmenRahmen() As Typ.Klemmsystem = Typ.Klemmsystem.getKlemmsysteme()
             For Each l_KS As Typ.Klemmsystem In moeglicheKlemmenRahmen
                 ListBoxKlemmen.Items.Add(l_KS)
             Next
         End If
 
         If p_PVModul.Modulrahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.Modulrahmen.ToString() = "281104" Then
-            Dim moeglicheKlemmen2() As Typ.Klemmsystem = Typ.UserKlemmsystemHG.getMoeglicheKlemmen()
+            Dim moeglicheKlemmen2() As Typ.Klemmsystem = Typ.Klemmsystem.getKlemmsysteme()
             For Each l_KS As Typ.Klemmsystem In moeglicheKlemmen2
                 ListBoxKlemmen.Items.Add(l_KS)
             Next
@@ -131,7 +131,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' The load suffix goes only on two-layer systems with no static module fields. It needs a
         ' selected system type and at least one entry in ListViewBfms, whose first tag must be a
         ' Haken.
-        If CType(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).Equals(PVscout.Gestellsystem.GestellsystemManager.ELMENIA_ZWEILAGIG) AndAlso CType(My.Application.MainForm, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.StatikModulfelder.Count = 0 Then
+        If CType(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp).Equals(PVscout.Gestellsystem.GestellsystemManager.ELMENIA_ZWEILAGIG) AndAlso CType(ModPVscout.g_dlgMain.navUserMainFrameUserContainer, Galnelio.Controls.Navigation.UserMainFrame).userDachZeichnung1.StatikModulfelder.Count = 0 Then
 
             ' NwP49 hooks put one suffix on rails and the other on traverses; every other hook
             ' gets them the other way round.

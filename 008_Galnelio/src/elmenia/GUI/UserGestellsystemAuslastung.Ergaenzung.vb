@@ -1,0 +1,21 @@
+Namespace elmenia.GUI
+
+    ' Members the rail and column set-up of UserGestellsystemAuslastung.4 calls and that no file
+    ' declares; written from those callers.
+    Partial Public Class UserGestellsystemAuslastung
+
+        ' Fills the lower and the upper rail choice with the maker's rail types and selects the
+        ' given ones.
+        Private Sub fillSchienen(ByVal p_SchieneUnten As Typ.Schienentyp, ByVal p_SchieneOben As Typ.Schienentyp)
+            Me.fuelleSchienenAuswahl(Me.cbSchieneUnten, p_SchieneUnten)
+            Me.fuelleSchienenAuswahl(Me.cbSchieneOben, p_SchieneOben)
+        End Sub
+
+        ' Whether the hook is an NwP49, by the name the hook carries.
+        Private Function isHaken_NwP49(ByVal p_Haken As Artikel.Haken) As Boolean
+            Return p_Haken IsNot Nothing AndAlso CStr(p_Haken.getBefestigungsmittelName()).Contains("NwP49")
+        End Function
+
+    End Class
+
+End Namespace
