@@ -3378,5 +3378,14 @@ Partial Public Class RoofElemente
         Return punkte
     End Function
 
+
+    ' Written from its caller (elmenia UserGestellsystemAuslastung.8, after DeleteAllModule): lays
+    ' the modules again from the roof's drawing data.
+    Public Sub ModuleErzeugen(ByVal p_Neu As Boolean)
+        If Me.parentRoof IsNot Nothing AndAlso Me.parentRoof.DatenZeichnung IsNot Nothing Then
+            Me.LesePVModuleEin(Me.parentRoof.DatenZeichnung)
+        End If
+    End Sub
+
 End Class
 

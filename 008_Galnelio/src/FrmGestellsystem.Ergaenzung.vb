@@ -16,4 +16,9 @@ Partial Class FrmGestellsystem
         Me.init()
     End Sub
 
+
+    ' Written from its caller (elmenia UserGestellsystemAuslastung.8): whether the screen is
+    ' loading; held (False until set).
+    Public Property IsLoading As Boolean
+
 End Class

@@ -50,6 +50,14 @@ Partial Class RafterPoint
         End Set
     End Property
 
+
+    ' Written from its caller (elmenia UserGestellsystemAuslastung.8): whether the point's centre
+    ' lies on the given rail.
+    Public Function istPareschenMittelSchiene(ByVal p_Schiene As Rail) As Boolean
+        Dim mitte As New PointF(Me.Left_cm + Me.PointSize * 0.5F, Me.Top_cm + Me.PointSize * 0.5F)
+        Return mitte.X >= p_Schiene.Left_cm AndAlso mitte.X <= p_Schiene.Right_cm AndAlso mitte.Y >= p_Schiene.Top_cm AndAlso mitte.Y <= p_Schiene.Bottom_cm
+    End Function
+
 End Class
 
 End Namespace

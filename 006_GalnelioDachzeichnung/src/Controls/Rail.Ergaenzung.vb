@@ -67,6 +67,17 @@ Partial Class Rail
                p_Punkt_cm.Y >= Me.Top_cm AndAlso p_Punkt_cm.Y <= Me.Bottom_cm
     End Function
 
+
+    ' Written from its caller (elmenia UserGestellsystemAuslastung.8): whether the given rail
+    ' crosses this rail's column (their left-right extents overlap).
+    Public Function istSchieneInSpalte(ByVal p_Schiene As Rail) As Boolean
+        Return Me.Left_cm <= p_Schiene.Right_cm AndAlso Me.Right_cm >= p_Schiene.Left_cm
+    End Function
+
+    Public Function istSchiene1_inSpalte(ByVal p_Schiene As Rail) As Boolean
+        Return p_Schiene.istSchieneInSpalte(Me)
+    End Function
+
 End Class
 
 End Namespace

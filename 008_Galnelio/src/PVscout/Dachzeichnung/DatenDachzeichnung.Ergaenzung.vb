@@ -714,6 +714,10 @@ Namespace PVscout.Dachzeichnung
         ' Written from its caller (LANDANEX EinlegesystemZweilagig.3 kragArmPruefen): whether the
         ' cantilever check is on and whether the roof's purlin is reinforced; held (False until set).
         Public Property KragarmPruefungAktiv As Boolean
+        ' Written from its caller (elmenia UserGestellsystemAuslastung.8): the adjustment of the
+        ' roof-member count in percent and the senders on the roof; held (0 until set).
+        Public Property AnpassungDKAnzahl_prozent As Decimal
+        Public Property getVorhandeneSender As Decimal
         Public Class Pfettendaten
             Public Property IstVerstaerkt As Boolean
         End Class

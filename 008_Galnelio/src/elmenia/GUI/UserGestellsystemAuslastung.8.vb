@@ -75,7 +75,7 @@ Partial Public Class UserGestellsystemAuslastung
         If ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.StatikModulfelder.Count > 0 AndAlso
                 modulNeu Then
             ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.RoofElemente1.ListePVModule.Clear()
-            Dachmanager.Module_loeschen(ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.RoofElemente1)
+            ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.RoofElemente1.DeleteAllModule()
             ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.RoofElemente1.ModuleErzeugen(True)
             ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.RoofElemente1.Refresh()
             ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.StatikModulfelder.Clear()
@@ -102,7 +102,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' Spacing in metres is the roof's adjustment percentage times the factor of the chosen
         ' occupancy. For example, 80 % with factor 1.2 gives 0.96.
         abstandBFMAktuell_m = CDbl(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).AnpassungDKAnzahl_prozent / 100 *
-            CDec(CType(Me.comboGestellbelegung.SelectedItem, Galnelio.Typ.GestellBelegung).Faktor))
+            CDec(CType(Me.comboGestellbelegung.SelectedItem, Galnelio.Typ.GestellBelegung).getValue()))
 
         ' Only the explicit button call (True) goes through the module reset. A combo change
         ' recalculates without it.
@@ -113,7 +113,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' The static path needs at least one static module field and a elmenia frame system on
         ' the current roof. In every other case only the rail loads are computed from the spacing.
         If ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.StatikModulfelder.Count > 0 AndAlso
-                TypeOf CType(ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.Daten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem Is PVscout.BaseGestellsystem.elmenia Then
+                TypeOf CType(ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem Is PVscout.BaseGestellsystem.elmenia Then
             AuslastungMitStatikModulfeldBerechnen(ModPVscout.g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.StatikModulfelder,
                 CDec(abstandBFMAktuell_m),
                 p_BerechnungDurchfuehren)

@@ -53,7 +53,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         ' getAktuellesDach must return a drawing here, because reading WindzoneModule on Nothing
         ' throws.
-        windzoneModule = dachZeichnung.WindzoneModule
+        windzoneModule = dachZeichnung.Windzone
 
         ' anzahlBfm is 2 only for ELMENIA_ZWEILAGIG; every other system type keeps 1.
         anzahlBfm = 1
@@ -191,7 +191,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         modul = CType(Me.Parent, FrmGestellsystem).PVModul
 
-        windzoneModule = dachZeichnung.WindzoneModule
+        windzoneModule = dachZeichnung.Windzone
 
         anzahlBfm = 1
         If (Me.gestellsystemTyp = GestellsystemManager.ELMENIA_ZWEILAGIG) Then
@@ -295,7 +295,7 @@ Partial Public Class UserGestellsystemAuslastung
     ''' </summary>
     Private Sub cbMitAufliegen_CheckedChanged(sender As Object, e As EventArgs)
 
-        BerechneAuslastung(True)
+        AuslastungBerechnen(True)
 
     End Sub
 
@@ -317,7 +317,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         Dim modul As Galnelio.Artikel.PVModul = CType(Me.Parent, FrmGestellsystem).PVModul
 
-        Dim windzoneModule As Decimal = dachZeichnung.WindzoneModule
+        Dim windzoneModule As Decimal = dachZeichnung.Windzone
 
         Dim anzahlBfm As Integer = 1
         If Me.gestellsystemTyp = GestellsystemManager.ELMENIA_ZWEILAGIG Then
@@ -346,7 +346,7 @@ Partial Public Class UserGestellsystemAuslastung
         ' lists.
         ListenZuruecksetzen()
 
-        BerechneMoeglicheBelegungModulfeld(abstandBFM_m)
+        BerechneAuslastungSchienen(abstandBFM_m)
 
     End Sub
 

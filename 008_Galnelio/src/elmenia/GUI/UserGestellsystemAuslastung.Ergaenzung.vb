@@ -16,6 +16,23 @@ Namespace elmenia.GUI
             Return p_Haken IsNot Nothing AndAlso CStr(p_Haken.getBefestigungsmittelName()).Contains("NwP49")
         End Function
 
+
+        ' Written from its callers (.8.vb, .9.vb): empties the result column of a utilisation
+        ' list, so that a new calculation starts from the bare rows.
+        Private Sub AuslastungListeLeeren(ByVal p_lv As ListView)
+            For Each item As ListViewItem In p_lv.Items
+                While item.SubItems.Count > 1
+                    item.SubItems.RemoveAt(1)
+                End While
+            Next
+        End Sub
+
+        ' The rail and base-carrier lists that the calculation without statics rates.
+        Private Sub ListenZuruecksetzen()
+            Me.AuslastungListeLeeren(Me.listViewSchienenHalterPosition)
+            Me.AuslastungListeLeeren(Me.listViewGrundTraegerHalterPosition)
+        End Sub
+
     End Class
 
 End Namespace
