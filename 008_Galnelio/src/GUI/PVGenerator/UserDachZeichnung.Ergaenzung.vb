@@ -1,6 +1,16 @@
 Namespace GUI.PVGenerator
 Partial Class UserDachZeichnung
 
+    Private m_UserDachModule As UserDachModule
+
+    ''' <summary>Die Module dieser Ansicht mit der Vorschau des Modulfelds (UserModulfeld.4).</summary>
+    Public ReadOnly Property UserDachModule As UserDachModule
+        Get
+            If m_UserDachModule Is Nothing Then m_UserDachModule = New UserDachModule(Me)
+            Return m_UserDachModule
+        End Get
+    End Property
+
     ''' <summary>
     ''' Das Dach dieser Ansicht (Roof1), unter den Namen, mit denen die Teile der Ansicht es ansprechen.
     ''' </summary>
@@ -44,6 +54,11 @@ Partial Class UserDachZeichnung
     ''' <summary>True, wenn der Bereich (in den Einheiten der Region) einen Teil des gesperrten Bereichs trifft; ohne gesperrten Bereich False.</summary>
     Private Shared Function IsInDeniedArea(ByVal p_Bereich As System.Drawing.RectangleF, ByVal p_GesperrterBereich As System.Drawing.Region) As Boolean
         Return p_GesperrterBereich IsNot Nothing AndAlso p_GesperrterBereich.IsVisible(p_Bereich)
+    End Function
+
+    ''' <summary>Ob die simulierte Last einer verlängerten Schiene (UserDachZeichnung.16) nirgends in den gesperrten Bereich reicht (nicht IsInDeniedArea).</summary>
+    Private Shared Function isSimulierteLastRechtfertigungOk(ByVal p_SimulierteLast As System.Drawing.RectangleF, ByVal p_GesperrterBereich As System.Drawing.Region) As Boolean
+        Return Not IsInDeniedArea(p_SimulierteLast, p_GesperrterBereich)
     End Function
 
     ''' <summary>Der Text eines Schlüssels in der eingestellten Sprache (für die Meldungen der Ansicht).</summary>
