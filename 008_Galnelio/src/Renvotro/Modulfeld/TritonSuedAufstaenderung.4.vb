@@ -16,7 +16,7 @@ Partial Public Class TritonSuedAufstaenderung
         Dim kraftbeiwertUnten, kraftbeiwertoben As Renvotro.Gestellsystem.Ballastberechnung.Kraftbeiwerte
 
 
-        wert_unten = Me.getTabellenGroesseUnten(p_vergleichsWert)
+        wert_unten = Me.getModulanzahlNiedrigerAlsVergleichswert(p_vergleichsWert)
 
         wert_oben = Me.getTabellenGroesseOben(p_vergleichsWert)
 
@@ -69,11 +69,11 @@ Partial Public Class TritonSuedAufstaenderung
             ' mass in kg. The own weight MAVW per area is then credited against it, so the result
             ' can be negative. Semiflexible fields also apply the building projection factor
             ' sigma.
-            Return Me.SicherheitsbeiwertAbheben * Me.BoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * _Kraftbeiwert.Abheben_cFz * Me.getGebaeudeProjektionsfaktor_sigma * Me.H / Me.B / 9.81 - MAVW * Me.getModulflaecheEinerEinheit()
+            Return Me.SicherheitsbeiwertAbheben * Me.BoehenStaudruck * 1000 * Me.ModulfaecheEinerEinheit * _Kraftbeiwert.Abheben_cFz * Me.getGebaeudeProjektionsfaktor_sigma * Me.H / Me.B / 9.81 - MAVW * Me.ModulfaecheEinerEinheit
         Else
 
             ' Same formula as the semiflexible case, but without the projection factor sigma.
-            Return Me.SicherheitsbeiwertAbheben * Me.BoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * _Kraftbeiwert.Abheben_cFz * Me.H / Me.B / 9.81 - MAVW * Me.getModulflaecheEinerEinheit
+            Return Me.SicherheitsbeiwertAbheben * Me.BoehenStaudruck * 1000 * Me.ModulfaecheEinerEinheit * _Kraftbeiwert.Abheben_cFz * Me.H / Me.B / 9.81 - MAVW * Me.ModulfaecheEinerEinheit
         End If
 
 
@@ -93,12 +93,12 @@ Partial Public Class TritonSuedAufstaenderung
         If Me.istSemiflexiblesModulfeld Then
             ' The tangential term is divided by the reference value c_ref, so c_ref must not be
             ' zero. Semiflexible fields weight c_t by RahmenHoeheC and c_n by LCTKorrekturfaktor.
-            Return Me.SicherheitsbeiwertVerschieben * Me.BoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * Me.H / Me.B / 9.81 * (_Kraftbeiwert.Verschieben_cFxy * Me.RahmenHoeheC / Me.UnterkonstruktionsLage.c_ref + _Kraftbeiwert.Verschieben_cFz * LCTKorrekturfaktor) - MAVW * Me.getModulflaecheEinerEinheit
+            Return Me.SicherheitsbeiwertVerschieben * Me.BoehenStaudruck * 1000 * Me.ModulfaecheEinerEinheit * Me.H / Me.B / 9.81 * (_Kraftbeiwert.Verschieben_cFxy * Me.RahmenHoeheC / Me.UnterkonstruktionsLage.c_ref + _Kraftbeiwert.Verschieben_cFz * LCTKorrekturfaktor) - MAVW * Me.ModulfaecheEinerEinheit
         Else
 
             ' Sliding resistance is c_t divided by c_ref plus the normal coefficient c_n. Like
             ' lifting, the own weight is subtracted and the result may be negative.
-            Return Me.SicherheitsbeiwertVerschieben * Me.BoehenStaudruck * 1000 * Me.getModulflaecheEinerEinheit * Me.H / Me.B / 9.81 * (_Kraftbeiwert.Verschieben_cFxy / Me.UnterkonstruktionsLage.c_ref + _Kraftbeiwert.Verschieben_cFz) - MAVW * Me.getModulflaecheEinerEinheit
+            Return Me.SicherheitsbeiwertVerschieben * Me.BoehenStaudruck * 1000 * Me.ModulfaecheEinerEinheit * Me.H / Me.B / 9.81 * (_Kraftbeiwert.Verschieben_cFxy / Me.UnterkonstruktionsLage.c_ref + _Kraftbeiwert.Verschieben_cFz) - MAVW * Me.ModulfaecheEinerEinheit
         End If
 
 

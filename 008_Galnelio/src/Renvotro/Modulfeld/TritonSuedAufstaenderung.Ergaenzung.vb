@@ -108,5 +108,91 @@ Namespace Renvotro.Modulfeld
             End Get
         End Property
 
+        ' Written from the ballast calculation (.4.vb): the norm values of the six wind-load
+        ' standards the field builds, under the names .4 reads; the standard is DE, the variants
+        ' follow in the order the field declares them (A, CH, PL, DK, GB).
+        Private Class Normwerte
+            Public SicherheitsbeiwertAbheben As Double
+            Public SicherheitsbeiwertVerschieben As Double
+            Public SicherheitsStaendigeLast As Double
+            Public BoehenStaudruck As Double
+            Public Sub New(ByVal p_Norm As Object)
+                Me.SicherheitsbeiwertAbheben = p_Norm.SicherheitsbeiwertAbheben
+                Me.SicherheitsbeiwertVerschieben = p_Norm.SicherheitsbeiwertVerschieben
+                Me.SicherheitsStaendigeLast = p_Norm.SicherheitsbeiwertStaendigeLasten
+                Me.BoehenStaudruck = p_Norm.Boenstaudruck_kNproqm
+            End Sub
+        End Class
+        Private ReadOnly Property NormwerteStandard As Normwerte
+            Get
+                Return New Normwerte(Me.DIN_EN1991_1_4_DE)
+            End Get
+        End Property
+        Private ReadOnly Property NormwerteVariante1 As Normwerte
+            Get
+                Return New Normwerte(Me.OENORM_EN_1991_1_4_A)
+            End Get
+        End Property
+        Private ReadOnly Property NormwerteVariante2 As Normwerte
+            Get
+                Return New Normwerte(Me.SIA_261_CH)
+            End Get
+        End Property
+        Private ReadOnly Property NormwerteVariante3 As Normwerte
+            Get
+                Return New Normwerte(Me.PN_EN_1991_1_4_PL)
+            End Get
+        End Property
+        Private ReadOnly Property NormwerteVariante4 As Normwerte
+            Get
+                Return New Normwerte(Me.DS_EN_1991_1_4_DK)
+            End Get
+        End Property
+        Private ReadOnly Property NormwerteVariante5 As Normwerte
+            Get
+                Return New Normwerte(Me.BS_EN_1991_1_4_GB)
+            End Get
+        End Property
+
+        ' The next table row above the value (the row below is getModulanzahlNiedrigerAlsVergleichswert),
+        ' as the Flex field's getModulanzahlHoeherAlsVergleichswert.
+        Private Function getTabellenGroesseOben(ByVal p_vergleichsWert As Integer) As Integer
+            Return SchluesselSpalteL.Where(Function(x) x > p_vergleichsWert).OrderBy(Function(x) x).Take(1).First
+        End Function
+
+        ' The substructure layer: its module's area from the system's module; the reference
+        ' coefficient c_ref held (1 until set).
+        Private Class Modultypdaten
+            Public Modulflaeche As Double
+        End Class
+        Private Class Modulstatikdaten
+            Public Modultyp As New Modultypdaten
+        End Class
+        Private Class Unterkonstruktionsdaten
+            Public Modulstatik As New Modulstatikdaten
+            Public c_ref As Double = 1
+        End Class
+        Private m_UnterkonstruktionsLage As New Unterkonstruktionsdaten
+        Private ReadOnly Property UnterkonstruktionsLage As Unterkonstruktionsdaten
+            Get
+                If Me.Gestellsystem.Modul IsNot Nothing Then m_UnterkonstruktionsLage.Modulstatik.Modultyp.Modulflaeche = Me.Gestellsystem.Modul.Flaeche_m2
+                Return m_UnterkonstruktionsLage
+            End Get
+        End Property
+
+        ' The correction factors of the ballast formulas (.4.vb), held and neutral (1) until set;
+        ' the own weight per area MAVW held (0 until set); a field is not semiflexible until set.
+        Private Property Erntefaktor As Double = 1
+        Private Property ErntefaktorVertikal As Double = 1
+        Private Property H As Double = 1
+        Private Property B As Double = 1
+        Private Property RahmenHoeheC As Double = 1
+        Private Property LCTKorrekturfaktor As Double = 1
+        Private Property MAVW As Double
+        Private Property istSemiflexiblesModulfeld As Boolean
+        Private Function getGebaeudeProjektionsfaktor_sigma() As Double
+            Return 1
+        End Function
+
     End Class
 End Namespace
