@@ -69,7 +69,7 @@ Partial Public Class FrmInternetUpdate
         Return False
     End Function
 
-    Private Sub buFrmBaseOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub buFrmBaseOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cCmdStart.Click
         ' A second start is refused while any download runs, because RunWorkerAsync on a busy
         ' BackgroundWorker throws InvalidOperationException.
         If Me.sindBackgroundWorkerAktiv Then
@@ -91,12 +91,12 @@ Partial Public Class FrmInternetUpdate
         End If
 
         ' A disabled checkbox is ignored even when it is checked.
-        If cbProgrammUpdate.Enabled And cbProgrammUpdate.Checked Then bgwProgrammUpdate.RunWorkerAsync()
-        If cbDatenbankUpdate.Enabled And cbDatenbankUpdate.Checked Then bgwDatenbankUpdate.RunWorkerAsync()
-        If cbStandortUpdate.Enabled AndAlso cbStandortUpdate.Checked Then bgwStandortUpdate.RunWorkerAsync()
+        If cChkProgram.Enabled And cChkProgram.Checked Then bgwProgrammUpdate.RunWorkerAsync()
+        If cChkCatalog.Enabled And cChkCatalog.Checked Then bgwDatenbankUpdate.RunWorkerAsync()
+        If cChkBundle.Enabled AndAlso cChkBundle.Checked Then bgwStandortUpdate.RunWorkerAsync()
     End Sub
 
-    Private Sub buCloseClick(ByVal p_Sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub buCloseClick(ByVal p_Sender As System.Object, ByVal e As System.EventArgs) Handles buFrmBaseClose.Click
         CloseDialog(DirectCast(p_Sender, ButtonLanguage).DialogResult)
     End Sub
 

@@ -52,7 +52,7 @@ Partial Public Class FrmInternetUpdate
 	''' Runs on the UI thread and writes the pending message that worker code left through
 	''' addFehlermeldung.
 	''' </summary>
-	Private Sub m_Timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub m_Timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_Timer.Tick
 
 		Me.Cursor = Cursors.WaitCursor
 
@@ -125,14 +125,14 @@ Partial Public Class FrmInternetUpdate
 	''' <param name="sender"></param>
 	''' <param name="e"></param>
 	''' <remarks></remarks>
-	Private Sub FrmInternetUpdate_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+	Private Sub FrmInternetUpdate_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.FormClosing
 		' The form cannot be closed while an update is still running.
 		If Me.updateLaeuft() Then
 			e.Cancel = True
 		End If
 	End Sub
 
-	Private Sub FrmInternetUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub FrmInternetUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 		Me.resetStatus()
 	End Sub
 
@@ -142,15 +142,15 @@ Partial Public Class FrmInternetUpdate
 
 		startEnabled = False
 
-		If Me.cbProgrammUpdate.Enabled Then
-			If Me.cbProgrammUpdate.Checked Then
+		If Me.cChkProgram.Enabled Then
+			If Me.cChkProgram.Checked Then
 				startEnabled = True
 			End If
 		End If
 
 		' A checked box counts only while it is enabled, so a disabled group cannot enable Start.
-		If Me.cbDatenbankUpdate.Enabled Then
-			If Me.cbDatenbankUpdate.Checked Then
+		If Me.cChkCatalog.Enabled Then
+			If Me.cChkCatalog.Checked Then
 				startEnabled = True
 			End If
 		End If
@@ -164,10 +164,10 @@ Partial Public Class FrmInternetUpdate
 		Me.btnStart.Enabled = startEnabled
 	End Sub
 
-	Private Sub grpDatenbank_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub grpDatenbank_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cGbCatalog.EnabledChanged
 		' Keeps the checkbox in step with its group, so checkButtonStart ignores the database
 		' option while the group is disabled.
-		Me.cbDatenbankUpdate.Enabled = Me.grpDatenbank.Enabled
+		Me.cChkCatalog.Enabled = Me.cGbCatalog.Enabled
 	End Sub
 
 	Private Sub schreibeAnzahlStandorte(ByVal p_local As Integer, ByVal p_web As Integer)
@@ -266,16 +266,16 @@ Partial Public Class FrmInternetUpdate
 
 	End Function
 
-	Private Sub cbProgrammUpdate_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub cbProgrammUpdate_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cChkProgram.CheckedChanged
 
 		Dim m_ctrl As Control
 
-		For Each m_ctrl In Me.grpProgramm.Controls
+		For Each m_ctrl In Me.cGbProgram.Controls
 			' The checkbox and the progress bar stay out of this loop. If the checkbox disabled
 			' itself, it could not be checked again.
-			If m_ctrl.Name <> Me.cbProgrammUpdate.Name Then
+			If m_ctrl.Name <> Me.cChkProgram.Name Then
 				If m_ctrl.Name <> Me.pbProgramm.Name Then
-					If Me.cbProgrammUpdate.Checked Then
+					If Me.cChkProgram.Checked Then
 						m_ctrl.Enabled = True
 					Else
 						m_ctrl.Enabled = False

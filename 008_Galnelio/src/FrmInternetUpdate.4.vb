@@ -30,7 +30,7 @@ Partial Public Class FrmInternetUpdate
 
 #Region "Programmupdate"
     Private m_filenameProgramm As String
-    Private Sub BackgroundWorkerLizenzdatei_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorkerLizenzdatei_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles cBwSearchUpdate.DoWork
         Dim stateCheck As ModLizenz.stateCheckLicense
 
         If s_license Is Nothing Then Return
@@ -45,17 +45,17 @@ Partial Public Class FrmInternetUpdate
             s_license.getPathModulTable(m_licenseFileName)
         End If
     End Sub
-    Private Sub BackgroundWorkerProgrammUpdate_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorkerProgrammUpdate_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles cBwWriteCat1.DoWork
         Me.setStatus(getSprachText(""), 0, False)
         Me.DownloadProcessProgramm()
     End Sub
-    Private Sub BackgroundWorkerProgrammUpdate_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub BackgroundWorkerProgrammUpdate_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles cBwWriteCat1.ProgressChanged
         ' Defines what task, what action the clsProgressBar shoud perform.
         Me.ProgressBarProgramm.Value = e.ProgressPercentage
         Me.ProgressBarProgramm.Refresh()
         Me.lblProgressProgramm.Text = Me.ProgressBarProgramm.Value.ToString("") & ""
     End Sub
-    Private Sub BackgroundWorkerProgrammUpdate_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorkerProgrammUpdate_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles cBwWriteCat1.RunWorkerCompleted
         Me.ProgressBarProgramm.Value = 100
         Me.lblProgressProgramm.Text = Me.ProgressBarProgramm.Value.ToString("") & ""
 
@@ -63,7 +63,7 @@ Partial Public Class FrmInternetUpdate
     End Sub
 
     Private Function shouldStoppProgrammUpdate() As Boolean
-        Return Me.BackgroundWorkerProgrammUpdate.CancellationPending
+        Return Me.cBwWriteCat1.CancellationPending
     End Function
     Private Sub performProgrammUpdate(ByVal p_ProgressPercentage As Decimal)
         ' wie immer einpacken !
@@ -72,7 +72,7 @@ Partial Public Class FrmInternetUpdate
         If newprogress < 0 Then newprogress = 0
         If newprogress > 100 Then newprogress = 100
 
-        Me.BackgroundWorkerProgrammUpdate.ReportProgress(newprogress)
+        Me.cBwWriteCat1.ReportProgress(newprogress)
     End Sub
 
     Private Sub DownloadProcessProgramm()
@@ -140,22 +140,22 @@ Partial Public Class FrmInternetUpdate
         If newprogress < 0 Then newprogress = 0
         If newprogress > 100 Then newprogress = 100
 
-        Me.BackgroundWorkerStandorteUpdate.ReportProgress(newprogress)
+        Me.cBwWriteBundle.ReportProgress(newprogress)
 
     End Sub
     Private Function shouldStoppStandorteUpdate() As Boolean
         ' gegen entsprechendem Cacnell button checken!
 
-        Return Me.BackgroundWorkerStandorteUpdate.CancellationPending
+        Return Me.cBwWriteBundle.CancellationPending
 
     End Function
-    Private Sub BackgroundWorkerStandorteUpdate_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorkerStandorteUpdate_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles cBwWriteBundle.DoWork
 
         Me.setStatus(getSprachText(""), 0, False)
         Me.DownloadProcessStandorte()
 
     End Sub
-    Private Sub BackgroundWorkerStandorteUpdate_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub BackgroundWorkerStandorteUpdate_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles cBwWriteBundle.ProgressChanged
         ' Defines what task, what action the clsProgressBar shoud perform.
 
         Me.ProgressBarStandort.Value = e.ProgressPercentage
@@ -163,7 +163,7 @@ Partial Public Class FrmInternetUpdate
         Me.lblProgressStandort.Text = Me.ProgressBarStandort.Value.ToString("") & ""
 
     End Sub
-    Private Sub BackgroundWorkerStandorteUpdate_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorkerStandorteUpdate_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles cBwWriteBundle.RunWorkerCompleted
         ' here we defined what shusl be done after the Progress was finished/canceled.
         Me.ProgressBarStandort.Value = 100
         Me.lblProgressStandort.Text = Me.ProgressBarStandort.Value.ToString("") & ""
@@ -184,13 +184,13 @@ Partial Public Class FrmInternetUpdate
 
     End Function
 
-    Private Sub cbStandortUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cbStandortUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cChkBundle.CheckedChanged
         Dim ctrl As Control
 
-        For Each ctrl In Me.grpStandorte.Controls
-            If ctrl.Name <> Me.cbStandortUpdate.Name Then
+        For Each ctrl In Me.cGbBundle.Controls
+            If ctrl.Name <> Me.cChkBundle.Name Then
                 If ctrl.Name <> Me.ProgressBarStandort.Name Then
-                    If Me.cbStandortUpdate.Checked Then
+                    If Me.cChkBundle.Checked Then
                         ctrl.Enabled = True
                     Else
                         ctrl.Enabled = False

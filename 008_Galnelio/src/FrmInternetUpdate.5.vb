@@ -166,18 +166,18 @@ Partial Public Class FrmInternetUpdate
         Return Me.bwDatenbank.CancellationPending
     End Function
 
-    Private Sub BackgroundWorkerDatenbankUpdate_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
+    Private Sub BackgroundWorkerDatenbankUpdate_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles cBwWriteCat.DoWork
         setStatus(GetTranslate(Ressources.ConnectingToHost), 0, False)
         exportUpdatedArtikel() ' die Datenbanken müssen schließlich immer aktuell sein, da hier die Preise gepflegt werden können !!!
     End Sub
 
-    Private Sub BackgroundWorkerDatenbankUpdate_ProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs)
+    Private Sub BackgroundWorkerDatenbankUpdate_ProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs) Handles cBwWriteCat.ProgressChanged
         Me.pbDatenbank.Value = e.ProgressPercentage
         Me.pbDatenbank.Refresh()
         Me.lblDatenbankProzent.Text = Me.pbDatenbank.Value.ToString("") & ""
     End Sub
 
-    Private Sub BackgroundWorkerDatenbankUpdate_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorkerDatenbankUpdate_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles cBwWriteCat.RunWorkerCompleted
         Me.pbDatenbank.Value = 100
         Me.lblDatenbankProzent.Text = Me.pbDatenbank.Value.ToString("") & ""
         ' The open project's article database is reloaded only when new database data arrived.

@@ -247,13 +247,13 @@ Partial Public Class FrmInternetUpdate
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub cbDatenbankUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        For Each Ctl As System.Windows.Forms.Control In Me.grpDatenbank.Controls
-            If Ctl.Name = Me.cbDatenbankUpdate.Name Then
+    Private Sub cbDatenbankUpdate_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cChkCatalog.CheckedChanged
+        For Each Ctl As System.Windows.Forms.Control In Me.cGbCatalog.Controls
+            If Ctl.Name = Me.cChkCatalog.Name Then
                 ' do nothing
             ElseIf Ctl.Name = Me.rcbUpdateMethode.Name Then
                 ' do nothing
-            ElseIf Not Me.cbDatenbankUpdate.Checked Then
+            ElseIf Not Me.cChkCatalog.Checked Then
                 Ctl.Enabled = False
             Else
                 Ctl.Enabled = True

@@ -46,9 +46,9 @@ Partial Public Class FrmInternetUpdate
         Return Galnelio.Sprache.Sprache.getText(p_TextKey)
     End Function
 
-    ''' <summary>Die Bestätigung der Lizenzbedingungen ist nötig, wenn der Dialog ihr Kästchen zeigt.</summary>
+    ''' <summary>Die Bestätigung der Lizenzbedingungen ist nötig, wenn der Dialog ihr Kästchen zeigt (dieses Layout hat keines).</summary>
     Private Function IstEulaBestaetigungNoetig() As Boolean
-        Return Me.cbEulaRed.Visible
+        Return Me.cbEulaRed IsNot Nothing AndAlso Me.cbEulaRed.Visible
     End Function
 
     ''' <summary>Die Meldungstexte eines Dialogs nach ihrer Nummer.</summary>
@@ -91,9 +91,18 @@ Partial Public Class FrmInternetUpdate
         m_StandortAdresse = p_StandortAdresse
         If Not String.IsNullOrEmpty(p_ProxyAdresse) Then Me.setProxy(New System.Net.WebProxy(p_ProxyAdresse))
         If p_ProgrammVersionImInternet IsNot Nothing Then m_remoteVersionsString = CStr(p_ProgrammVersionImInternet)
-        If Me.cbProgrammUpdate IsNot Nothing Then Me.cbProgrammUpdate.Enabled = p_ProgrammUpdate
-        If Me.cbDatenbankUpdate IsNot Nothing Then Me.cbDatenbankUpdate.Enabled = p_DatenbankUpdate
-        If Me.cbStandortUpdate IsNot Nothing Then Me.cbStandortUpdate.Enabled = p_StandortUpdate
+        Me.cChkProgram.Enabled = p_ProgrammUpdate
+        Me.cChkCatalog.Enabled = p_DatenbankUpdate
+        Me.cChkBundle.Enabled = p_StandortUpdate
+        ' Was kein Designer dieses Layouts anlegt: der Takt, der die Meldungen der Arbeiten ins Protokoll
+        ' schreibt, und zwei Kästchen, die nur der Code liest (nicht auf dem Dialog, also nie angehakt).
+        Me.m_Timer = New System.Windows.Forms.Timer()
+        Me.cbDownloadErzwingen = New Galnelio.Controls.CheckBoxLanguage()
+        Me.rcbUpdateMethode = New Galnelio.Controls.CheckBoxLanguage()
+        ' Die Ordner: die Downloads zuerst in den Anwenderordner (.7), die Standorte und Datenbanken des Programms.
+        m_LocalDirTempInternetUpdateFiles = ModPfadangaben.getPfadTempInternetUpdate()
+        m_LocalDirStandorte = ModPfadangaben.getPfadStandorte()
+        m_LocalDirDatenbank = ModPfadangaben.getPfadDatabase()
     End Sub
 
 End Class

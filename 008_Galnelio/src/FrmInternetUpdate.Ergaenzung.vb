@@ -71,7 +71,7 @@ Partial Public Class FrmInternetUpdate
         End Using
     End Sub
 
-    ''' <summary>Die Wahl der Art des Datenbank-Updates in der Gruppe der Datenbanken (.7 nimmt sie vom Sperren aus); angelegt wie die übrigen Steuerelemente dieses Layouts von keinem Designer.</summary>
+    ''' <summary>Die Wahl der Art des Datenbank-Updates in der Gruppe der Datenbanken (.7 nimmt sie vom Sperren aus); kein Designer legt es an, der Konstruktor (.Aufrufe) legt es unplatziert an.</summary>
     Friend WithEvents rcbUpdateMethode As Galnelio.Controls.CheckBoxLanguage
 
     ''' <summary>Ob der Dialog angezeigt ist.</summary>
