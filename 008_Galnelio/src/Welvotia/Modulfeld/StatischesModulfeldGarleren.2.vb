@@ -11,7 +11,7 @@ Namespace Welvotia.Modulfeld
         Private ReadOnly Property AbmessungFirstBlechMi_cm As SizeF
             Get
                 ' The factor 100 converts the dimension to cm, so 0.5 becomes 50.
-                Return New SizeF(Me.Gestellsystem.BlechDimension(Me.ErsterBefestigungspunkt).Width * 100, Me.Gestellsystem.BlechDimension(Me.ErsterBefestigungspunkt).Height * 100)
+                Return New SizeF(Me.Gestellsystem.AbmessungFirstBlechMi_m(Me.ModulausrichtungHochkant).Width * 100, Me.Gestellsystem.AbmessungFirstBlechMi_m(Me.ModulausrichtungHochkant).Height * 100)
             End Get
         End Property
         '''<summary>
@@ -19,7 +19,7 @@ Namespace Welvotia.Modulfeld
         '''</summary>
         Private ReadOnly Property AbmessungSeitenBlechObLi_cm As SizeF
             Get
-                Return New SizeF(Me.Gestellsystem.SeitenblechDimensionObenLinks().Width * 100, Me.Gestellsystem.SeitenblechDimensionObenLinks().Height * 100)
+                Return New SizeF(Me.Gestellsystem.AbmessungSeitenBlechObLi_m().Width * 100, Me.Gestellsystem.AbmessungSeitenBlechObLi_m().Height * 100)
             End Get
         End Property
         '''<summary>
@@ -27,7 +27,7 @@ Namespace Welvotia.Modulfeld
         '''</summary>
         Private ReadOnly Property AbmessungSeitenBlechObRe_cm As SizeF
             Get
-                Return New SizeF(Me.Gestellsystem.SeitenblechDimensionObenRechts().Width * 100, Me.Gestellsystem.SeitenblechDimensionObenRechts().Height * 100)
+                Return New SizeF(Me.Gestellsystem.AbmessungSeitenBlechObRe_m().Width * 100, Me.Gestellsystem.AbmessungSeitenBlechObRe_m().Height * 100)
             End Get
         End Property
         '''<summary>
@@ -35,7 +35,7 @@ Namespace Welvotia.Modulfeld
         '''</summary>
         Private ReadOnly Property AbmessungSeitenBlechLi_cm As SizeF
             Get
-                Return New SizeF(Me.Gestellsystem.SeitenblechDimensionLinks(Me.ErsterBefestigungspunkt).Width * 100, Me.Gestellsystem.SeitenblechDimensionLinks(Me.ErsterBefestigungspunkt).Height * 100)
+                Return New SizeF(Me.Gestellsystem.AbmessungSeitenBlechLi_m(Me.ModulausrichtungHochkant).Width * 100, Me.Gestellsystem.AbmessungSeitenBlechLi_m(Me.ModulausrichtungHochkant).Height * 100)
             End Get
         End Property
         '''<summary>
@@ -43,18 +43,18 @@ Namespace Welvotia.Modulfeld
         '''</summary>
         Private ReadOnly Property AbmessungSeitenBlechRe_cm As SizeF
             Get
-                Return New SizeF(Me.Gestellsystem.SeitenblechDimensionRechts(Me.ErsterBefestigungspunkt).Width * 100, Me.Gestellsystem.SeitenblechDimensionRechts(Me.ErsterBefestigungspunkt).Height * 100)
+                Return New SizeF(Me.Gestellsystem.AbmessungSeitenBlechRe_m(Me.ModulausrichtungHochkant).Width * 100, Me.Gestellsystem.AbmessungSeitenBlechRe_m(Me.ModulausrichtungHochkant).Height * 100)
             End Get
         End Property
 
         Private ReadOnly Property HoeheTraufschueze_cm As Double
             Get
-                If Me.Gestellsystem.MitTerrassen Then
-                    ' With terraces the height is doubled. For example, Top = 0.1 gives 20 cm
-                    ' instead of 10.
-                    Return Me.Gestellsystem.AnzeigeEbene.Top * 2 * 100
+                If Me.Gestellsystem.TraufschuerzeDoppelt Then
+                    ' With a doubled eaves apron the height is doubled. For example, a width of
+                    ' 0.1 m gives 20 cm instead of 10.
+                    Return Me.Gestellsystem.Traufschuerze.Breite * 2 * 100
                 Else
-                    Return Me.Gestellsystem.AnzeigeEbene.Top * 100
+                    Return Me.Gestellsystem.Traufschuerze.Breite * 100
                 End If
             End Get
         End Property
@@ -129,7 +129,7 @@ Namespace Welvotia.Modulfeld
                         ' right neighbour. A distance above 32.32 between the right edge of one
                         ' row and the start of the next counts as a gap. Because of Math.Abs, an
                         ' overlap of that size counts as well.
-                        If Math.Abs(modulreihenMitModulfeldProObigerReihe.Item(modulIndex + 1).PositionX - aktuellesModul.PositionXRechts) > 32.32 Then
+                        If Math.Abs(modulreihenMitModulfeldProObigerReihe.Item(modulIndex + 1).X_Links_mm - aktuellesModul.X_Rechts_mm) > 32.32 Then
                             hatModulfeldLuecken = True
                             Exit For
 

@@ -138,6 +138,31 @@ Namespace Welvotia.Modulfeld
             Return CSng(Me.Oben_m * 100)
         End Function
 
+        ' Written from StatischesModulfeldGarleren.2.vb: the most modules in one row and in one
+        ' column of the field.
+        Private ReadOnly Property MaxAnzahlModuleProReihe As Integer
+            Get
+                Dim anzahl As Integer = 0
+                For Each reihen As List(Of Galnelio.Dachzeichnung.Controls.ModulReihe) In Me.ModulReihenVonOben.Values
+                    For Each reihe As Galnelio.Dachzeichnung.Controls.ModulReihe In reihen
+                        anzahl = Math.Max(anzahl, reihe.AnzahlElemente)
+                    Next
+                Next
+                Return anzahl
+            End Get
+        End Property
+        Private ReadOnly Property MaxAnzahlModuleProSpalte As Integer
+            Get
+                Dim anzahl As Integer = 0
+                For Each spalten As List(Of Galnelio.Dachzeichnung.Controls.ModulSpalte) In Me.ModulSpaltenVonLinks.Values
+                    For Each spalte As Galnelio.Dachzeichnung.Controls.ModulSpalte In spalten
+                        anzahl = Math.Max(anzahl, spalte.AnzahlElemente)
+                    Next
+                Next
+                Return anzahl
+            End Get
+        End Property
+
     End Class
 
     ' The module's dimensions as the Garleren field reads them from the drawing's module.
