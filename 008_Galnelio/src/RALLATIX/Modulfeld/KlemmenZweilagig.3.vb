@@ -24,12 +24,12 @@ Namespace RALLATIX.Modulfeld
                         ' Half the module gap, scaled by 1/1000, is added to the row length. For
                         ' example, a length of 5.0 with a gap of 20 gives 5.01, centred on the
                         ' row, so 0.005 on each side.
-                        Dim mtLaenge As Double = modulreihe.Laenge + CDbl(GetConfiguration().ModulAbstand / 2 / 1000)
+                        Dim mtLaenge As Double = modulreihe.Laenge_mm + CDbl(GetConfiguration().ModulAbstand / 2 / 1000)
                         ' Each row gets two rails at 20% and 80% of its height. For example, a row
                         ' at 2.0 with a height of 1.0 gives rails at 2.2 and 2.8.
-                        Dim yPos As Double = posY(yIndex) + modulreihe.Hoehe * 0.2
-                        Dim yPosSchiene As Double = posY(yIndex) + modulreihe.Hoehe - modulreihe.Hoehe * 0.2
-                        Dim posX As Double = (modulreihe.Links + modulreihe.Rechts) / 2 - mtLaenge / 2
+                        Dim yPos As Double = posY(yIndex) + modulreihe.Hoehe_mm * 0.2
+                        Dim yPosSchiene As Double = posY(yIndex) + modulreihe.Hoehe_mm - modulreihe.Hoehe_mm * 0.2
+                        Dim posX As Double = (modulreihe.X_Links_mm + modulreihe.X_Rechts_mm) / 2 - mtLaenge / 2
                         Dim bis As Double = posX + mtLaenge
                         ' The keys are Doubles, so only rows with exactly the same computed
                         ' position share one rail line.
@@ -73,7 +73,7 @@ Namespace RALLATIX.Modulfeld
                         Dim position As PointF = New PointF(CSng(abschnitt.Start / 10), CSng(posySchiene.Key / 10))
                         ' The rail width is the configured rail width divided by 100.
                         Dim groesse As SizeF = New SizeF(CSng(abschnitt.Laenge / 10), CSng(GetConfiguration().Schienenbreite / 100))
-                        Dim neueSchiene As New Controls.Rail(position, Breite, DachElement, groesse, New List(Of Integer), enumArtDerSchiene.OhneVerbindung)
+                        Dim neueSchiene As New Controls.Rail(position, Skalierungsfaktor, RoofElemente, groesse, New List(Of Integer), enumArtDerSchiene.OhneVerbindung)
                         neueSchiene.Visible = True
                         ModultraegerSchienen.Add(neueSchiene)
                     Next
@@ -85,10 +85,10 @@ Namespace RALLATIX.Modulfeld
                 Dim xPositionSchienen As Dictionary(Of Double, List(Of Strecke)) = New Dictionary(Of Double, List(Of Strecke))
                 For xIndex As Integer = 0 To posX.Count - 1
                     For Each modulspalte As ModulSpalte In ModulSpaltenVonLinks(posX(xIndex))
-                        Dim mtLaenge As Double = modulspalte.Laenge + CDbl(GetConfiguration().ModulAbstand / 2 / 1000)
-                        Dim xPos As Double = posX(xIndex) + modulspalte.Breite * 0.2
-                        Dim xPosSchiene As Double = posX(xIndex) + modulspalte.Breite - modulspalte.Breite * 0.2
-                        Dim posY As Double = (modulspalte.Oben + modulspalte.Unten) / 2 - mtLaenge / 2
+                        Dim mtLaenge As Double = modulspalte.Laenge_mm + CDbl(GetConfiguration().ModulAbstand / 2 / 1000)
+                        Dim xPos As Double = posX(xIndex) + modulspalte.ElementBreite_mm * 0.2
+                        Dim xPosSchiene As Double = posX(xIndex) + modulspalte.ElementBreite_mm - modulspalte.ElementBreite_mm * 0.2
+                        Dim posY As Double = (modulspalte.Y_Oben_mm + modulspalte.Y_Unten_mm) / 2 - mtLaenge / 2
                         Dim bis As Double = posY + mtLaenge
                         If xPositionSchienen.ContainsKey(xPos) = False Then
                             xPositionSchienen.Add(xPos, New List(Of Strecke))
@@ -121,7 +121,7 @@ Namespace RALLATIX.Modulfeld
                         End If
                         Dim position As PointF = New PointF(CSng(xyStrecke.Key / 10), CSng(abschnitt.Start / 10))
                         Dim groesse As SizeF = New SizeF(CSng(GetConfiguration().Schienenbreite / 100), CSng(abschnitt.Laenge / 10))
-                        Dim neueSchiene As New Controls.Rail(position, Breite, DachElement, groesse, New List(Of Integer), enumArtDerSchiene.OhneVerbindung)
+                        Dim neueSchiene As New Controls.Rail(position, Skalierungsfaktor, RoofElemente, groesse, New List(Of Integer), enumArtDerSchiene.OhneVerbindung)
                         neueSchiene.Visible = True
                         ModultraegerSchienen.Add(neueSchiene)
                     Next

@@ -14,13 +14,13 @@ Namespace RALLATIX.Modulfeld
             Return Me.AnzahlModule > 0
         End Function
 
-        ' The steps of the layout: the ground rails with the field's own routine; the carrier rails
-        ' and fastening points at the rails' crossings with the roof members (the field's own
-        ' carrier and fastening routines stand in a partial of another release, .3.vb).
+        ' The steps of the layout: the ground rails and the carrier rails with the field's own
+        ' routines (.2.vb, .3.vb); the fastening points at the rails' crossings with the roof members.
         Private Sub GrundschieneAusrichten()
             Me.setzeGrundSchienen()
         End Sub
         Private Sub ModultraegerschieneAusrichten()
+            Me.setzeModultraegerSchienen()
         End Sub
         Private Sub BefestigungsPunkteAusrichten()
             GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.DatenZeichnung.BreiteDachkonstruktion_cm)
@@ -58,6 +58,20 @@ Namespace RALLATIX.Modulfeld
         Public Property MaximaleLaengeDK_m As Double
         Public Property AbstandZweiterModultraeger_mm As Double
 
+        ' Written from KlemmenZweilagig.3.vb: C-clamps lay the carrier rails along the module rows
+        ' instead of the columns; off unless set. The configuration is the field's mounting system.
+        Public Property UseCClamps As Boolean
+        Private Function GetConfiguration() As Global.PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem
+            Return Me.Gestellsystem
+        End Function
+        ' Either fastener sits at the fastening points of the rails' crossings with the roof members.
+        Private Sub SetzeCClamps()
+            Me.BefestigungsPunkteAusrichten()
+        End Sub
+        Private Sub SetzeHalteklammern()
+            Me.BefestigungsPunkteAusrichten()
+        End Sub
+
         ' The roofing of the drawing: its roof construction; the 35° group and the vertical
         ' covering are held.
         Public Class Eindeckungsdaten
@@ -83,5 +97,22 @@ Namespace PVscout.Gestellsystem.RALLATIX
     ' distance from the module edge to the field edge; held.
     Partial Public Class ZweilagigesKlemmsystem
         Public Property AbstandModulkanteUndModulrand_m As Decimal
+
+        ' Written from KlemmenZweilagig.3.vb: the gap between modules (the mid clamp's, as
+        ' HorizontalAbstand_m gives it upright) and the carrier rail's width, both in mm; whether
+        ' the field's C-clamps are used is the field's choice.
+        Public ReadOnly Property ModulAbstand As Decimal
+            Get
+                Return Me.HorizontalAbstand_m(True) * 1000D
+            End Get
+        End Property
+        Public ReadOnly Property Schienenbreite As Decimal
+            Get
+                Return Me.SchienenbreiteZweindimensional_m * 1000D
+            End Get
+        End Property
+        Public Function VerwendetCClamps(ByVal p_UseCClamps As Boolean) As Boolean
+            Return p_UseCClamps
+        End Function
     End Class
 End Namespace
