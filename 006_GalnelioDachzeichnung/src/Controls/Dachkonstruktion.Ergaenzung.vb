@@ -23,6 +23,18 @@ Partial Class Dachkonstruktion
 
         Public Property parentRoof As UserRoofComplete
 
+        ''' <summary>
+        ''' The rails of its roof that cross it (written from the welvinex Wasefix field's fastening
+        ''' routine, which fastens horizontal rails only on members that reach a rail).
+        ''' </summary>
+        Public ReadOnly Property ErreichbareSchienen As List(Of Rail)
+            Get
+                If Me.parentRoofElemente Is Nothing Then Return New List(Of Rail)
+                Return Me.parentRoofElemente.ListeSchienen.FindAll(Function(s) s.Left_cm <= Me.right_cm AndAlso s.Right_cm >= Me.left_cm AndAlso
+                                                                       s.Top_cm <= Me.Bottom_cm AndAlso s.Bottom_cm >= Me.top_cm)
+            End Get
+        End Property
+
         Public Sub New()
             MyBase.New()
         End Sub

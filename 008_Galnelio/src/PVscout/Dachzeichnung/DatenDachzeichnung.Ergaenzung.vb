@@ -933,6 +933,21 @@ Namespace PVscout.Dachzeichnung
         End Sub
 #End Region
 
+        ' Aus den Aufrufern (welvinex Wasefix, .2.vb): die Schienenbreite des Gestellsystems in cm; ob ein Kragarm
+        ' nach innen gewünscht ist und ob die Pfetten ihn erlauben, gehalten wie gesetzt.
+        Public ReadOnly Property SchienenBreite As Decimal
+            Get
+                Dim l_gestell As Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem = TryCast(Me.Gestellsystem, Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem)
+                If l_gestell Is Nothing Then Return 0
+                Return l_gestell.SchienenbreiteEindimensional_m * 100
+            End Get
+        End Property
+        Public Property KragarmInnen As Boolean
+        Public Class DatenPfetten
+            Public Property KragarmInnenErlaubt As Boolean
+        End Class
+        Public ReadOnly Property PfettenDaten As New DatenPfetten
+
         ' Aus den Aufrufern: das Gebäude eines Dachs ist seine Dachzeichnung (wie Projekt.Gebaeude).
         Public ReadOnly Property Gebaeude As DatenDachzeichnung
             Get

@@ -128,7 +128,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
             For Each dk In result
                 stempelKoordinaten = Nothing
                 If SchienenVertikal Then
-                    stempelKoordinaten = New PointF(CSng(CDbl(dk.MinX) + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(gs.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
+                    stempelKoordinaten = New PointF(CSng(CDbl(dk.left_cm) + CDbl(DatenZeichnung.SchienenBreite) * 0.5), CSng(gs.positionInCM.Y + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                 Else
                     stempelKoordinaten = New PointF(CSng(gs.positionInCM.X + gs.RailSize.Width * 0.5), CSng(CDbl(dk.top_cm(True)) + CDbl(DatenZeichnung.SchienenBreite) * 0.5))
                 End If

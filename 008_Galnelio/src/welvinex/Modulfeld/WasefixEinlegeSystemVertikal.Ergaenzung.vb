@@ -77,6 +77,42 @@ Namespace welvinex.Modulfeld
 			End Get
 		End Property
 
+		' Written from WasefixEinlegeSystemVertikal.2.vb (fastening free or on the roof members,
+		' overhang check): the field's mounting system, its area, the edge zone it fastens more
+		' densely in (the horizontal edge strip, in m), the roof's top and bottom edge (mm) with the
+		' system's tolerance (cm), and whether its base rails run upright (across horizontal members).
+		Private ReadOnly Property Montagesystem As Global.PVscout.Gestellsystem.welvinex.WasefixEinlegeSystemVertikal
+			Get
+				Return Me.Gestellsystem
+			End Get
+		End Property
+		Private ReadOnly Property Flaeche As Double
+			Get
+				Return Me.GeneratorFlaeche_m2
+			End Get
+		End Property
+		Private ReadOnly Property Randbereich As Double
+			Get
+				Return Me.getHoeheRandbereichHorizontal_m()
+			End Get
+		End Property
+		Private Class Dachraender
+			Public Property ObererRand As Double
+			Public Property UntererRand As Double
+			Public Property Toleranz As Double
+		End Class
+		Private ReadOnly Property Dach As Dachraender
+			Get
+				Return New Dachraender With {.ObererRand = Me.RoofElemente.RoofTop_mm, .UntererRand = Me.RoofElemente.RoofBottom_mm,
+											 .Toleranz = Me.Gestellsystem.Toleranz_m * 100}
+			End Get
+		End Property
+		Private ReadOnly Property SchienenVertikal As Boolean
+			Get
+				Return Not Me.DachKonstruktionenAusrichtungVertikal
+			End Get
+		End Property
+
 		Private Shared Function TypeOfDachkonstruktion(ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung) As Galnelio.Typ.Dachkonstruktion
 			Return p_DatenZeichnung.DachkonstruktionTyp
 		End Function
@@ -124,6 +160,24 @@ Namespace PVscout.Gestellsystem.welvinex
 		Public ReadOnly Property SchienenbreiteInM As Decimal
 			Get
 				Return Me.SchienenbreiteEindimensional_m
+			End Get
+		End Property
+		' Written from the Wasefix field's overhang check (.2.vb): the largest overhang across and
+		' along the rails in mm, from the system's two overhangs; the edge distance of the outer
+		' fastening from the rail's end in m is the one-dimensional overhang.
+		Public ReadOnly Property MaxKragarmX As Decimal
+			Get
+				Return Me.KragarmZweidimensional_m * 1000D
+			End Get
+		End Property
+		Public ReadOnly Property MaxKragarmY As Decimal
+			Get
+				Return Me.KragarmEindimensional_m * 1000D
+			End Get
+		End Property
+		Public ReadOnly Property Randabstand As Decimal
+			Get
+				Return Me.KragarmEindimensional_m
 			End Get
 		End Property
 	End Class
