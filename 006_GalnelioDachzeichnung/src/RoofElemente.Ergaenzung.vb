@@ -3367,6 +3367,14 @@ Partial Public Class RoofElemente
         End Sub
     End Class
 
+    ''' <summary>Die Breite des Befestigungsmittels des Gestellsystems der Zeichnung in cm (aus dem welvinex-Sewafix-Feld).</summary>
+    Public ReadOnly Property BefestigungsmittelBreite As Double
+        Get
+            If Me.parentRoof Is Nothing OrElse Me.parentRoof.DatenZeichnung Is Nothing OrElse Me.parentRoof.DatenZeichnung.Gestellsystem Is Nothing Then Return 0
+            Return Me.parentRoof.DatenZeichnung.Gestellsystem.Befestigungsmittelabmessung_m.Width * 100
+        End Get
+    End Property
+
     ''' <summary>Die Eckpunkte des Dachs (mm, Zeichnung), für die Maße der Dachfläche (UserRoofComplete.Dachflaeche).</summary>
     Friend Function getDachpunkte_mm() As List(Of PointF)
         Dim punkte As New List(Of PointF)

@@ -30,10 +30,21 @@ Partial Class Dachkonstruktion
         Public ReadOnly Property ErreichbareSchienen As List(Of Rail)
             Get
                 If Me.parentRoofElemente Is Nothing Then Return New List(Of Rail)
-                Return Me.parentRoofElemente.ListeSchienen.FindAll(Function(s) s.Left_cm <= Me.right_cm AndAlso s.Right_cm >= Me.left_cm AndAlso
-                                                                       s.Top_cm <= Me.Bottom_cm AndAlso s.Bottom_cm >= Me.top_cm)
+                Return Me.parentRoofElemente.ListeSchienen.FindAll(Function(s) Me.Kreuzt(s))
             End Get
         End Property
+
+        ''' <summary>Whether the rail crosses it (their areas overlap); from the welvinex Sewafix field.</summary>
+        Public Function Kreuzt(ByVal p_Schiene As Rail) As Boolean
+            Return p_Schiene.Left_cm <= Me.right_cm AndAlso p_Schiene.Right_cm >= Me.left_cm AndAlso
+                   p_Schiene.Top_cm <= Me.Bottom_cm AndAlso p_Schiene.Bottom_cm >= Me.top_cm
+        End Function
+
+        ''' <summary>
+        ''' Set for an element that is no roof member (a flat roof's fastening line); the Sewafix field
+        ''' fastens on flat roofs only on these, on pitched roofs only on the others. Held, False until set.
+        ''' </summary>
+        Public Property NoDK As Boolean
 
         Public Sub New()
             MyBase.New()

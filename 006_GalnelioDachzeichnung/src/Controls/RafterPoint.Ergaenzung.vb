@@ -8,6 +8,9 @@ Partial Class RafterPoint
             MyBase.New()
         End Sub
 
+        ''' <summary>Set by the welvinex Sewafix field on the points it lays (a fixed point); held.</summary>
+        Public Property Fixiert As Boolean
+
         ''' <summary>A roof hook at p_Position_cm; p_Size is its drawn width.</summary>
         Public Sub New(ByVal p_Position_cm As PointF, ByVal p_Massstab As Single, ByVal p_Parent As RoofElemente, Optional ByVal p_ID As Integer = -1, Optional ByVal p_Size As Integer = 10)
             MyBase.New()

@@ -947,6 +947,19 @@ Namespace PVscout.Dachzeichnung
             Public Property KragarmInnenErlaubt As Boolean
         End Class
         Public ReadOnly Property PfettenDaten As New DatenPfetten
+        ' Aus den Aufrufern (welvinex Sewafix, .3.vb): die Breite des Befestigungsmittels des Gestellsystems in cm;
+        ' ob auf den Sparren montiert wird und ob die Sparrenlage bekannt ist, gehalten wie gesetzt.
+        Public ReadOnly Property Befestigungsbreite As Decimal
+            Get
+                If Me.Gestellsystem Is Nothing Then Return 0
+                Return CDec(Me.Gestellsystem.Befestigungsmittelabmessung_m.Width * 100)
+            End Get
+        End Property
+        Public Property IstAufsparrenMontage As Boolean
+        Public Class DatenSparrenlage
+            Public Property IstBekannt As Boolean
+        End Class
+        Public ReadOnly Property Sparrenlage As New DatenSparrenlage
 
         ' Aus den Aufrufern: das Gebäude eines Dachs ist seine Dachzeichnung (wie Projekt.Gebaeude).
         Public ReadOnly Property Gebaeude As DatenDachzeichnung

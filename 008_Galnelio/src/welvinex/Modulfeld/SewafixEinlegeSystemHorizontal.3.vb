@@ -125,9 +125,9 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                 position = New PointF
 
                 If Me.IstFlachdach Then
-                    position = New PointF(CSng(CDbl(deckLeiste.PositionX) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(grundSchiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                    position = New PointF(CSng(CDbl(deckLeiste.left_cm) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5), CSng(grundSchiene.positionInCM.Y + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                 Else
-                    position = New PointF(CSng(grundSchiene.positionInCM.X + grundSchiene.RailSize.Width * 0.5), CSng(CDbl(deckLeiste.getPositionY(True)) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
+                    position = New PointF(CSng(grundSchiene.positionInCM.X + grundSchiene.RailSize.Width * 0.5), CSng(CDbl(deckLeiste.top_cm(True)) + CDbl(Me.DatenZeichnung.Befestigungsbreite) * 0.5))
                 End If
 
                 punkt = New RafterPoint(position, Me.Roofelemente.ScaleFactor, Me.Roofelemente, -1, 10)

@@ -74,6 +74,25 @@ Namespace welvinex.Modulfeld
         Public Property ModulAbstandVertikal_m As Double
         Public Property ModulAbstand_cm As Double
 
+        ' Written from SewafixEinlegeSystemHorizontal.3.vb (fastening free or on the roof members,
+        ' overhang check): the field's system data, the edge distance in m and whether the roof is
+        ' flat.
+        Private ReadOnly Property Gestelldaten As Global.PVscout.Gestellsystem.welvinex.SewafixEinlegeSystemHorizontal
+            Get
+                Return Me.Gestellsystem
+            End Get
+        End Property
+        Private ReadOnly Property Randabstand As Double
+            Get
+                Return Me.Randabstand_cm / 100
+            End Get
+        End Property
+        Private ReadOnly Property IstFlachdach As Boolean
+            Get
+                Return Me.DatenZeichnung.Dachart = Galnelio.Typ.Dachart.FLACHDACH
+            End Get
+        End Property
+
     End Class
 
 End Namespace
@@ -112,6 +131,25 @@ Namespace PVscout.Gestellsystem.welvinex
             Public Property OhneMindestwert As Boolean
         End Class
         Public ReadOnly Property Befestigung As New Befestigungsdaten
+
+        ' Written from the Sewafix field's fastening and overhang routines (.3.vb): the length kept
+        ' free at a rail's ends in m (the one-dimensional overhang), the largest overhang and the
+        ' end clamp distance in mm.
+        Public ReadOnly Property Einhaltelaenge As Decimal
+            Get
+                Return Me.KragarmEindimensional_m
+            End Get
+        End Property
+        Public ReadOnly Property MaxKragarm As Decimal
+            Get
+                Return Me.KragarmEindimensional_m * 1000D
+            End Get
+        End Property
+        Public ReadOnly Property MinKragarm As Decimal
+            Get
+                Return Me.EndklemmAbstand_m * 1000D
+            End Get
+        End Property
     End Class
 
 End Namespace
