@@ -990,6 +990,35 @@ Partial Class PVModul
     ''' <summary>Das Modul haelt nur einen Platz frei (kein echtes Modul); die Buegelsetzung uebergeht solche Module.</summary>
     Public Property IstPlatzhalter As Boolean
 
+    ''' <summary>
+    ''' The gap to the neighbour on that side in m, 0 where it has none (written from the welvinex
+    ''' Sewafix field's overhang correction, which treats a side with 0 as open).
+    ''' </summary>
+    Public ReadOnly Property Links_LateralerAbstand_m As Double
+        Get
+            If Not Me.hatLinkenNachbar Then Return 0
+            Return (Me.Left_cm - Me.LinkeNachbarn(0).Right_cm) / 100
+        End Get
+    End Property
+    Public ReadOnly Property Rechts_LateralerAbstand_m As Double
+        Get
+            If Not Me.hatRechtenNachbar Then Return 0
+            Return (Me.RechteNachbarn(0).Left_cm - Me.Right_cm) / 100
+        End Get
+    End Property
+    Public ReadOnly Property Oben_VertikalerAbstand_m As Double
+        Get
+            If Not Me.hatOberenNachbar Then Return 0
+            Return (Me.Top_cm - Me.ObereNachbarn(0).Bottom_cm) / 100
+        End Get
+    End Property
+    Public ReadOnly Property Unten_VertikalerAbstand_m As Double
+        Get
+            If Not Me.hatUnterenNachbar Then Return 0
+            Return (Me.UntereNachbarn(0).Top_cm - Me.Bottom_cm) / 100
+        End Get
+    End Property
+
 End Class
 
 End Namespace

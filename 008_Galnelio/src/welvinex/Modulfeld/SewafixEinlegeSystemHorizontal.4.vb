@@ -97,7 +97,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                             For Each kw In getModultraegerUnterModul(mdl)
                                 ' This is the left-side step turned vertical. Y moves up and the
                                 ' height grows by the same amount, so the bottom end stays fixed.
-                                Dim kw_vers_cm As Single = Math.Abs(mdl.Top_cm - dk.Start_cm_MitUeberstand(True))
+                                Dim kw_vers_cm As Single = Math.Abs(mdl.Top_cm - dk.top_cm(True))
                                 kw.positionInCM = New Drawing.PointF(kw.positionInCM.X, kw.positionInCM.Y - kw_vers_cm)
                                 kw.RailSize = New Drawing.SizeF(kw.RailSize.Width, kw.RailSize.Height + kw_vers_cm)
                             Next
@@ -114,7 +114,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                             For Each kw In getModultraegerUnterModul(mdl)
                                 ' Only the height grows, so the top end stays put and the rail
                                 ' reaches down toward the structure end with overhang.
-                                Dim kw_vers_cm As Single = Math.Abs(mdl.Bottom_cm - dk.Ende_cm_MitUeberstand(True))
+                                Dim kw_vers_cm As Single = Math.Abs(mdl.Bottom_cm - dk.Bottom_cm(True))
                                 kw.RailSize = New Drawing.SizeF(kw.RailSize.Width, kw.RailSize.Height + kw_vers_cm)
                             Next
                         Next

@@ -93,6 +93,30 @@ Namespace welvinex.Modulfeld
             End Get
         End Property
 
+        ' Written from SewafixEinlegeSystemHorizontal.4.vb (overhang correction): positions are
+        ' counted from the left where the roof members run upright; the member next to a position
+        ' is the field's getDachkonstruktionLautPos for the reference member's kind; the module
+        ' area is the field, its width from the left to the right module edge.
+        Private ReadOnly Property ModulPositionAbZaehlungVonLinks_BisberigeVorgehensweise As Boolean
+            Get
+                Return Me.DachKonstruktionenAusrichtungVertikal
+            End Get
+        End Property
+        Private Function setzeDachkonstruktion_(ByVal p_pos_cm As Single, ByVal p_naechstKleinerer As Boolean, ByVal p_AusrichtungVertikal As Boolean,
+                                                ByVal p_RefDk As Galnelio.Dachzeichnung.Controls.Dachkonstruktion) As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
+            Return Me.getDachkonstruktionLautPos(p_pos_cm, p_naechstKleinerer, p_AusrichtungVertikal, p_RefDk.ArtDerDachkonstruktion)
+        End Function
+        Private ReadOnly Property Modulflaeche As SewafixEinlegeSystemHorizontal
+            Get
+                Return Me
+            End Get
+        End Property
+        Private ReadOnly Property Breite_m As Double
+            Get
+                Return Me.Rechts_m - Me.Links_m
+            End Get
+        End Property
+
     End Class
 
 End Namespace
