@@ -1019,6 +1019,23 @@ Partial Class PVModul
         End Get
     End Property
 
+    ''' <summary>
+    ''' Whether the module's short side lies at that edge as it is drawn (top and bottom for an
+    ''' upright module, left and right for a landscape one); from the welvinex Wasefix field.
+    ''' </summary>
+    Public Function PV_modultyp_ist_kurze_Seite_oben() As Boolean
+        Return Me.Breite_mm <= Me.Laenge_mm
+    End Function
+    Public Function PV_modultyp_ist_kurze_Seite_unten() As Boolean
+        Return Me.Breite_mm <= Me.Laenge_mm
+    End Function
+    Public Function PV_modultyp_ist_kurze_Seite_links() As Boolean
+        Return Me.Laenge_mm <= Me.Breite_mm
+    End Function
+    Public Function PV_modultyp_ist_kurze_Seite_rechts() As Boolean
+        Return Me.Laenge_mm <= Me.Breite_mm
+    End Function
+
 End Class
 
 End Namespace

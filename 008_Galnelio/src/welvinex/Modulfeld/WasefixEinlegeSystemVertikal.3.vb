@@ -65,7 +65,7 @@ Namespace welvinex.Modulfeld
 
                         ' In the shown calls, the second argument is True for the upper or left
                         ' edge and False for the lower or right edge.
-                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Top_cm, True, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
+                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Top_cm, True, LinkeSeite, Me.DachKonstruktionen(0).Grad)
                         If (_dkkontrukt IsNot Nothing) Then
 
                             Me.setzeGrundSchienenParalellZurDk(_dkkontrukt, _listeFehlerhafteMPs)
@@ -76,10 +76,10 @@ Namespace welvinex.Modulfeld
 
                                     ' The rail start moves back by the overhang and the width
                                     ' grows by the same amount, so the far end stays in place.
-                                    ' With a module top of 120 and a Hoehe_in_cm of 100, the
+                                    ' With a module top of 120 and a member top of 100, the
                                     ' overhang is 20: the rail X drops by 20 and its width grows
                                     ' by 20.
-                                    Dim _dxo As Single = _modul.Top_cm - _dkkontrukt.Hoehe_in_cm
+                                    Dim _dxo As Single = _modul.Top_cm - _dkkontrukt.top_cm
                                     _modulschiene.positionInCM = New PointF(_modulschiene.positionInCM.X - _dxo, _modulschiene.positionInCM.Y)
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width + _dxo, _modulschiene.RailSize.Height)
 
@@ -94,7 +94,7 @@ Namespace welvinex.Modulfeld
 
                         ' The lower edge is moved in by one rail width, converted from m to cm. A
                         ' width of 0.04 m gives 4 cm.
-                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Bottom_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, False, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
+                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Bottom_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, False, LinkeSeite, Me.DachKonstruktionen(0).Grad)
                         If (_dkkontrukt IsNot Nothing) Then
 
                             Me.setzeGrundSchienenParalellZurDk(_dkkontrukt, _listeFehlerhafteMPs)
@@ -105,7 +105,7 @@ Namespace welvinex.Modulfeld
 
                                     ' Only the width grows here and the location is unchanged, so
                                     ' the rail extends toward the lower edge.
-                                    Dim _dxu As Single = _modul.Bottom_cm - _dkkontrukt.Position_y_cm
+                                    Dim _dxu As Single = _modul.Bottom_cm - _dkkontrukt.top_cm
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width + _dxu, _modulschiene.RailSize.Height)
 
                                 Next
@@ -130,7 +130,7 @@ Namespace welvinex.Modulfeld
 
                     If (Not _listeFehlerhafteMPs(0).PV_modultyp_ist_kurze_Seite_links()) Then
 
-                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Left_cm, True, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
+                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Left_cm, True, LinkeSeite, Me.DachKonstruktionen(0).Grad)
                         If (_dkkontrukt IsNot Nothing) Then
 
                             Me.setzeGrundSchienenParalellZurDk(_dkkontrukt, _listeFehlerhafteMPs)
@@ -141,7 +141,7 @@ Namespace welvinex.Modulfeld
 
                                     ' This mirrors the upright case on the other axis: Y moves
                                     ' back by the overhang and the height grows by it.
-                                    Dim _dxl As Single = _modul.Left_cm - _dkkontrukt.FirstPoint.X
+                                    Dim _dxl As Single = _modul.Left_cm - _dkkontrukt.left_cm
                                     _modulschiene.positionInCM = New PointF(_modulschiene.positionInCM.X, _modulschiene.positionInCM.Y - _dxl)
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width, _modulschiene.RailSize.Height + _dxl)
 
@@ -154,7 +154,7 @@ Namespace welvinex.Modulfeld
                     End If
                     If (Not _listeFehlerhafteMPs(0).PV_modultyp_ist_kurze_Seite_rechts()) Then
 
-                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Right_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, False, LinkeSeite, Me.DachKonstruktionen(0).neigung_in_grad)
+                        _dkkontrukt = Me.dachkonstruktionNeuBilden(_listeFehlerhafteMPs(0).Right_cm - Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, False, LinkeSeite, Me.DachKonstruktionen(0).Grad)
                         If (_dkkontrukt IsNot Nothing) Then
 
                             Me.setzeGrundSchienenParalellZurDk(_dkkontrukt, _listeFehlerhafteMPs)
@@ -163,7 +163,7 @@ Namespace welvinex.Modulfeld
 
                                 For Each _modulschiene In Me.getModultraegerUnterModul(_modul)
 
-                                    Dim _dxr As Single = _modul.Right_cm - _dkkontrukt.MaxX
+                                    Dim _dxr As Single = _modul.Right_cm - _dkkontrukt.right_cm
                                     ' Only the height grows, so the rail extends toward the right
                                     ' edge.
                                     _modulschiene.RailSize = New SizeF(_modulschiene.RailSize.Width, _modulschiene.RailSize.Height + _dxr)

@@ -113,6 +113,19 @@ Namespace welvinex.Modulfeld
 			End Get
 		End Property
 
+		' Written from WasefixEinlegeSystemVertikal.3.vb (overhang correction): the members are
+		' counted from the left side where they run upright; the member next to a position is the
+		' field's getDachkonstruktionLautPos for the kind of the field's members (the pitch passed
+		' with it changes nothing in that search).
+		Private ReadOnly Property LinkeSeite As Boolean
+			Get
+				Return Me.DachKonstruktionenAusrichtungVertikal
+			End Get
+		End Property
+		Private Function dachkonstruktionNeuBilden(ByVal p_pos_cm As Single, ByVal p_naechstKleinerer As Boolean, ByVal p_AusrichtungVertikal As Boolean, ByVal p_Neigung_grad As Double) As Galnelio.Dachzeichnung.Controls.Dachkonstruktion
+			Return Me.getDachkonstruktionLautPos(p_pos_cm, p_naechstKleinerer, p_AusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion)
+		End Function
+
 		Private Shared Function TypeOfDachkonstruktion(ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung) As Galnelio.Typ.Dachkonstruktion
 			Return p_DatenZeichnung.DachkonstruktionTyp
 		End Function
