@@ -23,7 +23,7 @@ Public Class G3Test
     ''' Rafter roof 1800 x 1100 mm, rafters at 20, 80 and 140 cm; two modules (600 x 400 mm) side by
     ''' side in landscape; the field lays its system as the roof drawing does.
     ''' </summary>
-    Private Shared Function LegeRallatixZweilagig(ByVal p_Fenster As Form) As RoofElemente
+    Private Shared Function LegeRallatixZweilagig(ByVal p_Fenster As Form, ByVal r_Bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe) As RoofElemente
         Dim l_modul As New Galnelio.Artikel.PVModul()
         l_modul.Laenge_mm = 600
         l_modul.Breite_mm = 400
@@ -59,10 +59,9 @@ Public Class G3Test
         l_roof.AddModulAb(0, 110, 2, 1, False, -1, True)
 
         Dim l_felder As ICollection(Of IModulFeld) = CType(l_basis.IGestellsystem.IModulfeld, IModulFeld).erzeugeZusammenGefassteModulFelder(l_roof.ListePVModule, 20, 20, 20, 20, l_dach, 0)
-        Dim l_bedarf As New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
         For Each l_feld As IModulFeld In l_felder
             l_feld.setzeGestellsystem()
-            l_feld.setzeGestellsystemInRoofelemente(l_roof, l_bedarf)
+            l_feld.setzeGestellsystemInRoofelemente(l_roof, r_Bedarf)
         Next
         Return l_roof
     End Function
@@ -70,7 +69,8 @@ Public Class G3Test
     <Fact>
     Public Sub RALLATIX_Zweilagig_legt_Modultraegerschienen_je_Modulspalte()
         Using l_fenster As New Form()
-            Dim l_roof As RoofElemente = LegeRallatixZweilagig(l_fenster)
+            Dim l_bedarf As New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
+            Dim l_roof As RoofElemente = LegeRallatixZweilagig(l_fenster, l_bedarf)
             Dim l_links_cm As Single = l_roof.ListePVModule.Min(Function(m) m.Left_cm)
             Dim l_oben_cm As Single = l_roof.ListePVModule.Min(Function(m) m.Top_cm)
             Dim l_traeger = l_roof.ListeSchienen.FindAll(Function(s) s.ArtDerSchiene = enumArtDerSchiene.OhneVerbindung)
@@ -80,6 +80,8 @@ Public Class G3Test
             Assert.All(l_traeger, Sub(s) Assert.Equal(40.0, Math.Round(s.RailSize.Height, 1)))
             Assert.All(l_traeger, Sub(s) Assert.Equal(0.0, Math.Round(s.Top_cm - l_oben_cm, 1)))
             Assert.All(l_traeger, Sub(s) Assert.Equal(1.0F, s.RailSize.Width))
+            ' the parts list: two end clamps per carrier rail
+            Assert.Equal(8, l_bedarf.AnzahlEndklemmen_St)
         End Using
     End Sub
 
