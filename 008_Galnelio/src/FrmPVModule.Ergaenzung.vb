@@ -260,6 +260,133 @@ Partial Public Class FrmPVModule
         Return False
     End Function
 
+    ''' <summary>
+    ''' Kennzeichen, unter dem berechneAnzahlZellen die zu erwartende Zellenzahl aus der Leerlaufspannung schätzt;
+    ''' nichts setzt es, so bleibt es False und berechneAnzahlZellen gibt -1 (wie sein Kommentar sagt).
+    ''' </summary>
+    Public Property IsSES As Boolean
+
+    ''' <summary>Die Klemmung an der kurzen Seite (TriState des Moduls) als Zustand eines Kästchens; ein anderer Wert gilt als unbestimmt.</summary>
+    Friend Function getCheckState(ByVal p_kurzeSeiteKlemmen As TriState) As CheckState
+        Select Case p_kurzeSeiteKlemmen
+            Case TriState.False
+                Return CheckState.Unchecked
+            Case TriState.True
+                Return CheckState.Checked
+        End Select
+        Return CheckState.Indeterminate
+    End Function
+
+    ''' <summary>Die Temperaturkoeffizienten der Maske absolut (A/K, V/K), wie getTKMPPStromInAproK_VonGUI und getBenutzerPVModul sie umrechnen.</summary>
+    Friend Function getTKKurzschlussStromInAproK_VonGUI() As Decimal
+        If Me.TextBoxTkIsc.Unit = "TK_UNIT" Then
+            Return Me.TextBoxTkIsc.getValueAsDecimal(0) / 100 * Me.TextBoxIsc.getValueAsDecimal(0)
+        End If
+        Return Me.TextBoxTkIsc.getValueAsDecimal(0)
+    End Function
+
+    Friend Function getTKMPPSpannungInVproK_VonGUI() As Decimal
+        If Me.TextBoxTkVmpp.Unit = "TK_UNIT" Then
+            Return Me.TextBoxTkVmpp.getValueAsDecimal(0) / 100 * Me.TextBoxVmpp.getValueAsDecimal(0)
+        End If
+        Return Me.TextBoxTkVmpp.getValueAsDecimal(0)
+    End Function
+
+    Friend Function getTKLeerlaufSpannungInVproK_VonGUI() As Decimal
+        If Me.TextBoxTkVoc.Unit = "TK_UNIT" Then
+            Return Me.TextBoxTkVoc.getValueAsDecimal(0) / 100 * Me.TextBoxVoc.getValueAsDecimal(0)
+        End If
+        Return Me.TextBoxTkVoc.getValueAsDecimal(0)
+    End Function
+
+    ''' <summary>Die eigenen Module in der Übersicht (Nr., Bezeichnung, Hersteller; das Modul im Tag), wie fillListViewBenutzer sie zeigt.</summary>
+    Friend Sub fillListViewOverview()
+        Me.lvListeOverview.Items.Clear()
+        If Me.m_PVModuleListBenutzer Is Nothing Then Exit Sub
+        For Each pvModul As Galnelio.Artikel.PVModul In Me.m_PVModuleListBenutzer
+            Dim lvItem As New ListViewItem(CStr(Me.lvListeOverview.Items.Count + 1))
+            lvItem.SubItems.Add(pvModul.GetModulBezeichnung())
+            lvItem.SubItems.Add(pvModul.Hersteller)
+            lvItem.Tag = pvModul
+            Me.lvListeOverview.Items.Add(lvItem)
+        Next
+    End Sub
+
+    ''' <summary>Die eigenen Module in der Import-/Exportliste (Nr., Benutzer, Hersteller), wie fillListViewBenutzer sie zeigt.</summary>
+    Friend Sub fillListViewImportExport()
+        Me.lvListeImportExport.Items.Clear()
+        If Me.m_PVModuleListBenutzer Is Nothing Then Exit Sub
+        For Each pvModul As Galnelio.Artikel.PVModul In Me.m_PVModuleListBenutzer
+            Me.lvListeImportExport.Items.Add(New ListViewItem(New String() {CStr(Me.lvListeImportExport.Items.Count + 1), pvModul.BenutzerName, pvModul.Hersteller}))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Die eingegebene Zellenzahl in Reihe (es_Gr, wie abw_es2calcZellen sie liest), die checkZellenInReihe mit der aus Uoc
+    ''' berechneten vergleicht; ein leeres Feld gibt -1 (checkZellenInReihe schlägt dann fehl, ohne ein Feld zu markieren).
+    ''' </summary>
+    Private Function getAnzahlZellenInReihe() As Integer
+        If String.IsNullOrEmpty(Me.es_Gr.Text) Then Return -1
+        Return CInt(Me.es_Gr.getValueAsDecimal(0))
+    End Function
+
+    ''' <summary>
+    ''' Die Prüfungen, die checkValues der Reihe nach ruft (bis zur ersten, die fehlschlägt): die Prüf-Funktionen der Klasse
+    ''' in der Folge ihrer Teile .8, .9 und .10; checkUmppOnly und checkUocOnly nicht, da checkUmpp und checkUoc dieselben
+    ''' Felder ebenso auf leer und 0 prüfen.
+    ''' </summary>
+    Private Function checkValue1() As Boolean
+        Return checkName()
+    End Function
+
+    Private Function checkValue2() As Boolean
+        Return checkImppOnly()
+    End Function
+
+    Private Function checkValue3() As Boolean
+        Return checkTKStrom()
+    End Function
+
+    Private Function checkValue4() As Boolean
+        Return checkTKSpannung()
+    End Function
+
+    Private Function checkValue5() As Boolean
+        Return checkVerhaeltnissUocZuUmpp()
+    End Function
+
+    Private Function checkValue6() As Boolean
+        Return checkVerhaeltnissIscZuImpp()
+    End Function
+
+    Private Function checkValue7() As Boolean
+        Return checkImpp()
+    End Function
+
+    Private Function checkValue8() As Boolean
+        Return checkIsc()
+    End Function
+
+    Private Function checkValue9() As Boolean
+        Return checkUmpp()
+    End Function
+
+    Private Function checkValue10() As Boolean
+        Return checkUoc()
+    End Function
+
+    Private Function checkValue11() As Boolean
+        Return checkPmpp()
+    End Function
+
+    Private Function checkValue12() As Boolean
+        Return checkZellenInReihe()
+    End Function
+
+    Private Function checkValue13() As Boolean
+        Return checkEtaStc()
+    End Function
+
 End Class
 
 

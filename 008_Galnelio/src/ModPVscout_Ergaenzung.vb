@@ -221,4 +221,40 @@ Partial Public Module ModPVscout
         Return p_Stufe IsNot Nothing AndAlso p_Stufe.Items IsNot Nothing AndAlso p_Stufe.Count > 0
     End Function
 
+    ''' <summary>
+    ''' Geschrieben nach dem Aufrufer (GUI/Auslegung/UserManuelleNachverschaltung.10, GetWechselrichterTypCombo):
+    ''' der erste aktive Wechselrichter der Datenbank mit diesem Typ (eine Kopie, wie getWechselrichterAusDB),
+    ''' Nothing, wenn sie keinen führt.
+    ''' </summary>
+    Public Function getWechselrichter(ByVal p_Typ As String) As Galnelio.Artikel.Wechselrichter
+        Dim liste As List(Of PVscout.Artikel.Wechselrichter) = getWechselrichterDatabase()
+        If liste Is Nothing Then Return Nothing
+        For Each wr As PVscout.Artikel.Wechselrichter In liste
+            If wr IsNot Nothing AndAlso wr.Aktiv AndAlso wr.Typ = p_Typ Then Return CType(wr.Clone(), PVscout.Artikel.Wechselrichter)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Geschrieben nach dem Aufrufer (GUI/Auslegung/UserPVGeneratorInfo, updateInfos): das Dach der Auslegung mit
+    ''' dieser ID aus getDachInfoListe (Nothing, wenn es keines gibt).
+    ''' </summary>
+    Public Function getDachInfo(ByVal p_DachID As Integer) As Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo
+        If getDachInfoListe() Is Nothing Then Return Nothing
+        Return getDachInfoListe().Find(Function(d) d.DachID = p_DachID)
+    End Function
+
+    ''' <summary>
+    ''' Die Einstrahlung, bei der die Auslegung die Grenzwerte der Stränge rechnet (UserPVGeneratorInfo): die
+    ''' Kombinationssuche rechnet mit 1000 W/m² (UebergabeParamKombinationMehrereDaecher), die kleinste und die
+    ''' größte sind dieselbe.
+    ''' </summary>
+    Public Function getMinBestrahlungsstaerke() As Decimal?
+        Return 1000D
+    End Function
+
+    Public Function getMaxBestrahlungsstaerke() As Decimal?
+        Return 1000D
+    End Function
+
 End Module

@@ -15,6 +15,12 @@ Partial Public Class Projekt
     ''' </summary>
     Public Property BillofMaterialsSpeicher As Galnelio.Stueckliste.BillOfMaterialsListe
 
+    ''' <summary>Die Zelltechnologie des Moduls des gewählten Dachs, die ModPVscout.5 den Gestellen von Zenlalio und elmenia gibt (ohne Modul: die erste).</summary>
+    Public Function getTechnologie() As Galnelio.Typ.Zellen
+        If Me.Modul Is Nothing Then Return Nothing
+        Return Me.Modul.Technologie
+    End Function
+
     ' Werte, die die Screens, die Auslegung und die Ausdrucke am Projekt setzen und lesen und die
     ' das Projekt für sie hält.
 
@@ -73,6 +79,13 @@ Partial Public Class Projekt
     Public Property Sonnenazimuth_Grad As Decimal
     Public Property VerschattungBerechnet As Boolean
     Public Property g_gk As Boolean
+
+    ' Written from its caller (Renvotro TritonSuedAufstaenderung.5.vb EigengewichtProModulflaeche): the
+    ' project's roof covering with its area weight, held (0 until set).
+    Public Class Eindeckungsdaten
+        Public Property Flaechengewicht As Decimal
+    End Class
+    Public Property Dacheindeckung As New Eindeckungsdaten
 
     ' Written from its callers (UserStandort.2.vb saveGK): whether the site lies on an island or on the coast.
     Public Class Standortlage

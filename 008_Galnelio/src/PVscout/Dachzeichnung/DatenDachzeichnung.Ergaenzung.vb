@@ -266,6 +266,21 @@ Namespace PVscout.Dachzeichnung
             End Get
         End Property
 
+        ''' <summary>Ob die Modulfelder auf Trapezblech liegen (die Eindeckung des Dachs); aus dem Aufrufer (UserDachZeichnung.15) geschrieben.</summary>
+        Public ReadOnly Property ModulfelderSindTrapezblech As Boolean
+            Get
+                Return Me.istTrapez
+            End Get
+        End Property
+
+        ''' <summary>Der Katalogeintrag des Gestellsystems des Dachs (GestellsystemManager.getGestellsystemTyp); Nothing ohne Gestellsystem.</summary>
+        Public ReadOnly Property GestellInfo As PVscout.Gestellsystem.Gestellsystemtyp
+            Get
+                If Me.BaseGestellsystem Is Nothing Then Return Nothing
+                Return PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(Me.BaseGestellsystem)
+            End Get
+        End Property
+
         Public Property Material As Galnelio.Typ.Materialart
             Get
                 Return Me.Materialart
@@ -711,6 +726,18 @@ Namespace PVscout.Dachzeichnung
         Public Property hoeheRand_m As Double
         Public Property breiteRand_m As Double
         Public Property Ueberstand As Double
+        ' Written from its caller (LANDANEX EinlegesystemZweilagig.3 kragArmPruefen): whether the
+        ' cantilever check is on and whether the roof's purlin is reinforced; held (False until set).
+        Public Property KragarmPruefungAktiv As Boolean
+        ' Written from its caller (elmenia UserGestellsystemAuslastung.8): the adjustment of the
+        ' roof-member count in percent and the senders on the roof; held (0 until set).
+        Public Property AnpassungDKAnzahl_prozent As Decimal
+        Public Property getVorhandeneSender As Decimal
+        Public Class DatenPfetten
+            Public Property IstVerstaerkt As Boolean
+            Public Property KragarmInnenErlaubt As Boolean
+        End Class
+        Public Property Pfette As New DatenPfetten
         Public Property Profilart As Object
         Public Property DachkonstruktionEingezeichnet As Boolean
         Public Property AusrichtungAutoAnpassen As Boolean
@@ -934,7 +961,7 @@ Namespace PVscout.Dachzeichnung
 #End Region
 
         ' Aus den Aufrufern (welvinex Wasefix, .2.vb): die Schienenbreite des Gestellsystems in cm; ob ein Kragarm
-        ' nach innen gewünscht ist und ob die Pfetten ihn erlauben, gehalten wie gesetzt.
+        ' nach innen gewünscht ist, gehalten wie gesetzt; die Pfettendaten sind die Pfette des Dachs (ob sie ihn erlaubt, gehalten).
         Public ReadOnly Property SchienenBreite As Decimal
             Get
                 Dim l_gestell As Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem = TryCast(Me.Gestellsystem, Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem)
@@ -943,10 +970,11 @@ Namespace PVscout.Dachzeichnung
             End Get
         End Property
         Public Property KragarmInnen As Boolean
-        Public Class DatenPfetten
-            Public Property KragarmInnenErlaubt As Boolean
-        End Class
-        Public ReadOnly Property PfettenDaten As New DatenPfetten
+        Public ReadOnly Property PfettenDaten As DatenPfetten
+            Get
+                Return Me.Pfette
+            End Get
+        End Property
         ' Aus den Aufrufern (welvinex Sewafix, .3.vb): die Breite des Befestigungsmittels des Gestellsystems in cm;
         ' ob auf den Sparren montiert wird und ob die Sparrenlage bekannt ist, gehalten wie gesetzt.
         Public ReadOnly Property Befestigungsbreite As Decimal
