@@ -2,8 +2,7 @@ Namespace Galnelio.PVscout
 Partial Public Class PrintRangeDCPlan
 
     ' Die Teile des DC-Plans, von ihren Aufrufern (druckeDCAnschlussplan) her geschrieben: je Aufbau
-    ' der Verschaltung die Kette ihrer Teile (Generator, Y-Stecker, Modulverteiler, DC-Freischalter,
-    ' Wechselrichter) als beschriftete Kästen, von links nach rechts durch die Leitung verbunden;
+    ' der Verschaltung die Zeichnung des Plans, die dieselben Teile zeichnet (druckeVerschaltungPVG...);
     ' mehrere gleiche Wechselrichter zeichnet der Plan wie einen (ihre Anzahl steht in den
     ' Kenndaten).
 
@@ -14,17 +13,6 @@ Partial Public Class PrintRangeDCPlan
     Private Function ermittleMaxAnzahlStraenge(ByVal p_MaxAnzahlVerteilerErsteStufe As Integer) As Single
         Return p_MaxAnzahlVerteilerErsteStufe + 2
     End Function
-
-    ''' <summary>Die Kenndaten des Wechselrichters (seine Beschriftung) im Bereich, Zeile für Zeile über der Höhe p_yUnten.</summary>
-    Private Sub druckeKenndaten(ByVal p_rect As RectangleF, ByVal p_yUnten As Single)
-        Dim y As Single = p_rect.Top
-        For Each zeile As String In getWRUnterBeschriftung(p_rect)
-            Dim hoehe As Single = PrintEngine.measureString(zeile, m_fontArial8Regular).Height
-            If y + hoehe > p_yUnten Then Exit For
-            PrintEngine.doPrintText(zeile, m_fontArial8Regular, New RectangleF(p_rect.Left, y, p_rect.Width, hoehe), Galnelio.Druck.PrintEngine.Alignment.LinksOben)
-            y += hoehe
-        Next
-    End Sub
 
     ''' <summary>Die Kette der Teile als Kästen gleicher Breite mit Lücken, mittig im Bereich, durch die Leitung verbunden.</summary>
     Private Sub zeichneKette(ByVal p_rect As RectangleF, ByVal p_teile As String())
@@ -47,7 +35,7 @@ Partial Public Class PrintRangeDCPlan
 
     ''' <summary>Y-Stecker und DC-Freischalter ohne Modulverteiler.</summary>
     Private Sub druckeEinzelverteiler(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
-        zeichneKette(p_rect, New String() {"PVGenerator", "YStecker", "DCFreischalter", "Wechselrichter"})
+        druckeVerschaltungPVGundYSundDCFundWR(p_rect, p_Verschaltung)
     End Sub
 
     Private Sub druckeYSteckerMehrereWR(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
@@ -74,7 +62,7 @@ Partial Public Class PrintRangeDCPlan
 
     ''' <summary>Die Stränge über Modulverteiler zum Wechselrichter.</summary>
     Private Sub druckeStraenge(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
-        zeichneKette(p_rect, New String() {"PVGenerator", "Modulverteiler", "Wechselrichter"})
+        druckeVerschaltungPVGUndYSTUndMVUndWR(p_rect, p_Verschaltung)
     End Sub
 
 End Class

@@ -13,6 +13,24 @@ Namespace Galnelio.PVscout
             m_Projekt = p_Projekt
             m_AnzahlderVerschaltung = p_AnzahlderVerschaltung
             initFonts()
+            ' Schriften, Stifte und Pinsel des Plans, wie der AC-Plan sie anlegt (declareFonts, declarePens).
+            m_fontArial2Regular = Style.Font.Druck.getArial2Regular()
+            m_fontArial4Regular = Style.Font.Druck.getArial4Regular()
+            m_fontArial6Regular = Style.Font.Druck.getArial6Regular()
+            m_fontArial8Regular = Style.Font.Druck.getArial8Regular()
+            m_fontArial10Regular = Style.Font.Druck.getArial10Regular()
+            m_fontArial12Regular = Style.Font.Druck.getArial12Regular()
+            m_fontArial13Regular = Style.Font.Druck.getArial13Regular()
+            m_fontArial16Regular = Style.Font.Druck.getArial16Regular()
+            m_fontArial10Bold = Style.Font.Druck.getArial10Bold()
+            m_penBlack = New Pen(Color.Black, 0.3)
+            m_penBlackDotted = New Pen(Color.Black, 0.1)
+            m_penBlackDotted.DashPattern = New Single() {3, 3}
+            m_Druck_DCAnschlussplan_Pen = New Pen(Color.FromArgb(50, 100, 0), 0.6)
+            m_Druck_DCAnschlussplan_PenThinDash = New Pen(Color.FromArgb(50, 100, 0), 0.1)
+            m_Druck_DCAnschlussplan_PenThinDash.DashPattern = New Single() {2, 3}
+            m_brushGrau = New SolidBrush(Color.Gray)
+            m_brushGrauLight = New SolidBrush(Color.LightGray)
         End Sub
 
         ''' <summary>True, wenn die Stufe fehlt oder keines ihrer Teile gelegt ist (Anzahl 0).</summary>

@@ -359,7 +359,7 @@ Partial Public Class PrintRangeDCPlan
         m_ZeicheneDebugausgabe = False
 
         ' The key data is drawn before the wiring, into the lower part of the area.
-        druckeKenndaten(BezugrechteckSmall, BezugrechteckOvehrAll.Top - y_abstandFusszeilebreich)
+        SchreibeBeschriftungszeile(BezugrechteckSmall, BezugrechteckOvehrAll.Top - y_abstandFusszeilebreich)
 
         If m_ZeicheneDebugausgabe Then
             printEngine.doPrintRectangle(m_penBlackDotted, BezugrechteckOvehrAll.X, BezugrechteckOvehrAll.Y, BezugrechteckOvehrAll.Width, BezugrechteckOvehrAll.Height)
