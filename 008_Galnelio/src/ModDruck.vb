@@ -127,7 +127,7 @@ Module ModDruck
 
                         ' The plan receives the position in the ungrouped list, plus the number of
                         ' identical wirings it stands for.
-                        pPE.addPrintRage(New Galnelio.PVscout.PrintRangeDCPlan(mKombi.BerechneteVerschaltung, True, CType(p_Project, Projekt), index, anzahl))
+                        pPE.addPrintRage(New Galnelio.PVscout.PrintRangeDCPlan(mKombi, True, CType(p_Project, Projekt), index, anzahl))
                     Next
                 End If
 

@@ -37,7 +37,7 @@ Public Class J1Test
                 New Galnelio.Stufe.Freischalter(New PVscout.Artikel.Freischalter(1, 1), 1), Nothing, Nothing, Nothing,
                 New Datentypen.Anschlussklemmenliste({New Datentypen.Anschlussklemme(12, 2, 0)}), 0D, 0D, 0D, True)
             Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, ModPVscout.g_projekt, Galnelio.PrintEngine.dictAnzahlen)
-            l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeDCPlan(l_Verschaltung, True, ModPVscout.g_projekt, 0, 1))
+            l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeDCPlan(l_Verschaltung.KonvertToVerschaltung(30, 180), True, ModPVscout.g_projekt, 0, 1))
 
             l_Engine.startPrintingPDF(Nothing, "DC-Plan", False, True, Nothing, False, True)
 

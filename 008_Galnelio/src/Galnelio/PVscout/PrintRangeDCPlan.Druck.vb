@@ -3,6 +3,7 @@ Partial Public Class PrintRangeDCPlan
 
     ' Die Teile des DC-Plans, von ihren Aufrufern (druckeDCAnschlussplan) her geschrieben: je Aufbau
     ' der Verschaltung die Zeichnung des Plans, die dieselben Teile zeichnet (druckeVerschaltungPVG...);
+    ' für Y-Stecker ohne Freischalter hat der Plan keine, dort die Kette der Teile als Kästen;
     ' mehrere gleiche Wechselrichter zeichnet der Plan wie einen (ihre Anzahl steht in den
     ' Kenndaten).
 
@@ -53,7 +54,7 @@ Partial Public Class PrintRangeDCPlan
 
     ''' <summary>Modulverteiler mit DC-Freischalter.</summary>
     Private Sub druckeModulverteiler(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)
-        zeichneKette(p_rect, New String() {"PVGenerator", "Modulverteiler", "DCFreischalter", "Wechselrichter"})
+        druckeVerschaltungPVGUndMV1UndMV2DCFUndWR(p_rect, m_Auslegungsverschaltung)
     End Sub
 
     Private Sub druckeStraengeMehrereWR(ByVal p_rect As RectangleF, ByVal p_Verschaltung As Verschaltung)

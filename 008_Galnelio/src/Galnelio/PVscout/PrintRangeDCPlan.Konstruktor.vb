@@ -2,13 +2,18 @@ Namespace Galnelio.PVscout
 
     Partial Public Class PrintRangeDCPlan
 
+        '''<summary>Der Datensatz der Auslegung zur Verschaltung (die Zeichnung mit zwei Modulverteilerstufen liest ihn).</summary>
+        Private m_Auslegungsverschaltung As Galnelio.Auslegung.Verschaltung
+
         ''' <summary>
-        ''' Der DC-Anschlussplan einer Verschaltung des Projekts; p_SeiteDCPlan wählt die Seite, die nach
+        ''' Der DC-Anschlussplan einer Verschaltung des Projekts (des Datensatzes der Auslegung, wie ModDruck
+        ''' ihn übergibt; gezeichnet wird seine berechnete Verschaltung); p_SeiteDCPlan wählt die Seite, die nach
         ''' reset() gedruckt wird, p_AnzahlderVerschaltung sagt, für wie viele gleiche Verschaltungen der
         ''' Plan steht (p_Index ist ihre Stelle in der Liste der Verschaltungen).
         ''' </summary>
-        Public Sub New(ByVal p_Verschaltung As Verschaltung, ByVal p_SeiteDCPlan As Boolean, ByVal p_Projekt As Projekt, ByVal p_Index As Integer, ByVal p_AnzahlderVerschaltung As Integer)
-            m_Verschaltung = p_Verschaltung
+        Public Sub New(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_SeiteDCPlan As Boolean, ByVal p_Projekt As Projekt, ByVal p_Index As Integer, ByVal p_AnzahlderVerschaltung As Integer)
+            m_Auslegungsverschaltung = p_Verschaltung
+            m_Verschaltung = p_Verschaltung.BerechneteVerschaltung
             m_SeiteDCPlan = p_SeiteDCPlan
             m_Projekt = p_Projekt
             m_AnzahlderVerschaltung = p_AnzahlderVerschaltung
