@@ -2,7 +2,7 @@ Namespace Galnelio.PVscout
 
     Partial Public Class PrintRangeDCPlan
 
-        '''<summary>Der Datensatz der Auslegung zur Verschaltung (die Zeichnung mit zwei Modulverteilerstufen liest ihn).</summary>
+        ''' <summary>Der Datensatz der Auslegung zur Verschaltung (die Zeichnung mit zwei Modulverteilerstufen liest ihn).</summary>
         Private m_Auslegungsverschaltung As Galnelio.Auslegung.Verschaltung
 
         ''' <summary>
