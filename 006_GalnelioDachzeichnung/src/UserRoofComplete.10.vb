@@ -47,15 +47,15 @@ Partial Public Class UserRoofComplete
         RaiseEvent WaitingStatusChanged(False)
     End Sub
 
-    Private Sub RoofElemente1_AddModuleNichtVoll(sender As Object, e As System.EventArgs)
+    Private Sub RoofElemente1_AddModuleNichtVoll(sender As Object, e As System.EventArgs) Handles RoofElemente1.AddModuleNichtVoll
         RaiseEvent addModuleNichtVoll(sender, e)
     End Sub
 
-    Private Sub RoofElemente1_AddModuleVoll(sender As Object, e As System.EventArgs)
+    Private Sub RoofElemente1_AddModuleVoll(sender As Object, e As System.EventArgs) Handles RoofElemente1.AddModuleVoll
         RaiseEvent addModuleVoll(sender, e)
     End Sub
 
-    Private Sub RoofElemente1_ModulAnzahlChanged(p_sender As Object, p_e As System.EventArgs, p_anzahlModule As Integer, p_neuBerechnen As Boolean)
+    Private Sub RoofElemente1_ModulAnzahlChanged(p_sender As Object, p_e As System.EventArgs, p_anzahlModule As Integer, p_neuBerechnen As Boolean) Handles RoofElemente1.eventModulAnzahlChanged
         ' This passes both the count from RoofElemente1 and this control's overall total.
         RaiseEvent eventModulAnzahlChanged(p_sender, p_e, p_anzahlModule, Me.AnzahlModuleGesamt, p_neuBerechnen)
         doRaiseEventIShadyAnzahlChanged(p_sender, p_e)
@@ -74,36 +74,36 @@ Partial Public Class UserRoofComplete
         RaiseEvent eventIShadyAnzahlChanged(p_sender, p_e, anzahl)
     End Sub
 
-    Private Sub RoofElemente1_DachobjektAnzahlChanged(p_sender As Object, p_e As System.EventArgs, p_AnzahlDachobjekte As Integer)
+    Private Sub RoofElemente1_DachobjektAnzahlChanged(p_sender As Object, p_e As System.EventArgs, p_AnzahlDachobjekte As Integer) Handles RoofElemente1.eventDachobjektAnzahlChanged
         RaiseEvent eventDachobjektAnzahlChanged(p_sender, p_e, p_AnzahlDachobjekte)
         doRaiseEventIShadyAnzahlChanged(p_sender, p_e)
     End Sub
 
-    Private Sub RoofElemente1_RoofpointPositionChanged(ByVal roofID As Integer, ByVal position As System.Drawing.PointF, ByVal neu As Boolean)
+    Private Sub RoofElemente1_RoofpointPositionChanged(ByVal roofID As Integer, ByVal position As System.Drawing.PointF, ByVal neu As Boolean) Handles RoofElemente1.RoofpointPositionChanged
         RaiseEvent RoofpointPositionChanged(roofID, position, neu)
     End Sub
 
-    Private Sub RoofElemente1_RoofSelectedChanged(ByRef p_roofElemente As RoofElemente)
+    Private Sub RoofElemente1_RoofSelectedChanged(ByRef p_roofElemente As RoofElemente) Handles RoofElemente1.RoofSelectedChanged
         RaiseEvent RoofSelectedChanged(p_roofElemente)
     End Sub
 
-    Private Sub RoofElemente1_SelectedModulChanged(ByRef sender As Controls.PVModul, e As System.EventArgs, ByVal p_AnzahlSelectedPVModule As Integer)
+    Private Sub RoofElemente1_SelectedModulChanged(ByRef sender As Controls.PVModul, e As System.EventArgs, ByVal p_AnzahlSelectedPVModule As Integer) Handles RoofElemente1.SelectedModulChanged
         RaiseEvent SelectedModulChanged(sender, e, p_AnzahlSelectedPVModule)
     End Sub
 
-    Private Sub RoofElemente1_SelectedDachobjektChanged(ByRef p_sender As Controls.Dachobjekt)
+    Private Sub RoofElemente1_SelectedDachobjektChanged(ByRef p_sender As Controls.Dachobjekt) Handles RoofElemente1.SelectedDachobjektChanged
         RaiseEvent SelectedPVDisturbObjectChanged(p_sender)
     End Sub
 
-    Private Sub RoofElemente1_verschiebenNichtMoeglich()
+    Private Sub RoofElemente1_verschiebenNichtMoeglich() Handles RoofElemente1.verschiebenNichtMoeglich
         RaiseEvent eventFehlerVerschieben()
     End Sub
 
-    Private Sub RoofElemente1_WaitingStatusChanged(ByVal waiting As Boolean)
+    Private Sub RoofElemente1_WaitingStatusChanged(ByVal waiting As Boolean) Handles RoofElemente1.WaitingStatusChanged
         RaiseEvent WaitingStatusChanged(waiting)
     End Sub
 
-    Private Sub RoofElemente1_ZoomFit(sender As Object, e As System.EventArgs)
+    Private Sub RoofElemente1_ZoomFit(sender As Object, e As System.EventArgs) Handles RoofElemente1.ZoomFit
         zoomFit()
     End Sub
 
@@ -117,7 +117,7 @@ Partial Public Class UserRoofComplete
         RaiseEvent WaitingStatusChanged(False)
     End Sub
 
-    Public Sub RoofElemente1_zoomIn(sender As Object, e As System.EventArgs)
+    Public Sub RoofElemente1_zoomIn(sender As Object, e As System.EventArgs) Handles RoofElemente1.ZoomIn
         zoomIn()
     End Sub
 
@@ -127,11 +127,11 @@ Partial Public Class UserRoofComplete
         RaiseEvent WaitingStatusChanged(False)
     End Sub
 
-    Public Sub RoofElemente1_zoomOut(sender As Object, e As System.EventArgs)
+    Public Sub RoofElemente1_zoomOut(sender As Object, e As System.EventArgs) Handles RoofElemente1.ZoomOut
         zoomOut()
     End Sub
 
-    Private Sub DachmodusChanged(sender As Object, e As System.EventArgs, p_dachmodus As enumDachModus)
+    Private Sub DachmodusChanged(sender As Object, e As System.EventArgs, p_dachmodus As enumDachModus) Handles RoofElemente1.eventDachmodusChanged
         RaiseEvent eventDachmodusChanged(sender, e, p_dachmodus)
     End Sub
 
@@ -146,7 +146,7 @@ Partial Public Class UserRoofComplete
     ''' The arguments are ByRef, so values set by handlers of evt_getValuesForMulticopySelection
     ''' flow back to RoofElemente1.
     ''' </summary>
-    Public Sub RoofElemente1_getValuesForMulticopySelection(ByVal sender As Object, e As System.EventArgs, ByRef anzahlX As Integer, ByRef anzahlY As Integer, ByRef abstandX As Single, ByRef abstandY As Single, ByRef aufXAchse As Boolean, ByRef aufYAchse As Boolean, ByRef periodischXAchse As Boolean, ByRef periodischYAchse As Boolean)
+    Public Sub RoofElemente1_getValuesForMulticopySelection(ByVal sender As Object, e As System.EventArgs, ByRef anzahlX As Integer, ByRef anzahlY As Integer, ByRef abstandX As Single, ByRef abstandY As Single, ByRef aufXAchse As Boolean, ByRef aufYAchse As Boolean, ByRef periodischXAchse As Boolean, ByRef periodischYAchse As Boolean) Handles RoofElemente1.evt_getValuesForMulticopySelection
         RaiseEvent evt_getValuesForMulticopySelection(sender, e, anzahlX, anzahlY, abstandX, abstandY, aufXAchse, aufYAchse, periodischXAchse, periodischYAchse)
     End Sub
 

@@ -13,50 +13,50 @@ Partial Public Class UserRoofComplete
     ''' <summary>
     ''' löscht  ein Hindernis
     ''' </summary>
-    Public Sub DeleteDisturbobjectByID(sender As System.Object, e As System.EventArgs, ByVal id As Integer)
+    Public Sub DeleteDisturbobjectByID(sender As System.Object, e As System.EventArgs, ByVal id As Integer) Handles RoofElemente1.eventDeleteDisturbobjectByID
         '' Löschen über API möglich ?
         RaiseEvent eventDeleteDisturbobjectExternByID(sender, e, id)
     End Sub
 
-    Private Sub RoofElemente1_SchienenZwangsweiseVerlaengern(sender As System.Object, e As System.EventArgs, ByRef r_SchienenZwangsweiseVerlaengern As Boolean)
+    Private Sub RoofElemente1_SchienenZwangsweiseVerlaengern(sender As System.Object, e As System.EventArgs, ByRef r_SchienenZwangsweiseVerlaengern As Boolean) Handles RoofElemente1.SchienenZwangsweiseVerlaengern
         ' The flag is passed ByRef, so a host handler can change it and the new value reaches the
         ' roof element after RaiseEvent. With no handler attached, the value stays as the caller
         ' set it.
         RaiseEvent SchienenZwangsweiseVerlaengern(sender, e, r_SchienenZwangsweiseVerlaengern)
     End Sub
 
-    Private Sub zeigeMeldungStatikWurdeManuelGeaender(sender As System.Object, e As System.EventArgs)
+    Private Sub zeigeMeldungStatikWurdeManuelGeaender(sender As System.Object, e As System.EventArgs) Handles RoofElemente1.eventStatikWurdeManuellGeandert
         RaiseEvent eventStatikWurdeManuellGeandert(sender, e)
     End Sub
 
-    Private Sub RoofElemente1_istModulMontageMoeglich(sender As System.Object, e As System.EventArgs, ByRef r_moeglich As Boolean, ByVal p_ModulmontageHochkant As Boolean, ByVal p_DachkonstruktionSenkrecht As Boolean)
+    Private Sub RoofElemente1_istModulMontageMoeglich(sender As System.Object, e As System.EventArgs, ByRef r_moeglich As Boolean, ByVal p_ModulmontageHochkant As Boolean, ByVal p_DachkonstruktionSenkrecht As Boolean) Handles RoofElemente1.istModulMontageMoeglich
         ' r_moeglich is ByRef, so the host's answer flows back to the caller. The two orientation
         ' flags are ByVal and only inform the handler.
         RaiseEvent istModulMontageMoeglich(sender, e, r_moeglich, p_ModulmontageHochkant, p_DachkonstruktionSenkrecht)
     End Sub
 
-    Private Sub RoofElemente1_eventGestellsystemSchienenVerlaengernTechnischMoeglich(p_sender As System.Object, p_ModulHochkant As Boolean, ByRef r_Moeglich As Boolean)
+    Private Sub RoofElemente1_eventGestellsystemSchienenVerlaengernTechnischMoeglich(p_sender As System.Object, p_ModulHochkant As Boolean, ByRef r_Moeglich As Boolean) Handles RoofElemente1.eventGestellsystemSchienenVerlaengernTechnischMoeglich
         ' r_Moeglich is ByRef and carries the host's answer back. With no subscriber it keeps the
         ' caller's value.
         RaiseEvent eventGestellsystemSchienenVerlaengernTechnischMoeglich(p_sender, p_ModulHochkant, r_Moeglich)
     End Sub
 
-    Private Sub RoofElemente1_eventRoofElementDachModusChanged(sender As System.Object, e As System.EventArgs, p_dachmodus As enumDachModus)
+    Private Sub RoofElemente1_eventRoofElementDachModusChanged(sender As System.Object, e As System.EventArgs, p_dachmodus As enumDachModus) Handles RoofElemente1.eventRoofElementDachModusChanged
         RaiseEvent eventRoofElementDachModusChanged(sender, e, p_dachmodus)
     End Sub
 
-    Private Sub RoofElemente1_istStatikBerechnenNotwendig(sender As System.Object, e As System.EventArgs, ByRef r_moeglich As Boolean)
+    Private Sub RoofElemente1_istStatikBerechnenNotwendig(sender As System.Object, e As System.EventArgs, ByRef r_moeglich As Boolean) Handles RoofElemente1.istStatikBerechnenNotwendig
         ' The host decides through the ByRef r_moeglich. If nobody handles the event, the caller's
         ' value is kept.
         RaiseEvent istStatikBerechnenNotwendig(sender, e, r_moeglich)
     End Sub
 
-    Private Sub RoofElemente1_istGestellsystemAufstaenderung(sender As System.Object, e As System.EventArgs, ByRef r_istGSysAufstaenderung As Boolean)
+    Private Sub RoofElemente1_istGestellsystemAufstaenderung(sender As System.Object, e As System.EventArgs, ByRef r_istGSysAufstaenderung As Boolean) Handles RoofElemente1.istGestellsystemAufstaenderung
         ' The host's answer returns through the ByRef r_istGSysAufstaenderung.
         RaiseEvent istGestellsystemAufstaenderung(sender, e, r_istGSysAufstaenderung)
     End Sub
 
-    Private Sub RoofElemente1_MakeScreenshot(sender As System.Object, e As System.EventArgs)
+    Private Sub RoofElemente1_MakeScreenshot(sender As System.Object, e As System.EventArgs) Handles RoofElemente1.MakeScreenshot
         RaiseEvent MakeScreenshot(sender, e)
     End Sub
 
@@ -287,7 +287,7 @@ Partial Public Class UserRoofComplete
 
 #Region "Event automatik"
 
-    Private Sub RoofElemente1_eventStarteAutomatikVertikaleVerschaltung(sender As System.Object, e As System.EventArgs)
+    Private Sub RoofElemente1_eventStarteAutomatikVertikaleVerschaltung(sender As System.Object, e As System.EventArgs) Handles RoofElemente1.eventStarteAutomatikVertikaleVerschaltung
         RaiseEvent eventStarteAutomatikVertikaleVerschaltung(sender, e)
     End Sub
 

@@ -51,25 +51,25 @@ Partial Public Class UserRoofComplete
 
 #Region "RoofElement Events"
 
-    Private Sub RoofElemente1_AllShadowsDeleted(ByVal p_sender As Object)
+    Private Sub RoofElemente1_AllShadowsDeleted(ByVal p_sender As Object) Handles RoofElemente1.AllShadowsDeleted
         RaiseEvent AllShadowsDeleted(p_sender)
     End Sub
 
-    Private Sub RoofElemente1_eventGestellsystemSchienenVerlaengern(ByVal p_sender As Object, ByVal p_Richtung As Galnelio.Typ.Richtung, ByVal p_ModulUnterMaus As Controls.PVModul)
+    Private Sub RoofElemente1_eventGestellsystemSchienenVerlaengern(ByVal p_sender As Object, ByVal p_Richtung As Galnelio.Typ.Richtung, ByVal p_ModulUnterMaus As Controls.PVModul) Handles RoofElemente1.eventGestellsystemSchienenVerlaengern
         RaiseEvent eventGestellsystemSchienenVerlaengern(p_sender, p_Richtung, p_ModulUnterMaus)
     End Sub
 
-    Private Sub RoofElemente1_eventSelectedStoerobjectChanged(ByVal p_sender As Object, ByVal e As System.EventArgs, ByVal p_ID As Integer, ByVal p_selected As Boolean)
+    Private Sub RoofElemente1_eventSelectedStoerobjectChanged(ByVal p_sender As Object, ByVal e As System.EventArgs, ByVal p_ID As Integer, ByVal p_selected As Boolean) Handles RoofElemente1.eventSelectedStoerobjectChanged
         ' Unlike the other forwarded events, this one raises with Me and EventArgs.Empty, so
         ' subscribers see this control as the sender and not the inner element.
         RaiseEvent eventSelectedStoerobjectChanged(Me, System.EventArgs.Empty, p_ID, p_selected)
     End Sub
 
-    Private Sub setzeDachzeichnungMenueStatikAktiv(ByVal sender As Object, ByVal e As System.EventArgs, ByVal value As Boolean)
+    Private Sub setzeDachzeichnungMenueStatikAktiv(ByVal sender As Object, ByVal e As System.EventArgs, ByVal value As Boolean) Handles RoofElemente1.setStatikBerechnenMoeglichAktiv
         RaiseEvent setzeDachzeichnungMenueStatik(sender, e, value)
     End Sub
 
-    Private Sub RoofElemente1_eventGestellsystemBerechnen(ByVal p_sender As Object)
+    Private Sub RoofElemente1_eventGestellsystemBerechnen(ByVal p_sender As Object) Handles RoofElemente1.eventGestellsystemBerechnen
         RaiseEvent eventGestellsystemBerechnen(p_sender)
     End Sub
 
@@ -210,21 +210,21 @@ Partial Public Class UserRoofComplete
         End Select
     End Sub
 
-    Private Sub RoofElemente1_DatenDachzeichungVorNeuemArbeitsschrittSpeichern(ByVal p_sender As Object, ByVal p_Arbeitsschritt As ArbeitsSchritte, ByVal p_DatenDachzeichnung As Data.Dachzeichnung)
+    Private Sub RoofElemente1_DatenDachzeichungVorNeuemArbeitsschrittSpeichern(ByVal p_sender As Object, ByVal p_Arbeitsschritt As ArbeitsSchritte, ByVal p_DatenDachzeichnung As Data.Dachzeichnung) Handles RoofElemente1.DatenDachzeichungVorNeuemArbeitsschrittSpeichern
         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(p_sender, p_Arbeitsschritt, p_DatenDachzeichnung)
     End Sub
 #End Region
 
 #Region "Verlauf Events"
 
-    Public Sub RoofElemente1_eventVerlaufEinSchrittVor(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub RoofElemente1_eventVerlaufEinSchrittVor(ByVal sender As Object, ByVal e As System.EventArgs) Handles RoofElemente1.eventVerlaufEinSchrittVor
         RaiseEvent eventVerlaufEinSchrittVor(sender, e)
     End Sub
 
     ''' <summary>
     ''' Clicking the back item in the history raises eventVerlaufEinSchrittZurueck.
     ''' </summary>
-    Private Sub RoofElemente1_verlaufZurueckItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RoofElemente1_verlaufZurueckItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RoofElemente1.eventVerlaufEinSchrittZurueck
         RaiseEvent eventVerlaufEinSchrittZurueck(sender, e)
     End Sub
 #End Region

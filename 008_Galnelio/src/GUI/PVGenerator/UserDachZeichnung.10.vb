@@ -12,7 +12,7 @@ Partial Public Class UserDachZeichnung
     ''' Sets inWork for the whole run and clears it at the end. The Waiting status is turned off
     ''' again even when Roof1.Data is not a DatenDachzeichnung.
     ''' </summary>
-    Private Sub Roof1_eventGestellsystemBerechnen(p_sender As Object)
+    Private Sub Roof1_eventGestellsystemBerechnen(p_sender As Object) Handles Roof1.eventGestellsystemBerechnen
 
         inWork = True
 

@@ -55,11 +55,14 @@ Partial Public Class UserDachZeichnung
         ' A fresh list that every field adds its parts to during placement.
         listeElemente = New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
 
-        ' Each new field first lays its system (as the rail extension does before laying again).
+        ' Each new field first lays its system (as the rail extension does before laying again,
+        ' with inWork set, so the span check of the roof's rails waits until they are all laid).
+        Me.inWork = True
         For Each modulfeld As IModulFeld In StatikModulfelder
             modulfeld.setzeGestellsystem()
             modulfeld.setzeGestellsystemInRoofelemente(Me.RoofComplete.RoofElements, listeElemente)
         Next
+        Me.inWork = False
 
         ' Runs only after all fields have placed their parts.
         Me.RoofComplete.RoofElements.ErstelleKzuLoecher(False)

@@ -146,7 +146,7 @@ Partial Public Class UserDachZeichnung
     ''' </summary>
     Private Sub Roof1_istGestellsystemAufstaenderung(ByVal sender As Object, _
                                                         ByVal e As EventArgs, _
-                                                        ByRef r_istGSysAufstaenderung As Boolean)
+                                                        ByRef r_istGSysAufstaenderung As Boolean) Handles Roof1.istGestellsystemAufstaenderung
 
         Dim gsys As BaseGestellsystem = New PVscout.BaseGestellsystem.MelvaTo_OneFitsAll
 

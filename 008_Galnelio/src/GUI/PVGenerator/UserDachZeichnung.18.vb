@@ -172,7 +172,7 @@ Partial Public Class UserDachZeichnung
 
     End Function
 
-    Private Sub roof1_eventGestellsystemSchienenVerlaengern(ByVal p_sender As Object, ByVal p_Richtung As Galnelio.Typ.Richtung, ByVal p_ModulUnterMaus As Dachzeichnung.Controls.PVModul)
+    Private Sub roof1_eventGestellsystemSchienenVerlaengern(ByVal p_sender As Object, ByVal p_Richtung As Galnelio.Typ.Richtung, ByVal p_ModulUnterMaus As Dachzeichnung.Controls.PVModul) Handles Roof1.eventGestellsystemSchienenVerlaengern
         Dim ret As Boolean = True
         Dim bl As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe
         Dim mf As IModulFeld = Nothing

@@ -52,14 +52,14 @@ Partial Public Class UserDachZeichnung
     End Sub
 
 
-    Private Sub Roof1_eventSpannWeitenPruefen(p_sender As Object, e As EventArgs)
+    Private Sub Roof1_eventSpannWeitenPruefen(p_sender As Object, e As EventArgs) Handles Roof1.eventSpannWeitenPruefen
         ' While inWork is set, span checks are suppressed.
         If TypeOf p_sender Is RoofElemente AndAlso Not inWork Then
             PluginStatischeSpannweiteOk(Me, DirectCast(p_sender, RoofElemente))
         End If
     End Sub
 
-    Private Sub Roof1_VerschiebenMoeglich(p_selectierte As List(Of Galnelio.Dachzeichnung.Controls.PVModul), p_alle As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByRef r_moeglich As Boolean)
+    Private Sub Roof1_VerschiebenMoeglich(p_selectierte As List(Of Galnelio.Dachzeichnung.Controls.PVModul), p_alle As List(Of Galnelio.Dachzeichnung.Controls.PVModul), ByRef r_moeglich As Boolean) Handles Roof1.VerschiebenMoeglich
 
         If TypeOf Roof1.DatenZeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid Then
             ' Rebuilds the static module fields first so the check uses the current layout.
@@ -105,7 +105,7 @@ Partial Public Class UserDachZeichnung
     End Sub
 
 
-    Private Sub Roof1_relevanteDachkonstruktion(ByRef p_DK As Galnelio.Typ.Dachkonstruktion)
+    Private Sub Roof1_relevanteDachkonstruktion(ByRef p_DK As Galnelio.Typ.Dachkonstruktion) Handles Roof1.relevanteDachkonstruktion
         Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = DatenDachzeichnung
         If daten Is Nothing Then Exit Sub
 
@@ -119,7 +119,7 @@ Partial Public Class UserDachZeichnung
 
     End Sub
 
-    Private Sub Roof1_DachkonstruktionAusblenden(ByRef r_moeglich As Boolean, p_DachModus As enumDachModus)
+    Private Sub Roof1_DachkonstruktionAusblenden(ByRef r_moeglich As Boolean, p_DachModus As enumDachModus) Handles Roof1.DachkonstruktionAusblenden
         If TypeOf DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Calnovia.SingleFix OrElse
            TypeOf DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.IXRATEC.ReDuceEinlagigTrapez OrElse
            TypeOf DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Obrotor.Trapez OrElse
@@ -138,7 +138,7 @@ Partial Public Class UserDachZeichnung
 
     End Sub
 
-    Private Sub Roof1_eventDachmodusChanged(sender As Object, e As EventArgs, p_dachmodus As enumDachModus)
+    Private Sub Roof1_eventDachmodusChanged(sender As Object, e As EventArgs, p_dachmodus As enumDachModus) Handles Roof1.eventDachmodusChanged
         WelvotiaAufDachmodusAenderungReagiert(p_dachmodus, True)
     End Sub
 
@@ -157,7 +157,7 @@ Partial Public Class UserDachZeichnung
 
     End Sub
 
-    Private Sub Roof1_HintergrundModulfeld(ByRef p_Farbe As System.Drawing.Color)
+    Private Sub Roof1_HintergrundModulfeld(ByRef p_Farbe As System.Drawing.Color) Handles Roof1.HintergrundModulfeld
         ' For other mounting systems p_Farbe is left as passed in.
         If TypeOf DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Welvotia.Garleren Then
             If DirectCast(DatenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Welvotia.Garleren).Oberflaechenveredelung = Welvotia.Typ.GarlerenOberflaeche.PULFERBESCHICKTET Then
@@ -169,7 +169,7 @@ Partial Public Class UserDachZeichnung
 
     End Sub
 
-    Private Sub Roof1_SchienenZwangsweiseVerlaengern(sender As Object, e As EventArgs, ByRef r_SchienenZwangsweiseVerlaengern As Boolean)
+    Private Sub Roof1_SchienenZwangsweiseVerlaengern(sender As Object, e As EventArgs, ByRef r_SchienenZwangsweiseVerlaengern As Boolean) Handles Roof1.SchienenZwangsweiseVerlaengern
         Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung
 
         ' If the data is not a DatenDachzeichnung, the flag stays as passed in.
@@ -191,7 +191,7 @@ Partial Public Class UserDachZeichnung
 
     End Sub
 
-    Private Sub Roof1_OffsetVerblechung(ByRef p_links_mm As Double, ByRef p_rechts_mm As Double, ByRef p_Oben_mm As Double, ByRef p_unten_mm As Double)
+    Private Sub Roof1_OffsetVerblechung(ByRef p_links_mm As Double, ByRef p_rechts_mm As Double, ByRef p_Oben_mm As Double, ByRef p_unten_mm As Double) Handles Roof1.OffsetVerblechung
         Dim gestell As PVscout.Gestellsystem.Welvotia.Garleren
         If TypeOf DatenDachzeichnung.Gestellsystem Is PVscout.Gestellsystem.Welvotia.Garleren Then
             gestell = DatenDachzeichnung.Gestellsystem
@@ -215,7 +215,7 @@ Partial Public Class UserDachZeichnung
 
     End Sub
 
-    Private Sub Roof1_ModulfeldNachkorrigieren(ByRef r_ListeModulfelder As List(Of Galnelio.Dachzeichnung.Controls.ModulField), p_korrigieren As Boolean)
+    Private Sub Roof1_ModulfeldNachkorrigieren(ByRef r_ListeModulfelder As List(Of Galnelio.Dachzeichnung.Controls.ModulField), p_korrigieren As Boolean) Handles Roof1.ModulfeldNachkorrigieren
 
         ' Outlines are changed only when p_korrigieren is set.
         If p_korrigieren Then
@@ -255,7 +255,7 @@ Partial Public Class UserDachZeichnung
 
 
     End Sub
-    Private Sub Roof1_DachflaechveraendertSich()
+    Private Sub Roof1_DachflaechveraendertSich() Handles Roof1.DachflaechveraendertSich
 
     End Sub
 

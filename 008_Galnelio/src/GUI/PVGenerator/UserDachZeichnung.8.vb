@@ -150,7 +150,7 @@ Partial Public Class UserDachZeichnung
     ''' <param name="r_istGSysAufstaenderungQuerZumFirst"></param>
     ''' <param name="p_Gestellsystem"></param>
     ''' <remarks></remarks>
-    Private Sub Roof1_istGestellsystemAufstaenderungQuerZumFirst(sender As Object, e As EventArgs, ByRef r_istGSysAufstaenderungQuerZumFirst As Boolean, p_Gestellsystem As IGestellsystem)
+    Private Sub Roof1_istGestellsystemAufstaenderungQuerZumFirst(sender As Object, e As EventArgs, ByRef r_istGSysAufstaenderungQuerZumFirst As Boolean, p_Gestellsystem As IGestellsystem) Handles Roof1.istGestellsystemAufstaenderungQuerZumFirst
         ' TypeOf also matches subclasses of these three systems. Every other system, including
         ' Nothing, yields False.
         If TypeOf p_Gestellsystem Is PVscout.Gestellsystem.Calnovia.AluGrid100 OrElse
@@ -176,7 +176,7 @@ Partial Public Class UserDachZeichnung
     ''' <param name="p_IstHochkant"></param>
     ''' <param name="p_PVModul"></param>
     ''' <remarks> </remarks>
-    Private Sub Roof1_AbstandZwischenDenPVModulenBerechnen(sender As Object, p_Dachneigung_grad As Integer, ByRef r_AbstandPVModuleHorizontal_mm As Single, ByRef r_AbstandPVModuleVertikal_mm As Single, p_IstHochkant As Boolean, p_PVModul As Galnelio.Interface.Zeichnung.IPVModul)
+    Private Sub Roof1_AbstandZwischenDenPVModulenBerechnen(sender As Object, p_Dachneigung_grad As Integer, ByRef r_AbstandPVModuleHorizontal_mm As Single, ByRef r_AbstandPVModuleVertikal_mm As Single, p_IstHochkant As Boolean, p_PVModul As Galnelio.Interface.Zeichnung.IPVModul) Handles Roof1.AbstandZwischenDenPVModulenBerechnen
         ' Only Velterex systems set the spacing. For any other system, both ByRef values keep
         ' whatever the caller passed in.
         If TypeOf CType(Roof1.DachDaten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem Is PVscout.BaseGestellsystem.Velterex Then
@@ -192,7 +192,7 @@ Partial Public Class UserDachZeichnung
 
     End Sub
 
-    Private Sub Roof1_eventModulGroesseAbhaenigVomGestellsystemBerechnen(p_sender As Object, p_PVModul As Galnelio.Interface.Zeichnung.IPVModul, ByRef r_PVModulBreite_mm As Decimal, ByRef r_PVModulLaenge_mm As Decimal, p_Hochkant As Boolean)
+    Private Sub Roof1_eventModulGroesseAbhaenigVomGestellsystemBerechnen(p_sender As Object, p_PVModul As Galnelio.Interface.Zeichnung.IPVModul, ByRef r_PVModulBreite_mm As Decimal, ByRef r_PVModulLaenge_mm As Decimal, p_Hochkant As Boolean) Handles Roof1.eventModulGroesseAbhaenigVomGestellsystemBerechnen
         Dim PVModulLaengeOriginal_mm As Decimal
         If TypeOf CType(Roof1.DachDaten, PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem Is PVscout.BaseGestellsystem.Velterex Then
             ' In landscape (not Hochkant), width and length are swapped before any further
@@ -217,7 +217,7 @@ Partial Public Class UserDachZeichnung
 
     End Sub
 
-    Private Sub roof_eventSetzeWartungsgang(sender As Object, e As EventArgs, ByRef r_wartungsgang As Wartungsgang)
+    Private Sub roof_eventSetzeWartungsgang(sender As Object, e As EventArgs, ByRef r_wartungsgang As Wartungsgang) Handles Roof1.WartungsgangChanged
         ' r_wartungsgang is ByRef, so changes a handler makes flow back to the raising control.
         RaiseEvent WartungsgangChanged(sender, e, r_wartungsgang)
     End Sub
@@ -227,7 +227,7 @@ Partial Public Class UserDachZeichnung
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Roof1_addModuleNichtVoll(sender As Object, e As EventArgs)
+    Private Sub Roof1_addModuleNichtVoll(sender As Object, e As EventArgs) Handles Roof1.addModuleNichtVoll
         ' The project is marked as changed before listeners are told about the partial row.
         setProjektGeaendert()
         RaiseEvent addModuleNichtVoll(sender, e)
@@ -239,7 +239,7 @@ Partial Public Class UserDachZeichnung
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Roof1_addModuleVoll(sender As Object, e As EventArgs)
+    Private Sub Roof1_addModuleVoll(sender As Object, e As EventArgs) Handles Roof1.addModuleVoll
         setProjektGeaendert()
         RaiseEvent addModuleVoll(sender, e)
     End Sub
@@ -260,7 +260,7 @@ Partial Public Class UserDachZeichnung
         End If
     End Sub
 
-    Private Sub Roof1_RoofpointPositionChanged(roofID As Integer, position As PointF, neu As Boolean)
+    Private Sub Roof1_RoofpointPositionChanged(roofID As Integer, position As PointF, neu As Boolean) Handles Roof1.RoofpointPositionChanged
         RaiseEvent RoofpointPositionChanged(roofID, position, neu)
     End Sub
 

@@ -29,7 +29,7 @@ Partial Public Class UserDachZeichnung
 #End Region
 
 #Region "Ereignisse der Dachzeichnung"
-    Private Sub Roof1_ModulAnzahlChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_anz As Integer, ByVal p_roofID As Integer, ByVal p_neuBerechnen As Boolean)
+    Private Sub Roof1_ModulAnzahlChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_anz As Integer, ByVal p_roofID As Integer, ByVal p_neuBerechnen As Boolean) Handles Roof1.eventModulAnzahlChanged
         ' The new count goes out first. Then the cleared Statik fields and the undo point both
         ' reflect the changed module layout.
         RaiseEvent eventModulAnzahlChanged(p_anz, p_roofID, p_neuBerechnen)
@@ -38,15 +38,15 @@ Partial Public Class UserDachZeichnung
         Me.aktualisiereDarstellung()
     End Sub
 
-    Private Sub Roof1_DachobjektAnzahlChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_AnzahlDachobjekte As Integer)
+    Private Sub Roof1_DachobjektAnzahlChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_AnzahlDachobjekte As Integer) Handles Roof1.eventDachobjektAnzahlChanged
         RaiseEvent eventDachobjektAnzahlChanged(p_AnzahlDachobjekte)
     End Sub
 
-    Private Sub Roof1_eventIShadyAnzahlChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_AnzahlIShady As Integer)
+    Private Sub Roof1_eventIShadyAnzahlChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_AnzahlIShady As Integer) Handles Roof1.eventIShadyAnzahlChanged
         RaiseEvent eventIShadyAnzahlChanged(p_AnzahlIShady)
     End Sub
 
-    Private Sub Roof1_zoomFit_Roof(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Roof1_zoomFit_Roof(ByVal sender As Object, ByVal e As System.EventArgs) Handles Roof1.zoomFit_Roof
         RaiseEvent eventWaitingStatusChanged(True)
         ' Skipped while Skalierung is 0. The factor is the reciprocal of the current Zoomfaktor,
         ' so a Zoomfaktor of 2.0 gives zoomen(0.5).
@@ -56,7 +56,7 @@ Partial Public Class UserDachZeichnung
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
-    Private Sub Roof1_zoomIn_Roof(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Roof1_zoomIn_Roof(ByVal sender As Object, ByVal e As System.EventArgs) Handles Roof1.zoomIn_Roof
         RaiseEvent eventWaitingStatusChanged(True)
         ' 1.25 and 0.8 are reciprocals (1.25 × 0.8 = 1), so one step in followed by one step out
         ' gives the same total factor.
@@ -64,34 +64,34 @@ Partial Public Class UserDachZeichnung
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
-    Private Sub Roof1_zoomOut_Roof(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Roof1_zoomOut_Roof(ByVal sender As Object, ByVal e As System.EventArgs) Handles Roof1.zoomOut_Roof
         RaiseEvent eventWaitingStatusChanged(True)
         Me.Roof1.zoomen(0.8F)
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
-    Private Sub Roof1_StoerobjektEigenschaftEditieren(ByRef obj As Dachobjekt)
+    Private Sub Roof1_StoerobjektEigenschaftEditieren(ByRef obj As Dachobjekt) Handles Roof1.StoerobjektEigenschaftEditieren
         RaiseEvent zeigeStoerObjektEigenschaftenAn(Me, obj)
     End Sub
 
-    Private Sub Roof1_WaitingStatusChanged(ByVal waiting As Boolean)
+    Private Sub Roof1_WaitingStatusChanged(ByVal waiting As Boolean) Handles Roof1.WaitingStatusChanged
         RaiseEvent eventWaitingStatusChanged(waiting)
     End Sub
 
-    Private Sub Roof1_RoofSelectedChanged(ByRef p_roofElemente As RoofElemente)
+    Private Sub Roof1_RoofSelectedChanged(ByRef p_roofElemente As RoofElemente) Handles Roof1.RoofSelectedChanged
         RaiseEvent RoofSelectedChanged(p_roofElemente)
     End Sub
 
-    Private Sub Roof1_SelectedPVDisturbObjectChanged(ByRef sender As Dachobjekt)
+    Private Sub Roof1_SelectedPVDisturbObjectChanged(ByRef sender As Dachobjekt) Handles Roof1.SelectedPVDisturbObjectChanged
         RaiseEvent eventSelectedPVDisturbObjectChanged(sender, Me.Roof1.RoofElemente)
     End Sub
 
-    Private Sub Roof1_SelectedModulChanged(ByRef sender As Galnelio.Dachzeichnung.Controls.PVModul, ByVal e As System.EventArgs, ByVal p_AnzahlSelectedPVModule As Integer)
+    Private Sub Roof1_SelectedModulChanged(ByRef sender As Galnelio.Dachzeichnung.Controls.PVModul, ByVal e As System.EventArgs, ByVal p_AnzahlSelectedPVModule As Integer) Handles Roof1.SelectedModulChanged
         RaiseEvent SelectedModulChanged(sender, p_AnzahlSelectedPVModule, Me.Roof1.RoofElemente)
     End Sub
 
     'reiner Aggregator (Wrapper) - Ereignis von innen nach außen
-    Private Sub Roof1_eventGestellsystemSchienenVerlaengernTechnischMoeglich(ByVal p_sender As Object, ByVal p_ModulHochkant As Boolean, ByRef r_Moeglich As Boolean)
+    Private Sub Roof1_eventGestellsystemSchienenVerlaengernTechnischMoeglich(ByVal p_sender As Object, ByVal p_ModulHochkant As Boolean, ByRef r_Moeglich As Boolean) Handles Roof1.eventGestellsystemSchienenVerlaengernTechnischMoeglich
         ' A Rallatix system decides by its subtype, even on a flat roof. If it is none of the
         ' three subtypes listed, r_Moeglich keeps the value the caller passed in.
         If TypeOf Me.Roof1.DatenZeichnung.Gestellsystem Is WelroNo.Gestellsystem.RALLATIX.BasisGestellRallaTix Then
@@ -109,7 +109,7 @@ Partial Public Class UserDachZeichnung
         End If
     End Sub
 
-    Private Sub Roof1_istModulMontageMoeglich(ByVal sender As Object, ByVal e As System.EventArgs, ByRef r_moeglich As Boolean, ByVal p_ModulmontageHochkant As Boolean, ByVal p_DachkonstruktionSenkrecht As Boolean)
+    Private Sub Roof1_istModulMontageMoeglich(ByVal sender As Object, ByVal e As System.EventArgs, ByRef r_moeglich As Boolean, ByVal p_ModulmontageHochkant As Boolean, ByVal p_DachkonstruktionSenkrecht As Boolean) Handles Roof1.istModulMontageMoeglich
         If p_ModulmontageHochkant Then
             ' Needs ParentForm to be a FrmMain whose aktuellerFrame is a UserMainFrame. Otherwise
             ' the casts throw. The result follows the menu checkbox for the given orientation.
