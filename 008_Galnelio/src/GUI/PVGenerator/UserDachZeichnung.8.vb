@@ -45,7 +45,7 @@ Partial Public Class UserDachZeichnung
 
 #Region "Verlauf"
 
-    Private Sub verlaufEinschrittVor(sender As Object, e As EventArgs)
+    Private Sub verlaufEinschrittVor(sender As Object, e As EventArgs) Handles Roof1.eventVerlaufEinSchrittVor
         Try
 
             Dim verlaufSchrittZurueck As Verlauf = listDatenDachzeichnungVor(listDatenDachzeichnungVor.Count - 1)
@@ -77,7 +77,7 @@ Partial Public Class UserDachZeichnung
         End Try
     End Sub
 
-    Private Sub verlaufEinschrittZurueck(sender As Object, e As EventArgs)
+    Private Sub verlaufEinschrittZurueck(sender As Object, e As EventArgs) Handles Roof1.eventVerlaufEinSchrittZurueck
         Try
 
             ' Undo takes the newest entry, the last one in the list.
