@@ -99,7 +99,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                         daten.ModulfeldLinkeKante_cm = reihenliste.Select(Function(m) m.Left_cm * 10).Min()
                         daten.ModulfeldRechteKante_cm = reihenliste.Select(Function(m) m.Right_cm * 10).Max()
                         daten.ModulfeldObereKante_cm = pvmTRICF.Top_cm * 10
-                        daten.ModulfeldUntereKante_cm = pvmTRICF.bottomInMM
+                        daten.ModulfeldUntereKante_cm = pvmTRICF.Bottom_cm * 10
                         ' For example, a Width of 1700 gives 170.
                         daten.Modulbreite_cm = CSng(pvmTRICF.sizeInMM.Width / 10)
                         pvmTRICF.Modulfelddaten = daten
@@ -253,7 +253,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
         Next i
 
         For Each rplusEintrag In rplus
-            setzeGesondertenBereich(rplusEintrag.Key, rplusEintrag.Value.Item1, rplusEintrag.Value.Item2)
+            GesondertenBereichSetzen(rplusEintrag.Key, rplusEintrag.Value.Item1, rplusEintrag.Value.Item2)
         Next
     End Sub
 End Class

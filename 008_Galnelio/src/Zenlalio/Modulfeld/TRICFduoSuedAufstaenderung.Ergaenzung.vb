@@ -64,11 +64,34 @@ Namespace Zenlalio.Modulfeld
         Private Sub dehnungsfugenEintragen()
         End Sub
 
-        ' Rails, then the modules' ballast (the area routines stand in partials of another release,
-        ' .4/.6.vb).
+        ' Rails, the modules' areas (.4), then the modules' ballast by area (.3).
         Private Sub setzeSchienenStuetzenLuecken()
             Me.setzeBodenschienen()
+            Me.setzeBereicheDerModule()
             Me.setzeBallastwerte()
+        End Sub
+
+        ' The side neighbours of a module anew from the field's modules (as erzeugeZusammenGefassteModulFelder
+        ' links them: overlapping rows, the system's gap between modules), called by setzeBereicheDerModule (.4).
+        Private Sub AktualisiereNachbarModule(ByVal p_Modul As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
+            Dim abstand_mm As Double = CDbl(Me.Gestellsystem.HorizontalAbstand_m(Me.Ausrichtung)) * 1000.0 * 1.01
+            Dim links As Double = p_Modul.PositionInMM.X
+            Dim rechts As Double = p_Modul.PositionInMM.X + p_Modul.sizeInMM.Width
+            p_Modul.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
+            p_Modul.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
+            For Each m As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
+                If m Is p_Modul Then Continue For
+                If m.PositionInMM.Y + m.sizeInMM.Height < p_Modul.PositionInMM.Y OrElse m.PositionInMM.Y > p_Modul.PositionInMM.Y + p_Modul.sizeInMM.Height Then Continue For
+                If m.PositionInMM.X + m.sizeInMM.Width < links AndAlso m.PositionInMM.X + m.sizeInMM.Width + abstand_mm >= links Then p_Modul.LinkeNachbarn.Add(m)
+                If m.PositionInMM.X > rechts AndAlso m.PositionInMM.X - abstand_mm <= rechts Then p_Modul.RechteNachbarn.Add(m)
+            Next
+        End Sub
+
+        ' Where each module stands in the field (column, row from 1): its orientation and id, as
+        ' setzeBereicheDerModule (.4) notes them.
+        Public ReadOnly Property Modulpositionen As New Dictionary(Of System.Drawing.Point, Tuple(Of Integer, Integer))
+        Private Sub setzeModulposition(ByVal p_Position As System.Drawing.Point, ByVal p_Ausrichtung As Integer, ByVal p_ModulId As Integer)
+            Me.Modulpositionen(p_Position) = New Tuple(Of Integer, Integer)(p_Ausrichtung, p_ModulId)
         End Sub
 
         Public Property hatModuleUnterModulfeld As Boolean

@@ -1,0 +1,76 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Galnelio.Dachzeichnung
+Imports Galnelio.Dachzeichnung.Data
+Imports PVscout.Gestellsystem
+Imports Xunit
+
+''' <summary>
+''' Issue 14, Zenlalio auf dem Flachdach: das System TRICF duo Süd, wie der GestellsystemManager es für
+''' den Hersteller baut (Z5Test), legt sein Gestell; seine Modulfelder teilen die Module dabei in Bereiche
+''' (TRICFduoSuedAufstaenderung.4/.6/.7) und ballastieren sie nach dem Bereich (.3).
+''' </summary>
+Public Class G1Test
+
+    ''' <summary>
+    ''' Flachdach 1800 x 1100 mm mit Kiesschüttung wie GestellsystemHerstellerTest.Lege, Module p_Spalten x p_Reihen
+    ''' 400 x 600 mm ab der linken unteren Ecke; gibt die Modulfelder, nachdem jedes sein Gestell gelegt hat.
+    ''' </summary>
+    Friend Shared Function LegeFlachdach(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_Spalten As Integer, ByVal p_Reihen As Integer, Optional ByVal p_Breite_mm As Integer = 1800) As List(Of Galnelio.Interface.Berechnung.IModulFeld)
+        Using fenster As New Form()
+            Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            daten.Dachart = Galnelio.Typ.Dachart.FLACHDACH
+            daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG
+            daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            ModPVscout.g_projekt.Daecherliste.Add(daten)
+            ModPVscout.setzeSelektiertesDachID(daten.ID)
+            Dim args As Object() = {p_Basis, daten}
+            daten.Gestellsystem = GetType(GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, args)
+            daten.BaseGestellsystem = CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem)
+            Dim dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+                New RoofPoint(0, "", New PointF(0, 0)), New RoofPoint(1, "", New PointF(p_Breite_mm, 0)),
+                New RoofPoint(2, "", New PointF(p_Breite_mm, 1100)), New RoofPoint(3, "", New PointF(0, 1100))}
+            dach.setDaten(daten)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.SizeInCM = New Size(p_Breite_mm \ 10, 110)
+            dach.UpdateFactor(New Size(p_Breite_mm \ 10 + 10, 120), 10)
+            dach.UpdateModul(daten.PVModul, False)
+            dach.RoofElemente.AddModulAb(0, 110, p_Spalten, p_Reihen, True, -1, True)
+            Dim basis As PVscout.Dachzeichnung.BaseGestellsystem = daten.BaseGestellsystem
+            Dim vorlage = CType(CType(daten.Gestellsystem, Galnelio.Interface.Gestellsystem.IGestellsystem).IModulfeld, Galnelio.Interface.Berechnung.IModulFeld)
+            Dim felder = vorlage.erzeugeZusammenGefassteModulFelder(dach.RoofElemente.ListePVModule,
+                                                                     basis.getAbstandPVModuleVertikal_mm(True, daten.PVModul) / 1000, basis.getAbstandPVModuleHorizontal_mm(True, daten.PVModul) / 1000,
+                                                                     basis.getAbstandPVModuleVertikal_mm(False, daten.PVModul) / 1000, basis.getAbstandPVModuleHorizontal_mm(False, daten.PVModul) / 1000,
+                                                                     dach, 0)
+            Dim bedarf As New BedarfsListe.BedarfsListe()
+            For Each feld In felder
+                feld.setzeGestellsystem()
+                feld.setzeGestellsystemInRoofelemente(dach.RoofElemente, bedarf)
+            Next
+            Return felder.ToList()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Eine erste Reihe aus 4 Modulen (bis 8 Module je Reihe ist die ganze erste Reihe Eckbereich, .6
+    ''' istPvmInGelberEckbereich): setzeBereicheDerModule (.4) gibt jedem Modul seine Felddaten und den Eckbereich.
+    ''' </summary>
+    <Fact>
+    Public Sub TRICFduoSued_teilt_die_Module_in_Bereiche()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Dim feld = Assert.IsType(Of Zenlalio.Modulfeld.TRICFduoSuedAufstaenderung)(LegeFlachdach(New PVscout.BaseGestellsystem.Zenlalio(), 4, 1).Single())
+            Dim module_ = feld.PvModule.Cast(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)().OrderBy(Function(m) m.Left_cm).ToList()
+            Assert.Equal({1, 2, 3, 4}, module_.Select(Function(m) m.Modulfelddaten.IndexSpalte).ToArray())
+            Assert.All(module_, Sub(m) Assert.Equal(PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck, m.Bereich))
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+        End Try
+    End Sub
+
+End Class
