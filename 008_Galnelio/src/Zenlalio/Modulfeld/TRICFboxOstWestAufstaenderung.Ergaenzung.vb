@@ -65,6 +65,15 @@ Namespace Zenlalio.Modulfeld
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
         End Sub
 
+        ' The corner modules of a unit (GesonderteEckBreicheSetzen, .6): the module stands for its
+        ' position, and the split position takes the area as SetzeModulDerart sets it.
+        Private Function ModulInfo(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul) As Galnelio.Dachzeichnung.Controls.PVModul
+            Return p_Modul
+        End Function
+        Private Sub ZeichnePositionenNachSplitten(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Me.SetzeModulDerart(p_Modul, p_Bereich)
+        End Sub
+
         ''' <summary>Zustand der Nachbarsuche (fh): Suchfenster nach rechts (anp) und nach oben/unten (anq), in mm.</summary>
         Partial Friend Class fg
             Public anp As Double
