@@ -56,7 +56,8 @@ Public Class G1Test
 
     ''' <summary>
     ''' Eine erste Reihe aus 4 Modulen (bis 8 Module je Reihe ist die ganze erste Reihe Eckbereich, .6
-    ''' istPvmInGelberEckbereich): setzeBereicheDerModule (.4) gibt jedem Modul seine Felddaten und den Eckbereich.
+    ''' istPvmInGelberEckbereich): setzeBereicheDerModule (.4) gibt jedem Modul seine Felddaten und den Eckbereich, nachdem
+    ''' ModulfeldteilerPruefen seine Abstände geprüft hat.
     ''' </summary>
     <Fact>
     Public Sub TRICFduoSued_teilt_die_Module_in_Bereiche()
@@ -68,6 +69,9 @@ Public Class G1Test
             Dim module_ = feld.PvModule.Cast(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)().OrderBy(Function(m) m.Left_cm).ToList()
             Assert.Equal({1, 2, 3, 4}, module_.Select(Function(m) m.Modulfelddaten.IndexSpalte).ToArray())
             Assert.All(module_, Sub(m) Assert.Equal(PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck, m.Bereich))
+            ' die Abstände zu den Nachbarn (.5 AbstaendePruefen): außen links und rechts keiner, das Modul ist ausgerückt
+            Assert.Equal(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter, module_.First().StatusAbstandLinks)
+            Assert.Equal(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter, module_.Last().StatusAbstandRechts)
         Finally
             ModPVscout.g_projekt = vorherProjekt
         End Try

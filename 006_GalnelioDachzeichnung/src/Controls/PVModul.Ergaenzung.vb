@@ -990,6 +990,33 @@ Partial Class PVModul
     ''' <summary>Das Modul haelt nur einen Platz frei (kein echtes Modul); die Buegelsetzung uebergeht solche Module.</summary>
     Public Property IstPlatzhalter As Boolean
 
+    ' Written from the TRICF duo south field (Zenlalio/Modulfeld/TRICFduoSuedAufstaenderung.5.vb,
+    ' BereiheImModulfeldAlsStoerbereichSetzen): how the module is fastened (nichtBenötigt: it needs no
+    ' fastening of its own; held, Unbekannt until set), whether it stands in the row or column of
+    ' another module, and its gap to a module north of it (up in the drawing), in cm.
+    Public Enum enumBefestigungsArt
+        Unbekannt
+        nichtBenötigt
+    End Enum
+    Public Property BefestigungsArt As enumBefestigungsArt
+
+    ' This module, when its top edge is that of p_Modul (its row; within p_Toleranz_cm, exactly when
+    ' negative), else Nothing.
+    Public Function Nebeneinander(ByVal p_Modul As PVModul, ByVal p_Toleranz_cm As Single) As PVModul
+        If p_Modul IsNot Nothing AndAlso p_Modul IsNot Me AndAlso Math.Abs(Me.Top_cm - p_Modul.Top_cm) <= Math.Max(p_Toleranz_cm, 0) Then Return Me
+        Return Nothing
+    End Function
+
+    ' This module, when its left edge is that of p_Modul (its column; tolerance as Nebeneinander), else Nothing.
+    Public Function Untereinander(ByVal p_Modul As PVModul, ByVal p_Toleranz_cm As Single) As PVModul
+        If p_Modul IsNot Nothing AndAlso p_Modul IsNot Me AndAlso Math.Abs(Me.Left_cm - p_Modul.Left_cm) <= Math.Max(p_Toleranz_cm, 0) Then Return Me
+        Return Nothing
+    End Function
+
+    Public Function UntererAbstandZuModulNachNorden(ByVal p_Modul As PVModul) As Double
+        Return Me.Top_cm - p_Modul.Bottom_cm
+    End Function
+
 End Class
 
 End Namespace

@@ -123,5 +123,11 @@ Namespace Zenlalio.Dachzeichnung.Controls
         Public Function getTRICFKlemme() As Object
             Return Me.TRICFKlemme
         End Function
+        ' The module's depth north to south in the drawing, in cm (TRICF duo south, .5).
+        Public ReadOnly Property Tiefe As Double
+            Get
+                Return Me.sizeInMM.Height / 10.0
+            End Get
+        End Property
     End Class
 End Namespace

@@ -33,6 +33,16 @@ Namespace Zenlalio.Modulfeld
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
         End Sub
 
+        ' The corner modules of a unit (GesonderteEckBreicheSetzen, Zenlalio.TRICFduoOstWestAufstaenderung.vb), as
+        ' the TRICF box east-west field's corner split: the module stands for its position, and the
+        ' construction corner takes the area as SetzeModulDerart sets it.
+        Private Function SetzeEinheitenModulVektor(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul) As Galnelio.Dachzeichnung.Controls.PVModul
+            Return p_Modul
+        End Function
+        Private Sub KonstruktionsEckeHinzufuegen(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Me.SetzeModulDerart(p_Modul, p_Bereich)
+        End Sub
+
         ''' <summary>
         ''' Das Modul des Feldes an Spalte und Reihe (IndexSpalte/IndexReihe, wie das Einteilen des Feldes sie setzt); Nothing, wenn dort keines liegt.
         ''' </summary>

@@ -55,9 +55,16 @@ Namespace Zenlalio.Modulfeld
             p_Modul.ModulAbstand_mm = New System.Drawing.Size(CInt(p_AbstandHorizontal_cm * 10), CInt(p_AbstandVertikal_cm * 10))
         End Sub
 
-        ' The field dividers: the distance checks stand in a partial of another release (.5.vb);
-        ' nothing is checked here.
+        ' The field dividers: each TRICF module's gaps to its neighbours (.5 AbstaendePruefen, with the
+        ' system's gaps in cm), checked afresh from Unbekannt, as AbstaendePruefen asks.
         Private Sub ModulfeldteilerPruefen()
+            For Each m As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF In Me.PvModule.OfType(Of Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)()
+                m.StatusAbstandLinks = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                m.StatusAbstandRechts = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                m.StatusAbstandOben = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                m.StatusAbstandUnten = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                Me.AbstaendePruefen(m, CDbl(Me.Gestellsystem.VertikalAbstand_m(Me.Ausrichtung)) * 100.0, CDbl(Me.Gestellsystem.HorizontalAbstand_m(Me.Ausrichtung)) * 100.0)
+            Next
         End Sub
 
         ' The expansion joint is held on the row matrix and read where the rails are built.
@@ -163,6 +170,12 @@ Namespace Zenlalio.Modulfeld
         Private Function gibModulballast(ByVal p_Gestellsystem As Object, ByVal p_Bereich As Object, ByVal p_Einreihig As Boolean, ByVal p_Gebaeudehoehe_m As Double, ByVal p_ModulUnterkante As Double, ByVal p_DachneigungX As Double, ByVal p_DachneigungY As Double) As Double
             Return Me.ModulballastPauschal_kg
         End Function
+
+        ' The upper disturbance strip south of an indented module, in cm (.5 BereiheImModulfeldAlsStoerbereichSetzen):
+        ' no file gives its value; its summary reckons with 60 (150 + 60 / 2 = 180).
+        Private Class MaxValue
+            Public Const ObererStoerbereich As Double = 60
+        End Class
 
         ' Marking colours of the ballast areas; no colour values are given anywhere: held.
         Private Class Farbe
