@@ -13,6 +13,7 @@ Namespace Controls
         ReadOnly Property Height_cm As Single
         ReadOnly Property Width_cm As Single
         ReadOnly Property Eckpunkte_cm As System.Drawing.PointF()
+        ReadOnly Property RechteckBegrenzung As Begrenzungsrechteck
         Sub NachEinlesenAufrufen(ByVal pvmodule As IEnumerable(Of PVModul))
     End Interface
 

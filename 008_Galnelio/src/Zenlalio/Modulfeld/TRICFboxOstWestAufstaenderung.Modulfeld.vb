@@ -123,6 +123,10 @@ Namespace Zenlalio.Dachzeichnung.Controls
         Public Function getTRICFKlemme() As Object
             Return Me.TRICFKlemme
         End Function
+        ' Sets the module's area (its setter keeps the lowest area met), TRICF duo east-west .5.
+        Public Sub BereichSetzen(ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Me.Bereich = p_Bereich
+        End Sub
         ' The module's depth north to south in the drawing, in cm (TRICF duo south, .5).
         Public ReadOnly Property Tiefe As Double
             Get

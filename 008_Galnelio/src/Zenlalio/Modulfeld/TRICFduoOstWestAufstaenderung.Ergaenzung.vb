@@ -33,6 +33,11 @@ Namespace Zenlalio.Modulfeld
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
         End Sub
 
+        ' Whether a unit's edge has the gap state the disturbance marking asks for (StoerStellenUndSchneisseSetzen, .5).
+        Private Function RandAbstaendeBerechnen(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl, ByVal p_Rand As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende, ByVal p_BereichVorgabe As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende) As Boolean
+            Return p_Rand = p_BereichVorgabe
+        End Function
+
         ' The corner modules of a unit (GesonderteEckBreicheSetzen, Zenlalio.TRICFduoOstWestAufstaenderung.vb), as
         ' the TRICF box east-west field's corner split: the module stands for its position, and the
         ' construction corner takes the area as SetzeModulDerart sets it.

@@ -7,6 +7,29 @@ Partial Public Class GeneratorEinheitControl
     ''' </summary>
     Public Property AbstandsGruppe As Integer = -1
 
+    ' The unit's gap state at each edge, as its gap check sets it (StatusAbstand*), read by the TRICF duo
+    ' east-west field's disturbance marking (Zenlalio/Modulfeld/TRICFduoOstWestAufstaenderung.5.vb).
+    Public ReadOnly Property RandEinheitLinks As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+        Get
+            Return Me.StatusAbstandLinks
+        End Get
+    End Property
+    Public ReadOnly Property RandEinheitRechts As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+        Get
+            Return Me.StatusAbstandRechts
+        End Get
+    End Property
+    Public ReadOnly Property RandEinheitOben As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+        Get
+            Return Me.StatusAbstandOben
+        End Get
+    End Property
+    Public ReadOnly Property RandEinheitUnten As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+        Get
+            Return Me.StatusAbstandUnten
+        End Get
+    End Property
+
 End Class
 
 End Namespace
