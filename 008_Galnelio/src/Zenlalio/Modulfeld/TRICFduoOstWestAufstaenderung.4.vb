@@ -69,17 +69,17 @@ Partial Public Class TRICFduoOstWestAufstaenderung
 						End If
 
 						If liegtZwischen(2, DreireihigeEinheitenGruppen.Count - 3, i) Then
-							Me.StatusAbstandSetzen(DreireihigeEinheit, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter)
+							Me.StoerStellenUndSchneisseSetzen(DreireihigeEinheit, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter)
 						End If
 
 					ElseIf DreireihigeEinheit.StatusAbstandKumunliert. _
 							Contains(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter) Then
 
-						Me.StatusAbstandSetzen(DreireihigeEinheit, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter)
+						Me.StoerStellenUndSchneisseSetzen(DreireihigeEinheit, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter)
 
 					ElseIf DreireihigeEinheit.StatusAbstandKumunliert.Contains(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung) Then
 
-						Me.StatusAbstandSetzen(DreireihigeEinheit, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung)
+						Me.StoerStellenUndSchneisseSetzen(DreireihigeEinheit, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung)
 
 					End If
 
@@ -105,7 +105,7 @@ Partial Public Class TRICFduoOstWestAufstaenderung
 
 				' Rounding the angle makes nearly equal angles tie, so they keep their existing
 				' order.
-				For Each Modul In DreireihigeEinheit.PV_Module.OrderBy(Function(x) Math.Round(x.Winkel, 2))
+				For Each Modul In DreireihigeEinheit.PV_Module.OrderBy(Function(x) Math.Round(x.Ausrichtung_Grad, 2))
 
 					Dim datenModul As New PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Modulfelddaten
 					datenModul.AnzahlModuleSenkrecht = DreireihigeEinheitenGruppen.Count
@@ -124,16 +124,16 @@ Partial Public Class TRICFduoOstWestAufstaenderung
 					' wins. A module in none of the three matrices gets no zone.
 					If Matrix_Gelber_Bereich.ContainsKey(datenModul.IndexReihe) AndAlso Matrix_Gelber_Bereich(datenModul.IndexReihe).Contains(datenModul.IndexSpalte) Then
 
-						Me.Bereichdefinieren(Modul.getIndex(), PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck)
+						Me.BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck)
 
 					ElseIf Matrix_Blauer_Bereich.ContainsKey(datenModul.IndexReihe) AndAlso Matrix_Blauer_Bereich(datenModul.IndexReihe).Contains(datenModul.IndexSpalte) Then
 
-						Me.Bereichdefinieren(Modul.getIndex(), PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Rand)
+						Me.BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Rand)
 
 					ElseIf Matrix_Roter_Bereich.ContainsKey(datenModul.IndexReihe) AndAlso Matrix_Roter_Bereich(datenModul.IndexReihe).Contains( _
 								datenModul.IndexSpalte) Then
 
-						Me.Bereichdefinieren(Modul.getIndex(), PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+						Me.BereichInModulSetzen(Modul.ID, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
 
 					End If
 

@@ -33,6 +33,19 @@ Namespace Zenlalio.Modulfeld
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
         End Sub
 
+        ' A unit more than 5 m from its neighbours (setzeBereicheDerModule, .4): its disturbance marking for that state (.5).
+        Private Sub AbstandGroesser5MeterDefinieren(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)
+            Me.StoerStellenUndSchneisseSetzen(p_Einheit, Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter)
+        End Sub
+
+        ' The set-back corners noted by ZurueckgesetzteEckenDefinierenOben/Unten (.4): each unit of the noted
+        ' area (its IDfuerGesonderteBehandlung) gets its construction corners (GesonderteEckBreicheSetzen).
+        Private Sub ZurueckgesetzteEckeSetzen(ByVal p_ID As Integer, ByVal p_Links As Boolean, ByVal p_Rechts As Boolean, ByVal p_Oben As Boolean, ByVal p_Unten As Boolean)
+            For Each einheit In Me.PVGeneratorEinheiten.OfType(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)().Where(Function(e) e.IDfuerGesonderteBehandlung = p_ID)
+                Me.GesonderteEckBreicheSetzen(einheit)
+            Next
+        End Sub
+
         ' Whether a unit's edge has the gap state the disturbance marking asks for (StoerStellenUndSchneisseSetzen, .5).
         Private Function RandAbstaendeBerechnen(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl, ByVal p_Rand As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende, ByVal p_BereichVorgabe As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende) As Boolean
             Return p_Rand = p_BereichVorgabe

@@ -30,6 +30,18 @@ Partial Public Class GeneratorEinheitControl
         End Get
     End Property
 
+    ' The gap state at the unit's top and bottom corners: that of its top and bottom edge (TRICF duo
+    ' east-west .4 asks for the corners before it notes set-back corners).
+    Public ReadOnly Property StatusAbstandEckeOben As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+        Get
+            Return Me.StatusAbstandOben
+        End Get
+    End Property
+    Public ReadOnly Property StatusAbstandEckeUnten As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+        Get
+            Return Me.StatusAbstandUnten
+        End Get
+    End Property
 End Class
 
 End Namespace
