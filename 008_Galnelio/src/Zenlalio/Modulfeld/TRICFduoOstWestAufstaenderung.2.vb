@@ -144,7 +144,7 @@ Namespace Zenlalio.Modulfeld
             setzeBodenschienen(
                     Me.Gestellsystem.Modulmontagesystem.getHorizontalenAbstandUeberModuleSchiene_m(True),
                     Me.Gestellsystem.Modulmontagesystem.VertikalerAbstand_m,
-                Me.RoofElemente, Me.SkaF)
+                Me.RoofElemente, Me.Skalierungsfaktor)
         End Sub
 
         ''' <summary>
@@ -174,8 +174,8 @@ Namespace Zenlalio.Modulfeld
                 For Each ph_pvreihe As PvGeneratorEinheitReihe In ZusammenhaengendeEinheiten
 
                     'Lege eine Strecke LinksReihe1 an, wenn es noch keine gibt.
-                    Dim key1 As Double = findeKey(ZusammenhaengendePvReihen.Keys.ToList, Math.Round(ph_pvreihe.Top - OffsetXvonKante_mm - OffsetYvonKante_mm, 0), 50)
-                    Dim key2 As Double = findeKey(ZusammenhaengendePvReihen.Keys.ToList, Math.Round(ph_pvreihe.Top - OffsetXvonKante_mm + OffsetYvonKante_mm, 0), 50)
+                    Dim key1 As Double = findeKey(ZusammenhaengendePvReihen.Keys.ToList, Math.Round(ph_pvreihe.Y_Oben_mm - OffsetXvonKante_mm - OffsetYvonKante_mm, 0), 50)
+                    Dim key2 As Double = findeKey(ZusammenhaengendePvReihen.Keys.ToList, Math.Round(ph_pvreihe.Y_Oben_mm - OffsetXvonKante_mm + OffsetYvonKante_mm, 0), 50)
 
                     If Not ZusammenhaengendePvReihen.ContainsKey(key1) Then
 
@@ -190,8 +190,8 @@ Namespace Zenlalio.Modulfeld
                     End If
 
                     ' The stretch reaches 100 mm past each side of the row.
-                    ZusammenhaengendePvReihen(key1).Add(New Strecke(ph_pvreihe.Left - 100, ph_pvreihe.Right + 100))
-                    ZusammenhaengendePvReihen(key2).Add(New Strecke(ph_pvreihe.Left - 100, ph_pvreihe.Right + 100))
+                    ZusammenhaengendePvReihen(key1).Add(New Strecke(ph_pvreihe.X_Links_mm - 100, ph_pvreihe.X_Rechts_mm + 100))
+                    ZusammenhaengendePvReihen(key2).Add(New Strecke(ph_pvreihe.X_Links_mm - 100, ph_pvreihe.X_Rechts_mm + 100))
 
                 Next
 

@@ -1,12 +1,12 @@
 Namespace Zenlalio.Modulfeld
 
-    ' The two steps every module field overrides and that the east-west TRICF duo field lacks.
-    ' Its layout routines stand in partials of another release (.2-.6.vb), so the layout clears
-    ' the rails and lays none; the rails it holds go to the roof.
+    ' The two steps every module field overrides and that the east-west TRICF duo field lacks:
+    ' the layout lays its base rails anew (.2); the rails it holds go to the roof.
     Partial Public Class TRICFduoOstWestAufstaenderung
 
         Public Overrides Sub setzeGestellsystem()
             Me.Schienen.Clear()
+            Me.setzeBodenschienen()
         End Sub
 
         Public Overrides Sub setzeGestellsystemInRoofelemente(ByRef r_roofElemente As Galnelio.Dachzeichnung.RoofElemente, ByRef r_bedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
@@ -32,6 +32,15 @@ Namespace Zenlalio.Modulfeld
             Dim modulTRICF As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF = TryCast(p_Modul, Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
         End Sub
+
+        ' The expansion joints the rails are cut at (.2): the system's, else the default the TRICF duo
+        ' south field sets when it has none.
+        Private ReadOnly Property Dehnungsfugen As Galnelio.Dachzeichnung.Data.Dehnungsfuge
+            Get
+                If Me.Gestellsystem.Dehnungsfuge Is Nothing Then Me.Gestellsystem.Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(False, True, 0D, 100D, 0D, 18000D)
+                Return Me.Gestellsystem.Dehnungsfuge
+            End Get
+        End Property
 
         ' A unit more than 5 m from its neighbours (setzeBereicheDerModule, .4): its disturbance marking for that state (.5).
         Private Sub AbstandGroesser5MeterDefinieren(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)

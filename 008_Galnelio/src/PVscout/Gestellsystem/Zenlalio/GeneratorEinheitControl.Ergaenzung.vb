@@ -42,6 +42,9 @@ Partial Public Class GeneratorEinheitControl
             Return Me.StatusAbstandUnten
         End Get
     End Property
+
+    ' Whether the unit is the left/upper one of its pair (TRICF duo east-west end clamps, .2); held.
+    Public Property LinksOben As Boolean
 End Class
 
 End Namespace
