@@ -9,6 +9,15 @@ Namespace Controls
             End Get
         End Property
 
+
+        ' Where the unit's mounting rail starts: its top edge in cm, the row the rail runs along
+        ' (TRICF duo east-west .3 groups units and modules by it).
+        Public ReadOnly Property MountingRail_DistanceStart As Single Implements IGeneratorEinheit.MountingRail_DistanceStart
+            Get
+                Return Me.Top_cm
+            End Get
+        End Property
+
     End Class
 
 End Namespace

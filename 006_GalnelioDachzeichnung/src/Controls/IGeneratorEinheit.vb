@@ -14,6 +14,7 @@ Namespace Controls
         ReadOnly Property Width_cm As Single
         ReadOnly Property Eckpunkte_cm As System.Drawing.PointF()
         ReadOnly Property RechteckBegrenzung As Begrenzungsrechteck
+        ReadOnly Property MountingRail_DistanceStart As Single
         Sub NachEinlesenAufrufen(ByVal pvmodule As IEnumerable(Of PVModul))
     End Interface
 

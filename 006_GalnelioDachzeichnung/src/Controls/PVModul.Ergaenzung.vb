@@ -1017,6 +1017,13 @@ Partial Class PVModul
         Return Me.Top_cm - p_Modul.Bottom_cm
     End Function
 
+    ' Where the module's mounting rail starts: its top edge in cm, as for its unit (IGeneratorEinheit).
+    Public ReadOnly Property MountingRail_DistanceStart As Single
+        Get
+            Return Me.Top_cm
+        End Get
+    End Property
+
 End Class
 
 End Namespace

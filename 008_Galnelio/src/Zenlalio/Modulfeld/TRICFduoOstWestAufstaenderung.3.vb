@@ -63,7 +63,7 @@ Namespace Zenlalio.Modulfeld
                 For Each schiene As S.Controls.Rail In Schienen
                     ' A rail part-way into the next module width still needs a support there. A
                     ' rail 3.5 module widths long counts 4.
-                    Dim length As Double = Ceiling(schiene.Length / Gestellsystem.PVModuleWidth)
+                    Dim length As Double = Ceiling(schiene.Laenge / Gestellsystem.PVModuleWidth)
                     anzahlStuetzeSchiene += CInt(length)
                 Next
 
@@ -83,7 +83,7 @@ Namespace Zenlalio.Modulfeld
 
                 Dim verbinderAnzahl As Integer = 0
                 For Each schiene As S.Controls.Rail In Schienen
-                    Dim length As Double = Ceiling(schiene.Length / Gestellsystem.PVModuleWidth)
+                    Dim length As Double = Ceiling(schiene.Laenge / Gestellsystem.PVModuleWidth)
                     ' One connector joins each pair of neighbouring rail segments. A rail of 3.5
                     ' widths has 4 segments and so 3 connectors.
                     verbinderAnzahl += CInt(length - 1)
@@ -138,7 +138,7 @@ Namespace Zenlalio.Modulfeld
                 Dim anzahlBallastSetzen As Double = Gestellsystem.anzahlBallastSetzenProModul(
                     modulgruppe.Bereich, Gestellsystem.Windlastzone, CType(Roofelemente, S.RoofElemente).parentRoof.Gebaeudehoehe / 1000,
                     Gestellsystem.PoleDistance, Gestellsystem.Ballast_RandabstandNotwendigZuAeussersterStuetze,
-                    Gestellsystem.Aufstellwinkel
+                    Gestellsystem.Aufstaenderungswinkel_Grad
                     )
                 ' Round to two decimals also rounds halves to even.
                 bla.Ballast_kg = Round(anzahlBallastSetzen, 2)

@@ -216,6 +216,8 @@ Namespace PVscout.Gestellsystem.Zenlalio
     ' terminal is drawn at; held.
     Partial Public Class Ballastierung
         Public Property Terminal As Global.Zenlalio.Modulfeld.PointFEx
+        ' Its label (TRICF duo east-west .3); held.
+        Public Property Bezeichnung As String
         Public Sub createTerminal(ByVal p_Punkt As Global.Zenlalio.Modulfeld.PointFEx)
             Me.Terminal = p_Punkt
         End Sub
