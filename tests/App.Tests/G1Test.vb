@@ -17,7 +17,7 @@ Public Class G1Test
     ''' Flachdach 1800 x 1100 mm mit Kiesschüttung wie GestellsystemHerstellerTest.Lege, Module p_Spalten x p_Reihen
     ''' 400 x 600 mm ab der linken unteren Ecke; gibt die Modulfelder, nachdem jedes sein Gestell gelegt hat.
     ''' </summary>
-    Friend Shared Function LegeFlachdach(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_Spalten As Integer, ByVal p_Reihen As Integer, Optional ByVal p_Breite_mm As Integer = 1800) As List(Of Galnelio.Interface.Berechnung.IModulFeld)
+    Friend Shared Function LegeFlachdach(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_Spalten As Integer, ByVal p_Reihen As Integer, Optional ByVal p_Breite_mm As Integer = 1800, Optional ByVal p_Art As Galnelio.Typ.Gestellsystem = Nothing) As List(Of Galnelio.Interface.Berechnung.IModulFeld)
         Using fenster As New Form()
             Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
             daten.Dachart = Galnelio.Typ.Dachart.FLACHDACH
@@ -28,6 +28,12 @@ Public Class G1Test
             Dim args As Object() = {p_Basis, daten}
             daten.Gestellsystem = GetType(GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, args)
             daten.BaseGestellsystem = CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem)
+            If p_Art IsNot Nothing Then
+                ' ein anderes System des Herstellers, wie sein Bildschirm es mit den Werten des Flachdachs baut
+                CType(daten.BaseGestellsystem, PVscout.BaseGestellsystem.Zenlalio).erzeugeIGestellsystem(p_Art, daten.PVModul, 0.5D, 0.85D, Nothing, Nothing, Nothing, Nothing, 0D, Nothing, False,
+                    Nothing, Nothing, Nothing, Zenlalio.Typ.Klemmsystem.ALUMINIUM, 12, 10, 1.74, 0, False, Nothing, 0, 6000, Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG, Nothing)
+                daten.Gestellsystem = daten.BaseGestellsystem.IGestellsystem
+            End If
             Dim dach As New UserRoofComplete()
             fenster.Controls.Add(dach)
             daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
@@ -72,6 +78,25 @@ Public Class G1Test
             ' die Abstände zu den Nachbarn (.5 AbstaendePruefen): außen links und rechts keiner, das Modul ist ausgerückt
             Assert.Equal(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter, module_.First().StatusAbstandLinks)
             Assert.Equal(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter, module_.Last().StatusAbstandRechts)
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Das System TRICF box Süd, wie der Zenlalio-Bildschirm es für das Flachdach baut: sein Modulfeld prüft die Abstände
+    ''' (.7) und teilt die Module in Bereiche (.6/.8), bevor es sie nach dem Bereich ballastiert.
+    ''' </summary>
+    <Fact>
+    Public Sub TRICFboxSued_teilt_die_Module_in_Bereiche()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Dim feld = Assert.IsType(Of Zenlalio.Modulfeld.TRICFboxSuedAufstaenderung)(LegeFlachdach(New PVscout.BaseGestellsystem.Zenlalio(), 4, 1, 1800, Zenlalio.Typ.Gestellsystem.ZENLALIO_TRICFBOX_AUFSTAENDERUNG).Single())
+            Dim module_ = feld.PvModule.Cast(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)().OrderBy(Function(m) m.Left_cm).ToList()
+            Assert.All(module_, Sub(m) Assert.Equal(PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck, m.Bereich))
+            Assert.Equal(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter, module_.First().StatusAbstandLinks)
         Finally
             ModPVscout.g_projekt = vorherProjekt
         End Try

@@ -127,6 +127,12 @@ Namespace Zenlalio.Dachzeichnung.Controls
         Public Sub BereichSetzen(ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
             Me.Bereich = p_Bereich
         End Sub
+        ' Read by the TRICF box south field's storm areas (.8): the module field of the drawing it lies in,
+        ' whether it is still being placed, its module preset and its storm exposure; held.
+        Public Property Dachelement As Object
+        Public Property InitPhase As Boolean
+        Public Property NurModulvorgabe As Integer
+        Public Property IstSturmgefaehrdet As Boolean
         ' The module's depth north to south in the drawing, in cm (TRICF duo south, .5).
         Public ReadOnly Property Tiefe As Double
             Get

@@ -20,7 +20,7 @@ Namespace Zenlalio.Modulfeld
       ' position share a number across all rows. Example: positions 0.0, 1.1 and 3.3 become 1, 2
       ' and 3.
       Dim SpaltenPositionen As List(Of Single) = (From Element In PvModule
-                                                  Group By Element.SpaltenPosition Into Group
+                                                  Group By SpaltenPosition = Element.PositionX Into Group
                                                   Order By SpaltenPosition
                                                   Select SpaltenPosition).ToList()
       For Spalte As Integer = 1 To SpaltenPositionen.Count
@@ -32,7 +32,7 @@ Namespace Zenlalio.Modulfeld
       'Reihenpositionen durchnummerieren
       Dim ReihenNummern As New Dictionary(Of Single, Integer)
       Dim ReihenPositionen As List(Of Single) = (From Element In PvModule
-                                                 Group By Element.ReihenPosition Into Group
+                                                 Group By ReihenPosition = Element.PositionY Into Group
                                                  Order By ReihenPosition
                                                  Select ReihenPosition).ToList()
       For Reihe As Integer = 1 To ReihenPositionen.Count
@@ -47,8 +47,8 @@ Namespace Zenlalio.Modulfeld
 
       'Module nach Reihen gruppieren, innerhalb der Reihe nach Spalten sortiert
       Dim ModulReihen As Dictionary(Of Single, List(Of PVModul)) = (From Element In PvModule
-                                                                    Order By Element.SpaltenPosition
-                                                                    Group By Element.ReihenPosition Into Group
+                                                                    Order By Element.PositionX
+                                                                    Group By ReihenPosition = Element.PositionY Into Group
                                                                     Order By ReihenPosition).ToDictionary(Function(Zeile) Zeile.ReihenPosition, Function(Zeile) Zeile.Group.ToList())
 
       Dim matrixBlauerRand As Dictionary(Of Integer, List(Of Integer))
@@ -242,7 +242,7 @@ Namespace Zenlalio.Modulfeld
       'Gesonderte Bereiche setzen
       For Each GesonderterBereich As KeyValuePair(Of Integer, Tuple(Of Boolean, Boolean)) In GesonderteBereiche
         ' Separate zones are set only after every module has its per-module Bereich.
-        setzeGesondertenBereich(GesonderterBereich.Key, GesonderterBereich.Value.Item1, GesonderterBereich.Value.Item2)
+        GesondertenBereichSetzen(GesonderterBereich.Key, GesonderterBereich.Value.Item1, GesonderterBereich.Value.Item2)
       Next GesonderterBereich
     End Sub
 #End Region

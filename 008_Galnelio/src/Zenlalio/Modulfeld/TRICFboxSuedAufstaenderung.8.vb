@@ -15,19 +15,19 @@ Partial Public Class TRICFboxSuedAufstaenderung
     ''' </summary>
     ''' <param name="p_AusgangsModul">An dieses Modul wird der Stoerbereich gesetzt</param>
     Private Sub BereiheImModulfeldAlsStoerbereichSetzen(ByVal p_AusgangsModul As Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
-        Dim lst_startwert As List(Of Galnelio.Dachzeichnung.Controls.Dachobjekt) = (From o In CType(Me.Gestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).RoofElements.ListeStoerObjekte Select o).ToList
+        Dim lst_startwert As List(Of Galnelio.Dachzeichnung.Controls.Dachobjekt) = (From o In Me.RoofElemente.ListeStoerObjekte Select o).ToList
         Dim dbl_AbstandErstreckungSued_cm As Double = (CType(p_AusgangsModul.Dachelement, Galnelio.Dachzeichnung.Controls.PVModuleField.PVModulfeld).dRandabstand_m * 10 / 10 + CInt(Me.Gestellsystem.dBefestigungsbereichStehbolzen * 10 * 100) / 100) * 1.25
         If lst_startwert.Count = 0 Then
             dbl_AbstandErstreckungSued_cm = ((CInt(Me.Gestellsystem.dBefestigungsbereichStehbolzen * 10 * 100) / 100) * 100) * 1.25
         End If
         Dim dbl_AbstandBefestigungsbereich_cm As Double = CType(Me.Gestellsystem, PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung).dBefestigungsbereichStehbolzen * 100 * 1.25
 
-        ' Only modules still in the plain Modul zone are taken, so storm exposure never overwrites
+        ' Only TRICF modules still in the plain (Normal) zone are taken, so storm exposure never overwrites
         ' a corner, edge or earlier obstacle assignment. Modules in InitPhase or with a nonzero
         ' NurModulvorgabe are skipped.
-        Dim lst_Module = (From m In PvModule Where Not m.InitPhase AndAlso
+        Dim lst_Module = (From m In PvModule.OfType(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)() Where Not m.InitPhase AndAlso
                                                        m.NurModulvorgabe = 0 AndAlso
-                                                       m.Bereich = PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Modul AndAlso
+                                                       m.Bereich = PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Normal AndAlso
                                                        m.IstSturmgefaehrdet).ToList
 
         ' The list is fixed by ToList before any Bereich is changed, so the changes below do not

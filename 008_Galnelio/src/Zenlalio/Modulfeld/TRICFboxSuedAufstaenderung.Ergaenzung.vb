@@ -10,9 +10,17 @@ Namespace Zenlalio.Modulfeld
             Me.setzeModulTraeger()
         End Sub
 
-        ' The overview areas: the modules' ballast by area (the area routines stand in partials of
-        ' another release, .6/.8.vb).
+        ' The overview areas: each TRICF module's gaps to its neighbours (.7, with the system's gaps in cm,
+        ' from Unbekannt), the modules' areas (.6), then their ballast by area.
         Private Sub berechneUebersichtBereiche()
+            For Each m As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF In Me.PvModule.OfType(Of Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)()
+                m.StatusAbstandLinks = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                m.StatusAbstandRechts = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                m.StatusAbstandOben = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                m.StatusAbstandUnten = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                Me.AbstaendePruefen(m, CDbl(Me.Gestellsystem.VertikalAbstand_m(Me.ModulausrichtungHochkant)) * 100.0, CDbl(Me.Gestellsystem.HorizontalAbstand_m(Me.ModulausrichtungHochkant)) * 100.0)
+            Next
+            Me.setzeBereicheDerModule()
             Me.setzeBallastwerte()
         End Sub
 
@@ -38,6 +46,28 @@ Namespace Zenlalio.Modulfeld
         End Property
 
         Public Property mitRueckwand As Boolean
+
+        ' The side neighbours of a module anew from the field's modules within the system's gap, before
+        ' setzeBereicheDerModule (.6) reads them (as the TRICF duo south field's AktualisiereNachbarModule).
+        Private Sub vermerkeAbstand(ByVal p_Modul As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
+            Dim abstand_mm As Double = CDbl(Me.Gestellsystem.HorizontalAbstand_m(Me.ModulausrichtungHochkant)) * 1000.0 * 1.01
+            Dim links As Double = p_Modul.PositionInMM.X
+            Dim rechts As Double = p_Modul.PositionInMM.X + p_Modul.sizeInMM.Width
+            p_Modul.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
+            p_Modul.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
+            For Each m As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
+                If m Is p_Modul Then Continue For
+                If m.PositionInMM.Y + m.sizeInMM.Height < p_Modul.PositionInMM.Y OrElse m.PositionInMM.Y > p_Modul.PositionInMM.Y + p_Modul.sizeInMM.Height Then Continue For
+                If m.PositionInMM.X + m.sizeInMM.Width < links AndAlso m.PositionInMM.X + m.sizeInMM.Width + abstand_mm >= links Then p_Modul.LinkeNachbarn.Add(m)
+                If m.PositionInMM.X > rechts AndAlso m.PositionInMM.X - abstand_mm <= rechts Then p_Modul.RechteNachbarn.Add(m)
+            Next
+        End Sub
+
+        ' Where each module stands in the field's grid (column, row from 1): its orientation and id (.6).
+        Public ReadOnly Property Modulraster As New Dictionary(Of System.Drawing.Point, Tuple(Of Integer, Integer))
+        Private Sub setzeModulInRaster(ByVal p_Position As System.Drawing.Point, ByVal p_Ausrichtung As Integer, ByVal p_ModulID As Integer)
+            Me.Modulraster(p_Position) = New Tuple(Of Integer, Integer)(p_Ausrichtung, p_ModulID)
+        End Sub
 
         ' Texts of the labels, by key.
         Private Class Uebersetzung

@@ -10,3 +10,13 @@ Namespace PVscout.Gestellsystem.Zenlalio
     End Class
 
 End Namespace
+
+Namespace PVscout.Gestellsystem.Zenlalio
+
+    ' Written from its caller (Zenlalio/Modulfeld/TRICFboxSuedAufstaenderung.8.vb, storm areas): the depth
+    ' of the stud bolts' fixing area in m; held.
+    Partial Public Class TRICFboxSuedAufstaenderung
+        Public Property dBefestigungsbereichStehbolzen As Double
+    End Class
+
+End Namespace
