@@ -1017,6 +1017,13 @@ Partial Class PVModul
         Return Me.Top_cm - p_Modul.Bottom_cm
     End Function
 
+    ' The module's first point in north-south alignment: its upper left corner in mm (TRICF box south, .4).
+    Public ReadOnly Property PositionModulGleichNordsuedAusrichtungErsterPunkt As PointF
+        Get
+            Return Me.TopLeftCorner_mm
+        End Get
+    End Property
+
     ' Where the module's mounting rail starts: its top edge in cm, as for its unit (IGeneratorEinheit).
     Public ReadOnly Property MountingRail_DistanceStart As Single
         Get

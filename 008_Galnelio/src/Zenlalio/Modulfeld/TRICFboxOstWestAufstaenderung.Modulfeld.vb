@@ -133,6 +133,9 @@ Namespace Zenlalio.Dachzeichnung.Controls
         Public Property InitPhase As Boolean
         Public Property NurModulvorgabe As Integer
         Public Property IstSturmgefaehrdet As Boolean
+        ' The area of the module's grid cell and its number (TRICF box south, older split .4); held.
+        Public Property RasterBereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich = PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Normal
+        Public Property RasterBereichNummer As Integer
         ' The module's depth north to south in the drawing, in cm (TRICF duo south, .5).
         Public ReadOnly Property Tiefe As Double
             Get

@@ -134,7 +134,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
 
                 ' This passes the module's current area and number on unchanged rather than
                 ' Bereich. A match in the loop below replaces it.
-                SetzeModulBereich(position, pvModulVergleich.RasterBereich, pvModulVergleich.RasterBereichNummer)
+                setzeDatenInUebersichtBereiche(position, pvModulVergleich.RasterBereich, pvModulVergleich.RasterBereichNummer)
                 istEckbereichZugewiesen = True
             Else
                 Bereich = PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Normal
@@ -148,7 +148,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                     pvModulVergleich = DirectCast(Reihe(index), Dachzeichnung.Controls.PVModulTRICF)
                     If pvModulVergleich.RasterBereich = PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck Then
 
-                        SetzeModulBereich(position, pvModulVergleich.RasterBereich, pvModulVergleich.RasterBereichNummer)
+                        setzeDatenInUebersichtBereiche(position, pvModulVergleich.RasterBereich, pvModulVergleich.RasterBereichNummer)
                         istEckbereichZugewiesen = True
                         Exit For
                     End If
@@ -157,7 +157,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
         Else
             ' When no module lies in the selected columns, the position gets area number 0 and the
             ' function returns False.
-            SetzeModulBereich(position, Bereich, 0)
+            setzeDatenInUebersichtBereiche(position, Bereich, 0)
         End If
 
         Return istEckbereichZugewiesen

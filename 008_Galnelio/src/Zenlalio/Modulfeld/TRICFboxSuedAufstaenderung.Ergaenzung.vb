@@ -63,6 +63,27 @@ Namespace Zenlalio.Modulfeld
             Next
         End Sub
 
+        ' The passes of the older area split (setzeBereicheDerModuleAlt, .4): a module starts in the plain
+        ' area of its grid cell, the edge check runs both of .5's passes, and the area its grid cell ends
+        ' with becomes the module's area.
+        Private Function PruefeUndSetzeNormalBereich(ByVal p_pvm As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF, ByVal p_Modulfeldaten As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Modulfelddaten) As Boolean
+            p_pvm.RasterBereich = PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Normal
+            p_pvm.RasterBereichNummer = 0
+            Me.setzeDatenInUebersichtBereiche(New System.Drawing.Point(p_Modulfeldaten.IndexSpalte, p_Modulfeldaten.IndexReihe), p_pvm.RasterBereich, p_pvm.RasterBereichNummer)
+            Return True
+        End Function
+        Private Function PruefeUndSetzeRandBereich(ByVal p_pvm As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF, ByVal p_Modulfeldaten As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Modulfelddaten) As Boolean
+            Return Me.PruefeUndSetzeRandBereichErsterDurchlauf(p_pvm, p_Modulfeldaten) OrElse Me.PruefeUndSetzeRandBereichZweiterDurchlauf(p_pvm, p_Modulfeldaten)
+        End Function
+        Private Function PruefeUndSetzeRasterBereich(ByVal p_pvm As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF, ByVal p_Modulfeldaten As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Modulfelddaten) As Boolean
+            Dim zelle As New System.Drawing.Point(p_Modulfeldaten.IndexSpalte, p_Modulfeldaten.IndexReihe)
+            If Me.UebersichtBereiche Is Nothing OrElse Not Me.UebersichtBereiche.ContainsKey(zelle) Then Return False
+            p_pvm.RasterBereich = Me.UebersichtBereiche(zelle).Item1
+            p_pvm.RasterBereichNummer = Me.UebersichtBereiche(zelle).Item2
+            p_pvm.Bereich = p_pvm.RasterBereich
+            Return True
+        End Function
+
         ' Where each module stands in the field's grid (column, row from 1): its orientation and id (.6).
         Public ReadOnly Property Modulraster As New Dictionary(Of System.Drawing.Point, Tuple(Of Integer, Integer))
         Private Sub setzeModulInRaster(ByVal p_Position As System.Drawing.Point, ByVal p_Ausrichtung As Integer, ByVal p_ModulID As Integer)
