@@ -37,7 +37,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                 modulfelddaten.AnzahlModuleWaagrecht = aktuelleReihe.Count
                 modulfelddaten.IndexReihe = reihe + 1
                 modulfelddaten.IndexSpalte = konstruktionsPosition + 1
-                einheitRechteckEcke.Modulfeld_DatenMuster = modulfelddaten
+                einheitRechteckEcke.Modulfelddaten = modulfelddaten
 
                 ' Eckeinheiten der ersten und letzten Reihe ausnehmen
                 Dim istKeineEcke As Boolean
@@ -68,12 +68,12 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                         ' The more-than-5 m status is set only for rows that istZwischen accepts
                         ' between 2 and Count - 3. Other rows keep the reset status.
                         If istZwischen(2, reihenEinheiten.Count - 3, reihe) Then
-                            Status_Bereich_Definieren(einheitRechteckEcke, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter)
+                            StoerStellenUndSchneisseSetzen(einheitRechteckEcke, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter)
                         End If
                     ElseIf einheitRechteckEcke.StatusAbstandKumunliert.Contains(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter) Then
-                        Status_Bereich_Definieren(einheitRechteckEcke, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter)
+                        StoerStellenUndSchneisseSetzen(einheitRechteckEcke, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser1MeterKleinerGleich5Meter)
                     ElseIf einheitRechteckEcke.StatusAbstandKumunliert.Contains(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung) Then
-                        Status_Bereich_Definieren(einheitRechteckEcke, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung)
+                        StoerStellenUndSchneisseSetzen(einheitRechteckEcke, Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.GleichModulEinheitAbmessung)
                     End If
                 End If
 
@@ -102,11 +102,11 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     ' Yellow corner takes precedence over blue edge, which takes precedence over
                     ' red disturbance. A module in none of them gets no zone here.
                     If gelberEckbereich.ContainsKey(moduldaten.IndexReihe) AndAlso gelberEckbereich(moduldaten.IndexReihe).Contains(moduldaten.IndexSpalte) Then
-                        Status_Bereich_Definieren(PVModul.Location, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck)
+                        SetzeBereich(PVModul.Location, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck)
                     ElseIf blauerRandbereich.ContainsKey(moduldaten.IndexReihe) AndAlso blauerRandbereich(moduldaten.IndexReihe).Contains(moduldaten.IndexSpalte) Then
-                        Status_Bereich_Definieren(PVModul.Location, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Rand)
+                        SetzeBereich(PVModul.Location, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Rand)
                     ElseIf roterRandbereich.ContainsKey(moduldaten.IndexReihe) AndAlso roterRandbereich(moduldaten.IndexReihe).Contains(moduldaten.IndexSpalte) Then
-                        Status_Bereich_Definieren(PVModul.Location, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
+                        SetzeBereich(PVModul.Location, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Stoer)
                     End If
                     modulRest -= 1
                 Next

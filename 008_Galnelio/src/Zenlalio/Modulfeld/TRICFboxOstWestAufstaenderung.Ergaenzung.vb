@@ -65,6 +65,38 @@ Namespace Zenlalio.Modulfeld
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
         End Sub
 
+        ' A unit more than 5 m from its neighbours is taken up afresh by the set-back corner walk
+        ' (setzeBereicheDerModule, .5): its separate treatment is reset.
+        Private Sub Status_Bereich_Zuruecksetzen(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)
+            p_Einheit.IDfuerGesonderteBehandlung = -1
+        End Sub
+
+        ' The set-back corners noted by ZurueckgesetzteEckenDefinierenOben/Unten (.5, .6): each unit of the
+        ' noted area (its IDfuerGesonderteBehandlung) gets its corner split (GesonderteEckBreicheSetzen).
+        Private Sub ZurueckgesetzteEckeSetzen(ByVal p_ID As Integer, ByVal p_Links As Boolean, ByVal p_Rechts As Boolean, ByVal p_Oben As Boolean, ByVal p_Unten As Boolean)
+            For Each einheit In Me.PVGeneratorEinheiten.OfType(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)().Where(Function(e) e.IDfuerGesonderteBehandlung = p_ID)
+                Me.GesonderteEckBreicheSetzen(einheit)
+            Next
+        End Sub
+
+        ' The disturbance marking (StoerStellenUndSchneisseSetzen, .7): a side of the unit (east, west, the
+        ' aisle below, the whole aisle above) is disturbed when its gap state is the one asked for.
+        Private Function StoerstelleVorhanden(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl, ByVal p_Seite As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende, ByVal p_BereichVorgabe As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende) As Boolean
+            Return p_Seite = p_BereichVorgabe
+        End Function
+        Private Function StoerstelleOst(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl) As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+            Return p_Einheit.StatusAbstandRechts
+        End Function
+        Private Function StoerstelleWest(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl) As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+            Return p_Einheit.StatusAbstandLinks
+        End Function
+        Private Function SchneisseBoden(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl) As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+            Return p_Einheit.StatusAbstandUnten
+        End Function
+        Private Function SchneisseGanzeleiter(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl) As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende
+            Return p_Einheit.StatusAbstandOben
+        End Function
+
         ' The corner modules of a unit (GesonderteEckBreicheSetzen, .6): the module stands for its
         ' position, and the split position takes the area as SetzeModulDerart sets it.
         Private Function ModulInfo(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul) As Galnelio.Dachzeichnung.Controls.PVModul

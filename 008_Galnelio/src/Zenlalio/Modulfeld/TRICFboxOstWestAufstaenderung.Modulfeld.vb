@@ -133,6 +133,15 @@ Namespace Zenlalio.Dachzeichnung.Controls
         Public Property InitPhase As Boolean
         Public Property NurModulvorgabe As Integer
         Public Property IstSturmgefaehrdet As Boolean
+        ' The module's chosen area (TRICF box east-west .7): its area, set as Bereich is.
+        Public Property Bereichsauswahl As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
+            Get
+                Return Me.Bereich
+            End Get
+            Set(ByVal value As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+                Me.Bereich = value
+            End Set
+        End Property
         ' The area of the module's grid cell and its number (TRICF box south, older split .4); held.
         Public Property RasterBereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich = PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Normal
         Public Property RasterBereichNummer As Integer

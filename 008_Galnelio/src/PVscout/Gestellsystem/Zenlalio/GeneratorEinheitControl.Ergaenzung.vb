@@ -45,6 +45,29 @@ Partial Public Class GeneratorEinheitControl
 
     ' Whether the unit is the left/upper one of its pair (TRICF duo east-west end clamps, .2); held.
     Public Property LinksOben As Boolean
+
+    ' The units east (child) and west (parent) of this one, as the TRICF box east-west disturbance
+    ' marking walks them (.7: east marks the child, west the parent): its right and left neighbour.
+    Public ReadOnly Property ChildEinheitControl As GeneratorEinheitControl
+        Get
+            Return Me.RechterNachbar
+        End Get
+    End Property
+    Public ReadOnly Property HatChildEinheitControl As Boolean
+        Get
+            Return Me.hatRechtenNachbar
+        End Get
+    End Property
+    Public ReadOnly Property ParentEinheitControl As GeneratorEinheitControl
+        Get
+            Return Me.LinkerNachbar
+        End Get
+    End Property
+    Public ReadOnly Property HatParentEinheitControl As Boolean
+        Get
+            Return Me.hatLinkenNachbar
+        End Get
+    End Property
 End Class
 
 End Namespace
