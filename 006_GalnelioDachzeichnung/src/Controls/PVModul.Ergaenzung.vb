@@ -1024,6 +1024,9 @@ Partial Class PVModul
         End Get
     End Property
 
+    ' The number of feet the module stands on (TRICF box east-west ballast, .4, groups modules by it); held.
+    Public Property FussCount As Single
+
     ' Where the module's mounting rail starts: its top edge in cm, as for its unit (IGeneratorEinheit).
     Public ReadOnly Property MountingRail_DistanceStart As Single
         Get

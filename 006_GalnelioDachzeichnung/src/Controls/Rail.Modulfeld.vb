@@ -73,5 +73,10 @@ Namespace Controls
             Return RailLage.Keine
         End Function
 
+
+        ' The load area of a support (TRICF box east-west ballast, .4, counts the supports of a module's
+        ' load area); held, Nothing until set.
+        Public Property Lastbereich As Object
+
     End Class
 End Namespace

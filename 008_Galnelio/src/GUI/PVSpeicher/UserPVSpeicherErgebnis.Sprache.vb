@@ -7,6 +7,10 @@ Friend Module CtlSprache
     Public ReadOnly SprachDatei As New Uebersetzer
 
     Public Class Uebersetzer
+        ' A text of the text list by its key (TRICF box east-west ballast, Zenlalio/Modulfeld/TRICFboxOstWestAufstaenderung.4.vb).
+        Public Shared Function getText(ByVal p_TextKey As String) As String
+            Return Global.PVscout.Sprache.Sprache.getText(p_TextKey)
+        End Function
         Public Sub Translate(ByVal p_Control As System.Windows.Forms.Control)
             For Each teil As System.Windows.Forms.Control In p_Control.Controls
                 If TypeOf teil Is Galnelio.UserControl Then DirectCast(teil, Galnelio.UserControl).setLanguage()

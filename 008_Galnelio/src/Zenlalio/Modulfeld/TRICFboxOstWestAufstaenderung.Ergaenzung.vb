@@ -65,6 +65,9 @@ Namespace Zenlalio.Modulfeld
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
         End Sub
 
+        ' Whether the ballast is reckoned for modules not optimised for the roof's slope (.4); held.
+        Private Property nichtNeigungsoptimiert As Boolean
+
         ' A unit more than 5 m from its neighbours is taken up afresh by the set-back corner walk
         ' (setzeBereicheDerModule, .5): its separate treatment is reset.
         Private Sub Status_Bereich_Zuruecksetzen(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)

@@ -133,6 +133,12 @@ Namespace Zenlalio.Dachzeichnung.Controls
         Public Property InitPhase As Boolean
         Public Property NurModulvorgabe As Integer
         Public Property IstSturmgefaehrdet As Boolean
+        ' The module's load area (TRICF box east-west ballast, .4): its area.
+        Public ReadOnly Property Lastbereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
+            Get
+                Return Me.Bereich
+            End Get
+        End Property
         ' The module's chosen area (TRICF box east-west .7): its area, set as Bereich is.
         Public Property Bereichsauswahl As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
             Get

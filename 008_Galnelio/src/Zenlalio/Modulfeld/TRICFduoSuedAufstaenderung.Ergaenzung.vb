@@ -218,6 +218,9 @@ Namespace PVscout.Gestellsystem.Zenlalio
         Public Property Terminal As Global.Zenlalio.Modulfeld.PointFEx
         ' Its label (TRICF duo east-west .3); held.
         Public Property Bezeichnung As String
+        ' Its ballast per m2 that cannot be coupled and its description (TRICF box east-west .4); held.
+        Public Property NichtKoppelbarProM2 As Double
+        Public Property Beschreibung As String
         Public Sub createTerminal(ByVal p_Punkt As Global.Zenlalio.Modulfeld.PointFEx)
             Me.Terminal = p_Punkt
         End Sub
