@@ -78,5 +78,8 @@ Namespace Controls
         ' load area); held, Nothing until set.
         Public Property Lastbereich As Object
 
+        ' Whether the drawing lets the rail be selected (TRICF box east-west supports, .2); held.
+        Public Property Selectable As Boolean
+
     End Class
 End Namespace

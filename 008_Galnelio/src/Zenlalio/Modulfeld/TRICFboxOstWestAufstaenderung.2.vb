@@ -82,7 +82,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         For Each kvp In SchienenDictionary
 
             ' Segments are sorted by start so the merge can run in one pass.
-            Dim OhneFugen = kvp.Value.OrderBy(Function(x) x.y_von_mm).ToList
+            Dim OhneFugen = kvp.Value.OrderBy(Function(x) x.Start).ToList
 
             Dim Sorted_OhneFugen = New List(Of Strecke)
 
@@ -94,8 +94,8 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     ' Segments join when the gap between one's end and the next one's start is
                     ' within this tolerance. Otherwise the finished run is kept and a new one
                     ' starts. The two halves of one column meet exactly, so they always join.
-                    If Math.Abs(m.y_von_mm - ersteStrecke.y_bis_mm) <= (ContainingErzeugendesElement.SchienenAbstand_mm.nicht0.half / 1000) Then
-                        ersteStrecke = New Strecke(ersteStrecke.y_von_mm, m.y_bis_mm)
+                    If Math.Abs(m.Start - ersteStrecke.Ende) <= (ContainingErzeugendesElement.SchienenAbstand_mm.nicht0.half / 1000) Then
+                        ersteStrecke = New Strecke(ersteStrecke.Start, m.Ende)
                     Else
                         Sorted_OhneFugen.Add(ersteStrecke)
                         ersteStrecke = m
@@ -115,11 +115,11 @@ Partial Public Class TRICFboxOstWestAufstaenderung
 
                 ' Axes swap for drawing. The segment's start becomes X, and the dictionary key
                 ' becomes Y, in mm divided by 10. A key of 1200 mm gives Y = 110.
-                SchienenX = (localstrecke.y_von_mm) / 10
+                SchienenX = (localstrecke.Start) / 10
                 SchienenY = (kvp.Key / 10) - 10
 
 
-                SchienenbreiteAlle = New SizeF(localstrecke.Laenge_mm / 10, SchienenbreiteEindimensional_m * 300)
+                SchienenbreiteAlle = New SizeF(localstrecke.Laenge / 10, SchienenbreiteEindimensional_m * 300)
 
                 Dim aktuelleStuetze = New Rail(New PointF(SchienenX, SchienenY), skalierungsFaktor, RoofElemente, SchienenbreiteAlle, New List(Of Integer), enumArtDerSchiene.eindimensionaleStuetze)
                 aktuelleStuetze.Selectable = True

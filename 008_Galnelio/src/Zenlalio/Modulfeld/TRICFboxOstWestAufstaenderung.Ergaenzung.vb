@@ -65,6 +65,44 @@ Namespace Zenlalio.Modulfeld
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
         End Sub
 
+        ' The element the field's ground rails come from (setzeBodenschienen with the field height, .2): the
+        ' system, which carries the field on the rails at its two edges (no inner rails: two rails, spaced
+        ' by the field height), joins segments across half its row gap and gives the expansion joint.
+        Private Class ErzeugendesElement
+            Private ReadOnly m_Gestellsystem As PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung
+            Public Sub New(ByVal p_Gestellsystem As PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung)
+                m_Gestellsystem = p_Gestellsystem
+            End Sub
+            Public ReadOnly Property ContainingRoofElement As PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung
+                Get
+                    Return m_Gestellsystem
+                End Get
+            End Property
+            Public Function AnzahlSchienen(ByVal p_Feldhoehe_m As Double) As Integer
+                Return 2
+            End Function
+            Public Function SchienenAbstand_m(ByVal p_Feldhoehe_m As Double) As Double
+                Return p_Feldhoehe_m
+            End Function
+            Public ReadOnly Property SchienenAbstand_mm As Double
+                Get
+                    Return CDbl(m_Gestellsystem.VertikalAbstand_m(False)) * 1000.0
+                End Get
+            End Property
+        End Class
+        Private ReadOnly Property ContainingErzeugendesElement As ErzeugendesElement
+            Get
+                Return New ErzeugendesElement(Me.Gestellsystem)
+            End Get
+        End Property
+
+        ' The first rail's offset from the field edge in m: half the system's row gap (as .2 reckons Versatz).
+        Private ReadOnly Property Versatz_m As Double
+            Get
+                Return CDbl(Me.Gestellsystem.VertikalAbstand_m(False)) / 2.0
+            End Get
+        End Property
+
         ' Whether the ballast is reckoned for modules not optimised for the roof's slope (.4); held.
         Private Property nichtNeigungsoptimiert As Boolean
 
@@ -116,5 +154,18 @@ Namespace Zenlalio.Modulfeld
         End Class
 
     End Class
+
+    ' The segment tolerance of the ground rails (.2: SchienenAbstand_mm.nicht0.half): a spacing that is
+    ' not 0 (1 mm where it is) and its half.
+    Friend Module SchienenAbstandErweiterung
+        <System.Runtime.CompilerServices.Extension>
+        Public Function nicht0(ByVal p_Wert As Double) As Double
+            Return If(p_Wert = 0, 1.0, p_Wert)
+        End Function
+        <System.Runtime.CompilerServices.Extension>
+        Public Function half(ByVal p_Wert As Double) As Double
+            Return p_Wert / 2.0
+        End Function
+    End Module
 
 End Namespace

@@ -133,6 +133,16 @@ Namespace Zenlalio.Dachzeichnung.Controls
         Public Property InitPhase As Boolean
         Public Property NurModulvorgabe As Integer
         Public Property IstSturmgefaehrdet As Boolean
+        ' The module's y in mm, and whether its row lies on a support's segment (its x span, in mm, meets
+        ' the segment's), TRICF box east-west .2.
+        Public ReadOnly Property y_mm As Single
+            Get
+                Return Me.PositionInMM.Y
+            End Get
+        End Property
+        Public Function ZeileIstAufLocalStrecke(ByVal p_Strecke As Galnelio.Dachzeichnung.Strecke, ByVal p_Stuetze As Galnelio.Dachzeichnung.Controls.Rail) As Boolean
+            Return Me.PositionInMM.X < p_Strecke.Ende AndAlso Me.PositionInMM.X + Me.sizeInMM.Width > p_Strecke.Start
+        End Function
         ' The module's load area (TRICF box east-west ballast, .4): its area.
         Public ReadOnly Property Lastbereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
             Get
