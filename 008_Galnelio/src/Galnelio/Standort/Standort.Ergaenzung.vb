@@ -4,6 +4,10 @@ Imports System.Globalization
 Namespace Galnelio.Standort
     Partial Public Class Standort
 
+        ''' <summary>Ob der Standort auf einer Insel liegt (die Geländekategorie des Zenlalio-Bildschirms,
+        ''' Zenlalio/GUI/UserGestellsystem.7.vb); gehalten, False bis gesetzt.</summary>
+        Public Property isInsel As Boolean
+
         ''' <summary>Die Entfernung zur Meeresküste in km, wie das Projekt sie hält (Projekt.Kuestenabstand).</summary>
         Public Property Kuestenentfernung_km As Decimal
 

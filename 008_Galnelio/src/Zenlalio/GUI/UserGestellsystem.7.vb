@@ -35,8 +35,8 @@ Namespace Zenlalio.GUI
 
             ' The category is compared as text, so each Case uses CStr of the number ("1", "2",
             ' "3") to match the same formatting.
-            gk = CStr(g_projekt.getStandort.getGelaendekategorie)
-            land = CStr(g_projekt.getAdresse.getLand)
+            gk = CStr(g_projekt.getGelaendekategorie.getValue)
+            land = CStr(g_projekt.Adresse.getLand)
 
             If land = "" Then
                 Select Case gk
@@ -145,8 +145,8 @@ Namespace Zenlalio.GUI
             traegerSchiene = CType(Me.comboTraegerProfilArt.SelectedItem, Zenlalio.Typ.Schienentyp)
             ' The roof hook choice is refreshed from the project's module and the new support rail
             ' before the rail itself is applied.
-            Me.setDachhaken(CType(g_entwurf.getModul, Galnelio.Artikel.PVModul), traegerSchiene)
-            Me.setTraegerProfil(traegerSchiene)
+            Me.setDachhaken(CType(ModPVscout.getAktuellesDach().PVModul, Galnelio.Artikel.PVModul), traegerSchiene)
+            Me.SchieneUebernehmen(traegerSchiene)
             Me.setzeBildSchienenTyp(traegerSchiene, BildSchieneProfilTraeger)
 
         End Sub
@@ -156,7 +156,7 @@ Namespace Zenlalio.GUI
             Me.setzeBildSchienenTyp(grundSchiene, BildSchieneProfilGrund)
         End Sub
 
-        Private Sub setzeBildSchienenTyp(ByVal p_Schienentyp As Zenlalio.Typ.Schienentyp, ByVal p_pictureBox As PictureBox)
+        Private Sub setzeBildSchienenTyp(ByVal p_Schienentyp As Zenlalio.Typ.Schienentyp, ByVal p_pictureBox As System.Windows.Forms.PictureBox)
             Dim bitmap As Bitmap = Nothing
 
             ' The first matching rail type wins. Any other type hides the picture box.
@@ -200,7 +200,7 @@ Namespace Zenlalio.GUI
                 bitmap = My.Resources.Blecheindeckung
             ElseIf vorgang.isWelldach Then
                 bitmap = My.Resources.Sinus
-            ElseIf vorgang.isStockschraube Then
+            ElseIf vorgang.istStockSchraube Then
                 bitmap = My.Resources.IMPLA
             End If
 
