@@ -123,5 +123,49 @@ Namespace Zenlalio.Dachzeichnung.Controls
         Public Function getTRICFKlemme() As Object
             Return Me.TRICFKlemme
         End Function
+        ' Sets the module's area (its setter keeps the lowest area met), TRICF duo east-west .5.
+        Public Sub BereichSetzen(ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Me.Bereich = p_Bereich
+        End Sub
+        ' Read by the TRICF box south field's storm areas (.8): the module field of the drawing it lies in,
+        ' whether it is still being placed, its module preset and its storm exposure; held.
+        Public Property Dachelement As Object
+        Public Property InitPhase As Boolean
+        Public Property NurModulvorgabe As Integer
+        Public Property IstSturmgefaehrdet As Boolean
+        ' The module's y in mm, and whether its row lies on a support's segment (its x span, in mm, meets
+        ' the segment's), TRICF box east-west .2.
+        Public ReadOnly Property y_mm As Single
+            Get
+                Return Me.PositionInMM.Y
+            End Get
+        End Property
+        Public Function ZeileIstAufLocalStrecke(ByVal p_Strecke As Galnelio.Dachzeichnung.Strecke, ByVal p_Stuetze As Galnelio.Dachzeichnung.Controls.Rail) As Boolean
+            Return Me.PositionInMM.X < p_Strecke.Ende AndAlso Me.PositionInMM.X + Me.sizeInMM.Width > p_Strecke.Start
+        End Function
+        ' The module's load area (TRICF box east-west ballast, .4): its area.
+        Public ReadOnly Property Lastbereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
+            Get
+                Return Me.Bereich
+            End Get
+        End Property
+        ' The module's chosen area (TRICF box east-west .7): its area, set as Bereich is.
+        Public Property Bereichsauswahl As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich
+            Get
+                Return Me.Bereich
+            End Get
+            Set(ByVal value As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+                Me.Bereich = value
+            End Set
+        End Property
+        ' The area of the module's grid cell and its number (TRICF box south, older split .4); held.
+        Public Property RasterBereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich = PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Normal
+        Public Property RasterBereichNummer As Integer
+        ' The module's depth north to south in the drawing, in cm (TRICF duo south, .5).
+        Public ReadOnly Property Tiefe As Double
+            Get
+                Return Me.sizeInMM.Height / 10.0
+            End Get
+        End Property
     End Class
 End Namespace

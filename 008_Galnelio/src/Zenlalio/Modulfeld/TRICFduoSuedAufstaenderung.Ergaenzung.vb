@@ -55,20 +55,50 @@ Namespace Zenlalio.Modulfeld
             p_Modul.ModulAbstand_mm = New System.Drawing.Size(CInt(p_AbstandHorizontal_cm * 10), CInt(p_AbstandVertikal_cm * 10))
         End Sub
 
-        ' The field dividers: the distance checks stand in a partial of another release (.5.vb);
-        ' nothing is checked here.
+        ' The field dividers: each TRICF module's gaps to its neighbours (.5 AbstaendePruefen, with the
+        ' system's gaps in cm), checked afresh from Unbekannt, as AbstaendePruefen asks.
         Private Sub ModulfeldteilerPruefen()
+            For Each m As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF In Me.PvModule.OfType(Of Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)()
+                m.StatusAbstandLinks = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                m.StatusAbstandRechts = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                m.StatusAbstandOben = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                m.StatusAbstandUnten = Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Unbekannt
+                Me.AbstaendePruefen(m, CDbl(Me.Gestellsystem.VertikalAbstand_m(Me.Ausrichtung)) * 100.0, CDbl(Me.Gestellsystem.HorizontalAbstand_m(Me.Ausrichtung)) * 100.0)
+            Next
         End Sub
 
         ' The expansion joint is held on the row matrix and read where the rails are built.
         Private Sub dehnungsfugenEintragen()
         End Sub
 
-        ' Rails, then the modules' ballast (the area routines stand in partials of another release,
-        ' .4/.6.vb).
+        ' Rails, the modules' areas (.4), then the modules' ballast by area (.3).
         Private Sub setzeSchienenStuetzenLuecken()
             Me.setzeBodenschienen()
+            Me.setzeBereicheDerModule()
             Me.setzeBallastwerte()
+        End Sub
+
+        ' The side neighbours of a module anew from the field's modules (as erzeugeZusammenGefassteModulFelder
+        ' links them: overlapping rows, the system's gap between modules), called by setzeBereicheDerModule (.4).
+        Private Sub AktualisiereNachbarModule(ByVal p_Modul As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
+            Dim abstand_mm As Double = CDbl(Me.Gestellsystem.HorizontalAbstand_m(Me.Ausrichtung)) * 1000.0 * 1.01
+            Dim links As Double = p_Modul.PositionInMM.X
+            Dim rechts As Double = p_Modul.PositionInMM.X + p_Modul.sizeInMM.Width
+            p_Modul.LinkeNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
+            p_Modul.RechteNachbarn = New List(Of Galnelio.Dachzeichnung.Controls.PVModul)()
+            For Each m As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
+                If m Is p_Modul Then Continue For
+                If m.PositionInMM.Y + m.sizeInMM.Height < p_Modul.PositionInMM.Y OrElse m.PositionInMM.Y > p_Modul.PositionInMM.Y + p_Modul.sizeInMM.Height Then Continue For
+                If m.PositionInMM.X + m.sizeInMM.Width < links AndAlso m.PositionInMM.X + m.sizeInMM.Width + abstand_mm >= links Then p_Modul.LinkeNachbarn.Add(m)
+                If m.PositionInMM.X > rechts AndAlso m.PositionInMM.X - abstand_mm <= rechts Then p_Modul.RechteNachbarn.Add(m)
+            Next
+        End Sub
+
+        ' Where each module stands in the field (column, row from 1): its orientation and id, as
+        ' setzeBereicheDerModule (.4) notes them.
+        Public ReadOnly Property Modulpositionen As New Dictionary(Of System.Drawing.Point, Tuple(Of Integer, Integer))
+        Private Sub setzeModulposition(ByVal p_Position As System.Drawing.Point, ByVal p_Ausrichtung As Integer, ByVal p_ModulId As Integer)
+            Me.Modulpositionen(p_Position) = New Tuple(Of Integer, Integer)(p_Ausrichtung, p_ModulId)
         End Sub
 
         Public Property hatModuleUnterModulfeld As Boolean
@@ -141,6 +171,12 @@ Namespace Zenlalio.Modulfeld
             Return Me.ModulballastPauschal_kg
         End Function
 
+        ' The upper disturbance strip south of an indented module, in cm (.5 BereiheImModulfeldAlsStoerbereichSetzen):
+        ' no file gives its value; its summary reckons with 60 (150 + 60 / 2 = 180).
+        Private Class MaxValue
+            Public Const ObererStoerbereich As Double = 60
+        End Class
+
         ' Marking colours of the ballast areas; no colour values are given anywhere: held.
         Private Class Farbe
             Public Shared Property KommissionierplatteSchraubgelenk As System.Drawing.Color
@@ -180,6 +216,11 @@ Namespace PVscout.Gestellsystem.Zenlalio
     ' terminal is drawn at; held.
     Partial Public Class Ballastierung
         Public Property Terminal As Global.Zenlalio.Modulfeld.PointFEx
+        ' Its label (TRICF duo east-west .3); held.
+        Public Property Bezeichnung As String
+        ' Its ballast per m2 that cannot be coupled and its description (TRICF box east-west .4); held.
+        Public Property NichtKoppelbarProM2 As Double
+        Public Property Beschreibung As String
         Public Sub createTerminal(ByVal p_Punkt As Global.Zenlalio.Modulfeld.PointFEx)
             Me.Terminal = p_Punkt
         End Sub
