@@ -97,7 +97,7 @@ Partial Public Class RoofElemente
 		successful = False
 
 		'Das Gestellsystem platziert die Module selbst, sofern vorhanden
-		If Not Me.parentRoof.GestellElementProdukt.Gestellsystem Is Nothing Then
+		If Not Me.parentRoof.Projekt.Gestellsystem Is Nothing Then
 			addModuleParameter = New addModuleParameter()
 			addModuleParameter.AnzModul = 0
 			addModuleParameter.DachVoll = False
@@ -107,7 +107,7 @@ Partial Public Class RoofElemente
 			addModuleParameter.Reihen = p_Reihen
 			addModuleParameter.Spalten = p_Spalten
 
-			successful = CType(Me.parentRoof.GestellElementProdukt.Gestellsystem, IGestellsystem).platziereModule(addModuleParameter, Me)
+			successful = CType(Me.parentRoof.Projekt.Gestellsystem, IGestellsystem).platziereModule(addModuleParameter, Me)
 		End If
 
 		' The grid placement also runs when a mounting system exists but reports no success.

@@ -18,11 +18,17 @@ Partial Public Class RoofElemente
     End Sub
 
     ''' <summary>
-    ''' Legt ab einem Punkt ein Modulfeld der Reihen und Anzahl (aus den Aufrufern in 008 UserModulfeld geschrieben): die Fläche
-    ''' wird mit Modulen der gewählten Lage und des gewählten Abstands gefüllt (AddModulVoll).
+    ''' Legt ab einem Punkt (linke untere Ecke des Feldes, cm von oben links, wie AddModulAb) höchstens p_Anzahl Module der
+    ''' gewählten Lage (aus den Aufrufern in 008 UserModulfeld geschrieben; p_Voll wie bei AddModul): belegt wird der Teil
+    ''' der gültigen Fläche rechts über dem Punkt, von links unten an.
     ''' </summary>
-    Public Sub AddModulfeldAnzahlAbPunkt(ByVal p_Reihen As Integer, ByVal p_Anzahl As Integer, ByVal p_X_cm As Single, ByVal p_Y_cm As Single, ByVal p_IstHochkant As Boolean, ByVal p_Modulabstand_mm As Single, ByVal p_a As Boolean)
-        Me.AddModulVoll(p_IstHochkant, Nothing, p_Modulabstand_mm)
+    Public Sub AddModulfeldAnzahlAbPunkt(ByVal p_IstHochkant As Boolean, ByVal p_Anzahl As Integer, ByVal p_X_cm As Single, ByVal p_Y_cm As Single, ByVal p_Voll As Boolean, ByVal p_Modulabstand_mm As Single, ByVal p_zeigeKeineMeldungenAn As Boolean)
+        Me.Bereich = RectangleF.Empty
+        Dim flaeche As RectangleF = Me.ErmittlePlatzierungsbereich()
+        Me.Bereich = RectangleF.FromLTRB(Math.Max(p_X_cm * Me.ScaleFactor + m_OffsetXTemp_cm, flaeche.Left), flaeche.Top,
+                                         flaeche.Right, Math.Min(p_Y_cm * Me.ScaleFactor + m_OffsetYTemp_cm, flaeche.Bottom))
+        Me.AddModul(p_IstHochkant, p_Voll, p_Anzahl, Typ.StartPosition.LINKSUNTEN, 20, p_Modulabstand_mm, p_zeigeKeineMeldungenAn, False)
+        Me.Bereich = RectangleF.Empty
     End Sub
 
     ''' <summary>Nach dem Legen des Gestells werden die Bügel verworfen (aus dem Aufrufer in 008 geschrieben).</summary>

@@ -118,8 +118,6 @@ Partial Public Class UserRoofComplete
 
     Public Property GeneratorSubSelected As Object
 
-    Public Property GestellElementProdukt As Object
-
     Public Function Gestellsystem() As Object
         Return Nothing
     End Function

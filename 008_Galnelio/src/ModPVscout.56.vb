@@ -90,6 +90,15 @@ Partial Public Module ModPVscout
     End Sub
 
     Private Sub HandlerToFrmModulfeld(ByVal p_add As Boolean, ByVal p_frm As Object)
+        ' OK des Dialogs legt das Feld der Maske (UserModulfeld.buOK_Click), sein Knopf btnRandUebernehmen übernimmt die Ränder.
+        Dim frm As FrmModulfeld = CType(p_frm, FrmModulfeld)
+        If p_add Then
+            AddHandler frm.Ok, AddressOf frm.UserModulfeld.buOK_Click
+            AddHandler frm.btnRandUebernehmen.Click, AddressOf frm.UserModulfeld.btnRandUebernehmen_Click
+        Else
+            RemoveHandler frm.Ok, AddressOf frm.UserModulfeld.buOK_Click
+            RemoveHandler frm.btnRandUebernehmen.Click, AddressOf frm.UserModulfeld.btnRandUebernehmen_Click
+        End If
     End Sub
 #End Region
 

@@ -39,7 +39,7 @@ Partial Module ModPVscout
         navigationsItemListe.Add(MenuePunkt.AddDisturb, New FirmenEinstellungen.NavigationsItem("Verschattungshindernis", "FrmStoerobjekt", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.ModulAuswahl, New FirmenEinstellungen.NavigationsItem("Benutzermodule", "FrmAuswahlModul", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.Gestellsystem, New FirmenEinstellungen.NavigationsItem("Dachhaken", "FrmGestellsystem", True, "PVGenerator", "Dachmaße"))
-        navigationsItemListe.Add(MenuePunkt.AddModul, New FirmenEinstellungen.NavigationsItem("Benutzermodul", "UserModulfeld", True, "PVGenerator", "Dachmaße"))
+        navigationsItemListe.Add(MenuePunkt.AddModul, New FirmenEinstellungen.NavigationsItem("Benutzermodul", "FrmModulfeld", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.Komplettsystem, New FirmenEinstellungen.NavigationsItem("Gesamtsystem", "FrmKomplettsystem", True, "PVGenerator", "Dachmaße"))
         navigationsItemListe.Add(MenuePunkt.Auslegung, New FirmenEinstellungen.NavigationsItem("", "Q04Planen", False, "", ""))
         navigationsItemListe.Add(MenuePunkt.AuslegungWRFilter, New FirmenEinstellungen.NavigationsItem("WR Anpassung", "AuslegungAlternativenWR", False, "Q04Planen", ""))

@@ -3,9 +3,11 @@
 
     ' Steuerelemente, die der Code dieses Bildschirms liest und setzt, die aber kein Designer-Teil
     ' erzeugt. Sie werden hier angelegt und unsichtbar angehängt; die sichtbare Anordnung bleibt
-    ' die von InitializeComponent.
-    Friend WithEvents tbAnzahlModuleNachDimension As Galnelio.Controls.TextBox
-    Friend WithEvents tbAnzahlReihenNachDimension As Galnelio.Controls.TextBox
+    ' die von InitializeComponent. Wo InitializeComponent das Steuerelement schon legt, steht der Name für
+    ' dieses: die Feld-Dimension (rbAuswahl1, Module je Reihe txtAuswahl1, Reihen txtAuswahl1Zusatz) und der
+    ' Startpunkt (rbOption1 mit den Abständen in pnlOptionen), so dass beide zugleich gewählt sein können.
+    Friend WithEvents tbAnzahlModuleNachDimension As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbAnzahlReihenNachDimension As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbLaengeNachAnzahl As Galnelio.Controls.TextBox
     Friend WithEvents tbAnzahlModuleNachAnzahl As Galnelio.Controls.TextBox
     Friend WithEvents rbAnzZeilenUngerade As Galnelio.Controls.RadioButton.RadioButtonLanguage
@@ -32,7 +34,7 @@
     Private Sub InitializeSteuerelemente()
         Me.rbAnzModule = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbAnzModule", .Visible = False}
         Me.rbLeistung = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbLeistung", .Visible = False}
-        Me.rbFeldDimension = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbFeldDimension", .Visible = False}
+        Me.rbFeldDimension = Me.rbAuswahl1
         Me.rbVoll = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbVoll", .Visible = False}
         Me.rbStartpunkt = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbStartpunkt", .Visible = False}
         Me.rbStartBereich = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbStartBereich", .Visible = False}
@@ -52,12 +54,12 @@
         Me.pHochQuerDummy = New Galnelio.Controls.Panel() With {.Name = "pHochQuerDummy", .Visible = False}
         Me.pStartDummy = New Galnelio.Controls.Panel() With {.Name = "pStartDummy", .Visible = False}
         Me.buUebernehmen = New Galnelio.Controls.ButtonNavLanguage() With {.Name = "buUebernehmen", .Visible = False}
-        Me.tbAnzahlModuleNachDimension = New Galnelio.Controls.TextBox() With {.Name = "tbAnzahlModuleNachDimension", .Visible = False}
-        Me.tbAnzahlReihenNachDimension = New Galnelio.Controls.TextBox() With {.Name = "tbAnzahlReihenNachDimension", .Visible = False}
+        Me.tbAnzahlModuleNachDimension = Me.txtAuswahl1
+        Me.tbAnzahlReihenNachDimension = Me.txtAuswahl1Zusatz
         Me.tbLaengeNachAnzahl = New Galnelio.Controls.TextBox() With {.Name = "tbLaengeNachAnzahl", .Visible = False}
         Me.tbAnzahlModuleNachAnzahl = New Galnelio.Controls.TextBox() With {.Name = "tbAnzahlModuleNachAnzahl", .Visible = False}
         Me.rbAnzZeilenUngerade = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbAnzZeilenUngerade", .Visible = False}
-        Me.rbStartAnzahl = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbStartAnzahl", .Visible = False}
+        Me.rbStartAnzahl = Me.rbOption1
         Me.rbAnzahlNachLaenge = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbAnzahlNachLaenge", .Visible = False}
         Me.rbSymEquer = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbSymEquer", .Visible = False}
         Me.rbSymELaengs = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbSymELaengs", .Visible = False}
@@ -76,7 +78,7 @@
         Me.muFeldLinks = New Galnelio.Controls.NumericUpDown() With {.Name = "muFeldLinks", .Visible = False}
         Me.muPlatzierungWinkel = New Galnelio.Controls.NumericUpDown() With {.Name = "muPlatzierungWinkel", .Visible = False}
         Me.grAusrichtung = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grAusrichtung", .Visible = False}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.rbAnzModule, Me.rbLeistung, Me.rbFeldDimension, Me.rbVoll, Me.rbStartpunkt, Me.rbStartBereich, Me.rbHochformat, Me.rbQuerformat, Me.labLeistung, Me.labAnzModule, Me.labReihen, Me.labModulProReihe, Me.comboPosition, Me.labModulStartpointY, Me.labModulStartpointX, Me.tbRandabstandUnten, Me.tbRandabstandRechts, Me.tbRandabstandLinks, Me.tbRandabstandOben, Me.pHochQuerDummy, Me.pStartDummy, Me.buUebernehmen, Me.tbAnzahlModuleNachDimension, Me.tbAnzahlReihenNachDimension, Me.tbLaengeNachAnzahl, Me.tbAnzahlModuleNachAnzahl, Me.rbAnzZeilenUngerade, Me.rbStartAnzahl, Me.rbAnzahlNachLaenge, Me.rbSymEquer, Me.rbSymELaengs, Me.rbPlatzierungManuell, Me.nudAbstandX, Me.nudAbstandY, Me.cbStartPosition, Me.pnlAutomatik, Me.pnlFeldDimension, Me.pnlRand, Me.pnlAnzModule, Me.lbPlatzierungWinkel, Me.muFeldUnten, Me.muFeldOben, Me.muFeldrechts, Me.muFeldLinks, Me.muPlatzierungWinkel, Me.grAusrichtung}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.rbAnzModule, Me.rbLeistung, Me.rbVoll, Me.rbStartpunkt, Me.rbStartBereich, Me.rbHochformat, Me.rbQuerformat, Me.labLeistung, Me.labAnzModule, Me.labReihen, Me.labModulProReihe, Me.comboPosition, Me.labModulStartpointY, Me.labModulStartpointX, Me.tbRandabstandUnten, Me.tbRandabstandRechts, Me.tbRandabstandLinks, Me.tbRandabstandOben, Me.pHochQuerDummy, Me.pStartDummy, Me.buUebernehmen, Me.tbLaengeNachAnzahl, Me.tbAnzahlModuleNachAnzahl, Me.rbAnzZeilenUngerade, Me.rbAnzahlNachLaenge, Me.rbSymEquer, Me.rbSymELaengs, Me.rbPlatzierungManuell, Me.nudAbstandX, Me.nudAbstandY, Me.cbStartPosition, Me.pnlAutomatik, Me.pnlFeldDimension, Me.pnlRand, Me.pnlAnzModule, Me.lbPlatzierungWinkel, Me.muFeldUnten, Me.muFeldOben, Me.muFeldrechts, Me.muFeldLinks, Me.muPlatzierungWinkel, Me.grAusrichtung}
             Me.Controls.Add(ctrl)
         Next
     End Sub

@@ -1,0 +1,15 @@
+Partial Class FrmModulfeld
+
+    ''' <summary>
+    ''' Der Dialog über dem Hauptfenster, wie die Navigation ihn öffnet (Schritt "Benutzermodul": UserSubNavItem.SetActive
+    ''' erzeugt ihn mit dem Hauptfenster als einzigem Argument); init setzt die Maske UserModulfeld ein. OK (buFrmBaseOk),
+    ''' das der Designer auf den Dialog legt, wird gezeigt: HandlerToFrmModulfeld hängt an sein Ok das buOK_Click der Maske.
+    ''' </summary>
+    Public Sub New(ByVal p_Parent As System.Windows.Forms.Form)
+        MyBase.New(p_Parent, String.Empty)
+        InitializeComponent()
+        Me.ShowOkButton = True
+        Me.init()
+    End Sub
+
+End Class
