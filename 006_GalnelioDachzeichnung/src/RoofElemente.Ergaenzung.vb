@@ -2585,8 +2585,9 @@ Partial Public Class RoofElemente
         Me.Invalidate()
     End Sub
 
+    ''' <summary>Zeichnet neu wie AktualisiereAnzeige: die Zeichenebene ist ein Bild, ein Invalidate allein zeigte ein eben gelegtes Modulfeld nicht.</summary>
     Public Sub Neuzeichnen()
-        Me.Invalidate()
+        Me.UpdateScreen(Me.parentRoof)
     End Sub
 
     Public Sub RedrawAll()

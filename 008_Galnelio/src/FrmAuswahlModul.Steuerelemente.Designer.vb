@@ -148,6 +148,9 @@ Partial Public Class FrmAuswahlModul
     ''' </summary>
     Public Sub New(ByVal p_parent As Form, ByVal p_alsEigenschaftenAnzeigen As Boolean)
         MyBase.New(p_parent, "")
+        ' OK (buFrmBaseOk, im Designer mit DialogResult.OK auf den Dialog gelegt) wird gezeigt: an seinem Ok hängt OKButton_Click,
+        ' FrmProgrammSetting liest DialogResult.OK (wie FrmGestellsystem.init es zeigt).
+        Me.ShowOkButton = True
         InitializeComponent()
         InitializeSteuerelemente()
         m_alsEigenschaftenAnzeigen = p_alsEigenschaftenAnzeigen

@@ -9,6 +9,9 @@ Partial Class FrmModulfeld
         MyBase.New(p_Parent, String.Empty)
         InitializeComponent()
         Me.ShowOkButton = True
+        ' init gibt dem Fenster die Größe der Maske plus diesen Rand (las ihn ungesetzt, 0: die Maske deckte die Knöpfe): links
+        ' und rechts je 10 und der Rahmen, oben die 40 bis zur Maske, unten die Zeile der Knöpfe.
+        Me.FrameOffsetToUserModulfeld = New System.Drawing.Point(30, 110)
         Me.init()
     End Sub
 

@@ -4,10 +4,10 @@
     ' Steuerelemente, die der Code dieses Bildschirms liest und setzt, die aber kein Designer-Teil
     ' erzeugt. Sie werden hier angelegt und unsichtbar angehängt; die sichtbare Anordnung bleibt
     ' die von InitializeComponent. Wo InitializeComponent das Steuerelement schon legt, steht der Name für
-    ' dieses: die Feld-Dimension (rbAuswahl1, Module je Reihe txtAuswahl1, Reihen txtAuswahl1Zusatz) und der
+    ' dieses: die Feld-Dimension (rbAuswahl1, Module je Reihe und Reihen im Wertfeld von txtAuswahl1 und txtAuswahl1Zusatz) und der
     ' Startpunkt (rbOption1 mit den Abständen in pnlOptionen), so dass beide zugleich gewählt sein können.
-    Friend WithEvents tbAnzahlModuleNachDimension As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents tbAnzahlReihenNachDimension As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbAnzahlModuleNachDimension As Galnelio.Controls.TextBox
+    Friend WithEvents tbAnzahlReihenNachDimension As Galnelio.Controls.TextBox
     Friend WithEvents tbLaengeNachAnzahl As Galnelio.Controls.TextBox
     Friend WithEvents tbAnzahlModuleNachAnzahl As Galnelio.Controls.TextBox
     Friend WithEvents rbAnzZeilenUngerade As Galnelio.Controls.RadioButton.RadioButtonLanguage
@@ -54,8 +54,8 @@
         Me.pHochQuerDummy = New Galnelio.Controls.Panel() With {.Name = "pHochQuerDummy", .Visible = False}
         Me.pStartDummy = New Galnelio.Controls.Panel() With {.Name = "pStartDummy", .Visible = False}
         Me.buUebernehmen = New Galnelio.Controls.ButtonNavLanguage() With {.Name = "buUebernehmen", .Visible = False}
-        Me.tbAnzahlModuleNachDimension = Me.txtAuswahl1
-        Me.tbAnzahlReihenNachDimension = Me.txtAuswahl1Zusatz
+        Me.tbAnzahlModuleNachDimension = Me.txtAuswahl1.txtValue
+        Me.tbAnzahlReihenNachDimension = Me.txtAuswahl1Zusatz.txtValue
         Me.tbLaengeNachAnzahl = New Galnelio.Controls.TextBox() With {.Name = "tbLaengeNachAnzahl", .Visible = False}
         Me.tbAnzahlModuleNachAnzahl = New Galnelio.Controls.TextBox() With {.Name = "tbAnzahlModuleNachAnzahl", .Visible = False}
         Me.rbAnzZeilenUngerade = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbAnzZeilenUngerade", .Visible = False}

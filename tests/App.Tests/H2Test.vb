@@ -10,8 +10,8 @@ Public Class H2Test
 
     ''' <summary>
     ''' Ein Feld von 3 x 2 Modulen nach Feld-Dimension ab dem Startpunkt (UserModulfeld.3 AddModulfeldNachDimension über
-    ''' RoofElemente.AddModulAb) auf einem Dach von 8 m x 5 m ohne Gestellsystem, über OK des Dialogs: 6 Module in 3 Spalten
-    ''' und 2 Reihen, das linke untere am Startpunkt.
+    ''' RoofElemente.AddModulAb) auf dem Pultdach der Seite "Spitzenleistung" (12 m x 8 m) ohne Gestellsystem, über OK des
+    ''' Dialogs: 6 Module in 3 Spalten und 2 Reihen, gezeichnet.
     ''' </summary>
     <Fact>
     Public Sub Modulfeld_NachDimension_AbStartpunkt_UeberOKDesDialogs()
@@ -19,29 +19,33 @@ Public Class H2Test
         Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
             IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
             module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        ' die Seite "Spitzenleistung" wählt ihr Dach (SelektiertesDachID, ein Wert des Moduls): danach wieder das alte (wie C10Test)
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
         Using l_Start As New W18Start()
+          Try
             ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
             Using hauptfenster As New FrmMain()
                 ModPVscout.g_dlgMain = hauptfenster
                 hauptfenster.initialisieren()
+                hauptfenster.Size = New Size(1260, 990)
+                hauptfenster.Show()
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                generator.setAktiv()
+                generator.rbpPultdach.Checked = True
                 hauptfenster.ShowUserCtrl("FrmDach", False)
+                System.Windows.Forms.Application.DoEvents()
                 Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
-                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(8000, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(8000, 5000)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 5000))}
-                seite.Roof1.setDaten(daten)
-                seite.importDatenAusDatenDachzeichnung(daten)
                 seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
 
                 Dim dialog As Form = New FrmModulfeld(hauptfenster)
                 ModPVscout.addHandlerToWindowsForm(dialog)
                 Dim maske As UserModulfeld = CType(dialog, FrmModulfeld).UserModulfeld
                 maske.rbAuswahl1.Checked = True
-                maske.txtAuswahl1.Text = "3"
-                maske.txtAuswahl1Zusatz.Text = "2"
+                maske.txtAuswahl1.TextValue = "3"
+                maske.txtAuswahl1Zusatz.TextValue = "2"
                 Assert.True(maske.rbOption1.Checked)
                 CType(dialog.Controls.Find("buFrmBaseOk", True)(0), Galnelio.Controls.ButtonLanguage).PerformClick()
                 ModPVscout.removeHandlerToWindowsForm(dialog)
@@ -50,7 +54,14 @@ Public Class H2Test
                 Assert.Equal(6, gelegt.Count)
                 Assert.Equal(3, gelegt.Select(Function(m) m.locationInMM.X).Distinct().Count())
                 Assert.Equal(2, gelegt.Select(Function(m) m.locationInMM.Y).Distinct().Count())
+                ' die Zeichenebene zeigt das Feld (Modulfarbe des Dachs, wie C10Test)
+                Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
+                Dim bild As Bitmap = DirectCast(seite.Roof1.RoofElemente1.Zeichenebene.Image, Bitmap)
+                Assert.Equal(Color.DarkBlue.ToArgb(), bild.GetPixel(gelegt(0).Left + versatz.X + 56, gelegt(0).Top + versatz.Y + 86).ToArgb())
             End Using
+          Finally
+            gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
+          End Try
         End Using
     End Sub
 
