@@ -4,8 +4,10 @@
     ' Steuerelemente, die der Code dieses Bildschirms liest und setzt, die aber kein Designer-Teil
     ' erzeugt. Sie werden hier angelegt und unsichtbar angehängt; die sichtbare Anordnung bleibt
     ' die von InitializeComponent. Wo InitializeComponent das Steuerelement schon legt, steht der Name für
-    ' dieses: die Feld-Dimension (rbAuswahl1, Module je Reihe und Reihen im Wertfeld von txtAuswahl1 und txtAuswahl1Zusatz) und der
-    ' Startpunkt (rbOption1 mit den Abständen in pnlOptionen), so dass beide zugleich gewählt sein können.
+    ' dieses: die Arten in der Folge der Felder (rbAuswahl1 Feld-Dimension mit Modulen je Reihe und Reihen in den
+    ' Wertfeldern von txtAuswahl1/txtAuswahl1Zusatz, rbAuswahl2 Anzahl der Module in txtAuswahl2, rbAuswahl3 Leistung in
+    ' txtAuswahl3 mit zwei Nachkommastellen, rbAuswahl4 voll) und der Startpunkt (rbOption1 mit den Abständen in pnlOptionen),
+    ' so dass Art und Startpunkt zugleich gewählt sein können.
     Friend WithEvents tbAnzahlModuleNachDimension As Galnelio.Controls.TextBox
     Friend WithEvents tbAnzahlReihenNachDimension As Galnelio.Controls.TextBox
     Friend WithEvents tbLaengeNachAnzahl As Galnelio.Controls.TextBox
@@ -32,15 +34,15 @@
     Friend WithEvents grAusrichtung As Galnelio.Controls.GroupBoxLanguage
 
     Private Sub InitializeSteuerelemente()
-        Me.rbAnzModule = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbAnzModule", .Visible = False}
-        Me.rbLeistung = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbLeistung", .Visible = False}
+        Me.rbAnzModule = Me.rbAuswahl2
+        Me.rbLeistung = Me.rbAuswahl3
         Me.rbFeldDimension = Me.rbAuswahl1
-        Me.rbVoll = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbVoll", .Visible = False}
+        Me.rbVoll = Me.rbAuswahl4
         Me.rbStartpunkt = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbStartpunkt", .Visible = False}
         Me.rbStartBereich = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbStartBereich", .Visible = False}
         Me.rbHochformat = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbHochformat", .Visible = False}
         Me.rbQuerformat = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbQuerformat", .Visible = False}
-        Me.labLeistung = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labLeistung", .Visible = False}
+        Me.labLeistung = Me.txtAuswahl3
         Me.labAnzModule = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labAnzModule", .Visible = False}
         Me.labReihen = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labReihen", .Visible = False}
         Me.labModulProReihe = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labModulProReihe", .Visible = False}
@@ -57,7 +59,7 @@
         Me.tbAnzahlModuleNachDimension = Me.txtAuswahl1.txtValue
         Me.tbAnzahlReihenNachDimension = Me.txtAuswahl1Zusatz.txtValue
         Me.tbLaengeNachAnzahl = New Galnelio.Controls.TextBox() With {.Name = "tbLaengeNachAnzahl", .Visible = False}
-        Me.tbAnzahlModuleNachAnzahl = New Galnelio.Controls.TextBox() With {.Name = "tbAnzahlModuleNachAnzahl", .Visible = False}
+        Me.tbAnzahlModuleNachAnzahl = Me.txtAuswahl2.txtValue
         Me.rbAnzZeilenUngerade = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbAnzZeilenUngerade", .Visible = False}
         Me.rbStartAnzahl = Me.rbOption1
         Me.rbAnzahlNachLaenge = New Galnelio.Controls.RadioButton.RadioButtonLanguage() With {.Name = "rbAnzahlNachLaenge", .Visible = False}
@@ -78,7 +80,7 @@
         Me.muFeldLinks = New Galnelio.Controls.NumericUpDown() With {.Name = "muFeldLinks", .Visible = False}
         Me.muPlatzierungWinkel = New Galnelio.Controls.NumericUpDown() With {.Name = "muPlatzierungWinkel", .Visible = False}
         Me.grAusrichtung = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grAusrichtung", .Visible = False}
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.rbAnzModule, Me.rbLeistung, Me.rbVoll, Me.rbStartpunkt, Me.rbStartBereich, Me.rbHochformat, Me.rbQuerformat, Me.labLeistung, Me.labAnzModule, Me.labReihen, Me.labModulProReihe, Me.comboPosition, Me.labModulStartpointY, Me.labModulStartpointX, Me.tbRandabstandUnten, Me.tbRandabstandRechts, Me.tbRandabstandLinks, Me.tbRandabstandOben, Me.pHochQuerDummy, Me.pStartDummy, Me.buUebernehmen, Me.tbLaengeNachAnzahl, Me.tbAnzahlModuleNachAnzahl, Me.rbAnzZeilenUngerade, Me.rbAnzahlNachLaenge, Me.rbSymEquer, Me.rbSymELaengs, Me.rbPlatzierungManuell, Me.nudAbstandX, Me.nudAbstandY, Me.cbStartPosition, Me.pnlAutomatik, Me.pnlFeldDimension, Me.pnlRand, Me.pnlAnzModule, Me.lbPlatzierungWinkel, Me.muFeldUnten, Me.muFeldOben, Me.muFeldrechts, Me.muFeldLinks, Me.muPlatzierungWinkel, Me.grAusrichtung}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.rbStartpunkt, Me.rbStartBereich, Me.rbHochformat, Me.rbQuerformat, Me.labAnzModule, Me.labReihen, Me.labModulProReihe, Me.comboPosition, Me.labModulStartpointY, Me.labModulStartpointX, Me.tbRandabstandUnten, Me.tbRandabstandRechts, Me.tbRandabstandLinks, Me.tbRandabstandOben, Me.pHochQuerDummy, Me.pStartDummy, Me.buUebernehmen, Me.tbLaengeNachAnzahl, Me.rbAnzZeilenUngerade, Me.rbAnzahlNachLaenge, Me.rbSymEquer, Me.rbSymELaengs, Me.rbPlatzierungManuell, Me.nudAbstandX, Me.nudAbstandY, Me.cbStartPosition, Me.pnlAutomatik, Me.pnlFeldDimension, Me.pnlRand, Me.pnlAnzModule, Me.lbPlatzierungWinkel, Me.muFeldUnten, Me.muFeldOben, Me.muFeldrechts, Me.muFeldLinks, Me.muPlatzierungWinkel, Me.grAusrichtung}
             Me.Controls.Add(ctrl)
         Next
     End Sub
