@@ -276,7 +276,7 @@ Partial Public Class PrintRangeACPlan
     Private m_akutelleUnterverteilungkey As Integer
 
     ' Gibt die maximale anzahl der WR pro seite aus
-    Private m_maximaleAnzahlWRAufEinerSeite As Integer
+    Private m_maximaleAnzahlWRAufEinerSeite As Integer = 4
 
     'Gibt die Aktuell zubereitende Verteilung an
     Private m_akutelleUnterverteilung As Integer
@@ -437,6 +437,10 @@ Partial Public Class PrintRangeACPlan
         initFonts()
         declareFonts()
         declarePens()
+        ' Die Pinsel des Plans (Grauton, Grauton hell, Schwarz), wie der DC-Plan sie anlegt.
+        m_brushGrau = New SolidBrush(Color.Gray)
+        m_brushGrauLight = New SolidBrush(Color.LightGray)
+        m_brushBlack = New SolidBrush(Color.Black)
     End Sub
 
     Public Overrides Sub reset()
@@ -462,6 +466,9 @@ Partial Public Class PrintRangeACPlan
         ' The total is read from getACAnschlussplanGesamtSeitenAnz only here and in init_ACPlan, so a later change is
         ' not seen until one of them runs again.
         Me.m_GesamtSeiten_ACPlan = Me.getACAnschlussplanGesamtSeitenAnz()
+
+        ' Stifte und Schriften des Plans (init_ACPlan arbeitet nur, wenn reset es oben scharf gemacht hat).
+        Me.init_ACPlan()
 
         ' allow_ACPlan always returns True, so m_SeiteACPlan alone decides whether the AC plan is
         ' printed.
