@@ -386,6 +386,8 @@ Partial Class FrmProgrammSetting
         ' FrmProgrammSetting
         '
         Me.ClientSize = New System.Drawing.Size(745, 560)
+        ' Die Seiten füllen die Fläche über der Knopfleiste der Basis (OK, Schließen unten rechts), nicht über ihr.
+        Me.Padding = New System.Windows.Forms.Padding(0, 0, 0, 40)
         Me.Controls.Add(Me.pStueckliste)
         Me.Controls.Add(Me.pDachzeichnung)
         Me.Controls.Add(Me.pVerschattung)
