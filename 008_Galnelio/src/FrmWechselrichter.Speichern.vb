@@ -75,14 +75,14 @@ Partial Public Class FrmWechselrichter
         Return l_WR
     End Function
 
-    ''' <summary>Ersetzt den bearbeiteten Wechselrichter durch p_WR und lässt ihn in die Benutzerdatenbank schreiben.</summary>
+    ''' <summary>Ersetzt den bearbeiteten Wechselrichter durch p_WR und lässt die Liste in die Benutzerdatenbank schreiben (wie Löschen).</summary>
     Private Function editierenderWechselrichterInBenutzerDBSpeichern(ByVal p_WR As PVscout.Artikel.Wechselrichter) As Boolean
         If p_WR Is Nothing OrElse m_WrListBenutzer Is Nothing Then Return False
         Dim l_Index As Integer = m_WrListBenutzer.IndexOf(m_aktuelzuEditierendesWR)
         If l_Index < 0 Then Return False
         m_WrListBenutzer(l_Index) = p_WR
         m_aktuelzuEditierendesWR = p_WR
-        RaiseEvent schreibeWRInBenutzerDatenbank(Me, p_WR)
+        RaiseEvent schreibeWRListeInBenutzerDatenbank(Me, m_WrListBenutzer)
         Return True
     End Function
 

@@ -45,10 +45,10 @@ Partial Public Class FrmWechselrichter
 
         For Each wr As PVscout.Artikel.Wechselrichter In m_WrListBenutzer
 
-            ' A row is matched by model (column 1) and type text (column 2). Only the first
-            ' matching inverter is copied.
-            If wr.modell.Equals(Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) Then
-                If wr.typ.ToString().Equals(Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
+            ' A row is matched by maker (column 1) and description (column 2), as the overview
+            ' lists them (fillListViewOverview). Only the first matching inverter is copied.
+            If wr.Hersteller.Equals(Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) Then
+                If wr.getBeschreibung1().Equals(Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
 
                     Dim newWR = CType(wr.Clone(), PVscout.Artikel.Wechselrichter)
 
@@ -141,8 +141,8 @@ Partial Public Class FrmWechselrichter
 
                 For Each wr As PVscout.Artikel.Wechselrichter In m_WrListBenutzer
 
-                    If wr.modell.Equals(Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) Then
-                        If wr.typ.ToString().Equals(Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
+                    If wr.Hersteller.Equals(Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) Then
+                        If wr.getBeschreibung1().Equals(Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                             m_aktuelzuEditierendesWR = wr
                             FrmWechselrichterEdit(wr)
                             zeigeDetails(wr.details)
