@@ -31,7 +31,7 @@ Partial Public Class UserGestellsystemVelterex
 
 #Region "init-Methoden"
     Private Sub initMetaSole(ByVal p_Metasole_Moeglich As Boolean)
-        Me.ucMetaSole.Enabled = p_Metasole_Moeglich
+        Me.pbMetaSole.Enabled = p_Metasole_Moeglich
     End Sub
 
     Private Sub initFarbenVario()
@@ -126,7 +126,7 @@ Partial Public Class UserGestellsystemVelterex
                 Me.comboBefestigungsmittel.Items.Add(haki)
             Next
         Else
-            For Each pfanne As Galnelio.Artikel.Haken In ModDatenbankVelterex.getDatabaseHakenVelterex(material, False)
+            For Each pfanne As Galnelio.Artikel.Haken In ModDatenbankVelterex.bfa(material, False)
                 Me.comboBefestigungsmittel.Items.Add(pfanne)
             Next
         End If

@@ -88,4 +88,9 @@ Partial Class UserGestellsystemVelterex
     Friend WithEvents m_Eigentransportgewicht As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents m_Klemmung1 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents m_Klemmung2 As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    ' Die Eingaben, die showFlachdach/hideFlachdach (.4) je nach Dachart zeigen, und der Kreuzstababstand (.5).
+    Friend WithEvents ucGesamtneigung As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents ucAufteilungsVerlauf As New Galnelio.Controls.Panel
+    Friend WithEvents ucAnzahlSparren As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents ucMontagehoehe As New Galnelio.Controls.TextBoxDescValueUnitLanguage
 End Class

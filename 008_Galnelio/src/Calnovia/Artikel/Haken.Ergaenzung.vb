@@ -2,6 +2,12 @@ Namespace Calnovia.Artikel
     Partial Public Class Haken
 
         ''' <summary>
+        ''' Die Schleifenvariable "hakentyp" von istGeeignetFuerSparren/-Pfetten (Haken.4, ohne Dim): seit der
+        ''' Basis-Haken eine Eigenschaft Hakentyp hat, bände der Name sonst an sie.
+        ''' </summary>
+        Private Shadows hakentyp As String
+
+        ''' <summary>
         ''' Written from its caller ModDatenbankCalnovia.3 (export_CalnoviaArtikel, the third column of
         ''' the hook rows): the roof coverings this hook fits, as the text keys of those coverings whose
         ''' fixing is the hook's own getBefestigungsmittel, joined by ",". A covering maps to its fixing

@@ -749,6 +749,16 @@ Namespace PVscout.Dachzeichnung
         Public Property DachAusrichtungSchiene As Object
         Public Property Dachflaechen As New List(Of Object)
 
+        ''' <summary>Ob die Zeichnung Dachflächen hat (die Velterex-Oberfläche fragt es vor ihrem Bestellhinweis).</summary>
+        Public ReadOnly Property istVorhanden As Boolean
+            Get
+                Return Me.Dachflaechen.Count > 0
+            End Get
+        End Property
+
+        ''' <summary>Ein Hinweistext der Zeichnung; ein gehaltener Wert, leer bis er gesetzt wird.</summary>
+        Public Property Hinweis As String = String.Empty
+
         ''' <summary>Ob für die Ausrichtung (hochkant/quer) alle Flächen des Daches konstruiert sind.</summary>
         Public Function AlleFlaechenKonstruiert(p_Hochkant As Boolean) As Boolean
             Return Me.DachkonstruktionEingezeichnet
