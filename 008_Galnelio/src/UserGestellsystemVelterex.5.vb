@@ -11,8 +11,8 @@ Partial Public Class UserGestellsystemVelterex
             ' Unchecking the other button raises its handler, which acts only when checked, so the
             ' two handlers cannot call each other in a loop.
             pbMetaSole.Checked = False
-            pgMetaSole.Visible = False
-            pgVarioSole.Visible = True
+            p_MetaSole.Visible = False
+            p_VarioSole.Visible = True
             ' The project's quick design flag takes priority; the Kreuzverbund choice is only
             ' consulted when the project does not ask for quick design.
             If ModPVscout.g_projekt.IstSchnellauslegung Then
@@ -39,8 +39,8 @@ Partial Public Class UserGestellsystemVelterex
         If pbMetaSole.Checked Then
             setVerfeinerungVisible(True)
             pbVarioSole.Checked = False
-            pgMetaSole.Visible = True
-            pgVarioSole.Visible = False
+            p_MetaSole.Visible = True
+            p_VarioSole.Visible = False
             ' MetaSole always forces quick design on, which in turn shows pgKombination.
             cbSchnellauslegung.Checked = True
             setMetaSoleOptionenVisible(True)
@@ -50,7 +50,7 @@ Partial Public Class UserGestellsystemVelterex
         End If
     End Sub
     Private Sub setVerfeinerungVisible(ByVal p_Visible As Boolean)
-        uscombo_Verfeinerung.Visible = p_Visible
+        p_GKVerfeinerung.Visible = p_Visible
     End Sub
     Private Sub comboTopographie_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Clears every value first, so inputs from the previously chosen terrain never carry over
@@ -160,9 +160,9 @@ Partial Public Class UserGestellsystemVelterex
 
     Private Sub userRegisterkarten_SelectedIndexChangedRegister(ByVal p_sender As Object, ByVal p_selectedIndex As String)
 
-        ' Leaving for any tab other than fix_pgGestellart runs checkTopologie first; only a
-        ' passing check then selects fix_pgGestellart, and a failing check selects nothing here.
-        If p_selectedIndex <> fix_pgGestellart.Text Then
+        ' Leaving for any tab other than p_Gsys runs checkTopologie first; only a
+        ' passing check then selects p_Gsys, and a failing check selects nothing here.
+        If p_selectedIndex <> p_Gsys.Text Then
 
             Dim isPlausibel As Boolean = False
 
@@ -174,7 +174,7 @@ Partial Public Class UserGestellsystemVelterex
 
             If isPlausibel Then
 
-                userRegisterkarten.SelectRegister(fix_pgGestellart.Text)
+                userRegisterkarten.SelectRegister(p_Gsys.Text)
 
             End If
 
@@ -182,6 +182,6 @@ Partial Public Class UserGestellsystemVelterex
     End Sub
 
     Private Sub comboSchienenLaenge3200_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        SubSchienenLaengeTypHasChanged()
+        setzeInfoSchienenverfuegbarkeit()
     End Sub
 End Class

@@ -31,4 +31,26 @@ Partial Public Class UserGestellsystemVelterex
         Me.initBefestigungsmittel()
     End Sub
 
+    ''' <summary>Die Schnellauslegung, wie das Projekt sie verlangt (.5, wenn Variosole gewählt wird).</summary>
+    Private Sub setSchnellauslegungAusProjekt()
+        Me.cbSchnellauslegung.Checked = ModPVscout.g_projekt.IstSchnellauslegung
+    End Sub
+
+    ''' <summary>Die Auswahlen, die nur Metasole hat (.2 liest sie nur bei Metasole): Schienenteilung, Farbe, Verstärkung, Kantenclip.</summary>
+    Private Sub setMetaSoleOptionenVisible(ByVal p_Visible As Boolean)
+        For Each c As System.Windows.Forms.Control In Me.MetaSoleOptionen()
+            c.Visible = p_Visible
+        Next
+    End Sub
+
+    Private Sub setMetaSoleOptionenEnabled(ByVal p_Enabled As Boolean)
+        For Each c As System.Windows.Forms.Control In Me.MetaSoleOptionen()
+            c.Enabled = p_Enabled
+        Next
+    End Sub
+
+    Private Function MetaSoleOptionen() As System.Windows.Forms.Control()
+        Return New System.Windows.Forms.Control() {Me.cbSchienenteilung, Me.cbFarbeMetasole, Me.chkVerstaerkungMetasole, Me.cbKantenClip_Metasole}
+    End Function
+
 End Class
