@@ -257,4 +257,12 @@ Partial Public Module ModPVscout
         Return 1000D
     End Function
 
+    ''' <summary>
+    ''' Ob ein Modul für die Gestellauswahl gilt (UserGestellsystemVelterex.3): ein PV-Modul mit Länge und Breite.
+    ''' </summary>
+    Public Function istModulGueltig(ByVal p_Modul As Object) As Boolean
+        Dim modul As Galnelio.Artikel.PVModul = TryCast(p_Modul, Galnelio.Artikel.PVModul)
+        Return modul IsNot Nothing AndAlso modul.Laenge_mm > 0 AndAlso modul.Breite_mm > 0
+    End Function
+
 End Module

@@ -11,9 +11,9 @@ Partial Public Class UserGestellsystemVelterex
         Dim logindaten As Galnelio.Kontakt.VelterexLogindaten = Nothing
         ' CType throws InvalidCastException if getLogindaten returns a non-null object of another
         ' type.
-        logindaten = CType(Me.getLogindaten(), Galnelio.Kontakt.VelterexLogindaten)
+        logindaten = CType(Me.VelterexLogin, Galnelio.Kontakt.VelterexLogindaten)
         If logindaten IsNot Nothing Then
-            Me.TextBoxLogin.Text = logindaten.Login
+            Me.TextBoxLogin.Text = logindaten.Username
             Me.TextBoxPasswort.Text = logindaten.Passwort
         End If
     End Sub
@@ -40,9 +40,9 @@ Partial Public Class UserGestellsystemVelterex
 
         ' When m_Euro is set, the European list is used whatever the site's country.
         If ModPVscout.m_Euro = True Then
-            Me.ComboBoxTopologie.Items.AddRange(ModPVscout.getTopologienEuro())
+            Me.ComboBoxTopologie.Items.AddRange(Galnelio.Standort.Typ.Topologie.getEUROCODEBeiwerte())
         Else
-            Me.ComboBoxTopologie.Items.AddRange(ModPVscout.getTopologien(ModPVscout.g_projekt.Standort.Land))
+            Me.ComboBoxTopologie.Items.AddRange(Galnelio.Standort.Typ.Topologie.getAlleBeiwerte(ModPVscout.g_projekt.Standort.Land))
         End If
 
         If Me.ComboBoxTopologie.Items.Count > 0 Then
@@ -84,17 +84,17 @@ Partial Public Class UserGestellsystemVelterex
                     Case CStr(1)
                         Me.LabelVerfeinerung.Text = "Text_GK"
                         projVerfeinerung = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_PROFIL_1.ToString()
-                        Me.ComboBoxVerfeinerung.Items.AddRange(ModPVscout.getVerfeinerungenGK1())
+                        Me.ComboBoxVerfeinerung.Items.AddRange(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getGelaendekategorieienDE_Profil_1())
                         Me.ComboBoxVerfeinerung.SelectedItem = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_1
                     Case CStr(2)
                         Me.LabelVerfeinerung.Text = "Text_GK"
                         projVerfeinerung = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_PROFIL_2.ToString()
-                        Me.ComboBoxVerfeinerung.Items.AddRange(ModPVscout.getVerfeinerungenGK2())
+                        Me.ComboBoxVerfeinerung.Items.AddRange(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getGelaendekategorieienDE_Profil_2())
                         Me.ComboBoxVerfeinerung.SelectedItem = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_2
                     Case CStr(3)
                         Me.LabelVerfeinerung.Text = "Text_GK"
                         projVerfeinerung = String.Empty
-                        Me.ComboBoxVerfeinerung.Items.AddRange(ModPVscout.getVerfeinerungenGK3())
+                        Me.ComboBoxVerfeinerung.Items.AddRange(Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.getGelaendekategorieienDE_Profil_3())
                         Me.ComboBoxVerfeinerung.SelectedItem = Galnelio.Standort.Typ.GelaendekategorieVerfeinerung.GELAENDEKATEGORIE_MISCHPROFIL_DE_3
                     Case Else
                         Me.setVerfeinerungSichtbar(False)
@@ -142,26 +142,26 @@ Partial Public Class UserGestellsystemVelterex
         Dim valrg As String = String.Empty
 
         ' Verfeinerung holen
-        projVerfeinerung = CStr(ModPVscout.g_projekt.SAT.Zone)
+        projVerfeinerung = CStr(ModPVscout.g_projekt.Schneelastzone.Zone)
 
         Select Case ModPVscout.g_projekt.Standort.Land
             Case "Land_SAT"
                 Select Case projVerfeinerung
                     Case "Zone_A"
                         Me.LabelVerfeinerung.Text = "Text_SAT"
-                        Me.ComboBoxVerfeinerung.Items.AddRange(ModPVscout.getVerfeinerungenSAT1())
+                        Me.ComboBoxVerfeinerung.Items.AddRange(Galnelio.Standort.Typ.SchneelastzoneVerfeinerung.getSzAT_Profil_1())
                         Me.ComboBoxVerfeinerung.SelectedItem = Galnelio.Standort.Typ.SchneelastzoneVerfeinerung.SCHNEELASTZONE_MISCHPROFIL_AT_2STERN
                     Case "Zone_B"
                         Me.LabelVerfeinerung.Text = "Text_SAT"
-                        Me.ComboBoxVerfeinerung.Items.AddRange(ModPVscout.getVerfeinerungenSAT2())
+                        Me.ComboBoxVerfeinerung.Items.AddRange(Galnelio.Standort.Typ.SchneelastzoneVerfeinerung.getSzAT_Profil_2())
                         Me.ComboBoxVerfeinerung.SelectedItem = Galnelio.Standort.Typ.SchneelastzoneVerfeinerung.SCHNEELASTZONE_MISCHPROFIL_AT_2
                     Case "Zone_C"
                         Me.LabelVerfeinerung.Text = "Text_SAT"
-                        Me.ComboBoxVerfeinerung.Items.AddRange(ModPVscout.getVerfeinerungenSAT3())
+                        Me.ComboBoxVerfeinerung.Items.AddRange(Galnelio.Standort.Typ.SchneelastzoneVerfeinerung.getSzAT_Profil_3())
                         Me.ComboBoxVerfeinerung.SelectedItem = Galnelio.Standort.Typ.SchneelastzoneVerfeinerung.SCHNEELASTZONE_MISCHPROFIL_AT_3
                     Case "Zone_D"
                         Me.LabelVerfeinerung.Text = "Text_SAT"
-                        Me.ComboBoxVerfeinerung.Items.AddRange(ModPVscout.getVerfeinerungenSAT4())
+                        Me.ComboBoxVerfeinerung.Items.AddRange(Galnelio.Standort.Typ.SchneelastzoneVerfeinerung.getSzAT_Profil_4())
                         Me.ComboBoxVerfeinerung.SelectedItem = Galnelio.Standort.Typ.SchneelastzoneVerfeinerung.SCHNEELASTZONE_MISCHPROFIL_AT_4
                     Case Else
                         Me.setVerfeinerungSichtbar(False)
@@ -179,7 +179,7 @@ Partial Public Class UserGestellsystemVelterex
 
         ' Each matched zone is a non-numeric string, so when items exist this takes the first
         ' branch.
-        If Not IsNumeric(projVerfeinerung) OrElse ModPVscout.g_projekt.SAT.isVerfeinert Then
+        If Not IsNumeric(projVerfeinerung) OrElse ModPVscout.g_projekt.Schneelastzone.isVerfeinert Then
             valrg = ModPVscout.getText("Text_Verfeinerung")
         ElseIf CDbl(projVerfeinerung) < 3 Then
             valrg = CStr(CDbl(projVerfeinerung) + 1.0)
@@ -224,10 +224,10 @@ Partial Public Class UserGestellsystemVelterex
         ' Dachtyp
         If datenDachzeichnung.Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
             ' Schneelast setzen
-            Call Me.initDropDownGUL()
+            Call Me.showFlachdach()
         Else
             ' GUL setzen
-            Call Me.initDropDownGul_Template()
+            Call Me.hideFlachdach()
         End If
 
         ' Runs last, once the site and the roof-type dropdowns are set.

@@ -53,4 +53,95 @@ Partial Public Class UserGestellsystemVelterex
         Return New System.Windows.Forms.Control() {Me.cbSchienenteilung, Me.cbFarbeMetasole, Me.chkVerstaerkungMetasole, Me.cbKantenClip_Metasole}
     End Function
 
+    ''' <summary>Ob die Oberfläche ein bestehendes System bearbeitet (dann baut initStandort die Übersicht nicht neu); ein gehaltener Wert.</summary>
+    Private m_edit As Boolean
+
+    ''' <summary>Ob das Dach gezeichnete Flächen hat (initGestellsystem setzt es).</summary>
+    Public Property DachzeichnungVorhanden As Boolean
+
+    ''' <summary>Ob Eingaben seit dem Füllen geändert sind; ein gehaltener Wert.</summary>
+    Public Property Geaendert As Boolean
+
+    ''' <summary>Das Velterex-System des Auswahlrahmens.</summary>
+    Private ReadOnly Property Gestell As PVscout.BaseGestellsystem.Velterex
+        Get
+            Return TryCast(Me.Parent.Gestellsystem, PVscout.BaseGestellsystem.Velterex)
+        End Get
+    End Property
+
+    ''' <summary>Das Modul des Auswahlrahmens.</summary>
+    Private ReadOnly Property Modul As Galnelio.Artikel.PVModul
+        Get
+            Return Me.Parent.PVModul
+        End Get
+    End Property
+
+    ''' <summary>Die Topographien des Standorts (mit ihren Bildern, comboTopographie_SelectedIndexChanged) in ihre Auswahl.</summary>
+    Private Sub initMapDropdown()
+        Me.comboTopographie.Items.Clear()
+        Me.comboTopographie.Items.AddRange(Galnelio.Standort.Typ.Topologie.getAlleBeiwerte(Me.Standort.IDLand))
+    End Sub
+
+    ''' <summary>Die Übersicht: die erste Topographie gewählt, ihr Bild vorn.</summary>
+    Private Sub initMapOverview()
+        If Me.comboTopographie.Items.Count > 0 Then Me.comboTopographie.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>Die Befestigung am Dach: die Haken (initBefestigungsmittel).</summary>
+    Private Sub initDropDownBodenbefestigung()
+        Me.initBefestigungsmittel()
+    End Sub
+
+    ''' <summary>Die Neigung: die des aktuellen Daches in die Gesamtneigung.</summary>
+    Private Sub initDropDownNeigungswinkel()
+        Me.ucGesamtneigung.Text = CStr(ModPVscout.getAktuellesDach().DachNeigung_grad)
+    End Sub
+
+    ''' <summary>Die Modulbefestigung: die Schienen-/Klemmentypen des gewählten Systems (initSchienenKlemmenTyp).</summary>
+    Private Sub initDropDownModulbefestigung()
+        Me.initSchienenKlemmenTyp(Me.rbMetasole.Checked)
+    End Sub
+
+    ''' <summary>Die Velterex-Listen führen keine Schneefänger: die Auswahl bleibt verborgen.</summary>
+    Private Sub initSchneefaengerErgaenzung()
+        Me.SchneefaengerSichtbar = False
+    End Sub
+
+    Private Property BodenbefestigungSichtbar As Boolean
+        Get
+            Return Me.comboBefestigungsmittel.Visible
+        End Get
+        Set(ByVal value As Boolean)
+            Me.comboBefestigungsmittel.Visible = value
+            Me.lblBefestigungsmittel.Visible = value
+        End Set
+    End Property
+
+    Private Property ModulbefestigungSichtbar As Boolean
+        Get
+            Return Me.comboTypSchieneKlemme.Visible
+        End Get
+        Set(ByVal value As Boolean)
+            Me.comboTypSchieneKlemme.Visible = value
+            Me.lblTypSchieneKlemme.Visible = value
+        End Set
+    End Property
+
+    Private Property NeigungswinkelSichtbar As Boolean
+        Get
+            Return Me.ucGesamtneigung.Visible
+        End Get
+        Set(ByVal value As Boolean)
+            Me.ucGesamtneigung.Visible = value
+        End Set
+    End Property
+
+    ''' <summary>Ein gehaltener Wert: die Oberfläche hat keine Schneefänger-Auswahl.</summary>
+    Private Property SchneefaengerSichtbar As Boolean
+
+    ''' <summary>Die Verfeinerung des Standorts: nach Geländekategorie, sonst nach Schneelastzone.</summary>
+    Private Sub initVerfeinerung()
+        If Not Me.setGKVerfeinerung() Then Me.setSzAtVerfeinerung()
+    End Sub
+
 End Class

@@ -95,6 +95,7 @@ Partial Class UserGestellsystemVelterex
     Friend WithEvents ucMontagehoehe As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     ' Die Seite der Schnellauslegungs-Kombination (.5 zeigt sie mit der Schnellauslegung) und der Kreuzstababstand vorne/hinten.
     Friend WithEvents pgKombination As New Galnelio.Controls.Panel
+    Friend WithEvents LabelVariatioMessagetext As New Galnelio.Controls.LabelLanguage
     Friend WithEvents ucKreuzstababstandVorneHinten As New Galnelio.Controls.TextBoxDescValueUnitLanguage
 
     ''' <summary>
@@ -187,7 +188,7 @@ Partial Class UserGestellsystemVelterex
         Me.anordnen(Me.p_Hindernisse, 340, Me.lblHindernisseA, Me.lblHindernisseB, Me.lblHindernisseC, Me.lblHindernisseD, Me.lblHindernisseE,
                     Me.lblHindernisseF, Me.lblHindernisseG, Me.lblHindernisseH, Me.txtMass1, Me.txtMass2, Me.txtMass3, Me.txtMass4, Me.txtMass5,
                     Me.txtMass6, Me.txtMass7, Me.txtMass8, Me.txtMass9, Me.txtMass10, Me.txtMass11, Me.txtMass12, Me.txtMass13)
-        Me.anordnen(Me.p_Login, 0, Me.lblUser, Me.tbVelterexLoginName, Me.TextBoxLogin, Me.lblPass, Me.tbVelterexKennwort, Me.TextBoxPasswort)
+        Me.anordnen(Me.p_Login, 0, Me.LabelVariatioMessagetext, Me.lblUser, Me.tbVelterexLoginName, Me.TextBoxLogin, Me.lblPass, Me.tbVelterexKennwort, Me.TextBoxPasswort)
         Me.anordnen(Me.p_Flachdach, 0, Me.lblFlachdachInfo, Me.labInfo, Me.p_SolBef, Me.comboWelvivik, Me.lblKlemmenfarbe, Me.cbProdukt, Me.cbTyp,
                     Me.cbAusfuehrung, Me.chkDachbefestigung, Me.cbDachbefestigung, Me.chkEinfuehrungsschiene, Me.chkKantenschutz, Me.cbMaterialDachkonstruktion,
                     Me.cbWinkelTyp, Me.cbSchienenKlemmenTyp, Me.m_Klemmung1, Me.m_Klemmung2, Me.m_Eigentransportgewicht, Me.ButtonWeiter)

@@ -10,6 +10,12 @@ Namespace Galnelio.Controls
             Me.Text = p_Text.ToString()
         End Sub
 
+
+        ''' <summary>Setzt den Text des Schildes (UserGestellsystemVelterex.3).</summary>
+        Public Sub setStrLabeltext(ByVal p_Text As String)
+            Me.Text = p_Text
+        End Sub
+
     End Class
 
 End Namespace

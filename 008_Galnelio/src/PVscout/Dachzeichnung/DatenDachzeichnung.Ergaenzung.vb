@@ -747,7 +747,17 @@ Namespace PVscout.Dachzeichnung
         Public Property DachElementHauptfeld As Object
         Public Property DachAusrichtungModul As Object
         Public Property DachAusrichtungSchiene As Object
-        Public Property Dachflaechen As New List(Of Object)
+        Public Property Dachflaechen As New Dachflaechenliste
+
+        ''' <summary>Die Dachflächen der Zeichnung; leer, solange keine eingezeichnet ist (UserGestellsystemVelterex.3 fragt IsEmpty).</summary>
+        Public Class Dachflaechenliste
+            Inherits List(Of Object)
+            Public ReadOnly Property IsEmpty As Boolean
+                Get
+                    Return Me.Count = 0
+                End Get
+            End Property
+        End Class
 
         ''' <summary>Ob die Zeichnung Dachflächen hat (die Velterex-Oberfläche fragt es vor ihrem Bestellhinweis).</summary>
         Public ReadOnly Property istVorhanden As Boolean

@@ -8,6 +8,14 @@ Namespace PVscout.BaseGestellsystem
         ''' </summary>
         Public Property QuerMontageErlaubt As Boolean
 
+
+        ''' <summary>Ob das System auf einem Flachdach steht: dort baut die Oberfläche Console (UserGestellsystemVelterex.2).</summary>
+        Public ReadOnly Property istFlachdach As Boolean
+            Get
+                Return Me.GestellsystemArtAufDach = Ixdalio.Typ.GestellsystemArt.CONSOLE
+            End Get
+        End Property
+
     End Class
 
 End Namespace

@@ -55,6 +55,10 @@ Namespace Galnelio.Standort.Typ
             End Get
         End Property
 
+
+        ''' <summary>Ob die Kategorie verfeinert ist (UserGestellsystemVelterex.3); ein gehaltener Wert.</summary>
+        Public Property isVerfeinert As Boolean
+
     End Class
 
 End Namespace

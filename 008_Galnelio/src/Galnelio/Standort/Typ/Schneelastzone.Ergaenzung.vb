@@ -22,6 +22,17 @@ Namespace Galnelio.Standort.Typ
             End Get
         End Property
 
+
+        ''' <summary>Die Nummer der Zone (getValue), wie Windlastzone.Zone.</summary>
+        Public ReadOnly Property Zone() As Integer
+            Get
+                Return m_Value
+            End Get
+        End Property
+
+        ''' <summary>Ob die Zone verfeinert ist (UserGestellsystemVelterex.3); ein gehaltener Wert.</summary>
+        Public Property isVerfeinert As Boolean
+
     End Class
 
 End Namespace
