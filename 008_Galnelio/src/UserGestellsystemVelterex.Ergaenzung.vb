@@ -144,4 +144,83 @@ Partial Public Class UserGestellsystemVelterex
         If Not Me.setGKVerfeinerung() Then Me.setSzAtVerfeinerung()
     End Sub
 
+    ''' <summary>
+    ''' Die Registerkarten der Oberfläche (jede zeigt das Panel ihres Namens); die Karte der Solarbefestiger nur,
+    ''' wenn sie angezeigt werden soll.
+    ''' </summary>
+    Private Sub initRegisterkarte(ByVal p_RegKartSolarbefestigerAnzeigen As Boolean)
+        Me.userRegisterkarten.Clear()
+        For Each seite As String In New String() {"Gestellart", "Standort", "Dachflaechen", "Login"}
+            Me.userRegisterkarten.addRegisterkarte(seite, seite)
+        Next
+        If p_RegKartSolarbefestigerAnzeigen Then
+            Me.userRegisterkarten.addRegisterkarte("Solarbefestiger", "Solarbefestiger")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Das Aussehen des Programms (wie .7s Helfer es lesen): der Inhaltshintergrund des Designs und die Schriftfarbe
+    ''' der Firmeneinstellungen für Beschreibung und Einheit der Werte-Felder.
+    ''' </summary>
+    Private Sub initPVscout()
+        Me.BackColor = Style.Color.Allgemein.getContentBackColor()
+        If ModPVscout.c_FirmenEinstellungen Is Nothing OrElse ModPVscout.c_FirmenEinstellungen.farbeinstellungen Is Nothing Then Return
+        Dim farbe As System.Drawing.Color = ModPVscout.c_FirmenEinstellungen.farbeinstellungen.defaultForeColor
+        For Each seite As System.Windows.Forms.Control In Me.Controls
+            For Each c As System.Windows.Forms.Control In seite.Controls
+                Dim feld As Galnelio.Controls.TextboxDescValueUnit = TryCast(c, Galnelio.Controls.TextboxDescValueUnit)
+                If feld IsNot Nothing Then
+                    feld.labDesc.ForeColor = farbe
+                    feld.labUnit.ForeColor = farbe
+                End If
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Die Schienenlängen: die Plus-Schiene (VS PLUS) 4200 oder verlängert 3200, die übrigen 3000 oder 3200
+    ''' (wie GestellsystemAufGUISchreiben der anderen Fassung sie zeigt); die erste gewählt.
+    ''' </summary>
+    Private Sub initSchienenLaenge(ByVal p_istPlusSchiene As Boolean)
+        Me.comboSchienenlaenge.Items.Clear()
+        Me.comboSchienenlaenge.Items.Add(getText(If(p_istPlusSchiene, Me.c_KEY_SCHIENENLAENGE_4200, Me.c_KEY_SCHIENENLAENGE_3000)))
+        Me.comboSchienenlaenge.Items.Add(getText(Me.c_KEY_SCHIENENLAENGE_3200))
+        Me.comboSchienenlaenge.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' Die Montagerichtung: Metasole und Betondächer nur längs, sonst längs oder quer (wie das Menü der Dachzeichnung
+    ''' die Modulknöpfe für Velterex freigibt); längs gewählt.
+    ''' </summary>
+    Private Sub initMontageRichtung(ByVal p_Metasole As Boolean)
+        Me.comboAusrichtungMontage.Items.Clear()
+        Me.comboAusrichtungMontage.Items.Add(getText(TextID.MONTAGERICHTUNG_LAENGS))
+        If Not p_Metasole AndAlso ModPVscout.getAktuellesDach().DachKonstruktion <> Galnelio.Typ.Dachkonstruktion.BETONDACH Then
+            Me.comboAusrichtungMontage.Items.Add(getText(TextID.MONTAGERICHTUNG_QUER))
+        End If
+        Me.comboAusrichtungMontage.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' Die Belegungen nach dem Abstand, den das System trägt: Metasole die Hochsicken je Modul, sonst die Sparren
+    ''' oder Pfetten der Dachkonstruktion (Abstände in m, wie .7s Helfer sie rechnen); die erste gewählt.
+    ''' </summary>
+    Private Sub initBelegung(ByVal p_Metasole As Boolean)
+        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
+        Me.cbBelegung.Items.Clear()
+        If p_Metasole Then
+            Me.cbBelegung.Items.AddRange(Galnelio.Typ.Belegung.getBelegungen_SickenProModul(CDbl(dach.AbstandHochSicken_cm / 100D)))
+        ElseIf dach.SparrenDach Then
+            Me.cbBelegung.Items.AddRange(Galnelio.Typ.Belegung.getBelegungen_Sparren(CDbl(dach.AbstandDachkonstruktion_cm / 100D)))
+        Else
+            Me.cbBelegung.Items.AddRange(Galnelio.Typ.Belegung.getBelegungen_Pfetten(CDbl(dach.AbstandDachkonstruktion_cm / 100D)))
+        End If
+        If Me.cbBelegung.Items.Count > 0 Then Me.cbBelegung.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>Die Schnellauslegung des Projekts.</summary>
+    Private Sub initSchnellauslegung()
+        Me.cbSchnellauslegung.Checked = ModPVscout.g_projekt.Schnellauslegung
+    End Sub
+
 End Class

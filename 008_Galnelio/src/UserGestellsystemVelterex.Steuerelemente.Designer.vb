@@ -100,7 +100,7 @@ Partial Class UserGestellsystemVelterex
 
     ''' <summary>
     ''' Erzeugt die Steuerelemente, die die Designer-Teile nur deklarieren, und ordnet sie auf den Seiten der
-    ''' Registerkarten an (Gestellart, Standort, Dachflächen, Login: die Karte zeigt das Panel ihres Namens).
+    ''' Registerkarten an (Gestellart, Standort, Dachflächen, Login, Solarbefestiger: die Karte zeigt das Panel ihres Namens).
     ''' Der Konstruktor, den der Compiler der DesignerGenerated-Klasse gibt, ruft es auf.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()>
@@ -156,6 +156,7 @@ Partial Class UserGestellsystemVelterex
         Me.p_Standort.Name = "Standort" : Me.p_Standort.Text = "Standort"
         Me.p_Hindernisse.Name = "Dachflaechen" : Me.p_Hindernisse.Text = "Dachflaechen"
         Me.p_Login.Name = "Login" : Me.p_Login.Text = "Login"
+        Me.p_SolBef.Name = "Solarbefestiger" : Me.p_SolBef.Text = "Solarbefestiger"
         Me.pbMetaSole.Text = "MetaSole" : Me.pbVarioSole.Text = "VarioSole"
         Me.pbMetaSole.Size = New System.Drawing.Size(120, 60) : Me.pbVarioSole.Size = New System.Drawing.Size(120, 60)
         Me.pbMetaSole.Location = New System.Drawing.Point(8, 8) : Me.pbVarioSole.Location = New System.Drawing.Point(136, 8)
@@ -189,10 +190,10 @@ Partial Class UserGestellsystemVelterex
                     Me.lblHindernisseF, Me.lblHindernisseG, Me.lblHindernisseH, Me.txtMass1, Me.txtMass2, Me.txtMass3, Me.txtMass4, Me.txtMass5,
                     Me.txtMass6, Me.txtMass7, Me.txtMass8, Me.txtMass9, Me.txtMass10, Me.txtMass11, Me.txtMass12, Me.txtMass13)
         Me.anordnen(Me.p_Login, 0, Me.LabelVariatioMessagetext, Me.lblUser, Me.tbVelterexLoginName, Me.TextBoxLogin, Me.lblPass, Me.tbVelterexKennwort, Me.TextBoxPasswort)
-        Me.anordnen(Me.p_Flachdach, 0, Me.lblFlachdachInfo, Me.labInfo, Me.p_SolBef, Me.comboWelvivik, Me.lblKlemmenfarbe, Me.cbProdukt, Me.cbTyp,
+        Me.anordnen(Me.p_Flachdach, 0, Me.lblFlachdachInfo, Me.labInfo, Me.comboWelvivik, Me.lblKlemmenfarbe, Me.cbProdukt, Me.cbTyp,
                     Me.cbAusfuehrung, Me.chkDachbefestigung, Me.cbDachbefestigung, Me.chkEinfuehrungsschiene, Me.chkKantenschutz, Me.cbMaterialDachkonstruktion,
                     Me.cbWinkelTyp, Me.cbSchienenKlemmenTyp, Me.m_Klemmung1, Me.m_Klemmung2, Me.m_Eigentransportgewicht, Me.ButtonWeiter)
-        For Each seite As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.p_Gsys, Me.p_Standort, Me.p_Hindernisse, Me.p_Login, Me.p_Flachdach}
+        For Each seite As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.p_Gsys, Me.p_Standort, Me.p_Hindernisse, Me.p_Login, Me.p_SolBef, Me.p_Flachdach}
             seite.Dock = System.Windows.Forms.DockStyle.Fill
             seite.Visible = False
             Me.Controls.Add(seite)
@@ -203,9 +204,7 @@ Partial Class UserGestellsystemVelterex
         Me.Controls.Add(Me.panDummyTop)
         Me.Controls.Add(Me.userRegisterkarten)
         Me.userRegisterkarten.ParentPanel = Me.p_Gsys
-        For Each seite As String In New String() {"Gestellart", "Standort", "Dachflaechen", "Login"}
-            Me.userRegisterkarten.addRegisterkarte(seite, seite)
-        Next
+        Me.initRegisterkarte(False)
         ' Die Handler der Oberfläche (.5, .6) an ihre Steuerelemente.
         AddHandler Me.pbVarioSole.CheckedChanged, AddressOf Me.pbVarioSole_CheckedChanged
         AddHandler Me.pbMetaSole.CheckedChanged, AddressOf Me.pbMetaSole_CheckedChanged

@@ -13,6 +13,8 @@ Partial Public Class UserGestellsystemVelterex
         Public Const WINKELTYP_B_KEY As String = "WINKELTYP_B_KEY"
         Public Const WINKELTYP_C As String = "WINKELTYP_C"
         Public Const WINKELTYP_C_KEY As String = "WINKELTYP_C_KEY"
+        Public Const MONTAGERICHTUNG_LAENGS As String = "MONTAGERICHTUNG_LAENGS"
+        Public Const MONTAGERICHTUNG_QUER As String = "MONTAGERICHTUNG_QUER"
     End Class
 
 End Class
