@@ -39,6 +39,10 @@ Public Class N1Test
                 Assert.False(gui.pbVarioSole.Checked)
                 Assert.True(gui.p_MetaSole.Visible)
                 Assert.True(gui.pgKombination.Visible)
+                ' Die Karte zeigt die Seite ihres Namens; der Handler der Karten prüft dabei die Topologie (ohne Fehler bleibt die Seite).
+                gui.userRegisterkarten.setSelectedID("Standort")
+                Assert.True(gui.p_Standort.Visible)
+                Assert.False(gui.p_Gsys.Visible)
             End Using
         Finally
             ModPVscout.g_projekt = vorherProjekt
