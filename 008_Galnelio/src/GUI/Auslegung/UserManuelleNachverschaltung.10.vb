@@ -263,6 +263,8 @@ Namespace GUI.Auslegung
             ' ArgumentOutOfRangeException, and the handler below is added afterwards so this start
             ' value does not fire it.
             tmp_NumericUpDownAnzahlModulAnString.Value = p_AnzahlModuleAnStrang
+            ' numModuleAnStrangValueChanged (Teil 5) liest aus dem Tag die Zeile der Verschaltung, deren Tracker die Liste zeigt.
+            tmp_NumericUpDownAnzahlModulAnString.Tag = CStr(m_AktuelleGewählterVerschaltungsIndex)
             AddHandler tmp_NumericUpDownAnzahlModulAnString.ValueChanged, AddressOf Me.numModuleAnStrangValueChanged
             Return tmp_NumericUpDownAnzahlModulAnString
 

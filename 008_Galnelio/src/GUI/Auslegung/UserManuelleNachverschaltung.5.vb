@@ -18,7 +18,7 @@ Namespace GUI.Auslegung
             ' the first wiring.
             Dim p_Index As Integer = 0
             If Me.setIndexVonName(CStr(sender.Tag), p_Index) Then
-                Me.uebernehmeModuleAnStrang()
+                Me.updateAnschlussklemmen()
             End If
             Me.aktualisiereAnzeige()
 
@@ -28,7 +28,7 @@ Namespace GUI.Auslegung
             m_SaveScrollposition = Me.pnlVerschaltung.VerticalScroll.Value
 
             Me.aktualisiereStatus(True)
-            Me.setAktiveVerschaltung(Me.m_AktuelleGewählterVerschaltungsIndex)
+            Me.ZeigeSelectedVerschaltung(Me.m_AktuelleGewählterVerschaltungsIndex)
             Me.FuelleStrangListView(CType(Me.lvNachverschaltung.Items(p_Index).Tag, Galnelio.Auslegung.Verschaltung), p_Index, getFarbeOk(), getFarbeWarnung(), getFarbeFehler())
 
             Me.pnlVerschaltung.VerticalScroll.Value = m_SaveScrollposition
@@ -43,7 +43,7 @@ Namespace GUI.Auslegung
             Dim Erzeugung As List(Of Double)
             Dim Verbrauch As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data = Nothing
 
-            Verbrauch = CType(GetVerbrauchslastgang(True), Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
+            Verbrauch = CType(getAktuellenLastgang(True), Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
             Dim EigenverbrauchVorgeben As Boolean = g_projekt.EigenverbrauchVorgeben
             ' The project stores both targets as percentages. For example, 80 becomes 0.8.
             Dim Autarkie As Double = CDbl(g_projekt.AutarkieVorgabe / 100)
@@ -83,11 +83,11 @@ Namespace GUI.Auslegung
             If EigenverbrauchVorgeben Then
                 ' If no result is found for the chosen target, the original combination is
                 ' returned.
-                If BerechneAkku.EigenverbrauchsAnteil(Galnelio.Berechnung.Elektrik.VerbraucherArt.pv_speicher) Is Nothing Then Return p_obj
-                Return CType(BerechneAkku.EigenverbrauchsAnteil(Galnelio.Berechnung.Elektrik.VerbraucherArt.pv_speicher), Galnelio.Auslegung.Kombination.Data)
+                If BerechneAkku.GetErgebnisEigenverbrauchsQuote(Galnelio.Berechnung.Elektrik.VerbraucherArt.pv_speicher) Is Nothing Then Return p_obj
+                Return CType(BerechneAkku.GetErgebnisEigenverbrauchsQuote(Galnelio.Berechnung.Elektrik.VerbraucherArt.pv_speicher), Galnelio.Auslegung.Kombination.Data)
             Else
-                If BerechneAkku.Autarkiegrad(Galnelio.Berechnung.Elektrik.VerbraucherArt.pv_speicher) Is Nothing Then Return p_obj
-                Return CType(BerechneAkku.Autarkiegrad(Galnelio.Berechnung.Elektrik.VerbraucherArt.pv_speicher), Galnelio.Auslegung.Kombination.Data)
+                If BerechneAkku.GetErgebnisAutakieGrad(Galnelio.Berechnung.Elektrik.VerbraucherArt.pv_speicher) Is Nothing Then Return p_obj
+                Return CType(BerechneAkku.GetErgebnisAutakieGrad(Galnelio.Berechnung.Elektrik.VerbraucherArt.pv_speicher), Galnelio.Auslegung.Kombination.Data)
             End If
         End Function
 
@@ -145,11 +145,11 @@ Namespace GUI.Auslegung
                 Dim item As ListViewItem = New ListViewItem((VNr + 1).ToString)
                 item.SubItems.Add(p_Kombination.m_listVerschaltungenWieOft(VNr).ToString(System.Globalization.CultureInfo.CurrentCulture))
                 item.Tag = p_Kombination.getVerschaltungen(False)(VNr)
-                item.SubItems.Add(Me.getVerschaltungsStatus(-1, item, False))
+                item.SubItems.Add(Me.GetVerschaltungsInfoTextByIndexOrLVItem(-1, item, False))
                 item.SubItems.Add(String.Empty)
                 ' The empty subitem is added just before it, so the control sits at column 3. The
                 ' same holds for column 4.
-                Me.lvVerschaltung.AddEmbeddedControl(CType(Me.CreateStrangConfigurationCombobox(VNr, pOriginalVerschaltung), Control), item, item.SubItems(3), 3, VNr)
+                Me.lvVerschaltung.AddEmbeddedControl(CType(Me.GetWechselrichterHerstellerCombo(VNr, pOriginalVerschaltung), Control), item, item.SubItems(3), 3, VNr)
                 item.SubItems.Add(String.Empty)
                 Me.lvVerschaltung.AddEmbeddedControl(CType(Me.CreateModuleAnStrangNumeric(p_Kombination.getVerschaltungen(False)(VNr).getAnzahlStränge.Count, VNr, pOriginalVerschaltung), Control), item, item.SubItems(4), 4, VNr)
                 item.SubItems.Add(Me.getTechnischerStatus(p_Kombination.getVerschaltungen(False)(VNr)))

@@ -49,15 +49,61 @@ Partial Public Class UserManuelleNachverschaltung
         Anzahl_An_String
     End Enum
 
-    ''' <summary>
-    ''' Die Module je Strang eines MPP-Trackers wurden geändert (Teil 10 hängt es an das Feld der Zeile): die
-    ''' Klemme des Trackers der gewählten Verschaltung bekommt die neue Anzahl, die Seite zeigt sie neu (wie
-    ''' numStrangAnMppValueChanged für die Stränge).
-    ''' </summary>
-    Private Sub numModuleAnStrangValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.updateAnschlussklemmen()
-        fillMppTrackerListView(Me.m_AktuelleGewählterVerschaltungsIndex)
+    ' Teil 5 (Liste der Verschaltungen, numModuleAnStrangValueChanged): die Schritte, unter deren Namen er die
+    ' Seite neu zeigt.
+
+    ''' <summary>Zeigt die angepasste Kombination neu: ihre Verschaltungen und ihre Werte.</summary>
+    Private Sub aktualisiereAnzeige()
+        fillLVVerschaltung()
+        updateAnzeige()
     End Sub
+
+    ''' <summary>Die Seite hat kein Diagramm: sie zeigt die Werte der angepassten Kombination (Teil 8).</summary>
+    Private Sub aktualisiereDiagramm()
+        ZeigeAngepassteKombinationsWerteAn()
+    End Sub
+
+    ''' <summary>Der Status der Seite nach einer Änderung: ihre Knöpfe Übernehmen und Löschen (Teil 9).</summary>
+    Private Sub aktualisiereStatus(Optional ByVal p_NachAenderung As Boolean = False)
+        ZeigeButtonUebernehmen()
+        ZeigeButtonDelete()
+    End Sub
+
+    ''' <summary>Die Farben des Status: eingehalten die Grundfarbe, Warnung Gelb (wie SetzeStatus), Fehler Rot.</summary>
+    Private Shared Function getFarbeOk() As System.Drawing.Color
+        Return SystemColors.Window
+    End Function
+
+    Private Shared Function getFarbeWarnung() As System.Drawing.Color
+        Return Color.Yellow
+    End Function
+
+    Private Shared Function getFarbeFehler() As System.Drawing.Color
+        Return Color.Red
+    End Function
+
+    ''' <summary>Die Stränge der Verschaltung: die Zeilen ihrer MPP-Tracker (Teil 6); die Grenzen färbt SetzeStatus je Feld.</summary>
+    Private Sub FuelleStrangListView(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_Index As Integer, ByVal p_FarbeOk As System.Drawing.Color, ByVal p_FarbeWarnung As System.Drawing.Color, ByVal p_FarbeFehler As System.Drawing.Color)
+        FuelleMppTrackerListView(p_Verschaltung)
+    End Sub
+
+    ''' <summary>
+    ''' Das Feld der Module je Strang in der Zeile der Verschaltung p_Index (Spalte 4 der Verschaltungsliste): der Tag
+    ''' nennt die Zeile, aus der numModuleAnStrangValueChanged sie liest.
+    ''' </summary>
+    Private Function CreateModuleAnStrangNumeric(ByVal p_Anzahl As Integer, ByVal p_Index As Integer, ByVal pOriginalVerschaltung As Boolean) As NumericUpDown
+        Dim feld As New Galnelio.Controls.NumericUpDown With {.Name = name_Module & p_Index, .Tag = name_Module & p_Index, .Minimum = 0, .Maximum = 150, .HorizontalAlignment = HorizontalAlignment.Right}
+        feld.Value = p_Anzahl
+        AddHandler feld.ValueChanged, AddressOf Me.numModuleAnStrangValueChanged
+        Return feld
+    End Function
+
+    ''' <summary>Die Seite prüft jede Verschaltung technisch (checkKombinationGueltig, Teil 8): die Prüfung ist immer aktiv.</summary>
+    Private ReadOnly Property TechnischePruefungAktiv As Boolean
+        Get
+            Return True
+        End Get
+    End Property
 
     ''' <summary>
     ''' Die Strangzahl je MPP-Tracker ist auf die Höchstzahl des Trackers begrenzt (Teil 6); die Seite

@@ -39,7 +39,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Kapazität in Wh.</summary>
-        Public Property Speicherkapazität As Double
+        Public Property Speicherkapazität As Double Implements Galnelio.Interface.Elektrik.IPvSpeicher.Size
             Get
                 Return Energiespeicher
             End Get
@@ -49,7 +49,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Nutzbare Kapazität in Wh; Double.MinValue: keine Angabe im Import.</summary>
-        Public Property NutzbareKapazität As Double
+        Public Property NutzbareKapazität As Double Implements Galnelio.Interface.Elektrik.IPvSpeicher.SizeNutzbar
             Get
                 Return Nutzkapazitaet
             End Get
@@ -149,7 +149,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Wirkungsgrad als Anteil (0,95 = 95 %).</summary>
-        Public Property Wirkungsgrad As Double
+        Public Property Wirkungsgrad As Double Implements Galnelio.Interface.Elektrik.IPvSpeicher.Wirkungsgrad
             Get
                 Return m_Wirkungsgrad
             End Get
@@ -159,7 +159,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Entladetiefe als Anteil (0,9 = 90 %).</summary>
-        Public Property Entladetiefe As Double
+        Public Property Entladetiefe As Double Implements Galnelio.Interface.Elektrik.IPvSpeicher.Entladetiefe
             Get
                 Return m_Entladetiefe
             End Get
@@ -249,7 +249,7 @@ Namespace Galnelio.Artikel
         End Property
 
         ''' <summary>Bezeichnung des Speichers (sein Name).</summary>
-        Public Property Bezeichnung As String
+        Public Property Bezeichnung As String Implements Galnelio.Interface.Elektrik.IPvSpeicher.Bezeichnung
             Get
                 Return Name
             End Get

@@ -23,6 +23,13 @@ Namespace Galnelio.Interface.Elektrik
         Sub setLadewirkungsgrad(ByVal p_Ladewirkungsgrad As Double)
         Sub setEntladewirkungsgrad(ByVal p_Entladewirkungsgrad As Double)
         Sub setBezeichnung(ByVal p_Bezeichnung As String)
+        ' Written from their caller (the manual re-wiring, GUI/Auslegung/UserManuelleNachverschaltung.5): the
+        ' values an empty storage is set up with (capacity and usable capacity in Wh, shares, name).
+        Property Size As Double
+        Property SizeNutzbar As Double
+        Property Wirkungsgrad As Double
+        Property Entladetiefe As Double
+        Property Bezeichnung As String
     End Interface
 
 End Namespace
