@@ -3367,6 +3367,14 @@ Partial Public Class RoofElemente
         End Sub
     End Class
 
+    ''' <summary>Die Breite des Befestigungsmittels des Gestellsystems der Zeichnung in cm (aus dem welvinex-Sewafix-Feld).</summary>
+    Public ReadOnly Property BefestigungsmittelBreite As Double
+        Get
+            If Me.parentRoof Is Nothing OrElse Me.parentRoof.DatenZeichnung Is Nothing OrElse Me.parentRoof.DatenZeichnung.Gestellsystem Is Nothing Then Return 0
+            Return Me.parentRoof.DatenZeichnung.Gestellsystem.Befestigungsmittelabmessung_m.Width * 100
+        End Get
+    End Property
+
     ''' <summary>Die Eckpunkte des Dachs (mm, Zeichnung), für die Maße der Dachfläche (UserRoofComplete.Dachflaeche).</summary>
     Friend Function getDachpunkte_mm() As List(Of PointF)
         Dim punkte As New List(Of PointF)
@@ -3377,6 +3385,15 @@ Partial Public Class RoofElemente
         End If
         Return punkte
     End Function
+
+
+    ' Written from its caller (elmenia UserGestellsystemAuslastung.8, after DeleteAllModule): lays
+    ' the modules again from the roof's drawing data.
+    Public Sub ModuleErzeugen(ByVal p_Neu As Boolean)
+        If Me.parentRoof IsNot Nothing AndAlso Me.parentRoof.DatenZeichnung IsNot Nothing Then
+            Me.LesePVModuleEin(Me.parentRoof.DatenZeichnung)
+        End If
+    End Sub
 
 End Class
 

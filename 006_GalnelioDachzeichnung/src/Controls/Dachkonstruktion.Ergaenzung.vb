@@ -23,6 +23,29 @@ Partial Class Dachkonstruktion
 
         Public Property parentRoof As UserRoofComplete
 
+        ''' <summary>
+        ''' The rails of its roof that cross it (written from the welvinex Wasefix field's fastening
+        ''' routine, which fastens horizontal rails only on members that reach a rail).
+        ''' </summary>
+        Public ReadOnly Property ErreichbareSchienen As List(Of Rail)
+            Get
+                If Me.parentRoofElemente Is Nothing Then Return New List(Of Rail)
+                Return Me.parentRoofElemente.ListeSchienen.FindAll(Function(s) Me.Kreuzt(s))
+            End Get
+        End Property
+
+        ''' <summary>Whether the rail crosses it (their areas overlap); from the welvinex Sewafix field.</summary>
+        Public Function Kreuzt(ByVal p_Schiene As Rail) As Boolean
+            Return p_Schiene.Left_cm <= Me.right_cm AndAlso p_Schiene.Right_cm >= Me.left_cm AndAlso
+                   p_Schiene.Top_cm <= Me.Bottom_cm AndAlso p_Schiene.Bottom_cm >= Me.top_cm
+        End Function
+
+        ''' <summary>
+        ''' Set for an element that is no roof member (a flat roof's fastening line); the Sewafix field
+        ''' fastens on flat roofs only on these, on pitched roofs only on the others. Held, False until set.
+        ''' </summary>
+        Public Property NoDK As Boolean
+
         Public Sub New()
             MyBase.New()
         End Sub

@@ -13,6 +13,8 @@ Namespace Controls
         ReadOnly Property Height_cm As Single
         ReadOnly Property Width_cm As Single
         ReadOnly Property Eckpunkte_cm As System.Drawing.PointF()
+        ReadOnly Property RechteckBegrenzung As Begrenzungsrechteck
+        ReadOnly Property MountingRail_DistanceStart As Single
         Sub NachEinlesenAufrufen(ByVal pvmodule As IEnumerable(Of PVModul))
     End Interface
 

@@ -990,6 +990,96 @@ Partial Class PVModul
     ''' <summary>Das Modul haelt nur einen Platz frei (kein echtes Modul); die Buegelsetzung uebergeht solche Module.</summary>
     Public Property IstPlatzhalter As Boolean
 
+    ''' <summary>
+    ''' The gap to the neighbour on that side in m, 0 where it has none (written from the welvinex
+    ''' Sewafix field's overhang correction, which treats a side with 0 as open).
+    ''' </summary>
+    Public ReadOnly Property Links_LateralerAbstand_m As Double
+        Get
+            If Not Me.hatLinkenNachbar Then Return 0
+            Return (Me.Left_cm - Me.LinkeNachbarn(0).Right_cm) / 100
+        End Get
+    End Property
+    Public ReadOnly Property Rechts_LateralerAbstand_m As Double
+        Get
+            If Not Me.hatRechtenNachbar Then Return 0
+            Return (Me.RechteNachbarn(0).Left_cm - Me.Right_cm) / 100
+        End Get
+    End Property
+    Public ReadOnly Property Oben_VertikalerAbstand_m As Double
+        Get
+            If Not Me.hatOberenNachbar Then Return 0
+            Return (Me.Top_cm - Me.ObereNachbarn(0).Bottom_cm) / 100
+        End Get
+    End Property
+    Public ReadOnly Property Unten_VertikalerAbstand_m As Double
+        Get
+            If Not Me.hatUnterenNachbar Then Return 0
+            Return (Me.UntereNachbarn(0).Top_cm - Me.Bottom_cm) / 100
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Whether the module's short side lies at that edge as it is drawn (top and bottom for an
+    ''' upright module, left and right for a landscape one); from the welvinex Wasefix field.
+    ''' </summary>
+    Public Function PV_modultyp_ist_kurze_Seite_oben() As Boolean
+        Return Me.Breite_mm <= Me.Laenge_mm
+    End Function
+    Public Function PV_modultyp_ist_kurze_Seite_unten() As Boolean
+        Return Me.Breite_mm <= Me.Laenge_mm
+    End Function
+    Public Function PV_modultyp_ist_kurze_Seite_links() As Boolean
+        Return Me.Laenge_mm <= Me.Breite_mm
+    End Function
+    Public Function PV_modultyp_ist_kurze_Seite_rechts() As Boolean
+        Return Me.Laenge_mm <= Me.Breite_mm
+    End Function
+
+    ' Written from the TRICF duo south field (Zenlalio/Modulfeld/TRICFduoSuedAufstaenderung.5.vb,
+    ' BereiheImModulfeldAlsStoerbereichSetzen): how the module is fastened (nichtBenötigt: it needs no
+    ' fastening of its own; held, Unbekannt until set), whether it stands in the row or column of
+    ' another module, and its gap to a module north of it (up in the drawing), in cm.
+    Public Enum enumBefestigungsArt
+        Unbekannt
+        nichtBenötigt
+    End Enum
+    Public Property BefestigungsArt As enumBefestigungsArt
+
+    ' This module, when its top edge is that of p_Modul (its row; within p_Toleranz_cm, exactly when
+    ' negative), else Nothing.
+    Public Function Nebeneinander(ByVal p_Modul As PVModul, ByVal p_Toleranz_cm As Single) As PVModul
+        If p_Modul IsNot Nothing AndAlso p_Modul IsNot Me AndAlso Math.Abs(Me.Top_cm - p_Modul.Top_cm) <= Math.Max(p_Toleranz_cm, 0) Then Return Me
+        Return Nothing
+    End Function
+
+    ' This module, when its left edge is that of p_Modul (its column; tolerance as Nebeneinander), else Nothing.
+    Public Function Untereinander(ByVal p_Modul As PVModul, ByVal p_Toleranz_cm As Single) As PVModul
+        If p_Modul IsNot Nothing AndAlso p_Modul IsNot Me AndAlso Math.Abs(Me.Left_cm - p_Modul.Left_cm) <= Math.Max(p_Toleranz_cm, 0) Then Return Me
+        Return Nothing
+    End Function
+
+    Public Function UntererAbstandZuModulNachNorden(ByVal p_Modul As PVModul) As Double
+        Return Me.Top_cm - p_Modul.Bottom_cm
+    End Function
+
+    ' The module's first point in north-south alignment: its upper left corner in mm (TRICF box south, .4).
+    Public ReadOnly Property PositionModulGleichNordsuedAusrichtungErsterPunkt As PointF
+        Get
+            Return Me.TopLeftCorner_mm
+        End Get
+    End Property
+
+    ' The number of feet the module stands on (TRICF box east-west ballast, .4, groups modules by it); held.
+    Public Property FussCount As Single
+
+    ' Where the module's mounting rail starts: its top edge in cm, as for its unit (IGeneratorEinheit).
+    Public ReadOnly Property MountingRail_DistanceStart As Single
+        Get
+            Return Me.Top_cm
+        End Get
+    End Property
+
 End Class
 
 End Namespace

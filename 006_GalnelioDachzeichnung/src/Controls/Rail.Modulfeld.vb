@@ -80,5 +80,13 @@ Namespace Controls
             Return RailLage.Keine
         End Function
 
+
+        ' The load area of a support (TRICF box east-west ballast, .4, counts the supports of a module's
+        ' load area); held, Nothing until set.
+        Public Property Lastbereich As Object
+
+        ' Whether the drawing lets the rail be selected (TRICF box east-west supports, .2); held.
+        Public Property Selectable As Boolean
+
     End Class
 End Namespace

@@ -726,6 +726,18 @@ Namespace PVscout.Dachzeichnung
         Public Property hoeheRand_m As Double
         Public Property breiteRand_m As Double
         Public Property Ueberstand As Double
+        ' Written from its caller (LANDANEX EinlegesystemZweilagig.3 kragArmPruefen): whether the
+        ' cantilever check is on and whether the roof's purlin is reinforced; held (False until set).
+        Public Property KragarmPruefungAktiv As Boolean
+        ' Written from its caller (elmenia UserGestellsystemAuslastung.8): the adjustment of the
+        ' roof-member count in percent and the senders on the roof; held (0 until set).
+        Public Property AnpassungDKAnzahl_prozent As Decimal
+        Public Property getVorhandeneSender As Decimal
+        Public Class DatenPfetten
+            Public Property IstVerstaerkt As Boolean
+            Public Property KragarmInnenErlaubt As Boolean
+        End Class
+        Public Property Pfette As New DatenPfetten
         Public Property Profilart As Object
         Public Property DachkonstruktionEingezeichnet As Boolean
         Public Property AusrichtungAutoAnpassen As Boolean
@@ -947,6 +959,35 @@ Namespace PVscout.Dachzeichnung
             Me.IstVerschaltet = False
         End Sub
 #End Region
+
+        ' Aus den Aufrufern (welvinex Wasefix, .2.vb): die Schienenbreite des Gestellsystems in cm; ob ein Kragarm
+        ' nach innen gewünscht ist, gehalten wie gesetzt; die Pfettendaten sind die Pfette des Dachs (ob sie ihn erlaubt, gehalten).
+        Public ReadOnly Property SchienenBreite As Decimal
+            Get
+                Dim l_gestell As Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem = TryCast(Me.Gestellsystem, Galnelio.Interface.Gestellsystem.IEindimensionalesGestellsystem)
+                If l_gestell Is Nothing Then Return 0
+                Return l_gestell.SchienenbreiteEindimensional_m * 100
+            End Get
+        End Property
+        Public Property KragarmInnen As Boolean
+        Public ReadOnly Property PfettenDaten As DatenPfetten
+            Get
+                Return Me.Pfette
+            End Get
+        End Property
+        ' Aus den Aufrufern (welvinex Sewafix, .3.vb): die Breite des Befestigungsmittels des Gestellsystems in cm;
+        ' ob auf den Sparren montiert wird und ob die Sparrenlage bekannt ist, gehalten wie gesetzt.
+        Public ReadOnly Property Befestigungsbreite As Decimal
+            Get
+                If Me.Gestellsystem Is Nothing Then Return 0
+                Return CDec(Me.Gestellsystem.Befestigungsmittelabmessung_m.Width * 100)
+            End Get
+        End Property
+        Public Property IstAufsparrenMontage As Boolean
+        Public Class DatenSparrenlage
+            Public Property IstBekannt As Boolean
+        End Class
+        Public ReadOnly Property Sparrenlage As New DatenSparrenlage
 
         ' Aus den Aufrufern: das Gebäude eines Dachs ist seine Dachzeichnung (wie Projekt.Gebaeude).
         Public ReadOnly Property Gebaeude As DatenDachzeichnung

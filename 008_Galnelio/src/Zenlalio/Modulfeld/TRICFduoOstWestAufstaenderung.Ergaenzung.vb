@@ -1,12 +1,12 @@
 Namespace Zenlalio.Modulfeld
 
-    ' The two steps every module field overrides and that the east-west TRICF duo field lacks.
-    ' Its layout routines stand in partials of another release (.2-.6.vb), so the layout clears
-    ' the rails and lays none; the rails it holds go to the roof.
+    ' The two steps every module field overrides and that the east-west TRICF duo field lacks:
+    ' the layout lays its base rails anew (.2); the rails it holds go to the roof.
     Partial Public Class TRICFduoOstWestAufstaenderung
 
         Public Overrides Sub setzeGestellsystem()
             Me.Schienen.Clear()
+            Me.setzeBodenschienen()
         End Sub
 
         Public Overrides Sub setzeGestellsystemInRoofelemente(ByRef r_roofElemente As Galnelio.Dachzeichnung.RoofElemente, ByRef r_bedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
@@ -31,6 +31,43 @@ Namespace Zenlalio.Modulfeld
         Private Sub SetzeModulDerart(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
             Dim modulTRICF As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF = TryCast(p_Modul, Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
             If modulTRICF IsNot Nothing Then modulTRICF.Bereich = p_Bereich
+        End Sub
+
+        ' The expansion joints the rails are cut at (.2): the system's, else the default the TRICF duo
+        ' south field sets when it has none.
+        Private ReadOnly Property Dehnungsfugen As Galnelio.Dachzeichnung.Data.Dehnungsfuge
+            Get
+                If Me.Gestellsystem.Dehnungsfuge Is Nothing Then Me.Gestellsystem.Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(False, True, 0D, 100D, 0D, 18000D)
+                Return Me.Gestellsystem.Dehnungsfuge
+            End Get
+        End Property
+
+        ' A unit more than 5 m from its neighbours (setzeBereicheDerModule, .4): its disturbance marking for that state (.5).
+        Private Sub AbstandGroesser5MeterDefinieren(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)
+            Me.StoerStellenUndSchneisseSetzen(p_Einheit, Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter)
+        End Sub
+
+        ' The set-back corners noted by ZurueckgesetzteEckenDefinierenOben/Unten (.4): each unit of the noted
+        ' area (its IDfuerGesonderteBehandlung) gets its construction corners (GesonderteEckBreicheSetzen).
+        Private Sub ZurueckgesetzteEckeSetzen(ByVal p_ID As Integer, ByVal p_Links As Boolean, ByVal p_Rechts As Boolean, ByVal p_Oben As Boolean, ByVal p_Unten As Boolean)
+            For Each einheit In Me.PVGeneratorEinheiten.OfType(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)().Where(Function(e) e.IDfuerGesonderteBehandlung = p_ID)
+                Me.GesonderteEckBreicheSetzen(einheit)
+            Next
+        End Sub
+
+        ' Whether a unit's edge has the gap state the disturbance marking asks for (StoerStellenUndSchneisseSetzen, .5).
+        Private Function RandAbstaendeBerechnen(ByVal p_Einheit As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl, ByVal p_Rand As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende, ByVal p_BereichVorgabe As Global.Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende) As Boolean
+            Return p_Rand = p_BereichVorgabe
+        End Function
+
+        ' The corner modules of a unit (GesonderteEckBreicheSetzen, Zenlalio.TRICFduoOstWestAufstaenderung.vb), as
+        ' the TRICF box east-west field's corner split: the module stands for its position, and the
+        ' construction corner takes the area as SetzeModulDerart sets it.
+        Private Function SetzeEinheitenModulVektor(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul) As Galnelio.Dachzeichnung.Controls.PVModul
+            Return p_Modul
+        End Function
+        Private Sub KonstruktionsEckeHinzufuegen(ByVal p_Modul As Galnelio.Dachzeichnung.Controls.PVModul, ByVal p_Bereich As PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich)
+            Me.SetzeModulDerart(p_Modul, p_Bereich)
         End Sub
 
         ''' <summary>
