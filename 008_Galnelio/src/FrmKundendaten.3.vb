@@ -12,18 +12,18 @@ Partial Public Class FrmKundendaten
         ' A Nothing record clears every field, which leaves the form empty for a new entry.
         If Not p_Kontakt Is Nothing Then
             With p_Kontakt
-                Me.tbFirma.Text = p_Kontakt.Firma
+                Me.tbFirma.Text = p_Kontakt.Name2
                 Me.tbNamePerson.Text = p_Kontakt.Name
                 Me.tbNachname.Text = .Name
                 Me.tbVorname.Text = .VorName
                 Me.TextBoxStrasseHausnummer.Text = .Strasse
-                Me.mbIban.Text = .m_Iban
+                Me.mbIban.Text = .Bankverbindung1
                 Me.tbOrtFirma.Text = .Ort
                 Me.tbEmail.Text = .Email
                 Me.mbTelefon1.Text = .Telefon
                 Me.mbTelefon2.Text = .Mobil
                 Me.TextBoxLaenderKurzel.Text = .LandISO
-                Me.mbBic.Text = .m_Bic
+                Me.mbBic.Text = .Bankverbindung2
                 Me.mbKundennummer.Text = p_Kontakt.Kundennummer
 
                 Me.Refresh()
@@ -147,32 +147,36 @@ Partial Public Class FrmKundendaten
     ''' lädt die BenutzerKundendaten
     ''' </summary>
     Private Function getBenutzerKundendaten() As Galnelio.Kontakt.Kundendaten
-        ' The arguments are positional and must keep the constructor's order. Fields not on this
-        ' form are passed as empty strings and the last one as Nothing.
-        Return New Galnelio.Kontakt.Kundendaten(Me.tbFirma.Text, _
-                            Me.tbNamePerson.Text, _
+        ' The arguments are positional and must keep the constructor's order (that of the
+        ' Kontakt fields, as UserKundendaten passes them; the firm is Name2, IBAN and BIC the first
+        ' two bank lines). Fields not on this form are passed as empty strings and the last one as
+        ' Nothing; the country code has no slot and is set after.
+        Dim kunde As New Galnelio.Kontakt.Kundendaten(String.Empty, _
+                            String.Empty, _
                             Me.tbVorname.Text, _
                             Me.tbNachname.Text, _
+                            Me.tbFirma.Text, _
+                            Me.TextBoxStrasseHausnummer.Text, _
                             String.Empty, _
-                            Me.tbEmail.Text, _
+                            String.Empty, _
                             Me.tbOrtFirma.Text, _
                             String.Empty, _
                             Me.mbTelefon1.Text, _
+                            String.Empty, _
                             Me.mbTelefon2.Text, _
-                            Me.TextBoxStrasseHausnummer.Text, _
-                            Me.TextBoxLaenderKurzel.Text, _
-                            Me.mbIban.Text, _
-                            Me.mbBic.Text, _
+                            Me.tbEmail.Text, _
                             Me.mbKundennummer.Text, _
                             String.Empty, _
-                            String.Empty, _
-                            String.Empty, _
+                            Me.mbIban.Text, _
+                            Me.mbBic.Text, _
                             String.Empty, _
                             String.Empty, _
                             String.Empty, _
                             String.Empty, _
                             String.Empty, _
                             Nothing)
+        kunde.LandISO = Me.TextBoxLaenderKurzel.Text
+        Return kunde
 
     End Function
 
@@ -200,12 +204,12 @@ Partial Public Class FrmKundendaten
                 ' m_kundendatenListe must be set once any row can be selected.
                 For Each zeile As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
 
-                    ' Selected rows are matched to records by sub-items 1 and 2 (last and first
-                    ' name), so each row needs at least three sub-items. Every record with the
+                    ' Selected rows are matched to records by sub-items 1 and 2 (title and name,
+                    ' as fillListView fills them), so each row needs at least three sub-items. Every record with the
                     ' same names is added for each selected row.
-                    If String.Equals(zeile.Name, kunde.SubItems.Item(1).Text) Then
+                    If String.Equals(zeile.Title, kunde.SubItems.Item(1).Text) Then
 
-                        If String.Equals(zeile.VorName, kunde.SubItems.Item(2).Text) Then
+                        If String.Equals(zeile.Name, kunde.SubItems.Item(2).Text) Then
 
                             exportliste.Add(zeile)
 

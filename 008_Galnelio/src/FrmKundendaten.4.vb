@@ -84,10 +84,10 @@ Partial Public Class FrmKundendaten
 
         If Not m_kundendatenListe Is Nothing AndAlso Not lvListeOverview.SelectedItems Is Nothing AndAlso Not lvListeOverview.SelectedItems(0) Is Nothing Then
             For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-                ' The selected row is matched to a contact by first name (column 1) and place
-                ' (column 2) only, with a case-sensitive comparison. If several contacts share
+                ' The selected row is matched to a contact by the overview's columns 1 and 2 (title
+                ' and name, see fillListView) only, with a case-sensitive comparison. If several contacts share
                 ' both values, the first one in the list is used.
-                If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
+                If String.Equals(kunde.Title, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Name, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                     m_aktuellZuEditierenderKontakt = kunde
                     schreibeWerte(kunde)
                     userRegisterkarten.selectRegisterkarte("")
@@ -105,7 +105,7 @@ Partial Public Class FrmKundendaten
         If m_kundendatenListe Is Nothing OrElse lvListeOverview.SelectedItems Is Nothing OrElse lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-            If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
+            If String.Equals(kunde.Title, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Name, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 ' A clone, not the list entry, is passed to the event.
                 Dim uebernommeneKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Copy(), Galnelio.Kontakt.Kundendaten)
                 RaiseEvent uebernehmeKundendaten(Me, uebernommeneKundendaten)
@@ -122,7 +122,7 @@ Partial Public Class FrmKundendaten
         If m_kundendatenListe Is Nothing OrElse lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-            If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
+            If String.Equals(kunde.Title, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Name, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 Dim kopieDerKundendaten As Galnelio.Kontakt.Kundendaten = CType(kunde.Copy(), Galnelio.Kontakt.Kundendaten)
                 ' Same renaming scheme as the import, so the copy never collides with an existing
                 ' contact.
@@ -150,10 +150,10 @@ Partial Public Class FrmKundendaten
         If m_kundendatenListe Is Nothing OrElse lvListeOverview.SelectedItems Is Nothing OrElse lvListeOverview.SelectedItems(0) Is Nothing Then Exit Sub
 
         For Each kunde As Galnelio.Kontakt.Kundendaten In m_kundendatenListe
-            If String.Equals(kunde.Vorname, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Ort, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
+            If String.Equals(kunde.Title, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso String.Equals(kunde.Name, Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                 ' If the contact being deleted is open in the editor, the editor is cleared first
                 ' so it no longer refers to a removed contact.
-                If kunde.Equals(m_aktuellZuEditierenderKontakt) Then
+                If Galnelio.Kontakt.Kundendaten.Equals(kunde, m_aktuellZuEditierenderKontakt) Then
                     m_aktuellZuEditierenderKontakt = Nothing
                     schreibeWerte(Nothing)
                 End If

@@ -5,54 +5,48 @@
 Partial Public Class FrmKundendaten
 
     Friend WithEvents tbFirma As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbNamePerson As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbNachname As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbVorname As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents TextBoxStrasseHausnummer As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbOrtFirma As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents TextBoxLaenderKurzel As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents mbTelefon1 As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents mbTelefon2 As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents mbIban As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents mbBic As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents mbKundennummer As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents lvKunden As New Galnelio.Controls.ListView()
+    ' Die übrigen Namen, die der Code liest, sind die Felder des Designers (InitializeComponent) mit
+    ' derselben Beschriftung: sie werden in initSteuerelemente auf diese gesetzt.
+    Friend WithEvents tbNamePerson As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbNachname As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents TextBoxStrasseHausnummer As Galnelio.Controls.TextboxDescValueUnit
+    Friend WithEvents tbOrtFirma As Galnelio.Controls.TextboxDescValueUnit
+    Friend WithEvents TextBoxLaenderKurzel As Galnelio.Controls.TextboxDescValueUnit
+    Friend WithEvents mbTelefon1 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents mbTelefon2 As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents mbKundennummer As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents lvKunden As Galnelio.Controls.ListView
 
     ''' <summary>
     ''' Legt die Felder nach InitializeComponent im Bearbeitungsbereich (pEdit) ab.
     ''' </summary>
     Private Sub initSteuerelemente()
         ' Die Listen und Schaltflächen, die FrmKundendaten.vb und FrmKundendaten.2.Designer.vb
-        ' deklarieren, legt sonst niemand an (der Konstruktor liest sie): jede Liste füllt ihre
-        ' Seite, die Schaltflächen stehen unten auf ihrer Seite und rufen ihre Handler.
-        Me.lvListeOverview = New Galnelio.Controls.ListView() With {.Name = "lvListeOverview", .Dock = System.Windows.Forms.DockStyle.Fill}
-        Me.lvListeImportExport = New Galnelio.Controls.ListView() With {.Name = "lvListeImportExport", .Dock = System.Windows.Forms.DockStyle.Fill}
+        ' deklarieren, sind die des Designers mit derselben Aufgabe (Übersicht ListView1, Bearbeiten,
+        ' Löschen, Kopieren, Neu; Speichern, Abbrechen; Import-Liste, Import, Export); was der Designer
+        ' nicht hat, wird angelegt und auf seine Seite gelegt. Die Schaltflächen rufen ihre Handler.
+        Me.lvListeOverview = Me.ListView1
+        Me.lvListeImportExport = Me.lvImport
+        Me.lvKunden = Me.lvImport
         Me.lvListeCopy = New Galnelio.Controls.ListView() With {.Name = "lvListeCopy", .Dock = System.Windows.Forms.DockStyle.Fill}
-        Me.buEdit = New Galnelio.Controls.ButtonLanguage() With {.Name = "buEdit"}
-        Me.buUebernehmeKundendaten = New Galnelio.Controls.ButtonLanguage() With {.Name = "buUebernehmeKundendaten"}
-        Me.buLoeschen = New Galnelio.Controls.ButtonLanguage() With {.Name = "buLoeschen"}
-        Me.buCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCopy"}
-        Me.buSave = New Galnelio.Controls.ButtonLanguage() With {.Name = "buSave"}
-        Me.buReset = New Galnelio.Controls.ButtonLanguage() With {.Name = "buReset"}
-        Me.buNew2Close = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNew2Close"}
-        Me.buImport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buImport"}
-        Me.buExport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buExport"}
+        Me.buEdit = Me.btnBearbeiten
+        Me.buUebernehmeKundendaten = New Galnelio.Controls.ButtonLanguage() With {.Name = "buUebernehmeKundendaten", .Location = New System.Drawing.Point(462, 280), .Size = New System.Drawing.Size(80, 23)}
+        Me.buLoeschen = Me.btnLoeschen
+        Me.buCopy = Me.btnKopieren
+        Me.buSave = Me.btnSpeichern
+        Me.buReset = Me.btnNeu
+        Me.buNew2Close = Me.btnAbbrechen
+        Me.buImport = Me.btnImport
+        Me.buExport = Me.btnExport
         Me.labKundenNr = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labKundenNr", .Visible = False}
         Me.labAnrede = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labAnrede", .Visible = False}
         Me.labTitel = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labTitel", .Visible = False}
-        Dim seiten As System.Windows.Forms.Control() = {Me.pOverview, Me.pEdit, Me.pImportExport, Me.pCopy}
-        Dim listen As System.Windows.Forms.Control() = {Me.lvListeOverview, Nothing, Me.lvListeImportExport, Me.lvListeCopy}
-        Dim knoepfe As System.Windows.Forms.Control()() = {
-            New System.Windows.Forms.Control() {Me.buEdit, Me.buUebernehmeKundendaten, Me.buLoeschen, Me.buCopy},
-            New System.Windows.Forms.Control() {Me.buSave, Me.buReset, Me.buNew2Close, Me.labKundenNr, Me.labAnrede, Me.labTitel},
-            New System.Windows.Forms.Control() {Me.buImport, Me.buExport},
-            New System.Windows.Forms.Control() {}}
-        For i As Integer = 0 To seiten.Length - 1
-            If listen(i) IsNot Nothing Then seiten(i).Controls.Add(listen(i))
-            Dim leiste As New System.Windows.Forms.FlowLayoutPanel() With {.Dock = System.Windows.Forms.DockStyle.Bottom, .AutoSize = True}
-            leiste.Controls.AddRange(knoepfe(i))
-            seiten(i).Controls.Add(leiste)
-        Next
+        Me.pCopy.Controls.Add(Me.lvListeCopy)
+        Me.pOverview.Controls.Add(Me.buUebernehmeKundendaten)
+        Me.pEdit.Controls.AddRange(New System.Windows.Forms.Control() {Me.labKundenNr, Me.labAnrede, Me.labTitel})
         AddHandler Me.buSave.Click, AddressOf Me.buSave_Click
         AddHandler Me.buEdit.Click, AddressOf Me.buEdit_Click
         AddHandler Me.buUebernehmeKundendaten.Click, AddressOf Me.buUebernehmeKundendaten_Click
@@ -72,20 +66,28 @@ Partial Public Class FrmKundendaten
         AddHandler Me.pImportExport.VisibleChanged, AddressOf Me.p_ImportExport
         AddHandler Me.pCopy.VisibleChanged, AddressOf Me.p_Copy
 
-        Dim felder As System.Windows.Forms.Control() = {tbFirma, tbNamePerson, tbNachname, tbVorname, TextBoxStrasseHausnummer, tbOrtFirma,
-            TextBoxLaenderKurzel, mbTelefon1, mbTelefon2, mbIban, mbBic, mbKundennummer, lvKunden}
-        Dim namen As String() = {"tbFirma", "tbNamePerson", "tbNachname", "tbVorname", "TextBoxStrasseHausnummer", "tbOrtFirma",
-            "TextBoxLaenderKurzel", "mbTelefon1", "mbTelefon2", "mbIban", "mbBic", "mbKundennummer", "lvKunden"}
-        Dim flow As New System.Windows.Forms.FlowLayoutPanel()
-        flow.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
-        flow.WrapContents = False
-        flow.AutoScroll = True
-        flow.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tbNachname = Me.tbName
+        Me.tbNamePerson = Me.tbName
+        Me.TextBoxStrasseHausnummer = Me.tbStr
+        Me.tbOrtFirma = Me.tbOrt
+        Me.TextBoxLaenderKurzel = Me.tbLand
+        Me.mbTelefon1 = Me.tbTelefon
+        Me.mbTelefon2 = Me.tbMobil
+        Me.mbKundennummer = Me.tbBestellNr
+        ' Vorname, Firma, IBAN und BIC hat der Designer nicht: sie stehen in den freien Plätzen seines Rasters.
+        Dim felder As Galnelio.Controls.TextBoxDescValueUnitLanguage() = {tbVorname, tbFirma, mbIban, mbBic}
+        Dim namen As String() = {"tbVorname", "tbFirma", "mbIban", "mbBic"}
+        Dim beschriftungen As String() = {"Vorname:", "Firma:", "IBAN:", "BIC:"}
+        Dim orte As System.Drawing.Point() = {New System.Drawing.Point(350, 14), New System.Drawing.Point(350, 112), New System.Drawing.Point(350, 178), New System.Drawing.Point(240, 280)}
         For i As Integer = 0 To felder.Length - 1
             felder(i).Name = namen(i)
-            flow.Controls.Add(felder(i))
+            felder(i).Description = beschriftungen(i)
+            felder(i).DescriptionWidth = 150
+            felder(i).ValueWidth = 150
+            felder(i).Location = orte(i)
+            felder(i).Size = New System.Drawing.Size(300, 23)
+            Me.pEdit.Controls.Add(felder(i))
         Next
-        Me.pEdit.Controls.Add(flow)
     End Sub
 
 End Class

@@ -22,9 +22,6 @@ Namespace Galnelio.Kontakt
         Private m_Logo As Bitmap
         Private m_Beschreibung As String
         Private m_LandISO As String
-        ' Written from its callers (FrmKundendaten.3.vb schreibeWerte): the customer's IBAN and BIC, read as fields.
-        Friend m_Iban As String
-        Friend m_Bic As String
 
         ' Written from its callers (GUI/Auslegung/UserAuslegung.2.vb, ausl13): the customer's type; empty until set.
         Public Property Typ As String = String.Empty
