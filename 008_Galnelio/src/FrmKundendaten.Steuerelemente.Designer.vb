@@ -1,6 +1,6 @@
 ''' <summary>
-''' Designer-Teil der Kundendatenmaske: die Felder, die schreibeWerte/leseWerte und der Export lesen
-''' und setzen, schlicht als Spalte aus Name und Feld im Bearbeitungsbereich angelegt.
+''' Designer-Teil der Kundendatenmaske: die Felder, Listen und Schaltflächen, die schreibeWerte,
+''' getBenutzerKundendaten, die Seiten und der Export lesen und setzen.
 ''' </summary>
 Partial Public Class FrmKundendaten
 
@@ -21,7 +21,7 @@ Partial Public Class FrmKundendaten
     Friend WithEvents lvKunden As Galnelio.Controls.ListView
 
     ''' <summary>
-    ''' Legt die Felder nach InitializeComponent im Bearbeitungsbereich (pEdit) ab.
+    ''' Setzt die Namen des Codes nach InitializeComponent auf die Steuerelemente des Designers und legt an, was dieser nicht hat.
     ''' </summary>
     Private Sub initSteuerelemente()
         ' Die Listen und Schaltflächen, die FrmKundendaten.vb und FrmKundendaten.2.Designer.vb
