@@ -40,13 +40,12 @@ Partial Class UserMenuDachzeichnung
 
     ''' <summary>
     ''' Sets the Laengs tooltip from the item's Enabled state and shows or clears the matching
-    ''' status message. The form must already be set, because its rack system is read without a
-    ''' check.
+    ''' status message. Without a form (no roof drawing yet) the tooltip is set all the same.
     ''' </summary>
     Private Sub SetToolTipUndStatusMonitorLaengs(Optional ByVal p_Init As Boolean = False)
         ' Obrotor rack systems are skipped entirely, so their tooltip and status messages stay
         ' as they were.
-        If (TypeOf getUserMenuDachzeichnungForm.Gestellsystem Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor) Then
+        If (getUserMenuDachzeichnungForm IsNot Nothing AndAlso TypeOf getUserMenuDachzeichnungForm.Gestellsystem Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor) Then
             Return
         End If
 
@@ -74,7 +73,7 @@ Partial Class UserMenuDachzeichnung
     ''' Follows the same rules as SetToolTipUndStatusMonitorLaengs, for the Quer item.
     ''' </summary>
     Private Sub SetToolTipUndStatusMonitorQuer(Optional ByVal p_Init As Boolean = False)
-        If (TypeOf getUserMenuDachzeichnungForm.Gestellsystem Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor) Then
+        If (getUserMenuDachzeichnungForm IsNot Nothing AndAlso TypeOf getUserMenuDachzeichnungForm.Gestellsystem Is PVscout.Gestellsystem.Obrotor.BasisGestellObrotor) Then
             Return
         End If
 

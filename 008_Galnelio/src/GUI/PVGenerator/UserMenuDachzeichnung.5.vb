@@ -15,9 +15,9 @@ Namespace GUI.PVGenerator
 
         ''' <summary>
         ''' One handler serves the menu item, the toolbar button and the context menu entry, so all
-        ''' three raise the same events.
+        ''' three raise the same events. The menu item's click is hung on by init_menuLeiste, once.
         ''' </summary>
-        Private Sub menuItemCut_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemCut.Click, menuToolCut.Click, contextMenuDachzeichnungCut.Click
+        Private Sub menuItemCut_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolCut.Click, contextMenuDachzeichnungCut.Click
             ' Every action keeps the same order: busy True, then the action event, then busy
             ' False. RaiseEvent runs the host's handlers synchronously, so the host finishes the
             ' action while the busy signal is on. New actions should keep this order.
@@ -43,13 +43,13 @@ Namespace GUI.PVGenerator
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
-        Private Sub menuItemZoomPlus_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemZoomPlus.Click, menuToolZoomPlus.Click, contextMenuDachzeichnungZoomPlus.Click
+        Private Sub menuItemZoomPlus_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolZoomPlus.Click, contextMenuDachzeichnungZoomPlus.Click
             RaiseEvent eventWaitingStatusChanged(True)
             RaiseEvent eventMenuDachzeichnungZoomIn(Me, p_e)
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
-        Private Sub menuItemZoomMinus_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemZoomMinus.Click, menuToolZoomMinus.Click, contextMenuDachzeichnungZoomMinus.Click
+        Private Sub menuItemZoomMinus_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolZoomMinus.Click, contextMenuDachzeichnungZoomMinus.Click
             RaiseEvent eventWaitingStatusChanged(True)
             RaiseEvent eventMenuDachzeichnungZoomOut(Me, p_e)
             RaiseEvent eventWaitingStatusChanged(False)
@@ -65,7 +65,7 @@ Namespace GUI.PVGenerator
         End Sub
 
 
-        Private Sub menuItemModulAnbauenLinks_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemModulAnbauenLinks.Click, menuToolModulAnbauenLinks.Click, contextMenuDachzeichnungModulAnbauenLinks.Click
+        Private Sub menuItemModulAnbauenLinks_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulAnbauenLinks.Click, contextMenuDachzeichnungModulAnbauenLinks.Click
             RaiseEvent eventWaitingStatusChanged(True)
             ' The add events pass menuToolNewLayout.Checked as read at click time. The move events
             ' carry no such flag.
@@ -73,37 +73,37 @@ Namespace GUI.PVGenerator
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
-        Private Sub menuItemModulAnbauenRechts_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemModulAnbauenRechts.Click, menuToolModulAnbauenRechts.Click, contextMenuDachzeichnungModulAnbauenRechts.Click
+        Private Sub menuItemModulAnbauenRechts_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulAnbauenRechts.Click, contextMenuDachzeichnungModulAnbauenRechts.Click
             RaiseEvent eventWaitingStatusChanged(True)
             RaiseEvent eventMenuDachzeichnungModulAnbauenRechts(Me, p_e, menuToolNewLayout.Checked)
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
-        Private Sub menuItemModulAnbauenOben_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemModulAnbauenOben.Click, menuToolModulAnbauenOben.Click, contextMenuDachzeichnungModulAnbauenOben.Click
+        Private Sub menuItemModulAnbauenOben_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulAnbauenOben.Click, contextMenuDachzeichnungModulAnbauenOben.Click
             RaiseEvent eventWaitingStatusChanged(True)
             RaiseEvent eventMenuDachzeichnungModulAnbauenOben(Me, p_e, menuToolNewLayout.Checked)
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
-        Private Sub menuItemModulAnbauenUnten_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemModulAnbauenUnten.Click, menuToolModulAnbauenUnten.Click, contextMenuDachzeichnungModulAnbauenUnten.Click
+        Private Sub menuItemModulAnbauenUnten_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulAnbauenUnten.Click, contextMenuDachzeichnungModulAnbauenUnten.Click
             RaiseEvent eventWaitingStatusChanged(True)
             RaiseEvent eventMenuDachzeichnungModulAnbauenUnten(Me, p_e, menuToolNewLayout.Checked)
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
-        Private Sub menuItemModulVerschiebenUnten_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemModulVerschiebenUnten.Click, menuToolModulVerschiebenUnten.Click, contextMenuDachzeichnungModulVerschiebenUnten.Click
+        Private Sub menuItemModulVerschiebenUnten_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulVerschiebenUnten.Click, contextMenuDachzeichnungModulVerschiebenUnten.Click
             RaiseEvent eventWaitingStatusChanged(True)
             RaiseEvent eventMenuDachzeichnungModulVerschiebenUnten(Me, p_e)
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
-        Private Sub menuItemModulVerschiebenOben_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemModulVerschiebenOben.Click, menuToolModulVerschiebenOben.Click, contextMenuDachzeichnungModulVerschiebenOben.Click
+        Private Sub menuItemModulVerschiebenOben_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulVerschiebenOben.Click, contextMenuDachzeichnungModulVerschiebenOben.Click
             RaiseEvent eventWaitingStatusChanged(True)
             RaiseEvent eventMenuDachzeichnungModulVerschiebenOben(Me, p_e)
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
-        Private Sub menuItemModulVerschiebenLinks_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuItemModulVerschiebenLinks.Click, menuToolModulVerschiebenLinks.Click, contextMenuDachzeichnungModulVerschiebenLinks.Click
+        Private Sub menuItemModulVerschiebenLinks_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulVerschiebenLinks.Click, contextMenuDachzeichnungModulVerschiebenLinks.Click
             RaiseEvent eventWaitingStatusChanged(True)
             RaiseEvent eventMenuDachzeichnungModulVerschiebenLinks(Me, p_e)
             RaiseEvent eventWaitingStatusChanged(False)
