@@ -21,6 +21,8 @@ Public Class O1Test
         Try
             ModPVscout.g_projekt = l_Projekt
             l_Projekt.ACAnschlussplan = New Galnelio.ACAnschlussPlan.ACAnschlussPlan()
+            ' Die Hauptleitung, die ModPVscout.60 jedem neuen Plan anlegt (die Planseiten drucken ihre Tabelle).
+            l_Projekt.ACAnschlussplan.HauptleitungAbHV = New Galnelio.ACAnschlussPlan.ItemHauptleitung()
             For i As Integer = 0 To 4
                 l_Projekt.ACAnschlussplan.addWechselrichter(New Galnelio.ACAnschlussPlan.ItemWechselrichter With {
                     .Wechselrichter = CType(l_Projekt.Kombination.getKombinationen()(0).getVerschaltungen(False)(0).Wechselrichter, Global.PVscout.Artikel.Wechselrichter)})

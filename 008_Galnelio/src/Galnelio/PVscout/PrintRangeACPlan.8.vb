@@ -97,7 +97,7 @@ Partial Public Class PrintRangeACPlan
     ''' </summary>
     ''' <param name="p_rect">Bezirk der Druckseite.</param>
     Private Sub druckeACAnschlussplan(ByVal p_rect As RectangleF)
-        Me.druckeACAnschlussPlanDetails(p_rect)
+        Me.druckeACAnschlussplanSeite(p_rect)
     End Sub
 
     ''' <summary>

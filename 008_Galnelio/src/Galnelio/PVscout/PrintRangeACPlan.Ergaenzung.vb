@@ -154,6 +154,87 @@ Namespace Galnelio.PVscout
         End Function
 
         ''' <summary>
+        ''' Eine Seite des AC-Anschlussplans (drucke_ACPlan ruft sie für jede Unterseite nach dem Deckblatt):
+        ''' Überschrift und Fußzeile, dazwischen oben die Schienen L1, L2, L3, N und PE, darunter in je einer
+        ''' Spalte (Breite durch m_maximaleAnzahlWRAufEinerSeite, wie die Infobox sie teilt) die Wechselrichter
+        ''' dieser Seite, Unterseite 1 die Wechselrichter 1 bis 4, Unterseite 2 die Wechselrichter 5 bis 8 ...:
+        ''' ihre Leitungen zu den Schienen nach der Zahl ihrer Phasen, ihre Sicherungen, ihr Symbol und ihre
+        ''' Infobox; unter den Infoboxen die Tabellen des Plans (Allgemeines, Hauptleitung, Ergebnisse).
+        ''' </summary>
+        Private Sub druckeACAnschlussplanSeite(ByVal p_rect As RectangleF)
+            Dim schienen As String() = {"L1", "L2", "L3", "N", "PE"}
+            Dim linienabstand As Single = 4.0F
+            Dim wrSeite As Single = 20.0F
+            Dim randLinie As Single = wrSeite / 5
+            Dim durchmesserPunkte As Single = 1.0F
+            Dim font As Font = m_Druck_ACAnschlussplan_Beschriftung_InfoWechselrichter
+
+            Dim rect As RectangleF = Me.ACPlanDruckeUeberschrift(p_rect)
+            rect.Height = Me.ACPlanDruckeFusszeile(rect).Height
+
+            ' Die Schienen, links beschriftet (ohne Umbruch und Abschneiden).
+            Dim textGroesse As SizeF = PrintEngine.MeasureString("PE", font)
+            Dim format As New StringFormat(StringFormatFlags.NoWrap Or StringFormatFlags.NoClip)
+            format.LineAlignment = StringAlignment.Center
+            Dim randOben As Single = rect.Y + 2 * linienabstand
+            For i As Integer = 0 To schienen.Length - 1
+                Dim beschriftung As New RectangleF(rect.X, randOben + i * linienabstand - textGroesse.Height / 2, textGroesse.Width, textGroesse.Height)
+                PrintEngine.doPrintText(schienen(i), font, m_Druck_ACAnschlussplan_Brush, beschriftung, format)
+                Me.zeichneLinien(m_Druck_ACAnschlussplan_Pen, rect, beschriftung, textGroesse.Width, randOben, i, linienabstand, 3.0F)
+            Next
+            Me.zeichneNMarkierung(m_Druck_ACAnschlussplan_Pen, m_Druck_ACAnschlussplan_Brush, rect, textGroesse.Width, 0, linienabstand, randOben, 3)
+            Me.zeichnePEmarkierung(m_Druck_ACAnschlussplan_Pen, rect, textGroesse.Width, 0, linienabstand, randOben, 4)
+
+            ' Die Wechselrichter dieser Unterseite (die erste Unterseite nach dem Deckblatt ist 1).
+            Dim spaltenBreite As Single = rect.Width / m_maximaleAnzahlWRAufEinerSeite
+            Dim yPE As Single = randOben + 4 * linienabstand
+            Dim yWR As Single = yPE + 30.0F
+            Dim yInfobox As Single = yWR + wrSeite + 4 * textGroesse.Height
+            For j As Integer = 0 To m_maximaleAnzahlWRAufEinerSeite - 1
+                Dim index As Integer = (m_aktuelleUnterseite_ACPlan - 1) * m_maximaleAnzahlWRAufEinerSeite + j
+                If index >= m_Projekt.Wechselrichterliste.Count Then Exit For
+                Dim item As Galnelio.ACAnschlussPlan.ItemWechselrichter = m_Projekt.Wechselrichterliste(index)
+                Dim phasen As Integer = item.Wechselrichter.AnzahlPhasen
+                Dim xWR As Single = rect.X + j * spaltenBreite + (spaltenBreite - wrSeite) / 2
+
+                ' Die Schienen der Phasen, an denen der Wechselrichter hängt; ohne gewählte Phasen L1 und L2.
+                Dim yPhasen As New List(Of Single)
+                Dim anPhase As Boolean() = {item.AnPhase1, item.AnPhase2, item.AnPhase3}
+                For k As Integer = 0 To 2
+                    If anPhase(k) Then yPhasen.Add(randOben + k * linienabstand)
+                Next
+                For k As Integer = 0 To 1
+                    If yPhasen.Count < 2 AndAlso Not yPhasen.Contains(randOben + k * linienabstand) Then yPhasen.Add(randOben + k * linienabstand)
+                Next
+
+                If phasen = 3 Then
+                    Me.VerbindeWechselrichterdreiphasigFuerACSchaltplan(xWR, yWR, wrSeite, randOben, linienabstand, randLinie, durchmesserPunkte)
+                ElseIf phasen = 2 Then
+                    Me.VerbindeWechselrichterZweiphasigFuerACSchaltplan(xWR, yWR, wrSeite, randOben, yPhasen(0), yPhasen(1), linienabstand, randLinie, durchmesserPunkte)
+                Else
+                    Me.VerbindeWechselrichtereinphasigFuerACSchaltplan(xWR, yWR, wrSeite, yPhasen(0), randOben + 3 * linienabstand, linienabstand, randLinie, durchmesserPunkte)
+                End If
+
+                ' Die Sicherungen liegen auf den Leitungen zwischen PE-Schiene und Wechselrichter; sie lesen
+                ' den Wechselrichter unter m_Aktuellersicherung. Ohne gewählte Art hat er keine Sicherung.
+                m_Aktuellersicherung = index
+                Me.ZeichneSicherungenFuerACSchaltplan(xWR, yWR, wrSeite, phasen = 3, phasen = 2, font, randLinie, durchmesserPunkte, yPE, linienabstand, index, If(item.SicherungArt, Galnelio.Typ.Sicherungstyp.KEINESICHERUNG))
+                Me.ZeichneWechselrichterFuerACSchaltplan(xWR, yWR, wrSeite, phasen = 3, font, index)
+
+                ' Die Zeilen der Infobox beginnen unter ihrem Tabellenkopf (so hoch, wie druckeTabellenKopf ihn zeichnet).
+                m_CursorY = yInfobox + Me.Graphics.MeasureString("X", m_fontArial8Bold).Height + Me.Skaliere(2) + 0.8F
+                Me.ZeichneACSchaltplanInfobox(j, index, rect, yInfobox)
+            Next
+
+            ' Die Tabellen des Plans nebeneinander in der unteren Hälfte des Platzes unter den Wechselrichtern.
+            Dim yTabellen As Single = yInfobox + (rect.Bottom - yInfobox) / 2
+            Dim tabellenBreite As Single = rect.Width / 3
+            Me.zeigeAllgemeinInformationenAn(New RectangleF(rect.X, yTabellen, tabellenBreite - 2, rect.Bottom - yTabellen))
+            Me.zeigeHauptleitungInformationenAn(New RectangleF(rect.X + tabellenBreite, yTabellen, tabellenBreite - 2, rect.Bottom - yTabellen))
+            Me.zeigeErgebnisseAn(New RectangleF(rect.X + 2 * tabellenBreite, yTabellen, tabellenBreite - 2, rect.Bottom - yTabellen))
+        End Sub
+
+        ''' <summary>
         ''' Die Zählungen des AC-Plans je Unterverteilung für den Seitenumbruch: aus den Wechselrichtern
         ''' des AC-Anschlussplans des Projekts (ACAnschlussPlan.getUnterverteilungen und
         ''' getAnzahlWechselrichterInUnterverteilung).

@@ -600,7 +600,7 @@ Partial Public Class PrintRangeACPlan
             p_printingArea.Y = p_printingArea.Y + 1
 
             ' Ausdrucken der einzelnen Seiten des AC-Anschlussplans
-            Me.druckeACAnschlussPlanDetails(p_printingArea)
+            Me.druckeACAnschlussplanSeite(p_printingArea)
             Me.m_aktuelleUnterseite_ACPlan += 1
         End If
 
