@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class UserGestellsystemMiveTro
     Inherits Galnelio.UserControl
     Implements Galnelio.IUserGestellsystemTyp

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class UserGestellsystemObrotor
     Inherits Galnelio.UserControl
     Implements Galnelio.IUserGestellsystemTyp
