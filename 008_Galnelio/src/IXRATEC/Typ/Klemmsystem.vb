@@ -101,13 +101,16 @@ Namespace IXRATEC.Typ
         End Function
 
         Public Shared Function getKlemmsystemeRahmen() As Klemmsystem()
-            ReDim getKlemmsystemeRahmen(1)
-            getKlemmsystemeRahmen(0) = ALUMINIUM
-            getKlemmsystemeRahmen(1) = ALUMINIUM_ELOXIERT
+            ' (the function's own name with an index calls it again: the list is filled in a local)
+            Dim l_Rahmen(1) As Klemmsystem
+            l_Rahmen(0) = ALUMINIUM
+            l_Rahmen(1) = ALUMINIUM_ELOXIERT
+            Return l_Rahmen
         End Function
         Public Shared Function getKlemmsystemeRahmenlos() As Klemmsystem()
-            ReDim getKlemmsystemeRahmenlos(0)
-            getKlemmsystemeRahmenlos(0) = LAMINAT_ALUMINIUM
+            Dim l_Rahmenlos(0) As Klemmsystem
+            l_Rahmenlos(0) = LAMINAT_ALUMINIUM
+            Return l_Rahmenlos
         End Function
 
 

@@ -86,7 +86,7 @@ Public Class IXRATEC
     End Sub
 
     Public Sub New(ByVal p_GestellsystemHersteller As String)
-        MyBase.New()
+        MyBase.New(p_GestellsystemHersteller)
     End Sub
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean

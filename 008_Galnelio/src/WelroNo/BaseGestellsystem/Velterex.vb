@@ -1423,7 +1423,7 @@ Partial Public Class Velterex
 
 
     Public Sub New()
-        MyBase.New()
+        MyBase.New(PVscout.Gestellsystem.Hersteller.Velterex.ToString())
     End Sub
 
     ''' <summary>
