@@ -124,8 +124,8 @@ Partial Public Class FrmAnsprechpartner
 				subitems = item.SubItems
 				subitems.Add(Ansprechpartner.Nachname)
 				subitems.Add(Ansprechpartner.Vorname)
-				subitems.Add(Ansprechpartner.NachnameVorname)
 				subitems.Add(Ansprechpartner.Tel)
+				subitems.Add(Ansprechpartner.Mobil)
 				subitems.Add(Ansprechpartner.Email)
 				subitems = Nothing
 				rowCount += 1

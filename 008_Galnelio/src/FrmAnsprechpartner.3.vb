@@ -62,7 +62,7 @@ Partial Public Class FrmAnsprechpartner
         ' selection.
         If p_listView.SelectedItems.Count <> 1 Then Return Nothing
 
-        ' Columns 1 to 5 map to Nachname, Vorname, Firma, Abteilung and Position, and column 0 is
+        ' Columns 1 to 5 map to Nachname, Vorname, Telefon, Mobil and Email, and column 0 is
         ' not read. The result is a new instance built from the row text, not an entry taken from
         ' m_AnsprechpartnerListe.
         Return New Ansprechpartner(CStr(p_listView.SelectedItems(0).SubItems(2).Text), _

@@ -3,11 +3,12 @@ Imports Galnelio.Kontakt
 
 Partial Public Class FrmAnsprechpartner
 
-    ' Written from their callers (FrmAnsprechpartner.2/.3): the mask's fields for company,
-    ' department, position and designation, and the search box.
-    Friend WithEvents tbFirma As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbAbteilung As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbPosition As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+    ' Written from their callers (FrmAnsprechpartner.2/.3): the names under which getBenutzerAnsprechpartnerVonGUI
+    ' reads phone, mobile and e-mail (set to those fields in initSteuerelemente), the designation
+    ' schreibeWerte writes and nothing reads, and the search box.
+    Friend WithEvents tbFirma As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbAbteilung As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbPosition As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbBezeichnung As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbSuche As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
 

@@ -2,7 +2,7 @@
 ''' Designer-Teil der Ansprechpartnermaske: die Listen und Schaltflächen, die FrmAnsprechpartner.vb
 ''' deklariert und der Code liest, sind die, die InitializeComponent unter den Namen des Designers
 ''' anlegt (Übersicht, Import/Export, Kopieren; Speichern, Rückgängig, Bearbeiten, Löschen, Import,
-''' Export); die übrigen Felder und Schaltflächen legt sonst niemand an.
+''' Export; die fünf Felder der Seite Bearbeiten; Abbrechen); was der Designer nicht hat, wird angelegt.
 ''' </summary>
 Partial Public Class FrmAnsprechpartner
 
@@ -21,21 +21,31 @@ Partial Public Class FrmAnsprechpartner
         Me.buDelete = Me.BtnAnsprechpartnerDel
         Me.buImport = Me.BtnImport
         Me.buExport = Me.BtnExport
-        Me.buCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCopy"}
-        Me.buUebernehmeAnsprechpartner = New Galnelio.Controls.ButtonLanguage() With {.Name = "buUebernehmeAnsprechpartner"}
-        Me.buNew2Close = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNew2Close"}
-        Me.labNachName = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labNachName"}
-        Me.labVorName = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labVorName"}
-        Me.labPhone = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labPhone"}
-        Me.labMobile = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labMobile"}
-        Me.labEmail = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labEmail"}
-
-        Dim leiste As New System.Windows.Forms.FlowLayoutPanel() With {.Dock = System.Windows.Forms.DockStyle.Bottom, .AutoSize = True}
-        leiste.Controls.AddRange(New System.Windows.Forms.Control() {Me.buCopy, Me.buUebernehmeAnsprechpartner})
-        Me.pOverview.Controls.Add(leiste)
-        Dim felder As New System.Windows.Forms.FlowLayoutPanel() With {.Dock = System.Windows.Forms.DockStyle.Right, .AutoSize = True, .FlowDirection = System.Windows.Forms.FlowDirection.TopDown}
-        felder.Controls.AddRange(New System.Windows.Forms.Control() {Me.labNachName, Me.labVorName, Me.labPhone, Me.labMobile, Me.labEmail, Me.tbFirma, Me.tbAbteilung, Me.tbPosition, Me.tbBezeichnung, Me.buNew2Close})
-        Me.pEdit.Controls.Add(felder)
+        ' Die Felder der Maske sind die fünf des Designers auf der Seite Bearbeiten, von oben nach unten in der
+        ' Reihenfolge des Ansprechpartner-Konstruktors (Nachname, Vorname, Telefon, Mobil, E-Mail; das letzte
+        ' Feld ist das lange); getBenutzerAnsprechpartnerVonGUI reicht Telefon, Mobil und E-Mail als tbFirma,
+        ' tbAbteilung, tbPosition weiter: dieselben Felder. Der Designer lässt ihre Beschriftungen leer.
+        Me.labNachName = Me.txtAnsprechpartner
+        Me.labVorName = Me.txtFahrtkosten
+        Me.labPhone = Me.txtFahrtkostenCredit
+        Me.labMobile = Me.txtFAX
+        Me.labEmail = Me.txtTelefon
+        Me.tbFirma = Me.labPhone
+        Me.tbAbteilung = Me.labMobile
+        Me.tbPosition = Me.labEmail
+        Me.labNachName.Description = "Nachname:"
+        Me.labVorName.Description = "Vorname:"
+        Me.labPhone.Description = "Telefon:"
+        Me.labMobile.Description = "Mobil:"
+        Me.labEmail.Description = "E-Mail:"
+        ' Schließen ohne Speichern ist Abbrechen der Seite Bearbeiten.
+        Me.buNew2Close = Me.BtnEditCancel
+        ' Übernehmen hat der Designer nicht: es steht im freien Platz der Knopfreihe der Übersicht; Kopieren
+        ' mit der Kopierliste des Designers auf der Seite Kopieren.
+        Me.buUebernehmeAnsprechpartner = New Galnelio.Controls.ButtonLanguage() With {.Name = "buUebernehmeAnsprechpartner", .Location = New System.Drawing.Point(462, 280), .Size = New System.Drawing.Size(80, 23)}
+        Me.buCopy = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCopy", .Location = New System.Drawing.Point(20, 280), .Size = New System.Drawing.Size(105, 23)}
+        Me.pOverview.Controls.Add(Me.buUebernehmeAnsprechpartner)
+        Me.pCopy.Controls.AddRange(New System.Windows.Forms.Control() {Me.lsvCopy, Me.buCopy})
 
         AddHandler Me.buEdit.Click, AddressOf Me.buEdit_Click
         AddHandler Me.buDelete.Click, AddressOf Me.buDelete_Click

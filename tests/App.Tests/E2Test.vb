@@ -22,7 +22,7 @@ Public Class E2Test
                 l_Frm.buSave.PerformClick()
 
                 Dim l_Zeile As System.Windows.Forms.ListViewItem = l_Frm.lsvAnsprechpartner.Items(0)
-                Assert.Equal("Berg, Eva", l_Zeile.SubItems(3).Text)
+                Assert.Equal({"Berg", "Eva"}, {l_Zeile.SubItems(1).Text, l_Zeile.SubItems(2).Text})
                 l_Zeile.Selected = True
                 Assert.Equal("Berg", l_Frm.getBenutzerAnsprechpartnerByDialogResultOK().Nachname)
                 l_Frm.buUebernehmeAnsprechpartner.PerformClick()
