@@ -16,11 +16,11 @@ Partial Public Class FrmModulverteiler
         Me.initListViewOverview()
     End Sub
 
-    ''' <summary>Schaltet die Eingabefelder eines eigenen Modulverteilers (die getBenutzerModulverteiler liest) bearbeitbar oder gesperrt.</summary>
+    ''' <summary>Schaltet das Bearbeiten der Übersicht ein oder aus (p_Overview: "Leaving the overview turns editing off",
+    ''' buCopy_Click: "disable edit if active"); die Felder der Maske bleiben bearbeitbar, sonst könnte nach dem Verlassen
+    ''' der Übersicht nichts mehr eingegeben werden.</summary>
     Private Sub toggleEditierbar(ByVal p_Editierbar As Boolean)
-        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.txtBezeichnung, Me.txtHerstellername, Me.txtTyp, Me.txtHoehe, Me.txtWidth, Me.txtTiefe, Me.txtAnzAnschlusse, Me.txtMaxModule, Me.txtStk, Me.txtpreis, Me.txtUnterkonstruktion, Me.chkUeberspannungsschutz, Me.chkTrennschalter, Me.CmBxAnschlussType}
-            feld.Enabled = p_Editierbar
-        Next
+        Me.buBearbeiten.Enabled = p_Editierbar
     End Sub
 
     Private Sub initDGVVerteiler()
