@@ -55,4 +55,33 @@ Public Class V1Test
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Bearbeiten → Datenbanken → Modulverteiler: auf der Seite Bearbeiten sind die Felder der Maske eingeschaltet (das
+    ''' Verlassen der Übersicht sperrte sie), Speichern der Seite legt den Verteiler an, und die Übersicht listet ihn.
+    ''' </summary>
+    <Fact>
+    Public Sub Modulverteiler_AufDerSeiteBearbeitenGespeichertUndGelistet()
+        Dim l_Start As New W20Startzustand()
+        Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.Modulverteiler)).getDateinameMitPfad(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), GetType(List(Of Galnelio.Artikel.Modulverteiler)))
+        Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
+        Try
+            Using l_Frm As New FrmModulverteiler(Nothing, "", ModPVscout.getBenutzerModulverteilerDatabase(), Nothing, New Galnelio.Artikel.Modulverteiler, Function(p_Text) p_Text)
+                AddHandler l_Frm.schreibeModulverteilerInBenutzerDatenbank, CType([Delegate].CreateDelegate(GetType(FrmModulverteiler.schreibeModulverteilerInBenutzerDatenbankEventHandler), GetType(ModPVscout).GetMethod("bew", BindingFlags.NonPublic Or BindingFlags.Static)), FrmModulverteiler.schreibeModulverteilerInBenutzerDatenbankEventHandler)
+                l_Frm.Show()
+                l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pEdit))
+                Assert.True(l_Frm.txtBezeichnung.Enabled AndAlso l_Frm.txtHerstellername.Enabled AndAlso l_Frm.txtHoehe.Enabled)
+                Dim l_Hersteller As String = "Verteilerbau " & Guid.NewGuid().ToString("N").Substring(0, 8)
+                l_Frm.txtBezeichnung.Text = "GAK 2"
+                l_Frm.txtHerstellername.Text = l_Hersteller
+                l_Frm.buSave.PerformClick()
+                Assert.Contains(l_Hersteller, ModPVscout.getBenutzerModulverteilerDatabase().Select(Function(p_V) p_V.Bezeichnung.Bezeichnung))
+                l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pOverview))
+                Assert.Contains(l_Frm.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem), Function(p_Z) p_Z.SubItems(1).Text = l_Hersteller)
+            End Using
+        Finally
+            l_Start.Dispose()
+            If l_Vorher Is Nothing Then File.Delete(l_Datei) Else File.WriteAllBytes(l_Datei, l_Vorher)
+        End Try
+    End Sub
+
 End Class
