@@ -35,6 +35,25 @@ class Erzeuge
         erzeugeCalnoviaUnterkonstruktion(z);
         erzeugeKabelStrecken(z);
         erzeugeKreditkonditionen(z);
+        erzeugeSpeicher(z);
+    }
+
+    // l1 (issue 18): zwei allgemeine AC-Speicher (5 und 10 kWh) für die Speicherwahl, wie getAkkuDatabase sie liest.
+    static void erzeugeSpeicher(string z)
+    {
+        var l = new List<Galnelio.Artikel.PvSpeicher> {
+            Speicher("SP-5", "Speicher 5 kWh", 5000, 4500, 2500),
+            Speicher("SP-10", "Speicher 10 kWh", 10000, 9000, 4600) };
+        Galnelio.Helper.XML.Serialisation<List<Galnelio.Artikel.PvSpeicher>>.startSerialize(z, l, XT.Standard, false);
+    }
+
+    static Galnelio.Artikel.PvSpeicher Speicher(string nr, string name, double kapazitaet, double nutzbar, double leistung)
+    {
+        var s = new Galnelio.Artikel.PvSpeicher();
+        s.Artikelnummer = nr; s.Hersteller = "Allgemein"; s.Name = name;
+        s.Energiespeicher = kapazitaet; s.Nutzkapazitaet = nutzbar; s.Nennleistung = leistung;
+        s.Berechnungssystem = Galnelio.Typ.PVSpeicherBerechnungssystem.AC_SYSTEM; s.MaxAnzahlZyklen = 6000;
+        return s;
     }
 
     // c12 (issue 19): die Kreditkonditionen, aus denen die Finanzierungsseite ihre Kredite wählt

@@ -69,6 +69,15 @@ Partial Public Class FrmArtikelHinzufuegen
         m_getArtikelMitArtikelGruppe = p_HoleArtikel
         m_fehlermeldung = p_fehlermeldung
         initSucheUndFilterHandler()
+        ' die Produktgruppen zur Wahl (wie FrmAngebotdaten); die erste gewählte füllt die Artikelliste
+        upProduktgruppenfilter.init()
+        ' die Verpackungseinheit beginnt bei einem Stück (buok_click liest sie als Zahl; gesperrt bleibt sie für Stückartikel)
+        tbVerpakungseinheit.Text = "1"
+        ' OK und Übernehmen der Grundform führen zu buok_click/bu_ubernehmen_click (wie FrmArtikelAnzahlAendern.initHandler);
+        ' buok_click schließt selbst, erst wenn ein Artikel gewählt ist
+        Me.CloseByOK = False
+        AddHandler Me.Ok, AddressOf buok_click
+        AddHandler Me.Uebernehmen, AddressOf bu_ubernehmen_click
 
     End Sub
 

@@ -85,11 +85,12 @@ Public Class X18Test
 
     ''' <summary>
     ''' Direkteingabe: der Knopf "Artikel hinzufügen" öffnet den Dialog zum Hinzufügen (vorher rief
-    ''' niemand die Handler der Seite an, und der Knopf tat nichts).
+    ''' niemand die Handler der Seite an, und der Knopf tat nichts); der Dialog bietet die Produktgruppen
+    ''' des Katalogs an (ein Modul).
     ''' </summary>
     <Fact>
     Public Sub DirekteingabeKnopfOeffnetArtikelHinzufuegen()
-        Using l_Start As New W18Start()
+        Using l_Start As New W18Start(), l_Katalog As New L1Modulkatalog()
             ModPVscout.g_projekt = New Projekt()
             Using l_Hauptfenster As New FrmMain()
                 ModPVscout.g_dlgMain = l_Hauptfenster

@@ -68,6 +68,9 @@ Partial Public Class UserPVSpeicherFilter
 
     Public Sub New()
         InitializeSteuerelemente()
+        ' die Rechnung des Speichers: ihr Hintergrundthread und der Knopf, der sie startet (legte sonst niemand an)
+        Me.initBackgroundworker()
+        AddHandler Me.btn_AkkuBerechnen.Click, AddressOf Me.btn_AkkuBerechnen_Click
     End Sub
 
     Private Sub InitializeSteuerelemente()

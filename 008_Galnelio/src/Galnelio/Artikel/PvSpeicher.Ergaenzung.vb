@@ -8,6 +8,14 @@ Namespace Galnelio.Artikel
         ''' </summary>
         Public Property KombinierbareWechselrichter As New List(Of String)
 
+        ''' <summary>
+        ''' Der Speicher, mit dem die Speicherrechnung für eine angehakte Zeile der Filterliste beginnt
+        ''' (UserPVSpeicherFilter.getGewaehltePVSpeicher, aus dem Tag der Zeile): der Speicher der Zeile selbst.
+        ''' </summary>
+        Public Function GetStartarticle() As Galnelio.Interface.Elektrik.IPvSpeicher
+            Return Me
+        End Function
+
     End Class
 
 End Namespace

@@ -41,15 +41,13 @@ Namespace Galnelio.Controls.Navigation
         End Sub
 
         ''' <summary>
-        ''' Übernimmt die Eingaben der Masken ins Projekt: jede Maske, die ihre Werte speichern kann
-        ''' (IReloadable), speichert sie.
+        ''' Übernimmt die Eingaben der gezeigten Maske ins Projekt, wenn sie ihre Werte speichern kann
+        ''' (IReloadable; FrmMain.doResetControlBuffer: "der aktiven Maske"). Masken, die nie gezeigt wurden,
+        ''' haben nichts geladen (die Finanzierung nicht einmal ihr Projekt) und speichern nicht.
         ''' </summary>
         Public Sub uebernehmeEingaben()
-            If Me.Elements Is Nothing Then Return
-            For Each eintrag As DictionaryEntry In Me.Elements
-                Dim maske As Galnelio.Controls.IReloadable = TryCast(eintrag.Value, Galnelio.Controls.IReloadable)
-                If maske IsNot Nothing Then maske.SaveMe()
-            Next
+            Dim maske As Galnelio.Controls.IReloadable = TryCast(Me.SelectedElement, Galnelio.Controls.IReloadable)
+            If maske IsNot Nothing Then maske.SaveMe()
         End Sub
 
     End Class
