@@ -427,11 +427,12 @@ Partial Public Class Projekt
     ' ModPVscout.45.vb (modrest13): the chosen load profile as its XML text; empty until set.
     Public Property LastprofilDaten As String
 
-    ' ModPVscout.58.vb (modrest13): the key the design data are saved under (the project's ID) and
-    ' the result of a complete calculation (Nothing until one was made).
+    ' ModPVscout.58.vb (modrest13): the key the design data are saved under (the project's ID, empty while
+    ' the project data hold none, as ProjektID without project data) and the result of a complete
+    ' calculation (Nothing until one was made).
     Public ReadOnly Property Key As String
         Get
-            Return ProjektID
+            Return If(ProjektID, String.Empty)
         End Get
     End Property
     Public Property BerechnungKomplett As Object

@@ -94,6 +94,39 @@ Public Class L1Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Report > Ausdruck: der Knopf Angebotstext öffnet den Dialog (vorher an nichts angeschlossen); der Text geht mit
+    ''' OK in die Anwenderdaten, danach wird die Auslegung unter dem Schlüssel des Projekts gesichert, der ohne
+    ''' Projektnummer leer ist (vorher Nothing: Path.Combine warf nach dem Dialog).
+    ''' </summary>
+    <Fact>
+    Public Sub AngebotstextAusDerDruckseite()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Anwenderdaten = New Galnelio.Kontakt.Anwenderdaten
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                l_Hauptfenster.initialisieren()
+                l_Hauptfenster.ShowUserCtrl("Praesentation", False)
+                Dim l_Seite As GUI.Report.UserPraesentation = CType(l_Hauptfenster.AktivesModul, GUI.Report.UserPraesentation)
+                Using l_Dialog As New Timer With {.Interval = 200}
+                    AddHandler l_Dialog.Tick, Sub()
+                                                  Dim l_Frm As FrmAngebotstext = Application.OpenForms.OfType(Of FrmAngebotstext)().FirstOrDefault()
+                                                  If l_Frm Is Nothing Then Return
+                                                  l_Dialog.Stop()
+                                                  l_Frm.tbAngebotstext.Text = "Wir bieten Ihnen an:"
+                                                  GetType(FrmAngebotstext).GetMethod("buFrmBaseOk_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Frm, {l_Frm, EventArgs.Empty})
+                                                  If l_Frm.Visible Then l_Frm.Close()
+                                              End Sub
+                    l_Dialog.Start()
+                    l_Seite.buAngebotstext.PerformClick()
+                End Using
+
+                Assert.Equal("Wir bieten Ihnen an:", ModPVscout.getAnwenderdaten().Angebotstext)
+            End Using
+        End Using
+    End Sub
+
 End Class
 
 ''' <summary>Ein Modulkatalog aus einem Modul M-300 (der zwischengespeicherte Katalog des Moduls); Dispose stellt den alten her.</summary>

@@ -201,7 +201,7 @@ Namespace GUI.Report
         ''' Legt die Steuerelemente der Seite an (kein Designer-Teil tat es, setAktiv und das Laden liefen auf Nothing):
         ''' jedes deklarierte in seiner schlichtesten Form; sichtbar stehen die Ausdruckseiten der Bereiche Auslegung,
         ''' Dachzeichnung, Stückliste und Wirtschaftlichkeit mit ihren Handlern, die drei Druckknöpfe und die Knöpfe der
-        ''' Dachnotizen und der eigenen Seiten.
+        ''' Dachnotizen, der eigenen Seiten und des Angebotstexts.
         ''' </summary>
         Private Sub InitializeComponent()
             Me.Panel1 = New Galnelio.Controls.PanelWithPictureBox()
@@ -467,6 +467,7 @@ Namespace GUI.Report
             Me.legeAktionAn(Me.buPrintToPdf, "buPrintToPdf", "PDF", 270, AddressOf buPrintToPdf_Click)
             Me.legeAktionAn(Me.buDachNotiz, "buDachNotiz", "Dachnotizen", 400, AddressOf buDachNotiz_Click)
             Me.legeAktionAn(Me.buEigeneAusdruckseite, "buEigeneAusdruckseite", "Eigene Seiten", 530, AddressOf buEigeneAusdruckseite_Click)
+            Me.legeAktionAn(Me.buAngebotstext, "buAngebotstext", "Angebotstext", 660, AddressOf buAngebotstext_Click)
             Me.Controls.Add(Me.panelAuswahl)
             Me.Controls.Add(Me.pnlDruckAktionen)
             Me.ResumeLayout(False)
