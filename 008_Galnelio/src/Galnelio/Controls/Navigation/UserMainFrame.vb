@@ -205,6 +205,9 @@ Partial Public Class UserMainFrame
             Me.Controls.Add(userSchnellauslegung1)
             userSchnellauslegung1.AutoScrollMargin = New Size(0, 50)
             Me.add("", userSchnellauslegung1)
+            ' die Spalten ihrer Modulliste und der Ausdruck der Schnellauslegung über das Hauptfenster (wie die anderen Seiten)
+            userSchnellauslegung1.initGUI()
+            p_frmMain.addHandlers(userSchnellauslegung1)
 
             UserACAnschlussplan1 = New GUI.ACAnschlussplan.UserACAnschlussplan
             setzeStandardWerte(UserACAnschlussplan1, "UserACAnschlussplan1")
