@@ -442,7 +442,7 @@ Namespace GUI.Report
             Me.panelAuswahl.Dock = DockStyle.Fill
             Me.panelAuswahl.AutoScroll = True
             Me.pnlDruckAktionen.Dock = DockStyle.Top
-            Me.pnlDruckAktionen.Height = 40
+            Me.pnlDruckAktionen.Height = 74
             Me.legeBereichAn(Me.grpAuslegung, "grpAuslegung", "Auslegung", 10, 121)
             Me.legeAuswahlAn(Me.grpAuslegung, Me.cbAuslegungInfo, "cbAuslegungInfo", "Auslegung", 20, AddressOf cbAuslegungInfo_CheckedChanged)
             Me.legeAuswahlAn(Me.grpAuslegung, Me.cbStrangverschaltung, "cbStrangverschaltung", "Dachzeichnung Strangverschaltung", 44, AddressOf cbStrangverschaltung_CheckedChanged)
@@ -467,7 +467,8 @@ Namespace GUI.Report
             Me.legeAktionAn(Me.buPrintToPdf, "buPrintToPdf", "PDF", 270, AddressOf buPrintToPdf_Click)
             Me.legeAktionAn(Me.buDachNotiz, "buDachNotiz", "Dachnotizen", 400, AddressOf buDachNotiz_Click)
             Me.legeAktionAn(Me.buEigeneAusdruckseite, "buEigeneAusdruckseite", "Eigene Seiten", 530, AddressOf buEigeneAusdruckseite_Click)
-            Me.legeAktionAn(Me.buAngebotstext, "buAngebotstext", "Angebotstext", 660, AddressOf buAngebotstext_Click)
+            Me.legeAktionAn(Me.buAngebotstext, "buAngebotstext", "Angebotstext", 10, AddressOf buAngebotstext_Click)
+            Me.buAngebotstext.Top = 40 ' in einer zweiten Reihe: die erste ist mit fünf Knöpfen voll
             Me.Controls.Add(Me.panelAuswahl)
             Me.Controls.Add(Me.pnlDruckAktionen)
             Me.ResumeLayout(False)
