@@ -12,8 +12,10 @@ Partial Public Class RoofElemente
         Me.Invalidate()
     End Sub
 
-    ''' <summary>Nach einer Änderung der Zeichnung werden ihre Elemente neu gezeichnet (aus dem Aufrufer in 008 geschrieben).</summary>
+    ''' <summary>Nach einer Änderung der Zeichnung wird das Gestellsystem neu gesetzt (aus dem Aufrufer in 008 geschrieben, dem
+    ''' Menü "Statik berechnen": SetGestellsystem mit denselben zwei Schaltern, Meldungen zeigen und Berechnung erzwingen).</summary>
     Public Sub ProjektelementeNachVeraenderungAnpassen(ByVal p_a As Boolean, ByVal p_b As Boolean)
+        Me.SetGestellsystem(p_a, p_b)
         Me.Invalidate()
     End Sub
 

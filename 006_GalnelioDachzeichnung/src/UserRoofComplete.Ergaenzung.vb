@@ -213,7 +213,14 @@ Partial Public Class UserRoofComplete
 
     Public Property Sparrenabstand As Single
 
-    Public Property Statikberechnung As Object
+    ''' <summary>Womit die Statik des Daches berechnet wird (RoofElemente.istStatikBerechnungMoeglich verlangt es): das
+    ''' Gestellsystem der Dachdaten, das 008 im Schritt Dachhaken setzt; ohne eines wird nichts berechnet.</summary>
+    Public ReadOnly Property Statikberechnung As Object
+        Get
+            If Me.Data Is Nothing Then Return Nothing
+            Return Me.Data.Gestellsystem
+        End Get
+    End Property
 
     Public Property Statik As Object
 

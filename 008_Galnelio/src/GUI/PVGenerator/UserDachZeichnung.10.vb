@@ -100,7 +100,7 @@ Partial Public Class UserDachZeichnung
                     aktualisiereDarstellung()
 
                 Case PVscout.Gestellsystem.BerechnungsModus.StatischesModulfeld
-                    erstelleStatischeModulfelder()
+                    GestellsystemeMitIModulfeldBerechnen()
                     aktualisiereDarstellung()
 
                 Case PVscout.Gestellsystem.BerechnungsModus.ExterneDLLVelterex
