@@ -50,7 +50,6 @@ Public Class X1Test
                                          End Sub
                 l_Timer.Start()
                 Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
-                menue.menuItemStatikBerechnen.Enabled = True
                 menue.menuItemStatikBerechnen.PerformClick()
                 l_Timer.Dispose()
 
