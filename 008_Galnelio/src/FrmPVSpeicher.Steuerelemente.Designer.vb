@@ -265,7 +265,45 @@
             liste.MinimumSize = New System.Drawing.Size(520, 200)
         Next
         legeAufSeite(Me.pOverview, New System.Windows.Forms.Control() {Me.lvListeOverview, Me.buEdit, Me.buLoeschen, Me.buCopy, Me.buCloseOverview})
-        legeAufSeite(Me.pEdit, New System.Windows.Forms.Control() {Me.labSystemArt, Me.comboSystemArt, Me.labAktuell, Me.comboAktuell, Me.tb_Artikelnummer, Me.tb_Hersteller, Me.tb_Beschreibung_DE, Me.tb_Beschreibung_EN, Me.tb_Kapazitaet, Me.tb_DOD, Me.tb_ETALaden, Me.tb_ETAEntladen, Me.tb_MaxLadeLesitung, Me.chkMaxLadeleistung, Me.tb_MaxEntladeLesitung, Me.chkMaxEntladeleistung, Me.tb_MaxZyklen, Me.TextBoxDescValueUnit_Lebensdauer, Me.TextBoxDescValueUnit_Garantie, Me.TextBoxDescValueUnit_Ladeleistung, Me.TextBoxDescValueUnit_Entladeleistung, Me.UltraTextEditor_Batterietyp, Me.tb_AnzahlPhasen, Me.tb_ArtikelnummerModule, Me.tb_AnzahlModule, Me.tb_MaxStrangStrom, Me.tb_MaxStrangspannung, Me.cb_Drehstromfaehig, Me.cb_Basiseinheit, Me.cb_Netzparallel, Me.cb_Foerderfaehig, Me.chkNotstrom, Me.chkInselbetrieb, Me.chkDreiphasig, Me.CheckBox_Erweiterbar, Me.CheckBox_Wechselrichter, Me.CheckBox_Laderegler, Me.cb_PVSWRSet, Me.cb_WRKompatiblitaet, Me.tb_WRKompatiblitaet, Me.bu_WRKompatilitaet, Me.buNone, Me.lv_WRKompatiblitaet, Me.cbBeachteMaxStrangstrom, Me.cbBeachteMaxStrangSpannung, Me.WRWirkungsgrad, Me.WRCount, Me.cb_PSAction, Me.cb_PSCount, Me.tb_BetriebsspannungsStart, Me.tb_BetriebsspannungsEnde, Me.buSave, Me.buReset, Me.buDefaultPVSpeicher, Me.buLaenderfreigabe, Me.buEditNichtEigenePVSpeicher, Me.buCloseEdit})
+        ' Beschriftungen: kein Designer-Teil gibt den Feldern der Seiten einen Textschlüssel; sie tragen den Namen ihres Werts
+        ' (wie die Spaltenköpfe getKapazitaet ...), die Einheit, in der getBenutzerPVspeicher/schreibeWerte ihn lesen und schreiben.
+        For Each feld As Object() In New Object()() {
+            New Object() {Me.tb_Artikelnummer, "Artikelnummer", ""}, New Object() {Me.tb_Hersteller, "Hersteller", ""},
+            New Object() {Me.tb_Beschreibung_DE, "Beschreibung (DE)", ""}, New Object() {Me.tb_Beschreibung_EN, "Beschreibung (EN)", ""},
+            New Object() {Me.tb_Kapazitaet, "Kapazitaet", "kWh"}, New Object() {Me.tb_DOD, "Entladetiefe", "%"},
+            New Object() {Me.tb_ETALaden, "Ladewirkungsgrad", "%"}, New Object() {Me.tb_ETAEntladen, "Entladewirkungsgrad", "%"},
+            New Object() {Me.tb_MaxLadeLesitung, "Max. Ladeleistung", "kW"}, New Object() {Me.tb_MaxEntladeLesitung, "Max. Entladeleistung", "kW"},
+            New Object() {Me.tb_MaxZyklen, "Zyklen", ""}, New Object() {Me.TextBoxDescValueUnit_Lebensdauer, "Lebensdauer", "Jahre"},
+            New Object() {Me.TextBoxDescValueUnit_Garantie, "Garantie", "Jahre"}, New Object() {Me.TextBoxDescValueUnit_Ladeleistung, "Nennladeleistung", "kW"},
+            New Object() {Me.TextBoxDescValueUnit_Entladeleistung, "Nennentladeleistung", "kW"}, New Object() {Me.tb_AnzahlPhasen, "Anzahl Phasen", ""},
+            New Object() {Me.tb_ArtikelnummerModule, "Artikelnummer Module", ""}, New Object() {Me.tb_AnzahlModule, "Anzahl Module", ""},
+            New Object() {Me.tb_MaxStrangStrom, "Max. Strangstrom", "A"}, New Object() {Me.tb_MaxStrangspannung, "Max. Strangspannung", "V"}}
+            DirectCast(feld(0), Galnelio.Controls.TextBoxDescValueUnitLanguage).TextKeyDescription = CStr(feld(1))
+            DirectCast(feld(0), Galnelio.Controls.TextBoxDescValueUnitLanguage).TextUnit = CStr(feld(2))
+        Next
+        For Each feld As Object() In New Object()() {
+            New Object() {Me.buEdit, "Bearbeiten"}, New Object() {Me.buLoeschen, "Loeschen"}, New Object() {Me.buCopy, "Kopieren"},
+            New Object() {Me.buCloseOverview, "Schliessen"}, New Object() {Me.buCloseEdit, "Schliessen"}, New Object() {Me.buCloseImportExport, "Schliessen"},
+            New Object() {Me.buCloseCopy, "Schliessen"}, New Object() {Me.buSave, "Speichern"}, New Object() {Me.buReset, "Zuruecksetzen"},
+            New Object() {Me.buDefaultPVSpeicher, "Standard"}, New Object() {Me.buLaenderfreigabe, "Laenderfreigabe"},
+            New Object() {Me.buEditNichtEigenePVSpeicher, "Fremden Speicher bearbeiten"}, New Object() {Me.buExport, "Export"},
+            New Object() {Me.buImport, "Import"}, New Object() {Me.bu_WRKompatilitaet, "Wechselrichter"}, New Object() {Me.buNone, "Keine"}}
+            DirectCast(feld(0), Galnelio.Controls.ButtonLanguage).TextKey = CStr(feld(1))
+        Next
+        For Each feld As Object() In New Object()() {
+            New Object() {Me.cb_Basiseinheit, "Basiseinheit"}, New Object() {Me.cb_Netzparallel, "Netzparallel"}, New Object() {Me.cb_Foerderfaehig, "Foerderfaehig"},
+            New Object() {Me.chkMaxLadeleistung, "Max. Ladeleistung"}, New Object() {Me.chkMaxEntladeleistung, "Max. Entladeleistung"},
+            New Object() {Me.chkNotstrom, "Notstrom"}, New Object() {Me.chkInselbetrieb, "Inselbetrieb"}, New Object() {Me.chkDreiphasig, "Dreiphasig"},
+            New Object() {Me.CheckBox_Erweiterbar, "Erweiterbar"}, New Object() {Me.CheckBox_Wechselrichter, "Wechselrichter integriert"},
+            New Object() {Me.CheckBox_Laderegler, "Laderegler integriert"}, New Object() {Me.cb_PVSWRSet, "Speicher-Wechselrichter-Set"},
+            New Object() {Me.cb_WRKompatiblitaet, "Wechselrichterkompatibilitaet"}, New Object() {Me.cbBeachteMaxStrangstrom, "Max. Strangstrom beachten"},
+            New Object() {Me.cbBeachteMaxStrangSpannung, "Max. Strangspannung beachten"}}
+            DirectCast(feld(0), Galnelio.Controls.CheckBoxLanguage).TextKey = CStr(feld(1))
+            DirectCast(feld(0), Galnelio.Controls.CheckBoxLanguage).AutoSize = True
+        Next
+        Me.labSystemArt.TextKey = "Systemart"
+        Me.labAktuell.TextKey = "Aktuell"
+        legeAufSeite(Me.pEdit, New System.Windows.Forms.Control() {Me.buSave, Me.buReset, Me.buDefaultPVSpeicher, Me.buLaenderfreigabe, Me.buEditNichtEigenePVSpeicher, Me.buCloseEdit, Me.labSystemArt, Me.comboSystemArt, Me.labAktuell, Me.comboAktuell, Me.tb_Artikelnummer, Me.tb_Hersteller, Me.tb_Beschreibung_DE, Me.tb_Beschreibung_EN, Me.tb_Kapazitaet, Me.tb_DOD, Me.tb_ETALaden, Me.tb_ETAEntladen, Me.tb_MaxLadeLesitung, Me.chkMaxLadeleistung, Me.tb_MaxEntladeLesitung, Me.chkMaxEntladeleistung, Me.tb_MaxZyklen, Me.TextBoxDescValueUnit_Lebensdauer, Me.TextBoxDescValueUnit_Garantie, Me.TextBoxDescValueUnit_Ladeleistung, Me.TextBoxDescValueUnit_Entladeleistung, beschriftung("Batterietyp"), Me.UltraTextEditor_Batterietyp, Me.tb_AnzahlPhasen, Me.tb_ArtikelnummerModule, Me.tb_AnzahlModule, Me.tb_MaxStrangStrom, Me.tb_MaxStrangspannung, beschriftung("Drehstromfaehig"), Me.cb_Drehstromfaehig, Me.cb_Basiseinheit, Me.cb_Netzparallel, Me.cb_Foerderfaehig, Me.chkNotstrom, Me.chkInselbetrieb, Me.chkDreiphasig, Me.CheckBox_Erweiterbar, Me.CheckBox_Wechselrichter, Me.CheckBox_Laderegler, Me.cb_PVSWRSet, Me.cb_WRKompatiblitaet, beschriftung("Wechselrichterkompatibilitaet"), Me.tb_WRKompatiblitaet, Me.bu_WRKompatilitaet, Me.buNone, Me.lv_WRKompatiblitaet, Me.cbBeachteMaxStrangstrom, Me.cbBeachteMaxStrangSpannung, beschriftung("Wechselrichter-Wirkungsgrad"), Me.WRWirkungsgrad, beschriftung("Anzahl Wechselrichter"), Me.WRCount, beschriftung("Aktion"), Me.cb_PSAction, beschriftung("Anzahl"), Me.cb_PSCount, beschriftung("Betriebsspannung Start"), Me.tb_BetriebsspannungsStart, beschriftung("Betriebsspannung Ende"), Me.tb_BetriebsspannungsEnde})
         legeAufSeite(Me.pImportExport, New System.Windows.Forms.Control() {Me.lvListeImportExport, Me.buExport, Me.buImport, Me.buCloseImportExport})
         legeAufSeite(Me.pCopy, New System.Windows.Forms.Control() {Me.upSuche, Me.lvListeCopy, Me.buCloseCopy})
         ' Die übrigen (anderer Fassungen) bleiben verborgen; die beiden Registerseiten TabContainerDatensaetze und
@@ -306,6 +344,11 @@
         AddHandler Me.pOverview.VisibleChanged, Sub(sender As Object, e As System.EventArgs) Me.rbBenutzerListe.Checked = Me.pOverview.Visible
         AddHandler Me.FormClosing, AddressOf Me.FrmPVModule_FormClosing
     End Sub
+
+    ''' <summary>Die Beschriftung vor einem Feld ohne eigene (Textschlüssel = ihr Text, solange keine Sprachdatei ihn übersetzt).</summary>
+    Private Shared Function beschriftung(ByVal p_TextKey As String) As System.Windows.Forms.Control
+        Return New Galnelio.Controls.LabelLanguage() With {.TextKey = p_TextKey, .AutoSize = True}
+    End Function
 
     ''' <summary>Legt die Steuerelemente einer Seite in Spalten untereinander (eine neue Spalte, wo die Seite endet).</summary>
     Private Shared Sub legeAufSeite(ByVal p_Seite As System.Windows.Forms.Control, ByVal p_Steuerelemente As System.Windows.Forms.Control())
