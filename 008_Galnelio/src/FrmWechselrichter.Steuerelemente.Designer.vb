@@ -883,12 +883,62 @@ Partial Public Class FrmWechselrichter
             Me.txtStringsProMPPTracker, Me.txtTechnologie, Me.txtTraftowandler, Me.txtUACMaximal, Me.txtUMPPmin, Me.txtUMaxMPP, _
             Me.txtUSBInterne, Me.txtVierterMPPeingang, Me.txtWirkungsgradCec, Me.txtWirkungsgradEuro, Me.txtWirkungsgradEuroStern, Me.txtWirkungsgradMPPT, _
             Me.txtWirkungsgradMax, Me.txtWirkungsgradMaxStern, Me.txtZusammenschaltbar, Me.txtZweiterMPPeingang, Me.cmbAnzahlPhasen, Me.cmbTechnologie}
-        Dim l_Index As Integer = 0
+        ' Die Seiten der Basis tragen, was ihre Routinen bedienen (wie im Speicher-Editor): die Übersicht ihre Liste mit
+        ' Bearbeiten, Löschen, Kopieren; Import/Export und Kopieren ihre Listen; "Bearbeiten" die Maske, die schreibeWerte
+        ' (.5) füllt und getBenutzerWechslerichter/checkPflichteingaben lesen (die txt-Felder, beschriftet mit ihrem Namen),
+        ' mit Speichern. Neu und Bearbeiten der anderen Fassung (p_Overview) sind Bearbeiten der Übersicht. Die übrigen
+        ' Steuerelemente (anderer Fassungen) bleiben verborgen.
+        Me.buNeu.Visible = False
+        Me.buBearbeiten.Visible = False
+        Me.buNeu = Me.buEdit
+        Me.buBearbeiten = Me.buEdit
+        For Each feld As Object() In New Object()() {
+            New Object() {Me.buEdit, "Bearbeiten"}, New Object() {Me.buLoeschen, "Loeschen"}, New Object() {Me.buCopy, "Kopieren"},
+            New Object() {Me.buSave, "Speichern"}, New Object() {Me.buReset, "Zuruecksetzen"}, New Object() {Me.budefault, "Standard"},
+            New Object() {Me.buLaenderfreigabe, "Laenderfreigabe"}, New Object() {Me.buImport, "Import"}, New Object() {Me.buExport, "Export"},
+            New Object() {Me.buEditNichtEigeneWR, "Fremden Wechselrichter bearbeiten"}}
+            DirectCast(feld(0), Galnelio.Controls.ButtonLanguage).TextKey = CStr(feld(1))
+        Next
+        Me.chkTransformator.TextKey = "Transformator"
+        Me.rbEigenverbrNachtAusschalten_ja.TextKey = "Eigenverbrauch nachts aus"
+        Dim l_Seiten As New System.Collections.Generic.Dictionary(Of System.Windows.Forms.Control, System.Windows.Forms.Control) From {
+            {Me.lvListeOverview, Me.pOverview}, {Me.buEdit, Me.pOverview}, {Me.buLoeschen, Me.pOverview}, {Me.buCopy, Me.pOverview},
+            {Me.lvListeImportExport, Me.pImportExport}, {Me.buImport, Me.pImportExport}, {Me.buExport, Me.pImportExport},
+            {Me.upSuche, Me.pCopy}, {Me.lvListeCopy, Me.pCopy}, {Me.buEditNichtEigeneWR, Me.pCopy},
+            {Me.buSave, Me.pEdit}, {Me.buReset, Me.pEdit}, {Me.budefault, Me.pEdit}, {Me.buLaenderfreigabe, Me.pEdit},
+            {Me.chkTransformator, Me.pEdit}, {Me.rbEigenverbrNachtAusschalten_ja, Me.pEdit}, {Me.lvMPPTracker, Me.pEdit}}
+        Dim l_Platz As New System.Collections.Generic.Dictionary(Of System.Windows.Forms.Control, Integer)
         For Each l_Steuerelement As System.Windows.Forms.Control In l_Steuerelemente
-            l_Steuerelement.Location = New System.Drawing.Point(10 + (l_Index Mod 4) * 260, 10 + (l_Index \ 4) * 30)
-            l_Steuerelement.Size = New System.Drawing.Size(250, 26)
-            Me.Controls.Add(l_Steuerelement)
-            l_Index += 1
+            If l_Steuerelement.Name.StartsWith("txt") AndAlso TypeOf l_Steuerelement Is Galnelio.Controls.TextBoxDescValueUnitLanguage Then
+                l_Seiten(l_Steuerelement) = Me.pEdit
+                DirectCast(l_Steuerelement, Galnelio.Controls.TextBoxDescValueUnitLanguage).TextKeyDescription = l_Steuerelement.Name.Substring(3)
+                DirectCast(l_Steuerelement, Galnelio.Controls.TextBoxDescValueUnitLanguage).TextUnit = String.Empty
+            End If
+            If Not l_Seiten.ContainsKey(l_Steuerelement) Then
+                l_Steuerelement.Visible = False
+                Me.Controls.Add(l_Steuerelement)
+                Continue For
+            End If
+            ' Bis zu 4 Spalten von 300 Punkt Breite, Zeilen von 30 Punkt; Listen nehmen die volle Breite.
+            Dim l_Seite As System.Windows.Forms.Control = l_Seiten(l_Steuerelement)
+            Dim l_Index As Integer = If(l_Platz.ContainsKey(l_Seite), l_Platz(l_Seite), 0)
+            If TypeOf l_Steuerelement Is System.Windows.Forms.ListView OrElse TypeOf l_Steuerelement Is UserpartArtikelsuche Then
+                l_Index = (l_Index + 3) \ 4 * 4
+                l_Steuerelement.Bounds = New System.Drawing.Rectangle(10, 10 + (l_Index \ 4) * 30, 760, 200)
+                l_Index += 28
+            Else
+                l_Steuerelement.Location = New System.Drawing.Point(10 + (l_Index Mod 4) * 300, 10 + (l_Index \ 4) * 30)
+                l_Steuerelement.Size = New System.Drawing.Size(290, 26)
+                l_Index += 1
+            End If
+            l_Platz(l_Seite) = l_Index
+            l_Seite.Controls.Add(l_Steuerelement)
+        Next
+        ' Die Seiten füllen den Dialog (wie im Speicher-Editor).
+        For Each l_Seite As System.Windows.Forms.Panel In New System.Windows.Forms.Panel() {Me.pOverview, Me.pEdit, Me.pImportExport, Me.pCopy}
+            l_Seite.Bounds = New System.Drawing.Rectangle(0, 0, l_Seite.Parent.Width, l_Seite.Parent.Height)
+            l_Seite.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
+            l_Seite.AutoScroll = True
         Next
 
 
