@@ -907,6 +907,11 @@ Partial Public Class FrmWechselrichter
             {Me.upSuche, Me.pCopy}, {Me.lvListeCopy, Me.pCopy}, {Me.buEditNichtEigeneWR, Me.pCopy},
             {Me.buSave, Me.pEdit}, {Me.buReset, Me.pEdit}, {Me.budefault, Me.pEdit}, {Me.buLaenderfreigabe, Me.pEdit},
             {Me.chkTransformator, Me.pEdit}, {Me.rbEigenverbrNachtAusschalten_ja, Me.pEdit}, {Me.lvMPPTracker, Me.pEdit}}
+        ' Vorn in der Maske: Speichern und die Felder, ohne die getBenutzerWechslerichter keinen Wechselrichter liefert.
+        Dim l_Vorn As System.Windows.Forms.Control() = {Me.buSave, Me.buReset, Me.budefault, Me.buLaenderfreigabe, Me.txtHersteller, Me.txtBezeichnung, Me.txtPacNenn,
+            Me.txtEingangsspannungMin, Me.txtEingangsspannungMax, Me.txtEingangsspannungMPPmin, Me.txtAusgangsspannung, Me.txtNennspannungMax,
+            Me.txtFrequenz, Me.txtMaxWirkungsgrad, Me.txtAnzahlMPPI, Me.txtPdcMaximalMPP}
+        l_Steuerelemente = l_Vorn.Concat(l_Steuerelemente.Except(l_Vorn)).ToArray()
         Dim l_Platz As New System.Collections.Generic.Dictionary(Of System.Windows.Forms.Control, Integer)
         For Each l_Steuerelement As System.Windows.Forms.Control In l_Steuerelemente
             If l_Steuerelement.Name.StartsWith("txt") AndAlso TypeOf l_Steuerelement Is Galnelio.Controls.TextBoxDescValueUnitLanguage Then
@@ -919,16 +924,17 @@ Partial Public Class FrmWechselrichter
                 Me.Controls.Add(l_Steuerelement)
                 Continue For
             End If
-            ' Bis zu 4 Spalten von 300 Punkt Breite, Zeilen von 30 Punkt; Listen nehmen die volle Breite.
+            ' So viele Spalten von 265 Punkt Breite, wie die Seite fasst, Zeilen von 30 Punkt; Listen nehmen zwei Spalten.
             Dim l_Seite As System.Windows.Forms.Control = l_Seiten(l_Steuerelement)
             Dim l_Index As Integer = If(l_Platz.ContainsKey(l_Seite), l_Platz(l_Seite), 0)
+            Dim l_Spalten As Integer = Math.Max(2, (l_Seite.Width - 20) \ 265)
             If TypeOf l_Steuerelement Is System.Windows.Forms.ListView OrElse TypeOf l_Steuerelement Is UserpartArtikelsuche Then
-                l_Index = (l_Index + 3) \ 4 * 4
-                l_Steuerelement.Bounds = New System.Drawing.Rectangle(10, 10 + (l_Index \ 4) * 30, 760, 200)
-                l_Index += 28
+                l_Index = (l_Index + l_Spalten - 1) \ l_Spalten * l_Spalten
+                l_Steuerelement.Bounds = New System.Drawing.Rectangle(10, 10 + (l_Index \ l_Spalten) * 30, 520, 200)
+                l_Index += 7 * l_Spalten
             Else
-                l_Steuerelement.Location = New System.Drawing.Point(10 + (l_Index Mod 4) * 300, 10 + (l_Index \ 4) * 30)
-                l_Steuerelement.Size = New System.Drawing.Size(290, 26)
+                l_Steuerelement.Location = New System.Drawing.Point(10 + (l_Index Mod l_Spalten) * 265, 10 + (l_Index \ l_Spalten) * 30)
+                l_Steuerelement.Size = New System.Drawing.Size(255, 26)
                 l_Index += 1
             End If
             l_Platz(l_Seite) = l_Index
