@@ -8,6 +8,18 @@ Imports Xunit
 ''' </summary>
 Public Class D4Test
 
+    ''' <summary>
+    ''' Die abgelehnte Navigation meldet sich mit dem Systemton (FrmMain.allowToNavigate). Dieser Rechner
+    ''' hat keine Soundkarte: ALSA scheitert dann bei jedem Ton an seiner Konfiguration, und der Testlauf
+    ''' brach gelegentlich danach mit "double free or corruption" ab. Ein Null-Gerät als Vorgabe nimmt
+    ''' den Ton an.
+    ''' </summary>
+    Public Sub New()
+        Dim l_Konfiguration As String = IO.Path.Combine(IO.Path.GetTempPath(), "alsa-null.conf")
+        IO.File.WriteAllText(l_Konfiguration, "pcm.!default { type null }" & vbLf)
+        Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", l_Konfiguration)
+    End Sub
+
     Private Shared Function klickeSchritt(ByVal p_Hauptfenster As FrmMain, ByVal p_Name As String) As UserSubNavItem
         p_Hauptfenster.navRegisterkarten.Tabs.setAktive("Q07Anl")
         System.Windows.Forms.Application.DoEvents()
