@@ -20,6 +20,8 @@ Public Class DatenbankEditorTest
     Private Shared Sub mitBenutzerdatenbank(Of T)(ByVal p_Schritt As Action)
         Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of T)).getDateinameMitPfad(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), GetType(List(Of T)))
         Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
+        ' jeder Schritt beginnt mit leerer Benutzerdatenbank, was immer dieser Rechner dort schon hat
+        File.Delete(l_Datei)
         Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
         Dim l_Start As New W20Startzustand()
         Try
