@@ -245,6 +245,9 @@ Partial Public Class UserGestellsystemVelterex
     ''' Velterex-Systems in den Bildschirm; andere Systeme lassen ihn unverändert.
     ''' </summary>
     Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
+        ' Wie die anderen Hersteller füllt die Oberfläche hier ihre Listen (.7s Helfer: Aussehen, dann Gestellsystem mit Standort, Topologien, Login).
+        UserGestellsystemVelterex.CallInitPVscout(Me)
+        UserGestellsystemVelterex.CallInitGestellsystem(Me)
         Dim gestell As WelroNo.BaseGestellsystem.Velterex = TryCast(p_Gestellsystem, WelroNo.BaseGestellsystem.Velterex)
         If gestell IsNot Nothing Then Me.StandortAufGUISchreiben(gestell)
     End Sub
