@@ -15,6 +15,8 @@ Public Class X14HerstellerTest
         Try
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_projekt.GelaendeKategorie = Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_2
+            ModPVscout.g_projekt.Schneelastzone = Galnelio.Standort.Typ.Schneelastzone.SLZ_DE_2
             ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
             Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
             dach.Dachart = Galnelio.Typ.Dachart.SATTELDACH
