@@ -28,9 +28,8 @@ Partial Public Class FrmWechselrichter
         txtTraftowandler.Text = IIf(p_wr.Trafowandler_RC_Gleichrichter, JA, NEIN)
 
         txtDrehstrom.Text = IIf(p_wr.Drehstrom, JA, NEIN)
-        ' ListMPPTracker is indexed directly here and in the efficiency lines below, so it must be
-        ' non-Nothing and hold at least three entries when this line runs.
-        txtStringsProMPPTracker.Text = DatenUmrechnung.ArrToStr(p_wr.ListMPPTracker(0).MaxAnzahlStrings)
+        ' The tracker entries are read only where the inverter has them (an own inverter holds as many as its tracker count).
+        txtStringsProMPPTracker.Text = If(p_wr.ListMPPTracker.Count > 0, DatenUmrechnung.ArrToStr(p_wr.ListMPPTracker(0).MaxAnzahlStrings), String.Empty)
         txtMinimaleEingangsspannung.Text = DatenUmrechnung.ArrToStr(p_wr.Minimale_Eingangsspannung_Vac(0))
         txtMaximaleEingangsspannung.Text = DatenUmrechnung.ArrToStr(p_wr.Maximale_Eingangsspannung_Vdc(0))
         txtTechnologie.Text = p_wr.Technologie.ToString
@@ -48,8 +47,8 @@ Partial Public Class FrmWechselrichter
         txtPnNennleistung3phasig.Text = DatenUmrechnung.ArrToStr(p_wr.Nennleistung(1))
         txtPstandby_Leerlaufverbrauch.Text = DatenUmrechnung.ArrToStr(p_wr.Leerlaufverbrauch)
 
-        txtEeuMaxEffizienzAc.Text = DatenUmrechnung.ArrToStr(p_wr.ListMPPTracker(0).MaximaleEffizienzACDC)
-        txtEeuMaxEffizienzAc_3_Wert.Text = DatenUmrechnung.ArrToStr(p_wr.ListMPPTracker(2).MaximaleEffizienzACDC)
+        txtEeuMaxEffizienzAc.Text = If(p_wr.ListMPPTracker.Count > 0, DatenUmrechnung.ArrToStr(p_wr.ListMPPTracker(0).MaximaleEffizienzACDC), String.Empty)
+        txtEeuMaxEffizienzAc_3_Wert.Text = If(p_wr.ListMPPTracker.Count > 2, DatenUmrechnung.ArrToStr(p_wr.ListMPPTracker(2).MaximaleEffizienzACDC), String.Empty)
         txtPnAcnachdc.Text = DatenUmrechnung.ArrToStr(p_wr.Nennleistung(0))
 
         If Not p_wr.ListMPPTracker Is Nothing Then

@@ -35,6 +35,10 @@ Partial Public Class FrmWechselrichter
         ' The tracker list is assigned only for a positive count. With a count of 0,
         ' ListMPPTracker keeps whatever the constructor set.
         If anzahlMPPTracker > 0 Then WR.ListMPPTracker = New List (Of Galnelio.[Interface].Elektrik.IMPPTracker)
+        ' Je Tracker ein Eintrag mit den Werten der Maske (Strings je Tracker, Eingangsstrom, Pdc je Tracker, MPP-Spannungen), die schreibeWerte beim Bearbeiten liest.
+        For i As Integer = 1 To anzahlMPPTracker
+            WR.ListMPPTracker.Add(New Galnelio.Datentypen.MPPTracker(txtStringsProMPPTracker.getValueAsInteger(), txtEingangsstromMax.getValueAsDecimal(), MPPiPacNennMax, 0, txtEingangsspannungMPPmin.getValueAsDecimal(), txtEingangsspannungMPPmax.getValueAsDecimal(), 0, 0, Nothing))
+        Next
 
         Dim listeKurvePacNenn As New List(Of PointF)()
         Dim listeKurveNennSpannung As New List(Of PointF)()
@@ -135,6 +139,8 @@ Partial Public Class FrmWechselrichter
 
         WR.Hersteller = lblHersteller.Text
         WR.ArtikelText = New Galnelio.Datentypen.ArtikelText(txtBezeichnung.Text, txtHersteller.Text, [String].Empty, [String].Empty, [String].Empty, [String].Empty)
+        ' the name field is also the inverter's type name, which schreibeWerte, existiertWR and the storage editor's list read
+        WR.Bezeichnung = txtBezeichnung.Text
         WR.PacNenn = txtPacNenn.getValueAsDecimal()
         ' The remaining numeric fields are not checked above, so empty or non-positive entries go
         ' through unchanged as getValueAsDecimal returns them.
