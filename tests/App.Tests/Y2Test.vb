@@ -29,14 +29,15 @@ Public Class Y2Test
             l_Frm.txtAnzahlMPPI.Text = "2"
             l_Frm.buSave.PerformClick()
 
-            ' nach dem Neustart: der Editor mit der Benutzerdatenbank, die Zeile des Wechselrichters gewählt, Bearbeiten
-            Dim l_Neu As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
-            Dim l_Zeile As System.Windows.Forms.ListViewItem = l_Neu.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem)().First(Function(p_Zeile) p_Zeile.SubItems(2).Text.Contains(l_Name))
-            l_Neu.Show()
-            l_Zeile.Selected = True
-            l_Neu.buEdit.PerformClick()
+            ' gleich nach dem Speichern und nach dem Neustart (der Editor mit der Benutzerdatenbank): die Zeile gewählt, Bearbeiten
+            For Each l_Editor As FrmWechselrichter In {l_Frm, New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)}
+                l_Editor.Show()
+                l_Editor.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem)().First(Function(p_Zeile) p_Zeile.SubItems(2).Text.Contains(l_Name)).Selected = True
+                l_Editor.buEdit.PerformClick()
 
-            Assert.Equal(l_Name, l_Neu.txtBezeichnung.Text)
+                Assert.Equal(l_Name, l_Editor.txtBezeichnung.Text)
+                l_Editor.Dispose()
+            Next
         Finally
             l_Start.Dispose()
             ModPVscout.g_infoTip = l_Tip

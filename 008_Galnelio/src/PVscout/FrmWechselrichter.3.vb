@@ -168,7 +168,8 @@ Partial Public Class FrmWechselrichter
         ' txtPdcMaximalMPP was empty.
         WR.MPPTrackerMPPI = AnzahlMPPTracker
         WR.MPPTrackerMaxMPP = MPPiPacNennMax
-        WR.Technologie = cmbTechnologie.getENUMValue(Of Galnelio.Typ.WechselrichterTechnologie)()
+        ' nothing fills the technology choice: without a chosen entry UNBEKANNT, as for the phase count below (schreibeWerte shows it)
+        WR.Technologie = CType(cmbTechnologie.getValueAsEnum(Galnelio.Typ.WechselrichterTechnologie.UNBEKANNT), Galnelio.Typ.WechselrichterTechnologie)
         WR.Einheit = Galnelio.Typ.Unit.STUECK
         WR.Transformator = chkTransformator.Checked
         ' A zero or negative Euro efficiency falls back to the maximum efficiency. For example,
