@@ -279,24 +279,23 @@ Partial Public Class FrmPVModule
 
     ''' <summary>Die Temperaturkoeffizienten der Maske absolut (A/K, V/K), wie getTKMPPStromInAproK_VonGUI und getBenutzerPVModul sie umrechnen.</summary>
     Friend Function getTKKurzschlussStromInAproK_VonGUI() As Decimal
-        If Me.TextBoxTkIsc.Unit = "TK_UNIT" Then
-            Return Me.TextBoxTkIsc.getValueAsDecimal(0) / 100 * Me.TextBoxIsc.getValueAsDecimal(0)
-        End If
-        Return Me.TextBoxTkIsc.getValueAsDecimal(0)
+        Return absoluterTK(Me.TextBoxTkIsc, Me.TextBoxIsc)
     End Function
 
     Friend Function getTKMPPSpannungInVproK_VonGUI() As Decimal
-        If Me.TextBoxTkVmpp.Unit = "TK_UNIT" Then
-            Return Me.TextBoxTkVmpp.getValueAsDecimal(0) / 100 * Me.TextBoxVmpp.getValueAsDecimal(0)
-        End If
-        Return Me.TextBoxTkVmpp.getValueAsDecimal(0)
+        Return absoluterTK(Me.TextBoxTkVmpp, Me.TextBoxVmpp)
     End Function
 
     Friend Function getTKLeerlaufSpannungInVproK_VonGUI() As Decimal
-        If Me.TextBoxTkVoc.Unit = "TK_UNIT" Then
-            Return Me.TextBoxTkVoc.getValueAsDecimal(0) / 100 * Me.TextBoxVoc.getValueAsDecimal(0)
+        Return absoluterTK(Me.TextBoxTkVoc, Me.TextBoxVoc)
+    End Function
+
+    ''' <summary>Ein Koeffizient in %/K (Einheit TK_UNIT) auf seinen Bezugswert umgerechnet, sonst wie eingegeben.</summary>
+    Private Shared Function absoluterTK(ByVal p_Koeffizient As Galnelio.Controls.TextBoxDescValueUnitLanguage, ByVal p_Bezugswert As Galnelio.Controls.TextBoxDescValueUnitLanguage) As Decimal
+        If p_Koeffizient.Unit = "TK_UNIT" Then
+            Return p_Koeffizient.getValueAsDecimal(0) / 100 * p_Bezugswert.getValueAsDecimal(0)
         End If
-        Return Me.TextBoxTkVoc.getValueAsDecimal(0)
+        Return p_Koeffizient.getValueAsDecimal(0)
     End Function
 
     ''' <summary>Die eigenen Module in der Übersicht (Nr., Bezeichnung, Hersteller; das Modul im Tag), wie fillListViewBenutzer sie zeigt.</summary>
