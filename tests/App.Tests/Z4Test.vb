@@ -112,4 +112,48 @@ Public Class Z4Test
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Issue 14, LANDANEX im Schritt Gestellsystem: seine Seite hatte kein Layout (der Designer-Teil
+    ''' deklariert die Steuerelemente nur), seine Typen kamen aus einer nachgeschriebenen Liste ohne den
+    ''' Ausschluss für Welleternit (initGestellsystemTyp). Welleternit-Satteldach: die Typliste steht auf
+    ''' der Seite, ohne das Einlegesystem einlagig; Klemmen zweilagig gewählt, baut OK das zweilagige
+    ''' Klemmsystem mit dem Listenplatz als Typnummer.
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Seite_bietet_die_Typen_des_Dachs_und_baut_den_gewaehlten()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
+            Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            dach.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            dach.Dacheindeckung = Galnelio.Typ.Dacheindeckung.WELLETERNIT
+            dach.DachNeigung_grad = 30
+            dach.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            ModPVscout.g_projekt.Daecherliste.Add(dach)
+            ModPVscout.setzeSelektiertesDachID(dach.ID)
+            Using dialog As New FrmGestellsystem()
+                dialog.Dachart = dach.Dachart
+                dialog.PVModul = dach.PVModul
+                dialog.Projekt = ModPVscout.g_projekt
+                dialog.setAktiv()
+                dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.LANDANEX)().Single()
+                Dim seite = dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single()
+                Assert.Contains(seite.comboGestellsystemTyp, seite.Controls.Cast(Of System.Windows.Forms.Control)())
+                Assert.Equal({"Landanex Klemmen Einlagig", "Landanex Klemmen Zweilagig", "Landanex Einlegeklemmsystem Zweilagig"},
+                             seite.comboGestellsystemTyp.Items.Cast(Of Object)().Select(Function(t) t.ToString()).ToArray())
+                seite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG
+
+                Dim gewaehlt = CType(seite.erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.LANDANEX)
+
+                Assert.IsType(Of LANDANEX.Gestellsystem.KlemmsystemZweilagig)(gewaehlt.IGestellsystem)
+                Assert.Equal(2, gewaehlt.Typnummer)
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+            ModPVscout.c_FirmenEinstellungen = vorherFirma
+        End Try
+    End Sub
+
 End Class

@@ -50,7 +50,7 @@ Partial Public Class UserGestellsystem
 
         ' The type list must be filled before a type is selected, because only listed items can be
         ' selected.
-        GestellsystemtypenLaden(DirectCast(ParentForm, FrmGestellsystem).Dachart, d.GetDacheindeckung())
+        initGestellsystemTyp(DirectCast(ParentForm, FrmGestellsystem).Dachart, d.GetDacheindeckung())
 
         ' On a flat roof none of the first four branches can match, so only south or east-west
         ' mounting or the first type remains.
@@ -89,7 +89,7 @@ Partial Public Class UserGestellsystem
 
         ' The available hooks depend on the selected type, so they are loaded only after the type
         ' is chosen.
-        HakenLaden(d.GetDacheindeckung(), CType(cmbGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
+        initDachhaken(d.GetDacheindeckung(), CType(cmbGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
 
         If gS.Dachhaken IsNot Nothing AndAlso cmbHaken.Items.Count > 0 Then
             For y As Integer = 0 To cmbHaken.Items.Count - 1
@@ -178,22 +178,6 @@ Partial Public Class UserGestellsystem
                 Me.AnstellwinkelComboBox.SelectedIndex = i
                 Exit For
             End If
-        Next
-    End Sub
-
-    ' Aus den Aufrufern: bietet die LANDANEX-Systeme an, die zu Dachart und Eindeckung passen.
-    Private Sub GestellsystemtypenLaden(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung)
-        Me.cmbGestellsystemtyp.Items.Clear()
-        For Each typ As PVscout.Gestellsystem.Gestellsystemtyp In PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.LANDANEX, p_Dachart, p_Dacheindeckung)
-            Me.cmbGestellsystemtyp.Items.Add(typ)
-        Next
-    End Sub
-
-    ' Aus den Aufrufern: bietet die Befestigungsmittel für Eindeckung und System an.
-    Private Sub HakenLaden(ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_Gestellsystemtyp As PVscout.Gestellsystem.Gestellsystemtyp)
-        Me.cmbHaken.Items.Clear()
-        For Each h As LANDANEX.Artikel.Haken In Me.getBFMsFuerDacheindeckung(p_Dacheindeckung, p_Gestellsystemtyp)
-            Me.cmbHaken.Items.Add(h)
         Next
     End Sub
 

@@ -5,7 +5,7 @@ Partial Public Class UserGestellsystem
     Inherits Galnelio.UserControl
     Implements Galnelio.IUserGestellsystemTyp
 
-    Private Sub comboGestellsystemTyp_SelectedIndexChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub comboGestellsystemTyp_SelectedIndexChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles comboGestellsystemTyp.SelectedIndexChanged
         '======================================================================================================================================================================
         Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = PVscout.Dachzeichnung.DatenDachzeichnung.Instance
         ' Every optional control is hidden first, so each branch only shows what its rack type

@@ -4,33 +4,65 @@ Namespace LANDANEX.GUI
 ''' Wo ein Teil sie im InitializeComponent erzeugt, stehen sie hier nur deklariert; die übrigen entstehen mit dem Objekt.
 ''' </summary>
 Partial Class UserGestellsystem
-    Friend WithEvents AnstellwinkelComboBox As New Galnelio.Controls.ComboBox
     Friend WithEvents AufstaenderverkuerzungCheckBox As New Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents cbGrundtraegerKurzeSchiene As New Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents cbKurzeSchienenVerwenden As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cbSchieneDoppelt As New Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents cmbGestellsystemtyp As New Galnelio.Controls.ComboBox
-    Friend WithEvents cmbHaken As New Galnelio.Controls.ComboBox
     Friend WithEvents cmbSchiene As New Galnelio.Controls.ComboBox
     Friend WithEvents GrundtraegerComboBox As New Galnelio.Controls.ComboBox
-    Friend WithEvents lblHaken As New Galnelio.Controls.LabelLanguage
     Friend WithEvents ModuleQuerCheckBox As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents pnlAufstaenderung As New Galnelio.Controls.Panel
     Friend WithEvents VerbinderCheckBox As New Galnelio.Controls.CheckBoxLanguage
 
     ''' <summary>
-    ''' Haken und Gestellsystemtyp, die GestellsystemAufGUISchreiben in cmbHaken und cmbGestellsystemtyp
-    ''' zeigt, unter den Namen, unter denen erstelleGestellsystemVonGUI die Auswahl liest.
+    ''' Die Steuerelemente des Designer-Teils (UserGestellsystem.2.Designer) unter den Namen, unter denen
+    ''' GestellsystemAufGUISchreiben sie füllt und erstelleGestellsystemVonGUI die Auswahl liest: dieselbe
+    ''' Liste der Gestellsystemtypen, die der Haken mit ihrer Beschriftung, die Optionen kurzer Grund- und
+    ''' Modulträger und der Aufständerungswinkel, die der Typ-Handler (UserGestellsystem.4) je Typ zeigt.
     ''' </summary>
-    Friend ReadOnly Property DachhakenComboBox As Galnelio.Controls.ComboBox
+    Friend ReadOnly Property cmbGestellsystemtyp As Galnelio.Controls.ComboBox
         Get
-            Return cmbHaken
+            Return comboGestellsystemTyp
         End Get
     End Property
 
     Friend ReadOnly Property GestellsystemTypComboBox As Galnelio.Controls.ComboBox
         Get
-            Return cmbGestellsystemtyp
+            Return comboGestellsystemTyp
+        End Get
+    End Property
+
+    Friend ReadOnly Property cmbHaken As Galnelio.Controls.ComboBox
+        Get
+            Return comboDachhaken
+        End Get
+    End Property
+
+    Friend ReadOnly Property DachhakenComboBox As Galnelio.Controls.ComboBox
+        Get
+            Return comboDachhaken
+        End Get
+    End Property
+
+    Friend ReadOnly Property lblHaken As Galnelio.Controls.LabelLanguage
+        Get
+            Return labBefestigungsmittel
+        End Get
+    End Property
+
+    Friend ReadOnly Property cbGrundtraegerKurzeSchiene As Galnelio.Controls.CheckBoxLanguage
+        Get
+            Return cbGrundTragerkurzVerwenden
+        End Get
+    End Property
+
+    Friend ReadOnly Property cbKurzeSchienenVerwenden As Galnelio.Controls.CheckBoxLanguage
+        Get
+            Return cbModulTragerkurzVerwenden
+        End Get
+    End Property
+
+    Friend ReadOnly Property AnstellwinkelComboBox As Galnelio.Controls.ComboBox
+        Get
+            Return comboAustaenderungsWinkel_Grad
         End Get
     End Property
 End Class
