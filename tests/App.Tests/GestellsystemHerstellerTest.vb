@@ -20,7 +20,7 @@ Public Class GestellsystemHerstellerTest
     ''' es für den Hersteller tut; darauf eine Reihe aus 4 Modulen 400 x 600 mm (hochkant) ab der
     ''' linken unteren Ecke; jedes Modulfeld legt sein Gestell in die Dachelemente.
     ''' </summary>
-    Friend Shared Function Lege(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByRef r_Bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe, Optional ByVal p_Flachdach As Boolean = False) As List(Of Controls.Rail)
+    Friend Shared Function Lege(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByRef r_Bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe, Optional ByVal p_Flachdach As Boolean = False, Optional ByVal p_SystemDesBildschirms As Boolean = False) As List(Of Controls.Rail)
         Using fenster As New Form()
             Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
             daten.Dachart = If(p_Flachdach, Galnelio.Typ.Dachart.FLACHDACH, Galnelio.Typ.Dachart.SATTELDACH)
@@ -33,9 +33,15 @@ Public Class GestellsystemHerstellerTest
                 ModPVscout.g_projekt.Daecherliste.Add(daten)
                 ModPVscout.setzeSelektiertesDachID(daten.ID)
             End If
-            Dim args As Object() = {p_Basis, daten}
-            daten.Gestellsystem = GetType(GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, args)
-            daten.BaseGestellsystem = CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem)
+            If p_SystemDesBildschirms Then
+                ' das System, das der Bildschirm des Herstellers gebaut hat, wie das OK es dem Dach gibt
+                daten.BaseGestellsystem = p_Basis
+                daten.Gestellsystem = p_Basis.IGestellsystem
+            Else
+                Dim args As Object() = {p_Basis, daten}
+                daten.Gestellsystem = GetType(GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, args)
+                daten.BaseGestellsystem = CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem)
+            End If
 
             Dim dach As New UserRoofComplete()
             fenster.Controls.Add(dach)

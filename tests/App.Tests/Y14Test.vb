@@ -13,7 +13,7 @@ Public Class Y14Test
         Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
         Dim basis = X14HerstellerTest.Waehle(Of PVscout.BaseGestellsystem.LANDANEX)()
         Assert.IsType(Of LANDANEX.Gestellsystem.EinlegesystemEinlagig)(basis.IGestellsystem)
-        Assert.Equal(8, GestellsystemHerstellerTest.Lege(basis, bedarf).Count)
+        Assert.Equal(8, GestellsystemHerstellerTest.Lege(basis, bedarf, False, True).Count)
     End Sub
 
 End Class
