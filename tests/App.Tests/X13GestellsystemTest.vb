@@ -36,7 +36,7 @@ Public Class X13GestellsystemTest
     ''' die AluGrid-Aufständerung, denn getMoeglicheTypen führt sie nun; ihre Modulfelder legen die
     ''' Schienen in die Dachzeichnung. Dazu braucht das AluGrid das Windblech seines Winkels (Tabelle
     ''' AluGrid_WindsafeBleche) und dessen Artikel aus der mitgelieferten Calnovia-Unterkonstruktion
-    ''' (Datenbank_Unterkonstruktion.dat, aus dem Datenbankordner der Anwenderdaten gelesen).
+    ''' (Datenbank_Calnovia_Unterkonstruktion.dat, aus dem Datenbankordner der Anwenderdaten gelesen).
     ''' Rechnung wie GestellsystemHerstellerTest: 4 Module Kante an Kante sind 4 Felder, je 2 Schienen.
     ''' </summary>
     <Fact>
@@ -49,10 +49,10 @@ Public Class X13GestellsystemTest
             Dim datenbank As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
             IO.Directory.CreateDirectory(datenbank)
             Dim quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            Do Until IO.File.Exists(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Unterkonstruktion.dat"))
+            Do Until IO.File.Exists(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Calnovia_Unterkonstruktion.dat"))
                 quelle = quelle.Parent
             Loop
-            IO.File.Copy(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Unterkonstruktion.dat"), datenbank & "Datenbank_Unterkonstruktion.dat")
+            IO.File.Copy(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Calnovia_Unterkonstruktion.dat"), datenbank & "Datenbank_Calnovia_Unterkonstruktion.dat")
             ModDatenbankCalnovia.resetDatenbanken()
             ModPVscout.g_projekt = New Projekt()
 

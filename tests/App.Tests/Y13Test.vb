@@ -26,10 +26,10 @@ Public Class Y13Test
             Dim datenbank As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
             IO.Directory.CreateDirectory(datenbank)
             Dim quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            Do Until IO.File.Exists(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Unterkonstruktion.dat"))
+            Do Until IO.File.Exists(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Calnovia_Unterkonstruktion.dat"))
                 quelle = quelle.Parent
             Loop
-            IO.File.Copy(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Unterkonstruktion.dat"), datenbank & "Datenbank_Unterkonstruktion.dat")
+            IO.File.Copy(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Datenbank/Datenbank_Calnovia_Unterkonstruktion.dat"), datenbank & "Datenbank_Calnovia_Unterkonstruktion.dat")
             ModDatenbankCalnovia.resetDatenbanken()
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort(String.Empty)

@@ -42,13 +42,18 @@ Namespace Galnelio.Helper
 
             ''' <summary>
             ''' Dateiname, unter dem ein Objekt des Typs p_Typ in einem Ordner liegt: bei einer Liste
-            ''' der Name des Elementtyps, z.B. List(Of DbPreise) ergibt "Datenbank_DbPreise.dat".
+            ''' der Name des Elementtyps, z.B. List(Of DbPreise) ergibt "Datenbank_DbPreise.dat". Die Artikel
+            ''' eines Herstellers (Namensraum außerhalb Galnelio/PVscout) tragen dessen Namen davor, denn
+            ''' mehrere Hersteller haben Klassen gleichen Namens (Haken, Klemme ...):
+            ''' List(Of RALLATIX.Artikel.Haken) ergibt "Datenbank_RALLATIX_Haken.dat".
             ''' </summary>
             Public Shared Function getDateiname(ByVal p_Typ As Type) As String
                 Dim l_Typ As Type = p_Typ
                 If l_Typ.IsGenericType AndAlso l_Typ.GetGenericArguments().Length = 1 Then l_Typ = l_Typ.GetGenericArguments()(0)
                 If l_Typ.IsArray Then l_Typ = l_Typ.GetElementType()
-                Return "Datenbank_" & l_Typ.Name & ".dat"
+                Dim l_Hersteller As String = If(l_Typ.Namespace, "").Split("."c)(0)
+                If l_Hersteller = "" OrElse l_Hersteller = "Galnelio" OrElse l_Hersteller = "PVscout" Then Return "Datenbank_" & l_Typ.Name & ".dat"
+                Return "Datenbank_" & l_Hersteller & "_" & l_Typ.Name & ".dat"
             End Function
 
             Public Shared Function getDateiname() As String
