@@ -7,17 +7,17 @@ Partial Class UserGestellsystem
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(UserGestellsystem))
-        Me.CheckBox1 = New Galnelio.Controls.CheckBoxLanguage()
-        Me.ComboBox2 = New Galnelio.Controls.ComboBox()
-        Me.Label1 = New Galnelio.Controls.LabelLanguage()
-        Me.Label2 = New Galnelio.Controls.LabelLanguage()
-        Me.ComboBox1 = New Galnelio.Controls.ComboBoxLanguage()
-        Me.ComboBox3 = New Galnelio.Controls.ComboBox()
-        Me.Label3 = New Galnelio.Controls.LabelLanguage()
-        Me.Label4 = New Galnelio.Controls.LabelLanguage()
-        Me.ComboBox4 = New Galnelio.Controls.ComboBoxLanguage()
-        Me.GroupBox1 = New Galnelio.Controls.GroupBoxLanguage()
-        Me.GroupBox2 = New Galnelio.Controls.GroupBoxLanguage()
+        Me.cbHolzschraube = New Galnelio.Controls.CheckBoxLanguage()
+        Me.comboGrundProfilArt = New Galnelio.Controls.ComboBox()
+        Me.labGestellsystemTyp = New Galnelio.Controls.LabelLanguage()
+        Me.labGestellsystemSchiene = New Galnelio.Controls.LabelLanguage()
+        Me.comboGestellsystemTyp = New Galnelio.Controls.ComboBoxLanguage()
+        Me.comboTraegerProfilArt = New Galnelio.Controls.ComboBox()
+        Me.labBefestigungsmittel = New Galnelio.Controls.LabelLanguage()
+        Me.labGestellsystemTraegerSchiene = New Galnelio.Controls.LabelLanguage()
+        Me.comboDachhaken = New Galnelio.Controls.ComboBoxLanguage()
+        Me.grpGestellsystem = New Galnelio.Controls.GroupBoxLanguage()
+        Me.gbDatenflachdach = New Galnelio.Controls.GroupBoxLanguage()
         Me.tbValue1 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.tbValue2 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.tbValue3 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
@@ -25,218 +25,218 @@ Partial Class UserGestellsystem
         Me.tbValue4 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.tbValue5 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.tbValue6 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-        Me.GroupBox3 = New Galnelio.Controls.GroupBoxLanguage()
+        Me.gbDatenGB_IR = New Galnelio.Controls.GroupBoxLanguage()
         Me.tbValue7 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.CheckBox3 = New Galnelio.Controls.CheckBoxLanguage()
         Me.tbValue8 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.tbValue9 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-        Me.PictureBox1 = New Galnelio.Controls.PictureBox()
-        Me.ComboBox6 = New Galnelio.Controls.ComboBox()
-        Me.PictureBox2 = New Galnelio.Controls.PictureBox()
-        Me.PictureBox3 = New Galnelio.Controls.PictureBox()
-        Me.ComboBox5 = New Galnelio.Controls.ComboBoxLanguage()
-        Me.PictureBox4 = New Galnelio.Controls.PictureBox()
-        Me.PictureBox5 = New Galnelio.Controls.PictureBox()
-        Me.Label5 = New Galnelio.Controls.LabelLanguage()
-        Me.ComboBox7 = New Galnelio.Controls.ComboBox()
-        Me.Label6 = New Galnelio.Controls.LabelLanguage()
-        Me.GroupBox1.SuspendLayout()
-        Me.GroupBox2.SuspendLayout()
-        Me.GroupBox3.SuspendLayout()
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox4, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.PictureBox5, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.picTraegerprofil = New Galnelio.Controls.PictureBox()
+        Me.comboAustaenderungsWinkel_Grad = New Galnelio.Controls.ComboBoxLanguage()
+        Me.picLogo = New Galnelio.Controls.PictureBox()
+        Me.picGrundprofil = New Galnelio.Controls.PictureBox()
+        Me.comboHolzschraube = New Galnelio.Controls.ComboBoxLanguage()
+        Me.picTritonOstWest = New Galnelio.Controls.PictureBox()
+        Me.picTritonSued = New Galnelio.Controls.PictureBox()
+        Me.labEinheitAufstaenderungswinkel_Grad = New Galnelio.Controls.LabelLanguage()
+        Me.comboKlemme = New Galnelio.Controls.ComboBox()
+        Me.labKlemme = New Galnelio.Controls.LabelLanguage()
+        Me.grpGestellsystem.SuspendLayout()
+        Me.gbDatenflachdach.SuspendLayout()
+        Me.gbDatenGB_IR.SuspendLayout()
+        CType(Me.picTraegerprofil, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picLogo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picGrundprofil, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picTritonOstWest, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picTritonSued, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'CheckBox1
         '
-        Me.CheckBox1.BackColor = System.Drawing.Color.White
-        Me.CheckBox1.Checked = True
-        Me.CheckBox1.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.CheckBox1.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBox1.ForeColor = System.Drawing.Color.Black
-        Me.CheckBox1.Location = New System.Drawing.Point(25, 125)
-        Me.CheckBox1.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
-        Me.CheckBox1.Name = "CheckBox1"
-        Me.CheckBox1.Size = New System.Drawing.Size(22, 24)
-        Me.CheckBox1.TabIndex = 3
-        Me.CheckBox1.Text = Nothing
-        Me.CheckBox1.UseVisualStyleBackColor = True
-        Me.CheckBox1.Visible = False
+        Me.cbHolzschraube.BackColor = System.Drawing.Color.White
+        Me.cbHolzschraube.Checked = True
+        Me.cbHolzschraube.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.cbHolzschraube.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cbHolzschraube.ForeColor = System.Drawing.Color.Black
+        Me.cbHolzschraube.Location = New System.Drawing.Point(25, 125)
+        Me.cbHolzschraube.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
+        Me.cbHolzschraube.Name = "cbHolzschraube"
+        Me.cbHolzschraube.Size = New System.Drawing.Size(22, 24)
+        Me.cbHolzschraube.TabIndex = 3
+        Me.cbHolzschraube.Text = Nothing
+        Me.cbHolzschraube.UseVisualStyleBackColor = True
+        Me.cbHolzschraube.Visible = False
         '
         'ComboBox3
         '
-        Me.ComboBox3.BackColor = System.Drawing.Color.White
-        Me.ComboBox3.BackColor = System.Drawing.Color.White
-        Me.ComboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox3.DropDownWidth = 200
-        Me.ComboBox3.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.ComboBox3.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox3.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox3.Location = New System.Drawing.Point(25, 235)
-        Me.ComboBox3.Name = "ComboBox3"
-        Me.ComboBox3.Size = New System.Drawing.Size(240, 23)
-        Me.ComboBox3.TabIndex = 11
+        Me.comboTraegerProfilArt.BackColor = System.Drawing.Color.White
+        Me.comboTraegerProfilArt.BackColor = System.Drawing.Color.White
+        Me.comboTraegerProfilArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboTraegerProfilArt.DropDownWidth = 200
+        Me.comboTraegerProfilArt.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.comboTraegerProfilArt.ForeColor = System.Drawing.Color.Black
+        Me.comboTraegerProfilArt.ForeColor = System.Drawing.Color.Black
+        Me.comboTraegerProfilArt.Location = New System.Drawing.Point(25, 235)
+        Me.comboTraegerProfilArt.Name = "comboTraegerProfilArt"
+        Me.comboTraegerProfilArt.Size = New System.Drawing.Size(240, 23)
+        Me.comboTraegerProfilArt.TabIndex = 11
         '
         'Label3
         '
-        Me.Label3.BackColor = System.Drawing.Color.Transparent
-        Me.Label3.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.Label3.ForeColor = System.Drawing.Color.Black
-        Me.Label3.ForeColor = System.Drawing.Color.Black
-        Me.Label3.Location = New System.Drawing.Point(20, 160)
-        Me.Label3.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(245, 23)
-        Me.Label3.TabIndex = 10
-        Me.Label3.Tag = "Label3"
-        Me.Label3.Text = "Label3"
-        Me.Label3.Visible = True
+        Me.labBefestigungsmittel.BackColor = System.Drawing.Color.Transparent
+        Me.labBefestigungsmittel.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.labBefestigungsmittel.ForeColor = System.Drawing.Color.Black
+        Me.labBefestigungsmittel.ForeColor = System.Drawing.Color.Black
+        Me.labBefestigungsmittel.Location = New System.Drawing.Point(20, 160)
+        Me.labBefestigungsmittel.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labBefestigungsmittel.Name = "labBefestigungsmittel"
+        Me.labBefestigungsmittel.Size = New System.Drawing.Size(245, 23)
+        Me.labBefestigungsmittel.TabIndex = 10
+        Me.labBefestigungsmittel.Tag = "Label3"
+        Me.labBefestigungsmittel.Text = "Label3"
+        Me.labBefestigungsmittel.Visible = True
         '
         'Label2
         '
-        Me.Label2.BackColor = System.Drawing.Color.Transparent
-        Me.Label2.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.Label2.ForeColor = System.Drawing.Color.Black
-        Me.Label2.ForeColor = System.Drawing.Color.Black
-        Me.Label2.Location = New System.Drawing.Point(20, 75)
-        Me.Label2.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(245, 23)
-        Me.Label2.TabIndex = 5
-        Me.Label2.Tag = "Label2"
-        Me.Label2.Text = "Label2"
-        Me.Label2.Visible = True
+        Me.labGestellsystemSchiene.BackColor = System.Drawing.Color.Transparent
+        Me.labGestellsystemSchiene.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.labGestellsystemSchiene.ForeColor = System.Drawing.Color.Black
+        Me.labGestellsystemSchiene.ForeColor = System.Drawing.Color.Black
+        Me.labGestellsystemSchiene.Location = New System.Drawing.Point(20, 75)
+        Me.labGestellsystemSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemSchiene.Name = "labGestellsystemSchiene"
+        Me.labGestellsystemSchiene.Size = New System.Drawing.Size(245, 23)
+        Me.labGestellsystemSchiene.TabIndex = 5
+        Me.labGestellsystemSchiene.Tag = "Label2"
+        Me.labGestellsystemSchiene.Text = "Label2"
+        Me.labGestellsystemSchiene.Visible = True
         '
         'ComboBox2
         '
-        Me.ComboBox2.BackColor = System.Drawing.Color.White
-        Me.ComboBox2.BackColor = System.Drawing.Color.White
-        Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox2.DropDownWidth = 200
-        Me.ComboBox2.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.ComboBox2.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox2.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox2.Location = New System.Drawing.Point(25, 100)
-        Me.ComboBox2.Name = "ComboBox2"
-        Me.ComboBox2.Size = New System.Drawing.Size(240, 23)
-        Me.ComboBox2.Sorted = True
-        Me.ComboBox2.TabIndex = 7
+        Me.comboGrundProfilArt.BackColor = System.Drawing.Color.White
+        Me.comboGrundProfilArt.BackColor = System.Drawing.Color.White
+        Me.comboGrundProfilArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboGrundProfilArt.DropDownWidth = 200
+        Me.comboGrundProfilArt.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.comboGrundProfilArt.ForeColor = System.Drawing.Color.Black
+        Me.comboGrundProfilArt.ForeColor = System.Drawing.Color.Black
+        Me.comboGrundProfilArt.Location = New System.Drawing.Point(25, 100)
+        Me.comboGrundProfilArt.Name = "comboGrundProfilArt"
+        Me.comboGrundProfilArt.Size = New System.Drawing.Size(240, 23)
+        Me.comboGrundProfilArt.Sorted = True
+        Me.comboGrundProfilArt.TabIndex = 7
         '
         'ComboBox4
         '
-        Me.ComboBox4.BackColor = System.Drawing.Color.White
-        Me.ComboBox4.BackColor = System.Drawing.Color.White
-        Me.ComboBox4.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox4.DropDownWidth = 200
-        Me.ComboBox4.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.ComboBox4.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox4.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox4.Items.AddRange(New Object() {"Item1", "Item2", "Item3", "Item4"})
-        Me.ComboBox4.Location = New System.Drawing.Point(25, 185)
-        Me.ComboBox4.Name = "ComboBox4"
-        Me.ComboBox4.Size = New System.Drawing.Size(240, 23)
-        Me.ComboBox4.TabIndex = 11
+        Me.comboDachhaken.BackColor = System.Drawing.Color.White
+        Me.comboDachhaken.BackColor = System.Drawing.Color.White
+        Me.comboDachhaken.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboDachhaken.DropDownWidth = 200
+        Me.comboDachhaken.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.comboDachhaken.ForeColor = System.Drawing.Color.Black
+        Me.comboDachhaken.ForeColor = System.Drawing.Color.Black
+        Me.comboDachhaken.Items.AddRange(New Object() {"Item1", "Item2", "Item3", "Item4"})
+        Me.comboDachhaken.Location = New System.Drawing.Point(25, 185)
+        Me.comboDachhaken.Name = "comboDachhaken"
+        Me.comboDachhaken.Size = New System.Drawing.Size(240, 23)
+        Me.comboDachhaken.TabIndex = 11
         '
         'Label4
         '
-        Me.Label4.BackColor = System.Drawing.Color.Transparent
-        Me.Label4.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.Label4.ForeColor = System.Drawing.Color.Black
-        Me.Label4.ForeColor = System.Drawing.Color.Black
-        Me.Label4.Location = New System.Drawing.Point(20, 210)
-        Me.Label4.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(245, 23)
-        Me.Label4.TabIndex = 10
-        Me.Label4.Tag = "Label4"
-        Me.Label4.Text = "Label4"
-        Me.Label4.Visible = True
+        Me.labGestellsystemTraegerSchiene.BackColor = System.Drawing.Color.Transparent
+        Me.labGestellsystemTraegerSchiene.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.labGestellsystemTraegerSchiene.ForeColor = System.Drawing.Color.Black
+        Me.labGestellsystemTraegerSchiene.ForeColor = System.Drawing.Color.Black
+        Me.labGestellsystemTraegerSchiene.Location = New System.Drawing.Point(20, 210)
+        Me.labGestellsystemTraegerSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemTraegerSchiene.Name = "labGestellsystemTraegerSchiene"
+        Me.labGestellsystemTraegerSchiene.Size = New System.Drawing.Size(245, 23)
+        Me.labGestellsystemTraegerSchiene.TabIndex = 10
+        Me.labGestellsystemTraegerSchiene.Tag = "Label4"
+        Me.labGestellsystemTraegerSchiene.Text = "Label4"
+        Me.labGestellsystemTraegerSchiene.Visible = True
         '
         'Label1
         '
-        Me.Label1.BackColor = System.Drawing.Color.Transparent
-        Me.Label1.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.Label1.ForeColor = System.Drawing.Color.Black
-        Me.Label1.ForeColor = System.Drawing.Color.Black
-        Me.Label1.Location = New System.Drawing.Point(20, 20)
-        Me.Label1.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(302, 23)
-        Me.Label1.TabIndex = 0
-        Me.Label1.Tag = "Label1"
-        Me.Label1.Text = "Label1"
-        Me.Label1.Visible = True
+        Me.labGestellsystemTyp.BackColor = System.Drawing.Color.Transparent
+        Me.labGestellsystemTyp.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.labGestellsystemTyp.ForeColor = System.Drawing.Color.Black
+        Me.labGestellsystemTyp.ForeColor = System.Drawing.Color.Black
+        Me.labGestellsystemTyp.Location = New System.Drawing.Point(20, 20)
+        Me.labGestellsystemTyp.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemTyp.Name = "labGestellsystemTyp"
+        Me.labGestellsystemTyp.Size = New System.Drawing.Size(302, 23)
+        Me.labGestellsystemTyp.TabIndex = 0
+        Me.labGestellsystemTyp.Tag = "Label1"
+        Me.labGestellsystemTyp.Text = "Label1"
+        Me.labGestellsystemTyp.Visible = True
         '
         'ComboBox1
         '
-        Me.ComboBox1.BackColor = System.Drawing.Color.White
-        Me.ComboBox1.BackColor = System.Drawing.Color.White
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.DropDownWidth = 200
-        Me.ComboBox1.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.ComboBox1.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox1.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox1.Location = New System.Drawing.Point(25, 45)
-        Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(307, 23)
-        Me.ComboBox1.TabIndex = 1
+        Me.comboGestellsystemTyp.BackColor = System.Drawing.Color.White
+        Me.comboGestellsystemTyp.BackColor = System.Drawing.Color.White
+        Me.comboGestellsystemTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboGestellsystemTyp.DropDownWidth = 200
+        Me.comboGestellsystemTyp.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.comboGestellsystemTyp.ForeColor = System.Drawing.Color.Black
+        Me.comboGestellsystemTyp.ForeColor = System.Drawing.Color.Black
+        Me.comboGestellsystemTyp.Location = New System.Drawing.Point(25, 45)
+        Me.comboGestellsystemTyp.Name = "comboGestellsystemTyp"
+        Me.comboGestellsystemTyp.Size = New System.Drawing.Size(307, 23)
+        Me.comboGestellsystemTyp.TabIndex = 1
         '
         'GroupBox1
         '
-        Me.GroupBox1.BackColor = System.Drawing.Color.White
-        Me.GroupBox1.Controls.Add(Me.Label6)
-        Me.GroupBox1.Controls.Add(Me.ComboBox7)
-        Me.GroupBox1.Controls.Add(Me.Label5)
-        Me.GroupBox1.Controls.Add(Me.PictureBox5)
-        Me.GroupBox1.Controls.Add(Me.PictureBox4)
-        Me.GroupBox1.Controls.Add(Me.ComboBox6)
-        Me.GroupBox1.Controls.Add(Me.PictureBox3)
-        Me.GroupBox1.Controls.Add(Me.PictureBox2)
-        Me.GroupBox1.Controls.Add(Me.Label2)
-        Me.GroupBox1.Controls.Add(Me.ComboBox2)
-        Me.GroupBox1.Controls.Add(Me.Label3)
-        Me.GroupBox1.Controls.Add(Me.ComboBox3)
-        Me.GroupBox1.Controls.Add(Me.ComboBox4)
-        Me.GroupBox1.Controls.Add(Me.Label4)
-        Me.GroupBox1.Controls.Add(Me.Label1)
-        Me.GroupBox1.Controls.Add(Me.ComboBox1)
-        Me.GroupBox1.Controls.Add(Me.CheckBox1)
-        Me.GroupBox1.Controls.Add(Me.ComboBox5)
-        Me.GroupBox1.Controls.Add(Me.PictureBox1)
-        Me.GroupBox1.Controls.Add(Me.GroupBox2)
-        Me.GroupBox1.DoubleBuffered = True
-        Me.GroupBox1.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.GroupBox1.Location = New System.Drawing.Point(0, 0)
-        Me.GroupBox1.Margin = New System.Windows.Forms.Padding(0)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
-        Me.GroupBox1.Size = New System.Drawing.Size(653, 365)
-        Me.GroupBox1.TabIndex = 0
-        Me.GroupBox1.Tag = "GroupBox1"
-        Me.GroupBox1.Text = "GroupBox1"
+        Me.grpGestellsystem.BackColor = System.Drawing.Color.White
+        Me.grpGestellsystem.Controls.Add(Me.labKlemme)
+        Me.grpGestellsystem.Controls.Add(Me.comboKlemme)
+        Me.grpGestellsystem.Controls.Add(Me.labEinheitAufstaenderungswinkel_Grad)
+        Me.grpGestellsystem.Controls.Add(Me.picTritonSued)
+        Me.grpGestellsystem.Controls.Add(Me.picTritonOstWest)
+        Me.grpGestellsystem.Controls.Add(Me.comboAustaenderungsWinkel_Grad)
+        Me.grpGestellsystem.Controls.Add(Me.picGrundprofil)
+        Me.grpGestellsystem.Controls.Add(Me.picLogo)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemSchiene)
+        Me.grpGestellsystem.Controls.Add(Me.comboGrundProfilArt)
+        Me.grpGestellsystem.Controls.Add(Me.labBefestigungsmittel)
+        Me.grpGestellsystem.Controls.Add(Me.comboTraegerProfilArt)
+        Me.grpGestellsystem.Controls.Add(Me.comboDachhaken)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemTraegerSchiene)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemTyp)
+        Me.grpGestellsystem.Controls.Add(Me.comboGestellsystemTyp)
+        Me.grpGestellsystem.Controls.Add(Me.cbHolzschraube)
+        Me.grpGestellsystem.Controls.Add(Me.comboHolzschraube)
+        Me.grpGestellsystem.Controls.Add(Me.picTraegerprofil)
+        Me.grpGestellsystem.Controls.Add(Me.gbDatenflachdach)
+        Me.grpGestellsystem.DoubleBuffered = True
+        Me.grpGestellsystem.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.grpGestellsystem.Location = New System.Drawing.Point(0, 0)
+        Me.grpGestellsystem.Margin = New System.Windows.Forms.Padding(0)
+        Me.grpGestellsystem.Name = "grpGestellsystem"
+        Me.grpGestellsystem.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
+        Me.grpGestellsystem.Size = New System.Drawing.Size(653, 365)
+        Me.grpGestellsystem.TabIndex = 0
+        Me.grpGestellsystem.Tag = "GroupBox1"
+        Me.grpGestellsystem.Text = "GroupBox1"
         '
         'GroupBox2
         '
-        Me.GroupBox2.BackColor = System.Drawing.Color.White
-        Me.GroupBox2.Controls.Add(Me.GroupBox3)
-        Me.GroupBox2.Controls.Add(Me.tbValue6)
-        Me.GroupBox2.Controls.Add(Me.tbValue5)
-        Me.GroupBox2.Controls.Add(Me.tbValue4)
-        Me.GroupBox2.Controls.Add(Me.CheckBox2)
-        Me.GroupBox2.Controls.Add(Me.tbValue3)
-        Me.GroupBox2.Controls.Add(Me.tbValue2)
-        Me.GroupBox2.Controls.Add(Me.tbValue1)
-        Me.GroupBox2.DoubleBuffered = True
-        Me.GroupBox2.Location = New System.Drawing.Point(20, 75)
-        Me.GroupBox2.Margin = New System.Windows.Forms.Padding(0)
-        Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
-        Me.GroupBox2.Size = New System.Drawing.Size(312, 290)
-        Me.GroupBox2.TabIndex = 43
-        Me.GroupBox2.Text = Nothing
+        Me.gbDatenflachdach.BackColor = System.Drawing.Color.White
+        Me.gbDatenflachdach.Controls.Add(Me.gbDatenGB_IR)
+        Me.gbDatenflachdach.Controls.Add(Me.tbValue6)
+        Me.gbDatenflachdach.Controls.Add(Me.tbValue5)
+        Me.gbDatenflachdach.Controls.Add(Me.tbValue4)
+        Me.gbDatenflachdach.Controls.Add(Me.CheckBox2)
+        Me.gbDatenflachdach.Controls.Add(Me.tbValue3)
+        Me.gbDatenflachdach.Controls.Add(Me.tbValue2)
+        Me.gbDatenflachdach.Controls.Add(Me.tbValue1)
+        Me.gbDatenflachdach.DoubleBuffered = True
+        Me.gbDatenflachdach.Location = New System.Drawing.Point(20, 75)
+        Me.gbDatenflachdach.Margin = New System.Windows.Forms.Padding(0)
+        Me.gbDatenflachdach.Name = "gbDatenflachdach"
+        Me.gbDatenflachdach.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
+        Me.gbDatenflachdach.Size = New System.Drawing.Size(312, 290)
+        Me.gbDatenflachdach.TabIndex = 43
+        Me.gbDatenflachdach.Text = Nothing
         '
         'tbValue1
         '
@@ -379,19 +379,19 @@ Partial Class UserGestellsystem
         '
         'GroupBox3
         '
-        Me.GroupBox3.BackColor = System.Drawing.Color.White
-        Me.GroupBox3.Controls.Add(Me.tbValue9)
-        Me.GroupBox3.Controls.Add(Me.tbValue8)
-        Me.GroupBox3.Controls.Add(Me.CheckBox3)
-        Me.GroupBox3.Controls.Add(Me.tbValue7)
-        Me.GroupBox3.DoubleBuffered = True
-        Me.GroupBox3.Location = New System.Drawing.Point(4, 119)
-        Me.GroupBox3.Margin = New System.Windows.Forms.Padding(0)
-        Me.GroupBox3.Name = "GroupBox3"
-        Me.GroupBox3.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
-        Me.GroupBox3.Size = New System.Drawing.Size(308, 171)
-        Me.GroupBox3.TabIndex = 42
-        Me.GroupBox3.Text = Nothing
+        Me.gbDatenGB_IR.BackColor = System.Drawing.Color.White
+        Me.gbDatenGB_IR.Controls.Add(Me.tbValue9)
+        Me.gbDatenGB_IR.Controls.Add(Me.tbValue8)
+        Me.gbDatenGB_IR.Controls.Add(Me.CheckBox3)
+        Me.gbDatenGB_IR.Controls.Add(Me.tbValue7)
+        Me.gbDatenGB_IR.DoubleBuffered = True
+        Me.gbDatenGB_IR.Location = New System.Drawing.Point(4, 119)
+        Me.gbDatenGB_IR.Margin = New System.Windows.Forms.Padding(0)
+        Me.gbDatenGB_IR.Name = "gbDatenGB_IR"
+        Me.gbDatenGB_IR.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
+        Me.gbDatenGB_IR.Size = New System.Drawing.Size(308, 171)
+        Me.gbDatenGB_IR.TabIndex = 42
+        Me.gbDatenGB_IR.Text = Nothing
         '
         'tbValue7
         '
@@ -472,147 +472,147 @@ Partial Class UserGestellsystem
         '
         'PictureBox1
         '
-        Me.PictureBox1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.PictureBox1.Location = New System.Drawing.Point(480, 239)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(133, 97)
-        Me.PictureBox1.TabIndex = 26
-        Me.PictureBox1.TabStop = False
+        Me.picTraegerprofil.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.picTraegerprofil.Location = New System.Drawing.Point(480, 239)
+        Me.picTraegerprofil.Name = "picTraegerprofil"
+        Me.picTraegerprofil.Size = New System.Drawing.Size(133, 97)
+        Me.picTraegerprofil.TabIndex = 26
+        Me.picTraegerprofil.TabStop = False
         '
         'ComboBox5
         '
-        Me.ComboBox5.BackColor = System.Drawing.Color.White
-        Me.ComboBox5.BackColor = System.Drawing.Color.White
-        Me.ComboBox5.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox5.DropDownWidth = 400
-        Me.ComboBox5.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.ComboBox5.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox5.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox5.Items.AddRange(New Object() {"Item1", "Item2", "Item3", "Item4"})
-        Me.ComboBox5.Location = New System.Drawing.Point(51, 125)
-        Me.ComboBox5.Name = "ComboBox5"
-        Me.ComboBox5.Size = New System.Drawing.Size(214, 23)
-        Me.ComboBox5.Sorted = True
-        Me.ComboBox5.TabIndex = 23
+        Me.comboHolzschraube.BackColor = System.Drawing.Color.White
+        Me.comboHolzschraube.BackColor = System.Drawing.Color.White
+        Me.comboHolzschraube.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboHolzschraube.DropDownWidth = 400
+        Me.comboHolzschraube.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.comboHolzschraube.ForeColor = System.Drawing.Color.Black
+        Me.comboHolzschraube.ForeColor = System.Drawing.Color.Black
+        Me.comboHolzschraube.Items.AddRange(New Object() {"Item1", "Item2", "Item3", "Item4"})
+        Me.comboHolzschraube.Location = New System.Drawing.Point(51, 125)
+        Me.comboHolzschraube.Name = "comboHolzschraube"
+        Me.comboHolzschraube.Size = New System.Drawing.Size(214, 23)
+        Me.comboHolzschraube.Sorted = True
+        Me.comboHolzschraube.TabIndex = 23
         '
         'PictureBox2
         '
-        Me.PictureBox2.BackgroundImage = CType(resources.GetObject("PictureBox2.BackgroundImage"), System.Drawing.Image)
-        Me.PictureBox2.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.PictureBox2.Location = New System.Drawing.Point(480, 42)
-        Me.PictureBox2.Name = "PictureBox2"
-        Me.PictureBox2.Size = New System.Drawing.Size(129, 89)
-        Me.PictureBox2.TabIndex = 24
-        Me.PictureBox2.TabStop = False
+        Me.picLogo.BackgroundImage = CType(resources.GetObject("PictureBox2.BackgroundImage"), System.Drawing.Image)
+        Me.picLogo.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.picLogo.Location = New System.Drawing.Point(480, 42)
+        Me.picLogo.Name = "picLogo"
+        Me.picLogo.Size = New System.Drawing.Size(129, 89)
+        Me.picLogo.TabIndex = 24
+        Me.picLogo.TabStop = False
         '
         'PictureBox3
         '
-        Me.PictureBox3.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.PictureBox3.Location = New System.Drawing.Point(480, 136)
-        Me.PictureBox3.Name = "PictureBox3"
-        Me.PictureBox3.Size = New System.Drawing.Size(133, 97)
-        Me.PictureBox3.TabIndex = 25
-        Me.PictureBox3.TabStop = False
+        Me.picGrundprofil.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.picGrundprofil.Location = New System.Drawing.Point(480, 136)
+        Me.picGrundprofil.Name = "picGrundprofil"
+        Me.picGrundprofil.Size = New System.Drawing.Size(133, 97)
+        Me.picGrundprofil.TabIndex = 25
+        Me.picGrundprofil.TabStop = False
         '
         'ComboBox6
         '
-        Me.ComboBox6.BackColor = System.Drawing.Color.White
-        Me.ComboBox6.BackColor = System.Drawing.Color.White
-        Me.ComboBox6.DisplayMember = "Name"
-        Me.ComboBox6.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox6.DropDownWidth = 200
-        Me.ComboBox6.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.ComboBox6.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox6.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox6.Location = New System.Drawing.Point(338, 45)
-        Me.ComboBox6.Name = "ComboBox6"
-        Me.ComboBox6.Size = New System.Drawing.Size(91, 23)
-        Me.ComboBox6.Sorted = True
-        Me.ComboBox6.TabIndex = 27
+        Me.comboAustaenderungsWinkel_Grad.BackColor = System.Drawing.Color.White
+        Me.comboAustaenderungsWinkel_Grad.BackColor = System.Drawing.Color.White
+        Me.comboAustaenderungsWinkel_Grad.DisplayMember = "Name"
+        Me.comboAustaenderungsWinkel_Grad.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboAustaenderungsWinkel_Grad.DropDownWidth = 200
+        Me.comboAustaenderungsWinkel_Grad.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.comboAustaenderungsWinkel_Grad.ForeColor = System.Drawing.Color.Black
+        Me.comboAustaenderungsWinkel_Grad.ForeColor = System.Drawing.Color.Black
+        Me.comboAustaenderungsWinkel_Grad.Location = New System.Drawing.Point(338, 45)
+        Me.comboAustaenderungsWinkel_Grad.Name = "comboAustaenderungsWinkel_Grad"
+        Me.comboAustaenderungsWinkel_Grad.Size = New System.Drawing.Size(91, 23)
+        Me.comboAustaenderungsWinkel_Grad.Sorted = True
+        Me.comboAustaenderungsWinkel_Grad.TabIndex = 27
         '
         'PictureBox4
         '
-        Me.PictureBox4.BackgroundImage = CType(resources.GetObject("PictureBox4.BackgroundImage"), System.Drawing.Image)
-        Me.PictureBox4.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.PictureBox4.Enabled = False
-        Me.PictureBox4.Location = New System.Drawing.Point(341, 136)
-        Me.PictureBox4.Name = "PictureBox4"
-        Me.PictureBox4.Size = New System.Drawing.Size(133, 97)
-        Me.PictureBox4.TabIndex = 28
-        Me.PictureBox4.TabStop = False
-        Me.PictureBox4.Visible = False
+        Me.picTritonOstWest.BackgroundImage = CType(resources.GetObject("PictureBox4.BackgroundImage"), System.Drawing.Image)
+        Me.picTritonOstWest.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.picTritonOstWest.Enabled = False
+        Me.picTritonOstWest.Location = New System.Drawing.Point(341, 136)
+        Me.picTritonOstWest.Name = "picTritonOstWest"
+        Me.picTritonOstWest.Size = New System.Drawing.Size(133, 97)
+        Me.picTritonOstWest.TabIndex = 28
+        Me.picTritonOstWest.TabStop = False
+        Me.picTritonOstWest.Visible = False
         '
         'PictureBox5
         '
-        Me.PictureBox5.BackgroundImage = CType(resources.GetObject("PictureBox5.BackgroundImage"), System.Drawing.Image)
-        Me.PictureBox5.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.PictureBox5.Enabled = False
-        Me.PictureBox5.Location = New System.Drawing.Point(341, 136)
-        Me.PictureBox5.Name = "PictureBox5"
-        Me.PictureBox5.Size = New System.Drawing.Size(133, 97)
-        Me.PictureBox5.TabIndex = 29
-        Me.PictureBox5.TabStop = False
-        Me.PictureBox5.Visible = False
+        Me.picTritonSued.BackgroundImage = CType(resources.GetObject("PictureBox5.BackgroundImage"), System.Drawing.Image)
+        Me.picTritonSued.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.picTritonSued.Enabled = False
+        Me.picTritonSued.Location = New System.Drawing.Point(341, 136)
+        Me.picTritonSued.Name = "picTritonSued"
+        Me.picTritonSued.Size = New System.Drawing.Size(133, 97)
+        Me.picTritonSued.TabIndex = 29
+        Me.picTritonSued.TabStop = False
+        Me.picTritonSued.Visible = False
         '
         'Label5
         '
-        Me.Label5.BackColor = System.Drawing.Color.Transparent
-        Me.Label5.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.Label5.ForeColor = System.Drawing.Color.Black
-        Me.Label5.ForeColor = System.Drawing.Color.Black
-        Me.Label5.Location = New System.Drawing.Point(432, 44)
-        Me.Label5.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(57, 23)
-        Me.Label5.TabIndex = 32
-        Me.Label5.Tag = "Label5"
-        Me.Label5.Text = "Label5"
-        Me.Label5.Visible = True
+        Me.labEinheitAufstaenderungswinkel_Grad.BackColor = System.Drawing.Color.Transparent
+        Me.labEinheitAufstaenderungswinkel_Grad.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.labEinheitAufstaenderungswinkel_Grad.ForeColor = System.Drawing.Color.Black
+        Me.labEinheitAufstaenderungswinkel_Grad.ForeColor = System.Drawing.Color.Black
+        Me.labEinheitAufstaenderungswinkel_Grad.Location = New System.Drawing.Point(432, 44)
+        Me.labEinheitAufstaenderungswinkel_Grad.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labEinheitAufstaenderungswinkel_Grad.Name = "labEinheitAufstaenderungswinkel_Grad"
+        Me.labEinheitAufstaenderungswinkel_Grad.Size = New System.Drawing.Size(57, 23)
+        Me.labEinheitAufstaenderungswinkel_Grad.TabIndex = 32
+        Me.labEinheitAufstaenderungswinkel_Grad.Tag = "Label5"
+        Me.labEinheitAufstaenderungswinkel_Grad.Text = "Label5"
+        Me.labEinheitAufstaenderungswinkel_Grad.Visible = True
         '
         'ComboBox7
         '
-        Me.ComboBox7.BackColor = System.Drawing.Color.White
-        Me.ComboBox7.BackColor = System.Drawing.Color.White
-        Me.ComboBox7.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox7.DropDownWidth = 200
-        Me.ComboBox7.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.ComboBox7.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox7.ForeColor = System.Drawing.Color.Black
-        Me.ComboBox7.Location = New System.Drawing.Point(25, 285)
-        Me.ComboBox7.Name = "ComboBox7"
-        Me.ComboBox7.Size = New System.Drawing.Size(240, 23)
-        Me.ComboBox7.TabIndex = 34
+        Me.comboKlemme.BackColor = System.Drawing.Color.White
+        Me.comboKlemme.BackColor = System.Drawing.Color.White
+        Me.comboKlemme.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboKlemme.DropDownWidth = 200
+        Me.comboKlemme.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.comboKlemme.ForeColor = System.Drawing.Color.Black
+        Me.comboKlemme.ForeColor = System.Drawing.Color.Black
+        Me.comboKlemme.Location = New System.Drawing.Point(25, 285)
+        Me.comboKlemme.Name = "comboKlemme"
+        Me.comboKlemme.Size = New System.Drawing.Size(240, 23)
+        Me.comboKlemme.TabIndex = 34
         '
         'Label6
         '
-        Me.Label6.BackColor = System.Drawing.Color.Transparent
-        Me.Label6.Font = New System.Drawing.Font("Segoe UI", 9.0!)
-        Me.Label6.ForeColor = System.Drawing.Color.Black
-        Me.Label6.ForeColor = System.Drawing.Color.Black
-        Me.Label6.Location = New System.Drawing.Point(20, 260)
-        Me.Label6.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(245, 23)
-        Me.Label6.TabIndex = 33
-        Me.Label6.Tag = "Label6"
-        Me.Label6.Text = "Label6"
-        Me.Label6.Visible = True
+        Me.labKlemme.BackColor = System.Drawing.Color.Transparent
+        Me.labKlemme.Font = New System.Drawing.Font("Segoe UI", 9.0!)
+        Me.labKlemme.ForeColor = System.Drawing.Color.Black
+        Me.labKlemme.ForeColor = System.Drawing.Color.Black
+        Me.labKlemme.Location = New System.Drawing.Point(20, 260)
+        Me.labKlemme.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labKlemme.Name = "labKlemme"
+        Me.labKlemme.Size = New System.Drawing.Size(245, 23)
+        Me.labKlemme.TabIndex = 33
+        Me.labKlemme.Tag = "Label6"
+        Me.labKlemme.Text = "Label6"
+        Me.labKlemme.Visible = True
         '
         'UserGestellsystem
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.grpGestellsystem)
         Me.Name = "UserGestellsystem"
         Me.Size = New System.Drawing.Size(653, 365)
         Me.Tag = "UserGestellsystem"
-        Me.GroupBox1.ResumeLayout(False)
-        Me.GroupBox2.ResumeLayout(False)
-        Me.GroupBox3.ResumeLayout(False)
-        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox4, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.PictureBox5, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpGestellsystem.ResumeLayout(False)
+        Me.gbDatenflachdach.ResumeLayout(False)
+        Me.gbDatenGB_IR.ResumeLayout(False)
+        CType(Me.picTraegerprofil, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picLogo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picGrundprofil, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picTritonOstWest, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picTritonSued, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub

@@ -101,8 +101,8 @@ Namespace Renvotro.GUI
             ' Integer.MinValue marks "no tilt angle" when the combo box is disabled. If it is
             ' enabled but nothing is selected, CInt of Nothing yields 0, not this marker.
             Dim anstellwinkel As Integer = Integer.MinValue
-            If CmbAnstellwinkel.Enabled Then
-                anstellwinkel = CInt(CmbAnstellwinkel.SelectedItem)
+            If comboAustaenderungsWinkel_Grad.Enabled Then
+                anstellwinkel = CInt(comboAustaenderungsWinkel_Grad.SelectedItem)
             End If
 
             ' This is read even when p_DatenVonOberflaecheUbernehmen is False, so the layer count
@@ -202,17 +202,17 @@ Namespace Renvotro.GUI
         Public Sub initAnstellwinkel(ByVal p_Winkel As Integer) Implements Galnelio.IUserGestellsystemTyp.initAnstellwinkel
             If p_Winkel = 10 OrElse p_Winkel = 15 OrElse p_Winkel = 20 Then
                 ' Clearing first keeps repeated calls from adding duplicate angles.
-                CmbAnstellwinkel.Items.Clear()
-                CmbAnstellwinkel.Items.Add(10)
-                CmbAnstellwinkel.Items.Add(15)
+                comboAustaenderungsWinkel_Grad.Items.Clear()
+                comboAustaenderungsWinkel_Grad.Items.Add(10)
+                comboAustaenderungsWinkel_Grad.Items.Add(15)
                 ' 20 degrees is offered only for east-west racks. Asking for 20 with another type
                 ' selects a value not in the list.
                 If CType(comboGestellsystemTyp.SelectedItem, Gestellsystemtyp).Equals(GestellsystemManager.RENVOTRO_OSTWEST) Then
-                    CmbAnstellwinkel.Items.Add(20)
+                    comboAustaenderungsWinkel_Grad.Items.Add(20)
                 End If
                 ' The items are boxed Integers, so the selection matches by value, and CInt in
                 ' erstelleGestellsystemVonGUI reads it back unchanged.
-                CmbAnstellwinkel.SelectedItem = p_Winkel
+                comboAustaenderungsWinkel_Grad.SelectedItem = p_Winkel
             End If
         End Sub
 

@@ -116,49 +116,49 @@ Partial Public Class UserGestellsystem
 
     Private Sub initSchienen()
 
-        Me.cmboSchiene.Items.Clear()
-        Me.cmboSchieneZweiteLage.Items.Clear()
+        Me.comboGrundProfilArt.Items.Clear()
+        Me.comboTraegerProfilArt.Items.Clear()
 
-        Me.cmboSchieneZweiteLage.Visible = True
-        Me.cmboSchiene.Visible = True
-        Me.lblSchiene.Visible = True
-        Me.lblSchieneZweiteLage.Visible = True
+        Me.comboTraegerProfilArt.Visible = True
+        Me.comboGrundProfilArt.Visible = True
+        Me.labGestellsystemSchiene.Visible = True
+        Me.labGestellsystemTraegerSchiene.Visible = True
 
         ' The single-layer system fills only the first rail list from the roof covering and hides
         ' the second layer.
         If CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_EINLAGIG Then
-            Me.lblSchieneZweiteLage.Visible = False
-            Me.cmboSchieneZweiteLage.Visible = False
+            Me.labGestellsystemTraegerSchiene.Visible = False
+            Me.comboTraegerProfilArt.Visible = False
 
             For Each l_Schiene As Renvotro.Typ.Schienentyp In Renvotro.Typ.Schienentyp.GetSchienentypen(CType(getAktuellesDach().Dacheindeckung, Dacheindeckung))
-                Me.cmboSchiene.Items.Add(l_Schiene)
+                Me.comboGrundProfilArt.Items.Add(l_Schiene)
             Next
 
-            If Me.cmboSchiene.Items.Count > 0 Then
-                If Me.cmboSchiene.SelectedIndex = -1 Then
-                    Me.cmboSchiene.SelectedIndex = 0
+            If Me.comboGrundProfilArt.Items.Count > 0 Then
+                If Me.comboGrundProfilArt.SelectedIndex = -1 Then
+                    Me.comboGrundProfilArt.SelectedIndex = 0
                 End If
             End If
 
         ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_ZWEILAGIG Then
             ' In the two-layer system the first layer holds only a text entry from getText. The
             ' real rail types for the covering go into the second layer.
-            Me.cmboSchiene.Items.Add(getText(""))
+            Me.comboGrundProfilArt.Items.Add(getText(""))
 
-            If Me.cmboSchiene.Items.Count > 0 Then
-                If Me.cmboSchiene.SelectedIndex = -1 Then
-                    Me.cmboSchiene.SelectedIndex = 0
+            If Me.comboGrundProfilArt.Items.Count > 0 Then
+                If Me.comboGrundProfilArt.SelectedIndex = -1 Then
+                    Me.comboGrundProfilArt.SelectedIndex = 0
                 End If
             End If
 
             For Each l_Schiene As Renvotro.Typ.Schienentyp In Renvotro.Typ.Schienentyp.GetSchienentypen(CType(getAktuellesDach().Dacheindeckung, Dacheindeckung))
-                Me.cmboSchieneZweiteLage.Items.Add(l_Schiene)
+                Me.comboTraegerProfilArt.Items.Add(l_Schiene)
             Next
 
             ' The second layer preselects its second entry, and only when it has at least two.
-            If Me.cmboSchieneZweiteLage.Items.Count > 1 Then
-                If Me.cmboSchieneZweiteLage.SelectedIndex = -1 Then
-                    Me.cmboSchieneZweiteLage.SelectedIndex = 1
+            If Me.comboTraegerProfilArt.Items.Count > 1 Then
+                If Me.comboTraegerProfilArt.SelectedIndex = -1 Then
+                    Me.comboTraegerProfilArt.SelectedIndex = 1
                 End If
             End If
 
@@ -166,22 +166,22 @@ Partial Public Class UserGestellsystem
             ' Both Chronos variants get only getText entries in both lists. The single-layer
             ' variant also hides the second layer.
             If CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_EINLAGIG_CHRONOS Then
-                Me.lblSchieneZweiteLage.Visible = False
-                Me.cmboSchieneZweiteLage.Visible = False
+                Me.labGestellsystemTraegerSchiene.Visible = False
+                Me.comboTraegerProfilArt.Visible = False
             End If
 
-            Me.cmboSchiene.Items.Add(getText(""))
-            Me.cmboSchieneZweiteLage.Items.Add(getText(""))
+            Me.comboGrundProfilArt.Items.Add(getText(""))
+            Me.comboTraegerProfilArt.Items.Add(getText(""))
 
-            If Me.cmboSchiene.Items.Count > 0 Then
-                If Me.cmboSchiene.SelectedIndex = -1 Then
-                    Me.cmboSchiene.SelectedIndex = 0
+            If Me.comboGrundProfilArt.Items.Count > 0 Then
+                If Me.comboGrundProfilArt.SelectedIndex = -1 Then
+                    Me.comboGrundProfilArt.SelectedIndex = 0
                 End If
             End If
 
-            If Me.cmboSchieneZweiteLage.Items.Count > 0 Then
-                If Me.cmboSchieneZweiteLage.SelectedIndex = -1 Then
-                    Me.cmboSchieneZweiteLage.SelectedIndex = 0
+            If Me.comboTraegerProfilArt.Items.Count > 0 Then
+                If Me.comboTraegerProfilArt.SelectedIndex = -1 Then
+                    Me.comboTraegerProfilArt.SelectedIndex = 0
                 End If
             End If
         End If

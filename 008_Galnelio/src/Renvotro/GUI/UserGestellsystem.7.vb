@@ -22,6 +22,8 @@ Partial Public Class UserGestellsystem
             eindeckung = CType(DatenDachzeichnung.getInstance().Dacheindeckung, Galnelio.Typ.Dacheindeckung)
         End If
 
+        ' Die Flachdach-Eingaben liegen über den Schienen- und Hakenlisten; sie gelten nur auf dem Flachdach (wie PanelFlachdach in .2).
+        Me.gbDatenflachdach.Visible = Galnelio.Typ.Dachart.FLACHDACH.Equals(Me.Parent.Dachart)
         Me.initGestellsystemTyp(Me.Parent.Dachart, eindeckung)
         Me.setGestellsystemTyp(gestell, Galnelio.Typ.Dachart.FLACHDACH.Equals(Me.Parent.Dachart))
 

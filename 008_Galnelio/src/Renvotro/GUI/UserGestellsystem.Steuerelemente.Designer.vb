@@ -7,10 +7,8 @@ Partial Class UserGestellsystem
     Friend WithEvents cbBemassungOstWest As New Galnelio.Controls.ComboBox
     Friend WithEvents cboGestellsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents cbUserDefinedDimension As New Galnelio.Controls.ComboBox
-    Friend WithEvents CheckBox1 As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents CheckBox2 As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents CheckBox3 As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents CmbAnstellwinkel As New Galnelio.Controls.ComboBox
     Friend WithEvents CmbArtikel_Haken As New Galnelio.Controls.ComboBox
     Friend WithEvents CmbArtikel_Klemme As New Galnelio.Controls.ComboBox
     Friend WithEvents CmbArtikel_Profil As New Galnelio.Controls.ComboBox
@@ -19,29 +17,11 @@ Partial Class UserGestellsystem
     Friend WithEvents cmboDachhaken As New Galnelio.Controls.ComboBox
     Friend WithEvents cmboGestellsystemTyp As New Galnelio.Controls.ComboBox
     Friend WithEvents cmboKlemme As New Galnelio.Controls.ComboBox
-    Friend WithEvents cmboSchiene As New Galnelio.Controls.ComboBox
-    Friend WithEvents cmboSchieneZweiteLage As New Galnelio.Controls.ComboBox
     Friend WithEvents cmboSchraube As New Galnelio.Controls.ComboBox
     Friend WithEvents CmbSchienentyp As New Galnelio.Controls.ComboBox
     Friend WithEvents comboAnzahlReihen As New Galnelio.Controls.ComboBox
     Friend WithEvents comboAufstaenderung As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBox1 As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBox2 As Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBox3 As Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBox4 As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBox5 As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBox6 As Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBox7 As Galnelio.Controls.ComboBox
     Friend WithEvents comboBreite As New Galnelio.Controls.ComboBox
-    Friend WithEvents GroupBox1 As Galnelio.Controls.GroupBoxLanguage
-    Friend WithEvents GroupBox2 As Galnelio.Controls.GroupBoxLanguage
-    Friend WithEvents GroupBox3 As Galnelio.Controls.GroupBoxLanguage
-    Friend WithEvents Label1 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents Label2 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents Label3 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents Label4 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents Label5 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents Label6 As Galnelio.Controls.LabelLanguage
     Friend WithEvents labelAbstand As New Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelAnzahlReihen As New Galnelio.Controls.LabelLanguage
     Friend WithEvents labelAufstaederung As New Galnelio.Controls.LabelLanguage
@@ -52,16 +32,9 @@ Partial Class UserGestellsystem
     Friend WithEvents LabelQuerschienen As New Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelSchienen As New Galnelio.Controls.LabelLanguage
     Friend WithEvents labelTraegerProfilArt As New Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblSchiene As New Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblSchieneZweiteLage As New Galnelio.Controls.LabelLanguage
     Friend WithEvents panelBemassungEinstellung As New Galnelio.Controls.Panel
     Friend WithEvents PanelFlachdach As New Galnelio.Controls.Panel
     Friend WithEvents PanelHinweis As New Galnelio.Controls.Panel
-    Friend WithEvents PictureBox1 As Galnelio.Controls.PictureBox
-    Friend WithEvents PictureBox2 As Galnelio.Controls.PictureBox
-    Friend WithEvents PictureBox3 As Galnelio.Controls.PictureBox
-    Friend WithEvents PictureBox4 As Galnelio.Controls.PictureBox
-    Friend WithEvents PictureBox5 As Galnelio.Controls.PictureBox
     Friend WithEvents pictureGrundProfilArt As New Galnelio.Controls.PictureBox
     Friend WithEvents pictureTraegerProfilArt As New Galnelio.Controls.PictureBox
     Friend WithEvents tbAbstandLuftdurchlass_mm As New Galnelio.Controls.TextBoxDescValueUnitLanguage

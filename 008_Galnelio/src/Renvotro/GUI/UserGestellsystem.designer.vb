@@ -16,26 +16,26 @@ Partial Class UserGestellsystem
     'Wird vom Windows Form-Designer benötigt.
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents cbHolzschraube As New Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents cbHolzschraube As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents labBefestigungsmittel As Galnelio.Controls.LabelLanguage
-    Friend WithEvents comboDachhaken As New Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents comboTraegerProfilArt As New Galnelio.Controls.ComboBox
+    Friend WithEvents comboDachhaken As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents comboTraegerProfilArt As Galnelio.Controls.ComboBox
     Friend WithEvents labGestellsystemSchiene As Galnelio.Controls.LabelLanguage
     Friend WithEvents labGestellsystemTyp As Galnelio.Controls.LabelLanguage
-    Friend WithEvents comboGestellsystemTyp As New Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents comboGestellsystemTyp As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents grpGestellsystem As Galnelio.Controls.GroupBoxLanguage
-    Friend WithEvents comboGrundProfilArt As New Galnelio.Controls.ComboBox
+    Friend WithEvents comboGrundProfilArt As Galnelio.Controls.ComboBox
     Friend WithEvents labGestellsystemTraegerSchiene As Galnelio.Controls.LabelLanguage
-    Friend WithEvents comboHolzschraube As New Galnelio.Controls.ComboBox
+    Friend WithEvents comboHolzschraube As Galnelio.Controls.ComboBox
     Friend WithEvents picLogo As Galnelio.Controls.PictureBox
     Friend WithEvents picTraegerprofil As Galnelio.Controls.PictureBox
     Friend WithEvents picGrundprofil As Galnelio.Controls.PictureBox
-    Friend WithEvents comboAustaenderungsWinkel_Grad As New Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents comboAustaenderungsWinkel_Grad As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents picTritonOstWest As Galnelio.Controls.PictureBox
     Friend WithEvents picTritonSued As Galnelio.Controls.PictureBox
     Friend WithEvents labEinheitAufstaenderungswinkel_Grad As Galnelio.Controls.LabelLanguage
     Friend WithEvents labKlemme As Galnelio.Controls.LabelLanguage
-    Friend WithEvents comboKlemme As New Galnelio.Controls.ComboBox
+    Friend WithEvents comboKlemme As Galnelio.Controls.ComboBox
     Friend WithEvents cbHangabtritskraftVernachlaessigbar As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents tbHaftreibungsbeiwert As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbTopograhiebeiwert As Galnelio.Controls.TextBoxDescValueUnitLanguage
