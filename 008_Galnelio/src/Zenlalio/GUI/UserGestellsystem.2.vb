@@ -43,36 +43,40 @@ Partial Public Class UserGestellsystem
 
         If istFlachdach Then
             Me.LabelDachart.Text = ""
-            Me.PanelFlachdach.BringToFront()
+            Me.pAufstaenderung.BringToFront()
         Else
             Me.LabelDachart.Text = ""
-            Me.PanelSchraegdach.BringToFront()
+            Me.pSchraegdach.BringToFront()
         End If
 
         ' Roof data comes from the shared drawing instance, not from the passed mounting system.
         Me.DachdatenAnzeigen(datenDachzeichnung.Dach, datenDachzeichnung.Gebaeude, datenDachzeichnung.Standort)
 
+        ' Die Auswahllisten von Typ und Haken füllen initGestellsystem (.5) und initDachhaken (.4), die sonst nur
+        ' die verborgene Laufzeithilfe (.9) ruft: zuerst die Typen, nach der Typwahl die Haken.
+        Me.initGestellsystem(CType(Me.ParentForm, FrmGestellsystem).Dachart, datenDachzeichnung.Dacheindeckung, datenDachzeichnung.DachKonstruktion)
+
         ' Gestellsystem auswählen
         If gestellsystem.IstEinlagig Then
-            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_EINLAGIG
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_EINLAGIG
         ElseIf gestellsystem.IstZweilagig Then
-            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG
         ElseIf gestellsystem.istTRfixS Then
-            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ
         ElseIf gestellsystem.istTRfixL Then
-            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG
         ElseIf gestellsystem.istAufstaenderungOstWestDuo Then
-            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST
         ElseIf gestellsystem.istAufstaenderungDuo10 Then
-            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10
         ElseIf gestellsystem.istAufstaenderungDuo18 Then
-            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18
         ElseIf gestellsystem.istAufstaenderungOstWestBox Then
-            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST
         ElseIf gestellsystem.istAufstaenderungBox Then
-            Me.ComboBoxGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED
         Else
-            Me.ComboBoxGestellsystem.SelectedIndex = 0
+            Me.comboGestellsystemTyp.SelectedIndex = 0
         End If
 
         Me.FortschrittAnzeigen(10)
@@ -83,13 +87,15 @@ Partial Public Class UserGestellsystem
 
             Me.LastenAnzeigen(datenDachzeichnung.Gebaeude, datenDachzeichnung.Standort, Nothing)
 
+            Me.initDachhaken(datenDachzeichnung.Dacheindeckung, datenDachzeichnung.DachKonstruktion, TryCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
+
             ' Haken suchen
-            If gestellsystem.Dachhaken IsNot Nothing AndAlso Me.ComboBoxHaken.Items.Count > 0 Then
-                For k As Integer = 0 To Me.ComboBoxHaken.Items.Count - 1
+            If gestellsystem.Dachhaken IsNot Nothing AndAlso Me.comboDachhaken.Items.Count > 0 Then
+                For k As Integer = 0 To Me.comboDachhaken.Items.Count - 1
                     ' Items that are not hooks are skipped before the comparison.
-                    If TypeOf Me.ComboBoxHaken.Items(k) Is Zenlalio.Artikel.Haken AndAlso gestellsystem.Dachhaken.Equals(CType(Me.ComboBoxHaken.Items(k), Zenlalio.Artikel.Haken)) Then
+                    If TypeOf Me.comboDachhaken.Items(k) Is Zenlalio.Artikel.Haken AndAlso gestellsystem.Dachhaken.Equals(CType(Me.comboDachhaken.Items(k), Zenlalio.Artikel.Haken)) Then
                         ' Haken in der ComboBox gefunden
-                        Me.ComboBoxHaken.SelectedIndex = k
+                        Me.comboDachhaken.SelectedIndex = k
                         Exit For
                     End If
                 Next
@@ -97,8 +103,8 @@ Partial Public Class UserGestellsystem
 
             ' If the stored hook is missing or not in the list, the first hook is used. An empty
             ' list leaves nothing selected.
-            If Me.ComboBoxHaken.SelectedIndex = -1 AndAlso Me.ComboBoxHaken.Items.Count > 0 Then
-                Me.ComboBoxHaken.SelectedIndex = 0
+            If Me.comboDachhaken.SelectedIndex = -1 AndAlso Me.comboDachhaken.Items.Count > 0 Then
+                Me.comboDachhaken.SelectedIndex = 0
             End If
 
             ' Rails are filled only after the hook is chosen, so each step works on the lists left
@@ -106,33 +112,33 @@ Partial Public Class UserGestellsystem
             Me.initSchienen()
 
             ' Schiene suchen
-            If gestellsystem.Modultraeger IsNot Nothing AndAlso Me.ComboBoxSchiene.Items.Count > 0 Then
-                For k As Integer = 0 To Me.ComboBoxSchiene.Items.Count - 1
-                    If CType(Me.ComboBoxSchiene.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Modultraeger) Then
+            If gestellsystem.Modultraeger IsNot Nothing AndAlso Me.comboTraegerProfilArt.Items.Count > 0 Then
+                For k As Integer = 0 To Me.comboTraegerProfilArt.Items.Count - 1
+                    If CType(Me.comboTraegerProfilArt.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Modultraeger) Then
                         ' Schiene in der ComboBox gefunden
-                        Me.ComboBoxSchiene.SelectedIndex = k
+                        Me.comboTraegerProfilArt.SelectedIndex = k
                         Exit For
                     End If
                 Next
             End If
 
-            If Me.ComboBoxSchiene.SelectedIndex = -1 AndAlso Me.ComboBoxSchiene.Items.Count > 0 Then
-                Me.ComboBoxSchiene.SelectedIndex = 0
+            If Me.comboTraegerProfilArt.SelectedIndex = -1 AndAlso Me.comboTraegerProfilArt.Items.Count > 0 Then
+                Me.comboTraegerProfilArt.SelectedIndex = 0
             End If
 
             ' Querschiene suchen
-            If gestellsystem.Grundtraeger IsNot Nothing AndAlso Me.ComboBoxQuerschiene.Items.Count > 0 Then
-                For k As Integer = 0 To Me.ComboBoxQuerschiene.Items.Count - 1
-                    If CType(Me.ComboBoxQuerschiene.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Grundtraeger) Then
+            If gestellsystem.Grundtraeger IsNot Nothing AndAlso Me.comboGrundProfilArt.Items.Count > 0 Then
+                For k As Integer = 0 To Me.comboGrundProfilArt.Items.Count - 1
+                    If CType(Me.comboGrundProfilArt.Items(k), Zenlalio.Typ.Schienentyp).Equals(gestellsystem.Grundtraeger) Then
                         ' Querschiene in der ComboBox gefunden
-                        Me.ComboBoxQuerschiene.SelectedIndex = k
+                        Me.comboGrundProfilArt.SelectedIndex = k
                         Exit For
                     End If
                 Next
             End If
 
-            If Me.ComboBoxQuerschiene.SelectedIndex = -1 AndAlso Me.ComboBoxQuerschiene.Items.Count > 0 Then
-                Me.ComboBoxQuerschiene.SelectedIndex = 0
+            If Me.comboGrundProfilArt.SelectedIndex = -1 AndAlso Me.comboGrundProfilArt.Items.Count > 0 Then
+                Me.comboGrundProfilArt.SelectedIndex = 0
             End If
 
             ' The clamp lists are built from the rail stored in the system, not from the rail
@@ -140,18 +146,18 @@ Partial Public Class UserGestellsystem
             Me.initKlemmen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Modultraeger)
 
             ' Klemmsystem suchen
-            If gestellsystem.Modulklemmen IsNot Nothing AndAlso Me.ComboBoxMittelklemme.Items.Count > 0 Then
-                For k As Integer = 0 To Me.ComboBoxMittelklemme.Items.Count - 1
-                    If CType(Me.ComboBoxMittelklemme.Items(k), Zenlalio.Typ.Klemmsystem).Equals(gestellsystem.Modulklemmen) Then
+            If gestellsystem.Modulklemmen IsNot Nothing AndAlso Me.comboKlemmsystem.Items.Count > 0 Then
+                For k As Integer = 0 To Me.comboKlemmsystem.Items.Count - 1
+                    If CType(Me.comboKlemmsystem.Items(k), Zenlalio.Typ.Klemmsystem).Equals(gestellsystem.Modulklemmen) Then
                         ' Klemmsystem in der ComboBox gefunden
-                        Me.ComboBoxMittelklemme.SelectedIndex = k
+                        Me.comboKlemmsystem.SelectedIndex = k
                         Exit For
                     End If
                 Next
             End If
 
-            If Me.ComboBoxMittelklemme.SelectedIndex = -1 AndAlso Me.ComboBoxMittelklemme.Items.Count > 0 Then
-                Me.ComboBoxMittelklemme.SelectedIndex = 0
+            If Me.comboKlemmsystem.SelectedIndex = -1 AndAlso Me.comboKlemmsystem.Items.Count > 0 Then
+                Me.comboKlemmsystem.SelectedIndex = 0
             End If
 
             Me.EndklemmenFuellen(CType(Me.ParentForm, FrmGestellsystem).PVModul, gestellsystem.Modultraeger)
@@ -177,8 +183,8 @@ Partial Public Class UserGestellsystem
                 Me.SchieneUebernehmen(gestellsystem.Modultraeger)
             Else
                 gewaehlteSchiene = Nothing
-                If Me.ComboBoxSchiene.SelectedIndex <> -1 Then
-                    gewaehlteSchiene = CType(Me.ComboBoxSchiene.SelectedItem, Zenlalio.Typ.Schienentyp)
+                If Me.comboTraegerProfilArt.SelectedIndex <> -1 Then
+                    gewaehlteSchiene = CType(Me.comboTraegerProfilArt.SelectedItem, Zenlalio.Typ.Schienentyp)
                 End If
                 Me.SchieneUebernehmen(gewaehlteSchiene)
             End If
@@ -328,7 +334,7 @@ Partial Public Class UserGestellsystem
 
     ' Wählt die Schiene in der Auswahl.
     Private Sub SchieneUebernehmen(ByVal p_Schienentyp As Global.Zenlalio.Typ.Schienentyp)
-        If p_Schienentyp IsNot Nothing AndAlso Me.ComboBoxSchiene.Items.Contains(p_Schienentyp) Then Me.ComboBoxSchiene.SelectedItem = p_Schienentyp
+        If p_Schienentyp IsNot Nothing AndAlso Me.comboTraegerProfilArt.Items.Contains(p_Schienentyp) Then Me.comboTraegerProfilArt.SelectedItem = p_Schienentyp
     End Sub
 
     ' Die Aufständerungswinkel stehen in der Auswahl des Designers.

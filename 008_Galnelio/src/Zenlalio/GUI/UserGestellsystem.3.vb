@@ -128,33 +128,33 @@ Partial Public Class UserGestellsystem
                     GelVerfeinerung = DirectCast(Me.ComboBoxGelaendekategorieVerfeinerung.SelectedItem, Galnelio.Standort.Typ.GelaendekategorieVerfeinerung)
                 End If
 
-                If Me.comboKlemmTyp.SelectedIndex <> -1 Then
-                    KlemmSys = DirectCast(Me.comboKlemmTyp.SelectedItem, Zenlalio.Typ.Klemmsystem)
+                If Me.comboKlemmsystem.SelectedIndex <> -1 Then
+                    KlemmSys = DirectCast(Me.comboKlemmsystem.SelectedItem, Zenlalio.Typ.Klemmsystem)
                 End If
             End If
 
             ' If no flat-roof variant matches, create_Gestellsystem is never called and g is
             ' returned unconfigured. On pitched roofs, the Else branch falls back to single-layer
             ' instead.
-            If DirectCast(Me.ComboBoxGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10 Then
+            If DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10 Then
                 ' SUED10 and SUED18 build the same rack type and the same expansion joint. The
                 ' only difference is the angle passed, 10 or 18. East-west also passes 10.
                 Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(False, True, 0D, 100D, 0D, 18000D)
                 create_Gestellsystem(g, Zenlalio.Typ.Gestellsystem.ZENLALIO_TRICFDUO_AUFSTAENDERUNG, PVModul, Windlast, Schneelast, GelaendeKat, WindLastzone, SchneeLastzone, GelVerfeinerung, Gebaeudehoehe, altGestellsystem.Dachneigung, False, Nothing, Nothing, Nothing, KlemmSys, AufstaenderungHoehe, 10, VerschatWinkel, EinlagigWindRichtung, verstaerkt, Nothing, 0, Staenderdisatnz, Dacheindeckung, Dehnungsfuge)
 
-            ElseIf DirectCast(Me.ComboBoxGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18 Then
+            ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18 Then
                 Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(False, True, 0D, 100D, 0D, 18000D)
                 create_Gestellsystem(g, Zenlalio.Typ.Gestellsystem.ZENLALIO_TRICFDUO_AUFSTAENDERUNG, PVModul, Windlast, Schneelast, GelaendeKat, WindLastzone, SchneeLastzone, GelVerfeinerung, Gebaeudehoehe, altGestellsystem.Dachneigung, False, Nothing, Nothing, Nothing, KlemmSys, AufstaenderungHoehe, 18, VerschatWinkel, EinlagigWindRichtung, verstaerkt, Nothing, 0, Staenderdisatnz, Dacheindeckung, Dehnungsfuge)
 
-            ElseIf DirectCast(Me.ComboBoxGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST Then
+            ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST Then
                 Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(False, True, 0D, 100D, 0D, 18000D)
                 create_Gestellsystem(g, Zenlalio.Typ.Gestellsystem.ZENLALIO_TRICFDUO_AUFSTAENDERUNG_OSTWEST, PVModul, Windlast, Schneelast, GelaendeKat, WindLastzone, SchneeLastzone, GelVerfeinerung, Gebaeudehoehe, altGestellsystem.Dachneigung, False, Nothing, Nothing, Nothing, KlemmSys, AufstaenderungHoehe, 10, VerschatWinkel, EinlagigWindRichtung, verstaerkt, Nothing, 0, Staenderdisatnz, Dacheindeckung, Dehnungsfuge)
 
-            ElseIf DirectCast(Me.ComboBoxGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED Then
+            ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_SUED Then
                 Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(True, True, 100D, 100D, 18000D, 18000D)
                 create_Gestellsystem(g, Zenlalio.Typ.Gestellsystem.ZENLALIO_TRICFBOX_AUFSTAENDERUNG, PVModul, Windlast, Schneelast, GelaendeKat, WindLastzone, SchneeLastzone, GelVerfeinerung, Gebaeudehoehe, altGestellsystem.Dachneigung, False, Nothing, Nothing, Nothing, KlemmSys, AufstaenderungHoehe, 10, VerschatWinkel, EinlagigWindRichtung, verstaerkt, Nothing, 0, Staenderdisatnz, Dacheindeckung, Dehnungsfuge)
 
-            ElseIf DirectCast(Me.ComboBoxGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST Then
+            ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST Then
                 Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(True, True, 100D, 100D, 18000D, 18000D)
                 create_Gestellsystem(g, Zenlalio.Typ.Gestellsystem.ZENLALIO_TRICFBOX_AUFSTAENDERUNG_OSTWEST, PVModul, Windlast, Schneelast, GelaendeKat, WindLastzone, SchneeLastzone, GelVerfeinerung, Gebaeudehoehe, altGestellsystem.Dachneigung, False, Nothing, Nothing, Nothing, KlemmSys, AufstaenderungHoehe, 10, VerschatWinkel, EinlagigWindRichtung, verstaerkt, Nothing, 0, Staenderdisatnz, Dacheindeckung, Dehnungsfuge)
             End If
@@ -164,22 +164,22 @@ Partial Public Class UserGestellsystem
             If p_DatenVonOberflaecheUbernehmen Then
                 ' The type check keeps non-hook entries from reaching the cast. Such entries leave
                 ' the hook data as Nothing.
-                If Me.ComboBoxAufstaenderunHaken.SelectedIndex <> -1 AndAlso TypeOf Me.ComboBoxAufstaenderunHaken.SelectedItem Is Zenlalio.Artikel.Haken Then
-                    kennwerteAufstaenderung = DirectCast(Me.ComboBoxAufstaenderunHaken.SelectedItem, Zenlalio.Artikel.Haken)
+                If Me.comboDachhaken.SelectedIndex <> -1 AndAlso TypeOf Me.comboDachhaken.SelectedItem Is Zenlalio.Artikel.Haken Then
+                    kennwerteAufstaenderung = DirectCast(Me.comboDachhaken.SelectedItem, Zenlalio.Artikel.Haken)
                 End If
 
-                If Me.ComboBoxTraegerprofilMt.SelectedIndex <> -1 Then
-                    SchienenArtSo = DirectCast(Me.ComboBoxTraegerprofilMt.SelectedItem, Zenlalio.Typ.Schienentyp)
+                If Me.comboTraegerProfilArt.SelectedIndex <> -1 Then
+                    SchienenArtSo = DirectCast(Me.comboTraegerProfilArt.SelectedItem, Zenlalio.Typ.Schienentyp)
                 End If
 
                 ' A hidden profile box is ignored even if it has a selection, so SchienenArtWo
                 ' stays Nothing.
-                If Me.ComboBoxTraegerprofilGt.Visible AndAlso Me.ComboBoxTraegerprofilGt.SelectedIndex <> -1 Then
-                    SchienenArtWo = DirectCast(Me.ComboBoxTraegerprofilGt.SelectedItem, Zenlalio.Typ.Schienentyp)
+                If Me.comboGrundProfilArt.Visible AndAlso Me.comboGrundProfilArt.SelectedIndex <> -1 Then
+                    SchienenArtWo = DirectCast(Me.comboGrundProfilArt.SelectedItem, Zenlalio.Typ.Schienentyp)
                 End If
 
-                If Me.comboKlemmTyp.SelectedIndex <> -1 Then
-                    KlemmSys = DirectCast(Me.comboKlemmTyp.SelectedItem, Zenlalio.Typ.Klemmsystem)
+                If Me.comboKlemmsystem.SelectedIndex <> -1 Then
+                    KlemmSys = DirectCast(Me.comboKlemmsystem.SelectedItem, Zenlalio.Typ.Klemmsystem)
                 End If
 
                 If Me.ComboBoxStaenderabstand.SelectedIndex <> -1 Then
@@ -197,18 +197,18 @@ Partial Public Class UserGestellsystem
                 Dacheindeckung = DirectCast(altGestellsystem.Dacheindeckung, Galnelio.Typ.Dacheindeckung)
             End If
 
-            If DirectCast(Me.ComboBoxGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_EINLAGIG Then
+            If DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_EINLAGIG Then
                 Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(True, False, 50D, 50D, 12000D, 12000D)
                 ' Pitched-roof racks get 0 for the stand height and for both angles and the wind
                 ' value, so the flat-roof inputs have no effect here.
                 create_Gestellsystem(g, Zenlalio.Typ.Gestellsystem.ZENLALIO_EINLAGIG, PVModul, Windlast, Schneelast, GelaendeKat, WindLastzone, SchneeLastzone, GelVerfeinerung, Gebaeudehoehe, altGestellsystem.Dachneigung, akkuAn, kennwerteAufstaenderung, SchienenArtSo, SchienenArtWo, KlemmSys, 0, 0, 0, 0, verstaerkt, Nothing, 0, Staenderdisatnz, Dacheindeckung, Dehnungsfuge)
 
-            ElseIf DirectCast(Me.ComboBoxGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG Then
+            ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG Then
                 Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(True, True, 50D, 50D, 12000D, 12000D)
                 create_Gestellsystem(g, Zenlalio.Typ.Gestellsystem.ZENLALIO_ZWEILAGIG, PVModul, Windlast, Schneelast, GelaendeKat, WindLastzone, SchneeLastzone, GelVerfeinerung, Gebaeudehoehe, altGestellsystem.Dachneigung, akkuAn, kennwerteAufstaenderung, SchienenArtSo, SchienenArtWo, KlemmSys, 0, 0, 0, 0, verstaerkt, Nothing, 0, Staenderdisatnz, Dacheindeckung, Dehnungsfuge)
 
-            ElseIf DirectCast(Me.ComboBoxGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ OrElse
-                DirectCast(Me.ComboBoxGestellsystemtyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG Then
+            ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ OrElse
+                DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG Then
                 Materialart = DirectCast(altGestellsystem.Materialart, Galnelio.Typ.Materialart)
                 Ueberstand = CDbl(altGestellsystem.Ueberstand)
                 Dehnungsfuge = New Galnelio.Dachzeichnung.Data.Dehnungsfuge(True, False, 50D, 0D, 6500D, 0D)
@@ -244,9 +244,9 @@ Partial Public Class UserGestellsystem
     Public ReadOnly Property TraegerProfilArtMt() As Zenlalio.Typ.Schienentyp
         Get
 
-            If Me.ComboBoxTraegerprofilMt IsNot Nothing AndAlso
-                Me.ComboBoxTraegerprofilMt.SelectedItem IsNot Nothing Then
-                Return DirectCast(Me.ComboBoxTraegerprofilMt.SelectedItem, Zenlalio.Typ.Schienentyp)
+            If Me.comboTraegerProfilArt IsNot Nothing AndAlso
+                Me.comboTraegerProfilArt.SelectedItem IsNot Nothing Then
+                Return DirectCast(Me.comboTraegerProfilArt.SelectedItem, Zenlalio.Typ.Schienentyp)
             End If
             Return Nothing
 
@@ -263,9 +263,9 @@ Partial Public Class UserGestellsystem
         Get
 
 
-            If Me.ComboBoxTraegerprofilGt IsNot Nothing AndAlso
-                Me.ComboBoxTraegerprofilGt.SelectedItem IsNot Nothing Then
-                Return DirectCast(Me.ComboBoxTraegerprofilGt.SelectedItem, Zenlalio.Typ.Schienentyp)
+            If Me.comboGrundProfilArt IsNot Nothing AndAlso
+                Me.comboGrundProfilArt.SelectedItem IsNot Nothing Then
+                Return DirectCast(Me.comboGrundProfilArt.SelectedItem, Zenlalio.Typ.Schienentyp)
             End If
             Return Nothing
 

@@ -69,26 +69,26 @@ Partial Public Class UserGestellsystem
     ''' </summary>
     Private Sub initDachhaken(p_Dacheindeckung As Dacheindeckung, p_Dachkonstruktion As Dachkonstruktion, p_Gestellsystem As PVscout.Gestellsystem.Gestellsystemtyp)
 
-        cmbDachhaken.Items.Clear()
+        comboDachhaken.Items.Clear()
 
         Dim TRfixEinlagigDachanker As List(Of String) = PVscout.Gestellsystem.Zenlalio.TRfixEinlagigTrapez.TRfixDachanker
         Dim TRfixEinlagigDachankerKurz As List(Of String) = PVscout.Gestellsystem.Zenlalio.TRfixEinlagigTrapez.TRfixDachankerKurz
         Dim TRfixEinlagigDachankerLang As List(Of String) = PVscout.Gestellsystem.Zenlalio.TRfixEinlagigTrapez.TRfixDachankerLang
 
-        ' The branch follows the selection in cmbGestellsystem; for any other system the hook list
+        ' The branch follows the selection in comboGestellsystemTyp; for any other system the hook list
         ' stays empty and nothing is preselected.
-        If CType(Me.cmbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_EINLAGIG OrElse CType(Me.cmbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG Then
+        If CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_EINLAGIG OrElse CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG Then
 
             'Alle kompatiblen Befestigungsmittel außer den Dachankern
             For Each haken As Zenlalio.Artikel.Haken In Me.getBFMsFuerDacheindeckung(p_Dacheindeckung)
                 ' Only article numbers in TRfixDachanker are excluded; a hook in just the short or
                 ' long anchor list still appears here.
                 If Not TRfixEinlagigDachanker.Contains(DirectCast(haken.Artikelnummer, String)) Then
-                    Me.cmbDachhaken.Items.Add(haken)
+                    Me.comboDachhaken.Items.Add(haken)
                 End If
             Next
 
-        ElseIf CType(Me.cmbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ Then
+        ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ Then
 
             'Kurze Dachanker
             For Each h_artikelnummer As String In TRfixEinlagigDachankerKurz
@@ -96,29 +96,29 @@ Partial Public Class UserGestellsystem
                 ' empty entries.
                 Dim haken As Zenlalio.Artikel.Haken = CType(getDatabaseHakenZenlalio(h_artikelnummer), Zenlalio.Artikel.Haken)
                 If haken IsNot Nothing Then
-                    Me.cmbDachhaken.Items.Add(haken)
+                    Me.comboDachhaken.Items.Add(haken)
                 End If
             Next
 
-        ElseIf CType(Me.cmbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG Then
+        ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG Then
 
             'Lange Dachanker
             For Each h_artikelnummer As String In TRfixEinlagigDachankerLang
                 Dim haken As Zenlalio.Artikel.Haken = CType(getDatabaseHakenZenlalio(h_artikelnummer), Zenlalio.Artikel.Haken)
                 If haken IsNot Nothing Then
-                    Me.cmbDachhaken.Items.Add(haken)
+                    Me.comboDachhaken.Items.Add(haken)
                 End If
             Next
 
         End If
 
         'Befestigungsmittel vorauswählen
-        If Me.cmbDachhaken.Items.Count > 0 Then
+        If Me.comboDachhaken.Items.Count > 0 Then
             If p_Dacheindeckung = Dacheindeckung.ZIEGEL_DACHPFANNE Then
-                Me.cmbDachhaken.SelectedItem = getDatabaseHakenZenlalio("")
+                Me.comboDachhaken.SelectedItem = getDatabaseHakenZenlalio("")
             Else
                 ' Index 0 is the first compatible hook in database order.
-                Me.cmbDachhaken.SelectedIndex = 0
+                Me.comboDachhaken.SelectedIndex = 0
             End If
         End If
     End Sub
@@ -139,42 +139,42 @@ Partial Public Class UserGestellsystem
         Dim selectedSchiene1 As Zenlalio.Typ.Schienentyp = CType(Me.getSchiene1(), Zenlalio.Typ.Schienentyp)
         Dim selectedSchiene2 As Zenlalio.Typ.Schienentyp = CType(Me.getSchiene2(), Zenlalio.Typ.Schienentyp)
 
-        cmdSchiene1.Items.Clear()
-        cmdSchiene2.Items.Clear()
+        comboTraegerProfilArt.Items.Clear()
+        comboGrundProfilArt.Items.Clear()
 
         ' A rail type whose Arten contains both profile kinds is offered in both comboboxes.
         For Each h_schienentyp As Zenlalio.Typ.Schienentyp In ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp()
 
             'Schiene 2
             If h_schienentyp.Arten.Contains(Galnelio.Typ.Profilart.Basisprofil) Then
-                Me.cmdSchiene2.Items.Add(h_schienentyp)
+                Me.comboGrundProfilArt.Items.Add(h_schienentyp)
             End If
 
             'Schiene 1
             If h_schienentyp.Arten.Contains(Galnelio.Typ.Profilart.Modultraegerprofil) Then
-                If CType(Me.cmbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ OrElse CType(Me.cmbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG Then
+                If CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ OrElse CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRFIX_EINLAGIG_TRAPEZ_LANG Then
                     If h_schienentyp.Bezeichnung = "" Then
-                        Me.cmdSchiene1.Items.Add(h_schienentyp)
+                        Me.comboTraegerProfilArt.Items.Add(h_schienentyp)
                     End If
                 Else
                     If h_schienentyp.Bezeichnung <> "" Then
-                        Me.cmdSchiene1.Items.Add(h_schienentyp)
+                        Me.comboTraegerProfilArt.Items.Add(h_schienentyp)
                     End If
                 End If
             End If
         Next
 
         'Ohne Auswahl "kein Profil" vorauswählen
-        If Me.cmdSchiene1.Items.Count > 0 AndAlso Me.cmdSchiene1.SelectedIndex = -1 Then
+        If Me.comboTraegerProfilArt.Items.Count > 0 AndAlso Me.comboTraegerProfilArt.SelectedIndex = -1 Then
 
             Dim KeinProfil As Zenlalio.Typ.Schienentyp = getDatabase_ZenlalioSchienentyp("")
 
             ' Directly after Clear no item is selected, so this preselection runs whenever both
             ' lists were filled.
-            If Me.cmdSchiene2.Items.Count > 0 AndAlso Me.cmdSchiene2.SelectedIndex = -1 Then
-                For index2 As Integer = 0 To Me.cmdSchiene2.Items.Count - 1
-                    If CType(Me.cmdSchiene2.Items(index2), Zenlalio.Typ.Schienentyp) = KeinProfil Then
-                        Me.cmdSchiene2.SelectedIndex = index2
+            If Me.comboGrundProfilArt.Items.Count > 0 AndAlso Me.comboGrundProfilArt.SelectedIndex = -1 Then
+                For index2 As Integer = 0 To Me.comboGrundProfilArt.Items.Count - 1
+                    If CType(Me.comboGrundProfilArt.Items(index2), Zenlalio.Typ.Schienentyp) = KeinProfil Then
+                        Me.comboGrundProfilArt.SelectedIndex = index2
                         Exit For
                     End If
                 Next
@@ -182,29 +182,29 @@ Partial Public Class UserGestellsystem
 
             ' Searched by comparison rather than SelectedItem so that the match uses the
             ' Schienentyp = operator.
-            For index1 As Integer = 0 To Me.cmdSchiene1.Items.Count - 1
-                If CType(Me.cmdSchiene1.Items(index1), Zenlalio.Typ.Schienentyp) = KeinProfil Then
-                    Me.cmdSchiene1.SelectedIndex = index1
+            For index1 As Integer = 0 To Me.comboTraegerProfilArt.Items.Count - 1
+                If CType(Me.comboTraegerProfilArt.Items(index1), Zenlalio.Typ.Schienentyp) = KeinProfil Then
+                    Me.comboTraegerProfilArt.SelectedIndex = index1
                     Exit For
                 End If
             Next
         End If
 
         'Schienen anzeigen
-        If Me.cmdSchiene1.Items.Count > 0 Then
+        If Me.comboTraegerProfilArt.Items.Count > 0 Then
             ' A previously chosen rail overrides the preselection; index 0 is the fallback
             ' whenever nothing ends up selected.
-            Me.cmdSchiene1.SelectedItem = selectedSchiene1
-            If Me.cmdSchiene1.SelectedIndex = -1 Then
-                Me.cmdSchiene1.SelectedIndex = 0
+            Me.comboTraegerProfilArt.SelectedItem = selectedSchiene1
+            If Me.comboTraegerProfilArt.SelectedIndex = -1 Then
+                Me.comboTraegerProfilArt.SelectedIndex = 0
             End If
         End If
 
         'Schienen anzeigen
-        If Me.cmdSchiene2.Items.Count > 0 Then
-            Me.cmdSchiene2.SelectedItem = selectedSchiene2
-            If Me.cmdSchiene2.SelectedIndex = -1 Then
-                Me.cmdSchiene2.SelectedIndex = 0
+        If Me.comboGrundProfilArt.Items.Count > 0 Then
+            Me.comboGrundProfilArt.SelectedItem = selectedSchiene2
+            If Me.comboGrundProfilArt.SelectedIndex = -1 Then
+                Me.comboGrundProfilArt.SelectedIndex = 0
             End If
         End If
 
@@ -212,12 +212,12 @@ Partial Public Class UserGestellsystem
 
     ''' <summary>Der in der Auswahl der ersten Schiene (Modulträgerprofil) gewählte Schienentyp, Nothing ohne Auswahl.</summary>
     Private Function getSchiene1() As Object
-        Return Me.cmdSchiene1.SelectedItem
+        Return Me.comboTraegerProfilArt.SelectedItem
     End Function
 
     ''' <summary>Der in der Auswahl der zweiten Schiene (Basisprofil) gewählte Schienentyp, Nothing ohne Auswahl.</summary>
     Private Function getSchiene2() As Object
-        Return Me.cmdSchiene2.SelectedItem
+        Return Me.comboGrundProfilArt.SelectedItem
     End Function
 
     ''' <summary>
@@ -227,7 +227,7 @@ Partial Public Class UserGestellsystem
     Private Sub initSchienenLaenge(p_Schienentyp As Zenlalio.Typ.Schienentyp)
 
         'Bevor die Schienenlängen gefüllt werden müssen alle Items entfernt werden
-        Me.cmdSchienenlaenge.Items.Clear()
+        Me.comboSchienenlaenge.Items.Clear()
 
         ' With no rail type the length list stays empty and no length is selected.
         If p_Schienentyp IsNot Nothing Then
@@ -240,12 +240,12 @@ Partial Public Class UserGestellsystem
                 ' Decimal division keeps the shown length exact in base ten, e.g. 4400 becomes 4.4
                 ' without binary rounding residue.
                 h_laenge = CDec(h_einzelneSchienenlaenge)
-                Me.cmdSchienenlaenge.Items.Add(getSprachtext("Zenlalio_Schienenlänge", (h_laenge / 1000).ToString("")))
+                Me.comboSchienenlaenge.Items.Add(getSprachtext("Zenlalio_Schienenlänge", (h_laenge / 1000).ToString("")))
             Next
         End If
 
         'Schienenlaenge auswählen
-        If Me.cmdSchienenlaenge.Items.Count > 0 Then Me.cmdSchienenlaenge.SelectedIndex = 0
+        If Me.comboSchienenlaenge.Items.Count > 0 Then Me.comboSchienenlaenge.SelectedIndex = 0
 
     End Sub
 

@@ -9,36 +9,36 @@ Partial Class UserGestellsystem
 
         ' Read the current clamp before Clear, which drops the selection, so it can be restored if
         ' the new list still has it.
-        If Not Me.comboKlemmTyp Is Nothing AndAlso Me.comboKlemmTyp.Items.Count > 0 AndAlso Not Me.comboKlemmTyp.SelectedItem Is Nothing Then
+        If Not Me.comboKlemmsystem Is Nothing AndAlso Me.comboKlemmsystem.Items.Count > 0 AndAlso Not Me.comboKlemmsystem.SelectedItem Is Nothing Then
 
-            l_SelectedKlemmtyp = CType(Me.comboKlemmTyp.SelectedItem, Typ.Klemmsystem)
+            l_SelectedKlemmtyp = CType(Me.comboKlemmsystem.SelectedItem, Typ.Klemmsystem)
 
         End If
 
-        Me.comboKlemmTyp.Items.Clear()
+        Me.comboKlemmsystem.Items.Clear()
 
         For Each l_Klemmsystem As Typ.Klemmsystem In Typ.Klemmsystem.getKlemmsysteme(p_Schienentyp)
 
-            Me.comboKlemmTyp.Items.Add(l_Klemmsystem)
+            Me.comboKlemmsystem.Items.Add(l_Klemmsystem)
 
         Next
 
-        If Me.comboKlemmTyp.Items.Count > 0 AndAlso Not l_SelectedKlemmtyp Is Nothing Then
+        If Me.comboKlemmsystem.Items.Count > 0 AndAlso Not l_SelectedKlemmtyp Is Nothing Then
 
             ' If the old clamp is not among the new items, this leaves nothing selected, and the
             ' check below falls back to the first entry.
-            Me.comboKlemmTyp.SelectedItem = l_SelectedKlemmtyp
+            Me.comboKlemmsystem.SelectedItem = l_SelectedKlemmtyp
 
-        ElseIf Me.comboKlemmTyp.Items.Count > 0 AndAlso l_SelectedKlemmtyp Is Nothing Then
+        ElseIf Me.comboKlemmsystem.Items.Count > 0 AndAlso l_SelectedKlemmtyp Is Nothing Then
 
-            Me.comboKlemmTyp.SelectedIndex = 0
+            Me.comboKlemmsystem.SelectedIndex = 0
 
         End If
 
         ' Ensures a clamp is always selected whenever the list is not empty.
-        If Me.comboKlemmTyp.Items.Count > 0 AndAlso Me.comboKlemmTyp.SelectedIndex = -1 Then
+        If Me.comboKlemmsystem.Items.Count > 0 AndAlso Me.comboKlemmsystem.SelectedIndex = -1 Then
 
-            Me.comboKlemmTyp.SelectedIndex = 0
+            Me.comboKlemmsystem.SelectedIndex = 0
 
         End If
 
@@ -52,35 +52,35 @@ Partial Class UserGestellsystem
 
         Dim l_SelectedKlemmtyp As Typ.Klemmsystem = Nothing
 
-        If Not Me.comboKlemmTyp Is Nothing AndAlso Me.comboKlemmTyp.Items.Count > 0 AndAlso Not Me.comboKlemmTyp.SelectedItem Is Nothing Then
+        If Not Me.comboKlemmsystem Is Nothing AndAlso Me.comboKlemmsystem.Items.Count > 0 AndAlso Not Me.comboKlemmsystem.SelectedItem Is Nothing Then
 
-            l_SelectedKlemmtyp = CType(Me.comboKlemmTyp.SelectedItem, Typ.Klemmsystem)
+            l_SelectedKlemmtyp = CType(Me.comboKlemmsystem.SelectedItem, Typ.Klemmsystem)
 
         End If
 
-        Me.comboKlemmTyp.Items.Clear()
+        Me.comboKlemmsystem.Items.Clear()
 
         Dim l_Klemmsysteme() As Zenlalio.Typ.Klemmsystem = Zenlalio.Typ.Klemmsystem.getKlemmsysteme()
 
         For Each l_Klemmsystem As Typ.Klemmsystem In l_Klemmsysteme
 
-            Me.comboKlemmTyp.Items.Add(l_Klemmsystem)
+            Me.comboKlemmsystem.Items.Add(l_Klemmsystem)
 
         Next
 
-        If Me.comboKlemmTyp.Items.Count > 0 AndAlso Not l_SelectedKlemmtyp Is Nothing Then
+        If Me.comboKlemmsystem.Items.Count > 0 AndAlso Not l_SelectedKlemmtyp Is Nothing Then
 
-            Me.comboKlemmTyp.SelectedItem = l_SelectedKlemmtyp
+            Me.comboKlemmsystem.SelectedItem = l_SelectedKlemmtyp
 
-        ElseIf Me.comboKlemmTyp.Items.Count > 0 AndAlso l_SelectedKlemmtyp Is Nothing Then
+        ElseIf Me.comboKlemmsystem.Items.Count > 0 AndAlso l_SelectedKlemmtyp Is Nothing Then
 
-            Me.comboKlemmTyp.SelectedIndex = 0
+            Me.comboKlemmsystem.SelectedIndex = 0
 
         End If
 
-        If Me.comboKlemmTyp.Items.Count > 0 AndAlso Me.comboKlemmTyp.SelectedIndex = -1 Then
+        If Me.comboKlemmsystem.Items.Count > 0 AndAlso Me.comboKlemmsystem.SelectedIndex = -1 Then
 
-            Me.comboKlemmTyp.SelectedIndex = 0
+            Me.comboKlemmsystem.SelectedIndex = 0
 
         End If
 

@@ -106,7 +106,7 @@ Namespace Zenlalio.GUI
                 ' Row spacing is a fixed value for each pair of frame type and shading angle.
                 ' ToString("0.00") uses the current culture, so the decimal separator follows the
                 ' user's regional settings.
-                If CType(Me.Combobox_GestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10 Then
+                If CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED10 Then
                     If winkel.Equals("31°") Then
                         txtReihenabstand.Text = 1.49.ToString("0.00")
                     End If
@@ -114,7 +114,7 @@ Namespace Zenlalio.GUI
                         txtReihenabstand.Text = 1.74.ToString("0.00")
                     End If
 
-                ElseIf CType(Me.Combobox_GestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18 Then
+                ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_SUED18 Then
                     If winkel.Equals("31°") Then
                         txtReihenabstand.Text = 1.84.ToString("0.00")
                     End If
@@ -122,7 +122,7 @@ Namespace Zenlalio.GUI
                         txtReihenabstand.Text = 2.09.ToString("0.00")
                     End If
 
-                ElseIf CType(Me.Combobox_GestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST Then
+                ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICDUO_OSTWEST Then
                     If winkel.Equals("") Then
                         txtReihenabstand.Text = 2.36.ToString("0.00")
                     End If

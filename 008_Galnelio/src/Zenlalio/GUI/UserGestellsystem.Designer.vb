@@ -8,73 +8,73 @@ Partial Class UserGestellsystem
 	<System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
 	Private Sub InitializeComponent()
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(UserGestellsystem))
-		Me.GroupBoxLanguage1 = New Galnelio.Controls.GroupBoxLanguage()
+		Me.grpGestellsystem = New Galnelio.Controls.GroupBoxLanguage()
 		Me.PictureBox1 = New System.Windows.Forms.PictureBox()
 		Me.LabelLanguage1 = New Galnelio.Controls.LabelLanguage()
 		Me.LabelLanguage2 = New Galnelio.Controls.LabelLanguage()
 		Me.PictureBox2 = New System.Windows.Forms.PictureBox()
-		Me.LabelLanguage3 = New Galnelio.Controls.LabelLanguage()
-		Me.ComboBoxLanguage1 = New Galnelio.Controls.ComboBoxLanguage()
-		Me.Panel1 = New System.Windows.Forms.Panel()
-		Me.ComboBox1 = New Galnelio.Controls.ComboBox()
+		Me.labGestellsystemTyp = New Galnelio.Controls.LabelLanguage()
+		Me.comboTraegerProfilArt = New Galnelio.Controls.ComboBoxLanguage()
+		Me.pAufstaenderung = New System.Windows.Forms.Panel()
+		Me.comboGestellsystemTyp = New Galnelio.Controls.ComboBoxLanguage()
 		Me.PictureBox3 = New System.Windows.Forms.PictureBox()
 		Me.LabelLanguage4 = New Galnelio.Controls.LabelLanguage()
 		Me.ComboBox2 = New Galnelio.Controls.ComboBox()
 		Me.LabelLanguage5 = New Galnelio.Controls.LabelLanguage()
 		Me.ComboBox3 = New Galnelio.Controls.ComboBox()
-		Me.TextboxDescValueUnitConverterLanguage1 = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage()
+		Me.tbReihenAbstand = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage()
 		Me.LabelLanguage6 = New Galnelio.Controls.LabelLanguage()
 		Me.LabelLanguage7 = New Galnelio.Controls.LabelLanguage()
 		Me.LabelLanguage8 = New Galnelio.Controls.LabelLanguage()
-		Me.Panel2 = New System.Windows.Forms.Panel()
-		Me.PictureBox4 = New System.Windows.Forms.PictureBox()
-		Me.PictureBox5 = New System.Windows.Forms.PictureBox()
-		Me.PictureBox6 = New System.Windows.Forms.PictureBox()
-		Me.PictureBox7 = New System.Windows.Forms.PictureBox()
+		Me.pSchraegdach = New System.Windows.Forms.Panel()
+		Me.pbModulklemme = New System.Windows.Forms.PictureBox()
+		Me.pbTraegerProfil = New System.Windows.Forms.PictureBox()
+		Me.pbGrundprofile = New System.Windows.Forms.PictureBox()
+		Me.pbBFM = New System.Windows.Forms.PictureBox()
 		Me.ComboBox4 = New Galnelio.Controls.ComboBox()
-		Me.LabelLanguage9 = New Galnelio.Controls.LabelLanguage()
-		Me.ComboBox5 = New Galnelio.Controls.ComboBox()
-		Me.LabelLanguage10 = New Galnelio.Controls.LabelLanguage()
-		Me.ComboBox6 = New Galnelio.Controls.ComboBox()
-		Me.LabelLanguage11 = New Galnelio.Controls.LabelLanguage()
-		Me.ComboBox7 = New Galnelio.Controls.ComboBox()
-		Me.LabelLanguage12 = New Galnelio.Controls.LabelLanguage()
-		Me.ComboBoxLanguage2 = New Galnelio.Controls.ComboBoxLanguage()
-		Me.LabelLanguage13 = New Galnelio.Controls.LabelLanguage()
+		Me.labSchienenlaenge = New Galnelio.Controls.LabelLanguage()
+		Me.comboSchienenlaenge = New Galnelio.Controls.ComboBox()
+		Me.labModulKlemmen = New Galnelio.Controls.LabelLanguage()
+		Me.comboKlemmsystem = New Galnelio.Controls.ComboBox()
+		Me.labGestellsystemTraegerSchiene = New Galnelio.Controls.LabelLanguage()
+		Me.comboDachhaken = New Galnelio.Controls.ComboBoxLanguage()
+		Me.labGestellsystemGrundSchiene = New Galnelio.Controls.LabelLanguage()
+		Me.comboGrundProfilArt = New Galnelio.Controls.ComboBoxLanguage()
+		Me.labBefestigungsmittel = New Galnelio.Controls.LabelLanguage()
 		Me.ComboBox8 = New Galnelio.Controls.ComboBox()
 		Me.LabelLanguage14 = New Galnelio.Controls.LabelLanguage()
-		Me.GroupBoxLanguage1.SuspendLayout()
+		Me.grpGestellsystem.SuspendLayout()
 		CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
 		CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
-		Me.Panel1.SuspendLayout()
+		Me.pAufstaenderung.SuspendLayout()
 		CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
-		Me.Panel2.SuspendLayout()
-		CType(Me.PictureBox4, System.ComponentModel.ISupportInitialize).BeginInit()
-		CType(Me.PictureBox5, System.ComponentModel.ISupportInitialize).BeginInit()
-		CType(Me.PictureBox6, System.ComponentModel.ISupportInitialize).BeginInit()
-		CType(Me.PictureBox7, System.ComponentModel.ISupportInitialize).BeginInit()
+		Me.pSchraegdach.SuspendLayout()
+		CType(Me.pbModulklemme, System.ComponentModel.ISupportInitialize).BeginInit()
+		CType(Me.pbTraegerProfil, System.ComponentModel.ISupportInitialize).BeginInit()
+		CType(Me.pbGrundprofile, System.ComponentModel.ISupportInitialize).BeginInit()
+		CType(Me.pbBFM, System.ComponentModel.ISupportInitialize).BeginInit()
 		Me.SuspendLayout()
 		'
 		'GroupBoxLanguage1
 		'
-		Me.GroupBoxLanguage1.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(245, Byte), Integer), CType(CType(245, Byte), Integer))
-		Me.GroupBoxLanguage1.Controls.Add(Me.Panel1)
-		Me.GroupBoxLanguage1.Controls.Add(Me.Panel2)
-		Me.GroupBoxLanguage1.Controls.Add(Me.PictureBox1)
-		Me.GroupBoxLanguage1.Controls.Add(Me.LabelLanguage1)
-		Me.GroupBoxLanguage1.Controls.Add(Me.LabelLanguage2)
-		Me.GroupBoxLanguage1.Controls.Add(Me.PictureBox2)
-		Me.GroupBoxLanguage1.Controls.Add(Me.LabelLanguage3)
-		Me.GroupBoxLanguage1.Controls.Add(Me.ComboBox1)
-		Me.GroupBoxLanguage1.DoubleBuffered = True
-		Me.GroupBoxLanguage1.Location = New System.Drawing.Point(0, 0)
-		Me.GroupBoxLanguage1.Margin = New System.Windows.Forms.Padding(0)
-		Me.GroupBoxLanguage1.Name = "GroupBoxLanguage1"
-		Me.GroupBoxLanguage1.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
-		Me.GroupBoxLanguage1.Size = New System.Drawing.Size(653, 365)
-		Me.GroupBoxLanguage1.TabIndex = 0
-		Me.GroupBoxLanguage1.Text = "GroupBoxLanguage1"
-		Me.GroupBoxLanguage1.TextDeutsch = "Montage Gestell System Designer"
+		Me.grpGestellsystem.BackColor = System.Drawing.Color.FromArgb(CType(CType(245, Byte), Integer), CType(CType(245, Byte), Integer), CType(CType(245, Byte), Integer))
+		Me.grpGestellsystem.Controls.Add(Me.pAufstaenderung)
+		Me.grpGestellsystem.Controls.Add(Me.pSchraegdach)
+		Me.grpGestellsystem.Controls.Add(Me.PictureBox1)
+		Me.grpGestellsystem.Controls.Add(Me.LabelLanguage1)
+		Me.grpGestellsystem.Controls.Add(Me.LabelLanguage2)
+		Me.grpGestellsystem.Controls.Add(Me.PictureBox2)
+		Me.grpGestellsystem.Controls.Add(Me.labGestellsystemTyp)
+		Me.grpGestellsystem.Controls.Add(Me.comboGestellsystemTyp)
+		Me.grpGestellsystem.DoubleBuffered = True
+		Me.grpGestellsystem.Location = New System.Drawing.Point(0, 0)
+		Me.grpGestellsystem.Margin = New System.Windows.Forms.Padding(0)
+		Me.grpGestellsystem.Name = "grpGestellsystem"
+		Me.grpGestellsystem.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
+		Me.grpGestellsystem.Size = New System.Drawing.Size(653, 365)
+		Me.grpGestellsystem.TabIndex = 0
+		Me.grpGestellsystem.Text = "GroupBoxLanguage1"
+		Me.grpGestellsystem.TextDeutsch = "Montage Gestell System Designer"
 		'
 		'PictureBox1
 		'
@@ -131,51 +131,51 @@ Partial Class UserGestellsystem
 		'
 		'LabelLanguage3
 		'
-		Me.LabelLanguage3.BackColor = System.Drawing.Color.Transparent
-		Me.LabelLanguage3.Font = New System.Drawing.Font("Segoe UI", 10.2!)
-		Me.LabelLanguage3.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage3.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage3.Location = New System.Drawing.Point(23, 33)
-		Me.LabelLanguage3.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-		Me.LabelLanguage3.Name = "LabelLanguage3"
-		Me.LabelLanguage3.Size = New System.Drawing.Size(238, 23)
-		Me.LabelLanguage3.TabIndex = 81
-		Me.LabelLanguage3.Text = "Montage Gestell"
-		Me.LabelLanguage3.TextDeutsch = "Montage Gestell"
-		Me.LabelLanguage3.UseCompatibleTextRendering = True
+		Me.labGestellsystemTyp.BackColor = System.Drawing.Color.Transparent
+		Me.labGestellsystemTyp.Font = New System.Drawing.Font("Segoe UI", 10.2!)
+		Me.labGestellsystemTyp.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labGestellsystemTyp.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labGestellsystemTyp.Location = New System.Drawing.Point(23, 33)
+		Me.labGestellsystemTyp.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+		Me.labGestellsystemTyp.Name = "labGestellsystemTyp"
+		Me.labGestellsystemTyp.Size = New System.Drawing.Size(238, 23)
+		Me.labGestellsystemTyp.TabIndex = 81
+		Me.labGestellsystemTyp.Text = "Montage Gestell"
+		Me.labGestellsystemTyp.TextDeutsch = "Montage Gestell"
+		Me.labGestellsystemTyp.UseCompatibleTextRendering = True
 		'
 		'ComboBox1
 		'
-		Me.ComboBox1.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBox1.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-		Me.ComboBox1.DropDownWidth = 200
-		Me.ComboBox1.Font = New System.Drawing.Font("Segoe UI", 10.1!)
-		Me.ComboBox1.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBox1.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBox1.Location = New System.Drawing.Point(268, 33)
-		Me.ComboBox1.Name = "ComboBox1"
-		Me.ComboBox1.Size = New System.Drawing.Size(165, 23)
-		Me.ComboBox1.TabIndex = 82
+		Me.comboGestellsystemTyp.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboGestellsystemTyp.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboGestellsystemTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+		Me.comboGestellsystemTyp.DropDownWidth = 200
+		Me.comboGestellsystemTyp.Font = New System.Drawing.Font("Segoe UI", 10.1!)
+		Me.comboGestellsystemTyp.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboGestellsystemTyp.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboGestellsystemTyp.Location = New System.Drawing.Point(268, 33)
+		Me.comboGestellsystemTyp.Name = "comboGestellsystemTyp"
+		Me.comboGestellsystemTyp.Size = New System.Drawing.Size(165, 23)
+		Me.comboGestellsystemTyp.TabIndex = 82
 		'
 		'Panel1
 		'
-		Me.Panel1.Controls.Add(Me.ComboBox8)
-		Me.Panel1.Controls.Add(Me.LabelLanguage14)
-		Me.Panel1.Controls.Add(Me.ComboBox2)
-		Me.Panel1.Controls.Add(Me.PictureBox3)
-		Me.Panel1.Controls.Add(Me.LabelLanguage4)
-		Me.Panel1.Controls.Add(Me.ComboBox3)
-		Me.Panel1.Controls.Add(Me.LabelLanguage5)
-		Me.Panel1.Controls.Add(Me.ComboBox4)
-		Me.Panel1.Controls.Add(Me.TextboxDescValueUnitConverterLanguage1)
-		Me.Panel1.Controls.Add(Me.LabelLanguage6)
-		Me.Panel1.Controls.Add(Me.LabelLanguage7)
-		Me.Panel1.Controls.Add(Me.LabelLanguage8)
-		Me.Panel1.Location = New System.Drawing.Point(23, 110)
-		Me.Panel1.Name = "Panel1"
-		Me.Panel1.Size = New System.Drawing.Size(612, 255)
-		Me.Panel1.TabIndex = 64
+		Me.pAufstaenderung.Controls.Add(Me.ComboBox8)
+		Me.pAufstaenderung.Controls.Add(Me.LabelLanguage14)
+		Me.pAufstaenderung.Controls.Add(Me.ComboBox2)
+		Me.pAufstaenderung.Controls.Add(Me.PictureBox3)
+		Me.pAufstaenderung.Controls.Add(Me.LabelLanguage4)
+		Me.pAufstaenderung.Controls.Add(Me.ComboBox3)
+		Me.pAufstaenderung.Controls.Add(Me.LabelLanguage5)
+		Me.pAufstaenderung.Controls.Add(Me.ComboBox4)
+		Me.pAufstaenderung.Controls.Add(Me.tbReihenAbstand)
+		Me.pAufstaenderung.Controls.Add(Me.LabelLanguage6)
+		Me.pAufstaenderung.Controls.Add(Me.LabelLanguage7)
+		Me.pAufstaenderung.Controls.Add(Me.LabelLanguage8)
+		Me.pAufstaenderung.Location = New System.Drawing.Point(23, 110)
+		Me.pAufstaenderung.Name = "pAufstaenderung"
+		Me.pAufstaenderung.Size = New System.Drawing.Size(612, 255)
+		Me.pAufstaenderung.TabIndex = 64
 		'
 		'ComboBox2
 		'
@@ -264,28 +264,28 @@ Partial Class UserGestellsystem
 		'
 		'TextboxDescValueUnitConverterLanguage1
 		'
-		Me.TextboxDescValueUnitConverterLanguage1.AbstandZeile = 23
-		Me.TextboxDescValueUnitConverterLanguage1.AllowNegative = True
-		Me.TextboxDescValueUnitConverterLanguage1.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
-		Me.TextboxDescValueUnitConverterLanguage1.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
-		Me.TextboxDescValueUnitConverterLanguage1.Font = New System.Drawing.Font("Segoe UI", 10.2!)
-		Me.TextboxDescValueUnitConverterLanguage1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.TextboxDescValueUnitConverterLanguage1.Location = New System.Drawing.Point(0, 34)
-		Me.TextboxDescValueUnitConverterLanguage1.Name = "TextboxDescValueUnitConverterLanguage1"
-		Me.TextboxDescValueUnitConverterLanguage1.NurZahlen = True
-		Me.TextboxDescValueUnitConverterLanguage1.PasswordChar = Global.Microsoft.VisualBasic.ChrW(0)
-		Me.TextboxDescValueUnitConverterLanguage1.SelectOnEnter = True
-		Me.TextboxDescValueUnitConverterLanguage1.Size = New System.Drawing.Size(405, 23)
-		Me.TextboxDescValueUnitConverterLanguage1.TabIndex = 78
-		Me.TextboxDescValueUnitConverterLanguage1.Text = "TextboxDescValueUnitConverterLanguage1"
-		Me.TextboxDescValueUnitConverterLanguage1.TextDeutsch = "TextboxDescValueUnitConverterLanguage1"
-		Me.TextboxDescValueUnitConverterLanguage1.TextEinheit = "mm"
-		Me.TextboxDescValueUnitConverterLanguage1.TextWert = "0"
-		Me.TextboxDescValueUnitConverterLanguage1.UnitConverter = Galnelio.Controls.UnitConverterCollection.UnitConverterEnum.Unbekannt
-		Me.TextboxDescValueUnitConverterLanguage1.MaskEingabeerwartet = Galnelio.Globals.Enums.Maske.ZahlMitNoetigenAberMaximal8NachStellenGetrimmt
-		Me.TextboxDescValueUnitConverterLanguage1.WidthDescription = 315
-		Me.TextboxDescValueUnitConverterLanguage1.WidthUnit = 20
-		Me.TextboxDescValueUnitConverterLanguage1.WidthValue = 60
+		Me.tbReihenAbstand.AbstandZeile = 23
+		Me.tbReihenAbstand.AllowNegative = True
+		Me.tbReihenAbstand.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
+		Me.tbReihenAbstand.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
+		Me.tbReihenAbstand.Font = New System.Drawing.Font("Segoe UI", 10.2!)
+		Me.tbReihenAbstand.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.tbReihenAbstand.Location = New System.Drawing.Point(0, 34)
+		Me.tbReihenAbstand.Name = "tbReihenAbstand"
+		Me.tbReihenAbstand.NurZahlen = True
+		Me.tbReihenAbstand.PasswordChar = Global.Microsoft.VisualBasic.ChrW(0)
+		Me.tbReihenAbstand.SelectOnEnter = True
+		Me.tbReihenAbstand.Size = New System.Drawing.Size(405, 23)
+		Me.tbReihenAbstand.TabIndex = 78
+		Me.tbReihenAbstand.Text = "TextboxDescValueUnitConverterLanguage1"
+		Me.tbReihenAbstand.TextDeutsch = "TextboxDescValueUnitConverterLanguage1"
+		Me.tbReihenAbstand.TextEinheit = "mm"
+		Me.tbReihenAbstand.TextWert = "0"
+		Me.tbReihenAbstand.UnitConverter = Galnelio.Controls.UnitConverterCollection.UnitConverterEnum.Unbekannt
+		Me.tbReihenAbstand.MaskEingabeerwartet = Galnelio.Globals.Enums.Maske.ZahlMitNoetigenAberMaximal8NachStellenGetrimmt
+		Me.tbReihenAbstand.WidthDescription = 315
+		Me.tbReihenAbstand.WidthUnit = 20
+		Me.tbReihenAbstand.WidthValue = 60
 		'
 		'LabelLanguage6
 		'
@@ -334,220 +334,220 @@ Partial Class UserGestellsystem
 		'
 		'Panel2
 		'
-		Me.Panel2.Controls.Add(Me.PictureBox4)
-		Me.Panel2.Controls.Add(Me.PictureBox5)
-		Me.Panel2.Controls.Add(Me.PictureBox6)
-		Me.Panel2.Controls.Add(Me.PictureBox7)
-		Me.Panel2.Controls.Add(Me.ComboBox5)
-		Me.Panel2.Controls.Add(Me.LabelLanguage9)
-		Me.Panel2.Controls.Add(Me.ComboBox6)
-		Me.Panel2.Controls.Add(Me.LabelLanguage10)
-		Me.Panel2.Controls.Add(Me.ComboBoxLanguage1)
-		Me.Panel2.Controls.Add(Me.LabelLanguage11)
-		Me.Panel2.Controls.Add(Me.ComboBoxLanguage2)
-		Me.Panel2.Controls.Add(Me.LabelLanguage12)
-		Me.Panel2.Controls.Add(Me.ComboBox7)
-		Me.Panel2.Controls.Add(Me.LabelLanguage13)
-		Me.Panel2.Location = New System.Drawing.Point(23, 110)
-		Me.Panel2.Name = "Panel2"
-		Me.Panel2.Size = New System.Drawing.Size(612, 255)
-		Me.Panel2.TabIndex = 64
+		Me.pSchraegdach.Controls.Add(Me.pbModulklemme)
+		Me.pSchraegdach.Controls.Add(Me.pbTraegerProfil)
+		Me.pSchraegdach.Controls.Add(Me.pbGrundprofile)
+		Me.pSchraegdach.Controls.Add(Me.pbBFM)
+		Me.pSchraegdach.Controls.Add(Me.comboSchienenlaenge)
+		Me.pSchraegdach.Controls.Add(Me.labSchienenlaenge)
+		Me.pSchraegdach.Controls.Add(Me.comboKlemmsystem)
+		Me.pSchraegdach.Controls.Add(Me.labModulKlemmen)
+		Me.pSchraegdach.Controls.Add(Me.comboTraegerProfilArt)
+		Me.pSchraegdach.Controls.Add(Me.labGestellsystemTraegerSchiene)
+		Me.pSchraegdach.Controls.Add(Me.comboGrundProfilArt)
+		Me.pSchraegdach.Controls.Add(Me.labGestellsystemGrundSchiene)
+		Me.pSchraegdach.Controls.Add(Me.comboDachhaken)
+		Me.pSchraegdach.Controls.Add(Me.labBefestigungsmittel)
+		Me.pSchraegdach.Location = New System.Drawing.Point(23, 110)
+		Me.pSchraegdach.Name = "pSchraegdach"
+		Me.pSchraegdach.Size = New System.Drawing.Size(612, 255)
+		Me.pSchraegdach.TabIndex = 64
 		'
 		'PictureBox4
 		'
-		Me.PictureBox4.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
-		Me.PictureBox4.Location = New System.Drawing.Point(415, 200)
-		Me.PictureBox4.Margin = New System.Windows.Forms.Padding(3, 3, 18, 3)
-		Me.PictureBox4.Name = "PictureBox4"
-		Me.PictureBox4.Size = New System.Drawing.Size(50, 50)
-		Me.PictureBox4.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-		Me.PictureBox4.TabIndex = 88
-		Me.PictureBox4.TabStop = False
+		Me.pbModulklemme.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+		Me.pbModulklemme.Location = New System.Drawing.Point(415, 200)
+		Me.pbModulklemme.Margin = New System.Windows.Forms.Padding(3, 3, 18, 3)
+		Me.pbModulklemme.Name = "pbModulklemme"
+		Me.pbModulklemme.Size = New System.Drawing.Size(50, 50)
+		Me.pbModulklemme.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+		Me.pbModulklemme.TabIndex = 88
+		Me.pbModulklemme.TabStop = False
 		'
 		'PictureBox5
 		'
-		Me.PictureBox5.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
-		Me.PictureBox5.Location = New System.Drawing.Point(415, 100)
-		Me.PictureBox5.Margin = New System.Windows.Forms.Padding(3, 3, 18, 3)
-		Me.PictureBox5.Name = "PictureBox5"
-		Me.PictureBox5.Size = New System.Drawing.Size(50, 50)
-		Me.PictureBox5.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-		Me.PictureBox5.TabIndex = 87
-		Me.PictureBox5.TabStop = False
+		Me.pbTraegerProfil.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+		Me.pbTraegerProfil.Location = New System.Drawing.Point(415, 100)
+		Me.pbTraegerProfil.Margin = New System.Windows.Forms.Padding(3, 3, 18, 3)
+		Me.pbTraegerProfil.Name = "pbTraegerProfil"
+		Me.pbTraegerProfil.Size = New System.Drawing.Size(50, 50)
+		Me.pbTraegerProfil.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+		Me.pbTraegerProfil.TabIndex = 87
+		Me.pbTraegerProfil.TabStop = False
 		'
 		'PictureBox6
 		'
-		Me.PictureBox6.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
-		Me.PictureBox6.Location = New System.Drawing.Point(415, 50)
-		Me.PictureBox6.Margin = New System.Windows.Forms.Padding(3, 3, 18, 3)
-		Me.PictureBox6.Name = "PictureBox6"
-		Me.PictureBox6.Size = New System.Drawing.Size(50, 50)
-		Me.PictureBox6.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-		Me.PictureBox6.TabIndex = 86
-		Me.PictureBox6.TabStop = False
+		Me.pbGrundprofile.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+		Me.pbGrundprofile.Location = New System.Drawing.Point(415, 50)
+		Me.pbGrundprofile.Margin = New System.Windows.Forms.Padding(3, 3, 18, 3)
+		Me.pbGrundprofile.Name = "pbGrundprofile"
+		Me.pbGrundprofile.Size = New System.Drawing.Size(50, 50)
+		Me.pbGrundprofile.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+		Me.pbGrundprofile.TabIndex = 86
+		Me.pbGrundprofile.TabStop = False
 		'
 		'PictureBox7
 		'
-		Me.PictureBox7.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
-		Me.PictureBox7.Location = New System.Drawing.Point(415, 0)
-		Me.PictureBox7.Margin = New System.Windows.Forms.Padding(3, 3, 18, 3)
-		Me.PictureBox7.Name = "PictureBox7"
-		Me.PictureBox7.Size = New System.Drawing.Size(50, 50)
-		Me.PictureBox7.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-		Me.PictureBox7.TabIndex = 85
-		Me.PictureBox7.TabStop = False
+		Me.pbBFM.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+		Me.pbBFM.Location = New System.Drawing.Point(415, 0)
+		Me.pbBFM.Margin = New System.Windows.Forms.Padding(3, 3, 18, 3)
+		Me.pbBFM.Name = "pbBFM"
+		Me.pbBFM.Size = New System.Drawing.Size(50, 50)
+		Me.pbBFM.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+		Me.pbBFM.TabIndex = 85
+		Me.pbBFM.TabStop = False
 		'
 		'ComboBox5
 		'
-		Me.ComboBox5.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBox5.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBox5.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-		Me.ComboBox5.DropDownWidth = 200
-		Me.ComboBox5.Font = New System.Drawing.Font("Segoe UI", 10.1!)
-		Me.ComboBox5.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBox5.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBox5.Location = New System.Drawing.Point(245, 165)
-		Me.ComboBox5.Name = "ComboBox5"
-		Me.ComboBox5.Size = New System.Drawing.Size(165, 23)
-		Me.ComboBox5.Sorted = True
-		Me.ComboBox5.TabIndex = 19
+		Me.comboSchienenlaenge.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboSchienenlaenge.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboSchienenlaenge.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+		Me.comboSchienenlaenge.DropDownWidth = 200
+		Me.comboSchienenlaenge.Font = New System.Drawing.Font("Segoe UI", 10.1!)
+		Me.comboSchienenlaenge.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboSchienenlaenge.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboSchienenlaenge.Location = New System.Drawing.Point(245, 165)
+		Me.comboSchienenlaenge.Name = "comboSchienenlaenge"
+		Me.comboSchienenlaenge.Size = New System.Drawing.Size(165, 23)
+		Me.comboSchienenlaenge.Sorted = True
+		Me.comboSchienenlaenge.TabIndex = 19
 		'
 		'LabelLanguage9
 		'
-		Me.LabelLanguage9.BackColor = System.Drawing.Color.Transparent
-		Me.LabelLanguage9.Font = New System.Drawing.Font("Segoe UI", 10.2!)
-		Me.LabelLanguage9.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage9.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage9.Location = New System.Drawing.Point(0, 165)
-		Me.LabelLanguage9.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-		Me.LabelLanguage9.Name = "LabelLanguage9"
-		Me.LabelLanguage9.Size = New System.Drawing.Size(239, 23)
-		Me.LabelLanguage9.TabIndex = 18
-		Me.LabelLanguage9.Text = "LabelLanguage9"
-		Me.LabelLanguage9.TextDeutsch = "LabelLanguage9"
-		Me.LabelLanguage9.UseCompatibleTextRendering = True
+		Me.labSchienenlaenge.BackColor = System.Drawing.Color.Transparent
+		Me.labSchienenlaenge.Font = New System.Drawing.Font("Segoe UI", 10.2!)
+		Me.labSchienenlaenge.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labSchienenlaenge.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labSchienenlaenge.Location = New System.Drawing.Point(0, 165)
+		Me.labSchienenlaenge.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+		Me.labSchienenlaenge.Name = "labSchienenlaenge"
+		Me.labSchienenlaenge.Size = New System.Drawing.Size(239, 23)
+		Me.labSchienenlaenge.TabIndex = 18
+		Me.labSchienenlaenge.Text = "LabelLanguage9"
+		Me.labSchienenlaenge.TextDeutsch = "LabelLanguage9"
+		Me.labSchienenlaenge.UseCompatibleTextRendering = True
 		'
 		'ComboBox6
 		'
-		Me.ComboBox6.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBox6.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBox6.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-		Me.ComboBox6.DropDownWidth = 200
-		Me.ComboBox6.Font = New System.Drawing.Font("Segoe UI", 10.1!)
-		Me.ComboBox6.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBox6.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBox6.Location = New System.Drawing.Point(245, 215)
-		Me.ComboBox6.Name = "ComboBox6"
-		Me.ComboBox6.Size = New System.Drawing.Size(165, 23)
-		Me.ComboBox6.Sorted = True
-		Me.ComboBox6.TabIndex = 17
+		Me.comboKlemmsystem.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboKlemmsystem.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboKlemmsystem.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+		Me.comboKlemmsystem.DropDownWidth = 200
+		Me.comboKlemmsystem.Font = New System.Drawing.Font("Segoe UI", 10.1!)
+		Me.comboKlemmsystem.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboKlemmsystem.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboKlemmsystem.Location = New System.Drawing.Point(245, 215)
+		Me.comboKlemmsystem.Name = "comboKlemmsystem"
+		Me.comboKlemmsystem.Size = New System.Drawing.Size(165, 23)
+		Me.comboKlemmsystem.Sorted = True
+		Me.comboKlemmsystem.TabIndex = 17
 		'
 		'LabelLanguage10
 		'
-		Me.LabelLanguage10.BackColor = System.Drawing.Color.Transparent
-		Me.LabelLanguage10.Font = New System.Drawing.Font("Segoe UI", 10.2!)
-		Me.LabelLanguage10.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage10.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage10.Location = New System.Drawing.Point(0, 215)
-		Me.LabelLanguage10.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-		Me.LabelLanguage10.Name = "LabelLanguage10"
-		Me.LabelLanguage10.Size = New System.Drawing.Size(239, 23)
-		Me.LabelLanguage10.TabIndex = 16
-		Me.LabelLanguage10.Text = "LabelLanguage10"
-		Me.LabelLanguage10.TextDeutsch = "LabelLanguage10"
-		Me.LabelLanguage10.UseCompatibleTextRendering = True
+		Me.labModulKlemmen.BackColor = System.Drawing.Color.Transparent
+		Me.labModulKlemmen.Font = New System.Drawing.Font("Segoe UI", 10.2!)
+		Me.labModulKlemmen.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labModulKlemmen.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labModulKlemmen.Location = New System.Drawing.Point(0, 215)
+		Me.labModulKlemmen.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+		Me.labModulKlemmen.Name = "labModulKlemmen"
+		Me.labModulKlemmen.Size = New System.Drawing.Size(239, 23)
+		Me.labModulKlemmen.TabIndex = 16
+		Me.labModulKlemmen.Text = "LabelLanguage10"
+		Me.labModulKlemmen.TextDeutsch = "LabelLanguage10"
+		Me.labModulKlemmen.UseCompatibleTextRendering = True
 		'
 		'ComboBoxLanguage1
 		'
-		Me.ComboBoxLanguage1.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBoxLanguage1.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBoxLanguage1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-		Me.ComboBoxLanguage1.DropDownWidth = 200
-		Me.ComboBoxLanguage1.Font = New System.Drawing.Font("Segoe UI", 10.1!)
-		Me.ComboBoxLanguage1.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBoxLanguage1.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBoxLanguage1.Items.AddRange(New Object() {"Green", "Red", "Blue", "White"})
-		Me.ComboBoxLanguage1.Location = New System.Drawing.Point(245, 115)
-		Me.ComboBoxLanguage1.Name = "ComboBoxLanguage1"
-		Me.ComboBoxLanguage1.Size = New System.Drawing.Size(165, 23)
-		Me.ComboBoxLanguage1.Sorted = True
-		Me.ComboBoxLanguage1.TabIndex = 15
+		Me.comboTraegerProfilArt.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboTraegerProfilArt.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboTraegerProfilArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+		Me.comboTraegerProfilArt.DropDownWidth = 200
+		Me.comboTraegerProfilArt.Font = New System.Drawing.Font("Segoe UI", 10.1!)
+		Me.comboTraegerProfilArt.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboTraegerProfilArt.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboTraegerProfilArt.Items.AddRange(New Object() {"Green", "Red", "Blue", "White"})
+		Me.comboTraegerProfilArt.Location = New System.Drawing.Point(245, 115)
+		Me.comboTraegerProfilArt.Name = "comboTraegerProfilArt"
+		Me.comboTraegerProfilArt.Size = New System.Drawing.Size(165, 23)
+		Me.comboTraegerProfilArt.Sorted = True
+		Me.comboTraegerProfilArt.TabIndex = 15
 		'
 		'LabelLanguage11
 		'
-		Me.LabelLanguage11.BackColor = System.Drawing.Color.Transparent
-		Me.LabelLanguage11.Font = New System.Drawing.Font("Segoe UI", 10.2!)
-		Me.LabelLanguage11.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage11.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage11.Location = New System.Drawing.Point(0, 115)
-		Me.LabelLanguage11.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-		Me.LabelLanguage11.Name = "LabelLanguage11"
-		Me.LabelLanguage11.Size = New System.Drawing.Size(239, 23)
-		Me.LabelLanguage11.TabIndex = 14
-		Me.LabelLanguage11.Text = "LabelLanguage11"
-		Me.LabelLanguage11.TextDeutsch = "LabelLanguage11"
-		Me.LabelLanguage11.UseCompatibleTextRendering = True
+		Me.labGestellsystemTraegerSchiene.BackColor = System.Drawing.Color.Transparent
+		Me.labGestellsystemTraegerSchiene.Font = New System.Drawing.Font("Segoe UI", 10.2!)
+		Me.labGestellsystemTraegerSchiene.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labGestellsystemTraegerSchiene.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labGestellsystemTraegerSchiene.Location = New System.Drawing.Point(0, 115)
+		Me.labGestellsystemTraegerSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+		Me.labGestellsystemTraegerSchiene.Name = "labGestellsystemTraegerSchiene"
+		Me.labGestellsystemTraegerSchiene.Size = New System.Drawing.Size(239, 23)
+		Me.labGestellsystemTraegerSchiene.TabIndex = 14
+		Me.labGestellsystemTraegerSchiene.Text = "LabelLanguage11"
+		Me.labGestellsystemTraegerSchiene.TextDeutsch = "LabelLanguage11"
+		Me.labGestellsystemTraegerSchiene.UseCompatibleTextRendering = True
 		'
 		'ComboBoxLanguage2
 		'
-		Me.ComboBoxLanguage2.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBoxLanguage2.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBoxLanguage2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-		Me.ComboBoxLanguage2.DropDownWidth = 200
-		Me.ComboBoxLanguage2.Font = New System.Drawing.Font("Segoe UI", 10.1!)
-		Me.ComboBoxLanguage2.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBoxLanguage2.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBoxLanguage2.Items.AddRange(New Object() {"Green", "Red", "Blue", "White"})
-		Me.ComboBoxLanguage2.Location = New System.Drawing.Point(245, 65)
-		Me.ComboBoxLanguage2.Name = "ComboBoxLanguage2"
-		Me.ComboBoxLanguage2.Size = New System.Drawing.Size(165, 23)
-		Me.ComboBoxLanguage2.Sorted = True
-		Me.ComboBoxLanguage2.TabIndex = 13
+		Me.comboGrundProfilArt.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboGrundProfilArt.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboGrundProfilArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+		Me.comboGrundProfilArt.DropDownWidth = 200
+		Me.comboGrundProfilArt.Font = New System.Drawing.Font("Segoe UI", 10.1!)
+		Me.comboGrundProfilArt.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboGrundProfilArt.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboGrundProfilArt.Items.AddRange(New Object() {"Green", "Red", "Blue", "White"})
+		Me.comboGrundProfilArt.Location = New System.Drawing.Point(245, 65)
+		Me.comboGrundProfilArt.Name = "comboGrundProfilArt"
+		Me.comboGrundProfilArt.Size = New System.Drawing.Size(165, 23)
+		Me.comboGrundProfilArt.Sorted = True
+		Me.comboGrundProfilArt.TabIndex = 13
 		'
 		'LabelLanguage12
 		'
-		Me.LabelLanguage12.BackColor = System.Drawing.Color.Transparent
-		Me.LabelLanguage12.Font = New System.Drawing.Font("Segoe UI", 10.2!)
-		Me.LabelLanguage12.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage12.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage12.Location = New System.Drawing.Point(0, 65)
-		Me.LabelLanguage12.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-		Me.LabelLanguage12.Name = "LabelLanguage12"
-		Me.LabelLanguage12.Size = New System.Drawing.Size(239, 23)
-		Me.LabelLanguage12.TabIndex = 12
-		Me.LabelLanguage12.Text = "LabelLanguage12"
-		Me.LabelLanguage12.TextDeutsch = "LabelLanguage12"
-		Me.LabelLanguage12.UseCompatibleTextRendering = True
+		Me.labGestellsystemGrundSchiene.BackColor = System.Drawing.Color.Transparent
+		Me.labGestellsystemGrundSchiene.Font = New System.Drawing.Font("Segoe UI", 10.2!)
+		Me.labGestellsystemGrundSchiene.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labGestellsystemGrundSchiene.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labGestellsystemGrundSchiene.Location = New System.Drawing.Point(0, 65)
+		Me.labGestellsystemGrundSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+		Me.labGestellsystemGrundSchiene.Name = "labGestellsystemGrundSchiene"
+		Me.labGestellsystemGrundSchiene.Size = New System.Drawing.Size(239, 23)
+		Me.labGestellsystemGrundSchiene.TabIndex = 12
+		Me.labGestellsystemGrundSchiene.Text = "LabelLanguage12"
+		Me.labGestellsystemGrundSchiene.TextDeutsch = "LabelLanguage12"
+		Me.labGestellsystemGrundSchiene.UseCompatibleTextRendering = True
 		'
 		'ComboBox7
 		'
-		Me.ComboBox7.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBox7.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
-		Me.ComboBox7.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-		Me.ComboBox7.DropDownWidth = 400
-		Me.ComboBox7.Font = New System.Drawing.Font("Segoe UI", 10.1!)
-		Me.ComboBox7.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBox7.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.ComboBox7.Location = New System.Drawing.Point(245, 15)
-		Me.ComboBox7.Name = "ComboBox7"
-		Me.ComboBox7.Size = New System.Drawing.Size(165, 23)
-		Me.ComboBox7.Sorted = True
-		Me.ComboBox7.TabIndex = 9
+		Me.comboDachhaken.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboDachhaken.BackColor = System.Drawing.Color.FromArgb(CType(CType(249, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(0, Byte), Integer))
+		Me.comboDachhaken.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+		Me.comboDachhaken.DropDownWidth = 400
+		Me.comboDachhaken.Font = New System.Drawing.Font("Segoe UI", 10.1!)
+		Me.comboDachhaken.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboDachhaken.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.comboDachhaken.Location = New System.Drawing.Point(245, 15)
+		Me.comboDachhaken.Name = "comboDachhaken"
+		Me.comboDachhaken.Size = New System.Drawing.Size(165, 23)
+		Me.comboDachhaken.Sorted = True
+		Me.comboDachhaken.TabIndex = 9
 		'
 		'LabelLanguage13
 		'
-		Me.LabelLanguage13.BackColor = System.Drawing.Color.Transparent
-		Me.LabelLanguage13.Font = New System.Drawing.Font("Segoe UI", 10.2!)
-		Me.LabelLanguage13.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage13.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.LabelLanguage13.Location = New System.Drawing.Point(0, 15)
-		Me.LabelLanguage13.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-		Me.LabelLanguage13.Name = "LabelLanguage13"
-		Me.LabelLanguage13.Size = New System.Drawing.Size(239, 23)
-		Me.LabelLanguage13.TabIndex = 8
-		Me.LabelLanguage13.Text = "Schrauben"
-		Me.LabelLanguage13.TextDeutsch = "Schrauben"
-		Me.LabelLanguage13.UseCompatibleTextRendering = True
+		Me.labBefestigungsmittel.BackColor = System.Drawing.Color.Transparent
+		Me.labBefestigungsmittel.Font = New System.Drawing.Font("Segoe UI", 10.2!)
+		Me.labBefestigungsmittel.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labBefestigungsmittel.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.labBefestigungsmittel.Location = New System.Drawing.Point(0, 15)
+		Me.labBefestigungsmittel.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+		Me.labBefestigungsmittel.Name = "labBefestigungsmittel"
+		Me.labBefestigungsmittel.Size = New System.Drawing.Size(239, 23)
+		Me.labBefestigungsmittel.TabIndex = 8
+		Me.labBefestigungsmittel.Text = "Schrauben"
+		Me.labBefestigungsmittel.TextDeutsch = "Schrauben"
+		Me.labBefestigungsmittel.UseCompatibleTextRendering = True
 		'
 		'ComboBox8
 		'
@@ -582,20 +582,20 @@ Partial Class UserGestellsystem
 		'UserGestellsystem
 		'
 		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-		Me.Controls.Add(Me.GroupBoxLanguage1)
+		Me.Controls.Add(Me.grpGestellsystem)
 		Me.Name = "UserGestellsystem"
 		Me.Size = New System.Drawing.Size(653, 365)
 		Me.Text = "Gestellsystem"
-		Me.GroupBoxLanguage1.ResumeLayout(False)
+		Me.grpGestellsystem.ResumeLayout(False)
 		CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
 		CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
-		Me.Panel1.ResumeLayout(False)
+		Me.pAufstaenderung.ResumeLayout(False)
 		CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
-		Me.Panel2.ResumeLayout(False)
-		CType(Me.PictureBox4, System.ComponentModel.ISupportInitialize).EndInit()
-		CType(Me.PictureBox5, System.ComponentModel.ISupportInitialize).EndInit()
-		CType(Me.PictureBox6, System.ComponentModel.ISupportInitialize).EndInit()
-		CType(Me.PictureBox7, System.ComponentModel.ISupportInitialize).EndInit()
+		Me.pSchraegdach.ResumeLayout(False)
+		CType(Me.pbModulklemme, System.ComponentModel.ISupportInitialize).EndInit()
+		CType(Me.pbTraegerProfil, System.ComponentModel.ISupportInitialize).EndInit()
+		CType(Me.pbGrundprofile, System.ComponentModel.ISupportInitialize).EndInit()
+		CType(Me.pbBFM, System.ComponentModel.ISupportInitialize).EndInit()
 		Me.ResumeLayout(False)
 
 	End Sub

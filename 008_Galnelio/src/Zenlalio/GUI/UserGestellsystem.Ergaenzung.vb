@@ -12,7 +12,7 @@ Namespace Zenlalio.GUI
         Private Sub setDachhaken(ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_Schienentyp As Zenlalio.Typ.Schienentyp)
             Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
             If dach Is Nothing Then Return
-            Me.initDachhaken(dach.Dacheindeckung, dach.DachKonstruktion, TryCast(Me.cmbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
+            Me.initDachhaken(dach.Dacheindeckung, dach.DachKonstruktion, TryCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
         End Sub
 
     End Class

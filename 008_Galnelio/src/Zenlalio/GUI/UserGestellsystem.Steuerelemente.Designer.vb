@@ -11,58 +11,29 @@ Partial Class UserGestellsystem
     Friend WithEvents cbSchraegdachGrundschienen As New Galnelio.Controls.ComboBox
     Friend WithEvents cbSchraegdachMittelklemmen As New Galnelio.Controls.ComboBox
     Friend WithEvents cbSchraegdachModultraeger As New Galnelio.Controls.ComboBox
-    Friend WithEvents cmbDachhaken As New Galnelio.Controls.ComboBox
-    Friend WithEvents cmbGestellsystem As New Galnelio.Controls.ComboBox
-    Friend WithEvents cmdSchiene1 As New Galnelio.Controls.ComboBox
-    Friend WithEvents cmdSchiene2 As New Galnelio.Controls.ComboBox
-    Friend WithEvents cmdSchienenlaenge As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBox1 As Galnelio.Controls.ComboBox
     Friend WithEvents ComboBox2 As Galnelio.Controls.ComboBox
     Friend WithEvents ComboBox3 As Galnelio.Controls.ComboBox
     Friend WithEvents ComboBox4 As Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBox5 As Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBox6 As Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBox7 As Galnelio.Controls.ComboBox
     Friend WithEvents ComboBox8 As Galnelio.Controls.ComboBox
-    Friend WithEvents Combobox_GestellsystemTyp As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBoxAbstand As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBoxAnordnung As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBoxAufstaenderung As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxAufstaenderunHaken As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBoxEndklemme As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBoxGelaendekategorie As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBoxGelaendekategorieVerfeinerung As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxGestellsystem As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxGestellsystemtyp As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxHaken As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxLanguage1 As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBoxLanguage2 As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBoxMittelklemme As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxQuerschiene As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxSchiene As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBoxStaenderabstand As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxTraegerprofilGt As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxTraegerprofilMt As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBoxVerstaerkt As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboBoxZenlalioEinlagigVerschattungswinkel As New Galnelio.Controls.ComboBox
     Friend WithEvents comboKlemmBautenschutz As New Galnelio.Controls.ComboBox
-    Friend WithEvents comboKlemmTyp As New Galnelio.Controls.ComboBox
-    Friend WithEvents GroupBoxLanguage1 As Galnelio.Controls.GroupBoxLanguage
     Friend WithEvents LabelDachart As New Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage1 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguage10 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguage11 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguage12 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguage13 As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage14 As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage2 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguage3 As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage4 As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage5 As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage6 As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage7 As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelLanguage8 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguage9 As Galnelio.Controls.LabelLanguage
     Friend WithEvents labelVerfeinerung As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblDachkonstruktion As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblGestellsystemBeschreibung As New Galnelio.Controls.LabelLanguage
@@ -70,19 +41,10 @@ Partial Class UserGestellsystem
     Friend WithEvents lblSchraegdachGrundschienen As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblSchraegdachModulklemmen As New Galnelio.Controls.LabelLanguage
     Friend WithEvents lblSchraegdachModultraeger As New Galnelio.Controls.LabelLanguage
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents Panel2 As System.Windows.Forms.Panel
-    Friend WithEvents panelFlachdach As New Galnelio.Controls.Panel
-    Friend WithEvents panelSchraegdach As New Galnelio.Controls.Panel
     Friend WithEvents picGestellsystem As New Galnelio.Controls.PictureBox
     Friend WithEvents picSchraegdach As New Galnelio.Controls.PictureBox
     Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox7 As System.Windows.Forms.PictureBox
-    Friend WithEvents TextboxDescValueUnitConverterLanguage1 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
     Friend WithEvents txtReihenabstand As New Galnelio.Controls.TextBox
     Friend WithEvents TextBoxHoehe As New Galnelio.Controls.TextBox
     Friend WithEvents TextBoxEinlagigWind As New Galnelio.Controls.TextBoxDescValueUnitLanguage
