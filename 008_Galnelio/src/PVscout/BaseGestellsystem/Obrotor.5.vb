@@ -52,7 +52,7 @@ Namespace PVscout.BaseGestellsystem
 
             Dachart = p_dz.Dachart
             j = p_dz.Sparrenabstand
-            g = TryCast(p_dz.Gestell, Obrotor)
+            g = TryCast(p_dz.BaseGestellsystem, Obrotor)
             m = g.Modul
 
             ' Steel is the default; only aluminium base material switches to Aluminium165.
@@ -120,7 +120,7 @@ Namespace PVscout.BaseGestellsystem
             Dim iAnzNP As Integer
             Dim fLastProPunkt_kN, fSchneelast_kN, fWinddruck_kN, fAbhebung_kN, fSchiene_kN As Double
 
-            g = TryCast(p_dz.Gestell, Obrotor)
+            g = TryCast(p_dz.BaseGestellsystem, Obrotor)
 
             ' The rail check applies only to E-module mounting; every other case passes.
             If Not g.IsE_Modul_Montage Then
