@@ -1,10 +1,9 @@
 Imports Xunit
 
 ''' <summary>
-''' Issue 15 im Auswahlrahmen (FrmGestellsystem), gewählt wie sein Auswahl-Handler es tut
-''' (comboGestellsystemHersteller_SelectedIndexChanged): MiveTro auf dem Ziegel-Satteldach, Obrotor auf
-''' dem Trapezblech-Satteldach (nur dort bietet der Rahmen Obrotor auf einem Schrägdach an). Gelegt wie
-''' GestellsystemHerstellerTest.Lege (4 Module Kante an Kante, 4 Felder).
+''' Issue 15: MiveTro im Auswahlrahmen (FrmGestellsystem) gewählt wie sein Auswahl-Handler es tut, gelegt wie
+''' GestellsystemHerstellerTest.Lege (4 Module Kante an Kante, 4 Felder); der Befestiger-Nachweis des
+''' Obrotor-Trapez-Systems.
 ''' </summary>
 Public Class Z5bTest
 
@@ -19,45 +18,48 @@ Public Class Z5bTest
     End Sub
 
     ''' <summary>
-    ''' Obrotor auf dem Schrägdach ist das Trapez-System (GestellsystemManager.erzeugeGestellsystem: Mach 1
-    ''' nur auf dem Flachdach, X15HerstellerTest). Sein Modulfeld legt Schienen nur nach den beiden
-    ''' Nachweisen (Befestiger, Schiene), die das Obrotor-System des Dachs lesen (Obrotor.5: es stand unter
-    ''' dem Namen des gelegten IGestellsystem, NullReference). Der Nachweis rechnet mit dem Winddruck aus der
-    ''' manuellen Windgeschwindigkeit des Projekts (25 m/s).
+    ''' Obrotor auf einem Schrägdach mit Trapezblech ist das Trapez-System mit Nieten
+    ''' (GestellsystemManager.erzeugeGestellsystem). Sein Modulfeld legt Schienen erst nach dem Nachweis der
+    ''' Befestiger (Obrotor.Trapez_NachweisBefestigerErfuellt): er liest das Obrotor-System des Dachs (es stand
+    ''' unter dem Namen des gelegten IGestellsystem: NullReference) und die zulässige Ankerlast des Trapezblechs
+    ''' aus dessen Dicke (Blech, wie das Modulfeld Trapez es baut; gelesen wurde ein Wert, den nichts setzt: 0 N).
+    ''' Ohne Wind (manuelle Lasten, 0 m/s) hebt nichts ab: 0,75 mm Stahl hält (1710 N je Niet), ein Blech
+    ''' ohne Tabellenwert (0,4 mm) nicht. Die Abhebelast liest den Wind wie der Rahmen das System baut (Konverter).
     ''' </summary>
     <Fact>
-    Public Sub Obrotor_auf_dem_Trapezdach_ist_das_Trapez_System_und_fuehrt_seine_Nachweise()
+    Public Sub Obrotor_Trapez_weist_die_Befestiger_nach_der_Blechdicke_nach()
         Dim vorherProjekt = ModPVscout.g_projekt
-        Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
         Try
             ModPVscout.g_projekt = New Projekt()
-            ModPVscout.g_projekt.Windgeschwindigkeit_Manuell = 25D
+            ModPVscout.g_projekt.LasteingabeManuell = True
+            ModPVscout.g_projekt.Windgeschwindigkeit_Manuell = 0D
             ModPVscout.g_projekt.SchneelastAmBoden_Manuell = 0.85D
-            ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
             Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
             dach.Dachart = Galnelio.Typ.Dachart.SATTELDACH
             dach.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH
             dach.DachNeigung_grad = 30
             dach.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            Dim args As Object() = {New PVscout.BaseGestellsystem.Obrotor(), dach}
+            dach.Gestellsystem = GetType(PVscout.Gestellsystem.GestellsystemManager).GetMethod("erzeugeGestellsystem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, args)
+            dach.BaseGestellsystem = CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem)
+            Assert.IsType(Of PVscout.Gestellsystem.Obrotor.Trapez)(dach.Gestellsystem)
+
+            dach.Blechdicke_mm = 0.75D
+            Assert.True(PVscout.BaseGestellsystem.Obrotor.Trapez_NachweisBefestigerErfuellt(dach))
+            dach.Blechdicke_mm = 0.4D
+            Assert.False(PVscout.BaseGestellsystem.Obrotor.Trapez_NachweisBefestigerErfuellt(dach))
+
+            ' ohne manuelle Lasten die des Standorts und des aktuellen Dachs (die nicht eingegebene manuelle
+            ' Windgeschwindigkeit, Decimal.MinValue, lief über)
+            ModPVscout.g_projekt.LasteingabeManuell = False
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_projekt.Schneelastzone = Galnelio.Standort.Typ.Schneelastzone.SLZ_DE_2
+            ModPVscout.g_projekt.Windgeschwindigkeit_Manuell = Decimal.MinValue
             ModPVscout.g_projekt.Daecherliste.Add(dach)
             ModPVscout.setzeSelektiertesDachID(dach.ID)
-            Dim basis As PVscout.BaseGestellsystem.Obrotor
-            Using dialog As New FrmGestellsystem()
-                dialog.Dachart = dach.Dachart
-                dialog.PVModul = dach.PVModul
-                dialog.Projekt = ModPVscout.g_projekt
-                dialog.setAktiv()
-                dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.Obrotor)().Single()
-                basis = Assert.IsType(Of PVscout.BaseGestellsystem.Obrotor)(dialog.Gestellsystem)
-            End Using
-            Assert.IsType(Of PVscout.Gestellsystem.Obrotor.Trapez)(basis.IGestellsystem)
-            ModPVscout.g_projekt.Daecherliste.Remove(dach)
-
-            Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
-            Assert.NotNull(GestellsystemHerstellerTest.Lege(basis, bedarf))
+            PVscout.BaseGestellsystem.Obrotor.Trapez_NachweisBefestigerErfuellt(dach)
         Finally
             ModPVscout.g_projekt = vorherProjekt
-            ModPVscout.c_FirmenEinstellungen = vorherFirma
         End Try
     End Sub
 

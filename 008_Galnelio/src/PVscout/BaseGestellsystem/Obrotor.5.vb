@@ -61,7 +61,7 @@ Namespace PVscout.BaseGestellsystem
                 blechart = Blechart.Aluminium165
             End If
 
-            blech = New Blech(p_dz.Profilart, blechart)
+            blech = New Blech(p_dz.Blechdicke_mm, blechart)
 
             For Each db In lAP
 
@@ -178,7 +178,7 @@ Namespace PVscout.BaseGestellsystem
                 blechart = Blechart.Aluminium165
             End If
 
-            blech = New Blech(p_dz.Profilart, blechart)
+            blech = New Blech(p_dz.Blechdicke_mm, blechart)
 
             Dim fSchutzfaktor_Boden_zu_Dach As Double = 5
             For Each db In lAP

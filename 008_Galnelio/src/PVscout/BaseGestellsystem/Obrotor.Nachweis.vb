@@ -7,10 +7,11 @@ Namespace PVscout.BaseGestellsystem
         ' zone follow CalvetraBerechnung's load formulas; j (rafter/corrugation spacing) only enters the rail value.
 
         ' Uplift per module (negative = suction wins, as get_F_Sog_Modul gives it); the caller passes no wind value, so the
-        ' project's wind pressure is read as the Obrotor checks read it elsewhere (holeWinddruckManuell, 0 until entered).
+        ' project's wind pressure is read as the frame builds the system with it (Konverter: the manual value where the
+        ' loads are entered by hand, else the location's and the current roof's).
         Private Shared Function Abhebelast_kN(ByVal p_Dachneigung_Grad As Decimal, ByVal p_Bereich As CalvetraBerechnung.DachbereichVerfeinert, ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Abstand As Integer, ByVal p_Modul As Galnelio.Artikel.PVModul) As Double
             Dim l_Wind As Double = 0
-            If ModPVscout.g_projekt IsNot Nothing Then l_Wind = CDbl(holeWinddruckManuell(ModPVscout.g_projekt))
+            If ModPVscout.g_projekt IsNot Nothing Then l_Wind = CDbl(Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(ModPVscout.g_projekt, ModPVscout.getAktuellesDach()).Item2)
             Return CalvetraBerechnung.get_F_Sog_Modul(l_Wind, p_Bereich, p_Dachart, CInt(p_Dachneigung_Grad), p_Modul)
         End Function
 

@@ -738,7 +738,6 @@ Namespace PVscout.Dachzeichnung
             Public Property KragarmInnenErlaubt As Boolean
         End Class
         Public Property Pfette As New DatenPfetten
-        Public Property Profilart As Object
         Public Property DachkonstruktionEingezeichnet As Boolean
         Public Property AusrichtungAutoAnpassen As Boolean
         Public Property contains_Eindeckung_ziegelsysteme_senkrecht As Boolean
