@@ -238,7 +238,8 @@ Partial Public Class PrintRangeACPlan
     Private m_MustPrintVorgabe_AuslegungACPlan As Boolean
 
     ''' <summary>
-    ''' Armed by reset. init_ACPlan does nothing while it is False.
+    ''' Armed by reset. init_ACPlan does nothing while it is False and clears it when the project has no
+    ''' sub-distribution; allow_ACPlan reads it.
     ''' </summary>
     Private m_MustPrint_AuslegungACPlan As Boolean
 
@@ -470,8 +471,7 @@ Partial Public Class PrintRangeACPlan
         ' Stifte und Schriften des Plans (init_ACPlan arbeitet nur, wenn reset es oben scharf gemacht hat).
         Me.init_ACPlan()
 
-        ' allow_ACPlan always returns True, so m_SeiteACPlan alone decides whether the AC plan is
-        ' printed.
+        ' allow_ACPlan reads what init_ACPlan left: without a sub-distribution the AC plan is not printed.
         Me.m_ACPlan = If(Me.m_SeiteACPlan AndAlso Me.allow_ACPlan(), True, False)
 
     End Sub
@@ -528,7 +528,7 @@ Partial Public Class PrintRangeACPlan
     Private Function allow_ACPlan() As Boolean
 
 
-        Return True
+        Return Me.m_MustPrint_AuslegungACPlan
 
     End Function
 
