@@ -42,4 +42,67 @@ Public Class Z8bTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Beantwortet den Speichern-Dialog (Monos Dateidialog) mit p_Datei und schließt danach jede Meldung.
+    ''' </summary>
+    Private Shared Function dialogAntwort(ByVal p_Datei As String) As System.Windows.Forms.Timer
+        Dim l_Timer As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler l_Timer.Tick, Sub()
+                                     For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+                                         If Not l_Form.Modal Then Continue For
+                                         Dim l_Alle = alle(l_Form).ToList()
+                                         Dim l_Name = l_Alle.OfType(Of System.Windows.Forms.ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown)
+                                         Dim l_Knopf = l_Alle.OfType(Of System.Windows.Forms.Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save")
+                                         If l_Name IsNot Nothing AndAlso l_Knopf IsNot Nothing Then
+                                             l_Name.Text = p_Datei
+                                             l_Knopf.PerformClick()
+                                         Else
+                                             l_Form.Close()
+                                         End If
+                                     Next
+                                 End Sub
+        Return l_Timer
+    End Function
+
+    Private Shared Iterator Function alle(ByVal p_Control As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)
+        For Each l_Kind As System.Windows.Forms.Control In p_Control.Controls
+            Yield l_Kind
+            For Each l_Enkel In alle(l_Kind)
+                Yield l_Enkel
+            Next
+        Next
+    End Function
+
+    ''' <summary>
+    ''' Datei &gt; Export &gt; Stückliste (mIDateiExportPVscoutStueckliste, starteStuecklistenExport) für das volle
+    ''' Projekt (12 Module, ein Wechselrichter), die Spalten in den Einstellungen Artikelnummer, Anzahl, Einheit,
+    ''' Bezeichnung, Position: die im Speichern-Dialog genannte Datei hat die Kopfzeile (die Position gibt keine
+    ''' Spalte) und je Position eine Zeile in derselben Spaltenfolge, jede mit ";" am Ende.
+    ''' </summary>
+    <Fact>
+    Public Sub DateiExportStueckliste_SchreibtDieCsvDatei()
+        Dim l_Csv As String = Path.Combine(Path.GetTempPath(), "z8_stueckliste_" & Guid.NewGuid().ToString("N") & ".csv")
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = X20Test.vollesProjekt(Path.Combine(Path.GetTempPath(), "z8_csv_" & Guid.NewGuid().ToString("N")))
+            ModPVscout.g_SettingsApplication = New Galnelio.Settings With {
+                .StuecklistenExportTextKeySpalte1 = "ARTIKELNUMMER", .StuecklistenExportTextKeySpalte2 = "ANZAHL_STK", .StuecklistenExportTextKeySpalte3 = "EINHEIT",
+                .StuecklistenExportTextKeySpalte4 = "BEZEICHNUNG", .StuecklistenExportTextKeySpalte5 = "POSITION", .StuecklistenExportTextKeySpalte6 = "POSITION"}
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                Using l_Antwort = dialogAntwort(l_Csv)
+                    l_Antwort.Start()
+                    l_Hauptfenster.mIDateiExportPVscoutStueckliste.PerformClick()
+                End Using
+            End Using
+
+            Try
+                Dim l_Stueck As String = Galnelio.Typ.Unit.STUECK.ToString()
+                Assert.Equal({"ARTIKELNUMMER;ANZAHL_STK;EINHEIT;BEZEICHNUNG;", "M-400;""12"";" & l_Stueck & ";;", "WR-5;""1"";" & l_Stueck & ";;"}, File.ReadAllLines(l_Csv))
+            Finally
+                File.Delete(l_Csv)
+            End Try
+        End Using
+    End Sub
+
 End Class
