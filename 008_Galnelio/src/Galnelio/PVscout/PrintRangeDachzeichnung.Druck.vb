@@ -129,7 +129,9 @@ Partial Public Class PrintRangeDachzeichnung
         Dim hoehe As Single = PrintEngine.measureString("X", getStandardSchrift()).Height
         If p_brush IsNot Nothing Then PrintEngine.doPrintRectangle(p_brush, p_box.Left, p_box.Top, hoehe, hoehe)
         PrintEngine.doPrintRectangle(getRahmenstift(), p_box.Left, p_box.Top, hoehe, hoehe)
-        Return druckeLegendenZeile(New RectangleF(p_box.Left + hoehe * 1.5F, p_box.Top, p_box.Width - hoehe * 1.5F, p_box.Height), p_text)
+        ' Der Text steht rechts vom Symbol; die nächste Zeile beginnt wieder am linken Rand des Kastens.
+        Dim zeile As RectangleF = druckeLegendenZeile(New RectangleF(p_box.Left + hoehe * 1.5F, p_box.Top, p_box.Width - hoehe * 1.5F, p_box.Height), p_text)
+        Return New RectangleF(p_box.Left, zeile.Top, p_box.Width, zeile.Height)
     End Function
 
     ''' <summary>Der Text der Legende: der Name des Dachs und sein freier Text.</summary>
