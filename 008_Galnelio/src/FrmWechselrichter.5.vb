@@ -30,22 +30,22 @@ Partial Public Class FrmWechselrichter
         txtDrehstrom.Text = IIf(p_wr.Drehstrom, JA, NEIN)
         ' The tracker entries are read only where the inverter has them (an own inverter holds as many as its tracker count).
         txtStringsProMPPTracker.Text = If(p_wr.ListMPPTracker.Count > 0, DatenUmrechnung.ArrToStr(p_wr.ListMPPTracker(0).MaxAnzahlStrings), String.Empty)
-        txtMinimaleEingangsspannung.Text = DatenUmrechnung.ArrToStr(p_wr.Minimale_Eingangsspannung_Vac(0))
-        txtMaximaleEingangsspannung.Text = DatenUmrechnung.ArrToStr(p_wr.Maximale_Eingangsspannung_Vdc(0))
+        txtEingangsspannungMin.Text = DatenUmrechnung.ArrToStr(p_wr.UEingangsspannungMinimal)
+        txtEingangsspannungMax.Text = DatenUmrechnung.ArrToStr(p_wr.UEingangsspannungMaximal)
         txtTechnologie.Text = p_wr.Technologie.ToString
 
-        ' These reads index 0 and 2, so the array must hold at least three elements.
-        txtNennausgangsspannung.Text = DatenUmrechnung.ArrToStr(p_wr.Nennausgangsspannung(0))
+        ' The three-phase reads index 2, so the array must hold at least three elements.
+        txtAusgangsspannung.Text = DatenUmrechnung.ArrToStr(p_wr.UAusgangsspannung)
         txtNennausgangsspannung_3_Wert.Text = DatenUmrechnung.ArrToStr(p_wr.Nennausgangsspannung(2))
         txtFrequenzbereichMin.Text = DatenUmrechnung.ArrToStr(p_wr.Frequenzbereich.Min)
         txtFrequenzbereichMax.Text = DatenUmrechnung.ArrToStr(p_wr.Frequenzbereich.Max)
 
         txtSchieflast.Text = IIf(p_wr.Schieflast, JA, NEIN)
-        txtIMaximalAusgangsstrom.Text = DatenUmrechnung.ArrToStr(p_wr.Maximaler_Ausgangsstrom(0))
+        txtAusgangsstromMax.Text = DatenUmrechnung.ArrToStr(p_wr.IAusgangsstromMaximal)
         txtIMaximalAusgangsstrom_3_Wert.Text = DatenUmrechnung.ArrToStr(p_wr.Maximaler_Ausgangsstrom(2))
-        txtPnNennleistung.Text = DatenUmrechnung.ArrToStr(p_wr.Nennleistung(0))
+        txtPacNenn.Text = DatenUmrechnung.ArrToStr(p_wr.PacNenn)
         txtPnNennleistung3phasig.Text = DatenUmrechnung.ArrToStr(p_wr.Nennleistung(1))
-        txtPstandby_Leerlaufverbrauch.Text = DatenUmrechnung.ArrToStr(p_wr.Leerlaufverbrauch)
+        txtEigenverbrNacht.Text = DatenUmrechnung.ArrToStr(p_wr.PEigenverbrauchNacht)
 
         txtEeuMaxEffizienzAc.Text = If(p_wr.ListMPPTracker.Count > 0, DatenUmrechnung.ArrToStr(p_wr.ListMPPTracker(0).MaximaleEffizienzACDC), String.Empty)
         txtEeuMaxEffizienzAc_3_Wert.Text = If(p_wr.ListMPPTracker.Count > 2, DatenUmrechnung.ArrToStr(p_wr.ListMPPTracker(2).MaximaleEffizienzACDC), String.Empty)
@@ -83,9 +83,9 @@ Partial Public Class FrmWechselrichter
         txtPCMCIA.Text = IIf(p_wr.PCMCIA, JA, NEIN)
         txtGuarantyPeriod.Text = p_wr.GarantiePeriod.ToString()
         ' The article holds one maximum and one European efficiency (no star-connection pair): the Stern boxes stay empty.
-        txtWirkungsgradMax.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradMax)
+        txtMaxWirkungsgrad.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradMax)
         txtWirkungsgradMaxStern.Text = String.Empty
-        txtWirkungsgradEuro.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradEuro)
+        txtEuroWirkungsgrad.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradEuro)
         txtWirkungsgradEuroStern.Text = String.Empty
         txtWirkungsgradCec.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradCec(0))
         txtWirkungsgradMPPT.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradMPPT(0))

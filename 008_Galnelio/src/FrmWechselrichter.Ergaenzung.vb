@@ -81,6 +81,22 @@ Partial Public Class FrmWechselrichter
     Private Sub setzeWechselrichter(ByVal p_WR As PVscout.Artikel.Wechselrichter)
         If p_WR Is Nothing Then p_WR = m_defaultWechselrichter
         schreibeWerte(p_WR)
+        If p_WR Is Nothing Then Return
+        ' Die Felder, die getBenutzerWechslerichter liest und schreibeWerte (eine andere Fassung der Maske) nicht füllt:
+        ' ohne sie gäbe Speichern nach Bearbeiten keinen Wechselrichter bzw. setzte ihre Werte auf 0.
+        txtEingangsspannungMPPmin.Text = DatenUmrechnung.ArrToStr(p_WR.UEingangsspannungMinimalMPP)
+        txtEingangsspannungMPPmax.Text = DatenUmrechnung.ArrToStr(p_WR.UEingangsspannungMaximalMPP)
+        txtEingangsstromMax.Text = DatenUmrechnung.ArrToStr(p_WR.IEingangsstromMaximum)
+        txtNennspannung.Text = DatenUmrechnung.ArrToStr(p_WR.Nennspannung)
+        txtNennspannungMax.Text = DatenUmrechnung.ArrToStr(p_WR.UNennspannungMax)
+        txtFrequenz.Text = DatenUmrechnung.ArrToStr(p_WR.FrequenzNenn)
+        txtPdcMax.Text = DatenUmrechnung.ArrToStr(p_WR.PDCMax)
+        txtPdcStart.Text = DatenUmrechnung.ArrToStr(p_WR.PDCStart)
+        txtML.Text = DatenUmrechnung.ArrToStr(p_WR.ML)
+        txtAnzahlMPPI.Text = DatenUmrechnung.ArrToStr(p_WR.MPPTrackerMPPI)
+        txtPdcMaximalMPP.Text = DatenUmrechnung.ArrToStr(p_WR.MPPTrackerMaxMPP)
+        chkTransformator.Checked = p_WR.Transformator
+        rbEigenverbrNachtAusschalten_ja.Checked = p_WR.EigenverbrauchNachtAusschalten
     End Sub
 
     ' Die Zeilenumbruchzeichen, die aus einer Bezeichnung entfernt werden (ASCII 13 und 10).

@@ -38,7 +38,6 @@ Partial Public Class FrmWechselrichter
     Friend WithEvents cboBenutzerHersteller As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents chkTransformator As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cosPhi As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents lblHersteller As Galnelio.Controls.LabelLanguage
     Friend WithEvents listView_Wechselrichter_MelvaTo As Galnelio.Controls.ListView
     Friend WithEvents lvMPPTracker As Galnelio.Controls.ListView
     Friend WithEvents m_dtuxWR_Euro_Eta As Galnelio.Controls.TextBoxDescValueUnitLanguage
@@ -486,8 +485,6 @@ Partial Public Class FrmWechselrichter
         Me.chkTransformator.Name = "chkTransformator"
         Me.cosPhi = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.cosPhi.Name = "cosPhi"
-        Me.lblHersteller = New Galnelio.Controls.LabelLanguage()
-        Me.lblHersteller.Name = "lblHersteller"
         Me.listView_Wechselrichter_MelvaTo = New Galnelio.Controls.ListView()
         Me.listView_Wechselrichter_MelvaTo.Name = "listView_Wechselrichter_MelvaTo"
         Me.lvMPPTracker = New Galnelio.Controls.ListView()
@@ -854,7 +851,7 @@ Partial Public Class FrmWechselrichter
             Me.TextBoxDescValueUnitLanguage9, Me.TextBoxEigenverbrauch, Me.TextBoxMaxDCLeistungJeEingang, Me.buBearbeiten, Me.buBtnChkMe, Me.buBtnChkMelvaTo, _
             Me.buBtnChkURL, Me.buNeu, Me.buSearch, Me.cbAnzahlBelegung, Me.cbDrehbar, Me.cbLaender, _
             Me.cbMPPTracker, Me.cbNotstromAutomatik, Me.cbNumber_Strings, Me.cbPhasen, Me.cbTechnologie, Me.cboBenutzerHersteller, _
-            Me.chkTransformator, Me.cosPhi, Me.lblHersteller, Me.listView_Wechselrichter_MelvaTo, Me.lvMPPTracker, Me.m_dtuxWR_Euro_Eta, _
+            Me.chkTransformator, Me.cosPhi, Me.listView_Wechselrichter_MelvaTo, Me.lvMPPTracker, Me.m_dtuxWR_Euro_Eta, _
             Me.m_dtuxWR_PR, Me.panBearbeiten, Me.panExport, Me.panImport, Me.panKopieren, Me.rbEigenverbrNachtAusschalten_ja, _
             Me.rbSelectModeCopy, Me.rbSelectModeMe, Me.rbSelectModeMelvaTo, Me.rbSelectModeSearch, Me.statusAnzeige, Me.tbEta75_2, _
             Me.tbGrenzwertA_3, Me.tbGrenzwertB_3, Me.tbSearch, Me.tbUs_DCmax_3, Me.tbxANSZ1, Me.tbxANSZ2, _

@@ -137,7 +137,7 @@ Partial Public Class FrmWechselrichter
             listeKurve2.Add(New PointF(100, txtSpannungI24.getValueAsSingle()))
         End If
 
-        WR.Hersteller = lblHersteller.Text
+        WR.Hersteller = txtHersteller.Text
         WR.ArtikelText = New Galnelio.Datentypen.ArtikelText(txtBezeichnung.Text, txtHersteller.Text, [String].Empty, [String].Empty, [String].Empty, [String].Empty)
         ' the name field is also the inverter's type name, which schreibeWerte, existiertWR and the storage editor's list read
         WR.Bezeichnung = txtBezeichnung.Text

@@ -368,13 +368,15 @@ Namespace Galnelio.Artikel
 
         ''' <summary>
         ''' Die Zahl der MPP-Tracker, wie die Maske sie einträgt: setzen legt so viele Tracker an
-        ''' (ListMPPTracker), lesen zählt sie.
+        ''' (ListMPPTracker), lesen zählt sie; hält die Liste schon so viele (die Maske legt sie mit
+        ''' ihren Werten an), bleibt sie.
         ''' </summary>
         Public Property MPPTrackerMPPI As Integer
             Get
                 Return AnzahlMppTracker
             End Get
             Set(value As Integer)
+                If ListMPPTracker IsNot Nothing AndAlso ListMPPTracker.Count = value Then Return
                 ListMPPTracker = New List(Of Galnelio.Interface.Elektrik.IMPPTracker)
                 For i As Integer = 1 To value
                     ListMPPTracker.Add(New Galnelio.Datentypen.MPPTracker())

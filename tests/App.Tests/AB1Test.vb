@@ -1,0 +1,89 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' Bearbeiten → Datenbanken: ein eigener Wechselrichter wird angelegt, nach einem Neustart (ein neuer Editor auf der
+''' Benutzerdatenbank, wie g_dlgMain_SetzeDatenbankenWechselrichter ihn anlegt) mit Bearbeiten in die Maske geladen,
+''' geändert gespeichert und gelöscht.
+''' </summary>
+Public Class AB1Test
+
+    Private Shared Function neuerWREditor() As FrmWechselrichter
+        Dim l_Frm As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
+        For Each l_Paar As String() In {New String() {"schreibeWRInBenutzerDatenbank", "schreibeBenutzerWRInDB"}, New String() {"schreibeWRListeInBenutzerDatenbank", "schreibeBenutzerWRListeInDB"}}
+            Dim l_Ereignis As EventInfo = GetType(FrmWechselrichter).GetEvent(l_Paar(0))
+            l_Ereignis.AddEventHandler(l_Frm, [Delegate].CreateDelegate(l_Ereignis.EventHandlerType, GetType(ModPVscout).GetMethod(l_Paar(1), BindingFlags.NonPublic Or BindingFlags.Static)))
+        Next
+        l_Frm.Show()
+        Return l_Frm
+    End Function
+
+    Private Shared Sub waehleZeile(ByVal p_Frm As FrmWechselrichter, ByVal p_Name As String)
+        p_Frm.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem)().Single(Function(p_Zeile) p_Zeile.SubItems(2).Text.Contains(p_Name)).Selected = True
+    End Sub
+
+    <Fact>
+    Public Sub EigenerWechselrichter_NachNeustartGeaendertUndGeloescht()
+        Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of PVscout.Artikel.Wechselrichter)).getDateinameMitPfad(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), GetType(List(Of PVscout.Artikel.Wechselrichter)))
+        Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
+        File.Delete(l_Datei)
+        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Start As New W20Startzustand()
+        Try
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            Dim l_Name As String = "WR " & Guid.NewGuid().ToString("N")
+            Dim l_Frm As FrmWechselrichter = neuerWREditor()
+            l_Frm.txtBezeichnung.Text = l_Name
+            l_Frm.txtHersteller.Text = "Hersteller AB1"
+            For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {l_Frm.txtPacNenn, l_Frm.txtEingangsspannungMin, l_Frm.txtEingangsspannungMax, l_Frm.txtEingangsspannungMPPmin, l_Frm.txtAusgangsspannung, l_Frm.txtNennspannungMax, l_Frm.txtFrequenz, l_Frm.txtMaxWirkungsgrad, l_Frm.txtPdcMaximalMPP}
+                l_Feld.Text = "50"
+            Next
+            l_Frm.txtAnzahlMPPI.Text = "2"
+            l_Frm.buSave.PerformClick()
+            l_Frm.Dispose()
+
+            ' nach dem Neustart: Bearbeiten lädt alle Pflichtfelder, die Leistung geändert und gespeichert
+            l_Frm = neuerWREditor()
+            waehleZeile(l_Frm, l_Name)
+            l_Frm.buEdit.PerformClick()
+            Assert.Equal("Hersteller AB1", l_Frm.txtHersteller.Text)
+            l_Frm.txtPacNenn.Text = "60"
+            l_Frm.buSave.PerformClick()
+            l_Frm.Dispose()
+            Dim l_WR As PVscout.Artikel.Wechselrichter = ModPVscout.getBenuterWRDatabase().Single(Function(p_WR) p_WR.Bezeichnung = l_Name)
+            Assert.Equal({"Hersteller AB1", "60", "50", "50", "2"}, {l_WR.Hersteller, CStr(l_WR.PacNenn), CStr(l_WR.FrequenzNenn), CStr(l_WR.UAusgangsspannung), CStr(l_WR.MPPTrackerMPPI)})
+
+            ' Löschen, die Rückfrage mit Ja beantwortet
+            l_Frm = neuerWREditor()
+            waehleZeile(l_Frm, l_Name)
+            Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                AddHandler l_Antwort.Tick, Sub()
+                                               For Each l_Box As Galnelio.Forms.FrmMsgBox In System.Windows.Forms.Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox).ToList()
+                                                   For Each l_Knopf As System.Windows.Forms.Button In alleKnoepfe(l_Box)
+                                                       If l_Knopf.Text = PVscout.Sprache.Sprache.getText(427924) Then l_Knopf.PerformClick()
+                                                   Next
+                                               Next
+                                           End Sub
+                l_Antwort.Start()
+                l_Frm.buLoeschen.PerformClick()
+            End Using
+            l_Frm.Dispose()
+            Assert.DoesNotContain(l_Name, If(ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter)).Select(Function(p_WR) p_WR.Bezeichnung))
+        Finally
+            l_Start.Dispose()
+            ModPVscout.g_infoTip = l_Tip
+            If l_Vorher Is Nothing Then File.Delete(l_Datei) Else File.WriteAllBytes(l_Datei, l_Vorher)
+        End Try
+    End Sub
+
+    Private Shared Function alleKnoepfe(ByVal p_Control As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Button)
+        Dim l_Knoepfe As New List(Of System.Windows.Forms.Button)
+        For Each l_Kind As System.Windows.Forms.Control In p_Control.Controls
+            If TypeOf l_Kind Is System.Windows.Forms.Button Then l_Knoepfe.Add(DirectCast(l_Kind, System.Windows.Forms.Button))
+            l_Knoepfe.AddRange(alleKnoepfe(l_Kind))
+        Next
+        Return l_Knoepfe
+    End Function
+
+End Class
