@@ -160,10 +160,10 @@ Partial Public Class FrmModulverteiler
 
             For Each mW As Artikel.Modulverteiler In Me.m_ModulverteilerListBenutzer
 
-                ' The selected row is matched by article number (column 1) and manufacturer name
-                ' (column 2). Only the first matching entry is copied.
-                If String.Equals(mW.ArtNr, Me.lvModulverteiler.SelectedItems(0).SubItems(1).Text) AndAlso _
-                   String.Equals(mW.Hersteller, Me.lvModulverteiler.SelectedItems(0).SubItems(2).Text) Then
+                ' The selected row is matched by name (column 1) and connection (column 2), as
+                ' fillListViewOverview lists them. Only the first matching entry is copied.
+                If String.Equals(mW.Name, Me.lvModulverteiler.SelectedItems(0).SubItems(1).Text) AndAlso _
+                   String.Equals(mW.Anschluss.ToString(), Me.lvModulverteiler.SelectedItems(0).SubItems(2).Text) Then
 
                     ''create a copy of a modulverteiler
                     Dim newModulverteiler As Artikel.Modulverteiler = CType(mW.Clone(), Artikel.Modulverteiler)
@@ -227,10 +227,10 @@ Partial Public Class FrmModulverteiler
 
             For Each mW As Artikel.Modulverteiler In Me.m_ModulverteilerListBenutzer
 
-                ' The selected row is matched by article number (column 1) and manufacturer name
-                ' (column 2). Only the first matching entry is removed.
-                If String.Equals(mW.ArtNr, Me.lvModulverteiler.SelectedItems(0).SubItems(1).Text) AndAlso _
-                   String.Equals(mW.Hersteller, Me.lvModulverteiler.SelectedItems(0).SubItems(2).Text) Then
+                ' The selected row is matched by name (column 1) and connection (column 2), as
+                ' fillListViewOverview lists them. Only the first matching entry is removed.
+                If String.Equals(mW.Name, Me.lvModulverteiler.SelectedItems(0).SubItems(1).Text) AndAlso _
+                   String.Equals(mW.Anschluss.ToString(), Me.lvModulverteiler.SelectedItems(0).SubItems(2).Text) Then
 
                     ' Clear the editor when the removed entry is the one being edited, so no
                     ' removed entry stays on display.

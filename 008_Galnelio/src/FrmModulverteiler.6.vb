@@ -6,11 +6,11 @@ Partial Public Class FrmModulverteiler
 
     Private Sub buEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.enableOverviewButtons(False)
-        If Not Me.m_ModulverteilerListBenutzer Is Nothing AndAlso Not Me.dgvArtikel.SelectedRows(0) Is Nothing Then
+        If Not Me.m_ModulverteilerListBenutzer Is Nothing AndAlso Not Me.lvListeOverview.SelectedItems(0) Is Nothing Then
             For Each z_Modul As Artikel.Modulverteiler In Me.m_ModulverteilerListBenutzer
-                ' A row is matched by designation in column 1 and manufacturer name in column 2,
-                ' and the first match wins.
-                If Object.Equals(z_Modul.Bezeichnung, Me.dgvArtikel.SelectedRows(0).Cells(1).Value) AndAlso Object.Equals(z_Modul.Hersteller, Me.dgvArtikel.SelectedRows(0).Cells(2).Value) Then
+                ' A row is matched by name in column 1 and connection in column 2 (as fillListViewOverview
+                ' lists them), and the first match wins.
+                If Object.Equals(z_Modul.Name, Me.lvListeOverview.SelectedItems(0).SubItems(1).Text) AndAlso Object.Equals(z_Modul.Anschluss.ToString(), Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                     Me.m_aktuelzuEditierenderModulverteiler = z_Modul
                     Me.schreibeWerte(z_Modul)
                     Me.userRegisterkarten.aktiviereRegisterkarte("")

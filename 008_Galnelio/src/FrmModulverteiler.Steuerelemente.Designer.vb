@@ -36,7 +36,6 @@
     Friend WithEvents LstVwImportExport As Galnelio.Controls.ListView
     Friend WithEvents LstVwCopy As Galnelio.Controls.ListView
     Friend WithEvents LstVwOverview As Galnelio.Controls.ListView
-    Friend WithEvents dgvArtikel As System.Windows.Forms.DataGridView
     Friend WithEvents toolTextLabel As Galnelio.Controls.LabelLanguage
 
     Private Sub InitializeComponent()
@@ -54,9 +53,7 @@
         Me.CmBxAnschlussStrangType = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "CmBxAnschlussStrangType", .Visible = False}
         Me.buCopyExportImport = New Galnelio.Controls.ButtonLanguage() With {.Name = "buCopyExportImport", .Visible = False}
         Me.buNew = New Galnelio.Controls.ButtonLanguage() With {.Name = "buNew", .Visible = False}
-        Me.buDelete = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDelete", .Visible = False}
         Me.buDeleteNichtEigeneModule = New Galnelio.Controls.ButtonLanguage() With {.Name = "buDeleteNichtEigeneModule", .Visible = False}
-        Me.lvModulverteiler = New Galnelio.Controls.ListView() With {.Name = "lvModulverteiler", .Visible = False}
         Me.txtHoehe = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtHoehe"}
         Me.txtWidth = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtWidth"}
         Me.txtTiefe = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtTiefe"}
@@ -70,12 +67,13 @@
         Me.LstVwImportExport = New Galnelio.Controls.ListView() With {.Name = "LstVwImportExport"}
         Me.LstVwCopy = New Galnelio.Controls.ListView() With {.Name = "LstVwCopy"}
         Me.LstVwOverview = New Galnelio.Controls.ListView() With {.Name = "LstVwOverview"}
-        Me.dgvArtikel = New System.Windows.Forms.DataGridView() With {.Name = "dgvArtikel", .Visible = False}
         Me.toolTextLabel = New Galnelio.Controls.LabelLanguage() With {.Name = "toolTextLabel", .Visible = False}
         ' Die Steuerelemente, die FrmModulverteiler.Designer.vb deklariert, legt sonst niemand an und FrmModulverteiler.vb deklarieren, legt sonst niemand an (der Konstruktor liest sie).
         ' Die Übersicht, die Import-/Export- und die Kopierliste, die initListViewOverview und die Auswahl-Handler unter
-        ' lvListe… und fillListView… unter LstVw… ansprechen, sind dieselben Listen.
+        ' lvListe… und fillListView… unter LstVw… ansprechen, sind dieselben Listen; Kopieren und Löschen (FrmModulverteiler.5)
+        ' nennen die Übersicht lvModulverteiler.
         Me.lvListeOverview = Me.LstVwOverview
+        Me.lvModulverteiler = Me.LstVwOverview
         Me.comboDCAnschlussTyp = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass() With {.Name = "comboDCAnschlussTyp", .Visible = False}
         Me.labDCAnschlusstyp = New Galnelio.Controls.LabelLanguage() With {.Name = "labDCAnschlusstyp", .Visible = False}
         Me.tb_Hersteller = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "tb_Hersteller", .Visible = False}
@@ -118,6 +116,8 @@
         ' Bearbeiten der Übersicht (wie beim PV-Modul-Editor Neu = Bearbeiten).
         Me.buNeu = Me.buEdit
         Me.buBearbeiten = Me.buEdit
+        ' Löschen, das enableOverviewButtons unter dem Namen buDelete schaltet, ist das Löschen der Übersicht.
+        Me.buDelete = Me.buLoeschen
         ' Jede Seite bekommt ihre Liste bzw. Maske und ihre Knöpfe (Liste oben, Knopfreihe unten, Größen wie in den
         ' Designern der anderen Datenbank-Editoren, z. B. FrmAnsprechpartner); was nur der Code liest, bleibt unsichtbar.
         Me.ClientSize = New System.Drawing.Size(672, 385)
@@ -188,7 +188,7 @@
             ctrl.Visible = False
             Me.Controls.Add(ctrl)
         Next
-        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lbTKStrom, Me.tbTKStrom, Me.tbTKSpannung, Me.CmBxAnschlussMessung, Me.CmBxAnschlussStrangType, Me.buCopyExportImport, Me.buNew, Me.buDelete, Me.lvModulverteiler, Me.dgvArtikel, Me.toolTextLabel, Me.buDeleteNichtEigeneModule}
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lbTKStrom, Me.tbTKStrom, Me.tbTKSpannung, Me.CmBxAnschlussMessung, Me.CmBxAnschlussStrangType, Me.buCopyExportImport, Me.buNew, Me.toolTextLabel, Me.buDeleteNichtEigeneModule}
             Me.Controls.Add(ctrl)
         Next
         ' Die Schaltflächen rufen ihre Handler (die Teile der Klasse nennen kein Handles).
@@ -201,6 +201,8 @@
         AddHandler Me.buReset.Click, AddressOf Me.buReset_Click
         AddHandler Me.buDefaultModul.Click, AddressOf Me.buDefaultModul_Click
         AddHandler Me.buEditNichtEigeneModul.Click, AddressOf Me.buEditNichtEigeneModul_Click
+        ' Die Wahl einer Zeile der Übersicht schaltet Bearbeiten, Löschen und Kopieren ein (lvListeOverview_SelectedIndexChanged).
+        AddHandler Me.LstVwOverview.SelectedIndexChanged, AddressOf Me.lvListeOverview_SelectedIndexChanged
         ' Der Seitenwechsel schaltet die Knöpfe (p_Overview, wie beim Kunden- und PV-Modul-Editor); außerhalb der Übersicht
         ' bietet p_Overview das Übernehmen des Dialogs an, und Übernehmen speichert den Verteiler der Maske (buSave_Click).
         AddHandler Me.pOverview.VisibleChanged, AddressOf Me.p_Overview

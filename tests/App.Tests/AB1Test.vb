@@ -77,6 +77,57 @@ Public Class AB1Test
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Bearbeiten → Datenbanken → Modulverteiler: ein Verteiler, gespeichert, wird nach einem Neustart in der Übersicht
+    ''' gewählt, mit Bearbeiten in die Maske geladen, geändert an seiner Stelle gespeichert und gelöscht.
+    ''' </summary>
+    <Fact>
+    Public Sub Modulverteiler_NachNeustartGeaendertUndGeloescht()
+        Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.Modulverteiler)).getDateinameMitPfad(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), GetType(List(Of Galnelio.Artikel.Modulverteiler)))
+        Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
+        Dim l_Start As New W20Startzustand()
+        Dim l_Hersteller As String = "Verteilerbau " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        ' wie g_dlgMain_SetzeDatenbankenModulverteiler
+        Dim l_NeuerEditor As Func(Of FrmModulverteiler) =
+            Function()
+                Dim l_Editor As New FrmModulverteiler(Nothing, "", ModPVscout.getBenutzerModulverteilerDatabase(), Nothing, New Galnelio.Artikel.Modulverteiler, Function(p_Text) p_Text)
+                AddHandler l_Editor.schreibeModulverteilerInBenutzerDatenbank, CType([Delegate].CreateDelegate(GetType(FrmModulverteiler.schreibeModulverteilerInBenutzerDatenbankEventHandler), GetType(ModPVscout).GetMethod("bew", BindingFlags.NonPublic Or BindingFlags.Static)), FrmModulverteiler.schreibeModulverteilerInBenutzerDatenbankEventHandler)
+                AddHandler l_Editor.schreibeModulverteilerListeInBenutzerDatenbank, CType([Delegate].CreateDelegate(GetType(FrmModulverteiler.schreibeModulverteilerListeInBenutzerDatenbankEventHandler), GetType(ModPVscout).GetMethod("schreibeBenutzerModulverteilerListeInDB", BindingFlags.NonPublic Or BindingFlags.Static)), FrmModulverteiler.schreibeModulverteilerListeInBenutzerDatenbankEventHandler)
+                l_Editor.Show()
+                Return l_Editor
+            End Function
+        Dim l_Waehle As Action(Of FrmModulverteiler) = Sub(p_Editor) p_Editor.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem)().Single(Function(p_Z) p_Z.SubItems(1).Text = l_Hersteller).Selected = True
+        Try
+            Using l_Frm As FrmModulverteiler = l_NeuerEditor()
+                l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pEdit))
+                l_Frm.txtBezeichnung.Text = "GAK 2"
+                l_Frm.txtHerstellername.Text = l_Hersteller
+                l_Frm.txtStk.Text = "1"
+                l_Frm.buSave.PerformClick()
+            End Using
+
+            Using l_Frm As FrmModulverteiler = l_NeuerEditor()
+                l_Waehle(l_Frm)
+                l_Frm.buEdit.PerformClick()
+                Assert.Equal("1", l_Frm.txtStk.Text)
+                ' die Karte, die Bearbeiten nennt, ist leer: die Seite Bearbeiten von Hand
+                l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pEdit))
+                l_Frm.txtStk.Text = "7"
+                l_Frm.buSave.PerformClick()
+            End Using
+            Assert.Equal(7, ModPVscout.getBenutzerModulverteilerDatabase().Single(Function(p_V) p_V.Name = l_Hersteller).Stückzahl)
+
+            Using l_Frm As FrmModulverteiler = l_NeuerEditor()
+                l_Waehle(l_Frm)
+                l_Frm.buLoeschen.PerformClick()
+            End Using
+            Assert.DoesNotContain(l_Hersteller, If(ModPVscout.getBenutzerModulverteilerDatabase(), New List(Of Galnelio.Artikel.Modulverteiler)).Select(Function(p_V) p_V.Name))
+        Finally
+            l_Start.Dispose()
+            If l_Vorher Is Nothing Then File.Delete(l_Datei) Else File.WriteAllBytes(l_Datei, l_Vorher)
+        End Try
+    End Sub
+
     Private Shared Function alleKnoepfe(ByVal p_Control As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Button)
         Dim l_Knoepfe As New List(Of System.Windows.Forms.Button)
         For Each l_Kind As System.Windows.Forms.Control In p_Control.Controls
