@@ -140,7 +140,8 @@
         Dim reihe As System.Action(Of System.Windows.Forms.Control, System.Windows.Forms.Control()) =
             Sub(p_Seite, p_Knoepfe)
                 For i As Integer = 0 To p_Knoepfe.Length - 1
-                    p_Knoepfe(i).Text = p_Knoepfe(i).Name.Substring(2)
+                    ' (ButtonLanguage malt seine Beschriftung aus dem TextKey)
+                    DirectCast(p_Knoepfe(i), Galnelio.Controls.ButtonLanguage).TextKey = p_Knoepfe(i).Name.Substring(2)
                     p_Knoepfe(i).Location = New System.Drawing.Point(20 + 111 * i, 280)
                     p_Knoepfe(i).Size = New System.Drawing.Size(105, 23)
                     p_Seite.Controls.Add(p_Knoepfe(i))

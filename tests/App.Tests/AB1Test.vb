@@ -57,17 +57,7 @@ Public Class AB1Test
             ' Löschen, die Rückfrage mit Ja beantwortet
             l_Frm = neuerWREditor()
             waehleZeile(l_Frm, l_Name)
-            Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                AddHandler l_Antwort.Tick, Sub()
-                                               For Each l_Box As Galnelio.Forms.FrmMsgBox In System.Windows.Forms.Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox).ToList()
-                                                   For Each l_Knopf As System.Windows.Forms.Button In alleKnoepfe(l_Box)
-                                                       If l_Knopf.Text = PVscout.Sprache.Sprache.getText(427924) Then l_Knopf.PerformClick()
-                                                   Next
-                                               Next
-                                           End Sub
-                l_Antwort.Start()
-                l_Frm.buLoeschen.PerformClick()
-            End Using
+            beantworteMitJa(Sub() l_Frm.buLoeschen.PerformClick())
             l_Frm.Dispose()
             Assert.DoesNotContain(l_Name, If(ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter)).Select(Function(p_WR) p_WR.Bezeichnung))
         Finally
@@ -126,6 +116,51 @@ Public Class AB1Test
             l_Start.Dispose()
             If l_Vorher Is Nothing Then File.Delete(l_Datei) Else File.WriteAllBytes(l_Datei, l_Vorher)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Bearbeiten → Datenbanken → Speicher: ein eigener Speicher der Benutzerdatenbank wird nach dem Neustart in der
+    ''' Übersicht gewählt und gelöscht (die Rückfrage mit Ja beantwortet); die Benutzerdatenbank hält ihn nicht mehr.
+    ''' </summary>
+    <Fact>
+    Public Sub Speicher_NachNeustartGeloescht()
+        Dim l_Pfad As String = ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False)
+        Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PvSpeicher)).getDateinameMitPfad(l_Pfad, GetType(List(Of Galnelio.Artikel.PvSpeicher)))
+        Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
+        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Start As New W20Startzustand()
+        Try
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            Dim l_Liste As New List(Of Galnelio.Artikel.PvSpeicher) From {New Galnelio.Artikel.PvSpeicher With {.Name = "Speicher AB1", .Artikelnummer = "AB1-1", .Hersteller = "Hersteller AB1", .Kapazitaet = 10000, .ArtikelText = New Galnelio.Datentypen.ArtikelText("Speicher AB1")}}
+            Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PvSpeicher)).startSerialize(l_Pfad, l_Liste, Galnelio.Helper.XML.enumSerialisationType.xtsExtended, False)
+            ' wie g_dlgMain_SetzeDatenbankenPVSpeicher
+            Using l_Frm As New FrmPVSpeicher(Nothing, "", ModPVscout.getBenuterPVSpeicherDatabase(), New List(Of Galnelio.Artikel.PvSpeicher), New List(Of Galnelio.Artikel.Wechselrichter), New List(Of PVscout.Artikel.Wechselrichter), New Galnelio.Artikel.PvSpeicher, Function(p_Text) p_Text)
+                AddHandler l_Frm.schreibePVSpeicherListeInBenutzerDatenbank, CType([Delegate].CreateDelegate(GetType(FrmPVSpeicher.schreibePVSpeicherListeInBenutzerDatenbankEventHandler), GetType(ModPVscout).GetMethod("schreibeBenutzerPVSpeicherListeInDB", BindingFlags.NonPublic Or BindingFlags.Static)), FrmPVSpeicher.schreibePVSpeicherListeInBenutzerDatenbankEventHandler)
+                l_Frm.Show()
+                l_Frm.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem)().Single(Function(p_Z) p_Z.SubItems(1).Text = "Speicher AB1").Selected = True
+                beantworteMitJa(Sub() l_Frm.buLoeschen.PerformClick())
+            End Using
+            Assert.DoesNotContain("AB1-1", If(ModPVscout.getBenuterPVSpeicherDatabase(), New List(Of Galnelio.Artikel.PvSpeicher)).Select(Function(p_S) p_S.Artikelnummer))
+        Finally
+            l_Start.Dispose()
+            ModPVscout.g_infoTip = l_Tip
+            If l_Vorher Is Nothing Then File.Delete(l_Datei) Else File.WriteAllBytes(l_Datei, l_Vorher)
+        End Try
+    End Sub
+
+    ''' <summary>Führt p_Schritt aus und beantwortet die Rückfrage (FrmMsgBox), die er stellt, mit Ja.</summary>
+    Private Shared Sub beantworteMitJa(ByVal p_Schritt As Action)
+        Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler l_Antwort.Tick, Sub()
+                                           For Each l_Box As Galnelio.Forms.FrmMsgBox In System.Windows.Forms.Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox).ToList()
+                                               For Each l_Knopf As System.Windows.Forms.Button In alleKnoepfe(l_Box)
+                                                   If l_Knopf.Text = PVscout.Sprache.Sprache.getText(427924) Then l_Knopf.PerformClick()
+                                               Next
+                                           Next
+                                       End Sub
+            l_Antwort.Start()
+            p_Schritt()
+        End Using
     End Sub
 
     Private Shared Function alleKnoepfe(ByVal p_Control As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Button)
