@@ -119,7 +119,9 @@ Namespace Galnelio.Helper
             ''' <summary>
             ''' Liest das Objekt aus p_Pfad (Datei oder Ordner) nach r_Objekt. Fehlt die Datei, bleibt
             ''' r_Objekt unverändert. Eine Datei, die sich in keiner der Formen lesen lässt, wird mit
-            ''' einer InvalidDataException abgewiesen.
+            ''' einer InvalidDataException abgewiesen. XML wird mit einem XmlReader gelesen, der den Leerraum
+            ''' zwischen den Elementen meldet, wie die ReadXml der Klassen ihn erwarten (etwa die Profilarten
+            ''' eines Schienentyps: erst der Leerraum, dann die Elemente).
             ''' </summary>
             Public Shared Sub startDeSerialize(ByVal p_Pfad As String, ByRef r_Objekt As T, Optional ByVal p_Typ As enumSerialisationType = enumSerialisationType.XML, Optional ByVal p_boOverwrite As Boolean = False)
                 Dim l_Datei As String = getDateinameMitPfad(p_Pfad, GetType(T))
@@ -130,12 +132,12 @@ Namespace Galnelio.Helper
                     Dim l_Serializer As New Global.System.Xml.Serialization.XmlSerializer(GetType(T))
                     If l_Bytes.Length >= 2 AndAlso l_Bytes(0) = &H1F AndAlso l_Bytes(1) = &H8B Then
                         ' komprimiertes XML
-                        r_Objekt = CType(l_Serializer.Deserialize(DeCompress(l_Bytes)), T)
+                        r_Objekt = CType(l_Serializer.Deserialize(Global.System.Xml.XmlReader.Create(DeCompress(l_Bytes))), T)
                     ElseIf istXmlText(l_Bytes) Then
-                        r_Objekt = CType(l_Serializer.Deserialize(New MemoryStream(l_Bytes)), T)
+                        r_Objekt = CType(l_Serializer.Deserialize(Global.System.Xml.XmlReader.Create(New MemoryStream(l_Bytes))), T)
                     ElseIf istBase64Text(l_Bytes) Then
                         ' verschlüsseltes XML
-                        r_Objekt = CType(l_Serializer.Deserialize(DeCompress(Decrypt(Text.Encoding.ASCII.GetString(l_Bytes)))), T)
+                        r_Objekt = CType(l_Serializer.Deserialize(Global.System.Xml.XmlReader.Create(DeCompress(Decrypt(Text.Encoding.ASCII.GetString(l_Bytes))))), T)
                     Else
                         Using l_Reader As Global.System.Xml.XmlDictionaryReader = Global.System.Xml.XmlDictionaryReader.CreateBinaryReader(l_Bytes, Global.System.Xml.XmlDictionaryReaderQuotas.Max)
                             r_Objekt = CType(l_Serializer.Deserialize(l_Reader), T)
