@@ -36,6 +36,85 @@ class Erzeuge
         erzeugeKabelStrecken(z);
         erzeugeKreditkonditionen(z);
         erzeugeSpeicher(z);
+        erzeugeRenvotro(z);
+        erzeugeZenlalio(z);
+        erzeugeElmenia(z);
+    }
+
+    // ac1 (issue 14): die Artikeltabellen der Gestellsystem-Hersteller, die ihre Bildschirme lesen
+    // (Datenbank_<Hersteller>_<Klasse>.dat). Haken liefert keiner mit: der allgemeine Haken
+    // (Galnelio.Artikel.Haken.WriteXml) schreibt vier Felder unter verborgenen Namen
+    // (My.Resources.getValue(5046) ...), die keine XML-Namen sind; ein Dach, dessen System einen Haken
+    // hält, lässt sich dann nicht mehr kopieren (der Rückgängig-Schritt wirft), auch mit dem
+    // LANDANEX-Vorgabesystem jedes neuen Dachs ("SM Klemmen").
+    static T Artikel<T>(T a, string nr, string text) where T : Galnelio.Artikel.Artikel
+    {
+        a.Artikelnummer = nr; a.BestellNummer = nr; a.Beschreibung1 = new Galnelio.Datentypen.ArtikelText(text, text);
+        a.ArtikelIstVerfuegbar = true; a.Einheit = Galnelio.Typ.Unit.STUECK; a.UpdateDatum = new System.DateTime(2026, 12, 15);
+        return a;
+    }
+
+    // Renvotro (ModDatenbank in Renvotro/Datenbank): die zwei Klemmen, die Klemme.getKlemmen sucht
+    // (ModArtikelkonstanten); die Zylinderkopfschrauben der Klemmen je Modulhöhe, die Basis nennt (für die
+    // Stückliste; ihr Schraubentyp steht unter einem verborgenen Namen, Schraube.WriteXml U8IPZoo1I(1026),
+    // und bleibt unbekannt).
+    static void erzeugeRenvotro(string z)
+    {
+        var klemmen = new List<global::Renvotro.Artikel.Klemme> {
+            RenvotroKlemme("KMAKlemmebaseplus", "KMA Klemme base plus"), RenvotroKlemme("KMAMontageklammer", "KMA Montageklammer") };
+        Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Klemme>>.startSerialize(z, klemmen, XT.exml, false);
+
+        var schrauben = new List<global::Renvotro.Artikel.Schraube>();
+        foreach (var nr in new[] { "13021046", "13021047", "13086073", "13086074", "13086075", "13021118", "13021119", "13021120" })
+            schrauben.Add(Artikel(new global::Renvotro.Artikel.Schraube(), nr, "Zylinderkopfschraube " + nr));
+        Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Schraube>>.startSerialize(z, schrauben, XT.exml, false);
+    }
+
+    static global::Renvotro.Artikel.Klemme RenvotroKlemme(string nr, string text)
+    {
+        var k = Artikel(new global::Renvotro.Artikel.Klemme(), nr, text);
+        k.Hersteller = "Renvotro";
+        k.KlemmenArt = Galnelio.Typ.KlemmenArt.MITTELKLEMME; k.RahmenArt = Galnelio.Typ.PVModulrahmen.RAHMEN;
+        k.MinModulDicke_mm = 30; k.MaxModulDicke_mm = 50; k.AbstandPVModule_mm = 20;
+        return k;
+    }
+
+    // Zenlalio (ModDatenbankZenlalio, Tabellen CSV_File): die vier Schienentypen, wie erzeugeSchienenTypen
+    // sie baut (Friend-Modul, daher über Reflection gerufen); je Typ eine Schiene von 4,4 und 6,0 m.
+    static void erzeugeZenlalio(string z)
+    {
+        var modul = typeof(global::Zenlalio.Typ.Schienentyp).Assembly.GetType("ModDatenbankZenlalio");
+        var typen = (List<global::Zenlalio.Typ.Schienentyp>)modul.GetMethod("erzeugeSchienenTypen").Invoke(null, null);
+        Galnelio.Helper.XML.Serialisation<List<global::Zenlalio.Typ.Schienentyp>>.startSerialize(z, typen, XT.CSV_File, false);
+
+        var schienen = new List<global::Zenlalio.Artikel.Schiene>();
+        foreach (var t in typen)
+            foreach (double l in new[] { 4400.0, 6000.0 })
+            {
+                var s = Artikel(new global::Zenlalio.Artikel.Schiene(), t.Bezeichnung + " " + l, t.Bezeichnung + " " + (l / 1000).ToString(System.Globalization.CultureInfo.InvariantCulture) + " m");
+                s.Hersteller = "Zenlalio"; s.Schienentyp = t; s.SchienenLaenge_mm = l; s.IstStange = true;
+                schienen.Add(s);
+            }
+        Galnelio.Helper.XML.Serialisation<List<global::Zenlalio.Artikel.Schiene>>.startSerialize(z, schienen, XT.CSV_File, false);
+    }
+
+    // elmenia (ModDatenbankElmenia): die drei Schienentypen, wie erzeugeSchienenTypen sie baut (die Schienenwahl
+    // des Bildschirms, fuelleSchienenAuswahl), je Typ eine Schiene von 4,4 und 6,0 m.
+    static void erzeugeElmenia(string z)
+    {
+        var modul = typeof(global::elmenia.Typ.Schienentyp).Assembly.GetType("ModDatenbankElmenia");
+        var typen = (List<global::elmenia.Typ.Schienentyp>)modul.GetMethod("erzeugeSchienenTypen").Invoke(null, null);
+        Galnelio.Helper.XML.Serialisation<List<global::elmenia.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
+
+        var schienen = new List<global::elmenia.Artikel.Schiene>();
+        foreach (var t in typen)
+            foreach (double l in new[] { 4400.0, 6000.0 })
+            {
+                var s = Artikel(new global::elmenia.Artikel.Schiene(), t.Bezeichnung + " " + l, t.Bezeichnung + " " + (l / 1000).ToString(System.Globalization.CultureInfo.InvariantCulture) + " m");
+                s.Hersteller = "elmenia"; s.Schienentyp = t; s.SchienenLaenge_mm = l; s.IstStange = true;
+                schienen.Add(s);
+            }
+        Galnelio.Helper.XML.Serialisation<List<global::elmenia.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
     }
 
     // l1 (issue 18): zwei allgemeine AC-Speicher (5 und 10 kWh) für die Speicherwahl, wie getAkkuDatabase sie liest.
