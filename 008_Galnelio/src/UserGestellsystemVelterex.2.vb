@@ -247,7 +247,21 @@ Partial Public Class UserGestellsystemVelterex
     Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
         ' Wie die anderen Hersteller füllt die Oberfläche hier ihre Listen (.7s Helfer: Aussehen, dann Gestellsystem mit Standort, Topologien, Login).
         UserGestellsystemVelterex.CallInitPVscout(Me)
+        ' Die Listen der Karte Gestellart (.7s übrige init-Helfer), das Material der Unterkonstruktion vor den Haken,
+        ' die initGestellsystem nach ihm wählt; die Schienenlängen nach dem (Plus-)Typ, den es vorwählt.
+        Dim l_Metasole As Boolean = Me.rbMetasole.Checked
+        UserGestellsystemVelterex.CallInitFarbenVario(Me)
+        UserGestellsystemVelterex.CallInitFarbenMeta(Me)
+        UserGestellsystemVelterex.CallInitWerkzeuge(Me)
+        UserGestellsystemVelterex.CallInitKreuzschienensystem(Me, l_Metasole)
+        UserGestellsystemVelterex.CallInitMontageRichtung(Me, l_Metasole)
+        UserGestellsystemVelterex.CallInitBelegung(Me, l_Metasole)
+        UserGestellsystemVelterex.CallInitSchnellauslegung(Me)
+        UserGestellsystemVelterex.CallInitWinkeltyp(Me)
+        UserGestellsystemVelterex.CallInitMaterialUK(Me)
+        UserGestellsystemVelterex.CallInitDichtung(Me)
         UserGestellsystemVelterex.CallInitGestellsystem(Me)
+        UserGestellsystemVelterex.CallInitSchienenLaenge(Me, Me.comboTypSchieneKlemme.SelectedItem IsNot Nothing AndAlso Velterex.Typ.SchienenKlemmenTyp.VS_PLUS.Equals(Me.comboTypSchieneKlemme.SelectedItem))
         Dim gestell As WelroNo.BaseGestellsystem.Velterex = TryCast(p_Gestellsystem, WelroNo.BaseGestellsystem.Velterex)
         If gestell IsNot Nothing Then Me.StandortAufGUISchreiben(gestell)
     End Sub

@@ -1,0 +1,138 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports Galnelio.Dachzeichnung
+Imports Galnelio.Dachzeichnung.Data
+Imports Galnelio.Interface.Berechnung
+Imports Xunit
+
+''' <summary>
+''' Issue 16 im laufenden Programm: Hersteller im Auswahlrahmen (FrmGestellsystem) gewählt, wie sein
+''' Auswahl-Handler es tut; die Oberfläche füllt ihre Listen (GestellsystemAufGUISchreiben), OK baut das
+''' System aus ihr (erstelleGestellsystemVonGUI(True), wie ModPVscout.g_dlgMain_GestellsystemChanged), und
+''' dessen Modulfelder legen es in die Dachzeichnung (wie UserDachZeichnung.GestellsystemeMitIModulfeldBerechnen).
+''' </summary>
+Public Class Z6bTest
+
+    ''' <summary>Satteldach (Ziegel, 30°) oder Flachdach (Kies) mit der gegebenen Dachkonstruktion als aktuelles Dach des Projekts.</summary>
+    Private Shared Function NeuesDach(ByVal p_Flachdach As Boolean, ByVal p_Konstruktion As Galnelio.Typ.Dachkonstruktion) As PVscout.Dachzeichnung.DatenDachzeichnung
+        Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+        dach.Dachart = If(p_Flachdach, Galnelio.Typ.Dachart.FLACHDACH, Galnelio.Typ.Dachart.SATTELDACH)
+        dach.Dacheindeckung = If(p_Flachdach, Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE)
+        dach.DachKonstruktion = p_Konstruktion
+        dach.DachNeigung_grad = If(p_Flachdach, 0, 30)
+        dach.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+        ModPVscout.g_projekt.Daecherliste.Add(dach)
+        ModPVscout.setzeSelektiertesDachID(dach.ID)
+        Return dach
+    End Function
+
+    ''' <summary>Führt p_Aktion mit dem Auswahlrahmen aus, in dem der Hersteller T für das Dach gewählt ist (Projekt mit Standort, wie eine neue Planung).</summary>
+    Private Shared Sub ImRahmen(Of T As PVscout.Dachzeichnung.BaseGestellsystem)(ByVal p_Flachdach As Boolean, ByVal p_Konstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_Aktion As Action(Of FrmGestellsystem))
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_projekt.GelaendeKategorie = Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_2
+            ModPVscout.g_projekt.Schneelastzone = Galnelio.Standort.Typ.Schneelastzone.SLZ_DE_2
+            ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
+            Dim dach = NeuesDach(p_Flachdach, p_Konstruktion)
+            Using dialog As New FrmGestellsystem()
+                dialog.Dachart = dach.Dachart
+                dialog.PVModul = dach.PVModul
+                dialog.Projekt = ModPVscout.g_projekt
+                dialog.setAktiv()
+                dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of T)().Single()
+                p_Aktion(dialog)
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+            ModPVscout.c_FirmenEinstellungen = vorherFirma
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Velterex: die Karte Gestellart füllt ihre Listen (.7s init-Helfer): das Material der Unterkonstruktion
+    ''' (Holz vorgewählt, die Haken werden danach gewählt), die Schienenlängen der vorgewählten Plus-Schiene
+    ''' (4200 und 3200), die Montagerichtungen (auf dem Ziegeldach längs und quer), die Belegung je Sparren.
+    ''' </summary>
+    <Fact>
+    Public Sub Velterex_im_Rahmen_gewaehlt_fuellt_die_Karte_Gestellart()
+        ImRahmen(Of PVscout.BaseGestellsystem.Velterex)(False, Galnelio.Typ.Dachkonstruktion.SPARRENDACH,
+            Sub(dialog)
+                Dim gui = dialog.Controls.OfType(Of UserGestellsystemVelterex)().Single()
+                Assert.Equal(5, gui.comboMaterialUK.Items.Count)
+                Assert.Equal(Velterex.Typ.MaterialDachkonstruktion.HOLZ_HOLZBALKEN, gui.comboMaterialUK.SelectedItem)
+                Assert.Equal(Velterex.Typ.SchienenKlemmenTyp.VS_PLUS, gui.comboTypSchieneKlemme.SelectedItem)
+                Assert.Equal(2, gui.comboSchienenlaenge.Items.Count)
+                Assert.Equal(2, gui.comboAusrichtungMontage.Items.Count)
+                Assert.NotEmpty(gui.cbBelegung.Items)
+            End Sub)
+    End Sub
+
+    ' Auf einem Betondach gibt es die Montage nur längs (initMontageRichtung).
+    <Fact>
+    Public Sub Velterex_auf_dem_Betondach_nur_laengs()
+        ImRahmen(Of PVscout.BaseGestellsystem.Velterex)(False, Galnelio.Typ.Dachkonstruktion.BETONDACH,
+            Sub(dialog)
+                Dim gui = dialog.Controls.OfType(Of UserGestellsystemVelterex)().Single()
+                Assert.Equal(1, gui.comboAusrichtungMontage.Items.Count)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Legt das System p_Basis wie die Dachzeichnung auf das aktuelle Dach, 1800 x 1100 mm, mit einer Reihe
+    ''' aus 4 Modulen (400 x 600 mm, Kante an Kante: 4 Felder); gibt die Schienen zurück.
+    ''' </summary>
+    Private Shared Function Lege(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem) As List(Of Controls.Rail)
+        Using fenster As New Form()
+            Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
+            daten.BaseGestellsystem = p_Basis
+            daten.Gestellsystem = p_Basis.IGestellsystem
+            daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+                New RoofPoint(0, "", New PointF(0, 0)), New RoofPoint(1, "", New PointF(1800, 0)),
+                New RoofPoint(2, "", New PointF(1800, 1100)), New RoofPoint(3, "", New PointF(0, 1100))}
+            Dim dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            dach.setDaten(daten)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.SizeInCM = New Size(180, 110)
+            dach.UpdateFactor(New Size(190, 120), 10)
+            dach.UpdateModul(daten.PVModul, False)
+            Assert.Equal(4, CInt(dach.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)))
+            Dim vorlage = CType(p_Basis.IGestellsystem.IModulfeld, IModulFeld)
+            Dim felder = vorlage.erzeugeZusammenGefassteModulFelder(dach.RoofElemente.ListePVModule,
+                p_Basis.getAbstandPVModuleVertikal_mm(True, daten.PVModul) / 1000, p_Basis.getAbstandPVModuleHorizontal_mm(True, daten.PVModul) / 1000,
+                p_Basis.getAbstandPVModuleVertikal_mm(False, daten.PVModul) / 1000, p_Basis.getAbstandPVModuleHorizontal_mm(False, daten.PVModul) / 1000, dach, 0)
+            Dim bedarf As New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
+            For Each feld In felder
+                feld.setzeGestellsystem()
+                feld.setzeGestellsystemInRoofelemente(dach.RoofElemente, bedarf)
+            Next
+            Return New List(Of Controls.Rail)(dach.RoofElemente.ListeSchienen)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' IXRATEC: auf dem Ziegeldach baut OK das einlagige Relay (je Feld 2 Schienen: 8), auf dem Flachdach die
+    ''' Aufständerung ReJectBa Süd (je Feld 3 Schienen: 12).
+    ''' </summary>
+    <Fact>
+    Public Sub IXRATEC_aus_dem_Rahmen_Relay_auf_dem_Ziegeldach_ReJectBa_auf_dem_Flachdach()
+        For Each flach As Boolean In {False, True}
+            ImRahmen(Of PVscout.BaseGestellsystem.IXRATEC)(flach, Galnelio.Typ.Dachkonstruktion.SPARRENDACH,
+                Sub(dialog)
+                    Dim gui = dialog.Controls.OfType(Of Galnelio.IUserGestellsystemTyp)().Single()
+                    Dim neu = gui.erstelleGestellsystemVonGUI(True)
+                    If flach Then
+                        Assert.IsType(Of PVscout.Gestellsystem.IXRATEC.ReJectBaSuedAufstaenderung)(neu.IGestellsystem)
+                        Assert.Equal(12, Lege(neu).Count)
+                    Else
+                        Assert.IsType(Of PVscout.Gestellsystem.IXRATEC.ReLayEinlagig)(neu.IGestellsystem)
+                        Assert.Equal(8, Lege(neu).Count)
+                    End If
+                End Sub)
+        Next
+    End Sub
+
+End Class
