@@ -19,7 +19,7 @@ Partial Public Class UserGestellsystemIXRATEC
 
 #Region "read-only Properties"
     ''' <summary>
-    ''' Builds the rack system for the selection in cb_Gestellsystem. The type branch below runs
+    ''' Builds the rack system for the selection in ComboBoxSystem. The type branch below runs
     ''' even when p_DatenVonOberflaecheUbernehmen is False. In that case only the defaults declared
     ''' here are passed on.
     ''' </summary>
@@ -55,10 +55,10 @@ Partial Public Class UserGestellsystemIXRATEC
 
         ' Wenn die Daten aus der Oberfläche übernommen werden sollen,
         If p_DatenVonOberflaecheUbernehmen Then
-            If Me.cb_Gestellsystem.SelectedIndex <> -1 Then
+            If Me.ComboBoxSystem.SelectedIndex <> -1 Then
                 ' Typnummer is the 1-based position in the list filled by initGestellsystemTyp, so
                 ' the first entry gives 1. Reordering that list changes the number.
-                p_Gestellsystem.Typnummer = Me.cb_Gestellsystem.SelectedIndex + 1
+                p_Gestellsystem.Typnummer = Me.ComboBoxSystem.SelectedIndex + 1
             End If
 
             If m_Parent.tb_Anstellwinkel.Enabled Then
@@ -100,20 +100,20 @@ Partial Public Class UserGestellsystemIXRATEC
             l_Winkelmaster = Me.tb_Winkelmaster.getValueAsDouble(0)
         End If
 
-        If CType(Me.cb_Gestellsystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_RELAY_EINLAGIG Then
+        If CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_RELAY_EINLAGIG Then
             p_Gestellsystem.setzeDaten(IXRATEC.Typ.Gestellsystem.IXRATEC_RELAY_EINLAGIG, l_PVModul, l_Windlast, l_Schneelast, l_Windgeschwindigkeit, l_DatenDachzeichnung.Dachneigung, l_DatenDachzeichnung.Gebaeudehoehe, l_Haken, l_Schraube, l_MontageartZuSessionline, l_Schienentyp, l_DruckSetupZB, l_Randabstand, l_Pressoffset, l_Winkelmaster, l_DatenDachzeichnung.Gelaendekategorie)
 
-        ElseIf CType(Me.cb_Gestellsystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ Then
+        ElseIf CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ Then
             ' Trapezoid types get no hook, because their list holds only a text entry.
             p_Gestellsystem.setzeDaten(IXRATEC.Typ.Gestellsystem.IXRATEC_REDUCE_CLASSIC_EINLAGIG_TRAPEZ, l_PVModul, l_Windlast, l_Schneelast, l_Windgeschwindigkeit, l_DatenDachzeichnung.Dachneigung, l_DatenDachzeichnung.Gebaeudehoehe, Nothing, l_Schraube, l_MontageartZuSessionline, l_Schienentyp, l_DruckSetupZB, l_Randabstand, l_Pressoffset, l_Winkelmaster, l_DatenDachzeichnung.Gelaendekategorie)
 
-        ElseIf CType(Me.cb_Gestellsystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ Then
+        ElseIf CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ Then
             p_Gestellsystem.setzeDaten(IXRATEC.Typ.Gestellsystem.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ, l_PVModul, l_Windlast, l_Schneelast, l_Windgeschwindigkeit, l_DatenDachzeichnung.Dachneigung, l_DatenDachzeichnung.Gebaeudehoehe, Nothing, l_Schraube, l_MontageartZuSessionline, l_Schienentyp, l_DruckSetupZB, l_Randabstand, l_Pressoffset, l_Winkelmaster, l_DatenDachzeichnung.Gelaendekategorie)
 
-        ElseIf CType(Me.cb_Gestellsystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG Then
+        ElseIf CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG Then
             p_Gestellsystem.setzeDaten(IXRATEC.Typ.Gestellsystem.IXRATEC_REJECTBA_AUFSTAENDERUNG, l_PVModul, l_Windlast, l_Schneelast, l_Windgeschwindigkeit, l_DatenDachzeichnung.Dachneigung, l_DatenDachzeichnung.Gebaeudehoehe, l_Haken, l_Schraube, l_MontageartZuSessionline, l_Schienentyp, l_DruckSetupZB, l_Randabstand, l_Pressoffset, l_Winkelmaster, l_DatenDachzeichnung.Gelaendekategorie)
 
-        ElseIf CType(Me.cb_Gestellsystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST Then
+        ElseIf CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST Then
             ' East-west ignores the rail type chosen in the form.
             l_Schienentyp = Schienentyp.getSchienentypVonBezeichnung("")
             p_Gestellsystem.setzeDaten(IXRATEC.Typ.Gestellsystem.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST, l_PVModul, l_Windlast, l_Schneelast, l_Windgeschwindigkeit, l_DatenDachzeichnung.Dachneigung, l_DatenDachzeichnung.Gebaeudehoehe, l_Haken, l_Schraube, l_MontageartZuSessionline, l_Schienentyp, l_DruckSetupZB, l_Randabstand, l_Pressoffset, l_Winkelmaster, l_DatenDachzeichnung.Gelaendekategorie)
@@ -207,17 +207,17 @@ Partial Public Class UserGestellsystemIXRATEC
     ''' selected.
     ''' </summary>
     Private Sub initGestellsystemTyp(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Eindeckung As Galnelio.Typ.Dacheindeckung)
-        Me.cb_Gestellsystem.Items.Clear()
+        Me.ComboBoxSystem.Items.Clear()
 
         'Ermitteln, welche Gestellsystemtypen sich für die vorhandene Dachart/Abdeckung eignen
         For Each l_Gestellsystemtyp As WelroNo.Gestellsystem.Gestellsystemtyp In WelroNo.Gestellsystem.GestellsystemManager.getMoeglicheTypen(WelroNo.Gestellsystem.Hersteller.IXRATEC, p_Dachart, p_Eindeckung)
-            Me.cb_Gestellsystem.Items.Add(l_Gestellsystemtyp)
+            Me.ComboBoxSystem.Items.Add(l_Gestellsystemtyp)
         Next
 
         'Wenn noch kein Gestellsystemtyp gewählt ist, den ersten wählen
-        If Me.cb_Gestellsystem.Items.Count > 0 Then
-            If Me.cb_Gestellsystem.SelectedIndex = -1 Then
-                Me.cb_Gestellsystem.SelectedIndex = 0
+        If Me.ComboBoxSystem.Items.Count > 0 Then
+            If Me.ComboBoxSystem.SelectedIndex = -1 Then
+                Me.ComboBoxSystem.SelectedIndex = 0
             End If
         End If
 
@@ -231,17 +231,17 @@ Partial Public Class UserGestellsystemIXRATEC
 
         Me.lb_BodenSparrenhalter.Items.Clear()
 
-        If CType(Me.cb_Gestellsystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_RELAY_EINLAGIG Then
+        If CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_RELAY_EINLAGIG Then
 
             For Each l_Haken In getBFMsFuerDacheindeckung(p_Dacheindeckung)
                 Me.lb_BodenSparrenhalter.Items.Add(l_Haken)
 
             Next
-        ElseIf CType(Me.cb_Gestellsystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ Then
+        ElseIf CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ Then
             ' This is a placeholder entry, not a Haken. erstelleGestellsystemVonGUI skips it.
             Me.lb_BodenSparrenhalter.Items.Add(String.Format(""))
 
-        ElseIf CType(Me.cb_Gestellsystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ Then
+        ElseIf CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ Then
             Me.lb_BodenSparrenhalter.Items.Add(Galnelio.Sprache.Sprache.getText(""))
 
         End If

@@ -4,12 +4,10 @@
 ''' </summary>
 Partial Class UserGestellsystemIXRATEC
     Friend WithEvents cb_Anstellwinkel As New Galnelio.Controls.ComboBox
-    Friend WithEvents cb_Gestellsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents cb_Klemmsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents cb_Schienentyp As New Galnelio.Controls.ComboBox
     Friend WithEvents cbDachhaken As New Galnelio.Controls.ComboBox
     Friend WithEvents cbKlemmsystem As New Galnelio.Controls.ComboBox
-    Friend WithEvents cboGestellsystemart As New Galnelio.Controls.ComboBox
     Friend WithEvents cboKlemmsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents cboKlemmsystemBezeichnung As New Galnelio.Controls.ComboBox
     Friend WithEvents cboSchienentyp As New Galnelio.Controls.ComboBox

@@ -35,20 +35,24 @@ Partial Public Class UserGestellsystemIXRATEC
             .initGestellsystemTyp(CType(.ParentForm, FrmGestellsystem).Dachart, dd.Dacheindeckung)
 
             If gestellsystem.istEinlagig Then
-                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_RELAY_EINLAGIG
+                .ComboBoxSystem.SelectedItem = GestellsystemManager.IXRATEC_RELAY_EINLAGIG
             ElseIf gestellsystem.IstReduce Then
-                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ
+                .ComboBoxSystem.SelectedItem = GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ
             ElseIf gestellsystem.IstReduceStick Then
-                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ
+                .ComboBoxSystem.SelectedItem = GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ
             ElseIf gestellsystem.istAufstaenderung Then
-                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG
+                .ComboBoxSystem.SelectedItem = GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG
                 aufgestaendert = True
             ElseIf gestellsystem.istAufstaenderungOstWest Then
-                .cboGestellsystemart.SelectedItem = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST
+                .ComboBoxSystem.SelectedItem = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST
                 aufgestaendert = True
             Else
-                .cboGestellsystemart.SelectedIndex = 0
+                .ComboBoxSystem.SelectedIndex = 0
             End If
+            ' A type this roof does not offer (the frame's first system, built before the list was
+            ' filled, is Relay) leaves the first type chosen, as SelectedItem does under .NET; Mono
+            ' clears the selection instead.
+            If .ComboBoxSystem.SelectedIndex = -1 AndAlso .ComboBoxSystem.Items.Count > 0 Then .ComboBoxSystem.SelectedIndex = 0
 
             ' RejectBA racks are raised, but their raising group stays hidden.
             If gestellsystem.istAufstaenderung Then
@@ -123,11 +127,11 @@ Partial Public Class UserGestellsystemIXRATEC
 
             ' This goes by the entry now selected, not the saved flags, so a variant missing from
             ' the list ends in the Else branch.
-            If CType(.cboGestellsystemart.SelectedItem, Gestellsystemtyp) = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST Then
+            If CType(.ComboBoxSystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST Then
                 .AufstaenderungAktiv = True
                 .ugbAufstaenderung.Visible = True
                 .Mindestabstand = 10
-            ElseIf CType(.cboGestellsystemart.SelectedItem, Gestellsystemtyp) = GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG Then
+            ElseIf CType(.ComboBoxSystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG Then
                 .AufstaenderungAktiv = True
                 .ugbAufstaenderung.Visible = False
                 .Mindestabstand = 15

@@ -114,20 +114,27 @@ Public Class Z6bTest
     End Function
 
     ''' <summary>
-    ''' IXRATEC: auf dem Ziegeldach baut OK das einlagige Relay (je Feld 2 Schienen: 8), auf dem Flachdach die
-    ''' Aufständerung ReJectBa Süd (je Feld 3 Schienen: 12).
+    ''' IXRATEC: die Systemauswahl des Bildschirms (ComboBoxSystem) bietet auf dem Ziegeldach das einlagige Relay
+    ''' (OK legt je Feld 2 Schienen: 8), auf dem Flachdach die Aufständerungen ReJect BA und ReLight XB, die erste
+    ''' gewählt (OK legt je Feld 3 Schienen: 12); ReLight gewählt, baut OK die Ost-West-Aufständerung.
     ''' </summary>
     <Fact>
-    Public Sub IXRATEC_aus_dem_Rahmen_Relay_auf_dem_Ziegeldach_ReJectBa_auf_dem_Flachdach()
+    Public Sub IXRATEC_Systemauswahl_bestimmt_das_System()
         For Each flach As Boolean In {False, True}
             ImRahmen(Of PVscout.BaseGestellsystem.IXRATEC)(flach, Galnelio.Typ.Dachkonstruktion.SPARRENDACH,
                 Sub(dialog)
-                    Dim gui = dialog.Controls.OfType(Of Galnelio.IUserGestellsystemTyp)().Single()
-                    Dim neu = gui.erstelleGestellsystemVonGUI(True)
+                    Dim gui = dialog.Controls.OfType(Of UserGestellsystemIXRATEC)().Single()
+                    Dim typ As Galnelio.IUserGestellsystemTyp = gui
+                    Assert.Equal(0, gui.ComboBoxSystem.SelectedIndex)
                     If flach Then
+                        Assert.Equal({PVscout.Gestellsystem.GestellsystemManager.IXRATEC_REJECTBA_AUFSTAENDERUNG, PVscout.Gestellsystem.GestellsystemManager.IXRATEC_RELIGHT_AUFSTAENDERUNG_OSTWEST}, gui.ComboBoxSystem.Items.Cast(Of Object)().ToArray())
+                        Dim neu = typ.erstelleGestellsystemVonGUI(True)
                         Assert.IsType(Of PVscout.Gestellsystem.IXRATEC.ReJectBaSuedAufstaenderung)(neu.IGestellsystem)
                         Assert.Equal(12, Lege(neu).Count)
+                        gui.ComboBoxSystem.SelectedIndex = 1
+                        Assert.IsType(Of PVscout.Gestellsystem.IXRATEC.ReLightOstWestAufstaenderung)(typ.erstelleGestellsystemVonGUI(True).IGestellsystem)
                     Else
+                        Dim neu = typ.erstelleGestellsystemVonGUI(True)
                         Assert.IsType(Of PVscout.Gestellsystem.IXRATEC.ReLayEinlagig)(neu.IGestellsystem)
                         Assert.Equal(8, Lege(neu).Count)
                     End If
