@@ -13,7 +13,7 @@ Public Class AC1Test
     ''' Legt die mitgelieferten Tabellen des Herstellers in einen eigenen Datenbankordner, öffnet den Rahmen, wählt den
     ''' Hersteller T und gibt dessen Bildschirm an p_Pruefe; danach leert p_Leeren die geladenen Listen.
     ''' </summary>
-    Private Shared Sub MitTabellen(Of T As PVscout.Dachzeichnung.BaseGestellsystem, B As Control)(ByVal p_Hersteller As String, ByVal p_Pruefe As Action(Of B), ByVal p_Leeren As Action)
+    Friend Shared Sub MitTabellen(Of T As PVscout.Dachzeichnung.BaseGestellsystem, B As Control)(ByVal p_Hersteller As String, ByVal p_Pruefe As Action(Of B), ByVal p_Leeren As Action)
         Dim ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "AC1Test_" & Guid.NewGuid().ToString("N"))
         Dim vorherPfad As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         Dim vorherProjekt = ModPVscout.g_projekt
@@ -89,13 +89,13 @@ Public Class AC1Test
 
     ''' <summary>
     ''' elmenia: die Schienenwahl oben und unten (GestellsystemAufGUISchreiben, fuelleSchienenAuswahl) bietet die
-    ''' drei Schienentypen der Tabelle an.
+    ''' drei Schienentypen der Tabelle an (die Listen des Designers sind sortiert).
     ''' </summary>
     <Fact>
     Public Sub Elmenia_Schienentypen_aus_der_Tabelle()
         MitTabellen(Of PVscout.BaseGestellsystem.elmenia, elmenia.GUI.UserGestellsystemAuslastung)("elmenia",
             Sub(b)
-                Assert.Equal({"Q-Rail", "Step 60", "Step 100"}, b.cbSchieneUnten.Items.OfType(Of elmenia.Typ.Schienentyp)().Select(Function(s) s.Bezeichnung).ToArray())
+                Assert.Equal({"Q-Rail", "Step 100", "Step 60"}, b.cbSchieneUnten.Items.OfType(Of elmenia.Typ.Schienentyp)().Select(Function(s) s.Bezeichnung).ToArray())
                 Assert.Equal(3, b.cbSchieneOben.Items.Count)
             End Sub,
             Sub() ModDatenbankElmenia.getDatabase_elmeniaSchienentyp().Clear())

@@ -45,21 +45,21 @@ Partial Public Class UserGestellsystemAuslastung
         ' The first matching flag wins. The trapezoid type is tested by class only after all three
         ' flags are false.
         If myElmenia.istAufstaenderung Then
-            Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_AUFSTAENDERUNG_SUED
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_AUFSTAENDERUNG_SUED
         ElseIf myElmenia.IstEinlagig Then
-            Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_EINLAGIG
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_EINLAGIG
         ElseIf myElmenia.IstZweilagig Then
-            Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_ZWEILAGIG
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_ZWEILAGIG
         ElseIf myElmenia.IGestellsystem IsNot Nothing AndAlso TypeOf myElmenia.IGestellsystem Is PVscout.Gestellsystem.elmenia.EinlagigTrapez Then
-            Me.cbGestellsystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_EINLAGIG_TRAPEZ
+            Me.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_EINLAGIG_TRAPEZ
         Else
-            Me.cbGestellsystem.SelectedIndex = 0
+            Me.comboGestellsystemTyp.SelectedIndex = 0
         End If
 
         ' Setting SelectedItem to a value not in the list leaves the index at -1, so the first
         ' entry is used.
-        If Me.cbGestellsystem.SelectedIndex < 0 Then
-            Me.cbGestellsystem.SelectedIndex = 0
+        If Me.comboGestellsystemTyp.SelectedIndex < 0 Then
+            Me.comboGestellsystemTyp.SelectedIndex = 0
         End If
 
         If myElmenia.IstZweilagig Then
@@ -218,8 +218,6 @@ Partial Public Class UserGestellsystemAuslastung
     Friend WithEvents plBildBFM As New Galnelio.Controls.PictureBox
     Friend WithEvents plBildBFMDetail As New Galnelio.Controls.PictureBox
     Friend WithEvents ModulAnzeige As New System.Windows.Forms.Label
-    Friend WithEvents CTRL_BelegungsplanMitSparrenAnzeige As New Galnelio.Controls.Panel With {.Text = "Belegungsplan"}
-    Friend WithEvents CTRL_Auslastung As New Galnelio.Controls.Panel With {.Text = "Auslastung"}
 
     Private Property WerteGeaendert As Boolean
     ' Die Gestellbelegungen, die der Bildschirm anbietet.
@@ -230,8 +228,8 @@ Partial Public Class UserGestellsystemAuslastung
     ' Füllt die Dacheindeckungen in die Auswahl und wählt die des Dachs; dazu die Systeme, die
     ' elmenia für Dachart und Eindeckung führt (der Aufrufer wählt danach eines davon).
     Private Sub fuelleDacheindeckungen(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dacheindeckung As Object)
-        Me.cbGestellsystem.Items.Clear()
-        Me.cbGestellsystem.Items.AddRange(PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.elmenia, p_Dachart, CType(p_Dacheindeckung, Galnelio.Typ.Dacheindeckung)).ToArray())
+        Me.comboGestellsystemTyp.Items.Clear()
+        Me.comboGestellsystemTyp.Items.AddRange(PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.elmenia, p_Dachart, CType(p_Dacheindeckung, Galnelio.Typ.Dacheindeckung)).ToArray())
         Me.cbUntergestell.Items.Clear()
         If p_Dacheindeckung IsNot Nothing Then
             Me.cbUntergestell.Items.Add(p_Dacheindeckung)

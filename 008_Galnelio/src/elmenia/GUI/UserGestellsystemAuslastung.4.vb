@@ -31,7 +31,7 @@ Partial Public Class UserGestellsystemAuslastung
 
         ' Rail selections are kept only while the panel tab is active; on any other tab both stay
         ' Nothing and fillSchienen gets no preselection.
-        If userRegisterkarten.AktiveRegisterkarte.ToUpper() = panelRegisterkarte.Name.ToUpper() Then
+        If userRegisterkarten.AktiveRegisterkarte.ToUpper() = CTRL_BelegungsplanMitSparrenAnzeige.Name.ToUpper() Then
             ausgewaehlteSchiene = DirectCast(cbSchieneUnten.SelectedItem, Typ.Schienentyp)
             ausgewaehlteSchieneOben = DirectCast(cbSchieneOben.SelectedItem, Typ.Schienentyp)
         End If
@@ -167,8 +167,8 @@ Partial Public Class UserGestellsystemAuslastung
         userRegisterkarten.addRegisterkarte("281804", "280190")
         ' The panel tab is shown and selected; initSchienen checks for this tab to keep rail
         ' selections.
-        userRegisterkarten.showRegisterkarte(panelRegisterkarte.Name)
-        userRegisterkarten.selectRegisterkarte(panelRegisterkarte.Name)
+        userRegisterkarten.showRegisterkarte(CTRL_BelegungsplanMitSparrenAnzeige.Name)
+        userRegisterkarten.selectRegisterkarte(CTRL_BelegungsplanMitSparrenAnzeige.Name)
     End Sub
 
 

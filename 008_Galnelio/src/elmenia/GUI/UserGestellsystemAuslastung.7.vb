@@ -175,7 +175,7 @@ Namespace elmenia.GUI
 
         End Sub
 
-        Private Sub userRegisterkarten_SelectedIndexChangedRegister(ByVal p_sender As Object, ByVal p_selectedIndex As String)
+        Private Sub userRegisterkarten_SelectedIndexChangedRegister(ByVal p_sender As Object, ByVal p_selectedIndex As String) Handles userRegisterkarten.SelectedIndexChangedRegister
             ' Tabs are matched by trimmed caption text. Any unknown caption falls back to the
             ' layout view.
             If Trim(p_selectedIndex) = Trim(Me.CTRL_BelegungsplanMitSparrenAnzeige.Text) Then

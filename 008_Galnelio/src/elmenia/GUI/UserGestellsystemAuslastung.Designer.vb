@@ -9,13 +9,13 @@ Namespace elmenia.GUI
         Private Sub InitializeComponent()
             Dim ComponentResourceManager As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(UserGestellsystemAuslastung))
             Dim ListViewItem1 As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem(New String() {"", ""}, -1)
-            Me.ComboBoxLanguage1 = New Galnelio.Controls.ComboBoxLanguage()
+            Me.comboGestellsystemTyp = New Galnelio.Controls.ComboBoxLanguage()
             Me.LabelLanguage1 = New Galnelio.Controls.LabelLanguage()
             Me.PanelInhalt = New Galnelio.Controls.Panel()
             Me.PictureBox1 = New Galnelio.Controls.PictureBox()
-            Me.ComboBoxLanguage2 = New Galnelio.Controls.ComboBoxLanguage()
+            Me.cbSchieneUnten = New Galnelio.Controls.ComboBoxLanguage()
             Me.PictureBox2 = New Galnelio.Controls.PictureBox()
-            Me.ComboBoxLanguage3 = New Galnelio.Controls.ComboBoxLanguage()
+            Me.cbSchieneOben = New Galnelio.Controls.ComboBoxLanguage()
             Me.ComboBox1 = New Galnelio.Controls.ComboBox()
             Me.LabelLanguage2 = New Galnelio.Controls.LabelLanguage()
             Me.LabelDescriptionValueUnitLanguage1 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
@@ -30,7 +30,7 @@ Namespace elmenia.GUI
             Me.LabelLanguage6 = New Galnelio.Controls.LabelLanguage()
             Me.LabelLanguage7 = New Galnelio.Controls.LabelLanguage()
             Me.PictureBox4 = New Galnelio.Controls.PictureBox()
-            Me.PanelEingabe = New Galnelio.Controls.Panel()
+            Me.CTRL_BelegungsplanMitSparrenAnzeige = New Galnelio.Controls.Panel()
             Me.LabelLanguage8 = New Galnelio.Controls.LabelLanguage()
             Me.ComboBoxLanguage4 = New Galnelio.Controls.ComboBoxLanguage()
             Me.LabelLanguage9 = New Galnelio.Controls.LabelLanguage()
@@ -44,34 +44,34 @@ Namespace elmenia.GUI
             Me.PictureBox7 = New Galnelio.Controls.PictureBox()
             Me.ComboBoxLanguage5 = New Galnelio.Controls.ComboBoxLanguage()
             Me.LabelLanguage10 = New Galnelio.Controls.LabelLanguage()
-            Me.Registerkarten1 = New Galnelio.Controls.Navigation.Registerkarten()
-            Me.PanelAuslastung = New Galnelio.Controls.Panel()
+            Me.userRegisterkarten = New Galnelio.Controls.Navigation.Registerkarten()
+            Me.CTRL_Auslastung = New Galnelio.Controls.Panel()
             Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader()
-            Me.PanelEingabe.SuspendLayout()
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.SuspendLayout()
             CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
             CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
             CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).BeginInit()
             CType(Me.PictureBox4, System.ComponentModel.ISupportInitialize).BeginInit()
-            Me.PanelAuslastung.SuspendLayout()
+            Me.CTRL_Auslastung.SuspendLayout()
             CType(Me.PictureBox5, System.ComponentModel.ISupportInitialize).BeginInit()
             CType(Me.PictureBox6, System.ComponentModel.ISupportInitialize).BeginInit()
             CType(Me.PictureBox7, System.ComponentModel.ISupportInitialize).BeginInit()
             Me.PanelInhalt.SuspendLayout()
             Me.SuspendLayout()
             '
-            'ComboBoxLanguage1
+            'comboGestellsystemTyp
             '
-            Me.ComboBoxLanguage1.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-            Me.ComboBoxLanguage1.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-            Me.ComboBoxLanguage1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-            Me.ComboBoxLanguage1.DropDownWidth = 200
-            Me.ComboBoxLanguage1.Font = New System.Drawing.Font("", 9.0!)
-            Me.ComboBoxLanguage1.ForeColor = System.Drawing.Color.White
-            Me.ComboBoxLanguage1.ForeColor = System.Drawing.Color.White
-            Me.ComboBoxLanguage1.Location = New System.Drawing.Point(18, 29)
-            Me.ComboBoxLanguage1.Name = "ComboBoxLanguage1"
-            Me.ComboBoxLanguage1.Size = New System.Drawing.Size(316, 22)
-            Me.ComboBoxLanguage1.TabIndex = 1
+            Me.comboGestellsystemTyp.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+            Me.comboGestellsystemTyp.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+            Me.comboGestellsystemTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+            Me.comboGestellsystemTyp.DropDownWidth = 200
+            Me.comboGestellsystemTyp.Font = New System.Drawing.Font("", 9.0!)
+            Me.comboGestellsystemTyp.ForeColor = System.Drawing.Color.White
+            Me.comboGestellsystemTyp.ForeColor = System.Drawing.Color.White
+            Me.comboGestellsystemTyp.Location = New System.Drawing.Point(18, 29)
+            Me.comboGestellsystemTyp.Name = "comboGestellsystemTyp"
+            Me.comboGestellsystemTyp.Size = New System.Drawing.Size(316, 22)
+            Me.comboGestellsystemTyp.TabIndex = 1
             '
             'LabelLanguage1
             '
@@ -88,34 +88,35 @@ Namespace elmenia.GUI
             Me.LabelLanguage1.Text = ""
             Me.LabelLanguage1.UseCompatibleTextRendering = True
             '
-            'PanelEingabe
+            'CTRL_BelegungsplanMitSparrenAnzeige
             '
-            Me.PanelEingabe.BackColor = System.Drawing.Color.Transparent
-            Me.PanelEingabe.BackColor = System.Drawing.Color.Transparent
-            Me.PanelEingabe.Controls.Add(Me.PictureBox1)
-            Me.PanelEingabe.Controls.Add(Me.ComboBox1)
-            Me.PanelEingabe.Controls.Add(Me.PictureBox2)
-            Me.PanelEingabe.Controls.Add(Me.ComboBoxLanguage2)
-            Me.PanelEingabe.Controls.Add(Me.ComboBoxLanguage3)
-            Me.PanelEingabe.Controls.Add(Me.LabelLanguage2)
-            Me.PanelEingabe.Controls.Add(Me.LabelDescriptionValueUnitLanguage1)
-            Me.PanelEingabe.Controls.Add(Me.LabelDescriptionValueUnitLanguage2)
-            Me.PanelEingabe.Controls.Add(Me.LabelLanguage3)
-            Me.PanelEingabe.Controls.Add(Me.LabelLanguage1)
-            Me.PanelEingabe.Controls.Add(Me.ComboBoxLanguage1)
-            Me.PanelEingabe.Controls.Add(Me.CheckBoxLanguage1)
-            Me.PanelEingabe.Controls.Add(Me.LabelLanguage4)
-            Me.PanelEingabe.Controls.Add(Me.ComboBoxLanguage4)
-            Me.PanelEingabe.Controls.Add(Me.PictureBox3)
-            Me.PanelEingabe.Controls.Add(Me.ComboBoxLanguage5)
-            Me.PanelEingabe.Controls.Add(Me.LabelLanguage5)
-            Me.PanelEingabe.Controls.Add(Me.LabelLanguage6)
-            Me.PanelEingabe.Controls.Add(Me.LabelLanguage7)
-            Me.PanelEingabe.Controls.Add(Me.PictureBox4)
-            Me.PanelEingabe.Location = New System.Drawing.Point(0, 37)
-            Me.PanelEingabe.Name = "PanelEingabe"
-            Me.PanelEingabe.Size = New System.Drawing.Size(653, 326)
-            Me.PanelEingabe.TabIndex = 23
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.BackColor = System.Drawing.Color.Transparent
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.BackColor = System.Drawing.Color.Transparent
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.PictureBox1)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.ComboBox1)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.PictureBox2)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.cbSchieneUnten)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.cbSchieneOben)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.LabelLanguage2)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.LabelDescriptionValueUnitLanguage1)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.LabelDescriptionValueUnitLanguage2)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.LabelLanguage3)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.LabelLanguage1)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.comboGestellsystemTyp)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.CheckBoxLanguage1)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.LabelLanguage4)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.ComboBoxLanguage4)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.PictureBox3)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.ComboBoxLanguage5)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.LabelLanguage5)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.LabelLanguage6)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.LabelLanguage7)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Controls.Add(Me.PictureBox4)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Location = New System.Drawing.Point(0, 37)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Name = "279116"
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Text = "279116"
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.Size = New System.Drawing.Size(653, 326)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.TabIndex = 23
             '
             'PictureBox1
             '
@@ -152,36 +153,36 @@ Namespace elmenia.GUI
             Me.PictureBox2.TabIndex = 50
             Me.PictureBox2.TabStop = False
             '
-            'ComboBoxLanguage2
+            'cbSchieneUnten
             '
-            Me.ComboBoxLanguage2.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-            Me.ComboBoxLanguage2.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-            Me.ComboBoxLanguage2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-            Me.ComboBoxLanguage2.DropDownWidth = 200
-            Me.ComboBoxLanguage2.Font = New System.Drawing.Font("", 9.0!)
-            Me.ComboBoxLanguage2.ForeColor = System.Drawing.Color.White
-            Me.ComboBoxLanguage2.ForeColor = System.Drawing.Color.White
-            Me.ComboBoxLanguage2.Location = New System.Drawing.Point(18, 156)
-            Me.ComboBoxLanguage2.Name = "ComboBoxLanguage2"
-            Me.ComboBoxLanguage2.Size = New System.Drawing.Size(316, 22)
-            Me.ComboBoxLanguage2.Sorted = True
-            Me.ComboBoxLanguage2.TabIndex = 53
+            Me.cbSchieneUnten.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+            Me.cbSchieneUnten.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+            Me.cbSchieneUnten.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+            Me.cbSchieneUnten.DropDownWidth = 200
+            Me.cbSchieneUnten.Font = New System.Drawing.Font("", 9.0!)
+            Me.cbSchieneUnten.ForeColor = System.Drawing.Color.White
+            Me.cbSchieneUnten.ForeColor = System.Drawing.Color.White
+            Me.cbSchieneUnten.Location = New System.Drawing.Point(18, 156)
+            Me.cbSchieneUnten.Name = "cbSchieneUnten"
+            Me.cbSchieneUnten.Size = New System.Drawing.Size(316, 22)
+            Me.cbSchieneUnten.Sorted = True
+            Me.cbSchieneUnten.TabIndex = 53
             '
-            'ComboBoxLanguage3
+            'cbSchieneOben
             '
-            Me.ComboBoxLanguage3.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-            Me.ComboBoxLanguage3.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-            Me.ComboBoxLanguage3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-            Me.ComboBoxLanguage3.DropDownWidth = 200
-            Me.ComboBoxLanguage3.Font = New System.Drawing.Font("", 9.0!)
-            Me.ComboBoxLanguage3.ForeColor = System.Drawing.Color.White
-            Me.ComboBoxLanguage3.ForeColor = System.Drawing.Color.White
-            Me.ComboBoxLanguage3.Items.AddRange(New Object() {"", "", "", ""})
-            Me.ComboBoxLanguage3.Location = New System.Drawing.Point(18, 208)
-            Me.ComboBoxLanguage3.Name = "ComboBoxLanguage3"
-            Me.ComboBoxLanguage3.Size = New System.Drawing.Size(316, 22)
-            Me.ComboBoxLanguage3.Sorted = True
-            Me.ComboBoxLanguage3.TabIndex = 55
+            Me.cbSchieneOben.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+            Me.cbSchieneOben.BackColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+            Me.cbSchieneOben.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+            Me.cbSchieneOben.DropDownWidth = 200
+            Me.cbSchieneOben.Font = New System.Drawing.Font("", 9.0!)
+            Me.cbSchieneOben.ForeColor = System.Drawing.Color.White
+            Me.cbSchieneOben.ForeColor = System.Drawing.Color.White
+            Me.cbSchieneOben.Items.AddRange(New Object() {"", "", "", ""})
+            Me.cbSchieneOben.Location = New System.Drawing.Point(18, 208)
+            Me.cbSchieneOben.Name = "cbSchieneOben"
+            Me.cbSchieneOben.Size = New System.Drawing.Size(316, 22)
+            Me.cbSchieneOben.Sorted = True
+            Me.cbSchieneOben.TabIndex = 55
             '
             'LabelLanguage2
             '
@@ -375,26 +376,27 @@ Namespace elmenia.GUI
             Me.PictureBox4.TabIndex = 1
             Me.PictureBox4.TabStop = False
             '
-            'PanelAuslastung
+            'CTRL_Auslastung
             '
-            Me.PanelAuslastung.BackColor = System.Drawing.Color.Transparent
-            Me.PanelAuslastung.BackColor = System.Drawing.Color.Transparent
-            Me.PanelAuslastung.Controls.Add(Me.LabelLanguage8)
-            Me.PanelAuslastung.Controls.Add(Me.ComboBox2)
-            Me.PanelAuslastung.Controls.Add(Me.LabelLanguage9)
-            Me.PanelAuslastung.Controls.Add(Me.ButtonLanguage1)
-            Me.PanelAuslastung.Controls.Add(Me.PictureBox5)
-            Me.PanelAuslastung.Controls.Add(Me.ListView1)
-            Me.PanelAuslastung.Controls.Add(Me.ListView2)
-            Me.PanelAuslastung.Controls.Add(Me.ListView3)
-            Me.PanelAuslastung.Controls.Add(Me.PictureBox6)
-            Me.PanelAuslastung.Controls.Add(Me.PictureBox7)
-            Me.PanelAuslastung.Controls.Add(Me.ComboBox3)
-            Me.PanelAuslastung.Controls.Add(Me.LabelLanguage10)
-            Me.PanelAuslastung.Location = New System.Drawing.Point(0, 37)
-            Me.PanelAuslastung.Name = "PanelAuslastung"
-            Me.PanelAuslastung.Size = New System.Drawing.Size(653, 326)
-            Me.PanelAuslastung.TabIndex = 50
+            Me.CTRL_Auslastung.BackColor = System.Drawing.Color.Transparent
+            Me.CTRL_Auslastung.BackColor = System.Drawing.Color.Transparent
+            Me.CTRL_Auslastung.Controls.Add(Me.LabelLanguage8)
+            Me.CTRL_Auslastung.Controls.Add(Me.ComboBox2)
+            Me.CTRL_Auslastung.Controls.Add(Me.LabelLanguage9)
+            Me.CTRL_Auslastung.Controls.Add(Me.ButtonLanguage1)
+            Me.CTRL_Auslastung.Controls.Add(Me.PictureBox5)
+            Me.CTRL_Auslastung.Controls.Add(Me.ListView1)
+            Me.CTRL_Auslastung.Controls.Add(Me.ListView2)
+            Me.CTRL_Auslastung.Controls.Add(Me.ListView3)
+            Me.CTRL_Auslastung.Controls.Add(Me.PictureBox6)
+            Me.CTRL_Auslastung.Controls.Add(Me.PictureBox7)
+            Me.CTRL_Auslastung.Controls.Add(Me.ComboBox3)
+            Me.CTRL_Auslastung.Controls.Add(Me.LabelLanguage10)
+            Me.CTRL_Auslastung.Location = New System.Drawing.Point(0, 37)
+            Me.CTRL_Auslastung.Name = "280190"
+            Me.CTRL_Auslastung.Text = "280190"
+            Me.CTRL_Auslastung.Size = New System.Drawing.Size(653, 326)
+            Me.CTRL_Auslastung.TabIndex = 50
             '
             'LabelLanguage8
             '
@@ -557,26 +559,26 @@ Namespace elmenia.GUI
             Me.LabelLanguage10.Text = ""
             Me.LabelLanguage10.UseCompatibleTextRendering = True
             '
-            'Registerkarten1
+            'userRegisterkarten
             '
-            Me.Registerkarten1.AutoSize = True
-            Me.Registerkarten1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-            Me.Registerkarten1.Location = New System.Drawing.Point(0, 0)
-            Me.Registerkarten1.MinimumSize = New System.Drawing.Size(300, 30)
-            Me.Registerkarten1.Name = "Registerkarten1"
-            Me.Registerkarten1.SelectedItem = Nothing
-            Me.Registerkarten1.Size = New System.Drawing.Size(653, 37)
-            Me.Registerkarten1.TabIndex = 26
-            Me.Registerkarten1.Tabs = Nothing
-            Me.Registerkarten1.TextColor = System.Drawing.Color.Empty
+            Me.userRegisterkarten.AutoSize = True
+            Me.userRegisterkarten.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+            Me.userRegisterkarten.Location = New System.Drawing.Point(0, 0)
+            Me.userRegisterkarten.MinimumSize = New System.Drawing.Size(300, 30)
+            Me.userRegisterkarten.Name = "userRegisterkarten"
+            Me.userRegisterkarten.SelectedItem = Nothing
+            Me.userRegisterkarten.Size = New System.Drawing.Size(653, 37)
+            Me.userRegisterkarten.TabIndex = 26
+            Me.userRegisterkarten.Tabs = Nothing
+            Me.userRegisterkarten.TextColor = System.Drawing.Color.Empty
             '
             'PanelInhalt
             '
             Me.PanelInhalt.BackColor = System.Drawing.Color.Transparent
             Me.PanelInhalt.BackColor = System.Drawing.Color.Transparent
-            Me.PanelInhalt.Controls.Add(Me.PanelAuslastung)
-            Me.PanelInhalt.Controls.Add(Me.PanelEingabe)
-            Me.PanelInhalt.Controls.Add(Me.Registerkarten1)
+            Me.PanelInhalt.Controls.Add(Me.CTRL_Auslastung)
+            Me.PanelInhalt.Controls.Add(Me.CTRL_BelegungsplanMitSparrenAnzeige)
+            Me.PanelInhalt.Controls.Add(Me.userRegisterkarten)
             Me.PanelInhalt.Location = New System.Drawing.Point(0, 0)
             Me.PanelInhalt.Name = "PanelInhalt"
             Me.PanelInhalt.Size = New System.Drawing.Size(653, 365)
@@ -590,12 +592,12 @@ Namespace elmenia.GUI
             Me.Name = "UserGestellsystemAuslastung"
             Me.Size = New System.Drawing.Size(653, 365)
             Me.Text = ""
-            Me.PanelEingabe.ResumeLayout(False)
+            Me.CTRL_BelegungsplanMitSparrenAnzeige.ResumeLayout(False)
             CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
             CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).EndInit()
             CType(Me.PictureBox3, System.ComponentModel.ISupportInitialize).EndInit()
             CType(Me.PictureBox4, System.ComponentModel.ISupportInitialize).EndInit()
-            Me.PanelAuslastung.ResumeLayout(False)
+            Me.CTRL_Auslastung.ResumeLayout(False)
             CType(Me.PictureBox5, System.ComponentModel.ISupportInitialize).EndInit()
             CType(Me.PictureBox6, System.ComponentModel.ISupportInitialize).EndInit()
             CType(Me.PictureBox7, System.ComponentModel.ISupportInitialize).EndInit()

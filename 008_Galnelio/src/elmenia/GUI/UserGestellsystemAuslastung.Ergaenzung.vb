@@ -4,6 +4,13 @@ Namespace elmenia.GUI
     ' declares; written from those callers.
     Partial Public Class UserGestellsystemAuslastung
 
+        ' As the other screens with a tab strip (FrmStandort...): after the designer, the tab strip's
+        ' set-up initRegisterkarte, which nothing else calls; it selects the input card.
+        Public Sub New()
+            InitializeComponent()
+            initRegisterkarte()
+        End Sub
+
         ' Fills the lower and the upper rail choice with the maker's rail types and selects the
         ' given ones.
         Private Sub fillSchienen(ByVal p_SchieneUnten As Typ.Schienentyp, ByVal p_SchieneOben As Typ.Schienentyp)

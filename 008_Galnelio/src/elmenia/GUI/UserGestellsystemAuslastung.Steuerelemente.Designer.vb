@@ -6,7 +6,6 @@ Namespace elmenia.GUI
 Partial Class UserGestellsystemAuslastung
     Friend WithEvents ButtonLanguage1 As Galnelio.Controls.ButtonLanguage
     Friend WithEvents cbGestellBelegung As New Galnelio.Controls.ComboBox
-    Friend WithEvents cbGestellsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents cbHaken As New Galnelio.Controls.ComboBox
     Friend WithEvents cbHakentyp As New Galnelio.Controls.ComboBox
     Friend WithEvents cboHaken As New Galnelio.Controls.ComboBox
@@ -22,9 +21,6 @@ Partial Class UserGestellsystemAuslastung
     Friend WithEvents ComboBox1 As Galnelio.Controls.ComboBox
     Friend WithEvents ComboBox2 As Galnelio.Controls.ComboBox
     Friend WithEvents ComboBox3 As Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxLanguage1 As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBoxLanguage2 As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBoxLanguage3 As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents ComboBoxLanguage4 As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents ComboBoxLanguage5 As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents labAuslastungSchieneGt As New Galnelio.Controls.LabelLanguage
@@ -58,10 +54,9 @@ Partial Class UserGestellsystemAuslastung
     Friend WithEvents lvwGt As New Galnelio.Controls.ListView
     Friend WithEvents lvwHaken As New Galnelio.Controls.ListView
     Friend WithEvents lvwSchiene As New Galnelio.Controls.ListView
-    Friend WithEvents PanelAuslastung As Galnelio.Controls.Panel
-    Friend WithEvents PanelEingabe As Galnelio.Controls.Panel
+    Friend WithEvents CTRL_Auslastung As Galnelio.Controls.Panel
+    Friend WithEvents CTRL_BelegungsplanMitSparrenAnzeige As Galnelio.Controls.Panel
     Friend WithEvents PanelInhalt As Galnelio.Controls.Panel
-    Friend WithEvents panelRegisterkarte As New Galnelio.Controls.Panel
     Friend WithEvents pbSchieneMt As New Galnelio.Controls.PictureBox
     Friend WithEvents picKlemmenansicht As New Galnelio.Controls.PictureBox
     Friend WithEvents PictureBox1 As Galnelio.Controls.PictureBox
@@ -71,10 +66,9 @@ Partial Class UserGestellsystemAuslastung
     Friend WithEvents PictureBox5 As Galnelio.Controls.PictureBox
     Friend WithEvents PictureBox6 As Galnelio.Controls.PictureBox
     Friend WithEvents PictureBox7 As Galnelio.Controls.PictureBox
-    Friend WithEvents Registerkarten1 As Galnelio.Controls.Navigation.Registerkarten
     Friend WithEvents txtKlemme As New Galnelio.Controls.TextBox
-    Friend WithEvents cbSchieneOben As New Galnelio.Controls.ComboBox
-    Friend WithEvents cbSchieneUnten As New Galnelio.Controls.ComboBox
+    Friend WithEvents cbSchieneOben As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents cbSchieneUnten As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents ListBoxHolzschrauben As New System.Windows.Forms.ListBox
     Friend WithEvents ListBoxKlemmen As New System.Windows.Forms.ListBox
     Friend WithEvents ListBoxSchienen As New System.Windows.Forms.ListBox
