@@ -506,9 +506,13 @@ Partial Public Class UserRoofComplete
         Me.importDatenAusDatenDachzeichnung(p_Daten)
     End Sub
 
-    ''' <summary>Die eingelesene Dachzeichnung wird die Dachzeichnung des Steuerelements.</summary>
+    ''' <summary>
+    ''' Die eingelesene Dachzeichnung wird die Dachzeichnung des Steuerelements, wenn es noch keine hat; sonst bleibt
+    ''' es bei seiner (die Seiten setzen sie vor dem Einlesen, setDaten/DatenZeichnung): ein Rückgängig-Schritt liest
+    ''' die Kopie seines Stands (Verlauf) in die Zeichnung des Dachs, das die Seite zeigt und das Projekt hält.
+    ''' </summary>
     Public Sub setzeDachInfo(ByVal p_Daten As Data.Dachzeichnung)
-        Me.DatenZeichnung = p_Daten
+        If Me.DatenZeichnung Is Nothing Then Me.DatenZeichnung = p_Daten
     End Sub
 
     ''' <summary>Leert die Elemente des Daches vor dem Einlesen.</summary>

@@ -166,6 +166,7 @@
     Friend WithEvents chkDachdachflaecheFreiflaeche As Galnelio.Controls.CheckBoxLanguage
 
     Friend pnlDacharten As System.Windows.Forms.FlowLayoutPanel
+    Friend pnlAbmessungen As System.Windows.Forms.FlowLayoutPanel
 
     Public Sub New()
         InitializeComponent()
@@ -356,6 +357,21 @@
         Next
         Me.Controls.Add(Me.pnlDacharten)
         Me.pnlDacharten.BringToFront()
+        ' The roof's dimensions a to e (Abmessung1-5, which the page's reader ModPVscout.2 takes and the roof types'
+        ' defaults set) beside the designer's labels a to e (panel2, placed by no designer part), in a row below the types.
+        Me.pnlAbmessungen = New System.Windows.Forms.FlowLayoutPanel() With {.Name = "pnlAbmessungen", .Dock = System.Windows.Forms.DockStyle.Top, .AutoSize = True}
+        For Each abmessung As KeyValuePair(Of Galnelio.Controls.LabelLanguage, Galnelio.Controls.NumericUpDown) In New Dictionary(Of Galnelio.Controls.LabelLanguage, Galnelio.Controls.NumericUpDown) From {
+                {Me.labA, Me.NumericUpDownDachlaenge}, {Me.labB, Me.NumericUpDownDachbreite}, {Me.labC, Me.NumericUpDownZusatzlaenge},
+                {Me.labD, Me.NumericUpDownZusatzhoehe}, {Me.labE, Me.NumericUpDownZusatzbreite}}
+            abmessung.Key.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+            abmessung.Value.DecimalPlaces = 2
+            abmessung.Value.Width = 70
+            abmessung.Value.Visible = True
+            Me.pnlAbmessungen.Controls.Add(abmessung.Key)
+            Me.pnlAbmessungen.Controls.Add(abmessung.Value)
+        Next
+        Me.Controls.Add(Me.pnlAbmessungen)
+        Me.pnlAbmessungen.BringToFront()
     End Sub
 
 End Class

@@ -89,4 +89,127 @@ Public Class Z1Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Schritt "Benutzermodule" (FrmAuswahlModul, wie UserSubNavItem ihn öffnet) auf der Seite "Dachmaße": das gewählte
+    ''' Modul (300 W) kommt über OK auf das Dach der Seite.
+    ''' </summary>
+    <Fact>
+    Public Sub Modulwahl_UeberOK_kommt_aufs_Dach()
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
+        Using l_Start As New W18Start()
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                    generator.setAktiv()
+                    generator.rbpPultdach.Checked = True
+                    hauptfenster.ShowUserCtrl("FrmDach", False)
+                    Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+
+                    Using dialog As New FrmAuswahlModul(hauptfenster, False)
+                        ModPVscout.addHandlerToWindowsForm(dialog)
+                        dialog.comboModultyp.SelectedItem = dialog.comboModultyp.Items.OfType(Of Galnelio.Artikel.PVModul)().First(Function(m) m.Pmpp_W = 300)
+                        CType(dialog.Controls.Find("buFrmBaseOk", True)(0), Galnelio.Controls.ButtonLanguage).PerformClick()
+                        ModPVscout.removeHandlerToWindowsForm(dialog)
+                    End Using
+
+                    Assert.Equal(300D, CType(seite.Roof1.DatenZeichnung.PVModul, Galnelio.Artikel.PVModul).Pmpp_W)
+                End Using
+            Finally
+                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Die Seite "Spitzenleistung" zeigt die Maße a bis e ihres Dachs (die Eingaben, die ihr Leser ModPVscout.2 als
+    ''' Abmessung1-5 nimmt, neben den Beschriftungen a bis e des Designers); ein eingegebenes Maß bestimmt das Dach:
+    ''' Pultdach mit a = 10 m und b = 6 m statt der Vorgaben 12 m x 8 m.
+    ''' </summary>
+    <Fact>
+    Public Sub Dachmasse_Eingeben_bestimmt_das_Dach()
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
+        Using l_Start As New W18Start()
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.Size = New Size(1260, 990)
+                    hauptfenster.Show()
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Dim seite = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                    seite.setAktiv()
+                    seite.rbpPultdach.Checked = True
+                    Assert.True(seite.NumericUpDownDachlaenge.Visible AndAlso seite.NumericUpDownDachbreite.Visible)
+                    Assert.True(seite.pnlAbmessungen.Top >= seite.pnlDacharten.Bottom)
+                    seite.NumericUpDownDachlaenge.Value = 10
+                    seite.NumericUpDownDachbreite.Value = 6
+                    seite.setDeaktiv()
+
+                    Dim ecken As PointF() = ModPVscout.AktuelleDachzeichnung.ListeDachEckpunkte.Select(Function(p) p.DirektePosition_mm).ToArray()
+                    Assert.Equal(10000.0F, ecken.Max(Function(p) p.X) - ecken.Min(Function(p) p.X))
+                    Assert.Equal(6000.0F, ecken.Max(Function(p) p.Y) - ecken.Min(Function(p) p.Y))
+                End Using
+            Finally
+                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Rückgängig auf der Seite "Dachmaße" (einSchrittZurueck, wie der Knopf der Menüleiste): nach dem Füllen des Pultdachs
+    ''' (40 Module, das Gestellsystem des neuen Dachs) und einem Kamin nimmt ein Schritt zurück den Kamin und lässt die
+    ''' Module. Vorher las der Schritt ein leeres Dach ein (die Kopie des Verlaufs brach beim Gestellsystem ab: es stand mit
+    ''' seinem Typ als Element geschrieben, gelesen als Attribut) und machte die Kopie, eine bloße Dachzeichnung, zur Zeichnung
+    ''' der Seite, deren Leser dann keine DatenDachzeichnung mehr fanden (NullReference beim Zeichnen).
+    ''' </summary>
+    <Fact>
+    Public Sub Rueckgaengig_nimmt_den_Kamin_und_laesst_die_Module()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
+            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
+            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
+        Using l_Start As New W18Start()
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.Show()
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                    generator.setAktiv()
+                    generator.rbpPultdach.Checked = True
+                    hauptfenster.ShowUserCtrl("FrmDach", False)
+                    Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                    seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                    Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
+                    seite.AddPVDisturbObject(New Galnelio.Dachzeichnung.Data.Dachobjekt(1, "Kamin", New List(Of PointF) From {
+                        New PointF(0.5F, 0.5F), New PointF(0.9F, 0.5F), New PointF(0.9F, 0.9F), New PointF(0.5F, 0.9F)}, Nothing, False, 0))
+                    Assert.Equal(1, elemente.ListeStoerObjekte.Count)
+
+                    seite.einSchrittZurueck(Nothing, EventArgs.Empty)
+
+                    Assert.Empty(elemente.ListeStoerObjekte)
+                    Assert.Equal(40, elemente.ListePVModule.Count)
+                    Assert.Same(ModPVscout.AktuelleDachzeichnung, seite.DatenDachzeichnung)
+                End Using
+            Finally
+                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
+            End Try
+        End Using
+    End Sub
+
 End Class

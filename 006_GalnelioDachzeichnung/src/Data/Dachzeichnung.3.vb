@@ -71,13 +71,14 @@ Partial Public Class Dachzeichnung
 
         ' Gestell
         If Not (IsNothing(m_Gestellsystem)) Then
-            ' The wrapper holds a Type element with the assembly qualified name, followed by the
+            ' The wrapper carries the assembly qualified name in its Type attribute, where
+            ' ReadXmlSelect reads it (as the module and roof-object entries do), followed by the
             ' frame system's own data. The type name comes first so the concrete class is known
             ' before its content. That name includes the assembly name and version, so renaming or
             ' moving the class changes what gets saved.
             p_writer.WriteStartElement("Gestellsystem")
             Dim gestellTyp As Type = Gestellsystem.GetType
-            p_writer.WriteElementString("Type", gestellTyp.AssemblyQualifiedName)
+            p_writer.WriteAttributeString("Type", gestellTyp.AssemblyQualifiedName)
             m_Gestellsystem.WriteXml(p_writer)
             p_writer.WriteEndElement()
         End If
