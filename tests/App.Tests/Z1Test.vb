@@ -91,14 +91,22 @@ Public Class Z1Test
 
     ''' <summary>
     ''' Schritt "Benutzermodule" (FrmAuswahlModul, wie UserSubNavItem ihn öffnet) auf der Seite "Dachmaße": das gewählte
-    ''' Modul (300 W) kommt über OK auf das Dach der Seite.
+    ''' Modul des Katalogs (A-300) kommt über OK auf das Dach der Seite.
     ''' </summary>
     <Fact>
     Public Sub Modulwahl_UeberOK_kommt_aufs_Dach()
-        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
-        Using l_Start As New W18Start()
-            Try
+        Dim privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim katalog As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVscout", privat)
+        Dim zweite As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVForum", privat)
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", privat)
+        Dim vorher As Object() = {katalog.GetValue(Nothing), zweite.GetValue(Nothing), gewaehltesDach.GetValue(Nothing)}
+        Try
+            ' der Katalog, wie C2Test ihn setzt
+            katalog.SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul) From {
+                New Galnelio.Artikel.PVModul With {.Hersteller = "Hersteller A", .Typ = "A-400", .Pmpp_W = 400, .Laenge_mm = 1722, .Breite_mm = 1134, .Aktiv = True, .ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN},
+                New Galnelio.Artikel.PVModul With {.Hersteller = "Hersteller A", .Typ = "A-300", .Pmpp_W = 300, .Laenge_mm = 1650, .Breite_mm = 990, .Aktiv = True, .ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN}})
+            zweite.SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul))
+            Using l_Start As New W18Start()
                 ModPVscout.g_projekt = New Projekt()
                 ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
                 Using hauptfenster As New FrmMain()
@@ -113,17 +121,19 @@ Public Class Z1Test
 
                     Using dialog As New FrmAuswahlModul(hauptfenster, False)
                         ModPVscout.addHandlerToWindowsForm(dialog)
-                        dialog.comboModultyp.SelectedItem = dialog.comboModultyp.Items.OfType(Of Galnelio.Artikel.PVModul)().First(Function(m) m.Pmpp_W = 300)
+                        dialog.comboModultyp.SelectedItem = dialog.comboModultyp.Items.OfType(Of Galnelio.Artikel.PVModul)().Single(Function(m) m.Typ = "A-300")
                         CType(dialog.Controls.Find("buFrmBaseOk", True)(0), Galnelio.Controls.ButtonLanguage).PerformClick()
                         ModPVscout.removeHandlerToWindowsForm(dialog)
                     End Using
 
-                    Assert.Equal(300D, CType(seite.Roof1.DatenZeichnung.PVModul, Galnelio.Artikel.PVModul).Pmpp_W)
+                    Assert.Equal("A-300", CType(seite.Roof1.DatenZeichnung.PVModul, Galnelio.Artikel.PVModul).Typ)
                 End Using
-            Finally
-                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
-            End Try
-        End Using
+            End Using
+        Finally
+            katalog.SetValue(Nothing, vorher(0))
+            zweite.SetValue(Nothing, vorher(1))
+            gewaehltesDach.SetValue(Nothing, vorher(2))
+        End Try
     End Sub
 
     ''' <summary>
