@@ -3120,11 +3120,12 @@ Partial Public Class RoofElemente
 
 
     ''' <summary>
-    ''' Legt die Dachpunkte neu an, wenn ihre Zahl nicht zu den Eckpunkten passt, und zeigt oder
-    ''' verbirgt sie.
+    ''' Legt die Dachpunkte neu an, wenn sie nicht zu den Eckpunkten passen (ihre Zahl oder ihre Lage: ein
+    ''' anderes Dach mit ebenso vielen Ecken, Walm- statt Pultdach), und zeigt oder verbirgt sie.
     ''' </summary>
     Public Sub SetRoofpoints(ByVal p_Sichtbar As Boolean)
-        If m_Points IsNot Nothing AndAlso Me.RoofpointsControls.Count <> m_Points.Length Then
+        If m_Points IsNot Nothing AndAlso (Me.RoofpointsControls.Count <> m_Points.Length OrElse Enumerable.Range(0, m_Points.Length).Any(
+                Function(i) Me.RoofpointsControls(i).positionInMM <> New Point(CInt(m_Points(i).X * 10), CInt(m_Points(i).Y * 10)))) Then
             m_RoofpointsControls.Clear()
             For i As Integer = 0 To m_Points.Length - 1
                 Dim punkt As New Controls.Roofpoint()

@@ -222,4 +222,48 @@ Public Class Z1Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Erst ein Pultdach (12 m x 8 m) auf der Seite "Dachmaße" gezeigt, dann auf "Spitzenleistung" das Walmdach gewählt
+    ''' (a = 15 m oben, c = 20 m unten, 4330 mm hoch): das Füllen über das Kontextmenü legt die Module auf das Trapez. Vorher
+    ''' blieben die Dachpunkte der Zeichnung die des Pultdachs (SetRoofpoints legte sie nur bei einer anderen Eckenzahl neu
+    ''' an), und die Module füllten das alte Rechteck, auch links und rechts neben dem Walmdach.
+    ''' </summary>
+    <Fact>
+    Public Sub Walmdach_nach_Pultdach_wird_auf_dem_Trapez_gefuellt()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
+            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
+            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
+        Using l_Start As New W18Start()
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.Show()
+                    For Each dachart As String In {"rbpPultdach", "rbpWalmdach"}
+                        hauptfenster.ShowUserCtrl("PVGenerator", False)
+                        Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                        generator.setAktiv()
+                        CType(generator.Controls.Find(dachart, True)(0), Galnelio.Controls.RadioButton.RadioButtonPicture).Checked = True
+                        hauptfenster.ShowUserCtrl("FrmDach", False)
+                    Next
+                    Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                    seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                    Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
+
+                    Assert.NotEmpty(elemente.ListePVModule)
+                    ' die obere Reihe (Y 0) liegt unter der 15 m langen Oberkante, die 2500 mm von links beginnt
+                    Assert.All(elemente.ListePVModule.Where(Function(m) m.locationInMM.Y = 0), Sub(m) Assert.InRange(m.locationInMM.X, 2500, 17500 - 1134))
+                End Using
+            Finally
+                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
+            End Try
+        End Using
+    End Sub
+
 End Class
