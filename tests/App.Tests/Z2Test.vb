@@ -3,7 +3,8 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Issue 12 im laufenden Programm: das Verschattungshindernis (Störobjekt) auf der Dachzeichnung.
+''' Issue 12 im laufenden Programm: das Verschattungshindernis (Störobjekt) auf der Dachzeichnung; Issue 13: die
+''' Bildschirme der Hersteller im Auswahlrahmen der Gestellsysteme.
 ''' </summary>
 Public Class Z2Test
 
@@ -85,6 +86,34 @@ Public Class Z2Test
             katalog.SetValue(Nothing, vorherKatalog)
             zweite.SetValue(Nothing, vorherZweite)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Issue 13: die Hersteller, die der Auswahlrahmen des Schritts Dachhaken für ein Kies-Flachdach und ein Ziegel-Satteldach
+    ''' listet (FrmGestellsystem.initGestellsysteme: GestellsystemManager.getAlleGestellsystemHersteller); für jeden findet die
+    ''' Zeile des Rahmens, die den Bildschirm des gewählten Herstellers anlegt (comboGestellsystemHersteller_SelectedIndexChanged:
+    ''' Activator.CreateInstance des Typs, den TypeGestellsystemGUI nennt), einen IUserGestellsystemTyp. Gelistet sind alle
+    ''' Hersteller, deren Klasse und Bildschirm gebaut werden (Welvotia nur mit Garleren-Modulen; Minovio, dessen
+    ''' TypeGestellsystemGUI wirft, und Fenrimex nicht).
+    ''' </summary>
+    <Fact>
+    Public Sub Auswahlrahmen_findet_den_Bildschirm_jedes_gelisteten_Herstellers()
+        Dim gesehen As New HashSet(Of String)
+        Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
+        Try
+            ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
+            For Each hersteller In PVscout.Gestellsystem.GestellsystemManager.getAlleGestellsystemHersteller(Galnelio.Typ.Dachart.FLACHDACH, Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG).Concat(
+                                   PVscout.Gestellsystem.GestellsystemManager.getAlleGestellsystemHersteller(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE))
+                Using bildschirm = CType(CType(Activator.CreateInstance(hersteller.TypeGestellsystemGUI), Galnelio.IUserGestellsystemTyp).MainControl, Control)
+                    Assert.IsType(hersteller.TypeGestellsystemGUI, bildschirm)
+                End Using
+                gesehen.Add(hersteller.GetType().Name)
+            Next
+        Finally
+            ModPVscout.c_FirmenEinstellungen = vorherFirma
+        End Try
+        Assert.Equal({"Calnovia", "elmenia", "IXRATEC", "LANDANEX", "LANNELIA", "Lanvotra", "MelvaTo_OneFitsAll", "MiveTro", "Obrotor", "RallaTix", "Renvotro", "SelraRio", "Velterex", "welvinex", "Zenlalio"},
+                     gesehen.OrderBy(Function(n) n, StringComparer.OrdinalIgnoreCase).ToArray())
     End Sub
 
 End Class
