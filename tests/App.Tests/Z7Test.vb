@@ -1,3 +1,4 @@
+Imports System.Collections
 Imports System.Reflection
 Imports Galnelio.Auslegung
 Imports Xunit
@@ -188,6 +189,35 @@ Public Class Z7Test
                 Dim ver As Verschaltung = ModPVscout.g_projekt.Kombination(0).getVerschaltungen(False)(0)
                 Assert.True(einstrahlung.ContainsKey(CStr(ver.getNeigungAnMPPT(0)) & "|" & CStr(ver.getAusrichtungAnMPPT(0))))
             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Die Schritte unter Planen (ModPVscout.buildNavigation), wie ein Klick auf sie das Hauptfenster ihre Seite
+    ''' zeigen lässt (ShowUserCtrl mit dem Bildschirmnamen des Schritts): WR Anpassung die Filterseite, Auswahl
+    ''' das Ergebnis der Auslegung, Modulauswahl die Alternativen, dann Strangverschaltung, Kabelübersicht und
+    ''' AC-Anschlussplan.
+    ''' </summary>
+    <Fact>
+    Public Sub Schritte_unter_Planen_zeigen_ihre_Seite()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                Dim liste As Hashtable = DirectCast(GetType(ModPVscout).GetField("navigationsItemListe", c_Flags).GetValue(Nothing), Hashtable)
+                Dim seiten As New Dictionary(Of ModPVscout.MenuePunkt, Type) From {
+                    {ModPVscout.MenuePunkt.AuslegungWRFilter, GetType(GUI.Auslegung.UserFilterWechselrichter)},
+                    {ModPVscout.MenuePunkt.AuslegungErgebnis, GetType(GUI.Auslegung.UserAuslegung)},
+                    {ModPVscout.MenuePunkt.AuslegungAlternativen, GetType(GUI.Auslegung.UserAuslegungAlternative)},
+                    {ModPVscout.MenuePunkt.AuslegungStrangverschaltung, GetType(GUI.Auslegung.UserStrangverschaltung)},
+                    {ModPVscout.MenuePunkt.Verkabelung, GetType(GUI.Auslegung.UserVerkabelung)},
+                    {ModPVscout.MenuePunkt.ACAnschlussplan, GetType(GUI.ACAnschlussplan.UserACAnschlussplan)}}
+                For Each schritt In seiten
+                    hauptfenster.ShowUserCtrl(DirectCast(liste(schritt.Key), FirmenEinstellungen.NavigationsItem).ctrlName, False)
+                    Assert.Equal(schritt.Value, hauptfenster.AktivesModul.GetType())
+                Next
+            End Using
+        End Using
     End Sub
 
 End Class

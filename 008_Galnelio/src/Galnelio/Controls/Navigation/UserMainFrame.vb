@@ -63,7 +63,9 @@ Partial Public Class UserMainFrame
             ' The extra 50 px margin keeps room below the last control when the page scrolls.
             userVorschlagWRAuslegung1.AutoScrollMargin = New Size(0, 50)
             Me.Controls.Add(userVorschlagWRAuslegung1)
-            Me.add("userVorschlagWRAuslegung1", userVorschlagWRAuslegung1)
+            ' registered under the screen name of its navigation step (Planen > Auswahl, "AuslegungAlternativenErgebnis"),
+            ' as the alternatives page is under "AuslegungAlternativen"; under "userVorschlagWRAuslegung1" the step found no page
+            Me.add("AuslegungAlternativenErgebnis", userVorschlagWRAuslegung1)
             p_frmMain.addHandlers(userVorschlagWRAuslegung1)
 
             userVorschlagWRAuslegungMitAkku2 = New GUI.PVSpeicher.UserPVSpeicherErgebnis(True)
@@ -173,7 +175,8 @@ Partial Public Class UserMainFrame
             setzeStandardWerte(UserFilterWechselrichter1, "UserFilterWechselrichter1")
             Me.Controls.Add(UserFilterWechselrichter1)
             UserFilterWechselrichter1.AutoScrollMargin = New Size(0, 50)
-            Me.add("UserFilterWechselrichter1", UserFilterWechselrichter1)
+            ' registered under the screen name of its navigation step (Planen > WR Anpassung, "AuslegungAlternativenWR")
+            Me.add("AuslegungAlternativenWR", UserFilterWechselrichter1)
             p_frmMain.addHandlers(UserFilterWechselrichter1)
 
             UserWirtschaftlichkeitsFinanzierung1 = New GUI.Service.UserWirtschaftlichkeitsFinanzierung
