@@ -192,6 +192,27 @@ Public Class Z7Test
     End Sub
 
     ''' <summary>
+    ''' Die Seite Verkabelung zeigt ihre Zeilen: sie liegen in ihrer eigenen Gruppe (grpVerkabelung), an der Stelle, an
+    ''' der die Auslegungsseite, von der sie erbt, ihre Ergebnisgruppe hat; und das Zeigen auf die Strecke Wechselrichter -
+    ''' PV-Module (Kontextmenü der Zeile, Verkabelung > Kabelstrecke 1) rahmt die Strecke in ihren Bildern, die drawBorder
+    ''' als Image liest (am Generatorende fehlte es, und jedes Zeigen endete in einer Fehlermeldung).
+    ''' </summary>
+    <Fact>
+    Public Sub Seite_Verkabelung_zeigt_ihre_Zeilen()
+        planeBisVerkabelung(False,
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.Show()
+                Dim seite As GUI.Auslegung.UserVerkabelung = X17Test.finde(Of GUI.Auslegung.UserVerkabelung)(hauptfenster)
+                Assert.True(seite.grpVerkabelung.Visible)
+                Assert.False(seite.GroupBoxAuslegung.Visible)
+                Dim zeile As GUI.Auslegung.UserVerkabelungitem = X17Test.finde(Of GUI.Auslegung.UserVerkabelungitem)(seite.grpVerkabelung)
+                Assert.NotNull(zeile)
+                Assert.NotNull(zeile.picStufe01.Image)
+                Assert.NotNull(zeile.picStufe45.Image)
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Die Schritte unter Planen (ModPVscout.buildNavigation), wie ein Klick auf sie das Hauptfenster ihre Seite
     ''' zeigen lässt (ShowUserCtrl mit dem Bildschirmnamen des Schritts): WR Anpassung die Filterseite, Auswahl
     ''' das Ergebnis der Auslegung, Modulauswahl die Alternativen, dann Strangverschaltung, Kabelübersicht und

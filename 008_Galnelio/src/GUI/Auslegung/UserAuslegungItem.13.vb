@@ -114,7 +114,9 @@ Partial Public Class UserAuslegungItem
 
         End If
 
-        picStufe45.BackgroundImage = img
+        ' the stage's picture is its Image, as the cabling row reads it back (drawBorder, the PV end of the run) and as
+        ' zeichneStufe01 sets it; as BackgroundImage, each highlight of the run stopped on the missing Image
+        picStufe45.Image = img
 
 
     End Sub

@@ -89,6 +89,9 @@ Partial Class UserVerkabelung
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.AutoScroll = True
         Me.Controls.Add(Me.grpVerkabelung)
+        ' the cabling group fills the page (0, 0, anchored on all sides) where the base page (UserAuslegung) lays its result
+        ' group, which covered the cabling rows
+        Me.GroupBoxAuslegung.Visible = False
         Me.Name = "UserVerkabelung"
         Me.Size = New System.Drawing.Size(645, 213)
         Me.TextKey = "pBreadcrumbVerkabelung"
