@@ -42,10 +42,10 @@ Partial Public Class UserGestellsystemMiveTro
     ''' <param name="p_sender"></param>
     ''' <param name="p_e"></param>
     ''' <remarks></remarks>
-    Private Sub comboGestellsystemTyp_SelectedIndexChanged(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs)
+    Private Sub comboGestellsystemTyp_SelectedIndexChanged(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles comboGestellsystemTyp.SelectedIndexChanged
         Dim datenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung = PVscout.Dachzeichnung.DatenDachzeichnung.GetInstance()
 
-        If DirectCast(Me.comboGestellsystemTyp.SelectedValue, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_ZWEILAGIG Then
+        If DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_ZWEILAGIG Then
 
             Me.labGestellsystemTraegerSchiene.TextKey = "artikel.Schiene"
             Me.lblGestellbelegung.Visible = True
@@ -54,7 +54,7 @@ Partial Public Class UserGestellsystemMiveTro
             Me.labTraegerschieneErg.Visible = True
             Me.pAufstaenderung.Visible = False
 
-        ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedValue, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_EINLAGIG Then
+        ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_EINLAGIG Then
 
             ' The roof construction is read only when the rack type changes. A later change of
             ' roof construction does not relabel until a new selection is made.
@@ -74,7 +74,7 @@ Partial Public Class UserGestellsystemMiveTro
             Me.labTraegerschieneErg.Visible = False
             Me.pAufstaenderung.Visible = False
 
-        ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedValue, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG Then
+        ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG Then
 
             ' The two elevation branches do not touch lblGestellbelegung, labGrundprofilErg,
             ' labGestellsystemSchiene or labTraegerschieneErg, so those keep whatever visibility
@@ -90,7 +90,7 @@ Partial Public Class UserGestellsystemMiveTro
             Me.comboBautenschutz.BringToFront()
             Me.cbSeitenblech.Checked = False
 
-        ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedValue, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG_OSTWEST Then
+        ElseIf DirectCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG_OSTWEST Then
 
             Me.labGestellsystemTraegerSchiene.TextKey = "artikel.Grundprofil"
             Me.pAufstaenderung.Visible = True
@@ -160,7 +160,7 @@ Partial Public Class UserGestellsystemMiveTro
 
 #Region "Mischfunktionen"
 
-    Private Sub cbHolzschraube_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cbHolzschraube_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbHolzschraube.CheckedChanged
         ' Hiding the wood-screw controls leaves Checked and Enabled as they were.
         Me.comboHolzschrauben.Enabled = Me.cbHolzschraube.Checked
     End Sub

@@ -7,335 +7,312 @@ Partial Class UserGestellsystemMiveTro
     'Wird vom Windows Form-Designer benötigt.
     Private components As System.ComponentModel.Container
 
-    Friend WithEvents ComboBoxLanguageGestellTyp As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents LabelLanguageLaenge As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguageOrientation As Galnelio.Controls.LabelLanguage
-    Friend WithEvents ComboBoxLanguageOrientation As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents GroupBoxLanguageGestell As Galnelio.Controls.GroupBoxLanguage
-    Friend WithEvents PanelAusrichtung As System.Windows.Forms.Panel
-    Friend WithEvents ComboBoxLanguageAlignment As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents LabelLanguageAlignment As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguageSystem As Galnelio.Controls.LabelLanguage
-    Friend WithEvents CheckBoxLanguageSystem As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents NumericUpDownLanguageAzimuth As Galnelio.Controls.NumericUpDownDecimal
-    Friend WithEvents LabelLanguageAzimuth As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguageModulTyp As Galnelio.Controls.LabelLanguage
-    Friend WithEvents ComboBoxLanguageGestellbibliothek As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents CheckBoxLanguageGestellbibliothek As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents LabelLanguageGestellTyp As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguageGestellbibliothek As Galnelio.Controls.LabelLanguage
-    Friend WithEvents ComboBoxLanguageModulTyp As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents LabelLanguageModulanzahl As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelStatik As System.Windows.Forms.Label
-    Friend WithEvents LabelDachform As System.Windows.Forms.Label
-    Friend WithEvents LabelLanguageMontage As Galnelio.Controls.LabelLanguage
-    Friend WithEvents TextboxDescValueUnitConverterRoofInclination As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
 
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.ComboBoxLanguageGestellTyp = New Galnelio.Controls.ComboBoxLanguage()
-        Me.LabelLanguageLaenge = New Galnelio.Controls.LabelLanguage()
-        Me.LabelLanguageOrientation = New Galnelio.Controls.LabelLanguage()
-        Me.ComboBoxLanguageOrientation = New Galnelio.Controls.ComboBoxLanguage()
-        Me.GroupBoxLanguageGestell = New Galnelio.Controls.GroupBoxLanguage()
-        Me.PanelAusrichtung = New System.Windows.Forms.Panel()
-        Me.ComboBoxLanguageAlignment = New Galnelio.Controls.ComboBoxLanguage()
-        Me.LabelLanguageAlignment = New Galnelio.Controls.LabelLanguage()
-        Me.LabelLanguageSystem = New Galnelio.Controls.LabelLanguage()
-        Me.CheckBoxLanguageSystem = New Galnelio.Controls.CheckBoxLanguage()
-        Me.NumericUpDownLanguageAzimuth = New Galnelio.Controls.NumericUpDownDecimal()
-        Me.LabelLanguageAzimuth = New Galnelio.Controls.LabelLanguage()
-        Me.LabelLanguageModulTyp = New Galnelio.Controls.LabelLanguage()
-        Me.ComboBoxLanguageGestellbibliothek = New Galnelio.Controls.ComboBoxLanguage()
-        Me.CheckBoxLanguageGestellbibliothek = New Galnelio.Controls.CheckBoxLanguage()
-        Me.LabelLanguageGestellTyp = New Galnelio.Controls.LabelLanguage()
-        Me.LabelLanguageGestellbibliothek = New Galnelio.Controls.LabelLanguage()
-        Me.ComboBoxLanguageModulTyp = New Galnelio.Controls.ComboBoxLanguage()
-        Me.LabelLanguageModulanzahl = New Galnelio.Controls.LabelLanguage()
-        Me.LabelStatik = New System.Windows.Forms.Label()
-        Me.LabelDachform = New System.Windows.Forms.Label()
-        Me.LabelLanguageMontage = New Galnelio.Controls.LabelLanguage()
-        Me.TextboxDescValueUnitConverterRoofInclination = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage()
-        Me.GroupBoxLanguageGestell.SuspendLayout()
-        Me.PanelAusrichtung.SuspendLayout()
-        CType(Me.NumericUpDownLanguageAzimuth, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.comboDachhaken = New Galnelio.Controls.ComboBoxLanguage()
+        Me.labGestellsystemSchiene = New Galnelio.Controls.LabelLanguage()
+        Me.labGestellsystemTyp = New Galnelio.Controls.LabelLanguage()
+        Me.comboGestellsystemTyp = New Galnelio.Controls.ComboBoxLanguage()
+        Me.grpGestellsystem = New Galnelio.Controls.GroupBoxLanguage()
+        Me.pAufstaenderung = New System.Windows.Forms.Panel()
+        Me.comboBautenschutz = New Galnelio.Controls.ComboBoxLanguage()
+        Me.lblBautenschutz = New Galnelio.Controls.LabelLanguage()
+        Me.lblSeitenblech = New Galnelio.Controls.LabelLanguage()
+        Me.cbSeitenblech = New Galnelio.Controls.CheckBoxLanguage()
+        Me.numAufstaenderungswinkel = New Galnelio.Controls.NumericUpDownDecimal()
+        Me.lblAufstaenderungsWinkel = New Galnelio.Controls.LabelLanguage()
+        Me.lblGestellbelegung = New Galnelio.Controls.LabelLanguage()
+        Me.comboHolzschrauben = New Galnelio.Controls.ComboBoxLanguage()
+        Me.cbHolzschraube = New Galnelio.Controls.CheckBoxLanguage()
+        Me.labMoeglicheBelegung = New Galnelio.Controls.LabelLanguage()
+        Me.labHolzSchraube = New Galnelio.Controls.LabelLanguage()
+        Me.comboGestellbelegung = New Galnelio.Controls.ComboBoxLanguage()
+        Me.labGestellsystemTraegerSchiene = New Galnelio.Controls.LabelLanguage()
+        Me.labGrundprofilErg = New System.Windows.Forms.Label()
+        Me.labTraegerschieneErg = New System.Windows.Forms.Label()
+        Me.labBefestigungsmittel = New Galnelio.Controls.LabelLanguage()
+        Me.tbBreiteRevisionsgang = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage()
+        Me.grpGestellsystem.SuspendLayout()
+        Me.pAufstaenderung.SuspendLayout()
+        CType(Me.numAufstaenderungswinkel, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'ComboBoxLanguageGestellTyp
+        'comboDachhaken
         '
-        Me.ComboBoxLanguageGestellTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxLanguageGestellTyp.DropDownWidth = 200
-        Me.ComboBoxLanguageGestellTyp.Location = New System.Drawing.Point(20, 156)
-        Me.ComboBoxLanguageGestellTyp.Name = "ComboBoxLanguageGestellTyp"
-        Me.ComboBoxLanguageGestellTyp.Size = New System.Drawing.Size(280, 22)
-        Me.ComboBoxLanguageGestellTyp.Sorted = True
-        Me.ComboBoxLanguageGestellTyp.TabIndex = 7
+        Me.comboDachhaken.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboDachhaken.DropDownWidth = 200
+        Me.comboDachhaken.Location = New System.Drawing.Point(20, 156)
+        Me.comboDachhaken.Name = "comboDachhaken"
+        Me.comboDachhaken.Size = New System.Drawing.Size(280, 22)
+        Me.comboDachhaken.Sorted = True
+        Me.comboDachhaken.TabIndex = 7
         '
-        'LabelLanguageLaenge
+        'labGestellsystemSchiene
         '
-        Me.LabelLanguageLaenge.Location = New System.Drawing.Point(20, 257)
-        Me.LabelLanguageLaenge.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageLaenge.Name = "LabelLanguageLaenge"
-        Me.LabelLanguageLaenge.Size = New System.Drawing.Size(280, 23)
-        Me.LabelLanguageLaenge.TabIndex = 10
-        Me.LabelLanguageLaenge.Text = "Länge"
-        Me.LabelLanguageLaenge.Value = "Länge"
+        Me.labGestellsystemSchiene.Location = New System.Drawing.Point(20, 257)
+        Me.labGestellsystemSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemSchiene.Name = "labGestellsystemSchiene"
+        Me.labGestellsystemSchiene.Size = New System.Drawing.Size(280, 23)
+        Me.labGestellsystemSchiene.TabIndex = 10
+        Me.labGestellsystemSchiene.Text = "Länge"
+        Me.labGestellsystemSchiene.Value = "Länge"
         '
-        'LabelLanguageOrientation
+        'labGestellsystemTyp
         '
-        Me.LabelLanguageOrientation.Location = New System.Drawing.Point(20, 31)
-        Me.LabelLanguageOrientation.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageOrientation.Name = "LabelLanguageOrientation"
-        Me.LabelLanguageOrientation.Size = New System.Drawing.Size(316, 23)
-        Me.LabelLanguageOrientation.TabIndex = 0
-        Me.LabelLanguageOrientation.Text = "Dach-Ausrichtung"
-        Me.LabelLanguageOrientation.Value = "Dach-Ausrichtung"
+        Me.labGestellsystemTyp.Location = New System.Drawing.Point(20, 31)
+        Me.labGestellsystemTyp.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemTyp.Name = "labGestellsystemTyp"
+        Me.labGestellsystemTyp.Size = New System.Drawing.Size(316, 23)
+        Me.labGestellsystemTyp.TabIndex = 0
+        Me.labGestellsystemTyp.Text = "Dach-Ausrichtung"
+        Me.labGestellsystemTyp.Value = "Dach-Ausrichtung"
         '
-        'ComboBoxLanguageOrientation
+        'comboGestellsystemTyp
         '
-        Me.ComboBoxLanguageOrientation.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxLanguageOrientation.DropDownWidth = 200
-        Me.ComboBoxLanguageOrientation.Location = New System.Drawing.Point(20, 57)
-        Me.ComboBoxLanguageOrientation.Name = "ComboBoxLanguageOrientation"
-        Me.ComboBoxLanguageOrientation.Size = New System.Drawing.Size(280, 22)
-        Me.ComboBoxLanguageOrientation.TabIndex = 1
+        Me.comboGestellsystemTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboGestellsystemTyp.DropDownWidth = 200
+        Me.comboGestellsystemTyp.Location = New System.Drawing.Point(20, 57)
+        Me.comboGestellsystemTyp.Name = "comboGestellsystemTyp"
+        Me.comboGestellsystemTyp.Size = New System.Drawing.Size(280, 22)
+        Me.comboGestellsystemTyp.TabIndex = 1
         '
-        'GroupBoxLanguageGestell
+        'grpGestellsystem
         '
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.PanelAusrichtung)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageMontage)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelDachform)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelStatik)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxLanguageGestellTyp)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageModulanzahl)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxLanguageGestellbibliothek)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageGestellbibliothek)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageGestellTyp)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageLaenge)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageOrientation)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxLanguageOrientation)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.CheckBoxLanguageGestellbibliothek)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxLanguageModulTyp)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageModulTyp)
-        Me.GroupBoxLanguageGestell.AutoSize = True
-        Me.GroupBoxLanguageGestell.Location = New System.Drawing.Point(0, 0)
-        Me.GroupBoxLanguageGestell.Margin = New System.Windows.Forms.Padding(0)
-        Me.GroupBoxLanguageGestell.Name = "GroupBoxLanguageGestell"
-        Me.GroupBoxLanguageGestell.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
-        Me.GroupBoxLanguageGestell.Size = New System.Drawing.Size(653, 365)
-        Me.GroupBoxLanguageGestell.TabIndex = 0
-        Me.GroupBoxLanguageGestell.Text = "GroupBoxLanguageGestell"
-        Me.GroupBoxLanguageGestell.Value = "Gestell"
+        Me.grpGestellsystem.Controls.Add(Me.pAufstaenderung)
+        Me.grpGestellsystem.Controls.Add(Me.labBefestigungsmittel)
+        Me.grpGestellsystem.Controls.Add(Me.labTraegerschieneErg)
+        Me.grpGestellsystem.Controls.Add(Me.labGrundprofilErg)
+        Me.grpGestellsystem.Controls.Add(Me.comboDachhaken)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemTraegerSchiene)
+        Me.grpGestellsystem.Controls.Add(Me.comboHolzschrauben)
+        Me.grpGestellsystem.Controls.Add(Me.labHolzSchraube)
+        Me.grpGestellsystem.Controls.Add(Me.labMoeglicheBelegung)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemSchiene)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemTyp)
+        Me.grpGestellsystem.Controls.Add(Me.comboGestellsystemTyp)
+        Me.grpGestellsystem.Controls.Add(Me.cbHolzschraube)
+        Me.grpGestellsystem.Controls.Add(Me.comboGestellbelegung)
+        Me.grpGestellsystem.Controls.Add(Me.lblGestellbelegung)
+        Me.grpGestellsystem.AutoSize = True
+        Me.grpGestellsystem.Location = New System.Drawing.Point(0, 0)
+        Me.grpGestellsystem.Margin = New System.Windows.Forms.Padding(0)
+        Me.grpGestellsystem.Name = "grpGestellsystem"
+        Me.grpGestellsystem.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
+        Me.grpGestellsystem.Size = New System.Drawing.Size(653, 365)
+        Me.grpGestellsystem.TabIndex = 0
+        Me.grpGestellsystem.Text = "grpGestellsystem"
+        Me.grpGestellsystem.Value = "Gestell"
         '
-        'PanelAusrichtung
+        'pAufstaenderung
         '
-        Me.PanelAusrichtung.Controls.Add(Me.TextboxDescValueUnitConverterRoofInclination)
-        Me.PanelAusrichtung.Controls.Add(Me.ComboBoxLanguageAlignment)
-        Me.PanelAusrichtung.Controls.Add(Me.LabelLanguageAlignment)
-        Me.PanelAusrichtung.Controls.Add(Me.LabelLanguageSystem)
-        Me.PanelAusrichtung.Controls.Add(Me.CheckBoxLanguageSystem)
-        Me.PanelAusrichtung.Controls.Add(Me.NumericUpDownLanguageAzimuth)
-        Me.PanelAusrichtung.Controls.Add(Me.LabelLanguageAzimuth)
-        Me.PanelAusrichtung.Location = New System.Drawing.Point(20, 126)
-        Me.PanelAusrichtung.Name = "PanelAusrichtung"
-        Me.PanelAusrichtung.Size = New System.Drawing.Size(609, 151)
-        Me.PanelAusrichtung.TabIndex = 64
+        Me.pAufstaenderung.Controls.Add(Me.tbBreiteRevisionsgang)
+        Me.pAufstaenderung.Controls.Add(Me.comboBautenschutz)
+        Me.pAufstaenderung.Controls.Add(Me.lblBautenschutz)
+        Me.pAufstaenderung.Controls.Add(Me.lblSeitenblech)
+        Me.pAufstaenderung.Controls.Add(Me.cbSeitenblech)
+        Me.pAufstaenderung.Controls.Add(Me.numAufstaenderungswinkel)
+        Me.pAufstaenderung.Controls.Add(Me.lblAufstaenderungsWinkel)
+        Me.pAufstaenderung.Location = New System.Drawing.Point(20, 126)
+        Me.pAufstaenderung.Name = "pAufstaenderung"
+        Me.pAufstaenderung.Size = New System.Drawing.Size(609, 151)
+        Me.pAufstaenderung.TabIndex = 64
         '
-        'ComboBoxLanguageAlignment
+        'comboBautenschutz
         '
-        Me.ComboBoxLanguageAlignment.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxLanguageAlignment.DropDownWidth = 200
-        Me.ComboBoxLanguageAlignment.Location = New System.Drawing.Point(326, 36)
-        Me.ComboBoxLanguageAlignment.Name = "ComboBoxLanguageAlignment"
-        Me.ComboBoxLanguageAlignment.Size = New System.Drawing.Size(280, 22)
-        Me.ComboBoxLanguageAlignment.TabIndex = 67
+        Me.comboBautenschutz.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboBautenschutz.DropDownWidth = 200
+        Me.comboBautenschutz.Location = New System.Drawing.Point(326, 36)
+        Me.comboBautenschutz.Name = "comboBautenschutz"
+        Me.comboBautenschutz.Size = New System.Drawing.Size(280, 22)
+        Me.comboBautenschutz.TabIndex = 67
         '
-        'LabelLanguageAlignment
+        'lblBautenschutz
         '
-        Me.LabelLanguageAlignment.Location = New System.Drawing.Point(1, 36)
-        Me.LabelLanguageAlignment.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageAlignment.Name = "LabelLanguageAlignment"
-        Me.LabelLanguageAlignment.Size = New System.Drawing.Size(280, 23)
-        Me.LabelLanguageAlignment.TabIndex = 68
-        Me.LabelLanguageAlignment.Text = "Basis-Ausrichtung"
-        Me.LabelLanguageAlignment.Value = "Basis-Ausrichtung"
+        Me.lblBautenschutz.Location = New System.Drawing.Point(1, 36)
+        Me.lblBautenschutz.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.lblBautenschutz.Name = "lblBautenschutz"
+        Me.lblBautenschutz.Size = New System.Drawing.Size(280, 23)
+        Me.lblBautenschutz.TabIndex = 68
+        Me.lblBautenschutz.Text = "Basis-Ausrichtung"
+        Me.lblBautenschutz.Value = "Basis-Ausrichtung"
         '
-        'LabelLanguageSystem
+        'lblSeitenblech
         '
-        Me.LabelLanguageSystem.Location = New System.Drawing.Point(29, 69)
-        Me.LabelLanguageSystem.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageSystem.Name = "LabelLanguageSystem"
-        Me.LabelLanguageSystem.Size = New System.Drawing.Size(252, 23)
-        Me.LabelLanguageSystem.TabIndex = 65
-        Me.LabelLanguageSystem.Text = "System"
-        Me.LabelLanguageSystem.Value = "System"
-        Me.LabelLanguageSystem.Visible = False
+        Me.lblSeitenblech.Location = New System.Drawing.Point(29, 69)
+        Me.lblSeitenblech.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.lblSeitenblech.Name = "lblSeitenblech"
+        Me.lblSeitenblech.Size = New System.Drawing.Size(252, 23)
+        Me.lblSeitenblech.TabIndex = 65
+        Me.lblSeitenblech.Text = "System"
+        Me.lblSeitenblech.Value = "System"
+        Me.lblSeitenblech.Visible = False
         '
-        'CheckBoxLanguageSystem
+        'cbSeitenblech
         '
-        Me.CheckBoxLanguageSystem.Checked = True
-        Me.CheckBoxLanguageSystem.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.CheckBoxLanguageSystem.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBoxLanguageSystem.Location = New System.Drawing.Point(4, 69)
-        Me.CheckBoxLanguageSystem.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
-        Me.CheckBoxLanguageSystem.Name = "CheckBoxLanguageSystem"
-        Me.CheckBoxLanguageSystem.Size = New System.Drawing.Size(22, 24)
-        Me.CheckBoxLanguageSystem.TabIndex = 27
-        Me.CheckBoxLanguageSystem.Value = Nothing
+        Me.cbSeitenblech.Checked = True
+        Me.cbSeitenblech.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.cbSeitenblech.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cbSeitenblech.Location = New System.Drawing.Point(4, 69)
+        Me.cbSeitenblech.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
+        Me.cbSeitenblech.Name = "cbSeitenblech"
+        Me.cbSeitenblech.Size = New System.Drawing.Size(22, 24)
+        Me.cbSeitenblech.TabIndex = 27
+        Me.cbSeitenblech.Value = Nothing
         '
-        'NumericUpDownLanguageAzimuth
+        'numAufstaenderungswinkel
         '
-        Me.NumericUpDownLanguageAzimuth.Location = New System.Drawing.Point(330, 5)
-        Me.NumericUpDownLanguageAzimuth.Maximum = New Decimal(New Integer() {-1, -1, -1, 0})
-        Me.NumericUpDownLanguageAzimuth.MaximumReal = New Decimal(New Integer() {45, 0, 0, 0})
-        Me.NumericUpDownLanguageAzimuth.Minimum = New Decimal(New Integer() {-1, -1, -1, -2147483648})
-        Me.NumericUpDownLanguageAzimuth.MinimumReal = New Decimal(New Integer() {5, 0, 0, 0})
-        Me.NumericUpDownLanguageAzimuth.Name = "NumericUpDownLanguageAzimuth"
-        Me.NumericUpDownLanguageAzimuth.Size = New System.Drawing.Size(120, 21)
-        Me.NumericUpDownLanguageAzimuth.TabIndex = 12
-        Me.NumericUpDownLanguageAzimuth.Value = New Decimal(New Integer() {15, 0, 0, 0})
+        Me.numAufstaenderungswinkel.Location = New System.Drawing.Point(330, 5)
+        Me.numAufstaenderungswinkel.Maximum = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.numAufstaenderungswinkel.MaximumReal = New Decimal(New Integer() {45, 0, 0, 0})
+        Me.numAufstaenderungswinkel.Minimum = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.numAufstaenderungswinkel.MinimumReal = New Decimal(New Integer() {5, 0, 0, 0})
+        Me.numAufstaenderungswinkel.Name = "numAufstaenderungswinkel"
+        Me.numAufstaenderungswinkel.Size = New System.Drawing.Size(120, 21)
+        Me.numAufstaenderungswinkel.TabIndex = 12
+        Me.numAufstaenderungswinkel.Value = New Decimal(New Integer() {15, 0, 0, 0})
         '
-        'LabelLanguageAzimuth
+        'lblAufstaenderungsWinkel
         '
-        Me.LabelLanguageAzimuth.Location = New System.Drawing.Point(1, 3)
-        Me.LabelLanguageAzimuth.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageAzimuth.Name = "LabelLanguageAzimuth"
-        Me.LabelLanguageAzimuth.Size = New System.Drawing.Size(280, 23)
-        Me.LabelLanguageAzimuth.TabIndex = 11
-        Me.LabelLanguageAzimuth.Text = "Azimut"
-        Me.LabelLanguageAzimuth.Value = "Azimut"
+        Me.lblAufstaenderungsWinkel.Location = New System.Drawing.Point(1, 3)
+        Me.lblAufstaenderungsWinkel.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.lblAufstaenderungsWinkel.Name = "lblAufstaenderungsWinkel"
+        Me.lblAufstaenderungsWinkel.Size = New System.Drawing.Size(280, 23)
+        Me.lblAufstaenderungsWinkel.TabIndex = 11
+        Me.lblAufstaenderungsWinkel.Text = "Azimut"
+        Me.lblAufstaenderungsWinkel.Value = "Azimut"
         '
-        'LabelLanguageModulTyp
+        'lblGestellbelegung
         '
-        Me.LabelLanguageModulTyp.Location = New System.Drawing.Point(20, 192)
-        Me.LabelLanguageModulTyp.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageModulTyp.Name = "LabelLanguageModulTyp"
-        Me.LabelLanguageModulTyp.Size = New System.Drawing.Size(185, 23)
-        Me.LabelLanguageModulTyp.TabIndex = 62
-        Me.LabelLanguageModulTyp.Text = "Modul-Typ"
-        Me.LabelLanguageModulTyp.Value = "Modul-Typ"
+        Me.lblGestellbelegung.Location = New System.Drawing.Point(20, 192)
+        Me.lblGestellbelegung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.lblGestellbelegung.Name = "lblGestellbelegung"
+        Me.lblGestellbelegung.Size = New System.Drawing.Size(185, 23)
+        Me.lblGestellbelegung.TabIndex = 62
+        Me.lblGestellbelegung.Text = "Modul-Typ"
+        Me.lblGestellbelegung.Value = "Modul-Typ"
         '
-        'ComboBoxLanguageModulTyp
+        'comboGestellbelegung
         '
-        Me.ComboBoxLanguageModulTyp.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.ComboBoxLanguageModulTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxLanguageModulTyp.Location = New System.Drawing.Point(349, 190)
-        Me.ComboBoxLanguageModulTyp.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
-        Me.ComboBoxLanguageModulTyp.Name = "ComboBoxLanguageModulTyp"
-        Me.ComboBoxLanguageModulTyp.Size = New System.Drawing.Size(111, 22)
-        Me.ComboBoxLanguageModulTyp.TabIndex = 63
+        Me.comboGestellbelegung.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.comboGestellbelegung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboGestellbelegung.Location = New System.Drawing.Point(349, 190)
+        Me.comboGestellbelegung.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
+        Me.comboGestellbelegung.Name = "comboGestellbelegung"
+        Me.comboGestellbelegung.Size = New System.Drawing.Size(111, 22)
+        Me.comboGestellbelegung.TabIndex = 63
         '
-        'CheckBoxLanguageGestellbibliothek
+        'cbHolzschraube
         '
-        Me.CheckBoxLanguageGestellbibliothek.Checked = True
-        Me.CheckBoxLanguageGestellbibliothek.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.CheckBoxLanguageGestellbibliothek.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.CheckBoxLanguageGestellbibliothek.Location = New System.Drawing.Point(349, 128)
-        Me.CheckBoxLanguageGestellbibliothek.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
-        Me.CheckBoxLanguageGestellbibliothek.Name = "CheckBoxLanguageGestellbibliothek"
-        Me.CheckBoxLanguageGestellbibliothek.Size = New System.Drawing.Size(22, 24)
-        Me.CheckBoxLanguageGestellbibliothek.TabIndex = 26
-        Me.CheckBoxLanguageGestellbibliothek.Value = Nothing
+        Me.cbHolzschraube.Checked = True
+        Me.cbHolzschraube.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.cbHolzschraube.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.cbHolzschraube.Location = New System.Drawing.Point(349, 128)
+        Me.cbHolzschraube.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
+        Me.cbHolzschraube.Name = "cbHolzschraube"
+        Me.cbHolzschraube.Size = New System.Drawing.Size(22, 24)
+        Me.cbHolzschraube.TabIndex = 26
+        Me.cbHolzschraube.Value = Nothing
         '
-        'LabelLanguageGestellTyp
+        'labMoeglicheBelegung
         '
-        Me.LabelLanguageGestellTyp.Location = New System.Drawing.Point(20, 89)
-        Me.LabelLanguageGestellTyp.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageGestellTyp.Name = "LabelLanguageGestellTyp"
-        Me.LabelLanguageGestellTyp.Size = New System.Drawing.Size(316, 23)
-        Me.LabelLanguageGestellTyp.TabIndex = 20
-        Me.LabelLanguageGestellTyp.Text = "Gestell-Typ"
-        Me.LabelLanguageGestellTyp.Value = "Gestell-Typ"
+        Me.labMoeglicheBelegung.Location = New System.Drawing.Point(20, 89)
+        Me.labMoeglicheBelegung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labMoeglicheBelegung.Name = "labMoeglicheBelegung"
+        Me.labMoeglicheBelegung.Size = New System.Drawing.Size(316, 23)
+        Me.labMoeglicheBelegung.TabIndex = 20
+        Me.labMoeglicheBelegung.Text = "Gestell-Typ"
+        Me.labMoeglicheBelegung.Value = "Gestell-Typ"
         '
-        'LabelLanguageGestellbibliothek
+        'labHolzSchraube
         '
-        Me.LabelLanguageGestellbibliothek.Location = New System.Drawing.Point(377, 129)
-        Me.LabelLanguageGestellbibliothek.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageGestellbibliothek.Name = "LabelLanguageGestellbibliothek"
-        Me.LabelLanguageGestellbibliothek.Size = New System.Drawing.Size(252, 23)
-        Me.LabelLanguageGestellbibliothek.TabIndex = 21
-        Me.LabelLanguageGestellbibliothek.Text = "Gestellbibliothek"
-        Me.LabelLanguageGestellbibliothek.Value = "Gestellbibliothek"
-        Me.LabelLanguageGestellbibliothek.Visible = False
+        Me.labHolzSchraube.Location = New System.Drawing.Point(377, 129)
+        Me.labHolzSchraube.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labHolzSchraube.Name = "labHolzSchraube"
+        Me.labHolzSchraube.Size = New System.Drawing.Size(252, 23)
+        Me.labHolzSchraube.TabIndex = 21
+        Me.labHolzSchraube.Text = "Gestellbibliothek"
+        Me.labHolzSchraube.Value = "Gestellbibliothek"
+        Me.labHolzSchraube.Visible = False
         '
-        'ComboBoxLanguageGestellbibliothek
+        'comboHolzschrauben
         '
-        Me.ComboBoxLanguageGestellbibliothek.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxLanguageGestellbibliothek.DropDownWidth = 200
-        Me.ComboBoxLanguageGestellbibliothek.Location = New System.Drawing.Point(349, 156)
-        Me.ComboBoxLanguageGestellbibliothek.Name = "ComboBoxLanguageGestellbibliothek"
-        Me.ComboBoxLanguageGestellbibliothek.Size = New System.Drawing.Size(280, 22)
-        Me.ComboBoxLanguageGestellbibliothek.TabIndex = 22
-        Me.ComboBoxLanguageGestellbibliothek.Visible = False
+        Me.comboHolzschrauben.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboHolzschrauben.DropDownWidth = 200
+        Me.comboHolzschrauben.Location = New System.Drawing.Point(349, 156)
+        Me.comboHolzschrauben.Name = "comboHolzschrauben"
+        Me.comboHolzschrauben.Size = New System.Drawing.Size(280, 22)
+        Me.comboHolzschrauben.TabIndex = 22
+        Me.comboHolzschrauben.Visible = False
         '
-        'LabelLanguageModulanzahl
+        'labGestellsystemTraegerSchiene
         '
-        Me.LabelLanguageModulanzahl.Location = New System.Drawing.Point(20, 224)
-        Me.LabelLanguageModulanzahl.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageModulanzahl.Name = "LabelLanguageModulanzahl"
-        Me.LabelLanguageModulanzahl.Size = New System.Drawing.Size(280, 23)
-        Me.LabelLanguageModulanzahl.TabIndex = 10
-        Me.LabelLanguageModulanzahl.Text = "Modulanzahl"
-        Me.LabelLanguageModulanzahl.Value = "Modulanzahl"
+        Me.labGestellsystemTraegerSchiene.Location = New System.Drawing.Point(20, 224)
+        Me.labGestellsystemTraegerSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemTraegerSchiene.Name = "labGestellsystemTraegerSchiene"
+        Me.labGestellsystemTraegerSchiene.Size = New System.Drawing.Size(280, 23)
+        Me.labGestellsystemTraegerSchiene.TabIndex = 10
+        Me.labGestellsystemTraegerSchiene.Text = "Modulanzahl"
+        Me.labGestellsystemTraegerSchiene.Value = "Modulanzahl"
         '
-        'LabelStatik
+        'labGrundprofilErg
         '
-        Me.LabelStatik.Location = New System.Drawing.Point(349, 224)
-        Me.LabelStatik.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelStatik.Name = "LabelStatik"
-        Me.LabelStatik.Size = New System.Drawing.Size(280, 23)
-        Me.LabelStatik.TabIndex = 23
+        Me.labGrundprofilErg.Location = New System.Drawing.Point(349, 224)
+        Me.labGrundprofilErg.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGrundprofilErg.Name = "labGrundprofilErg"
+        Me.labGrundprofilErg.Size = New System.Drawing.Size(280, 23)
+        Me.labGrundprofilErg.TabIndex = 23
         '
-        'LabelDachform
+        'labTraegerschieneErg
         '
-        Me.LabelDachform.Location = New System.Drawing.Point(349, 257)
-        Me.LabelDachform.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelDachform.Name = "LabelDachform"
-        Me.LabelDachform.Size = New System.Drawing.Size(280, 23)
-        Me.LabelDachform.TabIndex = 24
+        Me.labTraegerschieneErg.Location = New System.Drawing.Point(349, 257)
+        Me.labTraegerschieneErg.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labTraegerschieneErg.Name = "labTraegerschieneErg"
+        Me.labTraegerschieneErg.Size = New System.Drawing.Size(280, 23)
+        Me.labTraegerschieneErg.TabIndex = 24
         '
-        'LabelLanguageMontage
+        'labBefestigungsmittel
         '
-        Me.LabelLanguageMontage.Location = New System.Drawing.Point(20, 129)
-        Me.LabelLanguageMontage.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageMontage.Name = "LabelLanguageMontage"
-        Me.LabelLanguageMontage.Size = New System.Drawing.Size(280, 23)
-        Me.LabelLanguageMontage.TabIndex = 25
-        Me.LabelLanguageMontage.Text = "Montage"
-        Me.LabelLanguageMontage.Value = "Montage"
+        Me.labBefestigungsmittel.Location = New System.Drawing.Point(20, 129)
+        Me.labBefestigungsmittel.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labBefestigungsmittel.Name = "labBefestigungsmittel"
+        Me.labBefestigungsmittel.Size = New System.Drawing.Size(280, 23)
+        Me.labBefestigungsmittel.TabIndex = 25
+        Me.labBefestigungsmittel.Text = "Montage"
+        Me.labBefestigungsmittel.Value = "Montage"
         '
-        'TextboxDescValueUnitConverterRoofInclination
+        'tbBreiteRevisionsgang
         '
-        Me.TextboxDescValueUnitConverterRoofInclination.Abstand = 23
-        Me.TextboxDescValueUnitConverterRoofInclination.AllowUnitConvert = True
-        Me.TextboxDescValueUnitConverterRoofInclination.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
-        Me.TextboxDescValueUnitConverterRoofInclination.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
-        Me.TextboxDescValueUnitConverterRoofInclination.Location = New System.Drawing.Point(1, 70)
-        Me.TextboxDescValueUnitConverterRoofInclination.Name = "TextboxDescValueUnitConverterRoofInclination"
-        Me.TextboxDescValueUnitConverterRoofInclination.NumericOnly = True
-        Me.TextboxDescValueUnitConverterRoofInclination.PasswordChar = ChrW(0)
-        Me.TextboxDescValueUnitConverterRoofInclination.Size = New System.Drawing.Size(499, 23)
-        Me.TextboxDescValueUnitConverterRoofInclination.TabIndex = 69
-        Me.TextboxDescValueUnitConverterRoofInclination.Text = "Dachneigung"
-        Me.TextboxDescValueUnitConverterRoofInclination.Setting_Text = "Dachneigung"
-        Me.TextboxDescValueUnitConverterRoofInclination.Setting_captionUnit = "°"
-        Me.TextboxDescValueUnitConverterRoofInclination.ToolTipText = "Dachneigung"
-        Me.TextboxDescValueUnitConverterRoofInclination.Setting_unit_saved = Galnelio.Controls.UnitConverterCollection.UnitConverterEnum.Unbekannt
-        Me.TextboxDescValueUnitConverterRoofInclination.Setting_Maske = Galnelio.Globals.Enums.Maske.ZahlOhneNachkommaStellen
-        Me.TextboxDescValueUnitConverterRoofInclination.Setting_ReadOnly = False
-        Me.TextboxDescValueUnitConverterRoofInclination.WidthDescription = 314
-        Me.TextboxDescValueUnitConverterRoofInclination.WidthValue = 125
+        Me.tbBreiteRevisionsgang.Abstand = 23
+        Me.tbBreiteRevisionsgang.AllowUnitConvert = True
+        Me.tbBreiteRevisionsgang.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
+        Me.tbBreiteRevisionsgang.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
+        Me.tbBreiteRevisionsgang.Location = New System.Drawing.Point(1, 70)
+        Me.tbBreiteRevisionsgang.Name = "tbBreiteRevisionsgang"
+        Me.tbBreiteRevisionsgang.NumericOnly = True
+        Me.tbBreiteRevisionsgang.PasswordChar = ChrW(0)
+        Me.tbBreiteRevisionsgang.Size = New System.Drawing.Size(499, 23)
+        Me.tbBreiteRevisionsgang.TabIndex = 69
+        Me.tbBreiteRevisionsgang.Text = "Dachneigung"
+        Me.tbBreiteRevisionsgang.Setting_Text = "Dachneigung"
+        Me.tbBreiteRevisionsgang.Setting_captionUnit = "°"
+        Me.tbBreiteRevisionsgang.ToolTipText = "Dachneigung"
+        Me.tbBreiteRevisionsgang.Setting_unit_saved = Galnelio.Controls.UnitConverterCollection.UnitConverterEnum.Unbekannt
+        Me.tbBreiteRevisionsgang.Setting_Maske = Galnelio.Globals.Enums.Maske.ZahlOhneNachkommaStellen
+        Me.tbBreiteRevisionsgang.Setting_ReadOnly = False
+        Me.tbBreiteRevisionsgang.WidthDescription = 314
+        Me.tbBreiteRevisionsgang.WidthValue = 125
         '
         'UserGestellsystemMiveTro
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        Me.Controls.Add(Me.GroupBoxLanguageGestell)
+        Me.Controls.Add(Me.grpGestellsystem)
         Me.Name = "UserGestellsystemMiveTro"
         Me.Size = New System.Drawing.Size(653, 365)
         Me.Text = "UserGestellsystem"
-        Me.GroupBoxLanguageGestell.ResumeLayout(False)
-        Me.PanelAusrichtung.ResumeLayout(False)
-        CType(Me.NumericUpDownLanguageAzimuth, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpGestellsystem.ResumeLayout(False)
+        Me.pAufstaenderung.ResumeLayout(False)
+        CType(Me.numAufstaenderungswinkel, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub

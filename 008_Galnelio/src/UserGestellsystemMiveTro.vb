@@ -75,38 +75,38 @@ Partial Public Class UserGestellsystemMiveTro
         Dim l_Bautenschutz As MiveTro.Typ.Bautenschutz = Nothing
         Dim l_Aufstaenderung As Double = 0
 
-        ' The enabled state of the tilt group decides which inputs are read. Hook, screw and
-        ' occupancy are read only when the group is disabled. Tilt settings are read only when it
-        ' is enabled. Whatever is not read keeps its default, and so does everything when
-        ' p_DatenVonOberflaecheUbernehmen is False.
-        If p_DatenVonOberflaecheUbernehmen AndAlso Not Me.gbAufstaenderung.Enabled Then
-            If Me.cbGestellsystem.SelectedIndex <> -1 Then
+        ' Whether the tilt panel is shown (the type handler shows it for the two elevation types)
+        ' decides which inputs are read. Hook, screw and occupancy are read only when it is hidden.
+        ' Tilt settings are read only when it is shown. Whatever is not read keeps its default, and
+        ' so does everything when p_DatenVonOberflaecheUbernehmen is False.
+        If p_DatenVonOberflaecheUbernehmen AndAlso Not Me.pAufstaenderung.Visible Then
+            If Me.comboGestellsystemTyp.SelectedIndex <> -1 Then
                 ' The system number is one-based, so index 0 gives 1. With no selection, the
                 ' number is left unchanged.
-                l_MiveTroGestellsystem.GestellsystemNummer = Me.cbGestellsystem.SelectedIndex + 1
+                l_MiveTroGestellsystem.GestellsystemNummer = Me.comboGestellsystemTyp.SelectedIndex + 1
             End If
-            l_Dachhaken = CType(Me.cbBefestigung.SelectedItem, Haken)
-            If Me.cbSchrauben.Enabled Then
-                l_Schraube = CType(Me.cbSchrauben.SelectedItem, Schraube)
-                If Me.chkSonderbefestigung.Visible AndAlso Me.chkSonderbefestigung.Checked Then
+            l_Dachhaken = CType(Me.comboDachhaken.SelectedItem, Haken)
+            If Me.comboHolzschrauben.Enabled Then
+                l_Schraube = CType(Me.comboHolzschrauben.SelectedItem, Schraube)
+                If Me.cbHolzschraube.Visible AndAlso Me.cbHolzschraube.Checked Then
                     l_SonderbefestigungUndZiegelEntfernen = True
                 End If
             End If
             ' This overwrites the default True and the assignment above. Whenever the tilt group
             ' is disabled, the flag simply follows the checkbox, even if the screw box is disabled
             ' or the checkbox is hidden.
-            l_SonderbefestigungUndZiegelEntfernen = Me.chkSonderbefestigung.Checked
+            l_SonderbefestigungUndZiegelEntfernen = Me.cbHolzschraube.Checked
             ' Items that are not GestellBelegung are ignored, so occupancy stays 1.
-            If Me.cbGestellBelegung.SelectedItem IsNot Nothing AndAlso TypeOf Me.cbGestellBelegung.SelectedItem Is GestellBelegung Then
-                l_Belegung = CType(Me.cbGestellBelegung.SelectedItem, GestellBelegung).getValue()
+            If Me.comboGestellbelegung.SelectedItem IsNot Nothing AndAlso TypeOf Me.comboGestellbelegung.SelectedItem Is GestellBelegung Then
+                l_Belegung = CType(Me.comboGestellbelegung.SelectedItem, GestellBelegung).getValue()
             End If
-        ElseIf p_DatenVonOberflaecheUbernehmen AndAlso Me.gbAufstaenderung.Enabled Then
+        ElseIf p_DatenVonOberflaecheUbernehmen AndAlso Me.pAufstaenderung.Visible Then
             l_Ausrichtung = CInt(Me.Parent.nudAusrichtung.Value)
-            l_Anstellwinkel = CInt(Me.nudAnstellwinkel.Value)
+            l_Anstellwinkel = CInt(Me.numAufstaenderungswinkel.Value)
             l_IstBautenschutzAusParameterEinfuegen = Me.chkBautenschutz.Checked
-            l_Bautenschutz = CType(Me.cbBautenschutz.SelectedItem, MiveTro.Typ.Bautenschutz)
+            l_Bautenschutz = CType(Me.comboBautenschutz.SelectedItem, MiveTro.Typ.Bautenschutz)
             ' The integer read from the text box is stored as a Double for init.
-            l_Aufstaenderung = CType(Me.txtAufstaenderung, Galnelio.Controls.TextBoxDescValueUnitLanguage).getValueAsInteger(0)
+            l_Aufstaenderung = CType(Me.tbBreiteRevisionsgang, Galnelio.Controls.TextBoxDescValueUnitLanguage).getValueAsInteger(0)
         End If
 
         Dim l_Projekt As Projekt = Me.Parent.Projekt
@@ -121,7 +121,7 @@ Partial Public Class UserGestellsystemMiveTro
         ' On a flat roof only the two tilt-mount types call init. Any other selection returns the
         ' object exactly as it was created, without init.
         If l_Dachart = Dachart.FLACHDACH Then
-            If CType(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG Then
+            If CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG Then
                 ' Only the south-facing tilt mount resets the elevation to 0. The east-west
                 ' variant below keeps the value read from the text box.
                 l_Aufstaenderung = 0
@@ -133,7 +133,7 @@ Partial Public Class UserGestellsystemMiveTro
                                        l_SchienenTyp, l_SchienenTypZweiteLage, False,
                                        l_Belegung, l_Ausrichtung, l_Anstellwinkel,
                                        l_IstBautenschutzAusParameterEinfuegen, l_Bautenschutz, l_Aufstaenderung)
-            ElseIf CType(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG_OSTWEST Then
+            ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG_OSTWEST Then
                 'so wegen der Pfettenbreite spielt das Dach eine Rolle
                 l_MiveTroGestellsystem.init(MiveTro.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST,
                                        l_Modul, l_WindSogLast_kN_m2,
@@ -147,7 +147,7 @@ Partial Public Class UserGestellsystemMiveTro
         Else
             ' On pitched roofs, a single-layer system passes Nothing as the second rail type. Only
             ' the two-layer system gets the second rail.
-            If CType(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_EINLAGIG Then
+            If CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_EINLAGIG Then
                 l_MiveTroGestellsystem.init(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem,
                                        l_Modul, l_WindSogLast_kN_m2,
                                        l_SchneeBodenLast_kN_m2, l_SkalierungFaktor,
@@ -156,7 +156,7 @@ Partial Public Class UserGestellsystemMiveTro
                                        l_SchienenTyp, Nothing, False,
                                        l_Belegung, l_Ausrichtung, l_Anstellwinkel,
                                        l_IstBautenschutzAusParameterEinfuegen, l_Bautenschutz, l_Aufstaenderung)
-            ElseIf CType(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_ZWEILAGIG Then
+            ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.MiveTro_ZWEILAGIG Then
                 l_MiveTroGestellsystem.init(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem,
                                        l_Modul, l_WindSogLast_kN_m2,
                                        l_SchneeBodenLast_kN_m2, l_SkalierungFaktor,
@@ -224,36 +224,36 @@ Partial Public Class UserGestellsystemMiveTro
     End Function
 
     Private Sub initGestellbelegung()
-        Me.cbGestellBelegung.ResetText()
+        Me.comboGestellbelegung.ResetText()
         For Each l_GestellBelegung As GestellBelegung In CType(GestellBelegung.getGestellBelegung(3), GestellBelegung())
-            Me.cbGestellBelegung.Items.Add(l_GestellBelegung)
+            Me.comboGestellbelegung.Items.Add(l_GestellBelegung)
         Next
-        If Me.cbGestellBelegung.Items.Count <= 0 Then Return
+        If Me.comboGestellbelegung.Items.Count <= 0 Then Return
         ' The first occupancy is preselected only when the list is not empty, which avoids an
         ' out-of-range index.
-        Me.cbGestellBelegung.SelectedIndex = 0
+        Me.comboGestellbelegung.SelectedIndex = 0
     End Sub
 
     Private Sub initDachhaken(ByVal p_Dacheindeckung As Dacheindeckung, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion, ByVal p_Gestellsystem As PVscout.Gestellsystem.Gestellsystemtyp)
-        Me.cbBefestigung.Items.Clear()
+        Me.comboDachhaken.Items.Clear()
         For Each l_BFM As Haken In Me.getBFMsFuerDacheindeckung(p_Dacheindeckung, p_Dachkonstruktion, p_Gestellsystem)
-            Me.cbBefestigung.Items.Add(l_BFM)
+            Me.comboDachhaken.Items.Add(l_BFM)
         Next
-        If Me.cbBefestigung.Items.Count <= 0 Then
+        If Me.comboDachhaken.Items.Count <= 0 Then
             Return
         End If
-        Me.cbBefestigung.SelectedIndex = 0
+        Me.comboDachhaken.SelectedIndex = 0
     End Sub
 
     Private Sub initSchrauben()
-        Me.cbSchrauben.Items.Clear()
+        Me.comboHolzschrauben.Items.Clear()
         For Each l_Schraube As Schraube In ModDatenbankMiveTro.getDatabaseSchraubenMiveTro()
             ' Only non-null wood screws that are in the assortment are offered. No screw is
             ' preselected, so SelectedItem can stay Nothing.
             If l_Schraube Is Nothing Then Continue For
             If Not l_Schraube.ArtikelIstVerfuegbar Then Continue For
             If l_Schraube.Schraubentyp <> Schraube.enumSchraubenTyp.HolzSchraube Then Continue For
-            Me.cbSchrauben.Items.Add(l_Schraube)
+            Me.comboHolzschrauben.Items.Add(l_Schraube)
         Next
     End Sub
 
@@ -262,32 +262,32 @@ Partial Public Class UserGestellsystemMiveTro
     End Sub
 
     Private Sub initBautenschutz()
-        Me.cbBautenschutz.Items.Clear()
+        Me.comboBautenschutz.Items.Clear()
         For Each l_Bautenschutz As MiveTro.Typ.Bautenschutz In MiveTro.Typ.Bautenschutz.getBautenschutze()
-            Me.cbBautenschutz.Items.Add(l_Bautenschutz)
+            Me.comboBautenschutz.Items.Add(l_Bautenschutz)
         Next
-        If Me.cbBautenschutz.Items.Count <= 0 Then Return
-        Me.cbBautenschutz.SelectedIndex = 0
+        If Me.comboBautenschutz.Items.Count <= 0 Then Return
+        Me.comboBautenschutz.SelectedIndex = 0
     End Sub
 
     Private Sub initGestellsystemAnzahlSchienenLagen(ByVal p_Dachart As Dachart, ByVal p_Eindeckung As Dacheindeckung, ByVal p_Dachkonstruktion As Galnelio.Typ.Dachkonstruktion)
-        Me.cbGestellsystem.Items.Clear()
+        Me.comboGestellsystemTyp.Items.Clear()
 
         For Each l_Gestellsystem As PVscout.Gestellsystem.Gestellsystemtyp In PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.MiveTro, p_Dachart, p_Eindeckung)
             ' Flat roofs list every possible type without a hook check. Pitched roofs list a type
             ' only if at least one hook passes getBFMsFuerDacheindeckung for it.
             If p_Dachart = Dachart.FLACHDACH Then
-                Me.cbGestellsystem.Items.Add(l_Gestellsystem)
+                Me.comboGestellsystemTyp.Items.Add(l_Gestellsystem)
                 Continue For
             End If
             'Wenn es BFMs für diese Eindeckung und Konstruktion gibt
             If Me.getBFMsFuerDacheindeckung(p_Eindeckung, p_Dachkonstruktion, l_Gestellsystem).Count > 0 Then
-                Me.cbGestellsystem.Items.Add(l_Gestellsystem) 'Gestellsystem anbieten
+                Me.comboGestellsystemTyp.Items.Add(l_Gestellsystem) 'Gestellsystem anbieten
             End If
         Next
-        If Me.cbGestellsystem.Items.Count > 0 Then
+        If Me.comboGestellsystemTyp.Items.Count > 0 Then
             ' The first type is selected only when at least one was added.
-            Me.cbGestellsystem.SelectedIndex = 0
+            Me.comboGestellsystemTyp.SelectedIndex = 0
         End If
     End Sub
 
@@ -300,15 +300,17 @@ Partial Public Class UserGestellsystemMiveTro
         Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = TryCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
         Dim dachkonstruktion As Galnelio.Typ.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
         If daten IsNot Nothing AndAlso daten.Dachkonstruktion IsNot Nothing Then dachkonstruktion = CType(daten.Dachkonstruktion, Galnelio.Typ.Dachkonstruktion)
+        ' Der Rahmen übergibt die Eindeckung nur dem Welvotia-Bildschirm: sonst die des aktuellen Dachs.
+        If p_VorGewaehlteDacheineckung Is Nothing AndAlso daten IsNot Nothing Then p_VorGewaehlteDacheineckung = CType(daten.Dacheindeckung, Galnelio.Typ.Dacheindeckung)
 
         Me.initGestellsystemAnzahlSchienenLagen(Me.Parent.Dachart, p_VorGewaehlteDacheineckung, dachkonstruktion)
         If p_Gestellsystem IsNot Nothing Then
             Dim typ As PVscout.Gestellsystem.Gestellsystemtyp = PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(p_Gestellsystem)
-            If typ IsNot Nothing AndAlso Me.cbGestellsystem.Items.Contains(typ) Then Me.cbGestellsystem.SelectedItem = typ
+            If typ IsNot Nothing AndAlso Me.comboGestellsystemTyp.Items.Contains(typ) Then Me.comboGestellsystemTyp.SelectedItem = typ
         End If
-        If Me.cbGestellsystem.SelectedIndex < 0 AndAlso Me.cbGestellsystem.Items.Count > 0 Then Me.cbGestellsystem.SelectedIndex = 0
+        If Me.comboGestellsystemTyp.SelectedIndex < 0 AndAlso Me.comboGestellsystemTyp.Items.Count > 0 Then Me.comboGestellsystemTyp.SelectedIndex = 0
 
-        Me.initDachhaken(p_VorGewaehlteDacheineckung, dachkonstruktion, TryCast(Me.cbGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
+        Me.initDachhaken(p_VorGewaehlteDacheineckung, dachkonstruktion, TryCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp))
         Me.initSchrauben()
         Me.initBautenschutz()
         Me.initGestellbelegung()
