@@ -62,7 +62,7 @@ Partial Public Class UserGestellsystemObrotor
         Dim befestigungselementBfmTrapez As Obrotor.Typ.BefestigungselementBfmTrapez = Nothing
 
         ' When this is False, the defaults above stay in force: region from ModPVscout, 10°, 100.0
-        ' for the four limits, and -1.0 for both heights. CheckboxLeicht and ComboGestellsystem
+        ' for the four limits, and -1.0 for both heights. CheckboxLeicht and comboGestellsystemTyp
         ' are still read below in either case.
         If (p_DatenVonOberflaecheUbernehmen) Then
             If (Me.Parent IsNot Nothing) Then
@@ -74,16 +74,16 @@ Partial Public Class UserGestellsystemObrotor
             ' The combo holds either a trapezoid fastening element or a Bautenschutz value.
             ' Choosing a fastening element sets protection to KEINER and leaves the element as
             ' Nothing otherwise.
-            If (TypeOf Me.ComboBoxBautenschutz.SelectedItem Is Obrotor.Typ.BefestigungselementBfmTrapez) Then
-                befestigungselementBfmTrapez = CType(Me.ComboBoxBautenschutz.SelectedItem, Obrotor.Typ.BefestigungselementBfmTrapez)
+            If (TypeOf Me.comboBautenschutz.SelectedItem Is Obrotor.Typ.BefestigungselementBfmTrapez) Then
+                befestigungselementBfmTrapez = CType(Me.comboBautenschutz.SelectedItem, Obrotor.Typ.BefestigungselementBfmTrapez)
                 bautenschutzTyp = Obrotor.Typ.Bautenschutz.BAUTENSCHUTZ_KEINER
             Else
-                bautenschutzTyp = CType(Me.ComboBoxBautenschutz.SelectedItem, Obrotor.Typ.Bautenschutz)
+                bautenschutzTyp = CType(Me.comboBautenschutz.SelectedItem, Obrotor.Typ.Bautenschutz)
             End If
 
             ' Any index other than 0 gives 15°. That includes -1, which happens when
             ' initAnstellwinkel left the list empty. Index 0 gives 10°.
-            If (Me.ComboBoxAnstellwinkel.SelectedIndex <> 0) Then
+            If (Me.comboAufstaenderungswinkel.SelectedIndex <> 0) Then
                 anstellwinkel = 15
             Else
                 anstellwinkel = 10
@@ -140,9 +140,9 @@ Partial Public Class UserGestellsystemObrotor
 
         ' On a flat roof, any selection other than the east-west type is built as MACH1.
         If (dachartZeichnung = Dachart.FLACHDACH) Then
-            If (CType(Me.ComboGestellsystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG) Then
+            If (CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG) Then
                 obrotorGestellsystem.ini(Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1, modul, SchneeLast, Windlast, dachneigung, dachzeichnungsDaten.Gebaeudehoehe, plzRegion, anstellwinkel, vorgabeFlaechenanteil, vorgabeAbstandReihen, vorgabeAbstPvModule, vorgabeLL, bautenschutzTyp, alleModulTypen, extraPVModule, reihenJePVModulAfterDialog, anzahlModuleUeberMoeneLandschaft, abstandVerbinder, hVorne, hHinten, befestigungselementBfmTrapez, True, leicht)
-            ElseIf (CType(Me.ComboGestellsystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST) Then
+            ElseIf (CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST) Then
                 ' East-west frames are always built with reihenJePVModul switched off, whatever
                 ' the checkbox says.
                 reihenJePVModulAfterDialog = False
@@ -152,17 +152,17 @@ Partial Public Class UserGestellsystemObrotor
             End If
         Else
             ' On other roofs, an unmatched selection falls back to the trapezoid system.
-            If (CType(Me.ComboGestellsystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_TRAPEZ_HF) Then
+            If (CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_TRAPEZ_HF) Then
                 obrotorGestellsystem.ini(Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ, modul, SchneeLast, Windlast, dachneigung, dachzeichnungsDaten.Gebaeudehoehe, plzRegion, anstellwinkel, vorgabeFlaechenanteil, vorgabeAbstandReihen, vorgabeAbstPvModule, vorgabeLL, bautenschutzTyp, alleModulTypen, extraPVModule, reihenJePVModulAfterDialog, anzahlModuleUeberMoeneLandschaft, abstandVerbinder, hVorne, hHinten, befestigungselementBfmTrapez, True, leicht)
-            ElseIf (CType(Me.ComboGestellsystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_TRAPEZ_QF) Then
+            ElseIf (CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_TRAPEZ_QF) Then
                 ' QF and HF both map to GESTELLSYSTEMART_TRAPEZ. QF differs by forcing
                 ' extraPVModule off and by being the only branch that passes False in the
                 ' second-to-last argument.
                 extraPVModule = False
                 obrotorGestellsystem.ini(Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ, modul, SchneeLast, Windlast, dachneigung, dachzeichnungsDaten.Gebaeudehoehe, plzRegion, anstellwinkel, vorgabeFlaechenanteil, vorgabeAbstandReihen, vorgabeAbstPvModule, vorgabeLL, bautenschutzTyp, alleModulTypen, extraPVModule, reihenJePVModulAfterDialog, anzahlModuleUeberMoeneLandschaft, abstandVerbinder, hVorne, hHinten, befestigungselementBfmTrapez, False, leicht)
-            ElseIf (CType(Me.ComboGestellsystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG) Then
+            ElseIf (CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG) Then
                 obrotorGestellsystem.ini(Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1, modul, SchneeLast, Windlast, dachneigung, dachzeichnungsDaten.Gebaeudehoehe, plzRegion, anstellwinkel, vorgabeFlaechenanteil, vorgabeAbstandReihen, vorgabeAbstPvModule, vorgabeLL, bautenschutzTyp, alleModulTypen, extraPVModule, reihenJePVModulAfterDialog, anzahlModuleUeberMoeneLandschaft, abstandVerbinder, hVorne, hHinten, befestigungselementBfmTrapez, True, leicht)
-            ElseIf (CType(Me.ComboGestellsystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST) Then
+            ElseIf (CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST) Then
                 reihenJePVModulAfterDialog = False
                 obrotorGestellsystem.ini(Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST, modul, SchneeLast, Windlast, dachneigung, dachzeichnungsDaten.Gebaeudehoehe, plzRegion, anstellwinkel, vorgabeFlaechenanteil, vorgabeAbstandReihen, vorgabeAbstPvModule, vorgabeLL, bautenschutzTyp, alleModulTypen, extraPVModule, reihenJePVModulAfterDialog, anzahlModuleUeberMoeneLandschaft, abstandVerbinder, hVorne, hHinten, befestigungselementBfmTrapez, True, leicht)
             Else
@@ -193,19 +193,19 @@ Partial Public Class UserGestellsystemObrotor
                 Return
             End If
 
-            Me.ComboBoxAnstellwinkel.Items.Clear()
+            Me.comboAufstaenderungswinkel.Items.Clear()
 
             ' MACH1 gets two entries, which map to 10° and 15° in erstelleGestellsystemVonGUI.
             ' East-west gets one entry, so it always yields 10°. Other types leave the list empty.
-            If (CType(Me.ComboGestellsystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG) Then
-                Me.ComboBoxAnstellwinkel.Items.Add("")
-                Me.ComboBoxAnstellwinkel.Items.Add("")
-            ElseIf (CType(Me.ComboGestellsystem.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST) Then
-                Me.ComboBoxAnstellwinkel.Items.Add("")
+            If (CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG) Then
+                Me.comboAufstaenderungswinkel.Items.Add("")
+                Me.comboAufstaenderungswinkel.Items.Add("")
+            ElseIf (CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST) Then
+                Me.comboAufstaenderungswinkel.Items.Add("")
             End If
 
-            If (Me.ComboBoxAnstellwinkel.Items.Count > 0) Then
-                Me.ComboBoxAnstellwinkel.SelectedIndex = 0
+            If (Me.comboAufstaenderungswinkel.Items.Count > 0) Then
+                Me.comboAufstaenderungswinkel.SelectedIndex = 0
             End If
         End If
     End Sub
@@ -215,18 +215,18 @@ Partial Public Class UserGestellsystemObrotor
     ''' if any exist.
     ''' </summary>
     Private Sub initGestellsystemAnzahlSchienenLagen(ByVal p_Dachart As Dachart, ByVal p_Eindeckung As Dacheindeckung, ByVal p_Dachkonstruktion As Dachkonstruktion)
-        Me.ComboGestellsystem.Items.Clear()
+        Me.comboGestellsystemTyp.Items.Clear()
 
         For Each valueTyp As Gestellsystemtyp In GestellsystemManager.getMoeglicheTypen(Hersteller.Obrotor, p_Dachart, p_Eindeckung)
             If (p_Dachart = Dachart.FLACHDACH) Then
-                Me.ComboGestellsystem.Items.Add(valueTyp)
+                Me.comboGestellsystemTyp.Items.Add(valueTyp)
             Else
-                Me.ComboGestellsystem.Items.Add(valueTyp)
+                Me.comboGestellsystemTyp.Items.Add(valueTyp)
             End If
         Next
 
-        If (Me.ComboGestellsystem.Items.Count > 0) Then
-            Me.ComboGestellsystem.SelectedIndex = 0
+        If (Me.comboGestellsystemTyp.Items.Count > 0) Then
+            Me.comboGestellsystemTyp.SelectedIndex = 0
         End If
     End Sub
 
@@ -234,7 +234,7 @@ Partial Public Class UserGestellsystemObrotor
     ''' Whether stand heights are needed depends on the chosen frame type, so it is rechecked on
     ''' every change.
     ''' </summary>
-    Private Sub comboGestellsystemTyp_SelectedIndexChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub comboGestellsystemTyp_SelectedIndexChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles comboGestellsystemTyp.SelectedIndexChanged
         Me.updateStaenderhoeheBenoetigt()
     End Sub
 End Class

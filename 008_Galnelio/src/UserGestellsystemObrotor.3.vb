@@ -13,7 +13,7 @@ Partial Public Class UserGestellsystemObrotor
             setAnsicht(1)
             initOberflaeche()
             PanelDreheinrichtung.Enabled = True
-            PictureBoxGestellsystem.Image = My.Resources.Obrotor_Mach1
+            pbGestellsystem.Image = My.Resources.Obrotor_Mach1
             PanelBlechaufhaengung.Enabled = True
             PanelBlechaufhaengung.Visible = True
             NumReihenabstand.Enabled = True
@@ -37,7 +37,7 @@ Partial Public Class UserGestellsystemObrotor
             setAnsicht(1)
             initOberflaeche()
             PanelDreheinrichtung.Enabled = False
-            PictureBoxGestellsystem.Image = My.Resources.Obrotor_Mach1FastWest
+            pbGestellsystem.Image = My.Resources.Obrotor_Mach1FastWest
             PanelBlechaufhaengung.Enabled = False
             PanelBlechaufhaengung.Visible = False
             NumReihenabstand.Enabled = True
@@ -51,7 +51,7 @@ Partial Public Class UserGestellsystemObrotor
             LabelGestellsystem.Text = ""
             setAnsicht(1)
             initOberflaeche()
-            PictureBoxGestellsystem.Image = My.Resources.Obrotor_TrapezHF
+            pbGestellsystem.Image = My.Resources.Obrotor_TrapezHF
             PanelBlechaufhaengung.Enabled = False
             PanelBlechaufhaengung.Visible = False
             NumReihenabstand.Enabled = False
@@ -63,7 +63,7 @@ Partial Public Class UserGestellsystemObrotor
             LabelGestellsystem.Text = ""
             setAnsicht(1)
             initOberflaeche()
-            PictureBoxGestellsystem.Image = My.Resources.Obrotor_TrapezQF
+            pbGestellsystem.Image = My.Resources.Obrotor_TrapezQF
             PanelBlechaufhaengung.Enabled = False
             PanelBlechaufhaengung.Visible = False
             NumReihenabstand.Enabled = False
@@ -84,7 +84,7 @@ Partial Public Class UserGestellsystemObrotor
             LabelDachart.Text = ""
         End If
 
-        PictureBoxGestellsystem.Refresh()
+        pbGestellsystem.Refresh()
     End Sub
 
     Private Sub initBautenschutz()

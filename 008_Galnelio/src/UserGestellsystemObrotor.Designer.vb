@@ -6,19 +6,11 @@ Partial Public Class UserGestellsystemObrotor
     Friend WithEvents gbKopf As Galnelio.Controls.GroupBoxLanguage
     Friend WithEvents pnlSeite1 As System.Windows.Forms.Panel
     Friend WithEvents chkErsthelfer As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents pbVorschau As System.Windows.Forms.PictureBox
-    Friend WithEvents cbSystem As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents lblTitel As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblHinweis1 As Galnelio.Controls.LabelLanguage
     Friend WithEvents tbWert1 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
     Friend WithEvents tbWert2 As Galnelio.Controls.TextboxDescValueUnitConverterLanguage
     Friend WithEvents chkAufständerung As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents cbAuswahl1 As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents chkNeigungswinkel As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents lblAuswahl1 As Galnelio.Controls.LabelLanguage
     Friend WithEvents chkAbstaendeUnterkonstruktion As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents cbAuswahl2 As Galnelio.Controls.ComboBox
-    Friend WithEvents lblAuswahl2 As Galnelio.Controls.LabelLanguage
     Friend WithEvents pnlSeite5 As System.Windows.Forms.Panel
     Friend WithEvents lblHinweis3 As Galnelio.Controls.LabelLanguage
     Friend WithEvents cbAuswahl3 As Galnelio.Controls.ComboBox
@@ -64,19 +56,19 @@ Partial Public Class UserGestellsystemObrotor
         Me.gbKopf = New Galnelio.Controls.GroupBoxLanguage()
         Me.pnlSeite1 = New System.Windows.Forms.Panel()
         Me.chkErsthelfer = New Galnelio.Controls.CheckBoxLanguage()
-        Me.pbVorschau = New System.Windows.Forms.PictureBox()
-        Me.cbSystem = New Galnelio.Controls.ComboBoxLanguage()
-        Me.lblTitel = New Galnelio.Controls.LabelLanguage()
-        Me.lblHinweis1 = New Galnelio.Controls.LabelLanguage()
+        Me.pbGestellsystem = New System.Windows.Forms.PictureBox()
+        Me.comboGestellsystemTyp = New Galnelio.Controls.ComboBoxLanguage()
+        Me.labGestellsystemTyp = New Galnelio.Controls.LabelLanguage()
+        Me.labMoeglicheBelegung = New Galnelio.Controls.LabelLanguage()
         Me.tbWert1 = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage()
         Me.tbWert2 = New Galnelio.Controls.TextboxDescValueUnitConverterLanguage()
         Me.chkAufständerung = New Galnelio.Controls.CheckBoxLanguage()
-        Me.cbAuswahl1 = New Galnelio.Controls.ComboBoxLanguage()
+        Me.comboBautenschutz = New Galnelio.Controls.ComboBoxLanguage()
         Me.chkNeigungswinkel = New Galnelio.Controls.CheckBoxLanguage()
-        Me.lblAuswahl1 = New Galnelio.Controls.LabelLanguage()
+        Me.lblBautenschutz = New Galnelio.Controls.LabelLanguage()
         Me.chkAbstaendeUnterkonstruktion = New Galnelio.Controls.CheckBoxLanguage()
-        Me.cbAuswahl2 = New Galnelio.Controls.ComboBox()
-        Me.lblAuswahl2 = New Galnelio.Controls.LabelLanguage()
+        Me.comboAufstaenderungswinkel = New Galnelio.Controls.ComboBox()
+        Me.lblAufstaenderungsWinkel = New Galnelio.Controls.LabelLanguage()
         Me.pnlSeite5 = New System.Windows.Forms.Panel()
         Me.lblHinweis3 = New Galnelio.Controls.LabelLanguage()
         Me.cbAuswahl3 = New Galnelio.Controls.ComboBox()
@@ -114,7 +106,7 @@ Partial Public Class UserGestellsystemObrotor
         Me.rkRegisterkarten = New Galnelio.Controls.Navigation.Registerkarten()
         Me.rkRegisterkarten.SuspendLayout()
         Me.pnlSeite1.SuspendLayout()
-        CType(Me.pbVorschau, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pbGestellsystem, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnlSeite5.SuspendLayout()
         Me.pnlSeite4.SuspendLayout()
         CType(Me.pbSkizze, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -145,19 +137,19 @@ Partial Public Class UserGestellsystemObrotor
         'pnlSeite1
         '
         Me.pnlSeite1.Controls.Add(Me.chkAbstaendeUnterkonstruktion)
-        Me.pnlSeite1.Controls.Add(Me.pbVorschau)
-        Me.pnlSeite1.Controls.Add(Me.cbSystem)
-        Me.pnlSeite1.Controls.Add(Me.lblTitel)
-        Me.pnlSeite1.Controls.Add(Me.lblHinweis1)
+        Me.pnlSeite1.Controls.Add(Me.pbGestellsystem)
+        Me.pnlSeite1.Controls.Add(Me.comboGestellsystemTyp)
+        Me.pnlSeite1.Controls.Add(Me.labGestellsystemTyp)
+        Me.pnlSeite1.Controls.Add(Me.labMoeglicheBelegung)
         Me.pnlSeite1.Controls.Add(Me.tbWert2)
         Me.pnlSeite1.Controls.Add(Me.tbWert1)
         Me.pnlSeite1.Controls.Add(Me.chkAufständerung)
-        Me.pnlSeite1.Controls.Add(Me.cbAuswahl2)
+        Me.pnlSeite1.Controls.Add(Me.comboAufstaenderungswinkel)
         Me.pnlSeite1.Controls.Add(Me.chkNeigungswinkel)
-        Me.pnlSeite1.Controls.Add(Me.lblAuswahl2)
+        Me.pnlSeite1.Controls.Add(Me.lblAufstaenderungsWinkel)
         Me.pnlSeite1.Controls.Add(Me.chkErsthelfer)
-        Me.pnlSeite1.Controls.Add(Me.cbAuswahl1)
-        Me.pnlSeite1.Controls.Add(Me.lblAuswahl1)
+        Me.pnlSeite1.Controls.Add(Me.comboBautenschutz)
+        Me.pnlSeite1.Controls.Add(Me.lblBautenschutz)
         Me.pnlSeite1.Location = New System.Drawing.Point(20, 43)
         Me.pnlSeite1.Name = "pnlSeite1"
         Me.pnlSeite1.Size = New System.Drawing.Size(609, 316)
@@ -177,55 +169,55 @@ Partial Public Class UserGestellsystemObrotor
         Me.chkAbstaendeUnterkonstruktion.TextKey = "Abstände der Sparren"
         Me.chkAbstaendeUnterkonstruktion.UseVisualStyleBackColor = True
         '
-        'pbVorschau
+        'pbGestellsystem
         '
-        Me.pbVorschau.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
-        Me.pbVorschau.Location = New System.Drawing.Point(306, 40)
-        Me.pbVorschau.Name = "pbVorschau"
-        Me.pbVorschau.Size = New System.Drawing.Size(300, 245)
-        Me.pbVorschau.TabIndex = 76
-        Me.pbVorschau.TabStop = False
+        Me.pbGestellsystem.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.pbGestellsystem.Location = New System.Drawing.Point(306, 40)
+        Me.pbGestellsystem.Name = "pbGestellsystem"
+        Me.pbGestellsystem.Size = New System.Drawing.Size(300, 245)
+        Me.pbGestellsystem.TabIndex = 76
+        Me.pbGestellsystem.TabStop = False
         '
-        'cbSystem
+        'comboGestellsystemTyp
         '
-        Me.cbSystem.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-        Me.cbSystem.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-        Me.cbSystem.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbSystem.DropDownWidth = 200
-        Me.cbSystem.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
-        Me.cbSystem.ForeColor = System.Drawing.Color.Black
-        Me.cbSystem.Location = New System.Drawing.Point(0, 29)
-        Me.cbSystem.Name = "cbSystem"
-        Me.cbSystem.Size = New System.Drawing.Size(280, 22)
-        Me.cbSystem.TabIndex = 79
+        Me.comboGestellsystemTyp.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+        Me.comboGestellsystemTyp.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+        Me.comboGestellsystemTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboGestellsystemTyp.DropDownWidth = 200
+        Me.comboGestellsystemTyp.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
+        Me.comboGestellsystemTyp.ForeColor = System.Drawing.Color.Black
+        Me.comboGestellsystemTyp.Location = New System.Drawing.Point(0, 29)
+        Me.comboGestellsystemTyp.Name = "comboGestellsystemTyp"
+        Me.comboGestellsystemTyp.Size = New System.Drawing.Size(280, 22)
+        Me.comboGestellsystemTyp.TabIndex = 79
         '
-        'lblTitel
+        'labGestellsystemTyp
         '
-        Me.lblTitel.BackColor = System.Drawing.Color.Transparent
-        Me.lblTitel.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
-        Me.lblTitel.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
-        Me.lblTitel.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
-        Me.lblTitel.Location = New System.Drawing.Point(0, 3)
-        Me.lblTitel.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lblTitel.Name = "lblTitel"
-        Me.lblTitel.Size = New System.Drawing.Size(316, 23)
-        Me.lblTitel.TabIndex = 78
-        Me.lblTitel.Text = ""
-        Me.lblTitel.TextKey = ""
+        Me.labGestellsystemTyp.BackColor = System.Drawing.Color.Transparent
+        Me.labGestellsystemTyp.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
+        Me.labGestellsystemTyp.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
+        Me.labGestellsystemTyp.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
+        Me.labGestellsystemTyp.Location = New System.Drawing.Point(0, 3)
+        Me.labGestellsystemTyp.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemTyp.Name = "labGestellsystemTyp"
+        Me.labGestellsystemTyp.Size = New System.Drawing.Size(316, 23)
+        Me.labGestellsystemTyp.TabIndex = 78
+        Me.labGestellsystemTyp.Text = ""
+        Me.labGestellsystemTyp.TextKey = ""
         '
-        'lblHinweis1
+        'labMoeglicheBelegung
         '
-        Me.lblHinweis1.BackColor = System.Drawing.Color.Transparent
-        Me.lblHinweis1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
-        Me.lblHinweis1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
-        Me.lblHinweis1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
-        Me.lblHinweis1.Location = New System.Drawing.Point(0, 60)
-        Me.lblHinweis1.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lblHinweis1.Name = "lblHinweis1"
-        Me.lblHinweis1.Size = New System.Drawing.Size(316, 23)
-        Me.lblHinweis1.TabIndex = 80
-        Me.lblHinweis1.Text = ""
-        Me.lblHinweis1.TextKey = ""
+        Me.labMoeglicheBelegung.BackColor = System.Drawing.Color.Transparent
+        Me.labMoeglicheBelegung.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
+        Me.labMoeglicheBelegung.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
+        Me.labMoeglicheBelegung.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
+        Me.labMoeglicheBelegung.Location = New System.Drawing.Point(0, 60)
+        Me.labMoeglicheBelegung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labMoeglicheBelegung.Name = "labMoeglicheBelegung"
+        Me.labMoeglicheBelegung.Size = New System.Drawing.Size(316, 23)
+        Me.labMoeglicheBelegung.TabIndex = 80
+        Me.labMoeglicheBelegung.Text = ""
+        Me.labMoeglicheBelegung.TextKey = ""
         '
         'tbWert2
         '
@@ -291,19 +283,19 @@ Partial Public Class UserGestellsystemObrotor
         Me.chkAufständerung.TextKey = "Aufständerung Dach"
         Me.chkAufständerung.UseVisualStyleBackColor = True
         '
-        'cbAuswahl2
+        'comboAufstaenderungswinkel
         '
-        Me.cbAuswahl2.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-        Me.cbAuswahl2.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-        Me.cbAuswahl2.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.cbAuswahl2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbAuswahl2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
-        Me.cbAuswahl2.ForeColor = System.Drawing.Color.Black
-        Me.cbAuswahl2.Location = New System.Drawing.Point(174, 115)
-        Me.cbAuswahl2.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
-        Me.cbAuswahl2.Name = "cbAuswahl2"
-        Me.cbAuswahl2.Size = New System.Drawing.Size(111, 22)
-        Me.cbAuswahl2.TabIndex = 75
+        Me.comboAufstaenderungswinkel.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+        Me.comboAufstaenderungswinkel.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+        Me.comboAufstaenderungswinkel.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.comboAufstaenderungswinkel.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboAufstaenderungswinkel.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
+        Me.comboAufstaenderungswinkel.ForeColor = System.Drawing.Color.Black
+        Me.comboAufstaenderungswinkel.Location = New System.Drawing.Point(174, 115)
+        Me.comboAufstaenderungswinkel.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
+        Me.comboAufstaenderungswinkel.Name = "comboAufstaenderungswinkel"
+        Me.comboAufstaenderungswinkel.Size = New System.Drawing.Size(111, 22)
+        Me.comboAufstaenderungswinkel.TabIndex = 75
         '
         'chkNeigungswinkel
         '
@@ -319,19 +311,19 @@ Partial Public Class UserGestellsystemObrotor
         Me.chkNeigungswinkel.TextKey = "Dachneigungswinkel"
         Me.chkNeigungswinkel.UseVisualStyleBackColor = True
         '
-        'lblAuswahl2
+        'lblAufstaenderungsWinkel
         '
-        Me.lblAuswahl2.BackColor = System.Drawing.Color.Transparent
-        Me.lblAuswahl2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
-        Me.lblAuswahl2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
-        Me.lblAuswahl2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
-        Me.lblAuswahl2.Location = New System.Drawing.Point(1, 115)
-        Me.lblAuswahl2.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lblAuswahl2.Name = "lblAuswahl2"
-        Me.lblAuswahl2.Size = New System.Drawing.Size(167, 23)
-        Me.lblAuswahl2.TabIndex = 74
-        Me.lblAuswahl2.Text = ""
-        Me.lblAuswahl2.TextKey = ""
+        Me.lblAufstaenderungsWinkel.BackColor = System.Drawing.Color.Transparent
+        Me.lblAufstaenderungsWinkel.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
+        Me.lblAufstaenderungsWinkel.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
+        Me.lblAufstaenderungsWinkel.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
+        Me.lblAufstaenderungsWinkel.Location = New System.Drawing.Point(1, 115)
+        Me.lblAufstaenderungsWinkel.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.lblAufstaenderungsWinkel.Name = "lblAufstaenderungsWinkel"
+        Me.lblAufstaenderungsWinkel.Size = New System.Drawing.Size(167, 23)
+        Me.lblAufstaenderungsWinkel.TabIndex = 74
+        Me.lblAufstaenderungsWinkel.Text = ""
+        Me.lblAufstaenderungsWinkel.TextKey = ""
         '
         'chkErsthelfer
         '
@@ -347,33 +339,33 @@ Partial Public Class UserGestellsystemObrotor
         Me.chkErsthelfer.TextKey = "Ersthelfer / Monteur"
         Me.chkErsthelfer.UseVisualStyleBackColor = True
         '
-        'cbAuswahl1
+        'comboBautenschutz
         '
-        Me.cbAuswahl1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-        Me.cbAuswahl1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
-        Me.cbAuswahl1.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.cbAuswahl1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbAuswahl1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
-        Me.cbAuswahl1.ForeColor = System.Drawing.Color.Black
-        Me.cbAuswahl1.Location = New System.Drawing.Point(174, 90)
-        Me.cbAuswahl1.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
-        Me.cbAuswahl1.Name = "cbAuswahl1"
-        Me.cbAuswahl1.Size = New System.Drawing.Size(111, 22)
-        Me.cbAuswahl1.TabIndex = 73
+        Me.comboBautenschutz.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+        Me.comboBautenschutz.BorderColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(119, Byte), Integer), CType(CType(175, Byte), Integer))
+        Me.comboBautenschutz.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.comboBautenschutz.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboBautenschutz.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
+        Me.comboBautenschutz.ForeColor = System.Drawing.Color.Black
+        Me.comboBautenschutz.Location = New System.Drawing.Point(174, 90)
+        Me.comboBautenschutz.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
+        Me.comboBautenschutz.Name = "comboBautenschutz"
+        Me.comboBautenschutz.Size = New System.Drawing.Size(111, 22)
+        Me.comboBautenschutz.TabIndex = 73
         '
-        'lblAuswahl1
+        'lblBautenschutz
         '
-        Me.lblAuswahl1.BackColor = System.Drawing.Color.Transparent
-        Me.lblAuswahl1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
-        Me.lblAuswahl1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
-        Me.lblAuswahl1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
-        Me.lblAuswahl1.Location = New System.Drawing.Point(1, 90)
-        Me.lblAuswahl1.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lblAuswahl1.Name = "lblAuswahl1"
-        Me.lblAuswahl1.Size = New System.Drawing.Size(167, 23)
-        Me.lblAuswahl1.TabIndex = 11
-        Me.lblAuswahl1.Text = ""
-        Me.lblAuswahl1.TextKey = ""
+        Me.lblBautenschutz.BackColor = System.Drawing.Color.Transparent
+        Me.lblBautenschutz.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!)
+        Me.lblBautenschutz.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
+        Me.lblBautenschutz.ForeColor = System.Drawing.Color.FromArgb(CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer), CType(CType(71, Byte), Integer))
+        Me.lblBautenschutz.Location = New System.Drawing.Point(1, 90)
+        Me.lblBautenschutz.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.lblBautenschutz.Name = "lblBautenschutz"
+        Me.lblBautenschutz.Size = New System.Drawing.Size(167, 23)
+        Me.lblBautenschutz.TabIndex = 11
+        Me.lblBautenschutz.Text = ""
+        Me.lblBautenschutz.TextKey = ""
         '
         'pnlSeite5
         '
@@ -1019,7 +1011,7 @@ Partial Public Class UserGestellsystemObrotor
         Me.Text = ""
         Me.rkRegisterkarten.ResumeLayout(False)
         Me.pnlSeite1.ResumeLayout(False)
-        CType(Me.pbVorschau, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pbGestellsystem, System.ComponentModel.ISupportInitialize).EndInit()
         Me.pnlSeite5.ResumeLayout(False)
         Me.pnlSeite4.ResumeLayout(False)
         CType(Me.pbSkizze, System.ComponentModel.ISupportInitialize).EndInit()

@@ -3,9 +3,7 @@
 ''' Wo ein Teil sie im InitializeComponent erzeugt, stehen sie hier nur deklariert; die übrigen entstehen mit dem Objekt.
 ''' </summary>
 Partial Class UserGestellsystemObrotor
-    Friend WithEvents cbxAufstellwinkel As New Galnelio.Controls.ComboBox
     Friend WithEvents cbxEigeneWerte As New Galnelio.Controls.ComboBox
-    Friend WithEvents cbxGestellsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents cbxRandbereich As New Galnelio.Controls.ComboBox
     Friend WithEvents cbxRandbereichArt As New Galnelio.Controls.ComboBox
     Friend WithEvents cbxTrapezprofil As New Galnelio.Controls.ComboBox
@@ -20,10 +18,7 @@ Partial Class UserGestellsystemObrotor
     Friend WithEvents comboAttikaAktivieren As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboAuflastReihenverbinder As New Galnelio.Controls.ComboBox
     Friend WithEvents comboBallastgewichtEinschalten As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxAnstellwinkel As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboBoxBautenschutz As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboDuowattRueckwandbleche As New Galnelio.Controls.ComboBox
-    Friend WithEvents ComboGestellsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents ComboSegmenthoeheBlechaufhaengung As New Galnelio.Controls.ComboBox
     Friend WithEvents comboVerbindungsblech As New Galnelio.Controls.ComboBox
     Friend WithEvents comboVorgabeErzwingenAttika As New Galnelio.Controls.ComboBox
@@ -38,7 +33,6 @@ Partial Class UserGestellsystemObrotor
     Friend WithEvents PanelBlechaufhaengung As New Galnelio.Controls.Panel
     Friend WithEvents PanelDreheinrichtung As New Galnelio.Controls.Panel
     Friend WithEvents pbReihenverbinder As New Galnelio.Controls.PictureBox
-    Friend WithEvents PictureBoxGestellsystem As New Galnelio.Controls.PictureBox
     Friend WithEvents pnlOptionen As New Galnelio.Controls.Panel
     Friend WithEvents tbAnzahlSteinePrimaerEingang As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbVerbindungsblechAnzahl As New Galnelio.Controls.TextBox

@@ -32,15 +32,15 @@ Partial Public Class UserGestellsystemObrotor
 
         ' The first matching flag wins; with no flag set, the first list entry is chosen.
         If gestell.IstAufstaenderung Then
-            cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG
+            comboGestellsystemTyp.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG
         ElseIf gestell.istAufstaenderungOstWest Then
-            cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST
+            comboGestellsystemTyp.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST
         ElseIf gestell.IstTrapezHF Then
-            cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF
+            comboGestellsystemTyp.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF
         ElseIf gestell.istGestellTrapezQF Then
-            cbxGestellsystem.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_QF
+            comboGestellsystemTyp.SelectedValue = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_QF
         Else
-            cbxGestellsystem.SelectedIndex = 0
+            comboGestellsystemTyp.SelectedIndex = 0
         End If
 
         ListenBefuellen(10)
@@ -92,11 +92,11 @@ Partial Public Class UserGestellsystemObrotor
                 ' Only exactly 15 selects the second entry, and only if that entry exists. Any
                 ' other angle selects the first.
                 If gestell.Aufstaenderungswinkel_Grad = 15D Then
-                    If cbxAufstellwinkel.Items.Count > 1 Then
-                        cbxAufstellwinkel.SelectedIndex = 1
+                    If comboAufstaenderungswinkel.Items.Count > 1 Then
+                        comboAufstaenderungswinkel.SelectedIndex = 1
                     End If
                 Else
-                    cbxAufstellwinkel.SelectedIndex = 0
+                    comboAufstaenderungswinkel.SelectedIndex = 0
                 End If
 
                 If gestell.IstAufstaenderung Then
@@ -202,7 +202,7 @@ Partial Public Class UserGestellsystemObrotor
 
     Private ReadOnly Property pGestellsystem As GestellsystemAuswahl
         Get
-            Return New GestellsystemAuswahl With {.Gestellsystemtyp = TryCast(Me.cbxGestellsystem.SelectedValue, PVscout.Gestellsystem.Gestellsystemtyp)}
+            Return New GestellsystemAuswahl With {.Gestellsystemtyp = TryCast(Me.comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp)}
         End Get
     End Property
 
@@ -230,15 +230,14 @@ Partial Public Class UserGestellsystemObrotor
         Me.LabelDachart.Text = String.Format("{0} x {1} m, {2}°", p_Dachbreite, p_Dachlaenge, p_Dachneigung)
     End Sub
 
-    ' Füllt die Liste der Obrotor-Systeme (falls leer) und setzt die höchste Reihenanzahl.
+    ' Füllt die Listen mit ihren init-Routinen (die Obrotor-Systeme für Art und Eindeckung des Dachs, falls leer;
+    ' Bautenschutz auf dem Flachdach, sonst die Trapez-Befestiger) und setzt die höchste Reihenanzahl.
     Private Sub ListenBefuellen(ByVal p_MaxReihen As Integer)
-        If Me.cbxGestellsystem.Items.Count = 0 AndAlso Me.cbxGestellsystem.DataSource Is Nothing Then
-            Me.cbxGestellsystem.Items.AddRange(New Object() {PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG,
-                PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST,
-                PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF, PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_QF})
-        End If
+        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = TryCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        If Me.comboGestellsystemTyp.Items.Count = 0 AndAlso dach IsNot Nothing Then Me.initGestellsystemAnzahlSchienenLagen(Me.Elternform.Dachart, dach.Dacheindeckung, dach.DachKonstruktion)
+        Me.initBautenschutz()
         ' die Aufstellwinkel des Mach1 (10° und 15°, wie Mach1SuedAufstaenderung sie unterscheidet)
-        If Me.cbxAufstellwinkel.Items.Count = 0 Then Me.cbxAufstellwinkel.Items.AddRange(New Object() {10D, 15D})
+        If Me.comboAufstaenderungswinkel.Items.Count = 0 Then Me.comboAufstaenderungswinkel.Items.AddRange(New Object() {10D, 15D})
         Me.napReihenanzahl.Maximum = p_MaxReihen
     End Sub
 

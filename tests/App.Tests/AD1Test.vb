@@ -73,4 +73,30 @@ Public Class AD1Test
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Obrotor auf dem Trapezblech-Satteldach: Typ- und Befestigerliste sind die platzierten, gefüllt (die Typen mit
+    ''' den Trapez-Systemen dieses Dachs, die Befestiger von initBautenschutz, das nichts aufrief); Trapez LL und der dort
+    ''' gewählte Befestiger sind die des gebauten Trapez-Systems, und sein Modulfeld weist ihn auf 0,75 mm Blech nach.
+    ''' </summary>
+    <Fact>
+    Public Sub Obrotor_Trapez_Bildschirm_zeigt_und_nimmt_seinen_Befestiger()
+        MitBildschirm(Of PVscout.BaseGestellsystem.Obrotor, UserGestellsystemObrotor)(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.TRAPEZBLECH,
+            Sub(b)
+                LiegtAuf(b, b.comboGestellsystemTyp)
+                LiegtAuf(b, b.comboBautenschutz)
+                Assert.Contains(PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF, b.comboGestellsystemTyp.Items.OfType(Of PVscout.Gestellsystem.Gestellsystemtyp)())
+                Assert.NotEmpty(b.comboBautenschutz.Items.OfType(Of Obrotor.Typ.BefestigungselementBfmTrapez)())
+
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_TRAPEZ_HF
+                b.comboBautenschutz.SelectedIndex = b.comboBautenschutz.Items.Count - 1
+                Dim gestell = Assert.IsType(Of PVscout.BaseGestellsystem.Obrotor)(b.erstelleGestellsystemVonGUI(True))
+                Assert.IsType(Of PVscout.Gestellsystem.Obrotor.Trapez)(gestell.IGestellsystem)
+                Assert.Same(b.comboBautenschutz.SelectedItem, gestell.Befestiger)
+                Dim dach = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                dach.Gestellsystem = gestell.IGestellsystem
+                dach.BaseGestellsystem = gestell
+                Assert.True(PVscout.BaseGestellsystem.Obrotor.Trapez_NachweisBefestigerErfuellt(dach))
+            End Sub)
+    End Sub
+
 End Class
