@@ -303,6 +303,9 @@ Partial Public Class UserGestellsystemMiveTro
         ' Der Rahmen übergibt die Eindeckung nur dem Welvotia-Bildschirm: sonst die des aktuellen Dachs.
         If p_VorGewaehlteDacheineckung Is Nothing AndAlso daten IsNot Nothing Then p_VorGewaehlteDacheineckung = CType(daten.Dacheindeckung, Galnelio.Typ.Dacheindeckung)
 
+        ' Die Aufständerungstafel liegt über den Listen des Schrägdachs: nur auf dem Flachdach, dessen Typen die
+        ' Aufständerungen sind (der Typ-Handler zeigt sie für diese; ohne Typ in der Liste läuft er nicht).
+        Me.pAufstaenderung.Visible = (Me.Parent.Dachart = Galnelio.Typ.Dachart.FLACHDACH)
         Me.initGestellsystemAnzahlSchienenLagen(Me.Parent.Dachart, p_VorGewaehlteDacheineckung, dachkonstruktion)
         If p_Gestellsystem IsNot Nothing Then
             Dim typ As PVscout.Gestellsystem.Gestellsystemtyp = PVscout.Gestellsystem.GestellsystemManager.getGestellsystemTyp(p_Gestellsystem)

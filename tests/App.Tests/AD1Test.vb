@@ -73,6 +73,17 @@ Public Class AD1Test
             End Sub)
     End Sub
 
+    ''' <summary>MiveTro auf dem Ziegel-Satteldach: die Aufständerungstafel liegt nicht über den Schrägdach-Listen.</summary>
+    <Fact>
+    Public Sub MiveTro_Schraegdach_ohne_Aufstaenderungstafel()
+        MitBildschirm(Of PVscout.BaseGestellsystem.MiveTro, UserGestellsystemMiveTro)(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE,
+            Sub(b)
+                LiegtAuf(b, b.comboDachhaken)
+                Assert.True(b.comboDachhaken.Visible)
+                Assert.False(b.pAufstaenderung.Visible)
+            End Sub)
+    End Sub
+
     ''' <summary>
     ''' Obrotor auf dem Trapezblech-Satteldach: Typ- und Befestigerliste sind die platzierten, gefüllt (die Typen mit
     ''' den Trapez-Systemen dieses Dachs, die Befestiger von initBautenschutz, das nichts aufrief); Trapez LL und der dort
