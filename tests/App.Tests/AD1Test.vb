@@ -85,6 +85,20 @@ Public Class AD1Test
     End Sub
 
     ''' <summary>
+    ''' Das System, das der MiveTro-Bildschirm baut, auf dem Dach: jeder Arbeitsschritt (Füllen) kopiert das Dach über
+    ''' sein XML, und das System schrieb seine Belegung unter einem leeren Namen (ArgumentException, nichts gefüllt).
+    ''' </summary>
+    <Fact>
+    Public Sub MiveTro_Dach_mit_dem_System_des_Bildschirms_wird_kopiert()
+        MitBildschirm(Of PVscout.BaseGestellsystem.MiveTro, UserGestellsystemMiveTro)(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE,
+            Sub(b)
+                Dim dach = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                dach.Gestellsystem = CType(b.erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.MiveTro).IGestellsystem
+                Assert.NotNull(dach.Copy())
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Obrotor auf dem Trapezblech-Satteldach: Typ- und Befestigerliste sind die platzierten, gefüllt (die Typen mit
     ''' den Trapez-Systemen dieses Dachs, die Befestiger von initBautenschutz, das nichts aufrief); Trapez LL und der dort
     ''' gewählte Befestiger sind die des gebauten Trapez-Systems, und sein Modulfeld weist ihn auf 0,75 mm Blech nach.

@@ -687,7 +687,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 					Me.Holzschraube.ReadXml(p_reader)
 				Case c_XML_ELEMENT_HOLZSCHRAUBE_AKTIV
 					Me.HolzschraubeAktiv = XmlConvert.ToBoolean(p_reader.ReadElementString())
-				Case ""
+				Case c_XML_ELEMENT_GESTELLBELEGUNG
 					Me.jedeXteDk = XmlConvert.ToInt32(p_reader.ReadElementString())
 				Case c_XML_ELEMENT_BAUTENSCHUTZ
 					Me.Bautenschutz = New Bautenschutz
@@ -730,7 +730,7 @@ Namespace PVscout.Gestellsystem.MiveTro
 				writer.WriteEndElement()
 			End If
 			writer.WriteElementString(c_XML_ELEMENT_HOLZSCHRAUBE_AKTIV, XmlConvert.ToString(m_HolzschraubeAktiv))
-			writer.WriteElementString("", XmlConvert.ToString(m_jedeXteDk))
+			writer.WriteElementString(c_XML_ELEMENT_GESTELLBELEGUNG, XmlConvert.ToString(m_jedeXteDk))
 			If Me.Bautenschutz IsNot Nothing Then
 				writer.WriteStartElement(c_XML_ELEMENT_BAUTENSCHUTZ)
 				Me.Bautenschutz.WriteXml(writer)
