@@ -92,6 +92,8 @@ Public Class AD1Test
     Public Sub MiveTro_Dach_mit_dem_System_des_Bildschirms_wird_kopiert()
         MitBildschirm(Of PVscout.BaseGestellsystem.MiveTro, UserGestellsystemMiveTro)(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE,
             Sub(b)
+                ' ohne Haken, wie im Programm (keine MiveTro-Hakentabelle; ein Haken schriebe Felder unter verborgenen Namen)
+                b.comboDachhaken.SelectedIndex = -1
                 Dim dach = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
                 dach.Gestellsystem = CType(b.erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.MiveTro).IGestellsystem
                 Assert.NotNull(dach.Copy())
