@@ -39,14 +39,24 @@ class Erzeuge
         erzeugeRenvotro(z);
         erzeugeZenlalio(z);
         erzeugeElmenia(z);
+        erzeugeHaken(z);
+    }
+
+    // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
+    // getDatabaseHaken<Hersteller>. RALLATIX baut seine 14 Haken und 20 Schienentypen selbst
+    // (erzeugeBefestigungsmittel, erzeugeSchienenTypen; Friend-Modul, daher über Reflection gerufen);
+    // ohne Schienentypen baut sein Bildschirm kein System (erzeugeIGestellsystem nimmt den ersten).
+    static void erzeugeHaken(string z)
+    {
+        var rallatix = typeof(global::RALLATIX.Artikel.Haken).Assembly.GetType("ModDatenbankRALLATIX");
+        Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Artikel.Haken>>.startSerialize(z,
+            (List<global::RALLATIX.Artikel.Haken>)rallatix.GetMethod("erzeugeBefestigungsmittel").Invoke(null, null), XT.ORGINAL, false);
+        Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Typ.Schienentyp>>.startSerialize(z,
+            (List<global::RALLATIX.Typ.Schienentyp>)rallatix.GetMethod("erzeugeSchienenTypen").Invoke(null, null), XT.ORGINAL, false);
     }
 
     // ac1 (issue 14): die Artikeltabellen der Gestellsystem-Hersteller, die ihre Bildschirme lesen
-    // (Datenbank_<Hersteller>_<Klasse>.dat). Haken liefert keiner mit: der allgemeine Haken
-    // (Galnelio.Artikel.Haken.WriteXml) schreibt vier Felder unter verborgenen Namen
-    // (My.Resources.getValue(5046) ...), die keine XML-Namen sind; ein Dach, dessen System einen Haken
-    // hält, lässt sich dann nicht mehr kopieren (der Rückgängig-Schritt wirft), auch mit dem
-    // LANDANEX-Vorgabesystem jedes neuen Dachs ("SM Klemmen").
+    // (Datenbank_<Hersteller>_<Klasse>.dat).
     static T Artikel<T>(T a, string nr, string text) where T : Galnelio.Artikel.Artikel
     {
         a.Artikelnummer = nr; a.BestellNummer = nr; a.Beschreibung1 = new Galnelio.Datentypen.ArtikelText(text, text);

@@ -13,7 +13,7 @@ Public Class AC1Test
     ''' Legt die mitgelieferten Tabellen des Herstellers in einen eigenen Datenbankordner, öffnet den Rahmen, wählt den
     ''' Hersteller T und gibt dessen Bildschirm an p_Pruefe; danach leert p_Leeren die geladenen Listen.
     ''' </summary>
-    Private Shared Sub MitTabellen(Of T As PVscout.Dachzeichnung.BaseGestellsystem, B As Control)(ByVal p_Hersteller As String, ByVal p_Pruefe As Action(Of B), ByVal p_Leeren As Action)
+    Friend Shared Sub MitTabellen(Of T As PVscout.Dachzeichnung.BaseGestellsystem, B As Control)(ByVal p_Hersteller As String, ByVal p_Pruefe As Action(Of B), ByVal p_Leeren As Action)
         Dim ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "AC1Test_" & Guid.NewGuid().ToString("N"))
         Dim vorherPfad As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         Dim vorherProjekt = ModPVscout.g_projekt
