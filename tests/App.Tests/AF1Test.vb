@@ -20,6 +20,31 @@ Public Class AF1Test
                 Assert.Contains("5980802001", haken.Select(Function(h) h.Artikelnummer))
                 Dim gs = Assert.IsType(Of PVscout.BaseGestellsystem.RallaTix)(CType(b.Parent, FrmGestellsystem).Gestellsystem)
                 Assert.Equal(haken(0).Artikelnummer, CType(gs.Dachhaken, RALLATIX.Artikel.Haken).Artikelnummer)
+                Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+                ' gelegt: 4 Modulfelder je 2 Schienen
+                Assert.Equal(8, GestellsystemHerstellerTest.Lege(gs, bedarf, False, True).Count)
+            End Sub,
+            Sub()
+                ModDatenbankRALLATIX.getDatabaseHakenRALLATIX().Clear()
+                ModDatenbankRALLATIX.getDatabase_RALLATIXSchienentyp().Clear()
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Der Rückgängig-Schritt (UserDachZeichnung.DatenDachzeichungVorNeuemArbeitsschrittSpeichernZurueck) hält eine
+    ''' Kopie des Dachs (Verlauf, über Dachzeichnung.WriteXml/ReadXml): ein Dach mit dem RALLATIX-System und dem Haken der
+    ''' Tabelle wird kopiert (die Kopie warf, solange der Haken seine Felder unter Namen schrieb, die keine XML-Namen sind).
+    ''' </summary>
+    <Fact>
+    Public Sub Dach_mit_Haken_wird_fuer_den_Rueckgaengig_Schritt_kopiert()
+        AC1Test.MitTabellen(Of PVscout.BaseGestellsystem.RallaTix, UserGestellsystemRALLATIX)("RALLATIX",
+            Sub(b)
+                Dim gs = CType(CType(b.Parent, FrmGestellsystem).Gestellsystem, PVscout.BaseGestellsystem.RallaTix)
+                Dim dach = CType(ModPVscout.g_projekt.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung)
+                dach.BaseGestellsystem = gs
+                dach.Gestellsystem = gs.IGestellsystem
+                Dim schritt As New Galnelio.Dachzeichnung.Data.Verlauf(dach.ID, Galnelio.Dachzeichnung.Typ.ArbeitsSchritte.MODUL_PLATZIEREN, dach)
+                Assert.Equal(dach.Dacheindeckung, schritt.DatenDachzeichnung.Dacheindeckung)
             End Sub,
             Sub()
                 ModDatenbankRALLATIX.getDatabaseHakenRALLATIX().Clear()
