@@ -43,8 +43,9 @@ class Erzeuge
     }
 
     // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
-    // getDatabaseHaken<Hersteller>. RALLATIX baut seine 14 Haken und 20 Schienentypen selbst
-    // (erzeugeBefestigungsmittel, erzeugeSchienenTypen; Friend-Modul, daher über Reflection gerufen);
+    // getDatabaseHaken<Hersteller> (der Leser liest die Form, in der die Datei vorliegt). RALLATIX baut seine 14 Haken
+    // und 20 Schienentypen selbst (erzeugeBefestigungsmittel, erzeugeSchienenTypen; Friend-Modul, daher über
+    // Reflection gerufen);
     // ohne Schienentypen baut sein Bildschirm kein System (erzeugeIGestellsystem nimmt den ersten).
     static void erzeugeHaken(string z)
     {
@@ -53,6 +54,42 @@ class Erzeuge
             (List<global::RALLATIX.Artikel.Haken>)rallatix.GetMethod("erzeugeBefestigungsmittel").Invoke(null, null), XT.ORGINAL, false);
         Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Typ.Schienentyp>>.startSerialize(z,
             (List<global::RALLATIX.Typ.Schienentyp>)rallatix.GetMethod("erzeugeSchienenTypen").Invoke(null, null), XT.ORGINAL, false);
+
+        // Die übrigen bauen ihre Haken aus einer Tabelle in den Ressourcen (<Hersteller>_Befestigungsmittel), die hier
+        // nur ihren Namen hält: die Haken, die ihr Code nennt, mit den Dacheindeckungen, für die er sie nimmt.
+        var ziegel = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE;
+        var trapez = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH;
+        // LANDANEX: "SM Klemmen", mit dem GestellsystemManager jedes Schrägdach auf Dachpfannen belegt; TR-461018, der
+        // T-Schienen-Befestiger (Haken.istTRailBefestiger) des einlagigen Einlegesystems.
+        Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Haken>>.startSerialize(z, new List<global::LANDANEX.Artikel.Haken> {
+            Haken(new global::LANDANEX.Artikel.Haken(), "SM Klemmen", "LANDANEX", ziegel),
+            Haken(new global::LANDANEX.Artikel.Haken(), "TR-461018", "LANDANEX", ziegel) }, XT.XML, false);
+        // Renvotro: "Triton", der Haken des einlagigen Systems auf dem Schrägdach (GestellsystemManager).
+        Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Haken>>.startSerialize(z, new List<global::Renvotro.Artikel.Haken> {
+            Haken(new global::Renvotro.Artikel.Haken(), "Triton", "Renvotro", ziegel) }, XT.exml, false);
+        // Zenlalio: "Einlagig Standard" (Schrägdach), "TRfix Standard" (Trapezblech), wie der GestellsystemManager sie nimmt.
+        Galnelio.Helper.XML.Serialisation<List<global::Zenlalio.Artikel.Haken>>.startSerialize(z, new List<global::Zenlalio.Artikel.Haken> {
+            Haken(new global::Zenlalio.Artikel.Haken(), "Einlagig Standard", "Zenlalio", ziegel),
+            Haken(new global::Zenlalio.Artikel.Haken(), "TRfix Standard", "Zenlalio", trapez) }, XT.CSV_File, false);
+        // elmenia: "U 50/20/2", mit dem der GestellsystemManager Trapezblech und jede andere Eindeckung belegt.
+        Galnelio.Helper.XML.Serialisation<List<global::elmenia.Artikel.Haken>>.startSerialize(z, new List<global::elmenia.Artikel.Haken> {
+            Haken(new global::elmenia.Artikel.Haken(), "U 50/20/2", "elmenia", trapez, ziegel) }, XT.XML, false);
+        // MiveTro: die zwei Dachhaken (Haken.istHaken: 273644, 273660) und die zwei Befestiger auf der Eindeckung
+        // (MiveTro.istBefestiungAufDachEindeckung: IHAT.GP185, IHAT.GP135).
+        Galnelio.Helper.XML.Serialisation<List<global::MiveTro.Artikel.Haken>>.startSerialize(z, new List<global::MiveTro.Artikel.Haken> {
+            Haken(new global::MiveTro.Artikel.Haken(), "273644", "MiveTro", ziegel),
+            Haken(new global::MiveTro.Artikel.Haken(), "273660", "MiveTro", ziegel),
+            Haken(new global::MiveTro.Artikel.Haken(), "IHAT.GP185", "MiveTro", trapez),
+            Haken(new global::MiveTro.Artikel.Haken(), "IHAT.GP135", "MiveTro", trapez) }, XT.XML, false);
+    }
+
+    // Ein Haken, wie die erzeugeBefestigungsmittel der Hersteller ihn aus einer Tabellenzeile bauen.
+    static T Haken<T>(T h, string nr, string hersteller, params Galnelio.Typ.Dacheindeckung[] eindeckungen) where T : Galnelio.Artikel.Haken
+    {
+        Artikel(h, nr, nr);
+        h.Hersteller = hersteller; h.IstEigenerArtikel = false; h.Verpackungseinheit = 1;
+        typeof(T).GetProperty("GeeigneteDacheindeckungstypen").SetValue(h, new List<Galnelio.Typ.Dacheindeckung>(eindeckungen), null);
+        return h;
     }
 
     // ac1 (issue 14): die Artikeltabellen der Gestellsystem-Hersteller, die ihre Bildschirme lesen

@@ -300,6 +300,8 @@ Partial Public Class UserGestellsystemMiveTro
         Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = TryCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
         Dim dachkonstruktion As Galnelio.Typ.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
         If daten IsNot Nothing AndAlso daten.Dachkonstruktion IsNot Nothing Then dachkonstruktion = CType(daten.Dachkonstruktion, Galnelio.Typ.Dachkonstruktion)
+        ' Der Rahmen übergibt die Eindeckung nur dem Welvotia-Bildschirm: sonst die des aktuellen Dachs.
+        If p_VorGewaehlteDacheineckung Is Nothing AndAlso daten IsNot Nothing Then p_VorGewaehlteDacheineckung = CType(daten.Dacheindeckung, Galnelio.Typ.Dacheindeckung)
 
         Me.initGestellsystemAnzahlSchienenLagen(Me.Parent.Dachart, p_VorGewaehlteDacheineckung, dachkonstruktion)
         If p_Gestellsystem IsNot Nothing Then
