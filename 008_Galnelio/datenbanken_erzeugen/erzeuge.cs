@@ -39,6 +39,8 @@ class Erzeuge
         erzeugeRenvotro(z);
         erzeugeZenlalio(z);
         erzeugeElmenia(z);
+        erzeugeLANNELIA(z);
+        erzeugeSelraRio(z);
     }
 
     // ac1 (issue 14): die Artikeltabellen der Gestellsystem-Hersteller, die ihre Bildschirme lesen
@@ -115,6 +117,54 @@ class Erzeuge
                 schienen.Add(s);
             }
         Galnelio.Helper.XML.Serialisation<List<global::elmenia.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
+    }
+
+    // ah1 (issue 16): LANNELIA (ModDatenbankLANNELIA, Friend-Modul: über Reflection gerufen) baut seine Tabellen
+    // selbst: Schrauben, Schienen, Schienentypen, Haken, Unterkonstruktion und Klemmen aus den erzeuge-Funktionen.
+    // Dazu die zwei Schienentypen, die der Bildschirm unter ihrer Bezeichnung sucht und deren Namen er zeigt
+    // (UserGestellsystemLANNELIA: Trägerschiene "AluTraegerschiene", Grundprofil "KassetteAluMittelEinlagig").
+    // Die Leser nennen die Binärform; geschrieben wird XML, das sie ebenso lesen: Schienentyp.ReadXMLSelect
+    // überspringt vor den Profilarten den Leerraum, den nur die Textform hat.
+    static void erzeugeLANNELIA(string z)
+    {
+        var modul = typeof(global::LANNELIA.Typ.Schienentyp).Assembly.GetType("ModDatenbankLANNELIA");
+        var datum = new System.DateTime(2026, 12, 15);
+        var schrauben = (List<global::LANNELIA.Artikel.Schraube>)modul.GetMethod("erzeugeSchraube").Invoke(null, null);
+        var schienen = (List<global::LANNELIA.Artikel.Schiene>)modul.GetMethod("erzeugeSchienen").Invoke(null, null);
+        var haken = (List<global::LANNELIA.Artikel.Haken>)modul.GetMethod("erzeugeBefestigungsmittel").Invoke(null, null);
+        var uk = (List<global::LANNELIA.Artikel.Unterkonstruktion>)modul.GetMethod("erzeugeUkArtikel").Invoke(null, null);
+        var klemmen = (List<global::LANNELIA.Artikel.Klemme>)modul.GetMethod("erzeugeKlemmen").Invoke(null, null);
+        foreach (var a in schrauben) a.UpdateDatum = datum;
+        foreach (var a in schienen) a.UpdateDatum = datum;
+        foreach (var a in haken) a.UpdateDatum = datum;
+        foreach (var a in uk) a.UpdateDatum = datum;
+        foreach (var a in klemmen) a.UpdateDatum = datum;
+        var typen = (List<global::LANNELIA.Typ.Schienentyp>)modul.GetMethod("erzeugeSchienenTypen").Invoke(null, null);
+        typen.Add(new global::LANNELIA.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil },
+            new Galnelio.Datentypen.ArtikelText("Alu-Trägerschiene", "", "", "", "", ""), false, "AluTraegerschiene", "AluTraegerschiene"));
+        typen.Add(new global::LANNELIA.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Basisprofil },
+            new Galnelio.Datentypen.ArtikelText("Kassette Alu Mittel einlagig", "", "", "", "", ""), false, "KassetteAluMittelEinlagig", "KassetteAluMittelEinlagig"));
+        Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Haken>>.startSerialize(z, haken, XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
+    }
+
+    // ah1 (issue 16): SelraRio (ModDatenbankSelraRio) baut seine Stützen und seine Unterkonstruktion selbst
+    // (erzeugestuetze, erzeugeUnterkunstruktion); die Modulprüfung sucht die Stütze des Moduls darin
+    // (getStuetzeZuPvModul über getZuordnungStuetze).
+    static void erzeugeSelraRio(string z)
+    {
+        var modul = typeof(global::SelraRio.Artikel.Stuetze).Assembly.GetType("ModDatenbankSelraRio");
+        var datum = new System.DateTime(2026, 12, 15);
+        var stuetzen = (List<global::SelraRio.Artikel.Stuetze>)modul.GetMethod("erzeugestuetze").Invoke(null, null);
+        var uk = (List<global::SelraRio.Artikel.Unterkonstruktion>)modul.GetMethod("erzeugeUnterkunstruktion").Invoke(null, null);
+        foreach (var a in stuetzen) a.UpdateDatum = datum;
+        foreach (var a in uk) a.UpdateDatum = datum;
+        Galnelio.Helper.XML.Serialisation<List<global::SelraRio.Artikel.Stuetze>>.startSerialize(z, stuetzen, XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<global::SelraRio.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
     }
 
     // l1 (issue 18): zwei allgemeine AC-Speicher (5 und 10 kWh) für die Speicherwahl, wie getAkkuDatabase sie liest.

@@ -1,4 +1,4 @@
-Imports Galnelio
+﻿Imports Galnelio
 
 Partial Public Class UserGestellsystemLANNELIA
     Implements IUserGestellsystemTyp
@@ -63,6 +63,7 @@ Partial Public Class UserGestellsystemLANNELIA
         ' The hook list is rebuilt from the current roof covering before the stored hook is looked
         ' up, so a stored hook that does not suit this covering cannot be found.
         Me.initDachhaken(l_Daten.Dacheindeckung)
+        Me.initSchrauben()
 
         ' A system of another maker is not read. A new LANNELIA system carrying only the given sun
         ' angle takes its place, and its layer flags decide the type shown.
@@ -81,6 +82,8 @@ Partial Public Class UserGestellsystemLANNELIA
         End If
         Me.labBefestigungsmittel.Enabled = Not l_IstFlachdach
         Me.comboDachhaken.Enabled = Not l_IstFlachdach
+
+        Me.initGestellsystemAnzahlSchienenLagen(l_Daten.Dachart, l_Daten.Dacheindeckung)
 
         'Prüfen ob ein einlagiges oder zweilagiges Gestellsystem vorliegt
         If l_LANNELIAGestellsystem.istEinlagig Then
@@ -121,8 +124,7 @@ Partial Public Class UserGestellsystemLANNELIA
                 Next
             End If
         End If
-        ' The screw list is not refilled here. If the stored screw is not among the current items,
-        ' the first screw is used, if there is one.
+        ' If the stored screw is not among the current items, the first screw is used, if there is one.
         If Me.comboHolzschrauben.SelectedIndex = -1 Then
             If Me.comboHolzschrauben.Items.Count > 0 Then
                 Me.comboHolzschrauben.SelectedIndex = 0
