@@ -133,13 +133,22 @@ Public Class HerstellerGruppeBCTest
     End Sub
 
     ' LANNELIA Einlagig: die Schiene nimmt das System selbst aus der Datenbank (kurze Microrail);
-    ' hier wird sie mit ihrer Spannweitentabelle gesetzt.
+    ' hier wird sie mit ihrer Spannweitentabelle gesetzt. Ohne die Klemmentabelle des Anwenders (ah1: sie wird
+    ' mitgeliefert; mit ihr legt das Feld die Module im Abstand ihrer Mittelklemme, die Schienen werden kürzer).
     <Fact>
     Public Sub LANNELIA_Einlagig_legt_zwei_Schienen_und_vier_Haken()
-        Dim l_basis As New PVscout.BaseGestellsystem.LANNELIA()
-        l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, Modul(), 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False, New Global.LANNELIA.Artikel.Haken(), Nothing)
-        DirectCast(l_basis.IGestellsystem, PVscout.Gestellsystem.LANNELIA.EinlagigesKlemmsystem).Schienentyp = New Global.LANNELIA.Typ.Schienentyp(Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "LANNELIA_Microrailsystem_M_Kurzx", "Icon")
-        PruefeEinlagigesFeld(l_basis)
+        Dim l_vorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Try
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "HerstellerGruppeBCTest_" & Guid.NewGuid().ToString("N")))
+            ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA().Clear()
+            Dim l_basis As New PVscout.BaseGestellsystem.LANNELIA()
+            l_basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, Modul(), 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False, New Global.LANNELIA.Artikel.Haken(), Nothing)
+            DirectCast(l_basis.IGestellsystem, PVscout.Gestellsystem.LANNELIA.EinlagigesKlemmsystem).Schienentyp = New Global.LANNELIA.Typ.Schienentyp(Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "LANNELIA_Microrailsystem_M_Kurzx", "Icon")
+            PruefeEinlagigesFeld(l_basis)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_vorher)
+            ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA().Clear()
+        End Try
     End Sub
 
     ' IXRATEC Relay Einlagig, wie GestellsystemManager es für ein Ziegeldach erzeugt (19, Schiene
