@@ -104,7 +104,7 @@ Public Class AH1Test
     ''' LANNELIA auf dem Ziegeldach: die Typliste (einlagig, zweilagig) und die Holzschrauben füllen sich
     ''' (initGestellsystemAnzahlSchienenLagen, initSchrauben), die Haken sind die drei für Ziegel der Tabelle,
     ''' die Trägerschiene zeigt ihren Namen aus der Schienentyp-Tabelle; OK baut das einlagige System mit dem
-    ''' gewählten Haken.
+    ''' gewählten Haken, der 4 Module mit 8 Schienen belegt; der zweite Typ der Liste baut das zweilagige System.
     ''' </summary>
     <Fact>
     Public Sub LANNELIA_im_Rahmen_fuellt_die_Listen_und_OK_baut_das_System()
@@ -120,6 +120,10 @@ Public Class AH1Test
                 Assert.IsType(Of PVscout.Gestellsystem.LANNELIA.EinlagigesKlemmsystem)(neu.IGestellsystem)
                 Assert.Same(gui.comboDachhaken.SelectedItem, neu.Dachhaken)
                 Assert.Equal(8, Lege(neu).Count)
+                gui.comboGestellsystemTyp.SelectedIndex = 1
+                Dim zwei = DirectCast(CType(gui, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.LANNELIA)
+                Assert.IsType(Of PVscout.Gestellsystem.LANNELIA.ZweilagigesKlemmsystem)(zwei.IGestellsystem)
+                Assert.Equal(2, zwei.AnzahlSchienenLagen)
             End Sub, AddressOf LeereLANNELIA)
     End Sub
 
