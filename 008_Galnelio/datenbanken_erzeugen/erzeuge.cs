@@ -39,6 +39,7 @@ class Erzeuge
         erzeugeRenvotro(z);
         erzeugeZenlalio(z);
         erzeugeElmenia(z);
+        erzeugeLanvotra(z);
     }
 
     // ac1 (issue 14): die Artikeltabellen der Gestellsystem-Hersteller, die ihre Bildschirme lesen
@@ -285,5 +286,18 @@ class Erzeuge
             kabel.Add(k);
         }
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.KabelStrecke>>.startSerialize(z, kabel, XT.XML, false);
+    }
+
+    // Lanvotra (ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp): die vier Schienentypen, die
+    // Schienentyp.getSchienentypen nach ihrer Bezeichnung sucht (Medium und Strong, beim Plan-System
+    // Little Plan und Plan), Modul- und Basisprofil, wie erzeugeSchienenTypen sie baut.
+    static void erzeugeLanvotra(string z)
+    {
+        var typen = new List<global::Lanvotra.Typ.Schienentyp>();
+        foreach (var b in new[] { global::Lanvotra.Typ.Schienentyp.c_Typ_Medium, global::Lanvotra.Typ.Schienentyp.c_Typ_Strong,
+                                  global::Lanvotra.Typ.Schienentyp.c_Typ_Little_Plan, global::Lanvotra.Typ.Schienentyp.c_Typ_Plan })
+            typen.Add(new global::Lanvotra.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil },
+                new Galnelio.Datentypen.ArtikelText(b, b, b, b, b, string.Empty), false, b, b));
+        Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
     }
 }

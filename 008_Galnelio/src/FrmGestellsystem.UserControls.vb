@@ -10,7 +10,7 @@ Partial Public Class UserGestellsystemLanvotra
 	''' <summary>
 	''' Builds the mounting system from the project loads, the roof data and the module. If
 	''' p_DatenVonOberflaecheUbernehmen is False, hook, rails, fastener and clamp flags stay Nothing
-	''' or False. The system type is still read from dd_gestellTyp.
+	''' or False. The system type is still read from comboGestellsystemTyp.
 	''' </summary>
 	Public Function erstelleGestellsystemVonGUI(p_DatenVonOberflaecheUbernehmen As Boolean) As PVscout.Dachzeichnung.BaseGestellsystem Implements IUserGestellsystemTyp.erstelleGestellsystemVonGUI
 		Dim gestellsystem As PVscout.BaseGestellsystem.Lanvotra = New PVscout.BaseGestellsystem.Lanvotra
@@ -39,25 +39,25 @@ Partial Public Class UserGestellsystemLanvotra
 
 		If p_DatenVonOberflaecheUbernehmen Then
 
-			If dd_gestellTyp.SelectedIndex <> -1 Then
+			If comboGestellsystemTyp.SelectedIndex <> -1 Then
 				' Variants are numbered from 1, so list index 0 becomes variant 1.
-				gestellsystem.GestellsystemVariante = dd_gestellTyp.SelectedIndex + 1
+				gestellsystem.GestellsystemVariante = comboGestellsystemTyp.SelectedIndex + 1
 			End If
 
 			If Me.Parent.nudAnzahlReihen.Visible Then
 				gestellsystem.AnzahlReihen = CInt(Me.Parent.nudAnzahlReihen.Value)
 			End If
 
-			If comboDBHaken.SelectedIndex <> -1 Then
-				dbhaken = DirectCast(comboDBHaken.SelectedItem, Lanvotra.Artikel.Haken)
+			If comboDachhaken.SelectedIndex <> -1 Then
+				dbhaken = DirectCast(comboDachhaken.SelectedItem, Lanvotra.Artikel.Haken)
 			End If
 
-			If comboSchienentyp.SelectedIndex <> -1 Then
-				schienentyp = DirectCast(comboSchienentyp.SelectedItem, Lanvotra.Typ.Schienentyp)
+			If comboTraegerProfilArt.SelectedIndex <> -1 Then
+				schienentyp = DirectCast(comboTraegerProfilArt.SelectedItem, Lanvotra.Typ.Schienentyp)
 			End If
 
-			If comboSchienentypAuflast.SelectedIndex <> -1 Then
-				schienentypAuflast = DirectCast(comboSchienentypAuflast.SelectedItem, Lanvotra.Typ.Schienentyp)
+			If comboGrundProfilArt.SelectedIndex <> -1 Then
+				schienentypAuflast = DirectCast(comboGrundProfilArt.SelectedItem, Lanvotra.Typ.Schienentyp)
 			End If
 
 			' A hidden checkbox counts as unchecked even if its Checked state is True.
@@ -68,47 +68,47 @@ Partial Public Class UserGestellsystemLanvotra
 			' On trapezoidal sheet roofs the same combo holds BefestigungselementBfmTrapez items
 			' instead. The TypeOf check keeps those from being taken as a screw.
 			If datenDachzeichnung.Dacheindeckung <> Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
-				If comboBefestigungsmittel.SelectedIndex <> -1 Then
-					If TypeOf comboBefestigungsmittel.SelectedItem Is Lanvotra.Artikel.Schraube Then
-						bfmSchraube = DirectCast(comboBefestigungsmittel.SelectedItem, Lanvotra.Artikel.Schraube)
+				If comboHolzschraube.SelectedIndex <> -1 Then
+					If TypeOf comboHolzschraube.SelectedItem Is Lanvotra.Artikel.Schraube Then
+						bfmSchraube = DirectCast(comboHolzschraube.SelectedItem, Lanvotra.Artikel.Schraube)
 					End If
 				End If
 			End If
 
-			If comboKlemmsystem.SelectedIndex <> -1 Then
+			If comboModulKlemmen.SelectedIndex <> -1 Then
 				' For frameless modules only LAMINAT_ALUMINIUM_ELOXIERT counts as anodised, and
 				' klemmsystemSet always stays False.
 				If modul.Modulrahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then
-					If DirectCast(comboKlemmsystem.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.LAMINAT_ALUMINIUM_ELOXIERT Then
+					If DirectCast(comboModulKlemmen.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.LAMINAT_ALUMINIUM_ELOXIERT Then
 						klemmsystemEloxiert = True
 					End If
 				Else
 					' ALUMINIUM_ELOXIERT_SET matches both checks, so it sets both the anodised
 					' flag and the set flag.
-					If DirectCast(comboKlemmsystem.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.ALUMINIUM_ELOXIERT OrElse
-						DirectCast(comboKlemmsystem.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.ALUMINIUM_ELOXIERT_SET Then
+					If DirectCast(comboModulKlemmen.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.ALUMINIUM_ELOXIERT OrElse
+						DirectCast(comboModulKlemmen.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.ALUMINIUM_ELOXIERT_SET Then
 						klemmsystemEloxiert = True
 					End If
-					If DirectCast(comboKlemmsystem.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.ALUMINIUM_SET OrElse
-						DirectCast(comboKlemmsystem.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.ALUMINIUM_ELOXIERT_SET Then
+					If DirectCast(comboModulKlemmen.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.ALUMINIUM_SET OrElse
+						DirectCast(comboModulKlemmen.SelectedItem, Lanvotra.Typ.Klemmsystem) = Lanvotra.Typ.Klemmsystem.ALUMINIUM_ELOXIERT_SET Then
 						klemmsystemSet = True
 					End If
 				End If
 			End If
 
 			If datenDachzeichnung.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
-				If comboBefestigungsmittel.SelectedIndex <> -1 Then
-					dbbfmtrapez = DirectCast(comboBefestigungsmittel.SelectedItem, Lanvotra.Typ.BefestigungselementBfmTrapez)
+				If comboHolzschraube.SelectedIndex <> -1 Then
+					dbbfmtrapez = DirectCast(comboHolzschraube.SelectedItem, Lanvotra.Typ.BefestigungselementBfmTrapez)
 				End If
 			End If
 
 		End If
 
-		If DirectCast(dd_gestellTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_EINLAGIG Then
+		If DirectCast(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_EINLAGIG Then
 			gestellsystem.setzeBefestigungsSysteme(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, anstellwinkel, datenDachzeichnung.AnzahlBelegteMontageflaechen, datenDachzeichnung.DichtfahnenLaenge_mm, dbhaken, bfmSchraube, reservekraftBerechnung, schienentyp, schienentypAuflast, klemmsystemEloxiert, dbbfmtrapez, klemmsystemSet)
-		ElseIf DirectCast(dd_gestellTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_ZWEILAGIG Then
+		ElseIf DirectCast(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_ZWEILAGIG Then
 			gestellsystem.setzeBefestigungsSysteme(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, anstellwinkel, datenDachzeichnung.AnzahlBelegteMontageflaechen, datenDachzeichnung.DichtfahnenLaenge_mm, dbhaken, bfmSchraube, reservekraftBerechnung, schienentyp, schienentypAuflast, klemmsystemEloxiert, dbbfmtrapez, klemmsystemSet)
-		ElseIf DirectCast(dd_gestellTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN Then
+		ElseIf DirectCast(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN Then
 			gestellsystem.setzeBefestigungsSysteme(Galnelio.Typ.Gestellsystem.Einlegesystem, modul, windlast_kN_pro_m2, schneelast_kN_pro_m2, anstellwinkel, datenDachzeichnung.AnzahlBelegteMontageflaechen, datenDachzeichnung.DichtfahnenLaenge_mm, dbhaken, bfmSchraube, reservekraftBerechnung, schienentyp, schienentypAuflast, klemmsystemEloxiert, dbbfmtrapez, klemmsystemSet)
 		Else
 			' Any type not matched above is calculated as a single-layer clamp system.
@@ -197,29 +197,29 @@ Partial Public Class UserGestellsystemLanvotra
 																p_Eindeckung As Galnelio.Typ.Dacheindeckung)
 
 		' The list is cleared first, so repeated calls do not add duplicates.
-		dd_gestellTyp.Items.Clear()
+		comboGestellsystemTyp.Items.Clear()
 		For Each gestellTyp As PVscout.Gestellsystem.Gestellsystemtyp In
 			PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.Lanvotra,
 																																	p_Dachart,
 																																	p_Eindeckung)
 
-			dd_gestellTyp.Items.Add(gestellTyp)
+			comboGestellsystemTyp.Items.Add(gestellTyp)
 		Next
 	End Sub
 
 
 	Private Sub initDachhaken(p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, istPlan As Boolean)
 
-		comboDBHaken.Items.Clear()
+		comboDachhaken.Items.Clear()
 
 		For Each db_haken As Lanvotra.Artikel.Haken In getBFMsFuerDacheindeckung(p_Dacheindeckung)
 
 			' Only hooks whose plan-hook flag matches istPlan are offered.
 			If istPlan = db_haken.istPlan() Then
 				If db_haken.istPlan() Then
-					comboDBHaken.Items.Add(db_haken)
+					comboDachhaken.Items.Add(db_haken)
 				Else
-					comboDBHaken.Items.Add(db_haken)
+					comboDachhaken.Items.Add(db_haken)
 				End If
 			End If
 
@@ -227,8 +227,8 @@ Partial Public Class UserGestellsystemLanvotra
 
 		' Preselects the first hook. If the list is empty, nothing is selected, and the hook
 		' passed to the calculation stays Nothing.
-		If comboDBHaken.Items.Count > 0 Then
-			comboDBHaken.SelectedIndex = 0
+		If comboDachhaken.Items.Count > 0 Then
+			comboDachhaken.SelectedIndex = 0
 		End If
 
 	End Sub

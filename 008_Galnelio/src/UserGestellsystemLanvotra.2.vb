@@ -35,26 +35,26 @@ Partial Public Class UserGestellsystemLanvotra
         End If
 
         ' Flachdach: keine Haken
-        Me.lblHaken.Enabled = Not istFlachdach
-        Me.cmbHaken.Enabled = Not istFlachdach
+        Me.labBefestigungsmittel.Enabled = Not istFlachdach
+        Me.comboDachhaken.Enabled = Not istFlachdach
 
         istPlan = False
 
         ' Runs before the variant and item lookups below, so those searches see the lists as
         ' filled for this roof type and covering.
-        Me.SetVorauswahl(DirectCast(Me.ParentForm, FrmGestellsystem).Dachart, daten.Dacheindeckung)
+        Me.initGestellsystemTyp(DirectCast(Me.ParentForm, FrmGestellsystem).Dachart, daten.Dacheindeckung)
 
         ' Systemvariante
         If g.IstEinlagig Then
-            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_EINLAGIG.ToString()
+            Me.comboGestellsystemTyp.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_EINLAGIG.ToString()
         ElseIf g.IstZweilagig Then
-            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_ZWEILAGIG.ToString()
+            Me.comboGestellsystemTyp.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_ZWEILAGIG.ToString()
         ElseIf g.IstPlan Then
-            Me.cmbGestellsystem.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN.ToString()
+            Me.comboGestellsystemTyp.Text = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN.ToString()
             istPlan = True
         Else
             ' No known variant, so the first entry is shown.
-            Me.cmbGestellsystem.SelectedIndex = 0
+            Me.comboGestellsystemTyp.SelectedIndex = 0
         End If
 
         ' Runs after the variant is read, because the plan variant is passed in as a flag.
@@ -62,52 +62,52 @@ Partial Public Class UserGestellsystemLanvotra
 
         ' Haken ...
         If g.Dachhaken IsNot Nothing Then
-            If Me.cmbHaken.Items.Count > 0 Then
-                For i As Integer = 0 To Me.cmbHaken.Items.Count - 1
-                    If g.Dachhaken.Equals(CType(Me.cmbHaken.Items(i), Lanvotra.Artikel.Haken)) Then
-                        Me.cmbHaken.SelectedIndex = i
+            If Me.comboDachhaken.Items.Count > 0 Then
+                For i As Integer = 0 To Me.comboDachhaken.Items.Count - 1
+                    If g.Dachhaken.Equals(CType(Me.comboDachhaken.Items(i), Lanvotra.Artikel.Haken)) Then
+                        Me.comboDachhaken.SelectedIndex = i
                         Exit For
                     End If
                 Next
             End If
         End If
-        If Me.cmbHaken.SelectedIndex = -1 Then
-            If Me.cmbHaken.Items.Count > 0 Then
-                Me.cmbHaken.SelectedIndex = 0
+        If Me.comboDachhaken.SelectedIndex = -1 Then
+            If Me.comboDachhaken.Items.Count > 0 Then
+                Me.comboDachhaken.SelectedIndex = 0
             End If
         End If
 
         ' einlagige Schiene
         If g.SchienentypEinlagig IsNot Nothing Then
-            If Me.cmbEinlagig.Items.Count > 0 Then
-                For i As Integer = 0 To Me.cmbEinlagig.Items.Count - 1
-                    If CType(Me.cmbEinlagig.Items(i), Lanvotra.Typ.Schienentyp).Equals(g.SchienentypEinlagig) Then
-                        Me.cmbEinlagig.SelectedIndex = i
+            If Me.comboTraegerProfilArt.Items.Count > 0 Then
+                For i As Integer = 0 To Me.comboTraegerProfilArt.Items.Count - 1
+                    If CType(Me.comboTraegerProfilArt.Items(i), Lanvotra.Typ.Schienentyp).Equals(g.SchienentypEinlagig) Then
+                        Me.comboTraegerProfilArt.SelectedIndex = i
                         Exit For
                     End If
                 Next
             End If
         End If
-        If Me.cmbEinlagig.SelectedIndex = -1 Then
-            If Me.cmbEinlagig.Items.Count > 0 Then
-                Me.cmbEinlagig.SelectedIndex = 0
+        If Me.comboTraegerProfilArt.SelectedIndex = -1 Then
+            If Me.comboTraegerProfilArt.Items.Count > 0 Then
+                Me.comboTraegerProfilArt.SelectedIndex = 0
             End If
         End If
 
         ' zweilagige Schiene
         If g.SchienentypZweilagig IsNot Nothing Then
-            If Me.cmbZweilagig.Items.Count > 0 Then
-                For i As Integer = 0 To Me.cmbZweilagig.Items.Count - 1
-                    If CType(Me.cmbZweilagig.Items(i), Lanvotra.Typ.Schienentyp).Equals(g.SchienentypZweilagig) Then
-                        Me.cmbZweilagig.SelectedIndex = i
+            If Me.comboGrundProfilArt.Items.Count > 0 Then
+                For i As Integer = 0 To Me.comboGrundProfilArt.Items.Count - 1
+                    If CType(Me.comboGrundProfilArt.Items(i), Lanvotra.Typ.Schienentyp).Equals(g.SchienentypZweilagig) Then
+                        Me.comboGrundProfilArt.SelectedIndex = i
                         Exit For
                     End If
                 Next
             End If
         End If
-        If Me.cmbZweilagig.SelectedIndex = -1 Then
-            If Me.cmbZweilagig.Items.Count > 0 Then
-                Me.cmbZweilagig.SelectedIndex = 0
+        If Me.comboGrundProfilArt.SelectedIndex = -1 Then
+            If Me.comboGrundProfilArt.Items.Count > 0 Then
+                Me.comboGrundProfilArt.SelectedIndex = 0
             End If
         End If
 
@@ -117,18 +117,18 @@ Partial Public Class UserGestellsystemLanvotra
 
         ' Klemmen
         If g.Modulklemmen IsNot Nothing Then
-            If Me.cmbKlemmenEinlagig.Items.Count > 0 Then
-                For i As Integer = 0 To Me.cmbKlemmenEinlagig.Items.Count - 1
-                    If CType(Me.cmbKlemmenEinlagig.Items(i), Lanvotra.Typ.Klemmsystem).Equals(g.Modulklemmen) Then
-                        Me.cmbKlemmenEinlagig.SelectedIndex = i
+            If Me.comboModulKlemmen.Items.Count > 0 Then
+                For i As Integer = 0 To Me.comboModulKlemmen.Items.Count - 1
+                    If CType(Me.comboModulKlemmen.Items(i), Lanvotra.Typ.Klemmsystem).Equals(g.Modulklemmen) Then
+                        Me.comboModulKlemmen.SelectedIndex = i
                         Exit For
                     End If
                 Next
             End If
         End If
-        If Me.cmbKlemmenEinlagig.SelectedIndex = -1 Then
-            If Me.cmbKlemmenEinlagig.Items.Count > 0 Then
-                Me.cmbKlemmenEinlagig.SelectedIndex = 0
+        If Me.comboModulKlemmen.SelectedIndex = -1 Then
+            If Me.comboModulKlemmen.Items.Count > 0 Then
+                Me.comboModulKlemmen.SelectedIndex = 0
             End If
         End If
 
@@ -139,10 +139,10 @@ Partial Public Class UserGestellsystemLanvotra
         ' as Artikel. The horizontal-cut box is set only outside trapezoidal sheet.
         If DachEindeckungNeu = Dacheindeckung.TRAPEZBLECH Then
             If g.BefestigungselementBfmTrapez IsNot Nothing Then
-                If Me.cmbBefestigung.Items.Count > 0 Then
-                    For i As Integer = 0 To Me.cmbBefestigung.Items.Count - 1
-                        If CType(Me.cmbBefestigung.Items(i), Lanvotra.Typ.BefestigungselementBfmTrapez).Equals(g.BefestigungselementBfmTrapez) Then
-                            Me.cmbBefestigung.SelectedIndex = i
+                If Me.comboHolzschraube.Items.Count > 0 Then
+                    For i As Integer = 0 To Me.comboHolzschraube.Items.Count - 1
+                        If CType(Me.comboHolzschraube.Items(i), Lanvotra.Typ.BefestigungselementBfmTrapez).Equals(g.BefestigungselementBfmTrapez) Then
+                            Me.comboHolzschraube.SelectedIndex = i
                             Exit For
                         End If
                     Next
@@ -151,10 +151,10 @@ Partial Public Class UserGestellsystemLanvotra
         Else
             Me.CheckBoxHorizontalschnitt.Checked = g.Horizontalschnitt
             If g.Befestigungselement IsNot Nothing Then
-                If Me.cmbBefestigung.Items.Count > 0 Then
-                    For i As Integer = 0 To Me.cmbBefestigung.Items.Count - 1
-                        If CType(Me.cmbBefestigung.Items(i), Lanvotra.Artikel.Artikel).Equals(g.Befestigungselement) Then
-                            Me.cmbBefestigung.SelectedIndex = i
+                If Me.comboHolzschraube.Items.Count > 0 Then
+                    For i As Integer = 0 To Me.comboHolzschraube.Items.Count - 1
+                        If CType(Me.comboHolzschraube.Items(i), Lanvotra.Artikel.Artikel).Equals(g.Befestigungselement) Then
+                            Me.comboHolzschraube.SelectedIndex = i
                             Exit For
                         End If
                     Next
@@ -166,9 +166,9 @@ Partial Public Class UserGestellsystemLanvotra
         ' call leaves it.
         Me.BefestigungDisplayMgr()
 
-        If Me.cmbBefestigung.SelectedIndex = -1 Then
-            If Me.cmbBefestigung.Items.Count > 0 Then
-                Me.cmbBefestigung.SelectedIndex = 0
+        If Me.comboHolzschraube.SelectedIndex = -1 Then
+            If Me.comboHolzschraube.Items.Count > 0 Then
+                Me.comboHolzschraube.SelectedIndex = 0
             End If
         End If
 
@@ -202,35 +202,34 @@ Partial Public Class UserGestellsystemLanvotra
     ' Die folgenden Werte und Routinen sind aus ihren Aufrufern in diesem Bildschirm geschrieben.
     Public Property TextID As String
 
-    ' Bietet die Lanvotra-Systeme an, die zu Dachart und Eindeckung passen.
-    Private Sub SetVorauswahl(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung)
-        Me.dd_gestellTyp.Items.Clear()
-        For Each typ As PVscout.Gestellsystem.Gestellsystemtyp In PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.Lanvotra, p_Dachart, p_Dacheindeckung)
-            Me.dd_gestellTyp.Items.Add(typ)
-        Next
-        If Me.dd_gestellTyp.Items.Count > 0 Then Me.dd_gestellTyp.SelectedIndex = 0
-    End Sub
-
-    ' Den Horizontalschnitt gibt es nur beim Plan-System.
+    ' Den Horizontalschnitt gibt es nur beim Plan-System; die Haken (initDachhaken) und die Schienentypen
+    ' (Schienentyp.getSchienentypen) für Eindeckung und Plan-Kennung, bevor der Aufrufer darin die des Systems sucht.
     Private Sub SystemAnzeigeAnpassen(ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_IstPlan As Boolean)
         Me.CheckBoxHorizontalschnitt.Visible = p_IstPlan
+        Me.initDachhaken(p_Dacheindeckung, p_IstPlan)
+        Me.comboTraegerProfilArt.Items.Clear()
+        Me.comboGrundProfilArt.Items.Clear()
+        For Each s As Global.Lanvotra.Typ.Schienentyp In Global.Lanvotra.Typ.Schienentyp.getSchienentypen(p_Dacheindeckung, p_IstPlan)
+            Me.comboTraegerProfilArt.Items.Add(s)
+            Me.comboGrundProfilArt.Items.Add(s)
+        Next
     End Sub
 
     ' Bietet die Klemmsysteme passend zum Rahmen des Moduls an.
     Private Sub SetPVModul(ByVal p_PVModul As Galnelio.Artikel.PVModul)
-        Me.comboKlemmsystem.Items.Clear()
+        Me.comboModulKlemmen.Items.Clear()
         Dim liste As Global.Lanvotra.Typ.Klemmsystem() = Global.Lanvotra.Typ.Klemmsystem.getKlemmsysteme()
         If p_PVModul IsNot Nothing AndAlso p_PVModul.Rahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then liste = Global.Lanvotra.Typ.Klemmsystem.getKlemmsystemeRahmen()
         If p_PVModul IsNot Nothing AndAlso p_PVModul.Rahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then liste = Global.Lanvotra.Typ.Klemmsystem.getKlemmsystemeRahmenlos()
         For Each k As Global.Lanvotra.Typ.Klemmsystem In liste
-            Me.comboKlemmsystem.Items.Add(k)
+            Me.comboModulKlemmen.Items.Add(k)
         Next
-        If Me.comboKlemmsystem.Items.Count > 0 Then Me.comboKlemmsystem.SelectedIndex = 0
+        If Me.comboModulKlemmen.Items.Count > 0 Then Me.comboModulKlemmen.SelectedIndex = 0
     End Sub
 
     ' Die Befestigung wird nur gewählt, wenn es eine gibt.
     Private Sub BefestigungDisplayMgr()
-        Me.cmbBefestigung.Enabled = Me.cmbBefestigung.Items.Count > 0
+        Me.comboHolzschraube.Enabled = Me.comboHolzschraube.Items.Count > 0
     End Sub
 #End Region
 

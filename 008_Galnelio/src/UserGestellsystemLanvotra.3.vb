@@ -9,7 +9,7 @@ Partial Public Class UserGestellsystemLanvotra
 
 #Region "Funktionen GUI"
 
-    Private Sub comboModulKlemmen_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub comboModulKlemmen_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comboModulKlemmen.SelectedIndexChanged
         ' Stop when nothing is selected, so the cast below never sees an empty selection.
         If comboModulKlemmen.SelectedIndex = -1 Then Exit Sub
         Try
@@ -33,7 +33,7 @@ Partial Public Class UserGestellsystemLanvotra
 
     End Sub
 
-    Private Sub comboGestellsystemTyp_SelectedIndexChanged(p_sender As Object, p_e As EventArgs)
+    Private Sub comboGestellsystemTyp_SelectedIndexChanged(p_sender As Object, p_e As EventArgs) Handles comboGestellsystemTyp.SelectedIndexChanged
         Dim da As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
         Dim isDiv As Boolean = False
 
@@ -101,14 +101,14 @@ Partial Public Class UserGestellsystemLanvotra
         End If
     End Sub
 
-    Private Sub comboDachhaken_SelectedIndexChanged(p_sender As Object, p_e As EventArgs)
+    Private Sub comboDachhaken_SelectedIndexChanged(p_sender As Object, p_e As EventArgs) Handles comboDachhaken.SelectedIndexChanged
         toggleDachhaken()
         controlDachhaken()
         ' Runs last, so it reads the hook selection as it stands after the two calls above.
         setHolzSchraubenSichtbarUndOderAktiv()
     End Sub
 
-    Private Sub cbHolzschraube_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub cbHolzschraube_CheckedChanged(sender As Object, e As EventArgs) Handles cbHolzschraube.CheckedChanged
         ' A forced check on Trapezblech reaches this handler too and enables the combo.
         comboHolzschraube.Enabled = cbHolzschraube.Checked
     End Sub

@@ -6,226 +6,211 @@ Partial Class UserGestellsystemLanvotra
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.CheckBoxLanguageOption = New Galnelio.Controls.CheckBoxLanguage()
-        Me.ComboBoxAbstand = New Galnelio.Controls.ComboBox()
-        Me.LabelLanguageAbstand = New Galnelio.Controls.LabelLanguage()
-        Me.LabelDescriptionValueUnitLanguageWinkel = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
-        Me.ComboBoxVariante = New Galnelio.Controls.ComboBox()
-        Me.LabelLanguageVariante = New Galnelio.Controls.LabelLanguage()
-        Me.ComboBoxLanguageReihe = New Galnelio.Controls.ComboBoxLanguage()
-        Me.ComboBoxAusrichtung = New Galnelio.Controls.ComboBox()
-        Me.LabelLanguageAusrichtung = New Galnelio.Controls.LabelLanguage()
-        Me.LabelLanguageHinweis = New Galnelio.Controls.LabelLanguage()
-        Me.ComboBoxLanguageOption = New Galnelio.Controls.ComboBoxLanguage()
-        Me.GroupBoxLanguageGestell = New Galnelio.Controls.GroupBoxLanguage()
-        Me.LabelLanguageArt = New Galnelio.Controls.LabelLanguage()
-        Me.LabelLanguageReihe = New Galnelio.Controls.LabelLanguage()
-        Me.ComboBoxArt = New Galnelio.Controls.ComboBox()
-        Me.GroupBoxLanguageGestell.SuspendLayout()
+        Me.cbHolzschraube = New Galnelio.Controls.CheckBoxLanguage()
+        Me.comboGrundProfilArt = New Galnelio.Controls.ComboBox()
+        Me.labGestellsystemSchiene = New Galnelio.Controls.LabelLanguage()
+        Me.labModulabstandHorizontal_mm = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
+        Me.comboModulKlemmen = New Galnelio.Controls.ComboBox()
+        Me.labModulKlemmen = New Galnelio.Controls.LabelLanguage()
+        Me.comboTraegerProfilArt = New Galnelio.Controls.ComboBoxLanguage()
+        Me.comboDachhaken = New Galnelio.Controls.ComboBoxLanguage()
+        Me.labBefestigungsmittel = New Galnelio.Controls.LabelLanguage()
+        Me.labMoeglicheBelegung = New Galnelio.Controls.LabelLanguage()
+        Me.comboHolzschraube = New Galnelio.Controls.ComboBoxLanguage()
+        Me.grpGestellsystem = New Galnelio.Controls.GroupBoxLanguage()
+        Me.labGestellsystemTyp = New Galnelio.Controls.LabelLanguage()
+        Me.labGestellsystemTraegerSchiene = New Galnelio.Controls.LabelLanguage()
+        Me.comboGestellsystemTyp = New Galnelio.Controls.ComboBoxLanguage()
+        Me.grpGestellsystem.SuspendLayout()
         Me.SuspendLayout()
         '
-        'CheckBoxLanguageOption
+        'cbHolzschraube
         '
-        Me.CheckBoxLanguageOption.Checked = True
-        Me.CheckBoxLanguageOption.CheckState = System.Windows.Forms.CheckState.Checked
-        Me.CheckBoxLanguageOption.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBoxLanguageOption.Location = New System.Drawing.Point(23, 197)
-        Me.CheckBoxLanguageOption.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
-        Me.CheckBoxLanguageOption.Name = "CheckBoxLanguageOption"
-        Me.CheckBoxLanguageOption.Size = New System.Drawing.Size(22, 24)
-        Me.CheckBoxLanguageOption.TabIndex = 3
-        Me.CheckBoxLanguageOption.TextID = Nothing
-        Me.CheckBoxLanguageOption.UseVisualStyleBackColor = False
+        Me.cbHolzschraube.Checked = True
+        Me.cbHolzschraube.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.cbHolzschraube.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cbHolzschraube.Location = New System.Drawing.Point(23, 197)
+        Me.cbHolzschraube.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
+        Me.cbHolzschraube.Name = "cbHolzschraube"
+        Me.cbHolzschraube.Size = New System.Drawing.Size(22, 24)
+        Me.cbHolzschraube.TabIndex = 3
+        Me.cbHolzschraube.TextID = Nothing
+        Me.cbHolzschraube.UseVisualStyleBackColor = False
         '
-        'ComboBoxAbstand
+        'comboGrundProfilArt
         '
-        Me.ComboBoxAbstand.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxAbstand.DropDownWidth = 200
-        Me.ComboBoxAbstand.Location = New System.Drawing.Point(337, 276)
-        Me.ComboBoxAbstand.Name = "ComboBoxAbstand"
-        Me.ComboBoxAbstand.Size = New System.Drawing.Size(303, 22)
-        Me.ComboBoxAbstand.Sorted = False
-        Me.ComboBoxAbstand.TabIndex = 11
+        Me.comboGrundProfilArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboGrundProfilArt.DropDownWidth = 200
+        Me.comboGrundProfilArt.Location = New System.Drawing.Point(337, 276)
+        Me.comboGrundProfilArt.Name = "comboGrundProfilArt"
+        Me.comboGrundProfilArt.Size = New System.Drawing.Size(303, 22)
+        Me.comboGrundProfilArt.Sorted = False
+        Me.comboGrundProfilArt.TabIndex = 11
         '
-        'LabelLanguageReihe
+        'labGestellsystemTraegerSchiene
         '
-        Me.LabelLanguageReihe.Location = New System.Drawing.Point(23, 250)
-        Me.LabelLanguageReihe.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageReihe.Name = "LabelLanguageReihe"
-        Me.LabelLanguageReihe.Size = New System.Drawing.Size(299, 23)
-        Me.LabelLanguageReihe.TabIndex = 10
-        Me.LabelLanguageReihe.Text = ""
-        Me.LabelLanguageReihe.TextID = ""
+        Me.labGestellsystemTraegerSchiene.Location = New System.Drawing.Point(23, 250)
+        Me.labGestellsystemTraegerSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemTraegerSchiene.Name = "labGestellsystemTraegerSchiene"
+        Me.labGestellsystemTraegerSchiene.Size = New System.Drawing.Size(299, 23)
+        Me.labGestellsystemTraegerSchiene.TabIndex = 10
+        Me.labGestellsystemTraegerSchiene.Text = ""
+        Me.labGestellsystemTraegerSchiene.TextID = ""
         '
-        'LabelDescriptionValueUnitLanguageWinkel
+        'labModulabstandHorizontal_mm
         '
-        Me.LabelDescriptionValueUnitLanguageWinkel.AutoSize = True
-        Me.LabelDescriptionValueUnitLanguageWinkel.Location = New System.Drawing.Point(337, 197)
-        Me.LabelDescriptionValueUnitLanguageWinkel.Name = "LabelDescriptionValueUnitLanguageWinkel"
-        Me.LabelDescriptionValueUnitLanguageWinkel.Size = New System.Drawing.Size(219, 23)
-        Me.LabelDescriptionValueUnitLanguageWinkel.TabIndex = 15
-        Me.LabelDescriptionValueUnitLanguageWinkel.TextID = Nothing
-        Me.LabelDescriptionValueUnitLanguageWinkel.Description = ""
-        Me.LabelDescriptionValueUnitLanguageWinkel.Unit = ""
-        Me.LabelDescriptionValueUnitLanguageWinkel.Value = ""
-        Me.LabelDescriptionValueUnitLanguageWinkel.DefaultValue = ""
-        Me.LabelDescriptionValueUnitLanguageWinkel.DescriptionWidth = 150
-        Me.LabelDescriptionValueUnitLanguageWinkel.ValueWidth = 35
-        Me.LabelDescriptionValueUnitLanguageWinkel.UnitWidth = 30
+        Me.labModulabstandHorizontal_mm.AutoSize = True
+        Me.labModulabstandHorizontal_mm.Location = New System.Drawing.Point(337, 197)
+        Me.labModulabstandHorizontal_mm.Name = "labModulabstandHorizontal_mm"
+        Me.labModulabstandHorizontal_mm.Size = New System.Drawing.Size(219, 23)
+        Me.labModulabstandHorizontal_mm.TabIndex = 15
+        Me.labModulabstandHorizontal_mm.TextID = Nothing
+        Me.labModulabstandHorizontal_mm.Description = ""
+        Me.labModulabstandHorizontal_mm.Unit = ""
+        Me.labModulabstandHorizontal_mm.Value = ""
+        Me.labModulabstandHorizontal_mm.DefaultValue = ""
+        Me.labModulabstandHorizontal_mm.DescriptionWidth = 150
+        Me.labModulabstandHorizontal_mm.ValueWidth = 35
+        Me.labModulabstandHorizontal_mm.UnitWidth = 30
         '
-        'ComboBoxVariante
+        'comboModulKlemmen
         '
-        Me.ComboBoxVariante.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxVariante.DropDownWidth = 200
-        Me.ComboBoxVariante.Location = New System.Drawing.Point(337, 156)
-        Me.ComboBoxVariante.Name = "ComboBoxVariante"
-        Me.ComboBoxVariante.Size = New System.Drawing.Size(303, 22)
-        Me.ComboBoxVariante.Sorted = True
-        Me.ComboBoxVariante.TabIndex = 14
+        Me.comboModulKlemmen.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboModulKlemmen.DropDownWidth = 200
+        Me.comboModulKlemmen.Location = New System.Drawing.Point(337, 156)
+        Me.comboModulKlemmen.Name = "comboModulKlemmen"
+        Me.comboModulKlemmen.Size = New System.Drawing.Size(303, 22)
+        Me.comboModulKlemmen.Sorted = True
+        Me.comboModulKlemmen.TabIndex = 14
         '
-        'LabelLanguageAusrichtung
+        'labBefestigungsmittel
         '
-        Me.LabelLanguageAusrichtung.Location = New System.Drawing.Point(20, 129)
-        Me.LabelLanguageAusrichtung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageAusrichtung.Name = "LabelLanguageAusrichtung"
-        Me.LabelLanguageAusrichtung.Size = New System.Drawing.Size(171, 23)
-        Me.LabelLanguageAusrichtung.TabIndex = 5
-        Me.LabelLanguageAusrichtung.Text = "Ausrichtung"
-        Me.LabelLanguageAusrichtung.TextID = "Ausrichtung"
+        Me.labBefestigungsmittel.Location = New System.Drawing.Point(20, 129)
+        Me.labBefestigungsmittel.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labBefestigungsmittel.Name = "labBefestigungsmittel"
+        Me.labBefestigungsmittel.Size = New System.Drawing.Size(171, 23)
+        Me.labBefestigungsmittel.TabIndex = 5
+        Me.labBefestigungsmittel.Text = "Ausrichtung"
+        Me.labBefestigungsmittel.TextID = "Ausrichtung"
         '
-        'ComboBoxAusrichtung
+        'comboDachhaken
         '
-        Me.ComboBoxAusrichtung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxAusrichtung.DropDownWidth = 200
-        Me.ComboBoxAusrichtung.Location = New System.Drawing.Point(23, 156)
-        Me.ComboBoxAusrichtung.Name = "ComboBoxAusrichtung"
-        Me.ComboBoxAusrichtung.Size = New System.Drawing.Size(299, 22)
-        Me.ComboBoxAusrichtung.Sorted = True
-        Me.ComboBoxAusrichtung.TabIndex = 7
+        Me.comboDachhaken.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboDachhaken.DropDownWidth = 200
+        Me.comboDachhaken.Location = New System.Drawing.Point(23, 156)
+        Me.comboDachhaken.Name = "comboDachhaken"
+        Me.comboDachhaken.Size = New System.Drawing.Size(299, 22)
+        Me.comboDachhaken.Sorted = True
+        Me.comboDachhaken.TabIndex = 7
         '
-        'ComboBoxLanguageReihe
+        'comboTraegerProfilArt
         '
-        Me.ComboBoxLanguageReihe.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxLanguageReihe.DropDownWidth = 200
-        Me.ComboBoxLanguageReihe.Items.AddRange(New Object() {"", "", "", ""})
-        Me.ComboBoxLanguageReihe.Location = New System.Drawing.Point(23, 276)
-        Me.ComboBoxLanguageReihe.Name = "ComboBoxLanguageReihe"
-        Me.ComboBoxLanguageReihe.Size = New System.Drawing.Size(299, 22)
-        Me.ComboBoxLanguageReihe.Sorted = False
-        Me.ComboBoxLanguageReihe.TabIndex = 11
+        Me.comboTraegerProfilArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboTraegerProfilArt.DropDownWidth = 200
+        Me.comboTraegerProfilArt.Items.AddRange(New Object() {"", "", "", ""})
+        Me.comboTraegerProfilArt.Location = New System.Drawing.Point(23, 276)
+        Me.comboTraegerProfilArt.Name = "comboTraegerProfilArt"
+        Me.comboTraegerProfilArt.Size = New System.Drawing.Size(299, 22)
+        Me.comboTraegerProfilArt.Sorted = False
+        Me.comboTraegerProfilArt.TabIndex = 11
         '
-        'LabelLanguageAbstand
+        'labGestellsystemSchiene
         '
-        Me.LabelLanguageAbstand.Location = New System.Drawing.Point(337, 250)
-        Me.LabelLanguageAbstand.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageAbstand.Name = "LabelLanguageAbstand"
-        Me.LabelLanguageAbstand.Size = New System.Drawing.Size(303, 23)
-        Me.LabelLanguageAbstand.TabIndex = 10
-        Me.LabelLanguageAbstand.Text = ""
-        Me.LabelLanguageAbstand.TextID = ""
+        Me.labGestellsystemSchiene.Location = New System.Drawing.Point(337, 250)
+        Me.labGestellsystemSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemSchiene.Name = "labGestellsystemSchiene"
+        Me.labGestellsystemSchiene.Size = New System.Drawing.Size(303, 23)
+        Me.labGestellsystemSchiene.TabIndex = 10
+        Me.labGestellsystemSchiene.Text = ""
+        Me.labGestellsystemSchiene.TextID = ""
         '
-        'LabelLanguageArt
+        'labGestellsystemTyp
         '
-        Me.LabelLanguageArt.Location = New System.Drawing.Point(20, 31)
-        Me.LabelLanguageArt.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageArt.Name = "LabelLanguageArt"
-        Me.LabelLanguageArt.Size = New System.Drawing.Size(302, 23)
-        Me.LabelLanguageArt.TabIndex = 0
-        Me.LabelLanguageArt.Text = "Art"
-        Me.LabelLanguageArt.TextID = "Art"
+        Me.labGestellsystemTyp.Location = New System.Drawing.Point(20, 31)
+        Me.labGestellsystemTyp.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemTyp.Name = "labGestellsystemTyp"
+        Me.labGestellsystemTyp.Size = New System.Drawing.Size(302, 23)
+        Me.labGestellsystemTyp.TabIndex = 0
+        Me.labGestellsystemTyp.Text = "Art"
+        Me.labGestellsystemTyp.TextID = "Art"
         '
-        'ComboBoxArt
+        'comboGestellsystemTyp
         '
-        Me.ComboBoxArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxArt.DropDownWidth = 200
-        Me.ComboBoxArt.Location = New System.Drawing.Point(23, 57)
-        Me.ComboBoxArt.Name = "ComboBoxArt"
-        Me.ComboBoxArt.Size = New System.Drawing.Size(299, 22)
-        Me.ComboBoxArt.TabIndex = 1
+        Me.comboGestellsystemTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboGestellsystemTyp.DropDownWidth = 200
+        Me.comboGestellsystemTyp.Location = New System.Drawing.Point(23, 57)
+        Me.comboGestellsystemTyp.Name = "comboGestellsystemTyp"
+        Me.comboGestellsystemTyp.Size = New System.Drawing.Size(299, 22)
+        Me.comboGestellsystemTyp.TabIndex = 1
         '
-        'GroupBoxLanguageGestell
+        'grpGestellsystem
         '
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxLanguageOption)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxVariante)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageVariante)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.CheckBoxLanguageOption)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxArt)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageArt)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageAbstand)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxLanguageReihe)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageHinweis)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxAbstand)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageReihe)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.ComboBoxAusrichtung)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelDescriptionValueUnitLanguageWinkel)
-        Me.GroupBoxLanguageGestell.Controls.Add(Me.LabelLanguageAusrichtung)
-        Me.GroupBoxLanguageGestell.AutoSize = True
-        Me.GroupBoxLanguageGestell.Location = New System.Drawing.Point(0, 0)
-        Me.GroupBoxLanguageGestell.Margin = New System.Windows.Forms.Padding(0)
-        Me.GroupBoxLanguageGestell.Name = "GroupBoxLanguageGestell"
-        Me.GroupBoxLanguageGestell.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
-        Me.GroupBoxLanguageGestell.Size = New System.Drawing.Size(653, 365)
-        Me.GroupBoxLanguageGestell.TabIndex = 0
-        Me.GroupBoxLanguageGestell.Text = "GroupBoxLanguageGestell"
-        Me.GroupBoxLanguageGestell.TextID = ""
+        Me.grpGestellsystem.Controls.Add(Me.comboHolzschraube)
+        Me.grpGestellsystem.Controls.Add(Me.comboModulKlemmen)
+        Me.grpGestellsystem.Controls.Add(Me.labModulKlemmen)
+        Me.grpGestellsystem.Controls.Add(Me.cbHolzschraube)
+        Me.grpGestellsystem.Controls.Add(Me.comboGestellsystemTyp)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemTyp)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemSchiene)
+        Me.grpGestellsystem.Controls.Add(Me.comboTraegerProfilArt)
+        Me.grpGestellsystem.Controls.Add(Me.labMoeglicheBelegung)
+        Me.grpGestellsystem.Controls.Add(Me.comboGrundProfilArt)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemTraegerSchiene)
+        Me.grpGestellsystem.Controls.Add(Me.comboDachhaken)
+        Me.grpGestellsystem.Controls.Add(Me.labModulabstandHorizontal_mm)
+        Me.grpGestellsystem.Controls.Add(Me.labBefestigungsmittel)
+        Me.grpGestellsystem.AutoSize = True
+        Me.grpGestellsystem.Location = New System.Drawing.Point(0, 0)
+        Me.grpGestellsystem.Margin = New System.Windows.Forms.Padding(0)
+        Me.grpGestellsystem.Name = "grpGestellsystem"
+        Me.grpGestellsystem.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
+        Me.grpGestellsystem.Size = New System.Drawing.Size(653, 365)
+        Me.grpGestellsystem.TabIndex = 0
+        Me.grpGestellsystem.Text = "grpGestellsystem"
+        Me.grpGestellsystem.TextID = ""
         '
-        'LabelLanguageHinweis
+        'labMoeglicheBelegung
         '
-        Me.LabelLanguageHinweis.Location = New System.Drawing.Point(20, 89)
-        Me.LabelLanguageHinweis.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageHinweis.Name = "LabelLanguageHinweis"
-        Me.LabelLanguageHinweis.Size = New System.Drawing.Size(302, 23)
-        Me.LabelLanguageHinweis.TabIndex = 20
-        Me.LabelLanguageHinweis.Text = ""
-        Me.LabelLanguageHinweis.TextID = ""
+        Me.labMoeglicheBelegung.Location = New System.Drawing.Point(20, 89)
+        Me.labMoeglicheBelegung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labMoeglicheBelegung.Name = "labMoeglicheBelegung"
+        Me.labMoeglicheBelegung.Size = New System.Drawing.Size(302, 23)
+        Me.labMoeglicheBelegung.TabIndex = 20
+        Me.labMoeglicheBelegung.Text = ""
+        Me.labMoeglicheBelegung.TextID = ""
         '
-        'LabelLanguageVariante
+        'labModulKlemmen
         '
-        Me.LabelLanguageVariante.Location = New System.Drawing.Point(337, 130)
-        Me.LabelLanguageVariante.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.LabelLanguageVariante.Name = "LabelLanguageVariante"
-        Me.LabelLanguageVariante.Size = New System.Drawing.Size(303, 23)
-        Me.LabelLanguageVariante.TabIndex = 13
-        Me.LabelLanguageVariante.Text = ""
-        Me.LabelLanguageVariante.TextID = ""
+        Me.labModulKlemmen.Location = New System.Drawing.Point(337, 130)
+        Me.labModulKlemmen.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labModulKlemmen.Name = "labModulKlemmen"
+        Me.labModulKlemmen.Size = New System.Drawing.Size(303, 23)
+        Me.labModulKlemmen.TabIndex = 13
+        Me.labModulKlemmen.Text = ""
+        Me.labModulKlemmen.TextID = ""
         '
-        'ComboBoxLanguageOption
+        'comboHolzschraube
         '
-        Me.ComboBoxLanguageOption.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxLanguageOption.DropDownWidth = 400
-        Me.ComboBoxLanguageOption.Items.AddRange(New Object() {"", "", "", ""})
-        Me.ComboBoxLanguageOption.Location = New System.Drawing.Point(53, 198)
-        Me.ComboBoxLanguageOption.Name = "ComboBoxLanguageOption"
-        Me.ComboBoxLanguageOption.Size = New System.Drawing.Size(269, 22)
-        Me.ComboBoxLanguageOption.Sorted = True
-        Me.ComboBoxLanguageOption.TabIndex = 23
+        Me.comboHolzschraube.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboHolzschraube.DropDownWidth = 400
+        Me.comboHolzschraube.Items.AddRange(New Object() {"", "", "", ""})
+        Me.comboHolzschraube.Location = New System.Drawing.Point(53, 198)
+        Me.comboHolzschraube.Name = "comboHolzschraube"
+        Me.comboHolzschraube.Size = New System.Drawing.Size(269, 22)
+        Me.comboHolzschraube.Sorted = True
+        Me.comboHolzschraube.TabIndex = 23
         '
         'UserGestellsystemLanvotra
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        Me.Controls.Add(Me.GroupBoxLanguageGestell)
+        Me.Controls.Add(Me.grpGestellsystem)
         Me.Name = "UserGestellsystemLanvotra"
         Me.Size = New System.Drawing.Size(653, 365)
         Me.TextID = ""
-        Me.GroupBoxLanguageGestell.ResumeLayout(False)
+        Me.grpGestellsystem.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
 
-    Friend WithEvents CheckBoxLanguageOption As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents ComboBoxAbstand As Galnelio.Controls.ComboBox
-    Friend WithEvents LabelLanguageAbstand As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelDescriptionValueUnitLanguageWinkel As Galnelio.Controls.LabelDescriptionValueUnitLanguage
-    Friend WithEvents ComboBoxVariante As Galnelio.Controls.ComboBox
-    Friend WithEvents LabelLanguageVariante As Galnelio.Controls.LabelLanguage
-    Friend WithEvents ComboBoxLanguageReihe As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents ComboBoxAusrichtung As Galnelio.Controls.ComboBox
-    Friend WithEvents LabelLanguageAusrichtung As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguageHinweis As Galnelio.Controls.LabelLanguage
-    Friend WithEvents ComboBoxLanguageOption As Galnelio.Controls.ComboBoxLanguage
-    Friend WithEvents GroupBoxLanguageGestell As Galnelio.Controls.GroupBoxLanguage
-    Friend WithEvents LabelLanguageArt As Galnelio.Controls.LabelLanguage
-    Friend WithEvents LabelLanguageReihe As Galnelio.Controls.LabelLanguage
-    Friend WithEvents ComboBoxArt As Galnelio.Controls.ComboBox
 
 End Class

@@ -84,7 +84,7 @@ Public Class Z6bTest
     ''' Legt das System p_Basis wie die Dachzeichnung auf das aktuelle Dach, 1800 x 1100 mm, mit einer Reihe
     ''' aus 4 Modulen (400 x 600 mm, Kante an Kante: 4 Felder); gibt die Schienen zurück.
     ''' </summary>
-    Private Shared Function Lege(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem) As List(Of Controls.Rail)
+    Friend Shared Function Lege(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem) As List(Of Controls.Rail)
         Using fenster As New Form()
             Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
             daten.BaseGestellsystem = p_Basis
