@@ -202,8 +202,9 @@ Partial Public Class UserGestellsystemLanvotra
     ' Die folgenden Werte und Routinen sind aus ihren Aufrufern in diesem Bildschirm geschrieben.
     Public Property TextID As String
 
-    ' Den Horizontalschnitt gibt es nur beim Plan-System; die Haken (initDachhaken) und die Schienentypen
-    ' (Schienentyp.getSchienentypen) für Eindeckung und Plan-Kennung, bevor der Aufrufer darin die des Systems sucht.
+    ' Den Horizontalschnitt gibt es nur beim Plan-System; die Haken (initDachhaken), die Schienentypen
+    ' (Schienentyp.getSchienentypen) und die Befestigung für Eindeckung und Plan-Kennung, bevor der Aufrufer darin die
+    ' des Systems sucht.
     Private Sub SystemAnzeigeAnpassen(ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_IstPlan As Boolean)
         Me.CheckBoxHorizontalschnitt.Visible = p_IstPlan
         Me.initDachhaken(p_Dacheindeckung, p_IstPlan)
@@ -213,6 +214,18 @@ Partial Public Class UserGestellsystemLanvotra
             Me.comboTraegerProfilArt.Items.Add(s)
             Me.comboGrundProfilArt.Items.Add(s)
         Next
+        ' Die Befestigung wie initSchrauben der Fassung in PVscout/Gestellsystem: auf Trapezblech seine Befestigungselemente,
+        ' sonst die Holz- und Betonschrauben der Tabelle.
+        Me.comboHolzschraube.Items.Clear()
+        If p_Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
+            Me.comboHolzschraube.Items.AddRange(Global.Lanvotra.Typ.BefestigungselementBfmTrapez.getBefestigungselementBfmTrapezeRahmenlos())
+        Else
+            For Each item As Global.Lanvotra.Artikel.Schraube In ModDatenbankLanvotra.getDatabaseSchraubenLanvotra()
+                If item.SchraubenTyp = Global.Lanvotra.Artikel.Schraube.enumSchraubenTyp.HolzSchraube OrElse item.SchraubenTyp = Global.Lanvotra.Artikel.Schraube.enumSchraubenTyp.Betonschraube Then
+                    Me.comboHolzschraube.Items.Add(item)
+                End If
+            Next
+        End If
     End Sub
 
     ' Bietet die Klemmsysteme passend zum Rahmen des Moduls an.

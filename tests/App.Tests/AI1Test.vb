@@ -27,4 +27,23 @@ Public Class AI1Test
             Sub() ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp().Clear())
     End Sub
 
+    ''' <summary>
+    ''' Auf Trapezblech bietet die Maske dazu die Planklemme und als Befestigung die sechs Befestigungselemente fürs
+    ''' Trapezblech (sortiert, wie die Liste des Designers; nicht die leeren Einträge des Designers, an denen OK scheiterte); OK baut mit der Planklemme das Plan-System.
+    ''' </summary>
+    <Fact>
+    Public Sub Lanvotra_auf_Trapezblech_Planklemme_mit_Befestigungselement()
+        AC1Test.MitTabellen(Of PVscout.BaseGestellsystem.Lanvotra, UserGestellsystemLanvotra)("Lanvotra",
+            Sub(b)
+                Dim typ As Galnelio.IUserGestellsystemTyp = b
+                ModPVscout.getAktuellesDach().Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH
+                typ.GestellsystemAufGUISchreiben(Nothing, 30, Galnelio.Typ.Dacheindeckung.TRAPEZBLECH)
+                Assert.Contains(PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN, b.comboGestellsystemTyp.Items.Cast(Of PVscout.Gestellsystem.Gestellsystemtyp)())
+                Assert.Equal(Lanvotra.Typ.BefestigungselementBfmTrapez.getBefestigungselementBfmTrapezeRahmenlos().OrderBy(Function(e) e.ToString()), b.comboHolzschraube.Items.Cast(Of Lanvotra.Typ.BefestigungselementBfmTrapez)())
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANVOTRA_PLAN
+                Assert.IsType(Of PVscout.Gestellsystem.Lanvotra.PlanKlemmsystem)(typ.erstelleGestellsystemVonGUI(True).IGestellsystem)
+            End Sub,
+            Sub() ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp().Clear())
+    End Sub
+
 End Class
