@@ -42,6 +42,7 @@ class Erzeuge
         erzeugeHaken(z);
         erzeugeLANNELIA(z);
         erzeugeSelraRio(z);
+        erzeugeLanvotra(z);
     }
 
     // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
@@ -382,5 +383,18 @@ class Erzeuge
             kabel.Add(k);
         }
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.KabelStrecke>>.startSerialize(z, kabel, XT.XML, false);
+    }
+
+    // Lanvotra (ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp): die vier Schienentypen, die
+    // Schienentyp.getSchienentypen nach ihrer Bezeichnung sucht (Medium und Strong, beim Plan-System
+    // Little Plan und Plan), Modul- und Basisprofil, wie erzeugeSchienenTypen sie baut.
+    static void erzeugeLanvotra(string z)
+    {
+        var typen = new List<global::Lanvotra.Typ.Schienentyp>();
+        foreach (var b in new[] { global::Lanvotra.Typ.Schienentyp.c_Typ_Medium, global::Lanvotra.Typ.Schienentyp.c_Typ_Strong,
+                                  global::Lanvotra.Typ.Schienentyp.c_Typ_Little_Plan, global::Lanvotra.Typ.Schienentyp.c_Typ_Plan })
+            typen.Add(new global::Lanvotra.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil },
+                new Galnelio.Datentypen.ArtikelText(b, b, b, b, b, string.Empty), false, b, b));
+        Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
     }
 }
