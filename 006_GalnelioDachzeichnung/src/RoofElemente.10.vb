@@ -219,7 +219,7 @@ Partial Public Class RoofElemente
             ' A rejected mode returns silently: the old mode stays, aktualisiereDachModus is not
             ' called and no event is raised.
             If value = enumDachModus.GestellsystemEbene Then
-                If Not parentRoof.hasPfettendach Then Return
+                If Not parentRoof.AllowNavigatToGSysAnsicht Then Return
             ElseIf value = enumDachModus.SeitenAnsicht Then
                 If parentRoof.hatDkSeitenansicht Then Return
             End If

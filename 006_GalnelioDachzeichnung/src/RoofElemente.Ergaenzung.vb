@@ -819,7 +819,12 @@ Partial Public Class RoofElemente
 
     Public Property ReferenzModul As Object
 
+    ''' <summary>
+    ''' Zeigt das eben berechnete Gestellsystem (SetGestellsystem, nach eventGestellsystemBerechnen): die Zeichnung neu,
+    ''' in der Gestellsystemebene mit den gelegten Schienen und Haken (UpdateRoofElemente).
+    ''' </summary>
     Public Sub RefreshGestellsystem()
+        Me.Neuzeichnen()
     End Sub
 
     Public Sub RefreshTableLayout()
@@ -1232,7 +1237,12 @@ Partial Public Class RoofElemente
     Public Sub ZeichneKabeltrassen()
     End Sub
 
+    ''' <summary>
+    ''' Zeichnet die Ansicht der Dachfläche neu (RoofAnsichtGeandert: die Modulebene und, ausser auf Flachdach und
+    ''' Fassade, die Gestellsystemebene): UpdateRoofElemente malt je Dachmodus Module oder Schienen und Haken.
+    ''' </summary>
     Public Sub ZeichneModulansicht()
+        Me.Neuzeichnen()
     End Sub
 
 

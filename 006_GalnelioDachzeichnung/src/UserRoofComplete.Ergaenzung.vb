@@ -349,8 +349,6 @@ Partial Public Class UserRoofComplete
         End Get
     End Property
 
-    Public Property hasPfettendach As Boolean
-
     Public Property hatDkSeitenansicht As Boolean
 
     Public Function isPvPlanerModus() As Boolean
