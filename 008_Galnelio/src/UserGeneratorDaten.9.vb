@@ -42,9 +42,7 @@ Partial Public Class UserGeneratorDaten
         'Modulausrichtung
         Me.labModulausrichtung.Visible = False
         Me.numModulausrichtung.Visible = False
-        ' The shared string must hold a number that CDec can parse in the current culture, or this
-        ' line throws.
-        Me.numModulausrichtung.Value = CDec(MODULAUSRICHTUNG_NACHSUEDENAUSGERICHTET)
+        Me.numModulausrichtung.Value = MODULAUSRICHTUNG_NACHSUEDENAUSGERICHTET
 
     End Sub
 
@@ -66,7 +64,7 @@ Partial Public Class UserGeneratorDaten
         'Modulausrichtung
         Me.labModulausrichtung.Visible = False
         Me.numModulausrichtung.Visible = False
-        Me.numModulausrichtung.Value = CDec(MODULAUSRICHTUNG_NACHSUEDENAUSGERICHTET)
+        Me.numModulausrichtung.Value = MODULAUSRICHTUNG_NACHSUEDENAUSGERICHTET
 
     End Sub
 
@@ -89,7 +87,7 @@ Partial Public Class UserGeneratorDaten
         'Modulausrichtung
         Me.labModulausrichtung.Visible = True
         Me.numModulausrichtung.Visible = True
-        Me.numModulausrichtung.Value = CDec(MODULAUSRICHTUNG_NACHSUEDENAUSGERICHTET)
+        Me.numModulausrichtung.Value = MODULAUSRICHTUNG_NACHSUEDENAUSGERICHTET
 
     End Sub
 

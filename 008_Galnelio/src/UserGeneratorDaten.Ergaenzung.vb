@@ -29,12 +29,12 @@ Partial Public Class UserGeneratorDaten
     ''' <summary>
     ''' RadioButtonDachartChanged liest die Dachart aus den Knöpfen rbnDachArt*, die Seite zeigt die Bildknöpfe rbp*: der
     ''' zur gewählten Dachart passende rbnDachArt*-Knopf wird mitgewählt (Schlepp- und Dreieckdach haben keinen; ohne
-    ''' Bildknopf wird keiner gewählt). Flach- und Krüppelwalmdach bleiben ohne: ihre Vorgaben (setDefaultFlachdach,
-    ''' setDefaultKrueppelwalmdach) setzen numModulausrichtung auf CDec des Texts "Nach Süden ausgerichtet" und werfen.
+    ''' Bildknopf wird keiner gewählt).
     ''' </summary>
     Private Sub waehleDachartknopf(ByVal p_Bildknopf As Galnelio.Controls.RadioButton.RadioButtonPicture)
         Dim knoepfe As New Dictionary(Of Galnelio.Controls.RadioButton.RadioButtonPicture, Galnelio.Controls.RadioButton.RadioButtonLanguage) From {
-            {rbpSatteldach, rbnDachArtSattel}, {rbpPultdach, rbnDachArtPult}, {rbpWalmdach, rbnDachArtWalm}}
+            {rbpSatteldach, rbnDachArtSattel}, {rbpPultdach, rbnDachArtPult}, {rbpWalmdach, rbnDachArtWalm},
+            {rbpKrueppelwalmdach, rbnDachArtKrueppelwalm}, {rbpFlachdach, rbnDachartFlach}}
         For Each knopf As Galnelio.Controls.RadioButton.RadioButtonLanguage In knoepfe.Values
             knopf.Checked = p_Bildknopf IsNot Nothing AndAlso knoepfe.ContainsKey(p_Bildknopf) AndAlso knoepfe(p_Bildknopf) Is knopf
         Next
@@ -295,8 +295,11 @@ Partial Public Class UserGeneratorDaten
         End Get
     End Property
 
-    ''' <summary>Der Winkel der Modulausrichtung (Flachdach, nicht dachkantenparallel) in Grad.</summary>
-    Public ReadOnly Property Modulausrichtungswinkel As Decimal
+    ''' <summary>
+    ''' Die Modulausrichtung (Flachdach): ein Winkel in Grad oder der Eintrag, den die Vorgaben der Dacharten wählen
+    ''' ("Nach Süden ausgerichtet"); der Leser (ModPVscout.2) nimmt nur einen Winkel, sonst bleibt er 0.
+    ''' </summary>
+    Public ReadOnly Property Modulausrichtungswinkel As Object
         Get
             Return numModulausrichtung.Value
         End Get

@@ -75,7 +75,7 @@
     Friend WithEvents numGebaeudehoehe As Galnelio.Controls.NumericUpDown
     Friend WithEvents numKrueppelwalmhoehe As Galnelio.Controls.NumericUpDown
     Friend WithEvents numLeistungGesamt As Galnelio.Controls.NumericUpDown
-    Friend WithEvents numModulausrichtung As Galnelio.Controls.NumericUpDown
+    Friend WithEvents numModulausrichtung As Galnelio.Controls.ComboBox
     Friend WithEvents numModulbreite As Galnelio.Controls.NumericUpDown
     Friend WithEvents numModulhoehe As Galnelio.Controls.NumericUpDown
     Friend WithEvents numNeigung As Galnelio.Controls.NumericUpDown
@@ -252,7 +252,7 @@
         Me.numGebaeudehoehe = Me.NumericUpDownGebaeudehoehe
         Me.numKrueppelwalmhoehe = Me.NumericUpDownZusatzhoehe
         Me.numLeistungGesamt = New Galnelio.Controls.NumericUpDown() With {.Name = "numLeistungGesamt", .Visible = False}
-        Me.numModulausrichtung = New Galnelio.Controls.NumericUpDown() With {.Name = "numModulausrichtung", .Visible = False}
+        Me.numModulausrichtung = New Galnelio.Controls.ComboBox() With {.Name = "numModulausrichtung", .Visible = False}
         Me.numModulbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "numModulbreite", .Visible = False}
         Me.numModulhoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "numModulhoehe", .Visible = False}
         Me.numNeigung = New Galnelio.Controls.NumericUpDown() With {.Name = "numNeigung", .Visible = False}
