@@ -41,4 +41,46 @@ Public Class AK1Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Der Jahresschatten aus der Leiste der Dachzeichnung: ihr Eintrag menuItemJahresschatten (der Klick
+    ''' menuItemJahresschatten_Click hing an einem zweiten, eigenen Eintrag ohne Bild) erreicht das Hauptfenster, ein Kamin
+    ''' wirft Schatten; die Legende (tsmiSchattenLegendeAnzeigen) steht danach ganz unter der Leiste im Menü.
+    ''' </summary>
+    <Fact>
+    Public Sub Jahresschatten_aus_der_Leiste_mit_Legende()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
+            ModPVscout.g_projekt.Standort.GeoLaenge_grad = 15
+            ModPVscout.g_projekt.Standort.ZeitZone = 1
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
+                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(1800, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(1800, 1100)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 1100))}
+                seite.Roof1.setDaten(daten)
+                seite.importDatenAusDatenDachzeichnung(daten)
+                seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 80, 30, 0.3D, 0.3D, 0, 1.5D, 0))
+
+                Assert.Contains(menue.menuItemJahresschatten, menue.iconLeiste.Items.Cast(Of System.Windows.Forms.ToolStripItem)())
+                menue.menuItemJahresschatten.PerformClick()
+                Assert.NotEmpty(seite.Roof1.RoofElemente1.getSchatten())
+
+                menue.tsmiSchattenLegendeAnzeigen.PerformClick()
+                Dim legende As FrmSchattenLegende = menue.Controls.OfType(Of FrmSchattenLegende)().Single()
+                Assert.True(legende.Top >= menue.iconLeiste.Bottom AndAlso legende.Bottom <= menue.Height)
+                legende.Close()
+                Assert.Equal(menue.iconLeiste.Bottom, menue.Height)
+            End Using
+        End Using
+    End Sub
+
 End Class

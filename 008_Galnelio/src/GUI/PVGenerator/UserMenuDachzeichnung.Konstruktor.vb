@@ -96,7 +96,9 @@ Partial Class UserMenuDachzeichnung
         Me.menuItemPaste = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuItemPaste"}
         Me.menuToolCopy = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuToolCopy"}
         Me.menuToolCut = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuToolCut"}
-        Me.menuToolJahresschatten = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuToolJahresschatten"}
+        ' Der Klick des Jahresschattens (menuItemJahresschatten_Click, Handles menuToolJahresschatten) gilt dem Eintrag der
+        ' Leiste, menuItemJahresschatten: ein Eintrag unter beiden Namen.
+        Me.menuToolJahresschatten = Me.menuItemJahresschatten
         Me.menuToolModulAnbauenLinks = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuToolModulAnbauenLinks"}
         Me.menuToolModulAnbauenOben = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuToolModulAnbauenOben"}
         Me.menuToolModulAnbauenRechts = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuToolModulAnbauenRechts"}
@@ -220,7 +222,6 @@ Partial Class UserMenuDachzeichnung
         Me.iconLeiste.Items.Add(Me.menuItemPaste)
         Me.iconLeiste.Items.Add(Me.menuToolCopy)
         Me.iconLeiste.Items.Add(Me.menuToolCut)
-        Me.iconLeiste.Items.Add(Me.menuToolJahresschatten)
         Me.iconLeiste.Items.Add(Me.menuToolModulAnbauenLinks)
         Me.iconLeiste.Items.Add(Me.menuToolModulAnbauenOben)
         Me.iconLeiste.Items.Add(Me.menuToolModulAnbauenRechts)
