@@ -83,4 +83,75 @@ Public Class AK1Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Das Flachdach (a = 10 m, b = 8 m) mit dem AluGrid, im Schritt "Dachhaken" vor dem Modul gewählt: das Modul aus
+    ''' "Benutzermodule" (OK) erreicht die Berechnungen des AluGrid, und "Module quer" der Leiste legt die Module (30 des
+    ''' 400-W-Moduls). Die mitgelieferte Calnovia-Unterkonstruktion wie in Z4Test.
+    ''' </summary>
+    <Fact>
+    Public Sub Flachdach_mit_AluGrid_vor_dem_Modul_wird_belegt()
+        Dim privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        Dim felder As Reflection.FieldInfo() = {GetType(ModPVscout).GetField("SelektiertesDachID", privat), GetType(ModPVscout).GetField("Database_PVModul_PVscout", privat), GetType(ModPVscout).GetField("Database_PVModul_PVForum", privat)}
+        Dim vorher As Object() = felder.Select(Function(f) f.GetValue(Nothing)).ToArray()
+        Dim ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "AK1Test_" & Guid.NewGuid().ToString("N"))
+        Dim vorherPfad As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Using l_Start As New W18Start()
+            Try
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
+                Dim daten As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar
+                IO.Directory.CreateDirectory(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
+                IO.File.Copy(daten & "Datenbank_Calnovia_Unterkonstruktion.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar() & "Datenbank_Calnovia_Unterkonstruktion.dat")
+                ModDatenbankCalnovia.resetDatenbanken()
+                Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
+                Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(daten, module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+                felder(1).SetValue(Nothing, module_)
+                felder(2).SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul))
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                    generator.setAktiv()
+                    generator.rbpFlachdach.Checked = True
+                    generator.NumericUpDownDachlaenge.Value = 10
+                    generator.NumericUpDownDachbreite.Value = 8
+                    generator.setDeaktiv()
+                    hauptfenster.ShowUserCtrl("FrmDach", False)
+                    Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+
+                    ' wie die Schritte "Dachhaken" und "Benutzermodule" die Dialoge öffnen (Z4Test, Z1Test)
+                    Using dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                        ModPVscout.addHandlerToWindowsForm(dialog)
+                        dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.Calnovia)().Single()
+                        dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID
+                        CType(dialog.Controls.Find("buFrmBaseOk", True)(0), Galnelio.Controls.ButtonLanguage).PerformClick()
+                        ModPVscout.removeHandlerToWindowsForm(dialog)
+                    End Using
+                    Using dialog As New FrmAuswahlModul(hauptfenster, False)
+                        ModPVscout.addHandlerToWindowsForm(dialog)
+                        dialog.comboModultyp.SelectedItem = dialog.comboModultyp.Items.OfType(Of Galnelio.Artikel.PVModul)().First(Function(m) m.Pmpp_W = 400)
+                        CType(dialog.Controls.Find("buFrmBaseOk", True)(0), Galnelio.Controls.ButtonLanguage).PerformClick()
+                        ModPVscout.removeHandlerToWindowsForm(dialog)
+                    End Using
+                    Dim aluGrid = Assert.IsType(Of PVscout.Gestellsystem.Calnovia.AluGrid)(ModPVscout.AktuelleDachzeichnung.BaseGestellsystem.IGestellsystem)
+                    Assert.Equal(400D, aluGrid.Berechnungen.PvModul.Pmpp_W)
+
+                    hauptfenster.MainFrame.menuUserDachzeichnung.menuItemModulAddQuer.Enabled = True
+                    hauptfenster.MainFrame.menuUserDachzeichnung.menuItemModulAddQuer.PerformClick()
+
+                    Assert.Equal(30, seite.Roof1.DatenZeichnung.ListePVModule.Count)
+                End Using
+            Finally
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", vorherPfad)
+                ModDatenbankCalnovia.resetDatenbanken()
+                For i As Integer = 0 To felder.Length - 1
+                    felder(i).SetValue(Nothing, vorher(i))
+                Next
+                If IO.Directory.Exists(ordner) Then IO.Directory.Delete(ordner, True)
+            End Try
+        End Using
+    End Sub
+
 End Class
