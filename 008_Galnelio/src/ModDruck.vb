@@ -806,7 +806,7 @@ Module ModDruck
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function createPrintRangeErtragsminderung(ByVal p_Standort As Object) As Object
+    Private Function createPrintRangeErtragsminderung(ByVal p_Standort As Object) As PrintRange()
         Dim lPages As List(Of PrintRange)
         Dim listeStandorte As Galnelio.StandortListe
 
