@@ -370,7 +370,8 @@ Public Class PrintRangeWirtschaftlichkeit
     ''' </summary>
     ''' <summary>
     ''' Der Bereich mit dem Wirtschaftlichkeitsprojekt und den gewählten Teilen: Eingabeprotokoll
-    ''' (Übersicht), Finanz-, Liquiditäts- und Erfolgsplan und alle Diagramme. Die Seiten stehen
+    ''' (Übersicht), Finanz-, Liquiditäts- und Erfolgsplan und die Diagramme, für die print() eine Seite
+    ''' hat (das Cashflow-Detail hat keine: gewählt, bliebe es ohne Ende offen). Die Seiten stehen
     ''' erst nach reset() fest.
     ''' </summary>
     Public Sub New(ByVal p_schwarzWeiss As Boolean, ByVal p_WirtProjekt As Galnelio.Wirtschaftlichkeit.Konverter.Projekt, ByVal p_Eingabeprotokoll As Boolean, ByVal p_Finanzplan As Boolean, ByVal p_Liquiditaetsplan As Boolean, ByVal p_Erfolgsplan As Boolean, ByVal p_Diagramme As Boolean)
@@ -386,7 +387,6 @@ Public Class PrintRangeWirtschaftlichkeit
         m_DiagramCreditVorgabe = p_Diagramme
         m_DiagramTaxVorgabe = p_Diagramme
         m_DiagramDepreciationVorgabe = p_Diagramme
-        m_DiagramCashFlowDetailVorgabe = p_Diagramme
         m_DiagramErloeseUndEinsparungenVorgabe = p_Diagramme
         m_DiagramDirektverbrauchVorgabe = p_Diagramme
     End Sub

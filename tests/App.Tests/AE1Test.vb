@@ -101,4 +101,14 @@ Public Class AE1Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Wirtschaftlichkeit &gt; Diagramme auf der Seite gewählt: je Diagramm, für das print() eine Seite hat, eine Seite
+    ''' (ohne Kredit keine Kreditseite), 7 Seiten. Vorher wählte der Konstruktor auch das Cashflow-Detail, für das
+    ''' print() keine Seite hat: hasMorePages blieb True, und der Ausdruck zählte ohne Ende Seiten.
+    ''' </summary>
+    <Fact>
+    Public Sub WirtschaftlichkeitDiagramme_AufDerSeiteGewaehlt_SiebenSeiten()
+        Assert.Equal(7, druckeVonDerSeite(projekt("wd"), {"cbWirtschaftlichkeitDiagramme"}))
+    End Sub
+
 End Class
