@@ -168,8 +168,9 @@ Public Class PrintRangeMonitoring
 				End If
 
 				' After the last non-empty block, m_lastindex equals getCntBlocks(), which makes
-				' hasMorePages return False.
+				' hasMorePages return False (the first page done, too, when it holds the last block).
 				If iIndex + m_lastindex = getCntBlocks() Then
+					m_Seite1 = False
 					m_lastindex += iIndex
 					Return True
 				End If
@@ -179,6 +180,7 @@ Public Class PrintRangeMonitoring
 			Next
 		Next
 
+		m_Seite1 = False
 		Return False
 
 	End Function

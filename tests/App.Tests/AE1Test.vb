@@ -111,4 +111,16 @@ Public Class AE1Test
         Assert.Equal(7, druckeVonDerSeite(projekt("wd"), {"cbWirtschaftlichkeitDiagramme"}))
     End Sub
 
+    ''' <summary>
+    ''' Monitoring gewählt (die Seite bietet es nicht an; das Projekt trägt die Wahl, wie eine geladene Projektdatei):
+    ''' die erste Seite mit dem Einleitungstext, 1 Seite. Vorher blieb das Kennzeichen der ersten Seite gesetzt, wenn
+    ''' sie den letzten (hier: keinen) Eingangsblock trug, hasMorePages blieb True und der Ausdruck endete nie.
+    ''' </summary>
+    <Fact>
+    Public Sub Monitoring_EineSeite()
+        Dim l_Projekt As Projekt = projekt("mo")
+        l_Projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeMonitoring, True)
+        Assert.Equal(1, druckeVonDerSeite(l_Projekt, {}))
+    End Sub
+
 End Class
