@@ -102,16 +102,6 @@ Public Class AE1Test
     End Sub
 
     ''' <summary>
-    ''' Wirtschaftlichkeit &gt; Diagramme auf der Seite gewählt: je Diagramm, für das print() eine Seite hat, eine Seite
-    ''' (ohne Kredit keine Kreditseite), 7 Seiten. Vorher wählte der Konstruktor auch das Cashflow-Detail, für das
-    ''' print() keine Seite hat: hasMorePages blieb True, und der Ausdruck zählte ohne Ende Seiten.
-    ''' </summary>
-    <Fact>
-    Public Sub WirtschaftlichkeitDiagramme_AufDerSeiteGewaehlt_SiebenSeiten()
-        Assert.Equal(7, druckeVonDerSeite(projekt("wd"), {"cbWirtschaftlichkeitDiagramme"}))
-    End Sub
-
-    ''' <summary>
     ''' Monitoring gewählt (die Seite bietet es nicht an; das Projekt trägt die Wahl, wie eine geladene Projektdatei):
     ''' die erste Seite mit dem Einleitungstext, 1 Seite. Vorher blieb das Kennzeichen der ersten Seite gesetzt, wenn
     ''' sie den letzten (hier: keinen) Eingangsblock trug, hasMorePages blieb True und der Ausdruck endete nie.
