@@ -1,0 +1,75 @@
+Imports System.Linq
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Issue 15, wave 16 (am1): Obrotor Mach 1 auf dem Flachdach im laufenden Programm, wie auf dem Bildschirm gesehen.
+''' </summary>
+Public Class AM1Test
+
+    ''' <summary>
+    ''' Auf "Spitzenleistung" Pult, dann Flach (das Flachdach mit Umriss, 12 m x 8 m), ein Modul der Datenbank auf dem Dach,
+    ''' der Schritt "Dachhaken" (FrmGestellsystem, wie UserSubNavItem.SetActive ihn öffnet) mit Obrotor und OK: das Dach
+    ''' trägt die Mach1-Aufständerung; das Füllen des Kontextmenüs legt Module, "Statik berechnen" ihre Schienen.
+    ''' </summary>
+    <Fact>
+    Public Sub Obrotor_Mach1_auf_dem_Flachdach_gefuellt_und_berechnet()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
+            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
+            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
+        Using l_Start As New W18Start()
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.Show()
+                    For Each dachart As String In {"rbpPultdach", "rbpFlachdach"}
+                        hauptfenster.ShowUserCtrl("PVGenerator", False)
+                        Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                        generator.setAktiv()
+                        CType(generator.Controls.Find(dachart, True)(0), Galnelio.Controls.RadioButton.RadioButtonPicture).Checked = True
+                        hauptfenster.ShowUserCtrl("FrmDach", False)
+                    Next
+                    Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                    Dim daten = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                    daten.PVModul = module_.Find(Function(m) m.Pmpp_W = 400)
+                    seite.Roof1.UpdateModul(daten.PVModul, False)
+
+                    Dim dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                    ModPVscout.addHandlerToWindowsForm(dialog)
+                    dialog.setAktiv()
+                    dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.Obrotor)().Single()
+                    Assert.Equal(PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG, dialog.Controls.OfType(Of UserGestellsystemObrotor)().Single().comboGestellsystemTyp.SelectedItem)
+                    GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, New Object() {Nothing, EventArgs.Empty})
+                    ModPVscout.removeHandlerToWindowsForm(dialog)
+                    dialog.Dispose()
+                    Assert.IsType(Of PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung)(daten.Gestellsystem)
+
+                    Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
+                    Assert.NotEmpty(elemente.ListePVModule)
+                    Assert.Empty(elemente.ListeSchienen)
+
+                    ' der Hinweis vor der Rechnung (verborgener Text) wird bestätigt, wie in X1Test
+                    Dim l_Timer As New Timer With {.Interval = 200}
+                    AddHandler l_Timer.Tick, Sub()
+                                                 Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
+                                                 If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
+                                             End Sub
+                    l_Timer.Start()
+                    hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
+                    l_Timer.Dispose()
+                    Assert.NotEmpty(elemente.ListeSchienen)
+                End Using
+            Finally
+                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
+            End Try
+        End Using
+    End Sub
+
+End Class
