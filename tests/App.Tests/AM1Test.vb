@@ -8,7 +8,7 @@ Imports Xunit
 Public Class AM1Test
 
     ''' <summary>
-    ''' Auf "Spitzenleistung" Pult, dann Flach (das Flachdach mit Umriss, 12 m x 8 m), ein Modul der Datenbank auf dem Dach,
+    ''' Auf "Spitzenleistung" Flach mit a = 12 m, b = 8 m (die 15 m x 15 m der Vorgabe sind Monos Regionen zu groß), ein Modul der Datenbank auf dem Dach,
     ''' der Schritt "Dachhaken" (FrmGestellsystem, wie UserSubNavItem.SetActive ihn öffnet) mit Obrotor und OK: das Dach
     ''' trägt die Mach1-Aufständerung; das Füllen des Kontextmenüs legt Module, "Statik berechnen" ihre Schienen.
     ''' </summary>
@@ -28,13 +28,14 @@ Public Class AM1Test
                     ModPVscout.g_dlgMain = hauptfenster
                     hauptfenster.initialisieren()
                     hauptfenster.Show()
-                    For Each dachart As String In {"rbpPultdach", "rbpFlachdach"}
-                        hauptfenster.ShowUserCtrl("PVGenerator", False)
-                        Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
-                        generator.setAktiv()
-                        CType(generator.Controls.Find(dachart, True)(0), Galnelio.Controls.RadioButton.RadioButtonPicture).Checked = True
-                        hauptfenster.ShowUserCtrl("FrmDach", False)
-                    Next
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                    generator.setAktiv()
+                    generator.rbpFlachdach.Checked = True
+                    generator.NumericUpDownDachlaenge.Value = 12
+                    generator.NumericUpDownDachbreite.Value = 8
+                    generator.setDeaktiv()
+                    hauptfenster.ShowUserCtrl("FrmDach", False)
                     Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
                     Dim daten = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
                     daten.PVModul = module_.Find(Function(m) m.Pmpp_W = 400)
