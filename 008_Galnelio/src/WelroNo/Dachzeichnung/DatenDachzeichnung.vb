@@ -97,6 +97,9 @@ Namespace PVscout.Dachzeichnung
                     Me.Dachneigung = CInt(Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D))
 
                 Case "Gestellsystem", "Gestell" 'Version 3beta3
+                    ' Without the older versions' "Typ" attribute it is the base's own element, written
+                    ' with its "Type" attribute (Dachzeichnung.WriteXml): the base reads it.
+                    If p_reader.GetAttribute("Typ") Is Nothing Then Return MyBase.ReadXmlSelect(p_reader)
                     gestellTyp = Type.GetType(p_reader.GetAttribute("Typ"))
 
                     ' Types whose name contains "Obrotor", and type names that Type.GetType
