@@ -82,7 +82,8 @@ Partial Public Class FrmInternetUpdate
 
         System.Threading.Thread.Sleep(1000)
 
-        fileName = ""
+        ' die Versionsdatei heißt hier wie beim Server, der sie unter diesem Namen ausliefert (getProgrammupdateCheckdatei)
+        fileName = id_get_programmupdate_releases
         m_filenameProgramm = IO.Path.Combine(m_LocalDirTempInternetUpdateFiles, fileName)
 
         ' Versionsdatei herunterladen

@@ -29,9 +29,20 @@ Partial Public Class FrmInternetUpdate
     Private Const id_logInLizenznummer As String = "id_logInLizenznummer"
     Private Const id_logInKundennummer As String = "id_logInKundennummer"
     Private Const id_webDateiname As String = "id_webDateiname"
-    Private Const id_result As String = "id_result"
     Private Const id_get_programmupdate_releases As String = "id_get_programmupdate_releases"
     Private Const id_get_programmupdate_setupdatei As String = "id_get_programmupdate_setupdatei"
+
+    ''' <summary>
+    ''' Die Seite des Aktualisierungsservers, die die Dateien ausliefert: unter der Adresse der Einstellung
+    ''' "UpdateServerAdresse" (appSettings), ohne sie der Stand-in auf diesem Rechner (stubs/Updateserver).
+    ''' </summary>
+    Private Shared ReadOnly Property id_result As String
+        Get
+            Dim l_Adresse As String = System.Configuration.ConfigurationManager.AppSettings("UpdateServerAdresse")
+            If String.IsNullOrEmpty(l_Adresse) Then l_Adresse = "http://127.0.0.1:8766/"
+            Return New Uri(New Uri(l_Adresse), "id_result").ToString()
+        End Get
+    End Property
 
     ''' <summary>Die Mandantennummer, mit der sich das Programm beim Server meldet; leer, bis eine Lizenz sie setzt.</summary>
     Private Shared Property MandantenID As String = String.Empty

@@ -1,0 +1,72 @@
+Imports System.Net
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Hilfe > Internetupdate, Programm (issue 21): der Dialog lädt die Versionsdatei des Servers
+''' (id_get_programmupdate_releases) und vergleicht sie mit der Fassung des Programms; nur eine neuere
+''' Fassung holt das Setup (id_get_programmupdate_setupdatei). Der Server steht unter der Vorgabe der
+''' Einstellung UpdateServerAdresse (127.0.0.1:8766), hier ein Server des Tests, der sich die erfragten
+''' Dateien merkt.
+''' </summary>
+Public Class BA1Test
+
+    Private Shared Function programmlauf(ByVal p_Serverfassung As String) As List(Of String)
+        Dim l_Erfragt As New List(Of String)
+        Using l_Server As New HttpListener()
+            l_Server.Prefixes.Add("http://127.0.0.1:8766/")
+            l_Server.Start()
+            Dim l_Thread As New Threading.Thread(Sub()
+                                                     Try
+                                                         While l_Server.IsListening
+                                                             Dim l_Kontext As HttpListenerContext = l_Server.GetContext()
+                                                             Dim l_Datei As String = l_Kontext.Request.QueryString("id_webDateiname")
+                                                             SyncLock l_Erfragt
+                                                                 l_Erfragt.Add(l_Datei)
+                                                             End SyncLock
+                                                             If l_Datei = "id_get_programmupdate_releases" Then
+                                                                 Dim l_Inhalt As Byte() = Text.Encoding.ASCII.GetBytes(p_Serverfassung & vbCrLf)
+                                                                 l_Kontext.Response.OutputStream.Write(l_Inhalt, 0, l_Inhalt.Length)
+                                                             Else
+                                                                 l_Kontext.Response.StatusCode = 404
+                                                             End If
+                                                             l_Kontext.Response.Close()
+                                                         End While
+                                                     Catch ex As Exception
+                                                     End Try
+                                                 End Sub) With {.IsBackground = True}
+            l_Thread.Start()
+
+            ' wie performUpdate: Programmupdate angeboten, die Fassung des Programms gesetzt
+            Using l_Start As New W18Start(), dlg As New FrmInternetUpdate(Nothing, "", Nothing, "", "", "", True, "", True, True, "")
+                dlg.AktuelleProgrammVersion = GetType(FrmMain).Assembly.GetCustomAttribute(Of AssemblyInformationalVersionAttribute)().InformationalVersion
+                dlg.Show()
+                dlg.cChkProgram.Checked = True
+                dlg.cCmdStart.PerformClick()
+                Dim l_Ende As Date = Date.Now.AddSeconds(30)
+                While dlg.DialogResult <> DialogResult.Cancel AndAlso Date.Now < l_Ende
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                End While
+                Assert.Equal(DialogResult.Cancel, dlg.DialogResult)
+                Assert.False(dlg.UpdateDurchgefuehrt)
+            End Using
+        End Using
+        Return l_Erfragt
+    End Function
+
+    ''' <summary>Der Server nennt die Fassung des Programms: keine neuere, nur die Versionsdatei wird erfragt.</summary>
+    <Fact>
+    Public Sub Programmupdate_keine_neuere_Fassung()
+        Dim l_Fassung As String = GetType(FrmMain).Assembly.GetCustomAttribute(Of AssemblyInformationalVersionAttribute)().InformationalVersion
+        Assert.Equal({"id_get_programmupdate_releases"}, programmlauf(l_Fassung))
+    End Sub
+
+    ''' <summary>Eine neuere Fassung auf dem Server: der Dialog fragt nach ihrem Setup.</summary>
+    <Fact>
+    Public Sub Programmupdate_neuere_Fassung_holt_das_Setup()
+        Assert.Equal({"id_get_programmupdate_releases", "id_get_programmupdate_setupdatei"}, programmlauf("99.0.0"))
+    End Sub
+
+End Class
