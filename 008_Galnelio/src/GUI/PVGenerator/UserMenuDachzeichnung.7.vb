@@ -125,14 +125,14 @@ Partial Public Class UserMenuDachzeichnung
     End Function
 
 
-    Private Sub menuItemModuleAnbauenAnzahl_KeyPress(ByVal p_sender As Object, ByVal p_e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub menuItemModuleAnbauenAnzahl_KeyPress(ByVal p_sender As Object, ByVal p_e As System.Windows.Forms.KeyPressEventArgs) Handles menuItemModuleAnbauenAnzahl.KeyPress
         ' Only numeric input is let through to the count box.
         Galnelio.Helper.Tester.testNumericEingabe(CType(p_sender, WinForms.ToolStripTextBox).Text, _
                                                        CType(p_sender, WinForms.ToolStripTextBox).SelectedText, _
                                                        p_e, False, False, False)
     End Sub
 
-    Private Sub menuItemLabAnbauen_EnabledChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub menuItemLabAnbauen_EnabledChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles menuItemLabAnbauen.EnabledChanged
         ' The count box always follows the enabled state of its button.
         Me.menuItemModuleAnbauenAnzahl.Enabled = Me.menuItemLabAnbauen.Enabled
     End Sub
@@ -153,44 +153,44 @@ Partial Public Class UserMenuDachzeichnung
     ''' <summary>
     ''' Month numbers run from 1 for January to 12 for December.
     ''' </summary>
-    Private Sub mitVerschattungMonatsschattenJanuar_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenJanuar_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenJanuar.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 1)
     End Sub
-    Private Sub mitVerschattungMonatsschattenFebruar_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenFebruar_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenFebruar.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 2)
     End Sub
-    Private Sub mitVerschattungMonatsschattenMaerz_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenMaerz_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenMaerz.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 3)
     End Sub
-    Private Sub mitVerschattungMonatsschattenApril_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenApril_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenApril.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 4)
     End Sub
-    Private Sub mitVerschattungMonatsschattenMai_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenMai_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenMai.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 5)
     End Sub
-    Private Sub mitVerschattungMonatsschattenJuni_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenJuni_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenJuni.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 6)
     End Sub
-    Private Sub mitVerschattungMonatsschattenJuli_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenJuli_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenJuli.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 7)
     End Sub
-    Private Sub mitVerschattungMonatsschattenAugust_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenAugust_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenAugust.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 8)
     End Sub
-    Private Sub mitVerschattungMonatsschattenSeptember_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenSeptember_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenSeptember.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 9)
     End Sub
-    Private Sub mitVerschattungMonatsschattenOktober_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenOktober_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenOktober.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 10)
     End Sub
-    Private Sub mitVerschattungMonatsschattenNovember_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenNovember_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenNovember.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 11)
     End Sub
-    Private Sub mitVerschattungMonatsschattenDezember_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
+    Private Sub mitVerschattungMonatsschattenDezember_Click(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles mitVerschattungMonatsschattenDezember.Click
         Me.doRaiseEventMonatsschatten(p_sender, p_e, 12)
     End Sub
 
-    Private Sub tsmiSchattenEntfernen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsmiSchattenEntfernen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiSchattenEntfernen.Click
         ' After the shading is removed, no month stays checked.
         RaiseEvent eventLoescheSchatten(sender, e)
         ' For Each casts every dropdown item to ToolStripMenuItemLanguage, so all month entries
@@ -201,7 +201,7 @@ Partial Public Class UserMenuDachzeichnung
     End Sub
 
 
-    Private Sub menuItemMonatsschatten_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub menuItemMonatsschatten_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles menuItemMonatsschatten.DropDownItemClicked
         ' Clearing all entries before checking the clicked one keeps at most one month checked,
         ' like a radio group.
         For Each tsmi As Galnelio.Controls.Menue.ToolStripMenuItemLanguage In Me.menuItemMonatsschatten.DropDownItems
