@@ -31,7 +31,7 @@ Partial Public Class UserGestellsystemMiveTro
 
     ''' <summary>
     ''' Must be set before erstelleGestellsystemVonGUI runs, which reads Projekt, PVModul and
-    ''' nudAusrichtung through it.
+    ''' numSonnenEinfallwinkel_grad through it.
     ''' </summary>
     Public Property Parent() As FrmGestellsystem Implements IUserGestellsystemTyp.Parent
         Get
@@ -101,7 +101,7 @@ Partial Public Class UserGestellsystemMiveTro
                 l_Belegung = CType(Me.comboGestellbelegung.SelectedItem, GestellBelegung).getValue()
             End If
         ElseIf p_DatenVonOberflaecheUbernehmen AndAlso Me.pAufstaenderung.Visible Then
-            l_Ausrichtung = CInt(Me.Parent.nudAusrichtung.Value)
+            l_Ausrichtung = CInt(Me.Parent.numSonnenEinfallwinkel_grad.Value)
             l_Anstellwinkel = CInt(Me.numAufstaenderungswinkel.Value)
             l_IstBautenschutzAusParameterEinfuegen = Me.chkBautenschutz.Checked
             l_Bautenschutz = CType(Me.comboBautenschutz.SelectedItem, MiveTro.Typ.Bautenschutz)

@@ -31,7 +31,6 @@ Partial Class FrmGestellsystem
         Me.labGestellsystemHersteller = New Galnelio.Controls.LabelLanguage()
         Me.SchraubenlaengeNumericUpDown = New Galnelio.Controls.NumericUpDown()
         Me.nudAnzahlReihen = New Galnelio.Controls.NumericUpDown()
-        Me.nudAusrichtung = New Galnelio.Controls.NumericUpDown()
         Me.numPV1LageDaecher = New Galnelio.Controls.NumericUpDown()
         Me.uneReihenabstand = New Galnelio.Controls.NumericUpDown()
         Me.tb_Anstellwinkel = New System.Windows.Forms.TextBox()
@@ -141,12 +140,6 @@ Partial Class FrmGestellsystem
         Me.nudAnzahlReihen.Visible = False
         Me.nudAnzahlReihen.Enabled = False
         Me.pGestellsystemHersteller.Controls.Add(Me.nudAnzahlReihen)
-        Me.nudAusrichtung.Location = New System.Drawing.Point(106, 60)
-        Me.nudAusrichtung.Name = "nudAusrichtung"
-        Me.nudAusrichtung.Size = New System.Drawing.Size(41, 21)
-        Me.nudAusrichtung.Visible = False
-        Me.nudAusrichtung.Enabled = False
-        Me.pGestellsystemHersteller.Controls.Add(Me.nudAusrichtung)
         Me.numPV1LageDaecher.Location = New System.Drawing.Point(156, 60)
         Me.numPV1LageDaecher.Name = "numPV1LageDaecher"
         Me.numPV1LageDaecher.Size = New System.Drawing.Size(41, 21)
@@ -195,7 +188,6 @@ Partial Class FrmGestellsystem
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents SchraubenlaengeNumericUpDown As Galnelio.Controls.NumericUpDown
     Friend WithEvents nudAnzahlReihen As Galnelio.Controls.NumericUpDown
-    Friend WithEvents nudAusrichtung As Galnelio.Controls.NumericUpDown
     Friend WithEvents numPV1LageDaecher As Galnelio.Controls.NumericUpDown
     Friend WithEvents uneReihenabstand As Galnelio.Controls.NumericUpDown
     Friend WithEvents tb_Anstellwinkel As System.Windows.Forms.TextBox

@@ -10,7 +10,7 @@ Imports Xunit
 Public Class AD1Test
 
     ''' <summary>Öffnet den Rahmen für ein Dach der Art p_Dachart mit p_Eindeckung, wählt den Hersteller T und gibt dessen Bildschirm an p_Pruefe.</summary>
-    Private Shared Sub MitBildschirm(Of T As PVscout.Dachzeichnung.BaseGestellsystem, B As Control)(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Eindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_Pruefe As Action(Of B))
+    Friend Shared Sub MitBildschirm(Of T As PVscout.Dachzeichnung.BaseGestellsystem, B As Control)(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Eindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_Pruefe As Action(Of B))
         Dim vorherProjekt = ModPVscout.g_projekt
         Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
         Try
