@@ -28,6 +28,8 @@ Partial Public Class UserGestellsystemWelvinex
         ' looked up, because the lookup only searches the entries that are in the combo.
         Dim dachzeichnung As DatenDachzeichnung = CType(getAktuellesDach(), DatenDachzeichnung)
         Me.initDachhaken(dachzeichnung.Dacheindeckung)
+        ' die Befestigungsarten, deren Liste unten gewählt wird (initSchrauben rief nichts)
+        Me.initSchrauben()
 
         ' A system that is not a welvinex one is replaced by a fresh default. It takes only the
         ' given sun angle, so the selections below fall back to their first entries.

@@ -21,4 +21,23 @@ Public Class BC1Test
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' welvinex auf dem Ziegel-Satteldach: sein Bildschirm zeigt die Befestigungsarten (initSchrauben rief nichts, die
+    ''' Liste blieb leer); die dort gewählte ist die des gebauten Systems, und das Dach mit ihm wird für den
+    ''' Rückgängig-Schritt des Füllens kopiert.
+    ''' </summary>
+    <Fact>
+    Public Sub Welvinex_Bildschirm_nimmt_die_gewaehlte_Befestigungsart()
+        AD1Test.MitBildschirm(Of PVscout.BaseGestellsystem.welvinex, UserGestellsystemWelvinex)(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE,
+            Sub(b)
+                Assert.Equal(2, b.comboBefestigungsart.Items.Count)
+                b.comboBefestigungsart.SelectedItem = welvinex.Typ.Befestigungsart.FLACHKLEMMSTUECK
+                Dim gestell = CType(b.erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.welvinex)
+                Assert.Same(welvinex.Typ.Befestigungsart.FLACHKLEMMSTUECK, gestell.Befestigungsart)
+                Dim dach = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                dach.Gestellsystem = gestell.IGestellsystem
+                Assert.NotNull(dach.Copy())
+            End Sub)
+    End Sub
+
 End Class
