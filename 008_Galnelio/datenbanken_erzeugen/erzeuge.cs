@@ -55,8 +55,10 @@ class Erzeuge
         var rallatix = typeof(global::RALLATIX.Artikel.Haken).Assembly.GetType("ModDatenbankRALLATIX");
         Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Artikel.Haken>>.startSerialize(z,
             (List<global::RALLATIX.Artikel.Haken>)rallatix.GetMethod("erzeugeBefestigungsmittel").Invoke(null, null), XT.ORGINAL, false);
+        // bc1: ohne den Typ, den der Erbauer ohne Profilart anlegt (CALLENEX_21_35): er steht in keiner Schienenliste, und
+        // gelesen ist seine leere Artenliste Nothing (WriteXml schreibt sie nicht), an der initSchienen des Bildschirms scheitert.
         Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Typ.Schienentyp>>.startSerialize(z,
-            (List<global::RALLATIX.Typ.Schienentyp>)rallatix.GetMethod("erzeugeSchienenTypen").Invoke(null, null), XT.ORGINAL, false);
+            ((List<global::RALLATIX.Typ.Schienentyp>)rallatix.GetMethod("erzeugeSchienenTypen").Invoke(null, null)).FindAll(t => t.Arten.Count > 0), XT.ORGINAL, false);
 
         // Die übrigen bauen ihre Haken aus einer Tabelle in den Ressourcen (<Hersteller>_Befestigungsmittel), die hier
         // nur ihren Namen hält: die Haken, die ihr Code nennt, mit den Dacheindeckungen, für die er sie nimmt.

@@ -47,42 +47,49 @@ Partial Public Class UserGestellsystemRALLATIX
 
         End If
 
-        lblBefestigungSchraubenlaenge.Enabled = Not IstFlachdach
-        comboBoxBefestigungSchraubenlaenge.Enabled = Not IstFlachdach
+        labBefestigungsmittel.Enabled = Not IstFlachdach
+        comboDachhaken.Enabled = Not IstFlachdach
 
-        initDachbefestigung(Parent.Dachart, Daten.Dacheindeckung)
+        ' die Eindeckung des Dachs in ihrer Liste (OK schreibt die dort gewählte ins Dach), die Typen für Dach und
+        ' Eindeckung und die Haken für die Eindeckung (initDachhaken; die Routinen rief nichts)
+        comboDacheindeckung.SelectedItem = Daten.Dacheindeckung
+        initGestellsystemAnzahlSchienenLagen(Parent.Dachart, Daten.Dacheindeckung)
+        initDachhaken(Daten.Dacheindeckung)
 
 
         If gs.IstEinlagig Then
 
-            comboBoxMontagesystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLAGIG
+            comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLAGIG
 
         ElseIf gs.IstZweilagig Then
 
-            comboBoxMontagesystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_ZWEILAGIG
+            comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_ZWEILAGIG
 
         ElseIf gs.istEinlege Then
 
-            comboBoxMontagesystem.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE
+            comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE
 
         Else
 
-            comboBoxMontagesystem.SelectedIndex = 0
+            comboGestellsystemTyp.SelectedIndex = 0
 
         End If
 
 
+        ' die Schienen zum gewählten Typ (initSchienen rief nichts)
+        initSchienen()
+
         If gs.Dachhaken IsNot Nothing Then
 
-            If comboBoxBefestigungSchraubenlaenge.Items.Count > 0 Then
+            If comboDachhaken.Items.Count > 0 Then
 
-                For z1 = 0 To comboBoxBefestigungSchraubenlaenge.Items.Count - 1
+                For z1 = 0 To comboDachhaken.Items.Count - 1
 
                     ' The fastener is matched with Equals against each item, and the first match
                     ' wins.
-                    If gs.Dachhaken.Equals(CType(comboBoxBefestigungSchraubenlaenge.Items.Item(z1), Galnelio.[Interface].Statik.IDachbefestigung)) Then
+                    If gs.Dachhaken.Equals(CType(comboDachhaken.Items.Item(z1), Galnelio.[Interface].Statik.IDachbefestigung)) Then
 
-                        comboBoxBefestigungSchraubenlaenge.SelectedIndex = z1
+                        comboDachhaken.SelectedIndex = z1
 
                         Exit For
 
@@ -96,11 +103,11 @@ Partial Public Class UserGestellsystemRALLATIX
 
         ' If there is no stored value or no match, the first entry is chosen so a selection
         ' exists. An empty list leaves the index at -1.
-        If comboBoxBefestigungSchraubenlaenge.SelectedIndex = -1 Then
+        If comboDachhaken.SelectedIndex = -1 Then
 
-            If comboBoxBefestigungSchraubenlaenge.Items.Count > 0 Then
+            If comboDachhaken.Items.Count > 0 Then
 
-                comboBoxBefestigungSchraubenlaenge.SelectedIndex = 0
+                comboDachhaken.SelectedIndex = 0
 
             End If
 
@@ -109,13 +116,13 @@ Partial Public Class UserGestellsystemRALLATIX
 
         If gs.TraegerProfilArt IsNot Nothing Then
 
-            If comboBoxBefestigungTraegerartMt.Items.Count > 0 Then
+            If comboTraegerProfilArt.Items.Count > 0 Then
 
-                For z2 = 0 To comboBoxBefestigungTraegerartMt.Items.Count - 1
+                For z2 = 0 To comboTraegerProfilArt.Items.Count - 1
 
-                    If DirectCast(comboBoxBefestigungTraegerartMt.Items(z2), RALLATIX.Typ.Schienentyp) = gs.TraegerProfilArt Then
+                    If DirectCast(comboTraegerProfilArt.Items(z2), RALLATIX.Typ.Schienentyp) = gs.TraegerProfilArt Then
 
-                        comboBoxBefestigungTraegerartMt.SelectedIndex = z2
+                        comboTraegerProfilArt.SelectedIndex = z2
 
                         Exit For
 
@@ -127,11 +134,11 @@ Partial Public Class UserGestellsystemRALLATIX
 
         End If
 
-        If comboBoxBefestigungTraegerartMt.SelectedIndex = -1 Then
+        If comboTraegerProfilArt.SelectedIndex = -1 Then
 
-            If comboBoxBefestigungTraegerartMt.Items.Count > 0 Then
+            If comboTraegerProfilArt.Items.Count > 0 Then
 
-                comboBoxBefestigungTraegerartMt.SelectedIndex = 0
+                comboTraegerProfilArt.SelectedIndex = 0
 
             End If
 
@@ -140,13 +147,13 @@ Partial Public Class UserGestellsystemRALLATIX
 
         If gs.GrundProfilArt IsNot Nothing Then
 
-            If comboBoxBefestigungTraegerartGt.Items.Count > 0 Then
+            If comboGrundProfilArt.Items.Count > 0 Then
 
-                For z3 = 0 To comboBoxBefestigungTraegerartGt.Items.Count - 1
+                For z3 = 0 To comboGrundProfilArt.Items.Count - 1
 
-                    If DirectCast(comboBoxBefestigungTraegerartGt.Items(z3), RALLATIX.Typ.Schienentyp) = gs.GrundProfilArt Then
+                    If DirectCast(comboGrundProfilArt.Items(z3), RALLATIX.Typ.Schienentyp) = gs.GrundProfilArt Then
 
-                        comboBoxBefestigungTraegerartGt.SelectedIndex = z3
+                        comboGrundProfilArt.SelectedIndex = z3
 
                         Exit For
 
@@ -158,11 +165,11 @@ Partial Public Class UserGestellsystemRALLATIX
 
         End If
 
-        If comboBoxBefestigungTraegerartGt.SelectedIndex = -1 Then
+        If comboGrundProfilArt.SelectedIndex = -1 Then
 
-            If comboBoxBefestigungTraegerartGt.Items.Count > 0 Then
+            If comboGrundProfilArt.Items.Count > 0 Then
 
-                comboBoxBefestigungTraegerartGt.SelectedIndex = 0
+                comboGrundProfilArt.SelectedIndex = 0
 
             End If
 
@@ -174,13 +181,13 @@ Partial Public Class UserGestellsystemRALLATIX
 
         If gs.Klemmsystem IsNot Nothing Then
 
-            If comboBox_Klempe.Items.Count > 0 Then
+            If comboModulKlemmen.Items.Count > 0 Then
 
-                For z4 = 0 To comboBox_Klempe.Items.Count - 1
+                For z4 = 0 To comboModulKlemmen.Items.Count - 1
 
-                    If DirectCast(Me.comboBox_Klempe.Items.Item(z4), RALLATIX.Typ.Klemmsystem) = gs.Klemmsystem Then
+                    If DirectCast(Me.comboModulKlemmen.Items.Item(z4), RALLATIX.Typ.Klemmsystem) = gs.Klemmsystem Then
 
-                        Me.comboBox_Klempe.SelectedIndex = z4
+                        Me.comboModulKlemmen.SelectedIndex = z4
 
                         Exit For
 
@@ -192,11 +199,11 @@ Partial Public Class UserGestellsystemRALLATIX
 
         End If
 
-        If comboBox_Klempe.SelectedIndex = -1 Then
+        If comboModulKlemmen.SelectedIndex = -1 Then
 
-            If comboBox_Klempe.Items.Count > 0 Then
+            If comboModulKlemmen.Items.Count > 0 Then
 
-                comboBox_Klempe.SelectedIndex = 0
+                comboModulKlemmen.SelectedIndex = 0
 
             End If
 
@@ -264,21 +271,21 @@ Partial Public Class UserGestellsystemRALLATIX
 
         If p_DatenVonOberflaecheUbernehmen Then
 
-            If comboBoxMontagesystem.SelectedIndex <> -1 Then
+            If comboGestellsystemTyp.SelectedIndex <> -1 Then
 
                 ' The mounting type is taken from the list position plus one, so item 0 stores
                 ' Montageart 1. Reordering the combo's items changes which Montageart is saved.
-                gs.Montageart = comboBoxMontagesystem.SelectedIndex + 1
+                gs.Montageart = comboGestellsystemTyp.SelectedIndex + 1
 
             End If
 
             ' The combo is disabled on flat roofs when the system is shown. In that case the roof
             ' fastener is initialized with Nothing rather than with whatever item is still
             ' selected.
-            If comboBoxBefestigungSchraubenlaenge.Enabled Then
+            If comboDachhaken.Enabled Then
 
                 'setzt den Wert von Dachbefestigung
-                gs.Dachhaken = DirectCast(comboBoxBefestigungSchraubenlaenge.SelectedItem, Galnelio.[Interface].Statik.IDachbefestigung)
+                gs.Dachhaken = DirectCast(comboDachhaken.SelectedItem, Galnelio.[Interface].Statik.IDachbefestigung)
 
             Else
 
@@ -287,34 +294,34 @@ Partial Public Class UserGestellsystemRALLATIX
             End If
 
 
-            If comboBoxBefestigungTraegerartMt.SelectedIndex <> -1 Then
+            If comboTraegerProfilArt.SelectedIndex <> -1 Then
 
 
                 'setzt den Wert von ZtraegerVTyp
-                gs.TraegerProfilArt = DirectCast(comboBoxBefestigungTraegerartMt.SelectedItem, RALLATIX.Typ.Schienentyp)
+                gs.TraegerProfilArt = DirectCast(comboTraegerProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp)
 
 
             End If
 
-            If comboBoxBefestigungTraegerartGt.SelectedIndex <> -1 Then
+            If comboGrundProfilArt.SelectedIndex <> -1 Then
 
 
                 'setzt den Wert von ZtraegerVHorizontal
-                gs.GrundProfilArt = DirectCast(comboBoxBefestigungTraegerartGt.SelectedItem, RALLATIX.Typ.Schienentyp)
+                gs.GrundProfilArt = DirectCast(comboGrundProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp)
 
             End If
 
-            If comboBox_Klempe.SelectedIndex <> -1 Then
+            If comboModulKlemmen.SelectedIndex <> -1 Then
 
-                gs.Klemmsystem = DirectCast(comboBox_Klempe.SelectedItem, RALLATIX.Typ.Klemmsystem)
+                gs.Klemmsystem = DirectCast(comboModulKlemmen.SelectedItem, RALLATIX.Typ.Klemmsystem)
 
             End If
 
-            If comboBoxDacheindeckung.SelectedIndex <> -1 Then
+            If comboDacheindeckung.SelectedIndex <> -1 Then
 
                 ' This writes the roof covering into the shared current data, not only into the
                 ' new system. It changes Daten for every later reader.
-                Daten.Dacheindeckung = DirectCast(comboBoxDacheindeckung.SelectedItem, Galnelio.Typ.Dacheindeckung)
+                Daten.Dacheindeckung = DirectCast(comboDacheindeckung.SelectedItem, Galnelio.Typ.Dacheindeckung)
 
             End If
 
@@ -344,15 +351,15 @@ Partial Public Class UserGestellsystemRALLATIX
 
         ' This runs even when the GUI values were not taken over. The type, the front-side flag
         ' and the loads always come from the current combo, checkbox and project data.
-        If DirectCast(comboBoxMontagesystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLAGIG Then
+        If DirectCast(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLAGIG Then
 
             gs.Initialize(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, Modul, ZLagenbreite_G, ZLagenbreite_M, DachneigungGrad, Daten.Dachneigung, IstVorderseite, Daten.IstZweilagig)
 
-        ElseIf DirectCast(comboBoxMontagesystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_ZWEILAGIG Then
+        ElseIf DirectCast(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_ZWEILAGIG Then
 
             gs.Initialize(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem, Modul, ZLagenbreite_G, ZLagenbreite_M, DachneigungGrad, Daten.Dachneigung, IstVorderseite, False)
 
-        ElseIf DirectCast(comboBoxMontagesystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE Then
+        ElseIf DirectCast(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE Then
 
             gs.Initialize(Galnelio.Typ.Gestellsystem.Einlegesystem, Modul, ZLagenbreite_G, ZLagenbreite_M, DachneigungGrad, Daten.Dachneigung, IstVorderseite, False)
 
@@ -397,8 +404,8 @@ Partial Public Class UserGestellsystemRALLATIX
         Get
 
             ' Returns Nothing while no rail type is selected. Callers must allow for that.
-            If Me.comboBoxBefestigungTraegerartMt IsNot Nothing AndAlso Me.comboBoxBefestigungTraegerartMt.SelectedItem IsNot Nothing Then
-                Return DirectCast(Me.comboBoxBefestigungTraegerartMt.SelectedItem, RALLATIX.Typ.Schienentyp)
+            If Me.comboTraegerProfilArt IsNot Nothing AndAlso Me.comboTraegerProfilArt.SelectedItem IsNot Nothing Then
+                Return DirectCast(Me.comboTraegerProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp)
             End If
             Return Nothing
 
@@ -409,23 +416,13 @@ Partial Public Class UserGestellsystemRALLATIX
 
         Get
 
-            If Me.comboBoxBefestigungTraegerartGt IsNot Nothing AndAlso Me.comboBoxBefestigungTraegerartGt.SelectedItem IsNot Nothing Then
-                Return DirectCast(Me.comboBoxBefestigungTraegerartGt.SelectedItem, RALLATIX.Typ.Schienentyp)
+            If Me.comboGrundProfilArt IsNot Nothing AndAlso Me.comboGrundProfilArt.SelectedItem IsNot Nothing Then
+                Return DirectCast(Me.comboGrundProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp)
             End If
             Return Nothing
 
         End Get
 
     End Property
-
-
-    ' Aus den Aufrufern: füllt die Dachhaken des Herstellers in die Auswahl.
-    Private Sub initDachbefestigung(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Dacheindeckung As Object)
-        Me.CmbDachhaken.Items.Clear()
-        For Each h As Global.RALLATIX.Artikel.Haken In ModDatenbankRALLATIX.getDatabaseHakenRALLATIX()
-            Me.CmbDachhaken.Items.Add(h)
-        Next
-        If Me.CmbDachhaken.Items.Count > 0 Then Me.CmbDachhaken.SelectedIndex = 0
-    End Sub
 
 End Class

@@ -57,29 +57,29 @@ Partial Public Class UserGestellsystemRALLATIX
     End Function
 
     Private Sub initDacheindeckung()
-        DicDacheindeckung.Items.Clear()
+        comboDacheindeckung.Items.Clear()
 
         For Each de As Galnelio.Typ.Dacheindeckung In Galnelio.Typ.Dacheindeckung.getAlle()
             ' Coverings with no offered hook are left out, so every listed covering has at least
             ' one hook to choose.
             If getBFMsFuerDacheindeckung(de).Count <= 0 Then Continue For
 
-            DicDacheindeckung.Items.Add(de)
+            comboDacheindeckung.Items.Add(de)
 
         Next
 
         ' Requires at least one covering with a hook, because setting index 0 on an empty list
         ' throws.
-        DicDacheindeckung.SelectedIndex = 0
+        comboDacheindeckung.SelectedIndex = 0
     End Sub
 
     Private Sub initGestellsystemAnzahlSchienenLagen(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Eindeckung As Galnelio.Typ.Dacheindeckung)
-        DiGestellsystem.Items.Clear()
+        comboGestellsystemTyp.Items.Clear()
 
         ' The mounting variants depend on roof type and covering, so this list must be rebuilt
         ' whenever either changes.
         For Each mogellsystemTyp As PVscout.Gestellsystem.Gestellsystemtyp In PVscout.Gestellsystem.GestellsystemManager.getMoeglicheTypen(PVscout.Gestellsystem.Hersteller.rallatix, p_Dachart, p_Eindeckung)
-            DiGestellsystem.Items.Add(mogellsystemTyp)
+            comboGestellsystemTyp.Items.Add(mogellsystemTyp)
         Next
     End Sub
 
@@ -87,25 +87,25 @@ Partial Public Class UserGestellsystemRALLATIX
         'Aktuelle Auswahl nach dem Update wieder herstellen
         Dim aktuellerHaken As RALLATIX.Artikel.Haken = Nothing
         ' The selection is taken before Clear, which drops it.
-        If CmbDachhaken IsNot Nothing AndAlso CmbDachhaken.SelectedItem IsNot Nothing Then
-            aktuellerHaken = CmbDachhaken.SelectedItem
+        If comboDachhaken IsNot Nothing AndAlso comboDachhaken.SelectedItem IsNot Nothing Then
+            aktuellerHaken = comboDachhaken.SelectedItem
         End If
 
-        CmbDachhaken.Items.Clear()
+        comboDachhaken.Items.Clear()
 
         'Einträge der Deckungen entsprechende anpassen
         For Each bfm As RALLATIX.Artikel.Haken In getBFMsFuerDacheindeckung(p_Dacheindeckung)
-            CmbDachhaken.Items.Add(bfm)
+            comboDachhaken.Items.Add(bfm)
         Next
 
 
         'Aktuell selektierten Haken wieder einstellen
-        If CmbDachhaken.Items.Count > 0 Then
+        If comboDachhaken.Items.Count > 0 Then
             ' If the previous hook is no longer listed, or there was none, no item is selected and
             ' the first hook is used.
-            CmbDachhaken.SelectedItem = aktuellerHaken
-            If CmbDachhaken.SelectedIndex = -1 Then
-                CmbDachhaken.SelectedIndex = 0
+            comboDachhaken.SelectedItem = aktuellerHaken
+            If comboDachhaken.SelectedIndex = -1 Then
+                comboDachhaken.SelectedIndex = 0
             End If
         End If
 
@@ -114,14 +114,14 @@ Partial Public Class UserGestellsystemRALLATIX
     ''' <summary>Der in der Schienenauswahl gewählte Schienentyp, Nothing ohne Auswahl.</summary>
     Private ReadOnly Property AusgewaehlteSchiene As RALLATIX.Typ.Schienentyp
         Get
-            Return TryCast(CmbSchiene.SelectedItem, RALLATIX.Typ.Schienentyp)
+            Return TryCast(comboTraegerProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp)
         End Get
     End Property
 
     ''' <summary>Das in der Basisprofilauswahl gewählte Profil, Nothing ohne Auswahl.</summary>
     Private ReadOnly Property AusgewaehltesBasisprofil As RALLATIX.Typ.Schienentyp
         Get
-            Return TryCast(CmbBasisprofil.SelectedItem, RALLATIX.Typ.Schienentyp)
+            Return TryCast(comboGrundProfilArt.SelectedItem, RALLATIX.Typ.Schienentyp)
         End Get
     End Property
 
@@ -130,8 +130,8 @@ Partial Public Class UserGestellsystemRALLATIX
         Dim aktuelleSchiene As RALLATIX.Typ.Schienentyp = AusgewaehlteSchiene
         Dim aktuellesBasisprofil As RALLATIX.Typ.Schienentyp = AusgewaehltesBasisprofil
 
-        CmbSchiene.Items.Clear()
-        CmbBasisprofil.Items.Clear()
+        comboTraegerProfilArt.Items.Clear()
+        comboGrundProfilArt.Items.Clear()
 
         'Einträge der Schienen entsprechende anpassen
         For Each schiene As RALLATIX.Typ.Schienentyp In ModDatenbankRALLATIX.getDatabase_RALLATIXSchienentyp()
@@ -139,65 +139,65 @@ Partial Public Class UserGestellsystemRALLATIX
             If schiene.Arten.Contains(Galnelio.Typ.Profilart.Basisprofil) Then
                 ' Base profiles are listed for every mounting variant. Only the main rail list
                 ' depends on the variant.
-                CmbBasisprofil.Items.Add(schiene)
+                comboGrundProfilArt.Items.Add(schiene)
             End If
 
             ' The insertion variant offers insertion profiles, and all other variants offer module
             ' carrier profiles.
-            If CType(DiGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE Then
+            If CType(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE Then
                 If schiene.Arten.Contains(Galnelio.Typ.Profilart.Einlegeprofil) Then
-                    CmbSchiene.Items.Add(schiene)
+                    comboTraegerProfilArt.Items.Add(schiene)
                 End If
             Else
                 If schiene.Arten.Contains(Galnelio.Typ.Profilart.Modultraegerprofil) Then
-                    CmbSchiene.Items.Add(schiene)
+                    comboTraegerProfilArt.Items.Add(schiene)
                 End If
             End If
 
         Next
 
         'Standardprofile vorauswählen
-        If CmbSchiene.Items.Count > 0 AndAlso CmbSchiene.SelectedIndex = -1 Then
+        If comboTraegerProfilArt.Items.Count > 0 AndAlso comboTraegerProfilArt.SelectedIndex = -1 Then
             Dim standardSchiene As RALLATIX.Typ.Schienentyp = RALLATIX.Typ.Schienentyp.getSchienentyp("")
 
-            If CmbBasisprofil.Items.Count > 0 AndAlso CmbBasisprofil.SelectedIndex = -1 Then
-                For Nnr As Integer = 0 To CmbBasisprofil.Items.Count - 1
+            If comboGrundProfilArt.Items.Count > 0 AndAlso comboGrundProfilArt.SelectedIndex = -1 Then
+                For Nnr As Integer = 0 To comboGrundProfilArt.Items.Count - 1
                     'Profilname muss gleich sein:
-                    If CType(CmbBasisprofil.Items(Nnr), RALLATIX.Typ.Schienentyp) = standardSchiene Then
-                        CmbBasisprofil.SelectedIndex = Nnr
+                    If CType(comboGrundProfilArt.Items(Nnr), RALLATIX.Typ.Schienentyp) = standardSchiene Then
+                        comboGrundProfilArt.SelectedIndex = Nnr
                         Exit For
                     End If
                 Next
             End If
 
-            If CType(DiGestellsystem.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE Then
+            If CType(comboGestellsystemTyp.SelectedItem, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_EINLEGE Then
                 standardSchiene = RALLATIX.Typ.Schienentyp.getSchienentyp("")
             End If
 
-            For Nnr2 As Integer = 0 To CmbSchiene.Items.Count - 1
+            For Nnr2 As Integer = 0 To comboTraegerProfilArt.Items.Count - 1
                 'Profilname muss gleich sein:
-                If CType(CmbSchiene.Items(Nnr2), RALLATIX.Typ.Schienentyp) = standardSchiene Then
-                    CmbSchiene.SelectedIndex = Nnr2
+                If CType(comboTraegerProfilArt.Items(Nnr2), RALLATIX.Typ.Schienentyp) = standardSchiene Then
+                    comboTraegerProfilArt.SelectedIndex = Nnr2
                     Exit For
                 End If
             Next
         End If
 
         'Aktuell selektierte Schienenart wieder einstellen
-        If CmbSchiene.Items.Count > 0 Then
+        If comboTraegerProfilArt.Items.Count > 0 Then
             ' A previous profile still in the list replaces the default chosen above. Index 0
             ' applies only when nothing ends up selected.
-            CmbSchiene.SelectedItem = aktuelleSchiene
-            If CmbSchiene.SelectedIndex = -1 Then
-                CmbSchiene.SelectedIndex = 0
+            comboTraegerProfilArt.SelectedItem = aktuelleSchiene
+            If comboTraegerProfilArt.SelectedIndex = -1 Then
+                comboTraegerProfilArt.SelectedIndex = 0
             End If
         End If
 
         'Aktuell selektiertes Basisprofil wieder einstellen
-        If CmbBasisprofil.Items.Count > 0 Then
-            CmbBasisprofil.SelectedItem = aktuellesBasisprofil
-            If CmbBasisprofil.SelectedIndex = -1 Then
-                CmbBasisprofil.SelectedIndex = 0
+        If comboGrundProfilArt.Items.Count > 0 Then
+            comboGrundProfilArt.SelectedItem = aktuellesBasisprofil
+            If comboGrundProfilArt.SelectedIndex = -1 Then
+                comboGrundProfilArt.SelectedIndex = 0
             End If
         End If
     End Sub
@@ -205,11 +205,11 @@ Partial Public Class UserGestellsystemRALLATIX
     Private Sub initKlemmen(ByVal p_PVModul As Galnelio.Artikel.PVModul)
         'Aktuelle Auswahl merken
         Dim aktuellesKlemmsystem As Calnovia.Typ.Klemmsystem = Nothing
-        If CmbKlemmsystem IsNot Nothing AndAlso CmbKlemmsystem.Items.Count > 0 AndAlso CmbKlemmsystem.SelectedItem IsNot Nothing Then
-            aktuellesKlemmsystem = CmbKlemmsystem.SelectedItem
+        If comboModulKlemmen IsNot Nothing AndAlso comboModulKlemmen.Items.Count > 0 AndAlso comboModulKlemmen.SelectedItem IsNot Nothing Then
+            aktuellesKlemmsystem = comboModulKlemmen.SelectedItem
         End If
 
-        CmbKlemmsystem.Items.Clear()
+        comboModulKlemmen.Items.Clear()
 
         ' A missing module, or an unknown or unset frame, gets every clamp system. Both this
         ' branch and the framed branch return before the restore below, so those lists start with
@@ -217,33 +217,33 @@ Partial Public Class UserGestellsystemRALLATIX
         If p_PVModul Is Nothing OrElse Galnelio.Typ.PVModulrahmen.UNBEKANNT = p_PVModul.ModulRahmen OrElse p_PVModul.ModulRahmen = Nothing Then
             ' ohne Rahmen
             For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getKlemmsysteme()
-                CmbKlemmsystem.Items.Add(klemme)
+                comboModulKlemmen.Items.Add(klemme)
             Next
             Return
         ElseIf Galnelio.Typ.PVModulrahmen.RAHMEN = p_PVModul.ModulRahmen Then
             ' mit Rahmen
             For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getKlemmsystemeRahmen()
-                CmbKlemmsystem.Items.Add(klemme)
+                comboModulKlemmen.Items.Add(klemme)
             Next
             Return
         ElseIf p_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS OrElse p_PVModul.ModulRahmen.ToString() = "" Then
             ' rahmenlos
             'modulspezifische Auswahl von Zubehör, hier rahmenlose Klemmen
             For Each klemme As RALLATIX.Typ.Klemmsystem In RALLATIX.Typ.Klemmsystem.getKlemmsystemeRahmenlos()
-                CmbKlemmsystem.Items.Add(klemme)
+                comboModulKlemmen.Items.Add(klemme)
             Next
         End If
 
         'Aktuelles Klemmsystem wieder einstellen
-        If CmbKlemmsystem.Items.Count > 0 AndAlso aktuellesKlemmsystem IsNot Nothing Then
-            CmbKlemmsystem.SelectedItem = aktuellesKlemmsystem
-        ElseIf CmbKlemmsystem.Items.Count > 0 AndAlso aktuellesKlemmsystem Is Nothing Then
-            CmbKlemmsystem.SelectedIndex = 0
+        If comboModulKlemmen.Items.Count > 0 AndAlso aktuellesKlemmsystem IsNot Nothing Then
+            comboModulKlemmen.SelectedItem = aktuellesKlemmsystem
+        ElseIf comboModulKlemmen.Items.Count > 0 AndAlso aktuellesKlemmsystem Is Nothing Then
+            comboModulKlemmen.SelectedIndex = 0
         End If
 
         ' Catches a previous clamp system that is no longer offered, so an item is still selected.
-        If CmbKlemmsystem.Items.Count > 0 AndAlso CmbKlemmsystem.SelectedIndex = -1 Then
-            CmbKlemmsystem.SelectedIndex = 0
+        If comboModulKlemmen.Items.Count > 0 AndAlso comboModulKlemmen.SelectedIndex = -1 Then
+            comboModulKlemmen.SelectedIndex = 0
         End If
 
     End Sub

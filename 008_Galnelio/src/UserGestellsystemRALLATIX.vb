@@ -12,407 +12,407 @@ Partial Class UserGestellsystemRALLATIX
     ''' </summary>
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(UserGestellsystemRALLATIX))
-        Me.cbOrientierung = New Galnelio.Controls.CheckBoxLanguage
-        Me.lAusrichtung = New Galnelio.Controls.LabelLanguage
-        Me.cbAusrichtung = New Galnelio.Controls.ComboBox
-        Me.cbGestellsystemTyp = New Galnelio.Controls.ComboBox
-        Me.lDachform = New Galnelio.Controls.LabelLanguage
-        Me.pbAusrichtung = New Galnelio.Controls.PictureBox
-        Me.lWindlast = New Galnelio.Controls.LabelDescriptionValueUnitLanguage
-        Me.cbQuerneigung = New Galnelio.Controls.ComboBox
-        Me.lGestellsystemTyp = New Galnelio.Controls.LabelLanguage
-        Me.lHoehe = New Galnelio.Controls.LabelLanguage
-        Me.pbHoehe = New Galnelio.Controls.PictureBox
-        Me.cbBodenversieglung = New Galnelio.Controls.ComboBoxLanguage
-        Me.cbVerzinkung = New Galnelio.Controls.ComboBox
-        Me.lModulwinkel = New Galnelio.Controls.LabelLanguage
-        Me.pbGestellsystemTyp = New Galnelio.Controls.PictureBox
-        Me.lNeigung = New Galnelio.Controls.LabelLanguage
-        Me.lNeigungDF = New Galnelio.Controls.LabelLanguage
-        Me.nudNeigung = New Galnelio.Controls.NumericUpDownDecimal
-        Me.lNeigungEinheit = New System.Windows.Forms.Label
-        Me.cbDachform = New Galnelio.Controls.ComboBoxLanguage
-        Me.gbBasic = New Galnelio.Controls.GroupBoxLanguage
-        Me.pbVerzinkung = New Galnelio.Controls.PictureBox
-        Me.lOrientierung = New Galnelio.Controls.LabelLanguage
-        Me.lOrientierungBO = New Galnelio.Controls.LabelLanguage
-        Me.cbOrientierungBO = New Galnelio.Controls.CheckBoxLanguage
-        Me.lQuerneigung = New Galnelio.Controls.LabelLanguage
-        Me.lVerzinkung = New Galnelio.Controls.LabelLanguage
-        Me.cbNeigung = New Galnelio.Controls.ComboBoxLanguage
-        CType(Me.pbAusrichtung, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.pbHoehe, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.pbGestellsystemTyp, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.nudNeigung, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.gbBasic.SuspendLayout()
-        CType(Me.pbVerzinkung, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.cbHammerKopf = New Galnelio.Controls.CheckBoxLanguage
+        Me.labMoeglicheBelegung = New Galnelio.Controls.LabelLanguage
+        Me.comboModulKlemmen = New Galnelio.Controls.ComboBox
+        Me.comboHolzschrauben = New Galnelio.Controls.ComboBox
+        Me.labDacheindeckung = New Galnelio.Controls.LabelLanguage
+        Me.pbKlemme = New Galnelio.Controls.PictureBox
+        Me.labModulabstandHorizontal_mm = New Galnelio.Controls.LabelDescriptionValueUnitLanguage
+        Me.comboTraegerProfilArt = New Galnelio.Controls.ComboBox
+        Me.labGestellsystemSchiene = New Galnelio.Controls.LabelLanguage
+        Me.labBefestigungsmittel = New Galnelio.Controls.LabelLanguage
+        Me.pbGrundprofil = New Galnelio.Controls.PictureBox
+        Me.comboDachhaken = New Galnelio.Controls.ComboBoxLanguage
+        Me.comboGrundProfilArt = New Galnelio.Controls.ComboBox
+        Me.labModulKlemmen = New Galnelio.Controls.LabelLanguage
+        Me.pbGestellsystem = New Galnelio.Controls.PictureBox
+        Me.labGestellsystemTyp = New Galnelio.Controls.LabelLanguage
+        Me.labAnstellwinkel_grad = New Galnelio.Controls.LabelLanguage
+        Me.numAnstellwinkel_grad = New Galnelio.Controls.NumericUpDownDecimal
+        Me.labAnstellwinkel_gradEinheit = New System.Windows.Forms.Label
+        Me.comboDacheindeckung = New Galnelio.Controls.ComboBoxLanguage
+        Me.grpGestellsystem = New Galnelio.Controls.GroupBoxLanguage
+        Me.pbTraegerprofil = New Galnelio.Controls.PictureBox
+        Me.labHammerkopf = New Galnelio.Controls.LabelLanguage
+        Me.labGestellsystemTraegerSchiene = New Galnelio.Controls.LabelLanguage
+        Me.cbMitAufliegen = New Galnelio.Controls.CheckBoxLanguage
+        Me.labTraegerprofil = New Galnelio.Controls.LabelLanguage
+        Me.labGrundprofil = New Galnelio.Controls.LabelLanguage
+        Me.comboGestellsystemTyp = New Galnelio.Controls.ComboBoxLanguage
+        CType(Me.pbKlemme, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pbGrundprofil, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pbGestellsystem, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.numAnstellwinkel_grad, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpGestellsystem.SuspendLayout()
+        CType(Me.pbTraegerprofil, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'cbOrientierung
+        'cbHammerKopf
         '
-        Me.cbOrientierung.BackColor = System.Drawing.Color.Transparent
-        Me.cbOrientierung.ForeColor = System.Drawing.Color.Black
-        Me.cbOrientierung.Location = New System.Drawing.Point(23, 197)
-        Me.cbOrientierung.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
-        Me.cbOrientierung.Name = "cbOrientierung"
-        Me.cbOrientierung.Size = New System.Drawing.Size(22, 24)
-        Me.cbOrientierung.TabIndex = 3
-        Me.cbOrientierung.Text = Nothing
-        Me.cbOrientierung.UseVisualStyleBackColor = False
+        Me.cbHammerKopf.BackColor = System.Drawing.Color.Transparent
+        Me.cbHammerKopf.ForeColor = System.Drawing.Color.Black
+        Me.cbHammerKopf.Location = New System.Drawing.Point(23, 197)
+        Me.cbHammerKopf.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
+        Me.cbHammerKopf.Name = "cbHammerKopf"
+        Me.cbHammerKopf.Size = New System.Drawing.Size(22, 24)
+        Me.cbHammerKopf.TabIndex = 3
+        Me.cbHammerKopf.Text = Nothing
+        Me.cbHammerKopf.UseVisualStyleBackColor = False
         '
-        'lOrientierung
+        'labHammerkopf
         '
-        Me.lOrientierung.BackColor = System.Drawing.Color.Transparent
-        Me.lOrientierung.ForeColor = System.Drawing.Color.Black
-        Me.lOrientierung.Location = New System.Drawing.Point(46, 197)
-        Me.lOrientierung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lOrientierung.Name = "lOrientierung"
-        Me.lOrientierung.Size = New System.Drawing.Size(295, 23)
-        Me.lOrientierung.TabIndex = 2
-        Me.lOrientierung.Text = ""
-        Me.lOrientierung.TextKey = ""
+        Me.labHammerkopf.BackColor = System.Drawing.Color.Transparent
+        Me.labHammerkopf.ForeColor = System.Drawing.Color.Black
+        Me.labHammerkopf.Location = New System.Drawing.Point(46, 197)
+        Me.labHammerkopf.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labHammerkopf.Name = "labHammerkopf"
+        Me.labHammerkopf.Size = New System.Drawing.Size(295, 23)
+        Me.labHammerkopf.TabIndex = 2
+        Me.labHammerkopf.Text = ""
+        Me.labHammerkopf.TextKey = ""
         '
-        'cbBodenversieglung
+        'comboDachhaken
         '
-        Me.cbBodenversieglung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbBodenversieglung.DropDownWidth = 200
-        Me.cbBodenversieglung.Enabled = False
-        Me.cbBodenversieglung.ForeColor = System.Drawing.Color.Black
-        Me.cbBodenversieglung.Items.AddRange(New Object() {"", "", "", ""})
-        Me.cbBodenversieglung.Location = New System.Drawing.Point(140, 327)
-        Me.cbBodenversieglung.Name = "cbBodenversieglung"
-        Me.cbBodenversieglung.Size = New System.Drawing.Size(164, 23)
-        Me.cbBodenversieglung.Sorted = True
-        Me.cbBodenversieglung.TabIndex = 4
-        Me.cbBodenversieglung.Visible = False
+        Me.comboDachhaken.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboDachhaken.DropDownWidth = 200
+        Me.comboDachhaken.Enabled = False
+        Me.comboDachhaken.ForeColor = System.Drawing.Color.Black
+        Me.comboDachhaken.Items.AddRange(New Object() {"", "", "", ""})
+        Me.comboDachhaken.Location = New System.Drawing.Point(140, 327)
+        Me.comboDachhaken.Name = "comboDachhaken"
+        Me.comboDachhaken.Size = New System.Drawing.Size(164, 23)
+        Me.comboDachhaken.Sorted = True
+        Me.comboDachhaken.TabIndex = 4
+        Me.comboDachhaken.Visible = False
         '
-        'cbQuerneigung
+        'comboTraegerProfilArt
         '
-        Me.cbQuerneigung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbQuerneigung.DropDownWidth = 200
-        Me.cbQuerneigung.ForeColor = System.Drawing.Color.Black
-        Me.cbQuerneigung.Location = New System.Drawing.Point(23, 276)
-        Me.cbQuerneigung.Name = "cbQuerneigung"
-        Me.cbQuerneigung.Size = New System.Drawing.Size(313, 23)
-        Me.cbQuerneigung.Sorted = True
-        Me.cbQuerneigung.TabIndex = 11
+        Me.comboTraegerProfilArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboTraegerProfilArt.DropDownWidth = 200
+        Me.comboTraegerProfilArt.ForeColor = System.Drawing.Color.Black
+        Me.comboTraegerProfilArt.Location = New System.Drawing.Point(23, 276)
+        Me.comboTraegerProfilArt.Name = "comboTraegerProfilArt"
+        Me.comboTraegerProfilArt.Size = New System.Drawing.Size(313, 23)
+        Me.comboTraegerProfilArt.Sorted = True
+        Me.comboTraegerProfilArt.TabIndex = 11
         '
-        'lVerzinkung
+        'labGrundprofil
         '
-        Me.lVerzinkung.BackColor = System.Drawing.Color.Transparent
-        Me.lVerzinkung.ForeColor = System.Drawing.Color.Black
-        Me.lVerzinkung.Location = New System.Drawing.Point(354, 250)
-        Me.lVerzinkung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lVerzinkung.Name = "lVerzinkung"
-        Me.lVerzinkung.Size = New System.Drawing.Size(316, 23)
-        Me.lVerzinkung.TabIndex = 10
-        Me.lVerzinkung.Text = ""
-        Me.lVerzinkung.TextKey = ""
+        Me.labGrundprofil.BackColor = System.Drawing.Color.Transparent
+        Me.labGrundprofil.ForeColor = System.Drawing.Color.Black
+        Me.labGrundprofil.Location = New System.Drawing.Point(354, 250)
+        Me.labGrundprofil.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGrundprofil.Name = "labGrundprofil"
+        Me.labGrundprofil.Size = New System.Drawing.Size(316, 23)
+        Me.labGrundprofil.TabIndex = 10
+        Me.labGrundprofil.Text = ""
+        Me.labGrundprofil.TextKey = ""
         '
-        'pbAusrichtung
+        'pbKlemme
         '
-        Me.pbAusrichtung.Image = CType(resources.GetObject("pbAusrichtung.Image"), System.Drawing.Image)
-        Me.pbAusrichtung.Location = New System.Drawing.Point(582, 197)
-        Me.pbAusrichtung.Name = "pbAusrichtung"
-        Me.pbAusrichtung.Size = New System.Drawing.Size(55, 55)
-        Me.pbAusrichtung.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-        Me.pbAusrichtung.TabIndex = 3
-        Me.pbAusrichtung.TabStop = False
+        Me.pbKlemme.Image = CType(resources.GetObject("pbKlemme.Image"), System.Drawing.Image)
+        Me.pbKlemme.Location = New System.Drawing.Point(582, 197)
+        Me.pbKlemme.Name = "pbKlemme"
+        Me.pbKlemme.Size = New System.Drawing.Size(55, 55)
+        Me.pbKlemme.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.pbKlemme.TabIndex = 3
+        Me.pbKlemme.TabStop = False
         '
-        'lWindlast
+        'labModulabstandHorizontal_mm
         '
-        Me.lWindlast.AutoSize = True
-        Me.lWindlast.Location = New System.Drawing.Point(354, 197)
-        Me.lWindlast.Name = "lWindlast"
-        Me.lWindlast.Size = New System.Drawing.Size(225, 23)
-        Me.lWindlast.TabIndex = 15
-        Me.lWindlast.Text = Nothing
-        Me.lWindlast.TextDescription = ""
-        Me.lWindlast.TextUnit = ""
-        Me.lWindlast.TextValue = ""
-        Me.lWindlast.WidthDescription = 150
-        Me.lWindlast.WidthUnit = 35
-        Me.lWindlast.WidthValue = 30
+        Me.labModulabstandHorizontal_mm.AutoSize = True
+        Me.labModulabstandHorizontal_mm.Location = New System.Drawing.Point(354, 197)
+        Me.labModulabstandHorizontal_mm.Name = "labModulabstandHorizontal_mm"
+        Me.labModulabstandHorizontal_mm.Size = New System.Drawing.Size(225, 23)
+        Me.labModulabstandHorizontal_mm.TabIndex = 15
+        Me.labModulabstandHorizontal_mm.Text = Nothing
+        Me.labModulabstandHorizontal_mm.TextDescription = ""
+        Me.labModulabstandHorizontal_mm.TextUnit = ""
+        Me.labModulabstandHorizontal_mm.TextValue = ""
+        Me.labModulabstandHorizontal_mm.WidthDescription = 150
+        Me.labModulabstandHorizontal_mm.WidthUnit = 35
+        Me.labModulabstandHorizontal_mm.WidthValue = 30
         '
-        'cbAusrichtung
+        'comboModulKlemmen
         '
-        Me.cbAusrichtung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbAusrichtung.DropDownWidth = 200
-        Me.cbAusrichtung.ForeColor = System.Drawing.Color.Black
-        Me.cbAusrichtung.Location = New System.Drawing.Point(351, 156)
-        Me.cbAusrichtung.Name = "cbAusrichtung"
-        Me.cbAusrichtung.Size = New System.Drawing.Size(283, 23)
-        Me.cbAusrichtung.Sorted = True
-        Me.cbAusrichtung.TabIndex = 14
+        Me.comboModulKlemmen.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboModulKlemmen.DropDownWidth = 200
+        Me.comboModulKlemmen.ForeColor = System.Drawing.Color.Black
+        Me.comboModulKlemmen.Location = New System.Drawing.Point(351, 156)
+        Me.comboModulKlemmen.Name = "comboModulKlemmen"
+        Me.comboModulKlemmen.Size = New System.Drawing.Size(283, 23)
+        Me.comboModulKlemmen.Sorted = True
+        Me.comboModulKlemmen.TabIndex = 14
         '
-        'lModulwinkel
+        'labModulKlemmen
         '
-        Me.lModulwinkel.ForeColor = System.Drawing.Color.Black
-        Me.lModulwinkel.Location = New System.Drawing.Point(348, 130)
-        Me.lModulwinkel.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lModulwinkel.Name = "lModulwinkel"
-        Me.lModulwinkel.Size = New System.Drawing.Size(316, 23)
-        Me.lModulwinkel.TabIndex = 13
-        Me.lModulwinkel.Text = ""
-        Me.lModulwinkel.TextKey = ""
+        Me.labModulKlemmen.ForeColor = System.Drawing.Color.Black
+        Me.labModulKlemmen.Location = New System.Drawing.Point(348, 130)
+        Me.labModulKlemmen.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labModulKlemmen.Name = "labModulKlemmen"
+        Me.labModulKlemmen.Size = New System.Drawing.Size(316, 23)
+        Me.labModulKlemmen.TabIndex = 13
+        Me.labModulKlemmen.Text = ""
+        Me.labModulKlemmen.TextKey = ""
         '
-        'lNeigung
+        'labGestellsystemTyp
         '
-        Me.lNeigung.ForeColor = System.Drawing.Color.Black
-        Me.lNeigung.Location = New System.Drawing.Point(20, 129)
-        Me.lNeigung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lNeigung.Name = "lNeigung"
-        Me.lNeigung.Size = New System.Drawing.Size(185, 23)
-        Me.lNeigung.TabIndex = 5
-        Me.lNeigung.Text = ""
-        Me.lNeigung.TextKey = ""
+        Me.labGestellsystemTyp.ForeColor = System.Drawing.Color.Black
+        Me.labGestellsystemTyp.Location = New System.Drawing.Point(20, 129)
+        Me.labGestellsystemTyp.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemTyp.Name = "labGestellsystemTyp"
+        Me.labGestellsystemTyp.Size = New System.Drawing.Size(185, 23)
+        Me.labGestellsystemTyp.TabIndex = 5
+        Me.labGestellsystemTyp.Text = ""
+        Me.labGestellsystemTyp.TextKey = ""
         '
-        'pbHoehe
+        'pbGrundprofil
         '
-        Me.pbHoehe.Image = CType(resources.GetObject("pbHoehe.Image"), System.Drawing.Image)
-        Me.pbHoehe.Location = New System.Drawing.Point(582, 307)
-        Me.pbHoehe.Name = "pbHoehe"
-        Me.pbHoehe.Size = New System.Drawing.Size(55, 55)
-        Me.pbHoehe.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-        Me.pbHoehe.TabIndex = 2
-        Me.pbHoehe.TabStop = False
+        Me.pbGrundprofil.Image = CType(resources.GetObject("pbGrundprofil.Image"), System.Drawing.Image)
+        Me.pbGrundprofil.Location = New System.Drawing.Point(582, 307)
+        Me.pbGrundprofil.Name = "pbGrundprofil"
+        Me.pbGrundprofil.Size = New System.Drawing.Size(55, 55)
+        Me.pbGrundprofil.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.pbGrundprofil.TabIndex = 2
+        Me.pbGrundprofil.TabStop = False
         '
-        'cbNeigung
+        'comboGestellsystemTyp
         '
-        Me.cbNeigung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbNeigung.DropDownWidth = 200
-        Me.cbNeigung.ForeColor = System.Drawing.Color.Black
-        Me.cbNeigung.Location = New System.Drawing.Point(23, 156)
-        Me.cbNeigung.Name = "cbNeigung"
-        Me.cbNeigung.Size = New System.Drawing.Size(313, 23)
-        Me.cbNeigung.Sorted = True
-        Me.cbNeigung.TabIndex = 7
+        Me.comboGestellsystemTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboGestellsystemTyp.DropDownWidth = 200
+        Me.comboGestellsystemTyp.ForeColor = System.Drawing.Color.Black
+        Me.comboGestellsystemTyp.Location = New System.Drawing.Point(23, 156)
+        Me.comboGestellsystemTyp.Name = "comboGestellsystemTyp"
+        Me.comboGestellsystemTyp.Size = New System.Drawing.Size(313, 23)
+        Me.comboGestellsystemTyp.Sorted = True
+        Me.comboGestellsystemTyp.TabIndex = 7
         '
-        'cbVerzinkung
+        'comboGrundProfilArt
         '
-        Me.cbVerzinkung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbVerzinkung.DropDownWidth = 200
-        Me.cbVerzinkung.ForeColor = System.Drawing.Color.Black
-        Me.cbVerzinkung.Items.AddRange(New Object() {"", "", "", ""})
-        Me.cbVerzinkung.Location = New System.Drawing.Point(354, 276)
-        Me.cbVerzinkung.Name = "cbVerzinkung"
-        Me.cbVerzinkung.Size = New System.Drawing.Size(283, 23)
-        Me.cbVerzinkung.Sorted = True
-        Me.cbVerzinkung.TabIndex = 11
+        Me.comboGrundProfilArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboGrundProfilArt.DropDownWidth = 200
+        Me.comboGrundProfilArt.ForeColor = System.Drawing.Color.Black
+        Me.comboGrundProfilArt.Items.AddRange(New Object() {"", "", "", ""})
+        Me.comboGrundProfilArt.Location = New System.Drawing.Point(354, 276)
+        Me.comboGrundProfilArt.Name = "comboGrundProfilArt"
+        Me.comboGrundProfilArt.Size = New System.Drawing.Size(283, 23)
+        Me.comboGrundProfilArt.Sorted = True
+        Me.comboGrundProfilArt.TabIndex = 11
         '
-        'lQuerneigung
+        'labTraegerprofil
         '
-        Me.lQuerneigung.ForeColor = System.Drawing.Color.Black
-        Me.lQuerneigung.Location = New System.Drawing.Point(20, 250)
-        Me.lQuerneigung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lQuerneigung.Name = "lQuerneigung"
-        Me.lQuerneigung.Size = New System.Drawing.Size(316, 23)
-        Me.lQuerneigung.TabIndex = 10
-        Me.lQuerneigung.Text = ""
-        Me.lQuerneigung.TextKey = ""
+        Me.labTraegerprofil.ForeColor = System.Drawing.Color.Black
+        Me.labTraegerprofil.Location = New System.Drawing.Point(20, 250)
+        Me.labTraegerprofil.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labTraegerprofil.Name = "labTraegerprofil"
+        Me.labTraegerprofil.Size = New System.Drawing.Size(316, 23)
+        Me.labTraegerprofil.TabIndex = 10
+        Me.labTraegerprofil.Text = ""
+        Me.labTraegerprofil.TextKey = ""
         '
-        'pbGestellsystemTyp
+        'pbGestellsystem
         '
-        Me.pbGestellsystemTyp.Image = CType(resources.GetObject("pbGestellsystemTyp.Image"), System.Drawing.Image)
-        Me.pbGestellsystemTyp.Location = New System.Drawing.Point(354, 1)
-        Me.pbGestellsystemTyp.Name = "pbGestellsystemTyp"
-        Me.pbGestellsystemTyp.Size = New System.Drawing.Size(280, 124)
-        Me.pbGestellsystemTyp.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-        Me.pbGestellsystemTyp.TabIndex = 1
-        Me.pbGestellsystemTyp.TabStop = False
-        Me.pbGestellsystemTyp.Visible = False
+        Me.pbGestellsystem.Image = CType(resources.GetObject("pbGestellsystem.Image"), System.Drawing.Image)
+        Me.pbGestellsystem.Location = New System.Drawing.Point(354, 1)
+        Me.pbGestellsystem.Name = "pbGestellsystem"
+        Me.pbGestellsystem.Size = New System.Drawing.Size(280, 124)
+        Me.pbGestellsystem.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.pbGestellsystem.TabIndex = 1
+        Me.pbGestellsystem.TabStop = False
+        Me.pbGestellsystem.Visible = False
         '
-        'lGestellsystemTyp
+        'labGestellsystemSchiene
         '
-        Me.lGestellsystemTyp.ForeColor = System.Drawing.Color.Black
-        Me.lGestellsystemTyp.Location = New System.Drawing.Point(20, 31)
-        Me.lGestellsystemTyp.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lGestellsystemTyp.Name = "lGestellsystemTyp"
-        Me.lGestellsystemTyp.Size = New System.Drawing.Size(316, 23)
-        Me.lGestellsystemTyp.TabIndex = 0
-        Me.lGestellsystemTyp.Text = ""
-        Me.lGestellsystemTyp.TextKey = ""
+        Me.labGestellsystemSchiene.ForeColor = System.Drawing.Color.Black
+        Me.labGestellsystemSchiene.Location = New System.Drawing.Point(20, 31)
+        Me.labGestellsystemSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemSchiene.Name = "labGestellsystemSchiene"
+        Me.labGestellsystemSchiene.Size = New System.Drawing.Size(316, 23)
+        Me.labGestellsystemSchiene.TabIndex = 0
+        Me.labGestellsystemSchiene.Text = ""
+        Me.labGestellsystemSchiene.TextKey = ""
         '
-        'lNeigungDF
+        'labAnstellwinkel_grad
         '
-        Me.lNeigungDF.ForeColor = System.Drawing.Color.Black
-        Me.lNeigungDF.Location = New System.Drawing.Point(351, 128)
-        Me.lNeigungDF.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lNeigungDF.Name = "lNeigungDF"
-        Me.lNeigungDF.Size = New System.Drawing.Size(225, 23)
-        Me.lNeigungDF.TabIndex = 8
-        Me.lNeigungDF.Text = ""
-        Me.lNeigungDF.TextKey = ""
-        Me.lNeigungDF.Visible = False
+        Me.labAnstellwinkel_grad.ForeColor = System.Drawing.Color.Black
+        Me.labAnstellwinkel_grad.Location = New System.Drawing.Point(351, 128)
+        Me.labAnstellwinkel_grad.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labAnstellwinkel_grad.Name = "labAnstellwinkel_grad"
+        Me.labAnstellwinkel_grad.Size = New System.Drawing.Size(225, 23)
+        Me.labAnstellwinkel_grad.TabIndex = 8
+        Me.labAnstellwinkel_grad.Text = ""
+        Me.labAnstellwinkel_grad.TextKey = ""
+        Me.labAnstellwinkel_grad.Visible = False
         '
-        'nudNeigung
+        'numAnstellwinkel_grad
         '
-        Me.nudNeigung.Increment = New Decimal(New Integer() {5, 0, 0, 0})
-        Me.nudNeigung.Location = New System.Drawing.Point(582, 128)
-        Me.nudNeigung.Maximum = New Decimal(New Integer() {-1, -1, -1, 0})
-        Me.nudNeigung.MaximumReal = New Decimal(New Integer() {45, 0, 0, 0})
-        Me.nudNeigung.Minimum = New Decimal(New Integer() {-1, -1, -1, -2147483648})
-        Me.nudNeigung.MinimumReal = New Decimal(New Integer() {10, 0, 0, 0})
-        Me.nudNeigung.Name = "nudNeigung"
-        Me.nudNeigung.Size = New System.Drawing.Size(41, 21)
-        Me.nudNeigung.TabIndex = 17
-        Me.nudNeigung.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.nudNeigung.Value = New Decimal(New Integer() {30, 0, 0, 0})
-        Me.nudNeigung.Visible = False
+        Me.numAnstellwinkel_grad.Increment = New Decimal(New Integer() {5, 0, 0, 0})
+        Me.numAnstellwinkel_grad.Location = New System.Drawing.Point(582, 128)
+        Me.numAnstellwinkel_grad.Maximum = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.numAnstellwinkel_grad.MaximumReal = New Decimal(New Integer() {45, 0, 0, 0})
+        Me.numAnstellwinkel_grad.Minimum = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.numAnstellwinkel_grad.MinimumReal = New Decimal(New Integer() {10, 0, 0, 0})
+        Me.numAnstellwinkel_grad.Name = "numAnstellwinkel_grad"
+        Me.numAnstellwinkel_grad.Size = New System.Drawing.Size(41, 21)
+        Me.numAnstellwinkel_grad.TabIndex = 17
+        Me.numAnstellwinkel_grad.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.numAnstellwinkel_grad.Value = New Decimal(New Integer() {30, 0, 0, 0})
+        Me.numAnstellwinkel_grad.Visible = False
         '
-        'lNeigungEinheit
+        'labAnstellwinkel_gradEinheit
         '
-        Me.lNeigungEinheit.Location = New System.Drawing.Point(621, 120)
-        Me.lNeigungEinheit.Name = "lNeigungEinheit"
-        Me.lNeigungEinheit.Size = New System.Drawing.Size(16, 22)
-        Me.lNeigungEinheit.TabIndex = 18
-        Me.lNeigungEinheit.Text = ""
-        Me.lNeigungEinheit.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.lNeigungEinheit.Visible = False
+        Me.labAnstellwinkel_gradEinheit.Location = New System.Drawing.Point(621, 120)
+        Me.labAnstellwinkel_gradEinheit.Name = "labAnstellwinkel_gradEinheit"
+        Me.labAnstellwinkel_gradEinheit.Size = New System.Drawing.Size(16, 22)
+        Me.labAnstellwinkel_gradEinheit.TabIndex = 18
+        Me.labAnstellwinkel_gradEinheit.Text = ""
+        Me.labAnstellwinkel_gradEinheit.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.labAnstellwinkel_gradEinheit.Visible = False
         '
-        'cbGestellsystemTyp
+        'comboHolzschrauben
         '
-        Me.cbGestellsystemTyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbGestellsystemTyp.DropDownWidth = 200
-        Me.cbGestellsystemTyp.ForeColor = System.Drawing.Color.Black
-        Me.cbGestellsystemTyp.Location = New System.Drawing.Point(23, 57)
-        Me.cbGestellsystemTyp.Name = "cbGestellsystemTyp"
-        Me.cbGestellsystemTyp.Size = New System.Drawing.Size(313, 23)
-        Me.cbGestellsystemTyp.TabIndex = 1
+        Me.comboHolzschrauben.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboHolzschrauben.DropDownWidth = 200
+        Me.comboHolzschrauben.ForeColor = System.Drawing.Color.Black
+        Me.comboHolzschrauben.Location = New System.Drawing.Point(23, 57)
+        Me.comboHolzschrauben.Name = "comboHolzschrauben"
+        Me.comboHolzschrauben.Size = New System.Drawing.Size(313, 23)
+        Me.comboHolzschrauben.TabIndex = 1
         '
-        'gbBasic
+        'grpGestellsystem
         '
-        Me.gbBasic.Controls.Add(Me.pbGestellsystemTyp)
-        Me.gbBasic.Controls.Add(Me.lWindlast)
-        Me.gbBasic.Controls.Add(Me.nudNeigung)
-        Me.gbBasic.Controls.Add(Me.lNeigungEinheit)
-        Me.gbBasic.Controls.Add(Me.lNeigungDF)
-        Me.gbBasic.Controls.Add(Me.lNeigung)
-        Me.gbBasic.Controls.Add(Me.cbNeigung)
-        Me.gbBasic.Controls.Add(Me.lVerzinkung)
-        Me.gbBasic.Controls.Add(Me.cbQuerneigung)
-        Me.gbBasic.Controls.Add(Me.cbDachform)
-        Me.gbBasic.Controls.Add(Me.lDachform)
-        Me.gbBasic.Controls.Add(Me.lAusrichtung)
-        Me.gbBasic.Controls.Add(Me.pbAusrichtung)
-        Me.gbBasic.Controls.Add(Me.cbAusrichtung)
-        Me.gbBasic.Controls.Add(Me.lModulwinkel)
-        Me.gbBasic.Controls.Add(Me.cbVerzinkung)
-        Me.gbBasic.Controls.Add(Me.lQuerneigung)
-        Me.gbBasic.Controls.Add(Me.lGestellsystemTyp)
-        Me.gbBasic.Controls.Add(Me.cbGestellsystemTyp)
-        Me.gbBasic.Controls.Add(Me.cbOrientierungBO)
-        Me.gbBasic.Controls.Add(Me.cbOrientierung)
-        Me.gbBasic.Controls.Add(Me.lOrientierung)
-        Me.gbBasic.Controls.Add(Me.cbBodenversieglung)
-        Me.gbBasic.Controls.Add(Me.lOrientierungBO)
-        Me.gbBasic.Controls.Add(Me.pbHoehe)
-        Me.gbBasic.Controls.Add(Me.lHoehe)
-        Me.gbBasic.Controls.Add(Me.pbVerzinkung)
-        Me.gbBasic.AutoSize = True
-        Me.gbBasic.ForeColor = System.Drawing.Color.Black
-        Me.gbBasic.Location = New System.Drawing.Point(0, 0)
-        Me.gbBasic.Margin = New System.Windows.Forms.Padding(0)
-        Me.gbBasic.Name = "gbBasic"
-        Me.gbBasic.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
-        Me.gbBasic.Size = New System.Drawing.Size(653, 365)
-        Me.gbBasic.TabIndex = 0
-        Me.gbBasic.Text = "gbBasic"
-        Me.gbBasic.TextKey = ""
+        Me.grpGestellsystem.Controls.Add(Me.pbGestellsystem)
+        Me.grpGestellsystem.Controls.Add(Me.labModulabstandHorizontal_mm)
+        Me.grpGestellsystem.Controls.Add(Me.numAnstellwinkel_grad)
+        Me.grpGestellsystem.Controls.Add(Me.labAnstellwinkel_gradEinheit)
+        Me.grpGestellsystem.Controls.Add(Me.labAnstellwinkel_grad)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemTyp)
+        Me.grpGestellsystem.Controls.Add(Me.comboGestellsystemTyp)
+        Me.grpGestellsystem.Controls.Add(Me.labGrundprofil)
+        Me.grpGestellsystem.Controls.Add(Me.comboTraegerProfilArt)
+        Me.grpGestellsystem.Controls.Add(Me.comboDacheindeckung)
+        Me.grpGestellsystem.Controls.Add(Me.labDacheindeckung)
+        Me.grpGestellsystem.Controls.Add(Me.labMoeglicheBelegung)
+        Me.grpGestellsystem.Controls.Add(Me.pbKlemme)
+        Me.grpGestellsystem.Controls.Add(Me.comboModulKlemmen)
+        Me.grpGestellsystem.Controls.Add(Me.labModulKlemmen)
+        Me.grpGestellsystem.Controls.Add(Me.comboGrundProfilArt)
+        Me.grpGestellsystem.Controls.Add(Me.labTraegerprofil)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemSchiene)
+        Me.grpGestellsystem.Controls.Add(Me.comboHolzschrauben)
+        Me.grpGestellsystem.Controls.Add(Me.cbMitAufliegen)
+        Me.grpGestellsystem.Controls.Add(Me.cbHammerKopf)
+        Me.grpGestellsystem.Controls.Add(Me.labHammerkopf)
+        Me.grpGestellsystem.Controls.Add(Me.comboDachhaken)
+        Me.grpGestellsystem.Controls.Add(Me.labGestellsystemTraegerSchiene)
+        Me.grpGestellsystem.Controls.Add(Me.pbGrundprofil)
+        Me.grpGestellsystem.Controls.Add(Me.labBefestigungsmittel)
+        Me.grpGestellsystem.Controls.Add(Me.pbTraegerprofil)
+        Me.grpGestellsystem.AutoSize = True
+        Me.grpGestellsystem.ForeColor = System.Drawing.Color.Black
+        Me.grpGestellsystem.Location = New System.Drawing.Point(0, 0)
+        Me.grpGestellsystem.Margin = New System.Windows.Forms.Padding(0)
+        Me.grpGestellsystem.Name = "grpGestellsystem"
+        Me.grpGestellsystem.Padding = New System.Windows.Forms.Padding(8, 28, 8, 0)
+        Me.grpGestellsystem.Size = New System.Drawing.Size(653, 365)
+        Me.grpGestellsystem.TabIndex = 0
+        Me.grpGestellsystem.Text = "grpGestellsystem"
+        Me.grpGestellsystem.TextKey = ""
         '
-        'pbVerzinkung
+        'pbTraegerprofil
         '
-        Me.pbVerzinkung.Image = CType(resources.GetObject("pbVerzinkung.Image"), System.Drawing.Image)
-        Me.pbVerzinkung.Location = New System.Drawing.Point(276, 307)
-        Me.pbVerzinkung.Name = "pbVerzinkung"
-        Me.pbVerzinkung.Size = New System.Drawing.Size(55, 55)
-        Me.pbVerzinkung.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
-        Me.pbVerzinkung.TabIndex = 24
-        Me.pbVerzinkung.TabStop = False
+        Me.pbTraegerprofil.Image = CType(resources.GetObject("pbTraegerprofil.Image"), System.Drawing.Image)
+        Me.pbTraegerprofil.Location = New System.Drawing.Point(276, 307)
+        Me.pbTraegerprofil.Name = "pbTraegerprofil"
+        Me.pbTraegerprofil.Size = New System.Drawing.Size(55, 55)
+        Me.pbTraegerprofil.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.pbTraegerprofil.TabIndex = 24
+        Me.pbTraegerprofil.TabStop = False
         '
-        'lHoehe
+        'labBefestigungsmittel
         '
-        Me.lHoehe.ForeColor = System.Drawing.Color.Black
-        Me.lHoehe.Location = New System.Drawing.Point(20, 339)
-        Me.lHoehe.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lHoehe.Name = "lHoehe"
-        Me.lHoehe.Size = New System.Drawing.Size(249, 23)
-        Me.lHoehe.TabIndex = 25
-        Me.lHoehe.Text = ""
-        Me.lHoehe.TextKey = ""
+        Me.labBefestigungsmittel.ForeColor = System.Drawing.Color.Black
+        Me.labBefestigungsmittel.Location = New System.Drawing.Point(20, 339)
+        Me.labBefestigungsmittel.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labBefestigungsmittel.Name = "labBefestigungsmittel"
+        Me.labBefestigungsmittel.Size = New System.Drawing.Size(249, 23)
+        Me.labBefestigungsmittel.TabIndex = 25
+        Me.labBefestigungsmittel.Text = ""
+        Me.labBefestigungsmittel.TextKey = ""
         '
-        'lOrientierungBO
+        'labGestellsystemTraegerSchiene
         '
-        Me.lOrientierungBO.ForeColor = System.Drawing.Color.Black
-        Me.lOrientierungBO.Location = New System.Drawing.Point(354, 339)
-        Me.lOrientierungBO.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lOrientierungBO.Name = "lOrientierungBO"
-        Me.lOrientierungBO.Size = New System.Drawing.Size(222, 23)
-        Me.lOrientierungBO.TabIndex = 23
-        Me.lOrientierungBO.Text = ""
-        Me.lOrientierungBO.TextKey = ""
+        Me.labGestellsystemTraegerSchiene.ForeColor = System.Drawing.Color.Black
+        Me.labGestellsystemTraegerSchiene.Location = New System.Drawing.Point(354, 339)
+        Me.labGestellsystemTraegerSchiene.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labGestellsystemTraegerSchiene.Name = "labGestellsystemTraegerSchiene"
+        Me.labGestellsystemTraegerSchiene.Size = New System.Drawing.Size(222, 23)
+        Me.labGestellsystemTraegerSchiene.TabIndex = 23
+        Me.labGestellsystemTraegerSchiene.Text = ""
+        Me.labGestellsystemTraegerSchiene.TextKey = ""
         '
-        'cbOrientierungBO
+        'cbMitAufliegen
         '
-        Me.cbOrientierungBO.BackColor = System.Drawing.Color.Transparent
-        Me.cbOrientierungBO.ForeColor = System.Drawing.Color.Black
-        Me.cbOrientierungBO.Location = New System.Drawing.Point(357, 338)
-        Me.cbOrientierungBO.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
-        Me.cbOrientierungBO.Name = "cbOrientierungBO"
-        Me.cbOrientierungBO.Size = New System.Drawing.Size(222, 24)
-        Me.cbOrientierungBO.TabIndex = 19
-        Me.cbOrientierungBO.Tag = ""
-        Me.cbOrientierungBO.Text = ""
-        Me.cbOrientierungBO.UseVisualStyleBackColor = False
-        Me.cbOrientierungBO.Visible = False
+        Me.cbMitAufliegen.BackColor = System.Drawing.Color.Transparent
+        Me.cbMitAufliegen.ForeColor = System.Drawing.Color.Black
+        Me.cbMitAufliegen.Location = New System.Drawing.Point(357, 338)
+        Me.cbMitAufliegen.Margin = New System.Windows.Forms.Padding(3, 8, 3, 8)
+        Me.cbMitAufliegen.Name = "cbMitAufliegen"
+        Me.cbMitAufliegen.Size = New System.Drawing.Size(222, 24)
+        Me.cbMitAufliegen.TabIndex = 19
+        Me.cbMitAufliegen.Tag = ""
+        Me.cbMitAufliegen.Text = ""
+        Me.cbMitAufliegen.UseVisualStyleBackColor = False
+        Me.cbMitAufliegen.Visible = False
         '
-        'lAusrichtung
+        'labMoeglicheBelegung
         '
-        Me.lAusrichtung.ForeColor = System.Drawing.Color.Black
-        Me.lAusrichtung.Location = New System.Drawing.Point(20, 89)
-        Me.lAusrichtung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lAusrichtung.Name = "lAusrichtung"
-        Me.lAusrichtung.Size = New System.Drawing.Size(316, 23)
-        Me.lAusrichtung.TabIndex = 20
-        Me.lAusrichtung.Text = ""
-        Me.lAusrichtung.TextKey = ""
+        Me.labMoeglicheBelegung.ForeColor = System.Drawing.Color.Black
+        Me.labMoeglicheBelegung.Location = New System.Drawing.Point(20, 89)
+        Me.labMoeglicheBelegung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labMoeglicheBelegung.Name = "labMoeglicheBelegung"
+        Me.labMoeglicheBelegung.Size = New System.Drawing.Size(316, 23)
+        Me.labMoeglicheBelegung.TabIndex = 20
+        Me.labMoeglicheBelegung.Text = ""
+        Me.labMoeglicheBelegung.TextKey = ""
         '
-        'lDachform
+        'labDacheindeckung
         '
-        Me.lDachform.ForeColor = System.Drawing.Color.Black
-        Me.lDachform.Location = New System.Drawing.Point(348, 31)
-        Me.lDachform.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
-        Me.lDachform.Name = "lDachform"
-        Me.lDachform.Size = New System.Drawing.Size(259, 23)
-        Me.lDachform.TabIndex = 21
-        Me.lDachform.Text = ""
-        Me.lDachform.TextKey = ""
-        Me.lDachform.Visible = False
+        Me.labDacheindeckung.ForeColor = System.Drawing.Color.Black
+        Me.labDacheindeckung.Location = New System.Drawing.Point(348, 31)
+        Me.labDacheindeckung.Margin = New System.Windows.Forms.Padding(20, 10, 100, 0)
+        Me.labDacheindeckung.Name = "labDacheindeckung"
+        Me.labDacheindeckung.Size = New System.Drawing.Size(259, 23)
+        Me.labDacheindeckung.TabIndex = 21
+        Me.labDacheindeckung.Text = ""
+        Me.labDacheindeckung.TextKey = ""
+        Me.labDacheindeckung.Visible = False
         '
-        'cbDachform
+        'comboDacheindeckung
         '
-        Me.cbDachform.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbDachform.DropDownWidth = 200
-        Me.cbDachform.ForeColor = System.Drawing.Color.Black
-        Me.cbDachform.Location = New System.Drawing.Point(348, 57)
-        Me.cbDachform.Name = "cbDachform"
-        Me.cbDachform.Size = New System.Drawing.Size(286, 23)
-        Me.cbDachform.TabIndex = 22
-        Me.cbDachform.Visible = False
+        Me.comboDacheindeckung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboDacheindeckung.DropDownWidth = 200
+        Me.comboDacheindeckung.ForeColor = System.Drawing.Color.Black
+        Me.comboDacheindeckung.Location = New System.Drawing.Point(348, 57)
+        Me.comboDacheindeckung.Name = "comboDacheindeckung"
+        Me.comboDacheindeckung.Size = New System.Drawing.Size(286, 23)
+        Me.comboDacheindeckung.TabIndex = 22
+        Me.comboDacheindeckung.Visible = False
         '
         'UserGestellsystemRALLATIX
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        Me.Controls.Add(Me.gbBasic)
+        Me.Controls.Add(Me.grpGestellsystem)
         Me.Name = "UserGestellsystemRALLATIX"
         Me.Size = New System.Drawing.Size(653, 365)
         Me.Text = ""
-        CType(Me.pbAusrichtung, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.pbHoehe, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.pbGestellsystemTyp, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.nudNeigung, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.gbBasic.ResumeLayout(False)
-        CType(Me.pbVerzinkung, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pbKlemme, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pbGrundprofil, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pbGestellsystem, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.numAnstellwinkel_grad, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpGestellsystem.ResumeLayout(False)
+        CType(Me.pbTraegerprofil, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub

@@ -16,7 +16,7 @@ Public Class AF1Test
     Public Sub RALLATIX_im_Rahmen_baut_sein_System_mit_dem_Haken_der_Tabelle()
         AC1Test.MitTabellen(Of PVscout.BaseGestellsystem.RallaTix, UserGestellsystemRALLATIX)("RALLATIX",
             Sub(b)
-                Dim haken = b.CmbDachhaken.Items.OfType(Of RALLATIX.Artikel.Haken)().ToList()
+                Dim haken = b.comboDachhaken.Items.OfType(Of RALLATIX.Artikel.Haken)().ToList()
                 Assert.Contains("5980802001", haken.Select(Function(h) h.Artikelnummer))
                 Dim gs = Assert.IsType(Of PVscout.BaseGestellsystem.RallaTix)(CType(b.Parent, FrmGestellsystem).Gestellsystem)
                 Assert.Equal(haken(0).Artikelnummer, CType(gs.Dachhaken, RALLATIX.Artikel.Haken).Artikelnummer)

@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports Xunit
 
 ''' <summary>
@@ -37,6 +38,31 @@ Public Class BC1Test
                 Dim dach = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
                 dach.Gestellsystem = gestell.IGestellsystem
                 Assert.NotNull(dach.Copy())
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' RALLATIX auf dem Ziegel-Satteldach: seine Typliste ist die platzierte und zeigt die Typen für dieses Dach (der
+    ''' Designer legte Steuerelemente unter anderen Namen, der Code füllte nie platzierte); zweilagig dort gewählt baut das
+    ''' zweilagige System (das je Modulspalte Modulträgerschienen legt, G3Test) mit der dort gewählten Trägerschiene.
+    ''' </summary>
+    <Fact>
+    Public Sub RALLATIX_Bildschirm_baut_Typ_und_Schiene_seiner_Listen()
+        AC1Test.MitTabellen(Of PVscout.BaseGestellsystem.RallaTix, UserGestellsystemRALLATIX)("RALLATIX",
+            Sub(b)
+                Assert.Same(b.grpGestellsystem, b.comboGestellsystemTyp.Parent)
+                Assert.Same(b, b.grpGestellsystem.Parent)
+                Assert.Contains(PVscout.Gestellsystem.GestellsystemManager.RALLATIX_ZWEILAGIG, b.comboGestellsystemTyp.Items.OfType(Of PVscout.Gestellsystem.Gestellsystemtyp)())
+                Assert.True(b.comboTraegerProfilArt.Items.Count > 1)
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RALLATIX_ZWEILAGIG
+                b.comboTraegerProfilArt.SelectedIndex = 1
+                Dim gs = CType(b.erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.RallaTix)
+                Dim zweilagig = Assert.IsType(Of PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem)(gs.IGestellsystem)
+                Assert.Same(b.comboTraegerProfilArt.SelectedItem, zweilagig.ModulTraegerschienentyp)
+            End Sub,
+            Sub()
+                ModDatenbankRALLATIX.getDatabaseHakenRALLATIX().Clear()
+                ModDatenbankRALLATIX.getDatabase_RALLATIXSchienentyp().Clear()
             End Sub)
     End Sub
 
