@@ -128,6 +128,9 @@ Partial Public Class UserGestellsystemObrotor
         End If
 
         Dim leicht As Boolean = Me.CheckboxLeicht.Checked
+        ' der Sonneneinfallswinkel des Rahmens, den der Bildschirm als den des Systems zeigt: ini gibt ihn dem System
+        ' (Sonneneinfallswinkel_Grad, sonst 0: Mach 1 ohne Reihenabstand), wie die anderen Bildschirme ihn übergeben
+        If Me.Elternform IsNot Nothing Then obrotorGestellsystem.Sonneneinfallswinkel_Grad = CInt(Me.Elternform.numSonnenEinfallwinkel_grad.Value)
 
         Dim schneeLastAmBodenUndWindlast As System.Tuple(Of Decimal, Decimal) = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(aktuellesProjekt, dachzeichnungsDaten)
         ' Snow load is taken from Item2 and wind load from Item1. Every ini call below relies on

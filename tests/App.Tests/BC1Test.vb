@@ -66,4 +66,21 @@ Public Class BC1Test
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Obrotor Mach 1 auf dem Flachdach: der Sonneneinfallswinkel des Rahmens, den der Bildschirm als den des Systems
+    ''' zeigt, ist der der gebauten Aufständerung, und mit ihm hat die Reihe Abstand (mit 0° gab ihre Formel keinen
+    ''' Reihenabstand, nur die festen 8,4 cm).
+    ''' </summary>
+    <Fact>
+    Public Sub Obrotor_Mach1_nimmt_den_Sonneneinfallswinkel_des_Rahmens()
+        AD1Test.MitBildschirm(Of PVscout.BaseGestellsystem.Obrotor, UserGestellsystemObrotor)(Galnelio.Typ.Dachart.FLACHDACH, Galnelio.Typ.Dacheindeckung.FOLIE,
+            Sub(b)
+                CType(b.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = 20D
+                Dim gestell = CType(b.erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.Obrotor)
+                Dim mach1 = Assert.IsType(Of PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung)(gestell.IGestellsystem)
+                Assert.Equal(20, mach1.Sonneneinfallswinkwel_Grad)
+                Assert.True(mach1.VertikalAbstand_m(False) > 0.084D)
+            End Sub)
+    End Sub
+
 End Class
