@@ -66,11 +66,11 @@ Partial Public Class UserGestellsystemIXRATEC
                 p_Gestellsystem.Anstellwinkel_grad = CInt(m_Parent.tb_Anstellwinkel.Text)
             End If
 
-            If Me.lb_BodenSparrenhalter.SelectedIndex <> -1 Then
+            If Me.comboDachhaken.SelectedIndex <> -1 Then
                 ' The list can also hold a plain text entry for the trapezoid types, and that
                 ' entry must not be cast to Haken.
-                If TypeOf Me.lb_BodenSparrenhalter.SelectedItem Is IXRATEC.Artikel.Haken Then
-                    l_Haken = CType(Me.lb_BodenSparrenhalter.SelectedItem, IXRATEC.Artikel.Haken)
+                If TypeOf Me.comboDachhaken.SelectedItem Is IXRATEC.Artikel.Haken Then
+                    l_Haken = CType(Me.comboDachhaken.SelectedItem, IXRATEC.Artikel.Haken)
                 End If
             End If
 
@@ -78,18 +78,18 @@ Partial Public Class UserGestellsystemIXRATEC
                 l_Schienentyp = CType(Me.cb_Schienentyp.SelectedItem, Schienentyp)
             End If
 
-            If Me.cb_Klemmsystem.SelectedIndex <> -1 Then
+            If Me.comboModulKlemmen.SelectedIndex <> -1 Then
                 ' PV-Modul Typ ist RAHMENLOS
                 If l_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMENLOS Then
                     ' Print setup applies only to the clamp system matching the module frame.
                     ' Frameless modules need LAMINAT_ALUMINIUM_ELOXIERT, framed modules need
                     ' ALUMINIUM_ELOXIERT.
-                    If CType(Me.cb_Klemmsystem.SelectedItem, Klemmsystem) = Klemmsystem.LAMINAT_ALUMINIUM_ELOXIERT Then
+                    If CType(Me.comboModulKlemmen.SelectedItem, Klemmsystem) = Klemmsystem.LAMINAT_ALUMINIUM_ELOXIERT Then
                         ' Druck Setup
                         l_DruckSetupZB = True
                     End If
                 Else
-                    If CType(Me.cb_Klemmsystem.SelectedItem, Klemmsystem) = Klemmsystem.ALUMINIUM_ELOXIERT Then
+                    If CType(Me.comboModulKlemmen.SelectedItem, Klemmsystem) = Klemmsystem.ALUMINIUM_ELOXIERT Then
                         ' Druck Setup
                         l_DruckSetupZB = True
                     End If
@@ -229,24 +229,24 @@ Partial Public Class UserGestellsystemIXRATEC
     ''' </summary>
     Private Sub initDachhaken(ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung)
 
-        Me.lb_BodenSparrenhalter.Items.Clear()
+        Me.comboDachhaken.Items.Clear()
 
         If CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_RELAY_EINLAGIG Then
 
             For Each l_Haken In getBFMsFuerDacheindeckung(p_Dacheindeckung)
-                Me.lb_BodenSparrenhalter.Items.Add(l_Haken)
+                Me.comboDachhaken.Items.Add(l_Haken)
 
             Next
         ElseIf CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_EINLAGIG_TRAPEZ Then
             ' This is a placeholder entry, not a Haken. erstelleGestellsystemVonGUI skips it.
-            Me.lb_BodenSparrenhalter.Items.Add(String.Format(""))
+            Me.comboDachhaken.Items.Add(String.Format(""))
 
         ElseIf CType(Me.ComboBoxSystem.SelectedItem, WelroNo.Gestellsystem.Gestellsystemtyp) = WelroNo.Gestellsystem.GestellsystemManager.IXRATEC_REDUCE_STICK_EINLAGIG_TRAPEZ Then
-            Me.lb_BodenSparrenhalter.Items.Add(Galnelio.Sprache.Sprache.getText(""))
+            Me.comboDachhaken.Items.Add(Galnelio.Sprache.Sprache.getText(""))
 
         End If
-        If Me.lb_BodenSparrenhalter.Items.Count > 0 Then
-            Me.lb_BodenSparrenhalter.SelectedIndex = 0
+        If Me.comboDachhaken.Items.Count > 0 Then
+            Me.comboDachhaken.SelectedIndex = 0
         End If
 
     End Sub

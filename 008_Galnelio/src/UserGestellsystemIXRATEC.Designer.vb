@@ -12,9 +12,9 @@ Partial Class UserGestellsystemIXRATEC
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(UserGestellsystemIXRATEC))
         Me.LabelAuswahl = New Galnelio.Controls.LabelLanguage
         Me.LabelWert3 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage
-        Me.ComboBoxAusfuehrung = New Galnelio.Controls.ComboBox
+        Me.comboModulKlemmen = New Galnelio.Controls.ComboBox
         Me.LabelVariante = New Galnelio.Controls.LabelLanguage
-        Me.ComboBoxVariante = New Galnelio.Controls.ComboBoxLanguage
+        Me.comboDachhaken = New Galnelio.Controls.ComboBoxLanguage
         Me.ComboBoxAuswahl = New Galnelio.Controls.ComboBox
         Me.LabelSystem = New Galnelio.Controls.LabelLanguage
         Me.ComboBoxSystem = New Galnelio.Controls.ComboBoxLanguage
@@ -67,15 +67,15 @@ Partial Class UserGestellsystemIXRATEC
         Me.LabelWert3.WidthUnit = 35
         Me.LabelWert3.WidthValue = 30
         '
-        'ComboBoxAusfuehrung
+        'comboModulKlemmen
         '
-        Me.ComboBoxAusfuehrung.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxAusfuehrung.DropDownWidth = 200
-        Me.ComboBoxAusfuehrung.Location = New System.Drawing.Point(20, 301)
-        Me.ComboBoxAusfuehrung.Name = "ComboBoxAusfuehrung"
-        Me.ComboBoxAusfuehrung.Size = New System.Drawing.Size(302, 21)
-        Me.ComboBoxAusfuehrung.Sorted = True
-        Me.ComboBoxAusfuehrung.TabIndex = 14
+        Me.comboModulKlemmen.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboModulKlemmen.DropDownWidth = 200
+        Me.comboModulKlemmen.Location = New System.Drawing.Point(20, 301)
+        Me.comboModulKlemmen.Name = "comboModulKlemmen"
+        Me.comboModulKlemmen.Size = New System.Drawing.Size(302, 21)
+        Me.comboModulKlemmen.Sorted = True
+        Me.comboModulKlemmen.TabIndex = 14
         '
         'LabelVariante
         '
@@ -87,15 +87,15 @@ Partial Class UserGestellsystemIXRATEC
         Me.LabelVariante.Text = ""
         Me.LabelVariante.TextKey = ""
         '
-        'ComboBoxVariante
+        'comboDachhaken
         '
-        Me.ComboBoxVariante.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBoxVariante.DropDownWidth = 200
-        Me.ComboBoxVariante.Location = New System.Drawing.Point(20, 152)
-        Me.ComboBoxVariante.Name = "ComboBoxVariante"
-        Me.ComboBoxVariante.Size = New System.Drawing.Size(302, 21)
-        Me.ComboBoxVariante.Sorted = True
-        Me.ComboBoxVariante.TabIndex = 7
+        Me.comboDachhaken.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboDachhaken.DropDownWidth = 200
+        Me.comboDachhaken.Location = New System.Drawing.Point(20, 152)
+        Me.comboDachhaken.Name = "comboDachhaken"
+        Me.comboDachhaken.Size = New System.Drawing.Size(302, 21)
+        Me.comboDachhaken.Sorted = True
+        Me.comboDachhaken.TabIndex = 7
         '
         'ComboBoxAuswahl
         '
@@ -137,14 +137,14 @@ Partial Class UserGestellsystemIXRATEC
         Me.GroupBoxGestellsystem.Controls.Add(Me.PanelGrafik)
         Me.GroupBoxGestellsystem.Controls.Add(Me.PanelBild)
         Me.GroupBoxGestellsystem.Controls.Add(Me.LabelWert3)
-        Me.GroupBoxGestellsystem.Controls.Add(Me.ComboBoxVariante)
+        Me.GroupBoxGestellsystem.Controls.Add(Me.comboDachhaken)
         Me.GroupBoxGestellsystem.Controls.Add(Me.LabelAuswahl)
         Me.GroupBoxGestellsystem.Controls.Add(Me.LabelBeschreibung)
         Me.GroupBoxGestellsystem.Controls.Add(Me.ComboBoxAuswahl)
         Me.GroupBoxGestellsystem.Controls.Add(Me.LabelSystem)
         Me.GroupBoxGestellsystem.Controls.Add(Me.ComboBoxSystem)
         Me.GroupBoxGestellsystem.Controls.Add(Me.LabelAusfuehrung)
-        Me.GroupBoxGestellsystem.Controls.Add(Me.ComboBoxAusfuehrung)
+        Me.GroupBoxGestellsystem.Controls.Add(Me.comboModulKlemmen)
         Me.GroupBoxGestellsystem.Controls.Add(Me.LabelOption)
         Me.GroupBoxGestellsystem.Controls.Add(Me.PictureBoxGrafik1)
         Me.GroupBoxGestellsystem.Controls.Add(Me.PictureBoxGrafik2)
@@ -318,9 +318,9 @@ Partial Class UserGestellsystemIXRATEC
     End Sub
     Friend WithEvents LabelAuswahl As Galnelio.Controls.LabelLanguage
     Friend WithEvents LabelWert3 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
-    Friend WithEvents ComboBoxAusfuehrung As Galnelio.Controls.ComboBox
+    Friend WithEvents comboModulKlemmen As Galnelio.Controls.ComboBox
     Friend WithEvents LabelVariante As Galnelio.Controls.LabelLanguage
-    Friend WithEvents ComboBoxVariante As Galnelio.Controls.ComboBoxLanguage
+    Friend WithEvents comboDachhaken As Galnelio.Controls.ComboBoxLanguage
     Friend WithEvents ComboBoxAuswahl As Galnelio.Controls.ComboBox
     Friend WithEvents LabelSystem As Galnelio.Controls.LabelLanguage
     Friend WithEvents ComboBoxSystem As Galnelio.Controls.ComboBoxLanguage

@@ -4,18 +4,13 @@
 ''' </summary>
 Partial Class UserGestellsystemIXRATEC
     Friend WithEvents cb_Anstellwinkel As New Galnelio.Controls.ComboBox
-    Friend WithEvents cb_Klemmsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents cb_Schienentyp As New Galnelio.Controls.ComboBox
     Friend WithEvents cbDachhaken As New Galnelio.Controls.ComboBox
     Friend WithEvents cbKlemmsystem As New Galnelio.Controls.ComboBox
-    Friend WithEvents cboKlemmsystem As New Galnelio.Controls.ComboBox
-    Friend WithEvents cboKlemmsystemBezeichnung As New Galnelio.Controls.ComboBox
     Friend WithEvents cboSchienentyp As New Galnelio.Controls.ComboBox
     Friend WithEvents cbSchienentyp As New Galnelio.Controls.ComboBox
-    Friend WithEvents comboDachhaken As New Galnelio.Controls.ComboBox
     Friend WithEvents comboGestellsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents comboGestellsystemTyp As New Galnelio.Controls.ComboBox
-    Friend WithEvents comboModulKlemmen As New Galnelio.Controls.ComboBox
     Friend WithEvents comboSchienen As New Galnelio.Controls.ComboBox
     Friend WithEvents comboTraegerProfilArt As New Galnelio.Controls.ComboBox
     Friend WithEvents grpSchienen As New Galnelio.Controls.GroupBoxLanguage
@@ -28,7 +23,6 @@ Partial Class UserGestellsystemIXRATEC
     Friend WithEvents Label_Hakenbelastung As New Galnelio.Controls.LabelLanguage
     Friend WithEvents Label_Hakenbild As New Galnelio.Controls.LabelLanguage
     Friend WithEvents Label_Sparrenabstand As New Galnelio.Controls.LabelLanguage
-    Friend WithEvents lb_BodenSparrenhalter As New System.Windows.Forms.ListBox
     Friend WithEvents numSonnenEinfallwinkel_grad As New Galnelio.Controls.NumericUpDownDecimal
     Friend WithEvents PictureBox_Gestellsystem As New Galnelio.Controls.PictureBox
     Friend WithEvents PictureBox_Haken As New Galnelio.Controls.PictureBox

@@ -29,7 +29,7 @@ Partial Public Class UserGestellsystemIXRATEC
             ' Flat roofs disable the reduction group and the hook list.
             If CType(.ParentForm, FrmGestellsystem).Dachart = Dachart.FLACHDACH Then flachdach = True
             .ugbReduzierung.Enabled = Not flachdach
-            .cboKlemmsystemBezeichnung.Enabled = Not flachdach
+            .comboDachhaken.Enabled = Not flachdach
 
             aufgestaendert = False
             .initGestellsystemTyp(CType(.ParentForm, FrmGestellsystem).Dachart, dd.Dacheindeckung)
@@ -64,13 +64,13 @@ Partial Public Class UserGestellsystemIXRATEC
             .initDachhaken(dd.Dacheindeckung)
 
             If gestellsystem.Dachhaken IsNot Nothing Then
-                If .cboKlemmsystemBezeichnung.Items.Count > 0 Then
-                    For i1 = 0 To .cboKlemmsystemBezeichnung.Items.Count - 1
+                If .comboDachhaken.Items.Count > 0 Then
+                    For i1 = 0 To .comboDachhaken.Items.Count - 1
                         ' This list holds hooks, and the type check skips entries of any other
                         ' type before the cast.
-                        If TypeOf .cboKlemmsystemBezeichnung.Items(i1) Is IXRATEC.Artikel.Haken Then
-                            If gestellsystem.Dachhaken = CType(.cboKlemmsystemBezeichnung.Items(i1), IXRATEC.Artikel.Haken) Then
-                                .cboKlemmsystemBezeichnung.SelectedIndex = i1
+                        If TypeOf .comboDachhaken.Items(i1) Is IXRATEC.Artikel.Haken Then
+                            If gestellsystem.Dachhaken = CType(.comboDachhaken.Items(i1), IXRATEC.Artikel.Haken) Then
+                                .comboDachhaken.SelectedIndex = i1
                                 Exit For
                             End If
                         End If
@@ -80,9 +80,9 @@ Partial Public Class UserGestellsystemIXRATEC
 
             ' If nothing matched or no hook was saved, the first entry is taken. An empty list
             ' stays at -1.
-            If .cboKlemmsystemBezeichnung.SelectedIndex = -1 Then
-                If .cboKlemmsystemBezeichnung.Items.Count > 0 Then
-                    .cboKlemmsystemBezeichnung.SelectedIndex = 0
+            If .comboDachhaken.SelectedIndex = -1 Then
+                If .comboDachhaken.Items.Count > 0 Then
+                    .comboDachhaken.SelectedIndex = 0
                 End If
             End If
 
@@ -109,19 +109,19 @@ Partial Public Class UserGestellsystemIXRATEC
             .initKlemmen(CType(.ParentForm, FrmGestellsystem).PVModul)
 
             If gestellsystem.Modulklemmen IsNot Nothing Then
-                If .cboKlemmsystem.Items.Count > 0 Then
-                    For i3 = 0 To .cboKlemmsystem.Items.Count - 1
-                        If CType(.cboKlemmsystem.Items(i3), IXRATEC.Typ.Klemmsystem) = gestellsystem.Modulklemmen Then
-                            .cboKlemmsystem.SelectedIndex = i3
+                If .comboModulKlemmen.Items.Count > 0 Then
+                    For i3 = 0 To .comboModulKlemmen.Items.Count - 1
+                        If CType(.comboModulKlemmen.Items(i3), IXRATEC.Typ.Klemmsystem) = gestellsystem.Modulklemmen Then
+                            .comboModulKlemmen.SelectedIndex = i3
                             Exit For
                         End If
                     Next
                 End If
             End If
 
-            If .cboKlemmsystem.SelectedIndex = -1 Then
-                If .cboKlemmsystem.Items.Count > 0 Then
-                    .cboKlemmsystem.SelectedIndex = 0
+            If .comboModulKlemmen.SelectedIndex = -1 Then
+                If .comboModulKlemmen.Items.Count > 0 Then
+                    .comboModulKlemmen.SelectedIndex = 0
                 End If
             End If
 
