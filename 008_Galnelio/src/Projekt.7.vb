@@ -40,7 +40,10 @@ Partial Public Class Projekt
             'Neue Stückliste erzeugen und von den "einfachen Monatges" und/oder Obrotor Sachen erzeugen
             m_stueckListenListe = New BillOfMaterialsListe
             'Erstmal immer die von den Modul berechnen. Danach können noch welche hinzugefügt werden.
-            m_stueckListenListe.addStueckliste((New PVscoutBerechneStueckliste).calcBillOfMaterialsModul(DaecherListe, p_DachID, p_FeldID))
+            ' Without a connected module the module list is Nothing (calcBillOfMaterialsModul): it is not added, as a Nothing in
+            ' the list stopped the next addStueckliste here and every article added by hand afterwards (addItemtoStuecklistenListe).
+            Dim l_StuecklisteModul As BillOfMaterials = (New PVscoutBerechneStueckliste).calcBillOfMaterialsModul(DaecherListe, p_DachID, p_FeldID)
+            If l_StuecklisteModul IsNot Nothing Then m_stueckListenListe.addStueckliste(l_StuecklisteModul)
 
             'Wenn eine Kombination da ist, dann die Stückliste dieser Konfiguration hinzufügen.
             If Kombination IsNot Nothing AndAlso Kombination.getKombinationen() IsNot Nothing AndAlso Kombination.getKombinationen().Count > 0 Then

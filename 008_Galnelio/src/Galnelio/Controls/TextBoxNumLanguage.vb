@@ -67,6 +67,9 @@ Namespace Galnelio.Controls
 			' A new box needs a value and accepts zero until the designer sets otherwise.
 			m_notEmpty = True
 			m_ZeroIsAllowed = True
+			' The maximum starts at its designer default (99999, DefaultValue below), which the designers leave out: at 0 every
+			' count typed into a box without its own maximum was cut to 0 on leaving it (TextboxDescValueUnitConverterLanguage.LostFocus).
+			m_MaxValue = 99999
 
 			'Objekt machen
 			m_value = 0
