@@ -9,7 +9,7 @@ Imports System.Drawing
 ''' This print range covers the economic-feasibility part of the report: an overview page, three
 ''' year tables and a set of diagrams. Each section can be switched off separately.
 ''' </summary>
-Public Class PrintRangeWirtschaftlichkeit
+Partial Public Class PrintRangeWirtschaftlichkeit
 
     Inherits Galnelio.PVscout.PrintRange
 
@@ -917,6 +917,7 @@ Public Class PrintRangeWirtschaftlichkeit
         ' afterwards for the rest of the page.
         PrintEngine.Graphics.PageUnit = GraphicsUnit.Display
         If PrintEngine.PrintInProgess Then
+            m_Wirtschaftlichkeit_StartPunkt = getStartPunkt(p_printingArea)
             diagram.startYFooter = 723
             diagram.PaintDiagram(PrintEngine.Graphics, m_Wirtschaftlichkeit_StartPunkt, data)
         End If
@@ -966,6 +967,7 @@ Public Class PrintRangeWirtschaftlichkeit
             End If
 
             If PrintEngine.PrintInProgess Then
+                m_Wirtschaftlichkeit_StartPunkt = getStartPunkt(p_printingArea)
                 m_table.startYFooter = 732
                 m_table.PaintTable(PrintEngine.Graphics, m_Wirtschaftlichkeit_StartPunkt, plan)
             End If
@@ -998,6 +1000,7 @@ Public Class PrintRangeWirtschaftlichkeit
 
         PrintEngine.Graphics.PageUnit = GraphicsUnit.Display
         If PrintEngine.PrintInProgess Then
+            m_Wirtschaftlichkeit_StartPunkt = getStartPunkt(p_printingArea)
             overview.Height = 350
             overview.Paint(PrintEngine.Graphics, m_Wirtschaftlichkeit_StartPunkt)
         End If
