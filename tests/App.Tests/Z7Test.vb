@@ -17,7 +17,7 @@ Public Class Z7Test
     ''' Plant wie der Anwender bis zur Seite Verkabelung (mit p_Standort an einem Standort, dessen
     ''' Klimadatei im Standortordner liegt) und prüft dann mit p_Pruefe.
     ''' </summary>
-    Private Shared Sub planeBisVerkabelung(ByVal p_Standort As Boolean, ByVal p_Pruefe As Action(Of FrmMain))
+    Friend Shared Sub planeBisVerkabelung(ByVal p_Standort As Boolean, ByVal p_Pruefe As Action(Of FrmMain))
         Dim ordner As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Z7Test_" & Guid.NewGuid().ToString("N"))
         Dim vorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         Dim feld As FieldInfo = GetType(ModPVscout).GetField("m_neueKombis", c_Flags)

@@ -178,6 +178,8 @@ Partial Public Class UserAuslegungAlternative
         Else
             m_KombinationsList = Nothing
         End If
+        ' Die Übersicht zeigt die geschriebenen Alternativen (eine Zeile je Kombination).
+        erstelleLvListe()
 
     End Sub
 

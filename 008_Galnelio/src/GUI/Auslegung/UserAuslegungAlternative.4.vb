@@ -82,11 +82,11 @@ Partial Public Class UserAuslegungAlternative
 		 End If
 	End Sub
 
-	Private Sub lvListe_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub lvListe_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvListe.DoubleClick
 		 showDeatails()
 	End Sub
 
-	Private Sub lvListe_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub lvListe_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvListe.LostFocus
 
 		 ' Details stays enabled only while a list item is selected.
 		 If lvListe.SelectedItems.Count <= 0 Then
@@ -96,7 +96,7 @@ Partial Public Class UserAuslegungAlternative
 		 End If
 	End Sub
 
-	Protected Sub lvListe_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Protected Sub lvListe_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvListe.SelectedIndexChanged
 		 If lvListe.SelectedItems.Count > 0 Then
 			  butDetailsAnzeigen.Enabled = True
 		 Else
@@ -104,11 +104,11 @@ Partial Public Class UserAuslegungAlternative
 		 End If
 	End Sub
 
-	Private Sub butNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub butNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butNext.Click
 		 getNextKombination()
 	End Sub
 
-	Private Sub butLast_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub butLast_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butLast.Click
 		 getLastKombination()
 	End Sub
 
@@ -145,7 +145,7 @@ Partial Public Class UserAuslegungAlternative
 		 End If
 	End Sub
 
-	Private Sub butAuslegungUebernehmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub butAuslegungUebernehmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAuslegungUebernehmen.Click
 		 Dim antwort As MsgBoxResult = ModMsgBox.MsgBox(CStr(Galnelio.Sprache.Sprache.getText("UebernehmeAuslegung")), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "", 0UI, CUShort(0), 0)
 		 If antwort = MsgBoxResult.Yes Then
 			  ' The event gets the chosen combination before the project's alternatives are
@@ -159,16 +159,16 @@ Partial Public Class UserAuslegungAlternative
 		 End If
 	End Sub
 
-	Private Sub butDetailsAnzeigen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub butDetailsAnzeigen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butDetailsAnzeigen.Click
 		 showDeatails()
 	End Sub
 
-	Private Sub butUebersichtAnzeigen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub butUebersichtAnzeigen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butUebersichtAnzeigen.Click
 		 grpAuslegungErgebnis.Visible = False
 		 pUebersicht.Visible = True
 	End Sub
 
-	Private Sub grpAuslegungErgebnis_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub grpAuslegungErgebnis_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grpAuslegungErgebnis.VisibleChanged
 		 If Me.m_KombinationsList Is Nothing Then
 			  Return
 		 End If

@@ -41,10 +41,16 @@ Partial Class UserAuslegungAlternative
     Public Property showDirektVermarktung As Boolean
 
     ' Steuerelemente, die die Seite nutzt und kein Designer anlegt: der Knopf des größten
-    ' Speichers, die Übersicht und die Navigation.
+    ' Speichers und die Navigation.
     Friend WithEvents showMaxSpeicherKwK As New Galnelio.Controls.ButtonLanguage With {.Name = "showMaxSpeicherKwK", .Visible = False}
-    Friend WithEvents pUebersicht As New TeilBereich With {.Name = "pUebersicht"}
     Friend WithEvents pNavigation As New TeilBereich With {.Name = "pNavigation"}
+
+    ''' <summary>Die Übersicht (die Liste der Alternativen mit Details) ist die Gruppe grpUebersicht des Designers.</summary>
+    Private ReadOnly Property pUebersicht As Galnelio.Controls.GroupBoxLanguage
+        Get
+            Return grpUebersicht
+        End Get
+    End Property
 
     ''' <summary>Das Kreisdiagramm der Verbrauchsanteile einer Kombination.</summary>
     Private WchartMAkku As UltraChartExt

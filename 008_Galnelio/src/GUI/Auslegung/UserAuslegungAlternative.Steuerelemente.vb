@@ -28,6 +28,8 @@ Partial Class UserAuslegungAlternative
         Next
         Me.Controls.Add(Me.grpAuslegungErgebnis)
         InitializeComponent()
+        ' Die Schaltflächen Übernehmen, Weiter und Zurück der Ergebnisgruppe legt .2.designer danach an.
+        PostInitializeComponent()
     End Sub
 
     ' UserAuslegungAlternative.2 nennt die Liste der Alternativen lvAlternativen; der Designer hält sie als lvListe.
