@@ -11,56 +11,56 @@ Partial Class UserACAnschlussplan
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.gbMain = New Galnelio.Controls.GroupBoxLanguage()
-        Me.chkOption = New Galnelio.Controls.CheckBoxLanguage()
-        Me.cbxAuswahl9 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl9 = New Galnelio.Controls.LabelLanguage()
-        Me.lblUeberschrift4 = New Galnelio.Controls.LabelLanguage()
-        Me.lblUeberschrift3 = New Galnelio.Controls.LabelLanguage()
-        Me.lblUeberschrift1 = New Galnelio.Controls.LabelLanguage()
-        Me.lblUeberschrift2 = New Galnelio.Controls.LabelLanguage()
-        Me.lblUeberschrift5 = New Galnelio.Controls.LabelLanguage()
-        Me.ldvWert7 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
-        Me.ldvWert5 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
-        Me.ldvWert3 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
-        Me.ldvWert1 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
-        Me.txtEingabe2 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-        Me.ldvWert6 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
-        Me.ldvWert4 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
-        Me.ldvWert2 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
-        Me.cbxAuswahl7 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl7 = New Galnelio.Controls.LabelLanguage()
-        Me.lblAuswahl6 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl6 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.cbxAuswahl5 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl5 = New Galnelio.Controls.LabelLanguage()
-        Me.lvListe1 = New Galnelio.Controls.ListView()
-        Me.txtEingabe1 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-        Me.cbxAuswahl1 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl1 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl2 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl2 = New Galnelio.Controls.LabelLanguage()
-        Me.lvListe2 = New Galnelio.Controls.ListView()
-        Me.lblAuswahl3 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl3 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl4 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl4 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl8 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl8 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.cbxAuswahl10 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl10 = New Galnelio.Controls.LabelLanguage()
-        Me.lblAuswahl11 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl11 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl12 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl12 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl13 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl13 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl14 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl14 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl15 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl15 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.lblAuswahl16 = New Galnelio.Controls.LabelLanguage()
-        Me.cbxAuswahl16 = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
-        Me.txtEingabe3 = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+        Me.cbNASchutz = New Galnelio.Controls.CheckBoxLanguage()
+        Me.comboSicherungArtHV = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labSicherungArtHV = New Galnelio.Controls.LabelLanguage()
+        Me.lbUeberschriftErgebnisse = New Galnelio.Controls.LabelLanguage()
+        Me.lbUeberschriftHauptleitung = New Galnelio.Controls.LabelLanguage()
+        Me.lbUeberschriftWechselrichterVerschaltung = New Galnelio.Controls.LabelLanguage()
+        Me.lbUeberschriftUnterverteilungAufteilung = New Galnelio.Controls.LabelLanguage()
+        Me.lbUeberschriftZaehler = New Galnelio.Controls.LabelLanguage()
+        Me.labSchieflast = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
+        Me.labPhase3 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
+        Me.labPhase2 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
+        Me.labPhase1 = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
+        Me.tbKabellaengeAbHV = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+        Me.labGesamtSpannungsabfall = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
+        Me.labSpannungsabfallABHV = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
+        Me.labGesamteACleistung = New Galnelio.Controls.LabelDescriptionValueUnitLanguage()
+        Me.comboKabelQuerschnittAbHV = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labKabelQuerschnittAbHV = New Galnelio.Controls.LabelLanguage()
+        Me.labKabelVerlegeartAbHV = New Galnelio.Controls.LabelLanguage()
+        Me.comboVerlegeartAbHV = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.comboKabelmaterialAbHV = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labKabelMaterialAbHV = New Galnelio.Controls.LabelLanguage()
+        Me.lvWechselrichter = New Galnelio.Controls.ListView()
+        Me.tbUnterverteilungen = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+        Me.comboKabelmaterialAbWr = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labKabelMaterialAbWr = New Galnelio.Controls.LabelLanguage()
+        Me.comboVerlegeartAbWr = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labKabelVerlegeartAbWr = New Galnelio.Controls.LabelLanguage()
+        Me.lvUnterverteilungen = New Galnelio.Controls.ListView()
+        Me.labKabelMaterialAbUV = New Galnelio.Controls.LabelLanguage()
+        Me.comboKabelmaterialAbUV = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labKabelVerlegeartAbUV = New Galnelio.Controls.LabelLanguage()
+        Me.comboVerlegeartAbUV = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labSicherungStufenHV = New Galnelio.Controls.LabelLanguage()
+        Me.comboSicherungStufenHV = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.comboSicherungStufenNachZaehler = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labSicherungStufenNachZaehler = New Galnelio.Controls.LabelLanguage()
+        Me.labSicherungArtNachZaehler = New Galnelio.Controls.LabelLanguage()
+        Me.comboSicherungArtNachZaehler = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labKabelmaterialAbZaehler = New Galnelio.Controls.LabelLanguage()
+        Me.comboKabelmaterialAbZaehler = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labKabelQuerschnittAbZaehler = New Galnelio.Controls.LabelLanguage()
+        Me.comboKabelQuerschnittAbZaehler = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labSicherungStufenZaehler = New Galnelio.Controls.LabelLanguage()
+        Me.comboSicherungStufenZaehler = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labKabelVerlegeartAbZaehler = New Galnelio.Controls.LabelLanguage()
+        Me.comboVerlegeartAbZaehler = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.labSicherungArtZaehler = New Galnelio.Controls.LabelLanguage()
+        Me.comboSicherungArtZaehler = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass()
+        Me.tbKabellaengeAbZaehler = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.gbMain.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -71,56 +71,56 @@ Partial Class UserACAnschlussplan
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.gbMain.AutoSize = True
         Me.gbMain.BackColor = System.Drawing.Color.FromArgb(241, 242, 236)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl11)
-        Me.gbMain.Controls.Add(Me.lblAuswahl11)
-        Me.gbMain.Controls.Add(Me.lblAuswahl10)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl10)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl8)
-        Me.gbMain.Controls.Add(Me.lblAuswahl8)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl4)
-        Me.gbMain.Controls.Add(Me.lblAuswahl4)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl3)
-        Me.gbMain.Controls.Add(Me.lblAuswahl3)
-        Me.gbMain.Controls.Add(Me.lvListe2)
-        Me.gbMain.Controls.Add(Me.lblAuswahl2)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl2)
-        Me.gbMain.Controls.Add(Me.lblAuswahl1)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl1)
-        Me.gbMain.Controls.Add(Me.txtEingabe1)
-        Me.gbMain.Controls.Add(Me.lvListe1)
-        Me.gbMain.Controls.Add(Me.lblAuswahl5)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl5)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl6)
-        Me.gbMain.Controls.Add(Me.lblAuswahl6)
-        Me.gbMain.Controls.Add(Me.lblAuswahl7)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl7)
-        Me.gbMain.Controls.Add(Me.ldvWert2)
-        Me.gbMain.Controls.Add(Me.ldvWert4)
-        Me.gbMain.Controls.Add(Me.ldvWert6)
-        Me.gbMain.Controls.Add(Me.txtEingabe2)
-        Me.gbMain.Controls.Add(Me.ldvWert1)
-        Me.gbMain.Controls.Add(Me.ldvWert3)
-        Me.gbMain.Controls.Add(Me.ldvWert5)
-        Me.gbMain.Controls.Add(Me.ldvWert7)
-        Me.gbMain.Controls.Add(Me.lblUeberschrift2)
-        Me.gbMain.Controls.Add(Me.lblUeberschrift1)
-        Me.gbMain.Controls.Add(Me.lblUeberschrift3)
-        Me.gbMain.Controls.Add(Me.lblUeberschrift4)
-        Me.gbMain.Controls.Add(Me.lblAuswahl9)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl9)
-        Me.gbMain.Controls.Add(Me.chkOption)
-        Me.gbMain.Controls.Add(Me.lblUeberschrift5)
-        Me.gbMain.Controls.Add(Me.lblAuswahl12)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl12)
-        Me.gbMain.Controls.Add(Me.lblAuswahl13)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl13)
-        Me.gbMain.Controls.Add(Me.lblAuswahl14)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl14)
-        Me.gbMain.Controls.Add(Me.lblAuswahl15)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl15)
-        Me.gbMain.Controls.Add(Me.lblAuswahl16)
-        Me.gbMain.Controls.Add(Me.cbxAuswahl16)
-        Me.gbMain.Controls.Add(Me.txtEingabe3)
+        Me.gbMain.Controls.Add(Me.comboSicherungArtNachZaehler)
+        Me.gbMain.Controls.Add(Me.labSicherungArtNachZaehler)
+        Me.gbMain.Controls.Add(Me.labSicherungStufenNachZaehler)
+        Me.gbMain.Controls.Add(Me.comboSicherungStufenNachZaehler)
+        Me.gbMain.Controls.Add(Me.comboSicherungStufenHV)
+        Me.gbMain.Controls.Add(Me.labSicherungStufenHV)
+        Me.gbMain.Controls.Add(Me.comboVerlegeartAbUV)
+        Me.gbMain.Controls.Add(Me.labKabelVerlegeartAbUV)
+        Me.gbMain.Controls.Add(Me.comboKabelmaterialAbUV)
+        Me.gbMain.Controls.Add(Me.labKabelMaterialAbUV)
+        Me.gbMain.Controls.Add(Me.lvUnterverteilungen)
+        Me.gbMain.Controls.Add(Me.labKabelVerlegeartAbWr)
+        Me.gbMain.Controls.Add(Me.comboVerlegeartAbWr)
+        Me.gbMain.Controls.Add(Me.labKabelMaterialAbWr)
+        Me.gbMain.Controls.Add(Me.comboKabelmaterialAbWr)
+        Me.gbMain.Controls.Add(Me.tbUnterverteilungen)
+        Me.gbMain.Controls.Add(Me.lvWechselrichter)
+        Me.gbMain.Controls.Add(Me.labKabelMaterialAbHV)
+        Me.gbMain.Controls.Add(Me.comboKabelmaterialAbHV)
+        Me.gbMain.Controls.Add(Me.comboVerlegeartAbHV)
+        Me.gbMain.Controls.Add(Me.labKabelVerlegeartAbHV)
+        Me.gbMain.Controls.Add(Me.labKabelQuerschnittAbHV)
+        Me.gbMain.Controls.Add(Me.comboKabelQuerschnittAbHV)
+        Me.gbMain.Controls.Add(Me.labGesamteACleistung)
+        Me.gbMain.Controls.Add(Me.labSpannungsabfallABHV)
+        Me.gbMain.Controls.Add(Me.labGesamtSpannungsabfall)
+        Me.gbMain.Controls.Add(Me.tbKabellaengeAbHV)
+        Me.gbMain.Controls.Add(Me.labPhase1)
+        Me.gbMain.Controls.Add(Me.labPhase2)
+        Me.gbMain.Controls.Add(Me.labPhase3)
+        Me.gbMain.Controls.Add(Me.labSchieflast)
+        Me.gbMain.Controls.Add(Me.lbUeberschriftUnterverteilungAufteilung)
+        Me.gbMain.Controls.Add(Me.lbUeberschriftWechselrichterVerschaltung)
+        Me.gbMain.Controls.Add(Me.lbUeberschriftHauptleitung)
+        Me.gbMain.Controls.Add(Me.lbUeberschriftErgebnisse)
+        Me.gbMain.Controls.Add(Me.labSicherungArtHV)
+        Me.gbMain.Controls.Add(Me.comboSicherungArtHV)
+        Me.gbMain.Controls.Add(Me.cbNASchutz)
+        Me.gbMain.Controls.Add(Me.lbUeberschriftZaehler)
+        Me.gbMain.Controls.Add(Me.labKabelmaterialAbZaehler)
+        Me.gbMain.Controls.Add(Me.comboKabelmaterialAbZaehler)
+        Me.gbMain.Controls.Add(Me.labKabelQuerschnittAbZaehler)
+        Me.gbMain.Controls.Add(Me.comboKabelQuerschnittAbZaehler)
+        Me.gbMain.Controls.Add(Me.labSicherungStufenZaehler)
+        Me.gbMain.Controls.Add(Me.comboSicherungStufenZaehler)
+        Me.gbMain.Controls.Add(Me.labKabelVerlegeartAbZaehler)
+        Me.gbMain.Controls.Add(Me.comboVerlegeartAbZaehler)
+        Me.gbMain.Controls.Add(Me.labSicherungArtZaehler)
+        Me.gbMain.Controls.Add(Me.comboSicherungArtZaehler)
+        Me.gbMain.Controls.Add(Me.tbKabellaengeAbZaehler)
         Me.gbMain.Expandable = False
         Me.gbMain.Location = New System.Drawing.Point(0, 0)
         Me.gbMain.Margin = New System.Windows.Forms.Padding(0)
@@ -132,585 +132,585 @@ Partial Class UserACAnschlussplan
         Me.gbMain.Text = ""
         Me.gbMain.TextID = Nothing
         '
-        'chkOption
-        '
-        Me.chkOption.AutoSize = True
-        Me.chkOption.BackColor = System.Drawing.SystemColors.Control
-        Me.chkOption.Location = New System.Drawing.Point(24, 782)
-        Me.chkOption.Name = "chkOption"
-        Me.chkOption.Size = New System.Drawing.Size(82, 19)
-        Me.chkOption.TabIndex = 204
-        Me.chkOption.Text = ""
-        Me.chkOption.TextID = ""
-        Me.chkOption.UseVisualStyleBackColor = True
-        '
-        'cbxAuswahl9
-        '
-        Me.cbxAuswahl9.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl9.DropDownWidth = 200
-        Me.cbxAuswahl9.Location = New System.Drawing.Point(601, 568)
-        Me.cbxAuswahl9.Name = "cbxAuswahl9"
-        Me.cbxAuswahl9.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl9.TabIndex = 199
-        '
-        'lblAuswahl9
-        '
-        Me.lblAuswahl9.Location = New System.Drawing.Point(389, 568)
-        Me.lblAuswahl9.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl9.Name = "lblAuswahl9"
-        Me.lblAuswahl9.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl9.TabIndex = 198
-        Me.lblAuswahl9.Text = ""
-        Me.lblAuswahl9.TextID = ""
-        '
-        'lblUeberschrift4
-        '
-        Me.lblUeberschrift4.Location = New System.Drawing.Point(3, 605)
-        Me.lblUeberschrift4.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblUeberschrift4.Name = "lblUeberschrift4"
-        Me.lblUeberschrift4.Size = New System.Drawing.Size(613, 23)
-        Me.lblUeberschrift4.TabIndex = 195
-        Me.lblUeberschrift4.Text = ""
-        Me.lblUeberschrift4.TextID = ""
-        '
-        'lblUeberschrift3
-        '
-        Me.lblUeberschrift3.Location = New System.Drawing.Point(3, 475)
-        Me.lblUeberschrift3.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblUeberschrift3.Name = "lblUeberschrift3"
-        Me.lblUeberschrift3.Size = New System.Drawing.Size(508, 23)
-        Me.lblUeberschrift3.TabIndex = 194
-        Me.lblUeberschrift3.Text = ""
-        Me.lblUeberschrift3.TextID = ""
-        '
-        'lblUeberschrift1
-        '
-        Me.lblUeberschrift1.Location = New System.Drawing.Point(3, 13)
-        Me.lblUeberschrift1.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblUeberschrift1.Name = "lblUeberschrift1"
-        Me.lblUeberschrift1.Size = New System.Drawing.Size(540, 23)
-        Me.lblUeberschrift1.TabIndex = 193
-        Me.lblUeberschrift1.Text = ""
-        Me.lblUeberschrift1.TextID = ""
-        '
-        'lblUeberschrift2
-        '
-        Me.lblUeberschrift2.Location = New System.Drawing.Point(3, 228)
-        Me.lblUeberschrift2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblUeberschrift2.Name = "lblUeberschrift2"
-        Me.lblUeberschrift2.Size = New System.Drawing.Size(556, 23)
-        Me.lblUeberschrift2.TabIndex = 192
-        Me.lblUeberschrift2.Text = ""
-        Me.lblUeberschrift2.TextID = ""
-        '
-        'ldvWert7
-        '
-        Me.ldvWert7.AutoAlign = True
-        Me.ldvWert7.Location = New System.Drawing.Point(26, 722)
-        Me.ldvWert7.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
-        Me.ldvWert7.Name = "ldvWert7"
-        Me.ldvWert7.Size = New System.Drawing.Size(284, 23)
-        Me.ldvWert7.TabIndex = 191
-        Me.ldvWert7.Text = Nothing
-        Me.ldvWert7.TextDescription = ""
-        Me.ldvWert7.TextFormat = ""
-        Me.ldvWert7.TextSeparator = ""
-        Me.ldvWert7.TextUnit = ""
-        Me.ldvWert7.WidthDescription = 180
-        Me.ldvWert7.WidthUnit = 50
-        '
-        'ldvWert5
-        '
-        Me.ldvWert5.AutoAlign = True
-        Me.ldvWert5.Location = New System.Drawing.Point(26, 693)
-        Me.ldvWert5.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
-        Me.ldvWert5.Name = "ldvWert5"
-        Me.ldvWert5.Size = New System.Drawing.Size(284, 23)
-        Me.ldvWert5.TabIndex = 190
-        Me.ldvWert5.Text = Nothing
-        Me.ldvWert5.TextDescription = ""
-        Me.ldvWert5.TextFormat = ""
-        Me.ldvWert5.TextSeparator = ""
-        Me.ldvWert5.TextUnit = ""
-        Me.ldvWert5.WidthDescription = 180
-        Me.ldvWert5.WidthUnit = 50
-        '
-        'ldvWert3
-        '
-        Me.ldvWert3.AutoAlign = True
-        Me.ldvWert3.Location = New System.Drawing.Point(26, 664)
-        Me.ldvWert3.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
-        Me.ldvWert3.Name = "ldvWert3"
-        Me.ldvWert3.Size = New System.Drawing.Size(284, 23)
-        Me.ldvWert3.TabIndex = 189
-        Me.ldvWert3.Text = Nothing
-        Me.ldvWert3.TextDescription = ""
-        Me.ldvWert3.TextFormat = ""
-        Me.ldvWert3.TextSeparator = ""
-        Me.ldvWert3.TextUnit = ""
-        Me.ldvWert3.WidthDescription = 180
-        Me.ldvWert3.WidthUnit = 50
-        '
-        'ldvWert1
-        '
-        Me.ldvWert1.AutoAlign = True
-        Me.ldvWert1.Location = New System.Drawing.Point(26, 635)
-        Me.ldvWert1.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
-        Me.ldvWert1.Name = "ldvWert1"
-        Me.ldvWert1.Size = New System.Drawing.Size(284, 23)
-        Me.ldvWert1.TabIndex = 188
-        Me.ldvWert1.Text = ""
-        Me.ldvWert1.TextDescription = ""
-        Me.ldvWert1.TextFormat = ""
-        Me.ldvWert1.TextSeparator = ""
-        Me.ldvWert1.TextUnit = ""
-        Me.ldvWert1.WidthDescription = 180
-        Me.ldvWert1.WidthUnit = 50
-        '
-        'txtEingabe2
-        '
-        Me.txtEingabe2.ControlHeight = 23
-        Me.txtEingabe2.AutoAlign = True
-        Me.txtEingabe2.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
-        Me.txtEingabe2.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
-        Me.txtEingabe2.IsNumeric = True
-        Me.txtEingabe2.Location = New System.Drawing.Point(392, 534)
-        Me.txtEingabe2.MaxLength = 9
-        Me.txtEingabe2.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
-        Me.txtEingabe2.Name = "txtEingabe2"
-        Me.txtEingabe2.PasswordChar = ChrW(0)
-        Me.txtEingabe2.Size = New System.Drawing.Size(360, 23)
-        Me.txtEingabe2.TabIndex = 187
-        Me.txtEingabe2.Text = ""
-        Me.txtEingabe2.TextDescription = ""
-        Me.txtEingabe2.TextToolTip = ""
-        Me.txtEingabe2.TextUnit = ""
-        Me.txtEingabe2.ValueMaske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen
-        Me.txtEingabe2.WidthDescription = 200
-        Me.txtEingabe2.WordWrap = True
-        '
-        'ldvWert6
-        '
-        Me.ldvWert6.AutoAlign = True
-        Me.ldvWert6.Location = New System.Drawing.Point(392, 695)
-        Me.ldvWert6.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
-        Me.ldvWert6.Name = "ldvWert6"
-        Me.ldvWert6.Size = New System.Drawing.Size(284, 23)
-        Me.ldvWert6.TabIndex = 186
-        Me.ldvWert6.Text = ""
-        Me.ldvWert6.TextDescription = ""
-        Me.ldvWert6.TextFormat = ""
-        Me.ldvWert6.TextSeparator = ""
-        Me.ldvWert6.TextUnit = ""
-        Me.ldvWert6.Visible = False
-        Me.ldvWert6.WidthDescription = 180
-        Me.ldvWert6.WidthUnit = 50
-        '
-        'ldvWert4
-        '
-        Me.ldvWert4.AutoAlign = True
-        Me.ldvWert4.Location = New System.Drawing.Point(392, 666)
-        Me.ldvWert4.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
-        Me.ldvWert4.Name = "ldvWert4"
-        Me.ldvWert4.Size = New System.Drawing.Size(284, 23)
-        Me.ldvWert4.TabIndex = 185
-        Me.ldvWert4.Text = Nothing
-        Me.ldvWert4.TextDescription = ""
-        Me.ldvWert4.TextFormat = ""
-        Me.ldvWert4.TextSeparator = ""
-        Me.ldvWert4.TextUnit = ""
-        Me.ldvWert4.WidthDescription = 180
-        Me.ldvWert4.WidthUnit = 50
-        '
-        'ldvWert2
-        '
-        Me.ldvWert2.AutoAlign = True
-        Me.ldvWert2.Location = New System.Drawing.Point(392, 635)
-        Me.ldvWert2.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
-        Me.ldvWert2.Name = "ldvWert2"
-        Me.ldvWert2.Size = New System.Drawing.Size(284, 23)
-        Me.ldvWert2.TabIndex = 184
-        Me.ldvWert2.Text = Nothing
-        Me.ldvWert2.TextDescription = ""
-        Me.ldvWert2.TextFormat = ""
-        Me.ldvWert2.TextSeparator = ""
-        Me.ldvWert2.TextUnit = ""
-        Me.ldvWert2.WidthDescription = 180
-        Me.ldvWert2.WidthUnit = 50
-        '
-        'cbxAuswahl7
-        '
-        Me.cbxAuswahl7.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl7.DropDownWidth = 200
-        Me.cbxAuswahl7.Location = New System.Drawing.Point(235, 537)
-        Me.cbxAuswahl7.Name = "cbxAuswahl7"
-        Me.cbxAuswahl7.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl7.TabIndex = 183
-        '
-        'lblAuswahl7
-        '
-        Me.lblAuswahl7.Location = New System.Drawing.Point(23, 537)
-        Me.lblAuswahl7.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl7.Name = "lblAuswahl7"
-        Me.lblAuswahl7.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl7.TabIndex = 182
-        Me.lblAuswahl7.Text = ""
-        Me.lblAuswahl7.TextID = ""
-        '
-        'lblAuswahl6
-        '
-        Me.lblAuswahl6.Location = New System.Drawing.Point(389, 506)
-        Me.lblAuswahl6.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl6.Name = "lblAuswahl6"
-        Me.lblAuswahl6.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl6.TabIndex = 180
-        Me.lblAuswahl6.Text = ""
-        Me.lblAuswahl6.TextID = ""
-        '
-        'cbxAuswahl6
-        '
-        Me.cbxAuswahl6.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl6.DropDownWidth = 200
-        Me.cbxAuswahl6.Location = New System.Drawing.Point(601, 506)
-        Me.cbxAuswahl6.Name = "cbxAuswahl6"
-        Me.cbxAuswahl6.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl6.TabIndex = 181
-        '
-        'cbxAuswahl5
-        '
-        Me.cbxAuswahl5.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl5.DropDownWidth = 200
-        Me.cbxAuswahl5.Location = New System.Drawing.Point(235, 506)
-        Me.cbxAuswahl5.Name = "cbxAuswahl5"
-        Me.cbxAuswahl5.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl5.TabIndex = 179
-        '
-        'lblAuswahl5
-        '
-        Me.lblAuswahl5.Location = New System.Drawing.Point(23, 506)
-        Me.lblAuswahl5.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl5.Name = "lblAuswahl5"
-        Me.lblAuswahl5.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl5.TabIndex = 178
-        Me.lblAuswahl5.Text = ""
-        Me.lblAuswahl5.TextID = ""
-        '
-        'lvListe1
-        '
-        Me.lvListe1.FullRowSelect = True
-        Me.lvListe1.Location = New System.Drawing.Point(26, 75)
-        Me.lvListe1.MultiSelect = False
-        Me.lvListe1.Name = "lvListe1"
-        Me.lvListe1.RowHeight = 16
-        Me.lvListe1.Size = New System.Drawing.Size(794, 143)
-        Me.lvListe1.Sortable = False
-        Me.lvListe1.TabIndex = 2
-        Me.lvListe1.UseCompatibleStateImageBehavior = False
-        Me.lvListe1.View = System.Windows.Forms.View.Details
-        '
-        'txtEingabe1
-        '
-        Me.txtEingabe1.ControlHeight = 23
-        Me.txtEingabe1.AutoAlign = True
-        Me.txtEingabe1.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
-        Me.txtEingabe1.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
-        Me.txtEingabe1.IsNumeric = True
-        Me.txtEingabe1.Location = New System.Drawing.Point(24, 258)
-        Me.txtEingabe1.MaxLength = 1
-        Me.txtEingabe1.Maximum = New Decimal(New Integer() {5, 0, 0, 0})
-        Me.txtEingabe1.Name = "txtEingabe1"
-        Me.txtEingabe1.PasswordChar = ChrW(0)
-        Me.txtEingabe1.Size = New System.Drawing.Size(360, 23)
-        Me.txtEingabe1.TabIndex = 7
-        Me.txtEingabe1.Text = ""
-        Me.txtEingabe1.TextDescription = ""
-        Me.txtEingabe1.TextToolTip = ""
-        Me.txtEingabe1.TextUnit = ""
-        Me.txtEingabe1.ValueMaske = Galnelio.Globals.Enums.Maske.ZahlOhneNachkommaStellen
-        Me.txtEingabe1.WidthDescription = 200
-        Me.txtEingabe1.WordWrap = True
-        '
-        'cbxAuswahl1
-        '
-        Me.cbxAuswahl1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl1.DropDownWidth = 200
-        Me.cbxAuswahl1.Location = New System.Drawing.Point(252, 45)
-        Me.cbxAuswahl1.Name = "cbxAuswahl1"
-        Me.cbxAuswahl1.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl1.TabIndex = 170
-        '
-        'lblAuswahl1
-        '
-        Me.lblAuswahl1.Location = New System.Drawing.Point(39, 44)
-        Me.lblAuswahl1.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl1.Name = "lblAuswahl1"
-        Me.lblAuswahl1.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl1.TabIndex = 169
-        Me.lblAuswahl1.Text = ""
-        Me.lblAuswahl1.TextID = ""
-        '
-        'cbxAuswahl2
-        '
-        Me.cbxAuswahl2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl2.DropDownWidth = 200
-        Me.cbxAuswahl2.Location = New System.Drawing.Point(571, 44)
-        Me.cbxAuswahl2.Name = "cbxAuswahl2"
-        Me.cbxAuswahl2.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl2.TabIndex = 172
-        '
-        'lblAuswahl2
-        '
-        Me.lblAuswahl2.Location = New System.Drawing.Point(410, 44)
-        Me.lblAuswahl2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl2.Name = "lblAuswahl2"
-        Me.lblAuswahl2.Size = New System.Drawing.Size(142, 23)
-        Me.lblAuswahl2.TabIndex = 171
-        Me.lblAuswahl2.Text = ""
-        Me.lblAuswahl2.TextID = ""
-        '
-        'lvListe2
-        '
-        Me.lvListe2.FullRowSelect = True
-        Me.lvListe2.Location = New System.Drawing.Point(26, 320)
-        Me.lvListe2.MultiSelect = False
-        Me.lvListe2.Name = "lvListe2"
-        Me.lvListe2.RowHeight = 16
-        Me.lvListe2.Size = New System.Drawing.Size(794, 139)
-        Me.lvListe2.Sortable = False
-        Me.lvListe2.TabIndex = 173
-        Me.lvListe2.UseCompatibleStateImageBehavior = False
-        Me.lvListe2.View = System.Windows.Forms.View.Details
-        '
-        'lblAuswahl3
-        '
-        Me.lblAuswahl3.Location = New System.Drawing.Point(23, 290)
-        Me.lblAuswahl3.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl3.Name = "lblAuswahl3"
-        Me.lblAuswahl3.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl3.TabIndex = 174
-        Me.lblAuswahl3.Text = ""
-        Me.lblAuswahl3.TextID = ""
-        '
-        'cbxAuswahl3
-        '
-        Me.cbxAuswahl3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl3.DropDownWidth = 200
-        Me.cbxAuswahl3.Location = New System.Drawing.Point(235, 290)
-        Me.cbxAuswahl3.Name = "cbxAuswahl3"
-        Me.cbxAuswahl3.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl3.TabIndex = 175
-        '
-        'lblAuswahl4
-        '
-        Me.lblAuswahl4.Location = New System.Drawing.Point(389, 290)
-        Me.lblAuswahl4.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl4.Name = "lblAuswahl4"
-        Me.lblAuswahl4.Size = New System.Drawing.Size(142, 23)
-        Me.lblAuswahl4.TabIndex = 176
-        Me.lblAuswahl4.Text = ""
-        Me.lblAuswahl4.TextID = ""
-        '
-        'cbxAuswahl4
-        '
-        Me.cbxAuswahl4.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl4.DropDownWidth = 200
-        Me.cbxAuswahl4.Location = New System.Drawing.Point(601, 290)
-        Me.cbxAuswahl4.Name = "cbxAuswahl4"
-        Me.cbxAuswahl4.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl4.TabIndex = 177
-        '
-        'lblAuswahl8
-        '
-        Me.lblAuswahl8.Location = New System.Drawing.Point(23, 568)
-        Me.lblAuswahl8.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl8.Name = "lblAuswahl8"
-        Me.lblAuswahl8.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl8.TabIndex = 196
-        Me.lblAuswahl8.Text = ""
-        Me.lblAuswahl8.TextID = ""
-        '
-        'cbxAuswahl8
-        '
-        Me.cbxAuswahl8.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl8.DropDownWidth = 200
-        Me.cbxAuswahl8.Location = New System.Drawing.Point(235, 568)
-        Me.cbxAuswahl8.Name = "cbxAuswahl8"
-        Me.cbxAuswahl8.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl8.TabIndex = 197
-        '
-        'cbxAuswahl10
-        '
-        Me.cbxAuswahl10.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl10.DropDownWidth = 200
-        Me.cbxAuswahl10.Location = New System.Drawing.Point(235, 752)
-        Me.cbxAuswahl10.Name = "cbxAuswahl10"
-        Me.cbxAuswahl10.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl10.TabIndex = 201
-        '
-        'lblAuswahl10
-        '
-        Me.lblAuswahl10.Location = New System.Drawing.Point(23, 752)
-        Me.lblAuswahl10.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl10.Name = "lblAuswahl10"
-        Me.lblAuswahl10.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl10.TabIndex = 200
-        Me.lblAuswahl10.Text = ""
-        Me.lblAuswahl10.TextID = ""
-        '
-        'lblAuswahl11
-        '
-        Me.lblAuswahl11.Location = New System.Drawing.Point(389, 752)
-        Me.lblAuswahl11.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl11.Name = "lblAuswahl11"
-        Me.lblAuswahl11.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl11.TabIndex = 202
-        Me.lblAuswahl11.Text = ""
-        Me.lblAuswahl11.TextID = ""
-        '
-        'cbxAuswahl11
-        '
-        Me.cbxAuswahl11.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl11.DropDownWidth = 200
-        Me.cbxAuswahl11.Location = New System.Drawing.Point(601, 752)
-        Me.cbxAuswahl11.Name = "cbxAuswahl11"
-        Me.cbxAuswahl11.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl11.TabIndex = 203
-        '
-        'lblUeberschrift5
-        '
-        Me.lblUeberschrift5.BackColor = System.Drawing.Color.Transparent
-        Me.lblUeberschrift5.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.lblUeberschrift5.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.lblUeberschrift5.Location = New System.Drawing.Point(3, 808)
-        Me.lblUeberschrift5.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblUeberschrift5.Name = "lblUeberschrift5"
-        Me.lblUeberschrift5.Size = New System.Drawing.Size(508, 23)
-        Me.lblUeberschrift5.TabIndex = 194
-        Me.lblUeberschrift5.Text = ""
-        Me.lblUeberschrift5.TextID = ""
-        '
-        'lblAuswahl12
-        '
-        Me.lblAuswahl12.BackColor = System.Drawing.Color.Transparent
-        Me.lblAuswahl12.Location = New System.Drawing.Point(23, 839)
-        Me.lblAuswahl12.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl12.Name = "lblAuswahl12"
-        Me.lblAuswahl12.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl12.TabIndex = 205
-        Me.lblAuswahl12.Text = ""
-        Me.lblAuswahl12.TextID = ""
-        '
-        'cbxAuswahl12
-        '
-        Me.cbxAuswahl12.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl12.DropDownWidth = 200
-        Me.cbxAuswahl12.Location = New System.Drawing.Point(235, 839)
-        Me.cbxAuswahl12.Name = "cbxAuswahl12"
-        Me.cbxAuswahl12.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl12.TabIndex = 206
-        '
-        'lblAuswahl13
-        '
-        Me.lblAuswahl13.BackColor = System.Drawing.Color.Transparent
-        Me.lblAuswahl13.Location = New System.Drawing.Point(23, 870)
-        Me.lblAuswahl13.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl13.Name = "lblAuswahl13"
-        Me.lblAuswahl13.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl13.TabIndex = 209
-        Me.lblAuswahl13.Text = ""
-        Me.lblAuswahl13.TextID = ""
-        '
-        'cbxAuswahl13
-        '
-        Me.cbxAuswahl13.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl13.DropDownWidth = 200
-        Me.cbxAuswahl13.Location = New System.Drawing.Point(235, 870)
-        Me.cbxAuswahl13.Name = "cbxAuswahl13"
-        Me.cbxAuswahl13.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl13.TabIndex = 210
-        '
-        'lblAuswahl14
-        '
-        Me.lblAuswahl14.BackColor = System.Drawing.Color.Transparent
-        Me.lblAuswahl14.Location = New System.Drawing.Point(23, 901)
-        Me.lblAuswahl14.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl14.Name = "lblAuswahl14"
-        Me.lblAuswahl14.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl14.TabIndex = 212
-        Me.lblAuswahl14.Text = ""
-        Me.lblAuswahl14.TextID = ""
-        '
-        'cbxAuswahl14
-        '
-        Me.cbxAuswahl14.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl14.DropDownWidth = 200
-        Me.cbxAuswahl14.Location = New System.Drawing.Point(235, 901)
-        Me.cbxAuswahl14.Name = "cbxAuswahl14"
-        Me.cbxAuswahl14.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl14.TabIndex = 213
-        '
-        'lblAuswahl15
-        '
-        Me.lblAuswahl15.BackColor = System.Drawing.Color.Transparent
-        Me.lblAuswahl15.Location = New System.Drawing.Point(389, 839)
-        Me.lblAuswahl15.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl15.Name = "lblAuswahl15"
-        Me.lblAuswahl15.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl15.TabIndex = 207
-        Me.lblAuswahl15.Text = ""
-        Me.lblAuswahl15.TextID = ""
-        '
-        'cbxAuswahl15
-        '
-        Me.cbxAuswahl15.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl15.DropDownWidth = 200
-        Me.cbxAuswahl15.Location = New System.Drawing.Point(601, 839)
-        Me.cbxAuswahl15.Name = "cbxAuswahl15"
-        Me.cbxAuswahl15.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl15.TabIndex = 208
-        '
-        'txtEingabe3
-        '
-        Me.txtEingabe3.ControlHeight = 23
-        Me.txtEingabe3.AutoAlign = True
-        Me.txtEingabe3.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
-        Me.txtEingabe3.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
-        Me.txtEingabe3.IsNumeric = True
-        Me.txtEingabe3.Location = New System.Drawing.Point(392, 870)
-        Me.txtEingabe3.MaxLength = 9
-        Me.txtEingabe3.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
-        Me.txtEingabe3.Name = "txtEingabe3"
-        Me.txtEingabe3.PasswordChar = ChrW(0)
-        Me.txtEingabe3.Size = New System.Drawing.Size(360, 23)
-        Me.txtEingabe3.TabIndex = 187
-        Me.txtEingabe3.Text = ""
-        Me.txtEingabe3.TextDescription = ""
-        Me.txtEingabe3.TextToolTip = ""
-        Me.txtEingabe3.TextUnit = ""
-        Me.txtEingabe3.ValueMaske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen
-        Me.txtEingabe3.WidthDescription = 200
-        Me.txtEingabe3.WordWrap = True
-        '
-        'lblAuswahl16
-        '
-        Me.lblAuswahl16.BackColor = System.Drawing.Color.Transparent
-        Me.lblAuswahl16.Location = New System.Drawing.Point(389, 901)
-        Me.lblAuswahl16.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.lblAuswahl16.Name = "lblAuswahl16"
-        Me.lblAuswahl16.Size = New System.Drawing.Size(190, 23)
-        Me.lblAuswahl16.TabIndex = 214
-        Me.lblAuswahl16.Text = ""
-        Me.lblAuswahl16.TextID = ""
-        '
-        'cbxAuswahl16
-        '
-        Me.cbxAuswahl16.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbxAuswahl16.DropDownWidth = 200
-        Me.cbxAuswahl16.Items.AddRange(New Object() {""})
-        Me.cbxAuswahl16.Location = New System.Drawing.Point(601, 901)
-        Me.cbxAuswahl16.Name = "cbxAuswahl16"
-        Me.cbxAuswahl16.Size = New System.Drawing.Size(130, 23)
-        Me.cbxAuswahl16.TabIndex = 215
+        'cbNASchutz
+        '
+        Me.cbNASchutz.AutoSize = True
+        Me.cbNASchutz.BackColor = System.Drawing.SystemColors.Control
+        Me.cbNASchutz.Location = New System.Drawing.Point(24, 782)
+        Me.cbNASchutz.Name = "cbNASchutz"
+        Me.cbNASchutz.Size = New System.Drawing.Size(82, 19)
+        Me.cbNASchutz.TabIndex = 204
+        Me.cbNASchutz.Text = ""
+        Me.cbNASchutz.TextID = ""
+        Me.cbNASchutz.UseVisualStyleBackColor = True
+        '
+        'comboSicherungArtHV
+        '
+        Me.comboSicherungArtHV.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboSicherungArtHV.DropDownWidth = 200
+        Me.comboSicherungArtHV.Location = New System.Drawing.Point(601, 568)
+        Me.comboSicherungArtHV.Name = "comboSicherungArtHV"
+        Me.comboSicherungArtHV.Size = New System.Drawing.Size(130, 23)
+        Me.comboSicherungArtHV.TabIndex = 199
+        '
+        'labSicherungArtHV
+        '
+        Me.labSicherungArtHV.Location = New System.Drawing.Point(389, 568)
+        Me.labSicherungArtHV.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labSicherungArtHV.Name = "labSicherungArtHV"
+        Me.labSicherungArtHV.Size = New System.Drawing.Size(190, 23)
+        Me.labSicherungArtHV.TabIndex = 198
+        Me.labSicherungArtHV.Text = ""
+        Me.labSicherungArtHV.TextID = ""
+        '
+        'lbUeberschriftErgebnisse
+        '
+        Me.lbUeberschriftErgebnisse.Location = New System.Drawing.Point(3, 605)
+        Me.lbUeberschriftErgebnisse.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.lbUeberschriftErgebnisse.Name = "lbUeberschriftErgebnisse"
+        Me.lbUeberschriftErgebnisse.Size = New System.Drawing.Size(613, 23)
+        Me.lbUeberschriftErgebnisse.TabIndex = 195
+        Me.lbUeberschriftErgebnisse.Text = ""
+        Me.lbUeberschriftErgebnisse.TextID = ""
+        '
+        'lbUeberschriftHauptleitung
+        '
+        Me.lbUeberschriftHauptleitung.Location = New System.Drawing.Point(3, 475)
+        Me.lbUeberschriftHauptleitung.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.lbUeberschriftHauptleitung.Name = "lbUeberschriftHauptleitung"
+        Me.lbUeberschriftHauptleitung.Size = New System.Drawing.Size(508, 23)
+        Me.lbUeberschriftHauptleitung.TabIndex = 194
+        Me.lbUeberschriftHauptleitung.Text = ""
+        Me.lbUeberschriftHauptleitung.TextID = ""
+        '
+        'lbUeberschriftWechselrichterVerschaltung
+        '
+        Me.lbUeberschriftWechselrichterVerschaltung.Location = New System.Drawing.Point(3, 13)
+        Me.lbUeberschriftWechselrichterVerschaltung.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.lbUeberschriftWechselrichterVerschaltung.Name = "lbUeberschriftWechselrichterVerschaltung"
+        Me.lbUeberschriftWechselrichterVerschaltung.Size = New System.Drawing.Size(540, 23)
+        Me.lbUeberschriftWechselrichterVerschaltung.TabIndex = 193
+        Me.lbUeberschriftWechselrichterVerschaltung.Text = ""
+        Me.lbUeberschriftWechselrichterVerschaltung.TextID = ""
+        '
+        'lbUeberschriftUnterverteilungAufteilung
+        '
+        Me.lbUeberschriftUnterverteilungAufteilung.Location = New System.Drawing.Point(3, 228)
+        Me.lbUeberschriftUnterverteilungAufteilung.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.lbUeberschriftUnterverteilungAufteilung.Name = "lbUeberschriftUnterverteilungAufteilung"
+        Me.lbUeberschriftUnterverteilungAufteilung.Size = New System.Drawing.Size(556, 23)
+        Me.lbUeberschriftUnterverteilungAufteilung.TabIndex = 192
+        Me.lbUeberschriftUnterverteilungAufteilung.Text = ""
+        Me.lbUeberschriftUnterverteilungAufteilung.TextID = ""
+        '
+        'labSchieflast
+        '
+        Me.labSchieflast.AutoAlign = True
+        Me.labSchieflast.Location = New System.Drawing.Point(26, 722)
+        Me.labSchieflast.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
+        Me.labSchieflast.Name = "labSchieflast"
+        Me.labSchieflast.Size = New System.Drawing.Size(284, 23)
+        Me.labSchieflast.TabIndex = 191
+        Me.labSchieflast.Text = Nothing
+        Me.labSchieflast.TextDescription = ""
+        Me.labSchieflast.TextFormat = ""
+        Me.labSchieflast.TextSeparator = ""
+        Me.labSchieflast.TextUnit = ""
+        Me.labSchieflast.WidthDescription = 180
+        Me.labSchieflast.WidthUnit = 50
+        '
+        'labPhase3
+        '
+        Me.labPhase3.AutoAlign = True
+        Me.labPhase3.Location = New System.Drawing.Point(26, 693)
+        Me.labPhase3.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
+        Me.labPhase3.Name = "labPhase3"
+        Me.labPhase3.Size = New System.Drawing.Size(284, 23)
+        Me.labPhase3.TabIndex = 190
+        Me.labPhase3.Text = Nothing
+        Me.labPhase3.TextDescription = ""
+        Me.labPhase3.TextFormat = ""
+        Me.labPhase3.TextSeparator = ""
+        Me.labPhase3.TextUnit = ""
+        Me.labPhase3.WidthDescription = 180
+        Me.labPhase3.WidthUnit = 50
+        '
+        'labPhase2
+        '
+        Me.labPhase2.AutoAlign = True
+        Me.labPhase2.Location = New System.Drawing.Point(26, 664)
+        Me.labPhase2.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
+        Me.labPhase2.Name = "labPhase2"
+        Me.labPhase2.Size = New System.Drawing.Size(284, 23)
+        Me.labPhase2.TabIndex = 189
+        Me.labPhase2.Text = Nothing
+        Me.labPhase2.TextDescription = ""
+        Me.labPhase2.TextFormat = ""
+        Me.labPhase2.TextSeparator = ""
+        Me.labPhase2.TextUnit = ""
+        Me.labPhase2.WidthDescription = 180
+        Me.labPhase2.WidthUnit = 50
+        '
+        'labPhase1
+        '
+        Me.labPhase1.AutoAlign = True
+        Me.labPhase1.Location = New System.Drawing.Point(26, 635)
+        Me.labPhase1.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
+        Me.labPhase1.Name = "labPhase1"
+        Me.labPhase1.Size = New System.Drawing.Size(284, 23)
+        Me.labPhase1.TabIndex = 188
+        Me.labPhase1.Text = ""
+        Me.labPhase1.TextDescription = ""
+        Me.labPhase1.TextFormat = ""
+        Me.labPhase1.TextSeparator = ""
+        Me.labPhase1.TextUnit = ""
+        Me.labPhase1.WidthDescription = 180
+        Me.labPhase1.WidthUnit = 50
+        '
+        'tbKabellaengeAbHV
+        '
+        Me.tbKabellaengeAbHV.ControlHeight = 23
+        Me.tbKabellaengeAbHV.AutoAlign = True
+        Me.tbKabellaengeAbHV.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
+        Me.tbKabellaengeAbHV.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
+        Me.tbKabellaengeAbHV.IsNumeric = True
+        Me.tbKabellaengeAbHV.Location = New System.Drawing.Point(392, 534)
+        Me.tbKabellaengeAbHV.MaxLength = 9
+        Me.tbKabellaengeAbHV.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
+        Me.tbKabellaengeAbHV.Name = "tbKabellaengeAbHV"
+        Me.tbKabellaengeAbHV.PasswordChar = ChrW(0)
+        Me.tbKabellaengeAbHV.Size = New System.Drawing.Size(360, 23)
+        Me.tbKabellaengeAbHV.TabIndex = 187
+        Me.tbKabellaengeAbHV.Text = ""
+        Me.tbKabellaengeAbHV.TextDescription = ""
+        Me.tbKabellaengeAbHV.TextToolTip = ""
+        Me.tbKabellaengeAbHV.TextUnit = ""
+        Me.tbKabellaengeAbHV.ValueMaske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen
+        Me.tbKabellaengeAbHV.WidthDescription = 200
+        Me.tbKabellaengeAbHV.WordWrap = True
+        '
+        'labGesamtSpannungsabfall
+        '
+        Me.labGesamtSpannungsabfall.AutoAlign = True
+        Me.labGesamtSpannungsabfall.Location = New System.Drawing.Point(392, 695)
+        Me.labGesamtSpannungsabfall.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
+        Me.labGesamtSpannungsabfall.Name = "labGesamtSpannungsabfall"
+        Me.labGesamtSpannungsabfall.Size = New System.Drawing.Size(284, 23)
+        Me.labGesamtSpannungsabfall.TabIndex = 186
+        Me.labGesamtSpannungsabfall.Text = ""
+        Me.labGesamtSpannungsabfall.TextDescription = ""
+        Me.labGesamtSpannungsabfall.TextFormat = ""
+        Me.labGesamtSpannungsabfall.TextSeparator = ""
+        Me.labGesamtSpannungsabfall.TextUnit = ""
+        Me.labGesamtSpannungsabfall.Visible = False
+        Me.labGesamtSpannungsabfall.WidthDescription = 180
+        Me.labGesamtSpannungsabfall.WidthUnit = 50
+        '
+        'labSpannungsabfallABHV
+        '
+        Me.labSpannungsabfallABHV.AutoAlign = True
+        Me.labSpannungsabfallABHV.Location = New System.Drawing.Point(392, 666)
+        Me.labSpannungsabfallABHV.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
+        Me.labSpannungsabfallABHV.Name = "labSpannungsabfallABHV"
+        Me.labSpannungsabfallABHV.Size = New System.Drawing.Size(284, 23)
+        Me.labSpannungsabfallABHV.TabIndex = 185
+        Me.labSpannungsabfallABHV.Text = Nothing
+        Me.labSpannungsabfallABHV.TextDescription = ""
+        Me.labSpannungsabfallABHV.TextFormat = ""
+        Me.labSpannungsabfallABHV.TextSeparator = ""
+        Me.labSpannungsabfallABHV.TextUnit = ""
+        Me.labSpannungsabfallABHV.WidthDescription = 180
+        Me.labSpannungsabfallABHV.WidthUnit = 50
+        '
+        'labGesamteACleistung
+        '
+        Me.labGesamteACleistung.AutoAlign = True
+        Me.labGesamteACleistung.Location = New System.Drawing.Point(392, 635)
+        Me.labGesamteACleistung.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
+        Me.labGesamteACleistung.Name = "labGesamteACleistung"
+        Me.labGesamteACleistung.Size = New System.Drawing.Size(284, 23)
+        Me.labGesamteACleistung.TabIndex = 184
+        Me.labGesamteACleistung.Text = Nothing
+        Me.labGesamteACleistung.TextDescription = ""
+        Me.labGesamteACleistung.TextFormat = ""
+        Me.labGesamteACleistung.TextSeparator = ""
+        Me.labGesamteACleistung.TextUnit = ""
+        Me.labGesamteACleistung.WidthDescription = 180
+        Me.labGesamteACleistung.WidthUnit = 50
+        '
+        'comboKabelQuerschnittAbHV
+        '
+        Me.comboKabelQuerschnittAbHV.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboKabelQuerschnittAbHV.DropDownWidth = 200
+        Me.comboKabelQuerschnittAbHV.Location = New System.Drawing.Point(235, 537)
+        Me.comboKabelQuerschnittAbHV.Name = "comboKabelQuerschnittAbHV"
+        Me.comboKabelQuerschnittAbHV.Size = New System.Drawing.Size(130, 23)
+        Me.comboKabelQuerschnittAbHV.TabIndex = 183
+        '
+        'labKabelQuerschnittAbHV
+        '
+        Me.labKabelQuerschnittAbHV.Location = New System.Drawing.Point(23, 537)
+        Me.labKabelQuerschnittAbHV.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelQuerschnittAbHV.Name = "labKabelQuerschnittAbHV"
+        Me.labKabelQuerschnittAbHV.Size = New System.Drawing.Size(190, 23)
+        Me.labKabelQuerschnittAbHV.TabIndex = 182
+        Me.labKabelQuerschnittAbHV.Text = ""
+        Me.labKabelQuerschnittAbHV.TextID = ""
+        '
+        'labKabelVerlegeartAbHV
+        '
+        Me.labKabelVerlegeartAbHV.Location = New System.Drawing.Point(389, 506)
+        Me.labKabelVerlegeartAbHV.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelVerlegeartAbHV.Name = "labKabelVerlegeartAbHV"
+        Me.labKabelVerlegeartAbHV.Size = New System.Drawing.Size(190, 23)
+        Me.labKabelVerlegeartAbHV.TabIndex = 180
+        Me.labKabelVerlegeartAbHV.Text = ""
+        Me.labKabelVerlegeartAbHV.TextID = ""
+        '
+        'comboVerlegeartAbHV
+        '
+        Me.comboVerlegeartAbHV.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboVerlegeartAbHV.DropDownWidth = 200
+        Me.comboVerlegeartAbHV.Location = New System.Drawing.Point(601, 506)
+        Me.comboVerlegeartAbHV.Name = "comboVerlegeartAbHV"
+        Me.comboVerlegeartAbHV.Size = New System.Drawing.Size(130, 23)
+        Me.comboVerlegeartAbHV.TabIndex = 181
+        '
+        'comboKabelmaterialAbHV
+        '
+        Me.comboKabelmaterialAbHV.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboKabelmaterialAbHV.DropDownWidth = 200
+        Me.comboKabelmaterialAbHV.Location = New System.Drawing.Point(235, 506)
+        Me.comboKabelmaterialAbHV.Name = "comboKabelmaterialAbHV"
+        Me.comboKabelmaterialAbHV.Size = New System.Drawing.Size(130, 23)
+        Me.comboKabelmaterialAbHV.TabIndex = 179
+        '
+        'labKabelMaterialAbHV
+        '
+        Me.labKabelMaterialAbHV.Location = New System.Drawing.Point(23, 506)
+        Me.labKabelMaterialAbHV.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelMaterialAbHV.Name = "labKabelMaterialAbHV"
+        Me.labKabelMaterialAbHV.Size = New System.Drawing.Size(190, 23)
+        Me.labKabelMaterialAbHV.TabIndex = 178
+        Me.labKabelMaterialAbHV.Text = ""
+        Me.labKabelMaterialAbHV.TextID = ""
+        '
+        'lvWechselrichter
+        '
+        Me.lvWechselrichter.FullRowSelect = True
+        Me.lvWechselrichter.Location = New System.Drawing.Point(26, 75)
+        Me.lvWechselrichter.MultiSelect = False
+        Me.lvWechselrichter.Name = "lvWechselrichter"
+        Me.lvWechselrichter.RowHeight = 16
+        Me.lvWechselrichter.Size = New System.Drawing.Size(794, 143)
+        Me.lvWechselrichter.Sortable = False
+        Me.lvWechselrichter.TabIndex = 2
+        Me.lvWechselrichter.UseCompatibleStateImageBehavior = False
+        Me.lvWechselrichter.View = System.Windows.Forms.View.Details
+        '
+        'tbUnterverteilungen
+        '
+        Me.tbUnterverteilungen.ControlHeight = 23
+        Me.tbUnterverteilungen.AutoAlign = True
+        Me.tbUnterverteilungen.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
+        Me.tbUnterverteilungen.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
+        Me.tbUnterverteilungen.IsNumeric = True
+        Me.tbUnterverteilungen.Location = New System.Drawing.Point(24, 258)
+        Me.tbUnterverteilungen.MaxLength = 1
+        Me.tbUnterverteilungen.Maximum = New Decimal(New Integer() {5, 0, 0, 0})
+        Me.tbUnterverteilungen.Name = "tbUnterverteilungen"
+        Me.tbUnterverteilungen.PasswordChar = ChrW(0)
+        Me.tbUnterverteilungen.Size = New System.Drawing.Size(360, 23)
+        Me.tbUnterverteilungen.TabIndex = 7
+        Me.tbUnterverteilungen.Text = ""
+        Me.tbUnterverteilungen.TextDescription = ""
+        Me.tbUnterverteilungen.TextToolTip = ""
+        Me.tbUnterverteilungen.TextUnit = ""
+        Me.tbUnterverteilungen.ValueMaske = Galnelio.Globals.Enums.Maske.ZahlOhneNachkommaStellen
+        Me.tbUnterverteilungen.WidthDescription = 200
+        Me.tbUnterverteilungen.WordWrap = True
+        '
+        'comboKabelmaterialAbWr
+        '
+        Me.comboKabelmaterialAbWr.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboKabelmaterialAbWr.DropDownWidth = 200
+        Me.comboKabelmaterialAbWr.Location = New System.Drawing.Point(252, 45)
+        Me.comboKabelmaterialAbWr.Name = "comboKabelmaterialAbWr"
+        Me.comboKabelmaterialAbWr.Size = New System.Drawing.Size(130, 23)
+        Me.comboKabelmaterialAbWr.TabIndex = 170
+        '
+        'labKabelMaterialAbWr
+        '
+        Me.labKabelMaterialAbWr.Location = New System.Drawing.Point(39, 44)
+        Me.labKabelMaterialAbWr.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelMaterialAbWr.Name = "labKabelMaterialAbWr"
+        Me.labKabelMaterialAbWr.Size = New System.Drawing.Size(190, 23)
+        Me.labKabelMaterialAbWr.TabIndex = 169
+        Me.labKabelMaterialAbWr.Text = ""
+        Me.labKabelMaterialAbWr.TextID = ""
+        '
+        'comboVerlegeartAbWr
+        '
+        Me.comboVerlegeartAbWr.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboVerlegeartAbWr.DropDownWidth = 200
+        Me.comboVerlegeartAbWr.Location = New System.Drawing.Point(571, 44)
+        Me.comboVerlegeartAbWr.Name = "comboVerlegeartAbWr"
+        Me.comboVerlegeartAbWr.Size = New System.Drawing.Size(130, 23)
+        Me.comboVerlegeartAbWr.TabIndex = 172
+        '
+        'labKabelVerlegeartAbWr
+        '
+        Me.labKabelVerlegeartAbWr.Location = New System.Drawing.Point(410, 44)
+        Me.labKabelVerlegeartAbWr.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelVerlegeartAbWr.Name = "labKabelVerlegeartAbWr"
+        Me.labKabelVerlegeartAbWr.Size = New System.Drawing.Size(142, 23)
+        Me.labKabelVerlegeartAbWr.TabIndex = 171
+        Me.labKabelVerlegeartAbWr.Text = ""
+        Me.labKabelVerlegeartAbWr.TextID = ""
+        '
+        'lvUnterverteilungen
+        '
+        Me.lvUnterverteilungen.FullRowSelect = True
+        Me.lvUnterverteilungen.Location = New System.Drawing.Point(26, 320)
+        Me.lvUnterverteilungen.MultiSelect = False
+        Me.lvUnterverteilungen.Name = "lvUnterverteilungen"
+        Me.lvUnterverteilungen.RowHeight = 16
+        Me.lvUnterverteilungen.Size = New System.Drawing.Size(794, 139)
+        Me.lvUnterverteilungen.Sortable = False
+        Me.lvUnterverteilungen.TabIndex = 173
+        Me.lvUnterverteilungen.UseCompatibleStateImageBehavior = False
+        Me.lvUnterverteilungen.View = System.Windows.Forms.View.Details
+        '
+        'labKabelMaterialAbUV
+        '
+        Me.labKabelMaterialAbUV.Location = New System.Drawing.Point(23, 290)
+        Me.labKabelMaterialAbUV.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelMaterialAbUV.Name = "labKabelMaterialAbUV"
+        Me.labKabelMaterialAbUV.Size = New System.Drawing.Size(190, 23)
+        Me.labKabelMaterialAbUV.TabIndex = 174
+        Me.labKabelMaterialAbUV.Text = ""
+        Me.labKabelMaterialAbUV.TextID = ""
+        '
+        'comboKabelmaterialAbUV
+        '
+        Me.comboKabelmaterialAbUV.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboKabelmaterialAbUV.DropDownWidth = 200
+        Me.comboKabelmaterialAbUV.Location = New System.Drawing.Point(235, 290)
+        Me.comboKabelmaterialAbUV.Name = "comboKabelmaterialAbUV"
+        Me.comboKabelmaterialAbUV.Size = New System.Drawing.Size(130, 23)
+        Me.comboKabelmaterialAbUV.TabIndex = 175
+        '
+        'labKabelVerlegeartAbUV
+        '
+        Me.labKabelVerlegeartAbUV.Location = New System.Drawing.Point(389, 290)
+        Me.labKabelVerlegeartAbUV.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelVerlegeartAbUV.Name = "labKabelVerlegeartAbUV"
+        Me.labKabelVerlegeartAbUV.Size = New System.Drawing.Size(142, 23)
+        Me.labKabelVerlegeartAbUV.TabIndex = 176
+        Me.labKabelVerlegeartAbUV.Text = ""
+        Me.labKabelVerlegeartAbUV.TextID = ""
+        '
+        'comboVerlegeartAbUV
+        '
+        Me.comboVerlegeartAbUV.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboVerlegeartAbUV.DropDownWidth = 200
+        Me.comboVerlegeartAbUV.Location = New System.Drawing.Point(601, 290)
+        Me.comboVerlegeartAbUV.Name = "comboVerlegeartAbUV"
+        Me.comboVerlegeartAbUV.Size = New System.Drawing.Size(130, 23)
+        Me.comboVerlegeartAbUV.TabIndex = 177
+        '
+        'labSicherungStufenHV
+        '
+        Me.labSicherungStufenHV.Location = New System.Drawing.Point(23, 568)
+        Me.labSicherungStufenHV.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labSicherungStufenHV.Name = "labSicherungStufenHV"
+        Me.labSicherungStufenHV.Size = New System.Drawing.Size(190, 23)
+        Me.labSicherungStufenHV.TabIndex = 196
+        Me.labSicherungStufenHV.Text = ""
+        Me.labSicherungStufenHV.TextID = ""
+        '
+        'comboSicherungStufenHV
+        '
+        Me.comboSicherungStufenHV.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboSicherungStufenHV.DropDownWidth = 200
+        Me.comboSicherungStufenHV.Location = New System.Drawing.Point(235, 568)
+        Me.comboSicherungStufenHV.Name = "comboSicherungStufenHV"
+        Me.comboSicherungStufenHV.Size = New System.Drawing.Size(130, 23)
+        Me.comboSicherungStufenHV.TabIndex = 197
+        '
+        'comboSicherungStufenNachZaehler
+        '
+        Me.comboSicherungStufenNachZaehler.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboSicherungStufenNachZaehler.DropDownWidth = 200
+        Me.comboSicherungStufenNachZaehler.Location = New System.Drawing.Point(235, 752)
+        Me.comboSicherungStufenNachZaehler.Name = "comboSicherungStufenNachZaehler"
+        Me.comboSicherungStufenNachZaehler.Size = New System.Drawing.Size(130, 23)
+        Me.comboSicherungStufenNachZaehler.TabIndex = 201
+        '
+        'labSicherungStufenNachZaehler
+        '
+        Me.labSicherungStufenNachZaehler.Location = New System.Drawing.Point(23, 752)
+        Me.labSicherungStufenNachZaehler.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labSicherungStufenNachZaehler.Name = "labSicherungStufenNachZaehler"
+        Me.labSicherungStufenNachZaehler.Size = New System.Drawing.Size(190, 23)
+        Me.labSicherungStufenNachZaehler.TabIndex = 200
+        Me.labSicherungStufenNachZaehler.Text = ""
+        Me.labSicherungStufenNachZaehler.TextID = ""
+        '
+        'labSicherungArtNachZaehler
+        '
+        Me.labSicherungArtNachZaehler.Location = New System.Drawing.Point(389, 752)
+        Me.labSicherungArtNachZaehler.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labSicherungArtNachZaehler.Name = "labSicherungArtNachZaehler"
+        Me.labSicherungArtNachZaehler.Size = New System.Drawing.Size(190, 23)
+        Me.labSicherungArtNachZaehler.TabIndex = 202
+        Me.labSicherungArtNachZaehler.Text = ""
+        Me.labSicherungArtNachZaehler.TextID = ""
+        '
+        'comboSicherungArtNachZaehler
+        '
+        Me.comboSicherungArtNachZaehler.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboSicherungArtNachZaehler.DropDownWidth = 200
+        Me.comboSicherungArtNachZaehler.Location = New System.Drawing.Point(601, 752)
+        Me.comboSicherungArtNachZaehler.Name = "comboSicherungArtNachZaehler"
+        Me.comboSicherungArtNachZaehler.Size = New System.Drawing.Size(130, 23)
+        Me.comboSicherungArtNachZaehler.TabIndex = 203
+        '
+        'lbUeberschriftZaehler
+        '
+        Me.lbUeberschriftZaehler.BackColor = System.Drawing.Color.Transparent
+        Me.lbUeberschriftZaehler.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lbUeberschriftZaehler.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lbUeberschriftZaehler.Location = New System.Drawing.Point(3, 808)
+        Me.lbUeberschriftZaehler.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.lbUeberschriftZaehler.Name = "lbUeberschriftZaehler"
+        Me.lbUeberschriftZaehler.Size = New System.Drawing.Size(508, 23)
+        Me.lbUeberschriftZaehler.TabIndex = 194
+        Me.lbUeberschriftZaehler.Text = ""
+        Me.lbUeberschriftZaehler.TextID = ""
+        '
+        'labKabelmaterialAbZaehler
+        '
+        Me.labKabelmaterialAbZaehler.BackColor = System.Drawing.Color.Transparent
+        Me.labKabelmaterialAbZaehler.Location = New System.Drawing.Point(23, 839)
+        Me.labKabelmaterialAbZaehler.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelmaterialAbZaehler.Name = "labKabelmaterialAbZaehler"
+        Me.labKabelmaterialAbZaehler.Size = New System.Drawing.Size(190, 23)
+        Me.labKabelmaterialAbZaehler.TabIndex = 205
+        Me.labKabelmaterialAbZaehler.Text = ""
+        Me.labKabelmaterialAbZaehler.TextID = ""
+        '
+        'comboKabelmaterialAbZaehler
+        '
+        Me.comboKabelmaterialAbZaehler.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboKabelmaterialAbZaehler.DropDownWidth = 200
+        Me.comboKabelmaterialAbZaehler.Location = New System.Drawing.Point(235, 839)
+        Me.comboKabelmaterialAbZaehler.Name = "comboKabelmaterialAbZaehler"
+        Me.comboKabelmaterialAbZaehler.Size = New System.Drawing.Size(130, 23)
+        Me.comboKabelmaterialAbZaehler.TabIndex = 206
+        '
+        'labKabelQuerschnittAbZaehler
+        '
+        Me.labKabelQuerschnittAbZaehler.BackColor = System.Drawing.Color.Transparent
+        Me.labKabelQuerschnittAbZaehler.Location = New System.Drawing.Point(23, 870)
+        Me.labKabelQuerschnittAbZaehler.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelQuerschnittAbZaehler.Name = "labKabelQuerschnittAbZaehler"
+        Me.labKabelQuerschnittAbZaehler.Size = New System.Drawing.Size(190, 23)
+        Me.labKabelQuerschnittAbZaehler.TabIndex = 209
+        Me.labKabelQuerschnittAbZaehler.Text = ""
+        Me.labKabelQuerschnittAbZaehler.TextID = ""
+        '
+        'comboKabelQuerschnittAbZaehler
+        '
+        Me.comboKabelQuerschnittAbZaehler.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboKabelQuerschnittAbZaehler.DropDownWidth = 200
+        Me.comboKabelQuerschnittAbZaehler.Location = New System.Drawing.Point(235, 870)
+        Me.comboKabelQuerschnittAbZaehler.Name = "comboKabelQuerschnittAbZaehler"
+        Me.comboKabelQuerschnittAbZaehler.Size = New System.Drawing.Size(130, 23)
+        Me.comboKabelQuerschnittAbZaehler.TabIndex = 210
+        '
+        'labSicherungStufenZaehler
+        '
+        Me.labSicherungStufenZaehler.BackColor = System.Drawing.Color.Transparent
+        Me.labSicherungStufenZaehler.Location = New System.Drawing.Point(23, 901)
+        Me.labSicherungStufenZaehler.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labSicherungStufenZaehler.Name = "labSicherungStufenZaehler"
+        Me.labSicherungStufenZaehler.Size = New System.Drawing.Size(190, 23)
+        Me.labSicherungStufenZaehler.TabIndex = 212
+        Me.labSicherungStufenZaehler.Text = ""
+        Me.labSicherungStufenZaehler.TextID = ""
+        '
+        'comboSicherungStufenZaehler
+        '
+        Me.comboSicherungStufenZaehler.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboSicherungStufenZaehler.DropDownWidth = 200
+        Me.comboSicherungStufenZaehler.Location = New System.Drawing.Point(235, 901)
+        Me.comboSicherungStufenZaehler.Name = "comboSicherungStufenZaehler"
+        Me.comboSicherungStufenZaehler.Size = New System.Drawing.Size(130, 23)
+        Me.comboSicherungStufenZaehler.TabIndex = 213
+        '
+        'labKabelVerlegeartAbZaehler
+        '
+        Me.labKabelVerlegeartAbZaehler.BackColor = System.Drawing.Color.Transparent
+        Me.labKabelVerlegeartAbZaehler.Location = New System.Drawing.Point(389, 839)
+        Me.labKabelVerlegeartAbZaehler.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labKabelVerlegeartAbZaehler.Name = "labKabelVerlegeartAbZaehler"
+        Me.labKabelVerlegeartAbZaehler.Size = New System.Drawing.Size(190, 23)
+        Me.labKabelVerlegeartAbZaehler.TabIndex = 207
+        Me.labKabelVerlegeartAbZaehler.Text = ""
+        Me.labKabelVerlegeartAbZaehler.TextID = ""
+        '
+        'comboVerlegeartAbZaehler
+        '
+        Me.comboVerlegeartAbZaehler.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboVerlegeartAbZaehler.DropDownWidth = 200
+        Me.comboVerlegeartAbZaehler.Location = New System.Drawing.Point(601, 839)
+        Me.comboVerlegeartAbZaehler.Name = "comboVerlegeartAbZaehler"
+        Me.comboVerlegeartAbZaehler.Size = New System.Drawing.Size(130, 23)
+        Me.comboVerlegeartAbZaehler.TabIndex = 208
+        '
+        'tbKabellaengeAbZaehler
+        '
+        Me.tbKabellaengeAbZaehler.ControlHeight = 23
+        Me.tbKabellaengeAbZaehler.AutoAlign = True
+        Me.tbKabellaengeAbZaehler.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None
+        Me.tbKabellaengeAbZaehler.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.None
+        Me.tbKabellaengeAbZaehler.IsNumeric = True
+        Me.tbKabellaengeAbZaehler.Location = New System.Drawing.Point(392, 870)
+        Me.tbKabellaengeAbZaehler.MaxLength = 9
+        Me.tbKabellaengeAbZaehler.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
+        Me.tbKabellaengeAbZaehler.Name = "tbKabellaengeAbZaehler"
+        Me.tbKabellaengeAbZaehler.PasswordChar = ChrW(0)
+        Me.tbKabellaengeAbZaehler.Size = New System.Drawing.Size(360, 23)
+        Me.tbKabellaengeAbZaehler.TabIndex = 187
+        Me.tbKabellaengeAbZaehler.Text = ""
+        Me.tbKabellaengeAbZaehler.TextDescription = ""
+        Me.tbKabellaengeAbZaehler.TextToolTip = ""
+        Me.tbKabellaengeAbZaehler.TextUnit = ""
+        Me.tbKabellaengeAbZaehler.ValueMaske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen
+        Me.tbKabellaengeAbZaehler.WidthDescription = 200
+        Me.tbKabellaengeAbZaehler.WordWrap = True
+        '
+        'labSicherungArtZaehler
+        '
+        Me.labSicherungArtZaehler.BackColor = System.Drawing.Color.Transparent
+        Me.labSicherungArtZaehler.Location = New System.Drawing.Point(389, 901)
+        Me.labSicherungArtZaehler.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.labSicherungArtZaehler.Name = "labSicherungArtZaehler"
+        Me.labSicherungArtZaehler.Size = New System.Drawing.Size(190, 23)
+        Me.labSicherungArtZaehler.TabIndex = 214
+        Me.labSicherungArtZaehler.Text = ""
+        Me.labSicherungArtZaehler.TextID = ""
+        '
+        'comboSicherungArtZaehler
+        '
+        Me.comboSicherungArtZaehler.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.comboSicherungArtZaehler.DropDownWidth = 200
+        Me.comboSicherungArtZaehler.Items.AddRange(New Object() {""})
+        Me.comboSicherungArtZaehler.Location = New System.Drawing.Point(601, 901)
+        Me.comboSicherungArtZaehler.Name = "comboSicherungArtZaehler"
+        Me.comboSicherungArtZaehler.Size = New System.Drawing.Size(130, 23)
+        Me.comboSicherungArtZaehler.TabIndex = 215
         '
         'UserACAnschlussplan
         '
@@ -727,56 +727,6 @@ Partial Class UserACAnschlussplan
 
 
     Friend WithEvents gbMain As Galnelio.Controls.GroupBoxLanguage
-    Friend WithEvents chkOption As Galnelio.Controls.CheckBoxLanguage
-    Friend WithEvents cbxAuswahl9 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl9 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblUeberschrift4 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblUeberschrift3 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblUeberschrift1 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblUeberschrift2 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblUeberschrift5 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents ldvWert7 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
-    Friend WithEvents ldvWert5 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
-    Friend WithEvents ldvWert3 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
-    Friend WithEvents ldvWert1 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
-    Friend WithEvents txtEingabe2 As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents ldvWert6 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
-    Friend WithEvents ldvWert4 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
-    Friend WithEvents ldvWert2 As Galnelio.Controls.LabelDescriptionValueUnitLanguage
-    Friend WithEvents cbxAuswahl7 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl7 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblAuswahl6 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl6 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents cbxAuswahl5 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl5 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lvListe1 As Galnelio.Controls.ListView
-    Friend WithEvents txtEingabe1 As Galnelio.Controls.TextBoxDescValueUnitLanguage
-    Friend WithEvents cbxAuswahl1 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl1 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl2 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl2 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lvListe2 As Galnelio.Controls.ListView
-    Friend WithEvents lblAuswahl3 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl3 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl4 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl4 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl8 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl8 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents cbxAuswahl10 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl10 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents lblAuswahl11 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl11 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl12 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl12 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl13 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl13 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl14 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl14 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl15 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl15 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents lblAuswahl16 As Galnelio.Controls.LabelLanguage
-    Friend WithEvents cbxAuswahl16 As Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-    Friend WithEvents txtEingabe3 As Galnelio.Controls.TextBoxDescValueUnitLanguage
 
 End Class
 End Namespace

@@ -267,7 +267,7 @@ Public Class ItemWechselrichter
         ' The limit comes as a percent and is turned into a fraction here. Wechselrichter must be
         ' set, because it is dereferenced even though the current above falls back to 0.
         Dim maximalerSpannungsabfall_Prozent As Decimal = (Elektrotechnik.NormVorgaben.getMaximaleSpannungsabfall_prozent(Me.Wechselrichter.PacNenn_VA) / 100)
-        For Each kabelQuerschnitt_qmm As Decimal In Galnelio.Elektrotechnik.Konstanten.KabelQuerschnittStufen()
+        For Each kabelQuerschnitt_qmm As Decimal In Galnelio.Elektrotechnik.Konstanten.KabelQuerschnittStufen
             ' The drop across the outgoing and return conductors is 2·L·I/(κ·A). For example, 20
             ' m, κ 56, 4 mm² and 10 A give 40 / 224 · 10 ≈ 1.79 V, which is compared with the
             ' allowed fraction times c_AusenleitungsSpannung_V.

@@ -216,6 +216,8 @@ Partial Public Class UserMainFrame
             setzeStandardWerte(UserACAnschlussplan1, "UserACAnschlussplan1")
             Me.Controls.Add(UserACAnschlussplan1)
             Me.add("UserACAnschlussplan1", UserACAnschlussplan1)
+            ' the main window answers the page's events (its project values, cable and fuse choices), as for the other pages
+            p_frmMain.addHandlersFromUserACAnschlussplan(UserACAnschlussplan1)
 
             UserStrangverschaltung1 = New GUI.Auslegung.UserStrangverschaltung(TryCast(Me.Parent.Parent, FrmMain))
             setzeStandardWerte(UserStrangverschaltung1, "UserStrangverschaltung1")
