@@ -154,6 +154,7 @@ Partial Public Class UserGestellsystemAuslastung
         Dim m_SchneeLasten As Decimal = lasten.Item1   '' here: in kN pro m²
         Dim m_Modul As Galnelio.Artikel.PVModul = Me.Parent.PVModul
         Dim m_Gebaeudehoehe As Decimal = CDec(m_DatenDachzeichnung.Gebaeudehoehe)
+        Me.erzeugeVariante(m_Gestellsystem, m_Modul, m_WindLasten, m_SchneeLasten, m_DatenDachzeichnung)
 
         Return m_Gestellsystem
     End Function
