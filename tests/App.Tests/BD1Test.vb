@@ -36,7 +36,8 @@ Public Class BD1Test
     ''' Reihe): das Füllen des Dachs (Kontextmenü, AddModulVollItem) überlässt die Platzierung dem System, das eine Einheit
     ''' aus zwei Modulen legt, nach Osten (270°) und Westen (90°) geneigt, je 386 mm breit (400 mm bei 15°), 120 mm
     ''' auseinander. Das Flachdach ist 1,8 m x 1,1 m: das System prüft jede Einheit an Regionen in mm, und libgdiplus
-    ''' weist größere Regionen ab (OutOfMemory in Region.Intersect), dann legt es nichts.
+    ''' weist größere Regionen ab (OutOfMemory in Region.Intersect), dann legt es nichts. Das Dach ist das aktuelle des Projekts,
+    ''' wie im Programm (mit dem aktuellen Dach eines anderen Tests legte es nichts).
     ''' </summary>
     <Fact>
     Public Sub SelraRio_Fuellen_legt_eine_Ost_West_Einheit()
@@ -44,8 +45,13 @@ Public Class BD1Test
         Dim basis As New PVscout.BaseGestellsystem.SelraRio()
         basis.erzeugeIGestellsystem(SelraRio.Typ.Gestellsystem.AUFSTAENDERUNG_MIRALUX3_OST_WEST, modul, 0.5D, 0.85D, 0D, 15)
         DirectCast(basis.IGestellsystem, PVscout.Gestellsystem.SelraRio.Miralux3AufstaenderungOstWest).Stuetze = ModDatenbankSelraRio.erzeugestuetze().First(Function(s) s.Artikelnummer = "386272")
-        Using fenster As New Form()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Try
+          Using fenster As New Form()
             Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Daecherliste.Add(daten)
+            ModPVscout.setzeSelektiertesDachID(daten.ID)
             daten.Dachart = Galnelio.Typ.Dachart.FLACHDACH
             daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG
             daten.PVModul = modul
@@ -68,7 +74,10 @@ Public Class BD1Test
             Assert.Equal({270, 90}, elemente.ListePVModule.Select(Function(m) CInt(m.Ausrichtung_Grad)).ToArray())
             Assert.Equal({0, 506}, elemente.ListePVModule.Select(Function(m) m.locationInMM.X).ToArray())
             Assert.All(elemente.ListePVModule, Sub(m) Assert.Equal(New Size(386, 600), m.sizeInMM))
-        End Using
+          End Using
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+        End Try
     End Sub
 
 End Class
