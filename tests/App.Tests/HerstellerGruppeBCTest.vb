@@ -14,7 +14,7 @@ Imports Xunit
 Public Class HerstellerGruppeBCTest
 
     ''' <summary>Ein Modul der Datenbank, 400 mm breit und 600 mm lang (klein, wegen der Bitmap-Grenze von Mono).</summary>
-    Private Shared Function Modul() As Galnelio.Artikel.PVModul
+    Friend Shared Function Modul() As Galnelio.Artikel.PVModul
         Dim l_modul As New Galnelio.Artikel.PVModul()
         l_modul.Laenge_mm = 600
         l_modul.Breite_mm = 400
@@ -32,7 +32,7 @@ Public Class HerstellerGruppeBCTest
     ''' nebeneinander ab der unteren linken Ecke (20 mm Abstand): x 0..400, 420..820, 840..1240 mm,
     ''' y 350..950 mm. Legt das Gestellsystem des Herstellers darauf und gibt die Bedarfsliste zurück.
     ''' </summary>
-    Private Shared Function LegeGestell(ByVal p_Fenster As Form, ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByRef r_Dach As RoofElemente) As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe
+    Friend Shared Function LegeGestell(ByVal p_Fenster As Form, ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByRef r_Dach As RoofElemente) As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe
         Dim l_modul As Galnelio.Artikel.PVModul = DirectCast(p_Basis.IGestellsystem, Object).Modul
         Dim l_dach As New UserRoofComplete()
         p_Fenster.Controls.Add(l_dach)
@@ -84,7 +84,7 @@ Public Class HerstellerGruppeBCTest
 
 
     ''' <summary>Spannweitentabelle einer Schiene oder eines Hakens: bis 45°, 1 m Modulhöhe, 1 kN/m² Wind und Schnee 1.3 (m bzw. Haken/m²).</summary>
-    Private Shared Function Tabelle() As Galnelio.Statik.StatikWerteTabelle
+    Friend Shared Function Tabelle() As Galnelio.Statik.StatikWerteTabelle
         Return New Galnelio.Statik.StatikWerteTabelle(New System.IO.StringReader("Neigung;Hoehe;Wind;1.0" & vbCrLf & "45;1.0;1.0;1.3" & vbCrLf))
     End Function
 
