@@ -382,18 +382,21 @@ Partial Class FrmProgrammSetting
         '
         Me.userRegisterkarten.Name = "userRegisterkarten"
         Me.userRegisterkarten.Dock = System.Windows.Forms.DockStyle.Top
+        Me.userRegisterkarten.Height = 37
         '
         ' FrmProgrammSetting
         '
         Me.ClientSize = New System.Drawing.Size(745, 560)
         ' Die Seiten füllen die Fläche über der Knopfleiste der Basis (OK, Schließen unten rechts), nicht über ihr.
         Me.Padding = New System.Windows.Forms.Padding(0, 0, 0, 40)
+        ' FrmBase holt jedes hinzugefügte Steuerelement nach vorn (frmBase_ControlAdded): die Kartenleiste kommt zuerst,
+        ' so wird sie zuerst angedockt und die Seiten füllen die Fläche unter ihr, statt unter ihr zu liegen.
+        Me.Controls.Add(Me.userRegisterkarten)
         Me.Controls.Add(Me.pStueckliste)
         Me.Controls.Add(Me.pDachzeichnung)
         Me.Controls.Add(Me.pVerschattung)
         Me.Controls.Add(Me.pAuslegung)
         Me.Controls.Add(Me.pAllgemein)
-        Me.Controls.Add(Me.userRegisterkarten)
         Me.Name = "FrmProgrammSetting"
 
         AddHandler Me.buPfadauswahlzuPfadDB.Click, AddressOf Me.buPfadauswahlzuPfadDB_Click

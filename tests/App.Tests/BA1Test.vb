@@ -69,4 +69,27 @@ Public Class BA1Test
         Assert.Equal({"id_get_programmupdate_releases", "id_get_programmupdate_setupdatei"}, programmlauf("99.0.0"))
     End Sub
 
+    ''' <summary>
+    ''' Einstellungen > Programm, angelegt und gefüllt wie zeigeProgrammEinstellungenAn: die gewählte Seite liegt unter der
+    ''' Kartenleiste, nicht unter ihr verdeckt (FrmBase holt jedes hinzugefügte Steuerelement nach vorn).
+    ''' </summary>
+    <Fact>
+    Public Sub Programmeinstellungen_Seite_unter_der_Kartenleiste()
+        Dim l_Vorher As Galnelio.Settings = ModPVscout.g_SettingsApplication
+        Dim l_Start As New W20Startzustand()
+        Try
+            ModPVscout.g_SettingsApplication = New Galnelio.Settings()
+            Using l_Dlg As New FrmProgrammSetting(Nothing, "")
+                l_Dlg.init(ModPVscout.g_SettingsApplication, AddressOf ModPVscout.ermittleDateiNamenAnhandKomplettenStandortIDUndLeiferanten, ModPVscout.getLieferantenVonEinerKonplettenID(ModPVscout.g_SettingsApplication.DefaultStandortID), New Galnelio.PVGenerator.FilterWechselrichterListe(), New Galnelio.PVGenerator.FilterPVModulListe(), "")
+                l_Dlg.Show()
+                l_Dlg.userRegisterkarten.setAktive(l_Dlg.pDachzeichnung.Name)
+                Assert.True(l_Dlg.pDachzeichnung.Visible)
+                Assert.True(l_Dlg.pDachzeichnung.Top >= l_Dlg.userRegisterkarten.Bottom)
+            End Using
+        Finally
+            l_Start.Dispose()
+            ModPVscout.g_SettingsApplication = l_Vorher
+        End Try
+    End Sub
+
 End Class
