@@ -92,4 +92,34 @@ Public Class BA1Test
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Bearbeiten > Datenbanken > Kunden (wie g_dlgMain_SetzeDatenbankenKundendaten): ohne Nachnamen weist Speichern den
+    ''' Kunden ab, mit der Meldung des Codes (checkValues: Text 77172) in der Statuszeile und dem Feld rot; nichts geht an die
+    ''' Benutzerdatenbank.
+    ''' </summary>
+    <Fact>
+    Public Sub Kunde_ohne_Nachnamen_abgewiesen()
+        Dim l_Start As New W20Startzustand()
+        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Gespeichert As Boolean = False
+        Try
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            Using l_Frm As New FrmKundendaten(Nothing, "", ModPVscout.getBenuterKundendatenDatabase(), Function(p_Text) CStr(p_Text))
+                AddHandler l_Frm.schreibeKundendatenInBenutzerDatenbank, Sub(p_Sender, p_Kunde) l_Gespeichert = True
+                l_Frm.userRegisterkarten.setAktive("TAB_EDIT")
+                l_Frm.tbVorname.Text = "Eva"
+                l_Frm.mbKundennummer.Text = Guid.NewGuid().ToString("N")
+
+                l_Frm.btnSpeichern.PerformClick()
+
+                Assert.Equal("77172", l_Frm.labStatus.Text)
+                Assert.Equal(System.Drawing.Color.Red, l_Frm.tbNachname.BackColor)
+                Assert.False(l_Gespeichert)
+            End Using
+        Finally
+            ModPVscout.g_infoTip = l_Tip
+            l_Start.Dispose()
+        End Try
+    End Sub
+
 End Class
