@@ -8,7 +8,7 @@ Imports Xunit
 ''' (id_get_programmupdate_releases) und vergleicht sie mit der Fassung des Programms; nur eine neuere
 ''' Fassung holt das Setup (id_get_programmupdate_setupdatei). Der Server steht unter der Vorgabe der
 ''' Einstellung UpdateServerAdresse (127.0.0.1:8766), hier ein Server des Tests, der sich die erfragten
-''' Dateien merkt.
+''' Dateien merkt (der Stand-in stubs/Updateserver darf dann nicht auf diesem Port laufen).
 ''' </summary>
 Public Class BA1Test
 
