@@ -8,7 +8,7 @@ Imports Xunit
 ''' (id_get_programmupdate_releases) und vergleicht sie mit der Fassung des Programms; nur eine neuere
 ''' Fassung holt das Setup (id_get_programmupdate_setupdatei). Der Server steht unter der Vorgabe der
 ''' Einstellung UpdateServerAdresse (127.0.0.1:8766), hier ein Server des Tests, der sich die erfragten
-''' Dateien merkt.
+''' Dateien merkt (der Stand-in stubs/Updateserver darf dann nicht auf diesem Port laufen).
 ''' </summary>
 Public Class BA1Test
 
@@ -67,6 +67,59 @@ Public Class BA1Test
     <Fact>
     Public Sub Programmupdate_neuere_Fassung_holt_das_Setup()
         Assert.Equal({"id_get_programmupdate_releases", "id_get_programmupdate_setupdatei"}, programmlauf("99.0.0"))
+    End Sub
+
+    ''' <summary>
+    ''' Einstellungen > Programm, angelegt und gefüllt wie zeigeProgrammEinstellungenAn: die gewählte Seite liegt unter der
+    ''' Kartenleiste, nicht unter ihr verdeckt (FrmBase holt jedes hinzugefügte Steuerelement nach vorn).
+    ''' </summary>
+    <Fact>
+    Public Sub Programmeinstellungen_Seite_unter_der_Kartenleiste()
+        Dim l_Vorher As Galnelio.Settings = ModPVscout.g_SettingsApplication
+        Dim l_Start As New W20Startzustand()
+        Try
+            ModPVscout.g_SettingsApplication = New Galnelio.Settings()
+            Using l_Dlg As New FrmProgrammSetting(Nothing, "")
+                l_Dlg.init(ModPVscout.g_SettingsApplication, AddressOf ModPVscout.ermittleDateiNamenAnhandKomplettenStandortIDUndLeiferanten, ModPVscout.getLieferantenVonEinerKonplettenID(ModPVscout.g_SettingsApplication.DefaultStandortID), New Galnelio.PVGenerator.FilterWechselrichterListe(), New Galnelio.PVGenerator.FilterPVModulListe(), "")
+                l_Dlg.Show()
+                l_Dlg.userRegisterkarten.setAktive(l_Dlg.pDachzeichnung.Name)
+                Assert.True(l_Dlg.pDachzeichnung.Visible)
+                Assert.True(l_Dlg.pDachzeichnung.Top >= l_Dlg.userRegisterkarten.Bottom)
+            End Using
+        Finally
+            l_Start.Dispose()
+            ModPVscout.g_SettingsApplication = l_Vorher
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Bearbeiten > Datenbanken > Kunden (wie g_dlgMain_SetzeDatenbankenKundendaten): ohne Nachnamen weist Speichern den
+    ''' Kunden ab, mit der Meldung des Codes (checkValues: Text 77172) in der Statuszeile und dem Feld rot; nichts geht an die
+    ''' Benutzerdatenbank.
+    ''' </summary>
+    <Fact>
+    Public Sub Kunde_ohne_Nachnamen_abgewiesen()
+        Dim l_Start As New W20Startzustand()
+        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Gespeichert As Boolean = False
+        Try
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            Using l_Frm As New FrmKundendaten(Nothing, "", ModPVscout.getBenuterKundendatenDatabase(), Function(p_Text) CStr(p_Text))
+                AddHandler l_Frm.schreibeKundendatenInBenutzerDatenbank, Sub(p_Sender, p_Kunde) l_Gespeichert = True
+                l_Frm.userRegisterkarten.setAktive("TAB_EDIT")
+                l_Frm.tbVorname.Text = "Eva"
+                l_Frm.mbKundennummer.Text = Guid.NewGuid().ToString("N")
+
+                l_Frm.btnSpeichern.PerformClick()
+
+                Assert.Equal("77172", l_Frm.labStatus.Text)
+                Assert.Equal(System.Drawing.Color.Red, l_Frm.tbNachname.BackColor)
+                Assert.False(l_Gespeichert)
+            End Using
+        Finally
+            ModPVscout.g_infoTip = l_Tip
+            l_Start.Dispose()
+        End Try
     End Sub
 
 End Class
