@@ -59,6 +59,8 @@ Public Class BC1Test
                 Dim gs = CType(b.erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.RallaTix)
                 Dim zweilagig = Assert.IsType(Of PVscout.Gestellsystem.RALLATIX.ZweilagigesKlemmsystem)(gs.IGestellsystem)
                 Assert.Same(b.comboTraegerProfilArt.SelectedItem, zweilagig.ModulTraegerschienentyp)
+                ' die Eindeckung des Dachs, in der (verborgenen) Liste gewählt, schreibt OK ins Dach zurück
+                Assert.Equal(Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).Dacheindeckung)
             End Sub,
             Sub()
                 ModDatenbankRALLATIX.getDatabaseHakenRALLATIX().Clear()
