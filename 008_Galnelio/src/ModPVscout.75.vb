@@ -666,6 +666,9 @@ Module ModPVscout
         AddHandler p_frmMain.DoHistoryNextFrmMain, AddressOf DoHistoryNextFrmMain
         AddHandler p_frmMain.SchreibeKombinationInProjektFrmMain, AddressOf SchreibeKombinationInProjektFrmMain
         Add_AuslegungsErgenisseVonProjektAufDieGuiFrmMain(p_frmMain, New FrmMain.AuslegungsErgenisseVonProjektAufDieGuiFrmMainEventHandler(AddressOf frmMain_schreibeKombinationAufGui))
+        ' the storage result page asks for the project's storage results as the design result page asks for its own (its
+        ' writer frmMain_schreibeAkkuKombinationAufGui and Add_AkkuAuslegungsErgenisse... were called by nobody: the page stayed empty)
+        Add_AkkuAuslegungsErgenisseVonProjektAufDieGuiFrmMain(p_frmMain, New FrmMain.AkkuAuslegungsErgenisseVonProjektAufDieGuiFrmMainEventHandler(AddressOf frmMain_schreibeAkkuKombinationAufGui))
         Add_frmMain_VerkabelungVonProjektAufDieGui(p_frmMain, New FrmMain.frmMain_VerkabelungVonProjektAufDieGuiEventHandler(AddressOf frmMain_schreibeKombinationAufVerkabelungsGui))
         Add_frmMain_SetzeDefaultVerkabelung(p_frmMain, New FrmMain.frmMain_SetzeDefaultVerkabelungEventHandler(AddressOf frmMain_userVerkabelung_setzteDefaultVerkabelung))
         Add_frmMain_userVerkabelung_holeGueltigeKabelAusDatenbank(p_frmMain, New FrmMain.frmMain_userVerkabelung_holeGueltigeKabelAusDatenbankEventHandler(AddressOf frmMain_userVerkabelung_holeGueltigeKabelAusDatenbank_click))

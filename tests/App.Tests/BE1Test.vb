@@ -55,4 +55,41 @@ Public Class BE1Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Solarspeicher > Ergebnis, wie das Hauptfenster die Seite anbindet: die Speicherrechnung mit festem Lastgang
+    ''' (W18WarenkorbTest: PV 3.000/3.000/0/0 W, Verbrauch je 1.000 W, 1.500 Wh nutzbar) liegt als Ergebnis im Projekt;
+    ''' beim Anzeigen holt sich die Seite die Speicherergebnisse und zeigt den Eigenverbrauchsanteil 3.500 / 6.000 = 0,5833
+    ''' (vorher hängte niemand den Schreiber der Speicherergebnisse, frmMain_schreibeAkkuKombinationAufGui, an das Ereignis
+    ''' des Hauptfensters, und die Seite blieb leer).
+    ''' </summary>
+    <Fact>
+    Public Sub SpeicherErgebnisseiteZeigtDenEigenverbrauchDesProjekts()
+        Using l_Start As New W18Start()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.setzeSelektiertesDachID(ModPVscout.g_projekt.Daecherliste.getErsteDachID())
+            Dim l_Speicher As New Galnelio.Artikel.PvSpeicher With {.Artikelnummer = "SP-1", .Energiespeicher = 2000, .Nutzkapazitaet = 1500}
+            Dim l_Lastgang As New Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
+            l_Lastgang.Werte = Enumerable.Range(0, 4).Select(Function(i) New Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data.Wert(New DateTime(2026, 6, 1, 10 + i, 0, 0), 1000)).ToArray()
+            Dim l_Entwurf As New Galnelio.Auslegung.Kombination.Data
+            Dim l_Rechnung As New Galnelio.Auslegung.Kombination.BerechneAkku(l_Entwurf, New List(Of Double) From {3000, 3000, 0, 0},
+                                                                              New List(Of Galnelio.Interface.Elektrik.IPvSpeicher) From {l_Speicher}, 60, l_Lastgang, 0, 0, True, 0, True)
+            l_Rechnung.Berechne()
+            ModPVscout.g_projekt.Kombination = New Galnelio.Auslegung.Kombination.DataList
+            ModPVscout.g_projekt.Kombination.Add(l_Entwurf)
+            ModPVscout.g_projekt.AkkuKombinationen = New Galnelio.Auslegung.Kombination.DataList
+            ModPVscout.g_projekt.AkkuKombinationen.AddKombination(l_Rechnung.getErgebnis(Galnelio.Berechnung.Elektrik.VerbraucherArt.Privatkunde), False)
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                l_Hauptfenster.initialisieren()
+
+                l_Hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+
+                Dim l_Seite As GUI.PVSpeicher.UserPVSpeicherErgebnis = CType(l_Hauptfenster.AktivesModul, GUI.PVSpeicher.UserPVSpeicherErgebnis)
+                Dim l_Eigenverbrauch As Control = CType(GetType(GUI.PVSpeicher.UserPVSpeicherErgebnis).GetField("_labEigenverbrauch", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(l_Seite), Control)
+                Assert.Equal(0.5833, CDbl(l_Eigenverbrauch.Text), 4)
+            End Using
+        End Using
+    End Sub
+
 End Class
