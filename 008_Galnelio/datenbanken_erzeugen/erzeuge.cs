@@ -43,6 +43,7 @@ class Erzeuge
         erzeugeLANNELIA(z);
         erzeugeSelraRio(z);
         erzeugeLanvotra(z);
+        erzeugeNeutralesGestellsystem(z);
     }
 
     // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
@@ -396,5 +397,21 @@ class Erzeuge
             typen.Add(new global::Lanvotra.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil },
                 new Galnelio.Datentypen.ArtikelText(b, b, b, b, b, string.Empty), false, b, b));
         Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
+    }
+    // be1 (issue 18): die Artikel des herstellerneutralen Gestellsystems (MelvaTo_OneFitsAll.berechneStueckliste), die es
+    // unter ihren Artikelnummern (Galnelio.Typ.Artikeltyp) in den allgemeinen Tabellen sucht: die Schiene als Meterware
+    // (getSchieneDatabase, Datenbank_Schiene.dat), Mittelklemme und Montageplatte (getKlemmenAusDB, Datenbank_Klemme.dat),
+    // der Dachhaken (getHakenAusDB, Datenbank_Haken.dat).
+    static void erzeugeNeutralesGestellsystem(string z)
+    {
+        var schiene = Artikel(new PVscout.Artikel.Schiene(), "AluSchieneLang", "Aluminium-Montageschiene");
+        schiene.Einheit = Galnelio.Typ.Unit.METER_ZWEI_NKST;
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Schiene>>.startSerialize(z, new List<PVscout.Artikel.Schiene> { schiene }, XT.XML, false);
+        var klemmen = new List<PVscout.Artikel.Klemme> {
+            Artikel(new PVscout.Artikel.Klemme(), "KlemmeMittel", "Mittelklemme"),
+            Artikel(new PVscout.Artikel.Klemme(), "KlemmeMontageplatte", "Montageplatte") };
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
+        var haken = new List<PVscout.Artikel.Haken> { Artikel(new PVscout.Artikel.Haken(), "HakenSchraubeHolzbalken", "Dachhaken mit Holzschraube") };
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Haken>>.startSerialize(z, haken, XT.XML, false);
     }
 }

@@ -92,4 +92,91 @@ Public Class BE1Test
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Die Stückliste eines Entwurfs mit dem herstellerneutralen Gestellsystem (MelvaTo_OneFitsAll), wie die Seite
+    ''' Stückliste sie zeigt: ein Satteldach (Sparren) mit 4 Modulen M-1 hochkant, "Statik berechnen" legt 8 Schienen von
+    ''' 2,34 m, die Module sind verschaltet (wie die Strangverschaltung sie markiert), die Zeichnung schreibt ihre Daten ins
+    ''' Dach (getDatenDachzeichnung, wie SaveMe). Die Liste hat das Modul mit 4 Stück, die Schiene als eine Position mit der
+    ''' Gesamtlänge 8 * 2,34 = 18,72 m, 2 Montageplatten je Schiene = 16 und Mittelklemmen; die Artikel kommen aus den
+    ''' mitgelieferten Tabellen Datenbank_Schiene/_Klemme/_Haken.dat (vorher gab es sie nicht, und addItem ließ die
+    ''' Positionen ohne Artikel weg).
+    ''' </summary>
+    <Fact>
+    Public Sub StuecklisteMitDemNeutralenGestellsystem()
+        Dim l_Ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "BE1Test_" & Guid.NewGuid().ToString("N"))
+        Dim l_PfadVorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Dim l_Tabellen As FieldInfo() = {"Database_Schienen", "Database_Klemme", "Database_Haken"}.Select(Function(n) GetType(ModPVscout).GetField(n, BindingFlags.NonPublic Or BindingFlags.Static)).ToArray()
+        Dim l_TabellenVorher As Object() = l_Tabellen.Select(Function(f) f.GetValue(Nothing)).ToArray()
+        Try
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_Ordner)
+            Dim l_Datenbank As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
+            IO.Directory.CreateDirectory(l_Datenbank)
+            Dim l_Quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            Do Until IO.Directory.Exists(IO.Path.Combine(l_Quelle.FullName, "008_Galnelio/data/Datenbank"))
+                l_Quelle = l_Quelle.Parent
+            Loop
+            For Each l_Name In {"Datenbank_Schiene.dat", "Datenbank_Klemme.dat", "Datenbank_Haken.dat"}
+                IO.File.Copy(IO.Path.Combine(l_Quelle.FullName, "008_Galnelio/data/Datenbank", l_Name), l_Datenbank & l_Name)
+            Next
+            For Each l_Feld In l_Tabellen
+                l_Feld.SetValue(Nothing, Nothing)
+            Next
+
+            Using l_Start As New W18Start(), l_Hauptfenster As New FrmMain()
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                l_Hauptfenster.initialisieren()
+                l_Hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim l_Seite = DirectCast(l_Hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim l_Dach As New PVscout.Dachzeichnung.DatenDachzeichnung() With {.ID = 1, .Dachart = Galnelio.Typ.Dachart.SATTELDACH, .DachNeigung_grad = 30,
+                    .Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, .DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH,
+                    .PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}}
+                Dim l_Argumente As Object() = {New PVscout.BaseGestellsystem.MelvaTo_OneFitsAll(), l_Dach}
+                l_Dach.Gestellsystem = GetType(PVscout.Gestellsystem.GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, l_Argumente)
+                l_Dach.BaseGestellsystem = CType(l_Argumente(0), PVscout.Dachzeichnung.BaseGestellsystem)
+                l_Dach.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New Drawing.PointF(0, 0)), New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New Drawing.PointF(1800, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New Drawing.PointF(1800, 1100)), New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New Drawing.PointF(0, 1100))}
+                l_Seite.Roof1.setDaten(l_Dach)
+                l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
+                l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
+                l_Seite.Roof1.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)
+                Using l_Hinweise As New Timer With {.Interval = 200}
+                    AddHandler l_Hinweise.Tick, Sub()
+                                                    Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
+                                                    If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
+                                                End Sub
+                    l_Hinweise.Start()
+                    l_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
+                End Using
+                ModPVscout.g_projekt.Daecherliste.Clear()
+                ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
+                ' die Seite verlassen: sie schreibt die Zeichnung ins Dach (SaveMe); dann verschaltet der Entwurf die Module
+                l_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
+                For Each l_Modul In l_Dach.ListePVModule
+                    l_Modul.IstVerschaltet = True
+                Next
+
+                l_Hauptfenster.ShowUserCtrl("Stueckliste", False)
+
+                Dim l_Zeilen = CType(l_Hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
+                Assert.Equal({"AluSchieneLang", "KlemmeMittel", "KlemmeMontageplatte", "M-1"}, l_Zeilen.Keys.OrderBy(Function(k) k, StringComparer.Ordinal).ToArray())
+                Assert.Equal("4", l_Zeilen("M-1").SubItems(4).Text)
+                Assert.Equal("16", l_Zeilen("KlemmeMontageplatte").SubItems(4).Text)
+                Dim l_Schiene = ModPVscout.g_projekt.getStuecklisteByID(-1, -1).Items.Single(Function(p) p.Artikel.Artikelnummer = "AluSchieneLang")
+                Assert.Equal(18.72D, l_Schiene.VerpackungsEinheit * l_Schiene.Anzahl, 2)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_PfadVorher)
+            For i As Integer = 0 To l_Tabellen.Length - 1
+                l_Tabellen(i).SetValue(Nothing, l_TabellenVorher(i))
+            Next
+            Try
+                IO.Directory.Delete(l_Ordner, True)
+            Catch
+            End Try
+        End Try
+    End Sub
+
 End Class
