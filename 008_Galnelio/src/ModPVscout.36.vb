@@ -105,6 +105,9 @@ Partial Public Module ModPVscout
                         CType(.selectedDachelement.Gestell, PVscout.Gestellsystem.Minovio.BasisGestellMinovio).setzePVModulNamen(p_PVModul.Clone())
                     ElseIf TypeOf .selectedDachelement.Gestell Is Renvotro.Gestellsystem.Basis Then
                         CType(.selectedDachelement.Gestell, Renvotro.Gestellsystem.Basis).setzePVModulNamen(p_PVModul.Clone())
+                    ElseIf TypeOf .selectedDachelement.Gestell Is LANDANEX.Gestellsystem.Basis Then
+                        ' The roof's default system (GestellsystemManager.getDefaultGestellsystem, built with the roof before a module is chosen).
+                        CType(.selectedDachelement.Gestell, LANDANEX.Gestellsystem.Basis).Modul = p_PVModul.Clone()
                     ElseIf TypeOf .selectedDachelement.Gestell Is PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio Then
                         CType(.selectedDachelement.Gestell, PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio).setzePVModulNamen(p_PVModul.Clone())
                     ElseIf TypeOf .selectedDachelement.Gestell Is PVscout.Gestellsystem.elmenia.BasisGestellelmenia Then
