@@ -1,6 +1,7 @@
 Imports System.Drawing
 Imports System.Linq
 Imports System.Windows.Forms
+Imports Galnelio.Dachzeichnung
 Imports Galnelio.Dachzeichnung.Data
 Imports Xunit
 
@@ -35,6 +36,46 @@ Public Class BH1Test
                 Assert.IsType(Of PVscout.Gestellsystem.elmenia.Zweilagig)(zwei.IGestellsystem)
             End Sub, AddressOf LeereElmenia)
     End Sub
+
+    ''' <summary>
+    ''' Die Haken je m² der Statik (getHakenProQmTheoretisch) eines LANDANEX-Modulfelds auf einem Trapezblechdach aus 2
+    ''' Modulen 1,0 x 1,7 m hochkant: einlagig ein Befestiger je 0,7 m Modulbreite (1,0 / 0,7 / 1,7 m² = 0,840), zweilagig
+    ''' nur je volle 0,7 m (Floor(1,43) = 1, 1 / 1,7 m² = 0,588).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Trapezblech_Haken_je_m2_einlagig_und_zweilagig()
+        Assert.Equal(0.8403, HakenProQm(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem), 4)
+        Assert.Equal(0.5882, HakenProQm(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem), 4)
+    End Sub
+
+    Private Shared Function HakenProQm(ByVal p_Art As Galnelio.Typ.Gestellsystem) As Double
+        Using fenster As New Form()
+            Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            daten.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH
+            daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+            daten.DachNeigung_grad = 30
+            daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 1700D, .Breite_mm = 1000D, .Dicke_mm = 35D}
+            Dim basis As New PVscout.BaseGestellsystem.LANDANEX()
+            basis.erzeugeIGestellsystem(p_Art, daten.PVModul, 0.5D, 0.85D, 30D, daten.DachKonstruktion, New LANDANEX.Artikel.Haken(), Nothing, False, Nothing, Nothing, 0, 0, Nothing, False, False, daten.Dacheindeckung)
+            daten.BaseGestellsystem = basis
+            daten.Gestellsystem = basis.IGestellsystem
+            daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+                New RoofPoint(0, "", New PointF(0, 0)), New RoofPoint(1, "", New PointF(2400, 0)),
+                New RoofPoint(2, "", New PointF(2400, 2000)), New RoofPoint(3, "", New PointF(0, 2000))}
+            Dim dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            dach.setDaten(daten)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.SizeInCM = New Size(240, 200)
+            dach.UpdateFactor(New Size(250, 210), 10)
+            dach.UpdateModul(daten.PVModul, False)
+            Assert.Equal(2, CInt(dach.RoofElemente.AddModulAb(0, 200, 2, 1, True, -1, True)))
+            Dim vorlage = CType(basis.IGestellsystem.IModulfeld, Galnelio.Interface.Berechnung.IModulFeld)
+            Dim feld = vorlage.erzeugeZusammenGefassteModulFelder(dach.RoofElemente.ListePVModule, 0, 0, 0, 0, dach, 0)(0)
+            Return CDbl(feld.GetType().GetMethod("getHakenProQmTheoretisch", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(feld, Nothing))
+        End Using
+    End Function
 
     ''' <summary>
     ''' Das Vorgabesystem eines neuen Dachs (GestellsystemManager.getDefaultGestellsystem: LANDANEX, gebaut mit dem
