@@ -17,8 +17,8 @@ Public Class BH1Test
 
     ''' <summary>
     ''' elmenia: OK (erstelleGestellsystemVonGUI) gibt dem Dach die Variante des gewählten Typs (vorher das blanke System
-    ''' ohne IGestellsystem: keine Schienen): einlagig mit dem Haken U 50/20/2 und der gewählten Schiene legt 4 Module mit
-    ''' 8 Schienen; der zweite Typ der Liste baut das zweilagige System.
+    ''' ohne IGestellsystem: keine Schienen): einlagig mit dem Haken U 50/20/2 und der unteren Schienenwahl legt 4 Module mit
+    ''' 8 Schienen; zweilagig trägt die obere Wahl die Module, die untere ist der Grundträger.
     ''' </summary>
     <Fact>
     Public Sub Elmenia_OK_baut_die_Variante_des_gewaehlten_Typs()
@@ -29,11 +29,14 @@ Public Class BH1Test
                 Dim neu = DirectCast(CType(b, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.elmenia)
                 Dim einlagig = Assert.IsType(Of PVscout.Gestellsystem.elmenia.Einlagig)(neu.IGestellsystem)
                 Assert.Equal("U 50/20/2", einlagig.Befestigungsmittel.Artikelnummer)
+                Assert.Same(b.cbSchieneUnten.SelectedItem, einlagig.Schienentyp)
                 Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
                 Assert.Equal(8, GestellsystemHerstellerTest.Lege(neu, bedarf, False, True).Count)
                 b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_ZWEILAGIG
                 Dim zwei = DirectCast(CType(b, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True), PVscout.BaseGestellsystem.elmenia)
-                Assert.IsType(Of PVscout.Gestellsystem.elmenia.Zweilagig)(zwei.IGestellsystem)
+                Dim zweilagig = Assert.IsType(Of PVscout.Gestellsystem.elmenia.Zweilagig)(zwei.IGestellsystem)
+                Assert.Same(b.cbSchieneOben.SelectedItem, zweilagig.ModulTraegerschienentyp)
+                Assert.Same(b.cbSchieneUnten.SelectedItem, zweilagig.GrundTraegerschienentyp)
             End Sub, AddressOf LeereElmenia)
     End Sub
 

@@ -40,8 +40,8 @@ Namespace elmenia.GUI
         ' system's own erzeugeIGestellsystem with those loads, with the values GestellsystemManager.
         ' erzeugeGestellsystem gives elmenia's variants (its only caller starts from LANDANEX): hook
         ' U 50/20/2 on pitched roofs (the screen's hook lists are filled by nothing), aluminium clamps,
-        ' every rafter, 6 m rails, its expansion joints; the rails are the screen's lower and upper choice (upper = module
-        ' carrier, lower = base carrier of the two-layer system).
+        ' every rafter, 6 m rails, its expansion joints; the rails are the screen's lower and upper choice (two layers:
+        ' upper = module carrier, lower = base carrier; one layer: the lower, which initSchienen hands to both rows).
         Private Sub erzeugeVariante(ByVal p_Gestellsystem As PVscout.BaseGestellsystem.elmenia, ByVal p_Modul As Galnelio.Artikel.PVModul,
                                     ByVal p_Wind_kN_m2 As Decimal, ByVal p_Schnee_kN_m2 As Decimal, ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung)
             Dim art As Typ.Gestellsystem = Typ.Gestellsystem.ELMENIA_EINLAGIG
@@ -50,8 +50,8 @@ Namespace elmenia.GUI
             If Me.gestellsystemTyp = PVscout.Gestellsystem.GestellsystemManager.ELMENIA_AUFSTAENDERUNG_SUED Then art = Typ.Gestellsystem.ELMENIA_AUFSTAENDERUNG
             Dim haken As Artikel.Haken = Nothing
             If art IsNot Typ.Gestellsystem.ELMENIA_AUFSTAENDERUNG Then haken = ModDatenbankElmenia.getDatabaseHakenelmenia("U 50/20/2")
-            Dim schieneOben As Typ.Schienentyp = TryCast(Me.cbSchieneOben.SelectedItem, Typ.Schienentyp)
             Dim schieneUnten As Typ.Schienentyp = TryCast(Me.cbSchieneUnten.SelectedItem, Typ.Schienentyp)
+            Dim schieneOben As Typ.Schienentyp = If(art Is Typ.Gestellsystem.ELMENIA_ZWEILAGIG, TryCast(Me.cbSchieneOben.SelectedItem, Typ.Schienentyp), schieneUnten)
             Dim trapez As Boolean = art Is Typ.Gestellsystem.ELMENIA_EINLAGIG_TRAPEZ
             p_Gestellsystem.erzeugeIGestellsystem(art, p_Modul, haken, p_Wind_kN_m2, p_Schnee_kN_m2, Nothing, Nothing, Nothing, Nothing, p_Dach.DachNeigung_grad,
                 schieneOben, schieneUnten, p_Dach.DachKonstruktion, Typ.Klemmsystem.ALUMINIUM, Galnelio.Typ.GestellBelegung.JEDEDK, trapez,
