@@ -141,6 +141,9 @@ Partial Public Class FrmProgrammSetting
 
         r_Settings.setPreisKabelInMeterProEinheit(EinheitenKonverter.getDecimalWertZuUI(Me.textKabellaenge.Text))
 
+        readValuesAuslegung(r_Settings)
+        readValuesVerschattung(r_Settings)
+
         Return r_Settings
 
     End Function

@@ -28,10 +28,12 @@ Namespace Galnelio
 
         ''' <summary>
         ''' Die Prüfung der Phasenschieflast: mit dem von Hand gesetzten Höchstwert (kVA,
-        ''' getMaxSchieflast) oder, ohne ihn, mit den 4,6 kVA der Norm.
+        ''' getMaxSchieflast) oder, ohne ihn, mit den 4,6 kVA der Norm. Der Dialog der
+        ''' Programmeinstellungen schließt beide gegenseitig aus (cbBenutzeUserMaxSchieflast_CheckedChanged
+        ''' hakt "Maximale Schieflast beachten" ab), der Höchstwert von Hand gilt also für sich.
         ''' </summary>
         Public Function isSchieflastPruefungAktiv() As Boolean
-            Return MaximalePhasenSchieflastBeachten AndAlso MaximalePhasenSchieflastManuell
+            Return MaximalePhasenSchieflastManuell
         End Function
 
         Public Function isSchieflast4600PruefungAktiv() As Boolean

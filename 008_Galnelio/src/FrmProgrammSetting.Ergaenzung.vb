@@ -1,0 +1,46 @@
+''' <summary>
+''' Geschrieben nach readApplicationSettings ("calls all partial functions that are to be generated for the
+''' access of the control values of the dialog") und seinem Aufrufer, der nach OK die Schattenfarben aus den
+''' Einstellungen nimmt: die Seiten Auslegung und Verschattung geben die Werte zurück, die
+''' writeValuesAuslegung und writeValuesVerschattung (FrmProgrammSetting.4) zeigen.
+''' </summary>
+Partial Public Class FrmProgrammSetting
+
+    ''' <summary>Ein leeres oder unlesbares Zahlenfeld lässt den gespeicherten Wert; ein Filter ohne Auswahl seinen Namen.</summary>
+    Private Sub readValuesAuslegung(ByVal p_Settings As Galnelio.Settings)
+        p_Settings.MaximalePhasenSchieflastBeachten = Me.cbMaxPhasenSchieflastBeachten.Checked
+        p_Settings.MaximalePhasenSchieflastManuell = Me.cbBenutzeUserMaxSchieflast.Checked
+        p_Settings.MaximalePhasenSchieflastManuellWert = Me.tbMaxSchieflast.getValueAsDecimal(p_Settings.MaximalePhasenSchieflastManuellWert)
+
+        p_Settings.BenutzeUserAuslegungsveraheltnis = Me.cbBenutzeUserAuslegungsverhaeltnis.Checked
+        p_Settings.MinimalesAuslegungsverhaeltnis = Me.tbAuslegungsverhaeltnisVon_Prozent.getValueAsDecimal(p_Settings.MinimalesAuslegungsverhaeltnis)
+        p_Settings.MaximalesAuslegungsverhaeltnis = Me.tbAuslegungsverhaeltnisBis_Prozent.getValueAsDecimal(p_Settings.MaximalesAuslegungsverhaeltnis)
+
+        p_Settings.BenutzeUserModulTemperatur = Me.cbBenutzeUserModulTemperatur.Checked
+        p_Settings.MinimaleModulTemperaturUoc = Me.tbTemperaturVonUoc_Grad.getValueAsDecimal(p_Settings.MinimaleModulTemperaturUoc)
+        p_Settings.MinimaleModulTemperaturUmpp = Me.tbTemperaturVonUmpp_Grad.getValueAsDecimal(p_Settings.MinimaleModulTemperaturUmpp)
+        p_Settings.MaximaleModulTemperatur = Me.tbTemperaturBis_Grad.getValueAsDecimal(p_Settings.MaximaleModulTemperatur)
+
+        p_Settings.DefaultWRFilterVerwenden = Me.cbArtdesFiltersWR.Checked
+        If Me.cmbFilterWaehlenWR.SelectedItem IsNot Nothing Then p_Settings.DefaultWRFilterName = CStr(Me.cmbFilterWaehlenWR.SelectedItem)
+        p_Settings.DefaultPVFilterVerwenden = Me.cbArtdesFiltersPV.Checked
+        If Me.cmbFilterWaehlenPV.SelectedItem IsNot Nothing Then p_Settings.DefaultPVFilterName = CStr(Me.cmbFilterWaehlenPV.SelectedItem)
+
+        p_Settings.AuslegungsalternativenErtragZeigen = Me.cbAuslegungsalternativenErtrag.Checked
+        p_Settings.MaximalerSpannungsabfall = Me.tbSpannungsabfall_Maximal.getValueAsDecimal(p_Settings.MaximalerSpannungsabfall)
+        p_Settings.ModulvarianzAktiv = Me.cbModulvarianzVerwenden.Checked
+    End Sub
+
+    Private Sub readValuesVerschattung(ByVal p_Settings As Galnelio.Settings)
+        p_Settings.VerschattungMinimaleElevationUeberHorizont_grad = Me.tbMinimalerSonnenwinkelUeberHorizont_grad.getValueAsDecimal(p_Settings.VerschattungMinimaleElevationUeberHorizont_grad)
+        p_Settings.VerschattungMinimaleElevationUeberDach_grad = Me.tbMinimalerSonnenwinkelUeberGebaeude_grad.getValueAsDecimal(p_Settings.VerschattungMinimaleElevationUeberDach_grad)
+        p_Settings.VerschattungSchrittweiteInMinuten = Me.tbBerechnungsintervall_minuten.getValueAsInteger(p_Settings.VerschattungSchrittweiteInMinuten)
+
+        p_Settings.VerschattungSchattenfarbeSonnenstandSehrHoch = Me.panFarbe1.BackColor
+        p_Settings.VerschattungSchattenfarbeSonnenstandHoch = Me.panFarbe2.BackColor
+        p_Settings.VerschattungSchattenfarbeSonnenstandNormal = Me.panFarbe3.BackColor
+        p_Settings.VerschattungSchattenfarbeSonnenstandNiedrig = Me.panFarbe4.BackColor
+        p_Settings.VerschattungSchattenfarbeSonnenstandSehrNiedrig = Me.panFarbe5.BackColor
+    End Sub
+
+End Class
