@@ -77,7 +77,7 @@ Partial Public Class UserMenuStrangverschaltung
 
     End Sub
 
-    Private Sub tsmiSchattenEntfernen_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub tsmiSchattenEntfernen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmiSchattenEntfernen.Click
         RaiseEvent eventWaitingStatusChanged(True)
         ' The clicked item is passed as sender here, not the menu control.
         RaiseEvent eventLoescheSchatten(sender, e)
@@ -97,7 +97,7 @@ Partial Public Class UserMenuStrangverschaltung
     ''' type throws InvalidCastException. The clicked month is then disabled, leaving only the other
     ''' months selectable.
     ''' </summary>
-    Private Sub menuItemMonatsschatten_DropDownItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs)
+    Private Sub menuItemMonatsschatten_DropDownItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs) Handles menuItemMonatsschatten.DropDownItemClicked
         Dim C As ToolStripMenuItemLanguage
         For Each C In Me.menuItemMonatsschatten.DropDownItems
             C.Enabled = True
@@ -107,7 +107,7 @@ Partial Public Class UserMenuStrangverschaltung
 
     End Sub
 
-    Private Sub menuItemJahresschatten_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub menuItemJahresschatten_Click(ByVal sender As Object, ByVal e As EventArgs) Handles menuItemJahresschatten.Click
         RaiseEvent eventWaitingStatusChanged(True)
         RaiseEvent eventMenuDachzeichnungJahresschatten(Me, e)
         RaiseEvent eventWaitingStatusChanged(False)
@@ -123,51 +123,51 @@ Partial Public Class UserMenuStrangverschaltung
         RaiseEvent eventWaitingStatusChanged(False)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenJanuar_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenJanuar_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenJanuar.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 1)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenFebruar_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenFebruar_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenFebruar.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 2)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenMaerz_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenMaerz_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenMaerz.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 3)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenApril_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenApril_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenApril.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 4)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenMai_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenMai_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenMai.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 5)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenJuni_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenJuni_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenJuni.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 6)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenJuli_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenJuli_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenJuli.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 7)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenAugust_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenAugust_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenAugust.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 8)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenSeptember_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenSeptember_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenSeptember.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 9)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenOktober_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenOktober_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenOktober.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 10)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenNovember_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenNovember_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenNovember.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 11)
     End Sub
 
-    Private Sub mitVerschattungMonatsschattenDezember_Click(ByVal p_sender As Object, ByVal p_e As EventArgs)
+    Private Sub mitVerschattungMonatsschattenDezember_Click(ByVal p_sender As Object, ByVal p_e As EventArgs) Handles mitVerschattungMonatsschattenDezember.Click
         doRaiseEventMonatsschatten(p_sender, p_e, 12)
     End Sub
 
