@@ -88,7 +88,7 @@ Partial Public Class UserFilterWechselrichter
         For i As Integer = 0 To ModPVscout.getDachInfoListe.Count - 1
             ' UNBEKANNT triggers the same warning as TRAFOLOS. The combo value is read again on
             ' every iteration, but it cannot change during the loop.
-            If (Me.comboTechnologie.getENUMValue(Of Typ.WechselrichterTechnologie)() = Typ.WechselrichterTechnologie.TRAFOLOS OrElse Me.comboTechnologie.getENUMValue(Of Typ.WechselrichterTechnologie)() = Typ.WechselrichterTechnologie.UNBEKANNT) AndAlso ModPVscout.getDachInfoListe(i).Modul.Zellentyp = Typ.Zellen.DUENNFILM Then
+            If (Me.comboTechnologie.getENUMValue(Of Typ.WechselrichterTechnologie)() = Typ.WechselrichterTechnologie.TRAFOLOS OrElse Me.comboTechnologie.getENUMValue(Of Typ.WechselrichterTechnologie)() = Typ.WechselrichterTechnologie.UNBEKANNT) AndAlso ModPVscout.getDachInfoListe(i).Modul.Technologie = Typ.Zellen.DUENNFILM Then
                 Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, status)
                 Exit For
             Else

@@ -442,7 +442,7 @@ Namespace GUI.Auslegung
                 ' section. UNBEKANNT counts like TRAFOLOS. One thin-film roof adds the message and
                 ' stops the loop. Roofs checked before it each delete the message first. With no
                 ' roofs the monitor is left as it was.
-                If (CType(m_TechnologieWechselrichter.Value, Galnelio.Typ.WechselrichterTechnologie) = Galnelio.Typ.WechselrichterTechnologie.TRAFOLOS OrElse CType(m_TechnologieWechselrichter.Value, Galnelio.Typ.WechselrichterTechnologie) = Galnelio.Typ.WechselrichterTechnologie.UNBEKANNT) AndAlso ModPVscout.getDachInfoListe()(r).Modul.ZellenTyp = Galnelio.Typ.Zellen.DUENNFILM Then
+                If (CType(m_TechnologieWechselrichter.Value, Galnelio.Typ.WechselrichterTechnologie) = Galnelio.Typ.WechselrichterTechnologie.TRAFOLOS OrElse CType(m_TechnologieWechselrichter.Value, Galnelio.Typ.WechselrichterTechnologie) = Galnelio.Typ.WechselrichterTechnologie.UNBEKANNT) AndAlso ModPVscout.getDachInfoListe()(r).Modul.Technologie = Galnelio.Typ.Zellen.DUENNFILM Then
                     getProjektmonitor().InfoAdd(Me, objUserControl)
                     Exit For
                 Else

@@ -14,10 +14,12 @@ Namespace GUI.Auslegung
         End Sub
 
         ''' <summary>
-        ''' Füllt die Auswahllisten und lädt die Einstellungen; läuft, nachdem der Filter seinen
-        ''' Platz im Hauptfenster hat.
+        ''' Füllt die Auswahllisten (die der DC-Optimierer, Teil 5, vor den übrigen, da init die Einstellungen
+        ''' schon in sie schreibt) und lädt die Einstellungen; läuft, nachdem der Filter seinen Platz im
+        ''' Hauptfenster hat.
         ''' </summary>
         Public Sub SimpleInit()
+            initDCOptimizer()
             init()
         End Sub
 

@@ -383,6 +383,8 @@ Partial Class UserFilterWechselrichter
         Me.lstCosPhietLokal.Name = "lstCosPhietLokal"
         Me.m_AnzahlMPPT = New Galnelio.Controls.ComboBoxLanguage()
         Me.m_AnzahlMPPT.Name = "m_AnzahlMPPT"
+        ' Anzahl der MPP-Tracker 1 bis 3 (Index = Anzahl - 1, wie Teil 7 wählt; der Wechselrichter-Editor kennt höchstens drei Tracker).
+        Me.m_AnzahlMPPT.Items.AddRange(New Object() {1, 2, 3})
         Me.m_AnzahlMPPTAktiv = New Galnelio.Controls.CheckBoxLanguage()
         Me.m_AnzahlMPPTAktiv.Name = "m_AnzahlMPPTAktiv"
         Me.m_Demomodus = New Galnelio.Controls.ComboBoxLanguage()

@@ -237,6 +237,10 @@ Partial Public Class UserMainFrame
             Me.Controls.Add(UserManuelleNachverschaltung1)
             Me.add("", UserManuelleNachverschaltung1)
 
+            ' the inverter filter's choice lists filled and its settings loaded once it has its place, as the main window does for the
+            ' filter on its tab (ansichtWechselrichterFilterAendern); last, as its list of makers needs the inverter database
+            UserFilterWechselrichter1.SimpleInit()
+
         Catch ex As Exception
         End Try
     End Sub
