@@ -23,4 +23,23 @@ Public Class BI1Test
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Planen > AC-Anschlussplan (BG1Test legt den Plan an): die Auswahllisten der Kabel (Material und Verlegeart ab
+    ''' Wechselrichter, Unterverteilung und Zähler, Querschnitt ab Zähler) bietet die Seite an, in denen sie die Werte des Plans wählt.
+    ''' </summary>
+    <Fact>
+    Public Sub AC_Anschlussplan_bietet_die_Kabel_an()
+        Z7Test.planeBisVerkabelung(False,
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
+                Dim seite As GUI.ACAnschlussplan.UserACAnschlussplan = X17Test.finde(Of GUI.ACAnschlussplan.UserACAnschlussplan)(hauptfenster)
+                Dim materialien As Integer = Galnelio.Typ.bieteAlleKabeltypen().Count()
+                Assert.True(materialien > 1)
+                For Each liste As System.Windows.Forms.ComboBox In New System.Windows.Forms.ComboBox() {seite.comboKabelmaterialAbWr, seite.comboKabelmaterialAbUV, seite.comboKabelmaterialAbZaehler}
+                    Assert.Equal(materialien, liste.Items.Count)
+                Next
+                Assert.Equal(CType(Galnelio.Elektrotechnik.Konstanten.KabelQuerschnittStufen, Decimal()).Length, seite.comboKabelQuerschnittAbZaehler.Items.Count)
+            End Sub)
+    End Sub
+
 End Class

@@ -11,7 +11,7 @@ Partial Public Class UserACAnschlussplan
     ''' The host gets the new material first and is only then asked for the plan, so the plan shown
     ''' again already reflects the change.
     ''' </summary>
-    Private Sub comboKabelmaterialAbHV_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub comboKabelmaterialAbHV_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles comboKabelmaterialAbHV.SelectedIndexChanged
         If m_lookSchreibeWerte Then Exit Sub
         RaiseEvent KabelmaterialHV_Changed(sender, DirectCast(comboKabelmaterialAbHV.SelectedEnumValue, Kabelmaterial))
         Dim anschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = Nothing
@@ -23,12 +23,12 @@ Partial Public Class UserACAnschlussplan
     ''' The laying method only notifies the host; this handler does not fetch or show the plan
     ''' again.
     ''' </summary>
-    Private Sub comboVerlegeartAbHV_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub comboVerlegeartAbHV_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles comboVerlegeartAbHV.SelectedIndexChanged
         If m_lookSchreibeWerte Then Exit Sub
         RaiseEvent VerlegeartHV_Changed(sender, DirectCast(comboVerlegeartAbHV.SelectedEnumValue, KabelVerlegeart))
     End Sub
 
-    Private Sub comboKabelQuerschnittAbHV_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub comboKabelQuerschnittAbHV_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles comboKabelQuerschnittAbHV.SelectedIndexChanged
         If m_lookSchreibeWerte Then Exit Sub
         RaiseEvent Kabelquerschnitt_AbHV_Changed(sender, CType(comboKabelQuerschnittAbHV.SelectedEnumValue, KabelQuerschnitt))
         Dim anschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = Nothing
@@ -40,7 +40,7 @@ Partial Public Class UserACAnschlussplan
     ''' This runs on LostFocus, not per keystroke. Double.Parse uses the current culture and throws
     ''' on empty or non-numeric text.
     ''' </summary>
-    Private Sub tbKabellaengeAbHV_LostFocus(sender As Object, e As System.EventArgs)
+    Private Sub tbKabellaengeAbHV_LostFocus(sender As Object, e As System.EventArgs) Handles tbKabellaengeAbHV.LostFocus
         If m_lookSchreibeWerte Then Exit Sub
         RaiseEvent Kabellaenge_AbHV_Changed(sender, Double.Parse(tbKabellaengeAbHV.Text))
         Dim anschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = Nothing
@@ -48,26 +48,26 @@ Partial Public Class UserACAnschlussplan
         schreibeWerteAufGui(anschlussplan)
     End Sub
 
-    Private Sub comboKabelmaterialAbZaehler_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub comboKabelmaterialAbZaehler_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles comboKabelmaterialAbZaehler.SelectedIndexChanged
         If m_lookSchreibeWerte Then Exit Sub
         RaiseEvent KabelmaterialZaehler_Changed(sender, DirectCast(comboKabelmaterialAbZaehler.SelectedEnumValue, Kabelmaterial))
         Dim anschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = Nothing
         RaiseEvent GetAnschlussPlan(sender, anschlussplan, Nothing)
     End Sub
 
-    Private Sub comboVerlegeartAbZaehler_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub comboVerlegeartAbZaehler_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles comboVerlegeartAbZaehler.SelectedIndexChanged
         If m_lookSchreibeWerte Then Exit Sub
         RaiseEvent VerlegeartZaehler_Changed(sender, DirectCast(comboVerlegeartAbZaehler.SelectedEnumValue, KabelVerlegeart))
     End Sub
 
-    Private Sub comboKabelQuerschnittAbZaehler_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub comboKabelQuerschnittAbZaehler_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles comboKabelQuerschnittAbZaehler.SelectedIndexChanged
         If m_lookSchreibeWerte Then Exit Sub
         RaiseEvent Kabelquerschnitt_AbZaehler_Changed(sender, CType(comboKabelQuerschnittAbZaehler.SelectedEnumValue, KabelQuerschnitt))
         Dim anschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = Nothing
         RaiseEvent GetAnschlussPlan(sender, anschlussplan, Nothing)
     End Sub
 
-    Private Sub tbKabellaengeAbZaehler_LostFocus(sender As Object, e As System.EventArgs)
+    Private Sub tbKabellaengeAbZaehler_LostFocus(sender As Object, e As System.EventArgs) Handles tbKabellaengeAbZaehler.LostFocus
         If m_lookSchreibeWerte Then Exit Sub
         RaiseEvent Kabellaenge_AbZaehler_Changed(sender, Double.Parse(tbKabellaengeAbZaehler.Text))
         Dim anschlussplan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = Nothing
@@ -129,7 +129,7 @@ Partial Public Class UserACAnschlussplan
     ''' <summary>
     ''' The main-distribution protection level only notifies the host; the plan is not shown again.
     ''' </summary>
-    Private Sub comboSicherungStufenHV_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub comboSicherungStufenHV_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles comboSicherungStufenHV.SelectedIndexChanged
         If m_lookSchreibeWerte Then Exit Sub
         RaiseEvent SicherungStufe_AbHV_Changed(sender, CType(comboSicherungStufenHV.SelectedEnumValue, Ordnungsstufe))
     End Sub

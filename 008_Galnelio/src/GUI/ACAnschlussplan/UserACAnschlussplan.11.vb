@@ -26,7 +26,7 @@ Partial Public Class UserACAnschlussplan
     ''' <summary>
     ''' Event wenn NA-Schutz gewechselt wird 
     ''' </summary>
-    Private Sub cbNASchutz_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub cbNASchutz_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles cbNASchutz.CheckedChanged
         Dim l_leistung As Double
 
         ' The change is passed on before the check, whatever the power.
@@ -53,7 +53,7 @@ Partial Public Class UserACAnschlussplan
     ''' <summary>
     ''' Wenn Combo HV-Sicherungsart wechselt
     ''' </summary>
-    Private Sub comboSicherungArtHV_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub comboSicherungArtHV_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboSicherungArtHV.SelectedIndexChanged
         ' While this flag is set, selection changes are not passed on.
         If Not m_lookSchreibeWerte Then
             Dim l_sich As Sicherungstyp = Sicherungstyp.SCHMELZSICHERUNG
@@ -74,7 +74,7 @@ Partial Public Class UserACAnschlussplan
     ''' <summary>
     ''' Wenn Combo Stufe für Zählerveränderung ändert
     ''' </summary>
-    Private Sub comboSicherungStufenZaehler_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub comboSicherungStufenZaehler_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboSicherungStufenZaehler.SelectedIndexChanged
         If Not m_lookSchreibeWerte Then
             ' The selected item is passed on as it is, without conversion.
             RaiseEvent SicherungStufe_AbZaehler_Changed(sender, comboSicherungStufenZaehler.SelectedItem)
@@ -85,7 +85,7 @@ Partial Public Class UserACAnschlussplan
     ''' <summary>
     ''' Wenn Sicherungsart ab Zähler wechselt
     ''' </summary>
-    Private Sub comboSicherungArtZaehler_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub comboSicherungArtZaehler_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboSicherungArtZaehler.SelectedIndexChanged
         If Not m_lookSchreibeWerte Then
             Dim l_sich As Sicherungstyp = Sicherungstyp.SCHMELZSICHERUNG
             For Each l_currSicherung As Sicherungstyp In System.Enum.GetValues(GetType(Sicherungstyp))
@@ -103,7 +103,7 @@ Partial Public Class UserACAnschlussplan
     ''' <summary>
     ''' Wenn Stufe Zähler verändert 
     ''' </summary>
-    Private Sub comboSicherungStufenNachZaehler_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub comboSicherungStufenNachZaehler_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboSicherungStufenNachZaehler.SelectedIndexChanged
         If Not m_lookSchreibeWerte Then
             RaiseEvent SicherungStufe_NachZaehler_Changed(sender, comboSicherungStufenNachZaehler.SelectedItem)
         End If
@@ -112,7 +112,7 @@ Partial Public Class UserACAnschlussplan
     ''' <summary>
     ''' Wenn Sicherung WR wechselt 
     ''' </summary>
-    Private Sub comboSicherungArtNachZaehler_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub comboSicherungArtNachZaehler_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboSicherungArtNachZaehler.SelectedIndexChanged
         If Not m_lookSchreibeWerte Then
             Dim l_sich As Sicherungstyp = Sicherungstyp.SCHMELZSICHERUNG
 

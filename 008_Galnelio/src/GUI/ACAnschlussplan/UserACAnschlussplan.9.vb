@@ -40,7 +40,7 @@ Partial Public Class UserACAnschlussplan
     End Sub
 
     'Kabelmaterial Set WR->UV
-    Private Sub comboKabelmaterialAbWr_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub comboKabelmaterialAbWr_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comboKabelmaterialAbWr.SelectedIndexChanged
         If Me.m_lookSchreibeWerte Then
             Return
         End If
@@ -49,14 +49,14 @@ Partial Public Class UserACAnschlussplan
     End Sub
 
     'Kabelverlegeart Set WR->UV
-    Private Sub comboVerlegeartAbWr_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub comboVerlegeartAbWr_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comboVerlegeartAbWr.SelectedIndexChanged
         If Me.m_lookSchreibeWerte Then
             Return
         End If
         RaiseEvent VerlegeartWR_Changed(sender, DirectCast(Me.comboVerlegeartAbWr.SelectedItem, Galnelio.Typ.KabelVerlegeart))
     End Sub
 
-    Private Sub tbUnterverteilungen_LostFocus(sender As System.Object, e As System.EventArgs)
+    Private Sub tbUnterverteilungen_LostFocus(sender As System.Object, e As System.EventArgs) Handles tbUnterverteilungen.LostFocus
         If Me.m_lookSchreibeWerte Then
             Return
         End If
@@ -161,14 +161,14 @@ Partial Public Class UserACAnschlussplan
         End If
     End Sub
 
-    Private Sub comboKabelmaterialAbUV_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub comboKabelmaterialAbUV_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comboKabelmaterialAbUV.SelectedIndexChanged
         If (Not Me.m_lookSchreibeWerte) Then
             RaiseEvent KabelmaterialUV_Changed(sender, DirectCast(Me.comboKabelmaterialAbUV.SelectedItem, Galnelio.Typ.Kabelmaterial))
             Me.setSpannungsabfallFuerAlleFelder_UV(sender)
         End If
     End Sub
 
-    Private Sub comboVerlegeartAbUV_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub comboVerlegeartAbUV_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comboVerlegeartAbUV.SelectedIndexChanged
         If (Not Me.m_lookSchreibeWerte) Then
             RaiseEvent VerlegeartUV_Changed(sender, DirectCast(Me.comboVerlegeartAbUV.SelectedItem, Galnelio.Typ.KabelVerlegeart))
         End If
