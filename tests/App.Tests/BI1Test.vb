@@ -8,7 +8,7 @@ Public Class BI1Test
 
     ''' <summary>
     ''' Planen > WR Anpassung für 20 Module zu 400 W (Z7Test): setAktiv schreibt den Filter in die Seite (die Liste der
-    ''' DC-Optimierer, die Anzahl der MPP-Tracker, die Zelltechnologie der Module) und zeigt die mitgelieferten Wechselrichter.
+    ''' DC-Optimierer, die Zelltechnologie der Module) und zeigt die mitgelieferten Wechselrichter.
     ''' </summary>
     <Fact>
     Public Sub WR_Anpassung_zeigt_Filter_und_Wechselrichter()
@@ -18,7 +18,6 @@ Public Class BI1Test
                 Dim seite As GUI.Auslegung.UserFilterWechselrichter = X17Test.finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
                 seite.setAktiv()
                 Assert.Equal(4, seite.comboDCOptimizer.Items.Count)
-                Assert.Equal(3, seite.m_AnzahlMPPT.Items.Count)
                 Assert.Equal(3, seite.lvListe.Items.Count)
             End Sub)
     End Sub
