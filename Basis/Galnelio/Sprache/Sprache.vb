@@ -1,8 +1,9 @@
 Namespace Galnelio.Sprache
 
     ''' <summary>
-    ''' Liefert zu einem Textschlüssel den Text der eingestellten Sprache. Die Texte werden mit
-    ''' setText eingetragen; ein Schlüssel ohne Text liefert sich selbst.
+    ''' Liefert zu einem Textschlüssel den Text der eingestellten Sprache. Die Texte kommen aus der
+    ''' Sprachdatei (readLanguageFile) oder werden mit setText eingetragen; ein Schlüssel ohne Text
+    ''' liefert sich selbst.
     ''' </summary>
     Public Class Sprache
 
@@ -38,11 +39,24 @@ Namespace Galnelio.Sprache
         End Sub
 
         ''' <summary>
-        ''' Stellt die Sprache der Texte ein. Das Programm bringt keine Sprachdateien mit: die Texte
-        ''' bleiben die mit setText eingetragenen, sonst der Schlüssel selbst.
+        ''' Stellt die Sprache der Texte ein und liest ihre Sprachdatei, die wie die des Lizenzteils
+        ''' (ModFrmAktivierungsAssistent.readLanguageFile) als "Kultur.csv" eingebettet ist: je Zeile
+        ''' Status, Schlüssel und Text, durch Leerzeichen getrennt. Eine Sprache ohne eigene Datei liest
+        ''' die deutsche (GER, die erste Sprache des Programms).
         ''' </summary>
         Public Shared Sub readLanguageFile(ByVal p_CultureInfo As System.Globalization.CultureInfo)
             If p_CultureInfo IsNot Nothing Then CurrentCultureInfo = p_CultureInfo
+            Dim ass As System.Reflection.Assembly = GetType(Sprache).Assembly
+            Dim s As System.IO.Stream = ass.GetManifestResourceStream(CurrentCultureInfo.Name & ".csv")
+            If s Is Nothing Then s = ass.GetManifestResourceStream(GER & ".csv")
+            Using sReader As New System.IO.StreamReader(s)
+                Dim line As String = sReader.ReadLine()
+                Do Until line Is Nothing
+                    Dim lineSplit() As String = line.Split(New String() {" ", ".csv"}, 3, StringSplitOptions.None)
+                    m_Texte(Trim(lineSplit(1))) = Trim(lineSplit(2))
+                    line = sReader.ReadLine()
+                Loop
+            End Using
         End Sub
 
         Public Shared Function getText(ByVal p_TextKey As String) As String
