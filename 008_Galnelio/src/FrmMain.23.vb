@@ -136,7 +136,7 @@ Partial Public Class FrmMain
 
         End If
 
-
+        RaiseEvent StartStuecklistenExport(sender)
     End Sub
     Sub addHandlers(ByRef p_receiver As GUI.Warenkorb.UserMonitoring)
     End Sub
