@@ -42,12 +42,10 @@ Public Class AK1Test
     End Sub
 
     ''' <summary>
-    ''' Der Jahresschatten aus der Leiste der Dachzeichnung: ihr Eintrag menuItemJahresschatten (der Klick
-    ''' menuItemJahresschatten_Click hing an einem zweiten, eigenen Eintrag ohne Bild) erreicht das Hauptfenster, ein Kamin
-    ''' wirft Schatten; die Legende (tsmiSchattenLegendeAnzeigen) steht danach ganz unter der Leiste im Menü.
+    ''' Das Hauptfenster auf der Seite der Dachzeichnung, ihr Dach 1,8 m x 1,1 m mit einem Kamin (Standort 50° N, 15° O);
+    ''' p_Pruefe bekommt das Hauptfenster und die Seite.
     ''' </summary>
-    <Fact>
-    Public Sub Jahresschatten_aus_der_Leiste_mit_Legende()
+    Friend Shared Sub MitKaminDach(ByVal p_Pruefe As Action(Of FrmMain, GUI.PVGenerator.UserDachZeichnung))
         Using l_Start As New W18Start()
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
@@ -59,7 +57,6 @@ Public Class AK1Test
                 hauptfenster.initialisieren()
                 hauptfenster.ShowUserCtrl("FrmDach", False)
                 Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
                 Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
                 daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
                     New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
@@ -69,7 +66,21 @@ Public Class AK1Test
                 seite.Roof1.setDaten(daten)
                 seite.importDatenAusDatenDachzeichnung(daten)
                 seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 80, 30, 0.3D, 0.3D, 0, 1.5D, 0))
+                p_Pruefe(hauptfenster, seite)
+            End Using
+        End Using
+    End Sub
 
+    ''' <summary>
+    ''' Der Jahresschatten aus der Leiste der Dachzeichnung: ihr Eintrag menuItemJahresschatten (der Klick
+    ''' menuItemJahresschatten_Click hing an einem zweiten, eigenen Eintrag ohne Bild) erreicht das Hauptfenster, ein Kamin
+    ''' wirft Schatten; die Legende (tsmiSchattenLegendeAnzeigen) steht danach ganz unter der Leiste im Menü.
+    ''' </summary>
+    <Fact>
+    Public Sub Jahresschatten_aus_der_Leiste_mit_Legende()
+        AK1Test.MitKaminDach(
+            Sub(hauptfenster, seite)
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
                 Assert.Contains(menue.menuItemJahresschatten, menue.iconLeiste.Items.Cast(Of System.Windows.Forms.ToolStripItem)())
                 menue.menuItemJahresschatten.PerformClick()
                 Assert.NotEmpty(seite.Roof1.RoofElemente1.getSchatten())
@@ -79,8 +90,7 @@ Public Class AK1Test
                 Assert.True(legende.Top >= menue.iconLeiste.Bottom AndAlso legende.Bottom <= menue.Height)
                 legende.Close()
                 Assert.Equal(menue.iconLeiste.Bottom, menue.Height)
-            End Using
-        End Using
+            End Sub)
     End Sub
 
     ''' <summary>

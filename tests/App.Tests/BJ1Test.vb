@@ -13,27 +13,8 @@ Public Class BJ1Test
     ''' </summary>
     <Fact>
     Public Sub Monatsschatten_und_Jahresschatten_aus_der_Leiste_der_Strangverschaltung()
-        Using l_Start As New W18Start()
-            ModPVscout.g_projekt = New Projekt()
-            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-            ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
-            ModPVscout.g_projekt.Standort.GeoLaenge_grad = 15
-            ModPVscout.g_projekt.Standort.ZeitZone = 1
-            Using hauptfenster As New FrmMain()
-                ModPVscout.g_dlgMain = hauptfenster
-                hauptfenster.initialisieren()
-                hauptfenster.ShowUserCtrl("FrmDach", False)
-                Dim dachseite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
-                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(1800, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(1800, 1100)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 1100))}
-                dachseite.Roof1.setDaten(daten)
-                dachseite.importDatenAusDatenDachzeichnung(daten)
-                dachseite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 80, 30, 0.3D, 0.3D, 0, 1.5D, 0))
-
+        AK1Test.MitKaminDach(
+            Sub(hauptfenster, dachseite)
                 hauptfenster.ShowUserCtrl("AuslegungStrangverschaltung", False)
                 Dim seite As GUI.Auslegung.UserStrangverschaltung = DirectCast(hauptfenster.AktivesModul, GUI.Auslegung.UserStrangverschaltung)
                 Dim menue As GUI.Auslegung.UserMenuStrangverschaltung = hauptfenster.MainFrame.menuUserStrangverschaltung
@@ -52,8 +33,7 @@ Public Class BJ1Test
 
                 menue.menuItemJahresschatten.PerformClick()
                 Assert.NotEmpty(seite.Roof1.RoofElemente1.getSchatten())
-            End Using
-        End Using
+            End Sub)
     End Sub
 
 End Class
