@@ -14,118 +14,22 @@ Public Class Z7Test
     Private Const c_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
 
     ''' <summary>
-    ''' Plant wie der Anwender bis zur Seite Verkabelung (mit p_Standort an einem Standort, dessen
-    ''' Klimadatei im Standortordner liegt) und prüft dann mit p_Pruefe.
+    ''' Plant wie der Anwender bis zur Seite Verkabelung (X17Test.plane, mit p_Standort an einem Standort, dessen
+    ''' Klimadatei im Standortordner liegt): Ergebnis zeigen, die zweite Alternative übernehmen, Verkabelung zeigen;
+    ''' dann prüft p_Pruefe.
     ''' </summary>
     Friend Shared Sub planeBisVerkabelung(ByVal p_Standort As Boolean, ByVal p_Pruefe As Action(Of FrmMain))
-        Dim ordner As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Z7Test_" & Guid.NewGuid().ToString("N"))
-        Dim vorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Dim feld As FieldInfo = GetType(ModPVscout).GetField("m_neueKombis", c_Flags)
-        Dim arbeiter As PropertyInfo = GetType(ModPVscout).GetProperty("m_auslegungsBackgroundWorker", c_Flags)
-        Dim arbeiterVorher As Object = arbeiter.GetValue(Nothing)
-        Dim dachFeld As FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", c_Flags)
-        Dim dachVorher As Object = dachFeld.GetValue(Nothing)
-        Dim kabelDb As FieldInfo = GetType(ModPVscout).GetField("Database_KabelStrecken", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static)
-        Dim pfadFeld As FieldInfo = GetType(Galnelio.StandortListe).GetField("s_PfadStandorteInklSlash", c_Flags)
-        Dim pfadVorher As Object = pfadFeld.GetValue(Nothing)
-        Using l_Start As New W18Start()
-            Try
-                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
-                Dim datenbank As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
-                System.IO.Directory.CreateDirectory(datenbank)
-                Y17Test.kopiere("Datenbank_Wechselrichter.dat", datenbank)
-                Y17Test.kopiere("Datenbank_KabelStrecke.dat", datenbank)
-                ModPVscout.reloadWRDatenbank()
-                kabelDb.SetValue(Nothing, Nothing)
-
-                Dim modul As New Galnelio.Artikel.PVModul()
-                modul.Artikelnummer = "PV-400"
-                modul.Pmpp_W = 400D
-                modul.Uoc_V = 37D
-                modul.Umpp_V = 31D
-                modul.Isc_A = 13.7D
-                modul.Impp_A = 12.9D
-                modul.TK_Uoc_VproK = -0.0999D
-                modul.TK_Isc_AproK = 0.00685D
-                modul.UmaxSystem_V = 1000D
-                modul.Laenge_mm = 1722D
-                modul.Breite_mm = 1134D
-
-                ModPVscout.g_projekt = New Projekt()
-                If p_Standort Then
-                    ' Klimadatei Typ 0002 im Klartext: Kennung, 12 Kopfzeilen, je Einstrahlungsklasse eine
-                    ' Zeile mit den Häufigkeiten je Azimut- und Neigungsspalte (0 bis 164) und der
-                    ' mittleren Modultemperatur in Spalte 165; eine Leerzeile beendet die Klassen.
-                    Dim standorte As String = System.IO.Path.Combine(ordner, "Standorte") & System.IO.Path.DirectorySeparatorChar
-                    System.IO.Directory.CreateDirectory(standorte)
-                    Dim zeilen As New List(Of String) From {"0002"}
-                    For i As Integer = 1 To 12
-                        zeilen.Add("Kopf " & i)
-                    Next
-                    For Each haeufigkeit As Integer In New Integer() {500, 300, 200}
-                        zeilen.Add(String.Join(";", Enumerable.Repeat(haeufigkeit.ToString(), 165)) & ";25")
-                    Next
-                    zeilen.Add("")
-                    System.IO.File.WriteAllLines(standorte & "Z7Ort.mdb1", zeilen)
-                    pfadFeld.SetValue(Nothing, standorte)
-                    ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort(standorte, "Z7Ort")
-                End If
-                Dim dach As New Global.PVscout.Dachzeichnung.DatenDachzeichnung()
-                dach.ID = 0
-                dach.PVModul = modul
-                dach.Ausrichtung_grad = 180
-                dach.DachNeigung_grad = 30
-                For i As Integer = 0 To 19
-                    Dim x As Single = CSng((i Mod 10) * 1.134)
-                    Dim y As Single = CSng((i \ 10) * 1.722)
-                    Dim m As New Galnelio.Dachzeichnung.Data.PVModul()
-                    m.ID = i + 1
-                    m.ListeEckpunkteVonLinksUnten_m = New List(Of Drawing.PointF) From {New Drawing.PointF(x, y), New Drawing.PointF(x + 1.134F, y), New Drawing.PointF(x + 1.134F, y + 1.722F), New Drawing.PointF(x, y + 1.722F)}
-                    dach.ListePVModule.Add(m)
-                Next
-                Dim daecher As New DaecherListe()
-                daecher.Add(dach)
-                ModPVscout.g_projekt.Daecherliste = daecher
-                ModPVscout.setzeSelektiertesDachID(dach.ID)
-
-                Using hauptfenster As New FrmMain()
-                    ModPVscout.g_dlgMain = hauptfenster
-                    hauptfenster.initialisieren()
-                    hauptfenster.ShowUserCtrl("AuslegungAlternativenWR", False)
-                    Dim seite As GUI.Auslegung.UserFilterWechselrichter = X17Test.finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
-                    GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("setWechselrichterListe", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(seite, New Object() {ModPVscout.getWechselrichterDatabase().ToArray()})
-                    Dim knopf As Object = GetType(GUI.Auslegung.UserFilterWechselrichter).GetProperty("buAuslegungStarten", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(seite)
-                    GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("buAuslegungStarten_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite, New Object() {knopf, EventArgs.Empty})
-                    Dim worker As System.ComponentModel.BackgroundWorker = CType(arbeiter.GetValue(Nothing), System.ComponentModel.BackgroundWorker)
-                    Dim ende As Date = Date.Now.AddSeconds(60)
-                    Do While worker.IsBusy AndAlso Date.Now < ende
-                        System.Windows.Forms.Application.DoEvents()
-                        System.Threading.Thread.Sleep(50)
-                    Loop
-                    For i As Integer = 1 To 20
-                        System.Windows.Forms.Application.DoEvents()
-                        System.Threading.Thread.Sleep(20)
-                    Next
-                    hauptfenster.ShowUserCtrl("userVorschlagWRAuslegung1", False)
-                    ' Planen > Alternativen: die zweite Alternative übernehmen; die Seite Verkabelung zeigt sie.
-                    hauptfenster.ShowUserCtrl("AuslegungAlternativen", False)
-                    Dim alternativen As GUI.Auslegung.UserAuslegungAlternative = X17Test.finde(Of GUI.Auslegung.UserAuslegungAlternative)(hauptfenster)
-                    Dim gezeigt As Kombination.DataList = CType(GetType(GUI.Auslegung.UserAuslegung).GetField("m_KombinationsList", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), Kombination.DataList)
-                    hauptfenster.userVorschlagWRAuslegungAlternative1_WRFilterAufGuiSchreiben(alternativen, gezeigt(1))
-                    hauptfenster.ShowUserCtrl("userVerkabelung1", False)
-                    p_Pruefe(hauptfenster)
-                End Using
-            Finally
-                feld.SetValue(Nothing, Nothing)
-                arbeiter.SetValue(Nothing, arbeiterVorher)
-                kabelDb.SetValue(Nothing, Nothing)
-                dachFeld.SetValue(Nothing, dachVorher)
-                pfadFeld.SetValue(Nothing, pfadVorher)
-                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", vorher)
-                ModPVscout.reloadWRDatenbank()
-                If System.IO.Directory.Exists(ordner) Then System.IO.Directory.Delete(ordner, True)
-            End Try
-        End Using
+        X17Test.plane(p_Standort,
+            Sub(hauptfenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
+                hauptfenster.ShowUserCtrl("userVorschlagWRAuslegung1", False)
+                ' Planen > Alternativen: die zweite Alternative übernehmen; die Seite Verkabelung zeigt sie.
+                hauptfenster.ShowUserCtrl("AuslegungAlternativen", False)
+                Dim alternativen As GUI.Auslegung.UserAuslegungAlternative = X17Test.finde(Of GUI.Auslegung.UserAuslegungAlternative)(hauptfenster)
+                Dim gezeigt As Kombination.DataList = CType(GetType(GUI.Auslegung.UserAuslegung).GetField("m_KombinationsList", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), Kombination.DataList)
+                hauptfenster.userVorschlagWRAuslegungAlternative1_WRFilterAufGuiSchreiben(alternativen, gezeigt(1))
+                hauptfenster.ShowUserCtrl("userVerkabelung1", False)
+                p_Pruefe(hauptfenster)
+            End Sub)
     End Sub
 
     <Fact>
