@@ -36,7 +36,7 @@ Public Class D2Test
     ''' <summary>
     ''' Schritt "Dachhaken" (FrmGestellsystem, geöffnet wie UserSubNavItem.SetActive ihn öffnet) mit dem
     ''' Schrägdach-System des Rahmens (MelvaTo_OneFitsAll), OK: das System liegt auf dem Dach des Projekts,
-    ''' die danach gezeigte Dachzeichnung hat eben dieses Dach und legt die Schienen (wie C7Test: 4 Module,
+    ''' die danach gezeigte Dachzeichnung hat eben dieses Dach und legt die Schienen (wie X1Test: 4 Module,
     ''' 8 Schienen). Vorher warf OK: BaseGestellsystem.Hersteller las den Hersteller aus einem Schlüssel,
     ''' den dieses System nicht hat.
     ''' </summary>

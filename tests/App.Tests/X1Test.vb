@@ -8,13 +8,17 @@ Imports Xunit
 ''' <summary>
 ''' Issue 13, Welle 15 (x1): die Schienen im laufenden Programm: die Schaltfläche "Statik berechnen" der Menüleiste
 ''' (FrmMain.menuDachzeichnungStatik, UserDachZeichnung.StatikAnpassen, RoofElemente.SetGestellsystem) erreicht über
-''' eventGestellsystemBerechnen die Seite, die die Felder ihres Systems legt und die Bedarfsliste übernimmt.
+''' eventGestellsystemBerechnen die Seite, die die Felder ihres Systems legt (GestellsystemeMitIModulfeldBerechnen)
+''' und die Bedarfsliste übernimmt.
 ''' </summary>
 Public Class X1Test
 
-    ''' <summary>Dach, Modul und System wie C7Test (4 Module Kante an Kante: 4 Felder, je 2 Schienen).</summary>
-    <Fact>
-    Public Sub StatikBerechnen_LegtDieSchienenDesGewaehltenSystems()
+    ''' <summary>
+    ''' Die Dachzeichnungs-Seite des Hauptfensters mit dem Schrägdach-System des Rahmens (MelvaTo_OneFitsAll) auf einem
+    ''' Ziegel-Satteldach (Sparren, 1,8 m x 1,1 m), 4 Module M-1 hochkant Kante an Kante; dann "Statik berechnen" der
+    ''' Menüleiste (ihr Hinweis vorher, dessen Text verborgen ist, wird bestätigt) und p_Pruefe.
+    ''' </summary>
+    Friend Shared Sub StatikAufSatteldach(ByVal p_Pruefe As Action(Of FrmMain, GUI.PVGenerator.UserDachZeichnung))
         Dim vorherProjekt = ModPVscout.g_projekt
         Dim vorherFenster = ModPVscout.g_dlgMain
         Try
@@ -42,23 +46,26 @@ Public Class X1Test
                 Assert.Equal(4, CInt(seite.Roof1.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)))
                 Assert.Empty(seite.Roof1.RoofElemente.ListeSchienen)
 
-                ' der Hinweis der Seite vor der Rechnung (sein Text ist verborgen) wird bestätigt
-                Dim l_Timer As New Timer With {.Interval = 200}
-                AddHandler l_Timer.Tick, Sub()
-                                             Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                             If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                         End Sub
-                l_Timer.Start()
-                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
-                menue.menuItemStatikBerechnen.PerformClick()
-                l_Timer.Dispose()
-
-                Assert.Equal(8, seite.Roof1.RoofElemente.ListeSchienen.Count)
+                Using l_Timer As New Timer With {.Interval = 200}
+                    AddHandler l_Timer.Tick, Sub()
+                                                 Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
+                                                 If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
+                                             End Sub
+                    l_Timer.Start()
+                    hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
+                End Using
+                p_Pruefe(hauptfenster, seite)
             End Using
         Finally
             ModPVscout.g_projekt = vorherProjekt
             ModPVscout.g_dlgMain = vorherFenster
         End Try
+    End Sub
+
+    ''' <summary>4 Module Kante an Kante sind 4 Felder, je 2 Schienen (wie GestellsystemHerstellerTest rechnet).</summary>
+    <Fact>
+    Public Sub StatikBerechnen_LegtDieSchienenDesGewaehltenSystems()
+        StatikAufSatteldach(Sub(hauptfenster, seite) Assert.Equal(8, seite.Roof1.RoofElemente.ListeSchienen.Count))
     End Sub
 
 End Class
