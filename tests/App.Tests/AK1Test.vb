@@ -42,10 +42,11 @@ Public Class AK1Test
     End Sub
 
     ''' <summary>
-    ''' Das Hauptfenster auf der Seite der Dachzeichnung, ihr Dach 1,8 m x 1,1 m mit einem Kamin (Standort 50° N, 15° O);
+    ''' Das Hauptfenster auf der Seite der Dachzeichnung, ihr Dach 1,8 m x 1,1 m mit einem Kamin von 30 x 30 cm bei
+    ''' (80, 30) cm, mit p_Gross 8 m x 5 m mit einem Kamin von 60 x 60 cm bei (650, 380) cm (Standort 50° N, 15° O);
     ''' p_Pruefe bekommt das Hauptfenster und die Seite.
     ''' </summary>
-    Friend Shared Sub MitKaminDach(ByVal p_Pruefe As Action(Of FrmMain, GUI.PVGenerator.UserDachZeichnung))
+    Friend Shared Sub MitKaminDach(ByVal p_Pruefe As Action(Of FrmMain, GUI.PVGenerator.UserDachZeichnung), Optional ByVal p_Gross As Boolean = False)
         Using l_Start As New W18Start()
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
@@ -60,12 +61,16 @@ Public Class AK1Test
                 Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
                 daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
                     New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(1800, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(1800, 1100)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 1100))}
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(If(p_Gross, 8000, 1800), 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(If(p_Gross, 8000, 1800), If(p_Gross, 5000, 1100))),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, If(p_Gross, 5000, 1100)))}
                 seite.Roof1.setDaten(daten)
                 seite.importDatenAusDatenDachzeichnung(daten)
-                seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 80, 30, 0.3D, 0.3D, 0, 1.5D, 0))
+                If p_Gross Then
+                    seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 650, 380, 0.6D, 0.6D, 0, 1.5D, 0))
+                Else
+                    seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 80, 30, 0.3D, 0.3D, 0, 1.5D, 0))
+                End If
                 p_Pruefe(hauptfenster, seite)
             End Using
         End Using

@@ -19,30 +19,8 @@ Public Class X12Test
     ''' </summary>
     <Fact>
     Public Sub Jahresschatten_UeberDasMenue_GleichDoCalcShading()
-        Using l_Start As New W18Start()
-            ModPVscout.g_projekt = New Projekt()
-            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-            ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
-            ModPVscout.g_projekt.Standort.GeoLaenge_grad = 15
-            ModPVscout.g_projekt.Standort.ZeitZone = 1
-            Using hauptfenster As New FrmMain()
-                ModPVscout.g_dlgMain = hauptfenster
-                hauptfenster.initialisieren()
-                hauptfenster.ShowUserCtrl("FrmDach", False)
-                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-
-                ' klein gehalten (Mono's GDI+, siehe PVGeneratorTest): 1,8 m x 1,1 m
-                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
-                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(1800, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(1800, 1100)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 1100))}
-                seite.Roof1.setDaten(daten)
-                seite.importDatenAusDatenDachzeichnung(daten)
-                Dim kamin As Galnelio.Dachzeichnung.Data.Dachobjekt = daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 80, 30, 0.3D, 0.3D, 0, 1.5D, 0)
-                seite.AddPVDisturbObject(kamin)
-
+        AK1Test.MitKaminDach(
+            Sub(hauptfenster, seite)
                 GetType(FrmMain).GetMethod("calcVerschattungJahresschatten", c_Privat).Invoke(hauptfenster, New Object() {Nothing, EventArgs.Empty})
 
                 Dim schatten As List(Of Galnelio.Dachzeichnung.Data.Shadow) = seite.Roof1.RoofElemente1.getSchatten()
@@ -65,49 +43,7 @@ Public Class X12Test
                     Assert.Equal(erwartet.SolarAzimuth, s.SolarAzimuth)
                     Assert.Equal(erwartet.ShadowPoints_m, s.ShadowPoints_m)
                 Next
-            End Using
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' Ein Modulfeld nach Dimension ab einem Startpunkt, wie die Modulfeld-Maske es setzt
-    ''' (UserModulfeld.AddModulfeldNachDimension: AktivesElement.AddModulAb am Ursprung links unten,
-    ''' Abstand 0), mit dem mitgelieferten
-    ''' 400-W-Modul (Datenbank_PVModul.dat, 1134 x 1722 mm hochkant, ohne Gestellsystem ohne Abstand)
-    ''' auf einem Dach von 8 m x 5 m: 5 nebeneinander brauchen 5 x 1134 = 5670 mm der 8000 mm, 2
-    ''' übereinander 2 x 1722 = 3444 mm der 5000 mm: alle 10 passen. (Unter Mono scheiterte das an
-    ''' einem Dach dieser Größe: die Prüfung in mm überschritt die Flächengrenze von GDI+.)
-    ''' </summary>
-    <Fact>
-    Public Sub Modulfeld_5x2_AufDach8x5m_MitDemMitgeliefertenModul()
-        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
-        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
-            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
-            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
-        Dim modul400 As Galnelio.Artikel.PVModul = module_.Find(Function(m) m.Pmpp_W = 400)
-        Using l_Start As New W18Start()
-            ModPVscout.g_projekt = New Projekt()
-            Using hauptfenster As New FrmMain()
-                ModPVscout.g_dlgMain = hauptfenster
-                hauptfenster.initialisieren()
-                hauptfenster.ShowUserCtrl("FrmDach", False)
-                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
-                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(8000, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(8000, 5000)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 5000))}
-                seite.Roof1.setDaten(daten)
-                seite.importDatenAusDatenDachzeichnung(daten)
-                seite.Roof1.UpdateModul(modul400, False)
-
-                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Dachzeichnung.AktivesElement
-                dach.AddModulAb(0 + dach.Origin_cm.X, dach.Origin_cm.Y - 0, 5, 2, True, -1, False)
-
-                Assert.Equal(10, seite.Roof1.RoofElemente1.ListePVModule.Count)
-            End Using
-        End Using
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -122,29 +58,11 @@ Public Class X12Test
         Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
             IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
             module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
-        Using l_Start As New W18Start()
-            ModPVscout.g_projekt = New Projekt()
-            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-            ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
-            ModPVscout.g_projekt.Standort.GeoLaenge_grad = 15
-            ModPVscout.g_projekt.Standort.ZeitZone = 1
-            Using hauptfenster As New FrmMain()
-                ModPVscout.g_dlgMain = hauptfenster
-                hauptfenster.initialisieren()
-                hauptfenster.ShowUserCtrl("FrmDach", False)
-                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
-                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(8000, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(8000, 5000)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 5000))}
-                seite.Roof1.setDaten(daten)
-                seite.importDatenAusDatenDachzeichnung(daten)
+        AK1Test.MitKaminDach(
+            Sub(hauptfenster, seite)
                 seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
                 Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Dachzeichnung.AktivesElement
                 dach.AddModulAb(dach.Origin_cm.X, dach.Origin_cm.Y, 5, 2, True, -1, False)
-                seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 650, 380, 0.6D, 0.6D, 0, 1.5D, 0))
 
                 GetType(FrmMain).GetMethod("calcVerschattungJahresschatten", c_Privat).Invoke(hauptfenster, New Object() {Nothing, EventArgs.Empty})
 
@@ -163,8 +81,7 @@ Public Class X12Test
                         Assert.Equal(Color.Black.ToArgb(), bild.GetPixel(modul.Left + versatz.X, mitte.Y).ToArgb())
                     Next
                 End Using
-            End Using
-        End Using
+            End Sub, True)
     End Sub
 
 End Class

@@ -39,43 +39,6 @@ Public Class Y12Test
     End Sub
 
     ''' <summary>
-    ''' Das Menü der Dachzeichnung steht auf ihrer Seite, und seine Schaltfläche "Jahresschatten" erreicht das
-    ''' Hauptfenster (vorher legte UserMainFrame das Menü an, zeigte es nirgends und hängte keinen Handler an): ein
-    ''' Kamin auf dem Dach am Standort 50° N, 15° O wirft danach Schatten.
-    ''' </summary>
-    <Fact>
-    Public Sub Dachzeichnungsmenue_Jahresschatten_ErreichtDasHauptfenster()
-        Using l_Start As New W18Start()
-            ModPVscout.g_projekt = New Projekt()
-            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-            ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
-            ModPVscout.g_projekt.Standort.GeoLaenge_grad = 15
-            ModPVscout.g_projekt.Standort.ZeitZone = 1
-            Using hauptfenster As New FrmMain()
-                ModPVscout.g_dlgMain = hauptfenster
-                hauptfenster.initialisieren()
-                hauptfenster.ShowUserCtrl("FrmDach", False)
-                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
-
-                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
-                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(1800, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(1800, 1100)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 1100))}
-                seite.Roof1.setDaten(daten)
-                seite.importDatenAusDatenDachzeichnung(daten)
-                seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 80, 30, 0.3D, 0.3D, 0, 1.5D, 0))
-
-                GetType(GUI.PVGenerator.UserMenuDachzeichnung).GetMethod("menuItemJahresschatten_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(menue, New Object() {Nothing, EventArgs.Empty})
-
-                Assert.NotEmpty(seite.Roof1.RoofElemente1.getSchatten())
-            End Using
-        End Using
-    End Sub
-
-    ''' <summary>
     ''' Der Jahresschatten eines Kamins und der Kamin erscheinen auf der Zeichnung (DrawSchatten und DrawStoerobjekte, wie
     ''' UpdateRoofElemente sie auf die Zeichenebene malt; den Kamin malte nichts): vorher gab getDachRegion_cm Nothing, der Schnitt mit dem Dach warf, und kein Schatten wurde
     ''' gemalt; Schatten und Kamin lagen zudem gespiegelt (Dach-cm zählen nach oben, die Zeichnung nach unten). Kamin
@@ -84,26 +47,8 @@ Public Class Y12Test
     ''' </summary>
     <Fact>
     Public Sub Jahresschatten_WirdNoerdlichDesKaminsGezeichnet()
-        Using l_Start As New W18Start()
-            ModPVscout.g_projekt = New Projekt()
-            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-            ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
-            ModPVscout.g_projekt.Standort.GeoLaenge_grad = 15
-            ModPVscout.g_projekt.Standort.ZeitZone = 1
-            Using hauptfenster As New FrmMain()
-                ModPVscout.g_dlgMain = hauptfenster
-                hauptfenster.initialisieren()
-                hauptfenster.ShowUserCtrl("FrmDach", False)
-                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
-                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(8000, 0)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(8000, 5000)),
-                    New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 5000))}
-                seite.Roof1.setDaten(daten)
-                seite.importDatenAusDatenDachzeichnung(daten)
-                seite.AddPVDisturbObject(daten.createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 650, 380, 0.6D, 0.6D, 0, 1.5D, 0))
+        AK1Test.MitKaminDach(
+            Sub(hauptfenster, seite)
                 Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
                 GetType(GUI.PVGenerator.UserMenuDachzeichnung).GetMethod("menuItemJahresschatten_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(menue, New Object() {Nothing, EventArgs.Empty})
 
@@ -123,8 +68,7 @@ Public Class Y12Test
                     ' der Kamin selbst (ohne Bild: seine Fläche braun) in seiner Mitte (680, 410) cm
                     Assert.Equal(Color.Brown.ToArgb(), bild.GetPixel(CInt(punkte(3).X), CInt(punkte(3).Y)).ToArgb())
                 End Using
-            End Using
-        End Using
+            End Sub, True)
     End Sub
 
 End Class
