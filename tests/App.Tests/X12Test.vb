@@ -54,10 +54,7 @@ Public Class X12Test
     ''' </summary>
     <Fact>
     Public Sub Modulfeld_NachJahresschatten_HochkantInModulfarbeGezeichnet()
-        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
-        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
-            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
-            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Z1Test.MitgelieferteModule()
         AK1Test.MitKaminDach(
             Sub(hauptfenster, seite)
                 seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)

@@ -7,6 +7,42 @@ Imports Xunit
 ''' </summary>
 Public Class Z1Test
 
+    ''' <summary>Die mitgelieferten PV-Module (008_Galnelio/data/Datenbank/Datenbank_PVModul.dat).</summary>
+    Friend Shared Function MitgelieferteModule() As List(Of Galnelio.Artikel.PVModul)
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
+        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
+            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
+            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
+        Return module_
+    End Function
+
+    ''' <summary>
+    ''' Ein neues Projekt (Standort von Hand) im Hauptfenster (mit p_Zeigen gezeigt), auf der Seite
+    ''' "Spitzenleistung" nach ihrem setAktiv; p_Pruefe bekommt Hauptfenster und Seite. Das Übernehmen eines Dachs wählt
+    ''' es (SelektiertesDachID, ein Wert des Moduls): nach dem Test ist wieder das alte gewählt.
+    ''' </summary>
+    Friend Shared Sub AufSpitzenleistung(ByVal p_Pruefe As Action(Of FrmMain, UserGeneratorDaten), Optional ByVal p_Zeigen As Boolean = False)
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
+        Using l_Start As New W18Start()
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    If p_Zeigen Then hauptfenster.Show()
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Dim seite = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                    seite.setAktiv()
+                    p_Pruefe(hauptfenster, seite)
+                End Using
+            Finally
+                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Die Seite "Spitzenleistung" verlassen (setDeaktiv, wie die Navigation): der Leser der Seite (ModPVscout.2,
     ''' LeseGeneratorDatenVonGeneratorDatenGui) legt das gewählte Dach mit seinen Eckpunkten im Projekt an; vorher war er
@@ -16,44 +52,29 @@ Public Class Z1Test
     ''' </summary>
     <Fact>
     Public Sub Generatordaten_Verlassen_legt_das_Dach_an()
-        ' Uebernehmen wählt das neue Dach (SelektiertesDachID, ein Wert des Moduls): nach dem Test wieder der alte
-        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
-        Using l_Start As New W18Start()
-            Try
-                ModPVscout.g_projekt = New Projekt()
-                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-                Using hauptfenster As New FrmMain()
-                    ModPVscout.g_dlgMain = hauptfenster
-                    hauptfenster.initialisieren()
-                    hauptfenster.ShowUserCtrl("PVGenerator", False)
-                    Dim seite = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
-                    seite.setAktiv()
-                    seite.rbpWalmdach.Checked = True
-                    seite.setDeaktiv()
+        AufSpitzenleistung(
+            Sub(hauptfenster, seite)
+                seite.rbpWalmdach.Checked = True
+                seite.setDeaktiv()
 
-                    Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.AktuelleDachzeichnung
-                    Assert.Equal(Galnelio.Typ.Dachart.WALMDACH, dach.Dachart)
-                    Dim ecken As PointF() = dach.ListeDachEckpunkte.Select(Function(p) p.DirektePosition_mm).ToArray()
-                    Assert.Equal(4, ecken.Length)
-                    Assert.Equal(20000.0F, ecken.Max(Function(p) p.X) - ecken.Min(Function(p) p.X))
-                    Assert.Equal(4330.0F, ecken.Max(Function(p) p.Y) - ecken.Min(Function(p) p.Y), 0)
+                Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.AktuelleDachzeichnung
+                Assert.Equal(Galnelio.Typ.Dachart.WALMDACH, dach.Dachart)
+                Dim ecken As PointF() = dach.ListeDachEckpunkte.Select(Function(p) p.DirektePosition_mm).ToArray()
+                Assert.Equal(4, ecken.Length)
+                Assert.Equal(20000.0F, ecken.Max(Function(p) p.X) - ecken.Min(Function(p) p.X))
+                Assert.Equal(4330.0F, ecken.Max(Function(p) p.Y) - ecken.Min(Function(p) p.Y), 0)
 
-                    ' die Seite "Dachmaße" zeigt das gewählte Dach (beim Wechsel liest die Seite "Spitzenleistung" es noch einmal)
-                    hauptfenster.ShowUserCtrl("FrmDach", False)
-                    Dim dachseite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                    Assert.Same(ModPVscout.AktuelleDachzeichnung, dachseite.Roof1.DatenZeichnung)
-                    Assert.Equal(Galnelio.Typ.Dachart.WALMDACH, dachseite.Roof1.DatenZeichnung.Dachart)
-                    ' ... und zeichnet es (vorher blieb die Zeichnung ohne Bild: ZeichneDach war leer, nichts zeichnete das Dach)
-                    Assert.NotNull(dachseite.Roof1.RoofElemente1.BackgroundPicture.Image)
-                    ' die Menüleiste der Zeichnung (Jahresschatten, Zoom, ...) steht über ihr, nicht unter ihr verdeckt
-                    Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = dachseite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
-                    Assert.True(dachseite.Roof1.Top >= menue.Bottom)
-                End Using
-            Finally
-                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
-            End Try
-        End Using
+                ' die Seite "Dachmaße" zeigt das gewählte Dach (beim Wechsel liest die Seite "Spitzenleistung" es noch einmal)
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim dachseite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Assert.Same(ModPVscout.AktuelleDachzeichnung, dachseite.Roof1.DatenZeichnung)
+                Assert.Equal(Galnelio.Typ.Dachart.WALMDACH, dachseite.Roof1.DatenZeichnung.Dachart)
+                ' ... und zeichnet es (vorher blieb die Zeichnung ohne Bild: ZeichneDach war leer, nichts zeichnete das Dach)
+                Assert.NotNull(dachseite.Roof1.RoofElemente1.BackgroundPicture.Image)
+                ' die Menüleiste der Zeichnung (Jahresschatten, Zoom, ...) steht über ihr, nicht unter ihr verdeckt
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = dachseite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
+                Assert.True(dachseite.Roof1.Top >= menue.Bottom)
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -63,30 +84,16 @@ Public Class Z1Test
     ''' </summary>
     <Fact>
     Public Sub Wechsel_zum_Flachdach_ersetzt_das_belegte_Dach_ohne_Rueckfrage()
-        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
-        Using l_Start As New W18Start()
-            Try
-                ModPVscout.g_projekt = New Projekt()
-                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-                Using hauptfenster As New FrmMain()
-                    ModPVscout.g_dlgMain = hauptfenster
-                    hauptfenster.initialisieren()
-                    hauptfenster.ShowUserCtrl("PVGenerator", False)
-                    Dim seite = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
-                    seite.setAktiv()
-                    seite.rbpWalmdach.Checked = True
-                    ModPVscout.AktuelleDachzeichnung.ListePVModule.Add(New Galnelio.Dachzeichnung.Data.PVModul())
+        AufSpitzenleistung(
+            Sub(hauptfenster, seite)
+                seite.rbpWalmdach.Checked = True
+                ModPVscout.AktuelleDachzeichnung.ListePVModule.Add(New Galnelio.Dachzeichnung.Data.PVModul())
 
-                    seite.rbpFlachdach.Checked = True
+                seite.rbpFlachdach.Checked = True
 
-                    Assert.Equal(Galnelio.Typ.Dachart.FLACHDACH, ModPVscout.AktuelleDachzeichnung.Dachart)
-                    Assert.Empty(ModPVscout.AktuelleDachzeichnung.ListePVModule)
-                End Using
-            Finally
-                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
-            End Try
-        End Using
+                Assert.Equal(Galnelio.Typ.Dachart.FLACHDACH, ModPVscout.AktuelleDachzeichnung.Dachart)
+                Assert.Empty(ModPVscout.AktuelleDachzeichnung.ListePVModule)
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -98,23 +105,15 @@ Public Class Z1Test
         Dim privat As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
         Dim katalog As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVscout", privat)
         Dim zweite As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVForum", privat)
-        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", privat)
-        Dim vorher As Object() = {katalog.GetValue(Nothing), zweite.GetValue(Nothing), gewaehltesDach.GetValue(Nothing)}
+        Dim vorher As Object() = {katalog.GetValue(Nothing), zweite.GetValue(Nothing)}
         Try
             ' der Katalog, wie C2Test ihn setzt
             katalog.SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul) From {
                 New Galnelio.Artikel.PVModul With {.Hersteller = "Hersteller A", .Typ = "A-400", .Pmpp_W = 400, .Laenge_mm = 1722, .Breite_mm = 1134, .Aktiv = True, .ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN},
                 New Galnelio.Artikel.PVModul With {.Hersteller = "Hersteller A", .Typ = "A-300", .Pmpp_W = 300, .Laenge_mm = 1650, .Breite_mm = 990, .Aktiv = True, .ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN}})
             zweite.SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul))
-            Using l_Start As New W18Start()
-                ModPVscout.g_projekt = New Projekt()
-                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-                Using hauptfenster As New FrmMain()
-                    ModPVscout.g_dlgMain = hauptfenster
-                    hauptfenster.initialisieren()
-                    hauptfenster.ShowUserCtrl("PVGenerator", False)
-                    Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
-                    generator.setAktiv()
+            AufSpitzenleistung(
+                Sub(hauptfenster, generator)
                     generator.rbpPultdach.Checked = True
                     hauptfenster.ShowUserCtrl("FrmDach", False)
                     Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
@@ -127,12 +126,10 @@ Public Class Z1Test
                     End Using
 
                     Assert.Equal("A-300", CType(seite.Roof1.DatenZeichnung.PVModul, Galnelio.Artikel.PVModul).Typ)
-                End Using
-            End Using
+                End Sub)
         Finally
             katalog.SetValue(Nothing, vorher(0))
             zweite.SetValue(Nothing, vorher(1))
-            gewaehltesDach.SetValue(Nothing, vorher(2))
         End Try
     End Sub
 
@@ -143,35 +140,20 @@ Public Class Z1Test
     ''' </summary>
     <Fact>
     Public Sub Dachmasse_Eingeben_bestimmt_das_Dach()
-        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
-        Using l_Start As New W18Start()
-            Try
-                ModPVscout.g_projekt = New Projekt()
-                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-                Using hauptfenster As New FrmMain()
-                    ModPVscout.g_dlgMain = hauptfenster
-                    hauptfenster.initialisieren()
-                    hauptfenster.Size = New Size(1260, 990)
-                    hauptfenster.Show()
-                    hauptfenster.ShowUserCtrl("PVGenerator", False)
-                    Dim seite = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
-                    seite.setAktiv()
-                    seite.rbpPultdach.Checked = True
-                    Assert.True(seite.NumericUpDownDachlaenge.Visible AndAlso seite.NumericUpDownDachbreite.Visible)
-                    Assert.True(seite.pnlAbmessungen.Top >= seite.pnlDacharten.Bottom)
-                    seite.NumericUpDownDachlaenge.Value = 10
-                    seite.NumericUpDownDachbreite.Value = 6
-                    seite.setDeaktiv()
+        AufSpitzenleistung(
+            Sub(hauptfenster, seite)
+                hauptfenster.Size = New Size(1260, 990)
+                seite.rbpPultdach.Checked = True
+                Assert.True(seite.NumericUpDownDachlaenge.Visible AndAlso seite.NumericUpDownDachbreite.Visible)
+                Assert.True(seite.pnlAbmessungen.Top >= seite.pnlDacharten.Bottom)
+                seite.NumericUpDownDachlaenge.Value = 10
+                seite.NumericUpDownDachbreite.Value = 6
+                seite.setDeaktiv()
 
-                    Dim ecken As PointF() = ModPVscout.AktuelleDachzeichnung.ListeDachEckpunkte.Select(Function(p) p.DirektePosition_mm).ToArray()
-                    Assert.Equal(10000.0F, ecken.Max(Function(p) p.X) - ecken.Min(Function(p) p.X))
-                    Assert.Equal(6000.0F, ecken.Max(Function(p) p.Y) - ecken.Min(Function(p) p.Y))
-                End Using
-            Finally
-                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
-            End Try
-        End Using
+                Dim ecken As PointF() = ModPVscout.AktuelleDachzeichnung.ListeDachEckpunkte.Select(Function(p) p.DirektePosition_mm).ToArray()
+                Assert.Equal(10000.0F, ecken.Max(Function(p) p.X) - ecken.Min(Function(p) p.X))
+                Assert.Equal(6000.0F, ecken.Max(Function(p) p.Y) - ecken.Min(Function(p) p.Y))
+            End Sub, True)
     End Sub
 
     ''' <summary>
@@ -183,43 +165,25 @@ Public Class Z1Test
     ''' </summary>
     <Fact>
     Public Sub Rueckgaengig_nimmt_den_Kamin_und_laesst_die_Module()
-        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
-        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
-            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
-            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
-        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
-        Using l_Start As New W18Start()
-            Try
-                ModPVscout.g_projekt = New Projekt()
-                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-                Using hauptfenster As New FrmMain()
-                    ModPVscout.g_dlgMain = hauptfenster
-                    hauptfenster.initialisieren()
-                    hauptfenster.Show()
-                    hauptfenster.ShowUserCtrl("PVGenerator", False)
-                    Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
-                    generator.setAktiv()
-                    generator.rbpPultdach.Checked = True
-                    hauptfenster.ShowUserCtrl("FrmDach", False)
-                    Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                    seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
-                    Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
-                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
-                    seite.AddPVDisturbObject(New Galnelio.Dachzeichnung.Data.Dachobjekt(1, "Kamin", New List(Of PointF) From {
-                        New PointF(0.5F, 0.5F), New PointF(0.9F, 0.5F), New PointF(0.9F, 0.9F), New PointF(0.5F, 0.9F)}, Nothing, False, 0))
-                    Assert.Equal(1, elemente.ListeStoerObjekte.Count)
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = MitgelieferteModule()
+        AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
+                seite.AddPVDisturbObject(New Galnelio.Dachzeichnung.Data.Dachobjekt(1, "Kamin", New List(Of PointF) From {
+                    New PointF(0.5F, 0.5F), New PointF(0.9F, 0.5F), New PointF(0.9F, 0.9F), New PointF(0.5F, 0.9F)}, Nothing, False, 0))
+                Assert.Equal(1, elemente.ListeStoerObjekte.Count)
 
-                    seite.einSchrittZurueck(Nothing, EventArgs.Empty)
+                seite.einSchrittZurueck(Nothing, EventArgs.Empty)
 
-                    Assert.Empty(elemente.ListeStoerObjekte)
-                    Assert.Equal(40, elemente.ListePVModule.Count)
-                    Assert.Same(ModPVscout.AktuelleDachzeichnung, seite.DatenDachzeichnung)
-                End Using
-            Finally
-                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
-            End Try
-        End Using
+                Assert.Empty(elemente.ListeStoerObjekte)
+                Assert.Equal(40, elemente.ListePVModule.Count)
+                Assert.Same(ModPVscout.AktuelleDachzeichnung, seite.DatenDachzeichnung)
+            End Sub, True)
     End Sub
 
     ''' <summary>
@@ -230,40 +194,25 @@ Public Class Z1Test
     ''' </summary>
     <Fact>
     Public Sub Walmdach_nach_Pultdach_wird_auf_dem_Trapez_gefuellt()
-        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
-        Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
-            IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
-            module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
-        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
-        Using l_Start As New W18Start()
-            Try
-                ModPVscout.g_projekt = New Projekt()
-                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-                Using hauptfenster As New FrmMain()
-                    ModPVscout.g_dlgMain = hauptfenster
-                    hauptfenster.initialisieren()
-                    hauptfenster.Show()
-                    For Each dachart As String In {"rbpPultdach", "rbpWalmdach"}
-                        hauptfenster.ShowUserCtrl("PVGenerator", False)
-                        Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
-                        generator.setAktiv()
-                        CType(generator.Controls.Find(dachart, True)(0), Galnelio.Controls.RadioButton.RadioButtonPicture).Checked = True
-                        hauptfenster.ShowUserCtrl("FrmDach", False)
-                    Next
-                    Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                    seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
-                    Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
-                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = MitgelieferteModule()
+        AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                generator.setAktiv()
+                generator.rbpWalmdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
 
-                    Assert.NotEmpty(elemente.ListePVModule)
-                    ' die obere Reihe (Y 0) liegt unter der 15 m langen Oberkante, die 2500 mm von links beginnt
-                    Assert.All(elemente.ListePVModule.Where(Function(m) m.locationInMM.Y = 0), Sub(m) Assert.InRange(m.locationInMM.X, 2500, 17500 - 1134))
-                End Using
-            Finally
-                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
-            End Try
-        End Using
+                Assert.NotEmpty(elemente.ListePVModule)
+                ' die obere Reihe (Y 0) liegt unter der 15 m langen Oberkante, die 2500 mm von links beginnt
+                Assert.All(elemente.ListePVModule.Where(Function(m) m.locationInMM.Y = 0), Sub(m) Assert.InRange(m.locationInMM.X, 2500, 17500 - 1134))
+            End Sub, True)
     End Sub
 
 End Class
