@@ -10,9 +10,10 @@ Public NotInheritable Class ModLanguage
         Return Global.PVscout.Sprache.Sprache.getText(p_TextKey)
     End Function
 
-    ' A hidden text by its number: decodes nothing, gives the number as text.
+    ' A hidden text by its number: decodes nothing, gives the number as text, as a valid XML name
+    ' (XmlConvert.EncodeLocalName): IXRATEC's ReJectBaSuedAufstaenderung writes its elements under it.
     Public Shared Function getLanguageStringStatic(ByVal p_Nummer As Integer) As String
-        Return p_Nummer.ToString()
+        Return Global.System.Xml.XmlConvert.EncodeLocalName(p_Nummer.ToString())
     End Function
 
 End Class

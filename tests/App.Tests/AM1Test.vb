@@ -14,6 +14,37 @@ Public Class AM1Test
     ''' </summary>
     <Fact>
     Public Sub Obrotor_Mach1_auf_dem_Flachdach_gefuellt_und_berechnet()
+        AufDemDach(Of PVscout.BaseGestellsystem.Obrotor)(True,
+            Sub(dialog) Assert.Equal(PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG, dialog.Controls.OfType(Of UserGestellsystemObrotor)().Single().comboGestellsystemTyp.SelectedItem),
+            Sub(hauptfenster, seite, daten)
+                Assert.IsType(Of PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung)(daten.Gestellsystem)
+
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
+                Assert.NotEmpty(elemente.ListePVModule)
+                Assert.Empty(elemente.ListeSchienen)
+
+                ' der Hinweis vor der Rechnung (verborgener Text) wird bestätigt, wie in X1Test
+                Dim l_Timer As New Timer With {.Interval = 200}
+                AddHandler l_Timer.Tick, Sub()
+                                             Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
+                                             If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
+                                         End Sub
+                l_Timer.Start()
+                hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
+                l_Timer.Dispose()
+                Assert.NotEmpty(elemente.ListeSchienen)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Das Flachdach der Seite "Spitzenleistung" (a = 12 m, b = 8 m) oder ihr Pultdach (p_Flachdach False, Vorgabemaße) mit dem
+    ''' 400-W-Modul der Datenbank, im Schritt "Dachhaken"
+    ''' (FrmGestellsystem, wie UserSubNavItem.SetActive ihn öffnet) der Hersteller T gewählt, p_Pruefe sieht den Rahmen, dann OK;
+    ''' p_Danach bekommt Hauptfenster, Dachzeichnung und Dach.
+    ''' </summary>
+    Friend Shared Sub AufDemDach(Of T As PVscout.Dachzeichnung.BaseGestellsystem)(ByVal p_Flachdach As Boolean, ByVal p_Pruefe As Action(Of FrmGestellsystem),
+            ByVal p_Danach As Action(Of FrmMain, GUI.PVGenerator.UserDachZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung))
         Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
         Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
             IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
@@ -31,9 +62,13 @@ Public Class AM1Test
                     hauptfenster.ShowUserCtrl("PVGenerator", False)
                     Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
                     generator.setAktiv()
-                    generator.rbpFlachdach.Checked = True
-                    generator.NumericUpDownDachlaenge.Value = 12
-                    generator.NumericUpDownDachbreite.Value = 8
+                    If p_Flachdach Then
+                        generator.rbpFlachdach.Checked = True
+                        generator.NumericUpDownDachlaenge.Value = 12
+                        generator.NumericUpDownDachbreite.Value = 8
+                    Else
+                        generator.rbpPultdach.Checked = True
+                    End If
                     generator.setDeaktiv()
                     hauptfenster.ShowUserCtrl("FrmDach", False)
                     Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
@@ -44,28 +79,12 @@ Public Class AM1Test
                     Dim dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
                     ModPVscout.addHandlerToWindowsForm(dialog)
                     dialog.setAktiv()
-                    dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.Obrotor)().Single()
-                    Assert.Equal(PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1_AUFSTAENDERUNG, dialog.Controls.OfType(Of UserGestellsystemObrotor)().Single().comboGestellsystemTyp.SelectedItem)
+                    dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of T)().Single()
+                    p_Pruefe(dialog)
                     GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, New Object() {Nothing, EventArgs.Empty})
                     ModPVscout.removeHandlerToWindowsForm(dialog)
                     dialog.Dispose()
-                    Assert.IsType(Of PVscout.Gestellsystem.Obrotor.Mach1SuedAufstaenderung)(daten.Gestellsystem)
-
-                    Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
-                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
-                    Assert.NotEmpty(elemente.ListePVModule)
-                    Assert.Empty(elemente.ListeSchienen)
-
-                    ' der Hinweis vor der Rechnung (verborgener Text) wird bestätigt, wie in X1Test
-                    Dim l_Timer As New Timer With {.Interval = 200}
-                    AddHandler l_Timer.Tick, Sub()
-                                                 Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                                 If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                             End Sub
-                    l_Timer.Start()
-                    hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-                    l_Timer.Dispose()
-                    Assert.NotEmpty(elemente.ListeSchienen)
+                    p_Danach(hauptfenster, seite, daten)
                 End Using
             Finally
                 gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
