@@ -27,11 +27,10 @@ Partial Public Class RoofElemente
                 ' ContainsKey.
                 Dim dic = m_ListeSchienen.GroupBy(Function(x) x.ArtDerSchiene).ToDictionary(Function(x) x.Key, Function(x) x.ToList)
 
-                ' The fixed order sets the stacking: base rails first, then the mounting rails the
-                ' makers' fields lay (Montageschiene, over base rails where both are laid), then cross
-                ' rails, then middle cross rails, each painted over the ones before. Rail kinds not in this
-                ' array are never drawn.
-                For Each r In {enumArtDerSchiene.Grundschiene, enumArtDerSchiene.Montageschiene, enumArtDerSchiene.Querschiene, enumArtDerSchiene.Mittelquerschiene}
+                ' The fixed order sets the stacking: base rails first, then cross rails (the mounting
+                ' rails the makers' fields lay, Montageschiene), then middle cross rails, each painted
+                ' over the ones before. Rail kinds not in this array are never drawn.
+                For Each r In {enumArtDerSchiene.Grundschiene, enumArtDerSchiene.Querschiene, enumArtDerSchiene.Mittelquerschiene}
                     If dic.ContainsKey(r) Then
                         DrawSchienen(dic(r), p_Graphic, p_OffsetX, p_OffsetY)
                     End If

@@ -14,8 +14,10 @@ Public Enum enumArtDerSchiene
     MODULRAHMENTEILER
     Modultraeger
     Modultragprofil
-    Montageschiene
-    OBERSCHIENE
+    ' Die Modulträgerschiene, die die Felder der Hersteller als Montageschiene legen, ist die Querschiene, die die
+    ' Zeichnung als Modulträger liest (getModulTraegerSchienen) und in die Bedarfsliste der Quer-Montageschienen nimmt.
+    Montageschiene = Querschiene
+    OBERSCHIENE = 13
     Parallelschiene
     Riegel
     RiegelQuer
