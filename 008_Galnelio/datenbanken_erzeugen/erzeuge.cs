@@ -70,6 +70,14 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Haken>>.startSerialize(z, new List<global::LANDANEX.Artikel.Haken> {
             Haken(new global::LANDANEX.Artikel.Haken(), "SM Klemmen", "LANDANEX", ziegel),
             Haken(new global::LANDANEX.Artikel.Haken(), "TR-461018", "LANDANEX", ziegel) }, XT.XML, false);
+        // cb1: die zwei Klemmen und die Klemmenschraube, die die Stückliste des einlagigen Einlegesystems (des Systems, das
+        // sein Bildschirm auf Dachpfannen vorwählt) unter ihren Artikelnummern sucht (EinlegesystemEinlagig.getStueckliste).
+        Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Klemme>>.startSerialize(z, new List<global::LANDANEX.Artikel.Klemme> {
+            LANDANEXKlemme("CLICKFIX Mittelklemme mit Normalprofil", Galnelio.Typ.KlemmenArt.MITTELKLEMME),
+            LANDANEXKlemme("CLICKFIX Endklemme mit Normalprofil", Galnelio.Typ.KlemmenArt.ENDKLEMME) }, XT.XML, false);
+        var schraube = Artikel(new global::LANDANEX.Artikel.Schraube(), "CS-ECKKOP*M 8*20*8.8", "CS-ECKKOP*M 8*20*8.8");
+        schraube.Hersteller = "LANDANEX";
+        Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Schraube>>.startSerialize(z, new List<global::LANDANEX.Artikel.Schraube> { schraube }, XT.XML, false);
         // Renvotro: "Triton", der Haken des einlagigen Systems auf dem Schrägdach (GestellsystemManager).
         Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Haken>>.startSerialize(z, new List<global::Renvotro.Artikel.Haken> {
             Haken(new global::Renvotro.Artikel.Haken(), "Triton", "Renvotro", ziegel) }, XT.exml, false);
@@ -87,6 +95,14 @@ class Erzeuge
             Haken(new global::MiveTro.Artikel.Haken(), "273660", "MiveTro", ziegel),
             Haken(new global::MiveTro.Artikel.Haken(), "IHAT.GP185", "MiveTro", trapez),
             Haken(new global::MiveTro.Artikel.Haken(), "IHAT.GP135", "MiveTro", trapez) }, XT.XML, false);
+    }
+
+    static global::LANDANEX.Artikel.Klemme LANDANEXKlemme(string nr, Galnelio.Typ.KlemmenArt art)
+    {
+        var k = Artikel(new global::LANDANEX.Artikel.Klemme(), nr, nr);
+        k.Hersteller = "LANDANEX"; k.KlemmenArt = art; k.RahmenArt = Galnelio.Typ.PVModulrahmen.RAHMEN;
+        k.MinModulDicke_mm = 30; k.MaxModulDicke_mm = 50;
+        return k;
     }
 
     // Ein Haken, wie die erzeugeBefestigungsmittel der Hersteller ihn aus einer Tabellenzeile bauen.

@@ -92,4 +92,26 @@ Public Class CB1Test
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX, das einlagige Einlegesystem, das sein Bildschirm auf Dachpfannen vorwählt: die Stückliste hat die Klemmen und
+    ''' die Klemmenschraube, die sie unter ihren Artikelnummern sucht (mitgeliefert, Datenbank_LANDANEX_Klemme/_Schraube.dat):
+    ''' 4 Felder aus je einem Modul, je 4 Endklemmen = 16, keine Mittelklemme, je Klemme eine Schraube = 16.
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Stueckliste_mit_Klemmen()
+        AC1Test.MitTabellen(Of PVscout.BaseGestellsystem.LANDANEX, LANDANEX.GUI.UserGestellsystem)("LANDANEX",
+            Sub(b)
+                Dim l_Liste = StuecklisteAufDach(CType(b, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True))
+                Dim l_Zeilen = l_Liste.Items.ToDictionary(Function(i) i.Artikel.Artikelnummer, Function(i) i.Anzahl)
+                Assert.Equal(16D, l_Zeilen("CLICKFIX Endklemme mit Normalprofil"))
+                Assert.Equal(0D, l_Zeilen("CLICKFIX Mittelklemme mit Normalprofil"))
+                Assert.Equal(16D, l_Zeilen("CS-ECKKOP*M 8*20*8.8"))
+            End Sub,
+            Sub()
+                Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear()
+                Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseKlemmen().Clear()
+                Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchrauben().Clear()
+            End Sub)
+    End Sub
+
 End Class
