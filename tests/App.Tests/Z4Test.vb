@@ -66,7 +66,7 @@ Public Class Z4Test
             ModPVscout.g_projekt = New Projekt()
             Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
             Assert.Equal(8, GestellsystemHerstellerTest.Lege(gewaehlt, bedarf, True).Count)
-            ' die Stückliste, wie die Dachzeichnung sie nach dem Legen bekommt (uebernehmeBedarfsliste):
+            ' die Stückliste, wie die Dachzeichnung sie nach dem Legen bekommt (zusaetzlicheInformationenSpeichern):
             ' je Mittelklemme ein Modulauflager des Winkels (10°, keine Wahl getroffen), AG-MA10
             Dim gelegt = ModPVscout.getAktuellesDach()
             gelegt.BedarfsListe = bedarf

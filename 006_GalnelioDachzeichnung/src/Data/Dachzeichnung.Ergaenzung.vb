@@ -238,7 +238,7 @@ Partial Class Dachzeichnung
 
     ''' <summary>
     ''' Die eben beim Legen des Gestells erstellte Bedarfsliste (008 UserDachZeichnung, Schienen verlängern) wird die
-    ''' Bedarfsliste der Zeichnung, wie es uebernehmeBedarfsliste nach dem Legen aller Modulfelder tut.
+    ''' Bedarfsliste der Zeichnung, wie es zusaetzlicheInformationenSpeichern nach dem Legen aller Modulfelder tut.
     ''' </summary>
     Public Sub LetzteBedarfsListeErstellen(ByVal p_Liste As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
         Me.BedarfsListe = p_Liste

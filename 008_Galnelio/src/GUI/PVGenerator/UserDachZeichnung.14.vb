@@ -72,7 +72,7 @@ Partial Public Class UserDachZeichnung
         RoofComplete.RoofElements.setzeBuegelSchienenToNothing()
 
         ' Passed on only after the cleanup steps above.
-        Me.uebernehmeBedarfsliste(listeElemente)
+        Me.zusaetzlicheInformationenSpeichern(listeElemente)
 
     End Sub
 

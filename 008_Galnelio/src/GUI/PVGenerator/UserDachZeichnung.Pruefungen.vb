@@ -96,11 +96,6 @@ Partial Class UserDachZeichnung
         Return Me.GestellMitDoppelterUnterkonstruktion
     End Function
 
-    ''' <summary>Die Bedarfsliste, die die Modulfelder beim Legen des Gestells füllen, wird die Bedarfsliste der Zeichnung.</summary>
-    Private Sub uebernehmeBedarfsliste(ByVal p_Liste As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
-        Me.RoofComplete.Data.BedarfsListe = p_Liste
-    End Sub
-
     ''' <summary>Beim Zurücksetzen der Ansicht verlieren die Module ihre Fehlermarkierung (RoofElemente.ResetModulError).</summary>
     Private Sub resetRoofComplete(ByVal p_RoofElements As Galnelio.Dachzeichnung.RoofElemente)
         p_RoofElements.ResetModulError()
