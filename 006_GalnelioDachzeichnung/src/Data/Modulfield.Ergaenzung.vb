@@ -15,9 +15,32 @@ Partial Class Modulfield
 
     Public Property Modultyp As Object
 
-    ''' <summary>The module columns (from the left) and rows (from the top) of a grid field, as UserDachZeichnung stores them for the bill of materials.</summary>
+    ''' <summary>
+    ''' The module columns (from the left) and rows (from the top) of a grid field, as UserDachZeichnung stores them
+    ''' (ModulfeldInfoAluGrid); their counts are the field's modules side by side and rows, which the AluGrid's ballast
+    ''' calculation (AuflastBerechnungKonverter.getModulfeld) and a saved project ("Alucraster") read.
+    ''' </summary>
     Public Property ReihenProSpalte As List(Of KeyValuePair(Of Double, List(Of ModulSpalte)))
+        Get
+            Return m_ReihenProSpalte
+        End Get
+        Set(ByVal value As List(Of KeyValuePair(Of Double, List(Of ModulSpalte))))
+            m_ReihenProSpalte = value
+            Me.PVModuleNebeneinander = If(value Is Nothing, 0, value.Count)
+        End Set
+    End Property
+    Private m_ReihenProSpalte As List(Of KeyValuePair(Of Double, List(Of ModulSpalte)))
+
     Public Property SpaltenProReihe As List(Of KeyValuePair(Of Double, List(Of ModulReihe)))
+        Get
+            Return m_SpaltenProReihe
+        End Get
+        Set(ByVal value As List(Of KeyValuePair(Of Double, List(Of ModulReihe))))
+            m_SpaltenProReihe = value
+            Me.PVModuleUebereinander = If(value Is Nothing, 0, value.Count)
+        End Set
+    End Property
+    Private m_SpaltenProReihe As List(Of KeyValuePair(Of Double, List(Of ModulReihe)))
 
     ' The field's values under the names the drawing reads; they are the field's own properties.
 
