@@ -154,6 +154,8 @@ Partial Public Class UserGestellsystemCalnovia
         ' On flat roofs the radio buttons decide the tilt angle. It is 10° when neither button is
         ' checked, and this replaces any angle taken from uneAnstellwinkel.
         If l_Dachart = Galnelio.Typ.Dachart.FLACHDACH Then
+            ' the sun angle of the frame's field (shown for flat roofs), which erzeugeIGestellsystem hands to the AluGrid's shading distance
+            l_IGestell.SonnenEinfallwinkel_grad = CInt(Me.Parent.numSonnenEinfallwinkel_grad.Value)
 
             If CType(Me.cmbGestellsystem.Value, PVscout.Gestellsystem.Gestellsystemtyp) = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID Then
                 If Me.rbAluGrid10.Checked Then
