@@ -326,7 +326,7 @@ End Namespace
 Namespace GUI.PVGenerator
     ''' <summary>
     ''' Die Auflistungen der Zeichnung, die ein Raster zeigt (Pfeile, Modulfelder des AluGrid), werden vor dem Legen des Gestells
-    ''' neu aufgebaut (aus UserDachZeichnung.14 geschrieben): sie werden geleert, die Modulfelder füllen sie beim Legen wieder.
+    ''' neu aufgebaut (aus UserDachZeichnung.14 geschrieben): sie werden geleert; die des AluGrid füllt zusaetzlicheInformationenSpeichern nach dem Legen wieder.
     ''' </summary>
     Public Module DachzeichnungAuflistungen
         <System.Runtime.CompilerServices.Extension()>
