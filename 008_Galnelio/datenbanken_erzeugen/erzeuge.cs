@@ -44,6 +44,7 @@ class Erzeuge
         erzeugeSelraRio(z);
         erzeugeLanvotra(z);
         erzeugeNeutralesGestellsystem(z);
+        erzeugeMiveTro(z);
     }
 
     // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
@@ -415,5 +416,37 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
         var haken = new List<PVscout.Artikel.Haken> { Artikel(new PVscout.Artikel.Haken(), "HakenSchraubeHolzbalken", "Dachhaken mit Holzschraube") };
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Haken>>.startSerialize(z, haken, XT.XML, false);
+    }
+
+    // cc1 (issue 15): MiveTro (ModDatenbankMiveTro). Sein Schienentyp aus dem eigenen Erbauer (erzeugeSchienenTypen:
+    // "Typ 1"; die Aufständerung nimmt den ersten der Tabelle); die Schrauben und die Unterkonstruktion, die seine
+    // Stücklisten unter ihrer Nummer suchen (Aufstaenderung.getStueckliste: Klemmen, Schrauben, Seitenbleche,
+    // Distanzstück, die Schutzmatten der Bautenschutz-Typen; BasisGestellMiveTro.getStueckliste: die Schrauben zu
+    // Haken und Modulen). Die erzeuge-Funktionen der Artikel lesen Ressourcentabellen, die hier nur ihren Namen halten.
+    static void erzeugeMiveTro(string z)
+    {
+        var modul = typeof(global::MiveTro.Typ.Schienentyp).Assembly.GetType("ModDatenbankMiveTro");
+        Galnelio.Helper.XML.Serialisation<List<global::MiveTro.Typ.Schienentyp>>.startSerialize(z,
+            (List<global::MiveTro.Typ.Schienentyp>)modul.GetMethod("erzeugeSchienenTypen").Invoke(null, null), XT.XML, false);
+        var schrauben = new List<global::MiveTro.Artikel.Schraube>();
+        foreach (var t in new[] { new[] { "4101696", "Schraube Flachkopf 8,0x20 blank" }, new[] { "4100582", "Schraube Sechskant 8,0x35-15 blank" },
+                                  new[] { "4100576", "Distanzstück Sechskant 8,0x22 blank" }, new[] { "CRP/A4/A4 6.3/19 (20mm)", "CRP/A4/A4 6.3/19 (20mm)" },
+                                  new[] { "CRS/M/B 8.0/118/13 (70mm)", "CRS/M/B 8.0/118/13 (70mm)" }, new[] { "CR1/M/B 7.5/25", "CR1/M/B 7.5/25" } })
+        {
+            var a = Artikel(new global::MiveTro.Artikel.Schraube(), t[0], t[1]);
+            a.Hersteller = "MiveTro"; a.Verpackungseinheit = 1;
+            schrauben.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::MiveTro.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
+        var uk = new List<global::MiveTro.Artikel.Unterkonstruktion>();
+        foreach (var t in new[] { new[] { "4100690", "Mittelklemme" }, new[] { "4101102", "Endklemme" }, new[] { "4100664", "Seitenblech alt" },
+                                  new[] { "4100674", "Seitenblech neu" }, new[] { "Schwere Schutzmatte", "Schwere Schutzmatte" },
+                                  new[] { "PVA Systemschutz M UV Ultra", "PVA Systemschutz M UV Ultra" } })
+        {
+            var a = Artikel(new global::MiveTro.Artikel.Unterkonstruktion(), t[0], t[1]);
+            a.Hersteller = "MiveTro"; a.Verpackungseinheit = 1;
+            uk.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::MiveTro.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
     }
 }

@@ -112,7 +112,8 @@ Partial Public Class Aufstaenderung
 
         Dim Artikel_ As Galnelio.Artikel.Artikel = Nothing
 
-        Artikel_ = ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro(Bautenschutz.Artikelnummer)
+        ' Without building protection (not ticked on the screen) the system holds none and no mat is listed.
+        If Bautenschutz IsNot Nothing Then Artikel_ = ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro(Bautenschutz.Artikelnummer)
         If Not Artikel_ Is Nothing Then
             ' One protection mat per counted base rail.
             Liste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CDec(GrundSchienen), 1, Artikel_, DachZeichung.ID))
