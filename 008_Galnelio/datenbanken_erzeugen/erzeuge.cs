@@ -45,6 +45,7 @@ class Erzeuge
         erzeugeLanvotra(z);
         erzeugeNeutralesGestellsystem(z);
         erzeugeMiveTro(z);
+        erzeugeRALLATIX(z);
     }
 
     // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
@@ -448,5 +449,26 @@ class Erzeuge
             uk.Add(a);
         }
         Galnelio.Helper.XML.Serialisation<List<global::MiveTro.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
+    }
+
+    // cc1 (issue 15): RALLATIX (ModDatenbankRALLATIX, Tabellen ORGINAL): die Schrauben und der Nutenstein, die die
+    // Stückliste seines einlagigen Systems unter ihrer Nummer sucht (EinlagigesKlemmsystem.getStueckliste: die Schraube
+    // der Endklemmen, Schraube.getArtNrSchraubeFuerEndklemme M8x25, bei Laminatklemmen 334206/338694; je Klemme der
+    // Nutenstein 1007503 oder die Schraube 8000946). Sein Modul baut keine Artikeltabelle selbst.
+    static void erzeugeRALLATIX(string z)
+    {
+        var schrauben = new List<global::RALLATIX.Artikel.Schraube>();
+        foreach (var t in new[] { new[] { global::RALLATIX.Artikel.Schraube.c_ARTNR_M8x25, "Schraube M8x25" }, new[] { "334206", "Schraube Laminatklemme" },
+                                  new[] { "338694", "Schraube Laminatklemme Pro" }, new[] { "8000946", "Schraube Klemme" } })
+        {
+            var a = Artikel(new global::RALLATIX.Artikel.Schraube(), t[0], t[1]);
+            a.Hersteller = "RALLATIX"; a.Verpackungseinheit = 1;
+            schrauben.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Artikel.Schraube>>.startSerialize(z, schrauben, XT.ORGINAL, false);
+        var nutenstein = Artikel(new global::RALLATIX.Artikel.Unterkonstruktion(), "1007503", "Nutenstein");
+        nutenstein.Hersteller = "RALLATIX"; nutenstein.Verpackungseinheit = 1;
+        Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Artikel.Unterkonstruktion>>.startSerialize(z,
+            new List<global::RALLATIX.Artikel.Unterkonstruktion> { nutenstein }, XT.ORGINAL, false);
     }
 }

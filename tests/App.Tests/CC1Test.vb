@@ -109,4 +109,23 @@ Public Class CC1Test
         Assert.Equal({"3", "16", "4", "4", "16", "4"}, l_Zeilen.OrderBy(Function(z) z.Key, StringComparer.Ordinal).Select(Function(z) z.Value).ToArray())
     End Sub
 
+    Private Shared Sub RALLATIXLeeren()
+        ModDatenbankRALLATIX.getDatabaseHakenRALLATIX().Clear()
+        ModDatenbankRALLATIX.getDatabase_RALLATIXSchienentyp().Clear()
+        ModDatenbankRALLATIX.getDatabaseSchraubenRALLATIX().Clear()
+        ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX().Clear()
+    End Sub
+
+    ''' <summary>
+    ''' RALLATIX auf dem Ziegel-Satteldach (sein einlagiges Klemmsystem, 4 Felder je 2 Schienen): je Endklemme (4 Felder
+    ''' zu 4) die Schraube M8x25 (Schraube.getArtNrSchraubeFuerEndklemme) und die Klemmschraube 8000946 der Schiene ohne
+    ''' Nutenstein, aus Datenbank_RALLATIX_Schraube.dat (vorher keine Tabelle: die Liste hielt nur die Module).
+    ''' </summary>
+    <Fact>
+    Public Sub RALLATIX_Einlagig_listet_die_Schrauben_seiner_Endklemmen()
+        Dim l_Zeilen = Stueckliste(Of PVscout.BaseGestellsystem.RallaTix)(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, "RALLATIX", AddressOf RALLATIXLeeren)
+        Assert.Equal("16", l_Zeilen(RALLATIX.Artikel.Schraube.c_ARTNR_M8x25))
+        Assert.Equal("16", l_Zeilen("8000946"))
+    End Sub
+
 End Class
