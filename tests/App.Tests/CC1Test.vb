@@ -101,12 +101,16 @@ Public Class CC1Test
     ''' (Aufstaenderung.getStueckliste, Artikel aus Datenbank_MiveTro_Schraube/_Unterkonstruktion.dat): 4 Module geben
     ''' 4 Mittel- und 4 Endklemmen, 16 Flachkopf- und 16 Sechskantschrauben, 3 Distanzstücke. Ohne Bautenschutz (auf
     ''' dem Bildschirm nicht angehakt) keine Schutzmatte (vorher warf die Liste an ihm, und sie hielt nur die Module).
+    ''' Auf dem Ziegel-Satteldach das einlagige System: je Modul außer einem die Schraube CRP (BasisGestellMiveTro).
     ''' </summary>
     <Fact>
-    Public Sub MiveTro_Aufstaenderung_listet_Klemmen_und_Schrauben_je_Modul()
+    Public Sub MiveTro_listet_Klemmen_und_Schrauben_je_Modul()
         Dim l_Zeilen = Stueckliste(Of PVscout.BaseGestellsystem.MiveTro)(Galnelio.Typ.Dachart.FLACHDACH, Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG, "MiveTro", AddressOf MiveTroLeeren)
         Assert.Equal({"4100576", "4100582", "4100690", "4101102", "4101696", "M-1"}, l_Zeilen.Keys.OrderBy(Function(k) k, StringComparer.Ordinal).ToArray())
         Assert.Equal({"3", "16", "4", "4", "16", "4"}, l_Zeilen.OrderBy(Function(z) z.Key, StringComparer.Ordinal).Select(Function(z) z.Value).ToArray())
+
+        l_Zeilen = Stueckliste(Of PVscout.BaseGestellsystem.MiveTro)(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, "MiveTro", AddressOf MiveTroLeeren)
+        Assert.Equal("3", l_Zeilen("CRP/A4/A4 6.3/19 (20mm)"))
     End Sub
 
     Private Shared Sub RALLATIXLeeren()
