@@ -44,6 +44,7 @@ class Erzeuge
         erzeugeSelraRio(z);
         erzeugeLanvotra(z);
         erzeugeNeutralesGestellsystem(z);
+        erzeugeIXRATEC(z);
     }
 
     // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
@@ -195,6 +196,11 @@ class Erzeuge
             new Galnelio.Datentypen.ArtikelText("Alu-Trägerschiene", "", "", "", "", ""), false, "AluTraegerschiene", "AluTraegerschiene"));
         typen.Add(new global::LANNELIA.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Basisprofil },
             new Galnelio.Datentypen.ArtikelText("Kassette Alu Mittel einlagig", "", "", "", "", ""), false, "KassetteAluMittelEinlagig", "KassetteAluMittelEinlagig"));
+        // cd1: die zwei Modulträgerschienen, die das System unter ihrer Bezeichnung sucht (BaseGestellsystem.LANNELIA.erzeugeIGestellsystem);
+        // ohne sie ist sein Schienentyp Nothing, und seine Stückliste bricht ab (ModDatenbankLANNELIA.ber).
+        foreach (var b in new[] { "LANNELIA_Microrailsystem_M_Kurzx", "LANNELIA_Microrailsystem_M_Lang" })
+            typen.Add(new global::LANNELIA.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil },
+                new Galnelio.Datentypen.ArtikelText(b, "", "", "", "", ""), false, b, b));
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
@@ -415,5 +421,29 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
         var haken = new List<PVscout.Artikel.Haken> { Artikel(new PVscout.Artikel.Haken(), "HakenSchraubeHolzbalken", "Dachhaken mit Holzschraube") };
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Haken>>.startSerialize(z, haken, XT.XML, false);
+    }
+
+    // cd1 (issue 16): IXRATEC (ModDatenbankIXRATEC) baut Haken und Klemmen aus Tabellen in den Ressourcen, die hier nur
+    // ihren Namen halten: die Haken, die der GestellsystemManager für Relay nennt ("Relay 19" für die übrigen
+    // Schrägdach-Eindeckungen, "Blechfalz", "Kalzip"), und die Klemmen, die getEndKlemme/getMittelKlemme für gerahmte
+    // Module nennen (THEndklemme: ETX_25_mm, ETX_35_mm End-, ETZ_25_mm, ETZ_35_mm Mittelklemmen), wie erzeugeKlemmen sie baut.
+    static void erzeugeIXRATEC(string z)
+    {
+        Galnelio.Helper.XML.Serialisation<List<global::IXRATEC.Artikel.Haken>>.startSerialize(z, new List<global::IXRATEC.Artikel.Haken> {
+            Haken(new global::IXRATEC.Artikel.Haken(), "Relay 19", "IXRATEC", Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ,
+                  Galnelio.Typ.Dacheindeckung.MOENCH_NONNE, Galnelio.Typ.Dacheindeckung.SCHIEFER, Galnelio.Typ.Dacheindeckung.WELLETERNIT),
+            Haken(new global::IXRATEC.Artikel.Haken(), "Blechfalz", "IXRATEC", Galnelio.Typ.Dacheindeckung.BLECHFALZ),
+            Haken(new global::IXRATEC.Artikel.Haken(), "Kalzip", "IXRATEC", Galnelio.Typ.Dacheindeckung.KALZIPDACH) }, XT.XML, false);
+        var klemmen = new List<global::IXRATEC.Artikel.Klemme>();
+        foreach (var nr in new[] { global::IXRATEC.Typ.THEndklemme.ETX_25_mm, global::IXRATEC.Typ.THEndklemme.ETX_35_mm, global::IXRATEC.Typ.THEndklemme.ETZ_25_mm, global::IXRATEC.Typ.THEndklemme.ETZ_35_mm })
+        {
+            var k = Artikel(new global::IXRATEC.Artikel.Klemme(), nr, nr);
+            k.Hersteller = "IXRATEC"; k.Verpackungseinheit = 1;
+            k.KlemmenArt = nr.StartsWith("ETX") ? Galnelio.Typ.KlemmenArt.ENDKLEMME : Galnelio.Typ.KlemmenArt.MITTELKLEMME;
+            k.RahmenArt = Galnelio.Typ.PVModulrahmen.RAHMEN;
+            k.MinModulDicke_mm = 30; k.MaxModulDicke_mm = 50; k.AbstandPVModule_mm = 20;
+            klemmen.Add(k);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::IXRATEC.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
     }
 }

@@ -14,7 +14,7 @@ Imports Xunit
 ''' </summary>
 Public Class AH1Test
 
-    Private Shared Sub ImRahmen(Of T As PVscout.Dachzeichnung.BaseGestellsystem)(ByVal p_Hersteller As String, ByVal p_Flachdach As Boolean, ByVal p_Modul As String, ByVal p_Aktion As Action(Of FrmGestellsystem), ByVal p_Leeren As Action)
+    Friend Shared Sub ImRahmen(Of T As PVscout.Dachzeichnung.BaseGestellsystem)(ByVal p_Hersteller As String, ByVal p_Flachdach As Boolean, ByVal p_Modul As String, ByVal p_Aktion As Action(Of FrmGestellsystem), ByVal p_Leeren As Action)
         Dim ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "AH1Test_" & Guid.NewGuid().ToString("N"))
         Dim vorherPfad As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         Dim vorherProjekt = ModPVscout.g_projekt
@@ -91,7 +91,7 @@ Public Class AH1Test
         End Using
     End Function
 
-    Private Shared Sub LeereLANNELIA()
+    Friend Shared Sub LeereLANNELIA()
         ModDatenbankLANNELIA.getDatabaseSchraubenLANNELIA().Clear()
         ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA().Clear()
         ModDatenbankLANNELIA.getDatabase_LANNELIASchienentyp().Clear()

@@ -1,0 +1,84 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Issue 16, Welle 18 (cd1): die Stücklisten der Hersteller der Gruppe C mit verschalteten Modulen, wie BE1Test die des
+''' herstellerneutralen Systems: der Bildschirm im Auswahlrahmen baut das System (OK), die Dachzeichnung legt es, die Seite
+''' Stückliste zeigt seine Artikel aus den mitgelieferten Tabellen (Datenbank_&lt;Hersteller&gt;_*.dat).
+''' </summary>
+Public Class CD1Test
+
+    ''' <summary>
+    ''' Legt das System, das der Bildschirm baut (erstelleGestellsystemVonGUI(True)), auf das aktuelle Dach (Dach 1, 1800 x 1100 mm,
+    ''' ein gerahmtes Modul von 35 mm, eine Reihe aus 4 Modulen: 4 Felder zu je 2 Schienen) wie BE1Test: Seite Dachzeichnung,
+    ''' "Statik berechnen", verlassen, die Module verschaltet, Seite Stückliste; gibt deren Zeilen nach Artikelnummer zurück.
+    ''' </summary>
+    Private Shared Function Stueckliste(ByVal p_Rahmen As FrmGestellsystem) As Dictionary(Of String, ListViewItem)
+        Dim l_Dach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
+        l_Dach.ID = 1
+        ModPVscout.setzeSelektiertesDachID(1)
+        CType(l_Dach.PVModul, Galnelio.Artikel.PVModul).ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN
+        Dim l_System = p_Rahmen.Controls.OfType(Of Galnelio.IUserGestellsystemTyp)().Single().erstelleGestellsystemVonGUI(True)
+        l_Dach.BaseGestellsystem = l_System
+        l_Dach.Gestellsystem = l_System.IGestellsystem
+        l_Dach.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+            New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New Drawing.PointF(0, 0)), New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New Drawing.PointF(1800, 0)),
+            New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New Drawing.PointF(1800, 1100)), New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New Drawing.PointF(0, 1100))}
+        Using l_Start As New W18Start(), l_Hauptfenster As New FrmMain()
+            ModPVscout.g_dlgMain = l_Hauptfenster
+            ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+            l_Hauptfenster.initialisieren()
+            l_Hauptfenster.ShowUserCtrl("FrmDach", False)
+            Dim l_Seite = DirectCast(l_Hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+            l_Seite.Roof1.setDaten(l_Dach)
+            l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
+            l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
+            l_Seite.Roof1.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)
+            l_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
+            ModPVscout.g_projekt.Daecherliste.Clear()
+            ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
+            l_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
+            For Each l_Modul In l_Dach.ListePVModule
+                l_Modul.IstVerschaltet = True
+            Next
+            l_Hauptfenster.ShowUserCtrl("Stueckliste", False)
+            Return CType(l_Hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' IXRATEC Relay auf dem Ziegeldach: die Hakenliste des Bildschirms bietet den Haken "Relay 19" (Datenbank_IXRATEC_Haken.dat),
+    ''' OK baut Relay mit ihm; die Stückliste hat neben den Modulen seine Endklemme für 35 mm (ETX_35_mm, getEndKlemme), je Schiene 2:
+    ''' 16 (vorher brach sie am fehlenden Haken ab, ReLayEinlagig.getStueckliste, und zeigte nur die Module).
+    ''' </summary>
+    <Fact>
+    Public Sub IXRATEC_Relay_Stueckliste_hat_Haken_und_Klemmen()
+        AH1Test.ImRahmen(Of PVscout.BaseGestellsystem.IXRATEC)("IXRATEC", False, "M-1",
+            Sub(d)
+                Dim l_Zeilen = Stueckliste(d)
+                Assert.Equal("4", l_Zeilen("M-1").SubItems(4).Text)
+                Assert.Equal("16", l_Zeilen("ETX_35_mm").SubItems(4).Text)
+                Assert.Equal("Relay 19", DirectCast(ModPVscout.getAktuellesDach().Gestellsystem, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).Befestigungsmittel.Artikelnummer)
+            End Sub,
+            Sub()
+                ModDatenbankIXRATEC.getDatabaseHakenIXRATEC().Clear()
+                ModDatenbankIXRATEC.getDatabaseKlemmenIXRATEC().Clear()
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' LANNELIA einlagig auf dem Ziegeldach: das System findet seine Modulträgerschiene (LANNELIA_Microrailsystem_M_Kurzx, jetzt in
+    ''' Datenbank_LANNELIA_Schienentyp.dat); die Stückliste hat seine Endklemme 400215 aus der Klemmentabelle, 16 (vorher brach sie
+    ''' an der Schiene Nothing ab, ModDatenbankLANNELIA.ber).
+    ''' </summary>
+    <Fact>
+    Public Sub LANNELIA_Stueckliste_hat_ihre_Klemmen()
+        AH1Test.ImRahmen(Of PVscout.BaseGestellsystem.LANNELIA)("LANNELIA", False, "M-1",
+            Sub(d)
+                Dim l_Zeilen = Stueckliste(d)
+                Assert.Equal("4", l_Zeilen("M-1").SubItems(4).Text)
+                Assert.Equal("16", l_Zeilen("400215").SubItems(4).Text)
+            End Sub, AddressOf AH1Test.LeereLANNELIA)
+    End Sub
+
+End Class
