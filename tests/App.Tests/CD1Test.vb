@@ -81,4 +81,38 @@ Public Class CD1Test
             End Sub, AddressOf AH1Test.LeereLANNELIA)
     End Sub
 
+    ''' <summary>
+    ''' LANNELIA zweilagig auf dem Sparrendach von HerstellerGruppeBCTest (Sparren bei 20, 80, 140 cm; sein einlagiges System legt dort zwei
+    ''' Schienen von 130 cm und vier Haken): unter den Modulschienen (kurze Microrail) liegen zwei Grundschienen (lange Microrail) auf den
+    ''' Sparren bei 20 und 80 cm, so hoch wie das Modul; die vier Haken sitzen auf ihnen, die Modulschienen stehen um den Endklemmabstand
+    ''' des zweilagigen Systems (3,3 cm) über.
+    ''' </summary>
+    <Fact>
+    Public Sub LANNELIA_Zweilagig_legt_Grundschienen_auf_die_Sparren()
+        Dim l_Vorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Try
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "CD1Test_" & Guid.NewGuid().ToString("N")))
+            ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA().Clear()
+            Dim l_Basis As New PVscout.BaseGestellsystem.LANNELIA()
+            l_Basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem, HerstellerGruppeBCTest.Modul(), 0.5D, 0.85D, 30D, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False, New Global.LANNELIA.Artikel.Haken(), Nothing)
+            Dim l_System = DirectCast(l_Basis.IGestellsystem, PVscout.Gestellsystem.LANNELIA.ZweilagigesKlemmsystem)
+            l_System.ModulTraegerschienentyp = New Global.LANNELIA.Typ.Schienentyp(HerstellerGruppeBCTest.Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "LANNELIA_Microrailsystem_M_Kurzx", "Icon")
+            l_System.GrundTraegerschienentyp = New Global.LANNELIA.Typ.Schienentyp(HerstellerGruppeBCTest.Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "LANNELIA_Microrailsystem_M_Lang", "Icon")
+            Using l_Fenster As New Form()
+                Dim l_Dach As Galnelio.Dachzeichnung.RoofElemente = Nothing
+                Dim l_Bedarf = HerstellerGruppeBCTest.LegeGestell(l_Fenster, l_Basis, l_Dach)
+                Dim l_Grund = l_Dach.ListeSchienen.FindAll(Function(r) r.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Grundschiene)
+                Assert.Equal({19.0F, 79.0F}, l_Grund.Select(Function(r) r.Left_cm).ToArray())
+                Assert.All(l_Grund, Sub(r) Assert.Equal(New Drawing.SizeF(10, 60), r.RailSize))
+                Dim l_Modulschienen = l_Dach.ListeSchienen.FindAll(Function(r) r.ArtDerSchiene <> Galnelio.Dachzeichnung.enumArtDerSchiene.Grundschiene)
+                Assert.Equal({47.0F, 83.0F}, l_Modulschienen.Select(Function(r) r.Top_cm).ToArray())
+                Assert.All(l_Modulschienen, Sub(r) Assert.Equal(130.6F, r.RailSize.Width, 3))
+                Assert.Equal(4, l_Bedarf.AnzahlBefestigungsmittel_St)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_Vorher)
+            ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA().Clear()
+        End Try
+    End Sub
+
 End Class
