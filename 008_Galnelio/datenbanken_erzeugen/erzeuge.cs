@@ -405,6 +405,23 @@ class Erzeuge
             typen.Add(new global::Lanvotra.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil },
                 new Galnelio.Datentypen.ArtikelText(b, b, b, b, b, string.Empty), false, b, b));
         Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
+
+        // cd1 (issue 16): Haken und Schrauben baut erzeugeBefestigungsmittel/erzeugeSchraube aus Ressourcen, die nur ihren
+        // Namen halten: der Haken "Standard" und die Holzschraube "Standard", die der GestellsystemManager jedem Schrägdach
+        // gibt, und die Schrauben, die die Stückliste nennt (BasisGestellLanvotra: 73000808 und 73000971 je Haken,
+        // getSchraubeRahmenKlemmen: RT009351-1, 73001655, SCHRAUBE_45_50 je Klemme nach Modulhöhe).
+        Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Artikel.Haken>>.startSerialize(z, new List<global::Lanvotra.Artikel.Haken> {
+            Haken(new global::Lanvotra.Artikel.Haken(), "Standard", "Lanvotra", Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ,
+                  Galnelio.Typ.Dacheindeckung.MOENCH_NONNE, Galnelio.Typ.Dacheindeckung.SCHIEFER, Galnelio.Typ.Dacheindeckung.WELLETERNIT) }, XT.XML, false);
+        var schrauben = new List<global::Lanvotra.Artikel.Schraube>();
+        foreach (var nr in new[] { "Standard", "73000808", "73000971", "RT009351-1", "73001655", "SCHRAUBE_45_50" })
+        {
+            var sc = Artikel(new global::Lanvotra.Artikel.Schraube(), nr, nr);
+            sc.Hersteller = "Lanvotra"; sc.Verpackungseinheit = 1;
+            if (nr == "Standard") sc.Schraubentyp = global::Lanvotra.Artikel.Schraube.enumSchraubenTyp.HolzSchraube;
+            schrauben.Add(sc);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
     }
     // be1 (issue 18): die Artikel des herstellerneutralen Gestellsystems (MelvaTo_OneFitsAll.berechneStueckliste), die es
     // unter ihren Artikelnummern (Galnelio.Typ.Artikeltyp) in den allgemeinen Tabellen sucht: die Schiene als Meterware

@@ -82,6 +82,26 @@ Public Class CD1Test
     End Sub
 
     ''' <summary>
+    ''' Lanvotra einlagig auf dem Ziegeldach: die Hakenliste des Bildschirms bietet den Haken "Standard" (Datenbank_Lanvotra_Haken.dat), OK
+    ''' baut das System mit ihm; die Stückliste hat die Rahmenschraube der Endklemmen (getSchraubeRahmenKlemmen: RT009351-1), je Endklemme
+    ''' eine: 16 (vorher hatte sie keine Zeile des Gestells).
+    ''' </summary>
+    <Fact>
+    Public Sub Lanvotra_Stueckliste_hat_die_Rahmenschrauben()
+        AH1Test.ImRahmen(Of PVscout.BaseGestellsystem.Lanvotra)("Lanvotra", False, "M-1",
+            Sub(d)
+                Dim l_Zeilen = Stueckliste(d)
+                Assert.Equal("16", l_Zeilen("RT009351-1").SubItems(4).Text)
+                Assert.Equal("Standard", DirectCast(ModPVscout.getAktuellesDach().BaseGestellsystem, PVscout.BaseGestellsystem.Lanvotra).Dachhaken.Artikelnummer)
+            End Sub,
+            Sub()
+                ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp().Clear()
+                ModDatenbankLanvotra.getDatabaseHakenLanvotra().Clear()
+                ModDatenbankLanvotra.getDatabaseSchraubenLanvotra().Clear()
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' LANNELIA zweilagig auf dem Sparrendach von HerstellerGruppeBCTest (Sparren bei 20, 80, 140 cm; sein einlagiges System legt dort zwei
     ''' Schienen von 130 cm und vier Haken): unter den Modulschienen (kurze Microrail) liegen zwei Grundschienen (lange Microrail) auf den
     ''' Sparren bei 20 und 80 cm, so hoch wie das Modul; die vier Haken sitzen auf ihnen, die Modulschienen stehen um den Endklemmabstand
