@@ -46,6 +46,7 @@ class Erzeuge
         erzeugeNeutralesGestellsystem(z);
         erzeugeMiveTro(z);
         erzeugeRALLATIX(z);
+        erzeugeIXRATEC(z);
     }
 
     // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
@@ -213,6 +214,11 @@ class Erzeuge
             new Galnelio.Datentypen.ArtikelText("Alu-Trägerschiene", "", "", "", "", ""), false, "AluTraegerschiene", "AluTraegerschiene"));
         typen.Add(new global::LANNELIA.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Basisprofil },
             new Galnelio.Datentypen.ArtikelText("Kassette Alu Mittel einlagig", "", "", "", "", ""), false, "KassetteAluMittelEinlagig", "KassetteAluMittelEinlagig"));
+        // cd1: die zwei Modulträgerschienen, die das System unter ihrer Bezeichnung sucht (BaseGestellsystem.LANNELIA.erzeugeIGestellsystem);
+        // ohne sie ist sein Schienentyp Nothing, und seine Stückliste bricht ab (ModDatenbankLANNELIA.ber).
+        foreach (var b in new[] { "LANNELIA_Microrailsystem_M_Kurzx", "LANNELIA_Microrailsystem_M_Lang" })
+            typen.Add(new global::LANNELIA.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil },
+                new Galnelio.Datentypen.ArtikelText(b, "", "", "", "", ""), false, b, b));
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
@@ -417,6 +423,23 @@ class Erzeuge
             typen.Add(new global::Lanvotra.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil },
                 new Galnelio.Datentypen.ArtikelText(b, b, b, b, b, string.Empty), false, b, b));
         Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
+
+        // cd1 (issue 16): Haken und Schrauben baut erzeugeBefestigungsmittel/erzeugeSchraube aus Ressourcen, die nur ihren
+        // Namen halten: der Haken "Standard" und die Holzschraube "Standard", die der GestellsystemManager jedem Schrägdach
+        // gibt, und die Schrauben, die die Stückliste nennt (BasisGestellLanvotra: 73000808 und 73000971 je Haken,
+        // getSchraubeRahmenKlemmen: RT009351-1, 73001655, SCHRAUBE_45_50 je Klemme nach Modulhöhe).
+        Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Artikel.Haken>>.startSerialize(z, new List<global::Lanvotra.Artikel.Haken> {
+            Haken(new global::Lanvotra.Artikel.Haken(), "Standard", "Lanvotra", Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ,
+                  Galnelio.Typ.Dacheindeckung.MOENCH_NONNE, Galnelio.Typ.Dacheindeckung.SCHIEFER, Galnelio.Typ.Dacheindeckung.WELLETERNIT) }, XT.XML, false);
+        var schrauben = new List<global::Lanvotra.Artikel.Schraube>();
+        foreach (var nr in new[] { "Standard", "73000808", "73000971", "RT009351-1", "73001655", "SCHRAUBE_45_50" })
+        {
+            var sc = Artikel(new global::Lanvotra.Artikel.Schraube(), nr, nr);
+            sc.Hersteller = "Lanvotra"; sc.Verpackungseinheit = 1;
+            if (nr == "Standard") sc.Schraubentyp = global::Lanvotra.Artikel.Schraube.enumSchraubenTyp.HolzSchraube;
+            schrauben.Add(sc);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
     }
     // be1 (issue 18): die Artikel des herstellerneutralen Gestellsystems (MelvaTo_OneFitsAll.berechneStueckliste), die es
     // unter ihren Artikelnummern (Galnelio.Typ.Artikeltyp) in den allgemeinen Tabellen sucht: die Schiene als Meterware
@@ -486,5 +509,29 @@ class Erzeuge
         nutenstein.Hersteller = "RALLATIX"; nutenstein.Verpackungseinheit = 1;
         Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Artikel.Unterkonstruktion>>.startSerialize(z,
             new List<global::RALLATIX.Artikel.Unterkonstruktion> { nutenstein }, XT.ORGINAL, false);
+    }
+
+    // cd1 (issue 16): IXRATEC (ModDatenbankIXRATEC) baut Haken und Klemmen aus Tabellen in den Ressourcen, die hier nur
+    // ihren Namen halten: die Haken, die der GestellsystemManager für Relay nennt ("Relay 19" für die übrigen
+    // Schrägdach-Eindeckungen, "Blechfalz", "Kalzip"), und die Klemmen, die getEndKlemme/getMittelKlemme für gerahmte
+    // Module nennen (THEndklemme: ETX_25_mm, ETX_35_mm End-, ETZ_25_mm, ETZ_35_mm Mittelklemmen), wie erzeugeKlemmen sie baut.
+    static void erzeugeIXRATEC(string z)
+    {
+        Galnelio.Helper.XML.Serialisation<List<global::IXRATEC.Artikel.Haken>>.startSerialize(z, new List<global::IXRATEC.Artikel.Haken> {
+            Haken(new global::IXRATEC.Artikel.Haken(), "Relay 19", "IXRATEC", Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, Galnelio.Typ.Dacheindeckung.BIBERSCHWANZ,
+                  Galnelio.Typ.Dacheindeckung.MOENCH_NONNE, Galnelio.Typ.Dacheindeckung.SCHIEFER, Galnelio.Typ.Dacheindeckung.WELLETERNIT),
+            Haken(new global::IXRATEC.Artikel.Haken(), "Blechfalz", "IXRATEC", Galnelio.Typ.Dacheindeckung.BLECHFALZ),
+            Haken(new global::IXRATEC.Artikel.Haken(), "Kalzip", "IXRATEC", Galnelio.Typ.Dacheindeckung.KALZIPDACH) }, XT.XML, false);
+        var klemmen = new List<global::IXRATEC.Artikel.Klemme>();
+        foreach (var nr in new[] { global::IXRATEC.Typ.THEndklemme.ETX_25_mm, global::IXRATEC.Typ.THEndklemme.ETX_35_mm, global::IXRATEC.Typ.THEndklemme.ETZ_25_mm, global::IXRATEC.Typ.THEndklemme.ETZ_35_mm })
+        {
+            var k = Artikel(new global::IXRATEC.Artikel.Klemme(), nr, nr);
+            k.Hersteller = "IXRATEC"; k.Verpackungseinheit = 1;
+            k.KlemmenArt = nr.StartsWith("ETX") ? Galnelio.Typ.KlemmenArt.ENDKLEMME : Galnelio.Typ.KlemmenArt.MITTELKLEMME;
+            k.RahmenArt = Galnelio.Typ.PVModulrahmen.RAHMEN;
+            k.MinModulDicke_mm = 30; k.MaxModulDicke_mm = 50; k.AbstandPVModule_mm = 20;
+            klemmen.Add(k);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::IXRATEC.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
     }
 }
