@@ -151,6 +151,12 @@ Partial Public Class FrmVerkabelung
 		' The part of the control name after the separator is the row index in the list.
 		setEmCtrlItem(l_emCtrl, CType(p_emCtrlKabelstreckenListe.Items(CInt(Split(CType(sender, TextBoxMaskedLanguage).Name, STR_SEPARATOR)(1))).Tag, Verkabelung.Strecke).getKabel)
 
+		' Die Länge der Strecke in ihre Zelle (wie setEmCtrlName die Wahl einer Liste), aus der
+		' setSpannungsabfallUndEnergieverluste sie liest; dann Spannungsfall und Verluste der Zeile, wie bei
+		' der Längenauswahl konfektionierter Kabel.
+		l_emCtrl.ItemToWriteText.Text = DOKS_NUMBERS(CType(sender, TextBoxMaskedLanguage).Text).ToString()
+		setSpannungsabfallUndEnergieverluste(l_emCtrl, CType(l_emCtrl.Item.Tag, Verkabelung.Strecke).DachID)
+
 	End Sub
 
 	Private Sub tbKabellaenge_Leave(sender As Object, e As System.EventArgs)

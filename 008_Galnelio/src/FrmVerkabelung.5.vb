@@ -99,7 +99,7 @@ Partial Public Class FrmVerkabelung
             If Not Me.lvKabelstrecken.Items(index).Bounds.Top = p_emCtrl.ItemToWriteText.Bounds.Top _
                 Then Continue For
 
-            ' Columns: 1 is length, 2 is route number, 4 is voltage drop, 5 is energy loss;
+            ' Columns: 1 is length, 2 the cross-section, 4 is voltage drop, 5 is energy loss;
             ' non-numeric text makes CDec throw.
             streckenNummer = CDec(Me.lvKabelstrecken.Items(index).SubItems(2).Text)
             kabellaenge = CDec(Me.lvKabelstrecken.Items(index).SubItems(1).Text)
@@ -117,9 +117,9 @@ Partial Public Class FrmVerkabelung
 
         For streckenIndex As Integer = 0 To m_arrKabelstrecken.Count - 1
 
-            ' Routes are matched by Nummer, not by row position. A DachID missing from the maps
-            ' throws.
-            If Not CDbl(m_arrKabelstrecken(streckenIndex).Nummer) = CDbl(streckenNummer) Then Continue For
+            ' Routes are matched by the cross-section in column 2 (the losses per metre depend on it
+            ' alone), not by row position. A DachID missing from the maps throws.
+            If Not m_arrKabelstrecken(streckenIndex).getQuerschnitt() = streckenNummer Then Continue For
 
             'Spannung pro Kabelstrecke
             If m_arrSpannungsabfaelle(p_DachID)(streckenIndex) * kabellaenge * 100 > 1 Then
@@ -129,10 +129,10 @@ Partial Public Class FrmVerkabelung
             End If
 
             ' The shown percentage is capped at 100.
-            itemSpannung.Text = Math.Min(m_arrSpannungsabfaelle(p_DachID)(streckenIndex) * kabellaenge * 100, 100).ToString(",") & ""
+            itemSpannung.Text = Math.Min(m_arrSpannungsabfaelle(p_DachID)(streckenIndex) * kabellaenge * 100, 100).ToString("#,##0.00") & ""
 
             'Energie pro Kabelstrecke
-            itemEnergie.Text = (m_arrEnergieverluste(p_DachID)(streckenIndex) * kabellaenge).ToString(",") & ""
+            itemEnergie.Text = (m_arrEnergieverluste(p_DachID)(streckenIndex) * kabellaenge).ToString("#,##0.00") & ""
 
         Next
 
