@@ -319,6 +319,8 @@ class Erzeuge
         var w = new PVscout.Artikel.Wechselrichter();
         w.Artikelnummer = nummer;
         w.Bezeichnung = bezeichnung;
+        // ch1 (issue 18): die Beschreibung, unter der die Seiten ihn zeigen und wählen (getBeschreibung1), wie bei den Modulen
+        w.Beschreibung1 = new Galnelio.Datentypen.ArtikelText(bezeichnung, bezeichnung);
         w.Hersteller = "Allgemein";
         w.HerstellerID = "ALG";
         w.Aktiv = true;

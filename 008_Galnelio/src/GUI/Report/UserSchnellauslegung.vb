@@ -160,9 +160,9 @@ Public Class UserSchnellauslegung
         'items checked wenn vorhanden in projekt
         If ModPVscout.g_projekt.SchnellauslegungPVMArtNr.Count > 0 Then
             For Each l_lvl As System.Windows.Forms.ListViewItem In Me.lvPVModule.Items
-                ' _Artikelnummer is read late-bound from the Tag and compared as a string with the
+                ' Artikelnummer is read late-bound from the Tag and compared as a string with the
                 ' stored article numbers.
-                If ModPVscout.g_projekt.SchnellauslegungPVMArtNr.Contains(CStr(l_lvl.Tag._Artikelnummer)) Then
+                If ModPVscout.g_projekt.SchnellauslegungPVMArtNr.Contains(CStr(l_lvl.Tag.Artikelnummer)) Then
                     l_lvl.Checked = True
                 End If
             Next
@@ -237,7 +237,7 @@ Public Class UserSchnellauslegung
     Private Sub setCheckedPVModule()
 
         For Each l_lvl As System.Windows.Forms.ListViewItem In Me.lvPVModule.Items
-            If ModPVscout.g_projekt.SchnellauslegungPVMArtNr.Contains(CStr(l_lvl.Tag._Artikelnummer)) Then
+            If ModPVscout.g_projekt.SchnellauslegungPVMArtNr.Contains(CStr(l_lvl.Tag.Artikelnummer)) Then
                 l_lvl.Checked = True
             End If
         Next
