@@ -32,9 +32,10 @@ Public Class CH1Test
                     seite.cbWRHersteller.SelectedItem = "Allgemein"
                     Dim wr As PVscout.Artikel.Wechselrichter = seite.cbWRTyp.Items.OfType(Of PVscout.Artikel.Wechselrichter)().First()
                     seite.cbWRTyp.SelectedItem = wr
-                    Assert.Equal("M-300", CType(Assert.Single(seite.lvPVModule.Items.Cast(Of Windows.Forms.ListViewItem)()).Tag, Galnelio.Artikel.PVModul).Artikelnummer)
+                    Dim angehakt = Function() seite.lvPVModule.Items.Cast(Of Windows.Forms.ListViewItem)().Where(Function(z) z.Checked).Select(Function(z) CType(z.Tag, Galnelio.Artikel.PVModul).Artikelnummer).ToArray()
+                    Dim zeile = seite.lvPVModule.Items.Cast(Of Windows.Forms.ListViewItem)().Single(Function(z) CType(z.Tag, Galnelio.Artikel.PVModul).Artikelnummer = "M-300")
                     Assert.False(seite.buPrintPreview.Enabled)
-                    seite.lvPVModule.Items(0).Checked = True
+                    zeile.Checked = True
                     Assert.True(seite.buPrintPreview.Enabled AndAlso seite.buPrint.Enabled)
 
                     hauptfenster.ShowUserCtrl("Preiskalkulation", False)
@@ -42,7 +43,7 @@ Public Class CH1Test
                     Assert.Equal({"M-300"}, ModPVscout.g_projekt.SchnellauslegungPVMArtNr.ToArray())
                     hauptfenster.ShowUserCtrl("GUI.Report.UserSchnellauslegung", False)
                     Assert.Same(wr, seite.cbWRTyp.SelectedItem)
-                    Assert.True(seite.lvPVModule.Items(0).Checked)
+                    Assert.Equal({"M-300"}, angehakt())
                 End Using
             Finally
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", vorher)
