@@ -93,6 +93,33 @@ Public Class BE1Test
     End Sub
 
     ''' <summary>
+    ''' Was die Stücklisten-Tests teilen: 4 Module hochkant ab (p_X, p_Y) cm auf die Zeichnung der Seite, "Statik berechnen"
+    ''' der Menüleiste (ihr Hinweis vorher wird bestätigt), das Dach als Dach des Projekts, die Seite verlassen (sie schreibt
+    ''' die Zeichnung ins Dach, SaveMe), die Module verschaltet (wie der Entwurf, die Strangverschaltung, sie markiert), dann die
+    ''' Seite Stückliste, die ihre Liste neu rechnet.
+    ''' </summary>
+    Friend Shared Function ZurStueckliste(ByVal p_Hauptfenster As FrmMain, ByVal p_Seite As GUI.PVGenerator.UserDachZeichnung, ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung,
+                                          ByVal p_X As Integer, ByVal p_Y As Integer) As GUI.Warenkorb.UserStueckliste
+        p_Seite.Roof1.RoofElemente.AddModulAb(p_X, p_Y, 4, 1, True, -1, True)
+        Using l_Hinweise As New Timer With {.Interval = 200}
+            AddHandler l_Hinweise.Tick, Sub()
+                                            Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
+                                            If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
+                                        End Sub
+            l_Hinweise.Start()
+            p_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
+        End Using
+        ModPVscout.g_projekt.Daecherliste.Clear()
+        ModPVscout.g_projekt.Daecherliste.Add(p_Dach)
+        p_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
+        For Each l_Modul In p_Dach.ListePVModule
+            l_Modul.IstVerschaltet = True
+        Next
+        p_Hauptfenster.ShowUserCtrl("Stueckliste", False)
+        Return CType(p_Hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste)
+    End Function
+
+    ''' <summary>
     ''' Die Stückliste eines Entwurfs mit dem herstellerneutralen Gestellsystem (MelvaTo_OneFitsAll), wie die Seite
     ''' Stückliste sie zeigt: ein Satteldach (Sparren) mit 4 Modulen M-1 hochkant, "Statik berechnen" legt 8 Schienen von
     ''' 2,34 m, die Module sind verschaltet (wie die Strangverschaltung sie markiert), die Zeichnung schreibt ihre Daten ins
@@ -141,26 +168,7 @@ Public Class BE1Test
                 l_Seite.Roof1.setDaten(l_Dach)
                 l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
                 l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
-                l_Seite.Roof1.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)
-                Using l_Hinweise As New Timer With {.Interval = 200}
-                    AddHandler l_Hinweise.Tick, Sub()
-                                                    Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                                    If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                                End Sub
-                    l_Hinweise.Start()
-                    l_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-                End Using
-                ModPVscout.g_projekt.Daecherliste.Clear()
-                ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
-                ' die Seite verlassen: sie schreibt die Zeichnung ins Dach (SaveMe); dann verschaltet der Entwurf die Module
-                l_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
-                For Each l_Modul In l_Dach.ListePVModule
-                    l_Modul.IstVerschaltet = True
-                Next
-
-                l_Hauptfenster.ShowUserCtrl("Stueckliste", False)
-
-                Dim l_Zeilen = CType(l_Hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
+                Dim l_Zeilen = ZurStueckliste(l_Hauptfenster, l_Seite, l_Dach, 0, 110).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
                 Assert.Equal({"AluSchieneLang", "KlemmeMittel", "KlemmeMontageplatte", "M-1"}, l_Zeilen.Keys.OrderBy(Function(k) k, StringComparer.Ordinal).ToArray())
                 Assert.Equal("4", l_Zeilen("M-1").SubItems(4).Text)
                 Assert.Equal("16", l_Zeilen("KlemmeMontageplatte").SubItems(4).Text)

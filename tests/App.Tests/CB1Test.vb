@@ -29,20 +29,7 @@ Public Class CB1Test
             l_Seite.Roof1.setDaten(l_Dach)
             l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
             l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
-            l_Seite.Roof1.RoofElemente.AddModulAb(50, 350, 4, 1, True, -1, True)
-            Using l_Hinweise As New Timer With {.Interval = 200}
-                AddHandler l_Hinweise.Tick, Sub()
-                                                Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                                If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                            End Sub
-                l_Hinweise.Start()
-                l_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-            End Using
-            l_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
-            For Each l_Modul In l_Dach.ListePVModule
-                l_Modul.IstVerschaltet = True
-            Next
-            l_Hauptfenster.ShowUserCtrl("Stueckliste", False)
+            BE1Test.ZurStueckliste(l_Hauptfenster, l_Seite, l_Dach, 50, 350)
             Return ModPVscout.g_projekt.getStuecklisteByID(-1, -1)
         End Using
     End Function

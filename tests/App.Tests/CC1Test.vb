@@ -9,7 +9,7 @@ Imports Xunit
 Public Class CC1Test
 
     ''' <summary>
-    ''' Ein Dach (18 m x 11 m) der gegebenen Art im Hauptfenster; im Schritt "Dachhaken" (FrmGestellsystem, gezeigt, wie die
+    ''' Ein Dach (1,8 m x 1,1 m) der gegebenen Art im Hauptfenster; im Schritt "Dachhaken" (FrmGestellsystem, gezeigt, wie die
     ''' Navigation ihn öffnet) der Hersteller T gewählt und OK; 4 Module M-1 (35 mm) gelegt, "Statik berechnen", die Seite
     ''' verlassen, die Module verschaltet (wie BE1Test), dann die Seite Stückliste: ihre Zeilen (Artikelnummer, Anzahl).
     ''' Die Tabellen Datenbank_&lt;p_Hersteller&gt;_*.dat werden wie bei der Installation kopiert; p_Leeren leert die
@@ -17,77 +17,46 @@ Public Class CC1Test
     ''' </summary>
     Friend Shared Function Stueckliste(Of T As PVscout.Dachzeichnung.BaseGestellsystem)(ByVal p_Dachart As Galnelio.Typ.Dachart, ByVal p_Eindeckung As Galnelio.Typ.Dacheindeckung,
                                                                                      ByVal p_Hersteller As String, ByVal p_Leeren As Action) As Dictionary(Of String, String)
-        Dim l_Ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "CC1Test_" & Guid.NewGuid().ToString("N"))
-        Dim l_PfadVorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Try
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_Ordner)
-            Dim l_Datenbank As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
-            IO.Directory.CreateDirectory(l_Datenbank)
-            Dim l_Quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            Do Until IO.Directory.Exists(IO.Path.Combine(l_Quelle.FullName, "008_Galnelio/data/Datenbank"))
-                l_Quelle = l_Quelle.Parent
-            Loop
-            For Each l_Datei In IO.Directory.GetFiles(IO.Path.Combine(l_Quelle.FullName, "008_Galnelio/data/Datenbank"), "Datenbank_" & p_Hersteller & "_*.dat")
-                IO.File.Copy(l_Datei, l_Datenbank & IO.Path.GetFileName(l_Datei))
-            Next
-            p_Leeren()
-            Using l_Start As New W18Start(), l_Hauptfenster As New FrmMain()
-                ModPVscout.g_projekt = New Projekt()
-                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
-                ModPVscout.g_projekt.GelaendeKategorie = Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_2
-                ModPVscout.g_projekt.Schneelastzone = Galnelio.Standort.Typ.Schneelastzone.SLZ_DE_2
-                ModPVscout.g_dlgMain = l_Hauptfenster
-                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
-                l_Hauptfenster.initialisieren()
-                l_Hauptfenster.ShowUserCtrl("FrmDach", False)
-                Dim l_Seite = DirectCast(l_Hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-                Dim l_Dach As New PVscout.Dachzeichnung.DatenDachzeichnung() With {.ID = 1, .Dachart = p_Dachart, .DachNeigung_grad = If(p_Dachart = Galnelio.Typ.Dachart.FLACHDACH, 0, 30),
-                    .Dacheindeckung = p_Eindeckung, .DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH,
-                    .PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D},
-                    .ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
-                        New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New Drawing.PointF(0, 0)), New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New Drawing.PointF(1800, 0)),
-                        New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New Drawing.PointF(1800, 1100)), New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New Drawing.PointF(0, 1100))}}
-                ModPVscout.g_projekt.Daecherliste.Clear()
-                ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
-                ModPVscout.setzeSelektiertesDachID(l_Dach.ID)
-                l_Seite.Roof1.setDaten(l_Dach)
-                l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
-                l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
+        Dim l_Zeilen As Dictionary(Of String, String) = Nothing
+        CA1Test.MitTabellen(p_Hersteller, p_Leeren,
+            Sub()
+                Using l_Start As New W18Start(), l_Hauptfenster As New FrmMain()
+                    ModPVscout.g_projekt = New Projekt()
+                    ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                    ModPVscout.g_projekt.GelaendeKategorie = Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_2
+                    ModPVscout.g_projekt.Schneelastzone = Galnelio.Standort.Typ.Schneelastzone.SLZ_DE_2
+                    ModPVscout.g_dlgMain = l_Hauptfenster
+                    ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                    l_Hauptfenster.initialisieren()
+                    l_Hauptfenster.ShowUserCtrl("FrmDach", False)
+                    Dim l_Seite = DirectCast(l_Hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                    Dim l_Dach As New PVscout.Dachzeichnung.DatenDachzeichnung() With {.ID = 1, .Dachart = p_Dachart, .DachNeigung_grad = If(p_Dachart = Galnelio.Typ.Dachart.FLACHDACH, 0, 30),
+                        .Dacheindeckung = p_Eindeckung, .DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH,
+                        .PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D},
+                        .ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                            New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New Drawing.PointF(0, 0)), New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New Drawing.PointF(1800, 0)),
+                            New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New Drawing.PointF(1800, 1100)), New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New Drawing.PointF(0, 1100))}}
+                    ModPVscout.g_projekt.Daecherliste.Clear()
+                    ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
+                    ModPVscout.setzeSelektiertesDachID(l_Dach.ID)
+                    l_Seite.Roof1.setDaten(l_Dach)
+                    l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
+                    l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
 
-                Using l_Dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), l_Hauptfenster), FrmGestellsystem)
-                    ModPVscout.addHandlerToWindowsForm(l_Dialog)
-                    l_Dialog.setAktiv()
-                    l_Dialog.Show()
-                    l_Dialog.comboGestellsystemHersteller.SelectedItem = l_Dialog.comboGestellsystemHersteller.Items.OfType(Of T)().Single()
-                    GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Dialog, {Nothing, EventArgs.Empty})
-                    ModPVscout.removeHandlerToWindowsForm(l_Dialog)
-                End Using
-                Assert.IsType(Of T)(l_Dach.BaseGestellsystem)
+                    Using l_Dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), l_Hauptfenster), FrmGestellsystem)
+                        ModPVscout.addHandlerToWindowsForm(l_Dialog)
+                        l_Dialog.setAktiv()
+                        l_Dialog.Show()
+                        l_Dialog.comboGestellsystemHersteller.SelectedItem = l_Dialog.comboGestellsystemHersteller.Items.OfType(Of T)().Single()
+                        GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Dialog, {Nothing, EventArgs.Empty})
+                        ModPVscout.removeHandlerToWindowsForm(l_Dialog)
+                    End Using
+                    Assert.IsType(Of T)(l_Dach.BaseGestellsystem)
 
-                l_Seite.Roof1.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)
-                Using l_Hinweise As New Timer With {.Interval = 200}
-                    AddHandler l_Hinweise.Tick, Sub()
-                                                    Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                                    If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                                End Sub
-                    l_Hinweise.Start()
-                    l_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
+                    l_Zeilen = BE1Test.ZurStueckliste(l_Hauptfenster, l_Seite, l_Dach, 0, 110).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text, Function(z) z.SubItems(4).Text)
                 End Using
-                l_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
-                For Each l_Modul In l_Dach.ListePVModule
-                    l_Modul.IstVerschaltet = True
-                Next
-                l_Hauptfenster.ShowUserCtrl("Stueckliste", False)
-                Return CType(l_Hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text, Function(z) z.SubItems(4).Text)
-            End Using
-        Finally
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_PfadVorher)
-            p_Leeren()
-            Try
-                IO.Directory.Delete(l_Ordner, True)
-            Catch
-            End Try
-        End Try
+            End Sub)
+        Return l_Zeilen
     End Function
 
     Private Shared Sub MiveTroLeeren()

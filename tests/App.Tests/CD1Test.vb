@@ -33,16 +33,7 @@ Public Class CD1Test
             l_Seite.Roof1.setDaten(l_Dach)
             l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
             l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
-            l_Seite.Roof1.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)
-            l_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-            ModPVscout.g_projekt.Daecherliste.Clear()
-            ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
-            l_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
-            For Each l_Modul In l_Dach.ListePVModule
-                l_Modul.IstVerschaltet = True
-            Next
-            l_Hauptfenster.ShowUserCtrl("Stueckliste", False)
-            Return CType(l_Hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
+            Return BE1Test.ZurStueckliste(l_Hauptfenster, l_Seite, l_Dach, 0, 110).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
         End Using
     End Function
 
