@@ -76,11 +76,13 @@ Partial Public Class Projekt
         ' the running application.
         m_ProductVersion = New Version("1.0.0.0")
         m_ProductName = Application.ProductName
-        ' Every new project starts with exactly one roof drawing with the ID 1, as the default roof elsewhere.
+        ' Every new project starts with exactly one roof drawing with a fresh ID (the roof number counter, as a new roof
+        ' gets in neuesDachErstellen); it is the chosen roof, so the Spitzenleistung page draws it (its drawing keeps the ID).
         Dim ADachzeichnung As New DatenDachzeichnung
         ADachzeichnung.Bezeichnung = "Dach"
-        ADachzeichnung.ID = 1
+        ADachzeichnung.ID = ModPVscout.getNextID()
         Daecher.Add(ADachzeichnung)
+        ModPVscout.setzeSelektiertesDachID(ADachzeichnung.ID)
         ' The drawing is added first and then emptied, so the new project has a roof drawing with
         ' no roof areas.
         ADachzeichnung.Dachflaechen.Clear()

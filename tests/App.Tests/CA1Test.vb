@@ -30,7 +30,7 @@ Public Class CA1Test
     ''' <summary>
     ''' Renvotro auf dem Pultdach der Seite (Ziegel, Sparren): das einlagige System mit dem Haken Triton; das Füllen legt 40 Module,
     ''' die Kopie des Rückgängig-Schritts hat den Haken wieder (gelesen über das Typ-Attribut), "Statik berechnen" legt 8 Schienen.
-    ''' Mit verschalteten Modulen zeigt die Seite Stückliste Renvotros Mittelklemme der Tabelle und die Zylinderkopfschrauben der
+    ''' Mit verschalteten Modulen zeigt die Seite Stückliste die Module (das Dach der Seite ist das Projektdach mit dessen ID), Renvotros Mittelklemme der Tabelle und die Zylinderkopfschrauben der
     ''' Klemmen je Modulhöhe (35 mm: 13021046 zur Mittelklemme, 13021118 zu den Endklemmen, deren Klemme die Tabelle nicht führt);
     ''' Schienen und Haken fehlen: die Schienenartikel sucht Renvotro unter verborgenen Namen, Haken setzt es nur auf Sparren, die
     ''' das Dach der Zeichnung nicht hat.
@@ -56,7 +56,7 @@ Public Class CA1Test
                     Next
                     hauptfenster.ShowUserCtrl("Stueckliste", False)
                     Dim l_Zeilen = CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().Select(Function(z) z.SubItems(1).Text & " " & z.SubItems(4).Text)
-                    Assert.Equal({"13021046 72", "13021118 16", "KMAMontageklammer 72"}, l_Zeilen.OrderBy(Function(z) z, StringComparer.Ordinal).ToArray())
+                    Assert.Equal({"13021046 72", "13021118 16", "KMAMontageklammer 72", "PV-GM-400M 40"}, l_Zeilen.OrderBy(Function(z) z, StringComparer.Ordinal).ToArray())
                 End Sub))
     End Sub
 

@@ -327,7 +327,15 @@ Namespace PVscout.Dachzeichnung
         End Property
 
         Public Property DachNummer As Integer
+        ''' <summary>The roof's number as ModPVscout.neuesDachErstellen/kopiereDach give and select it: its ID.</summary>
         Public Property NummerIntern As Integer
+            Get
+                Return Me.ID
+            End Get
+            Set(value As Integer)
+                Me.ID = value
+            End Set
+        End Property
         Public Property Nummer As Integer
         Public Property Index As Integer
         ''' <summary>The roof's form, as the print of the drawing reads it (Dach.IstFlachdach, Dach.IstFassade).</summary>
