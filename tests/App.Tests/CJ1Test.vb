@@ -23,11 +23,25 @@ Public Class CJ1Test
                 Assert.Same(dach, l_Daecher.Single())
                 Assert.NotEqual(-1, dach.ID)
 
-                ' "Dach anlegen" und "Kopieren" der Dachauswahl (UserDachAuswahl.btnDachAnlegen_Click, copyRoof)
-                Dim l_Neu = ModPVscout.neuesDachErstellen("Garage")
-                Assert.Equal(2, l_Daecher.Count)
-                Assert.Same(l_Neu, ModPVscout.getAktuellesDach())
-                ModPVscout.kopiereDach(l_Neu)
+                ' "Dach anlegen" und "Kopieren" in der Dachauswahl
+                hauptfenster.ShowUserCtrl("userDachAuswahl1", False)
+                Dim l_Auswahl = DirectCast(hauptfenster.AktivesModul, UserDachAuswahl)
+                l_Auswahl.tbDachname.TextKeyValue = "Garage"
+                ' die Nachfrage (das Projekt hat eine Auslegung): Ja
+                Using l_Nachfrage As New Timer With {.Interval = 200}
+                    AddHandler l_Nachfrage.Tick, Sub()
+                                                     For Each l_Knopf In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot hauptfenster).SelectMany(Function(f) f.Controls.OfType(Of Button)()).Where(Function(b) b.Text = "Yes").ToList()
+                                                         l_Knopf.PerformClick()
+                                                     Next
+                                                 End Sub
+                    l_Nachfrage.Start()
+                    l_Auswahl.btnDachAnlegen.PerformClick()
+                    Dim l_Neu = l_Daecher.getDachzeichnung("Garage")
+                    Assert.Equal(2, l_Daecher.Count)
+                    Assert.Same(l_Neu, ModPVscout.getAktuellesDach())
+                    Dim l_Element = l_Auswahl.flpDachauswahl.Controls.OfType(Of UserDachAuswahlelement)().Single(Function(e) e.roof Is l_Neu)
+                    GetType(UserDachAuswahlelement).GetMethod("btnCopy_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Element, New Object() {Nothing, EventArgs.Empty})
+                End Using
                 Assert.Equal(3, l_Daecher.Select(Function(d) d.ID).Where(Function(i) i <> -1).Distinct().Count())
             End Sub)
     End Sub
