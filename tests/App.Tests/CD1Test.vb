@@ -10,31 +10,16 @@ Public Class CD1Test
 
     ''' <summary>
     ''' Legt das System, das der Bildschirm baut (erstelleGestellsystemVonGUI(True)), auf das aktuelle Dach (Dach 1, 1800 x 1100 mm,
-    ''' ein gerahmtes Modul von 35 mm, eine Reihe aus 4 Modulen: 4 Felder zu je 2 Schienen) wie BE1Test: Seite Dachzeichnung,
-    ''' "Statik berechnen", verlassen, die Module verschaltet, Seite Stückliste; gibt deren Zeilen nach Artikelnummer zurück.
+    ''' ein gerahmtes Modul von 35 mm, eine Reihe aus 4 Modulen: 4 Felder zu je 2 Schienen) wie CB1Test: Seite Dachzeichnung,
+    ''' "Statik berechnen", verlassen, die Module verschaltet, Seite Stückliste; gibt die Anzahlen der Liste nach Artikelnummer.
     ''' </summary>
-    Private Shared Function Stueckliste(ByVal p_Rahmen As FrmGestellsystem) As Dictionary(Of String, ListViewItem)
+    Private Shared Function Stueckliste(ByVal p_Rahmen As FrmGestellsystem) As Dictionary(Of String, Decimal)
         Dim l_Dach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
         l_Dach.ID = 1
         ModPVscout.setzeSelektiertesDachID(1)
         CType(l_Dach.PVModul, Galnelio.Artikel.PVModul).ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN
         Dim l_System = p_Rahmen.Controls.OfType(Of Galnelio.IUserGestellsystemTyp)().Single().erstelleGestellsystemVonGUI(True)
-        l_Dach.BaseGestellsystem = l_System
-        l_Dach.Gestellsystem = l_System.IGestellsystem
-        l_Dach.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
-            New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New Drawing.PointF(0, 0)), New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New Drawing.PointF(1800, 0)),
-            New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New Drawing.PointF(1800, 1100)), New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New Drawing.PointF(0, 1100))}
-        Using l_Start As New W18Start(), l_Hauptfenster As New FrmMain()
-            ModPVscout.g_dlgMain = l_Hauptfenster
-            ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
-            l_Hauptfenster.initialisieren()
-            l_Hauptfenster.ShowUserCtrl("FrmDach", False)
-            Dim l_Seite = DirectCast(l_Hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
-            l_Seite.Roof1.setDaten(l_Dach)
-            l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
-            l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
-            Return BE1Test.ZurStueckliste(l_Hauptfenster, l_Seite, l_Dach, 0, 110).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
-        End Using
+        Return CB1Test.StuecklisteAufDach(l_System, True).Items.ToDictionary(Function(i) i.Artikel.Artikelnummer, Function(i) i.Anzahl)
     End Function
 
     ''' <summary>
@@ -47,8 +32,8 @@ Public Class CD1Test
         AH1Test.ImRahmen(Of PVscout.BaseGestellsystem.IXRATEC)("IXRATEC", False, "M-1",
             Sub(d)
                 Dim l_Zeilen = Stueckliste(d)
-                Assert.Equal("4", l_Zeilen("M-1").SubItems(4).Text)
-                Assert.Equal("16", l_Zeilen("ETX_35_mm").SubItems(4).Text)
+                Assert.Equal(4D, l_Zeilen("M-1"))
+                Assert.Equal(16D, l_Zeilen("ETX_35_mm"))
                 Assert.Equal("Relay 19", DirectCast(ModPVscout.getAktuellesDach().Gestellsystem, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).Befestigungsmittel.Artikelnummer)
             End Sub,
             Sub()
@@ -67,8 +52,8 @@ Public Class CD1Test
         AH1Test.ImRahmen(Of PVscout.BaseGestellsystem.LANNELIA)("LANNELIA", False, "M-1",
             Sub(d)
                 Dim l_Zeilen = Stueckliste(d)
-                Assert.Equal("4", l_Zeilen("M-1").SubItems(4).Text)
-                Assert.Equal("16", l_Zeilen("400215").SubItems(4).Text)
+                Assert.Equal(4D, l_Zeilen("M-1"))
+                Assert.Equal(16D, l_Zeilen("400215"))
             End Sub, AddressOf AH1Test.LeereLANNELIA)
     End Sub
 
@@ -82,7 +67,7 @@ Public Class CD1Test
         AH1Test.ImRahmen(Of PVscout.BaseGestellsystem.Lanvotra)("Lanvotra", False, "M-1",
             Sub(d)
                 Dim l_Zeilen = Stueckliste(d)
-                Assert.Equal("16", l_Zeilen("RT009351-1").SubItems(4).Text)
+                Assert.Equal(16D, l_Zeilen("RT009351-1"))
                 Assert.Equal("Standard", DirectCast(ModPVscout.getAktuellesDach().BaseGestellsystem, PVscout.BaseGestellsystem.Lanvotra).Dachhaken.Artikelnummer)
             End Sub,
             Sub()
