@@ -24,15 +24,7 @@ Public Class AM1Test
                 Assert.NotEmpty(elemente.ListePVModule)
                 Assert.Empty(elemente.ListeSchienen)
 
-                ' der Hinweis vor der Rechnung (verborgener Text) wird bestätigt, wie in X1Test
-                Dim l_Timer As New Timer With {.Interval = 200}
-                AddHandler l_Timer.Tick, Sub()
-                                             Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                             If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                         End Sub
-                l_Timer.Start()
-                hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-                l_Timer.Dispose()
+                X1Test.StatikBerechnen(hauptfenster)
                 Assert.NotEmpty(elemente.ListeSchienen)
             End Sub)
     End Sub

@@ -101,14 +101,7 @@ Public Class BE1Test
     Friend Shared Function ZurStueckliste(ByVal p_Hauptfenster As FrmMain, ByVal p_Seite As GUI.PVGenerator.UserDachZeichnung, ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung,
                                           ByVal p_X As Integer, ByVal p_Y As Integer) As GUI.Warenkorb.UserStueckliste
         p_Seite.Roof1.RoofElemente.AddModulAb(p_X, p_Y, 4, 1, True, -1, True)
-        Using l_Hinweise As New Timer With {.Interval = 200}
-            AddHandler l_Hinweise.Tick, Sub()
-                                            Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                            If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                        End Sub
-            l_Hinweise.Start()
-            p_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-        End Using
+        X1Test.StatikBerechnen(p_Hauptfenster)
         ModPVscout.g_projekt.Daecherliste.Clear()
         ModPVscout.g_projekt.Daecherliste.Add(p_Dach)
         p_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)

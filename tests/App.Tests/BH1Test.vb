@@ -114,14 +114,7 @@ Public Class BH1Test
                 seite.Roof1.UpdateModul(modul, False)
                 seite.Roof1.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)
 
-                Dim l_Timer As New Timer With {.Interval = 200}
-                AddHandler l_Timer.Tick, Sub()
-                                             Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                             If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                         End Sub
-                l_Timer.Start()
-                hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-                l_Timer.Dispose()
+                X1Test.StatikBerechnen(hauptfenster)
                 Assert.Equal(8, seite.Roof1.RoofElemente.ListeSchienen.Count)
             End Using
         Finally

@@ -14,14 +14,7 @@ Public Class CA1Test
 
     Private Shared Function FuellenUndBerechnen(ByVal p_Hauptfenster As FrmMain, ByVal p_Seite As GUI.PVGenerator.UserDachZeichnung) As Galnelio.Dachzeichnung.Data.Dachzeichnung
         GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(p_Seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
-        Using l_Hinweise As New Timer With {.Interval = 200}
-            AddHandler l_Hinweise.Tick, Sub()
-                                            Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                            If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                        End Sub
-            l_Hinweise.Start()
-            p_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-        End Using
+        X1Test.StatikBerechnen(p_Hauptfenster)
         ' die Kopie des Dachs im letzten Rückgängig-Schritt
         Dim l_Verlauf = CType(GetType(GUI.PVGenerator.UserDachZeichnung).GetProperty("listDatenDachzeichnungZurueck", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p_Seite), List(Of Galnelio.Dachzeichnung.Data.Verlauf))
         Return l_Verlauf.Last().DatenDachzeichnung

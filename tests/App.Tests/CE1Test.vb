@@ -67,14 +67,7 @@ Public Class CE1Test
                     End Using
                     hauptfenster.MainFrame.menuUserDachzeichnung.menuItemModulAddQuer.Enabled = True
                     hauptfenster.MainFrame.menuUserDachzeichnung.menuItemModulAddQuer.PerformClick()
-                    Using hinweise As New Timer With {.Interval = 200}
-                        AddHandler hinweise.Tick, Sub()
-                                                      Dim hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                                      If hinweis IsNot Nothing Then hinweis.Close()
-                                                  End Sub
-                        hinweise.Start()
-                        hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-                    End Using
+                    X1Test.StatikBerechnen(hauptfenster)
 
                     Dim dach = ModPVscout.AktuelleDachzeichnung
                     Dim feld = Assert.Single(dach.ModulfeldInfoAluGrid)

@@ -46,20 +46,25 @@ Public Class X1Test
                 Assert.Equal(4, CInt(seite.Roof1.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)))
                 Assert.Empty(seite.Roof1.RoofElemente.ListeSchienen)
 
-                Using l_Timer As New Timer With {.Interval = 200}
-                    AddHandler l_Timer.Tick, Sub()
-                                                 Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
-                                                 If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
-                                             End Sub
-                    l_Timer.Start()
-                    hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
-                End Using
+                StatikBerechnen(hauptfenster)
                 p_Pruefe(hauptfenster, seite)
             End Using
         Finally
             ModPVscout.g_projekt = vorherProjekt
             ModPVscout.g_dlgMain = vorherFenster
         End Try
+    End Sub
+
+    ''' <summary>"Statik berechnen" der Menüleiste der Dachzeichnung; ihr Hinweis vor der Rechnung (verborgener Text) wird bestätigt.</summary>
+    Friend Shared Sub StatikBerechnen(ByVal p_Hauptfenster As FrmMain)
+        Using l_Timer As New Timer With {.Interval = 200}
+            AddHandler l_Timer.Tick, Sub()
+                                         Dim l_Hinweis = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
+                                         If l_Hinweis IsNot Nothing Then l_Hinweis.Close()
+                                     End Sub
+            l_Timer.Start()
+            p_Hauptfenster.MainFrame.menuUserDachzeichnung.menuItemStatikBerechnen.PerformClick()
+        End Using
     End Sub
 
     ''' <summary>4 Module Kante an Kante sind 4 Felder, je 2 Schienen (wie GestellsystemHerstellerTest rechnet).</summary>
