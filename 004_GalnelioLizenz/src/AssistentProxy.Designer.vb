@@ -143,6 +143,7 @@ Partial Class AssistentProxy
         Me.Controls.Add(Me.radioProxyEigener)
         Me.Controls.Add(Me.radioProxyKeiner)
         Me.Name = "AssistentProxy"
+        Me.Size = New System.Drawing.Size(430, 190)
         Me.Controls.SetChildIndex(Me.radioProxyKeiner, 0)
         Me.Controls.SetChildIndex(Me.radioProxyEigener, 0)
         Me.Controls.SetChildIndex(Me.labProxyAdresse, 0)

@@ -125,10 +125,12 @@ Partial Public Class FrmAktivierungsAssistent
 
     ''' <summary>
     ''' Ist die Seite schon im Verlauf, wird der Verlauf bis vor sie gekürzt, damit sie nur einmal darin steht.
+    ''' Die Warteseite ist kein Vorgänger: zurück zu ihr schickte die Anfrage an den Server erneut.
     ''' </summary>
     Private Sub VorgaengerMerken(ByVal p_Assistent As AssistentBase)
         Dim l_Index As Integer = m_verlaufAssistentBase.IndexOf(p_Assistent)
         If l_Index >= 0 Then m_verlaufAssistentBase.RemoveRange(l_Index, m_verlaufAssistentBase.Count - l_Index)
+        m_verlaufAssistentBase.Remove(Me.AssistentWarteAufErgebnisDerOnlineAktivitaeten1)
     End Sub
 
     Private Sub ResetAssistentBase(ByVal p_Assistent As AssistentBase)

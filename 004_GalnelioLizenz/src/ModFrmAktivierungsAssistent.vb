@@ -651,10 +651,11 @@ Public Module ModFrmAktivierungsAssistent
         ByVal p_Seriennummer As String, ByVal p_SerienNummerSpeichern As Boolean)
         Dim objStreamWriter As System.IO.StreamWriter
 
-        ' Nothing is written unless saving is requested. When it is, the file is overwritten with
-        ' the serial number on a single line in the system's ANSI code page.
+        ' Nothing is written unless saving is requested. When it is, the file Seriennummer.txt in
+        ' the given folder is overwritten with the serial number on a single line in the system's
+        ' ANSI code page.
         If p_SerienNummerSpeichern Then
-            objStreamWriter = New System.IO.StreamWriter(p_filenameSerienNummer, False, System.Text.Encoding.Default)
+            objStreamWriter = New System.IO.StreamWriter(IO.Path.Combine(p_filenameSerienNummer, "Seriennummer.txt"), False, System.Text.Encoding.Default)
 
             objStreamWriter.WriteLine(p_Seriennummer)
 

@@ -110,6 +110,13 @@ Public Class FrmAktivierungsAssistentTest
             Assert.IsType(Of AssistentErgebnisOnlineAktivierung)(Seite(l_Form))
             Assert.Equal(1, l_Server.Anfragen)
             Assert.False(l_Form.isLicenseValid())
+            ' Zurück führt an der Warteseite vorbei zur Verbindungsseite, ohne neue Anfrage.
+            Ctrl(Of Button)(l_Form, "buZurueck").PerformClick()
+            Application.DoEvents()
+            Assert.IsType(Of AssistentVerbindenErgebnisDerOnlineAktivität)(Seite(l_Form))
+            Threading.Thread.Sleep(500)
+            Application.DoEvents()
+            Assert.Equal(1, l_Server.Anfragen)
         End Using
     End Sub
 
@@ -135,6 +142,20 @@ Public Class FrmAktivierungsAssistentTest
         Finally
             ModMsgBox.initMsgBox(Nothing, Nothing)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub SeriennummerAusgeben_speichertDateiImOrdnerDesProdukts()
+        Using l_Form As FrmAktivierungsAssistent = NeuerAssistent()
+            l_Form.Navigation(DirectCast(l_Form.Controls.Find("AssistentAusgabeSeriennummer1", True)(0), AssistentBase), True)
+            Ctrl(Of TextBox)(l_Form, "tbSeriennummer").Text = "SN-4711-0815"
+            Ctrl(Of CheckBox)(l_Form, "cbSeriennummerSpeichern").Checked = True
+            Weiter(l_Form)
+            Assert.IsType(Of AssistentTestzeitraum)(Seite(l_Form))
+            Dim l_Datei As String = IO.Path.Combine(l_Form.getSpeicherortFuerDieSerienNummer(), "Seriennummer.txt")
+            Assert.Equal("SN-4711-0815", IO.File.ReadAllText(l_Datei).Trim())
+            IO.File.Delete(l_Datei)
+        End Using
     End Sub
 
     <Fact>

@@ -27,7 +27,9 @@ Namespace Galnelio.Forms
             Me.MaximizeBox = False
             Me.MinimizeBox = False
             Me.StartPosition = If(p_parentForm Is Nothing, FormStartPosition.CenterScreen, FormStartPosition.CenterParent)
-            Me.ClientSize = New Size(420, 150)
+            ' Das Fenster wächst mit dem Text, damit keine Zeile abgeschnitten wird.
+            Dim l_TextHoehe As Integer = TextRenderer.MeasureText(p_prompt, Me.Font, New Size(420 - 24, 0), TextFormatFlags.WordBreak).Height
+            Me.ClientSize = New Size(420, Math.Max(150, l_TextHoehe + 24 + 40))
             m_lblPrompt.Text = p_prompt
             m_lblPrompt.Dock = DockStyle.Fill
             m_lblPrompt.Padding = New Padding(12)
