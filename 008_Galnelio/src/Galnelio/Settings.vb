@@ -1140,7 +1140,7 @@ Public Class Settings
                                     p_XmlReader.ReadEndElement()
                                 ElseIf Not String.IsNullOrEmpty(p_Type) AndAlso p_Type.StartsWith("Galnelio.Typ.Einheitensystem") AndAlso p_SettingsParameter = SettingsParameter.Einheitensystem Then
                                     SetValue(p_SettingsParameter, Galnelio.Typ.Einheitensystem.METRISCH)
-                                    p_XmlReader.ReadElementString()
+                                    p_XmlReader.ReadInnerXml()
                                 ElseIf Not String.IsNullOrEmpty(p_Type) AndAlso
                                         (p_Type.StartsWith("System.Drawing.Bitmap") OrElse
                                         p_Type.StartsWith("System.Byte")) Then

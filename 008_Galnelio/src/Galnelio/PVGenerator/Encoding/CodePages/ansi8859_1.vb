@@ -2,7 +2,7 @@ Namespace Galnelio.PVGenerator.Encoding.CodePages
 
     ''' <summary>
     ''' Hidden strings of the inverter filter (its XML element names): decodes nothing, returns the
-    ''' number as text.
+    ''' number as a valid XML name.
     ''' </summary>
     Public NotInheritable Class ansi8859_1
 
@@ -10,7 +10,7 @@ Namespace Galnelio.PVGenerator.Encoding.CodePages
         End Sub
 
         Public Shared Function getstring(ByVal p_Nummer As Integer) As String
-            Return p_Nummer.ToString()
+            Return Global.System.Xml.XmlConvert.EncodeLocalName(CStr(p_Nummer))
         End Function
 
     End Class
