@@ -1,61 +1,72 @@
 Partial Public Class FrmAnwenderdaten
 
     ' Written from its caller (ModPVscout.24.vb g_dlgMain_SetzeAnwenderdaten): the dialog starts
-    ' with the project's user data and hands back each field under the name the caller reads.
+    ' with the project's user data and hands back each field under the name the caller reads; the
+    ' fields the form shows (company, contact, street, postcode and town, e-mail, fax, country) come
+    ' from its text boxes, the others stay as they were.
     Private m_Anwenderdaten As Galnelio.Kontakt.Anwenderdaten
 
     Public Sub New(ByVal p_Owner As Object, ByVal p_Titel As String, ByVal p_Anwenderdaten As Galnelio.Kontakt.Anwenderdaten)
         InitializeComponent()
         m_Anwenderdaten = If(p_Anwenderdaten, New Galnelio.Kontakt.Anwenderdaten)
         m_bmp = m_Anwenderdaten.Logo
+        Me.ShowOkButton = True
         Me.Telefon.Text = m_Anwenderdaten.Telefon
+        Me.Ansprechpartner.Text = m_Anwenderdaten.Ansprechpartner
+        Me.Firma.Text = m_Anwenderdaten.Name
+        Me.Firma2.Text = m_Anwenderdaten.Name2
+        Me.Adresse.Text = m_Anwenderdaten.Strasse
+        Me.PLZOrt.Text = (m_Anwenderdaten.Postleitzahl & " " & m_Anwenderdaten.Ort).Trim()
+        Me.E_Mail.Text = m_Anwenderdaten.Email
+        Me.Telefax.Text = m_Anwenderdaten.Fax
+        Me.Country.Text = m_Anwenderdaten.Land
     End Sub
 
     Public ReadOnly Property Anwendername As String
         Get
-            Return m_Anwenderdaten.Ansprechpartner
+            Return Me.Ansprechpartner.Text
         End Get
     End Property
 
     Public ReadOnly Property Unternehmen As String
         Get
-            Return m_Anwenderdaten.Name
+            Return Me.Firma.Text
         End Get
     End Property
 
     Public ReadOnly Property Abteilung As String
         Get
-            Return m_Anwenderdaten.Name2
+            Return Me.Firma2.Text
         End Get
     End Property
 
     Public ReadOnly Property Strasse As String
         Get
-            Return m_Anwenderdaten.Strasse
+            Return Me.Adresse.Text
         End Get
     End Property
 
     Public ReadOnly Property Postleitzahl As String
         Get
-            Return m_Anwenderdaten.Postleitzahl
+            Return Me.PLZOrt.Text.Split(" "c)(0)
         End Get
     End Property
 
     Public ReadOnly Property Ort As String
         Get
-            Return m_Anwenderdaten.Ort
+            Return Me.PLZOrt.Text.Substring(Me.PLZOrt.Text.Split(" "c)(0).Length).Trim()
         End Get
     End Property
 
     Public ReadOnly Property Email As String
         Get
-            Return m_Anwenderdaten.Email
+            Return Me.E_Mail.Text
         End Get
     End Property
 
     Public ReadOnly Property Fax As String
         Get
-            Return m_Anwenderdaten.Fax
+            Return Me.Telefax.Text
         End Get
     End Property
 
@@ -97,7 +108,7 @@ Partial Public Class FrmAnwenderdaten
 
     Public ReadOnly Property Land As String
         Get
-            Return m_Anwenderdaten.Land
+            Return Me.Country.Text
         End Get
     End Property
 
