@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Der Dialog des Proxyservers mit den gespeicherten Werten, und die Werte, die er nach OK
-''' zurückgibt: Proxy verwenden, Server, Benutzer, Passwort (aus seinen Feldern) und die Domäne
+''' zurückgibt: Proxy verwenden, Server, Port, Benutzer, Passwort (aus seinen Feldern) und die Domäne
 ''' (der Dialog hat kein Feld dafür: gehalten).
 ''' </summary>
 Partial Public Class FrmProxyServer
@@ -12,12 +12,15 @@ Partial Public Class FrmProxyServer
         MyBase.New(p_Parent, p_Titel)
         InitializeComponent()
         Me.tbProxyServer.Text = p_Server
+        Me.tbProxyServerPort.Text = g_SettingsApplication.ProxyServerPort
         Me.tbProxyServerUser.Text = p_User
         Me.tbProxyServerPasswort.Text = p_Password
         m_Domain = p_Domain
         ' Setzt auch die Freigabe der Felder (cbProxyVerwenden_CheckedChanged).
         Me.cbProxyVerwenden.Checked = p_useProxy
         cbProxyVerwenden_CheckedChanged(Me.cbProxyVerwenden, EventArgs.Empty)
+        ' OK prüft Server und Port (buUebernehmen_Click) und bleibt bei Fehlern offen.
+        AddHandler Me.Ok, AddressOf buUebernehmen_Click
     End Sub
 
     Public ReadOnly Property useProxy As Boolean
@@ -29,6 +32,12 @@ Partial Public Class FrmProxyServer
     Public ReadOnly Property Server As String
         Get
             Return Me.tbProxyServer.Text
+        End Get
+    End Property
+
+    Public ReadOnly Property Port As String
+        Get
+            Return Me.tbProxyServerPort.Text
         End Get
     End Property
 

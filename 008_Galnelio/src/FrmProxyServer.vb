@@ -43,8 +43,8 @@ Partial Public Class FrmProxyServer
         ' so the dialog stays open with the message.
         Me.CloseByOK = True
 
-        'ServerName und Port gültig ?
-        If Not checkIPAdress(Me.tbProxyServer.Text, -1) OrElse Not checkPort(Me.tbProxyServerPort.Text) Then
+        'ServerName und Port gültig ? (nur wenn der Proxy verwendet wird; sonst sind die Felder gesperrt)
+        If Me.cbProxyVerwenden.Checked AndAlso (Not checkIPAdress(Me.tbProxyServer.Text, -1) OrElse Not checkPort(Me.tbProxyServerPort.Text)) Then
             ModMsgBox.MsgBox(PVscout.Sprache.Sprache.getText("ERR_SERVER_EINGABE"), MsgBoxStyle.Exclamation, "", 0UI, 0US, 0)
             Me.CloseByOK = False
         End If

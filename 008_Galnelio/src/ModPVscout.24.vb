@@ -198,6 +198,7 @@ Partial Public Module ModPVscout
 
             g_SettingsApplication.WIN32_PROXY_Enabled = dlgNetzwerk.useProxy
             g_SettingsApplication.WIN32_PROXY_Server = dlgNetzwerk.Server
+            g_SettingsApplication.ProxyServerPort = dlgNetzwerk.Port
             g_SettingsApplication.WIN32_PROXY_User = dlgNetzwerk.User
             g_SettingsApplication.WIN32_PROXY_Password = dlgNetzwerk.Password
             g_SettingsApplication.WIN32_PROXY_Domain = dlgNetzwerk.Domain
@@ -396,8 +397,11 @@ Partial Public Module ModPVscout
         Return getAktivierungsAdresse()
     End Function
 
+    ' Der Standortindex kommt vom Aktualisierungsserver (Einstellung "UpdateServerAdresse", wie FrmInternetUpdate id_result).
     Private Function getStandortWebAdresse() As String
-        Return getAktivierungsAdresse()
+        Dim l_Adresse As String = System.Configuration.ConfigurationManager.AppSettings("UpdateServerAdresse")
+        If String.IsNullOrEmpty(l_Adresse) Then l_Adresse = "http://127.0.0.1:8766/"
+        Return l_Adresse
     End Function
 
     Private Function ermittleProgrammVersion() As String

@@ -190,6 +190,8 @@ Partial Public Module ModPVscout
                 Return False
             End If
         Catch ex As Exception
+            ' Text that is no number (e.g. "abc") is no port.
+            Return False
         End Try
 
         Return True
