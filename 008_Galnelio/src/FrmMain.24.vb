@@ -288,6 +288,14 @@ Partial Public Class FrmMain
         ' Me is passed rather than sender, so subscribers get the main form, not the menu item.
         RaiseEvent SetzeAnwenderdaten(Me)
     End Sub
+
+    Private Sub mIEinstellungenBenutzer_Click(sender As Object, e As EventArgs)
+        RaiseEvent SetzeEinstellungenBenutzer(Me)
+    End Sub
+
+    Private Sub mIEinstellungenProjekt_Click(sender As Object, e As EventArgs)
+        RaiseEvent SetzeEinstellungenProjekt(Me)
+    End Sub
 #End Region
 
 End Class

@@ -171,6 +171,8 @@ Partial Public Class FrmMain
         AddHandler Me.mIEinstellungenProxy.Click, AddressOf mIEinstellungenProxy_Click
         AddHandler Me.mIEinstellungenStueckliste.Click, AddressOf mIEinstellungenStueckliste_Click
         AddHandler Me.mIEinstellungenAnwenderdaten.Click, AddressOf mIEinstellungenAnwenderdaten_Click
+        AddHandler Me.mIEinstellungenBenutzer.Click, AddressOf mIEinstellungenBenutzer_Click
+        AddHandler Me.mIEinstellungenProjekt.Click, AddressOf mIEinstellungenProjekt_Click
         AddHandler Me.mIHilfeHandbuch.Click, AddressOf mIHilfePVscout_Click
         AddHandler Me.mIHilfeAufnahmebogen.Click, AddressOf mIHilfeAufnahmebogen_Click
         AddHandler Me.mIHilfeAufnahmebogenErgaenzung.Click, AddressOf mIHilfeAufnahmebogenErgaenzung_Click
@@ -600,7 +602,12 @@ Partial Public Class FrmMain
 
     ''' <summary>Öffnet p_url im Standardbrowser.</summary>
     Private Sub openURLInDefaultBrowser(ByVal p_url As String)
-        System.Diagnostics.Process.Start(p_url)
+        ' Without a browser the message is shown, as for the help files (ModPVscout.60).
+        Try
+            System.Diagnostics.Process.Start(p_url)
+        Catch p_expExc As System.ComponentModel.Win32Exception
+            ModMsgBox.MsgBox(p_expExc.Message, MsgBoxStyle.Information, "", 0UI, 0US, 0)
+        End Try
     End Sub
 
     ''' <summary>Zeigt eine Meldung im Statusmonitor (über EventHandling, wie die Masken es tun).</summary>

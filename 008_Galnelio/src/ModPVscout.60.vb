@@ -182,8 +182,8 @@ Partial Module ModPVscout
     Private Sub g_dlgMain_mIHilfeChangelogOeffnen(ByVal sender As Object, ByVal e As Object)
 
         Try
-            ' The relative name is resolved against the current working directory.
-            System.Diagnostics.Process.Start("Changelog.pdf")
+            ' The changelog lies in the program folder, wherever the program was started from.
+            System.Diagnostics.Process.Start(IO.Path.Combine(Application.StartupPath, "Changelog.pdf"))
         Catch p_expExc As System.ComponentModel.Win32Exception
             ModMsgBox.MsgBox(p_expExc.Message, MsgBoxStyle.Information, "", 0UI, 0US, 0)
 

@@ -538,6 +538,9 @@ Module ModPVscout
         AddSetzeEinstellungenStuecklistenExport(p_frmMain, New FrmMain.SetzeEinstellungenStuecklistenExportEventHandler(AddressOf g_dlgMain_SetzeEinstellungenStuecklistenExport))
         AddStartInternetUpdate(p_frmMain, New FrmMain.StartInternetUpdateEventHandler(AddressOf g_dlgMain_StartInternetUpdate))
         AddSetzeAnwenderdaten(p_frmMain, New FrmMain.SetzeAnwenderdatenEventHandler(AddressOf g_dlgMain_SetzeAnwenderdaten))
+        ' Benutzer- und Projekteinstellungen: die Programmeinstellungen auf ihrer allgemeinen bzw. Auslegungs-Registerkarte.
+        AddHandler p_frmMain.SetzeEinstellungenBenutzer, Sub(p_Sender) zeigeProgrammEinstellungenAn(p_Sender, EventArgs.Empty, "pAllgemein")
+        AddHandler p_frmMain.SetzeEinstellungenProjekt, Sub(p_Sender) zeigeProgrammEinstellungenAn(p_Sender, EventArgs.Empty, "pAuslegung")
         AddSetzeDatenbankenAnsprechpartner(p_frmMain, New FrmMain.SetzeDatenbankenAnsprechpartnerEventHandler(AddressOf g_dlgMain_SetzeDatenbankenAnsprechpartner))
         AddSetzeDatenbankenKundendaten(p_frmMain, New FrmMain.SetzeDatenbankenKundendatenEventHandler(AddressOf g_dlgMain_SetzeDatenbankenKundendaten))
         AddSetzeDatenbankenWechselrichter(p_frmMain, New FrmMain.SetzeDatenbankenWechselrichterEventHandler(AddressOf g_dlgMain_SetzeDatenbankenWechselrichter))
