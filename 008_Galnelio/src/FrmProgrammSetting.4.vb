@@ -171,8 +171,10 @@ Partial Public Class FrmProgrammSetting
         ' ##### Ab hier: 3. Allgemeine Auslegungsparameter für PV ######
         ' #################################################################
 
-        Me.cbMaxPhasenSchieflastBeachten.Checked = p_MaximalePhasenSchieflastBeachten
+        ' Erst der Wert von Hand: sein CheckedChanged hakt "Maximale Schieflast beachten" ab, das
+        ' danach den gespeicherten Wert zeigt (OK ändert ihn so nicht ungefragt).
         Me.cbBenutzeUserMaxSchieflast.Checked = p_MaximalePhasenSchieflastManuell
+        Me.cbMaxPhasenSchieflastBeachten.Checked = p_MaximalePhasenSchieflastBeachten
         ' The numeric fields of this page are filled regardless of their checkbox state. This
         ' method changes no Enabled flags for them.
         Me.tbMaxSchieflast.Text = CStr(p_MaximalePhasenSchieflastManuellWert)

@@ -732,7 +732,8 @@ Partial Public Class UserSubNavItem
         Me.Width = Me.m_With
         ' Höhe berechnen
         differenz = Me.CreateGraphics().MeasureString(Global.PVscout.Sprache.Sprache.getText(Me.ItemKey), Me.m_Font, Me.Width - Me.m_OffsetLeft)
-        ganzeHoehe = differenz.Height
+        ' Ohne Text (verborgene Beschriftung) bleibt der Schritt eine Zeile hoch und damit anklickbar.
+        ganzeHoehe = Math.Max(differenz.Height, Me.m_Font.GetHeight())
         Me.Height = CInt(Me.m_OffsetTop + Me.m_OffsetTextTop + ganzeHoehe)
     End Sub
 
