@@ -103,10 +103,11 @@ Namespace Galnelio.Forms
 
         ''' <summary>
         ''' Führt die Startschritte der Reihe nach aus, legt dann das Hauptfenster an und zeigt es.
-        ''' Der Startbildschirm wird geschlossen, sobald das Hauptfenster gezeigt wird.
+        ''' Der Startbildschirm wird geschlossen, sobald das Hauptfenster gezeigt wird. Das geschieht,
+        ''' sobald er auf dem Schirm steht (Shown), damit er während der Schritte zu sehen ist.
         ''' </summary>
-        Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
-            MyBase.OnLoad(e)
+        Protected Overrides Sub OnShown(ByVal e As System.EventArgs)
+            MyBase.OnShown(e)
 
             Dim schritte As New List(Of Func(Of Boolean)) From {
                 AddressOf MehrsprachlichkeitSetzen,
@@ -124,6 +125,7 @@ Namespace Galnelio.Forms
             proBarLadevorgang.Maximum = schritte.Count + 1
             Me.Show()
             Me.Refresh()
+            System.Windows.Forms.Application.DoEvents()
 
             For Each schritt As Func(Of Boolean) In schritte
                 schritt()
