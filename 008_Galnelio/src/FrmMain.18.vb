@@ -43,6 +43,11 @@ Partial Public Class FrmMain
         saveMainFrame(Me.Controls)
     End Sub
 
+    ''' <summary>Die Seiten des Fensters zeigen wieder die Werte des (eben geöffneten) Projekts.</summary>
+    Friend Sub reloadMainFrame()
+        reloadMainFrame(Me.Controls)
+    End Sub
+
     ''' <summary>
     ''' Walks the whole control tree and recurses into every control with children, whether or not
     ''' it is IReloadable. The whole loop sits in one Try, so an exception stops the remaining

@@ -265,6 +265,8 @@ Partial Module ModPVscout
             ' The path and file name are set only after every file check has passed.
             g_projekt.ProjektdateiNameMitPfad = p_str
             g_dlgMain.setzeProjekt(g_projekt.getDaecherliste_ProjektInfos)
+            ' Die gezeigte Seite zeigt die Werte des geöffneten Projekts, nicht die alten, die sie beim Verlassen schriebe.
+            CType(g_dlgMain, FrmMain).reloadMainFrame()
             m_Projektdateiname = g_dlgMain.getProjektdateiname(p_str)
             CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
             g_dlgMain.setAnsichtAktiv(True)
