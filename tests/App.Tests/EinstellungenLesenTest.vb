@@ -12,6 +12,7 @@ Public Class EinstellungenLesenTest
         Dim l_Vorher As Galnelio.Settings = ModPVscout.g_SettingsApplication
         Try
             ModPVscout.g_SettingsApplication = New Galnelio.Settings()
+            ModPVscout.g_SettingsApplication.Einheitensystem = Galnelio.Typ.Einheitensystem.METRISCH
             ModPVscout.g_SettingsApplication.ProxyServerAdresse = "proxy.local"
             ModPVscout.g_SettingsApplication.ProxyServerPort = "3128"
             ModPVscout.g_SettingsApplication.MaximalerSpannungsabfall = 1.5D
