@@ -541,14 +541,15 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
         protected List<OverviewValue> CreateInstPaymentEegListe()
         {
             List<OverviewValue> l = new List<OverviewValue>();
-            // Builds one entry per run of equal tariffs. The comparison is seeded from index 1,
-            // and the years are numbered by list index.
+            // Builds one entry per run of equal tariffs. The comparison is seeded from the first
+            // year, key 0 (as Konverter.Projekt.GetDataProject writes the list), and the years are
+            // numbered by list index.
             decimal vPaymentDetail = -1;
             int vPaymentBeginning = 1;
 
 
             if (project.Installation.PaymentDetail != null && project.Installation.PaymentDetail.Count > 0)
-                vPaymentDetail = (decimal)project.Installation.PaymentDetail[1];
+                vPaymentDetail = (decimal)project.Installation.PaymentDetail[0];
 
 
             // Worked example: the list null,10,10,8,8 with Duration 20. At i=3 the value changes
