@@ -26,7 +26,7 @@ Partial Public Module ModPVscout
 
                 ' With no country set (or no location at all), the full set of defaults is written.
                 ' With a country, only the operating cost and its increase are reset to zero.
-                If g_projekt.getStandort Is Nothing OrElse g_projekt.getStandort.getLand.Equals("") Then
+                If g_projekt.getStandort Is Nothing OrElse String.IsNullOrEmpty(g_projekt.getStandort.getLand) Then
                     g_projekt.getWirtschaftlichkeit.getAnlage.setLaufzeit(25)
                     g_projekt.getWirtschaftlichkeit.getAnlage.setDegradation(0.2D)
                     g_projekt.getWirtschaftlichkeit.getAnlage.setAbschreibungsdauer(7)
