@@ -50,14 +50,14 @@ Partial Public Module ModPVscout
                 g_projekt.getWirtschaftlichkeit.getAnlage.setSpezifischerErtrag(950)
 
                 If g_projekt.Kombination Is Nothing = False Then
-                    ' The rated power is divided by 1000 before it is stored as plant power, so
-                    ' 9800 becomes 9.8.
-                    g_projekt.getWirtschaftlichkeit.getAnlage.setAnlagenleistung(CDec(DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).getLeistung(False) / 1000))
-                    g_projekt.getWirtschaftlichkeit.getAnlage.setSpezifischerErtrag(CInt(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0), getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getAbriegelungsfaktor())))
-
                     If DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen() Is Nothing = False Then
                         If DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen().Count > 0 Then
                             If DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0) Is Nothing = False Then
+                                ' The first combination gives plant power and yield; a new project's list is
+                                ' empty. The rated power is divided by 1000 before it is stored as plant power,
+                                ' so 9800 becomes 9.8.
+                                g_projekt.getWirtschaftlichkeit.getAnlage.setAnlagenleistung(CDec(DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0).getLeistung(False) / 1000))
+                                g_projekt.getWirtschaftlichkeit.getAnlage.setSpezifischerErtrag(CInt(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(DirectCast(g_projekt.Kombination, Galnelio.Auslegung.Kombination.DataList).getKombinationen()(0), getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getAbriegelungsfaktor())))
                                 ' The combination gives its share as a fraction and the
                                 ' calculation stores percent, so 0.35 becomes 35. This matches the
                                 ' default of 100 for a full share.
