@@ -24,10 +24,14 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter.Ansicht
             set { this.m_Projekt.SolarCheckBasisdaten.EinspeiseverguetungManuell = value; }
         }
 
+        /// <summary>
+        /// The years the tariff (Verguetungssatz) is paid: the project's years of the manual tariff,
+        /// which GetDataProject reads when it lays the tariff year by year.
+        /// </summary>
         public int Laufzeit
         {
-            get { return this.m_Projekt.TechnischeUndFinanzielleDaten.EinspeiseverguetungszeitraumInJahren; }
-            set { this.m_Projekt.TechnischeUndFinanzielleDaten.EinspeiseverguetungszeitraumInJahren = value; }
+            get { return this.m_Projekt.SolarCheckBasisdaten.EinspeiseverguetungManuellCombo; }
+            set { this.m_Projekt.SolarCheckBasisdaten.EinspeiseverguetungManuellCombo = value; }
         }
 
         public decimal Eigenverbrauchsanteil

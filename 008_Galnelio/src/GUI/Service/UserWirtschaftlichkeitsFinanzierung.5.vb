@@ -29,6 +29,15 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             m_Projekt.Wirtschaftlichkeit.Finanzierung.Kredit.Zinssatz = CDec(txtFixerZinssatz.Text)
         End If
 
+        ' The investment is stored as a lump sum (the page's one field), the plant size and yield as typed.
+        m_Projekt.Wirtschaftlichkeit.Finanzierung.Investitionskosten.Berechnungsart = BerechnungInvestitionskosten.Pauschal
+        If txtAnschaffung.Text = String.Empty Then
+            m_Projekt.Wirtschaftlichkeit.Kosten.Anschaffung = 0
+        Else
+            m_Projekt.Wirtschaftlichkeit.Kosten.Anschaffung = CDec(txtAnschaffung.Text)
+        End If
+        berechneErtrag()
+
         ' Operating costs are always stored as absolute amounts.
         m_Projekt.Wirtschaftlichkeit.Betriebskosten.Angabe = BetriebskostenAngabe.Absolut
         If txtWartung.Text = String.Empty Then

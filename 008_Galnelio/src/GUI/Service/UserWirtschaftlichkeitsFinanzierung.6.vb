@@ -129,6 +129,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung : Inherits Galnelio.Use
         Me.SuspendLayout()
 
         ' Saving is raised before the fields are cleared, and m_Projekt must be set here.
+        SaveMe()
         RaiseEvent wirtschaftlichkeitsDatenSpeichern(Me, m_Projekt.Wirtschaftlichkeitsdaten)
         m_AnzahlKredite = 0
         m_KreditControls = Nothing
