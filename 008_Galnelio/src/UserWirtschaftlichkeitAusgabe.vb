@@ -64,6 +64,10 @@ Public Class UserWirtschaftlichkeitAusgabe
             Console.WriteLine("Error UserWirtschaftIch blabla")
         End Try
 
+        ' A project whose economics were never entered holds none of its parts yet: the plant's view
+        ' lays them (empty), as the input page does.
+        p_PVProfitProjekt.getAnlage()
+
         ' Any installation type other than the three checked below keeps this default title.
         titel = "Standart"
 
@@ -80,9 +84,10 @@ Public Class UserWirtschaftlichkeitAusgabe
 
         End If
 
+        ' The feed-in tariff is the one the input page writes (Verguetung.Verguetungssatz).
         ' The commissioning date is built as month, a dot, then year, with no leading zero; month
         ' 3 gives "3." followed by the year.
-        Me.UserWirtschaftlichkeitAusgabePVAnalangenEckdaten1.schreibeWerte(titel, p_PVProfitProjekt.WirtProjektdaten.Anlagengroesse, p_PVProfitProjekt.WirtProjektdaten.SpezJahresertrag, p_PVProfitProjekt.WirtProjektdaten.LeistungsminderungGesamt, p_PVProfitProjekt.WirtProjektdaten.InbetriebnahmeMonat.ToString + "." + p_PVProfitProjekt.WirtProjektdaten.InbetriebnahmeJahr.ToString, p_PVProfitProjekt.WirtProjektdaten.Nutzungsdauer, p_PVProfitProjekt.WirtProjektdaten.EinspeiseverguetungVoreinstellungen, p_PVProfitProjekt.WirtProjektdaten.EinspeiseverguetungNachEEGZeitraum)
+        Me.UserWirtschaftlichkeitAusgabePVAnalangenEckdaten1.schreibeWerte(titel, p_PVProfitProjekt.WirtProjektdaten.Anlagengroesse, p_PVProfitProjekt.WirtProjektdaten.SpezJahresertrag, p_PVProfitProjekt.WirtProjektdaten.LeistungsminderungGesamt, p_PVProfitProjekt.WirtProjektdaten.InbetriebnahmeMonat.ToString + "." + p_PVProfitProjekt.WirtProjektdaten.InbetriebnahmeJahr.ToString, p_PVProfitProjekt.WirtProjektdaten.Nutzungsdauer, p_PVProfitProjekt.Verguetung.Verguetungssatz, p_PVProfitProjekt.WirtProjektdaten.EinspeiseverguetungNachEEGZeitraum)
         ' Shows the total investment including subsidies, as returned by the project.
         Me.UserWirtschaftlichkeitAusgabeInvesttitionskosten1.schreibeWerte(p_PVProfitProjekt.GetGesamtbetragMitZuschuessen())
         Me.UserWirtschaftlichkeitAusgabeBetriebskosten1.schreibeWerte(p_PVProfitProjekt.WirtBetriebskosten.BetriebskostenProzentual, p_PVProfitProjekt.WirtBetriebskosten.Betiebskostensteigerung, p_PVProfitProjekt.WirtBetriebskosten.Reparaturrueckstellung)
