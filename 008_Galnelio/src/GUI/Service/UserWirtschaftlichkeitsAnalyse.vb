@@ -234,15 +234,18 @@ Public Class UserWirtschaftlichkeitsAnalyse
             Dim listOfStringMenuItem As New List(Of String)
             ' Items are added in KreditListe order. The position of an item in
             ' m_ContextDiagramCreditDiagramList is what later becomes pnlDiagram.CreditNum.
-            For Each Kredit As Konverter.Kredit In CType(p_Projekt.WirtProjekt.WirtFinanzierung, Konverter.Finanzierung).KreditListe
-                Dim MenuItem As New MenuItem
-                MenuItem.Text = get_Kredit_ID(listOfStringMenuItem, Kredit)
-                ' The label is recorded so the next credit with the same name and variant gets a
-                ' longer label from get_Kredit_ID.
-                listOfStringMenuItem.Add(MenuItem.Text)
-                AddHandler MenuItem.Click, AddressOf setzteDiagramCreditDiagram
-                m_ContextDiagramCreditDiagramList.Add(MenuItem)
-            Next
+            ' A project without credits (a new one) holds no list: KreditListe is Nothing then.
+            If CType(p_Projekt.WirtProjekt.WirtFinanzierung, Konverter.Finanzierung).KreditListe IsNot Nothing Then
+                For Each Kredit As Konverter.Kredit In CType(p_Projekt.WirtProjekt.WirtFinanzierung, Konverter.Finanzierung).KreditListe
+                    Dim MenuItem As New MenuItem
+                    MenuItem.Text = get_Kredit_ID(listOfStringMenuItem, Kredit)
+                    ' The label is recorded so the next credit with the same name and variant gets a
+                    ' longer label from get_Kredit_ID.
+                    listOfStringMenuItem.Add(MenuItem.Text)
+                    AddHandler MenuItem.Click, AddressOf setzteDiagramCreditDiagram
+                    m_ContextDiagramCreditDiagramList.Add(MenuItem)
+                Next
+            End If
 
             InitComboAnsicht(p_Projekt.WirtProjekt)
             initContext(p_Projekt.WirtProjekt)
@@ -648,7 +651,8 @@ Public Class UserWirtschaftlichkeitsAnalyse
         Dim item As Galnelio.Controls.ComboBoxItemLanguage = CType(comboAnsicht.SelectedItem, Galnelio.Controls.ComboBoxItemLanguage)
         ' Re-applies the selected view so visibility matches the combo after the panel shuffling
         ' above.
-        SetzeAnsicht(item.TextKey)
+        ' Without data (the load failed) the combo holds no view: the page stays as it is.
+        If item IsNot Nothing Then SetzeAnsicht(item.TextKey)
         Me.Refresh()
         Me.Cursor = Cursors.Default
     End Sub
