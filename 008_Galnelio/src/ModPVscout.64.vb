@@ -63,6 +63,8 @@ Partial Module ModPVscout
         navigationsItemListe.Add(MenuePunkt.StuecklisteManuell, New FirmenEinstellungen.NavigationsItem("Direkteingabe", "StuecklisteEingabe", False, "Q04Planen", ""))
         navigationsItemListe.Add(MenuePunkt.Preiskalkulation, New FirmenEinstellungen.NavigationsItem("Kalkulation", "Preiskalkulation", False, "Q04Planen", ""))
         navigationsItemListe.Add(MenuePunkt.Wirtschaftlichkeit, New FirmenEinstellungen.NavigationsItem("Wirtschaftlichkeit", "Wirtschaftlichkeit", False, "", ""))
+        ' The input step opens the same screen as its parent step, as Spitzenleistung does.
+        navigationsItemListe.Add(MenuePunkt.WirtschaftlichkeitEingaben, New FirmenEinstellungen.NavigationsItem("Eingaben", "Wirtschaftlichkeit", False, "Wirtschaftlichkeit", ""))
         navigationsItemListe.Add(MenuePunkt.WirtschaftlichkeitUndFinanzierung, New FirmenEinstellungen.NavigationsItem("Szenarienvergleich", "WirtschaftlichkeitUebersicht", False, "Wirtschaftlichkeit", ""))
         navigationsItemListe.Add(MenuePunkt.Wirtschaftlichkeitsanalyse, New FirmenEinstellungen.NavigationsItem("Infoblatt", "WirtschaftlichkeitErgebnis", False, "Wirtschaftlichkeit", ""))
         navigationsItemListe.Add(MenuePunkt.Report, New FirmenEinstellungen.NavigationsItem("Report", "rpt_reportDruckAktuellesProjekt", False, "", ""))

@@ -144,6 +144,7 @@ Partial Module ModPVscout
         ' The economics steps are skipped in the parts-list-only version, like the design steps.
         If Not istNurStuecklistenVersion() Then
             returnValue.menuePunkte.Add(navigationsItemListe(MenuePunkt.Wirtschaftlichkeit))
+            returnValue.menuePunkte.Add(navigationsItemListe(MenuePunkt.WirtschaftlichkeitEingaben))
         End If
         If Not istNurStuecklistenVersion() Then
             returnValue.menuePunkte.Add(navigationsItemListe(MenuePunkt.WirtschaftlichkeitUndFinanzierung))

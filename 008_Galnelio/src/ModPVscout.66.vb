@@ -196,6 +196,7 @@ Partial Public Module ModPVscout
         End If
         If Not istEingeschraenkteVersion() Then
             FirmenEinstellungenDefault.menuePunkte.Add(navigationsItemListe.Item(MenuePunkt.Wirtschaftlichkeit))
+            FirmenEinstellungenDefault.menuePunkte.Add(navigationsItemListe.Item(MenuePunkt.WirtschaftlichkeitEingaben))
         End If
         If Not istEingeschraenkteVersion() Then
             FirmenEinstellungenDefault.menuePunkte.Add(navigationsItemListe.Item(MenuePunkt.WirtschaftlichkeitUndFinanzierung))

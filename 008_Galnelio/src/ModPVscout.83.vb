@@ -56,7 +56,7 @@ Partial Public Module ModPVscout
     End Class
 
     ''' <summary>
-    ''' Every entry has an explicit Integer value, running without gaps from 0 to 40, so reordering
+    ''' Every entry has an explicit Integer value, running without gaps from 0 to 41, so reordering
     ''' the lines leaves each value unchanged. Any conversion to or from Integer relies on these
     ''' numbers staying fixed.
     ''' </summary>
@@ -102,6 +102,7 @@ Partial Public Module ModPVscout
         Schnellauslegung = 38
         Solarmanager = 39
         SolarmanagerAuswahl = 40
+        WirtschaftlichkeitEingaben = 41
     End Enum
 
     ''' <summary>
