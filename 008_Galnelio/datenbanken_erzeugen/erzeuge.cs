@@ -264,20 +264,21 @@ class Erzeuge
     // (LeseKreditkonditionen: XML-serialisierte List(Of Kreditkondition)), als Kreditkonditionen-Datei
     // "Finanzierung" der Installationskopie, die der Start (KreditKonditionenKopieren) kopiert.
     // Zwei Programme: das KfW-Programm 270 (Annuität, vierteljährlich, tilgungsfreie Anlaufjahre)
-    // und ein Ratenkredit der Hausbank; die Zinsen sind Beispielwerte.
+    // und ein Ratenkredit der Hausbank; die Zinsen und Darlehenssummen sind Beispielwerte (der
+    // Kreditkonditionen-Editor nimmt nur Varianten mit einer Darlehenssumme über 0 an).
     static void erzeugeKreditkonditionen(string z)
     {
         var kfw = new Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition("KfW 270 Erneuerbare Energien", 100m,
             Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsart.Annuitaet, Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsfrequenz.Vierteljaehrlich,
             false, 0m, "KfW-Förderkredit über die Hausbank", new List<Galnelio.Wirtschaftlichkeit.Konverter.Variante> {
-                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("5 Jahre", 5, 1, 5, 4.30m),
-                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("10 Jahre", 10, 2, 10, 4.60m),
-                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("20 Jahre", 20, 3, 10, 4.80m) }) { Bindungsdauer = 10 };
+                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("5 Jahre", 5, 1, 5, 4.30m) { Darlehenssumme = 50000m, Auszahlung = 50000m },
+                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("10 Jahre", 10, 2, 10, 4.60m) { Darlehenssumme = 50000m, Auszahlung = 50000m },
+                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("20 Jahre", 20, 3, 10, 4.80m) { Darlehenssumme = 50000m, Auszahlung = 50000m } }) { Bindungsdauer = 10 };
         var raten = new Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition("Ratenkredit Hausbank", 100m,
             Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsart.Rate, Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsfrequenz.Monatlich,
             false, 0m, "Ratenkredit mit gleichen Tilgungsraten", new List<Galnelio.Wirtschaftlichkeit.Konverter.Variante> {
-                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("10 Jahre", 10, 0, 10, 5.50m),
-                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("15 Jahre", 15, 0, 15, 5.90m) }) { Bindungsdauer = 10 };
+                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("10 Jahre", 10, 0, 10, 5.50m) { Darlehenssumme = 20000m, Auszahlung = 20000m },
+                new Galnelio.Wirtschaftlichkeit.Konverter.Variante("15 Jahre", 15, 0, 15, 5.90m) { Darlehenssumme = 20000m, Auszahlung = 20000m } }) { Bindungsdauer = 10 };
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition>>.startSerialize(
             z + "../Finanzierung", new List<Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition> { kfw, raten }, XT.XML, false);
     }
