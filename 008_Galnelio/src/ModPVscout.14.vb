@@ -145,11 +145,11 @@ Partial Public Module ModPVscout
         Try
 
             Dim dlgFilespeichern As New SaveFileDialog
-            dlgFilespeichern.FileName = Tools.StringTools.UeberSetzeFilterstring("CSV (*.csv)|*.csv")
-            If pExportBestellliste Then
-                dlgFilespeichern.FileName = Tools.StringTools.UeberSetzeFilterstring("CSV-Bestellliste (*_BL.csv)|*_BL.csv")
-            End If
+            ' The file types are the dialog's filter (the order list its own); the file name stays empty.
             dlgFilespeichern.Filter = Tools.StringTools.getFilterstring(11)
+            If pExportBestellliste Then
+                dlgFilespeichern.Filter = Tools.StringTools.UeberSetzeFilterstring("CSV-Bestellliste (*_BL.csv)|*_BL.csv")
+            End If
             dlgFilespeichern.FilterIndex = 0
             dlgFilespeichern.OverwritePrompt = True
 
