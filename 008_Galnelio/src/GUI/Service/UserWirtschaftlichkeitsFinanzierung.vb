@@ -71,11 +71,13 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 #End Region
 
     ''' <summary>
-    ''' Dim at class level makes these fields Private. They start at zero or False until set.
+    ''' Dim at class level makes these fields Private. The yield and size start at zero until set;
+    ''' m_WriteErtrag starts True, so the load shows the project's plant size and yield (checkAuslegung
+    ''' turns it off once it has written the design's values itself).
     ''' </summary>
     Dim m_WSErtrag As Decimal
     Dim m_WSAnlagengroeße As Decimal
-    Dim m_WriteErtrag As Boolean
+    Dim m_WriteErtrag As Boolean = True
 
 End Class
 End Namespace
