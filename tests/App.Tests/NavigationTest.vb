@@ -22,9 +22,9 @@ Public Class NavigationTest
         ' the start (initPanelMain) builds the table once: leave it as it was
         feld.SetValue(Nothing, vorher)
 
-        ' every MenuePunkt from Project (0) to Schnellauslegung (38) but the manual rewiring, which the
-        ' design screen opens itself (the main window skips the empty entry): 39 - 1
-        Assert.Equal(38, liste.Count)
+        ' every MenuePunkt from Project (0) to Schnellauslegung (38) and the economics input step (41) but the
+        ' manual rewiring, which the design screen opens itself (the main window skips the empty entry): 40 - 1
+        Assert.Equal(39, liste.Count)
         Assert.False(liste.ContainsKey(ModPVscout.MenuePunkt.UserManuelleNachverschaltung))
         Dim eintraege = liste.Values.Cast(Of FirmenEinstellungen.NavigationsItem)().ToList()
         Dim hauptBildschirme = eintraege.Where(Function(e) e.groupName = "").Select(Function(e) e.ctrlName).ToList()
