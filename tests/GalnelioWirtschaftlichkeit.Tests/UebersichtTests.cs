@@ -9,10 +9,11 @@ namespace GalnelioWirtschaftlichkeit.Tests
     public class UebersichtTests
     {
         /// <summary>
-        /// A plant as the economics input page writes it with its tariff duration left empty
-        /// (saved as 0): size, yield, a tariff and a lump-sum investment. The per-year tariff list
+        /// A plant as the economics input page writes it with its tariff duration and investment
+        /// left empty (saved as 0): size, yield and a tariff. The per-year tariff list
         /// then holds year 1 (key 0) only, with the preset tariff (none); the overview lists it
-        /// for the whole term.
+        /// for the whole term. Without investment and credit its financing block holds no item,
+        /// and the overview control, as the analysis page shows it, draws it.
         /// </summary>
         [Fact]
         public void UebersichtOhneVerguetungsdauer()
@@ -23,10 +24,15 @@ namespace GalnelioWirtschaftlichkeit.Tests
             projekt.Verguetung.Verguetungssatz = 0.08M;
             projekt.Verguetung.Laufzeit = 0;
             projekt.getFinanzierung().Investitionskosten.Berechnungsart = BerechnungInvestitionskosten.Pauschal;
-            projekt.Kosten.Anschaffung = 12000M;
+            projekt.Kosten.Anschaffung = 0M;
 
             var uebersicht = new OverviewShort();
             uebersicht.Project = projekt.GetDataProject(false);
+            using (var steuerelement = new Galnelio.Wirtschaftlichkeit.Controls.OverviewControl())
+            {
+                steuerelement.Project = uebersicht.Project;
+                steuerelement.OverviewType = Galnelio.Wirtschaftlichkeit.Controls.OverviewType.Long_Direktverbrauch;
+            }
 
             var werte = new List<OverviewValue>();
             for (int b = 0; b < uebersicht.BlockCount(OverviewSection.Main); b++)

@@ -103,9 +103,10 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
             }
         }
 
+        /// <summary>The item at index; null past the last one (a block without items, as Overview.GetPosBlock reads it).</summary>
         public object GetItem(int index)
         {
-            return items[index];
+            return index < items.Count ? items[index] : null;
         }
     }
 
