@@ -1,0 +1,51 @@
+using System.Collections.Generic;
+using System.Linq;
+using Galnelio.Wirtschaftlichkeit.Konverter;
+using Galnelio.Wirtschaftlichkeit.Overview;
+using Xunit;
+
+namespace GalnelioWirtschaftlichkeit.Tests
+{
+    public class UebersichtTests
+    {
+        /// <summary>
+        /// A plant as the economics input page writes it with its tariff duration and investment
+        /// left empty (saved as 0): size, yield and a tariff. The per-year tariff list
+        /// then holds year 1 (key 0) only, with the preset tariff (none); the overview lists it
+        /// for the whole term. Without investment and credit its financing block holds no item,
+        /// and the overview control, as the analysis page shows it, draws it.
+        /// </summary>
+        [Fact]
+        public void UebersichtOhneVerguetungsdauer()
+        {
+            var projekt = new Projekt();
+            projekt.Anlage.Leistung = 8M;
+            projekt.Anlage.SpezifischerErtrag = 1000;
+            projekt.Verguetung.Verguetungssatz = 0.08M;
+            projekt.Verguetung.Laufzeit = 0;
+            projekt.getFinanzierung().Investitionskosten.Berechnungsart = BerechnungInvestitionskosten.Pauschal;
+            projekt.Kosten.Anschaffung = 0M;
+
+            var uebersicht = new OverviewShort();
+            uebersicht.Project = projekt.GetDataProject(false);
+            using (var steuerelement = new Galnelio.Wirtschaftlichkeit.Controls.OverviewControl())
+            {
+                steuerelement.Project = uebersicht.Project;
+                steuerelement.OverviewType = Galnelio.Wirtschaftlichkeit.Controls.OverviewType.Long_Direktverbrauch;
+            }
+
+            var werte = new List<OverviewValue>();
+            for (int b = 0; b < uebersicht.BlockCount(OverviewSection.Main); b++)
+            {
+                OverviewBlock block = uebersicht.GetBlock(OverviewSection.Main, b);
+                for (int i = 0; i < block.ItemCount; i++)
+                {
+                    if (block.GetItem(i) is OverviewValue wert) werte.Add(wert);
+                }
+            }
+            OverviewValue verguetung = werte.Single(w => w.Caption.StartsWith("EEG-Vergütung (Jahr"));
+            Assert.Equal("EEG-Vergütung (Jahr 1-20)", verguetung.Caption);
+            Assert.Equal(0M, decimal.Parse(verguetung.Val.Replace(',', '.'), System.Globalization.CultureInfo.InvariantCulture));
+        }
+    }
+}
