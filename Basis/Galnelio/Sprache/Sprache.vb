@@ -41,7 +41,7 @@ Namespace Galnelio.Sprache
         ''' <summary>
         ''' Stellt die Sprache der Texte ein und liest ihre Sprachdatei, die wie die des Lizenzteils
         ''' (ModFrmAktivierungsAssistent.readLanguageFile) als "Kultur.csv" eingebettet ist: je Zeile
-        ''' Status, Schlüssel und Text, durch Leerzeichen getrennt. Eine Sprache ohne eigene Datei liest
+        ''' Status, Schlüssel und Text, durch Leerzeichen (bei einem Schlüssel mit Leerzeichen durch Tabulatoren) getrennt. Eine Sprache ohne eigene Datei liest
         ''' die deutsche (GER, die erste Sprache des Programms).
         ''' </summary>
         Public Shared Sub readLanguageFile(ByVal p_CultureInfo As System.Globalization.CultureInfo)
@@ -52,7 +52,8 @@ Namespace Galnelio.Sprache
             Using sReader As New System.IO.StreamReader(s)
                 Dim line As String = sReader.ReadLine()
                 Do Until line Is Nothing
-                    Dim lineSplit() As String = line.Split(New String() {" ", ".csv"}, 3, StringSplitOptions.None)
+                    ' eine Zeile, deren Schlüssel selbst Leerzeichen hat, trennt ihre drei Teile mit Tabulatoren
+                    Dim lineSplit() As String = line.Split(If(line.Contains(vbTab), New String() {vbTab}, New String() {" ", ".csv"}), 3, StringSplitOptions.None)
                     m_Texte(Trim(lineSplit(1))) = Trim(lineSplit(2))
                     line = sReader.ReadLine()
                 Loop
