@@ -161,6 +161,15 @@ Partial Module ModPVscout
 
         Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Kontakt.Kundendaten)).startSerialize(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(), lstBenuterDatabase)
     End Sub
+    ' Speichern der Kundenseite: ohne Name oder Vorname werden beide Felder markiert, sonst kommt der Kunde in die Benutzerdatenbank.
+    Private Sub g_dlgMain_speicherKundendatenInDB(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_kundendaten As Kundendaten, ByVal p_func As UserKundendaten.setzeFarbenNameundVorname)
+        If String.IsNullOrEmpty(GetKontaktName(p_kundendaten)) OrElse String.IsNullOrEmpty(GetKontaktVorName(p_kundendaten)) Then
+            InvokeSetzeFarbenNameUndVorname(p_func, GetTextBoxErrorBackColor())
+            Exit Sub
+        End If
+        InvokeSetzeFarbenNameUndVorname(p_func, GetTextBoxDefaultBackColor())
+        schreibeBenutzerKundendatenInDB(p_sender, p_kundendaten.Copy())
+    End Sub
 #End Region
     Private Sub uebernehmeBenutzerKundendaten(ByVal sender As Object, p_benutzerKundendaten As Object)
         If Not g_projekt.Kundendaten Is Nothing Then
