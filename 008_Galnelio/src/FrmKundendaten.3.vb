@@ -16,6 +16,8 @@ Partial Public Class FrmKundendaten
                 Me.tbNamePerson.Text = p_Kontakt.Name
                 Me.tbNachname.Text = .Name
                 Me.tbVorname.Text = .VorName
+                Me.tbAnrede.Text = .Anrede
+                Me.tbPLZ.Text = .Postleitzahl
                 Me.TextBoxStrasseHausnummer.Text = .Strasse
                 Me.mbIban.Text = .Bankverbindung1
                 Me.tbOrtFirma.Text = .Ort
@@ -34,6 +36,8 @@ Partial Public Class FrmKundendaten
                 .tbNamePerson.Text = String.Empty
                 .tbNachname.Text = String.Empty
                 .tbVorname.Text = String.Empty
+                .tbAnrede.Text = String.Empty
+                .tbPLZ.Text = String.Empty
                 .TextBoxStrasseHausnummer.Text = String.Empty
                 .mbIban.Text = String.Empty
                 .tbOrtFirma.Text = String.Empty
@@ -151,13 +155,13 @@ Partial Public Class FrmKundendaten
         ' Kontakt fields, as UserKundendaten passes them; the firm is Name2, IBAN and BIC the first
         ' two bank lines). Fields not on this form are passed as empty strings and the last one as
         ' Nothing; the country code has no slot and is set after.
-        Dim kunde As New Galnelio.Kontakt.Kundendaten(String.Empty, _
+        Dim kunde As New Galnelio.Kontakt.Kundendaten(Me.tbAnrede.Text, _
                             String.Empty, _
                             Me.tbVorname.Text, _
                             Me.tbNachname.Text, _
                             Me.tbFirma.Text, _
                             Me.TextBoxStrasseHausnummer.Text, _
-                            String.Empty, _
+                            Me.tbPLZ.Text, _
                             String.Empty, _
                             Me.tbOrtFirma.Text, _
                             String.Empty, _
