@@ -6,8 +6,8 @@ Partial Public Class FrmAngebotdaten
         If Not m_ArtikelListe Is Nothing Then
             Dim lintCount As Integer = 1
 
-            ' This collection wraps p_ListView, so adding to it adds the rows to the list view.
-            Dim lCollection As ListView.ListViewItemCollection = New ListView.ListViewItemCollection(p_ListView)
+            ' The list view's own collection: a New ListViewItemCollection(p_ListView) is, under Mono, a collection apart from the list.
+            Dim lCollection As ListView.ListViewItemCollection = p_ListView.Items
 
             For Each lArtikel As Galnelio.Artikel.Artikel In p_ArtikelListe
                 Dim lStringBenutzerArtikelnummer As String = BenutzerArtikelnummernKonverter.getBenutzerArtikelnummer(lArtikel.Artikelnummer, "")
