@@ -109,7 +109,7 @@ Partial Public Class FrmModulverteiler
         Else
             With p_zuEditierenderModulverteiler
                 Me.txtBezeichnung.Text = p_zuEditierenderModulverteiler.Bezeichnung.ToString()
-                Me.txtHerstellername.Text = Artikeltext_hersteller(p_zuEditierenderModulverteiler.Artikeltext)
+                Me.txtHerstellername.Text = p_zuEditierenderModulverteiler.Hersteller
                 Me.txtTyp.Text = Artikeltext_typ(p_zuEditierenderModulverteiler.Artikeltext)
                 Me.txtHoehe.Text = DB_String(.Hoehe)
                 Me.txtWidth.Text = DB_String(.Breite)
@@ -131,7 +131,8 @@ Partial Public Class FrmModulverteiler
         z_neuerAnzuschreibenderModulverteiler = New Artikel.Modulverteiler
         With z_neuerAnzuschreibenderModulverteiler
             z_neuerAnzuschreibenderModulverteiler.setBezeichnung(Me.txtBezeichnung.Text)
-            .setArtikeltext(New Galnelio.Datentypen.ArtikelText(Me.txtHerstellername.Text, Me.txtTyp.Text, String.Empty, String.Empty, String.Empty, String.Empty))
+            .Hersteller = Me.txtHerstellername.Text
+            .setArtikeltext(New Galnelio.Datentypen.ArtikelText(Me.txtTyp.Text, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
             .setHoehe(Me.txtHoehe.getValueAsDouble(0))
             .setBreite(Me.txtWidth.getValueAsDouble(0))
             .setHoehe(Me.txtHoehe.getValueAsDouble(0))

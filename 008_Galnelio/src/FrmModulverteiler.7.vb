@@ -71,7 +71,7 @@ Partial Public Class FrmModulverteiler
     Private Function checkName() As Boolean
         Dim istOK As Boolean = True
 
-        If String.IsNullOrEmpty(Me.lab_ModulName_extern.Text) Then
+        If String.IsNullOrEmpty(Me.txtBezeichnung.Text) Then
             Me.lab_ModulName_extern.ForeColor = Color.Red
             istOK = False
         Else
@@ -79,16 +79,16 @@ Partial Public Class FrmModulverteiler
         End If
 
         ' One of the two description fields is enough. Only both empty fails the check.
-        If String.IsNullOrEmpty(Me.lab_ModulNameBezeichnung_extern.Text) AndAlso
-            String.IsNullOrEmpty(Me.lab_ModulBezeichnung_extern.Text) Then
-            If String.IsNullOrEmpty(Me.lab_ModulNameBezeichnung_extern.Text) Then
+        If String.IsNullOrEmpty(Me.txtTyp.Text) AndAlso
+            String.IsNullOrEmpty(Me.txtHerstellername.Text) Then
+            If String.IsNullOrEmpty(Me.txtTyp.Text) Then
                 Me.lab_ModulNameBezeichnung_extern.ForeColor = Color.Red
             End If
-            If String.IsNullOrEmpty(Me.lab_ModulBezeichnung_extern.Text) Then
+            If String.IsNullOrEmpty(Me.txtHerstellername.Text) Then
                 Me.lab_ModulBezeichnung_extern.ForeColor = Color.Red
             End If
-            If String.IsNullOrEmpty(Me.lab_ModulNameBezeichnung_extern.Text) AndAlso
-                String.IsNullOrEmpty(Me.lab_ModulBezeichnung_extern.Text) Then
+            If String.IsNullOrEmpty(Me.txtTyp.Text) AndAlso
+                String.IsNullOrEmpty(Me.txtHerstellername.Text) Then
                 istOK = False
             End If
         Else

@@ -9,17 +9,12 @@ Partial Public Class FrmModulverteiler
     End Function
 
     ''' <summary>
-    ''' Hersteller und Typ aus dem Artikeltext eines eigenen Modulverteilers: getBenutzerModulverteiler
-    ''' legt den Hersteller als ersten, den Typ als zweiten Text an.
+    ''' Der Typ aus dem Artikeltext eines eigenen Modulverteilers: getBenutzerModulverteiler legt ihn als
+    ''' deutsche Beschreibung an (der Hersteller steht im Artikel selbst).
     ''' </summary>
-    Private Shared Function Artikeltext_hersteller(ByVal p_Artikeltext As Galnelio.Datentypen.ArtikelText) As String
-        If p_Artikeltext Is Nothing Then Return String.Empty
-        Return p_Artikeltext.Beschreibung_de_DE
-    End Function
-
     Private Shared Function Artikeltext_typ(ByVal p_Artikeltext As Galnelio.Datentypen.ArtikelText) As String
         If p_Artikeltext Is Nothing Then Return String.Empty
-        Return p_Artikeltext.Beschreibung_en_GB
+        Return p_Artikeltext.Beschreibung_de_DE
     End Function
 
 End Class
