@@ -28,10 +28,18 @@ Partial Class UserProjektdaten
     If Me.m_Ansprechpartner Is Nothing AndAlso String.IsNullOrEmpty(Me.tbAnsprechpartner.Text) Then
       ' No contact loaded and an empty text box give an empty contact.
       Me.m_Ansprechpartner = New Galnelio.Kontakt.Ansprechpartner()
-    Else
-      ' Otherwise the contact is rebuilt from the text box alone on every call, replacing any
-      ' contact loaded before, with the other fields empty.
-      Me.m_Ansprechpartner = New Galnelio.Kontakt.Ansprechpartner(String.Empty, Me.tbAnsprechpartner.Text, String.Empty, String.Empty, String.Empty)
+    ElseIf Me.m_Ansprechpartner Is Nothing OrElse Not String.Equals(Trim(Me.tbAnsprechpartner.Text), Me.m_Ansprechpartner.getName()) Then
+      ' Otherwise a changed text is the contact "first name surname" (as getName builds it): what
+      ' stands before the last space is the first name; the other fields stay empty.
+      Dim ansprechpartner As String = Trim(Me.tbAnsprechpartner.Text)
+      Dim leerzeichen As Integer = ansprechpartner.LastIndexOf(" "c)
+      Me.m_Ansprechpartner = New Galnelio.Kontakt.Ansprechpartner(If(leerzeichen < 0, String.Empty, ansprechpartner.Substring(0, leerzeichen)), ansprechpartner.Substring(leerzeichen + 1), String.Empty, String.Empty, String.Empty)
+    End If
+
+    ' The creation date the screen shows; without a readable one the project keeps its own.
+    Dim erstelldatum As String = Me.labErstellDatum.Text
+    If Not Date.TryParse(erstelldatum, Nothing) AndAlso ModPVscout.g_projekt IsNot Nothing AndAlso ModPVscout.g_projekt.ProjektDaten IsNot Nothing Then
+      erstelldatum = ModPVscout.g_projekt.ProjektDaten.DatumErstellung.ToString()
     End If
 
     Dim risiko As Double = 0
@@ -68,7 +76,7 @@ Partial Class UserProjektdaten
       Me.tbEntfernung.Value, '' Entfernung
       Me.tbGrundBezeichnung.Text,  '' Grundbezeichnung
       Me.tbZuschlag.Value, '' Zuschlag
-      Me.labErstellDatum.Text, ' Erstell Datum
+      erstelldatum, ' Erstell Datum
       druckerstelldatum, ' Druckerstell Datum
       projektdatum, ' ProjektDatum
       Me.dtpBenutzerdefiniertesDatum.Value, ' BenutzerDatum
@@ -120,7 +128,7 @@ Partial Class UserProjektdaten
     ' If the contact is still Nothing after the event, the text box keeps its current text.
     If m_Ansprechpartner Is Nothing Then Exit Sub
 
-    Me.tbAnsprechpartner.Text = m_Ansprechpartner.Name
+    Me.tbAnsprechpartner.Text = m_Ansprechpartner.getName()
 
   End Sub
 
