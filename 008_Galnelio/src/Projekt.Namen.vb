@@ -455,9 +455,9 @@ Partial Public Class Projekt
         m_LastprofilTyp_Gewaehlt = p_LastgangTyp
     End Sub
 
-    ''' <summary>Der Lastgang des Projekts (Lastprofil), wie die Speicherberechnung ihn liest.</summary>
+    ''' <summary>Der Lastgang des Projekts (Lastprofil, sonst der importierte), wie die Speicherberechnung ihn liest.</summary>
     Public Function getAktuellenLastgang() As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
-        Return TryCast(Lastprofil, Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
+        Return If(TryCast(Lastprofil, Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data), m_LastprofilImported)
     End Function
 
     Public ReadOnly Property Lastgang_Typ() As String

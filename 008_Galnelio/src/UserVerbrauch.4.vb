@@ -35,6 +35,8 @@ Partial Public Class UserVerbrauch
         ModPVscout.setProjektGeaendert()
         'save lastValue
         _lastValueConsumption = Me.tbGesamtverbauchJahr.getValueAsDouble(0)
+        ' the chart shows the project's load curve for the consumption now entered
+        Me.refreshLastgang(p_sender, e)
     End Sub
 
     Private Sub comboLastprofile_SelectedIndexChanged(p_sender As Object, p_e As System.EventArgs)

@@ -10,6 +10,22 @@ Partial Public Class UserVerbrauch
         ' asks nothing and a declined change goes back to it
         Me._lastValueConsumption = Me.tbGesamtverbauchJahr.getValueAsDouble(0)
         Me.cbAkkuBeachten.Checked = ModPVscout.g_projekt.Verbrauch_Akku_Beachten
+        ' the kinds of load curve and the standard profiles (filled once), with the project's choice
+        ' (a synthetic profile is the typical kind with the profile kept as its XML text)
+        If Me.comboLastgangTyp.Items.Count = 0 Then
+            initLastgangTypen()
+            initStandardProfile()
+        End If
+        Dim l_Typ As String = ModPVscout.g_projekt.Lastgangtyp
+        If l_Typ = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString() Then l_Typ = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Typisch.ToString()
+        If getLastgangTypIndex(l_Typ) >= 0 Then Me.comboLastgangTyp.SelectedIndex = getLastgangTypIndex(l_Typ)
+        If Not String.IsNullOrEmpty(ModPVscout.g_projekt.LastprofilDaten) Then
+            Using l_Text As New IO.StringReader(ModPVscout.g_projekt.LastprofilDaten)
+                Me.comboLastprofile.SelectedItem = New Xml.Serialization.XmlSerializer(GetType(Galnelio.Berechnung.Elektrik.Lastprofil.Profil)).Deserialize(l_Text)
+            End Using
+        End If
+        ' a project without a choice takes the page's first one
+        If String.IsNullOrEmpty(ModPVscout.g_projekt.Lastgangtyp) Then uebernehmeLastgang()
         zeigeLastgang()
     End Sub
 
@@ -18,6 +34,26 @@ Partial Public Class UserVerbrauch
         If ModPVscout.g_projekt Is Nothing Then Return
         pv_setVerbrauchGesamtJahresVerbrauch(Me)
         ModPVscout.g_projekt.Verbrauch_Akku_Beachten = Me.cbAkkuBeachten.Checked
+        uebernehmeLastgang()
+    End Sub
+
+    ' Written from its callers (refreshLastgang, after a choice on the page): the kind of load curve
+    ' chosen becomes the project's; a typical one is the synthetic profile chosen in the list, kept as
+    ' its XML text, which getAktuellenLastgang scales to the yearly consumption; another kind uses
+    ' the project's own curve (the imported one).
+    Private Sub uebernehmeLastgang()
+        If ModPVscout.g_projekt Is Nothing OrElse Me.comboLastgangTyp.SelectedComboBoxItemLanguage Is Nothing Then Return
+        Dim l_Typ As String = Me.comboLastgangTyp.SelectedComboBoxItemLanguage.TextKey
+        If l_Typ = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Typisch.ToString() AndAlso Me.comboLastprofile.SelectedItem IsNot Nothing Then
+            l_Typ = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString()
+            Using l_Text As New IO.StringWriter()
+                Call New Xml.Serialization.XmlSerializer(GetType(Galnelio.Berechnung.Elektrik.Lastprofil.Profil)).Serialize(l_Text, getSelectedProfil())
+                ModPVscout.g_projekt.LastprofilDaten = l_Text.ToString()
+            End Using
+            ' the data year of the profiles the list shows (Projekt.Lastprofil_Data)
+            ModPVscout.g_projekt.Lastprofil_Datenjahr = ModPVscout.g_projekt.Lastprofil_Data.Jahr
+        End If
+        ModPVscout.g_projekt.Lastgangtyp = l_Typ
     End Sub
 
     ' Written from its callers (SaveMe): the yearly consumption entered becomes the project's.
@@ -102,18 +138,29 @@ Partial Public Class UserVerbrauch
         Return p_Ctrl.Controls
     End Function
 
-    ' Written from its callers (UserVerbrauch.4: after the profile or the year of the standard
-    ' profile changed): the chart shows the load curve now chosen (getSelectedLastgang).
+    ' Written from its callers (UserVerbrauch.4/.5: after the consumption, the profile, the year of the
+    ' standard profile or the kind of load curve changed): the consumption and load curve now chosen become the project's
+    ' (not while the page loads the project's own) and the chart shows it.
     Private Sub refreshLastgang(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
-        zeigeLastgang(getSelectedLastgang())
+        If Not _init Then
+            SaveMe()
+            uebernehmeLastgang()
+        End If
+        zeigeLastgang()
     End Sub
 
     ' Written from its caller (buDurchsuchenImport_Click, after a load curve was imported): the
-    ' imported curve becomes the project's load profile (Projekt.Lastprofil, which
+    ' imported curve becomes the project's imported load profile (Projekt.LastprofilImported, which
     ' getAktuellenLastgang reads); without one the project keeps its own.
     Private Sub LoadProjektHardwareVerbraucher(ByVal p_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
         If p_Lastgang Is Nothing Then Return
-        ModPVscout.g_projekt.Lastprofil = p_Lastgang
+        ModPVscout.g_projekt.LastprofilImported = p_Lastgang
+        ' the imported curve is the measured kind, chosen in the list as the import says
+        ' ("lastgang automatically selected by import"), without the question a change asks
+        _init = True
+        Me.comboLastgangTyp.SelectedIndex = getLastgangTypIndex(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Gemessen.ToString())
+        _init = False
+        refreshLastgang(Me, EventArgs.Empty)
     End Sub
 
     ' Written from its caller (setVisibilityLastgangUndAkku, which nothing calls): the storage
