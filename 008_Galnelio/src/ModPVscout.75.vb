@@ -565,6 +565,8 @@ Module ModPVscout
         AddWindlastzoneChanged(p_frmMain, New FrmMain.WindlastzoneChangedEventHandler(AddressOf g_dlgMain_WindlastzoneChanged))
         ' the terrain category reaches the project as the zones do (its handler in ModPVScout.20 is g_dlgMain_LastChanged)
         AddGelaendeKategorieChanged(p_frmMain, New FrmMain.GelaendeKategorieChangedEventHandler(AddressOf g_dlgMain_LastChanged))
+        ' the location page's height field reaches the project as the user's height (attached by nobody)
+        Add_StandortSchreibeBenutzerHNNInProjekt(p_frmMain, New FrmMain.StandortSchreibeBenutzerHNNInProjektEventHandler(AddressOf g_dlgMain_StandortSetzeBenutzerHNN))
         ' the location page's manual snow and wind load reach the project as its zones do (AddLasteingabeWechseln was called by nobody)
         AddLasteingabeWechseln(p_frmMain, New FrmMain.LasteingabeWechselnEventHandler(AddressOf g_dlgMain_LasteingabeChanged))
         AddKabelmaterialHV_Changed(p_frmMain, New FrmMain.KabelmaterialHV_ChangedEventHandler(AddressOf g_dlgMain_KabelmaterialHV_Changed))

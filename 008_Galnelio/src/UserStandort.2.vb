@@ -73,15 +73,15 @@ Partial Class UserStandort
             Return True
         End If
 
-        ' Only empty text blocks navigation, so spaces or non-numeric text pass this check.
-        If String.IsNullOrEmpty(txt_Windlast.Text) OrElse String.IsNullOrEmpty(txt_Schneelast.Text) Then
+        ' Empty or non-numeric text blocks navigation (getValueAsDouble would read it as 0).
+        If Not IsNumeric(txt_Windlast.Text) OrElse Not IsNumeric(txt_Schneelast.Text) Then
 
             ' Each empty box is marked red on its own, but both return to white only once both are
             ' filled.
-            If String.IsNullOrEmpty(txt_Windlast.Text) Then
+            If Not IsNumeric(txt_Windlast.Text) Then
                 txt_Windlast.BackColor = Color.Red
             End If
-            If String.IsNullOrEmpty(txt_Schneelast.Text) Then
+            If Not IsNumeric(txt_Schneelast.Text) Then
                 txt_Schneelast.BackColor = Color.Red
             End If
 

@@ -50,9 +50,14 @@ Partial Public Class UserStandort
         grpSWManuell.Visible = cbx_manuelleLasteingabe.Checked
     End Sub
 
-    ' Written from its callers: the entered height is reported as the user's height.
+    ' Written from its callers: the height entered in the page's height field (keyinBenutzerHNN) is
+    ' reported as the user's height, on each change as its neighbours report theirs.
     Private Sub raiseBenutzerHNN()
-        schreibeBenutzHNN(Me, EventArgs.Empty)
+        RaiseEvent StandortSchreibeBenutzerHNN(Me, keyinBenutzerHNN.Value)
+    End Sub
+
+    Private Sub keyinBenutzerHNN_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles keyinBenutzerHNN.ValueChanged
+        raiseBenutzerHNN()
     End Sub
 
     Private Sub setOrtstyp(ByVal p_kompletteStandortID As String)

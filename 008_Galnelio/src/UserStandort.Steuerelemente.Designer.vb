@@ -137,6 +137,9 @@ Partial Class UserStandort
         Me.cbx_manuelleLasteingabe.Width = 380
         Me.cbx_manuelleLasteingabe.Text = Galnelio.Sprache.Sprache.getText("manuelle Lasteingabe")
         Me.keyinBenutzerHNN.Location = New System.Drawing.Point(200, 315)
+        ' heights above sea level in metres (the control's default range ends at 100)
+        Me.keyinBenutzerHNN.Minimum = -500
+        Me.keyinBenutzerHNN.Maximum = 9000
         ' The manual load entry: its two rows in their group, shown while manual load entry is ticked.
         Me.labSchneelastAmBoden.Location = New System.Drawing.Point(10, 20)
         Me.labSchneelastAmBoden.Width = 250
