@@ -24,8 +24,8 @@ Partial Public Class UserVerbrauch
                 Me.comboLastprofile.SelectedItem = New Xml.Serialization.XmlSerializer(GetType(Galnelio.Berechnung.Elektrik.Lastprofil.Profil)).Deserialize(l_Text)
             End Using
         End If
-        ' a project without a choice takes the page's first one
-        If String.IsNullOrEmpty(ModPVscout.g_projekt.Lastgangtyp) Then uebernehmeLastgang()
+        ' a project whose kind the list does not offer (a new one: Standardlastprofil) takes the page's first choice
+        If getLastgangTypIndex(l_Typ) < 0 Then uebernehmeLastgang()
         zeigeLastgang()
     End Sub
 
