@@ -1,0 +1,56 @@
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' Die Verbrauchsseite (Schritt "Strombedarf") mit ihren Listen der Lastgangart und des Lastprofils: das gewählte
+''' Profil wird das des Projekts, auf den Jahresverbrauch skaliert, und das Diagramm zeigt es.
+''' </summary>
+Public Class VerbrauchLastprofilTest
+
+    ''' <summary>
+    ''' Ein neues Projekt mit 3000 kWh Jahresverbrauch: die Seite bietet die Lastgangarten und das mitgelieferte
+    ''' Haushaltsprofil (Vorlage 2010) an, die Wahl "Typisch" mit diesem Profil geht ins Projekt (synthetisches Profil),
+    ''' und das Diagramm zeigt seine 12 Monatswerte, skaliert wie in X11Test (Januar 416,37 W). Vorher gab es die
+    ''' Listen nicht, das Projekt bekam kein Profil, und das Diagramm blieb leer.
+    ''' </summary>
+    <Fact>
+    Public Sub GewaehltesProfil_IstDasDesProjekts_UndImDiagramm()
+        Dim l_Feld As FieldInfo = GetType(ModPVscout).GetField("Database_Lastgaenge", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim l_AltAnwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Using l_Start As New W18Start()
+            Try
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", System.IO.Path.Combine(System.IO.Path.GetTempPath(), "verbrauch_" & Guid.NewGuid().ToString("N")))
+                Dim l_Db As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
+                System.IO.Directory.CreateDirectory(l_Db)
+                Dim l_Ordner As New System.IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+                While Not System.IO.Directory.Exists(System.IO.Path.Combine(l_Ordner.FullName, "008_Galnelio"))
+                    l_Ordner = l_Ordner.Parent
+                End While
+                System.IO.File.Copy(System.IO.Path.Combine(l_Ordner.FullName, "008_Galnelio", "data", "Datenbank", "Datenbank_Lastprofil_Datasets.dat"),
+                                    System.IO.Path.Combine(l_Db, "Datenbank_Lastprofil_Datasets.dat"))
+                l_Feld.SetValue(Nothing, Nothing)
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = 3000D
+
+                Using l_Hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = l_Hauptfenster
+                    l_Hauptfenster.initialisieren()
+                    l_Hauptfenster.ShowUserCtrl("Verbrauch", False)
+                    Dim l_Seite = DirectCast(l_Hauptfenster.m_userFrame.SelectedElement, UserVerbrauch)
+                    Assert.Same(l_Seite, l_Seite.comboLastprofile.Parent)
+                    Assert.Equal("Typisch", l_Seite.comboLastgangTyp.SelectedComboBoxItemLanguage.TextKey)
+                    Assert.Equal(Galnelio.Berechnung.Elektrik.Lastprofil.Profil.Haushalt_ermittelt, l_Seite.comboLastprofile.SelectedItem)
+
+                    Assert.Equal(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString(), ModPVscout.g_projekt.Lastgangtyp)
+                    Dim l_Tabelle = DirectCast(l_Seite.chartLastgang.DataSource, System.Data.DataTable)
+                    Assert.Equal(12, l_Tabelle.Rows.Count)
+                    Assert.Equal(416.37, CDbl(l_Tabelle.Rows(0)("Wert")), 2)
+                End Using
+            Finally
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltAnwenderdaten)
+                l_Feld.SetValue(Nothing, Nothing)
+            End Try
+        End Using
+    End Sub
+
+End Class
