@@ -110,7 +110,7 @@ Partial Public Class FrmModulverteiler
             With p_zuEditierenderModulverteiler
                 Me.txtBezeichnung.Text = p_zuEditierenderModulverteiler.Bezeichnung.ToString()
                 Me.txtHerstellername.Text = p_zuEditierenderModulverteiler.Hersteller
-                Me.txtTyp.Text = Artikeltext_typ(p_zuEditierenderModulverteiler.Artikeltext)
+                Me.txtTyp.Text = Artikeltext_typ(p_zuEditierenderModulverteiler.Beschreibung2)
                 Me.txtHoehe.Text = DB_String(.Hoehe)
                 Me.txtWidth.Text = DB_String(.Breite)
                 Me.txtTiefe.Text = DB_String(.Tiefe)
@@ -132,7 +132,7 @@ Partial Public Class FrmModulverteiler
         With z_neuerAnzuschreibenderModulverteiler
             z_neuerAnzuschreibenderModulverteiler.setBezeichnung(Me.txtBezeichnung.Text)
             .Hersteller = Me.txtHerstellername.Text
-            .setArtikeltext(New Galnelio.Datentypen.ArtikelText(Me.txtTyp.Text, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty))
+            .Beschreibung2 = New Galnelio.Datentypen.ArtikelText(Me.txtTyp.Text, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty)
             .setHoehe(Me.txtHoehe.getValueAsDouble(0))
             .setBreite(Me.txtWidth.getValueAsDouble(0))
             .setHoehe(Me.txtHoehe.getValueAsDouble(0))

@@ -9,8 +9,8 @@ Partial Public Class FrmModulverteiler
     End Function
 
     ''' <summary>
-    ''' Der Typ aus dem Artikeltext eines eigenen Modulverteilers: getBenutzerModulverteiler legt ihn als
-    ''' deutsche Beschreibung an (der Hersteller steht im Artikel selbst).
+    ''' Der Typ eines eigenen Modulverteilers: getBenutzerModulverteiler legt ihn als deutsche zweite
+    ''' Beschreibung an (die erste ist seine Bezeichnung, der Hersteller steht im Artikel selbst).
     ''' </summary>
     Private Shared Function Artikeltext_typ(ByVal p_Artikeltext As Galnelio.Datentypen.ArtikelText) As String
         If p_Artikeltext Is Nothing Then Return String.Empty

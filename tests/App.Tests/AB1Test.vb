@@ -76,7 +76,7 @@ Public Class AB1Test
         Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.Modulverteiler)).getDateinameMitPfad(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), GetType(List(Of Galnelio.Artikel.Modulverteiler)))
         Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
         Dim l_Start As New W20Startzustand()
-        Dim l_Typ As String = "Typ " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim l_Bezeichnung As String = "GAK " & Guid.NewGuid().ToString("N").Substring(0, 8)
         ' wie g_dlgMain_SetzeDatenbankenModulverteiler
         Dim l_NeuerEditor As Func(Of FrmModulverteiler) =
             Function()
@@ -86,13 +86,12 @@ Public Class AB1Test
                 l_Editor.Show()
                 Return l_Editor
             End Function
-        Dim l_Waehle As Action(Of FrmModulverteiler) = Sub(p_Editor) p_Editor.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem)().Single(Function(p_Z) p_Z.SubItems(1).Text = l_Typ).Selected = True
+        Dim l_Waehle As Action(Of FrmModulverteiler) = Sub(p_Editor) p_Editor.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem)().Single(Function(p_Z) p_Z.SubItems(1).Text = l_Bezeichnung).Selected = True
         Try
             Using l_Frm As FrmModulverteiler = l_NeuerEditor()
                 l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pEdit))
-                l_Frm.txtBezeichnung.Text = "GAK 2"
+                l_Frm.txtBezeichnung.Text = l_Bezeichnung
                 l_Frm.txtHerstellername.Text = "Verteilerbau"
-                l_Frm.txtTyp.Text = l_Typ
                 l_Frm.txtStk.Text = "1"
                 l_Frm.buSave.PerformClick()
             End Using
@@ -106,13 +105,13 @@ Public Class AB1Test
                 l_Frm.txtStk.Text = "7"
                 l_Frm.buSave.PerformClick()
             End Using
-            Assert.Equal(7, ModPVscout.getBenutzerModulverteilerDatabase().Single(Function(p_V) p_V.Name = l_Typ).Stückzahl)
+            Assert.Equal(7, ModPVscout.getBenutzerModulverteilerDatabase().Single(Function(p_V) p_V.Name = l_Bezeichnung).Stückzahl)
 
             Using l_Frm As FrmModulverteiler = l_NeuerEditor()
                 l_Waehle(l_Frm)
                 l_Frm.buLoeschen.PerformClick()
             End Using
-            Assert.DoesNotContain(l_Typ, If(ModPVscout.getBenutzerModulverteilerDatabase(), New List(Of Galnelio.Artikel.Modulverteiler)).Select(Function(p_V) p_V.Name))
+            Assert.DoesNotContain(l_Bezeichnung, If(ModPVscout.getBenutzerModulverteilerDatabase(), New List(Of Galnelio.Artikel.Modulverteiler)).Select(Function(p_V) p_V.Name))
         Finally
             l_Start.Dispose()
             If l_Vorher Is Nothing Then File.Delete(l_Datei) Else File.WriteAllBytes(l_Datei, l_Vorher)

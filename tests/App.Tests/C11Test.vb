@@ -44,7 +44,7 @@ Public Class C11Test
                 l_Frm.lab_ModulName_extern.Text = "Verteiler C11"
                 l_Frm.lab_ModulBezeichnung_extern.Text = l_Hersteller
                 l_Uebernehmen.PerformClick()
-                Assert.Contains(l_Hersteller, ModPVscout.getBenutzerModulverteilerDatabase().Select(Function(p_Verteiler) p_Verteiler.Bezeichnung.Bezeichnung))
+                Assert.Contains(l_Hersteller, ModPVscout.getBenutzerModulverteilerDatabase().Select(Function(p_Verteiler) p_Verteiler.Hersteller))
                 l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pOverview))
                 Assert.False(l_Uebernehmen.Visible)
             End Using

@@ -70,13 +70,13 @@ Public Class V1Test
                 l_Frm.Show()
                 l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pEdit))
                 Assert.True(l_Frm.txtBezeichnung.Enabled AndAlso l_Frm.txtHerstellername.Enabled AndAlso l_Frm.txtHoehe.Enabled)
-                Dim l_Hersteller As String = "Verteilerbau " & Guid.NewGuid().ToString("N").Substring(0, 8)
-                l_Frm.txtBezeichnung.Text = "GAK 2"
-                l_Frm.txtHerstellername.Text = l_Hersteller
+                Dim l_Bezeichnung As String = "GAK " & Guid.NewGuid().ToString("N").Substring(0, 8)
+                l_Frm.txtBezeichnung.Text = l_Bezeichnung
+                l_Frm.txtHerstellername.Text = "Verteilerbau"
                 l_Frm.buSave.PerformClick()
-                Assert.Contains(l_Hersteller, ModPVscout.getBenutzerModulverteilerDatabase().Select(Function(p_V) p_V.Bezeichnung.Bezeichnung))
+                Assert.Contains(l_Bezeichnung, ModPVscout.getBenutzerModulverteilerDatabase().Select(Function(p_V) p_V.Bezeichnung.Bezeichnung))
                 l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pOverview))
-                Assert.Contains(l_Frm.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem), Function(p_Z) p_Z.SubItems(1).Text = l_Hersteller)
+                Assert.Contains(l_Frm.lvListeOverview.Items.Cast(Of System.Windows.Forms.ListViewItem), Function(p_Z) p_Z.SubItems(1).Text = l_Bezeichnung)
             End Using
         Finally
             l_Start.Dispose()

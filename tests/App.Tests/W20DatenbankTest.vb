@@ -24,7 +24,7 @@ Public Class W20DatenbankTest
             ' wie g_dlgMain_SetzeDatenbankenModulverteiler: der Editor mit der Benutzerliste, sein Speichern an bew
             Dim l_Frm As New FrmModulverteiler(Nothing, "", New List(Of Galnelio.Artikel.Modulverteiler), Nothing, New Galnelio.Artikel.Modulverteiler, Function(p_Text) p_Text)
             AddHandler l_Frm.schreibeModulverteilerInBenutzerDatenbank, CType([Delegate].CreateDelegate(GetType(FrmModulverteiler.schreibeModulverteilerInBenutzerDatenbankEventHandler), GetType(ModPVscout).GetMethod("bew", l_Statisch)), FrmModulverteiler.schreibeModulverteilerInBenutzerDatenbankEventHandler)
-            ' der Artikeltext des Verteilers kommt aus Hersteller und Typ (getBenutzerModulverteiler)
+            ' der Hersteller des Verteilers ist der des Artikels (getBenutzerModulverteiler)
             Dim l_Hersteller As String = "Hersteller " & Guid.NewGuid().ToString("N")
             l_Frm.txtBezeichnung.Text = "Verteiler W20"
             l_Frm.txtHerstellername.Text = l_Hersteller
@@ -35,7 +35,7 @@ Public Class W20DatenbankTest
             l_Frm.buSave.PerformClick()
 
             Dim l_Gelesen = ModPVscout.getBenutzerModulverteilerDatabase()
-            Assert.Contains(l_Hersteller, l_Gelesen.Select(Function(p_Verteiler) p_Verteiler.Bezeichnung.Bezeichnung))
+            Assert.Contains(l_Hersteller, l_Gelesen.Select(Function(p_Verteiler) p_Verteiler.Hersteller))
         Finally
             l_Start.Dispose()
             If l_Vorher Is Nothing Then
