@@ -14,7 +14,8 @@ Partial Public Class UserVerbrauch
         ' (a synthetic profile is the typical kind with the profile kept as its XML text)
         If Me.comboLastgangTyp.Items.Count = 0 Then
             initLastgangTypen()
-            initStandardProfile()
+            ' the profiles of the load-curve templates (without the template database the list stays empty)
+            If ModPVscout.g_projekt.Lastprofil_Data IsNot Nothing Then initStandardProfile()
         End If
         Dim l_Typ As String = ModPVscout.g_projekt.Lastgangtyp
         If l_Typ = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString() Then l_Typ = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Typisch.ToString()
