@@ -12,9 +12,9 @@ Partial Public Class FrmAnsprechpartner
     Friend WithEvents tbBezeichnung As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbSuche As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
 
-    ' Written from its callers (checkValues): the back colour of an empty required field; no
-    ' colour is given in the code, so it stays Color.Empty (the default back colour).
-    Private color_pflichtfeld As Color
+    ' Written from its callers (checkValues): the back colour of an empty required field, the
+    ' error colour of the program's text boxes (as the customer page marks its name fields).
+    Private color_pflichtfeld As Color = Style.Color.Textbox.getTextBoxErrorBackColor()
 
     ' Written from its callers: the planning mode the buttons switch off.
     Private m_Vorausplanung As Boolean

@@ -30,8 +30,20 @@ Partial Public Class FrmWechselrichter
     Private Function neuerWR() As PVscout.Artikel.Wechselrichter
         Dim l_WR As PVscout.Artikel.Wechselrichter = getBenutzerWechslerichter()
         If l_WR IsNot Nothing Then l_WR.Artikelnummer = ModPVscout.getNextBenutzerWRArtikelnummer()
+        markierePflichtfelder()
         Return l_WR
     End Function
+
+    ''' <summary>
+    ''' Markiert die Pflichtfelder, an denen getBenutzerWechslerichter scheitert (leer oder nicht über 0), wie der
+    ''' Kunden- und der PV-Modul-Editor ihre Pflichtfelder markieren; gefüllte bekommen ihre Grundfarbe.
+    ''' </summary>
+    Private Sub markierePflichtfelder()
+        For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {txtBezeichnung, txtPacNenn, txtEingangsspannungMin, txtEingangsspannungMax, txtEingangsspannungMPPmin, txtAusgangsspannung, txtNennspannungMax, txtFrequenz, txtMaxWirkungsgrad, txtAnzahlMPPI}
+            Dim l_Fehlt As Boolean = String.IsNullOrEmpty(l_Feld.Text) OrElse (l_Feld IsNot txtBezeichnung AndAlso l_Feld.getValueAsDecimal() <= 0)
+            l_Feld.setBackColorTextbox(If(l_Fehlt, Style.Color.Textbox.getTextBoxErrorBackColor(), Style.Color.Textbox.getTextBoxDefaultBackColor()))
+        Next
+    End Sub
 
     ''' <summary>Nimmt den Wechselrichter zu denen des Benutzers und lässt ihn in die Benutzerdatenbank schreiben.</summary>
     Private Function wechselrichterZuBenutzerPool(ByVal p_WR As PVscout.Artikel.Wechselrichter) As Boolean
@@ -72,6 +84,7 @@ Partial Public Class FrmWechselrichter
     Private Function InstanzEditierenderWechselrichter() As PVscout.Artikel.Wechselrichter
         Dim l_WR As PVscout.Artikel.Wechselrichter = getBenutzerWechslerichter()
         If l_WR IsNot Nothing AndAlso m_aktuelzuEditierendesWR IsNot Nothing Then l_WR.Artikelnummer = m_aktuelzuEditierendesWR.Artikelnummer
+        markierePflichtfelder()
         Return l_WR
     End Function
 
