@@ -55,13 +55,13 @@ Partial Module ModPVscout
         navigationsItemListe.Add(MenuePunkt.PVSpeicherErgebnis, New FirmenEinstellungen.NavigationsItem("Solarspeicher Ergebnis", "PVSpeicherErgebnisUebersicht", False, "PVSpeicherGrund", ""))
         navigationsItemListe.Add(MenuePunkt.PVSpeicherAlternativen, New FirmenEinstellungen.NavigationsItem("Modulauswahl", "PVSpeicher", False, "PVSpeicherGrund", ""))
         navigationsItemListe.Add(MenuePunkt.PVSpeicherPraesentation, New FirmenEinstellungen.NavigationsItem("Solarspeicher Präsentation", "PVSpeicherPraes", False, "PVSpeicherGrund", ""))
-        ' This entry opens Q04Planen just like Auslegung. Its children below name the same parent
-        ' screen, so the parent screen alone does not tell them apart from the design steps.
-        navigationsItemListe.Add(MenuePunkt.Warenkorb, New FirmenEinstellungen.NavigationsItem("", "Q04Planen", False, "", ""))
-        navigationsItemListe.Add(MenuePunkt.StuecklisteAktuell, New FirmenEinstellungen.NavigationsItem("Stückliste", "Stueckliste", False, "Q04Planen", ""))
-        navigationsItemListe.Add(MenuePunkt.Monitoring, New FirmenEinstellungen.NavigationsItem("Monitoring", "Monitoring", False, "Q04Planen", ""))
-        navigationsItemListe.Add(MenuePunkt.StuecklisteManuell, New FirmenEinstellungen.NavigationsItem("Direkteingabe", "StuecklisteEingabe", False, "Q04Planen", ""))
-        navigationsItemListe.Add(MenuePunkt.Preiskalkulation, New FirmenEinstellungen.NavigationsItem("Kalkulation", "Preiskalkulation", False, "Q04Planen", ""))
+        ' The parts list steps have their own top-level step: named Q04Planen like Auslegung, both made a group of that
+        ' name (one tab showing the first, the steps in the second), and all nine steps in one bar ran past its end.
+        navigationsItemListe.Add(MenuePunkt.Warenkorb, New FirmenEinstellungen.NavigationsItem("", "Warenkorb", False, "", ""))
+        navigationsItemListe.Add(MenuePunkt.StuecklisteAktuell, New FirmenEinstellungen.NavigationsItem("Stückliste", "Stueckliste", False, "Warenkorb", ""))
+        navigationsItemListe.Add(MenuePunkt.Monitoring, New FirmenEinstellungen.NavigationsItem("Monitoring", "Monitoring", False, "Warenkorb", ""))
+        navigationsItemListe.Add(MenuePunkt.StuecklisteManuell, New FirmenEinstellungen.NavigationsItem("Direkteingabe", "StuecklisteEingabe", False, "Warenkorb", ""))
+        navigationsItemListe.Add(MenuePunkt.Preiskalkulation, New FirmenEinstellungen.NavigationsItem("Kalkulation", "Preiskalkulation", False, "Warenkorb", ""))
         navigationsItemListe.Add(MenuePunkt.Wirtschaftlichkeit, New FirmenEinstellungen.NavigationsItem("Wirtschaftlichkeit", "Wirtschaftlichkeit", False, "", ""))
         navigationsItemListe.Add(MenuePunkt.WirtschaftlichkeitUndFinanzierung, New FirmenEinstellungen.NavigationsItem("Szenarienvergleich", "WirtschaftlichkeitUebersicht", False, "Wirtschaftlichkeit", ""))
         navigationsItemListe.Add(MenuePunkt.Wirtschaftlichkeitsanalyse, New FirmenEinstellungen.NavigationsItem("Infoblatt", "WirtschaftlichkeitErgebnis", False, "Wirtschaftlichkeit", ""))
