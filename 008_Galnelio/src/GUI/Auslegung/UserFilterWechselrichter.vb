@@ -37,8 +37,9 @@ Partial Public Class UserFilterWechselrichter
         End If
 
         ' The inverter list is replaced only when no filter came back. A restored filter keeps the
-        ' current list.
-        If filterWechselrichter Is Nothing Then
+        ' current list; the page's first activation has none yet and loads it (the count written
+        ' below reads it).
+        If filterWechselrichter Is Nothing OrElse m_ListeWR Is Nothing Then
             If ModPVscout.g_projekt.Standort.Land <> "XX" OrElse Not ModPVscout.istDimensionierungsfilterAktiv() Then
                 setWechselrichterListe(ModPVscout.getWechselrichterDatabase().ToArray())
             Else
