@@ -15,8 +15,10 @@ Partial Public Class FrmArtikelAnzahlAendern
 
         m_addArtikel = p_addArtikel
         m_artikelnummer = p_Artikelnummer
-        m_Startanzahl = p_Anzahl
-        m_verpakungseinheit = p_Verpackungseinheit
+        ' buOk_Click takes the count typed less m_verpakungseinheit as the change of the count, and the
+        ' packaging field less m_Startanzahl as that of the packaging unit: they hold the count and the unit.
+        m_Startanzahl = p_Verpackungseinheit
+        m_verpakungseinheit = p_Anzahl
         m_OrginalVPE = CInt(p_Verpackungseinheit)
 
         labArtikelHersteller.Value = p_Hersteller

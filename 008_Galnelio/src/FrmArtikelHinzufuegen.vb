@@ -331,6 +331,11 @@ Partial Public Class FrmArtikelHinzufuegen
         If StatusMonitor.Objekt.checkEntrys(Me.Controls, StatusMonitor.Message.FALSCHEEINGABE_NUMMER_MISSED_STD, Nothing, -22, Nothing) = False Then
             Exit Sub
         End If
+        ' The count field is mandatory (NotEmpty) but is passed over by the check above while it counts as not visible.
+        If tbArtikelanzahl.isNullOrEmtpy() Then
+            StatusMonitor.EventHandling.setStatusMonitorSub(Nothing, New StatusMonitor.Objekt(StatusMonitor.Message.FALSCHEEINGABE_NUMMER_MISSED_STD, StatusMonitor.Farbe.TECHOK, StatusMonitor.Show.NOTALWAYS))
+            Exit Sub
+        End If
 
         If lvArtikel.SelectedIndices Is Nothing Then
             Exit Sub
@@ -372,6 +377,11 @@ Partial Public Class FrmArtikelHinzufuegen
 
         'Neu: Prüfung, ob alle erforderlichen Felder ausgefüllt sind:
         If StatusMonitor.Objekt.checkEntrys(Me.Controls, StatusMonitor.Message.FALSCHEEINGABE_NUMMER_MISSED_STD, Nothing, -22, Nothing) = False Then
+            Exit Sub
+        End If
+        ' The count field is mandatory (NotEmpty) but is passed over by the check above while it counts as not visible.
+        If tbArtikelanzahl.isNullOrEmtpy() Then
+            StatusMonitor.EventHandling.setStatusMonitorSub(Nothing, New StatusMonitor.Objekt(StatusMonitor.Message.FALSCHEEINGABE_NUMMER_MISSED_STD, StatusMonitor.Farbe.TECHOK, StatusMonitor.Show.NOTALWAYS))
             Exit Sub
         End If
 

@@ -16,20 +16,21 @@ Partial Public Module ModPVscout
 
         olddata = g_dlgMain_holeArtiklemitArtikelnummer(p_Artikelnummer, p_ArtikelGruppe)
 
-        ' The list is created lazily because a reset leaves it as Nothing.
-        If g_projekt.Stückliste Is Nothing Then
-            g_projekt.StueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
+        ' The list is created lazily because a reset leaves it as Nothing. Rows changed by hand go to the
+        ' difference list, which the recalculated parts list leaves alone (Projekt.getGesamteStueckliste adds it).
+        If g_projekt.DiffStueckListe Is Nothing Then
+            g_projekt.DiffStueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
         End If
 
         If olddata IsNot Nothing Then
             ' An unknown article is added only for a negative quantity, as a stub carrying just
             ' the article number. With a positive quantity it is dropped, but the list is still
             ' refreshed below.
-            g_projekt.Stückliste.addItemtoStuecklistenListe(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, p_Anzahl, p_verpakungseinheit, olddata, -1))
+            g_projekt.DiffStueckListe.addItemtoStuecklistenListe(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, p_Anzahl, p_verpakungseinheit, olddata, -1))
         ElseIf p_Anzahl < 0 Then
             Dim m As New Galnelio.Artikel.Artikel
             m.ArtNr = p_Artikelnummer
-            g_projekt.Stückliste.addItemtoStuecklistenListe(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, p_Anzahl, p_verpakungseinheit, m, -1))
+            g_projekt.DiffStueckListe.addItemtoStuecklistenListe(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, p_Anzahl, p_verpakungseinheit, m, -1))
         End If
 
         ' p_func is called late-bound with a freshly built bill of materials, so the view is
@@ -117,9 +118,9 @@ Partial Public Module ModPVscout
     End Sub
 
     Private Sub g_dlgMain_SetzeStuecklisteZurueck(sender As Object, e As Object, p_func As Object)
-        ' Setting the list to Nothing is enough to empty it, because the next add creates a new
+        ' Setting the list of changes to Nothing is enough to empty it, because the next add creates a new
         ' one.
-        g_projekt.StueckListe = Nothing
+        g_projekt.DiffStueckListe = Nothing
 
         p_func.Invoke(GetBillOfMaterialFromDBAndSchreibeSieAuf(getProjektDruck(g_projekt, -1, -1, True), getAktuelleSprache(), c_AnzahlDatenbanken))
 

@@ -133,9 +133,10 @@ Partial Public Class Projekt
 		Try
 			If Not m_DiffStueckliste Is Nothing Then
 				' Added rows for this roof and field are appended after the computed rows. An
-				' exception here ends the appending, and the rows added so far are returned.
+				' exception here ends the appending, and the rows added so far are returned. addItem
+				' makes the item list, which a new or empty list does not have yet.
 				For Each objWs In m_DiffStueckliste.getStueckliste(p_DachID, p_FeldID).Items
-					objStueckliste.Items.Add(objWs)
+					objStueckliste.addItem(objWs)
 				Next
 			End If
 		Catch ex As Exception

@@ -438,9 +438,9 @@ Partial Public Class Projekt
     Public Property BerechnungKomplett As Object
 
     ' PVscout/ModPVscout.9.vb (modrest13): the bill of materials of direct entry for a roof and
-    ' field is the project's bill of materials of that roof and field.
+    ' field is the project's bill of materials of that roof and field with the rows changed by hand.
     Public Function getDirektEingabeStuecklisteByID(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, Optional ByVal p_recalc As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
-        Return getStuecklisteByID(p_DachID, p_FeldID, p_recalc)
+        Return getGesamteStueckliste(p_DachID, p_FeldID, p_recalc)
     End Function
 
     ' GUI/Auslegung/UserAuslegungAlternative.4.vb (ausl13): the design alternatives the project

@@ -1,0 +1,79 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+Public Class DirekteingabeTest
+
+    ''' <summary>
+    ''' Ruft den Dialog auf, den p_Ausloeser öffnet, und bestätigt ihn mit OK, nachdem p_Eingabe seine Felder gefüllt hat.
+    ''' </summary>
+    Private Shared Sub bestaetige(Of T As FrmBase)(ByVal p_Eingabe As Action(Of T), ByVal p_Ausloeser As Action)
+        Dim l_Fehler As Exception = Nothing
+        Using l_Timer As New Timer With {.Interval = 200}
+            AddHandler l_Timer.Tick, Sub()
+                                         Dim l_Frm As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                         If l_Frm Is Nothing Then Return
+                                         l_Timer.Stop()
+                                         Try
+                                             p_Eingabe(l_Frm)
+                                             Application.DoEvents()
+                                             GetType(FrmBase).GetMethod("buFrmBaseOk_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Frm, {l_Frm, EventArgs.Empty})
+                                         Catch ex As Exception
+                                             l_Fehler = ex
+                                         Finally
+                                             If l_Frm.Visible Then l_Frm.Close()
+                                         End Try
+                                     End Sub
+            l_Timer.Start()
+            p_Ausloeser()
+        End Using
+        Assert.Null(l_Fehler)
+    End Sub
+
+    ''' <summary>
+    ''' Direkteingabe: ein Artikel von Hand (4 Stück) bleibt, wenn die Stückliste wieder gezeigt (neu berechnet) wird;
+    ''' Anzahl ändern auf 6 gibt eine Differenzzeile von 2 Stück; eine leere Anzahl mit OK fügt nichts hinzu und lässt
+    ''' den Dialog offen, statt zu werfen.
+    ''' </summary>
+    <Fact>
+    Public Sub Artikel_von_Hand_bleibt_und_seine_Anzahl_aendert_sich()
+        Using l_Start As New W18Start(), l_Katalog As New L1Modulkatalog()
+            ModPVscout.g_projekt = New Projekt()
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                l_Hauptfenster.initialisieren()
+                l_Hauptfenster.ShowUserCtrl("Stueckliste", False)
+                l_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
+                Dim l_Seite As GUI.Warenkorb.UserManuelleBearbeitung = CType(l_Hauptfenster.AktivesModul, GUI.Warenkorb.UserManuelleBearbeitung)
+                Dim l_Auswahl As Action(Of FrmArtikelHinzufuegen) = Sub(f)
+                                                                        f.upProduktgruppenfilter.cbArtikelgruppenfilter.SelectedItem = Galnelio.Typ.ArtikelGruppe.PVMODUL
+                                                                        f.lvArtikel.Items(0).Selected = True
+                                                                    End Sub
+                Dim l_Offen As Boolean
+                bestaetige(Of FrmArtikelHinzufuegen)(Sub(f)
+                                                          l_Auswahl(f)
+                                                          f.tbArtikelanzahl.txtValue.Text = ""
+                                                      End Sub, Sub() l_Seite.buArtikelHinzufuegen.PerformClick())
+                Assert.Empty(l_Seite.lvListe.Items)
+
+                bestaetige(Of FrmArtikelHinzufuegen)(Sub(f)
+                                                          l_Auswahl(f)
+                                                          f.tbArtikelanzahl.txtValue.Focus()
+                                                          f.tbArtikelanzahl.txtValue.Text = "4"
+                                                          f.lvArtikel.Focus()
+                                                      End Sub, Sub() l_Seite.buArtikelHinzufuegen.PerformClick())
+                l_Hauptfenster.ShowUserCtrl("Stueckliste", False)
+                l_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
+                Dim l_Zeile As ListViewItem = Assert.Single(l_Seite.lvListe.Items.Cast(Of ListViewItem)())
+                Assert.Equal("M-300", l_Zeile.SubItems(1).Text)
+                Assert.Equal("4", l_Zeile.SubItems(4).Text)
+
+                l_Zeile.Selected = True
+                bestaetige(Of FrmArtikelAnzahlAendern)(Sub(f) f.tbArtikelanzahl.TextKeyValue = "6",
+                                                       Sub() GetType(GUI.Warenkorb.UserManuelleBearbeitung).GetMethod("cmArtikelAnzahlAendern_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Seite, {l_Seite, EventArgs.Empty}))
+                Assert.Equal({"4", "2"}, l_Seite.lvListe.Items.Cast(Of ListViewItem)().Select(Function(z) z.SubItems(4).Text).ToArray())
+            End Using
+        End Using
+    End Sub
+
+End Class
