@@ -74,6 +74,9 @@ Partial Public Class UserPreiskalkulation_PVscout
                 End If
             End If
 
+            ' The parts below are those of the roof's Calnovia base system: a roof without one (a new roof, another maker's) has none.
+            If TypeOf datenDachzeichnung.BasisGestellsystem IsNot PVscout.BaseGestellsystem.Calnovia Then Continue For
+
             ' Schraube
             Dim schraube As Calnovia.Artikel.Schraube = DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Holzschraube, Calnovia.Artikel.Schraube)
             If schraube IsNot Nothing Then

@@ -13,6 +13,11 @@ Partial Public Class UserPreiskalkulation_PVscout
     ''' </summary>
     Public Sub setAktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setAktiv
         Me.Enabled = True
+        ' Die Zusatzzeilen sind Eingaben, die SaveMe ans Projekt gibt; der Designer legt ihre Felder schreibgeschützt an.
+        For zeile As Integer = 1 To 5
+            getProduktfeld(zeile).ReadOnly = False
+            getPreisfeld(zeile).ReadOnly = False
+        Next
         Me.ReloadMe()
     End Sub
 
