@@ -316,10 +316,10 @@ Partial Public Module ModPVscout
 
     ' Written from its callers: the project's parts list, which the parts-list view then shows
     ' (one BillOfMaterials over all roofs and fields, as the view's delegate and the export take it),
-    ' recalculated, with the rows changed by hand (getGesamteStueckliste).
+    ' with the rows changed by hand (getGesamteStueckliste).
     Private Function GetBillOfMaterialFromDBAndSchreibeSieAuf(ByVal p_Projekt As Projekt, ByVal p_Sprache As String, ByVal p_AnzahlDatenbanken As Integer) As Object
         If p_Projekt Is Nothing Then Return Nothing
-        Return p_Projekt.getGesamteStueckliste(-1, -1, True)
+        Return p_Projekt.getGesamteStueckliste(-1, -1, False)
     End Function
 
     ' Written from its callers: the maker's name as the parts list shows it (the text it is held under).

@@ -127,7 +127,7 @@ Partial Public Class Projekt
 		' returned.
 		objStueckliste = getStuecklisteByID(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen)
 		If objStueckliste Is Nothing Then
-			objStueckliste = New BillOfMaterials
+			objStueckliste = New BillOfMaterials With {.Items = New List(Of BillOfMaterialsItem)}
 		End If
 
 		Try

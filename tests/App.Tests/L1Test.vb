@@ -18,7 +18,7 @@ Public Class L1Test
     ''' <summary>
     ''' Direkteingabe > Artikel hinzufügen: der Dialog bietet die Produktgruppen des Katalogs an, die Gruppe
     ''' füllt die Artikelliste; der gewählte Artikel mit 3 Stück geht mit OK als weitere Position in die Stückliste des
-    ''' Projekts (ein Dach mit 12 verschalteten Modulen M-300) (vorher: keine Gruppe zur Wahl, OK erreichte buok_click nicht, die leere Verpackungseinheit warf).
+    ''' Projekts (ein Dach mit 12 verschalteten Modulen M-300; über die Differenzliste, getGesamteStueckliste) (vorher: keine Gruppe zur Wahl, OK erreichte buok_click nicht, die leere Verpackungseinheit warf).
     ''' </summary>
     <Fact>
     Public Sub ArtikelHinzufuegenUeberDenDialog()
@@ -52,7 +52,7 @@ Public Class L1Test
                     l_Seite.buArtikelHinzufuegen.PerformClick()
                 End Using
 
-                Dim l_Positionen = ModPVscout.g_projekt.getStuecklisteByID(-1, -1).Items.Where(Function(p) p.Artikel.Artikelnummer = "M-300").ToList()
+                Dim l_Positionen = ModPVscout.g_projekt.getGesamteStueckliste(-1, -1, False).Items.Where(Function(p) p.Artikel.Artikelnummer = "M-300").ToList()
                 Assert.Equal({12D, 3D}, l_Positionen.Select(Function(p) p.Anzahl).ToArray())
             End Using
         End Using

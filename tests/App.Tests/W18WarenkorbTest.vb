@@ -143,7 +143,7 @@ Public Class W18WarenkorbTest
     ''' <summary>
     ''' Anzahl ändern in der Direkteingabe (der Dialog ruft fireEventAddArtikelHinzufuegen mit der
     ''' Differenz): 12 Module M-300 auf 10 gibt über das Hauptfenster eine Differenzposition -2 in der
-    ''' Stückliste des Projekts, zusammen 12 - 2 = 10; die Seite bekommt die Liste neu geschrieben.
+    ''' Differenzliste des Projekts, mit der Stückliste zusammen 12 - 2 = 10; die Seite bekommt die Liste neu geschrieben.
     ''' </summary>
     <Fact>
     Public Sub DirekteingabeAendertAnzahlUeberDifferenzposition()
@@ -161,7 +161,7 @@ Public Class W18WarenkorbTest
 
                 l_Seite.fireEventAddArtikelHinzufuegen("M-300", Galnelio.Typ.ArtikelGruppe.PVMODUL, -2D, 1D)
 
-                Dim l_Positionen = ModPVscout.g_projekt.getStuecklisteByID(-1, -1).Items.Where(Function(p) p.Artikel.Artikelnummer = "M-300").ToList()
+                Dim l_Positionen = ModPVscout.g_projekt.getGesamteStueckliste(-1, -1, False).Items.Where(Function(p) p.Artikel.Artikelnummer = "M-300").ToList()
                 Assert.Contains(l_Positionen, Function(p) p.Anzahl = -2D)
                 Assert.Equal(10D, l_Positionen.Sum(Function(p) p.Anzahl))
                 Assert.NotEmpty(l_Seite.lvListe.Items)
