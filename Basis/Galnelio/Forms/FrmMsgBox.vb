@@ -43,6 +43,14 @@ Namespace Galnelio.Forms
             setTitel()
         End Sub
 
+        ''' <summary>
+        ''' Die Meldung steht vor ihrem Besitzer (etwa dem Startbildschirm), auch ohne Fenstermanager.
+        ''' </summary>
+        Protected Overrides Sub OnShown(e As EventArgs)
+            MyBase.OnShown(e)
+            Me.BringToFront()
+        End Sub
+
         Public ReadOnly Property MsgBoxResult As MsgBoxResult
             Get
                 Return m_MsgBoxResult
