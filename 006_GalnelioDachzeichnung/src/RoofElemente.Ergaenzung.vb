@@ -445,8 +445,13 @@ Partial Public Class RoofElemente
 
 
 
+    ''' <summary>Die gesperrte Flaeche in mm: die Hindernisse (Stoerobjekte) auf dem Dach.</summary>
     Public Function GetSperrRegion() As Region
-        Return Nothing
+        Dim sperre As New Region(Rectangle.Empty)
+        For Each objekt As Controls.Dachobjekt In m_ListeStoerObjekte
+            sperre.Union(objekt.GetRegion(0, 0))
+        Next
+        Return sperre
     End Function
 
 
@@ -522,8 +527,13 @@ Partial Public Class RoofElemente
     Public Property IstKontextMenuGeteilt As Boolean
 
 
-    Public Function IstModulPositionGueltig(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
-        Return False
+    ''' <summary>
+    ''' True, wenn der Bereich frei ist und das Modul ganz in der gueltigen Flaeche liegt, auf keinem Hindernis und
+    ''' keinem anderen Modul (die belegte Flaeche p_BelegteRegion ist in Pixeln, HasModulOn prueft die Module).
+    ''' </summary>
+    Public Function IstModulPositionGueltig(ByVal p_BereichFrei As Boolean, ByVal p_PruefungUebersprungen As Boolean, ByVal p_Modul As Controls.PVModul, ByVal p_BelegteRegion As Region, ByVal p_GueltigerBereich As Region) As Boolean
+        If p_Modul Is Nothing OrElse Not p_BereichFrei Then Return False
+        Return Me.PruefeModulPosition(Nothing, Nothing, p_Modul, Me.GetSperrRegion(), p_GueltigerBereich)
     End Function
 
     Public Property KabelBreite As Single
@@ -665,8 +675,9 @@ Partial Public Class RoofElemente
     End Function
 
 
+    ''' <summary>True, wenn das Dach gesperrt ist und keine Module platziert werden.</summary>
     Public Function ModulplatzierungGesperrt() As Boolean
-        Return False
+        Return Me.gesperrt
     End Function
 
     Public Property Modus As Boolean
@@ -3099,7 +3110,7 @@ Partial Public Class RoofElemente
     Public Function IstModulPlatzierbar(ByVal p_BereichInnerhalb As Boolean, ByVal p_SpalteFrei As Boolean, ByVal p_Modul As Controls.PVModul, ByVal p_DachRegion As Region, ByVal p_RegionValid As Region) As Boolean
         If p_Modul Is Nothing OrElse Not p_SpalteFrei Then Return False
         ' die gueltige Flaeche ist in mm (GetRegionValidReal): die Pruefung der Modulposition in mm, wie beim Modulfeld
-        Return Me.PruefeModulPosition(Nothing, Nothing, p_Modul, Nothing, p_RegionValid)
+        Return Me.PruefeModulPosition(Nothing, Nothing, p_Modul, Me.GetSperrRegion(), p_RegionValid)
     End Function
 
     Public Sub VorbereitenModulplatzierung()
