@@ -1873,8 +1873,12 @@ Partial Public Class RoofElemente
 
 
 
-    ''' <summary>Entfernt das Hindernis mit dem Listenindex (Ki) von der Zeichnung (DeleteDachobjekt).</summary>
+    ''' <summary>
+    ''' Entfernt das Hindernis mit dem Listenindex (Ki) von der Zeichnung (DeleteDachobjekt, das seine Flaeche der freien
+    ''' Dachflaeche zuschlaegt: die Regionen werden vorher nach dem Stand der Zeichnung gebildet).
+    ''' </summary>
     Public Sub removeDisturbObjekt(ByVal p_Index As Object)
+        Me.UpdateRegion()
         Me.DeleteDachobjekt(CInt(p_Index))
     End Sub
 
@@ -2269,7 +2273,8 @@ Partial Public Class RoofElemente
         End If
         Me.LeseZusammenhaengendeModulfelderEin(p_DatenDachzeichnung)
         Me.LeseSchienenEin(p_DatenDachzeichnung)
-        Me.LeseDachobjekteEin(p_DatenDachzeichnung, False, False, False)
+        ' Ein Hindernis, das nicht auf das Dach passt, wird nicht uebernommen (wie beim Setzen seiner Lage, PVObjektPosition).
+        Me.LeseDachobjekteEin(p_DatenDachzeichnung, True, True, False)
         Me.LeseBefestigungsmittelEin(p_DatenDachzeichnung)
         Me.LeseBuegelEin(p_DatenDachzeichnung)
         Me.LeseVerblechungEin(p_DatenDachzeichnung)

@@ -145,7 +145,12 @@ Partial Class Dachobjekt
 
     Public Property AblationActive As Boolean
 
-    Public Property Bounds As Object
+    ''' <summary>Das Rechteck des Hindernisses auf der Zeichnung (Pixel).</summary>
+    Public ReadOnly Property Bounds As Rectangle
+        Get
+            Return New Rectangle(Me.Left, Me.Top, Me.Width, Me.Height)
+        End Get
+    End Property
 
     ''' <summary>The obstacle's data (getData under the name the drawing uses).</summary>
     Public Function getDisturObjekt(ByVal p_SelectionUebernehmen As Boolean) As Galnelio.Dachzeichnung.Data.Dachobjekt
