@@ -976,7 +976,9 @@ Partial Public Class RoofElemente
 
     Public Property SelectedModulID As Integer
 
-    Public Sub SelectedModulShiftEnd(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Nach dem Verschieben der ausgewaehlten Module (um cm): die Zeichnung zeigt sie an der neuen Stelle.</summary>
+    Public Sub SelectedModulShiftEnd(ByVal p_VersatzX_cm As Object, ByVal p_VersatzY_cm As Object)
+        Me.UpdateRoofElemente()
     End Sub
 
     Public Property SelectedRoofPoints As PointF()
@@ -1344,7 +1346,9 @@ Partial Public Class RoofElemente
     Public Sub addKabelBetweenTwoAnschlussDose(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub addModulAtPosition(ByVal p1 As Object)
+    ''' <summary>Setzt ein Modul (hochkant) mit seiner linken unteren Ecke an die Stelle (Pixel), wie das Einfuegen an der Maus.</summary>
+    Public Sub addModulAtPosition(ByVal p_Position As Point)
+        Me.AddModulAb(p_Position.X / Me.ScaleFactor, p_Position.Y / Me.ScaleFactor, 1, 1, True, -1, False)
     End Sub
 
     Public Sub aenderePositionDerKabelRichtung(ByVal p1 As Object, ByVal p2 As Object)
@@ -2147,7 +2151,9 @@ Partial Public Class RoofElemente
 
     Public Property PictureBoxGenerator As PictureBox = New PictureBox With {.Image = New Bitmap(1, 1)}
 
-    Public Sub PlaceModulAt(ByVal p1 As Object)
+    ''' <summary>Doppelklick im Modulraster: ein Modul an der Stelle (Pixel).</summary>
+    Public Sub PlaceModulAt(ByVal p_Position As Point)
+        Me.addModulAtPosition(p_Position)
     End Sub
 
 
