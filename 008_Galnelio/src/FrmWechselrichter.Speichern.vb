@@ -36,12 +36,12 @@ Partial Public Class FrmWechselrichter
 
     ''' <summary>
     ''' Markiert die Pflichtfelder, an denen getBenutzerWechslerichter scheitert (leer oder nicht über 0), wie der
-    ''' Kunden- und der PV-Modul-Editor ihre Pflichtfelder markieren; gefüllte bekommen ihre Grundfarbe.
+    ''' Kunden- und der Ansprechpartner-Editor ihre Pflichtfelder markieren; gefüllte bekommen ihre Grundfarbe.
     ''' </summary>
     Private Sub markierePflichtfelder()
         For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {txtBezeichnung, txtPacNenn, txtEingangsspannungMin, txtEingangsspannungMax, txtEingangsspannungMPPmin, txtAusgangsspannung, txtNennspannungMax, txtFrequenz, txtMaxWirkungsgrad, txtAnzahlMPPI}
             Dim l_Fehlt As Boolean = String.IsNullOrEmpty(l_Feld.Text) OrElse (l_Feld IsNot txtBezeichnung AndAlso l_Feld.getValueAsDecimal() <= 0)
-            l_Feld.setBackColorTextbox(If(l_Fehlt, Style.Color.Textbox.getTextBoxErrorBackColor(), Style.Color.Textbox.getTextBoxDefaultBackColor()))
+            l_Feld.BackColor = If(l_Fehlt, Style.Color.Textbox.getTextBoxErrorBackColor(), System.Drawing.Color.Empty)
         Next
     End Sub
 
