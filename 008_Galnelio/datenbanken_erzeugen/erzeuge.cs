@@ -47,6 +47,7 @@ class Erzeuge
         erzeugeMiveTro(z);
         erzeugeRALLATIX(z);
         erzeugeIXRATEC(z);
+        erzeugeStandorte(z + "../Default Standorte/");
     }
 
     // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
@@ -535,5 +536,38 @@ class Erzeuge
             klemmen.Add(k);
         }
         Galnelio.Helper.XML.Serialisation<List<global::IXRATEC.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
+    }
+
+    // Die Rohdaten der Projektstandorte (getRohdatenAusDB, Datenbank der Projektstandorte in Solar-Standorte,
+    // die der Start aus "Default Standorte" kopiert): fünf deutsche Orte mit ihren Koordinaten, der Höhe und den
+    // langjährigen Monatssummen der Globalstrahlung auf die Horizontale (kWh/m²) und Monatsmitteln der Temperatur (°C).
+    static void erzeugeStandorte(string z)
+    {
+        var db = new ALVAVEL.Ertrag.StandortProjekt();
+        db.RohdatenListe.Add(Rohdaten("0101010001", 52.52, 13.40, 34,
+            new double[] { 19, 33, 68, 112, 147, 152, 151, 129, 86, 51, 22, 14 },
+            new double[] { 0.6, 2.3, 5.1, 10.2, 14.8, 17.9, 20.3, 19.7, 15.3, 10.0, 5.0, 1.5 }));
+        db.RohdatenListe.Add(Rohdaten("0101020001", 53.55, 10.00, 6,
+            new double[] { 17, 32, 64, 110, 146, 146, 145, 124, 82, 47, 21, 12 },
+            new double[] { 1.4, 1.9, 4.6, 8.9, 13.1, 16.0, 18.4, 18.1, 14.7, 10.1, 5.6, 2.4 }));
+        db.RohdatenListe.Add(Rohdaten("0101030001", 50.94, 6.96, 53,
+            new double[] { 21, 36, 70, 113, 143, 149, 150, 130, 89, 54, 25, 16 },
+            new double[] { 2.6, 3.4, 6.6, 10.3, 14.5, 17.3, 19.3, 18.8, 15.2, 11.1, 6.5, 3.5 }));
+        db.RohdatenListe.Add(Rohdaten("0101040001", 48.14, 11.58, 519,
+            new double[] { 30, 48, 85, 121, 150, 160, 163, 142, 100, 63, 33, 24 },
+            new double[] { -0.5, 0.9, 4.8, 9.0, 13.6, 16.8, 18.9, 18.5, 14.5, 9.5, 4.3, 0.8 }));
+        db.RohdatenListe.Add(Rohdaten("0101050001", 47.99, 7.85, 278,
+            new double[] { 30, 47, 84, 117, 145, 158, 162, 139, 99, 60, 32, 23 },
+            new double[] { 1.9, 3.3, 7.0, 10.6, 14.9, 18.2, 20.3, 19.8, 15.8, 11.1, 6.0, 2.8 }));
+        Galnelio.Helper.XML.Serialisation<ALVAVEL.Ertrag.StandortProjekt>.startSerialize(z, db, XT.XML, false);
+    }
+
+    static ALVAVEL.Ertrag.Rohdaten Rohdaten(string id, double breite, double laenge, double hoehe, double[] einstrahlung, double[] temperatur)
+    {
+        var r = new ALVAVEL.Ertrag.Rohdaten();
+        r.Id = id; r.Breitengrad = breite; r.Laengengrad = laenge; r.HNN = hoehe;
+        r.Temperaturzone = "1"; r.Truebungszone = "1"; r.Zeitzone = "1";
+        for (int m = 0; m < 12; m++) { r.Einstrahlungen.Add(m + 1, einstrahlung[m]); r.Temperaturen.Add(m + 1, temperatur[m]); }
+        return r;
     }
 }

@@ -227,8 +227,14 @@ Partial Public Module ModPVscout
             Leistungssumme += zahl
         Next
 
+        ' Ohne Sonne in den Zeitschritten bleibt die Kurve 0 (statt 0/0).
+        If Leistungssumme = 0 Then Return pacWert.PAC.ToList
+
         'Spezischer Erzeugungswert berechnen
         Dim spez_Erzeugungswert As Object = (Leistungssumme) / (p_Kombi.getGesamtPVLeistung_W(False) / 1000.0)
+
+        ' Ohne Ertrag aus Häufigkeiten (keine Klimadatei des Standorts) gilt der Ertrag der Zeitschritte.
+        If spezischenertrag = 0 Then spezischenertrag = CDec(spez_Erzeugungswert)
 
         'SpeziischenErtrag pro spez Erzeugungswert
         Dim ObereGrenzePacWert As Double = spezischenertrag / spez_Erzeugungswert

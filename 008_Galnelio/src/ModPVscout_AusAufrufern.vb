@@ -594,10 +594,17 @@ Partial Public Module ModPVscout
         End Sub
     End Class
 
-    ' Written from its callers: the raw site data of an ID from a second source; there is none besides
-    ' the project site database, so nothing is found.
+    ' Written from its callers: the raw site data of an ID that the project site database does not hold
+    ' (a location entered by hand): its record nearest to the project's coordinates, measured as
+    ' getAngenaeherteRohdatenAusDB measures (which itself cannot be called here: it looks the ID up again).
     Private Function getWolfRohdaten(ByVal p_KompletteID As String) As Object
-        Return Nothing
+        If g_projekt Is Nothing OrElse g_projekt.Standort Is Nothing OrElse Database_StandorteProjekt Is Nothing OrElse Database_StandorteProjekt.RohdatenListe Is Nothing Then Return Nothing
+        Dim res As ALVAVEL.Ertrag.Rohdaten = Nothing
+        For Each avl In Database_StandorteProjekt.RohdatenListe
+            If res Is Nothing OrElse Math.Pow(g_projekt.Standort.Latitude - avl.Latitude, 2) + Math.Pow(g_projekt.Standort.Longitude - avl.Longitude, 2) _
+                                   < Math.Pow(g_projekt.Standort.Latitude - res.Latitude, 2) + Math.Pow(g_projekt.Standort.Longitude - res.Longitude, 2) Then res = avl
+        Next
+        Return res
     End Function
 
     ' Written from its callers: the article of the DC optimizer database of a model (its type text).

@@ -15,7 +15,7 @@ Namespace Galnelio.Auslegung
 
 ''' <summary>
 ''' Computes yearly yields, specific yields and performance ratios of inverter wiring setups from
-''' time-step irradiance and temperature series keyed "tilt$azimuth".
+''' time-step irradiance and temperature series keyed "tilt|azimuth".
 ''' </summary>
 Module ErtragsberechnungZeitschirtte
     Dim ertrag_kWhP As Double
@@ -112,8 +112,8 @@ Module ErtragsberechnungZeitschirtte
         For t = 0 To p_Verschaltung.Wechselrichter.AnzahlMppTracker - 1
             ' A key with no series still adds an empty list so that index p below stays aligned
             ' with the MPPT index.
-            If p_einstrahlungsZeitschritte.ContainsKey(p_Verschaltung.getNeigungAnMPPT(t) & "$" & p_Verschaltung.getAusrichtungAnMPPT(t)) Then
-                einstrahlungsZeitschritteProMPPT.Add(p_einstrahlungsZeitschritte(p_Verschaltung.getNeigungAnMPPT(t) & "$" & p_Verschaltung.getAusrichtungAnMPPT(t)))
+            If p_einstrahlungsZeitschritte.ContainsKey(p_Verschaltung.getNeigungAnMPPT(t) & "|" & p_Verschaltung.getAusrichtungAnMPPT(t)) Then
+                einstrahlungsZeitschritteProMPPT.Add(p_einstrahlungsZeitschritte(p_Verschaltung.getNeigungAnMPPT(t) & "|" & p_Verschaltung.getAusrichtungAnMPPT(t)))
 
             Else
                 einstrahlungsZeitschritteProMPPT.Add(New List(Of Double))
@@ -258,7 +258,7 @@ Module ErtragsberechnungZeitschirtte
                 ' The summed series is sized from the first setup, so every later setup must share
                 ' its time grid and step count.
                 ergebnis = New Ertragsberechnung.Zeitschritte.Rueckgabe
-                Dim p_AC(rueckgabe_ertrag_Verschaltung.PAC.GetLength(0)) As Double
+                Dim p_AC(rueckgabe_ertrag_Verschaltung.PAC.GetLength(0) - 1) As Double
                 ergebnis.PAC = p_AC
             End If
             ergebnis.Ertrag_kWh += rueckgabe_ertrag_Verschaltung.Ertrag_kWh
@@ -326,16 +326,18 @@ Module ErtragsberechnungZeitschirtte
             ' Every MPPT is treated as a grid-connected installation.
             inversterTyp.Add(GeneratroInstallation.Netzgekoppelte_Photovoltaikanlage)
 
-            If p_einstrahlungsZeitschritte.ContainsKey(p_Verschaltung.getNeigungAnMPPT(t) & "$" & p_Verschaltung.getAusrichtungAnMPPT(t)) Then
-                einstrahlungsZeitschritteProMPPT.Add(p_einstrahlungsZeitschritte(p_Verschaltung.getNeigungAnMPPT(t) & "$" & p_Verschaltung.getAusrichtungAnMPPT(t)))
+            If p_einstrahlungsZeitschritte.ContainsKey(p_Verschaltung.getNeigungAnMPPT(t) & "|" & p_Verschaltung.getAusrichtungAnMPPT(t)) Then
+                einstrahlungsZeitschritteProMPPT.Add(p_einstrahlungsZeitschritte(p_Verschaltung.getNeigungAnMPPT(t) & "|" & p_Verschaltung.getAusrichtungAnMPPT(t)))
             Else
                 ' An empty placeholder keeps the irradiance list index-aligned with the other
                 ' per-MPPT lists.
                 einstrahlungsZeitschritteProMPPT.Add(New List(Of Double))
             End If
 
-            If p_Temperaturen.ContainsKey(p_Verschaltung.getNeigungAnMPPT(t) & "$" & p_Verschaltung.getAusrichtungAnMPPT(t)) Then
-                temperaturenProMPPT.Add(p_Temperaturen(p_Verschaltung.getNeigungAnMPPT(t) & "$" & p_Verschaltung.getAusrichtungAnMPPT(t)))
+            If p_Temperaturen.ContainsKey(p_Verschaltung.getNeigungAnMPPT(t) & "|" & p_Verschaltung.getAusrichtungAnMPPT(t)) Then
+                temperaturenProMPPT.Add(p_Temperaturen(p_Verschaltung.getNeigungAnMPPT(t) & "|" & p_Verschaltung.getAusrichtungAnMPPT(t)))
+            Else
+                temperaturenProMPPT.Add(New List(Of Double))
             End If
 
             vmpp_V.Add(p_Verschaltung.getPVModulAnMPPT(t).Umpp_V)
