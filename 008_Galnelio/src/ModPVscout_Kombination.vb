@@ -154,31 +154,41 @@ Namespace Galnelio.Auslegung.Kombination
 
         Private ReadOnly m_Kombination As Data
         Private ReadOnly m_Erzeugung As List(Of Double)
-        Private ReadOnly m_Speicher As Galnelio.Interface.Elektrik.IPvSpeicher
+        Private ReadOnly m_Speicher As New List(Of Galnelio.Interface.Elektrik.IPvSpeicher)
         Private ReadOnly m_Zeitschritt_h As Double
         Private ReadOnly m_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data
-        Private m_Ergebnis As Data
-        Private m_Verlauf As AkkuSimulation
+        Private m_Ergebnisse As New List(Of Data)
+        Private m_Verlaeufe As New List(Of AkkuSimulation)
 
         Public Sub New(ByVal p_Kombination As Data, ByVal p_Erzeugungslastgang As List(Of Double), ByVal p_Speicher As List(Of Galnelio.Interface.Elektrik.IPvSpeicher), ByVal p_ZeitschritteinheitMinuten As Double, ByVal p_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data, ByVal p_ZielEigenverbrauch As Double, ByVal p_ZielAutarkie As Double, ByVal p_MultiThread As Boolean, ByVal p_Verluste As Double, ByVal p_hatWr100 As Boolean)
             m_Kombination = p_Kombination
             m_Erzeugung = p_Erzeugungslastgang
-            If p_Speicher IsNot Nothing AndAlso p_Speicher.Count > 0 Then m_Speicher = p_Speicher(0)
+            If p_Speicher IsNot Nothing Then m_Speicher.AddRange(p_Speicher)
             m_Zeitschritt_h = p_ZeitschritteinheitMinuten / 60
             m_Lastgang = p_Lastgang
         End Sub
 
+        ''' <summary>
+        ''' Rechnet jeden gewählten Speicher (ohne Speicher einmal ohne): das Ergebnis des ersten ist die Kombination selbst,
+        ''' jedes weitere eine Kopie von ihr mit seinem Speicher.
+        ''' </summary>
         Public Sub Berechne()
-            m_Ergebnis = Nothing
-            m_Verlauf = Nothing
+            m_Ergebnisse.Clear()
+            m_Verlaeufe.Clear()
             If m_Kombination Is Nothing OrElse m_Erzeugung Is Nothing OrElse m_Lastgang Is Nothing OrElse m_Lastgang.Werte Is Nothing OrElse m_Zeitschritt_h <= 0 Then Return
+            If m_Speicher.Count = 0 Then m_Speicher.Add(Nothing)
+            For Each speicher As Galnelio.Interface.Elektrik.IPvSpeicher In m_Speicher
+                Berechne(speicher, If(m_Ergebnisse.Count = 0, m_Kombination, m_Kombination.Copy()))
+            Next
+        End Sub
 
-            Dim pvSpeicher As Galnelio.Artikel.PvSpeicher = TryCast(m_Speicher, Galnelio.Artikel.PvSpeicher)
+        Private Sub Berechne(ByVal p_Speicher As Galnelio.Interface.Elektrik.IPvSpeicher, ByVal p_Ergebnis As Data)
+            Dim pvSpeicher As Galnelio.Artikel.PvSpeicher = TryCast(p_Speicher, Galnelio.Artikel.PvSpeicher)
             Dim kapazitaet_Wh As Double = 0
             Dim ladeWirkungsgrad As Double = 1
             Dim entladeWirkungsgrad As Double = 1
-            If m_Speicher IsNot Nothing Then
-                kapazitaet_Wh = If(m_Speicher.Nutzkapazitaet > 0, m_Speicher.Nutzkapazitaet, m_Speicher.Energiespeicher)
+            If p_Speicher IsNot Nothing Then
+                kapazitaet_Wh = If(p_Speicher.Nutzkapazitaet > 0, p_Speicher.Nutzkapazitaet, p_Speicher.Energiespeicher)
             End If
             If pvSpeicher IsNot Nothing Then
                 If pvSpeicher.Ladewirkungsgrad > 0 Then ladeWirkungsgrad = pvSpeicher.Ladewirkungsgrad
@@ -186,12 +196,21 @@ Namespace Galnelio.Auslegung.Kombination
             End If
 
             Dim ladung_Wh, erzeugung_Wh, verbrauch_Wh, direkt_Wh, entladen_Wh, einspeisung_Wh, bezug_Wh, verlust_Wh As Double
-            Dim schritte As Integer = Math.Min(m_Erzeugung.Count, m_Lastgang.Werte.Length)
+            Dim schritte As Integer = If(m_Lastgang.Werte.Length = 0, 0, m_Erzeugung.Count)
             Dim verlauf As New AkkuSimulation(schritte)
+            Dim k As Integer = 0
             For i As Integer = 0 To schritte - 1
                 Dim pv As Double = Math.Max(0, m_Erzeugung(i)) * m_Zeitschritt_h
                 Dim last As Double = 0
-                If m_Lastgang.Werte(i) IsNot Nothing Then last = Math.Max(0, m_Lastgang.Werte(i).Value_Watt_Strom) * m_Zeitschritt_h
+                ' Ein Lastgang mit weniger Werten als Schritten (die Monatsmittel eines Profils) gilt je Wert bis zum nächsten.
+                If m_Lastgang.Werte.Length >= schritte Then
+                    k = i
+                Else
+                    Do While k + 1 < m_Lastgang.Werte.Length AndAlso m_Lastgang.Werte(k + 1).Zeitpunkt <= m_Lastgang.Werte(0).Zeitpunkt.AddHours(i * m_Zeitschritt_h)
+                        k += 1
+                    Loop
+                End If
+                If m_Lastgang.Werte(k) IsNot Nothing Then last = Math.Max(0, m_Lastgang.Werte(k).Value_Watt_Strom) * m_Zeitschritt_h
                 erzeugung_Wh += pv
                 verbrauch_Wh += last
 
@@ -218,50 +237,46 @@ Namespace Galnelio.Auslegung.Kombination
                 verlauf.Ergebnis.m_PVDirekt_W(i) = direkt / m_Zeitschritt_h
                 verlauf.Ergebnis.EigenverbrauchFehl_W(i) = (bedarf - entladen) / m_Zeitschritt_h
             Next
-            m_Verlauf = verlauf
+            m_Verlaeufe.Add(verlauf)
+            m_Ergebnisse.Add(p_Ergebnis)
 
-            m_Ergebnis = m_Kombination
-            m_Ergebnis.PVSpeicher = pvSpeicher
-            m_Ergebnis.DirektVerbrauch_kWh = direkt_Wh / 1000
-            m_Ergebnis.EingespeistNetz_kWh = einspeisung_Wh / 1000
-            m_Ergebnis.BezogenNetz_kWh = bezug_Wh / 1000
-            m_Ergebnis.SpeicherVerluste_kWh = verlust_Wh / 1000
-            m_Ergebnis.EigenverbrauchsQuote_Absolut = If(erzeugung_Wh > 0, (direkt_Wh + entladen_Wh) / erzeugung_Wh, 0)
-            m_Ergebnis.AutakieGrad_Absolut = If(verbrauch_Wh > 0, (direkt_Wh + entladen_Wh) / verbrauch_Wh, 0)
-            m_Ergebnis.Eigenverbrauchsquote = m_Ergebnis.EigenverbrauchsQuote_Absolut
-            m_Ergebnis.Autarkiequote = m_Ergebnis.AutakieGrad_Absolut
+            p_Ergebnis.PVSpeicher = pvSpeicher
+            p_Ergebnis.DirektVerbrauch_kWh = direkt_Wh / 1000
+            p_Ergebnis.EingespeistNetz_kWh = einspeisung_Wh / 1000
+            p_Ergebnis.BezogenNetz_kWh = bezug_Wh / 1000
+            p_Ergebnis.SpeicherVerluste_kWh = verlust_Wh / 1000
+            p_Ergebnis.EigenverbrauchsQuote_Absolut = If(erzeugung_Wh > 0, (direkt_Wh + entladen_Wh) / erzeugung_Wh, 0)
+            p_Ergebnis.AutakieGrad_Absolut = If(verbrauch_Wh > 0, (direkt_Wh + entladen_Wh) / verbrauch_Wh, 0)
+            p_Ergebnis.Eigenverbrauchsquote = p_Ergebnis.EigenverbrauchsQuote_Absolut
+            p_Ergebnis.Autarkiequote = p_Ergebnis.AutakieGrad_Absolut
         End Sub
 
         ''' <summary>Die gerechnete Kombination (Nothing, wenn Lastgang oder Erzeugung fehlen).</summary>
         Public Function GetErgebnisEigenverbrauchsQuote(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
-            Return m_Ergebnis
+            Return getErgebnis(p_Verbraucher)
         End Function
 
         Public Function GetErgebnisAutakieGrad(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
-            Return m_Ergebnis
+            Return getErgebnis(p_Verbraucher)
         End Function
 
         ' Written from its callers (GUI/PVSpeicher: the storage filter and presentation): the result for a
-        ' kind of consumer, the best one (one storage is calculated, so its result), the list of results,
-        ' and the course of the simulation step by step (W per step).
+        ' kind of consumer (that of the first storage), the best one (the highest self-consumption), the list of
+        ' results (one per storage), and the course of each simulation step by step (W per step).
         Public Function getErgebnis(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
-            Return m_Ergebnis
+            Return m_Ergebnisse.FirstOrDefault()
         End Function
 
         Public Function getBestesErgebnis(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
-            Return m_Ergebnis
+            Return m_Ergebnisse.OrderByDescending(Function(e) e.EigenverbrauchsQuote_Absolut).FirstOrDefault()
         End Function
 
         Public Function GetErgebnisListe(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As List(Of Data)
-            Dim liste As New List(Of Data)
-            If m_Ergebnis IsNot Nothing Then liste.Add(m_Ergebnis)
-            Return liste
+            Return New List(Of Data)(m_Ergebnisse)
         End Function
 
         Public Function GetErgebnisListeAkkuSimulation() As List(Of AkkuSimulation)
-            Dim liste As New List(Of AkkuSimulation)
-            If m_Verlauf IsNot Nothing Then liste.Add(m_Verlauf)
-            Return liste
+            Return New List(Of AkkuSimulation)(m_Verlaeufe)
         End Function
 
         ''' <summary>Der Verlauf einer Speicherrechnung: die Erzeugung je Schritt und die Leistungen des Ergebnisses (W).</summary>

@@ -158,8 +158,14 @@ Partial Public Class UserPVSpeicherFilter
         ' A load curve is required, and the standard load profile does not count.
         Dim lastgangGueltig As Boolean = (g_projekt.Lastgang <> "" AndAlso g_projekt.Lastgang <> Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Standardlastprofil.ToString())
 
-        If m_gewaehltePVspeicher.Count <= 0 Then Exit Sub
-        If Not lastgangGueltig Then Exit Sub
+        If m_gewaehltePVspeicher.Count <= 0 Then
+            ModMsgBox.MsgBox("Bitte mindestens einen Speicher in der Liste anhaken.", MsgBoxStyle.OkOnly, "", 0UI, 0US, 0)
+            Exit Sub
+        End If
+        If Not lastgangGueltig Then
+            ModMsgBox.MsgBox("Die Speicherberechnung braucht den Lastgang des Verbrauchs; mit dem Standardlastprofil ist sie nicht möglich.", MsgBoxStyle.OkOnly, "", 0UI, 0US, 0)
+            Exit Sub
+        End If
         If g_projekt.Kombination Is Nothing Then Exit Sub
         If g_projekt.Kombination(0) Is Nothing Then Exit Sub
 

@@ -106,7 +106,7 @@ Partial Public Class UserPVSpeicherFilter
         Me.comboDatenbank = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "comboDatenbank", .Location = New System.Drawing.Point(8, 820)}
         Me.comboAktuell = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "comboAktuell", .Location = New System.Drawing.Point(8, 848)}
         Me.ComboBoxLanguage15 = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboBoxLanguage15", .Location = New System.Drawing.Point(8, 876)}
-        Me.lvListe = New Galnelio.Controls.ListView() With {.Name = "lvListe", .Location = New System.Drawing.Point(8, 904)}
+        Me.lvListe = New Galnelio.Controls.ListView() With {.Name = "lvListe", .Location = New System.Drawing.Point(240, 8), .Size = New System.Drawing.Size(560, 160), .CheckBoxes = True}
         Me.lvHersteller = New Galnelio.Controls.ListView() With {.Name = "lvHersteller", .Location = New System.Drawing.Point(8, 932)}
         Me.ListView = New Galnelio.Controls.ListView() With {.Name = "ListView", .Location = New System.Drawing.Point(8, 960)}
         Me.labAnzahlPVSpeicher = New Galnelio.Controls.Label() With {.Name = "labAnzahlPVSpeicher", .Location = New System.Drawing.Point(8, 988)}
@@ -132,9 +132,9 @@ Partial Public Class UserPVSpeicherFilter
         Me.ToolStripMenuItemAddAktueller = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItemAddParent = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItemRemoveSelected = New System.Windows.Forms.ToolStripMenuItem()
-        Me.btn_AuswahlKeine = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_AuswahlKeine", .Location = New System.Drawing.Point(8, 1408)}
-        Me.btn_AuswahlAlle = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_AuswahlAlle", .Location = New System.Drawing.Point(8, 1436)}
-        Me.btn_AkkuBerechnen = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_AkkuBerechnen", .Location = New System.Drawing.Point(8, 1464)}
+        Me.btn_AuswahlKeine = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_AuswahlKeine", .Location = New System.Drawing.Point(340, 176)}
+        Me.btn_AuswahlAlle = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_AuswahlAlle", .Location = New System.Drawing.Point(240, 176)}
+        Me.btn_AkkuBerechnen = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_AkkuBerechnen", .Location = New System.Drawing.Point(700, 176)}
         Me.btn_FilterAnpassen = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_FilterAnpassen", .Location = New System.Drawing.Point(8, 1492)}
         Me.btn_FilterLoeschen = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_FilterLoeschen", .Location = New System.Drawing.Point(8, 1520)}
         Me.btn_FilterReset = New Galnelio.Controls.ButtonLanguage() With {.Name = "btn_FilterReset", .Location = New System.Drawing.Point(8, 1548)}

@@ -1,0 +1,88 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Galnelio.Auslegung
+Imports Xunit
+
+''' <summary>
+''' Das Speicherergebnis eines Projekts: Solarspeicher > Filter rechnet die angehakten Speicher mit der Erzeugungskurve
+''' des Entwurfs gegen den Lastgang des Verbrauchs.
+''' </summary>
+Public Class SpeicherergebnisTest
+
+    Private Const c_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
+
+    ''' <summary>
+    ''' Der geplante Entwurf (X17Test.plane) an einem von Hand eingegebenen Standort bei Berlin, der Verbrauch mit dem
+    ''' mitgelieferten Haushaltsprofil (Datenjahr 2010, seine Monatsmittel) auf 3000, dann 6000 kWh im Jahr skaliert: auf
+    ''' der Filterseite sind die beiden mitgelieferten Speicher (5 und 10 kWh) angehakt, Berechnen gibt je Speicher ein
+    ''' Ergebnis mit Eigenverbrauch und Autarkie zwischen 0 und 1, der größere Speicher mehr Eigenverbrauch; der größere
+    ''' Verbrauch gibt mehr Eigenverbrauch und weniger Autarkie.
+    ''' </summary>
+    <Fact>
+    Public Sub Zwei_Speicher_fuer_den_Entwurf_und_den_Verbrauch()
+        Dim akku As FieldInfo = GetType(ModPVscout).GetField("Database_Akku", c_Flags)
+        Dim lastgaenge As FieldInfo = GetType(ModPVscout).GetField("Database_Lastgaenge", c_Flags)
+        X17Test.plane(False,
+            Sub(hauptfenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
+                Y17Test.kopiere("Datenbank_PvSpeicher.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
+                Y17Test.kopiere("Datenbank_Lastprofil_Datasets.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
+                akku.SetValue(Nothing, Nothing)
+                lastgaenge.SetValue(Nothing, Nothing)
+                Try
+                    ErzeugungslastgangTest.setzeStandort(52.5F, 13.4F)
+                    Dim profil As New System.Text.StringBuilder()
+                    Using schreiber As New IO.StringWriter(profil)
+                        Call New System.Xml.Serialization.XmlSerializer(GetType(Galnelio.Berechnung.Elektrik.Lastprofil.Profil)).Serialize(schreiber, Galnelio.Berechnung.Elektrik.Lastprofil.Profil.Haushalt_ermittelt)
+                    End Using
+                    ModPVscout.g_projekt.Lastgangtyp = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString()
+                    ModPVscout.g_projekt.LastprofilDaten = profil.ToString()
+                    ModPVscout.g_projekt.Lastprofil_Datenjahr = "2010"
+
+                    Dim klein = rechne(hauptfenster, 3000D)
+                    Dim gross = rechne(hauptfenster, 6000D)
+
+                    Assert.Equal({"SP-10", "SP-5"}, klein.Keys.OrderBy(Function(k) k).ToArray())
+                    Assert.Equal({"SP-10", "SP-5"}, gross.Keys.OrderBy(Function(k) k).ToArray())
+                    For Each k In klein.Values.Concat(gross.Values)
+                        Assert.InRange(k.Item1, 0.01, 0.99)
+                        Assert.InRange(k.Item2, 0.01, 0.99)
+                    Next
+                    Assert.True(klein("SP-10").Item1 > klein("SP-5").Item1)
+                    Assert.True(gross("SP-5").Item1 > klein("SP-5").Item1)
+                    Assert.True(gross("SP-5").Item2 < klein("SP-5").Item2)
+                Finally
+                    akku.SetValue(Nothing, Nothing)
+                    lastgaenge.SetValue(Nothing, Nothing)
+                End Try
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Der Jahresverbrauch p_Verbrauch_kWh, die Filterseite mit allen Speichern angehakt, Berechnen: die Ergebnisse des Projekts
+    ''' (Speicher, Eigenverbrauch, Autarkie).
+    ''' </summary>
+    Private Shared Function rechne(ByVal p_Hauptfenster As FrmMain, ByVal p_Verbrauch_kWh As Decimal) As Dictionary(Of String, Tuple(Of Double, Double))
+        ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = p_Verbrauch_kWh
+        ModPVscout.g_projekt.Kombination = New Kombination.DataList
+        ModPVscout.g_projekt.Kombination.Add(ModPVscout.g_projekt.KombinationListe.getKombinationen()(0))
+        ModPVscout.g_projekt.Kombination.getKombination(0).PVSpeicher = Nothing
+        p_Hauptfenster.ShowUserCtrl("PVSpeicherFilter", False)
+        Dim seite As GUI.PVSpeicher.UserPVSpeicherFilter = X17Test.finde(Of GUI.PVSpeicher.UserPVSpeicherFilter)(p_Hauptfenster)
+        Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(seite), ListView)
+        For Each zeile As ListViewItem In liste.Items
+            zeile.Checked = True
+        Next
+        Assert.Equal(2, liste.Items.Count)
+        Dim knopf As Control = CType(GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetField("_btn_AkkuBerechnen", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(seite), Control)
+        Dim worker As FieldInfo = GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetField("m_PVSpeicherBackgroundworker", BindingFlags.NonPublic Or BindingFlags.Instance)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(knopf, {EventArgs.Empty})
+        Dim ende As Date = Date.Now.AddSeconds(60)
+        Do While CType(worker.GetValue(seite), System.ComponentModel.BackgroundWorker).IsBusy AndAlso Date.Now < ende
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Application.DoEvents()
+        Return ModPVscout.g_projekt.AkkuKombinationen.getKombinationen().ToDictionary(Function(k) k.PVSpeicher.Artikelnummer, Function(k) Tuple.Create(k.EigenverbrauchsQuote_Absolut, k.AutakieGrad_Absolut))
+    End Function
+
+End Class
