@@ -20,10 +20,11 @@ Namespace Galnelio.WetterdatenSynthese
 
         ''' <summary>
         ''' Die Viertelstundenwerte eines Jahres (365 Tage, 35040 Schritte) zu den Rohdaten und
-        ''' Parametern der Übergabe: Einstrahlung auf die geneigte Ebene (W/m²) und Temperatur (°C).
+        ''' Parametern der Übergabe: Einstrahlung auf die geneigte Ebene (W/m²) und Temperatur (°C);
+        ''' ohne Übergabe (FrmMain.Wetterdaten) bleiben die Reihen leer.
         ''' </summary>
         Public Sub GetZeitschritteFuenfZehnMinuten(ByVal p_Uebergabe As Object)
-            If m_Rueckgabe Is Nothing Then Return
+            If m_Rueckgabe Is Nothing OrElse p_Uebergabe Is Nothing Then Return
             Dim roh = DirectCast(p_Uebergabe, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteUebergabe).Rohdaten
             Dim par = DirectCast(p_Uebergabe, Galnelio.WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteUebergabe).ZeitschritteParameter
             Dim tage() As Integer = {31, 28, 31, 30, 31, 30, 31, 31, 30, 31, 30, 31}
