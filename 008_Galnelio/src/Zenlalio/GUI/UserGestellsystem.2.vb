@@ -78,6 +78,8 @@ Partial Public Class UserGestellsystem
         Else
             Me.comboGestellsystemTyp.SelectedIndex = 0
         End If
+        ' Ein Typ, den die Liste des Dachs nicht führt (die einlagige Vorgabe auf dem Flachdach), wählt wie oben den ersten.
+        If Me.comboGestellsystemTyp.SelectedIndex = -1 AndAlso Me.comboGestellsystemTyp.Items.Count > 0 Then Me.comboGestellsystemTyp.SelectedIndex = 0
 
         Me.FortschrittAnzeigen(10)
 
