@@ -438,8 +438,11 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
+    ''' <summary>Die Fläche eines Moduls aus seinen Eckpunkten in mm (PVModul.getPointsInMM); die Module liegen achsparallel
+    ''' (angle_deg setzt nichts), die Fläche ist das Rechteck der Ecken.</summary>
     Public Function GetRegionPolygon(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
-        Return Nothing
+        Dim ecken As Point() = CType(p1, Point())
+        Return New Region(Rectangle.FromLTRB(ecken.Min(Function(p) p.X), ecken.Min(Function(p) p.Y), ecken.Max(Function(p) p.X), ecken.Max(Function(p) p.Y)))
     End Function
 
 

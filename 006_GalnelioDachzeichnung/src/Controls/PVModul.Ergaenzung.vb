@@ -403,7 +403,12 @@ Partial Class PVModul
 
     Public Property setModulTyp As Object
 
-    Public Property getPointsInMM As Object
+    ''' <summary>Die vier Ecken des Moduls in mm auf dem Dach, von oben links im Uhrzeigersinn.</summary>
+    Public ReadOnly Property getPointsInMM As Point()
+        Get
+            Return {Me.locationInMM, New Point(Me.locationInMM.X + Me.sizeInMM.Width, Me.locationInMM.Y), New Point(Me.locationInMM.X + Me.sizeInMM.Width, Me.locationInMM.Y + Me.sizeInMM.Height), New Point(Me.locationInMM.X, Me.locationInMM.Y + Me.sizeInMM.Height)}
+        End Get
+    End Property
 
     Public Property angle_deg As Object
 

@@ -584,7 +584,8 @@ Namespace LANDANEX.Gestellsystem
                     Dim spaltenModulabstand_horizontal_mm As Integer = CInt(Me.HorizontalAbstand_m(addModulparameter.ModulMontageHochkant) * 1000)
                     Dim reihenModulabstand_vertikal_mm As Integer = CInt(Me.VertikalAbstand_m(addModulparameter.ModulMontageHochkant) * 1000)
 
-                    'markierten Bereich in mm umrechnen
+                    'markierten Bereich in mm umrechnen; ohne markierten Bereich (Dach voll) die gültige Fläche des Dachs
+                    If addModulparameter.Bereich.IsEmpty Then addModulparameter.Bereich = aktuelles_Roofelement.ErmittlePlatzierungsbereich()
                     Dim factor As Double = aktuelles_Roofelement.GetFactor()
                     ' Reverses the drawing conversion: (drawing coordinate - offset_cm) / factor
                     ' gives cm, and * 10 gives mm. For example, X = 250, offset 50 and factor 2
