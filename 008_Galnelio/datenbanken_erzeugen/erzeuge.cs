@@ -28,6 +28,10 @@ class Erzeuge
             Modul("GM-400M", "Monomodul 400 W", Galnelio.Typ.Zellen.MONOKRISTALLIEN, 400m, 37.0m, 13.70m, 31.0m, 12.90m, 1722m, 1134m, 30m, 21.5m, 54),
             Modul("GM-370M", "Monomodul 370 W", Galnelio.Typ.Zellen.MONOKRISTALLIEN, 370m, 41.0m, 11.40m, 34.2m, 10.82m, 1755m, 1038m, 35m, 20.0m, 66),
             Modul("GM-300P", "Polymodul 300 W", Galnelio.Typ.Zellen.POLYKRISTALLIEN, 300m, 39.8m, 9.60m, 32.4m, 9.26m, 1650m, 992m, 35m, 18.5m, 60) };
+        // SelraRio ordnet seine Stützen den Modulen nach deren Artikelnummer zu (getZuordnungStuetze): ein Modul unter einer dieser Nummern.
+        var selraRioModul = Modul("295P", "Polymodul 295 W", Galnelio.Typ.Zellen.POLYKRISTALLIEN, 295m, 39.5m, 9.45m, 32.0m, 9.22m, 1650m, 992m, 35m, 18.5m, 60);
+        selraRioModul.Artikelnummer = "295 Si-60/P";
+        module.Add(selraRioModul);
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Artikel.PVModul>>.startSerialize(z, module, XT.XML, false);
 
         ErzeugeWechselrichter(z);
