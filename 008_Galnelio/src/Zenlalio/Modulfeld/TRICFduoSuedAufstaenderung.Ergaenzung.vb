@@ -67,8 +67,10 @@ Namespace Zenlalio.Modulfeld
             Next
         End Sub
 
-        ' The expansion joint is held on the row matrix and read where the rails are built.
+        ' The rails are built with the system's expansion joint (setzeBodenschienen, .2): a system without one
+        ' takes the joint of the row matrix.
         Private Sub dehnungsfugenEintragen()
+            If Me.ModuleMatrixSchienenproReihe IsNot Nothing AndAlso Me.Gestellsystem.Dehnungsfuge Is Nothing Then Me.Gestellsystem.Dehnungsfuge = Me.ModuleMatrixSchienenproReihe.Dehnungsfuge
         End Sub
 
         ' Rails, the modules' areas (.4), then the modules' ballast by area (.3).

@@ -72,13 +72,22 @@ Namespace Zenlalio.Modulfeld
             GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.DatenZeichnung.BreiteDachkonstruktion_cm)
         End Sub
 
-        ' Steps of the layout whose rules the field does not hold (spacers, rail angle and slope,
-        ' closing the edges): they change nothing.
+        ' The first step of the layout, before the carrier rails: the ground rails under them with the field's own
+        ' routines (.3), along the roof members where the drawing lays them so, else free.
         Private Sub Abstandshalter()
+            If Me.DatenZeichnung.GrundschienenParallelZurDk(Me.ModulausrichtungHochkant) Then
+                Me.setzeGrundSchienenParalellZurDk(Me.DachKonstruktionen)
+            Else
+                Me.setzeGrundSchienenFrei()
+            End If
         End Sub
+        ' Rail angle and slope: the field holds no rule of its own for them; they change nothing.
         Private Sub sWinkelUndSchienenneigung()
         End Sub
+        ' The last step (also after an extension, which empties the points first): the fastening points where the
+        ' ground rails cross the roof members.
         Private Sub RandAbschließen()
+            Me.setzeBefestigungsmittel()
         End Sub
 
         Private Function IstHaveAlleBefestigungenVorhanden() As Boolean
