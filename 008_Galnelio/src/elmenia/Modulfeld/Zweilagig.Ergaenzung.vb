@@ -136,10 +136,16 @@ Namespace elmenia.Modulfeld
 			Return True
 		End Function
 
-		' Steps of the layout whose rules the field does not hold (first module, ballast rails):
-		' they change nothing.
+		' The first step of the layout, before the carrier rails: the ground rails under them with the field's own
+		' routines (.2), along the roof members where the drawing lays them so, else free.
 		Private Sub setzeErstesModul()
+			If Me.DatenZeichnung.GrundschienenParallelZurDk(Me.ModulausrichtungHochkant) Then
+				Me.setzeGrundSchienenParalellZurDk(Me.DachKonstruktionen)
+			Else
+				Me.setzeGrundSchienenFrei()
+			End If
 		End Sub
+		' Ballast rails: the field holds no rule for them; this step changes nothing.
 		Private Sub setzeSchienenAuflastschienen()
 		End Sub
 
