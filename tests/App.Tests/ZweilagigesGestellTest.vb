@@ -46,6 +46,23 @@ Public Class ZweilagigesGestellTest
         Return l_roof
     End Function
 
+    ''' <summary>Zenlalio: mit den Lasten des Systems legt das Feld die Grundschienen unter den Modulträgern und die Haken.</summary>
+    <Fact>
+    Public Sub Zenlalio_legt_Grundschienen_und_Haken()
+        Using f As New Form()
+            Dim m As New Galnelio.Artikel.PVModul With {.Laenge_mm = 600, .Breite_mm = 400, .Hersteller = "Test", .Dicke_mm = 35}
+            Dim b As New PVscout.BaseGestellsystem.Zenlalio()
+            ' die Spannweitentabelle der Schienen: 1,3 m Befestigungsabstand
+            Dim schiene As New Zenlalio.Typ.Schienentyp(New Galnelio.Statik.StatikWerteTabelle(New IO.StringReader("Neigung;Hoehe;Wind;1.0" & vbCrLf & "45;1.0;1.0;1.3" & vbCrLf)), New List(Of Galnelio.Typ.Profilart), Nothing, False, "Standard", "Icon")
+            b.erzeugeIGestellsystem(New PVscout.Gestellsystem.Zenlalio.Zweilagig(New Zenlalio.Artikel.Haken(), m, 0.5D, 0.85D, 30D, New Zenlalio.Typ.Klemmsystem(), schiene, schiene, False, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, 4400, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, Nothing))
+            Dim bed As New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
+            Dim r = Lege(b, m, f, bed)
+            Assert.Equal(4, r.ListeSchienen.Where(Function(s) s.ArtDerSchiene = enumArtDerSchiene.Montageschiene).Count())
+            Assert.Equal(2, r.ListeSchienen.Where(Function(s) s.ArtDerSchiene = enumArtDerSchiene.Grundschiene).Count())
+            Assert.Equal(4, r.RafterPoints.Count)
+        End Using
+    End Sub
+
     ''' <summary>elmenia: unter den Modulträgern die Grundschienen quer zu den Sparren, an ihren Kreuzungen die Haken.</summary>
     <Fact>
     Public Sub elmenia_legt_Grundschienen_und_Haken()

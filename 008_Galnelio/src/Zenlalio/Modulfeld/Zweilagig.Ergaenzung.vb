@@ -139,7 +139,14 @@ Namespace PVscout.Gestellsystem.Zenlalio
         Public Property IstInselAnlage As Boolean
         Public Property IstAufständerung As Boolean
         Public Property IstDreilagigeModulausrichtung As Boolean
-        Public Property Lastberechnung As Object
+        ' The load calculation the field's layout waits for: the wind pressure and snow load the system is built with
+        ' (GestellsystemManager from the location); Nothing while neither is known.
+        Public ReadOnly Property Lastberechnung As Object
+            Get
+                If Me.Winddruck_kN_pro_m2 = 0D AndAlso Me.SchneelastAmBoden_kN_pro_m2 = 0D Then Return Nothing
+                Return New Tuple(Of Decimal, Decimal)(Me.Winddruck_kN_pro_m2, Me.SchneelastAmBoden_kN_pro_m2)
+            End Get
+        End Property
 
         ' The module's length and width in cm.
         Public ReadOnly Property Laenge_cm As Decimal
