@@ -38,8 +38,10 @@ Namespace LANDANEX.Modulfeld
             GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.AbstandDK_cm)
         End Sub
 
-        ' The crossing points stay where the roof members cross the rails; none is moved.
+        ' Other roofs than trapezoidal sheet: the field's own fastening (.2), free on the roof covering where the
+        ' fastener allows it, else at the crossings of the ground rails with the rafters.
         Private Sub DkKreuzungsPunkteVerlaengern()
+            Me.setzeBefestigungsmittel()
         End Sub
 
         ' Every module's frame height is accepted.
