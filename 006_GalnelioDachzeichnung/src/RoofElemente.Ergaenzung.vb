@@ -2719,12 +2719,19 @@ Partial Public Class RoofElemente
         Return matrix
     End Function
 
-    ''' <summary>Farbe eines Schattens je Sonnenhoehe: tiefe Sonne dunkel, hohe Sonne hell.</summary>
+    ''' <summary>
+    ''' Farbe eines Schattens je Sonnenhoehe: die fuenf Schattenfarben der Farbeinstellungen des Dachs, die auch die
+    ''' Schattenlegende zeigt (Sonnenstand sehr hoch ab 75 Grad, hoch ab 60, normal ab 45, niedrig ab 30, darunter sehr
+    ''' niedrig); ohne feste Farbskala auf 0 bis 90 Grad des Bereichs p_Min bis p_Max umgerechnet.
+    ''' </summary>
     Public Function GetSchattenFarbe(ByVal p_Sonnenhoehe As Single, ByVal p_Min As Single, ByVal p_Max As Single) As Color
-        Dim anteil As Single = If(p_Max > p_Min, (p_Sonnenhoehe - p_Min) / (p_Max - p_Min), 0.0F)
-        anteil = System.Math.Max(0.0F, System.Math.Min(1.0F, anteil))
-        Dim grau As Integer = CInt(64 + anteil * 128)
-        Return Color.FromArgb(128, grau, grau, grau)
+        Dim hoehe As Single = If(p_Max > p_Min, (p_Sonnenhoehe - p_Min) / (p_Max - p_Min) * 90, p_Sonnenhoehe)
+        Dim farben As Farbeinstellungen = Me.parentRoof.farbEinstellung
+        If hoehe >= 75 Then Return farben.VerschattungSchattenfarbeSonnenstandSehrHoch
+        If hoehe >= 60 Then Return farben.VerschattungSchattenfarbeSonnenstandHoch
+        If hoehe >= 45 Then Return farben.VerschattungSchattenfarbeSonnenstandNormal
+        If hoehe >= 30 Then Return farben.VerschattungSchattenfarbeSonnenstandNiedrig
+        Return farben.VerschattungSchattenfarbeSonnenstandSehrNiedrig
     End Function
 
     Public Function KeineModuleVorhanden() As Boolean

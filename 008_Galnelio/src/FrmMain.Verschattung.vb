@@ -26,9 +26,17 @@ Partial Public Class FrmMain
         Else
             Exit Sub
         End If
+        ' Die Schatten in den Farben der Einstellungen, die auch die Schattenlegende zeigt (RoofElemente.GetSchattenFarbe).
+        Dim einstellungen As Galnelio.Settings = ModPVscout.g_SettingsApplication
+        With dach.farbEinstellung
+            .VerschattungSchattenfarbeSonnenstandSehrHoch = einstellungen.VerschattungSchattenfarbeSonnenstandSehrHoch
+            .VerschattungSchattenfarbeSonnenstandHoch = einstellungen.VerschattungSchattenfarbeSonnenstandHoch
+            .VerschattungSchattenfarbeSonnenstandNormal = einstellungen.VerschattungSchattenfarbeSonnenstandNormal
+            .VerschattungSchattenfarbeSonnenstandNiedrig = einstellungen.VerschattungSchattenfarbeSonnenstandNiedrig
+            .VerschattungSchattenfarbeSonnenstandSehrNiedrig = einstellungen.VerschattungSchattenfarbeSonnenstandSehrNiedrig
+        End With
         Dim daten As Galnelio.Dachzeichnung.Data.Dachzeichnung = dach.getDatenDachzeichnung(dach.DatenZeichnung, False, True)
         Dim standort As Galnelio.Standort.Standort = ModPVscout.g_projekt.Standort
-        Dim einstellungen As Galnelio.Settings = ModPVscout.g_SettingsApplication
         Me.Cursor = Cursors.WaitCursor
         Using grafik As Drawing.Graphics = dach.CreateGraphics()
             Galnelio.Zeichnung.Verschattung.ModVerschattung.calcVerschattung(

@@ -59,6 +59,7 @@ Partial Public Class FrmProgrammSetting
                                 p_applicationSettings.VerschattungSchattenfarbeSonnenstandNormal, _
                                 p_applicationSettings.VerschattungSchattenfarbeSonnenstandNiedrig, _
                                 p_applicationSettings.VerschattungSchattenfarbeSonnenstandSehrNiedrig)
+        writeValueSonnenstandsalgorithmus(p_applicationSettings.VerschattungSonnenstandsalgorithmus)
 
         writeValuesStandortAuswahl(p_applicationSettings.DefaultStandortID, _
                                    p_applicationSettings.DefaultStandortDateiName, p_listLieferanten)

@@ -35,12 +35,20 @@ Partial Public Class FrmProgrammSetting
         p_Settings.VerschattungMinimaleElevationUeberHorizont_grad = Me.tbMinimalerSonnenwinkelUeberHorizont_grad.getValueAsDecimal(p_Settings.VerschattungMinimaleElevationUeberHorizont_grad)
         p_Settings.VerschattungMinimaleElevationUeberDach_grad = Me.tbMinimalerSonnenwinkelUeberGebaeude_grad.getValueAsDecimal(p_Settings.VerschattungMinimaleElevationUeberDach_grad)
         p_Settings.VerschattungSchrittweiteInMinuten = Me.tbBerechnungsintervall_minuten.getValueAsInteger(p_Settings.VerschattungSchrittweiteInMinuten)
+        If Me.comboSonnenstandsalgorithmus.SelectedItem IsNot Nothing Then p_Settings.VerschattungSonnenstandsalgorithmus = CType(Me.comboSonnenstandsalgorithmus.SelectedItem, Galnelio.Verschattung.Sonnenstandsalgorithmus.Sonnenstandsalgorithmus).Copy()
 
         p_Settings.VerschattungSchattenfarbeSonnenstandSehrHoch = Me.panFarbe1.BackColor
         p_Settings.VerschattungSchattenfarbeSonnenstandHoch = Me.panFarbe2.BackColor
         p_Settings.VerschattungSchattenfarbeSonnenstandNormal = Me.panFarbe3.BackColor
         p_Settings.VerschattungSchattenfarbeSonnenstandNiedrig = Me.panFarbe4.BackColor
         p_Settings.VerschattungSchattenfarbeSonnenstandSehrNiedrig = Me.panFarbe5.BackColor
+    End Sub
+
+    ''' <summary>Zeigt den Sonnenstandsalgorithmus der Einstellungen als Wahl der Seite Verschattung (die gleiche Klasse).</summary>
+    Private Sub writeValueSonnenstandsalgorithmus(ByVal p_Sonnenstandsalgorithmus As Galnelio.Verschattung.Sonnenstandsalgorithmus.Sonnenstandsalgorithmus)
+        For Each algorithmus As Object In Me.comboSonnenstandsalgorithmus.Items
+            If p_Sonnenstandsalgorithmus IsNot Nothing AndAlso algorithmus.GetType() Is p_Sonnenstandsalgorithmus.GetType() Then Me.comboSonnenstandsalgorithmus.SelectedItem = algorithmus
+        Next
     End Sub
 
 End Class

@@ -19,6 +19,7 @@ Partial Class FrmProgrammSetting
     Friend WithEvents cbAuswertungstabelleVerschattung As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cbVerschattungsuebersicht As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cbVerschattungsstatistik As Galnelio.Controls.CheckBoxLanguage
+    Friend WithEvents comboSonnenstandsalgorithmus As System.Windows.Forms.ComboBox
 
     Public Sub New(ByVal p_parent As Form, ByVal p_title As String)
         MyBase.New()
@@ -91,6 +92,10 @@ Partial Class FrmProgrammSetting
         Me.cbAuswertungstabelleVerschattung = New Galnelio.Controls.CheckBoxLanguage()
         Me.cbVerschattungsuebersicht = New Galnelio.Controls.CheckBoxLanguage()
         Me.cbVerschattungsstatistik = New Galnelio.Controls.CheckBoxLanguage()
+        ' Die Wahl des Sonnenstandsalgorithmus (Einstellung VerschattungSonnenstandsalgorithmus): 002's drei, unter ihrem Klassennamen.
+        Me.comboSonnenstandsalgorithmus = New System.Windows.Forms.ComboBox() With {.Name = "comboSonnenstandsalgorithmus", .DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList, .Width = 200, .FormattingEnabled = True}
+        Me.comboSonnenstandsalgorithmus.Items.AddRange(New Object() {Galnelio.Verschattung.Sonnenstandsalgorithmus.SonnenstandsalgorithmusEnum.DIN5034TEIL2, Galnelio.Verschattung.Sonnenstandsalgorithmus.SonnenstandsalgorithmusEnum.SUNAE, Galnelio.Verschattung.Sonnenstandsalgorithmus.SonnenstandsalgorithmusEnum.SOLPOS})
+        AddHandler Me.comboSonnenstandsalgorithmus.Format, Sub(sender As Object, e As System.Windows.Forms.ListControlConvertEventArgs) e.Value = e.ListItem.GetType().Name
         Me.pDachzeichnung = New Galnelio.Controls.Panel()
         Me.labWartungsgangTitel = New Galnelio.Controls.LabelLanguage()
         Me.cbDachzeichnungWartungGangXAktiv = New Galnelio.Controls.CheckBoxLanguage()
@@ -288,6 +293,7 @@ Partial Class FrmProgrammSetting
         flow_pVerschattung.Controls.Add(Me.tbBerechnungsintervall_minuten)
         flow_pVerschattung.Controls.Add(Me.tbMinimalerSonnenwinkelUeberHorizont_grad)
         flow_pVerschattung.Controls.Add(Me.tbMinimalerSonnenwinkelUeberGebaeude_grad)
+        flow_pVerschattung.Controls.Add(Me.comboSonnenstandsalgorithmus)
         flow_pVerschattung.Controls.Add(Me.Panel3)
         flow_pVerschattung.Controls.Add(Me.cbMonatsverschattung)
         flow_pVerschattung.Controls.Add(Me.cbVerschattungStanddrehen)

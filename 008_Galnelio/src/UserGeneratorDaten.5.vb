@@ -156,6 +156,8 @@ Partial Public Class UserGeneratorDaten
         End If
 
         txtNeigung.Text = CStr(p_DDZ.Neigung)
+        ' Integer.MinValue: kein Azimut gesetzt (der Leser ModPVscout.2 bei gesperrtem Feld).
+        If p_DDZ.Azimut <> Integer.MinValue Then NumericUpDownAzimut.Value = p_DDZ.Azimut
 
         ' A missing zone keeps the current selection.
         If p_DDZ.Schneelastzone IsNot Nothing Then

@@ -370,6 +370,16 @@
             Me.pnlAbmessungen.Controls.Add(abmessung.Key)
             Me.pnlAbmessungen.Controls.Add(abmessung.Value)
         Next
+        ' Neigung und Azimut des Dachs (txtNeigung und NumericUpDownAzimut, die der Leser ModPVscout.2 nimmt) mit den
+        ' Beschriftungen des Designers in derselben Zeile; die Vorgabe einer Dachart (NumericUpDownDachneigung) steht im Neigungsfeld.
+        Me.labDachNeigung.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.labAusrichtung.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtNeigung.Width = 50
+        Me.txtNeigung.Visible = True
+        Me.NumericUpDownAzimut.Width = 60
+        Me.NumericUpDownAzimut.Visible = True
+        Me.pnlAbmessungen.Controls.AddRange(New System.Windows.Forms.Control() {Me.labDachNeigung, Me.txtNeigung, Me.labAusrichtung, Me.NumericUpDownAzimut})
+        AddHandler Me.NumericUpDownDachneigung.ValueChanged, Sub(sender As Object, e As EventArgs) Me.txtNeigung.Text = CStr(Me.NumericUpDownDachneigung.Value)
         Me.Controls.Add(Me.pnlAbmessungen)
         Me.pnlAbmessungen.BringToFront()
     End Sub

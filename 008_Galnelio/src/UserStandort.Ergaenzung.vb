@@ -41,6 +41,11 @@ Partial Public Class UserStandort
         txtWindlastzone.schreibeValue(If(p_Projekt.Windgeschwindigkeit_Manuell = Decimal.MinValue, String.Empty, CStr(p_Projekt.Windgeschwindigkeit_Manuell)))
         txtSchneelastzone.schreibeValue(If(p_Projekt.SchneelastAmBoden_Manuell = Decimal.MinValue, String.Empty, CStr(p_Projekt.SchneelastAmBoden_Manuell)))
         schreibeZonenWerte(p_Projekt, p_refreshComboBox)
+        If p_Projekt.Standort IsNot Nothing Then
+            labBreitengrad.schreibeValue(CStr(p_Projekt.Standort.GeoBreite_grad))
+            labLaengengrad.schreibeValue(CStr(p_Projekt.Standort.GeoLaenge_grad))
+            labZeitzone.schreibeValue(CStr(p_Projekt.Standort.ZeitZone))
+        End If
     End Sub
 
     ' Written from the page's manual load rows (grpSWManuell) and allowToNavigate, which checks them
@@ -63,6 +68,11 @@ Partial Public Class UserStandort
     ' manual load entry as SaveMe hands it on.
     Private Sub speichern()
         saveGK()
+        If ModPVscout.g_projekt IsNot Nothing AndAlso ModPVscout.g_projekt.Standort IsNot Nothing Then
+            ModPVscout.g_projekt.Standort.GeoBreite_grad = CSng(labBreitengrad.getValueAsDouble(ModPVscout.g_projekt.Standort.GeoBreite_grad))
+            ModPVscout.g_projekt.Standort.GeoLaenge_grad = CSng(labLaengengrad.getValueAsDouble(ModPVscout.g_projekt.Standort.GeoLaenge_grad))
+            ModPVscout.g_projekt.Standort.ZeitZone = CInt(labZeitzone.getValueAsDouble(ModPVscout.g_projekt.Standort.ZeitZone))
+        End If
         RaiseEvent LasteingabeChanged(Me, cbx_manuelleLasteingabe.Checked, txtWindlastzone.getValueAsDouble(0.0), txtSchneelastzone.getValueAsDouble(0.0))
     End Sub
 

@@ -100,6 +100,12 @@ Partial Class UserStandort
         End Get
     End Property
 
+    ' Breiten-, Laengengrad und Zeitzone des von Hand eingegebenen Standorts (Standort.GeoBreite_grad, GeoLaenge_grad,
+    ' ZeitZone), mit denen die Verschattung rechnet; ohne Standortliste setzt sie sonst nichts.
+    Friend WithEvents labBreitengrad As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents labLaengengrad As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents labZeitzone As Galnelio.Controls.TextBoxDescValueUnitLanguage
+
     ''' <summary>
     ''' Die Maske hat im Build keinen Designer-Lauf (kein InitializeComponent): die Steuerelemente,
     ''' die UserStandort.Designer.vb nur nennt, entstehen hier. Sichtbar liegen die Standortauswahl,
@@ -154,6 +160,18 @@ Partial Class UserStandort
         Me.grpSWManuell.Size = New System.Drawing.Size(265, 85)
         Me.grpSWManuell.Visible = False
         Me.grpSWManuell.Controls.AddRange(New System.Windows.Forms.Control() {Me.labSchneelastAmBoden, Me.labWindgeschwindigkeit})
+        Me.labBreitengrad = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labBreitengrad", .Location = New System.Drawing.Point(20, 350)}
+        Me.labLaengengrad = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labLaengengrad", .Location = New System.Drawing.Point(20, 380)}
+        Me.labZeitzone = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "labZeitzone", .Location = New System.Drawing.Point(20, 410)}
+        For Each koordinate As KeyValuePair(Of Galnelio.Controls.TextBoxDescValueUnitLanguage, String) In New Dictionary(Of Galnelio.Controls.TextBoxDescValueUnitLanguage, String) From {
+                {Me.labBreitengrad, "Breitengrad"}, {Me.labLaengengrad, "Längengrad"}, {Me.labZeitzone, "Zeitzone"}}
+            koordinate.Key.Width = 380
+            koordinate.Key.DescriptionWidth = 170
+            koordinate.Key.TextBoxWidth = 70
+            koordinate.Key.TextDescription = Galnelio.Sprache.Sprache.getText(koordinate.Value)
+            koordinate.Key.TextUnit = If(koordinate.Key Is Me.labZeitzone, "h", "°")
+            Me.Controls.Add(koordinate.Key)
+        Next
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.UserStandortAuswahl1, Me.labAuswahlSLZSmall, Me.comboSchneelastzone, Me.labAuswahlWLZSmall, Me.comboWindlastzone,
                                                                  Me.labAuswahlGelaendekategorieSmall, Me.comboGelaendekategorie, Me.cbx_manuelleLasteingabe, Me.keyinBenutzerHNN, Me.grpSWManuell})
         Me.init_SZ_WZ_DE()

@@ -387,7 +387,15 @@ Namespace PVscout.Dachzeichnung
 
         Public Property Dachhoehe_in_m As Double
         Public Property HoeheUeberNN As Double
+        ' Der Azimut der Seite Spitzenleistung (ModPVscout.2) ist die Ausrichtung des Dachs, mit der die Verschattung rechnet.
         Public Property Azimut As Integer
+            Get
+                Return Me.Ausrichtung_grad
+            End Get
+            Set(value As Integer)
+                Me.Ausrichtung_grad = value
+            End Set
+        End Property
         Public Property Azimut_grad As Integer
         Public Property DrehungDerZeichnungUmGrad As Integer
         Public Property ManuelleDachausrichtung As Boolean
