@@ -2726,7 +2726,7 @@ Partial Public Class RoofElemente
     ''' </summary>
     Public Function GetSchattenFarbe(ByVal p_Sonnenhoehe As Single, ByVal p_Min As Single, ByVal p_Max As Single) As Color
         Dim hoehe As Single = If(p_Max > p_Min, (p_Sonnenhoehe - p_Min) / (p_Max - p_Min) * 90, p_Sonnenhoehe)
-        Dim farben As Farbeinstellungen = Me.parentRoof.farbEinstellung
+        Dim farben As Farbeinstellungen = If(Me.parentRoof.farbEinstellung, New Farbeinstellungen())
         If hoehe >= 75 Then Return farben.VerschattungSchattenfarbeSonnenstandSehrHoch
         If hoehe >= 60 Then Return farben.VerschattungSchattenfarbeSonnenstandHoch
         If hoehe >= 45 Then Return farben.VerschattungSchattenfarbeSonnenstandNormal

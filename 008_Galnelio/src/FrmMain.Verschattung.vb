@@ -28,6 +28,7 @@ Partial Public Class FrmMain
         End If
         ' Die Schatten in den Farben der Einstellungen, die auch die Schattenlegende zeigt (RoofElemente.GetSchattenFarbe).
         Dim einstellungen As Galnelio.Settings = ModPVscout.g_SettingsApplication
+        If dach.farbEinstellung Is Nothing Then dach.farbEinstellung = New PVscout.Dachzeichnung.Farbeinstellungen()
         With dach.farbEinstellung
             .VerschattungSchattenfarbeSonnenstandSehrHoch = einstellungen.VerschattungSchattenfarbeSonnenstandSehrHoch
             .VerschattungSchattenfarbeSonnenstandHoch = einstellungen.VerschattungSchattenfarbeSonnenstandHoch
