@@ -4,7 +4,12 @@ Imports Galnelio.Dachzeichnung.Data
 Partial Public Class RoofElemente
 
 
-    Public Property ActualModus As Boolean
+    ''' <summary>Die Ebene, in der die Zeichnung steht (drawKabel zeichnet in der Verkabelungsebene alle Kabel): der Dachmodus.</summary>
+    Public ReadOnly Property ActualModus As enumDachModus
+        Get
+            Return Me.DachModus
+        End Get
+    End Property
 
     ''' <summary>Die Flaeche eines Moduls, die der freien Dachflaeche zugeschlagen wird: seine ausgepraegte Region.</summary>
     Public Function AddRegionModul(ByVal p_Region As Region, ByVal p_Groesse_mm As Object, ByVal p_Grundmontierung As Object, ByVal p4 As Object) As Region
@@ -126,7 +131,9 @@ Partial Public Class RoofElemente
     Public Property Bereich As RectangleF
 
 
+    ''' <summary>Vor der Strangverschaltung: die Verteilung der Module nach Wechselrichter und Strang (sortDicVerteilungStrangverschaltung).</summary>
     Public Sub BereiteStrangverschaltungVor()
+        Me.sortDicVerteilungStrangverschaltungNeuSetzen()
     End Sub
 
     Public Property Bitmap_Sel As Bitmap
@@ -344,7 +351,9 @@ Partial Public Class RoofElemente
 
     Public Property EntstehtEinFehlerBeimHinzufügenNeuenModulfeldes As Object
 
+    ''' <summary>Die Kabel der Verkabelungsebene: die Kabelliste, leer angelegt, wo die Zeichnung noch keine hat.</summary>
     Public Sub ErmittleKabel()
+        If Me.listeKabel Is Nothing Then Me.listeKabel = New List(Of Controls.Kabel)
     End Sub
 
 
@@ -529,7 +538,9 @@ Partial Public Class RoofElemente
     Public Property KabelBreite As Single
 
 
-    Public Sub KabelFuerStrangErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Legt die Kabel des Strangs p_StrangNr am Wechselrichter p_WRNr (-1, -1: aller Straenge) zwischen den Anschlussdosen.</summary>
+    Public Sub KabelFuerStrangErzeugen(ByVal p_WRNr As Object, ByVal p_StrangNr As Object)
+        Me.erzeugeKabelZwischenAnschlussDose(CInt(p_WRNr), CInt(p_StrangNr))
     End Sub
 
     Public Property KabelRichtung As Object
@@ -669,7 +680,12 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Property Modus As Boolean
+    ''' <summary>Die Ebene der Zeichnung, nach der Maus und Anschlussdosen fragen: der Dachmodus.</summary>
+    Public ReadOnly Property Modus As enumDachModus
+        Get
+            Return Me.DachModus
+        End Get
+    End Property
 
     Public Property MouseDownLocation As PointF
 
@@ -1195,7 +1211,9 @@ Partial Public Class RoofElemente
 
     Public Property VerblechungOffsetUnten As Single
 
+    ''' <summary>Die Verkabelungsebene: jedes Modul bekommt seine Anschlussdose, wo sie noch keine haben.</summary>
     Public Sub VerkabelungsEbeneVorbereiten()
+        Me.erzeugeAnschlussDosenDerPVModule()
     End Sub
 
 
@@ -1234,7 +1252,9 @@ Partial Public Class RoofElemente
         If parentRoof IsNot Nothing Then parentRoof.UpdateBackground()
     End Sub
 
+    ''' <summary>Die Kabel und Anschlussdosen der Verkabelungsebene malt das Bild der Zeichnung (drawAnschlussDose, drawKabel): neu zeichnen.</summary>
     Public Sub ZeichneKabeltrassen()
+        Me.Invalidate()
     End Sub
 
     ''' <summary>
@@ -1246,7 +1266,9 @@ Partial Public Class RoofElemente
     End Sub
 
 
+    ''' <summary>Die Straenge: jedes Modul in der Farbe und mit der Nummer seines Strangs (zeichneModuleNeuStrangverschaltung).</summary>
     Public Sub ZeichneStraenge()
+        Me.zeichneModuleNeuStrangverschaltung()
     End Sub
 
     Public Sub ZeichneStrangLegende()
