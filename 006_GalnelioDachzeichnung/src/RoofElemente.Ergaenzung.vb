@@ -131,8 +131,13 @@ Partial Public Class RoofElemente
     Public Property Bereich As RectangleF
 
 
-    ''' <summary>Vor der Strangverschaltung: die Verteilung der Module nach Wechselrichter und Strang (sortDicVerteilungStrangverschaltung).</summary>
+    ''' <summary>
+    ''' Vor der Strangverschaltung: die Module gezeigt wie in der Modulebene (DeselectRoof), die Verteilung der Module nach
+    ''' Wechselrichter und Strang neu (sortDicVerteilungStrangverschaltung, die nur gezeigte Module nimmt).
+    ''' </summary>
     Public Sub BereiteStrangverschaltungVor()
+        Me.DeselectRoof(False)
+        Me.sortDicVerteilungStrangverschaltung = Nothing
         Me.sortDicVerteilungStrangverschaltungNeuSetzen()
     End Sub
 
@@ -351,8 +356,12 @@ Partial Public Class RoofElemente
 
     Public Property EntstehtEinFehlerBeimHinzufügenNeuenModulfeldes As Object
 
-    ''' <summary>Die Kabel der Verkabelungsebene: die Kabelliste, leer angelegt, wo die Zeichnung noch keine hat.</summary>
+    ''' <summary>
+    ''' Die Kabel der Verkabelungsebene: jedes Modul mit seiner Anschlussdose (VerkabelungsEbeneVorbereiten), die Kabelliste
+    ''' der Zeichnung; ohne Kabel legt der Benutzer sie im Kabelmodus (RoofAnsichtGeandert).
+    ''' </summary>
     Public Sub ErmittleKabel()
+        Me.VerkabelungsEbeneVorbereiten()
         If Me.listeKabel Is Nothing Then Me.listeKabel = New List(Of Controls.Kabel)
     End Sub
 
@@ -1351,8 +1360,9 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Function checkWrStrang_Key(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
+    ''' <summary>Der Schluessel eines Strangs in der Verteilung der Module (sortDicVerteilungStrangverschaltung): "WR@Strang", wie erzeugeKabelZwischenAnschlussDose ihn zerlegt.</summary>
+    Public Function checkWrStrang_Key(ByVal p_WRNummer As Object, ByVal p_StrangNummer As Object) As String
+        Return CStr(p_WRNummer) & "@" & CStr(p_StrangNummer)
     End Function
 
 

@@ -391,7 +391,8 @@ Partial Public Class UserRoofComplete
 
     Public Property userOffset_upperLeft_IN_PIXEL As PointF
 
-    Public Property zoomStandart As Single
+    ''' <summary>Der Standardzoom, auf den die Anschlussdosen sich beziehen (erzeugeAnschlussDosenDerPVModule setzt ihn wieder auf 1).</summary>
+    Public Property zoomStandart As Single = 1
 
 
 

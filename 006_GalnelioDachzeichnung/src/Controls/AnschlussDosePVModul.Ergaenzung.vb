@@ -25,6 +25,13 @@ Partial Class AnschlussDosePVModul
             m_PositionInMM = New Point(CInt(p_PositionInMM.X), CInt(p_PositionInMM.Y))
             If TypeOf p_SizeInMM Is SizeF Then m_sizeInMM = DirectCast(p_SizeInMM, SizeF)
             m_ModulMontageHochkant = p_Hochkant
+            ' Die naechste freie ID der Dosen der Zeichnung, wie getNextIDKabel die der Kabel gibt (die Module finden ihre
+            ' Dose ueber sie, getAnschlussDoseUeberID); eine gespeicherte Dose bekommt danach ihre eigene (SetiId).
+            If p_Parent IsNot Nothing AndAlso p_Parent.listeAnschlussDosenPVModul IsNot Nothing Then
+                For Each dose As AnschlussDosePVModul In p_Parent.listeAnschlussDosenPVModul
+                    If dose.ID >= Me.ID Then Me.ID = dose.ID + 1
+                Next
+            End If
         End Sub
 
     Public Property ModulPosition As System.Drawing.Point
