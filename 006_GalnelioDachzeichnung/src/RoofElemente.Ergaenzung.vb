@@ -1054,7 +1054,9 @@ Partial Public Class RoofElemente
         End Get
     End Property
 
+    ''' <summary>Nach einem Klick der Strangverschaltung: die Module neu in den Farben ihrer Straenge (ZeichneStraenge).</summary>
     Public Sub StrangverschaltungAktualisieren()
+        Me.ZeichneStraenge()
     End Sub
 
 
@@ -1853,7 +1855,9 @@ Partial Public Class RoofElemente
 
     Public Property ssDach As Region
 
-    Public Sub strangSelektieren(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Waehlt die Module des Strangs p_StrangIndex am Wechselrichter p_WRindex aus (SelectWechselrichterStrang).</summary>
+    Public Sub strangSelektieren(ByVal p_WRindex As Object, ByVal p_StrangIndex As Object)
+        Me.SelectWechselrichterStrang(CInt(p_WRindex), CInt(p_StrangIndex))
     End Sub
 
     Public Property tempMasstab_px_mm As Single
