@@ -120,7 +120,12 @@ Partial Public Class RoofElemente
                               flaeche_mm.Width / 10 * Me.MultFaktor, flaeche_mm.Height / 10 * Me.MultFaktor)
     End Function
 
+    ''' <summary>Nach dem Klick auf ein Modul: bei aktiver Verschattung des Dachs ihre Schatten neu, wie DeselectRoof sie nimmt.</summary>
     Public Function BerechneVerschattung() As Object
+        If parentRoof.Verschattung.Aktiv Then
+            Me.SchattenBerechnen(Nothing)
+            Me.SchattenZeichnen(Nothing)
+        End If
         Return Nothing
     End Function
 
@@ -1252,7 +1257,9 @@ Partial Public Class RoofElemente
     Public Sub ZeichneAufspannrahmen(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
+    ''' <summary>Die Gestellsystemebene von Flachdach und Fassade: UpdateRoofElemente malt in ihr Schienen und Haken (wie ZeichneModulansicht).</summary>
     Public Sub ZeichneAufstaenderung()
+        Me.Neuzeichnen()
     End Sub
 
     ''' <summary>
