@@ -4,7 +4,12 @@ Imports Galnelio.Dachzeichnung.Data
 Partial Public Class RoofElemente
 
 
-    Public Property ActualModus As Boolean
+    ''' <summary>Die Ebene, in der die Zeichnung steht (drawKabel zeichnet in der Verkabelungsebene alle Kabel): der Dachmodus.</summary>
+    Public ReadOnly Property ActualModus As enumDachModus
+        Get
+            Return Me.DachModus
+        End Get
+    End Property
 
     ''' <summary>Die Flaeche eines Moduls, die der freien Dachflaeche zugeschlagen wird: seine ausgepraegte Region.</summary>
     Public Function AddRegionModul(ByVal p_Region As Region, ByVal p_Groesse_mm As Object, ByVal p_Grundmontierung As Object, ByVal p4 As Object) As Region
@@ -120,7 +125,12 @@ Partial Public Class RoofElemente
                               flaeche_mm.Width / 10 * Me.MultFaktor, flaeche_mm.Height / 10 * Me.MultFaktor)
     End Function
 
+    ''' <summary>Nach dem Klick auf ein Modul: bei aktiver Verschattung des Dachs ihre Schatten neu, wie DeselectRoof sie nimmt.</summary>
     Public Function BerechneVerschattung() As Object
+        If parentRoof.Verschattung.Aktiv Then
+            Me.SchattenBerechnen(Nothing)
+            Me.SchattenZeichnen(Nothing)
+        End If
         Return Nothing
     End Function
 
@@ -131,7 +141,14 @@ Partial Public Class RoofElemente
     Public Property Bereich As RectangleF
 
 
+    ''' <summary>
+    ''' Vor der Strangverschaltung: die Module gezeigt wie in der Modulebene (DeselectRoof), die Verteilung der Module nach
+    ''' Wechselrichter und Strang neu (sortDicVerteilungStrangverschaltung, die nur gezeigte Module nimmt).
+    ''' </summary>
     Public Sub BereiteStrangverschaltungVor()
+        Me.DeselectRoof(False)
+        Me.sortDicVerteilungStrangverschaltung = Nothing
+        Me.sortDicVerteilungStrangverschaltungNeuSetzen()
     End Sub
 
     Public Property Bitmap_Sel As Bitmap
@@ -354,7 +371,13 @@ Partial Public Class RoofElemente
 
     Public Property EntstehtEinFehlerBeimHinzufügenNeuenModulfeldes As Object
 
+    ''' <summary>
+    ''' Die Kabel der Verkabelungsebene: jedes Modul mit seiner Anschlussdose (VerkabelungsEbeneVorbereiten), die Kabelliste
+    ''' der Zeichnung; ohne Kabel legt der Benutzer sie im Kabelmodus (RoofAnsichtGeandert).
+    ''' </summary>
     Public Sub ErmittleKabel()
+        Me.VerkabelungsEbeneVorbereiten()
+        If Me.listeKabel Is Nothing Then Me.listeKabel = New List(Of Controls.Kabel)
     End Sub
 
 
@@ -559,7 +582,9 @@ Partial Public Class RoofElemente
     Public Property KabelBreite As Single
 
 
-    Public Sub KabelFuerStrangErzeugen(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Legt die Kabel des Strangs p_StrangNr am Wechselrichter p_WRNr (-1, -1: aller Straenge) zwischen den Anschlussdosen.</summary>
+    Public Sub KabelFuerStrangErzeugen(ByVal p_WRNr As Object, ByVal p_StrangNr As Object)
+        Me.erzeugeKabelZwischenAnschlussDose(CInt(p_WRNr), CInt(p_StrangNr))
     End Sub
 
     Public Property KabelRichtung As Object
@@ -704,7 +729,12 @@ Partial Public Class RoofElemente
         Return Me.gesperrt
     End Function
 
-    Public Property Modus As Boolean
+    ''' <summary>Die Ebene der Zeichnung, nach der Maus und Anschlussdosen fragen: der Dachmodus.</summary>
+    Public ReadOnly Property Modus As enumDachModus
+        Get
+            Return Me.DachModus
+        End Get
+    End Property
 
     Public Property MouseDownLocation As PointF
 
@@ -1080,7 +1110,9 @@ Partial Public Class RoofElemente
         End Get
     End Property
 
+    ''' <summary>Nach einem Klick der Strangverschaltung: die Module neu in den Farben ihrer Straenge (ZeichneStraenge).</summary>
     Public Sub StrangverschaltungAktualisieren()
+        Me.ZeichneStraenge()
     End Sub
 
 
@@ -1246,7 +1278,9 @@ Partial Public Class RoofElemente
 
     Public Property VerblechungOffsetUnten As Single
 
+    ''' <summary>Die Verkabelungsebene: jedes Modul bekommt seine Anschlussdose, wo sie noch keine haben.</summary>
     Public Sub VerkabelungsEbeneVorbereiten()
+        Me.erzeugeAnschlussDosenDerPVModule()
     End Sub
 
 
@@ -1296,7 +1330,9 @@ Partial Public Class RoofElemente
         End Using
     End Sub
 
+    ''' <summary>Die Gestellsystemebene von Flachdach und Fassade: UpdateRoofElemente malt in ihr Schienen und Haken (wie ZeichneModulansicht).</summary>
     Public Sub ZeichneAufstaenderung()
+        Me.Neuzeichnen()
     End Sub
 
     ''' <summary>
@@ -1307,7 +1343,9 @@ Partial Public Class RoofElemente
         If parentRoof IsNot Nothing Then parentRoof.UpdateBackground()
     End Sub
 
+    ''' <summary>Die Kabel und Anschlussdosen der Verkabelungsebene malt das Bild der Zeichnung (drawAnschlussDose, drawKabel): neu zeichnen.</summary>
     Public Sub ZeichneKabeltrassen()
+        Me.Invalidate()
     End Sub
 
     ''' <summary>
@@ -1319,7 +1357,9 @@ Partial Public Class RoofElemente
     End Sub
 
 
+    ''' <summary>Die Straenge: jedes Modul in der Farbe und mit der Nummer seines Strangs (zeichneModuleNeuStrangverschaltung).</summary>
     Public Sub ZeichneStraenge()
+        Me.zeichneModuleNeuStrangverschaltung()
     End Sub
 
     Public Sub ZeichneStrangLegende()
@@ -1405,8 +1445,9 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Function checkWrStrang_Key(ByVal p1 As Object, ByVal p2 As Object) As Boolean
-        Return False
+    ''' <summary>Der Schluessel eines Strangs in der Verteilung der Module (sortDicVerteilungStrangverschaltung): "WR@Strang", wie erzeugeKabelZwischenAnschlussDose ihn zerlegt.</summary>
+    Public Function checkWrStrang_Key(ByVal p_WRNummer As Object, ByVal p_StrangNummer As Object) As String
+        Return CStr(p_WRNummer) & "@" & CStr(p_StrangNummer)
     End Function
 
 
@@ -1952,7 +1993,9 @@ Partial Public Class RoofElemente
 
     Public Property ssDach As Region
 
-    Public Sub strangSelektieren(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Waehlt die Module des Strangs p_StrangIndex am Wechselrichter p_WRindex aus (SelectWechselrichterStrang).</summary>
+    Public Sub strangSelektieren(ByVal p_WRindex As Object, ByVal p_StrangIndex As Object)
+        Me.SelectWechselrichterStrang(CInt(p_WRindex), CInt(p_StrangIndex))
     End Sub
 
     Public Property tempMasstab_px_mm As Single
@@ -2871,12 +2914,19 @@ Partial Public Class RoofElemente
         Return matrix
     End Function
 
-    ''' <summary>Farbe eines Schattens je Sonnenhoehe: tiefe Sonne dunkel, hohe Sonne hell.</summary>
+    ''' <summary>
+    ''' Farbe eines Schattens je Sonnenhoehe: die fuenf Schattenfarben der Farbeinstellungen des Dachs, die auch die
+    ''' Schattenlegende zeigt (Sonnenstand sehr hoch ab 75 Grad, hoch ab 60, normal ab 45, niedrig ab 30, darunter sehr
+    ''' niedrig); ohne feste Farbskala auf 0 bis 90 Grad des Bereichs p_Min bis p_Max umgerechnet.
+    ''' </summary>
     Public Function GetSchattenFarbe(ByVal p_Sonnenhoehe As Single, ByVal p_Min As Single, ByVal p_Max As Single) As Color
-        Dim anteil As Single = If(p_Max > p_Min, (p_Sonnenhoehe - p_Min) / (p_Max - p_Min), 0.0F)
-        anteil = System.Math.Max(0.0F, System.Math.Min(1.0F, anteil))
-        Dim grau As Integer = CInt(64 + anteil * 128)
-        Return Color.FromArgb(128, grau, grau, grau)
+        Dim hoehe As Single = If(p_Max > p_Min, (p_Sonnenhoehe - p_Min) / (p_Max - p_Min) * 90, p_Sonnenhoehe)
+        Dim farben As Farbeinstellungen = If(Me.parentRoof.farbEinstellung, New Farbeinstellungen())
+        If hoehe >= 75 Then Return farben.VerschattungSchattenfarbeSonnenstandSehrHoch
+        If hoehe >= 60 Then Return farben.VerschattungSchattenfarbeSonnenstandHoch
+        If hoehe >= 45 Then Return farben.VerschattungSchattenfarbeSonnenstandNormal
+        If hoehe >= 30 Then Return farben.VerschattungSchattenfarbeSonnenstandNiedrig
+        Return farben.VerschattungSchattenfarbeSonnenstandSehrNiedrig
     End Function
 
     Public Function KeineModuleVorhanden() As Boolean
