@@ -202,7 +202,8 @@ Namespace GUI.Service
             Me.PanelKredite.AutoScroll = True
             Me.pnlNebenkosten = Me.PanelKredite
             Me.Panel1 = Me.PanelKredite
-            Me.m_grpCreditparams = Me.grpFinanzierung
+            ' Die Kreditzeilen liegen in PanelKredite: dort suchen ihre Handler (Betrag, Anteil) die Felder der Zeile.
+            Me.m_grpCreditparams = Me.PanelKredite
             Zeile(Me.grpFinanzierung, "Kreditbetrag (EUR)", Me.txtKreditbetrag)
             Zeile(Me.grpFinanzierung, "Fester Zinssatz (%)", Me.txtFixerZinssatz)
             Zeile(Me.grpFinanzierung, "Kalkulationszins (%)", Me.nudZinssatz)

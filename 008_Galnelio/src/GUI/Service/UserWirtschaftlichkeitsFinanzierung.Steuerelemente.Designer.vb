@@ -39,7 +39,7 @@ Namespace GUI.Service
         Friend WithEvents ctrnumWirtschaftlichkeitsinvestitionenUmsatzsteuer As Galnelio.Controls.TextBoxDescValueUnitLanguage
         Friend WithEvents ctrnumWirtschaftlichkeitsverguetungeinspeiseverguetungBetrag As Galnelio.Controls.TextBoxDescValueUnitLanguage
         Friend WithEvents labAbschreibungsdauerEinheit As Galnelio.Controls.LabelLanguage
-        Friend WithEvents m_grpCreditparams As Galnelio.Controls.GroupBoxLanguage
+        Friend WithEvents m_grpCreditparams As System.Windows.Forms.Control
         Friend WithEvents nudAbschreibungssatz As Galnelio.Controls.NumericUpDown
         Friend WithEvents nudAufteilungJahr1 As Galnelio.Controls.NumericUpDown
         Friend WithEvents nudAufteilungJahr2 As Galnelio.Controls.NumericUpDown
