@@ -159,18 +159,18 @@ Partial Public Class UserPVSpeicherPraesentation
             Dim myFlaeche As Double = CDbl(verarbeitetesDach.Modul.Laenge * verarbeitetesDach.Modul.Breite / 1000000D)
             ' Dividing by Nennleistung turns the value into a relative coefficient; -1.26 over 300
             ' gives -0.0042.
-            Dim myTempKoeffizient As Double = CDbl(verarbeitetesDach.Modul.TemperaturkoeffizientPmpp / verarbeitetesDach.Modul.Nennleistung)
+            Dim myTempKoeffizient As Double = CDbl(verarbeitetesDach.Modul.TK_Pmpp_WproK / verarbeitetesDach.Modul.Nennleistung)
 
             ' A missing coefficient of zero falls back to -0.0042.
-            If verarbeitetesDach.Modul.TemperaturkoeffizientPmpp = 0D Then
+            If verarbeitetesDach.Modul.TK_Pmpp_WproK = 0D Then
                 myTempKoeffizient = -0.0042
             End If
 
-            Dim myModul As New Galnelio.Berechnung.Elektrik.PvModulTechnischeDaten(CDbl(verarbeitetesDach.Modul.Nennleistung), CDbl(verarbeitetesDach.Modul.Wirkungsgrad), myTempKoeffizient, myFlaeche)
+            Dim myModul As New Galnelio.Berechnung.Elektrik.PvModulTechnischeDaten(CDbl(verarbeitetesDach.Modul.Nennleistung), CDbl(verarbeitetesDach.Modul.Wirkungsgrad / 100D), myTempKoeffizient, myFlaeche)
 
             ' This key must match the keys of both weather dictionaries; a roof without an entry
             ' throws KeyNotFoundException.
-            Dim myKey As String = verarbeitetesDach.Dach_Key & "" & verarbeitetesDach.Dach_Name
+            Dim myKey As String = verarbeitetesDach.Neigung & "|" & verarbeitetesDach.Ausrichtung
 
             Dim myDach As New Galnelio.Berechnung.Elektrik.DachDaten(myModul, verarbeitetesDach.Ausrichtung, myTuple.Item1(myKey), myTuple.Item2(myKey), Galnelio.Berechnung.Elektrik.Simulation.GeneratroInstallation.AUSLEGUNG_BEI_BEKANNTER_ANLAGENGROESSE)
             myDachDatenListe.Add(myDach)
