@@ -252,6 +252,8 @@ Partial Public Module ModPVscout
 
     ' Written from its callers (neuesProjektAnlegen): the main window is drawn again for the new project.
     Private Sub g_neuesProjektNeuLaden()
+        ' The new project starts without the last project's module.
+        If g_dlgMain IsNot Nothing Then g_dlgMain.PVModul = Nothing
         If g_dlgMain IsNot Nothing Then g_dlgMain.Refresh()
     End Sub
 
