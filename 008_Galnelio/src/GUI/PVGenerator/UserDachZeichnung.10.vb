@@ -84,7 +84,7 @@ Partial Public Class UserDachZeichnung
                 Case PVscout.Gestellsystem.BerechnungsModus.GalnelioGestellsystemDll
                     Dim BGSystem1 As PVscout.Dachzeichnung.BaseGestellsystem = New PVscout.BaseGestellsystem.MelvaTo_OneFitsAll()
                     ' CType throws if Gestellsystem is not a Dachzeichnung.BaseGestellsystem.
-                    BGSystem1 = CType(editDachzeichnung.Gestellsystem, PVscout.Dachzeichnung.BaseGestellsystem)
+                    BGSystem1 = CType(editDachzeichnung.BaseGestellsystem, PVscout.Dachzeichnung.BaseGestellsystem)
 
                     ' Clears the lower structure before recalculating and stores the result in
                     ' Roof1.
@@ -108,7 +108,7 @@ Partial Public Class UserDachZeichnung
 
                 Case PVscout.Gestellsystem.BerechnungsModus.AufstaenderungBerechnenAlt
                     Dim BGSystem2 As PVscout.Dachzeichnung.BaseGestellsystem = New PVscout.BaseGestellsystem.MelvaTo_OneFitsAll()
-                    BGSystem2 = CType(editDachzeichnung.Gestellsystem, PVscout.Dachzeichnung.BaseGestellsystem)
+                    BGSystem2 = CType(editDachzeichnung.BaseGestellsystem, PVscout.Dachzeichnung.BaseGestellsystem)
 
                     Roof1.setDaten(Roof1.clearUnteresGestell(Roof1.Data, False, True))
 
