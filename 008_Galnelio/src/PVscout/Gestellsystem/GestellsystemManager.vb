@@ -373,6 +373,8 @@ Namespace PVscout.Gestellsystem
                     Return CALNOVIA_SINGLEFIX
                 ElseIf TypeOf p_gsys.IGestellsystem Is PVscout.Gestellsystem.Calnovia.ZweilaigigesKlemmsystem Then
                     Return CALNOVIA_ZWEILAGIG
+                ElseIf TypeOf p_gsys.IGestellsystem Is PVscout.Gestellsystem.Calnovia.Aufstaenderung Then
+                    Return CALNOVIA_AUFSTAENDERUNG
                 Else
                     Return CALNOVIA_EINLAGIG
                 End If
