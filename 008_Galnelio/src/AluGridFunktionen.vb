@@ -231,7 +231,7 @@ Friend Module AluGridFunktionen
 
         For Each kvp As KeyValuePair(Of Double, List(Of Strecke)) In fugen
             For Each strk As Strecke In Strecke.bildeStrecken(kvp.Value)
-                Dim schiene As New Galnelio.Dachzeichnung.Controls.Rail(New PointF(CSng(kvp.Key), CSng(strk.Start)), Skalierungsfaktor, CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente), New SizeF(CSng(breite_cm), CSng(strk.Laenge)), New List(Of Integer), enumArtDerSchiene.Bodenschiene)
+                Dim schiene As New Galnelio.Dachzeichnung.Controls.Rail(New PointF(CSng(kvp.Key), CSng(strk.Start)), Skalierungsfaktor, CType(RoofElemente, Galnelio.Dachzeichnung.RoofElemente), New SizeF(CSng(breite_cm), CSng(strk.Laenge)), New List(Of Integer), enumArtDerSchiene.Grundschiene)
                 Schienen.Add(schiene)
             Next
         Next
