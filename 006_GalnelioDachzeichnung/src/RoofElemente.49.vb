@@ -102,7 +102,8 @@ Partial Public Class RoofElemente
                     x_Sparren = New Dachkonstruktion(x_NrSparren, New PointF(x_X, 0), _
                                                      m_ScaleFactor / Me.parentRoof.ScaleFactor, Me, _
                                                      New SizeF(CSng(Me.SparrenStaerke_mm), _
-                                                               Me.parentRoof.Size.Height + Me.Ueberstand_mm))
+                                                               Me.parentRoof.Size.Height + Me.Ueberstand_mm), _
+                                                     Me.parentRoof.Dachkonstruktion)
 
                     x_Sparren.Sichtbar = True
                     x_Sparren.Berechnen()
@@ -135,7 +136,8 @@ Partial Public Class RoofElemente
                     x_Latte = New Dachkonstruktion(x_NrLatte, New PointF(Me.LattenStart_X / 10, y_Y), _
                                                    m_ScaleFactor / Me.parentRoof.ScaleFactor, Me, _
                                                    New SizeF(Me.parentRoof.Size.Width + Me.Ueberstand_mm, _
-                                                             CSng(Me.SparrenStaerke_mm)))
+                                                             CSng(Me.SparrenStaerke_mm)), _
+                                                   Me.parentRoof.Dachkonstruktion)
 
                     x_Latte.Sichtbar = True
                     x_Latte.Berechnen()

@@ -993,11 +993,24 @@ Partial Public Class RoofElemente
 
     Public Property SnapToModulRaster As Boolean
 
-    Public Property SparrenAbstand_mm As Single
+    ''' <summary>The roof's rafter spacing, width and first rafter (AbstandDachkonstruktion_cm ...) under the names SetDachkonstruktion reads.</summary>
+    Public ReadOnly Property SparrenAbstand_mm As Single
+        Get
+            Return Me.AbstandDachkonstruktion_cm
+        End Get
+    End Property
 
-    Public Property SparrenStaerke_mm As Single
+    Public ReadOnly Property SparrenStaerke_mm As Single
+        Get
+            Return CSng(Me.BreiteDachkonstruktion_cm)
+        End Get
+    End Property
 
-    Public Property SparrenStart_mm As Single
+    Public ReadOnly Property SparrenStart_mm As Single
+        Get
+            Return CSng(Me.AbstandErsteDachkonstruktion_cm)
+        End Get
+    End Property
 
     Public Sub SpracheAnwenden(ByVal p1 As Object)
     End Sub

@@ -355,8 +355,24 @@ Partial Public Class RoofElemente
 
         ' The region is copied so that Exclude leaves the cached ssDach as it is.
         outOfRoof = New Region(Me.ssDach.GetRegionData())
-        outOfRoof.Exclude(roofRegion)
-        Return outOfRoof
+        ' libgdiplus rasterises a polygon region over its whole extent and refuses more than 262144 bytes
+        ' (a roof of about 2 m² in mm): the Exclude is done at a scale that fits, and its rectangles are
+        ' handed back at full size as a rectangle region, which needs no raster.
+        Dim roofScaled As Region = roofRegion.Clone()
+        Dim result As New Region()
+        result.MakeEmpty()
+        Using bild As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bild), m As New Matrix()
+            Dim bounds As RectangleF = RectangleF.Union(outOfRoof.GetBounds(g), roofRegion.GetBounds(g))
+            Dim scale As Single = CSng(Math.Min(1.0, Math.Sqrt(2000000.0 / Math.Max(1.0, bounds.Right * bounds.Bottom))))
+            m.Scale(scale, scale)
+            roofScaled.Transform(m)
+            outOfRoof.Transform(m)
+            outOfRoof.Exclude(roofScaled)
+            For Each r As RectangleF In outOfRoof.GetRegionScans(New Matrix())
+                result.Union(New RectangleF(r.X / scale, r.Y / scale, r.Width / scale, r.Height / scale))
+            Next
+        End Using
+        Return result
     End Function
 
     ''' <summary>

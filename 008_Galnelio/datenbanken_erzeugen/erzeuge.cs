@@ -58,11 +58,11 @@ class Erzeuge
     {
         var rallatix = typeof(global::RALLATIX.Artikel.Haken).Assembly.GetType("ModDatenbankRALLATIX");
         Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Artikel.Haken>>.startSerialize(z,
-            (List<global::RALLATIX.Artikel.Haken>)rallatix.GetMethod("erzeugeBefestigungsmittel").Invoke(null, null), XT.ORGINAL, false);
+            ((List<global::RALLATIX.Artikel.Haken>)rallatix.GetMethod("erzeugeBefestigungsmittel").Invoke(null, null)).ConvertAll(h => MitTabelle(h, HakenProQm())), XT.ORGINAL, false);
         // bc1: ohne den Typ, den der Erbauer ohne Profilart anlegt (CALLENEX_21_35): er steht in keiner Schienenliste, und
         // gelesen ist seine leere Artenliste Nothing (WriteXml schreibt sie nicht), an der initSchienen des Bildschirms scheitert.
         Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Typ.Schienentyp>>.startSerialize(z,
-            ((List<global::RALLATIX.Typ.Schienentyp>)rallatix.GetMethod("erzeugeSchienenTypen").Invoke(null, null)).FindAll(t => t.Arten.Count > 0), XT.ORGINAL, false);
+            ((List<global::RALLATIX.Typ.Schienentyp>)rallatix.GetMethod("erzeugeSchienenTypen").Invoke(null, null)).FindAll(t => t.Arten.Count > 0).ConvertAll(t => MitTabelle(t, Stuetzweite())), XT.ORGINAL, false);
 
         // Die übrigen bauen ihre Haken aus einer Tabelle in den Ressourcen (<Hersteller>_Befestigungsmittel), die hier
         // nur ihren Namen hält: die Haken, die ihr Code nennt, mit den Dacheindeckungen, für die er sie nimmt.
@@ -114,7 +114,44 @@ class Erzeuge
         Artikel(h, nr, nr);
         h.Hersteller = hersteller; h.IstEigenerArtikel = false; h.Verpackungseinheit = 1;
         typeof(T).GetProperty("GeeigneteDacheindeckungstypen").SetValue(h, new List<Galnelio.Typ.Dacheindeckung>(eindeckungen), null);
-        return h;
+        return MitTabelle(h, HakenProQm());
+    }
+
+    // Die Statiktabellen der Haken und Schienentypen (StatikWerteTabelle: Dachneigung, Modulhöhe, Windlast, Schneelast),
+    // die die Statik der Modulfelder liest (getHakenProQmTheoretisch, MaximalerBefestigungsMittelabstandErsteDimension_m).
+    // Ihre Ressourcen halten nur ihren Namen, und Zenlalio und LANDANEX bilden den Schlüssel mit einem geleerten Literal
+    // (Replace("", …)): die Tabelle reist im XML des Artikels mit (ReadXmlSelect "StatikWerteTabelle"), in ihrer
+    // schlichtesten Form: Werte, die mit Wind- und Schneelast steigen (Haken je m²) oder fallen (Stützweite in m).
+    static Galnelio.Statik.StatikWerteTabelle Tabelle(decimal grund, decimal jeLast)
+    {
+        var inv = System.Globalization.CultureInfo.InvariantCulture;
+        var text = new System.Text.StringBuilder("Neigung;Modulhoehe;Windlast;0.5;1;2;3\n");
+        foreach (var n in new[] { 0, 30, 60 })
+            foreach (var hoehe in new[] { 1.2m, 2m })
+                foreach (var wind in new[] { 0.5m, 1m, 1.5m })
+                {
+                    text.Append(n + ";" + hoehe.ToString(inv) + ";" + wind.ToString(inv));
+                    foreach (var schnee in new[] { 0.5m, 1m, 2m, 3m }) text.Append(";" + (grund + jeLast * (wind + schnee)).ToString(inv));
+                    text.Append("\n");
+                }
+        return new Galnelio.Statik.StatikWerteTabelle(new System.IO.StringReader(text.ToString()));
+    }
+    static Galnelio.Statik.StatikWerteTabelle HakenProQm() { return Tabelle(0.6m, 0.3m); }
+    static Galnelio.Statik.StatikWerteTabelle Stuetzweite() { return Tabelle(3m, -0.3m); }
+
+    // Setzt die Tabelle über die Eigenschaft StatikWerteTabelle des Artikels (bei Zenlalio, elmenia und IXRATEC mit der
+    // Materialart als Index, den der Setter nicht liest).
+    static T MitTabelle<T>(T a, Galnelio.Statik.StatikWerteTabelle t)
+    {
+        foreach (var p in a.GetType().GetProperties())
+            if (p.Name == "StatikWerteTabelle" && p.CanWrite && p.PropertyType == typeof(Galnelio.Statik.StatikWerteTabelle))
+            {
+                var index = p.GetIndexParameters();
+                var werte = new object[index.Length];
+                for (int i = 0; i < index.Length; i++) werte[i] = index[i].ParameterType.IsValueType ? System.Activator.CreateInstance(index[i].ParameterType) : null;
+                p.SetValue(a, t, werte);
+            }
+        return a;
     }
 
     // ac1 (issue 14): die Artikeltabellen der Gestellsystem-Hersteller, die ihre Bildschirme lesen
@@ -176,7 +213,7 @@ class Erzeuge
     {
         var modul = typeof(global::elmenia.Typ.Schienentyp).Assembly.GetType("ModDatenbankElmenia");
         var typen = (List<global::elmenia.Typ.Schienentyp>)modul.GetMethod("erzeugeSchienenTypen").Invoke(null, null);
-        Galnelio.Helper.XML.Serialisation<List<global::elmenia.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<global::elmenia.Typ.Schienentyp>>.startSerialize(z, typen.ConvertAll(t => MitTabelle(t, Stuetzweite())), XT.XML, false);
 
         var schienen = new List<global::elmenia.Artikel.Schiene>();
         foreach (var t in typen)
@@ -206,7 +243,7 @@ class Erzeuge
         var klemmen = (List<global::LANNELIA.Artikel.Klemme>)modul.GetMethod("erzeugeKlemmen").Invoke(null, null);
         foreach (var a in schrauben) a.UpdateDatum = datum;
         foreach (var a in schienen) a.UpdateDatum = datum;
-        foreach (var a in haken) a.UpdateDatum = datum;
+        foreach (var a in haken) MitTabelle(a, HakenProQm()).UpdateDatum = datum;
         foreach (var a in uk) a.UpdateDatum = datum;
         foreach (var a in klemmen) a.UpdateDatum = datum;
         var typen = (List<global::LANNELIA.Typ.Schienentyp>)modul.GetMethod("erzeugeSchienenTypen").Invoke(null, null);
@@ -221,7 +258,7 @@ class Erzeuge
                 new Galnelio.Datentypen.ArtikelText(b, "", "", "", "", ""), false, b, b));
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
-        Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Typ.Schienentyp>>.startSerialize(z, typen.ConvertAll(t => MitTabelle(t, Stuetzweite())), XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Haken>>.startSerialize(z, haken, XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
@@ -422,7 +459,7 @@ class Erzeuge
         var typen = new List<global::Lanvotra.Typ.Schienentyp>();
         foreach (var b in new[] { global::Lanvotra.Typ.Schienentyp.c_Typ_Medium, global::Lanvotra.Typ.Schienentyp.c_Typ_Strong,
                                   global::Lanvotra.Typ.Schienentyp.c_Typ_Little_Plan, global::Lanvotra.Typ.Schienentyp.c_Typ_Plan })
-            typen.Add(new global::Lanvotra.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil },
+            typen.Add(new global::Lanvotra.Typ.Schienentyp(Stuetzweite(), new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil, Galnelio.Typ.Profilart.Basisprofil },
                 new Galnelio.Datentypen.ArtikelText(b, b, b, b, b, string.Empty), false, b, b));
         Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
 

@@ -333,8 +333,8 @@
         Me.txtWindlast = New Galnelio.Controls.TextBox() With {.Name = "txtWindlast", .Visible = False}
         Me.rbFreieForm = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbFreieForm", .Visible = False}
         Me.rbSonderform = New Galnelio.Controls.RadioButton.RadioButtonPicture() With {.Name = "rbSonderform", .Visible = False}
-        Me.nudPfettenbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "nudPfettenbreite", .Visible = False}
-        Me.nudSparrenbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "nudSparrenbreite", .Visible = False}
+        Me.nudPfettenbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "nudPfettenbreite", .Visible = False, .DecimalPlaces = 2, .Value = 0.1D}
+        Me.nudSparrenbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "nudSparrenbreite", .Visible = False, .DecimalPlaces = 2, .Value = 0.1D}
         Me.txtModulzwischenraum = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtModulzwischenraum", .Visible = False}
         Me.txtWindgeschwindigkeit = New Galnelio.Controls.TextBoxDescValueUnitLanguage() With {.Name = "txtWindgeschwindigkeit", .Visible = False}
         Me.cboLastzone = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cboLastzone", .Visible = False}

@@ -88,6 +88,8 @@ Public Class BH1Test
     ''' </summary>
     <Fact>
     Public Sub LANDANEX_Vorgabesystem_bekommt_das_gewaehlte_Modul_und_legt_Schienen()
+        ' mit den Tabellen des Herstellers: das Dach legt seine Sparren, und der Haken rechnet mit seiner Statiktabelle
+        CA1Test.MitTabellen("LANDANEX", Sub() Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear(), Sub()
         Dim vorherProjekt = ModPVscout.g_projekt
         Dim vorherFenster = ModPVscout.g_dlgMain
         Try
@@ -121,6 +123,7 @@ Public Class BH1Test
             ModPVscout.g_projekt = vorherProjekt
             ModPVscout.g_dlgMain = vorherFenster
         End Try
+        End Sub)
     End Sub
 
 End Class

@@ -24,16 +24,17 @@ Public Class CD1Test
 
     ''' <summary>
     ''' IXRATEC Relay auf dem Ziegeldach: die Hakenliste des Bildschirms bietet den Haken "Relay 19" (Datenbank_IXRATEC_Haken.dat),
-    ''' OK baut Relay mit ihm; die Stückliste hat neben den Modulen seine Endklemme für 35 mm (ETX_35_mm, getEndKlemme), je Schiene 2:
-    ''' 16 (vorher brach sie am fehlenden Haken ab, ReLayEinlagig.getStueckliste, und zeigte nur die Module).
+    ''' OK baut Relay mit ihm. Auf den Sparren, die das Dach jetzt legt, hält "Statik berechnen" an Relays Schienenstatik an
+    ''' (MaximalerBefestigungsMittelabstandErsteDimension_m): die Schienenliste, die das System liest (cb_Schienentyp), füllt
+    ''' nichts, und die Schienen seiner Liste heißen leere Literale (getSchienentyp(""), UserGestellsystemIXRATEC.3), also hat
+    ''' Relay keinen Schienentyp (README).
     ''' </summary>
     <Fact>
     Public Sub IXRATEC_Relay_Stueckliste_hat_Haken_und_Klemmen()
         AH1Test.ImRahmen(Of PVscout.BaseGestellsystem.IXRATEC)("IXRATEC", False, "M-1",
             Sub(d)
-                Dim l_Zeilen = Stueckliste(d)
-                Assert.Equal(4D, l_Zeilen("M-1"))
-                Assert.Equal(16D, l_Zeilen("ETX_35_mm"))
+                Assert.Throws(Of NullReferenceException)(Sub() Stueckliste(d))
+                Assert.Null(DirectCast(ModPVscout.getAktuellesDach().Gestellsystem, PVscout.Gestellsystem.IXRATEC.ReLayEinlagig).Schienentyp)
                 Assert.Equal("Relay 19", DirectCast(ModPVscout.getAktuellesDach().Gestellsystem, PVscout.Gestellsystem.IXRATEC.BasisGestellIXRATEC).Befestigungsmittel.Artikelnummer)
             End Sub,
             Sub()

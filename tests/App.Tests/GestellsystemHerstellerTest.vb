@@ -26,6 +26,8 @@ Public Class GestellsystemHerstellerTest
             daten.Dachart = If(p_Flachdach, Galnelio.Typ.Dachart.FLACHDACH, Galnelio.Typ.Dachart.SATTELDACH)
             daten.Dacheindeckung = If(p_Flachdach, Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE)
             daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+            ' ein Dach ohne Sparren (Abstand 0: das Dach legt keine), so setzen die Felder nur ihre Schienen
+            daten.AbstandDachkonstruktion_cm = 0
             daten.DachNeigung_grad = 30
             daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
             If p_Flachdach Then

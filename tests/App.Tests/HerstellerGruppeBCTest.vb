@@ -45,6 +45,8 @@ Public Class HerstellerGruppeBCTest
         l_daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
         l_daten.AbstandDachkonstruktion_cm = 60
         l_daten.BreiteDachkonstruktion_cm = 8
+        ' die Sparren, die das Dach daraus legt: Mitte 24 cm, dann alle 60 cm, 8 cm breit (links bei 20, 80, 140 cm)
+        l_daten.AbstandErsteDachkonstruktion_cm = 24
         l_daten.BaseGestellsystem = p_Basis
         l_daten.Gestellsystem = p_Basis.IGestellsystem
         l_daten.PVModul = l_modul
@@ -55,9 +57,6 @@ Public Class HerstellerGruppeBCTest
         l_dach.UpdateFactor(New Size(190, 120), 10)
         l_dach.UpdateModul(l_modul, False)
         r_Dach = l_dach.RoofElemente
-        For Each l_links_cm As Integer In {20, 80, 140}
-            r_Dach.GesamteDachkonstruktionAufDach.Add(New Controls.Dachkonstruktion(l_links_cm, New PointF(l_links_cm, 0), 1, r_Dach, New SizeF(8, 110), Galnelio.Typ.Dachkonstruktion.SPARRENDACH))
-        Next
         AddHandler r_Dach.AbstandZwischenDenPVModulenBerechnen, AddressOf Abstand20mm
         r_Dach.AddModulAb(0, 110, 3, 1, True, -1, True)
 

@@ -1,0 +1,73 @@
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' Die Systeme der Hersteller auf dem Pultdach der Seite "Spitzenleistung" (Ziegel, Sparren alle 80 cm): im Schritt "Dachhaken"
+''' gewählt und OK (AM1Test.AufDemDach), Füllen aus dem Kontextmenü (40 Module des 400-W-Moduls), "Statik berechnen". Das Dach legt
+''' seine Sparren aus Sparrenabstand, -breite und erstem Sparren (RoofElemente.SetDachkonstruktion); die Felder legen ihre 8 Schienen
+''' und setzen die Haken dort, wo die Schienen die 9 Sparren kreuzen (72), mit den Statiktabellen ihrer Haken und Schienentypen.
+''' </summary>
+Public Class DachhakenAufSparrenTest
+
+    ''' <summary>Legt das System des Herstellers T (Tabellen p_Hersteller) und gibt die Dachelemente; p_Lasten setzt vor OK die Zonen.</summary>
+    Friend Shared Sub Legen(Of T As PVscout.Dachzeichnung.BaseGestellsystem)(ByVal p_Hersteller As String, ByVal p_Pruefe As Action(Of Galnelio.Dachzeichnung.RoofElemente, PVscout.Dachzeichnung.DatenDachzeichnung),
+                                                                              Optional ByVal p_Lasten As Action = Nothing)
+        CA1Test.MitTabellen(p_Hersteller, Sub()
+                                          End Sub,
+            Sub() AM1Test.AufDemDach(Of T)(False, Sub(dialog) If p_Lasten IsNot Nothing Then p_Lasten(),
+                Sub(hauptfenster, seite, dach)
+                    Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
+                    X1Test.StatikBerechnen(hauptfenster)
+                    p_Pruefe(elemente, dach)
+                End Sub))
+    End Sub
+
+    Private Shared Sub SchienenUndHaken(ByVal p_Elemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung)
+        Assert.Equal(9, p_Elemente.ListeDachkonstruktion.Count)
+        Assert.Equal(40, p_Elemente.ListePVModule.Count)
+        Assert.Equal(8, p_Elemente.ListeSchienen.Count)
+        Assert.Equal(72, p_Elemente.RafterPoints.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Rahmensystem_setzt_Haken_auf_die_Sparren()
+        Legen(Of PVscout.BaseGestellsystem.MelvaTo_OneFitsAll)("Haken", AddressOf SchienenUndHaken)
+    End Sub
+
+    <Fact>
+    Public Sub Zenlalio_setzt_Haken_auf_die_Sparren()
+        Legen(Of PVscout.BaseGestellsystem.Zenlalio)("Zenlalio", AddressOf SchienenUndHaken)
+    End Sub
+
+    <Fact>
+    Public Sub LANDANEX_setzt_Haken_auf_die_Sparren()
+        Legen(Of PVscout.BaseGestellsystem.LANDANEX)("LANDANEX", AddressOf SchienenUndHaken)
+    End Sub
+
+    <Fact>
+    Public Sub Elmenia_setzt_Haken_auf_die_Sparren()
+        Legen(Of PVscout.BaseGestellsystem.elmenia)("elmenia", AddressOf SchienenUndHaken)
+    End Sub
+
+    <Fact>
+    Public Sub RALLATIX_setzt_Haken_auf_die_Sparren()
+        Legen(Of PVscout.BaseGestellsystem.RallaTix)("RALLATIX", AddressOf SchienenUndHaken)
+    End Sub
+
+    <Fact>
+    Public Sub MiveTro_setzt_Haken_auf_die_Sparren()
+        Legen(Of PVscout.BaseGestellsystem.MiveTro)("MiveTro", AddressOf SchienenUndHaken)
+    End Sub
+
+    <Fact>
+    Public Sub LANNELIA_setzt_Haken_auf_die_Sparren()
+        Legen(Of PVscout.BaseGestellsystem.LANNELIA)("LANNELIA", AddressOf SchienenUndHaken)
+    End Sub
+
+    <Fact>
+    Public Sub Lanvotra_setzt_Haken_auf_die_Sparren()
+        Legen(Of PVscout.BaseGestellsystem.Lanvotra)("Lanvotra", AddressOf SchienenUndHaken)
+    End Sub
+
+End Class
