@@ -70,4 +70,25 @@ Public Class DachhakenAufSparrenTest
         Legen(Of PVscout.BaseGestellsystem.Lanvotra)("Lanvotra", AddressOf SchienenUndHaken)
     End Sub
 
+    ''' <summary>
+    ''' Die Statik von Zenlalio aus den Lasten des Standorts (hier von Hand eingegeben: Schneelast am Boden, Windgeschwindigkeit):
+    ''' der größte Befestigungsabstand seines Schienentyps (Tabelle nach Wind- und Schneelast) gibt, auf wie vielen Sparren die
+    ''' Schienen Haken bekommen (GestellsystemFunktionen.selectiereBefestigungspunkte); bei kleinen Lasten reicht weniger als jede
+    ''' Kreuzung, bei großen zählt die Bedarfsliste mehr Haken.
+    ''' </summary>
+    <Fact>
+    Public Sub Statik_zaehlt_die_Haken_aus_den_Lasten()
+        Dim anzahl As New List(Of Integer)
+        For Each lasten In {Tuple.Create(0.5D, 20D), Tuple.Create(2D, 40D)}
+            Legen(Of PVscout.BaseGestellsystem.Zenlalio)("Zenlalio",
+                Sub(elemente, dach) anzahl.Add(dach.BedarfsListe.AnzahlBefestigungsmittel_St),
+                Sub()
+                    ModPVscout.g_projekt.LasteingabeManuell = True
+                    ModPVscout.g_projekt.SchneelastAmBoden_Manuell = lasten.Item1
+                    ModPVscout.g_projekt.Windgeschwindigkeit_Manuell = lasten.Item2
+                End Sub)
+        Next
+        Assert.True(anzahl(0) < anzahl(1), String.Join(", ", anzahl))
+    End Sub
+
 End Class
