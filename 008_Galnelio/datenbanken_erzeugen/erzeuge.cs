@@ -27,7 +27,10 @@ class Erzeuge
         var module = new List<Galnelio.Artikel.PVModul> {
             Modul("GM-400M", "Monomodul 400 W", Galnelio.Typ.Zellen.MONOKRISTALLIEN, 400m, 37.0m, 13.70m, 31.0m, 12.90m, 1722m, 1134m, 30m, 21.5m, 54),
             Modul("GM-370M", "Monomodul 370 W", Galnelio.Typ.Zellen.MONOKRISTALLIEN, 370m, 41.0m, 11.40m, 34.2m, 10.82m, 1755m, 1038m, 35m, 20.0m, 66),
-            Modul("GM-300P", "Polymodul 300 W", Galnelio.Typ.Zellen.POLYKRISTALLIEN, 300m, 39.8m, 9.60m, 32.4m, 9.26m, 1650m, 992m, 35m, 18.5m, 60) };
+            Modul("GM-300P", "Polymodul 300 W", Galnelio.Typ.Zellen.POLYKRISTALLIEN, 300m, 39.8m, 9.60m, 32.4m, 9.26m, 1650m, 992m, 35m, 18.5m, 60),
+            // ein Modul unter einer Artikelnummer, der SelraRios getZuordnungStuetze eine Stütze zuordnet (386272), damit sein System wählbar ist
+            Modul("210 Si-15/Q", "Polymodul 210 W", Galnelio.Typ.Zellen.POLYKRISTALLIEN, 210m, 36.5m, 7.70m, 29.0m, 7.25m, 1580m, 808m, 35m, 16.0m, 54) };
+        module[3].Artikelnummer = module[3].Typ;
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Artikel.PVModul>>.startSerialize(z, module, XT.XML, false);
 
         ErzeugeWechselrichter(z);
