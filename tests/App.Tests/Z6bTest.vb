@@ -89,6 +89,8 @@ Public Class Z6bTest
             Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
             daten.BaseGestellsystem = p_Basis
             daten.Gestellsystem = p_Basis.IGestellsystem
+            ' ein Dach ohne Sparren (Abstand 0: das Dach legt keine), so setzen die Felder nur ihre Schienen
+            daten.AbstandDachkonstruktion_cm = 0
             daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
                 New RoofPoint(0, "", New PointF(0, 0)), New RoofPoint(1, "", New PointF(1800, 0)),
                 New RoofPoint(2, "", New PointF(1800, 1100)), New RoofPoint(3, "", New PointF(0, 1100))}
