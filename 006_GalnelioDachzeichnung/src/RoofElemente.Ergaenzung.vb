@@ -133,11 +133,24 @@ Partial Public Class RoofElemente
 
     Public Property Bitmap As Bitmap
 
-    Public Property BlechAbstand_mm As Single
+    ''' <summary>The roof's sheet ribs (AbstandHochSicken_cm ...) under the names SetDachkonstruktion reads; a held 0 made its rib loop endless.</summary>
+    Public ReadOnly Property BlechAbstand_mm As Single
+        Get
+            Return CSng(Me.AbstandHochSicken_cm)
+        End Get
+    End Property
 
-    Public Property BlechBreite_mm As Single
+    Public ReadOnly Property BlechBreite_mm As Single
+        Get
+            Return CSng(Me.BreiteHochSicke_cm)
+        End Get
+    End Property
 
-    Public Property BlechStart_mm As Single
+    Public ReadOnly Property BlechStart_mm As Single
+        Get
+            Return CSng(Me.AbstandErsteHochSicke_cm)
+        End Get
+    End Property
 
     Public Property BorderWidth As Single
 
