@@ -99,6 +99,8 @@ Partial Public Class FrmAngebotdaten
     ''' entered own number. Needs m_EditingArtikel and m_ArtikelListe to be set.
     ''' </summary>
     Private Function ArtikelnummerVorhandenOhneSelectedArtikel() As Boolean
+        ' Ohne eigene Nummer (writeValues zeigt dann ein leeres Feld) gleicht sie keiner.
+        If String.IsNullOrEmpty(Me.tb_Artikelnummer.Text) Then Return False
         For Each lArtikel As Galnelio.Artikel.Artikel In Me.m_ArtikelListe
             If lArtikel.Artikelnummer = Me.m_EditingArtikel.Artikelnummer Then
                 Continue For

@@ -39,6 +39,8 @@ Partial Public Class FrmAngebotdaten
         End If
 
         m_unsavedData = True
+        ' Übernommene Daten sind zu speichern.
+        btnSave.Enabled = True
         editingIndex = setSelectedArtikelLv(selectedArtikelIndex)
 
         ' Uses the position returned by the take-over, not the one from the lookup.
@@ -131,6 +133,8 @@ Partial Public Class FrmAngebotdaten
         End If
 
         writeValues(m_EditingArtikel)
+        ' Übernehmen gilt dem gewählten Artikel.
+        btnDatensatzUebernehmen.Enabled = m_EditingArtikel IsNot Nothing
     End Sub
 
     Private Sub FrmAngebotdaten_FormClosing(sender As Object, e As FormClosingEventArgs)
