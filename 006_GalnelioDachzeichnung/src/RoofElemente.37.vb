@@ -186,6 +186,8 @@ Partial Public Class RoofElemente
             NotifyLanguageChanged()
 
             Me.Refresh()
+            ' Die Zeichenebene ist ein Bild: ohne neues Bild zeigte sie die geloeschten Module weiter.
+            Me.Neuzeichnen()
 
             Me.UpdateProjektMonitor12(False, False, True)
 

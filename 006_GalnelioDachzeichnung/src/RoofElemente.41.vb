@@ -278,6 +278,8 @@ Partial Public Class RoofElemente
         SelectionRectangle = RectangleF.Empty
 
         Me.Invalidate()
+        ' Die Zeichenebene ist ein Bild: ohne neues Bild zeigte sie die geloeschten Objekte weiter.
+        Me.Neuzeichnen()
 
         If update Then
             UpdateDachobjektAuswahlControl()
