@@ -73,8 +73,8 @@ Namespace Renvotro.GUI
                     klemmenartikel = CType(comboKlemme.SelectedItem, Renvotro.Artikel.Klemme)
                 End If
 
-                If CmbSchienentyp.SelectedIndex <> -1 Then
-                    schienentyp = CType(CmbSchienentyp.SelectedItem, Renvotro.Typ.Schienentyp)
+                If comboGrundProfilArt.SelectedIndex <> -1 Then
+                    schienentyp = CType(comboGrundProfilArt.SelectedItem, Renvotro.Typ.Schienentyp)
                 End If
 
                 If CmbArtikel_Profil.SelectedIndex <> -1 Then

@@ -18,7 +18,6 @@ Partial Class UserGestellsystem
     Friend WithEvents cmboGestellsystemTyp As New Galnelio.Controls.ComboBox
     Friend WithEvents cmboKlemme As New Galnelio.Controls.ComboBox
     Friend WithEvents cmboSchraube As New Galnelio.Controls.ComboBox
-    Friend WithEvents CmbSchienentyp As New Galnelio.Controls.ComboBox
     Friend WithEvents comboAnzahlReihen As New Galnelio.Controls.ComboBox
     Friend WithEvents comboAufstaenderung As New Galnelio.Controls.ComboBox
     Friend WithEvents comboBreite As New Galnelio.Controls.ComboBox
