@@ -21,10 +21,9 @@ Public Class CA1Test
     End Function
 
     ''' <summary>
-    ''' Renvotro auf dem Pultdach der Seite (Ziegel, Sparren): das einlagige System mit dem Haken Triton; das Füllen legt 40 Module.
-    ''' Auf den Sparren, die das Dach jetzt legt, hält "Statik berechnen" an Renvotros Schienenstatik an
-    ''' (MaximalerBefestigungsMittelabstandErsteDimension_m): sein System liest den Schienentyp aus der Liste einer anderen
-    ''' Fassung des Bildschirms (CmbSchienentyp, Renvotro/GUI/UserGestellsystem.3), die nichts füllt (README).
+    ''' Renvotro auf dem Pultdach der Seite (Ziegel, Sparren): das einlagige System mit dem Haken Triton und dem Schienentyp der
+    ''' Schienenliste des Bildschirms; das Füllen legt 40 Module, "Statik berechnen" 8 Schienen und die Haken auf den 9 Sparren (72).
+    ''' Die Stückliste zeigt die Module, die Mittelklemme, die Zylinderkopfschrauben der Klemmen und die Montageklammern.
     ''' </summary>
     <Fact>
     Public Sub Renvotro_gefuellt_berechnet_und_in_der_Stueckliste()
@@ -36,11 +35,21 @@ Public Class CA1Test
             Sub() AM1Test.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(False, Sub(dialog)
                                                                                    End Sub,
                 Sub(hauptfenster, seite, dach)
-                    Assert.Throws(Of NullReferenceException)(Sub() FuellenUndBerechnen(hauptfenster, seite))
+                    Dim l_Kopie = FuellenUndBerechnen(hauptfenster, seite)
                     Assert.Equal(40, dach.ListePVModule.Count)
-                    Dim l_System = Assert.IsType(Of Renvotro.Gestellsystem.EinlagigesKlemmsystem)(dach.Gestellsystem)
+                    Dim l_System = Assert.IsType(Of Renvotro.Gestellsystem.EinlagigesKlemmsystem)(l_Kopie.Gestellsystem)
                     Assert.Equal("Triton", l_System.Befestigungsmittel.Artikelnummer)
-                    Assert.Null(l_System.Schienentyp)
+                    Assert.NotNull(l_System.Schienentyp)
+                    Assert.Equal(8, seite.Roof1.RoofElemente1.ListeSchienen.Count)
+                    Assert.Equal(72, seite.Roof1.RoofElemente1.RafterPoints.Count)
+
+                    hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
+                    For Each l_Modul In dach.ListePVModule
+                        l_Modul.IstVerschaltet = True
+                    Next
+                    hauptfenster.ShowUserCtrl("Stueckliste", False)
+                    Dim l_Zeilen = CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().Select(Function(z) z.SubItems(1).Text & " " & z.SubItems(4).Text)
+                    Assert.Equal({"13021046 72", "13021118 16", "KMAMontageklammer 72", "PV-GM-400M 40"}, l_Zeilen.OrderBy(Function(z) z, StringComparer.Ordinal).ToArray())
                 End Sub))
     End Sub
 
