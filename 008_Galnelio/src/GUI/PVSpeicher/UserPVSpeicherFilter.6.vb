@@ -166,8 +166,10 @@ Partial Public Class UserPVSpeicherFilter
             ModMsgBox.MsgBox("Die Speicherberechnung braucht den Lastgang des Verbrauchs; mit dem Standardlastprofil ist sie nicht möglich.", MsgBoxStyle.OkOnly, "", 0UI, 0US, 0)
             Exit Sub
         End If
-        If g_projekt.Kombination Is Nothing Then Exit Sub
-        If g_projekt.Kombination(0) Is Nothing Then Exit Sub
+        If g_projekt.Kombination Is Nothing OrElse g_projekt.Kombination(0) Is Nothing Then
+            ModMsgBox.MsgBox("Die Speicherberechnung braucht eine Auslegung (Wechselrichter und Verschaltung) des Projekts.", MsgBoxStyle.OkOnly, "", 0UI, 0US, 0)
+            Exit Sub
+        End If
 
         ' Inputs are taken over before the worker reads g_projekt.
         getMainFrame().uebernehmeEingaben()

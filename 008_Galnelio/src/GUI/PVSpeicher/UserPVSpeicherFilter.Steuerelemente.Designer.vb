@@ -106,7 +106,7 @@ Partial Public Class UserPVSpeicherFilter
         Me.comboDatenbank = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "comboDatenbank", .Location = New System.Drawing.Point(8, 820)}
         Me.comboAktuell = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "comboAktuell", .Location = New System.Drawing.Point(8, 848)}
         Me.ComboBoxLanguage15 = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboBoxLanguage15", .Location = New System.Drawing.Point(8, 876)}
-        Me.lvListe = New Galnelio.Controls.ListView() With {.Name = "lvListe", .Location = New System.Drawing.Point(240, 8), .Size = New System.Drawing.Size(560, 160), .CheckBoxes = True}
+        Me.lvListe = New Galnelio.Controls.ListView() With {.Name = "lvListe", .Location = New System.Drawing.Point(300, 8), .Size = New System.Drawing.Size(560, 160), .CheckBoxes = True}
         Me.lvHersteller = New Galnelio.Controls.ListView() With {.Name = "lvHersteller", .Location = New System.Drawing.Point(8, 932)}
         Me.ListView = New Galnelio.Controls.ListView() With {.Name = "ListView", .Location = New System.Drawing.Point(8, 960)}
         Me.labAnzahlPVSpeicher = New Galnelio.Controls.Label() With {.Name = "labAnzahlPVSpeicher", .Location = New System.Drawing.Point(8, 988)}
