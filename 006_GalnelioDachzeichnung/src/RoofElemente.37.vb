@@ -186,8 +186,6 @@ Partial Public Class RoofElemente
             NotifyLanguageChanged()
 
             Me.Refresh()
-            ' Die Zeichenebene ist ein Bild: ohne neues Bild zeigte sie die geloeschten Module weiter.
-            Me.Neuzeichnen()
 
             Me.UpdateProjektMonitor12(False, False, True)
 

@@ -278,8 +278,6 @@ Partial Public Class RoofElemente
         SelectionRectangle = RectangleF.Empty
 
         Me.Invalidate()
-        ' Die Zeichenebene ist ein Bild: ohne neues Bild zeigte sie die geloeschten Objekte weiter.
-        Me.Neuzeichnen()
 
         If update Then
             UpdateDachobjektAuswahlControl()

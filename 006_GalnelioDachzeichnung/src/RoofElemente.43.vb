@@ -176,8 +176,6 @@ Partial Public Class RoofElemente
 
             Me.Invalidate()
             Me.Update()
-            ' Die Zeichenebene ist ein Bild: ohne neues Bild zeigte sie das geloeschte Objekt weiter.
-            Me.Neuzeichnen()
             UpdateSelectedDachobjektChanged(Nothing)
 
             RaiseEvent eventDeleteDisturbobjectByID(Me, Nothing, id)
