@@ -314,7 +314,7 @@ Partial Class FrmAuswahlModul
         Me.UserFilterPVModule1.BackColor = System.Drawing.Color.FromArgb(241, 242, 236)
         Me.UserFilterPVModule1.Location = New System.Drawing.Point(445, 68)
         Me.UserFilterPVModule1.Name = "UserFilterPVModule1"
-        Me.UserFilterPVModule1.Size = New System.Drawing.Size(324, 331)
+        Me.UserFilterPVModule1.Size = New System.Drawing.Size(420, 449)
         Me.UserFilterPVModule1.TabIndex = 54
         Me.UserFilterPVModule1.Text = Nothing
         '
@@ -401,7 +401,7 @@ Partial Class FrmAuswahlModul
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 15.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        Me.ClientSize = New System.Drawing.Size(763, 414)
+        Me.ClientSize = New System.Drawing.Size(875, 562)
         Me.Controls.Add(Me.Label_LabelDescriptionValueUnitLanguage4)
         Me.Controls.Add(Me.Label_LabelDescriptionValueUnitLanguage3)
         Me.Controls.Add(Me.ButtonLanguage3)

@@ -149,12 +149,13 @@ Namespace Galnelio.Helper
             End Sub
 
             ''' <summary>
-            ''' Liest das Objekt aus der Datei p_Dateiname im Ordner p_Pfad; ohne Dateinamen wie
-            ''' startDeSerialize mit dem Ordner.
+            ''' Liest das Objekt aus der Datei p_Dateiname im Ordner p_Pfad; ohne Dateinamen ist keine
+            ''' Datei genannt und nichts wird gelesen (die Datei des Typs im Ordner ist die einer anderen
+            ''' Datenbank: die PV-Module der zweiten Moduldatenbank standen sonst doppelt in der Liste).
             ''' </summary>
             Public Shared Sub startDeSerialize(ByVal p_Pfad As String, ByVal p_Dateiname As String, ByRef r_Objekt As T, ByVal p_Typ As enumSerialisationType)
                 If String.IsNullOrEmpty(p_Dateiname) Then
-                    startDeSerialize(p_Pfad, r_Objekt, p_Typ, False)
+                    Exit Sub
                 Else
                     startDeSerialize(Path.Combine(p_Pfad, p_Dateiname), r_Objekt, p_Typ, False)
                 End If
