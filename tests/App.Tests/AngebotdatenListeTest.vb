@@ -13,7 +13,7 @@ Public Class AngebotdatenListeTest
     <Fact>
     Public Sub Uebersicht_ZeigtDieArtikel()
         Dim l_AltAnwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             Try
                 ' die mitgelieferten Datenbanken, wie der Start sie in die Anwenderdaten kopiert (der Gruppenfilter des
                 ' Editors bietet die Gruppen an, die dort Artikel haben)

@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Die Aufständerung eines Herstellers auf dem Flachdach 12 m x 8 m, wie auf dem Bildschirm: im Schritt "Dachhaken" der
-''' Hersteller gewählt und OK (AM1Test.AufDemDach), Füllen aus dem Kontextmenü der Dachzeichnung, "Statik berechnen".
+''' Hersteller gewählt und OK (ObrotorTest.AufDemDach), Füllen aus dem Kontextmenü der Dachzeichnung, "Statik berechnen".
 ''' </summary>
 Public Class AufstaenderungFlachdachTest
 
@@ -13,13 +13,13 @@ Public Class AufstaenderungFlachdachTest
     ''' </summary>
     <Fact>
     Public Sub Zenlalio_legt_die_TRICFbox_auf_dem_Flachdach()
-        AM1Test.AufDemDach(Of PVscout.BaseGestellsystem.Zenlalio)(True, Sub(dialog)
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Zenlalio)(True, Sub(dialog)
                                                                         End Sub,
             Sub(hauptfenster, seite, dach)
                 Assert.IsType(Of PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung)(dach.Gestellsystem)
                 GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
                 Assert.NotEmpty(dach.ListePVModule)
-                X1Test.StatikBerechnen(hauptfenster)
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
                 Assert.NotEmpty(seite.Roof1.RoofElemente1.ListeSchienen)
             End Sub)
     End Sub

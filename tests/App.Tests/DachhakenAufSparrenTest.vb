@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Die Systeme der Hersteller auf dem Pultdach der Seite "Spitzenleistung" (Ziegel, Sparren alle 80 cm): im Schritt "Dachhaken"
-''' gewählt und OK (AM1Test.AufDemDach), Füllen aus dem Kontextmenü (40 Module des 400-W-Moduls), "Statik berechnen". Das Dach legt
+''' gewählt und OK (ObrotorTest.AufDemDach), Füllen aus dem Kontextmenü (40 Module des 400-W-Moduls), "Statik berechnen". Das Dach legt
 ''' seine Sparren aus Sparrenabstand, -breite und erstem Sparren (RoofElemente.SetDachkonstruktion); die Felder legen ihre 8 Schienen
 ''' und setzen die Haken dort, wo die Schienen die 9 Sparren kreuzen (72), mit den Statiktabellen ihrer Haken und Schienentypen.
 ''' </summary>
@@ -12,13 +12,13 @@ Public Class DachhakenAufSparrenTest
     ''' <summary>Legt das System des Herstellers T (Tabellen p_Hersteller) und gibt die Dachelemente; p_Lasten setzt vor OK die Zonen.</summary>
     Friend Shared Sub Legen(Of T As PVscout.Dachzeichnung.BaseGestellsystem)(ByVal p_Hersteller As String, ByVal p_Pruefe As Action(Of Galnelio.Dachzeichnung.RoofElemente, PVscout.Dachzeichnung.DatenDachzeichnung),
                                                                               Optional ByVal p_Lasten As Action = Nothing)
-        CA1Test.MitTabellen(p_Hersteller, Sub()
+        RenvotroTest.MitTabellen(p_Hersteller, Sub()
                                           End Sub,
-            Sub() AM1Test.AufDemDach(Of T)(False, Sub(dialog) If p_Lasten IsNot Nothing Then p_Lasten(),
+            Sub() ObrotorTest.AufDemDach(Of T)(False, Sub(dialog) If p_Lasten IsNot Nothing Then p_Lasten(),
                 Sub(hauptfenster, seite, dach)
                     Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
                     GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(elemente, New Object() {Nothing, EventArgs.Empty})
-                    X1Test.StatikBerechnen(hauptfenster)
+                    StatikBerechnenTest.StatikBerechnen(hauptfenster)
                     p_Pruefe(elemente, dach)
                 End Sub))
     End Sub

@@ -23,7 +23,7 @@ Public Class DatenbankEditorTest
         ' jeder Schritt beginnt mit leerer Benutzerdatenbank, was immer dieser Rechner dort schon hat
         File.Delete(l_Datei)
         Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
-        Dim l_Start As New W20Startzustand()
+        Dim l_Start As New Startzustand()
         Try
             ' der Tooltip, den Main vor dem Hauptfenster anlegt (die Schaltflächen der Editoren setzen ihn)
             ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()

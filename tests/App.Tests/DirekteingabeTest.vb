@@ -37,7 +37,7 @@ Public Class DirekteingabeTest
     ''' </summary>
     <Fact>
     Public Sub Artikel_von_Hand_bleibt_und_seine_Anzahl_aendert_sich()
-        Using l_Start As New W18Start(), l_Katalog As New L1Modulkatalog()
+        Using l_Start As New Programmstart(), l_Katalog As New Modulkatalog()
             ModPVscout.g_projekt = New Projekt()
             Using l_Hauptfenster As New FrmMain()
                 ModPVscout.g_dlgMain = l_Hauptfenster

@@ -33,14 +33,14 @@ Public Class ErzeugungslastgangTest
     End Sub
 
     ''' <summary>
-    ''' Der geplante Entwurf (X17Test.plane: 20 Module zu 400 W, 30° geneigt) an einem Standort bei Berlin: die Kurve hat
+    ''' Der geplante Entwurf (AuslegungStartenTest.plane: 20 Module zu 400 W, 30° geneigt) an einem Standort bei Berlin: die Kurve hat
     ''' die 35040 Viertelstunden eines Jahres (W), und ihre Summe (/4 h, /1000) ist der Jahresertrag, den die
     ''' Zeitschrittrechnung für die Verschaltungen des Entwurfs mit demselben Wetter gibt (ohne Klimadatei des Standorts
     ''' kein Ertrag aus Häufigkeiten, der ihn umskaliert), ein Ertrag je kWp, wie er dort zu erwarten ist.
     ''' </summary>
     <Fact>
     Public Sub Ein_Jahr_Viertelstunden_mit_dem_Ertrag_des_Entwurfs()
-        X17Test.plane(False,
+        AuslegungStartenTest.plane(False,
             Sub(hauptfenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
                 setzeStandort(52.5F, 13.4F)
                 Dim entwurf As Kombination.Data = ModPVscout.g_projekt.KombinationListe.getKombinationen()(0)

@@ -11,7 +11,7 @@ Public Class InfoblattTest
         Dim l_AltCfg As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "ib_" & Guid.NewGuid().ToString("N")))
         Try
-            Using l_Start As New W18Start()
+            Using l_Start As New Programmstart()
                 ModPVscout.g_projekt = New Projekt()
                 ModPVscout.g_projekt.Anwenderdaten = New Galnelio.Kontakt.Anwenderdaten With {.Land = "DE"}
                 Using hauptfenster As New FrmMain()

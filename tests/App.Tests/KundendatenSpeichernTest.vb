@@ -16,7 +16,7 @@ Public Class KundendatenSpeichernTest
         Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Kontakt.Kundendaten)).getDateinameMitPfad(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), GetType(List(Of Galnelio.Kontakt.Kundendaten)))
         Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
         Dim l_Name As String = "Berg" & Guid.NewGuid().ToString("N")
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             Try
                 ModPVscout.g_projekt = New Projekt()
                 Using l_Hauptfenster As New FrmMain(), l_Seite As New UserKundendaten()

@@ -17,7 +17,7 @@ Public Class LastgangImportTest
         Dim l_Csv As String = Path.Combine(Path.GetTempPath(), "lastgang_" & Guid.NewGuid().ToString("N") & ".csv")
         File.WriteAllLines(l_Csv, {"Profil;Messung", "Extern_Profil-Nr;Messung", "Datum;Zeit;Wert", "01.01.2017;00:00;1", "01.01.2017;00:15;2", "01.01.2017;00:30;3"})
         Dim l_Filter As String = Nothing
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             Try
                 Galnelio.Sprache.Sprache.readLanguageFile(ModPVscout.g_SettingsApplication.CultureInfo)
                 ModPVscout.g_projekt = New Projekt()

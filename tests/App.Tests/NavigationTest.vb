@@ -46,7 +46,7 @@ Public Class NavigationTest
     ''' </summary>
     <Fact>
     Public Sub Jeder_Schritt_zeigt_seine_Seite()
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             ModPVscout.g_projekt = New Projekt()
             Using hauptfenster As New FrmMain()
                 ModPVscout.g_dlgMain = hauptfenster
@@ -72,7 +72,7 @@ Public Class NavigationTest
     ''' </summary>
     <Fact>
     Public Sub Seitenwechsel_laedt_und_uebergibt_die_Werte()
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = 3000D
             Using hauptfenster As New FrmMain()
@@ -97,7 +97,7 @@ Public Class NavigationTest
     ''' </summary>
     <Fact>
     Public Sub Registerkarte_zeigt_ihre_Unternavigation()
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             ModPVscout.g_projekt = New Projekt()
             Using hauptfenster As New FrmMain()
                 ModPVscout.g_dlgMain = hauptfenster

@@ -13,7 +13,7 @@ Public Class PlanenNavigationTest
     ''' </summary>
     <Fact>
     Public Sub Jeder_Schritt_liegt_in_der_Gruppe_seiner_Karte()
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             Dim liste As Hashtable = DirectCast(GetType(ModPVscout).GetField("navigationsItemListe", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable)
             Dim punkt = Function(p As ModPVscout.MenuePunkt) DirectCast(liste(p), FirmenEinstellungen.NavigationsItem)
             Dim auslegung As ModPVscout.MenuePunkt() = {ModPVscout.MenuePunkt.Auslegung, ModPVscout.MenuePunkt.AuslegungWRFilter, ModPVscout.MenuePunkt.AuslegungErgebnis,

@@ -13,7 +13,7 @@ Public Class ProjektOeffnenMaskeTest
         Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "ProjektOeffnen_" & Guid.NewGuid().ToString("N") & ".pvs")
         Dim l_Vorher As Projekt = ModPVscout.g_projekt
         Dim l_VorherFenster As FrmMain = ModPVscout.g_dlgMain
-        Dim l_Start As New W20Startzustand()
+        Dim l_Start As New Startzustand()
         Try
             ' der Tooltip, den der Start vor dem Hauptfenster anlegt (initPanelMain)
             GetType(ModPVscout).GetMethod("prepareTooltip", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)

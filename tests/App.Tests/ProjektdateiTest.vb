@@ -62,14 +62,14 @@ Public Class ProjektdateiTest
     End Sub
 
     ''' <summary>
-    ''' Ein Projekt mit Auslegung (X20Test.vollesProjekt: ein Strang zu 12 Modulen), auch in der Liste
+    ''' Ein Projekt mit Auslegung (ProjektausdruckTest.vollesProjekt: ein Strang zu 12 Modulen), auch in der Liste
     ''' zur Auswahl, wird gespeichert und geöffnet: die gewählte Auslegung und die Liste kommen zurück
     ''' (Projekt.3 schrieb sie in der neuen Form unter den Namen, die Projekt.2 in der alten liest).
     ''' </summary>
     <Fact>
     Public Sub ProjektMitAuslegungGespeichertUndGeoeffnet()
         Dim l_Datei As String = neueDatei()
-        Dim l_Projekt As Projekt = X20Test.vollesProjekt(l_Datei)
+        Dim l_Projekt As Projekt = ProjektausdruckTest.vollesProjekt(l_Datei)
         l_Projekt.KombinationListe = l_Projekt.Kombination
 
         speichere(l_Datei, l_Projekt)

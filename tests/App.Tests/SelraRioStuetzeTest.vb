@@ -8,9 +8,9 @@ Public Class SelraRioStuetzeTest
 
     <Fact>
     Public Sub Ein_mitgeliefertes_Modul_hat_eine_Stuetze()
-        CA1Test.MitTabellen("SelraRio", Sub() ModDatenbankSelraRio.getDatabaseStuetzenSelraRio().Clear(),
+        RenvotroTest.MitTabellen("SelraRio", Sub() ModDatenbankSelraRio.getDatabaseStuetzenSelraRio().Clear(),
             Sub()
-                Dim modul = Z1Test.MitgelieferteModule().Single(Function(m) ModDatenbankSelraRio.getZuordnungStuetze().ContainsKey(m.Artikelnummer))
+                Dim modul = SpitzenleistungTest.MitgelieferteModule().Single(Function(m) ModDatenbankSelraRio.getZuordnungStuetze().ContainsKey(m.Artikelnummer))
                 Assert.Equal("386542", ModDatenbankSelraRio.getStuetzeZuPvModul(modul).Artikelnummer)
             End Sub)
     End Sub

@@ -42,7 +42,7 @@ Public Class SettingsTest
     <Fact>
     Public Sub Programmeinstellungen_ohneStandortliste_gespeichert()
         Dim l_Vorher As Galnelio.Settings = ModPVscout.g_SettingsApplication
-        Dim l_Start As New W20Startzustand()
+        Dim l_Start As New Startzustand()
         Try
             ModPVscout.g_SettingsApplication = New Galnelio.Settings()
             Using l_Dlg As New FrmProgrammSetting(Nothing, "")

@@ -11,7 +11,7 @@ Public Class SpeicherPraesentationTest
     Private Const c_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
 
     ''' <summary>
-    ''' Der geplante Entwurf (X17Test.plane) an einem von Hand eingegebenen Standort bei Berlin mit dem mitgelieferten
+    ''' Der geplante Entwurf (AuslegungStartenTest.plane) an einem von Hand eingegebenen Standort bei Berlin mit dem mitgelieferten
     ''' 5-kWh-Speicher, der Verbrauch das Haushaltsprofil auf 3000 kWh, das Modul mit 20,5 % Wirkungsgrad: die Seite rechnet
     ''' beim Zeigen einen Jahresgang in Viertelstunden, dessen Erzeugung im Juni mehr gibt als im Januar
     ''' und übers Jahr die Einstrahlung des Daches mal Modulfläche, Wirkungsgrad und Systemfaktor ist (bis auf die Temperatur).
@@ -20,10 +20,10 @@ Public Class SpeicherPraesentationTest
     Public Sub Das_Diagramm_hat_die_Erzeugung_des_Entwurfs()
         Dim akku As FieldInfo = GetType(ModPVscout).GetField("Database_Akku", c_Flags)
         Dim lastgaenge As FieldInfo = GetType(ModPVscout).GetField("Database_Lastgaenge", c_Flags)
-        X17Test.plane(False,
+        AuslegungStartenTest.plane(False,
             Sub(hauptfenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
-                Y17Test.kopiere("Datenbank_PvSpeicher.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
-                Y17Test.kopiere("Datenbank_Lastprofil_Datasets.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
+                AlternativenTest.kopiere("Datenbank_PvSpeicher.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
+                AlternativenTest.kopiere("Datenbank_Lastprofil_Datasets.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
                 akku.SetValue(Nothing, Nothing)
                 lastgaenge.SetValue(Nothing, Nothing)
                 Try
@@ -43,7 +43,7 @@ Public Class SpeicherPraesentationTest
                     entwurf.PVSpeicher = ModPVscout.getAkkuDatabase().Cast(Of Galnelio.Artikel.PvSpeicher)().First(Function(s) s.Artikelnummer = "SP-5")
 
                     hauptfenster.ShowUserCtrl("PVSpeicherPraes", False)
-                    Dim seite As GUI.PVSpeicher.UserPVSpeicherPraesentation = X17Test.finde(Of GUI.PVSpeicher.UserPVSpeicherPraesentation)(hauptfenster)
+                    Dim seite As GUI.PVSpeicher.UserPVSpeicherPraesentation = AuslegungStartenTest.finde(Of GUI.PVSpeicher.UserPVSpeicherPraesentation)(hauptfenster)
                     Dim rechnung As Kombination.BerechneAkku = CType(GetType(GUI.PVSpeicher.UserPVSpeicherPraesentation).GetField("m_Akkuberechnung", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(seite), Kombination.BerechneAkku)
 
                     Assert.NotNull(rechnung)

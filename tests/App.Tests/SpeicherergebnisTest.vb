@@ -12,7 +12,7 @@ Public Class SpeicherergebnisTest
     Private Const c_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
 
     ''' <summary>
-    ''' Der geplante Entwurf (X17Test.plane) an einem von Hand eingegebenen Standort bei Berlin, der Verbrauch mit dem
+    ''' Der geplante Entwurf (AuslegungStartenTest.plane) an einem von Hand eingegebenen Standort bei Berlin, der Verbrauch mit dem
     ''' mitgelieferten Haushaltsprofil (Datenjahr 2010, seine Monatsmittel) auf 3000, dann 6000 kWh im Jahr skaliert: auf
     ''' der Filterseite sind die beiden mitgelieferten Speicher (5 und 10 kWh) angehakt, Berechnen gibt je Speicher ein
     ''' Ergebnis mit Eigenverbrauch und Autarkie zwischen 0 und 1, der größere Speicher mehr Eigenverbrauch; der größere
@@ -22,10 +22,10 @@ Public Class SpeicherergebnisTest
     Public Sub Zwei_Speicher_fuer_den_Entwurf_und_den_Verbrauch()
         Dim akku As FieldInfo = GetType(ModPVscout).GetField("Database_Akku", c_Flags)
         Dim lastgaenge As FieldInfo = GetType(ModPVscout).GetField("Database_Lastgaenge", c_Flags)
-        X17Test.plane(False,
+        AuslegungStartenTest.plane(False,
             Sub(hauptfenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
-                Y17Test.kopiere("Datenbank_PvSpeicher.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
-                Y17Test.kopiere("Datenbank_Lastprofil_Datasets.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
+                AlternativenTest.kopiere("Datenbank_PvSpeicher.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
+                AlternativenTest.kopiere("Datenbank_Lastprofil_Datasets.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
                 akku.SetValue(Nothing, Nothing)
                 lastgaenge.SetValue(Nothing, Nothing)
                 Try
@@ -67,7 +67,7 @@ Public Class SpeicherergebnisTest
         ModPVscout.g_projekt.Kombination.Add(ModPVscout.g_projekt.KombinationListe.getKombinationen()(0))
         ModPVscout.g_projekt.Kombination.getKombination(0).PVSpeicher = Nothing
         p_Hauptfenster.ShowUserCtrl("PVSpeicherFilter", False)
-        Dim seite As GUI.PVSpeicher.UserPVSpeicherFilter = X17Test.finde(Of GUI.PVSpeicher.UserPVSpeicherFilter)(p_Hauptfenster)
+        Dim seite As GUI.PVSpeicher.UserPVSpeicherFilter = AuslegungStartenTest.finde(Of GUI.PVSpeicher.UserPVSpeicherFilter)(p_Hauptfenster)
         Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(seite), ListView)
         For Each zeile As ListViewItem In liste.Items
             zeile.Checked = True

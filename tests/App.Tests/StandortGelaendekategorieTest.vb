@@ -12,7 +12,7 @@ Public Class StandortGelaendekategorieTest
     ''' </summary>
     <Fact>
     Public Sub GewaehlteKategorie_IstDieDesProjekts()
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             ModPVscout.g_projekt = New Projekt()
             Using l_Hauptfenster As New FrmMain()
                 ModPVscout.g_dlgMain = l_Hauptfenster

@@ -14,7 +14,7 @@ Public Class StandortKoordinatenTest
     ''' </summary>
     <Fact>
     Public Sub Koordinaten_der_Standortmaske_gehen_ins_Projekt()
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
             Using hauptfenster As New FrmMain()

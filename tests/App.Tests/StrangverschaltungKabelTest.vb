@@ -14,8 +14,8 @@ Public Class StrangverschaltungKabelTest
     ''' </summary>
     <Fact>
     Public Sub Strang_und_Kabel_nach_der_Verschaltung()
-        Dim module_ As List(Of Galnelio.Artikel.PVModul) = Z1Test.MitgelieferteModule()
-        AK1Test.MitKaminDach(
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        VerschattungTest.MitKaminDach(
             Sub(hauptfenster, dachseite)
                 Dim modul400 As Galnelio.Artikel.PVModul = module_.Find(Function(m) m.Pmpp_W = 400)
                 dachseite.Roof1.UpdateModul(modul400, False)

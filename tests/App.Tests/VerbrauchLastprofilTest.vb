@@ -10,14 +10,14 @@ Public Class VerbrauchLastprofilTest
     ''' <summary>
     ''' Ein neues Projekt mit 3000 kWh Jahresverbrauch: die Seite bietet die Lastgangarten und das mitgelieferte
     ''' Haushaltsprofil (Vorlage 2010) an, die Wahl "Typisch" mit diesem Profil geht ins Projekt (synthetisches Profil),
-    ''' und das Diagramm zeigt seine 12 Monatswerte, skaliert wie in X11Test (Januar 416,37 W). Vorher gab es die
+    ''' und das Diagramm zeigt seine 12 Monatswerte, skaliert wie in VerbrauchTest (Januar 416,37 W). Vorher gab es die
     ''' Listen nicht, das Projekt bekam kein Profil, und das Diagramm blieb leer.
     ''' </summary>
     <Fact>
     Public Sub GewaehltesProfil_IstDasDesProjekts_UndImDiagramm()
         Dim l_Feld As FieldInfo = GetType(ModPVscout).GetField("Database_Lastgaenge", BindingFlags.NonPublic Or BindingFlags.Static)
         Dim l_AltAnwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             Try
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", System.IO.Path.Combine(System.IO.Path.GetTempPath(), "verbrauch_" & Guid.NewGuid().ToString("N")))
                 Dim l_Db As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()

@@ -18,7 +18,7 @@ Public Class VerschattungStandortTest
     <Fact>
     Public Sub Jahresschatten_mit_jedem_Sonnenstandsalgorithmus_am_Standort()
         For Each algorithmus As Sonnenstandsalgorithmus In {SonnenstandsalgorithmusEnum.DIN5034TEIL2, SonnenstandsalgorithmusEnum.SUNAE, SonnenstandsalgorithmusEnum.SOLPOS}
-            AK1Test.MitKaminDach(
+            VerschattungTest.MitKaminDach(
                 Sub(hauptfenster, seite)
                     Dim vorher As Sonnenstandsalgorithmus = ModPVscout.g_SettingsApplication.VerschattungSonnenstandsalgorithmus
                     ModPVscout.g_SettingsApplication.VerschattungSonnenstandsalgorithmus = algorithmus

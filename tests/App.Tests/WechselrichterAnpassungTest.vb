@@ -9,14 +9,14 @@ Public Class WechselrichterAnpassungTest
     ''' </summary>
     <Fact>
     Public Sub Seite_mit_gespeichertem_Filter_zeigt_die_Wechselrichter()
-        X17Test.plane(True,
+        AuslegungStartenTest.plane(True,
             Sub(erstesFenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
                 Assert.NotNull(ModPVscout.g_projekt.FilterWechselrichter)
                 Using hauptfenster As New FrmMain()
                     ModPVscout.g_dlgMain = hauptfenster
                     hauptfenster.initialisieren()
                     hauptfenster.ShowUserCtrl("AuslegungAlternativenWR", False)
-                    Dim seite As GUI.Auslegung.UserFilterWechselrichter = X17Test.finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
+                    Dim seite As GUI.Auslegung.UserFilterWechselrichter = AuslegungStartenTest.finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
                     seite.setAktiv()
                     Assert.Equal(3, seite.lvListe.Items.Count)
                 End Using

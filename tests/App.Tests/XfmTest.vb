@@ -10,7 +10,7 @@ Public Class XfmTest
     ''' </summary>
     <Fact>
     Public Sub Hauptfenster_startet_maximiert_in_seiner_Mindestgroesse()
-        Using l_Start As New W18Start()
+        Using l_Start As New Programmstart()
             Using hauptfenster As New FrmMain()
                 Assert.Equal(FormWindowState.Maximized, hauptfenster.WindowState)
                 Assert.Equal(New Size(890, 650), hauptfenster.MinimumSize)

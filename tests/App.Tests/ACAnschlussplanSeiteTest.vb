@@ -1,0 +1,72 @@
+Imports System.Reflection
+Imports Galnelio.Auslegung
+Imports Xunit
+
+''' <summary>
+''' Planen > AC-Anschlussplan: der Plan der Auslegung, seine Kabel und Querschnitte.
+''' </summary>
+Public Class ACAnschlussplanSeiteTest
+    ' Planen > Modulauswahl (UserAuslegungAlternative) nach der Auslegung von 20 Modulen zu 400 W (VerkabelungTest):
+    ' die Übersicht zeigt eine Zeile je gefundener Kombination, die der Anwender wählt und mit einem
+    ' Doppelklick (oder Details) in der Ergebnisansicht öffnet.
+    ''' <summary>
+    ''' Planen > AC-Anschlussplan: die Seite zeigt die Steuerelemente ihres Designers unter den Namen ihres Codes, und
+    ''' das Hauptfenster beantwortet ihre Frage nach den Projektwerten: ModPVscout.60 legt den Plan mit einem
+    ''' Wechselrichter je Verschaltung der Auslegung an, jeder mit seinem Mindestquerschnitt.
+    ''' </summary>
+    <Fact>
+    Public Sub AC_Anschlussplan_legt_den_Plan_der_Auslegung_an()
+        VerkabelungTest.planeBisVerkabelung(False,
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
+                Dim seite As GUI.ACAnschlussplan.UserACAnschlussplan = AuslegungStartenTest.finde(Of GUI.ACAnschlussplan.UserACAnschlussplan)(hauptfenster)
+                Assert.Same(seite.gbMain, seite.lvWechselrichter.Parent)
+                Dim plan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = ModPVscout.g_projekt.ACAnschlussplan
+                Assert.NotNull(plan)
+                Assert.Equal(ModPVscout.g_projekt.Kombination(0).getVerschaltungen(False).Count, plan.m_arrACAnschlussplanWechselrichterItem.Count)
+                For Each wr As Galnelio.ACAnschlussPlan.ItemWechselrichter In plan.m_arrACAnschlussplanWechselrichterItem
+                    Assert.True(wr.Kabelquerschnitt_qmm > 0D)
+                Next
+            End Sub)
+    End Sub
+
+    ''' <summary>Der kleinste Querschnitt ab Wechselrichter, der Spannungsfall und Belastbarkeit einhält, von Hand.</summary>
+    <Fact>
+    Public Sub Mindestquerschnitt_ab_Wechselrichter_von_Hand()
+        Dim wr As New PVscout.Artikel.Wechselrichter()
+        wr.PacMax_VA = 5000D
+        wr.AnzahlEinspeisephasen = 1
+        Dim item As New Galnelio.ACAnschlussPlan.ItemWechselrichter()
+        item.Wechselrichter = wr
+        item.KabelMaterial = Galnelio.Typ.Kabelmaterial.KUPFER
+        item.KabelVerlegeart = Galnelio.Typ.KabelVerlegeart.AUFPUTZIMROHRODERKANAL
+        ' I = 5000 VA / 230 V = 21,74 A; erlaubt 0,5 % von 230 V = 1,15 V; 2 · L · I / (56 · A) <= 1,15 V:
+        ' bei 20 m ab A = 13,5 mm², also 16 mm²; bei 10 m ab 6,75 mm², also 10 mm².
+        item.KabelLaenge_m = 20D
+        Assert.Equal(16D, item.getMinimalerQueschnittAC_AbWR_qmm())
+        item.KabelLaenge_m = 10D
+        Assert.Equal(10D, item.getMinimalerQueschnittAC_AbWR_qmm())
+    End Sub
+
+    ' Planen nach BG1: die Seite WR Anpassung, wie das Hauptfenster sie anlegt (UserMainFrame) und zeigt.
+
+    ''' <summary>
+    ''' Planen > AC-Anschlussplan (AlternativenTest legt den Plan an): die Auswahllisten der Kabel (Material und Verlegeart ab
+    ''' Wechselrichter, Unterverteilung und Zähler, Querschnitt ab Zähler) bietet die Seite an, in denen sie die Werte des Plans wählt.
+    ''' </summary>
+    <Fact>
+    Public Sub AC_Anschlussplan_bietet_die_Kabel_an()
+        VerkabelungTest.planeBisVerkabelung(False,
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
+                Dim seite As GUI.ACAnschlussplan.UserACAnschlussplan = AuslegungStartenTest.finde(Of GUI.ACAnschlussplan.UserACAnschlussplan)(hauptfenster)
+                Dim materialien As Integer = Galnelio.Typ.bieteAlleKabeltypen().Count()
+                Assert.True(materialien > 1)
+                For Each liste As System.Windows.Forms.ComboBox In New System.Windows.Forms.ComboBox() {seite.comboKabelmaterialAbWr, seite.comboKabelmaterialAbUV, seite.comboKabelmaterialAbZaehler}
+                    Assert.Equal(materialien, liste.Items.Count)
+                Next
+                Assert.Equal(CType(Galnelio.Elektrotechnik.Konstanten.KabelQuerschnittStufen, Decimal()).Length, seite.comboKabelQuerschnittAbZaehler.Items.Count)
+            End Sub)
+    End Sub
+
+End Class

@@ -1,0 +1,42 @@
+Imports System.Drawing
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' Der CAD-Export eines Dachs (ModPVscout.77 CadExportDach).
+''' </summary>
+Public Class CadExportTest
+    ''' <summary>
+    ''' Ein Dach von 1,8 m x 1,1 m als DXF: seine Kontur steht als geschlossene Polylinie auf der
+    ''' Ebene DACH, mit den vier Eckpunkten in Metern von links unten.
+    ''' </summary>
+    <Fact>
+    Public Sub CadExport_SchreibtDieDachkonturInMetern()
+        ' Die Ecken, wie das Dach sie hält (RoofPoint: je Ecke ihr Punkt in Metern von links unten).
+        Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+        daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint)
+        For Each ecke As PointF In {New PointF(0, 0), New PointF(1.8F, 0), New PointF(1.8F, 1.1F), New PointF(0, 1.1F)}
+            Dim punkt As New Galnelio.Dachzeichnung.Data.RoofPoint()
+            punkt.ListeEckpunkteVonLinksUnten_m = New List(Of PointF) From {ecke}
+            daten.ListeDachEckpunkte.Add(punkt)
+        Next
+        Dim pfad As String = Path.Combine(Path.GetTempPath(), "y12b_" & Guid.NewGuid().ToString("N") & ".dxf")
+        Try
+            ModPVscout.CadExportDach(daten, pfad)
+            Dim zeilen As String() = File.ReadAllLines(pfad)
+            Dim i As Integer = Array.IndexOf(zeilen, "LWPOLYLINE")
+            Assert.True(i >= 0)
+            Assert.Equal({"8", "DACH", "90", "4", "70", "1"}, zeilen.Skip(i + 1).Take(6).ToArray())
+            Dim punkte As New List(Of PointF)
+            For k As Integer = i + 7 To i + 7 + 4 * 4 - 1 Step 4
+                punkte.Add(New PointF(Single.Parse(zeilen(k + 1), Globalization.CultureInfo.InvariantCulture), Single.Parse(zeilen(k + 3), Globalization.CultureInfo.InvariantCulture)))
+            Next
+            Assert.Equal(daten.getDachEckpunkteVonLinksUnten_m(), punkte.ToArray())
+            Assert.Contains(New PointF(1.8F, 1.1F), punkte)
+            Assert.Equal("EOF", zeilen.Last())
+        Finally
+            If File.Exists(pfad) Then File.Delete(pfad)
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,52 @@
+Imports System.Drawing
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' Der DC-Anschlussplan (Menü Drucken, DC-Schaltplan: ModDruck legt je Verschaltung einen
+''' PrintRangeDCPlan an die Galnelio.PrintEngine) zeichnet die Verschaltung durch die Zeichnung,
+''' die der Plan für ihren Aufbau hat.
+''' </summary>
+Public Class DCPlanDruckTest
+    Private Shared Function dunkelImBereich(ByVal p_bild As Bitmap, ByVal p_x1_mm As Single, ByVal p_y1_mm As Single, ByVal p_x2_mm As Single, ByVal p_y2_mm As Single) As Boolean
+        ' 150 dpi: 1 mm = 5.9 Pixel
+        For x As Integer = CInt(p_x1_mm * 150 / 25.4) To CInt(p_x2_mm * 150 / 25.4)
+            For y As Integer = CInt(p_y1_mm * 150 / 25.4) To CInt(p_y2_mm * 150 / 25.4)
+                If p_bild.GetPixel(x, y).GetBrightness() < 0.5 Then Return True
+            Next
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Ein Wechselrichter, zwei Stränge zu 12 Modulen an einer Klemme, über Y-Stecker und einen
+    ''' DC-Freischalter (ohne Modulverteiler): druckeEinzelverteiler zeichnet durch
+    ''' druckeVerschaltungPVGundYSundDCFundWR. Die Stränge stehen links oben (erstes Modul ab 53 mm),
+    ''' der Freischalter bei 8/11 der Breite (linke Kante 214 mm, 81 bis 106 mm hoch).
+    ''' </summary>
+    <Fact>
+    Public Sub YSteckerUndFreischalter_ZeichnungDesPlans()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Start As New Startzustand()
+        Try
+            ModPVscout.g_projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "j1_" & Guid.NewGuid().ToString("N")))
+            ModPVscout.setzeSelektiertesDachID(CType(ModPVscout.g_projekt.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung).ID)
+            Dim l_Verschaltung As New Galnelio.Verschaltung(New Galnelio.Stufe.YStecker(New Galnelio.Artikel.Verbindung, New Galnelio.Artikel.Verbindung, 1),
+                New Galnelio.Artikel.PVModul, New PVscout.Artikel.Wechselrichter(3, False), Nothing, Nothing, Nothing, 1D, 0.0,
+                New Galnelio.Stufe.Freischalter(New PVscout.Artikel.Freischalter(1, 1), 1), Nothing, Nothing, Nothing,
+                New Datentypen.Anschlussklemmenliste({New Datentypen.Anschlussklemme(12, 2, 0)}), 0D, 0D, 0D, True)
+            Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, ModPVscout.g_projekt, Galnelio.PrintEngine.dictAnzahlen)
+            l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeDCPlan(l_Verschaltung.KonvertToVerschaltung(30, 180), True, ModPVscout.g_projekt, 0, 1))
+
+            l_Engine.startPrintingPDF(Nothing, "DC-Plan", False, True, Nothing, False, True)
+
+            Dim l_Seite As Bitmap = DirectCast(Assert.Single(l_Engine.PrintToImage.BilderListe), Bitmap)
+            Assert.True(dunkelImBereich(l_Seite, 34, 52.5, 36, 54))
+            Assert.True(dunkelImBereich(l_Seite, 213.5, 100, 215, 105))
+        Finally
+            ModPVscout.g_projekt = vorher
+            l_Start.Dispose()
+        End Try
+    End Sub
+
+End Class

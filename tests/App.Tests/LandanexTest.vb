@@ -1,0 +1,141 @@
+Imports System.Drawing
+Imports System.Linq
+Imports System.Windows.Forms
+Imports Galnelio.Dachzeichnung
+Imports Galnelio.Dachzeichnung.Data
+Imports Xunit
+
+''' <summary>
+''' LANDANEX: Vorgabesystem, Trapezblech, Schienen, Stückliste.
+''' </summary>
+Public Class LandanexTest
+    ' Die Hersteller im Auswahlrahmen (FrmGestellsystem) wie im laufenden Programm.
+    Friend Shared Sub LeereElmenia()
+        ModDatenbankElmenia.getDatabase_elmeniaSchienentyp().Clear()
+        ModDatenbankElmenia.getDatabaseHakenelmenia().Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Die Haken je m² der Statik (getHakenProQmTheoretisch) eines LANDANEX-Modulfelds auf einem Trapezblechdach aus 2
+    ''' Modulen 1,0 x 1,7 m hochkant: einlagig ein Befestiger je 0,7 m Modulbreite (1,0 / 0,7 / 1,7 m² = 0,840), zweilagig
+    ''' nur je volle 0,7 m (Floor(1,43) = 1, 1 / 1,7 m² = 0,588).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Trapezblech_Haken_je_m2_einlagig_und_zweilagig()
+        Assert.Equal(0.8403, HakenProQm(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem), 4)
+        Assert.Equal(0.5882, HakenProQm(Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem), 4)
+    End Sub
+
+    Private Shared Function HakenProQm(ByVal p_Art As Galnelio.Typ.Gestellsystem) As Double
+        Using fenster As New Form()
+            Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            daten.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH
+            daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+            daten.DachNeigung_grad = 30
+            daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 1700D, .Breite_mm = 1000D, .Dicke_mm = 35D}
+            Dim basis As New PVscout.BaseGestellsystem.LANDANEX()
+            basis.erzeugeIGestellsystem(p_Art, daten.PVModul, 0.5D, 0.85D, 30D, daten.DachKonstruktion, New LANDANEX.Artikel.Haken(), Nothing, False, Nothing, Nothing, 0, 0, Nothing, False, False, daten.Dacheindeckung)
+            daten.BaseGestellsystem = basis
+            daten.Gestellsystem = basis.IGestellsystem
+            daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+                New RoofPoint(0, "", New PointF(0, 0)), New RoofPoint(1, "", New PointF(2400, 0)),
+                New RoofPoint(2, "", New PointF(2400, 2000)), New RoofPoint(3, "", New PointF(0, 2000))}
+            Dim dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            dach.setDaten(daten)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.SizeInCM = New Size(240, 200)
+            dach.UpdateFactor(New Size(250, 210), 10)
+            dach.UpdateModul(daten.PVModul, False)
+            Assert.Equal(2, CInt(dach.RoofElemente.AddModulAb(0, 200, 2, 1, True, -1, True)))
+            Dim vorlage = CType(basis.IGestellsystem.IModulfeld, Galnelio.Interface.Berechnung.IModulFeld)
+            Dim feld = vorlage.erzeugeZusammenGefassteModulFelder(dach.RoofElemente.ListePVModule, 0, 0, 0, 0, dach, 0)(0)
+            Return CDbl(feld.GetType().GetMethod("getHakenProQmTheoretisch", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(feld, Nothing))
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Das Vorgabesystem eines neuen Dachs (GestellsystemManager.getDefaultGestellsystem: LANDANEX, gebaut mit dem
+    ''' Dach, bevor ein Modul gewählt ist) bekommt das unter Benutzermodule gewählte Modul (g_dlgMain_UserAuswahlModultyp_
+    ''' holeWerteVonGui); "Statik berechnen" legt dann die Schienen (vorher NullReference in BerechnungMoeglich, das
+    ''' Programm endete).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Vorgabesystem_bekommt_das_gewaehlte_Modul_und_legt_Schienen()
+        ' mit den Tabellen des Herstellers: das Dach legt seine Sparren, und der Haken rechnet mit seiner Statiktabelle
+        RenvotroTest.MitTabellen("LANDANEX", Sub() Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear(), Sub()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Dim vorherFenster = ModPVscout.g_dlgMain
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            Using l_Start As New Programmstart(), hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                daten.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+                daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE
+                daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+                daten.DachNeigung_grad = 30
+                daten.BaseGestellsystem = PVscout.Gestellsystem.GestellsystemManager.getDefaultGestellsystem(daten)
+                daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+                    New RoofPoint(0, "", New PointF(0, 0)), New RoofPoint(1, "", New PointF(1800, 0)),
+                    New RoofPoint(2, "", New PointF(1800, 1100)), New RoofPoint(3, "", New PointF(0, 1100))}
+                seite.Roof1.setDaten(daten)
+                seite.importDatenAusDatenDachzeichnung(daten)
+                Dim modul As New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Hersteller = "Allgemein", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+                ModPVscout.g_dlgMain_UserAuswahlModultyp_holeWerteVonGui(Nothing, modul)
+                Assert.Equal("M-1", DirectCast(daten.Gestellsystem, LANDANEX.Gestellsystem.Basis).Modul.Artikelnummer)
+                seite.Roof1.UpdateModul(modul, False)
+                seite.Roof1.RoofElemente.AddModulAb(0, 110, 4, 1, True, -1, True)
+
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Assert.Equal(8, seite.Roof1.RoofElemente.ListeSchienen.Count)
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+            ModPVscout.g_dlgMain = vorherFenster
+        End Try
+        End Sub)
+    End Sub
+
+    ' Die Stücklisten von LANDANEX, Zenlalio und elmenia mit verschalteten Modulen.
+
+    ''' <summary>
+    ''' LANDANEX, das einlagige Einlegesystem, das sein Bildschirm auf Dachpfannen vorwählt: die Stückliste hat die Klemmen und
+    ''' die Klemmenschraube, die sie unter ihren Artikelnummern sucht (mitgeliefert, Datenbank_LANDANEX_Klemme/_Schraube.dat):
+    ''' 4 Felder aus je einem Modul, je 4 Endklemmen = 16, keine Mittelklemme, je Klemme eine Schraube = 16.
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Stueckliste_mit_Klemmen()
+        HerstellertabellenTest.MitTabellen(Of PVscout.BaseGestellsystem.LANDANEX, LANDANEX.GUI.UserGestellsystem)("LANDANEX",
+            Sub(b)
+                Dim l_Liste = HerstellerStueckliste.StuecklisteAufDach(CType(b, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True))
+                Dim l_Zeilen = l_Liste.Items.ToDictionary(Function(i) i.Artikel.Artikelnummer, Function(i) i.Anzahl)
+                Assert.Equal(16D, l_Zeilen("CLICKFIX Endklemme mit Normalprofil"))
+                Assert.Equal(0D, l_Zeilen("CLICKFIX Mittelklemme mit Normalprofil"))
+                Assert.Equal(16D, l_Zeilen("CS-ECKKOP*M 8*20*8.8"))
+            End Sub,
+            Sub()
+                Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear()
+                Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseKlemmen().Clear()
+                Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchrauben().Clear()
+            End Sub)
+    End Sub
+
+    ' Hersteller LANDANEX im Auswahlrahmen gewählt (wie ElmeniaTest für elmenia und
+    ' Zenlalio): sein Bildschirm baut das Einlegesystem einlagig (GestellsystemHerstellerTest legt nur
+    ' das Klemmsystem des Vorgabe-Wegs), dessen Modulfelder legen die Schienen.
+    ' Rechnung wie GestellsystemHerstellerTest: 4 Module Kante an Kante sind 4 Felder, je 2 Schienen.
+
+    <Fact>
+    Public Sub LANDANEX_im_Rahmen_gewaehlt_legt_Schienen()
+        Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+        Dim basis = ElmeniaTest.Waehle(Of PVscout.BaseGestellsystem.LANDANEX)()
+        Assert.IsType(Of LANDANEX.Gestellsystem.EinlegesystemEinlagig)(basis.IGestellsystem)
+        Assert.Equal(8, GestellsystemHerstellerTest.Lege(basis, bedarf, False, True).Count)
+    End Sub
+
+End Class

@@ -1,0 +1,190 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports System.Linq
+
+''' <summary>
+''' Renvotro: Bildschirm im Auswahlrahmen, Schienen, Füllen, Statik und Stückliste.
+''' </summary>
+Public Class RenvotroTest
+    ' Renvotro und IXRATEC ReJect BA im laufenden Programm, wie auf dem Bildschirm: Dach auf der Seite
+    ' "Spitzenleistung", im Schritt "Dachhaken" der Hersteller gewählt und OK (ObrotorTest.AufDemDach), Füllen aus dem Kontextmenü der
+    ' Dachzeichnung, "Statik berechnen". Das Füllen legt vorher einen Rückgängig-Schritt mit einer Kopie des Dachs an (Verlauf, über
+    ' WriteXml/ReadXml); beide Systeme schreiben dort Namen, die die Stand-ins der verborgenen Texte liefern (Renvotro das Typ-Attribut
+    ' U8IPZoo1I(2228), ReJect BA seine Winkel unter getLanguageStringStatic(375492/163362)): als bloße Zahl keine XML-Namen, das Füllen
+    ' brach ab.
+    Friend Shared Function FuellenUndBerechnen(ByVal p_Hauptfenster As FrmMain, ByVal p_Seite As GUI.PVGenerator.UserDachZeichnung) As Galnelio.Dachzeichnung.Data.Dachzeichnung
+        GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(p_Seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+        StatikBerechnenTest.StatikBerechnen(p_Hauptfenster)
+        ' die Kopie des Dachs im letzten Rückgängig-Schritt
+        Dim l_Verlauf = CType(GetType(GUI.PVGenerator.UserDachZeichnung).GetProperty("listDatenDachzeichnungZurueck", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p_Seite), List(Of Galnelio.Dachzeichnung.Data.Verlauf))
+        Return l_Verlauf.Last().DatenDachzeichnung
+    End Function
+
+    ''' <summary>
+    ''' Renvotro auf dem Pultdach der Seite (Ziegel, Sparren): das einlagige System mit dem Haken Triton und dem Schienentyp der
+    ''' Schienenliste des Bildschirms; das Füllen legt 40 Module, "Statik berechnen" 8 Schienen und die Haken auf den 9 Sparren (72).
+    ''' Die Stückliste zeigt die Module, die Mittelklemme, die Zylinderkopfschrauben der Klemmen und die Montageklammern.
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_gefuellt_berechnet_und_in_der_Stueckliste()
+        RenvotroTest.MitTabellen("Renvotro", Sub()
+                                            Renvotro.Datenbank.ModDatenbank.GetDatabaseKlemmen().Clear()
+                                            Renvotro.Datenbank.ModDatenbank.GetDatabaseHaken().Clear()
+                                            Renvotro.Datenbank.ModDatenbank.GetDatabaseSchrauben().Clear()
+                                        End Sub,
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(False, Sub(dialog)
+                                                                                   End Sub,
+                Sub(hauptfenster, seite, dach)
+                    Dim l_Kopie = FuellenUndBerechnen(hauptfenster, seite)
+                    Assert.Equal(40, dach.ListePVModule.Count)
+                    Dim l_System = Assert.IsType(Of Renvotro.Gestellsystem.EinlagigesKlemmsystem)(l_Kopie.Gestellsystem)
+                    Assert.Equal("Triton", l_System.Befestigungsmittel.Artikelnummer)
+                    Assert.NotNull(l_System.Schienentyp)
+                    Assert.Equal(8, seite.Roof1.RoofElemente1.ListeSchienen.Count)
+                    Assert.Equal(72, seite.Roof1.RoofElemente1.RafterPoints.Count)
+
+                    hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
+                    For Each l_Modul In dach.ListePVModule
+                        l_Modul.IstVerschaltet = True
+                    Next
+                    hauptfenster.ShowUserCtrl("Stueckliste", False)
+                    Dim l_Zeilen = CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().Select(Function(z) z.SubItems(1).Text & " " & z.SubItems(4).Text)
+                    Assert.Equal({"13021046 72", "13021118 16", "KMAMontageklammer 72", "PV-GM-400M 40"}, l_Zeilen.OrderBy(Function(z) z, StringComparer.Ordinal).ToArray())
+                End Sub))
+    End Sub
+
+    ''' <summary>Legt die mitgelieferten Tabellen des Herstellers (Datenbank_&lt;Hersteller&gt;_*.dat) in einen eigenen Datenbankordner für p_Aktion.</summary>
+    Friend Shared Sub MitTabellen(ByVal p_Hersteller As String, ByVal p_Leeren As Action, ByVal p_Aktion As Action)
+        Dim l_Ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "CA1Test_" & Guid.NewGuid().ToString("N"))
+        Dim l_PfadVorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Try
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_Ordner)
+            Dim l_Datenbank As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
+            IO.Directory.CreateDirectory(l_Datenbank)
+            Dim l_Quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            Do Until IO.Directory.Exists(IO.Path.Combine(l_Quelle.FullName, "008_Galnelio/data/Datenbank"))
+                l_Quelle = l_Quelle.Parent
+            Loop
+            For Each l_Datei In IO.Directory.GetFiles(IO.Path.Combine(l_Quelle.FullName, "008_Galnelio/data/Datenbank"), "Datenbank_" & p_Hersteller & "_*.dat")
+                IO.File.Copy(l_Datei, l_Datenbank & IO.Path.GetFileName(l_Datei))
+            Next
+            p_Leeren()
+            p_Aktion()
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_PfadVorher)
+            p_Leeren()
+            If IO.Directory.Exists(l_Ordner) Then IO.Directory.Delete(l_Ordner, True)
+        End Try
+    End Sub
+
+    ' Die Bildschirme von Renvotro und Zenlalio im Auswahlrahmen (FrmGestellsystem), gewählt wie
+    ' ElmeniaTest es tut, für ein Ziegel-Satteldach. Ihre Designer legten Platzhalter (ComboBox1 ...), der Code
+    ' füllte eigene, nie platzierte Listen: jetzt sind es dieselben Steuerelemente auf dem Bildschirm, und die Wahl
+    ' des Systemtyps dort bestimmt das System, das der Bildschirm baut.
+
+    ''' <summary>Öffnet den Rahmen für ein Ziegel-Satteldach 30°, wählt den Hersteller T und gibt dessen Bildschirm an p_Pruefe.</summary>
+    Friend Shared Sub MitBildschirm(Of T As PVscout.Dachzeichnung.BaseGestellsystem, B As Control)(ByVal p_Pruefe As Action(Of B))
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_projekt.GelaendeKategorie = Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_2
+            ModPVscout.g_projekt.Schneelastzone = Galnelio.Standort.Typ.Schneelastzone.SLZ_DE_2
+            ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
+            Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            dach.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            dach.Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE
+            dach.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+            dach.DachNeigung_grad = 30
+            dach.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            ModPVscout.g_projekt.Daecherliste.Add(dach)
+            ModPVscout.setzeSelektiertesDachID(dach.ID)
+            Using dialog As New FrmGestellsystem()
+                dialog.Dachart = dach.Dachart
+                dialog.PVModul = dach.PVModul
+                dialog.Projekt = ModPVscout.g_projekt
+                dialog.setAktiv()
+                dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of T)().Single()
+                p_Pruefe(dialog.Controls.OfType(Of B)().Single())
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+            ModPVscout.c_FirmenEinstellungen = vorherFirma
+        End Try
+    End Sub
+
+    ''' <summary>Das Steuerelement liegt auf dem Bildschirm (seine Eltern führen zu ihm).</summary>
+    Friend Shared Sub LiegtAuf(ByVal p_Bildschirm As Control, ByVal p_Element As Control)
+        Dim c As Control = p_Element.Parent
+        While c IsNot Nothing AndAlso c IsNot p_Bildschirm
+            c = c.Parent
+        End While
+        Assert.Same(p_Bildschirm, c)
+    End Sub
+
+    ''' <summary>
+    ''' Renvotro: Typ- und Schienenliste sind die platzierten, gefüllt (einlagig gewählt, die zweite Lage verborgen),
+    ''' die Flachdach-Eingaben über den Listen sind auf dem Schrägdach verborgen; Zweilagig gewählt baut das
+    ''' zweilagige Klemmsystem.
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Bildschirm_zeigt_und_nimmt_seine_Listen()
+        MitBildschirm(Of PVscout.BaseGestellsystem.Renvotro, Renvotro.GUI.UserGestellsystem)(
+            Sub(b)
+                LiegtAuf(b, b.comboGestellsystemTyp)
+                LiegtAuf(b, b.comboGrundProfilArt)
+                Assert.Equal(PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG, b.comboGestellsystemTyp.SelectedItem)
+                Assert.NotEmpty(b.comboGrundProfilArt.Items.OfType(Of Renvotro.Typ.Schienentyp)())
+                Assert.False(b.comboTraegerProfilArt.Visible)
+                Assert.False(b.gbDatenflachdach.Visible)
+
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_ZWEILAGIG
+                Dim gestell = Assert.IsType(Of PVscout.BaseGestellsystem.Renvotro)(b.erstelleGestellsystemVonGUI(True))
+                Assert.IsType(Of Renvotro.Gestellsystem.ZweilagigesKlemmsystem)(gestell.IGestellsystem)
+            End Sub)
+    End Sub
+
+    ' Renvotro im Auswahlrahmen gewählt (wie ElmeniaTest für elmenia und Zenlalio): sein
+    ' Bildschirm füllt die Schienenlisten aus Schienentyp.GetSchienentypen (die drei Typen unter den
+    ' Datenbank-Schlüsseln, die der Typ nennt), baut das einlagige System, dessen Modulfelder legen die Schienen.
+    ' Rechnung wie GestellsystemHerstellerTest: 4 Module Kante an Kante sind 4 Felder, je 2 Schienen.
+
+    <Fact>
+    Public Sub Renvotro_im_Rahmen_gewaehlt_legt_Schienen()
+        Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+        Dim basis = ElmeniaTest.Waehle(Of PVscout.BaseGestellsystem.Renvotro)()
+        Assert.IsType(Of Renvotro.Gestellsystem.EinlagigesKlemmsystem)(basis.IGestellsystem)
+        Assert.Equal(8, GestellsystemHerstellerTest.Lege(basis, bedarf).Count)
+    End Sub
+
+    ''' <summary>
+    ''' Flachdach, System des Herstellers wie GestellsystemManager.erzeugeGestellsystem es wählt (der Weg des
+    ''' Auswahlrahmens): Renvotro baut das Triton Ost-West, Zenlalio das TRICF duo Süd, nicht das einlagige
+    ''' Schrägdach-System (die Arten beider Hersteller trugen alle denselben leeren Textschlüssel und waren
+    ''' so alle gleich). Modul 1700 x 990 mm: Triton nimmt Modulbreiten von 950 bis 1000 mm ohne Rückfrage.
+    ''' </summary>
+    <Fact>
+    Public Sub Flachdach_baut_das_aufgestaenderte_System_des_Herstellers()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Dim erzeuge = GetType(PVscout.Gestellsystem.GestellsystemManager).GetMethod("erzeugeGestellsystem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+            For Each paar In {Tuple.Create(Of PVscout.Dachzeichnung.BaseGestellsystem, Type)(New PVscout.BaseGestellsystem.Renvotro(), GetType(Renvotro.Gestellsystem.TritonOstWestAufstaenderung)),
+                              Tuple.Create(Of PVscout.Dachzeichnung.BaseGestellsystem, Type)(New PVscout.BaseGestellsystem.Zenlalio(), GetType(PVscout.Gestellsystem.Zenlalio.TRICFduoSuedAufstaenderung))}
+                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                daten.Dachart = Galnelio.Typ.Dachart.FLACHDACH
+                daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG
+                daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 1700D, .Breite_mm = 990D, .Dicke_mm = 35D}
+                Dim args As Object() = {paar.Item1, daten}
+                erzeuge.Invoke(Nothing, args)
+                Assert.IsType(paar.Item2, CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem).IGestellsystem)
+            Next
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,166 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports Galnelio.Dachzeichnung.Data
+Imports Xunit
+Imports System.Reflection
+Imports Galnelio.Dachzeichnung
+Imports PVscout.Gestellsystem
+Imports System.Linq
+
+''' <summary>
+''' Zenlalio: Bildschirm, Modulfelder auf dem Flachdach, Stückliste.
+''' </summary>
+Public Class ZenlalioTest
+    ' Die Stücklisten von LANDANEX, Zenlalio und elmenia mit verschalteten Modulen.
+    ''' <summary>
+    ''' Zenlalio einlagig, wie sein Bildschirm es baut (Trägerprofil UNI, Schienen von 6 m): "Statik berechnen" legt je Modul
+    ''' zwei Schienen von 460 mm; die Stückliste hat den Haken "Einlagig Standard" und die Schiene UNI 6000 als ganze Stangen:
+    ''' 8 * (460 + 56) mm = 4,1 m, eine Stange von 6 m (vorher fand die Stückliste die gelegten Montageschienen nicht in der
+    ''' Bedarfsliste: die Zeichnung nahm die Bedarfsliste der Felder ohne ihre Schienen).
+    ''' </summary>
+    <Fact>
+    Public Sub Zenlalio_Stueckliste_mit_Schiene_und_Haken()
+        HerstellertabellenTest.MitTabellen(Of PVscout.BaseGestellsystem.Zenlalio, Zenlalio.GUI.UserGestellsystem)("Zenlalio",
+            Sub(b)
+                Dim l_Liste = HerstellerStueckliste.StuecklisteAufDach(CType(b, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True))
+                Dim l_Schiene = l_Liste.Items.Single(Function(i) TypeOf i.Artikel Is Zenlalio.Artikel.Schiene)
+                Assert.Equal("UNI 6000", l_Schiene.Artikel.Artikelnummer)
+                Assert.Equal(6D, l_Schiene.Anzahl)
+                Assert.Equal("Einlagig Standard", l_Liste.Items.Single(Function(i) TypeOf i.Artikel Is Zenlalio.Artikel.Haken).Artikel.Artikelnummer)
+            End Sub,
+            Sub()
+                ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp().Clear()
+                ModDatenbankZenlalio.getDatabaseSchieneZenlalio().Clear()
+                ModDatenbankZenlalio.getDatabaseHakenZenlalio().Clear()
+            End Sub)
+    End Sub
+
+    ' Zenlalio auf dem Flachdach: das System TRICF duo Süd, wie der GestellsystemManager es für
+    ' den Hersteller baut (RenvotroTest), legt sein Gestell; seine Modulfelder teilen die Module dabei in Bereiche
+    ' (TRICFduoSuedAufstaenderung.4/.6/.7) und ballastieren sie nach dem Bereich (.3).
+
+    ''' <summary>
+    ''' Flachdach 1800 x 1100 mm mit Kiesschüttung wie GestellsystemHerstellerTest.Lege, Module p_Spalten x p_Reihen
+    ''' 400 x 600 mm ab der linken unteren Ecke; gibt die Modulfelder, nachdem jedes sein Gestell gelegt hat.
+    ''' </summary>
+    Friend Shared Function LegeFlachdach(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_Spalten As Integer, ByVal p_Reihen As Integer, Optional ByVal p_Breite_mm As Integer = 1800, Optional ByVal p_Art As Galnelio.Typ.Gestellsystem = Nothing) As List(Of Galnelio.Interface.Berechnung.IModulFeld)
+        Using fenster As New Form()
+            Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            daten.Dachart = Galnelio.Typ.Dachart.FLACHDACH
+            daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG
+            daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            ModPVscout.g_projekt.Daecherliste.Add(daten)
+            ModPVscout.setzeSelektiertesDachID(daten.ID)
+            Dim args As Object() = {p_Basis, daten}
+            daten.Gestellsystem = GetType(GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, args)
+            daten.BaseGestellsystem = CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem)
+            If p_Art IsNot Nothing Then
+                ' ein anderes System des Herstellers, wie sein Bildschirm es mit den Werten des Flachdachs baut
+                CType(daten.BaseGestellsystem, PVscout.BaseGestellsystem.Zenlalio).erzeugeIGestellsystem(p_Art, daten.PVModul, 0.5D, 0.85D, Nothing, Nothing, Nothing, Nothing, 0D, Nothing, False,
+                    Nothing, Nothing, Nothing, Zenlalio.Typ.Klemmsystem.ALUMINIUM, 12, 10, 1.74, 0, False, Nothing, 0, 6000, Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG, Nothing)
+                daten.Gestellsystem = daten.BaseGestellsystem.IGestellsystem
+            End If
+            Dim dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+                New RoofPoint(0, "", New PointF(0, 0)), New RoofPoint(1, "", New PointF(p_Breite_mm, 0)),
+                New RoofPoint(2, "", New PointF(p_Breite_mm, 1100)), New RoofPoint(3, "", New PointF(0, 1100))}
+            dach.setDaten(daten)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.SizeInCM = New Size(p_Breite_mm \ 10, 110)
+            dach.UpdateFactor(New Size(p_Breite_mm \ 10 + 10, 120), 10)
+            dach.UpdateModul(daten.PVModul, False)
+            dach.RoofElemente.AddModulAb(0, 110, p_Spalten, p_Reihen, True, -1, True)
+            Dim basis As PVscout.Dachzeichnung.BaseGestellsystem = daten.BaseGestellsystem
+            Dim vorlage = CType(CType(daten.Gestellsystem, Galnelio.Interface.Gestellsystem.IGestellsystem).IModulfeld, Galnelio.Interface.Berechnung.IModulFeld)
+            Dim felder = vorlage.erzeugeZusammenGefassteModulFelder(dach.RoofElemente.ListePVModule,
+                                                                     basis.getAbstandPVModuleVertikal_mm(True, daten.PVModul) / 1000, basis.getAbstandPVModuleHorizontal_mm(True, daten.PVModul) / 1000,
+                                                                     basis.getAbstandPVModuleVertikal_mm(False, daten.PVModul) / 1000, basis.getAbstandPVModuleHorizontal_mm(False, daten.PVModul) / 1000,
+                                                                     dach, 0)
+            Dim bedarf As New BedarfsListe.BedarfsListe()
+            For Each feld In felder
+                feld.setzeGestellsystem()
+                feld.setzeGestellsystemInRoofelemente(dach.RoofElemente, bedarf)
+            Next
+            Return felder.ToList()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Eine erste Reihe aus 4 Modulen (bis 8 Module je Reihe ist die ganze erste Reihe Eckbereich, .6
+    ''' istPvmInGelberEckbereich): setzeBereicheDerModule (.4) gibt jedem Modul seine Felddaten und den Eckbereich, nachdem
+    ''' ModulfeldteilerPruefen seine Abstände geprüft hat.
+    ''' </summary>
+    <Fact>
+    Public Sub TRICFduoSued_teilt_die_Module_in_Bereiche()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Dim feld = Assert.IsType(Of Zenlalio.Modulfeld.TRICFduoSuedAufstaenderung)(LegeFlachdach(New PVscout.BaseGestellsystem.Zenlalio(), 4, 1).Single())
+            Dim module_ = feld.PvModule.Cast(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)().OrderBy(Function(m) m.Left_cm).ToList()
+            Assert.Equal({1, 2, 3, 4}, module_.Select(Function(m) m.Modulfelddaten.IndexSpalte).ToArray())
+            Assert.All(module_, Sub(m) Assert.Equal(PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck, m.Bereich))
+            ' die Abstände zu den Nachbarn (.5 AbstaendePruefen): außen links und rechts keiner, das Modul ist ausgerückt
+            Assert.Equal(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter, module_.First().StatusAbstandLinks)
+            Assert.Equal(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter, module_.Last().StatusAbstandRechts)
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Das System TRICF box Süd, wie der Zenlalio-Bildschirm es für das Flachdach baut: sein Modulfeld prüft die Abstände
+    ''' (.7) und teilt die Module in Bereiche (.6/.8), bevor es sie nach dem Bereich ballastiert.
+    ''' </summary>
+    <Fact>
+    Public Sub TRICFboxSued_teilt_die_Module_in_Bereiche()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Dim feld = Assert.IsType(Of Zenlalio.Modulfeld.TRICFboxSuedAufstaenderung)(LegeFlachdach(New PVscout.BaseGestellsystem.Zenlalio(), 4, 1, 1800, Zenlalio.Typ.Gestellsystem.ZENLALIO_TRICFBOX_AUFSTAENDERUNG).Single())
+            Dim module_ = feld.PvModule.Cast(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)().OrderBy(Function(m) m.Left_cm).ToList()
+            Assert.All(module_, Sub(m) Assert.Equal(PVscout.Gestellsystem.Zenlalio.BasisGestellZenlalio.Bereich.Eck, m.Bereich))
+            Assert.Equal(Zenlalio.Dachzeichnung.Controls.EnumStatusAbstaende.Groesser5Meter, module_.First().StatusAbstandLinks)
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+        End Try
+    End Sub
+
+    ' Hersteller, die der Auswahlrahmen (FrmGestellsystem) anbietet, im Rahmen gewählt wie sein
+    ' Auswahl-Handler es tut (comboGestellsystemHersteller_SelectedIndexChanged): ihr Bildschirm baut
+    ' ihr System, und dessen Modulfelder legen die Schienen (GestellsystemHerstellerTest.Lege).
+    ' Rechnung wie GestellsystemHerstellerTest: 4 Module Kante an Kante sind 4 Felder, je 2 Schienen.
+
+    <Fact>
+    Public Sub Zenlalio_im_Rahmen_gewaehlt_legt_Schienen()
+        Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+        Assert.Equal(8, GestellsystemHerstellerTest.Lege(ElmeniaTest.Waehle(Of PVscout.BaseGestellsystem.Zenlalio)(), bedarf).Count)
+    End Sub
+
+    ' Die Bildschirme von Renvotro und Zenlalio im Auswahlrahmen (FrmGestellsystem), gewählt wie
+    ' ElmeniaTest es tut, für ein Ziegel-Satteldach. Ihre Designer legten Platzhalter (ComboBox1 ...), der Code
+    ' füllte eigene, nie platzierte Listen: jetzt sind es dieselben Steuerelemente auf dem Bildschirm, und die Wahl
+    ' des Systemtyps dort bestimmt das System, das der Bildschirm baut.
+
+    ''' <summary>
+    ''' Zenlalio: die Typliste ist die platzierte und gefüllt (GestellsystemAufGUISchreiben wählte in einer leeren
+    ''' Liste), die Klemmenliste der Schrägdachtafel ebenso; Zweilagig gewählt baut das zweilagige System.
+    ''' </summary>
+    <Fact>
+    Public Sub Zenlalio_Bildschirm_zeigt_und_nimmt_seine_Listen()
+        RenvotroTest.MitBildschirm(Of PVscout.BaseGestellsystem.Zenlalio, Zenlalio.GUI.UserGestellsystem)(
+            Sub(b)
+                RenvotroTest.LiegtAuf(b, b.comboGestellsystemTyp)
+                RenvotroTest.LiegtAuf(b, b.comboKlemmsystem)
+                Assert.Equal(PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_EINLAGIG, b.comboGestellsystemTyp.SelectedItem)
+                Assert.NotEmpty(b.comboKlemmsystem.Items.OfType(Of Zenlalio.Typ.Klemmsystem)())
+
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG
+                Dim gestell = Assert.IsType(Of PVscout.BaseGestellsystem.Zenlalio)(b.erstelleGestellsystemVonGUI(True))
+                Assert.True(gestell.IstZweilagig)
+            End Sub)
+    End Sub
+
+End Class
