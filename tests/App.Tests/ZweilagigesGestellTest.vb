@@ -33,6 +33,8 @@ Public Class ZweilagigesGestellTest
         l_dach.UpdateFactor(New Size(190, 120), 10)
         l_dach.UpdateModul(l_modul, False)
         Dim l_roof As RoofElemente = l_dach.RoofElemente
+        ' genau diese Sparren (das Dach legt aus seinen Werten eigene)
+        l_roof.GesamteDachkonstruktionAufDach.Clear()
         For Each l_links_cm As Integer In {20, 80, 140}
             l_roof.GesamteDachkonstruktionAufDach.Add(New Controls.Dachkonstruktion(l_links_cm, New PointF(l_links_cm, 0), 1, l_roof, New SizeF(8, 110), Galnelio.Typ.Dachkonstruktion.SPARRENDACH))
         Next
