@@ -42,6 +42,8 @@ Public Class LanneliaTest
             dach.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
             dach.DachNeigung_grad = If(p_Flachdach, 0, 30)
             dach.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = p_Modul, .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+            ' das einzige Dach des Projekts (das eigene Dach des neuen Projekts kann dieselbe Nummer tragen)
+            ModPVscout.g_projekt.Daecherliste.Clear()
             ModPVscout.g_projekt.Daecherliste.Add(dach)
             ModPVscout.setzeSelektiertesDachID(dach.ID)
             Using dialog As New FrmGestellsystem()
