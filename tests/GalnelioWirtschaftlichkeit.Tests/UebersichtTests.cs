@@ -47,5 +47,33 @@ namespace GalnelioWirtschaftlichkeit.Tests
             Assert.Equal("EEG-Vergütung (Jahr 1-20)", verguetung.Caption);
             Assert.Equal(0M, decimal.Parse(verguetung.Val.Replace(',', '.'), System.Globalization.CultureInfo.InvariantCulture));
         }
+
+        /// <summary>
+        /// The overview as the analysis page shows it (OverviewControl, Long_PV: CreateStdOverview(22, 4, 3)) lays its
+        /// values in columns of 22 lines: for a plant with investment and running costs the control is some columns
+        /// wide and many lines high. While the 22 counted as pixels, every value began a column of its own, one
+        /// line high, and the page showed the title and the first row only.
+        /// </summary>
+        [Fact]
+        public void UebersichtInSpaltenZuZweiundzwanzigZeilen()
+        {
+            var projekt = new Projekt();
+            projekt.Anlage.Leistung = 8M;
+            projekt.Anlage.SpezifischerErtrag = 1000;
+            projekt.Verguetung.Verguetungssatz = 0.08M;
+            projekt.Verguetung.Laufzeit = 20;
+            projekt.getFinanzierung().Investitionskosten.Berechnungsart = BerechnungInvestitionskosten.Pauschal;
+            projekt.Kosten.Anschaffung = 12000M;
+
+            using (var steuerelement = new Galnelio.Wirtschaftlichkeit.Controls.OverviewControl())
+            {
+                steuerelement.OverviewType = Galnelio.Wirtschaftlichkeit.Controls.OverviewType.Long_PV;
+                steuerelement.Project = projekt.GetDataProject(false);
+
+                float zeile = Galnelio.Wirtschaftlichkeit.Data.GuiSettings.FontStd.GetHeight();
+                Assert.True(steuerelement.Height > 10 * zeile, "Höhe " + steuerelement.Height);
+                Assert.True(steuerelement.Width < 6 * 455, "Breite " + steuerelement.Width);
+            }
+        }
     }
 }

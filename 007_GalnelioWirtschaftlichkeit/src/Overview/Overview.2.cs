@@ -32,9 +32,12 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
             this.widthValue = template.widthValue;
             this.widthUnit = template.widthUnit;
             this.widthDepth = template.widthDepth;
-            this.maxHeight = template.maxHeight;
-            this.maxHeightHead = template.maxHeightHead;
-            this.maxHeightFoot = template.maxHeightFoot;
+            // Die Vorlage gibt ihre Höhen in Zeilen an (CreateStdOverview(22, 4, 3)), die Übersicht misst in Bildpunkten:
+            // eine Zeile ist so hoch wie die Schrift der Beschriftung und der Abstand zweier Zeilen.
+            float zeile = template.fontCaption.GetHeight() + template.marginItemItem;
+            this.maxHeight = template.maxHeight * zeile;
+            this.maxHeightHead = template.maxHeightHead * zeile;
+            this.maxHeightFoot = template.maxHeightFoot * zeile;
         }
 
         /// <summary>Titel der Übersicht</summary>
