@@ -1764,7 +1764,12 @@ Partial Public Class RoofElemente
     Public Sub loescheKabelDesStranges(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
+    ''' <summary>
+    ''' Verwirft die Modulfelder; mit True bildet es sie aus den liegenden Modulen neu, Reihe für Reihe
+    ''' (ModuleSortierenReihenweise), wie toDatenDachzeichnungPVModulFelder es für Module ohne Feld ruft.
+    ''' </summary>
     Public Sub loescheModulfelder(ByVal p1 As Object)
+        If CBool(p1) Then Me.ModuleSortierenReihenweise() Else m_ListeModulFelder.Clear()
     End Sub
 
     Public Property m_AnschlusskabelueberhangEnde As Single

@@ -317,6 +317,56 @@ Public Class ProjektausdruckTest
     End Sub
 
     ''' <summary>
+    ''' Module, die auf dem Dach der Seite "Dachmaße" einzeln liegen (vier nach Anzahl ab dem Ursprung, AddModulfeldAnzahlAbPunkt, wie
+    ''' der Schritt "Benutzermodul" sie legt), kein Modulfeld: die Zeichnung übergibt dem Dach ihre Modulfelder aus den Modulen
+    ''' (toDatenDachzeichnung, loescheModulfelder(True) bildet sie Reihe für Reihe), und die gewählte Dachzeichnung
+    ''' PV-Generator hat ihre Seite im PDF. Vorher tat loescheModulfelder nichts: das Dach hatte kein Modulfeld, und die
+    ''' Seite fiel weg (allow_Gesamtansicht).
+    ''' </summary>
+    <Fact>
+    Public Sub ModuleOhneFeld_DachzeichnungHatIhreSeite()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Anzahlen As Dictionary(Of Integer, Integer) = Galnelio.PrintEngine.dictAnzahlen
+        Dim l_Datei As String = Path.Combine(Path.GetTempPath(), "dach_einzeln_" & Guid.NewGuid().ToString("N"))
+        Try
+            Using l_Start As New Programmstart(), hauptfenster As New FrmMain()
+                ModPVscout.g_projekt = New Projekt() With {.ProjektdateiNameMitPfad = l_Datei}
+                Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                daten.Dachart = Galnelio.Typ.Dachart.PULTDACH
+                daten.DachNeigung_grad = 30
+                daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+                daten.ListeDachEckpunkte = New List(Of Galnelio.Dachzeichnung.Data.RoofPoint) From {
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(0, "", New PointF(0, 0)), New Galnelio.Dachzeichnung.Data.RoofPoint(1, "", New PointF(1800, 0)),
+                    New Galnelio.Dachzeichnung.Data.RoofPoint(2, "", New PointF(1800, 1100)), New Galnelio.Dachzeichnung.Data.RoofPoint(3, "", New PointF(0, 1100))}
+                ModPVscout.g_projekt.Daecherliste.Add(daten)
+                ModPVscout.setzeSelektiertesDachID(daten.ID)
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(daten.PVModul, False)
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente
+                elemente.AddModulfeldAnzahlAbPunkt(True, 4, elemente.Origin_cm.X, elemente.Origin_cm.Y, False, -1, True)
+                Assert.Equal(4, elemente.ListePVModule.Count)
+
+                seite.Roof1.RoofElemente.toDatenDachzeichnung(daten, False, False)
+                Assert.NotEmpty(daten.ListeModulfelder)
+
+                ModPVscout.g_projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungPVGenerator, True)
+                ModuleDruck.starteProjektAusdruck(ModPVscout.g_projekt, False, True, False, False)
+                Dim l_Pdf As String = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(l_Datei) & "*").Single()))
+                Assert.Equal(1, System.Text.RegularExpressions.Regex.Matches(l_Pdf, "/Type\s*/Page\b").Count)
+            End Using
+        Finally
+            ModPVscout.g_projekt = vorher
+            Galnelio.PrintEngine.setAnzahl(l_Anzahlen)
+            For Each l_Pdf In Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(l_Datei) & "*")
+                File.Delete(l_Pdf)
+            Next
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Beantwortet den Speichern-Dialog (Monos Dateidialog) mit p_Datei und schließt danach jede Meldung.
     ''' </summary>
     Friend Shared Function dialogAntwort(ByVal p_Datei As String) As System.Windows.Forms.Timer
