@@ -86,6 +86,7 @@ Partial Public Class FrmProgrammSetting
 
 
         writeValuesStueklisteSettings(p_applicationSettings)
+        writeValuesStuecklisteSpalten(p_applicationSettings)
 
         '' neuer Text
         tbAuslegungsverhaeltnisVon_Prozent.TextUnit = PVscout.Sprache.Sprache.getText(tbAuslegungsverhaeltnisVon_Prozent.TextUnit)

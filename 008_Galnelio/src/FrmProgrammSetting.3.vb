@@ -143,6 +143,7 @@ Partial Public Class FrmProgrammSetting
 
         readValuesAuslegung(r_Settings)
         readValuesVerschattung(r_Settings)
+        readValuesStuecklisteSpalten(r_Settings)
 
         Return r_Settings
 

@@ -51,4 +51,30 @@ Partial Public Class FrmProgrammSetting
         Next
     End Sub
 
+    ''' <summary>
+    ''' Zeigt die Spalten 1 bis 6 des Stücklistenexports auf der Seite Stückliste zur Wahl unter den Spalten, die
+    ''' ModPVscout.erzeugeZeileStueckliste schreibt; ein Schlüssel, den der Export nicht kennt, bleibt ohne Wahl.
+    ''' </summary>
+    Private Sub writeValuesStuecklisteSpalten(ByVal p_Settings As Galnelio.Settings)
+        Dim combos As Galnelio.Controls.ComboBoxLanguage() = {Me.comboStuecklisteSpalte1, Me.comboStuecklisteSpalte2, Me.comboStuecklisteSpalte3, Me.comboStuecklisteSpalte4, Me.comboStuecklisteSpalte5, Me.comboStuecklisteSpalte6}
+        Dim spalten As String() = {p_Settings.StuecklistenExportTextKeySpalte1, p_Settings.StuecklistenExportTextKeySpalte2, p_Settings.StuecklistenExportTextKeySpalte3, p_Settings.StuecklistenExportTextKeySpalte4, p_Settings.StuecklistenExportTextKeySpalte5, p_Settings.StuecklistenExportTextKeySpalte6}
+        For i As Integer = 0 To combos.Length - 1
+            combos(i).Items.Clear()
+            For Each textKey As String In {"BEZEICHNUNG", "POSITION", "REIHENFOLGE", "ARTIKELNUMMER", "HERSTELLER", "ANZAHL_STK", "BESCHREIBUNG", "EINHEIT"}
+                combos(i).Items.Add(New Galnelio.Controls.ComboBoxItemLanguage(textKey))
+                If textKey = spalten(i) Then combos(i).SelectedIndex = combos(i).Items.Count - 1
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Eine Spalte ohne Wahl lässt ihren gespeicherten Schlüssel.</summary>
+    Private Sub readValuesStuecklisteSpalten(ByVal p_Settings As Galnelio.Settings)
+        If Me.comboStuecklisteSpalte1.SelectedItem IsNot Nothing Then p_Settings.StuecklistenExportTextKeySpalte1 = CType(Me.comboStuecklisteSpalte1.SelectedItem, Galnelio.Controls.ComboBoxItemLanguage).TextKey
+        If Me.comboStuecklisteSpalte2.SelectedItem IsNot Nothing Then p_Settings.StuecklistenExportTextKeySpalte2 = CType(Me.comboStuecklisteSpalte2.SelectedItem, Galnelio.Controls.ComboBoxItemLanguage).TextKey
+        If Me.comboStuecklisteSpalte3.SelectedItem IsNot Nothing Then p_Settings.StuecklistenExportTextKeySpalte3 = CType(Me.comboStuecklisteSpalte3.SelectedItem, Galnelio.Controls.ComboBoxItemLanguage).TextKey
+        If Me.comboStuecklisteSpalte4.SelectedItem IsNot Nothing Then p_Settings.StuecklistenExportTextKeySpalte4 = CType(Me.comboStuecklisteSpalte4.SelectedItem, Galnelio.Controls.ComboBoxItemLanguage).TextKey
+        If Me.comboStuecklisteSpalte5.SelectedItem IsNot Nothing Then p_Settings.StuecklistenExportTextKeySpalte5 = CType(Me.comboStuecklisteSpalte5.SelectedItem, Galnelio.Controls.ComboBoxItemLanguage).TextKey
+        If Me.comboStuecklisteSpalte6.SelectedItem IsNot Nothing Then p_Settings.StuecklistenExportTextKeySpalte6 = CType(Me.comboStuecklisteSpalte6.SelectedItem, Galnelio.Controls.ComboBoxItemLanguage).TextKey
+    End Sub
+
 End Class
