@@ -1391,7 +1391,12 @@ Partial Public Class RoofElemente
     Public Sub buildContextMenuStrangverschaltungPVModul(ByVal p1 As Object)
     End Sub
 
-    Public Sub buildContextMenuStrangverschaltungStrang(ByVal p1 As Object)
+    ''' <summary>
+    ''' Die Eintraege des Strangs im Menue der Strangverschaltung: Kabel sortieren (links, oben) und die Kabel eines
+    ''' Strangs loeschen, die checkContextMenuStrangverschaltung je Ebene zeigt (buildContextMenuStrangverschaltung).
+    ''' </summary>
+    Public Sub buildContextMenuStrangverschaltungStrang(ByVal p_ContextMenu As ContextMenu)
+        Me.buildContextMenuStrangverschaltung(p_ContextMenu)
     End Sub
 
     Public Sub changeKabelColorBySelectionAndCreation()
