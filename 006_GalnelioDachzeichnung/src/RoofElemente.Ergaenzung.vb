@@ -1684,7 +1684,12 @@ Partial Public Class RoofElemente
         Return False
     End Function
 
-    Public Property isStrangVerschaltungActiv As Boolean
+    ''' <summary>True in den Ansichten der Strangverschaltung (Straenge und Verkabelung): dort gilt deren Kontextmenue (getContextMenu).</summary>
+    Public ReadOnly Property isStrangVerschaltungActiv As Boolean
+        Get
+            Return Me.istDachzeichnungStrangverschaltung()
+        End Get
+    End Property
 
     Public Property isVirtuelMode As Boolean
 
@@ -1762,8 +1767,10 @@ Partial Public Class RoofElemente
     End Function
 
     ''' <summary>Passt das Kontextmenue an die neue Ansicht an.</summary>
+    ''' <summary>Nach dem Wechsel der Ansicht: die Eintraege je Ansicht und das Kontextmenue der Zeichnung fuer diese Ansicht (getContextMenu).</summary>
     Public Sub kontextAnpassen()
         Me.AnsichtGeandertUndSetztKontextMenue()
+        Me.ContextMenu = Me.getContextMenu()
     End Sub
 
     Public Sub loescheKabelDesStranges(ByVal p1 As Object, ByVal p2 As Object)

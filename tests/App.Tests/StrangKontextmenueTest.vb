@@ -3,9 +3,9 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Das Kontextmenü der Dachzeichnung in der Kabelansicht der Strangverschaltung (RoofElemente.buildContextMenuStrangverschaltung,
-''' checkContextMenuStrangverschaltung beim Aufklappen): es trägt die Einträge des Strangs (Kabel sortieren, Kabel eines
-''' Strangs löschen), die das Aufklappen je Ebene zeigt oder verbirgt.
+''' Das Kontextmenü der Dachzeichnung in den Ansichten der Strangverschaltung: die Zeichnung zeigt das Menü der
+''' Strangverschaltung (RoofElemente.getContextMenu nach dem Wechsel der Ansicht), und es trägt die Einträge des Strangs
+''' (Kabel sortieren, Kabel eines Strangs löschen), die sein Aufklappen (checkContextMenuStrangverschaltung) je Ebene zeigt oder verbirgt.
 ''' </summary>
 Public Class StrangKontextmenueTest
 
@@ -29,10 +29,12 @@ Public Class StrangKontextmenueTest
                 seite.Roof1.AktiviereAnsichtStrangverschaltung(seite, EventArgs.Empty)
                 Dim zeichnung As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
                 hauptfenster.Stringansicht(Nothing, EventArgs.Empty)
-                hauptfenster.Kabelansicht(Nothing, EventArgs.Empty)
-
+                ' in der Stringansicht zeigt die Zeichnung das Menü der Strangverschaltung, nicht das der Modulebene
                 Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                 Dim menue As ContextMenu = DirectCast(GetType(Galnelio.Dachzeichnung.RoofElemente).GetField("m_StrangverschaltungContextMenu", flags).GetValue(zeichnung), ContextMenu)
+                Assert.Same(menue, zeichnung.ContextMenu)
+
+                hauptfenster.Kabelansicht(Nothing, EventArgs.Empty)
                 GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("checkContextMenuStrangverschaltung", flags).Invoke(zeichnung, New Object() {menue, EventArgs.Empty})
 
                 Dim texte As List(Of String) = menue.MenuItems.Cast(Of MenuItem)().Select(Function(m) m.Text).ToList()
