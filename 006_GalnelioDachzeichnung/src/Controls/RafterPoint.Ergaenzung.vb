@@ -16,6 +16,10 @@ Partial Class RafterPoint
             m_Size = p_Size
             Me.Location = New Point(CInt(p_Position_cm.X), CInt(p_Position_cm.Y))
             Me.Size_cm = New SizeF(p_Size, p_Size)
+            ' Ein frei gesetzter Haken: an keinem Sparren/Balken gefuehrt, positionInCM ist seine Mitte (Left_cm, Top_cm, scaleObject).
+            Me.rafterId = -1
+            Me.roofbeamId = -1
+            Me.positionInCM = New PointF(p_Position_cm.X + p_Size / 2.0F, p_Position_cm.Y + p_Size / 2.0F)
         End Sub
 
     Public Sub initEntsprechendKontextMenü()
