@@ -121,11 +121,15 @@ Partial Public Class UserDachZeichnung
 
             End Select
 
+            ' Das Ergebnis der Statik (markierte Module, Meldungen der Hersteller) in den Statusmonitor.
+            WarnungenAusgeben()
+
         End If
 
         RaiseEvent eventWaitingStatusChanged(False)
 
         inWork = False
+        StatikBerechnungErgebnisFuerStatusMonitor()
     End Sub
 
 End Class
