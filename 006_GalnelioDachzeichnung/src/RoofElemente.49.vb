@@ -87,7 +87,7 @@ Partial Public Class RoofElemente
                 ' For example, start 300 and thickness 80 give a left edge at 260.
                 x_Start = CSng(x_Start - Me.SparrenStaerke_mm / 2)
 
-                For x_X = x_Start To Me.parentRoof.Size.Width Step Me.SparrenAbstand_mm
+                For x_X = x_Start To Me.parentRoof.SizeInCM.Width Step Me.SparrenAbstand_mm
 
                     x_NrSparren = 0
                     If m_ListeDachkonstruktion.Count > 0 Then
@@ -102,7 +102,7 @@ Partial Public Class RoofElemente
                     x_Sparren = New Dachkonstruktion(x_NrSparren, New PointF(x_X, 0), _
                                                      m_ScaleFactor / Me.parentRoof.ScaleFactor, Me, _
                                                      New SizeF(CSng(Me.SparrenStaerke_mm), _
-                                                               Me.parentRoof.Size.Height + Me.Ueberstand_mm), _
+                                                               Me.parentRoof.SizeInCM.Height + Me.Ueberstand_mm), _
                                                      Me.parentRoof.Dachkonstruktion)
 
                     x_Sparren.Sichtbar = True
@@ -110,7 +110,7 @@ Partial Public Class RoofElemente
 
                     ' Only elements lying fully within the roof width are kept. Berechnen runs
                     ' before this check, which reads Left_mm and Right_mm.
-                    If x_Sparren.Left_mm >= 0 AndAlso x_Sparren.Right_mm <= Me.parentRoof.Size.Width Then
+                    If x_Sparren.Left_mm >= 0 AndAlso x_Sparren.Right_mm <= Me.parentRoof.SizeInCM.Width Then
                         m_ListeDachkonstruktion.Add(x_Sparren)
                     End If
 
@@ -119,7 +119,7 @@ Partial Public Class RoofElemente
             Else
 
                 ' Konstruktion waagrecht von unten nach oben zeichnen
-                x_StartY = CSng(Me.parentRoof.Size.Height - Me.SparrenStart_mm)
+                x_StartY = CSng(Me.parentRoof.SizeInCM.Height - Me.SparrenStart_mm)
                 ' Battens are placed from the eaves upwards, so the start is measured from the
                 ' bottom edge. For example, height 5000, start 300 and thickness 40 give 4720.
                 x_StartY = CSng(x_StartY + Me.SparrenStaerke_mm / 2)
@@ -135,7 +135,7 @@ Partial Public Class RoofElemente
                     ' The batten runs the full roof width plus Ueberstand_mm.
                     x_Latte = New Dachkonstruktion(x_NrLatte, New PointF(Me.LattenStart_X / 10, y_Y), _
                                                    m_ScaleFactor / Me.parentRoof.ScaleFactor, Me, _
-                                                   New SizeF(Me.parentRoof.Size.Width + Me.Ueberstand_mm, _
+                                                   New SizeF(Me.parentRoof.SizeInCM.Width + Me.Ueberstand_mm, _
                                                              CSng(Me.SparrenStaerke_mm)), _
                                                    Me.parentRoof.Dachkonstruktion)
 
@@ -159,7 +159,7 @@ Partial Public Class RoofElemente
                 x_StartBlech = CSng(Me.BlechStart_mm)
                 x_StartBlech -= Me.BlechBreite_mm / 2
 
-                For x_XBlech = x_StartBlech To Me.parentRoof.Size.Width Step Me.BlechAbstand_mm
+                For x_XBlech = x_StartBlech To Me.parentRoof.SizeInCM.Width Step Me.BlechAbstand_mm
 
                     x_NrBlech = 0
                     If m_ListeDachkonstruktion.Count > 0 Then
@@ -169,13 +169,13 @@ Partial Public Class RoofElemente
                     x_Blech = New Dachkonstruktion(x_NrBlech, New PointF(x_XBlech, 0), _
                                                    m_ScaleFactor / Me.parentRoof.ScaleFactor, Me, _
                                                    New SizeF(CSng(Me.BlechBreite_mm), _
-                                                             Me.parentRoof.Size.Height + Me.Ueberstand_mm), _
+                                                             Me.parentRoof.SizeInCM.Height + Me.Ueberstand_mm), _
                                                    Galnelio.Typ.Dachkonstruktion.BLECHDACH)
 
                     x_Blech.Sichtbar = True
                     x_Blech.Berechnen()
 
-                    If x_Blech.Left_mm >= 0 AndAlso x_Blech.Right_mm <= Me.parentRoof.Size.Width Then
+                    If x_Blech.Left_mm >= 0 AndAlso x_Blech.Right_mm <= Me.parentRoof.SizeInCM.Width Then
                         m_ListeDachkonstruktion.Add(x_Blech)
                     End If
 

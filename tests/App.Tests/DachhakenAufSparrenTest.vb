@@ -5,7 +5,7 @@ Imports Xunit
 ''' Die Systeme der Hersteller auf dem Pultdach der Seite "Spitzenleistung" (Ziegel, Sparren alle 80 cm): im Schritt "Dachhaken"
 ''' gewählt und OK (ObrotorTest.AufDemDach), Füllen aus dem Kontextmenü (40 Module des 400-W-Moduls), "Statik berechnen". Das Dach legt
 ''' seine Sparren aus Sparrenabstand, -breite und erstem Sparren (RoofElemente.SetDachkonstruktion); die Felder legen ihre 8 Schienen
-''' und setzen die Haken dort, wo die Schienen die 9 Sparren kreuzen (72), mit den Statiktabellen ihrer Haken und Schienentypen.
+''' und setzen die Haken dort, wo die Schienen die Sparren des 12 m breiten Daches kreuzen (15 Sparren, 14 unter den Schienen: 112), mit den Statiktabellen ihrer Haken und Schienentypen.
 ''' </summary>
 Public Class DachhakenAufSparrenTest
 
@@ -24,10 +24,10 @@ Public Class DachhakenAufSparrenTest
     End Sub
 
     Private Shared Sub SchienenUndHaken(ByVal p_Elemente As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung)
-        Assert.Equal(9, p_Elemente.ListeDachkonstruktion.Count)
+        Assert.Equal(15, p_Elemente.ListeDachkonstruktion.Count)
         Assert.Equal(40, p_Elemente.ListePVModule.Count)
         Assert.Equal(8, p_Elemente.ListeSchienen.Count)
-        Assert.Equal(72, p_Elemente.RafterPoints.Count)
+        Assert.Equal(112, p_Elemente.RafterPoints.Count)
     End Sub
 
     <Fact>

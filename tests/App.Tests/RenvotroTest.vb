@@ -23,7 +23,7 @@ Public Class RenvotroTest
 
     ''' <summary>
     ''' Renvotro auf dem Pultdach der Seite (Ziegel, Sparren): das einlagige System mit dem Haken Triton und dem Schienentyp der
-    ''' Schienenliste des Bildschirms; das Füllen legt 40 Module, "Statik berechnen" 8 Schienen und die Haken auf den 9 Sparren (72).
+    ''' Schienenliste des Bildschirms; das Füllen legt 40 Module, "Statik berechnen" 8 Schienen und die Haken auf den Sparren unter den Schienen (112).
     ''' Die Stückliste zeigt die Module, die Mittelklemme, die Zylinderkopfschrauben der Klemmen und die Montageklammern.
     ''' </summary>
     <Fact>
@@ -42,7 +42,7 @@ Public Class RenvotroTest
                     Assert.Equal("Triton", l_System.Befestigungsmittel.Artikelnummer)
                     Assert.NotNull(l_System.Schienentyp)
                     Assert.Equal(8, seite.Roof1.RoofElemente1.ListeSchienen.Count)
-                    Assert.Equal(72, seite.Roof1.RoofElemente1.RafterPoints.Count)
+                    Assert.Equal(112, seite.Roof1.RoofElemente1.RafterPoints.Count)
 
                     hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
                     For Each l_Modul In dach.ListePVModule
