@@ -333,6 +333,15 @@ Partial Public Class RoofElemente
         regionToTest = New Region(region2.GetRegionData())
 
         reg = New Region(region1.GetRegionData())
+        ' libgdiplus rasterises a polygon region over its whole extent and refuses more than 262144 bytes
+        ' (a roof of about 2 m² in mm): both regions are compared at a scale that fits (as in GetRegionOutOfRoof).
+        Using bild As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bild), m As New Matrix()
+            Dim bounds As RectangleF = RectangleF.Union(regionToTest.GetBounds(g), reg.GetBounds(g))
+            Dim scale As Single = CSng(Math.Min(1.0, Math.Sqrt(2000000.0 / Math.Max(1.0, bounds.Right * bounds.Bottom))))
+            m.Scale(scale, scale)
+            regionToTest.Transform(m)
+            reg.Transform(m)
+        End Using
         ' region1 lies inside region2 exactly when region1 minus its overlap with region2 is
         ' empty. An empty region1 therefore always returns True.
         regionToTest.Intersect(reg)

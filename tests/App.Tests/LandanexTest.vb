@@ -138,4 +138,20 @@ Public Class LandanexTest
         Assert.Equal(8, GestellsystemHerstellerTest.Lege(basis, bedarf, False, True).Count)
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Flex Ost-West, das Vorgabesystem des Flachdachs (12 m x 8 m): das Füllen prüft jede Einheit gegen die
+    ''' Dachregion in mm (RoofElemente.IsRegionInRegion, das libgdiplus verkleinert rechnen lässt) und legt ihre Module; der
+    ''' Rückgängig-Schritt danach findet zu jedem Modul der Einheit seine Daten (deren Ecken aus seiner Lage auf dem Dach).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Flex_OstWest_legt_Module_aufs_Flachdach()
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.LANDANEX)(True, Sub(dialog)
+                                                                           End Sub,
+            Sub(hauptfenster, seite, dach)
+                Assert.IsType(Of LANDANEX.Gestellsystem.FlexOstWestAufstaenderung)(dach.Gestellsystem)
+                GetType(RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                Assert.NotEmpty(seite.Roof1.RoofElemente1.ListePVModule)
+            End Sub)
+    End Sub
+
 End Class

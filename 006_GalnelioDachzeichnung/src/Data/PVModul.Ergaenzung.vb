@@ -10,9 +10,22 @@ Partial Class PVModul
 
     ''' <summary>The data of a drawn PVModul: its corners in m from the drawing's lower left (p_minX_mm, p_maxY_mm) and its orientation.</summary>
     Public Sub New(ByVal p_Control As Controls.PVModul, ByVal p_minX_mm As Decimal, ByVal p_maxY_mm As Decimal)
-        MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(p_Control, p_minX_mm, p_maxY_mm))
+        MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusModul_m(p_Control, p_minX_mm, p_maxY_mm))
         Me.Hochkant = p_Control.Hochkant
     End Sub
+
+    ''' <summary>
+    ''' The corners of a drawn module from its position on the roof in mm (PositionInMM and sizeInMM, as
+    ''' RoofElemente.getEckpunkte reads them); its Location is its place in the scaled picture.
+    ''' </summary>
+    Private Shared Function EckpunkteAusModul_m(ByVal p_Control As Controls.PVModul, ByVal p_minX_mm As Decimal, ByVal p_maxY_mm As Decimal) As System.Collections.Generic.List(Of PointF)
+        Dim links As Single = CSng((p_Control.PositionInMM.X - p_minX_mm) / 1000)
+        Dim rechts As Single = CSng((p_Control.PositionInMM.X + p_Control.sizeInMM.Width - p_minX_mm) / 1000)
+        Dim oben As Single = CSng((p_maxY_mm - p_Control.PositionInMM.Y) / 1000)
+        Dim unten As Single = CSng((p_maxY_mm - p_Control.PositionInMM.Y - p_Control.sizeInMM.Height) / 1000)
+        Return New System.Collections.Generic.List(Of PointF) From {
+            New PointF(links, unten), New PointF(rechts, unten), New PointF(rechts, oben), New PointF(links, oben)}
+    End Function
 
     Protected Const c_XML_ELEMENT_BALLASTIERUNG As String = "Ballastierung"
     Protected Const c_XML_ELEMENT_BALLASTIERUNG_ZWEITERWERT As String = "BallastierungZweiterWert"
