@@ -20,6 +20,8 @@ Partial Class RafterPoint
             Me.rafterId = -1
             Me.roofbeamId = -1
             Me.positionInCM = New PointF(p_Position_cm.X + p_Size / 2.0F, p_Position_cm.Y + p_Size / 2.0F)
+            ' Lage und Groesse im Massstab der Zeichnung, wie beim Zoomen (scaleObject), wie die Schienen.
+            Me.scaleObject(p_Massstab, p_Massstab, 0, 0)
         End Sub
 
     Public Sub initEntsprechendKontextMenü()

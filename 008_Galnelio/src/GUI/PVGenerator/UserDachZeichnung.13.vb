@@ -92,7 +92,7 @@ Partial Public Class UserDachZeichnung
             ' Ballast and free area are shown together only when the system has a MaxAuflast above
             ' zero and some ballast was summed. Otherwise the free area is shown alone if it is
             ' positive. When both are zero, no total message is shown.
-            If TryCast(p_dz.Gestell, PVscout.BaseGestellsystem.Obrotor).MaxAuflast > 0 AndAlso v_summeAuflast > 0 Then
+            If TryCast(p_dz.BaseGestellsystem, PVscout.BaseGestellsystem.Obrotor).MaxAuflast > 0 AndAlso v_summeAuflast > 0 Then
                 getFromMainFrame.zeigeWarning(New Objekt(String.Format(getText(""), v_summeAuflast, v_summeFreiflaeche),
                                                          Galnelio.Controls.StatusMonitor.Farbe.OK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS))
             ElseIf v_summeFreiflaeche > 0 Then
