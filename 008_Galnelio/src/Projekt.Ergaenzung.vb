@@ -108,7 +108,7 @@ Partial Public Class Projekt
     Public Property BackgroundWorker_Auslegung As System.ComponentModel.BackgroundWorker
 
     ''' <summary>Die Kombinationen der manuellen Nachverschaltung und der Speicherauswahl.</summary>
-    Public Property ManuelleKombinationen As Galnelio.Auslegung.Kombination.DataList
+    Public Property ManuelleKombinationen As New Galnelio.Auslegung.Kombination.DataList
     Public Property PvSpeicherKombinationen As Galnelio.Auslegung.Kombination.DataList
     Public Property NachverschaltungKombinationLISTE As Galnelio.Auslegung.Kombination.DataList
     Public Property NachverschaltungKombination As Galnelio.Auslegung.Kombination.Data

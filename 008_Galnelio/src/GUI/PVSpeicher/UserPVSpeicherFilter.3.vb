@@ -22,6 +22,7 @@ Partial Public Class UserPVSpeicherFilter
     Private Sub initBackgroundworker()
         Me.m_PVSpeicherBackgroundworker = New System.ComponentModel.BackgroundWorker()
         Me.m_PVSpeicherBackgroundworker.WorkerReportsProgress = True
+        Me.m_PVSpeicherBackgroundworker.WorkerSupportsCancellation = True
         AddHandler Me.m_PVSpeicherBackgroundworker.DoWork, AddressOf PVSpeicherBackgroundworker_DoWork
         AddHandler Me.m_PVSpeicherBackgroundworker.RunWorkerCompleted, AddressOf PVSpeicherBackgroundworker_RunWorkerCompleted
     End Sub

@@ -133,6 +133,8 @@ Partial Public Class UserPVSpeicherFilter
    e As System.ComponentModel.RunWorkerCompletedEventArgs)
 
         ladezustand(Me, False)
+        ' Ein Fehler der Berechnung wird gemeldet wie die übrigen Meldungen der Seite.
+        If e.Error IsNot Nothing Then ModMsgBox.MsgBox(e.Error.Message, MsgBoxStyle.OkOnly, "", 0UI, 0US, 0)
 
         ' If there is no success or the run was cancelled, the partly filled results are dropped.
         If m_ErfolgreicheAuslegung AndAlso Not e.Cancelled Then
