@@ -20,6 +20,57 @@ Public Class SpeicherergebnisTest
     ''' </summary>
     <Fact>
     Public Sub Zwei_Speicher_fuer_den_Entwurf_und_den_Verbrauch()
+        imEntwurf(
+            Sub(hauptfenster As FrmMain)
+                Dim klein = rechne(hauptfenster, 3000D)
+                Dim gross = rechne(hauptfenster, 6000D)
+
+                Assert.Equal({"SP-10", "SP-5"}, klein.Keys.OrderBy(Function(k) k).ToArray())
+                Assert.Equal({"SP-10", "SP-5"}, gross.Keys.OrderBy(Function(k) k).ToArray())
+                For Each k In klein.Values.Concat(gross.Values)
+                    Assert.InRange(k.Item1, 0.01, 0.99)
+                    Assert.InRange(k.Item2, 0.01, 0.99)
+                Next
+                Assert.True(klein("SP-10").Item1 > klein("SP-5").Item1)
+                Assert.True(gross("SP-5").Item1 > klein("SP-5").Item1)
+                Assert.True(gross("SP-5").Item2 < klein("SP-5").Item2)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Nach Berechnen zeigen die Seiten die Ergebnisse des Entwurfs: Solarspeicher Ergebnis den Eigenverbrauch der
+    ''' gewählten Kombination (vorher scheiterte das Zeichnen ihrer Verschaltungen an Zeilen der Größe 0 x 0, die Seite blieb
+    ''' leer und verborgen), die Alternativen (Schritt Modulauswahl) je Speicher eine Zeile mit Eigenverbrauch und Autarkie
+    ''' in Prozent (vorher füllte niemand die Liste).
+    ''' </summary>
+    <Fact>
+    Public Sub Ergebnis_und_Alternativen_zeigen_jeden_Speicher()
+        imEntwurf(
+            Sub(hauptfenster As FrmMain)
+                rechne(hauptfenster, 4000D)
+
+                hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+                Dim ergebnis As GUI.PVSpeicher.UserPVSpeicherErgebnis = CType(hauptfenster.AktivesModul, GUI.PVSpeicher.UserPVSpeicherErgebnis)
+                Dim eigenverbrauch As Control = CType(GetType(GUI.PVSpeicher.UserPVSpeicherErgebnis).GetField("_labEigenverbrauch", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ergebnis), Control)
+                Assert.Equal(CType(ModPVscout.g_projekt.Kombination(0), Kombination.Data).EigenverbrauchsQuote_Absolut, CDbl(eigenverbrauch.Text), 4)
+
+                hauptfenster.ShowUserCtrl("PVSpeicher", False)
+                Dim alternativen As GUI.PVSpeicher.UserPVSpeicherAlternativen = CType(hauptfenster.AktivesModul, GUI.PVSpeicher.UserPVSpeicherAlternativen)
+                Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), ListView)
+                Dim ergebnisse = ModPVscout.g_projekt.AkkuKombinationen.getKombinationen()
+                Assert.Equal(2, liste.Items.Count)
+                For i As Integer = 0 To 1
+                    Assert.Equal((ergebnisse(i).EigenverbrauchsQuote_Absolut * 100).ToString("0"), liste.Items(i).SubItems(4).Text)
+                    Assert.Equal((ergebnisse(i).AutakieGrad_Absolut * 100).ToString("0"), liste.Items(i).SubItems(5).Text)
+                Next
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Der geplante Entwurf mit den mitgelieferten Speichern und Lastprofilen, einem von Hand eingegebenen Standort bei Berlin
+    ''' und dem Haushaltsprofil (Datenjahr 2010) als Lastgang des Verbrauchs; dann prüft p_Pruefe mit dem Hauptfenster.
+    ''' </summary>
+    Private Shared Sub imEntwurf(ByVal p_Pruefe As Action(Of FrmMain))
         Dim akku As FieldInfo = GetType(ModPVscout).GetField("Database_Akku", c_Flags)
         Dim lastgaenge As FieldInfo = GetType(ModPVscout).GetField("Database_Lastgaenge", c_Flags)
         AuslegungStartenTest.plane(False,
@@ -37,19 +88,7 @@ Public Class SpeicherergebnisTest
                     ModPVscout.g_projekt.Lastgangtyp = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString()
                     ModPVscout.g_projekt.LastprofilDaten = profil.ToString()
                     ModPVscout.g_projekt.Lastprofil_Datenjahr = "2010"
-
-                    Dim klein = rechne(hauptfenster, 3000D)
-                    Dim gross = rechne(hauptfenster, 6000D)
-
-                    Assert.Equal({"SP-10", "SP-5"}, klein.Keys.OrderBy(Function(k) k).ToArray())
-                    Assert.Equal({"SP-10", "SP-5"}, gross.Keys.OrderBy(Function(k) k).ToArray())
-                    For Each k In klein.Values.Concat(gross.Values)
-                        Assert.InRange(k.Item1, 0.01, 0.99)
-                        Assert.InRange(k.Item2, 0.01, 0.99)
-                    Next
-                    Assert.True(klein("SP-10").Item1 > klein("SP-5").Item1)
-                    Assert.True(gross("SP-5").Item1 > klein("SP-5").Item1)
-                    Assert.True(gross("SP-5").Item2 < klein("SP-5").Item2)
+                    p_Pruefe(hauptfenster)
                 Finally
                     akku.SetValue(Nothing, Nothing)
                     lastgaenge.SetValue(Nothing, Nothing)
@@ -59,7 +98,8 @@ Public Class SpeicherergebnisTest
 
     ''' <summary>
     ''' Der Jahresverbrauch p_Verbrauch_kWh, die Filterseite mit allen Speichern angehakt, Berechnen: die Ergebnisse des Projekts
-    ''' (Speicher, Eigenverbrauch, Autarkie).
+    ''' (Speicher, Eigenverbrauch, Autarkie). Die Berechnung endet ohne Fehler (vorher warf sie an ihrem Ende: CancelAsync
+    ''' ohne WorkerSupportsCancellation, die manuellen Kombinationen eines neuen Projekts Nothing).
     ''' </summary>
     Private Shared Function rechne(ByVal p_Hauptfenster As FrmMain, ByVal p_Verbrauch_kWh As Decimal) As Dictionary(Of String, Tuple(Of Double, Double))
         ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = p_Verbrauch_kWh
@@ -75,6 +115,8 @@ Public Class SpeicherergebnisTest
         Assert.Equal(2, liste.Items.Count)
         Dim knopf As Control = CType(GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetField("_btn_AkkuBerechnen", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(seite), Control)
         Dim worker As FieldInfo = GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetField("m_PVSpeicherBackgroundworker", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim fehler As Exception = Nothing
+        AddHandler CType(worker.GetValue(seite), System.ComponentModel.BackgroundWorker).RunWorkerCompleted, Sub(sender, e) fehler = e.Error
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(knopf, {EventArgs.Empty})
         Dim ende As Date = Date.Now.AddSeconds(60)
         Do While CType(worker.GetValue(seite), System.ComponentModel.BackgroundWorker).IsBusy AndAlso Date.Now < ende
@@ -82,6 +124,7 @@ Public Class SpeicherergebnisTest
             Threading.Thread.Sleep(20)
         Loop
         Application.DoEvents()
+        Assert.Null(fehler)
         Return ModPVscout.g_projekt.AkkuKombinationen.getKombinationen().ToDictionary(Function(k) k.PVSpeicher.Artikelnummer, Function(k) Tuple.Create(k.EigenverbrauchsQuote_Absolut, k.AutakieGrad_Absolut))
     End Function
 

@@ -73,6 +73,7 @@ Partial Public Class UserPVSpeicherAlternativen
         ' rebuilt. With no handler attached, nothing is written.
         RaiseEvent schreibeProjektWerteAufDieGui(Me, AddressOf schreibeWerteAufGui)
         Me.initListView()
+        Me.erstelleLvListe()
         ' The view is enabled only after the columns are rebuilt, so no clicks reach a half-built
         ' list.
         Me.Enabled = True

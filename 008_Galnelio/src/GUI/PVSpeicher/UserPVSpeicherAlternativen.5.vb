@@ -103,6 +103,7 @@ Partial Public Class UserPVSpeicherAlternativen
 
         End If
 
+        Me.zeichneDieGeschriebenenWerte()
     End Sub
 
     Protected Overrides Sub zeichneDieGeschriebenenWerte()

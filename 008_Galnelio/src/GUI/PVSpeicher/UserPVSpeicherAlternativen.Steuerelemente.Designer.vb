@@ -12,7 +12,7 @@ Partial Public Class UserPVSpeicherAlternativen
     End Sub
 
     Private Sub InitializeSteuerelemente()
-        Me.lvListe = New Galnelio.Controls.ListView() With {.Name = "lvListe", .Location = New System.Drawing.Point(8, 8)}
+        Me.lvListe = New Galnelio.Controls.ListView() With {.Name = "lvListe", .Location = New System.Drawing.Point(8, 8), .Size = New System.Drawing.Size(850, 160), .View = System.Windows.Forms.View.Details, .FullRowSelect = True}
         Me.butDetailsAnzeigen = New Galnelio.Controls.ButtonLanguage() With {.Name = "butDetailsAnzeigen", .Location = New System.Drawing.Point(8, 36)}
         Me.butAuslegungUebernehmen = New Galnelio.Controls.ButtonLanguage() With {.Name = "butAuslegungUebernehmen", .Location = New System.Drawing.Point(8, 64)}
         Me.butLast = New Galnelio.Controls.ButtonLanguage() With {.Name = "butLast", .Location = New System.Drawing.Point(8, 92)}
@@ -20,10 +20,13 @@ Partial Public Class UserPVSpeicherAlternativen
         Me.butUebersichtAnzeigen = New Galnelio.Controls.ButtonLanguage() With {.Name = "butUebersichtAnzeigen", .Location = New System.Drawing.Point(8, 148)}
         Me.grpUebersicht = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpUebersicht", .Location = New System.Drawing.Point(8, 176)}
         Me.ListView2 = New Galnelio.Controls.ListView() With {.Name = "ListView2", .Visible = False}
-        Me.liv_Results_WithBat = New Galnelio.Controls.ListView() With {.Name = "liv_Results_WithBat", .Visible = False}
+        ' Die Ergebnisliste mit Speicher (erstelleLvListe) ist die Liste der Seite (ihre Spalten: initListView).
+        Me.liv_Results_WithBat = Me.lvListe
         For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lvListe, Me.butDetailsAnzeigen, Me.butAuslegungUebernehmen, Me.butLast, Me.butNext, Me.butUebersichtAnzeigen, Me.grpUebersicht, Me.ListView2, Me.liv_Results_WithBat}
             Me.Controls.Add(ctrl)
         Next
+        ' Die Liste liegt über der Anordnung des Designers der Ergebnisseite.
+        Me.lvListe.BringToFront()
     End Sub
 
 End Class

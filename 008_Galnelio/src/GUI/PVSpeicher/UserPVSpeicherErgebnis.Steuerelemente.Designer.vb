@@ -29,6 +29,10 @@ Partial Public Class UserPVSpeicherErgebnis
     Public Sub New()
         InitializeComponent()
         InitializeSteuerelemente()
+        ' Die Verschaltungen stehen in Zeilen der Größe, die ihr Designer ihnen gibt (UserAuslegungItem 700 x 225), wie in
+        ' der Auslegung; ungesetzt (0 x 0) scheitert das Zeichnen ihrer Bilder.
+        m_item_sizeX = 700
+        m_item_sizeY = 225
     End Sub
 
     Private Sub InitializeSteuerelemente()
