@@ -41,7 +41,7 @@ Public Class SpeicherergebnisTest
     ''' Nach Berechnen zeigen die Seiten die Ergebnisse des Entwurfs: Solarspeicher Ergebnis den Eigenverbrauch der
     ''' gewählten Kombination (vorher scheiterte das Zeichnen ihrer Verschaltungen an Zeilen der Größe 0 x 0, die Seite blieb
     ''' leer und verborgen), die Alternativen (Schritt Modulauswahl) je Speicher eine Zeile mit Eigenverbrauch und Autarkie
-    ''' in Prozent (vorher füllte niemand die Liste).
+    ''' in Prozent (vorher füllte niemand die Liste), und ihr Knopf öffnet die Verbrauchsübersicht der Zeile.
     ''' </summary>
     <Fact>
     Public Sub Ergebnis_und_Alternativen_zeigen_jeden_Speicher()
@@ -63,6 +63,15 @@ Public Class SpeicherergebnisTest
                     Assert.Equal((ergebnisse(i).EigenverbrauchsQuote_Absolut * 100).ToString("0"), liste.Items(i).SubItems(4).Text)
                     Assert.Equal((ergebnisse(i).AutakieGrad_Absolut * 100).ToString("0"), liste.Items(i).SubItems(5).Text)
                 Next
+
+                ' Der Knopf "mit Speicher" der zweiten Zeile öffnet deren Verbrauchsübersicht (vorher hieß er nicht nach seiner
+                ' Zeile, die Umwandlung seines Namens warf und beendete das Programm).
+                Dim knopf As Control = liste.Controls.Cast(Of Control)().First(Function(c) "MitAkku_2".Equals(c.Tag))
+                GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetMethod("ButtonDetailsMitAkku_Clicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(alternativen, {knopf, EventArgs.Empty})
+                Using info As FrmPvSpeicherVerbrauchInfo = CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("m_frmDialogVerbrauchInfoMAkku", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), FrmPvSpeicherVerbrauchInfo)
+                    Assert.True(info.Visible)
+                    Assert.InRange(CDbl(info.labAutarkiegrad.TextValue), ergebnisse(1).AutakieGrad_Absolut * 100 - 0.01, ergebnisse(1).AutakieGrad_Absolut * 100 + 0.01)
+                End Using
             End Sub)
     End Sub
 

@@ -170,6 +170,7 @@ Partial Class UserPVSpeicherAlternativen
             ' late-bound; a button named "2" opens item 1. Any earlier with-battery dialog is
             ' disposed first, so only one stays open.
             Me.m_frmDialogVerbrauchInfoMAkku = New FrmPvSpeicherVerbrauchInfo(m_KombinationMitAkkuList.Item(sender.Name - 1), True, Me.FindForm)
+            Me.m_frmDialogVerbrauchInfoMAkku.Show()
         End If
 
     End Sub
@@ -185,6 +186,7 @@ Partial Class UserPVSpeicherAlternativen
                 ' Same as with battery: the name gives the 1-based number, and the previous
                 ' without-battery dialog is disposed first.
                 Me.m_frmDialogVerbrauchInfoOAkku = New FrmPvSpeicherVerbrauchInfo(m_KombinationMitAkkuList.Item(sender.Name - 1), False, Me.FindForm)
+                Me.m_frmDialogVerbrauchInfoOAkku.Show()
             End If
         End If
     End Sub

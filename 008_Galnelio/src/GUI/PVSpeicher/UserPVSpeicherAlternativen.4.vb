@@ -190,7 +190,7 @@ Partial Public Class UserPVSpeicherAlternativen
         btn = New ButtonLanguage()
         btn.Tag = "MitAkku_" & CStr(p_Index)
         btn.ImageResourceName = "ShowCombination16"
-        btn.Name = "btnDetailsMitAkku"
+        btn.Name = CStr(p_Index)
         btn.Size = New Size(27, 22)
         AddHandler btn.Click, AddressOf Me.ButtonDetailsMitAkku_Clicked
         Return btn
@@ -206,7 +206,7 @@ Partial Public Class UserPVSpeicherAlternativen
         btn = New ButtonLanguage()
         btn.Tag = "OhneAkku_" & CStr(p_Index)
         btn.ImageResourceName = "ShowCombination16"
-        btn.Name = "btnDetailsOhneAkku"
+        btn.Name = CStr(p_Index)
         btn.Size = New Size(27, 22)
         AddHandler btn.Click, AddressOf Me.ButtonDetailsOhneAkku_Clicked
 

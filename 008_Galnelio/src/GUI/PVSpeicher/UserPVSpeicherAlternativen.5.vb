@@ -18,6 +18,7 @@ Partial Public Class UserPVSpeicherAlternativen
             ' The index suffix keeps each detail button's name unique, while all share one click
             ' handler.
             .Name = "butDetailsVerbrauch" & CStr(p_Index)
+            .Tag = "Verbrauch_" & CStr(p_Index)
 
             .TextKey = "'...'"
 
