@@ -76,6 +76,40 @@ Public Class SpeicherergebnisTest
     End Sub
 
     ''' <summary>
+    ''' Endet die Berechnung mit einem Fehler, meldet die Filterseite ihn in einem Meldungsfenster (vorher übersah
+    ''' RunWorkerCompleted e.Error, und der Anwender sah nichts).
+    ''' </summary>
+    <Fact>
+    Public Sub Ein_Fehler_der_Berechnung_wird_gemeldet()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            Using seite As New GUI.PVSpeicher.UserPVSpeicherFilter()
+                Dim gemeldet As New List(Of String)
+                Using l_Timer As New Timer With {.Interval = 200}
+                    AddHandler l_Timer.Tick, Sub()
+                                                 Dim hinweis As Form = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "FrmMsgBox")
+                                                 If hinweis Is Nothing Then Return
+                                                 sammle(hinweis, gemeldet)
+                                                 hinweis.Close()
+                                             End Sub
+                    l_Timer.Start()
+                    GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetMethod("PVSpeicherBackgroundworker_RunWorkerCompleted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite,
+                        {seite, New System.ComponentModel.RunWorkerCompletedEventArgs(Nothing, New InvalidOperationException("Speicherfehler"), False)})
+                End Using
+                Assert.Contains(gemeldet, Function(t) t.Contains("Speicherfehler"))
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>Die Texte von p_Control und allen seinen Steuerelementen.</summary>
+    Private Shared Sub sammle(ByVal p_Control As Control, ByVal p_Texte As List(Of String))
+        p_Texte.Add(p_Control.Text)
+        For Each c As Control In p_Control.Controls
+            sammle(c, p_Texte)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Der geplante Entwurf mit den mitgelieferten Speichern und Lastprofilen, einem von Hand eingegebenen Standort bei Berlin
     ''' und dem Haushaltsprofil (Datenjahr 2010) als Lastgang des Verbrauchs; dann prüft p_Pruefe mit dem Hauptfenster.
     ''' </summary>
