@@ -102,7 +102,11 @@ Partial Public Class RoofElemente
     ''' text is not overwritten.
     ''' </summary>
     Sub setToolTipText(p_text As String)
-        If Not (ShowMassstab OrElse m_MausAufspannungsModus = enumMausAufspannenModus.MassNehmen) Then
+        If String.IsNullOrEmpty(p_text) Then
+            ' Without text no tooltip (as on Windows): Mono showed an empty tooltip window under the mouse, whose
+            ' appearance moved the drawing's mouse again, so every update of the drawing showed it anew.
+            ToolTipRoofElement.Hide(Me)
+        ElseIf Not (ShowMassstab OrElse m_MausAufspannungsModus = enumMausAufspannenModus.MassNehmen) Then
             ToolTipRoofElement.Show(p_text, Me)
         End If
     End Sub

@@ -16,7 +16,12 @@ Partial Public Class RoofElemente
         Return p_Region
     End Function
 
+    ''' <summary>Mit Strg aufgespannt: auch die Hindernisse im Markierungsrechteck kommen zur Auswahl.</summary>
     Public Sub AddToSelection()
+        For Each objekt As Controls.Dachobjekt In m_ListeStoerObjekte
+            If m_MarkRectAngleF.IntersectsWith(New RectangleF(objekt.Left, objekt.Top, objekt.Width, objekt.Height)) Then objekt.Selected = True
+        Next
+        Me.UpdateRoofElemente()
     End Sub
 
 
@@ -240,17 +245,22 @@ Partial Public Class RoofElemente
 
 
 
+    ''' <summary>Ohne geschlossenen Umriss (eine einzelne Dachkante) hat das Dach keine Flaeche.</summary>
     Public Sub ClearRoof()
+        Me.ClearRoofShape()
     End Sub
 
-    Public Function CopyMakierterModulToClipBoard() As Object
-        Return Nothing
-    End Function
+    ''' <summary>Kopiert die markierten Module (oder das markierte Hindernis) in die Zwischenablage der Zeichnung.</summary>
+    Public Sub CopyMakierterModulToClipBoard()
+        Me.copySelection()
+    End Sub
 
 
-    Public Function CutMakierterModulToClipBoard() As Object
-        Return Nothing
-    End Function
+    ''' <summary>Schneidet die markierten Module aus: Kopien kommen in die Zwischenablage, die Module werden entfernt.</summary>
+    Public Sub CutMakierterModulToClipBoard()
+        Me.setzeTemporaerePVModuleListe()
+        Me.DeleteAllSelectedModule()
+    End Sub
 
     ''' <summary>Die Daten der Dachzeichnung (DatenZeichnung des Daches).</summary>
     Public ReadOnly Property DachDaten As Data.Dachzeichnung
@@ -484,8 +494,21 @@ Partial Public Class RoofElemente
 
 
 
+    ''' <summary>
+    ''' Die gesperrte Flaeche in mm, wie die Lage der Module (LocationInMM, von oben links): die Hindernisse auf dem Dach,
+    ''' ihre Umrisse in Pixeln (GetRealRegion) ohne den Versatz der Zeichnung und durch den Massstab; Nothing ohne Hindernis.
+    ''' </summary>
     Public Function GetSperrRegion() As Region
-        Return Nothing
+        If m_ListeStoerObjekte.Count = 0 Then Return Nothing
+        Dim sperre As New Region(Rectangle.Empty)
+        For Each objekt As Controls.Dachobjekt In m_ListeStoerObjekte
+            sperre.Union(objekt.GetRealRegion(-m_OffsetXTemp_cm, -m_OffsetYTemp_cm))
+        Next
+        Using inMm As New System.Drawing.Drawing2D.Matrix()
+            inMm.Scale(10 / Me.ScaleFactor, 10 / Me.ScaleFactor)
+            sperre.Transform(inMm)
+        End Using
+        Return sperre
     End Function
 
 
@@ -561,8 +584,13 @@ Partial Public Class RoofElemente
     Public Property IstKontextMenuGeteilt As Boolean
 
 
-    Public Function IstModulPositionGueltig(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object, ByVal p5 As Object) As Boolean
-        Return False
+    ''' <summary>
+    ''' True, wenn der Bereich frei ist und das Modul ganz in der gueltigen Flaeche liegt, auf keinem Hindernis und
+    ''' keinem anderen Modul (die belegte Flaeche p_BelegteRegion ist in Pixeln, HasModulOn prueft die Module).
+    ''' </summary>
+    Public Function IstModulPositionGueltig(ByVal p_BereichFrei As Boolean, ByVal p_PruefungUebersprungen As Boolean, ByVal p_Modul As Controls.PVModul, ByVal p_BelegteRegion As Region, ByVal p_GueltigerBereich As Region) As Boolean
+        If p_Modul Is Nothing OrElse Not p_BereichFrei Then Return False
+        Return Me.PruefeModulPosition(Nothing, Nothing, p_Modul, Me.GetSperrRegion(), p_GueltigerBereich)
     End Function
 
     Public Property KabelBreite As Single
@@ -625,7 +653,11 @@ Partial Public Class RoofElemente
     Public Sub MarkiereKabel(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
+    ''' <summary>Entfernt das Markierungsrechteck und den markierten Bereich.</summary>
     Public Sub MarkierungEntfernen()
+        m_MarkRectAngleF = RectangleF.Empty
+        Me.markierterBereich = RectangleF.Empty
+        Me.Invalidate()
     End Sub
 
     Public Property MarkierungsLayer As Object
@@ -706,8 +738,9 @@ Partial Public Class RoofElemente
     End Function
 
 
+    ''' <summary>True, wenn das Dach gesperrt ist und keine Module platziert werden.</summary>
     Public Function ModulplatzierungGesperrt() As Boolean
-        Return False
+        Return Me.gesperrt
     End Function
 
     ''' <summary>Die Ebene der Zeichnung, nach der Maus und Anschlussdosen fragen: der Dachmodus.</summary>
@@ -892,7 +925,10 @@ Partial Public Class RoofElemente
 
 
 
+    ''' <summary>Hebt die Auswahl der Module, Punkte, Konstruktionen und Hindernisse auf.</summary>
     Public Sub ResetSelection(Optional ByVal p1 As Object = Nothing)
+        Me.DeselectAll()
+        Me.DeselectAllPVDisturbobjects()
     End Sub
 
     Public Sub ResetStatikErgebnis()
@@ -909,16 +945,21 @@ Partial Public Class RoofElemente
 
 
 
-    Public Sub RoofElemente_DoubleClick(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Die Maus auf der Zeichenflaeche (und ihrem Rand): die Behandlung der Bildebene des Daches.</summary>
+    Public Sub RoofElemente_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.DoubleClick
+        Me.pictureBoxRoof_DoubleClick(sender, e)
     End Sub
 
-    Public Sub RoofElemente_MouseDown(ByVal p1 As Object, ByVal p2 As Object)
+    Public Sub RoofElemente_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseDown
+        Me.pictureBoxRoof_MouseDown(sender, e)
     End Sub
 
-    Public Sub RoofElemente_MouseMove(ByVal p1 As Object, ByVal p2 As Object)
+    Public Sub RoofElemente_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseMove
+        Me.pictureBoxRoof_MouseMove(sender, e)
     End Sub
 
-    Public Sub RoofElemente_MouseUp(ByVal p1 As Object, ByVal p2 As Object)
+    Public Sub RoofElemente_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseUp
+        Me.pictureBoxRoof_MouseUp(sender, e)
     End Sub
 
     Public Property RoofPointPositionRel As Object
@@ -982,7 +1023,9 @@ Partial Public Class RoofElemente
 
     Public Property SelectedModulID As Integer
 
-    Public Sub SelectedModulShiftEnd(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Nach dem Verschieben der ausgewaehlten Module (um cm): die Zeichnung zeigt sie an der neuen Stelle.</summary>
+    Public Sub SelectedModulShiftEnd(ByVal p_VersatzX_cm As Object, ByVal p_VersatzY_cm As Object)
+        Me.UpdateRoofElemente()
     End Sub
 
     Public Property SelectedRoofPoints As PointF()
@@ -1020,9 +1063,15 @@ Partial Public Class RoofElemente
     Public Sub ShowModulFields()
     End Sub
 
-    Public Function ShowModulverschiebung(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
-    End Function
+    ''' <summary>Zeigt die ausgewaehlten Module, um den Versatz (Pixel) verschoben, als Rahmen auf der Zeichenebene.</summary>
+    Public Sub ShowModulverschiebung(ByVal p_VersatzX As Single, ByVal p_VersatzY As Single)
+        Me.Zeichenebene.Refresh()
+        Using grafik As Graphics = Me.Zeichenebene.CreateGraphics()
+            For Each modul As Controls.PVModul In m_ListePVModule
+                If modul.Selected Then grafik.DrawRectangle(m_penMarkierung, CSng(modul.Left + p_VersatzX), CSng(modul.Top + p_VersatzY), modul.Width, modul.Height)
+            Next
+        End Using
+    End Sub
 
     Public Sub ShowRoofpointShift(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -1262,7 +1311,9 @@ Partial Public Class RoofElemente
     End Sub
 
 
+    ''' <summary>Vor dem Verschieben der Module: die Markierung des Ziehens verschwindet.</summary>
     Public Sub VorVerschieben()
+        Me.MarkierungEntfernen()
     End Sub
 
 
@@ -1273,7 +1324,15 @@ Partial Public Class RoofElemente
     ''' <summary>Bildebene Zeichenebene, bei Bedarf angelegt.</summary>
     Public Property Zeichenebene As Bildebene
         Get
-            If m_Zeichenebene Is Nothing Then m_Zeichenebene = New Bildebene(Me) : Me.Controls.Add(m_Zeichenebene) : m_Zeichenebene.BringToFront()
+            If m_Zeichenebene Is Nothing Then
+                m_Zeichenebene = New Bildebene(Me) : Me.Controls.Add(m_Zeichenebene) : m_Zeichenebene.BringToFront()
+                ' Die Ebene liegt ueber der ganzen Zeichenflaeche: ihre Maus geht an die der Flaeche.
+                AddHandler m_Zeichenebene.MouseDown, AddressOf Me.RoofElemente_MouseDown
+                AddHandler m_Zeichenebene.MouseMove, AddressOf Me.RoofElemente_MouseMove
+                AddHandler m_Zeichenebene.MouseUp, AddressOf Me.RoofElemente_MouseUp
+                AddHandler m_Zeichenebene.DoubleClick, AddressOf Me.RoofElemente_DoubleClick
+                AddHandler m_Zeichenebene.Click, AddressOf Me.pictureBoxRoof_Click
+            End If
             Return m_Zeichenebene
         End Get
         Set(ByVal value As Bildebene)
@@ -1283,7 +1342,19 @@ Partial Public Class RoofElemente
 
     Public Property Zeichenflaeche As Object
 
-    Public Sub ZeichneAufspannrahmen(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>
+    ''' Der Rahmen, den die Maus vom Anfang (m_MarkStartpoint) um Hoehe und Breite (Pixel, auch negativ) aufspannt:
+    ''' beim Auswaehlen wird er das Markierungsrechteck, gezeichnet auf der Zeichenebene (die ueber der Flaeche liegt;
+    ''' DrawMarkWindow malt auf die verdeckte Flaeche ueber das Bild von pictureBoxRoof, das keines hat).
+    ''' </summary>
+    Public Sub ZeichneAufspannrahmen(ByVal p_Hoehe As Integer, ByVal p_Breite As Integer)
+        If m_MausAufspannungsModus = enumMausAufspannenModus.MassNehmen Then Exit Sub
+        m_MarkRectAngleF = RectangleF.FromLTRB(Math.Min(m_MarkStartpoint.X, m_MarkStartpoint.X + p_Breite), Math.Min(m_MarkStartpoint.Y, m_MarkStartpoint.Y + p_Hoehe),
+                                               Math.Max(m_MarkStartpoint.X, m_MarkStartpoint.X + p_Breite), Math.Max(m_MarkStartpoint.Y, m_MarkStartpoint.Y + p_Hoehe))
+        Me.Zeichenebene.Refresh()
+        Using grafik As Graphics = Me.Zeichenebene.CreateGraphics()
+            grafik.DrawRectangle(m_penMarkierung, Rectangle.Round(m_MarkRectAngleF))
+        End Using
     End Sub
 
     ''' <summary>Die Gestellsystemebene von Flachdach und Fassade: UpdateRoofElemente malt in ihr Schienen und Haken (wie ZeichneModulansicht).</summary>
@@ -1330,9 +1401,10 @@ Partial Public Class RoofElemente
 
     Public Property Zeichung2D_Sqm_cm As Single
 
-    Public Function ZeigeAuswahlrahmen(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
-    End Function
+    ''' <summary>Der Auswahlrahmen, den die Maus ueber einem Modul aufspannt (Hoehe, Breite in Pixel).</summary>
+    Public Sub ZeigeAuswahlrahmen(ByVal p_Hoehe As Integer, ByVal p_Breite As Integer)
+        Me.ZeichneAufspannrahmen(p_Hoehe, p_Breite)
+    End Sub
 
     Public Sub ZoomFeldAuswaehlen()
     End Sub
@@ -1344,7 +1416,9 @@ Partial Public Class RoofElemente
     Public Sub addKabelBetweenTwoAnschlussDose(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Sub addModulAtPosition(ByVal p1 As Object)
+    ''' <summary>Setzt ein Modul (hochkant) mit seiner linken unteren Ecke an die Stelle (Pixel), wie das Einfuegen an der Maus.</summary>
+    Public Sub addModulAtPosition(ByVal p_Position As Point)
+        Me.AddModulAb(p_Position.X / Me.ScaleFactor, p_Position.Y / Me.ScaleFactor, 1, 1, True, -1, False)
     End Sub
 
     Public Sub aenderePositionDerKabelRichtung(ByVal p1 As Object, ByVal p2 As Object)
@@ -1414,15 +1488,19 @@ Partial Public Class RoofElemente
     Public Property cm_hoehe_wiederholung As Single
 
 
-    Public Function copyAndPasteObjekt(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
+    ''' <summary>Fuegt eine Kopie des Hindernisses an der Position (Pixel) ein; False, wenn es dort nicht passt.</summary>
+    Public Function copyAndPasteObjekt(ByVal p_Position As PointF, ByVal p_Objekt As Controls.Dachobjekt) As Boolean
+        Return Me.PasteDisturbObject(p_Position, p_Objekt)
     End Function
 
-    Public Sub copyAndPasteStoerobjekt(ByVal p1 As Object)
+    ''' <summary>Fuegt das kopierte Hindernis (nach seiner ID) an der Position (Pixel) ein.</summary>
+    Public Sub copyAndPasteStoerobjekt(ByVal p_Position As PointF)
+        Me.PasteDisturbObject(p_Position)
     End Sub
 
-    Public Function createAddIn(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Object
-        Return Nothing
+    ''' <summary>Der Stand der Zeichnung in ihren Daten (fuer Rueckgaengig), wie toDatenDachzeichnung.</summary>
+    Public Function createAddIn(ByVal p_Daten As Object, ByVal p_MitAuswahl As Object, ByVal p3 As Object) As Object
+        Return Me.toDatenDachzeichnung(p_Daten, p_MitAuswahl, p3)
     End Function
 
     Public Function createPVModulColor(ByVal p1 As Object) As Object
@@ -1608,8 +1686,16 @@ Partial Public Class RoofElemente
         Return Me.getSelektiertePVModuleGraphicsPath(0, 0, Nothing)
     End Function
 
+    ''' <summary>Das Rechteck (Pixel) um die ausgewaehlten Module; leer ohne Auswahl.</summary>
     Public Function getSelektiertesObjektRect() As RectangleF
-        Return Nothing
+        Dim rechteck As RectangleF = RectangleF.Empty
+        For Each modul As Controls.PVModul In m_ListePVModule
+            If modul.Selected Then
+                Dim lage As New RectangleF(modul.Left, modul.Top, modul.Width, modul.Height)
+                rechteck = If(rechteck.IsEmpty, lage, RectangleF.Union(rechteck, lage))
+            End If
+        Next
+        Return rechteck
     End Function
 
     ''' <summary>
@@ -1662,8 +1748,9 @@ Partial Public Class RoofElemente
 
     Public Property isFlachdach As Boolean
 
-    Public Function isInMarkedArea(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
-        Return False
+    ''' <summary>True, wenn das Modul im markierten Bereich (Pixel) liegt oder ihn beruehrt.</summary>
+    Public Function isInMarkedArea(ByVal p_Dach As RoofElemente, ByVal p_Modul As Controls.PVModul, ByVal p_Bereich As RectangleF) As Boolean
+        Return p_Bereich.IntersectsWith(New RectangleF(p_Modul.Left, p_Modul.Top, p_Modul.Width, p_Modul.Height))
     End Function
 
 
@@ -1764,7 +1851,9 @@ Partial Public Class RoofElemente
     Public Sub loescheKabelDesStranges(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
+    ''' <summary>Entfernt die Modulfelder (die Module bleiben).</summary>
     Public Sub loescheModulfelder(ByVal p1 As Object)
+        m_ListeModulFelder.Clear()
     End Sub
 
     Public Property m_AnschlusskabelueberhangEnde As Single
@@ -1803,9 +1892,38 @@ Partial Public Class RoofElemente
     Public Property panelOffset As Single
 
 
-    Public Function pictureBoxRoof_MouseDown(ByVal p1 As Object, ByVal p2 As Object) As Object
-        Return Nothing
-    End Function
+    ''' <summary>
+    ''' Maustaste gedrueckt: merkt den Anfang des Aufspannrahmens; das Element unter der Maus (Modul oder Hindernis,
+    ''' im Gestellsystem Punkt, Haken, Schiene, Konstruktion) bekommt den Druck, die rechte Taste zeigt sein
+    ''' Kontextmenue (sonst das des Daches); links ins Leere hebt die Auswahl auf (mit Strg bleibt sie).
+    ''' </summary>
+    Public Sub pictureBoxRoof_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Dim element As Controls.Item = Nothing
+
+        m_MousePositionOnRoof = e.Location
+        m_MousePosition = e.Location
+        m_MarkStartpoint = e.Location
+        m_MarkRectAngleF = RectangleF.Empty
+        Me.MouseDownLocation = e.Location
+
+        Select Case Me.DachModus
+            Case enumDachModus.ModulEbene, enumDachModus.Strangverschaltung
+                If m_ModulUnterMaus IsNot Nothing Then element = m_ModulUnterMaus Else element = m_DachobjektUnterMaus
+            Case enumDachModus.GestellsystemEbene
+                element = If(CType(m_DachpunktUnterMaus, Controls.Item), If(CType(m_DachhakenUnterMaus, Controls.Item), If(CType(m_SchienenUnterMaus, Controls.Item), m_DachkonstruktionUnterMaus)))
+        End Select
+
+        If e.Button = MouseButtons.Right Then
+            Dim menue As ContextMenu = Me.ContextMenu
+            If element IsNot Nothing AndAlso element.ContextMenu IsNot Nothing Then menue = element.ContextMenu
+            If menue IsNot Nothing Then menue.Show(DirectCast(sender, Control), e.Location)
+        ElseIf element IsNot Nothing Then
+            element.RaiseMouseDown(e)
+        ElseIf e.Button = MouseButtons.Left AndAlso Not IsControlKeyPressed() AndAlso Me.DachModus = enumDachModus.ModulEbene Then
+            Me.ResetSelection()
+            Me.UpdateRoofElemente()
+        End If
+    End Sub
 
 
     Public Sub pointToRoofPoint(ByVal p1 As Object)
@@ -1821,11 +1939,22 @@ Partial Public Class RoofElemente
 
     Public Property pvModulGroesseSkaliertIn_cm As Single
 
-    Public Property raster As Object
+    ''' <summary>Pixel je cm der Zeichnung (der Massstab): Verschiebungen in Pixel durch raster sind cm.</summary>
+    Public ReadOnly Property raster As Single
+        Get
+            Return Me.ScaleFactor
+        End Get
+    End Property
 
 
 
-    Public Sub removeDisturbObjekt(ByVal p1 As Object)
+    ''' <summary>
+    ''' Entfernt das Hindernis mit dem Listenindex (Ki) von der Zeichnung (DeleteDachobjekt, das seine Flaeche der freien
+    ''' Dachflaeche zuschlaegt: die Regionen werden vorher nach dem Stand der Zeichnung gebildet).
+    ''' </summary>
+    Public Sub removeDisturbObjekt(ByVal p_Index As Object)
+        Me.UpdateRegion()
+        Me.DeleteDachobjekt(CInt(p_Index))
     End Sub
 
 
@@ -1901,7 +2030,15 @@ Partial Public Class RoofElemente
     Public Sub transparentesModul(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
 
-    Public Property ttDachdaten As Object
+    ''' <summary>Der Tooltip der Zeichnung (ToolTipRoofElement, den init_ToolTipp unter diesem Namen anlegt).</summary>
+    Public Property ttDachdaten As ToolTip
+        Get
+            Return Me.ToolTipRoofElement
+        End Get
+        Set(ByVal value As ToolTip)
+            Me.ToolTipRoofElement = value
+        End Set
+    End Property
 
 
     Public Sub updateDatagrid()
@@ -2003,9 +2140,14 @@ Partial Public Class RoofElemente
 
     Public Property AnzahlAusgewaehlteModule As Integer
 
-    Public Function Ausschneiden() As Object
-        Return Nothing
-    End Function
+    ''' <summary>Schneidet die Auswahl aus: ein markiertes Hindernis, sonst die markierten Module.</summary>
+    Public Sub Ausschneiden()
+        If m_ListeStoerObjekte.Exists(Function(objekt As Controls.Dachobjekt) objekt.istSelektiert()) Then
+            Me.cutSelection()
+        Else
+            Me.CutMakierterModulToClipBoard()
+        End If
+    End Sub
 
     Public Property BackgroundImageVirtuellPVModul As Object = New Bitmap(1, 1)
 
@@ -2072,14 +2214,19 @@ Partial Public Class RoofElemente
 
     Public Property Modul As Object
 
-    Public Sub MoveSelectedStructure(ByVal p1 As Object, ByVal p2 As Object)
+    ''' <summary>Verschiebt die ausgewaehlten Module um den Versatz der Maus (Pixel; nicht beim Massnehmen).</summary>
+    Public Sub MoveSelectedStructure(ByVal p_VersatzY As Integer, ByVal p_VersatzX As Integer)
+        If (p_VersatzX = 0 AndAlso p_VersatzY = 0) OrElse m_MausAufspannungsModus = enumMausAufspannenModus.MassNehmen OrElse Me.AnzahlMakierterModule = 0 Then Exit Sub
+        Me.SelectedModulShiftStart(p_VersatzX / Me.raster, p_VersatzY / Me.raster, 0, 0, Nothing)
     End Sub
 
     Public Property PictureBoxDrehung As PictureBox = New PictureBox With {.Image = New Bitmap(1, 1)}
 
     Public Property PictureBoxGenerator As PictureBox = New PictureBox With {.Image = New Bitmap(1, 1)}
 
-    Public Sub PlaceModulAt(ByVal p1 As Object)
+    ''' <summary>Doppelklick im Modulraster: ein Modul an der Stelle (Pixel).</summary>
+    Public Sub PlaceModulAt(ByVal p_Position As Point)
+        Me.addModulAtPosition(p_Position)
     End Sub
 
 
@@ -2121,9 +2268,10 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function einfuegen() As Object
-        Return Nothing
-    End Function
+    ''' <summary>Fuegt die Zwischenablage der Zeichnung an der Mausposition ein.</summary>
+    Public Sub einfuegen()
+        Me.pasteSelection()
+    End Sub
 
     Public Property gesperrt As Boolean
 
@@ -2135,9 +2283,10 @@ Partial Public Class RoofElemente
 
     Public Property istStatikUngueltig As Boolean
 
-    Public Function kopieren() As Object
-        Return Nothing
-    End Function
+    ''' <summary>Kopiert die Auswahl (ein markiertes Hindernis oder die markierten Module) in die Zwischenablage der Zeichnung.</summary>
+    Public Sub kopieren()
+        Me.copySelection()
+    End Sub
 
     Public Sub neuSelectiertesElementMerken(Optional ByVal p1 As Object = Nothing)
     End Sub
@@ -2203,7 +2352,8 @@ Partial Public Class RoofElemente
         End If
         Me.LeseZusammenhaengendeModulfelderEin(p_DatenDachzeichnung)
         Me.LeseSchienenEin(p_DatenDachzeichnung)
-        Me.LeseDachobjekteEin(p_DatenDachzeichnung, False, False, False)
+        ' Ein Hindernis, das nicht auf das Dach passt, wird nicht uebernommen (wie beim Setzen seiner Lage, PVObjektPosition).
+        Me.LeseDachobjekteEin(p_DatenDachzeichnung, True, True, False)
         Me.LeseBefestigungsmittelEin(p_DatenDachzeichnung)
         Me.LeseBuegelEin(p_DatenDachzeichnung)
         Me.LeseVerblechungEin(p_DatenDachzeichnung)
@@ -3178,14 +3328,19 @@ Partial Public Class RoofElemente
     Public Function IstModulPlatzierbar(ByVal p_BereichInnerhalb As Boolean, ByVal p_SpalteFrei As Boolean, ByVal p_Modul As Controls.PVModul, ByVal p_DachRegion As Region, ByVal p_RegionValid As Region) As Boolean
         If p_Modul Is Nothing OrElse Not p_SpalteFrei Then Return False
         ' die gueltige Flaeche ist in mm (GetRegionValidReal): die Pruefung der Modulposition in mm, wie beim Modulfeld
-        Return Me.PruefeModulPosition(Nothing, Nothing, p_Modul, Nothing, p_RegionValid)
+        Return Me.PruefeModulPosition(Nothing, Nothing, p_Modul, m_SperrRegionBelegung, p_RegionValid)
     End Function
+
+    ''' <summary>Die Flaeche der Hindernisse (GetSperrRegion) fuer die laufende Belegung, einmal vor ihr gebildet.</summary>
+    Private m_SperrRegionBelegung As Region
 
     Public Sub VorbereitenModulplatzierung()
         Me.UpdateRegion()
+        m_SperrRegionBelegung = Me.GetSperrRegion()
     End Sub
 
     Public Sub AbschliessenModulplatzierung()
+        m_SperrRegionBelegung = Nothing
         Me.Invalidate()
     End Sub
 

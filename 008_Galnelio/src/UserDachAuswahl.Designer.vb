@@ -73,7 +73,7 @@ Partial Class UserDachAuswahl
         'btnDachAnlegen
         '
         Me.btnDachAnlegen.AllowDrop = True
-        Me.btnDachAnlegen.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnDachAnlegen.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.btnDachAnlegen.BackColor = System.Drawing.Color.FromArgb(CType(CType(241, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(236, Byte), Integer))
         Me.btnDachAnlegen.BackgroundImage = CType(resources.GetObject("btnDachAnlegen.BackgroundImage"), System.Drawing.Image)
         Me.btnDachAnlegen.Cursor = System.Windows.Forms.Cursors.Default
@@ -88,7 +88,7 @@ Partial Class UserDachAuswahl
         '
         Me.tbDachname.AllgemeineHoehe = 23
         Me.tbDachname.AllowDrop = True
-        Me.tbDachname.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.tbDachname.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.tbDachname.AutoCompleteModeTextBox = System.Windows.Forms.AutoCompleteMode.None
         Me.tbDachname.AutoCompleteSourceTextBox = System.Windows.Forms.AutoCompleteSource.None
         Me.tbDachname.AutoSize = True

@@ -390,8 +390,8 @@ Public Class DachzeichnungTest
     ''' Der Schritt "Verschattungshindernis" öffnet den Dialog FrmStoerobjekt so, wie UserSubNavItem.SetActive ihn anlegt
     ''' (vorher nannte der Schritt "UserStoerobjekt", ein Panel, das SetActive nicht anlegen konnte, und das Panel hatte
     ''' keine Steuerelemente; ButtonNavLanguage gab den Klick nicht an sein Click weiter): Kamin gewählt, Position
-    ''' 6,5 m / 3,8 m, Übernehmen legt einen eckigen Kamin mit den
-    ''' Vorgaben der Art (0,6 m x 0,6 m, 1 m hoch) auf das Dach von 18 m x 11 m, und der Dialog schließt.
+    ''' 0,65 m / 0,38 m, Übernehmen legt einen eckigen Kamin mit den
+    ''' Vorgaben der Art (0,6 m x 0,6 m, 1 m hoch) auf das Dach von 1,8 m x 1,1 m (ein Kamin neben dem Dach passt nicht), und der Dialog schließt.
     ''' </summary>
     <Fact>
     Public Sub Verschattungshindernis_KaminKommtAufsDach()
@@ -417,8 +417,8 @@ Public Class DachzeichnungTest
                     Dim panel As UserStoerobjekt = dialog.userStoerObjekt
                     Assert.False(panel.buUebernehmen.Enabled)
                     panel.picKamin.Checked = True
-                    panel.labStartpointX.Value = 6.5D
-                    panel.labStartpointY.Value = 3.8D
+                    panel.labStartpointX.Value = 0.65D
+                    panel.labStartpointY.Value = 0.38D
                     Assert.True(panel.buUebernehmen.Enabled)
                     panel.buUebernehmen.PerformClick()
 

@@ -6,6 +6,9 @@ Partial Class Dachobjekt
 
         Public Sub New()
             MyBase.New()
+            ' Ein Hindernis ist sichtbar (und unter der Maus zu finden), solange die Zeichnung es nicht ausblendet.
+            Me.Visible = True
+            Me.MausVerbinden()
         End Sub
 
         ''' <summary>
@@ -14,6 +17,9 @@ Partial Class Dachobjekt
         ''' </summary>
         Public Sub New(ByVal p_Data As Galnelio.Dachzeichnung.Data.Dachobjekt)
             MyBase.New()
+            ' Ein Hindernis ist sichtbar (und unter der Maus zu finden), solange die Zeichnung es nicht ausblendet.
+            Me.Visible = True
+            Me.MausVerbinden()
             m_Data = p_Data
             If p_Data IsNot Nothing Then
                 Me.ID = p_Data.ID
@@ -44,7 +50,37 @@ Partial Class Dachobjekt
             Me.scaleObject(p_factorX, p_factorY, p_offsetX, p_offsetY)
         End Sub
 
-    Public Property Marking As Boolean
+    ''' <summary>Markiert (zum Verschieben) ist das ausgewaehlte Hindernis.</summary>
+    Public ReadOnly Property Marking As Boolean
+        Get
+            Return Me.Selected
+        End Get
+    End Property
+
+    ''' <summary>Die Mausereignisse, die die Zeichnung an das Hindernis weitergibt, gehen an seine Behandlungen.</summary>
+    Private Sub MausVerbinden()
+        AddHandler Me.MouseDown, AddressOf Me.Dachobjekt_MouseDown
+        AddHandler Me.MouseMove, AddressOf Me.PVDachobjekt_MouseMove
+        AddHandler Me.MouseUp, AddressOf Me.pictureBox_MouseUp
+        AddHandler Me.MouseEnter, AddressOf Me.pictureBox_MouseEnter
+        AddHandler Me.MouseLeave, AddressOf Me.pictureBox_MouseLeave
+    End Sub
+
+    ''' <summary>
+    ''' Linke Maustaste auf dem Hindernis: es wird ausgewaehlt (mit Strg zur Auswahl hinzu, sonst allein) und kann
+    ''' gezogen werden; die Lage beim Druck (Pixel der Zeichnung) ist der Bezug der Verschiebung.
+    ''' </summary>
+    Private Sub Dachobjekt_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If parentRoofElemente Is Nothing OrElse e.Button <> System.Windows.Forms.MouseButtons.Left Then Exit Sub
+        If Not Me.Selected AndAlso Not RoofElemente.IsControlKeyPressed() Then
+            parentRoofElemente.DeselectAll()
+            parentRoofElemente.DeselectAllPVDisturbobjects()
+        End If
+        Me.Selected = True
+        m_Clicked = True
+        oldMouselocation = New Point(Me.Location.X + e.X, Me.Location.Y + e.Y)
+        parentRoofElemente.UpdateRoofElemente()
+    End Sub
 
     ''' <summary>
     ''' The obstacle's outline in mm (its points in cm times 10), moved by p_OffsetX/p_OffsetY;
@@ -81,8 +117,16 @@ Partial Class Dachobjekt
     Public Property RegionPx As Object
 
     ''' <summary>The area the obstacle covers (its outline in mm, moved by the offsets).</summary>
+    ''' <summary>
+    ''' Der Umriss in cm der Zeichnung, von oben links wie die Dachflaeche (m_RoofRegion) und ihre freie Flaeche, mit der
+    ''' die Zeichnung ihn vereint (in mm ueberschritte die Vereinigung die Flaechengrenze von Mono's GDI+); um den Versatz verschoben.
+    ''' </summary>
     Public Function GetRegion(ByVal p_OffsetX As Integer, ByVal p_OffsetY As Integer) As Region
-        Return New Region(Me.GetGraphicsPath_mm(p_OffsetX, p_OffsetY, 0))
+        Dim pfad As New System.Drawing.Drawing2D.GraphicsPath
+        If m_PointsInCM Is Nothing OrElse m_PointsInCM.Length < 3 Then Return New Region(pfad)
+        Dim ursprungY_cm As Single = If(Me.parentRoofElemente IsNot Nothing, Me.parentRoofElemente.Origin_cm.Y, 0.0F)
+        pfad.AddPolygon(m_PointsInCM.Select(Function(p) New PointF(p.X + p_OffsetX, ursprungY_cm - p.Y + p_OffsetY)).ToArray())
+        Return New Region(pfad)
     End Function
 
     Public Property Size As Object
@@ -101,7 +145,12 @@ Partial Class Dachobjekt
 
     Public Property AblationActive As Boolean
 
-    Public Property Bounds As Object
+    ''' <summary>Das Rechteck des Hindernisses auf der Zeichnung (Pixel).</summary>
+    Public ReadOnly Property Bounds As Rectangle
+        Get
+            Return New Rectangle(Me.Left, Me.Top, Me.Width, Me.Height)
+        End Get
+    End Property
 
     ''' <summary>The obstacle's data (getData under the name the drawing uses).</summary>
     Public Function getDisturObjekt(ByVal p_SelectionUebernehmen As Boolean) As Galnelio.Dachzeichnung.Data.Dachobjekt
@@ -139,7 +188,12 @@ Partial Class Dachobjekt
 
     Public Property GroesseF As System.Drawing.SizeF
 
-    Public Property Ki As Object
+    ''' <summary>Der Index des Hindernisses in der Liste der Zeichnung (DeleteDachobjekt nimmt ihn).</summary>
+    Public ReadOnly Property Ki As Integer
+        Get
+            Return Me.parentRoofElemente.ListeStoerObjekte.IndexOf(Me)
+        End Get
+    End Property
 
     Public Property getBoundingRechteckXInRoof As Single
 

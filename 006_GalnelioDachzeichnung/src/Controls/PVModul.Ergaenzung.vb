@@ -36,6 +36,7 @@ Partial Class PVModul
 
     Public Sub New()
         MyBase.New()
+        Me.MausVerbinden()
     End Sub
 
     ''' <summary>
@@ -48,6 +49,7 @@ Partial Class PVModul
                    ByVal p_StrangNummerWR As Object, ByVal p_Wechselrichter As Object, ByVal p_WRNummer As Object, _
                    ByVal p_HoeheZ_m As Decimal, ByVal p_Modultyp As Object, ByVal p_Ausrichtung As Object)
         MyBase.New()
+        Me.MausVerbinden()
         Me.parentRoofElemente = p_Parent
         m_delegateAddModulNachReferenzModul = p_AddModul
         If TypeOf p_Groesse Is Size Then Me.Size = DirectCast(p_Groesse, Size)
@@ -86,10 +88,34 @@ Partial Class PVModul
     Public Sub New(ByVal p_Parent As RoofElemente, ByVal p_Hochkant As Boolean, ByVal p_VertikalAbstand_mm As Decimal, _
                    ByVal p_PositionInMM As Point, ByVal p_ExterneBerechnung As Object)
         MyBase.New()
+        Me.MausVerbinden()
         Me.parentRoofElemente = p_Parent
         m_Hochkant = p_Hochkant
         m_Modulabstand_mm = New Size(m_Modulabstand_mm.Width, CInt(p_VertikalAbstand_mm))
         m_PositionInMM = p_PositionInMM
+    End Sub
+
+    ''' <summary>Die Mausereignisse, die die Zeichnung an das Modul weitergibt, gehen an seine Behandlungen.</summary>
+    Private Sub MausVerbinden()
+        AddHandler Me.MouseDown, AddressOf Me.Modul_MouseDown
+        AddHandler Me.MouseMove, AddressOf Me.Modul_MouseMove
+        AddHandler Me.MouseUp, AddressOf Me.pictureBox_MouseUp
+    End Sub
+
+    ''' <summary>
+    ''' Linke Maustaste auf dem Modul: es wird ausgewaehlt (mit Strg zur Auswahl hinzu, sonst allein) und in der
+    ''' Modulebene gezogen; die Lage beim Druck (Pixel der Zeichnung) ist der Bezug der Verschiebung.
+    ''' </summary>
+    Private Sub Modul_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If parentRoofElemente Is Nothing OrElse e.Button <> MouseButtons.Left Then Exit Sub
+        If Not Me.Selected AndAlso Not RoofElemente.IsControlKeyPressed() Then
+            parentRoofElemente.DeselectAll()
+            parentRoofElemente.DeselectAllPVDisturbobjects()
+        End If
+        Me.Selected = True
+        m_Clicked = parentRoofElemente.DachModus = enumDachModus.ModulEbene
+        oldMouselocation = New Point(Me.Location.X + e.X, Me.Location.Y + e.Y)
+        parentRoofElemente.UpdateRoofElemente()
     End Sub
 
     Public Property IsModuleSelect As Boolean
