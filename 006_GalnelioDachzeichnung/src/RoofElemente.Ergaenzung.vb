@@ -1950,11 +1950,13 @@ Partial Public Class RoofElemente
 
     ''' <summary>
     ''' Entfernt das Hindernis mit dem Listenindex (Ki) von der Zeichnung (DeleteDachobjekt, das seine Flaeche der freien
-    ''' Dachflaeche zuschlaegt: die Regionen werden vorher nach dem Stand der Zeichnung gebildet).
+    ''' Dachflaeche zuschlaegt: die Regionen werden vorher nach dem Stand der Zeichnung gebildet); die Zeichnung, ein Bild,
+    ''' wird danach neu gemalt (das Invalidate von DeleteDachobjekt liess das Hindernis darauf stehen).
     ''' </summary>
     Public Sub removeDisturbObjekt(ByVal p_Index As Object)
         Me.UpdateRegion()
         Me.DeleteDachobjekt(CInt(p_Index))
+        Me.UpdateRoofElemente()
     End Sub
 
 
@@ -3016,7 +3018,8 @@ Partial Public Class RoofElemente
                 modul.Selektiert = True
             End If
         Next
-        Me.Invalidate()
+        ' Die Zeichnung ist ein Bild: ein Invalidate allein zeigte die Auswahl nicht.
+        Me.UpdateRoofElemente()
     End Sub
 
     Public Sub UpdateSelectionStatus()
@@ -3532,9 +3535,13 @@ Partial Public Class RoofElemente
         RaiseEvent eventModulAnzahlChanged(Me, EventArgs.Empty, Me.ListePVModule.Count, False)
     End Sub
 
-    ''' <summary>Meldet die neue Zahl der Dachobjekte.</summary>
+    ''' <summary>
+    ''' Meldet die neue Zahl der Dachobjekte; die Zeichnung, ein Bild, wird neu gemalt (das Invalidate nach dem Loeschen
+    ''' liess ein geloeschtes Hindernis darauf stehen).
+    ''' </summary>
     Public Sub UpdateDachobjektAuswahlControl()
         RaiseEvent eventDachobjektAnzahlChanged(Me, EventArgs.Empty, Me.ListeStoerObjekte.Count)
+        Me.UpdateRoofElemente()
     End Sub
 
     ''' <summary>
