@@ -286,7 +286,9 @@ Partial Public Class RoofElemente
 
             ' This is the inverse of the mapping in SelectedModulShift. The shift is added in
             ' cm before scaling, so Location already reflects the new position.
-            m_ListePVModule(Index).Location = New Point(CInt((m_ListePVModule(Index).PositionInMM.X / 10 + p_OffsetX_cm) * faktor + Me.Width / 2.0F + m_OffsetXTemp_cm), CInt((m_ListePVModule(Index).PositionInMM.Y / 10 + p_Offsety_cm) * faktorGrafik + Me.Width / 2.0F + m_OffsetYTemp_cm))
+            ' The module's place on the drawing moves by the shift in pixels (cm times the scale): the factor handed in is
+            ' the module transparency, which is no scale, and the drawing lays modules from its offsets alone (no half width).
+            m_ListePVModule(Index).Location = New Point(CInt(m_ListePVModule(Index).Location.X + p_OffsetX_cm * Me.ScaleFactor), CInt(m_ListePVModule(Index).Location.Y + p_Offsety_cm * Me.ScaleFactor))
 
             ' This must run after Location, because Location reads the old PositionInMM.
             ' Swapping the two lines would apply the offset twice on screen.

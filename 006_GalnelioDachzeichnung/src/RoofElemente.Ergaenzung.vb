@@ -762,8 +762,9 @@ Partial Public Class RoofElemente
     End Property
 
     ''' <summary>Zeichnet die Module an ihrer neuen Lage.</summary>
+    ''' <summary>Nach dem Verschieben: die Zeichnung, ein Bild, wird neu gemalt (ein Invalidate zeigte die Module an der alten Stelle).</summary>
     Public Sub NachVerschieben()
-        Me.Invalidate()
+        Me.UpdateRoofElemente()
     End Sub
 
 

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Auswählen, Löschen, Kopieren, Ausschneiden und Einfügen auf dem Dach mit der Maus der Zeichnung (RoofElemente_Mouse*,
+''' Auswählen, Verschieben, Löschen, Kopieren, Ausschneiden und Einfügen auf dem Dach mit der Maus der Zeichnung (RoofElemente_Mouse*,
 ''' wie die Zeichenebene sie weitergibt), auf dem Dach 8 m x 5 m mit einem Kamin (VerschattungTest.MitKaminDach).
 ''' </summary>
 Public Class DachAuswahlTest
@@ -50,6 +50,38 @@ Public Class DachAuswahlTest
                 Klick(dach, Mitte(dach.ListePVModule(0)), Mitte(dach.ListePVModule(0)))
                 Klick(dach, New Point(790, 490), New Point(790, 490))
                 Assert.Equal(0, dach.AnzahlMakierterModule)
+            End Sub, True)
+    End Sub
+
+    ''' <summary>
+    ''' Ein Modul allein unten links, mit der Maus um 100 Pixel nach rechts gezogen: es liegt auf der Zeichnung 100 Pixel
+    ''' weiter rechts und in mm um 100 Pixel durch den Massstab (vorher sprang es an einen festen Punkt, den der
+    ''' Verschiebung übergebene Faktor war die Modultransparenz).
+    ''' </summary>
+    <Fact>
+    Public Sub Modul_mit_der_Maus_verschieben()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        VerschattungTest.MitKaminDach(
+            Sub(hauptfenster, seite)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                dach.AddModulAb(dach.Origin_cm.X, dach.Origin_cm.Y, 1, 1, True, -1, False)
+                dach.AktualisiereAnzeige()
+                Dim modul As Galnelio.Dachzeichnung.Controls.PVModul = dach.ListePVModule.Single()
+                Dim vorher As Point = modul.Location
+                Dim vorherMM As Point = modul.locationInMM
+
+                Dim von As Point = Mitte(modul)
+                Dim bis As Point = von + New Size(100, 0)
+                dach.RoofElemente_MouseMove(dach.Zeichenebene, New MouseEventArgs(MouseButtons.None, 0, von.X, von.Y, 0))
+                dach.RoofElemente_MouseDown(dach.Zeichenebene, New MouseEventArgs(MouseButtons.Left, 1, von.X, von.Y, 0))
+                ' Die Maus bleibt auf dem Modul (das Neuzeichnen beim Drücken gibt die Ereignisse des Bildschirms weiter,
+                ' dessen Zeiger anderswo steht).
+                dach.RoofElemente_MouseMove(dach.Zeichenebene, New MouseEventArgs(MouseButtons.None, 0, von.X, von.Y, 0))
+                dach.RoofElemente_MouseMove(dach.Zeichenebene, New MouseEventArgs(MouseButtons.Left, 0, bis.X, bis.Y, 0))
+                dach.RoofElemente_MouseUp(dach.Zeichenebene, New MouseEventArgs(MouseButtons.Left, 1, bis.X, bis.Y, 0))
+                Assert.Equal(New Point(vorher.X + 100, vorher.Y), modul.Location)
+                Assert.Equal(New Point(vorherMM.X + CInt(100 / dach.ScaleFactor * 10), vorherMM.Y), modul.locationInMM)
             End Sub, True)
     End Sub
 

@@ -6,7 +6,7 @@ Public Class HindernisPasstAufsDachTest
     ''' <summary>
     ''' Dach 1,8 m x 1,1 m mit seinem Kamin: ein zweiter Kamin bei (500, 30) cm liegt neben dem Dach, die Seite meldet
     ''' "passt nicht" (in der Farbe NOTOK, die des passenden ist OK), und das Dach behält nur den ersten; einer bei
-''' (20, 30) cm passt und steht auf dem Dach.
+    ''' (20, 30) cm passt und steht auf dem Dach.
     ''' </summary>
     <Fact>
     Public Sub Hindernis_ausserhalb_passt_nicht()

@@ -116,7 +116,6 @@ Partial Class Dachobjekt
 
     Public Property RegionPx As Object
 
-    ''' <summary>The area the obstacle covers (its outline in mm, moved by the offsets).</summary>
     ''' <summary>
     ''' Der Umriss in cm der Zeichnung, von oben links wie die Dachflaeche (m_RoofRegion) und ihre freie Flaeche, mit der
     ''' die Zeichnung ihn vereint (in mm ueberschritte die Vereinigung die Flaechengrenze von Mono's GDI+); um den Versatz verschoben.
