@@ -24,7 +24,7 @@ Public Class GestellsystemFunktionenTest
     ' A rail from x 100 to 500 cm at y 200, 4 cm high, over rafters 8 cm wide at left 50, 160 and
     ' 300 cm: the rafter at 50 (centre 54) lies left of the rail, so the points sit where the centre
     ' lines 164 and 304 cross the rail's centre line 202. A point is 10 cm wide, so its corner lies
-    ' 5 cm up and left: (159, 197) and (299, 197).
+    ' 5 cm up and left: (159, 197) and (299, 197) in cm (its Location is its place in the scaled picture).
     <Fact>
     Public Sub Befestigungspunkte_an_den_Kreuzungen_von_Schiene_und_Sparren()
         Using fenster As New Form()
@@ -38,7 +38,7 @@ Public Class GestellsystemFunktionenTest
 
             GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(punkte, New List(Of Controls.Rail) From {schiene}, sparren, dachElemente, True, 8)
 
-            Assert.Equal({New Point(159, 197), New Point(299, 197)}, punkte.Select(Function(p) p.Location).ToArray())
+            Assert.Equal({New PointF(159, 197), New PointF(299, 197)}, punkte.Select(Function(p) New PointF(p.Left_cm, p.Top_cm)).ToArray())
         End Using
     End Sub
 
