@@ -68,7 +68,8 @@ Partial Public Class RoofElemente
 
         ' This works on a copy, so the caller's free region stays unchanged and can be reused for
         ' the next module and the recursive calls.
-        regionFree = New Region(regionFreeVitual.GetRegionData)
+        ' (Clone: a region rebuilt from GetRegionData keeps only its first rectangle under libgdiplus.)
+        regionFree = regionFreeVitual.Clone()
         ' What remains is the part of the module area outside the free area. It is empty only when
         ' the module with its spacing lies fully on free area.
         regionModul.Exclude(regionFree)

@@ -330,9 +330,10 @@ Partial Public Class RoofElemente
         If region2 Is Nothing Then Return False
 
 
-        regionToTest = New Region(region2.GetRegionData())
+        ' (Clone: a region rebuilt from GetRegionData keeps only its first rectangle under libgdiplus.)
+        regionToTest = region2.Clone()
 
-        reg = New Region(region1.GetRegionData())
+        reg = region1.Clone()
         ' libgdiplus rasterises a polygon region over its whole extent and refuses more than 262144 bytes
         ' (a roof of about 2 m² in mm): both regions are compared at a scale that fits (as in GetRegionOutOfRoof).
         Using bild As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bild), m As New Matrix()

@@ -140,8 +140,9 @@ Public Class LandanexTest
 
     ''' <summary>
     ''' LANDANEX Flex Ost-West, das Vorgabesystem des Flachdachs (12 m x 8 m): das Füllen prüft jede Einheit gegen die
-    ''' Dachregion in mm (RoofElemente.IsRegionInRegion, das libgdiplus verkleinert rechnen lässt) und legt ihre Module; der
-    ''' Rückgängig-Schritt danach findet zu jedem Modul der Einheit seine Daten (deren Ecken aus seiner Lage auf dem Dach).
+    ''' Dachregion in mm (RoofElemente.IsRegionInRegion, das libgdiplus verkleinert rechnen lässt) und gegen die freie Fläche
+    ''' (deren Kopie alle ihre Rechtecke behält) und legt 20 Einheiten zu 2 Modulen; der Rückgängig-Schritt danach findet zu
+    ''' jedem Modul seine Daten (deren Ecken aus seiner Lage auf dem Dach).
     ''' </summary>
     <Fact>
     Public Sub LANDANEX_Flex_OstWest_legt_Module_aufs_Flachdach()
@@ -150,7 +151,7 @@ Public Class LandanexTest
             Sub(hauptfenster, seite, dach)
                 Assert.IsType(Of LANDANEX.Gestellsystem.FlexOstWestAufstaenderung)(dach.Gestellsystem)
                 GetType(RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
-                Assert.NotEmpty(seite.Roof1.RoofElemente1.ListePVModule)
+                Assert.Equal(40, seite.Roof1.RoofElemente1.ListePVModule.Count)
             End Sub)
     End Sub
 
