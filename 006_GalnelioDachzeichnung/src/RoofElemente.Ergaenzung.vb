@@ -2291,7 +2291,10 @@ Partial Public Class RoofElemente
         Dim x As Single = m_OffsetXTemp_cm
         Dim y As Single = m_OffsetYTemp_cm
         For Each modul As Controls.PVModul In Me.ListePVModule
-            ScaleModul(modul, p_ScaleFactor, p_ScaleFactor, x, y)
+            ' PVModul.scaleObject scales the position it finds: that is the module's place on the roof in mm
+            ' (as LesePVModuleEin places a module), not its last place in the picture.
+            modul.Location = modul.PositionInMM
+            ScaleModul(modul, p_ScaleFactor, p_ScaleFactor, x + Me.OffsetPixel / 2, y + Me.OffsetPixel / 2)
         Next
         For Each objekt As Controls.Dachobjekt In Me.ListeStoerObjekte
             ScaleDachobjekt(objekt, p_ScaleFactor, p_ScaleFactor, x, y)
