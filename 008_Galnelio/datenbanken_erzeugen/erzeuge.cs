@@ -52,6 +52,13 @@ class Erzeuge
         erzeugeRALLATIX(z);
         erzeugeIXRATEC(z);
         erzeugeStandorte(z + "../Default Standorte/");
+        // Die Kataloge ohne mitgelieferte Artikel als leere Listen: getArtikelDatabase (ModPVscout.26) legt alle zusammen,
+        // und ein Katalog ohne Datei bleibt Nothing, an dem die Suche ohne Artikelgruppe (Anzahl ändern) scheitert.
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Freischalter>>.startSerialize(z, new List<PVscout.Artikel.Freischalter>(), XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Monitoring>>.startSerialize(z, new List<PVscout.Artikel.Monitoring>(), XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Modulverteiler>>.startSerialize(z, new List<PVscout.Artikel.Modulverteiler>(), XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Unterkonstruktion>>.startSerialize(z, new List<PVscout.Artikel.Unterkonstruktion>(), XT.XML, false);
+        Galnelio.Helper.XML.Serialisation<List<Galnelio.Artikel.Verbindung>>.startSerialize(z, new List<Galnelio.Artikel.Verbindung>(), XT.XML, false);
     }
 
     // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von

@@ -76,4 +76,31 @@ Public Class DirekteingabeTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Anzahl ändern sucht den Artikel ohne Gruppe (g_dlgMain_holeArtiklemitArtikelnummer): mit den mitgelieferten Katalogen
+    ''' findet es einen RALLATIX-Haken (vorher warf die Suche im allgemeinen Katalog, getArtikelDatabase, an den Katalogen
+    ''' ohne Datei, und ihr Catch gab Nothing).
+    ''' </summary>
+    <Fact>
+    Public Sub Anzahl_aendern_findet_einen_Haken_aus_dem_Herstellerkatalog()
+        Dim l_Vorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Try
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "Direkteingabe_" & Guid.NewGuid().ToString("N")))
+            Dim l_Datenbank As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
+            IO.Directory.CreateDirectory(l_Datenbank)
+            Dim l_Quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            Do Until IO.Directory.Exists(IO.Path.Combine(l_Quelle.FullName, "008_Galnelio/data/Datenbank"))
+                l_Quelle = l_Quelle.Parent
+            Loop
+            For Each l_Datei In IO.Directory.GetFiles(IO.Path.Combine(l_Quelle.FullName, "008_Galnelio/data/Datenbank"))
+                IO.File.Copy(l_Datei, l_Datenbank & IO.Path.GetFileName(l_Datei))
+            Next
+            Dim l_Haken As Galnelio.Artikel.Artikel = ModPVscout.g_dlgMain_holeArtiklemitArtikelnummer("5980802001", Nothing)
+            Assert.NotNull(l_Haken)
+            Assert.Equal("5980802001", l_Haken.Artikelnummer)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_Vorher)
+        End Try
+    End Sub
+
 End Class
