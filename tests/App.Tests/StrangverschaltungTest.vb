@@ -52,7 +52,8 @@ Public Class StrangverschaltungTest
         AuslegungStartenTest.plane(False,
             Sub(hauptfenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
                 hauptfenster.ShowUserCtrl("userVorschlagWRAuslegung1", False)
-                Assert.Equal(0, dach.getAnzahlModuleVerschaltet())
+                ' der Vorschlag der Auswahl schreibt seine Stränge ins Dach: dessen Module zählen als verschaltet
+                Assert.Equal(20, dach.getAnzahlModuleVerschaltet())
 
                 hauptfenster.ShowUserCtrl("AuslegungStrangverschaltung", False)
                 Dim seite As GUI.Auslegung.UserStrangverschaltung = DirectCast(hauptfenster.AktivesModul, GUI.Auslegung.UserStrangverschaltung)

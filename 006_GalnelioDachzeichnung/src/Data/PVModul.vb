@@ -628,6 +628,8 @@ Namespace Data
             Me.WRNummer = p_WRNummer
             Me.StrangVerschaltungFortlaufendeModulnummer = p_StrangVerschaltungFortlaufendeModulnummer
             Me.StrangVerschaltungAuslegungsRichtung = p_StrangVerschaltungAuslegungsRichtung
+            ' a module in a string is wired (getAnzahlModuleVerschaltet, the parts list, counts it)
+            Me.m_IstVerschaltet = p_StrangNummerVortlaufend > -1
         End Sub
 
         ''' <summary>
