@@ -515,10 +515,12 @@ Partial Public Class Projekt
 
 #Region "Preiskalkulation"
 
-    ''' <summary>Der Zuschlag der Preiskalkulation in Prozent (Preiskalkulation_Aufschlag).</summary>
+    ''' <summary>Der Zuschlag der Preiskalkulation in Prozent: der Zuschlag der Projektdaten (tbZuschlag der Seite
+    ''' Projektdaten, den auch der Ausdruck auf die Artikelpreise legt); Nothing ohne Projektdaten.</summary>
     Public ReadOnly Property Preiskalkulation_Zuschlag() As Object
         Get
-            Return Preiskalkulation_Aufschlag
+            If Projektdaten Is Nothing Then Return Nothing
+            Return Projektdaten.Zuschlag
         End Get
     End Property
 

@@ -318,7 +318,7 @@ Public Class WarenkorbTest
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_projekt.StueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
             ModPVscout.g_projekt.StueckListe.addStueckliste(l_Liste)
-            ModPVscout.g_projekt.Preiskalkulation_Aufschlag = 10D
+            ModPVscout.g_projekt.Projektdaten = New Galnelio.Kontakt.Projektdaten With {.Zuschlag = 10}
             ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen = New Dictionary(Of Integer, List(Of String)) From {
                 {1, New List(Of String) From {"Montage", "500"}}}
 
@@ -385,8 +385,8 @@ Public Class WarenkorbTest
 
     ''' <summary>
     ''' Die Seite Kalkulation, wie das Hauptfenster sie anbindet: beim Anzeigen holt sie über das
-    ''' Hauptfenster die Zusatzzeilen und die Summe des Projekts, beim Speichern gibt sie die
-    ''' geänderten Zeilen zurück ins Projekt.
+    ''' Hauptfenster die Zusatzzeilen des Projekts und rechnet mit ihnen die Summe (ohne Stückliste
+    ''' die Zusatzzeile allein), beim Speichern gibt sie die geänderten Zeilen zurück ins Projekt.
     ''' </summary>
     <Fact>
     Public Sub KalkulationsseiteZeigtUndSpeichertZusatzzeilenDesProjekts()
@@ -404,7 +404,7 @@ Public Class WarenkorbTest
 
                 l_Seite.setAktiv()
                 Assert.Equal("Montage", l_Seite.box_text3.Text)
-                Assert.Equal(2700D, Decimal.Parse(l_Seite.lbl_value13.Text))
+                Assert.Equal(500D, Decimal.Parse(l_Seite.lbl_value13.Text))
 
                 l_Seite.box_text4.Text = "Gerüst"
                 l_Seite.SaveMe()

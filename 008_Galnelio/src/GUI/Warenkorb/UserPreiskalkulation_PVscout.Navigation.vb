@@ -43,7 +43,7 @@ Partial Public Class UserPreiskalkulation_PVscout
 
     ''' <summary>
     ''' Aktualisiert die Preise der Stückliste aus dem Artikelstamm und zeigt die Zusatzzeilen
-    ''' (Bezeichnung, Preis je Zeile 1 bis 5) und die Summe, die das Hauptfenster hält.
+    ''' (Bezeichnung, Preis je Zeile 1 bis 5) und die damit gerechnete Summe.
     ''' </summary>
     Public Sub ReloadMe() Implements Galnelio.Controls.IReloadable.ReloadMe
         Dim zeilenExtras As New Dictionary(Of Integer, List(Of String))
@@ -58,7 +58,8 @@ Partial Public Class UserPreiskalkulation_PVscout
             getProduktfeld(zeile).Text = If(werte IsNot Nothing AndAlso werte.Count > 0, werte(0), "")
             getPreisfeld(zeile).Text = If(werte IsNot Nothing AndAlso werte.Count > 1, werte(1), "")
         Next
-        Me.lbl_value13.Text = CStr(summe)
+        ' die Summe: Stückliste mit Zuschlag, Zusatzzeilen und Rabatt des Projekts (ModPVscout.getZusatzzeilenSummeMitAnlagenpreis)
+        Me.lbl_value13.Text = CStr(ModPVscout.getZusatzzeilenSummeMitAnlagenpreis(True, True))
     End Sub
 
     Public Sub ResetMe() Implements Galnelio.Controls.IReloadable.ResetMe
