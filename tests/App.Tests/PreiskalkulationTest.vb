@@ -7,7 +7,8 @@ Imports Xunit
 ''' </summary>
 Public Class PreiskalkulationTest
 
-    ''' <summary>Stückliste 20 Module zu 100 EUR, 10 % Zuschlag der Projektdaten, Zusatzzeile Montage 500 EUR: 2.000 * 1,1 + 500 = 2.700 EUR.</summary>
+    ''' <summary>Stückliste 20 Module zu 100 EUR, 10 % Zuschlag der Projektdaten: 2.000 * 1,1 = 2.200 EUR; mit der getippten
+    ''' Zusatzzeile Montage 500 EUR, nach dem Speichern und erneuten Zeigen: 2.700 EUR.</summary>
     <Fact>
     Public Sub Kalkulation_zeigt_den_Preis_mit_dem_Zuschlag_der_Projektdaten()
         Using l_Start As New Programmstart()
@@ -18,15 +19,19 @@ Public Class PreiskalkulationTest
             ModPVscout.g_projekt.StueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
             ModPVscout.g_projekt.StueckListe.addStueckliste(l_Liste)
             ModPVscout.g_projekt.Projektdaten = New Galnelio.Kontakt.Projektdaten With {.Zuschlag = 10}
-            ModPVscout.g_projekt.Preiskalkulation_ExtraZeilen = New Dictionary(Of Integer, List(Of String)) From {
-                {1, New List(Of String) From {"Montage", "500"}}}
             Using l_Hauptfenster As New FrmMain()
                 ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
                 Dim l_Seite As New GUI.Warenkorb.UserPreiskalkulation_PVscout
                 l_Hauptfenster.addHandlers(l_Seite)
 
                 l_Seite.setAktiv()
+                Assert.Equal(2200D, Decimal.Parse(l_Seite.lbl_value13.Text))
 
+                ' die Zusatzzeile, getippt; die vier leeren Zeilen gehen mit dem Preis 0 ins Projekt (mit leerem Text warf die Summe)
+                l_Seite.box_text3.Text = "Montage"
+                l_Seite.box_value3.Text = "500"
+                l_Seite.SaveMe()
+                l_Seite.setAktiv()
                 Assert.Equal(2700D, Decimal.Parse(l_Seite.lbl_value13.Text))
             End Using
         End Using
