@@ -25,7 +25,8 @@ Public Class FrmAngebotstext
   End Sub
 
   Private Sub leseWerte()
-    ModPVscout.getAnwenderdaten()
+    ' der gespeicherte Angebotstext der Anwenderdaten, den OK und Übernehmen schreiben
+    Me.tbAngebotstext.Text = ModPVscout.getAnwenderdaten().Angebotstext
   End Sub
 
   Private Sub buFrmBaseOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buFrmBaseOk.Click
