@@ -1382,6 +1382,8 @@ Partial Public Class RoofElemente
 
 
     Public Sub berechneZusammengefassteModulfelder()
+        ' aneinanderstossende Modulfelder zu zusammengefassten Feldern gruppieren
+        Me.ZusammengefassteModulfelderBerechnen()
     End Sub
 
     Public Property blechdachProfil As Object
@@ -1537,7 +1539,8 @@ Partial Public Class RoofElemente
     End Function
 
     Public Function getIDvonPVModul_FromPVModulID(ByVal p1 As Object) As Object
-        Return Nothing
+        ' die Reihe (das Modulfeld) des Moduls, unter deren Schlüssel seine Schatten stehen, wie GetPVModulRow
+        Return Me.GetPVModulRow(CInt(p1))
     End Function
 
     Public Function getKabelVonKabelelement(ByVal p1 As Object) As Object
@@ -1583,7 +1586,7 @@ Partial Public Class RoofElemente
     End Function
 
     Public Function getRahmenbreite() As Object
-        Return Nothing
+        Return Me.Rahmenbreite
     End Function
 
     Public Function getReferenzDachkonstruktion(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object, ByVal p4 As Object) As Object
@@ -2131,10 +2134,14 @@ Partial Public Class RoofElemente
     Public Property addDBInfo As Object
 
     Public Function aktualisiereAnsicht() As Object
+        ' die Ansicht des Dachs (Zeichnung und Koordinaten) neu
+        parentRoof.AktualisiereAnsicht()
         Return Nothing
     End Function
 
     Public Function drawRoof() As Object
+        ' das Bild der Zeichnung mit Dach und Modulen neu malen
+        Me.Neuzeichnen()
         Return Nothing
     End Function
 
