@@ -55,11 +55,16 @@ Namespace Renvotro.Modulfeld
             End Get
         End Property
 
-        ' Written from its caller setzeGestellsystem: the three steps it runs. The field holds no
-        ' purlin, rail-fastening or wind-factor data of its own; the steps compute nothing yet.
+        ' Written from its caller setzeGestellsystem: the three steps it runs. The purlin spacing
+        ' (the profile spacings getSpannweite_m reads) has no data in the field and nothing reached
+        ' reads it; the rails are the field's own ground rails and clamp bars (.2). The wind step is
+        ' the ballast per module by zone, row and place (BallastwerteAufModuleDesModulfeldesVerteilen,
+        ' .3), which is not built yet: it stays without effect.
         Private Sub SollMittelPfettenAbstandAusrechnen()
         End Sub
         Private Sub schienenBefestigungAusrechnen()
+            Me.setzeBodenschienen()
+            Me.setzeModulklemmleisten()
         End Sub
         Private Sub windFaktorBestimmen()
         End Sub
