@@ -163,4 +163,29 @@ Public Class ZenlalioTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Zenlalio auf dem Flachdach 12 m x 8 m, Typ TRICFbox Ost-West gewählt: OK baut ihn, das Füllen legt die Module,
+    ''' "Statik berechnen" die Bodenschienen und Stützen des Feldes (sein Schienenmuster legte keine).
+    ''' </summary>
+    <Fact>
+    Public Sub Zenlalio_TRICFbox_OstWest_legt_Bodenschienen_und_Stuetzen()
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Zenlalio)(True, Sub(dialog)
+                                                                          Dim offen As New Queue(Of Control)({dialog})
+                                                                          Do While offen.Count > 0
+                                                                              Dim c = offen.Dequeue()
+                                                                              If TypeOf c Is Zenlalio.GUI.UserGestellsystem Then CType(c, Zenlalio.GUI.UserGestellsystem).comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_TRICFBOX_OSTWEST
+                                                                              For Each k As Control In c.Controls : offen.Enqueue(k) : Next
+                                                                          Loop
+                                                                      End Sub,
+            Sub(hauptfenster, seite, dach)
+                Assert.IsType(Of PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung)(dach.Gestellsystem)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                Assert.NotEmpty(dach.ListePVModule)
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Dim arten = seite.Roof1.RoofElemente1.ListeSchienen.Select(Function(r) r.ArtDerSchiene).ToList()
+                Assert.Contains(enumArtDerSchiene.eindimensionalerBodenSchiene, arten)
+                Assert.Contains(enumArtDerSchiene.eindimensionaleStuetze, arten)
+            End Sub)
+    End Sub
+
 End Class

@@ -152,7 +152,8 @@ Namespace Zenlalio.Modulfeld
                     listeModulFelder = New List(Of IModulFeld)()
                 End If
                 ' Each connected group becomes one field. r_dach is only read here.
-                listeModulFelder.Add(New TRICFboxOstWestAufstaenderung(getModuleAusGeneratorEinheiten(zusammenhaengendeEinheiten), r_dach.RoofElemente1, r_dach.DatenZeichnung))
+                ' Die Felder rechnen mit TRICF-Modulen (convert), wie das Süd-Feld sie aus den Modulen der Zeichnung erzeugt.
+                listeModulFelder.Add(New TRICFboxOstWestAufstaenderung(PVscout.Gestellsystem.Zenlalio.Helper.erzeugePVModulTRICFSued(getModuleAusGeneratorEinheiten(zusammenhaengendeEinheiten)).Cast(Of Galnelio.Dachzeichnung.Controls.PVModul).ToList(), r_dach.RoofElemente1, r_dach.DatenZeichnung))
                 For Each pvZusammengehoerendeEinheit As IGeneratorEinheit In zusammenhaengendeEinheiten
                     pvEinheitenOhneFeldZuweisung.Remove(pvZusammengehoerendeEinheit)
                 Next pvZusammengehoerendeEinheit

@@ -23,9 +23,9 @@ Namespace Zenlalio.Modulfeld
             p_Modul.Modulbefestigung = p_Klemme
         End Sub
 
-        ' Steps whose parts the field does not lay as drawing elements (supports of a unit,
-        ' expansion joints, supports, clamps): they change nothing; the supports are counted from
-        ' the units.
+        ' Steps whose parts the field lays elsewhere or not as drawing elements: the supports and the
+        ' cuts at the expansion joints come with the ground rails (.2, setzeBodenschienenMuster2), the
+        ' clamps are the modules' TRICF clamps (held); these steps change nothing.
         Private Sub setzeGenerarorEinheitStuetzen(ByVal p_Einheit As Object, ByVal p_Laenge As Double, ByVal p_Breite As Double)
         End Sub
         Private Sub setzeDehnungsfugen()
@@ -40,15 +40,16 @@ Namespace Zenlalio.Modulfeld
         Public Property QuerAbstandHorizontal_mm As Double
         Public Property QuerAbstandVertikal_mm As Double
 
-        ' No cut list is held: no smallest mounting rail is found, and the second ground-rail
-        ' pattern lays nothing without one (the field's rail routines stand in partials of another
-        ' release, .2/.3.vb).
+        ' No cut list is held: no smallest mounting rail is found (Nothing). The ground-rail pattern
+        ' is the field's own (.2): the ground rails along the units' columns, cut at the expansion
+        ' joints, and a support under each half column, with the system's rail width and row gap.
         Private Class Schnittoptimierung
             Public Shared Function KleinsteMontageschiene(ByVal p_Schienentyp As Object) As Galnelio.Dachzeichnung.Controls.Rail
                 Return Nothing
             End Function
         End Class
         Private Sub setzeBodenschienenMuster2(ByVal p_Montageschiene As Galnelio.Dachzeichnung.Controls.Rail, ByVal p_KurzeSchiene As Galnelio.Dachzeichnung.Controls.Rail, ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByVal p_EinrueckungProzent As Double)
+            Me.setzeBodenschienen(Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.Gestellsystem.VertikalAbstand_m(Me.ModulausrichtungHochkant), Me.RoofElemente, Me.Skalierungsfaktor, Me.MaximaleHoehe_m)
         End Sub
 
     End Class
