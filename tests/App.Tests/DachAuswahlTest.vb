@@ -54,6 +54,27 @@ Public Class DachAuswahlTest
     End Sub
 
     ''' <summary>
+    ''' Ein angeklicktes Modul, mit dem ersten Eintrag der Leiste der Dachzeichnung (menuItemCut) ausgeschnitten, ist vom Dach.
+    ''' </summary>
+    <Fact>
+    Public Sub Modul_mit_der_Leiste_ausschneiden()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        VerschattungTest.MitKaminDach(
+            Sub(hauptfenster, seite)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                seite.Roof1.AddModulQuerOderLaengs(True)
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Dim anzahl As Integer = dach.ListePVModule.Count
+                Dim modul As Galnelio.Dachzeichnung.Controls.PVModul = dach.ListePVModule(1)
+                Klick(dach, Mitte(modul), Mitte(modul))
+
+                hauptfenster.MainFrame.menuUserDachzeichnung.menuItemCut.PerformClick()
+                Assert.Equal(anzahl - 1, dach.ListePVModule.Count)
+                Assert.DoesNotContain(modul, dach.ListePVModule)
+            End Sub, True)
+    End Sub
+
+    ''' <summary>
     ''' Ein Modul allein unten links, mit der Maus um 100 Pixel nach rechts gezogen: es liegt auf der Zeichnung 100 Pixel
     ''' weiter rechts und in mm um 100 Pixel durch den Massstab (vorher sprang es an einen festen Punkt, den der
     ''' Verschiebung übergebene Faktor war die Modultransparenz).

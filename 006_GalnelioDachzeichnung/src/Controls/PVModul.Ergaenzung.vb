@@ -104,7 +104,8 @@ Partial Class PVModul
 
     ''' <summary>
     ''' Linke Maustaste auf dem Modul: es wird ausgewaehlt (mit Strg zur Auswahl hinzu, sonst allein) und in der
-    ''' Modulebene gezogen; die Lage beim Druck (Pixel der Zeichnung) ist der Bezug der Verschiebung.
+    ''' Modulebene gezogen; die Lage beim Druck (Pixel der Zeichnung) ist der Bezug der Verschiebung. Die Auswahl
+    ''' meldet sie der Seite (UpdateModulInfo, wie der Klick des Moduls): erst sie gibt das Menue der Dachzeichnung frei.
     ''' </summary>
     Private Sub Modul_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
         If parentRoofElemente Is Nothing OrElse e.Button <> MouseButtons.Left Then Exit Sub
@@ -113,6 +114,7 @@ Partial Class PVModul
             parentRoofElemente.DeselectAllPVDisturbobjects()
         End If
         Me.Selected = True
+        parentRoofElemente.UpdateModulInfo(Me)
         m_Clicked = parentRoofElemente.DachModus = enumDachModus.ModulEbene
         oldMouselocation = New Point(Me.Location.X + e.X, Me.Location.Y + e.Y)
         parentRoofElemente.UpdateRoofElemente()
