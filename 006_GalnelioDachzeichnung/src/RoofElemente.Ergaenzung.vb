@@ -3034,6 +3034,9 @@ Partial Public Class RoofElemente
                 modul.Selektiert = True
             End If
         Next
+        ' Die Auswahl geht wie in SelectMarkedModul an die Seite: erst ihre Anzahl gibt das Menue der Dachzeichnung frei.
+        Dim auswahl As List(Of Controls.PVModul) = Me.getSelectedPVModule()
+        If auswahl.Count > 0 Then RaiseEvent SelectedModulChanged(auswahl(0), EventArgs.Empty, auswahl.Count)
         ' Die Zeichnung ist ein Bild: ein Invalidate allein zeigte die Auswahl nicht.
         Me.UpdateRoofElemente()
     End Sub

@@ -134,6 +134,31 @@ Public Class DachAuswahlTest
     End Sub
 
     ''' <summary>
+    ''' Ein Feld 2 x 1, mit einem Rahmen der Maus ausgewählt, über die Leiste der Dachzeichnung kopiert (menuItemCopy) und
+    ''' an der Maus weiter rechts eingefügt (menuItemPaste): dort liegt ein zweites Feld 2 x 1.
+    ''' </summary>
+    <Fact>
+    Public Sub Feld_mit_der_Leiste_kopieren_und_einfuegen()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        VerschattungTest.MitKaminDach(
+            Sub(hauptfenster, seite)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                dach.AddModulAb(dach.Origin_cm.X, dach.Origin_cm.Y, 2, 1, True, -1, False)
+                Dim feld As Rectangle = Rectangle.Union(Lage(dach.ListePVModule(0)), Lage(dach.ListePVModule(1)))
+                Klick(dach, New Point(feld.Left - 5, feld.Top - 5), New Point(feld.Right + 5, feld.Bottom - 5))
+
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
+                menue.menuItemCopy.PerformClick()
+                Dim ziel As New Point(feld.Right + 100, feld.Bottom)
+                dach.RoofElemente_MouseMove(dach.Zeichenebene, New MouseEventArgs(MouseButtons.None, 0, ziel.X, ziel.Y, 0))
+                menue.menuItemPaste.PerformClick()
+                Assert.Equal(4, dach.ListePVModule.Count)
+                Assert.All(dach.ListePVModule.Skip(2), Sub(m) Assert.True(m.Left >= feld.Right + 90))
+            End Sub, True)
+    End Sub
+
+    ''' <summary>
     ''' Der Kamin, angeklickt, wird ausgewählt; der Eintrag Löschen seines Kontextmenüs (mnuDelete, nur beim
     ''' ausgewählten sichtbar) nimmt ihn vom Dach.
     ''' </summary>
