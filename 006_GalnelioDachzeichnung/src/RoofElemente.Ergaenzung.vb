@@ -2286,9 +2286,10 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    ''' <summary>Fuegt die Zwischenablage der Zeichnung an der Mausposition ein.</summary>
+    ''' <summary>Fuegt die Zwischenablage der Zeichnung an der Mausposition ein; die Zeichnung, ein Bild, wird danach neu gemalt.</summary>
     Public Sub einfuegen()
         Me.pasteSelection()
+        Me.UpdateRoofElemente()
     End Sub
 
     Public Property gesperrt As Boolean
