@@ -2293,9 +2293,10 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    ''' <summary>Fuegt die Zwischenablage der Zeichnung an der Mausposition ein.</summary>
+    ''' <summary>Fuegt die Zwischenablage der Zeichnung an der Mausposition ein; die Zeichnung, ein Bild, wird danach neu gemalt.</summary>
     Public Sub einfuegen()
         Me.pasteSelection()
+        Me.UpdateRoofElemente()
     End Sub
 
     Public Property gesperrt As Boolean
@@ -3044,6 +3045,9 @@ Partial Public Class RoofElemente
                 modul.Selektiert = True
             End If
         Next
+        ' Die Auswahl geht wie in SelectMarkedModul an die Seite: erst ihre Anzahl gibt das Menue der Dachzeichnung frei.
+        Dim auswahl As List(Of Controls.PVModul) = Me.getSelectedPVModule()
+        If auswahl.Count > 0 Then RaiseEvent SelectedModulChanged(auswahl(0), EventArgs.Empty, auswahl.Count)
         ' Die Zeichnung ist ein Bild: ein Invalidate allein zeigte die Auswahl nicht.
         Me.UpdateRoofElemente()
     End Sub
