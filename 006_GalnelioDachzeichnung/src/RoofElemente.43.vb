@@ -35,25 +35,29 @@ Partial Public Class RoofElemente
 
         RaiseEvent WaitingStatusChanged(True)
 
-        Me.Parent.CreateGraphics.DrawImage(parentRoof.RoofElemente1.pictureBoxRoof.Image, New Point(0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.X, 0 - parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
+        ' Das Bild des Daches ueber die Spur: die Zeichenebene (pictureBoxRoof wird nie gesetzt).
+        Me.Zeichenebene.Refresh()
+        ' Die Regionen nach dem Stand der Zeichnung (wie removeDisturbObjekt): die freie Flaeche gibt es sonst erst beim Belegen.
+        Me.UpdateRegion()
 
         For i As Integer = 0 To m_ListeStoerObjekte.Count - 1
             If m_ListeStoerObjekte(i).Marking Then
-                Dim p_roofRegion As Region = m_ListeStoerObjekte(i).GetRealRegion(p_OffsetX, p_Offsety)
+                ' Dach und freie Flaeche sind in cm von oben links: der Umriss wird dort (GetRegion) um die Pixel durch den Massstab verschoben.
+                Dim p_roofRegion As Region = m_ListeStoerObjekte(i).GetRegion(CInt(p_OffsetX / Me.ScaleFactor), CInt(p_Offsety / Me.ScaleFactor))
 
                 ' A marked object moves only if its shifted region lies inside the roof and
                 ' its shifted path stays within the free roof area. Otherwise
                 ' verschiebenNichtMoeglich is raised for that object, and other marked objects
                 ' are still tried.
-                If Me.IsRegionInRegion(p_roofRegion, Me.DachRegion) AndAlso ChkDachobjektAusserhalbRegion(Me, Me.CreateGraphics, Me.FreieDachRegion, m_ListeStoerObjekte(i).GetGraphicsPath_mm(p_OffsetX, p_Offsety, 0), False) = False Then
+                If Me.IsRegionInRegion(p_roofRegion, Me.DachRegion) AndAlso Me.IsRegionInRegion(p_roofRegion, Me.FreieDachRegion) Then
 
                     'Shift
                     For s As Integer = 0 To m_ListeStoerObjekte(i).ptsDP2.Length - 1
-                        ' ptsDP2 is in mm, so the pixel offset is divided by the px/mm scale.
-                        ' Example: 10 px at 0.5 px/mm gives 20 mm. ptsDP stays in pixels,
-                        ' rounded by CInt.
-                        m_ListeStoerObjekte(i).ptsDP2(s).X = m_ListeStoerObjekte(i).ptsDP2(s).X + p_OffsetX / Me.tempMasstab_px_mm
-                        m_ListeStoerObjekte(i).ptsDP2(s).Y = m_ListeStoerObjekte(i).ptsDP2(s).Y + p_Offsety / Me.tempMasstab_px_mm
+                        ' ptsDP2 holds the corners in cm upwards from the roof's lower left, so the
+                        ' pixel offset is divided by the px/cm scale and y is turned. Example: 10 px
+                        ' at 0.5 px/cm gives 20 cm. ptsDP stays in pixels, rounded by CInt.
+                        m_ListeStoerObjekte(i).ptsDP2(s).X = m_ListeStoerObjekte(i).ptsDP2(s).X + p_OffsetX / Me.ScaleFactor
+                        m_ListeStoerObjekte(i).ptsDP2(s).Y = m_ListeStoerObjekte(i).ptsDP2(s).Y - p_Offsety / Me.ScaleFactor
                         m_ListeStoerObjekte(i).ptsDP(s).X = CInt(m_ListeStoerObjekte(i).ptsDP(s).X + p_OffsetX)
                         m_ListeStoerObjekte(i).ptsDP(s).Y = CInt(m_ListeStoerObjekte(i).ptsDP(s).Y + p_Offsety)
                     Next
@@ -68,7 +72,8 @@ Partial Public Class RoofElemente
                     p_dataObjekt.Position_m = New PointF(m_ListeStoerObjekte(i).GetGPointF.X * 0.01, m_ListeStoerObjekte(i).GetGPointF.Y * 0.01)
 
                     Dim shiftedMINOVIO As Controls.Dachobjekt
-                    shiftedMINOVIO = New Controls.Dachobjekt(Me, p_dataObjekt, Me.tempMasstab_px_mm, Me.tempMasstab_px_mm, Me.Width / 2 + m_OffsetXTemp_cm, Me.Width / 2 + m_OffsetYTemp_cm,
+                    ' Laid onto the drawing as LeseDachobjekteEin lays obstacles (its corners are cm: px/cm, no half panel width).
+                    shiftedMINOVIO = New Controls.Dachobjekt(Me, p_dataObjekt, Me.ScaleFactor, Me.ScaleFactor, Me.getRahmenbreite() / 2 + m_OffsetXTemp_cm, Me.getRahmenbreite() / 2 + m_OffsetYTemp_cm,
                                                 p_dataObjekt.Position_m.X * 100, p_dataObjekt.Position_m.Y * 100)
 
                     shiftedMINOVIO.Farbe = m_ListeStoerObjekte(i).Farbe
@@ -98,7 +103,8 @@ Partial Public Class RoofElemente
             End If
         Next
 
-        Refresh()
+        ' Die Zeichnung ist ein Bild: neu gemalt wie nach dem Verschieben von Modulen (Refresh zeigte das alte).
+        Me.NachVerschieben()
         RaiseEvent WaitingStatusChanged(False)
     End Sub
 

@@ -133,4 +133,34 @@ Public Class DachAuswahlTest
             End Sub, True)
     End Sub
 
+    ''' <summary>
+    ''' Der Kamin, mit der Maus um 100 Pixel nach links gezogen: er liegt auf der Zeichnung 100 Pixel weiter links und in
+    ''' den Daten des Daches um 100 Pixel durch den Massstab (vorher blieb er stehen: die Verschiebung malte ein Bild, das
+    ''' es nicht gibt, und rechnete seine Ecken in cm als mm).
+    ''' </summary>
+    <Fact>
+    Public Sub Hindernis_mit_der_Maus_verschieben()
+        VerschattungTest.MitKaminDach(
+            Sub(hauptfenster, seite)
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Dim kamin As Galnelio.Dachzeichnung.Controls.Dachobjekt = dach.ListeStoerObjekte.Single()
+                Dim vorher As Point = kamin.Location
+                Dim vorher_m As PointF = seite.Roof1.DatenZeichnung.ListeDachobjekte.Single().Position_m
+
+                Dim von As Point = Mitte(kamin)
+                Dim bis As Point = von - New Size(100, 0)
+                dach.RoofElemente_MouseMove(dach.Zeichenebene, New MouseEventArgs(MouseButtons.None, 0, von.X, von.Y, 0))
+                dach.RoofElemente_MouseDown(dach.Zeichenebene, New MouseEventArgs(MouseButtons.Left, 1, von.X, von.Y, 0))
+                dach.RoofElemente_MouseMove(dach.Zeichenebene, New MouseEventArgs(MouseButtons.None, 0, von.X, von.Y, 0))
+                dach.RoofElemente_MouseMove(dach.Zeichenebene, New MouseEventArgs(MouseButtons.Left, 0, bis.X, bis.Y, 0))
+                dach.RoofElemente_MouseUp(dach.Zeichenebene, New MouseEventArgs(MouseButtons.Left, 1, bis.X, bis.Y, 0))
+
+                Dim nachher As Galnelio.Dachzeichnung.Controls.Dachobjekt = dach.ListeStoerObjekte.Single()
+                Assert.Equal(New Point(vorher.X - 100, vorher.Y), nachher.Location)
+                Dim nachher_m As PointF = seite.Roof1.DatenZeichnung.ListeDachobjekte.Single().Position_m
+                Assert.Equal(vorher_m.X - 1.0F / dach.ScaleFactor, nachher_m.X, 2)
+                Assert.Equal(vorher_m.Y, nachher_m.Y, 2)
+            End Sub, True)
+    End Sub
+
 End Class

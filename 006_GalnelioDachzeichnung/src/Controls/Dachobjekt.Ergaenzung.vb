@@ -114,7 +114,12 @@ Partial Class Dachobjekt
 
     Public Property Schattenwurf As Object
 
-    Public Property RegionPx As Object
+    ''' <summary>Die Flaeche des Hindernisses auf der Zeichnung (Pixel), die die Zeichnung nach dem Verschieben neu malt.</summary>
+    Public ReadOnly Property RegionPx As Region
+        Get
+            Return Me.GetRealRegion()
+        End Get
+    End Property
 
     ''' <summary>
     ''' Der Umriss in cm der Zeichnung, von oben links wie die Dachflaeche (m_RoofRegion) und ihre freie Flaeche, mit der

@@ -1009,8 +1009,10 @@ Namespace Controls
                     If xPositionMin > tempPosPointXkoordinate.X Then
                         xPositionMin = tempPosPointXkoordinate.X
                     End If
-                    If tempPosHoehe < tempPosPointXkoordinate.Y Then
-                        tempPosHoehe = tempPosPointXkoordinate.Y
+                    ' The corners count upwards from the roof's lower left (scaleObject): the depth
+                    ' from the roof's top, which Origin_cm holds, is Origin_cm.Y less y.
+                    If tempPosHoehe < Me.parentRoofElemente.Origin_cm.Y - tempPosPointXkoordinate.Y Then
+                        tempPosHoehe = Me.parentRoofElemente.Origin_cm.Y - tempPosPointXkoordinate.Y
                     End If
                 Next
 
