@@ -63,11 +63,12 @@ Partial Public Class RoofElemente
 
             ' This temporary control is built from the source only to be moved to the target.
             ' The object returned is a second control built from its cloned data.
+            ' Both controls are laid onto the drawing as LeseDachobjekteEin lays obstacles (no half panel width).
             disturObjectNewControl = New Dachobjekt(Me, disturObjectNew.getDisturObjekt(False),
                                                     ScaleFactor,
                                                     ScaleFactor,
-                                                    Me.Width / 2.0F + m_OffsetXTemp_cm,
-                                                    Me.Width / 2.0F + m_OffsetYTemp_cm, disturObjectNew.getRelativeFormOriginCenterX, _
+                                                    Me.Rahmenbreite / 2.0F + m_OffsetXTemp_cm,
+                                                    Me.Rahmenbreite / 2.0F + m_OffsetYTemp_cm, disturObjectNew.getRelativeFormOriginCenterX, _
                                                                                         disturObjectNew.getRelativeFormOriginCenterY)
 
             With disturObjectNewControl
@@ -102,13 +103,15 @@ Partial Public Class RoofElemente
             ' The stored position is in metres. A control at PositionInCm 250 by 120 is saved
             ' as 2.5 by 1.2, and is turned back into 250 by 120 for the origin of the second
             ' control.
-            disturObjectData.Position = New PointF(disturObjectNewControl.PositionInCm.X / 100, disturObjectNewControl.PositionInCm.Y / 100)
+            ' (getPosition_cm: the lower left corner from the roof's lower left, as the data holds it; PositionInCM reads the
+            ' corners as counted from the top and gave the upper one.)
+            disturObjectData.Position = New PointF(disturObjectNewControl.getPosition_cm.X / 100, disturObjectNewControl.getPosition_cm.Y / 100)
 
             disturObjectNew = New Dachobjekt(Me, disturObjectData,
                                              ScaleFactor,
                                              ScaleFactor,
-                                             Me.Width / 2.0F + m_OffsetXTemp_cm,
-                                             Me.Width / 2.0F + m_OffsetYTemp_cm,
+                                             Me.Rahmenbreite / 2.0F + m_OffsetXTemp_cm,
+                                             Me.Rahmenbreite / 2.0F + m_OffsetYTemp_cm,
                                              disturObjectData.Position.X * 100,
                                              disturObjectData.Position.Y * 100)
 

@@ -163,4 +163,27 @@ Public Class DachAuswahlTest
             End Sub, True)
     End Sub
 
+    ''' <summary>
+    ''' Der Kamin, mit dem Eintrag Kopieren seines Kontextmenüs kopiert und an der Maus eingefügt: ein zweiter Kamin liegt
+    ''' mit seiner linken oberen Ecke an der Maus, der erste bleibt (vorher wurde keiner eingefügt).
+    ''' </summary>
+    <Fact>
+    Public Sub Hindernis_kopieren_und_einfuegen()
+        VerschattungTest.MitKaminDach(
+            Sub(hauptfenster, seite)
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Dim kamin As Galnelio.Dachzeichnung.Controls.Dachobjekt = dach.ListeStoerObjekte.Single()
+                Dim vorher As Rectangle = Lage(kamin)
+                Klick(dach, Mitte(kamin), Mitte(kamin))
+                kamin.ContextMenu.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Name = "mnuCopyDachobjektMenuItem").PerformClick()
+
+                Dim ziel As New Point(200, 200)
+                dach.RoofElemente_MouseMove(dach.Zeichenebene, New MouseEventArgs(MouseButtons.None, 0, ziel.X, ziel.Y, 0))
+                dach.einfuegen()
+                Assert.Equal(2, dach.ListeStoerObjekte.Count)
+                Assert.Equal(vorher, Lage(dach.ListeStoerObjekte(0)))
+                Assert.Equal(New Rectangle(ziel, vorher.Size), Lage(dach.ListeStoerObjekte(1)))
+            End Sub, True)
+    End Sub
+
 End Class

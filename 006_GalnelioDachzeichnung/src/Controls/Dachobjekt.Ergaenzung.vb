@@ -173,7 +173,12 @@ Partial Class Dachobjekt
 
     Public Property ObjectHeightInUnit As Object
 
-    Public Property LocationRelativeToFormOriginInUnit As PointF
+    ''' <summary>Die Lage des Hindernisses auf der Zeichnung (Pixel), von der aus das Einfuegen die Verschiebung zur Maus rechnet.</summary>
+    Public ReadOnly Property LocationRelativeToFormOriginInUnit As PointF
+        Get
+            Return New PointF(Me.Location.X, Me.Location.Y)
+        End Get
+    End Property
 
     Public Property hatVerschattung As Boolean
 
@@ -309,11 +314,15 @@ Partial Class Dachobjekt
     End Function
 
 
-    ''' <summary>Moves the obstacle by the given distance in cm.</summary>
+    ''' <summary>
+    ''' Moves the obstacle by the given distance in cm, y downwards as on the drawing: its start and corners count upwards
+    ''' from the roof's lower left (scaleObject), its place on the drawing moves by the distance times the scale (px/cm).
+    ''' </summary>
     Public Sub moveRelative(ByVal p_dx_cm As Single, ByVal p_dy_cm As Single)
         Me.StartX_cm += p_dx_cm
-        Me.StartY_cm += p_dy_cm
-        Me.Location = New Point(Me.Location.X + CInt(p_dx_cm), Me.Location.Y + CInt(p_dy_cm))
+        Me.StartY_cm -= p_dy_cm
+        m_PointsInCM = m_PointsInCM.Select(Function(p) New PointF(p.X + p_dx_cm, p.Y - p_dy_cm)).ToArray()
+        Me.Location = New Point(Me.Location.X + CInt(p_dx_cm * Me.parentRoofElemente.ScaleFactor), Me.Location.Y + CInt(p_dy_cm * Me.parentRoofElemente.ScaleFactor))
     End Sub
 
 
