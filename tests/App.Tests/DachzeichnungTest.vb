@@ -54,6 +54,14 @@ Public Class DachzeichnungTest
                 Dim erstes As Galnelio.Dachzeichnung.Controls.PVModul = elemente.ListePVModule(0)
                 Dim bild As Bitmap = DirectCast(elemente.Zeichenebene.Image, Bitmap)
                 Assert.Equal(Color.DarkBlue.ToArgb(), bild.GetPixel(erstes.Left + versatz.X + 56, erstes.Top + versatz.Y + 86).ToArgb())
+                ' die Daten des Dachs (toDatenDachzeichnung, die das Projekt speichert) halten die zusammengefassten Modulfelder:
+                ' jedes Modulfeld steht in genau einem davon
+                Dim daten As Galnelio.Dachzeichnung.Data.Dachzeichnung = elemente.toDatenDachzeichnung(New Galnelio.Dachzeichnung.Data.Dachzeichnung(), False, False)
+                For Each feld In elemente.ListeModulFelder
+                    Assert.Single(elemente.ListeZusammengefassteModulfelder, Function(z) z.Modulfelder.Contains(feld))
+                Next
+                Assert.NotEmpty(daten.ListeZusammengefassteModulfelder)
+                Assert.Equal(elemente.ListeZusammengefassteModulfelder.Count, daten.ListeZusammengefassteModulfelder.Count)
             End Using
           Finally
             gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
