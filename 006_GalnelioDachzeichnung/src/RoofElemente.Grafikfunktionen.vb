@@ -338,7 +338,7 @@ Partial Public Class RoofElemente
         ' (a roof of about 2 m² in mm): both regions are compared at a scale that fits (as in GetRegionOutOfRoof).
         Using bild As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bild), m As New Matrix()
             Dim bounds As RectangleF = RectangleF.Union(regionToTest.GetBounds(g), reg.GetBounds(g))
-            Dim scale As Single = CSng(Math.Min(1.0, Math.Sqrt(2000000.0 / Math.Max(1.0, bounds.Right * bounds.Bottom))))
+            Dim scale As Single = RasterMassstab(bounds)
             m.Scale(scale, scale)
             regionToTest.Transform(m)
             reg.Transform(m)
@@ -348,6 +348,14 @@ Partial Public Class RoofElemente
         regionToTest.Intersect(reg)
         reg.Exclude(regionToTest)
         Return reg.IsEmpty(Me.Graphics)
+    End Function
+
+    ''' <summary>
+    ''' Der Massstab (hoechstens 1), in dem libgdiplus Flaechen dieser Ausdehnung noch rastert: es rastert eine
+    ''' Polygonflaeche ueber ihre ganze Ausdehnung und verweigert mehr als 262144 Bytes (ein Dach von etwa 2 m² in mm).
+    ''' </summary>
+    Private Shared Function RasterMassstab(ByVal p_Bounds As RectangleF) As Single
+        Return CSng(Math.Min(1.0, Math.Sqrt(2000000.0 / Math.Max(1.0, p_Bounds.Right * p_Bounds.Bottom))))
     End Function
 
     Private Function GetRegionOutOfRoof(ByVal roofRegion As Region) As Region
@@ -373,7 +381,7 @@ Partial Public Class RoofElemente
         result.MakeEmpty()
         Using bild As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bild), m As New Matrix()
             Dim bounds As RectangleF = RectangleF.Union(outOfRoof.GetBounds(g), roofRegion.GetBounds(g))
-            Dim scale As Single = CSng(Math.Min(1.0, Math.Sqrt(2000000.0 / Math.Max(1.0, bounds.Right * bounds.Bottom))))
+            Dim scale As Single = RasterMassstab(bounds)
             m.Scale(scale, scale)
             roofScaled.Transform(m)
             outOfRoof.Transform(m)
