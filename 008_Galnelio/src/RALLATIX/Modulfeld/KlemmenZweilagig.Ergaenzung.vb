@@ -25,11 +25,13 @@ Namespace RALLATIX.Modulfeld
         Private Sub BefestigungsPunkteAusrichten()
             GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.DatenZeichnung.BreiteDachkonstruktion_cm)
         End Sub
-        ' The fastening follows the roof members laid; no other substrate is chosen, and the rails
-        ' are laid at their full length.
+        ' The fastening follows the roof members laid; no other substrate is chosen.
         Private Sub BefestigungAufUntergrundWählen()
         End Sub
+        ' The modules whose rails must be lengthened are marked with the field's own check, as the
+        ' other fields end.
         Private Sub SchienenVerlängern()
+            Me.fehlerhafteModuleAufVerlaengernPruefen()
         End Sub
 
         Private Function anzahlDachbefestigungen(ByVal p_Befestigungspunkte As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)) As Integer
