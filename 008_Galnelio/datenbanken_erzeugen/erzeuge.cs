@@ -533,13 +533,18 @@ class Erzeuge
         var uk = new List<global::MiveTro.Artikel.Unterkonstruktion>();
         foreach (var t in new[] { new[] { "4100690", "Mittelklemme" }, new[] { "4101102", "Endklemme" }, new[] { "4100664", "Seitenblech alt" },
                                   new[] { "4100674", "Seitenblech neu" }, new[] { "Schwere Schutzmatte", "Schwere Schutzmatte" },
-                                  new[] { "PVA Systemschutz M UV Ultra", "PVA Systemschutz M UV Ultra" } })
+                                  new[] { "PVA Systemschutz M UV Ultra", "PVA Systemschutz M UV Ultra" }, new[] { "4.903.142", "Schraube Unterkonstruktion" } })
         {
             var a = Artikel(new global::MiveTro.Artikel.Unterkonstruktion(), t[0], t[1]);
             a.Hersteller = "MiveTro"; a.Verpackungseinheit = 1;
             uk.Add(a);
         }
         Galnelio.Helper.XML.Serialisation<List<global::MiveTro.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
+        // Die Schiene, aus deren 5-m-Stangen die Stückliste die Grundschienen der Aufständerung schneidet
+        // (BasisGestellMiveTro.getSchienen: 4.931.030, je Stange die Schraube 4.903.142).
+        var schiene = Artikel(new global::MiveTro.Artikel.Schiene(), "4.931.030", "Schiene 5 m");
+        schiene.Hersteller = "MiveTro"; schiene.Verpackungseinheit = 1; schiene.IstStange = true; schiene.SchienenLaenge_mm = 5000;
+        Galnelio.Helper.XML.Serialisation<List<global::MiveTro.Artikel.Schiene>>.startSerialize(z, new List<global::MiveTro.Artikel.Schiene> { schiene }, XT.XML, false);
     }
 
     // cc1 (issue 15): RALLATIX (ModDatenbankRALLATIX, Tabellen ORGINAL): die Schrauben und der Nutenstein, die die

@@ -182,15 +182,16 @@ Public Class MiveTroTest
     ''' <summary>
     ''' MiveTro auf dem Flachdach (Kies): die Aufständerung listet je Modul ihre Klemmen und Schrauben
     ''' (Aufstaenderung.getStueckliste, Artikel aus Datenbank_MiveTro_Schraube/_Unterkonstruktion.dat): 4 Module geben
-    ''' 4 Mittel- und 4 Endklemmen, 16 Flachkopf- und 16 Sechskantschrauben, 3 Distanzstücke. Ohne Bautenschutz (auf
+    ''' 4 Mittel- und 4 Endklemmen, 16 Flachkopf- und 16 Sechskantschrauben, 3 Distanzstücke; ihre Grundschienen aus 2 Stangen
+    ''' der Schiene 4.931.030 mit je einer Schraube 4.903.142 (BasisGestellMiveTro.getSchienen). Ohne Bautenschutz (auf
     ''' dem Bildschirm nicht angehakt) keine Schutzmatte (vorher warf die Liste an ihm, und sie hielt nur die Module).
     ''' Auf dem Ziegel-Satteldach das einlagige System: je Modul außer einem die Schraube CRP (BasisGestellMiveTro).
     ''' </summary>
     <Fact>
     Public Sub MiveTro_listet_Klemmen_und_Schrauben_je_Modul()
         Dim l_Zeilen = Stueckliste(Of PVscout.BaseGestellsystem.MiveTro)(Galnelio.Typ.Dachart.FLACHDACH, Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG, "MiveTro", AddressOf MiveTroLeeren)
-        Assert.Equal({"4100576", "4100582", "4100690", "4101102", "4101696", "M-1"}, l_Zeilen.Keys.OrderBy(Function(k) k, StringComparer.Ordinal).ToArray())
-        Assert.Equal({"3", "16", "4", "4", "16", "4"}, l_Zeilen.OrderBy(Function(z) z.Key, StringComparer.Ordinal).Select(Function(z) z.Value).ToArray())
+        Assert.Equal({"4.903.142", "4.931.030", "4100576", "4100582", "4100690", "4101102", "4101696", "M-1"}, l_Zeilen.Keys.OrderBy(Function(k) k, StringComparer.Ordinal).ToArray())
+        Assert.Equal({"2", "2", "3", "16", "4", "4", "16", "4"}, l_Zeilen.OrderBy(Function(z) z.Key, StringComparer.Ordinal).Select(Function(z) z.Value).ToArray())
 
         l_Zeilen = Stueckliste(Of PVscout.BaseGestellsystem.MiveTro)(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, "MiveTro", AddressOf MiveTroLeeren)
         Assert.Equal("3", l_Zeilen("CRP/A4/A4 6.3/19 (20mm)"))

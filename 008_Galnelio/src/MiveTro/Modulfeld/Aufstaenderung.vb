@@ -251,7 +251,7 @@ Public Class Aufstaenderung
                 Dim position As New System.Drawing.PointF(Linie.Key / 10, (Strecke.Start / 10 - rueckblech_mm))
                 Dim m_size As New System.Drawing.SizeF(SchienenbreiteEindimensional_m * 100, CSng(Strecke.Laenge / 10 + rueckblech_mm))
 
-                Dim schieneNeu As New Dachzeichnung.Controls.Rail(position, skalierungsFaktor, RoofElemente, m_size, New List(Of Integer), Dachzeichnung.enumArtDerSchiene.Bodenschiene)
+                Dim schieneNeu As New Dachzeichnung.Controls.Rail(position, skalierungsFaktor, RoofElemente, m_size, New List(Of Integer), Dachzeichnung.enumArtDerSchiene.Grundschiene)
                 schieneNeu.Selected = True
 
                 Schienen.Add(schieneNeu)

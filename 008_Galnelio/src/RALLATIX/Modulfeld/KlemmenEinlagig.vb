@@ -314,7 +314,7 @@ Partial Public Class KlemmenEinlagig
                     ' times 100.
                     railstartpoint = New PointF(CSng(abschnitt.Start / 10), CSng(streckenListe.Key / 10))
                     schienenlaenge = New SizeF(CSng(abschnitt.Laenge / 10), CSng(Gestellsystem.SchienenbreiteEindimensional_m * 100))
-                    schiene = New Galnelio.Dachzeichnung.Controls.Rail(railstartpoint, Skalierungsfaktor, RoofElemente, schienenlaenge, New List(Of Integer), enumArtDerSchiene.Horizintal)
+                    schiene = New Galnelio.Dachzeichnung.Controls.Rail(railstartpoint, Skalierungsfaktor, RoofElemente, schienenlaenge, New List(Of Integer), enumArtDerSchiene.Querschiene)
                     schiene.Selected = True
 
                     Schienen.Add(schiene)
@@ -383,7 +383,7 @@ Partial Public Class KlemmenEinlagig
 
                     railstartpoint = New PointF(CSng(streckenListe.Key / 10), CSng(abschnitt.Start / 10))
                     schienenlaenge = New SizeF(CSng(Gestellsystem.SchienenbreiteEindimensional_m * 100), CSng(abschnitt.Laenge / 10))
-                    schiene = New Galnelio.Dachzeichnung.Controls.Rail(railstartpoint, Skalierungsfaktor, RoofElemente, schienenlaenge, New List(Of Integer), enumArtDerSchiene.Horizintal)
+                    schiene = New Galnelio.Dachzeichnung.Controls.Rail(railstartpoint, Skalierungsfaktor, RoofElemente, schienenlaenge, New List(Of Integer), enumArtDerSchiene.Querschiene)
                     schiene.Selected = True
 
                     Schienen.Add(schiene)
