@@ -23,16 +23,27 @@ Namespace Zenlalio.Modulfeld
             p_Modul.Modulbefestigung = p_Klemme
         End Sub
 
-        ' Steps whose parts the field lays elsewhere or not as drawing elements: the supports and the
-        ' cuts at the expansion joints come with the ground rails (.2, setzeBodenschienenMuster2), the
-        ' clamps are the modules' TRICF clamps (held); these steps change nothing.
+        ' The supports (one under each half column) and the cuts at the expansion joints are laid with
+        ' the ground rails (.2, setzeBodenschienenMuster2; .3 SchieneNachDehungsfugeBauen), and the
+        ' support count reads Stuetzen: nothing is left for these two steps.
         Private Sub setzeGenerarorEinheitStuetzen(ByVal p_Einheit As Object, ByVal p_Laenge As Double, ByVal p_Breite As Double)
         End Sub
         Private Sub setzeDehnungsfugen()
         End Sub
+        ' Each support takes the load area of the module laid on it (.2), by which the ballast (.4)
+        ' counts the supports of a module's load area.
         Private Sub setzeStuetzen()
+            For Each m As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF In Me.PvModuleTRICF
+                If m.Stuetze IsNot Nothing Then m.Stuetze.Lastbereich = m.Lastbereich
+            Next
         End Sub
+        ' Each TRICF module gets the system's middle clamp for the module, which
+        ' setzeGestellsystemInRoofelemente hands to the roof's module as its fastening.
         Private Sub setzeKlemmen()
+            Dim klemme As Object = Me.Gestellsystem.getMittelKlemme(Me.Gestellsystem.Modul)
+            For Each m As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF In Me.PvModuleTRICF
+                m.TRICFKlemme = klemme
+            Next
         End Sub
 
         Public Property AnzahlSchienenKurz As Integer

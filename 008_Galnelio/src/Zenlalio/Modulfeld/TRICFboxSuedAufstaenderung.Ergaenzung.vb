@@ -24,13 +24,19 @@ Namespace Zenlalio.Modulfeld
             Me.setzeBallastwerte()
         End Sub
 
-        ' Supports and rear walls are counted (anzahlStuetzen, anzahlRueckwand), not laid as
-        ' drawing elements: these steps change nothing.
+        ' The module's statics data: the distances of its front and rear supports in m, without
+        ' which the ballast step (.3) gives the module no ballast value.
         Private Sub setzeStuetzen(ByVal p_Modul As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF, ByVal p_AbstandVorne_m As Double, ByVal p_AbstandHinten_m As Double)
+            p_Modul.Statikdaten = New Tuple(Of Double, Double)(p_AbstandVorne_m, p_AbstandHinten_m)
         End Sub
+        ' The supports themselves are laid with the ground rails (setzeBodenschienen, .2) into
+        ' Stuetzen, which anzahlStuetzen counts: nothing is left for this step.
         Private Sub erzeugeStuetzen()
         End Sub
+        ' Every row gets its rear walls (anzahlRueckwand counts them), so the ballast (.3) is
+        ' reckoned with rear wall.
         Private Sub erzeugeRueckwaende()
+            Me.mitRueckwand = Me.anzahlRueckwand > 0
         End Sub
 
         ' The rear walls run along the rows: their length is the field's width in m.
