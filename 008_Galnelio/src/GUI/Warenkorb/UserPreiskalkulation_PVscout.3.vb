@@ -35,7 +35,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             If datenDachzeichnung Is Nothing Then Continue For
 
             ' Modul des Gestellsystems
-            Dim gestellCalnovia As PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia = CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
+            Dim gestellCalnovia As PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia = TryCast(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia)
             If gestellCalnovia IsNot Nothing Then
                 Dim neuesGestellModul As Galnelio.Artikel.PVModul = DirectCast(ModPVscout.getPVModulAusDB(gestellCalnovia.Modul.Artikelnummer), Galnelio.Artikel.PVModul)
                 ' The comparison is on Preis alone, so a catalogue article with the same price is
@@ -45,8 +45,8 @@ Partial Public Class UserPreiskalkulation_PVscout
                 End If
             End If
 
-            'Haken (a roof without mounting system, as a new roof, has none)
-            Dim haken As Calnovia.Artikel.Haken = If(datenDachzeichnung.BasisGestellsystem Is Nothing, Nothing, DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Dachhaken, Calnovia.Artikel.Haken))
+            'Haken (a roof without Calnovia's base system, as a new roof or another maker's, has none)
+            Dim haken As Calnovia.Artikel.Haken = If(TypeOf datenDachzeichnung.BasisGestellsystem IsNot PVscout.BaseGestellsystem.Calnovia, Nothing, DirectCast(CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Dachhaken, Calnovia.Artikel.Haken))
             If haken IsNot Nothing Then
                 Dim neuerHaken As Calnovia.Artikel.Haken = DirectCast(ModDatenbankCalnovia.getDatabaseHakenCalnovia(haken.Artikelnummer), Calnovia.Artikel.Haken)
                 If neuerHaken IsNot Nothing AndAlso neuerHaken.Preis <> haken.Preis Then
@@ -68,8 +68,8 @@ Partial Public Class UserPreiskalkulation_PVscout
                     ' The roof module is also written to the Calnovia rack's Modul, so the roof
                     ' and the rack show the same price.
                     datenDachzeichnung.Modul = DirectCast(neuesModul.Clone(), Galnelio.Interface.Zeichnung.IPVModul)
-                    If datenDachzeichnung IsNot Nothing Then
-                        CType(datenDachzeichnung.Gestellsystem, PVscout.Gestellsystem.Calnovia.BasisGestellCalnovia).Modul = DirectCast(neuesModul.Clone(), Galnelio.Artikel.PVModul)
+                    If gestellCalnovia IsNot Nothing Then
+                        gestellCalnovia.Modul = DirectCast(neuesModul.Clone(), Galnelio.Artikel.PVModul)
                     End If
                 End If
             End If
