@@ -147,6 +147,9 @@ Partial Public Module ModPVscout
     Private Sub schreibeDbPreiseInDB(ByVal sender As Object, ByVal p_DbPreiseListe As List(Of DbPreise))
         Dim _Pfad As String = getPfadDatabaseInklDirectorySeparatorChar()
         Serialisation(Of List(Of DbPreise)).startSerialize(_Pfad, p_DbPreiseListe, enumSerialisationType.XML, False)
+        ' Die Artikeldatenbanken tragen die Preise nur beim Einlesen ein (SetNeuePreiseAusDb): neu einlesen, damit die
+        ' geänderten Preise schon in dieser Sitzung gelten, nicht erst nach dem Neustart.
+        reloadDatenbanken()
     End Sub
     Private Sub schreibeVerfuegbarkeitenInDB(ByVal sender As Object, ByVal p_VerfuegbarkeitListe As List(Of Verfuegbarkeit))
         Dim _Pfad As String = getPfadDatabaseInklDirectorySeparatorChar()
