@@ -22,9 +22,11 @@ Partial Public Class UserPreiskalkulation_PVscout
     End Sub
 
     ''' <summary>
-    ''' Wie bei der WelroNo-Preiskalkulation: zurücksetzen und sperren.
+    ''' Wie bei der WelroNo-Preiskalkulation: zurücksetzen und sperren; die Zusatzzeilen gehen beim Verlassen
+    ''' ans Projekt (wie die Kundendaten ihre Felder), sonst holt das nächste Zeigen die alten zurück.
     ''' </summary>
     Public Sub setDeaktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setDeaktiv
+        Me.SaveMe()
         Me.ResetMe()
         Me.Enabled = False
     End Sub
