@@ -14,11 +14,8 @@ Partial Class UserProjektdaten
         RaiseEvent ProjektDatenHolen(Me, AddressOf schreibeWerteAufGui)
     End Sub
 
-    ''' <summary>Beim Verlassen gehen die Eingaben ans Projekt (wie bei den Kundendaten), so rechnet die Kalkulation mit
-    ''' dem Zuschlag, der hier getippt wurde.</summary>
     Public Sub setDeaktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setDeaktiv
         Me.Visible = False
-        Me.SaveMe()
     End Sub
 
     ''' <summary>Das Verlassen der Maske wird nie verhindert.</summary>
