@@ -290,11 +290,21 @@ Partial Public Class RoofElemente
 
 
 
-    Public Property DachPfad As Drawing2D.GraphicsPath
+    ''' <summary>Umriss des Daches aus den Dachpunkten (GetDachPfad).</summary>
+    Public ReadOnly Property DachPfad As Drawing2D.GraphicsPath
+        Get
+            Return Me.GetDachPfad()
+        End Get
+    End Property
 
     Public Property DachPunktPositionX_Rel As Object
 
-    Public Property DachRechteck As RectangleF
+    ''' <summary>Das Rechteck um die Dachpunkte, in deren Einheit (cm der Zeichnung, mit dem Versatz m_OffsetXTemp_cm).</summary>
+    Public ReadOnly Property DachRechteck As RectangleF
+        Get
+            Return Me.GetDachPfad().GetBounds()
+        End Get
+    End Property
 
 
     Public Property Dach_Modus As Boolean
@@ -2706,14 +2716,15 @@ Partial Public Class RoofElemente
         Return m_SelectedRoofpointID
     End Function
 
+    ''' <summary>Nach den Anschlussdosen (deselectAnschlussdosen hebt sie auf und ruft dies) die Kabel.</summary>
     Public Sub deSelectAnschlussDosenUndKabel()
-        Me.deselectAnschlussdosen()
         Me.deselectKabel()
     End Sub
 
     ''' <summary>Hebt die Auswahl von Modulen, Anschlussdosen und Kabeln auf.</summary>
     Public Sub auswahlAufheben()
         Me.DeselectAllSelectedModule()
+        Me.deselectAnschlussdosen()
         Me.deSelectAnschlussDosenUndKabel()
         Me.Invalidate()
     End Sub
