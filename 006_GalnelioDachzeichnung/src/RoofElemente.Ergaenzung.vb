@@ -942,7 +942,14 @@ Partial Public Class RoofElemente
         Me.DeselectAllPVDisturbobjects()
     End Sub
 
+    ''' <summary>
+    ''' Vor einer neuen Rechnung (SetGestellsystem): die Markierungen fehlerhafter Module, das Ergebnis der vorigen Statik,
+    ''' das die Zeichnung zeigt und die Seite liest (StatikBerechnungErfolgreich), sind aufgehoben.
+    ''' </summary>
     Public Sub ResetStatikErgebnis()
+        For Each modul As Controls.PVModul In Me.ListePVModule
+            modul.HasError = False
+        Next
     End Sub
 
     Public Sub ResizeWidth()
