@@ -17,13 +17,15 @@ Public Enum enumArtDerSchiene
     ' Die Modulträgerschiene, die die Felder der Hersteller als Montageschiene legen, ist die Querschiene, die die
     ' Zeichnung als Modulträger liest (getModulTraegerSchienen) und in die Bedarfsliste der Quer-Montageschienen nimmt.
     Montageschiene = Querschiene
-    OBERSCHIENE = 13
-    Parallelschiene
+    ' Die obere Lage eines zweilagigen Gestells ist diese Modulträgerschiene, die untere die Grundschiene: so legen die
+    ' Felder der Hersteller sie, und so liest sie die Spannweitenprüfung (Oberschiene auf Unterschiene auf Haken).
+    OBERSCHIENE = Querschiene
+    Parallelschiene = 14
     Riegel
     RiegelQuer
     SchieneOberSolarmodul
-    Unterschiene
-    VertikaleSchiene
+    Unterschiene = Grundschiene
+    VertikaleSchiene = 19
     Modulsicherung
     ModuleSpaltenweise
     ModuleReihenweise
@@ -41,8 +43,9 @@ Public Enum enumArtDerSchiene
     Modultragschiene
     Gestellsystem
     LangsSchiene
-    OhneVerbindung
-    Traeger
+    ' Die Modulträgerschienen des zweilagigen RALLATIX-Klemmfelds (KlemmenZweilagig.3).
+    OhneVerbindung = Querschiene
+    Traeger = 38
     eindimensionaleStuetze
     eindimensionalerBodenSchiene
 End Enum
