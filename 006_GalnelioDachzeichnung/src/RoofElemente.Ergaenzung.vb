@@ -1568,8 +1568,9 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Function getBitmap() As Object
-        Return Nothing
+    ''' <summary>Das Bild der Module (das der Auswahl, wenn es eines gibt), wie RedrawImage die Groesse aus ihm nimmt.</summary>
+    Public Function getBitmap() As Bitmap
+        Return If(Me.Bitmap_Sel, Me.Bitmap)
     End Function
 
     Public Property getBoundsAsRectangleF As RectangleF
@@ -1821,7 +1822,21 @@ Partial Public Class RoofElemente
         Return Not Me.IsRegionInRegion(p_RegionVerschoben, p_RegionFrei)
     End Function
 
-    Public Function istRestloch(ByVal p1 As Object, ByVal p2 As Object, ByVal p3 As Object) As Boolean
+    ''' <summary>
+    ''' True, wenn neben dem Randmodul in dieser Richtung ein Restloch liegt: jenseits der Luecke liegt in
+    ''' derselben Reihe (Spalte) noch ein Modul, die Schienen ueberbruecken sie; am Aussenrand liegt keins.
+    ''' </summary>
+    Public Function istRestloch(ByVal p_Dach As Object, ByVal p_Modul As Object, ByVal p_Richtung As Object) As Boolean
+        Dim r As RectangleF = DirectCast(p_Modul, Controls.PVModul).getRechteck
+        For Each anderes As Controls.PVModul In DirectCast(p_Dach, RoofElemente).ListePVModule
+            Dim a As RectangleF = anderes.getRechteck
+            Select Case CType(p_Richtung, Galnelio.Typ.Richtung)
+                Case Galnelio.Typ.Richtung.LINKS : If a.Right <= r.Left AndAlso a.Top < r.Bottom AndAlso a.Bottom > r.Top Then Return True
+                Case Galnelio.Typ.Richtung.RECHTS : If a.Left >= r.Right AndAlso a.Top < r.Bottom AndAlso a.Bottom > r.Top Then Return True
+                Case Galnelio.Typ.Richtung.OBEN : If a.Bottom <= r.Top AndAlso a.Left < r.Right AndAlso a.Right > r.Left Then Return True
+                Case Galnelio.Typ.Richtung.UNTEN : If a.Top >= r.Bottom AndAlso a.Left < r.Right AndAlso a.Right > r.Left Then Return True
+            End Select
+        Next
         Return False
     End Function
 

@@ -184,7 +184,9 @@ Partial Class Dachobjekt
 
     Public Property Verschattung As Object
 
+    ''' <summary>Die Zeichnung malt die Hindernisse in der Reihenfolge ihrer Liste: vorn ist das zuletzt gemalte.</summary>
     Public Sub BringToFront()
+        If parentRoofElemente.ListeStoerObjekte.Remove(Me) Then parentRoofElemente.ListeStoerObjekte.Add(Me)
     End Sub
 
     Public Property Abmessung As Object

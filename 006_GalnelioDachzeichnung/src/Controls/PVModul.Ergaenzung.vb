@@ -144,7 +144,12 @@ Partial Class PVModul
 
     Public Property IsSelectable As Boolean
 
+    ''' <summary>
+    ''' Das Modul ist kein Steuerelement, es hat kein Graphics: RedrawImage ruft dies, wo ihm das
+    ''' Bild misslingt ("malen irgendwelche Rechtecke drauf"): das Modul malt sein schlichtes Bild.
+    ''' </summary>
     Public Sub CreateGraphics()
+        Me.drawImage()
     End Sub
 
     Public Property zeichnungsModulgroesse As Object
@@ -392,7 +397,10 @@ Partial Class PVModul
 
     Public Property PVParkName As Object
 
-    Public Sub setRasterWerte(ByVal p1 As Object)
+    ''' <summary>Reihe und Spalte im Raster wie beim Modul mit der Nummer p_Index (der Vorlage einer Kopie).</summary>
+    Public Sub setRasterWerte(ByVal p_Index As Object)
+        Dim vorlage As PVModul = parentRoofElemente.ListePVModule.Find(Function(m) m.index = CInt(p_Index))
+        If vorlage IsNot Nothing Then Me.IndexReihe = vorlage.IndexReihe : Me.IndexSpalte = vorlage.IndexSpalte
     End Sub
 
     ''' <summary>The module's upper left corner on the drawing in mm (its PositionInMM).</summary>
