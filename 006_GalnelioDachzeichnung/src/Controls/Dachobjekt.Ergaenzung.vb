@@ -186,7 +186,9 @@ Partial Class Dachobjekt
 
     ''' <summary>Die Zeichnung malt die Hindernisse in der Reihenfolge ihrer Liste: vorn ist das zuletzt gemalte.</summary>
     Public Sub BringToFront()
-        If parentRoofElemente.ListeStoerObjekte.Remove(Me) Then parentRoofElemente.ListeStoerObjekte.Add(Me)
+        Dim liste As List(Of Dachobjekt) = parentRoofElemente.ListeStoerObjekte
+        Dim i As Integer = liste.FindIndex(Function(o) o Is Me)
+        If i >= 0 Then liste.RemoveAt(i) : liste.Add(Me)
     End Sub
 
     Public Property Abmessung As Object
