@@ -495,8 +495,10 @@ Partial Public Class UserRoofComplete
         Me.BackgroundImage = p_Bild
     End Sub
 
+    ''' <summary>Die Ansicht neu: die Zeichenebene wird neu gemalt (AktualisiereAnzeige), ein Invalidate allein zeigte nach dem
+    ''' Wechsel in die Strangansicht die Module im Bild der Modulansicht.</summary>
     Public Sub AktualisiereAnsicht()
-        Me.RoofElemente1.Invalidate()
+        Me.RoofElemente1.AktualisiereAnzeige()
         Me.DrawCoordinate(False)
     End Sub
 
