@@ -95,10 +95,11 @@ Partial Public Class Projekt
     End Property
 
     ''' <summary>Die Kombinationen zur Auswahl (KombinationListe) und die mit Speicher (KombinationListeMitAkku).</summary>
-    ''' <summary>Die Kombinationen (KombinationListe) und die Auslegung (Kombination) unter den Namen der Strangverschaltung und der Nachverschaltung.</summary>
+    ''' <summary>Die Auslegung (Kombination: die gewählte oder übernommene Kombination) unter dem Namen der Strangverschaltung, die ein
+    ''' unverschaltetes Dach mit ihr verschaltet (die Liste zur Auswahl gab ihr deren erste Kombination).</summary>
     Public ReadOnly Property CollKombinationen() As Galnelio.Auslegung.Kombination.DataList
         Get
-            Return m_kombinationListe
+            Return m_kombination
         End Get
     End Property
 
