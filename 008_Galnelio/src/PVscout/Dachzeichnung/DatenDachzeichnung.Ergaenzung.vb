@@ -738,7 +738,16 @@ Namespace PVscout.Dachzeichnung
         Public Property breite_quer_mm As Double
         Public Property breite_laengs_mm As Double
         Public Property ausrichtung_quer_mm As Double
+        ' The roof members' spacing along the field in mm: the roof's rafter spacing (elmenia's two-layer field
+        ' takes its AbstandDK_cm from it, as the other fields take AbstandDachkonstruktion_cm).
         Public Property ausrichtung_laengs_mm As Double
+            Get
+                Return Me.AbstandDachkonstruktion_cm * 10
+            End Get
+            Set(value As Double)
+                Me.AbstandDachkonstruktion_cm = CDec(value / 10)
+            End Set
+        End Property
         Public Property hoeheRand_m As Double
         Public Property breiteRand_m As Double
         Public Property Ueberstand As Double

@@ -314,7 +314,7 @@ Namespace elmenia.Modulfeld
       End If
 
       ' Selection runs in both branches, after all candidate points have been set.
-      GestellsystemFunktionen.selectiereBefestigungspunkte(BefestigungsPunkte, GrundSchienen, DachKonstruktionen, RoofElemente, MaxAbweichungAbMitteBefestigungspunkteDachkonstruktion, Abstandsensoren.GleicherAbstand_lang, Abstand, Modulabstand_hoch, Modulabstand_lang, BefestigungspunktToleranz, False, True, False)
+      GestellsystemFunktionen.selectiereBefestigungspunkte(BefestigungsPunkte, GrundSchienen, DachKonstruktionen, RoofElemente, AbstandDK_cm, HakenProQm, Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(ModulausrichtungHochkant), GeneratorFlaeche_m2, getBreiteRandbereichVertikal_m(), getHoeheRandbereichHorizontal_m(), False, True, False)
     End Sub
     Private Sub kragArmPruefen()
       Dim MindestensEinrWegVorhanden As Boolean
