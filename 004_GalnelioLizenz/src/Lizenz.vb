@@ -117,10 +117,11 @@ Public Class Lizenz
 
 #Region "Verborgene Texte"
     ''' <summary>
-    ''' Entschlüsselt nichts: gibt die Nummer des Textes als Text zurück.
+    ''' Entschlüsselt nichts: gibt die Nummer des Textes als Text zurück, als gültiger XML-Name (XmlConvert.EncodeLocalName),
+    ''' denn elmenias zweilagiges System schreibt seine Elemente unter ihm.
     ''' </summary>
     Public Shared Function getLokalisierteText(ByVal p_Nummer As Integer) As String
-        Return CStr(p_Nummer)
+        Return Global.System.Xml.XmlConvert.EncodeLocalName(CStr(p_Nummer))
     End Function
 
     ''' <summary>
