@@ -210,7 +210,7 @@ Public Class UserManuelleBearbeitung
         Dim l_Hersteller As String = p_Hersteller
         Dim artikel As BillOfMaterialsItem
         For Each artikel In Me.m_Stueckliste.Items
-            If String.Equals(l_Hersteller, p_Hersteller) Then
+            If String.Equals(artikel.Artikel.Hersteller, l_Hersteller) Then
                 If String.Equals(artikel.Artikel.getBeschreibung1, p_Beschreibung1) Then
                     ' The first matching item wins, and the loop stops there.
                     If String.IsNullOrEmpty(l_ArtikelNummer) Then
