@@ -103,4 +103,25 @@ Public Class DirekteingabeTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Anzahl ändern auf der Zeile eines Artikels ohne Beschreibung gibt die Differenz diesem Artikel, nicht dem ersten der
+    ''' Liste mit derselben (leeren) Beschreibung (getArtikelnummer verglich den Hersteller mit sich selbst).
+    ''' </summary>
+    <Fact>
+    Public Sub Anzahl_aendern_gilt_dem_Artikel_der_Zeile()
+        Using l_Start As New Programmstart(), l_Seite As New GUI.Warenkorb.UserManuelleBearbeitung()
+            ModPVscout.g_projekt = New Projekt()
+            Dim l_Liste As New Galnelio.Stueckliste.BillOfMaterials("Stückliste", -1, -1)
+            l_Liste.addItem(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 80D, 1D, New Galnelio.Artikel.Artikel With {.Artikelnummer = "SK-6", .Hersteller = "Allgemein"}, 1))
+            l_Liste.addItem(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 4D, 1D, New Galnelio.Artikel.Artikel With {.Artikelnummer = "SP-10", .Hersteller = "Speicher"}, 1))
+            GetType(GUI.Warenkorb.UserStueckliste).GetMethod("schreibeWerteAufGui", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(Galnelio.Stueckliste.BillOfMaterials)}, Nothing).Invoke(l_Seite, {l_Liste})
+            Dim l_Nummer As String = Nothing
+            AddHandler l_Seite.AddArtikelHinzufuegen, Sub(s, n, g, a, f, v) l_Nummer = n
+            l_Seite.lvListe.Items(1).Selected = True
+            bestaetige(Of FrmArtikelAnzahlAendern)(Sub(f) f.tbArtikelanzahl.TextKeyValue = "6",
+                                                   Sub() GetType(GUI.Warenkorb.UserManuelleBearbeitung).GetMethod("cmArtikelAnzahlAendern_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Seite, {l_Seite, EventArgs.Empty}))
+            Assert.Equal("SP-10", l_Nummer)
+        End Using
+    End Sub
+
 End Class
