@@ -336,13 +336,7 @@ Partial Public Class RoofElemente
         reg = region1.Clone()
         ' libgdiplus rasterises a polygon region over its whole extent and refuses more than 262144 bytes
         ' (a roof of about 2 m² in mm): both regions are compared at a scale that fits (as in GetRegionOutOfRoof).
-        Using bild As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bild), m As New Matrix()
-            Dim bounds As RectangleF = RectangleF.Union(regionToTest.GetBounds(g), reg.GetBounds(g))
-            Dim scale As Single = RasterMassstab(bounds)
-            m.Scale(scale, scale)
-            regionToTest.Transform(m)
-            reg.Transform(m)
-        End Using
+        AufRasterSkalieren(regionToTest, reg)
         ' region1 lies inside region2 exactly when region1 minus its overlap with region2 is
         ' empty. An empty region1 therefore always returns True.
         regionToTest.Intersect(reg)
@@ -351,11 +345,19 @@ Partial Public Class RoofElemente
     End Function
 
     ''' <summary>
-    ''' Der Massstab (hoechstens 1), in dem libgdiplus Flaechen dieser Ausdehnung noch rastert: es rastert eine
-    ''' Polygonflaeche ueber ihre ganze Ausdehnung und verweigert mehr als 262144 Bytes (ein Dach von etwa 2 m² in mm).
+    ''' Skaliert beide Flaechen in den Massstab (hoechstens 1, zurueckgegeben), in dem libgdiplus ihre gemeinsame
+    ''' Ausdehnung noch rastert: es rastert eine Polygonflaeche ueber ihre ganze Ausdehnung und verweigert mehr als
+    ''' 262144 Bytes (ein Dach von etwa 2 m² in mm).
     ''' </summary>
-    Private Shared Function RasterMassstab(ByVal p_Bounds As RectangleF) As Single
-        Return CSng(Math.Min(1.0, Math.Sqrt(2000000.0 / Math.Max(1.0, p_Bounds.Right * p_Bounds.Bottom))))
+    Private Shared Function AufRasterSkalieren(ByVal p_Region1 As Region, ByVal p_Region2 As Region) As Single
+        Using bild As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bild), m As New Matrix()
+            Dim bounds As RectangleF = RectangleF.Union(p_Region1.GetBounds(g), p_Region2.GetBounds(g))
+            Dim scale As Single = CSng(Math.Min(1.0, Math.Sqrt(2000000.0 / Math.Max(1.0, bounds.Right * bounds.Bottom))))
+            m.Scale(scale, scale)
+            p_Region1.Transform(m)
+            p_Region2.Transform(m)
+            Return scale
+        End Using
     End Function
 
     Private Function GetRegionOutOfRoof(ByVal roofRegion As Region) As Region
@@ -379,14 +381,10 @@ Partial Public Class RoofElemente
         Dim roofScaled As Region = roofRegion.Clone()
         Dim result As New Region()
         result.MakeEmpty()
-        Using bild As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bild), m As New Matrix()
-            Dim bounds As RectangleF = RectangleF.Union(outOfRoof.GetBounds(g), roofRegion.GetBounds(g))
-            Dim scale As Single = RasterMassstab(bounds)
-            m.Scale(scale, scale)
-            roofScaled.Transform(m)
-            outOfRoof.Transform(m)
-            outOfRoof.Exclude(roofScaled)
-            For Each r As RectangleF In outOfRoof.GetRegionScans(New Matrix())
+        Dim scale As Single = AufRasterSkalieren(outOfRoof, roofScaled)
+        outOfRoof.Exclude(roofScaled)
+        Using m As New Matrix()
+            For Each r As RectangleF In outOfRoof.GetRegionScans(m)
                 result.Union(New RectangleF(r.X / scale, r.Y / scale, r.Width / scale, r.Height / scale))
             Next
         End Using
