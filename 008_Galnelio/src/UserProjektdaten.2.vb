@@ -57,16 +57,16 @@ Partial Class UserProjektdaten
     Dim ProjektdatenNeu As New Galnelio.Kontakt.Projektdaten(
       Me.tbVorname.Text, '' VorName
       Me.tbNachname.Text, '' LastName
-      Me.tbOrt.Text, '' City
-      Me.tbPlz.Text, '' Postcode
-      Me.tbLand.Text, '' Country
-      Me.tbEmail.Text,  '' Email
+      Me.txtOrt.Text, '' City
+      Me.txtPlz.Text, '' Postcode
+      Me.txtLand.Text, '' Country
+      Me.txtEmail.Text,  '' Email
       Me.tbFax.Text, '' Fax
       String.Empty, '' Authoritativefireoffice
       Me.tbHandy.Text, '' Handy
       Me.labLandValue.Text, '' CountryISO
-      Me.tbStrasse.Text, '' Street
-      Me.tbTelefon.Text, '' Phone
+      Me.txtStrasse.Text, '' Street
+      Me.txtTelefon.Text, '' Phone
       Me.Projektnummer, '' ProjectID
       Me.Projektname, '' ProjectName
       String.Empty, '' ProjectType
@@ -84,6 +84,10 @@ Partial Class UserProjektdaten
       Not druckerstelldatum = Nothing, ' Druckerstelldatum validieren
       risiko ' Risiko
       )
+    ' The lightning protection as schreibeWerteAufGui shows it: Typ 2 is the type button with
+    ' protection and the surge box without.
+    ProjektdatenNeu.Blitzschutz = Me.getBlitzschutz()
+    ProjektdatenNeu.BlitzschutzTyp2 = CBool(If(ProjektdatenNeu.Blitzschutz, Me.getBlitzschutzTyp2(), Me.getUessTyp2()))
 
     Return ProjektdatenNeu
 

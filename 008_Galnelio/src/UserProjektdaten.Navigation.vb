@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Die Projektdatenmaske als Schritt der Navigation, wie die zweite Fassung der Maske
 ''' (Galnelio/UserProjektdaten.2.vb) es tut: beim Zeigen holt sie die Projektdaten über
-''' ProjektDatenHolen, beim Speichern gibt sie sie über ProjektDatenSchreiben ab.
+''' ProjektDatenHolen, beim Speichern und beim Verlassen (wie die Kundendatenmaske) gibt sie sie über
+''' ProjektDatenSchreiben ab.
 ''' </summary>
 Partial Class UserProjektdaten
 
@@ -16,6 +17,7 @@ Partial Class UserProjektdaten
 
     Public Sub setDeaktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setDeaktiv
         Me.Visible = False
+        Me.SaveMe()
     End Sub
 
     ''' <summary>Das Verlassen der Maske wird nie verhindert.</summary>

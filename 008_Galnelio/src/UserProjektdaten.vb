@@ -91,6 +91,17 @@ Partial Class UserProjektdaten
             Me.txtBreitengrad.Value = p_Projekdaten.Breitengrad
             Me.txtLaengengrad.Value = p_Projekdaten.Laengengrad
             Me.txtBemerkung.Value = p_Projekdaten.Bemerkung
+            ' The project's own fields that getProjektdaten reads back.
+            Me.labProjektname.Text = p_Projekdaten.Projektname
+            Me.tbZuschlag.Value = p_Projekdaten.Zuschlag
+            Me.tbVorname.Text = p_Projekdaten.VorName
+            Me.tbNachname.Text = p_Projekdaten.Name
+            Me.tbFax.Text = p_Projekdaten.Fax
+            Me.tbHandy.Text = p_Projekdaten.Mobil
+            Me.tbEntfernung.Value = p_Projekdaten.EntfernungZumElekrischenStandort
+            Me.tbGrundBezeichnung.Text = p_Projekdaten.GrundstueckBezeichnung
+            Me.labLandValue.Text = p_Projekdaten.LandISO
+            Me.tbAnsprechpartner.Text = If(p_Projekdaten.Ansprechpartner Is Nothing, String.Empty, p_Projekdaten.Ansprechpartner.getName())
 
             Me.lblDatumErsteKontaktaufnahme.Text = p_Projekdaten.DatumErsteKontaktaufnahme.ToShortDateString
             Me.txtMonteurstundenSumme.Value = CStr(p_Projekdaten.Monteurstunden)

@@ -137,7 +137,7 @@ Public Class ProjektdatenMaskenTest
                 hauptfenster.addHandlers(maske)
                 maske.txtProjektnummer.Text = "P-2026-17"
                 maske.labProjektname.Text = "Dach Lindenweg"
-                maske.tbOrt.Text = "Freiburg"
+                maske.txtOrt.Text = "Freiburg"
                 maske.SaveMe()
 
                 ModPVscout.g_projekt = gespeichertUndGeoeffnet()

@@ -512,7 +512,16 @@ Public Class Projektdaten : Inherits Kontakt
 	Public Property DatumErsteKontaktaufnahme As DateTime
 	Public Property DatumLetzteKontaktaufnahme As DateTime
 	Public Property DatumAbnahme As DateTime
+
+	''' <summary>Typ 2 des Blitzschutzes bzw. der Überspannungsschutz Typ 2 ohne ihn: gespeichert als UessTyp2.</summary>
 	Public Property BlitzschutzTyp2 As Boolean
+		Get
+			Return Me.UessTyp2
+		End Get
+		Set(ByVal value As Boolean)
+			Me.UessTyp2 = value
+		End Set
+	End Property
 
 	Public Property Plz() As String
 		Get
