@@ -230,6 +230,8 @@ Partial Public Module ModPVscout
         g_neuesProjektNeuLaden()
         g_projekt = New Projekt()
         setDefaultStandort()
+        ' The pages show the new project, as after opening one.
+        g_dlgMain.reloadMainFrame()
         g_dlgMain.setAnsichtAktiv(True)
     End Sub
     '
