@@ -177,10 +177,10 @@ Partial Module ModPVscout
         End If
         g_projekt.Kundendaten = p_benutzerKundendaten
 
-        ' g_dlgMain must have an active MDI child here. Only a UserKundendaten control is
-        ' reloaded, so it shows the newly taken-over customer.
-        If Not g_dlgMain.ActiveMdiChild.ActiveControl Is Nothing AndAlso TypeOf (g_dlgMain.ActiveMdiChild.ActiveControl) Is UserKundendaten Then
-            TryCast(g_dlgMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).ReloadMe()
+        ' Only the customer page that shows (AktivesModul) is reloaded, so it shows the newly
+        ' taken-over customer.
+        If Not g_dlgMain.AktivesModul Is Nothing AndAlso TypeOf (g_dlgMain.AktivesModul) Is UserKundendaten Then
+            TryCast(g_dlgMain.AktivesModul, Galnelio.Controls.IReloadable).ReloadMe()
         End If
     End Sub
     Private Sub g_dlgMain_SetzeDatenbankenKundendaten(ByVal sender As Object)
