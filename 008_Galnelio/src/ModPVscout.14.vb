@@ -379,7 +379,7 @@ Partial Public Module ModPVscout
 
                     If g_projekt.getProjektname() IsNot Nothing Then
                         ' Dateiname des Projekts ohne Pfad und Endung
-                        fileE = g_projekt.getProjektname().Split("\"c).Last()
+                        fileE = System.IO.Path.GetFileName(g_projekt.getProjektname())
                         ' The project file name is cut before its extension (.pvs). Example:
                         ' "C:\p\Haus.pvs" with roof "Süd" gives "Haus_Süd.dxf".
                         _kopierzeilen = fileE.Substring(0, fileE.IndexOf(ApplicationFileInfo.Dateiendung)) & "_" & f.Name & ".dxf"
