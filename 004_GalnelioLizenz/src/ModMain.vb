@@ -47,9 +47,9 @@ Public Module ModMain
                             If sProxyHost <> CStr(0) AndAlso iProxyPort <> 0 Then
                                 oProxy = New WebProxy(sProxyHost, iProxyPort)
                             End If
-                            ' Credentials are set only when both user and password are given; a
-                            ' user alone is ignored.
-                            If p_Args.Length > 8 Then
+                            ' Credentials are set only on a proxy built above and only when both
+                            ' user and password are given; a user alone is ignored.
+                            If p_Args.Length > 8 AndAlso oProxy IsNot Nothing Then
                                 oProxy.Credentials = New NetworkCredential(p_Args(7), p_Args(8))
                             End If
                         End If
