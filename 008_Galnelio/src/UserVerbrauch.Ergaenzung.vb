@@ -74,21 +74,27 @@ Partial Public Class UserVerbrauch
         Me.cbAkkuBeachten.Enabled = ModPVscout.istSpeicherLizenziert()
     End Sub
 
-    ' Written from its callers (fillchartLastgang): the chart's data, one row per point with its
-    ' time (date and time of day) and value, for the year ...
+    ' Written from its callers (fillchartLastgang): the chart's data for the year as the line chart
+    ' reads a table (a row is a line, a column a point): one row, a column per point in the order of
+    ' the curve (the axis shows no labels) ...
     Private Function getDataSourceJahr(ByVal p_DateList() As DateTime, ByVal p_TimeList() As DateTime, ByVal p_ValueList() As Double) As DataTable
+        Dim l_Tabelle As New DataTable
+        For i As Integer = 0 To p_ValueList.Length - 1
+            l_Tabelle.Columns.Add(Nothing, GetType(Double))
+        Next
+        l_Tabelle.Rows.Add(p_ValueList.Cast(Of Object).ToArray())
+        Return l_Tabelle
+    End Function
+
+    ' ... and for one day as the time series binds it: one row per point with its time and value, in
+    ' the order of the time of day.
+    Private Function getDataSourceTag(ByVal p_DateList() As DateTime, ByVal p_TimeList() As DateTime, ByVal p_ValueList() As Double) As DataTable
         Dim l_Tabelle As New DataTable
         l_Tabelle.Columns.Add("Zeitpunkt", GetType(DateTime))
         l_Tabelle.Columns.Add("Wert", GetType(Double))
         For i As Integer = 0 To p_ValueList.Length - 1
             l_Tabelle.Rows.Add(p_DateList(i).Date.Add(p_TimeList(i).TimeOfDay), p_ValueList(i))
         Next
-        Return l_Tabelle
-    End Function
-
-    ' ... and for one day, in the order of the time of day.
-    Private Function getDataSourceTag(ByVal p_DateList() As DateTime, ByVal p_TimeList() As DateTime, ByVal p_ValueList() As Double) As DataTable
-        Dim l_Tabelle As DataTable = getDataSourceJahr(p_DateList, p_TimeList, p_ValueList)
         l_Tabelle.DefaultView.Sort = "Zeitpunkt"
         Return l_Tabelle.DefaultView.ToTable()
     End Function

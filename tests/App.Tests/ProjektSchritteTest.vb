@@ -101,8 +101,8 @@ Public Class ProjektSchritteTest
                     Dim seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, UserVerbrauch)
                     Assert.Same(seite.panDiagrammLastgang, seite.chartLastgang.Parent)
                     Dim l_Tabelle = DirectCast(seite.chartLastgang.DataSource, System.Data.DataTable)
-                    Assert.Equal(12, l_Tabelle.Rows.Count)
-                    Assert.Equal(416.37, CDbl(l_Tabelle.Rows(0)("Wert")), 2)
+                    Assert.Equal(12, l_Tabelle.Columns.Count)
+                    Assert.Equal(416.37, CDbl(l_Tabelle.Rows(0)(0)), 2)
                 End Using
             Finally
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltAnwenderdaten)

@@ -43,8 +43,8 @@ Public Class VerbrauchLastprofilTest
 
                     Assert.Equal(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString(), ModPVscout.g_projekt.Lastgangtyp)
                     Dim l_Tabelle = DirectCast(l_Seite.chartLastgang.DataSource, System.Data.DataTable)
-                    Assert.Equal(12, l_Tabelle.Rows.Count)
-                    Assert.Equal(416.37, CDbl(l_Tabelle.Rows(0)("Wert")), 2)
+                    Assert.Equal(12, l_Tabelle.Columns.Count)
+                    Assert.Equal(416.37, CDbl(l_Tabelle.Rows(0)(0)), 2)
                 End Using
             Finally
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltAnwenderdaten)
