@@ -207,6 +207,9 @@ Partial Public Class UserAuslegung
                 Me.zeichneDieGeschriebenenWerte()
 
             Else
+                ' Without a design result (a new project) the last project's items go, as the
+                ' alternatives page removes them for an empty entry.
+                Me.RemoveItems()
                 Me.m_KombinationsList = p_kombination
                 Me.zeichneDieGeschriebenenWerte()
             End If
