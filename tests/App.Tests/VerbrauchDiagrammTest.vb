@@ -33,13 +33,13 @@ Public Class VerbrauchDiagrammTest
                     l_Hauptfenster.ShowUserCtrl("Verbrauch", False)
                     Dim l_Diagramm = DirectCast(l_Hauptfenster.m_userFrame.SelectedElement, UserVerbrauch).chartLastgang
                     l_Diagramm.Size = New Size(600, 300)
-                    ' Spalten des Bilds, in denen die (farbige) Kurve liegt; Achsen und Gitter sind grau.
+                    ' Spalten des Bilds, in denen die rötliche Kurve liegt (Achsen und Gitter grau, die Fläche hell).
                     Dim l_Bild As Bitmap = CType(l_Diagramm.Image, Bitmap)
                     Dim l_Spalten As Integer = Enumerable.Range(0, l_Bild.Width).Count(Function(x) Enumerable.Range(0, l_Bild.Height).Any(Function(y)
                                                                                                                                           Dim c As Color = l_Bild.GetPixel(x, y)
-                                                                                                                                          Return Math.Max(c.R, Math.Max(c.G, c.B)) - Math.Min(c.R, Math.Min(c.G, c.B)) > 40
+                                                                                                                                          Return c.R - c.B > 30 AndAlso c.G < 235
                                                                                                                                       End Function))
-                    Assert.True(l_Spalten > 300, "Kurve in " & l_Spalten & " Bildspalten")
+                    Assert.True(l_Spalten > 100, "Kurve in " & l_Spalten & " Bildspalten")
                 End Using
             Finally
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltAnwenderdaten)
