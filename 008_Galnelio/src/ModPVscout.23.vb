@@ -231,10 +231,10 @@ Partial Module ModPVscout
         End If
         g_projekt.Projektdaten.Ansprechpartner = p_benutzerAnsprechpartner
 
-        ' g_dlgMain must have an active MDI child here. Only a UserProjektdaten control is
-        ' reloaded, so it shows the newly taken-over contact.
-        If Not g_dlgMain.ActiveMdiChild.ActiveControl Is Nothing AndAlso TypeOf (g_dlgMain.ActiveMdiChild.ActiveControl) Is UserProjektdaten Then
-            TryCast(g_dlgMain.ActiveMdiChild.ActiveControl, Galnelio.Controls.IReloadable).ReloadMe()
+        ' Only the project data page that shows (AktivesModul) is reloaded, so it shows the newly
+        ' taken-over contact.
+        If Not g_dlgMain.AktivesModul Is Nothing AndAlso TypeOf (g_dlgMain.AktivesModul) Is UserProjektdaten Then
+            TryCast(g_dlgMain.AktivesModul, Galnelio.Controls.IReloadable).ReloadMe()
         End If
     End Sub
     Private Sub g_dlgMain_SetzeDatenbankenAnsprechpartner(ByVal sender As Object)
