@@ -1073,8 +1073,10 @@ Partial Public Class Projekt
         End Set
     End Property
 
+    ''' <summary>Die Kombinationen der Auslegung; Nothing ohne Auslegung (der AC-Anschlussplan wird dann nicht angelegt).</summary>
     Public ReadOnly Property ItemVerschaltung() As Galnelio.Auslegung.Kombination.DataList
         Get
+            If m_kombination Is Nothing OrElse m_kombination.Count = 0 Then Return Nothing
             Return m_kombination
         End Get
     End Property
