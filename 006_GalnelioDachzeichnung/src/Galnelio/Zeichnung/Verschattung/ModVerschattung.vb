@@ -509,6 +509,8 @@ Namespace Global.Galnelio.Zeichnung.Verschattung
 			If listShade Is Nothing OrElse listShade.Count <= 0 And p_funcClearSchattenUndLegende IsNot Nothing Then
 				p_funcClearSchattenUndLegende.Invoke(True)
 			End If
+			' Nach der Sonnenhöhe (Shadow.CompareTo): die Zeichnung skaliert ihre Farben vom ersten zum letzten Schatten.
+			listShade.Sort()
 			If p_funcSetSchattenUndLegende IsNot Nothing Then
 				' Called even with an empty list. Because p_deleteIfEmptyList is False, the clear
 				' with redraw above takes care of the empty case.
