@@ -320,6 +320,16 @@ Partial Public Class UserFilterPVModule
         AddHandler Me.labStrom.Click, AddressOf Me.labStrom_Click
         AddHandler Me.labBreite.Click, AddressOf Me.labBreite_Click
         AddHandler Me.labLaenge.Click, AddressOf Me.labLaenge_Click
+        ' Die Schaltfläche Vorsortieren baut der Designer gesperrt: der Filter wirkt, wie beim Kästchen der gespeicherten
+        ' Filter (cbArtdesFilters_CheckedChanged), sobald eines seiner Kästchen, Felder oder Auswahlen sich ändert.
+        For Each l_Kaestchen As System.Windows.Forms.CheckBox In {cbTechnologie, cbRahmen, cbLeistungsbereich, cbSpannungsbereich, cbStrombereich, cbBreitebereich, cbLaengebereich}
+            AddHandler l_Kaestchen.CheckedChanged, AddressOf Me.buVorsotieren_Click
+        Next
+        For Each l_Feld As System.Windows.Forms.Control In {tbLeistungVon, tbLeistungBis, tbSpannungVon, tbSpannungBis, tbStromVon, tbStromBis, tbBreiteVon, tbBreiteBis, tbLaengeVon, tbLaengeBis}
+            AddHandler l_Feld.Leave, AddressOf Me.buVorsotieren_Click
+        Next
+        AddHandler Me.comboTechnologie.SelectedIndexChanged, AddressOf Me.buVorsotieren_Click
+        AddHandler Me.comboRahmen.SelectedIndexChanged, AddressOf Me.buVorsotieren_Click
     End Sub
 
     Private Sub InitializeSteuerelemente()
