@@ -1066,7 +1066,10 @@ Partial Public Class RoofElemente
 
 
 
-    Public Sub SetSchienen(ByVal p1 As Object)
+    ''' <summary>Nach einer geaenderten Dachkonstruktion (SetDachkonstruktion): die Schienen folgen ihr, das Gestellsystem
+    ''' wird neu gelegt (p_Berechnen: erzwungen), wie nach dem Verschieben einer Dachkonstruktion.</summary>
+    Public Sub SetSchienen(ByVal p_Berechnen As Object)
+        Me.SetGestellsystem(False, CBool(p_Berechnen))
     End Sub
 
     Public Sub SetStatikAnzeige(ByVal p1 As Object)
