@@ -5,11 +5,12 @@ Public Class ProjektOhneAuslegungTest
 
     ''' <summary>
     ''' Ein Projekt ohne Auslegung: die Seite AC-Anschlussplan lädt sich, wie das Hauptfenster sie
-    ''' anbindet (schreibeProjektWerteAufDieGui), ohne Fehler und ohne Anschlussplan, so dass das
-    ''' Laden der übrigen Seiten weitergeht (vorher lief es auf die erste Kombination, die es nicht gibt).
+    ''' anbindet (schreibeProjektWerteAufDieGui), ohne Fehler und ohne Anschlussplan, und die Speicherpräsentation
+    ''' ohne Diagramm, so dass das Laden der übrigen Seiten weitergeht (vorher liefen beide auf die erste
+    ''' Kombination, die es nicht gibt).
     ''' </summary>
     <Fact>
-    Public Sub ACAnschlussplan_laedt_ohne_Auslegung()
+    Public Sub Seiten_laden_ohne_Auslegung()
         Using l_Start As New Programmstart()
             ModPVscout.g_projekt = New Projekt()
             Using l_Hauptfenster As New FrmMain()
@@ -20,6 +21,8 @@ Public Class ProjektOhneAuslegungTest
 
                 Assert.Null(Record.Exception(Sub() l_Seite.ReloadMe()))
                 Assert.Null(ModPVscout.g_projekt.ACAnschlussPlan)
+                Dim l_Speicher = l_Hauptfenster.navUserMainFrameUserContainer.Controls.OfType(Of GUI.PVSpeicher.UserPVSpeicherPraesentation)().Single()
+                Assert.Null(Record.Exception(Sub() l_Speicher.ReloadMe()))
             End Using
         End Using
     End Sub

@@ -1,8 +1,10 @@
 Namespace GUI.PVSpeicher
 Partial Public Class UserPVSpeicherPraesentation
 
-    ''' <summary>Richtet das Diagramm des gewählten Speichers ein: seine Daten werden geladen (LoadData); aus setAktiv/ReloadMe geschrieben.</summary>
+    ''' <summary>Richtet das Diagramm des gewählten Speichers ein: seine Daten werden geladen (LoadData, aus der ersten Kombination
+    ''' des Projekts; ohne Auslegung gibt es keine und nichts zu zeigen); aus setAktiv/ReloadMe geschrieben.</summary>
     Private Sub initDiagramm(ByVal p_PVSpeicher As Object)
+        If ModPVscout.g_projekt.m_Kombinationen Is Nothing OrElse ModPVscout.g_projekt.m_Kombinationen.Count = 0 Then Return
         Me.LoadData()
     End Sub
 
