@@ -77,8 +77,8 @@ Namespace Renvotro.GUI
                     schienentyp = CType(comboGrundProfilArt.SelectedItem, Renvotro.Typ.Schienentyp)
                 End If
 
-                If CmbArtikel_Profil.SelectedIndex <> -1 Then
-                    profiltyp = CType(CmbArtikel_Profil.SelectedItem, Renvotro.Typ.Schienentyp)
+                If comboGrundProfilArt.SelectedIndex <> -1 Then
+                    profiltyp = CType(comboGrundProfilArt.SelectedItem, Renvotro.Typ.Schienentyp)
                 End If
 
                 ' A checked box counts only while it is visible, so a hidden, still-checked box is

@@ -11,7 +11,6 @@ Partial Class UserGestellsystem
     Friend WithEvents CheckBox3 As Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents CmbArtikel_Haken As New Galnelio.Controls.ComboBox
     Friend WithEvents CmbArtikel_Klemme As New Galnelio.Controls.ComboBox
-    Friend WithEvents CmbArtikel_Profil As New Galnelio.Controls.ComboBox
     Friend WithEvents CmbArtikel_Stockschraube As New Galnelio.Controls.ComboBox
     Friend WithEvents CmbGestellsystem As New Galnelio.Controls.ComboBox
     Friend WithEvents cmboDachhaken As New Galnelio.Controls.ComboBox
