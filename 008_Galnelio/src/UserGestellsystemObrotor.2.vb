@@ -133,10 +133,10 @@ Partial Public Class UserGestellsystemObrotor
         If Me.Elternform IsNot Nothing Then obrotorGestellsystem.Sonneneinfallswinkel_Grad = CInt(Me.Elternform.numSonnenEinfallwinkel_grad.Value)
 
         Dim schneeLastAmBodenUndWindlast As System.Tuple(Of Decimal, Decimal) = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(aktuellesProjekt, dachzeichnungsDaten)
-        ' Snow load is taken from Item2 and wind load from Item1. Every ini call below relies on
-        ' this pairing and passes snow before wind.
-        Dim SchneeLast As Decimal = schneeLastAmBodenUndWindlast.Item2
-        Dim Windlast As Decimal = schneeLastAmBodenUndWindlast.Item1
+        ' Snow load is taken from Item1 and wind load from Item2, as the converter returns them.
+        ' Every ini call below passes snow before wind.
+        Dim SchneeLast As Decimal = schneeLastAmBodenUndWindlast.Item1
+        Dim Windlast As Decimal = schneeLastAmBodenUndWindlast.Item2
 
         Dim dachneigung As Decimal = CDec(dachzeichnungsDaten.Dachneigung)
         Dim dachartZeichnung As Dachart = dachzeichnungsDaten.Dachart
