@@ -61,7 +61,7 @@ Partial Public Class RoofElemente
 				datenDachzeichnung.DachzeichnungHoehe = Me.Height
 				datenDachzeichnung.Dacheindeckung = parentRoof.Dacheindeckung
 				datenDachzeichnung.ProjektID = parentRoof.ProjektID
-				datenDachzeichnung.Sparrenabstand = parentRoof.Sparrenabstand
+				datenDachzeichnung.AbstandDachkonstruktion_cm = Me.AbstandDachkonstruktion_cm
 				datenDachzeichnung.Lattenabstand = parentRoof.Lattenabstand
 			End If
 		End If

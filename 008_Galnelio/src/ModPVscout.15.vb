@@ -160,7 +160,7 @@ Partial Public Module ModPVscout
         If p_roofA.Schneelastzone <> p_roofB.Schneelastzone Then Return False
         If p_roofA.Gelaendekategorie <> p_roofB.Gelaendekategorie Then Return False
         If p_roofA.HoeheUeberNN <> p_roofB.HoeheUeberNN Then Return False
-        If p_roofA.Sparrenabstand <> p_roofB.Sparrenabstand Then Return False
+        If p_roofA.AbstandDachkonstruktion_cm <> p_roofB.AbstandDachkonstruktion_cm Then Return False
         If p_roofA.Sparrenbreite <> p_roofB.Sparrenbreite Then Return False
         If p_roofA.Lattenabstand <> p_roofB.Lattenabstand Then Return False
         If p_roofA.Dachhautdicke <> p_roofB.Dachhautdicke Then Return False

@@ -192,7 +192,7 @@ Partial Public Class UserGeneratorDaten
         End If
 
         ' The stored rafter spacing is multiplied by 10, e.g. 80 shows "800".
-        txtSparrenabstand.Text = CStr(p_DDZ.Sparrenabstand * 10)
+        txtSparrenabstand.Text = CStr(p_DDZ.AbstandDachkonstruktion_cm * 10)
         txtDachlaenge.Text = CStr(p_DDZ.Dachlaenge)
         txtDachbreite.Text = CStr(p_DDZ.Dachbreite)
         txtSchneelast.Text = CStr(p_DDZ.Schneelast)

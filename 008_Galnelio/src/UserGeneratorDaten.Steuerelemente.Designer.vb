@@ -226,7 +226,7 @@
         Me.NumericUpDownDachlaenge = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachlaenge", .Visible = False}
         Me.NumericUpDownDachneigung = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachneigung", .Visible = False}
         Me.NumericUpDownGebaeudehoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownGebaeudehoehe", .Visible = False}
-        Me.NumericUpDownSparrenabstand = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownSparrenabstand", .Visible = False}
+        Me.NumericUpDownSparrenabstand = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownSparrenabstand", .Visible = False, .DecimalPlaces = 2, .Value = 0.8D}
         Me.NumericUpDownVorgabe = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownVorgabe", .Visible = False}
         Me.NumericUpDownZusatzbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownZusatzbreite", .Visible = False}
         Me.NumericUpDownZusatzhoehe = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownZusatzhoehe", .Visible = False}
@@ -379,6 +379,14 @@
         Me.NumericUpDownAzimut.Width = 60
         Me.NumericUpDownAzimut.Visible = True
         Me.pnlAbmessungen.Controls.AddRange(New System.Windows.Forms.Control() {Me.labDachNeigung, Me.txtNeigung, Me.labAusrichtung, Me.NumericUpDownAzimut})
+        ' Der Sparrenabstand (m, ab dem Vorgabewert des Dachs 80 cm) in derselben Zeile, unter dem Textschlüssel des Designers
+        ' (labSparrenAbstand); der Handler der Dachkonstruktion blendet ihn beim Pfettendach aus.
+        Me.Label28.TextKey = "Allgemeine.Dach.Sparrenabstand"
+        Me.Label28.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.Label28.Visible = True
+        Me.NumericUpDownSparrenabstand.Width = 60
+        Me.NumericUpDownSparrenabstand.Visible = True
+        Me.pnlAbmessungen.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label28, Me.NumericUpDownSparrenabstand})
         AddHandler Me.NumericUpDownDachneigung.ValueChanged, Sub(sender As Object, e As EventArgs) Me.txtNeigung.Text = CStr(Me.NumericUpDownDachneigung.Value)
         Me.Controls.Add(Me.pnlAbmessungen)
         Me.pnlAbmessungen.BringToFront()

@@ -94,9 +94,9 @@ Partial Public Class UserGestellsystemVelterex
             Me.comboAnzahlWerkzeuge.SelectedIndex = 0
         End If
 
-        ' Spacing below 0.75 disables the inner panel choice, while exactly 0.75 keeps it enabled.
+        ' Rafter spacing below 0.75 m disables the inner panel choice, while exactly 0.75 keeps it enabled.
         ' Either way the first number stays selected.
-        If CDbl(ModPVscout.getAktuellesDach().Sparrenabstand) < 0.75 Then
+        If CDbl(ModPVscout.getAktuellesDach().AbstandDachkonstruktion_cm) / 100 < 0.75 Then
             Me.comboAnzahlWerkzeuge.Enabled = False
         Else
             Me.comboAnzahlWerkzeuge.Enabled = True

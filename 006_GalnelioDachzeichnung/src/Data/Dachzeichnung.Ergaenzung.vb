@@ -187,8 +187,6 @@ Partial Class Dachzeichnung
 
     Public Property ProjektID As Object
 
-    Public Property Sparrenabstand As Object
-
     Public Property Lattenabstand As Object
 
     Public Property StanderMaximalBelegung As Boolean

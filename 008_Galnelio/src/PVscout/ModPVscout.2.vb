@@ -162,7 +162,7 @@ Partial Public Module ModPVscout
         abstand = 0
         breite = 0
         ' Purlin values are used for purlin roofs and rafter values for all others. Both end up in
-        ' the Sparren properties.
+        ' the roof's AbstandDachkonstruktion_cm and Sparrenbreite.
         If neueDachzeichnung.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
             Try
                 ' Scaled by 100, so 0.8 becomes 80.
@@ -183,7 +183,7 @@ Partial Public Module ModPVscout
             Catch ex As Exception
             End Try
         End If
-        neueDachzeichnung.Sparrenabstand = abstand
+        neueDachzeichnung.AbstandDachkonstruktion_cm = abstand
         neueDachzeichnung.Sparrenbreite = breite
 
         neueDachzeichnung.Standort = AktuelleDachzeichnung.Standort
@@ -323,7 +323,7 @@ Partial Public Module ModPVscout
                                 AktuelleDachzeichnung.ListeDachkonstruktion = New List(Of Galnelio.Dachzeichnung.Data.Dachkonstruktion)
                             End If
                             AktuelleDachzeichnung.Sparrenbreite = breite
-                            AktuelleDachzeichnung.Sparrenabstand = abstand
+                            AktuelleDachzeichnung.AbstandDachkonstruktion_cm = abstand
                             ' A changed outline makes the placement stale. If modules are also
                             ' cleared below, this becomes True again, because no placement is left
                             ' to be stale.
@@ -337,7 +337,7 @@ Partial Public Module ModPVscout
                             End If
                             AktuelleDachzeichnung.Dachkonstruktion = neueDachzeichnung.Dachkonstruktion
                             AktuelleDachzeichnung.Sparrenbreite = breite
-                            AktuelleDachzeichnung.Sparrenabstand = abstand
+                            AktuelleDachzeichnung.AbstandDachkonstruktion_cm = abstand
                             AktuelleDachzeichnung.Dacheindeckung = DirectCast(generatordaten.cb_Dacheindeckung.SelectedItem, Galnelio.Typ.Dacheindeckung)
                             ' Here the metal roof flag follows the covering type (TRAPEZBLECH
                             ' only). The new drawing took it from the form flag instead.

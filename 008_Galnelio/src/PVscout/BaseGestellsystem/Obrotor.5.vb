@@ -51,7 +51,7 @@ Namespace PVscout.BaseGestellsystem
             End If
 
             Dachart = p_dz.Dachart
-            j = p_dz.Sparrenabstand
+            j = p_dz.AbstandDachkonstruktion_cm
             g = TryCast(p_dz.BaseGestellsystem, Obrotor)
             m = g.Modul
 
@@ -147,7 +147,7 @@ Namespace PVscout.BaseGestellsystem
             End If
 
             Dachart = p_dz.Dachart
-            j = p_dz.Sparrenabstand
+            j = p_dz.AbstandDachkonstruktion_cm
             m = g.Modul
 
             cic = Nothing

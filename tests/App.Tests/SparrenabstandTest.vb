@@ -1,0 +1,44 @@
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' Der Sparrenabstand der Seite "Spitzenleistung" und die Sparren des Dachs.
+''' </summary>
+Public Class SparrenabstandTest
+
+    ''' <summary>
+    ''' Pultdach 12 m x 8 m auf der Seite "Spitzenleistung", dort 1,2 m Sparrenabstand eingegeben: das Dach hat 120 cm
+    ''' (der Leser der Seite schrieb ihn unter einem Namen, den das Dach nicht liest: es blieb bei 80 cm), und nach Füllen
+    ''' und "Statik berechnen" liegen 10 Sparren (ab 30 cm alle 120 cm; mit 80 cm waren es 15).
+    ''' </summary>
+    <Fact>
+    Public Sub Sparrenabstand_der_Seite_legt_die_Sparren()
+        Dim gewaehltesDach As FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim vorher As Object = gewaehltesDach.GetValue(Nothing)
+        Using l_Start As New Programmstart()
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    ModPVscout.HauptfensterEventsAnbinden(hauptfenster)
+                    hauptfenster.initialisieren()
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                    generator.setAktiv()
+                    generator.rbpPultdach.Checked = True
+                    generator.NumericUpDownSparrenabstand.Value = 1.2D
+                    generator.setDeaktiv()
+                    hauptfenster.ShowUserCtrl("FrmDach", False)
+                    Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                    Assert.Equal(120D, ModPVscout.getAktuellesDach().AbstandDachkonstruktion_cm)
+                    StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                    Assert.Equal(10, seite.Roof1.RoofElemente1.ListeDachkonstruktion.Count)
+                End Using
+            Finally
+                gewaehltesDach.SetValue(Nothing, vorher)
+            End Try
+        End Using
+    End Sub
+
+End Class
