@@ -1,0 +1,26 @@
+Imports Xunit
+
+''' <summary>
+''' Calnovia AluGrid Plus auf dem Flachdach: die Module im Randbereich des Dachs.
+''' </summary>
+Public Class AluGridPlusRandbereichTest
+
+    ''' <summary>
+    ''' Flachdach 12 m x 8 m, im Schritt "Dachhaken" Calnovia AluGrid Plus, das 400-W-Modul, Füllen, "Statik berechnen": die
+    ''' Module im Randbereich des Dachs sind markiert (HasError), wie beim AluGrid.
+    ''' </summary>
+    <Fact>
+    Public Sub AluGrid_Plus_markiert_die_Module_im_Randbereich()
+        RenvotroTest.MitTabellen("Calnovia", Sub() ModDatenbankCalnovia.resetDatenbanken(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(True,
+                Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_PLUS,
+                Sub(hauptfenster, seite, dach)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim l_Module = seite.Roof1.RoofElemente1.ListePVModule
+                    Assert.NotEmpty(l_Module)
+                    Assert.Contains(l_Module, Function(m) m.HasError)
+                    Assert.Contains(l_Module, Function(m) Not m.HasError)
+                End Sub))
+    End Sub
+
+End Class
