@@ -41,6 +41,15 @@ Partial Public Module ModPVscout
     '''
     Public Sub Main(cmdArgs As String())
 
+        ' Wie der Host des .NET Framework: eine unbehandelte Ausnahme eines Ereignisses zeigt den Ausnahmedialog,
+        ' "Beenden" beendet das Programm, sonst geht es weiter.
+        AddHandler System.Windows.Forms.Application.ThreadException,
+            Sub(sender As Object, e As System.Threading.ThreadExceptionEventArgs)
+                Using dlg As New System.Windows.Forms.ThreadExceptionDialog(e.Exception)
+                    If dlg.ShowDialog() = System.Windows.Forms.DialogResult.Abort Then System.Windows.Forms.Application.Exit()
+                End Using
+            End Sub
+
         'Einstellungen einlesen
         EinstellungenEinlesen()
 
