@@ -322,8 +322,14 @@ Partial Public Class FrmMain
         RaiseEvent ModuleAnzahlChanged(p_anzModule, roofID, neuBerechnen)
 
         ' The status bar is updated after the subscribers have run. Its third argument is always
-        ' True, whatever neuBerechnen is.
-        setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, True)
+        ' True, whatever neuBerechnen is. It runs once the drawing's step is done, so an error of
+        ' the status line shows in the exception dialog without breaking off the step.
+        ' A window not shown yet (no handle) cannot queue it and updates it at once.
+        If Me.IsHandleCreated Then
+            Me.BeginInvoke(New MethodInvoker(Sub() setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, True)))
+        Else
+            setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, True)
+        End If
     End Sub
 
     ''' <summary>

@@ -268,7 +268,12 @@ Partial Module ModPVscout
             ' Die gezeigte Seite zeigt die Werte des geöffneten Projekts, nicht die alten, die sie beim Verlassen schriebe.
             CType(g_dlgMain, FrmMain).reloadMainFrame()
             m_Projektdateiname = g_dlgMain.getProjektdateiname(p_str)
-            CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
+            ' Die Statuszeile folgt nach dem Oeffnen (wie nach einem Schritt der Zeichnung): ihr Fehler zeigt der Ausnahmedialog.
+            If g_dlgMain.IsHandleCreated Then
+                g_dlgMain.BeginInvoke(New MethodInvoker(Sub() CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)))
+            Else
+                CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
+            End If
             g_dlgMain.setAnsichtAktiv(True)
             g_dlgMain.DoPropertyChanged()
             Return True

@@ -60,7 +60,6 @@ Partial Class PVModul
         m_Wechselrichter = TryCast(p_Wechselrichter, Galnelio.Interface.Strangverschaltung.IWechselrichter)
         If IsNumeric(p_WRNummer) Then m_WRNummer = CInt(p_WRNummer)
         m_HoeheZ_m = p_HoeheZ_m
-        Me.ModulTyp = p_Modultyp
         Me.Modulausrichtung = p_Ausrichtung
     End Sub
 
@@ -293,7 +292,12 @@ Partial Class PVModul
 
     Public Property Kopie As Integer
 
-    Public Property ModulTyp As Object
+    ''' <summary>Die Art, wie das Modul liegt (wie Data.PVModul.Modultyp): hochkant (Hochkant) oder quer.</summary>
+    Public ReadOnly Property ModulTyp As Object
+        Get
+            Return Me.Hochkant
+        End Get
+    End Property
 
     ''' <summary>The module's frame in mm (Rectangle).</summary>
     Public ReadOnly Property getRechteck As RectangleF
