@@ -1,30 +1,45 @@
+Imports System.Drawing
 Imports Xunit
 
 ''' <summary>
-''' Ein Modul eines Daches, das sein Modul und schon Module trägt (so listet es die Statuszeile, deren verborgener
-''' Membername wirft), wird gelöscht (DeleteAllSelectedModule, wie Entf): die Statuszeile folgt erst nach dem Schritt,
-''' so erreicht er sein Ende, die Zeichnung hat ein Modul weniger.
+''' Ein Modul eines Pultdachs von 9 m x 6 m, das ein Feld von 4 x 2 Modulen und sein Modul trägt (so listet es die
+''' Statuszeile, deren verborgener Membername wirft), wird gelöscht (DeleteAllSelectedModule, wie Entf): die Statuszeile
+''' folgt erst nach dem Schritt, so erreicht er sein Ende, die Zeichnung hat ein Modul weniger.
 ''' </summary>
 Public Class ModuleLoeschenTest
 
     <Fact>
     Public Sub Modul_Loeschen_AufEinemBelegtenDach()
         Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
-        VerschattungTest.MitKaminDach(
-            Sub(hauptfenster, seite)
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.Size = New Size(1260, 990)
                 hauptfenster.Show()
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                generator.setAktiv()
+                generator.rbpPultdach.Checked = True
+                generator.NumericUpDownDachlaenge.Value = 9
+                generator.NumericUpDownDachbreite.Value = 6
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                System.Windows.Forms.Application.DoEvents()
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
                 Dim modul As Galnelio.Artikel.PVModul = module_.Find(Function(m) m.Pmpp_W = 400)
                 seite.Roof1.UpdateModul(modul, False)
                 Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
-                dach.AddModulAb(dach.Origin_cm.X, dach.Origin_cm.Y, 2, 1, True, -1, False)
-                Assert.Equal(2, dach.ListePVModule.Count)
+                dach.AddModulAb(0, 600, 4, 2, True)
                 DirectCast(ModPVscout.getDaecher()(0), PVscout.Dachzeichnung.DatenDachzeichnung).Modul = modul
 
                 dach.ListePVModule(0).Selected = True
                 dach.DeleteAllSelectedModule()
-                Assert.Equal(1, dach.ListePVModule.Count)
+                Assert.Equal(7, dach.ListePVModule.Count)
                 Assert.Equal(0, dach.AnzahlMakierterModule)
-            End Sub, True)
+            End Using
+        End Using
     End Sub
 
 End Class
