@@ -614,6 +614,66 @@ class Erzeuge
             new double[] { 30, 47, 84, 117, 145, 158, 162, 139, 99, 60, 32, 23 },
             new double[] { 1.9, 3.3, 7.0, 10.6, 14.9, 18.2, 20.3, 19.8, 15.8, 11.1, 6.0, 2.8 }));
         Galnelio.Helper.XML.Serialisation<ALVAVEL.Ertrag.StandortProjekt>.startSerialize(z, db, XT.XML, false);
+        erzeugeKlimadatei(z, db);
+    }
+
+    // Die Klimadatei zur ID, die die Standortseite einem von Hand eingegebenen deutschen Standort gibt
+    // (EU DE000 000 0000), im Klartextformat 0002, das Standort.getEinstrahlungsdaten und getMittTemperaturwerte
+    // lesen (getKlartextStream findet sie unter der ID): aus dem Mittel der Monatswerte der Projektstandorte
+    // oben, über die Wettersynthese des Programms (wie die Erzeugungskurve des Speichers) für jede Neigung
+    // und jeden Azimut ihres Rasters (getNeigungIndex, getAzimutIndex; 180° Süden). Nach der Typzeile 12
+    // Kopfzeilen, dann je Einstrahlungsklasse i (i W/m²) eine Zeile: die Minuten im Jahr je Azimut * 15 +
+    // Neigung, in Spalte 165 die mittlere Modultemperatur der Klasse (Luft + 25 K je 800 W/m²).
+    static void erzeugeKlimadatei(string z, ALVAVEL.Ertrag.StandortProjekt db)
+    {
+        int n = db.RohdatenListe.Count, k = Galnelio.Standort.Standort.c_Einstrahlungsklassen;
+        double[] e = new double[12], t = new double[12];
+        double breite = 0, laenge = 0, hoehe = 0;
+        foreach (var r in db.RohdatenListe)
+        {
+            breite += r.Breitengrad / n; laenge += r.Laengengrad / n; hoehe += r.HNN / n;
+            for (int m = 0; m < 12; m++) { e[m] += r.Einstrahlungen[m + 1] / n; t[m] += r.Temperaturen[m + 1] / n; }
+        }
+        var par = new Galnelio.WetSynService.ZeitschritteParameter { Albedo = 0.2, Zeitzone = 1, AnzahlJahre = 1 };
+        var uebergabe = new Galnelio.WetSynService.ZeitschritteUebergabe
+        {
+            Rohdaten = new Galnelio.WetSynService.Rohdaten { Breitengrad = breite, Laengengrad = laenge, Einstrahlungsdaten = e, Temperaturwerte = t },
+            ZeitschritteParameter = par
+        };
+        int[] neigung = { 0, 5, 10, 15, 20, 25, 28, 30, 35, 40, 45, 50, 60, 75, 90 };
+        int[] azimut = { 0, 30, 60, 90, 105, 120, 135, 150, 160, 170, 180 };
+        var minuten = new int[k + 1, 165];
+        var tSumme = new double[k + 1];
+        var tAnzahl = new int[k + 1];
+        for (int x = 0; x < 11; x++)
+            for (int i = 0; i < 15; i++)
+            {
+                par.Neigung = neigung[i]; par.Ausrichtung = azimut[x] - 180;
+                var rueck = new Galnelio.WetterdatenSynthese.Data.Zeitschritte.ZeitschritteRueckgabe();
+                var dienst = new Galnelio.WetSynService.service();
+                dienst.Inject(rueck);
+                dienst.GetZeitschritteFuenfZehnMinuten(uebergabe);
+                for (int j = 0; j < rueck.GesamtSchiefeEbende.Length; j++)
+                {
+                    double g = rueck.GesamtSchiefeEbende[j];
+                    int c = System.Math.Min(k, (int)System.Math.Round(g));
+                    minuten[c, x * 15 + i] += 15;
+                    tSumme[c] += rueck.Temperatur[j] + 25 * g / 800; tAnzahl[c]++;
+                }
+            }
+        var inv = System.Globalization.CultureInfo.InvariantCulture;
+        var text = new System.Text.StringBuilder();
+        text.Append("0002\nEUDE0000000000\nMittel der Projektstandorte (Datenbank_ALVAVEL_StandortProjekt.dat)\n");
+        text.Append("Breite " + breite.ToString("0.00", inv) + "\nLaenge " + laenge.ToString("0.00", inv) + "\nHoehe " + hoehe.ToString("0", inv) + "\nZeitzone 1\nAlbedo 0.2\n");
+        text.Append("Einstrahlung kWh/m2 " + string.Join(";", System.Array.ConvertAll(e, v => v.ToString("0.0", inv))) + "\n");
+        text.Append("Temperatur C " + string.Join(";", System.Array.ConvertAll(t, v => v.ToString("0.0", inv))) + "\n");
+        text.Append("Klasse i = i W/m2\nMinuten je Jahr je Azimut * 15 + Neigung\nSpalte 165 mittlere Modultemperatur\n");
+        for (int c = 0; c <= k; c++)
+        {
+            for (int s = 0; s < 165; s++) text.Append(minuten[c, s].ToString(inv)).Append(';');
+            text.Append(tAnzahl[c] > 0 ? (tSumme[c] / tAnzahl[c]).ToString("0.0", inv) : "0").Append('\n');
+        }
+        System.IO.File.WriteAllText(z + "EUDE0000000000.mdb1", text.ToString(), new System.Text.UTF8Encoding(false));
     }
 
     static ALVAVEL.Ertrag.Rohdaten Rohdaten(string id, double breite, double laenge, double hoehe, double[] einstrahlung, double[] temperatur)

@@ -32,12 +32,13 @@ Namespace Galnelio.Berechnung.Elektrik
 
         ''' <summary>
         ''' Die Form für Einstrahlungshäufigkeiten (ErtragsberechnungHaufigkeiten): Eintrag i zählt die
-        ''' Zeit in der Einstrahlungsklasse i. Die Klassen (ihre Einstrahlung in W/m²) liegen nicht vor,
-        ''' so dass sich die eingestrahlte Energie nicht bilden lässt: diese Form gibt 0.
+        ''' Zeitschritte (p_Zeitschritt Minuten) in der Einstrahlungsklasse i, die i W/m² hat (so die
+        ''' Standortdateien); die eingestrahlte Energie ist die Summe von i mal Häufigkeit.
         ''' </summary>
         Public Shared Function getPerformanceRatio(ByVal p_Ertrag_Wh As Double, ByVal p_Haeufigkeiten As Integer(), ByVal p_AnzahlModule As Integer,
                                                    ByVal p_Eta_absolut As Double, ByVal p_Laenge_mm As Double, ByVal p_Breite_mm As Double, ByVal p_Zeitschritt As Double) As Double
-            Return 0
+            If p_Haeufigkeiten Is Nothing Then Return 0
+            Return getPerformanceRatio(p_Ertrag_Wh, p_Haeufigkeiten.Select(Function(h, i) CDbl(i) * h), p_AnzahlModule, p_Eta_absolut, p_Laenge_mm, p_Breite_mm, p_Zeitschritt)
         End Function
 
     End Class

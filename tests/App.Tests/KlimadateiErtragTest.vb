@@ -1,0 +1,36 @@
+Imports System.Reflection
+Imports Galnelio.Auslegung
+Imports Xunit
+
+''' <summary>
+''' Der Ertrag eines Entwurfs aus der mitgelieferten Klimadatei (Default Standorte, EUDE0000000000.mdb1, die
+''' datenbanken_erzeugen aus den Monatswerten der Projektstandorte schreibt).
+''' </summary>
+Public Class KlimadateiErtragTest
+
+    ''' <summary>
+    ''' Der geplante Entwurf (20 Module zu 400 W, Süd, 30°) an einem von Hand eingegebenen Standort (51° N, 7° O): die
+    ''' Standortdateien liegen, wie der Start sie kopiert, im Standortordner; die Häufigkeiten und Modultemperaturen der
+    ''' Datei geben einen spezifischen Ertrag und eine Performance Ratio (vorher 0 für jedes Projekt).
+    ''' </summary>
+    <Fact>
+    Public Sub Entwurf_an_einem_eingegebenen_Standort_hat_Ertrag_und_PR()
+        AuslegungStartenTest.plane(False,
+            Sub(hauptfenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
+                ErzeugungslastgangTest.setzeStandort(51.0F, 7.0F)
+                Dim quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+                Do Until IO.Directory.Exists(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte"))
+                    quelle = quelle.Parent
+                Loop
+                IO.File.Copy(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte/EUDE0000000000.mdb1"), IO.Path.Combine(ModPfadangaben.getPfadStandorte(), "EUDE0000000000.mdb1"), True)
+                GetType(Galnelio.StandortListe).GetField("s_PfadStandorteInklSlash", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+
+                Dim kombi As Kombination.Data = ModPVscout.g_projekt.KombinationListe.getKombinationen()(0)
+                Dim ertrag As Double = ErtragsberechnungHaufigkeiten.getSpezifischenErtrag_Kombinaion_kWh_Pro_kW(kombi, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor())
+                Dim pr As Double = ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(kombi, ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor())
+                Assert.InRange(ertrag, 700, 1100)
+                Assert.InRange(pr, 70, 95)
+            End Sub)
+    End Sub
+
+End Class
