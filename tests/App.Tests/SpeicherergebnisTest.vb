@@ -113,7 +113,7 @@ Public Class SpeicherergebnisTest
     ''' Der geplante Entwurf mit den mitgelieferten Speichern und Lastprofilen, einem von Hand eingegebenen Standort bei Berlin
     ''' und dem Haushaltsprofil (Datenjahr 2010) als Lastgang des Verbrauchs; dann prüft p_Pruefe mit dem Hauptfenster.
     ''' </summary>
-    Private Shared Sub imEntwurf(ByVal p_Pruefe As Action(Of FrmMain))
+    Friend Shared Sub imEntwurf(ByVal p_Pruefe As Action(Of FrmMain))
         Dim akku As FieldInfo = GetType(ModPVscout).GetField("Database_Akku", c_Flags)
         Dim lastgaenge As FieldInfo = GetType(ModPVscout).GetField("Database_Lastgaenge", c_Flags)
         AuslegungStartenTest.plane(False,
@@ -144,7 +144,7 @@ Public Class SpeicherergebnisTest
     ''' (Speicher, Eigenverbrauch, Autarkie). Die Berechnung endet ohne Fehler (vorher warf sie an ihrem Ende: CancelAsync
     ''' ohne WorkerSupportsCancellation, die manuellen Kombinationen eines neuen Projekts Nothing).
     ''' </summary>
-    Private Shared Function rechne(ByVal p_Hauptfenster As FrmMain, ByVal p_Verbrauch_kWh As Decimal) As Dictionary(Of String, Tuple(Of Double, Double))
+    Friend Shared Function rechne(ByVal p_Hauptfenster As FrmMain, ByVal p_Verbrauch_kWh As Decimal) As Dictionary(Of String, Tuple(Of Double, Double))
         ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = p_Verbrauch_kWh
         ModPVscout.g_projekt.Kombination = New Kombination.DataList
         ModPVscout.g_projekt.Kombination.Add(ModPVscout.g_projekt.KombinationListe.getKombinationen()(0))

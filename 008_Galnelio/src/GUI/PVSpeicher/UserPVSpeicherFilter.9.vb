@@ -16,10 +16,10 @@ Partial Public Class UserPVSpeicherFilter
         RemoveHandler lvListe.ItemChecked, AddressOf lvListe_ItemChecked
         RemoveHandler lvListe.ItemChecked, AddressOf lvListe_ItemChecked
 
-        ' With storage in the project, p_CheckAll is ignored. Only entries whose manufacturer
-        ' article number matches the project's first storage get checked. All are unchecked if it
-        ' has no PvSpeicher.
-        If ModPVscout.istSpeicherImProjekt() Then
+        ' Checking all with storage in the project checks only the entries whose manufacturer
+        ' article number matches the project's first storage (none if it has no PvSpeicher);
+        ' unchecking unchecks all.
+        If p_CheckAll AndAlso ModPVscout.istSpeicherImProjekt() Then
 
           Me.Cursor = Cursors.WaitCursor
 

@@ -1,0 +1,45 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Solarspeicher > Filter: "Auswahl keine" hakt die Speicher der Liste ab, auch wenn das Projekt schon Speicher hat.
+''' </summary>
+Public Class SpeicherAuswahlKeineTest
+
+    Private Const c_Instanz As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ''' <summary>
+    ''' Nach einer Berechnung mit beiden Speichern hat das Projekt seine gewählten Speicher; "Auswahl keine" hakt alle
+    ''' Zeilen ab (vorher blieb der Speicher des Projekts angehakt), und Berechnen meldet, dass kein Speicher angehakt ist.
+    ''' </summary>
+    <Fact>
+    Public Sub Auswahl_keine_hakt_ab_und_Berechnen_meldet_es()
+        SpeicherergebnisTest.imEntwurf(
+            Sub(hauptfenster As FrmMain)
+                SpeicherergebnisTest.rechne(hauptfenster, 3500D)
+                Assert.True(ModPVscout.istSpeicherImProjekt())
+                hauptfenster.ShowUserCtrl("PVSpeicherFilter", False)
+                Dim seite As GUI.PVSpeicher.UserPVSpeicherFilter = AuslegungStartenTest.finde(Of GUI.PVSpeicher.UserPVSpeicherFilter)(hauptfenster)
+                Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetField("_lvListe", c_Instanz).GetValue(seite), ListView)
+                Assert.Contains(liste.Items.Cast(Of ListViewItem)(), Function(z) z.Checked)
+
+                GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetMethod("btn_AuswahlKeine_Click", c_Instanz).Invoke(seite, {seite, EventArgs.Empty})
+                Assert.DoesNotContain(liste.Items.Cast(Of ListViewItem)(), Function(z) z.Checked)
+
+                Dim gemeldet As New List(Of String)
+                Using l_Timer As New Timer With {.Interval = 200}
+                    AddHandler l_Timer.Tick, Sub()
+                                                 Dim hinweis As Form = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "FrmMsgBox")
+                                                 If hinweis Is Nothing Then Return
+                                                 gemeldet.AddRange(hinweis.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.Cast(Of Control)().Concat({c})).Select(Function(c) c.Text))
+                                                 hinweis.Close()
+                                             End Sub
+                    l_Timer.Start()
+                    GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetMethod("btn_AkkuBerechnen_Click", c_Instanz).Invoke(seite, {seite, EventArgs.Empty})
+                End Using
+                Assert.Contains(gemeldet, Function(t) t.Contains("mindestens einen Speicher"))
+            End Sub)
+    End Sub
+
+End Class
