@@ -509,7 +509,9 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
                 e = StringTable.GetString("Nominaler Jahresertrag bei Netzeinspeisung");
             }
 
-            wert = Decimal2String(project.Installation.Profit, 2);
+            // Profit is the specific yield (kWh/kWp, as Production reads it); the field is the
+            // nominal annual yield of the plant in kWh.
+            wert = Decimal2String(project.Installation.Profit * project.Installation.Size, 2);
             return new OverviewValue(e, wert, StringTable.GetString("kWh"));
         }
 
@@ -561,7 +563,7 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
                 if (project.Installation.PaymentDetail[i] != null && vPaymentDetail != (decimal)project.Installation.PaymentDetail[i])
                 {
                     string description = string.Format(StringTable.GetString("EEG-Vergütung (Jahr {0}-{1})"), vPaymentBeginning, (i - 1));
-                    string value = this.Decimal2String(vPaymentDetail, 4);
+                    string value = this.Decimal2String(vPaymentDetail * 100, 4);
                     string unit = StringTable.GetString("ct/kWh");
 
                     l.Add(new OverviewValue(description, value, unit));
@@ -578,7 +580,7 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
                         // The final range always ends at Installation.Duration rather than at the
                         // last index.
                         string d = string.Format(StringTable.GetString("EEG-Vergütung (Jahr {0}-{1})"), vPaymentBeginning, project.Installation.Duration);
-                        string v = this.Decimal2String(vPaymentDetail, 4);
+                        string v = this.Decimal2String(vPaymentDetail * 100, 4);
                         string u = StringTable.GetString("ct/kWh");
 
                         l.Add(new OverviewValue(d, v, u));
@@ -594,7 +596,9 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
             string n;
 
             e = StringTable.GetString("EEG-Vergütung");
-            n = Decimal2String(project.Installation.Payment, 4);
+            // The tariffs are held in EUR/kWh (Income multiplies them with the kWh); the fields
+            // print ct/kWh.
+            n = Decimal2String(project.Installation.Payment * 100, 4);
             
             return new OverviewValue(e, n, StringTable.GetString("ct/kWh"));
 
@@ -648,7 +652,7 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
             {
 
                 e = StringTable.GetString("EEG-Vergütung nach Ende EEG-Bezug");
-                n = Decimal2String(project.Installation.PaymentAfterEeg, 4);
+                n = Decimal2String(project.Installation.PaymentAfterEeg * 100, 4);
                 return new OverviewValue(e, n, StringTable.GetString("ct/kWh"));
 
             }
