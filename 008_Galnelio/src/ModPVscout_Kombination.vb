@@ -249,6 +249,12 @@ Namespace Galnelio.Auslegung.Kombination
             p_Ergebnis.AutakieGrad_Absolut = If(verbrauch_Wh > 0, (direkt_Wh + entladen_Wh) / verbrauch_Wh, 0)
             p_Ergebnis.Eigenverbrauchsquote = p_Ergebnis.EigenverbrauchsQuote_Absolut
             p_Ergebnis.Autarkiequote = p_Ergebnis.AutakieGrad_Absolut
+            ' Dieselbe Rechnung ohne Speicher: der Direktverbrauch bleibt, der Überschuss geht ins Netz.
+            p_Ergebnis.DirektVerbrauchOhnePVSpeicher_kWh = direkt_Wh / 1000
+            p_Ergebnis.EingespeisstNetzOhnePVSpeicher_kWh = (erzeugung_Wh - direkt_Wh) / 1000
+            p_Ergebnis.BezogenNetzOhnePVSpeicher_kWh = (verbrauch_Wh - direkt_Wh) / 1000
+            p_Ergebnis.EigenverbrauchsQuoteOhnePVSpeicher_Absolut = If(erzeugung_Wh > 0, direkt_Wh / erzeugung_Wh, 0)
+            p_Ergebnis.AutakieGradOhnePVSpeicher_Absolut = If(verbrauch_Wh > 0, direkt_Wh / verbrauch_Wh, 0)
         End Sub
 
         ''' <summary>Die gerechnete Kombination (Nothing, wenn Lastgang oder Erzeugung fehlen).</summary>
