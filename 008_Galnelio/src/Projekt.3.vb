@@ -289,11 +289,25 @@ Partial Public Class Projekt : Implements IXmlSerializable
             Helper.XML.WriteEndElement(writer)
         End If
 
-        Helper.XML.WriteString(writer, "Windzone", Galnelio.Helper.XML.ConvertToString(Me.Windzone))
+        If Me.m_GelaendeKategorie IsNot Nothing Then
+            Helper.XML.WriteStartElement(writer, "GelaendeKategorie")
+            Me.m_GelaendeKategorie.WriteXml(writer)
+            Helper.XML.WriteEndElement(writer)
+        End If
 
-        Helper.XML.WriteString(writer, "Gelaendehoehe", Galnelio.Helper.XML.ConvertToString(Me.Gelaendehoehe))
+        If Me.m_Windlastzone IsNot Nothing Then
+            Helper.XML.WriteStartElement(writer, "WindLastzone")
+            Me.m_Windlastzone.WriteXml(writer)
+            Helper.XML.WriteEndElement(writer)
+        End If
 
-        Helper.XML.WriteString(writer, "Schneelast", Galnelio.Helper.XML.ConvertToString(Me.Schneelast_kN))
+        If Me.m_Schneelastzone IsNot Nothing Then
+            Helper.XML.WriteStartElement(writer, "SchneeLastzone")
+            Me.m_Schneelastzone.WriteXml(writer)
+            Helper.XML.WriteEndElement(writer)
+        End If
+
+        Helper.XML.WriteString(writer, "BenutzerHNN_m", Galnelio.Helper.XML.ConvertToString(Me.m_BenutzerHNN_m))
 
         Helper.XML.WriteString(writer, "Windgeschwindigkeit_Manuell", Galnelio.Helper.XML.ConvertToString(Me.m_Windgeschwindigkeit_Manuell))
 

@@ -366,25 +366,6 @@ Partial Public Class Projekt
     Public Property Lastprofil As System.Xml.Serialization.IXmlSerializable
     Public Property LastprofilSpeicher As System.Xml.Serialization.IXmlSerializable
 
-    ''' <summary>Die Windlastzone, die Geländehöhe und die Schneelast, wie WriteXml sie schreibt.</summary>
-    Public ReadOnly Property Windzone() As Galnelio.Standort.Typ.Windlastzone
-        Get
-            Return Windlastzone
-        End Get
-    End Property
-
-    Public ReadOnly Property Gelaendehoehe() As Decimal
-        Get
-            Return getHNN_m()
-        End Get
-    End Property
-
-    Public ReadOnly Property Schneelast_kN() As Decimal
-        Get
-            Return SchneelastAmBoden_Manuell
-        End Get
-    End Property
-
 #End Region
 
 #Region "Werte unter den Namen von Projekt.6"

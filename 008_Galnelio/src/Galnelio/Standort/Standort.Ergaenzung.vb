@@ -242,7 +242,7 @@ Namespace Galnelio.Standort
 
         ''' <summary>
         ''' Liest die Standortdaten, die als Attribute am Standort-Element stehen (Höhe, Breiten- und
-        ''' Längengrad, Regelschneelast); fehlende bleiben, wie sie sind. Der Leser bleibt auf dem
+        ''' Längengrad, Zeitzone, Regelschneelast); fehlende bleiben, wie sie sind. Der Leser bleibt auf dem
         ''' Element stehen, der Aufrufer liest danach den Lieferanten.
         ''' </summary>
         Private Sub ReadSTDXmlData(ByVal reader As System.Xml.XmlReader, ByVal p_ElementName As String)
@@ -252,6 +252,8 @@ Namespace Galnelio.Standort
             If Not String.IsNullOrEmpty(wert) Then m_GeoBreite_grad = System.Xml.XmlConvert.ToSingle(wert)
             wert = reader.GetAttribute("GeoLaenge_grad")
             If Not String.IsNullOrEmpty(wert) Then m_GeoLaenge_grad = System.Xml.XmlConvert.ToSingle(wert)
+            wert = reader.GetAttribute("ZeitZone")
+            If Not String.IsNullOrEmpty(wert) Then m_zeitZone = System.Xml.XmlConvert.ToInt32(wert)
             wert = reader.GetAttribute("Regelschneelast_kN_pro_qm")
             If Not String.IsNullOrEmpty(wert) Then m_Regelschneelast_kN_pro_qm = System.Xml.XmlConvert.ToSingle(wert)
         End Sub

@@ -200,14 +200,14 @@ Partial Public Class Standort
 
             Dim s As String = PfadStandorte
 
-            ' If the key tables cannot be read from the archive, the four code parts fall back to
-            ' fixed "X" markers instead of keeping the constructor defaults.
+            ' If the key tables cannot be read from the archive, the four code parts are taken
+            ' from the stored ID (continent 2, country 5, region 3, place 4 characters).
             If Not (Me.readSchluesseltabellen(getKlartextStream(s, sKontinent, sLand))) Then
 
-                Me.m_KontinentID = "XX"
-                Me.m_LandID = "XX000"
-                Me.m_RegionID = "XXX"
-                Me.m_OrtID = "XXXX"
+                Me.m_KontinentID = Mid(sKontinent, 1, 2)
+                Me.m_LandID = Mid(sKontinent, 3, 5)
+                Me.m_RegionID = Mid(sKontinent, 8, 3)
+                Me.m_OrtID = Mid(sKontinent, 11)
 
             End If
 
@@ -259,6 +259,9 @@ Partial Public Class Standort
         writer.WriteAttributeString("Schneelastzone", Me.m_Regelschneelast_Zone)
         writer.WriteAttributeString("Windlastzone", Me.m_Windlast_Zone)
         writer.WriteAttributeString("IDKomplett", Me.m_IDKomplett)
+        writer.WriteAttributeString("GeoBreite_grad", System.Xml.XmlConvert.ToString(Me.m_GeoBreite_grad))
+        writer.WriteAttributeString("GeoLaenge_grad", System.Xml.XmlConvert.ToString(Me.m_GeoLaenge_grad))
+        writer.WriteAttributeString("ZeitZone", System.Xml.XmlConvert.ToString(Me.m_zeitZone))
         ' m_lieferant must be set before writing, since the constructor leaves it Nothing.
         writer.WriteStartElement("Lieferant")
         m_lieferant.WriteXml(writer)
