@@ -570,6 +570,8 @@ Module ModPVscout
         AddGelaendeKategorieChanged(p_frmMain, New FrmMain.GelaendeKategorieChangedEventHandler(AddressOf g_dlgMain_LastChanged))
         ' the location page's height field reaches the project as the user's height (attached by nobody)
         Add_StandortSchreibeBenutzerHNNInProjekt(p_frmMain, New FrmMain.StandortSchreibeBenutzerHNNInProjektEventHandler(AddressOf g_dlgMain_StandortSetzeBenutzerHNN))
+        ' and the page shows the project's height when it is shown (attached by nobody)
+        Add_StandortHoleBenutzerHNNAusProjekt(p_frmMain, New FrmMain.StandortHoleBenutzerHNNAusProjektEventHandler(AddressOf g_dlgMain_StandortHoleBenutzerHNN))
         ' the location page's manual snow and wind load reach the project as its zones do (AddLasteingabeWechseln was called by nobody)
         AddLasteingabeWechseln(p_frmMain, New FrmMain.LasteingabeWechselnEventHandler(AddressOf g_dlgMain_LasteingabeChanged))
         AddKabelmaterialHV_Changed(p_frmMain, New FrmMain.KabelmaterialHV_ChangedEventHandler(AddressOf g_dlgMain_KabelmaterialHV_Changed))

@@ -1118,7 +1118,7 @@ Partial Public Class Projekt
     ''' <summary>Die vom Anwender gesetzte Höhe über NN (Nothing ohne).</summary>
     Public ReadOnly Property ERstelltHNN() As Decimal?
         Get
-            If m_BenutzerHNN_m = 0D Then Return Nothing
+            If m_BenutzerHNN_m <= -3000D Then Return Nothing
             Return m_BenutzerHNN_m
         End Get
     End Property

@@ -51,19 +51,25 @@ Partial Public Class UserStandort
 
     Public Sub schreibeZonenWerte(ByVal p_Projekt As Projekt, ByVal p_refreshBomboBox As Boolean)
         ' A zone the user chose takes precedence over the site's zone. If both are Nothing, the
-        ' current selection stays as it is. p_Projekt must not be Nothing.
+        ' list shows none. p_Projekt must not be Nothing.
         If Not p_Projekt.BenutzerWindlastzone Is Nothing Then
             ' Changing SelectedItem raises SelectedIndexChanged if the zone handlers are attached.
             comboWindlastzone.SelectedItem = p_Projekt.BenutzerWindlastzone
         ElseIf Not p_Projekt.Standort Is Nothing Then
             comboWindlastzone.SelectedItem = p_Projekt.Standort.Windlastzone
+        Else
+            comboWindlastzone.SelectedIndex = -1
         End If
 
         If Not p_Projekt.BenutzerSchneelastzone Is Nothing Then
             comboSchneelastzone.SelectedItem = p_Projekt.BenutzerSchneelastzone
         ElseIf Not p_Projekt.Standort Is Nothing Then
             comboSchneelastzone.SelectedItem = p_Projekt.Standort.Schneelastzone
+        Else
+            comboSchneelastzone.SelectedIndex = -1
         End If
+
+        comboGelaendekategorie.SelectedItem = p_Projekt.GK
     End Sub
 
 

@@ -126,7 +126,8 @@ Partial Class UserStandort
         m_Euro = False
         comboGelaendekategorie.Items.Clear()
 
-        For Each kat As Galnelio.Standort.Typ.Gelaendekategorie In Galnelio.Standort.Typ.Gelaendekategorie.GetValues
+        ' die deutschen Zeilen, die comboGelaendekategorie_SelectedIndexChanged nach ihrer Stelle speichert
+        For Each kat As Galnelio.Standort.Typ.Gelaendekategorie In Galnelio.Standort.Typ.Gelaendekategorie.GetValues.Where(Function(k) k.getTextKey.StartsWith("GK_DE_"))
             comboGelaendekategorie.Items.Add(kat)
         Next
 

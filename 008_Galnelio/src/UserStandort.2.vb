@@ -45,7 +45,7 @@ Partial Class UserStandort
 
         ctrl_StandortAuswahl.setzteStandortAufGUI(Nothing)
 
-        cbx_manuelleLasteingabe.Checked = Me.Standort.manuelleLasteingabe
+        cbx_manuelleLasteingabe.Checked = ModPVscout.g_projekt.LasteingabeManuell
 
         ' Handlers get callbacks that write the fetched data onto the screen. If no handler is
         ' attached, nothing is written and the fields keep their values.

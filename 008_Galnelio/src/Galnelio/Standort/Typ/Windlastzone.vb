@@ -412,6 +412,15 @@ Namespace Galnelio.Standort.Typ
 
         End Sub
 
+        ' Wie bei der Schneelastzone: eine gelesene Zone ist der gleichen Zone einer Liste gleich (Auswahllisten suchen mit Equals).
+        Public Overrides Function Equals(ByVal obj As Object) As Boolean
+            Return Equals(Me, TryCast(obj, Windlastzone))
+        End Function
+
+        Public Overrides Function GetHashCode() As Integer
+            Return 3652
+        End Function
+
         Overloads Shared Function Equals(ByVal objA As Windlastzone, _
                                          ByVal objB As Windlastzone) As Boolean
 
