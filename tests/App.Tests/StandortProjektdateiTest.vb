@@ -1,0 +1,119 @@
+Imports System.Linq
+Imports System.Reflection
+Imports Galnelio.Controls.Navigation
+Imports Galnelio.Helper.XML
+Imports Galnelio.Standort.Typ
+Imports Xunit
+
+''' <summary>
+''' Der Standort eines Projekts, das gespeichert (wie SaveProject) und wieder geöffnet wird (wie OpenProject): Zonen,
+''' Geländekategorie, Höhe, Breiten- und Längengrad und Zeitzone kommen zurück, mit ihnen die Lasten, und die Standortseite zeigt sie.
+''' </summary>
+Public Class StandortProjektdateiTest
+
+    ''' <summary>
+    ''' Ein neues Projekt mit dem Standort, den der Start ihm gibt (setDefaultStandort), darin Schneelastzone 2,
+    ''' Windlastzone 2, GK_DE_2, 450 m, 52,52° N, 13,4° O und UTC+1.
+    ''' </summary>
+    Private Shared Function neuesProjekt() As Projekt
+        ModPVscout.g_projekt = New Projekt With {.Schneelastzone = Schneelastzone.SLZ_DE_2, .Windlastzone = Windlastzone.WLZ_DE_2,
+                                                 .GelaendeKategorie = Gelaendekategorie.GELAENDEKATEGORIE_DE_2, .BenutzerHNN_m = 450D}
+        GetType(ModPVscout).GetMethod("setDefaultStandort", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+        ModPVscout.g_projekt.Standort.GeoBreite_grad = 52.52F
+        ModPVscout.g_projekt.Standort.GeoLaenge_grad = 13.4F
+        ModPVscout.g_projekt.Standort.ZeitZone = 1
+        Return ModPVscout.g_projekt
+    End Function
+
+    Private Shared Function speichere(ByVal p_Projekt As Projekt) As String
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Standort_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Assert.True(Serialisierer.Speichere(l_Datei, p_Projekt, enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+        Return l_Datei
+    End Function
+
+    ''' <summary>
+    ''' Nach dem Öffnen hat das Projekt seine Standortwerte und das Land seiner Standort-ID wieder, und die Lasten sind
+    ''' dieselben (vorher las der Leser Namen, die niemand schrieb, und ohne Standortliste wurde das Land "XX000": 0 / 0 kN/m²).
+    ''' </summary>
+    <Fact>
+    Public Sub Standortwerte_und_Lasten_kommen_nach_dem_Oeffnen_zurueck()
+        Using l_Start As New Programmstart()
+            neuesProjekt()
+            Dim l_Lasten = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(ModPVscout.g_projekt, Nothing)
+            Dim l_Datei As String = speichere(ModPVscout.g_projekt)
+
+            ' wie nach einem Neustart: ein neues Projekt ist offen, die Datei wird gelesen (der Wechselrichterfilter liest es)
+            ModPVscout.g_projekt = New Projekt()
+            Dim l_Gelesen As Projekt = Nothing
+            Serialisation(Of Projekt).startDeSerialize(l_Datei, l_Gelesen, enumSerialisationType.verschluesselt, False)
+            IO.File.Delete(l_Datei)
+            ModPVscout.g_projekt = l_Gelesen
+            Assert.Equal(Schneelastzone.SLZ_DE_2, l_Gelesen.Schneelastzone)
+            Assert.Equal(Windlastzone.WLZ_DE_2, l_Gelesen.Windlastzone)
+            Assert.Equal(Gelaendekategorie.GELAENDEKATEGORIE_DE_2, l_Gelesen.GK)
+            Assert.Equal(450D, l_Gelesen.BenutzerHNN_m)
+            Assert.Equal({52.52F, 13.4F}, {l_Gelesen.Standort.GeoBreite_grad, l_Gelesen.Standort.GeoLaenge_grad})
+            Assert.Equal(1, l_Gelesen.Standort.ZeitZone)
+            Assert.Equal("DE000", l_Gelesen.Standort.IDLand)
+            Assert.True(l_Lasten.Item1 > 0D AndAlso l_Lasten.Item2 > 0D)
+            Assert.Equal(l_Lasten, Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(l_Gelesen, Nothing))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Ein Projekt mit von Hand eingegebenen Lasten wird geöffnet, während die Standortseite eines anderen steht: die Seite
+    ''' zeigt seine Zonen, seine Geländekategorie (aus der Liste, die nur die deutschen Zeilen hat, die sie speichern kann),
+    ''' seine Höhe und seine Koordinaten, und das Verlassen lässt die Lasteingabe angekreuzt.
+    ''' </summary>
+    <Fact>
+    Public Sub Standortseite_zeigt_das_geoeffnete_Projekt()
+        Using l_Start As New Programmstart()
+            Dim l_Projekt As Projekt = neuesProjekt()
+            l_Projekt.LasteingabeManuell = True
+            l_Projekt.SchneelastAmBoden_Manuell = 1.5D
+            l_Projekt.Windgeschwindigkeit_Manuell = 28D
+            Dim l_Datei As String = speichere(l_Projekt)
+            ModPVscout.g_projekt = New Projekt()
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                l_Hauptfenster.initialisieren()
+                l_Hauptfenster.Show()
+                klickeSchritt(l_Hauptfenster, "Standort")
+                Dim l_Seite = Assert.IsType(Of UserStandort)(l_Hauptfenster.m_userFrame.SelectedElement)
+                ' Fragen, die OpenProject stellen kann, werden geschlossen.
+                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(f) f.Modal).ToList()
+                                                       l_Form.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    Assert.True(ModPVscout.OpenProject(l_Datei, False))
+                End Using
+                IO.File.Delete(l_Datei)
+
+                Assert.Equal(6, l_Seite.comboGelaendekategorie.Items.Count)
+                Assert.Equal(Gelaendekategorie.GELAENDEKATEGORIE_DE_2, l_Seite.comboGelaendekategorie.SelectedItem)
+                Assert.Equal(Schneelastzone.SLZ_DE_2, l_Seite.comboSchneelastzone.SelectedItem)
+                Assert.Equal(Windlastzone.WLZ_DE_2, l_Seite.comboWindlastzone.SelectedItem)
+                Assert.Equal(450D, l_Seite.keyinBenutzerHNN.Value)
+                Assert.Equal({52.52, 13.4, 1.0}, {l_Seite.labBreitengrad.getValueAsDouble(), l_Seite.labLaengengrad.getValueAsDouble(), l_Seite.labZeitzone.getValueAsDouble()})
+                Assert.True(l_Seite.cbx_manuelleLasteingabe.Checked)
+
+                klickeSchritt(l_Hauptfenster, "Projektdaten")
+                Assert.True(ModPVscout.g_projekt.LasteingabeManuell)
+                Assert.Equal(1.5D, ModPVscout.g_projekt.SchneelastAmBoden_Manuell)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>Klickt den Schritt p_Name der Gruppe "Anlage" an, wie der Benutzer es tut (UserSubNavItem_Click).</summary>
+    Private Shared Sub klickeSchritt(ByVal p_Hauptfenster As FrmMain, ByVal p_Name As String)
+        p_Hauptfenster.navRegisterkarten.Tabs.setAktive("Q07Anl")
+        System.Windows.Forms.Application.DoEvents()
+        Dim l_Schritt = p_Hauptfenster.navUserSubNavContainer.SelectedGroup.ItemList.Single(Function(i) i.userControlName = p_Name)
+        GetType(UserSubNavItem).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Schritt, {EventArgs.Empty})
+    End Sub
+
+End Class
