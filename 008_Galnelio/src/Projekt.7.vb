@@ -66,7 +66,8 @@ Partial Public Class Projekt
                 If zaehlerArtikel IsNot Nothing Then
                     acPlanBOM.addItem(New BillOfMaterialsItem(-1, 1, 1, zaehlerArtikel, -1))
                 End If
-                m_stueckListenListe.addStueckliste(acPlanBOM)
+                ' joined, not added: addStueckliste replaced the entry of the same roof and field
+                m_stueckListenListe.joinStueckliste(acPlanBOM)
             End If
 
             ' The Velterex mounting items are merged one by one into the existing list entry for
@@ -104,7 +105,7 @@ Partial Public Class Projekt
 
             'Auslegung für aktives Feld übernehmen
             If ACAnschlussPlan IsNot Nothing Then
-                m_stueckListenListe.addStueckliste(ACAnschlussPlan.calcBillOfMaterials(p_DachID, p_FeldID))
+                m_stueckListenListe.joinStueckliste(ACAnschlussPlan.calcBillOfMaterials(p_DachID, p_FeldID))
             End If
 
         Catch ex As Exception
