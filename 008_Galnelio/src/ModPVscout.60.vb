@@ -232,6 +232,8 @@ Partial Module ModPVscout
             For Each m_einzelnerWR As Galnelio.Auslegung.Verschaltung In CType(g_projekt.ItemVerschaltung(0), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False)
                 p_itemWechselrichter = New Galnelio.ACAnschlussPlan.ItemWechselrichter
                 p_itemWechselrichter.Wechselrichter = CType(m_einzelnerWR.Wechselrichter.Clone(), PVscout.Artikel.Wechselrichter)
+                ' Sicherungsart als Start (wie Hauptleitung und Zählerleitung); WriteXml schreibt sie
+                p_itemWechselrichter.SicherungArt = Galnelio.Typ.Sicherungstyp.SCHMELZSICHERUNG
 
                 'minimaler Querschnitt als Start
                 p_itemWechselrichter.Kabelquerschnitt_qmm = GetMinimalerQuerschnittAbWR(p_itemWechselrichter)
