@@ -33,9 +33,10 @@ Partial Public Class Projekt
                                                 ByVal p_stuecklisteNeuBerechnen As Boolean) As Decimal
 
         Dim returnGesamtpreis As Decimal = 0
-        If g_projekt.getStuecklisteByID(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen) IsNot Nothing Then
-            If g_projekt.getStuecklisteByID(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen).Items IsNot Nothing Then
-                For Each stuecklisteZeile As Galnelio.Stueckliste.BillOfMaterialsItem In g_projekt.getStuecklisteByID(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen).Items
+        ' die Stückliste mit den Zeilen von Hand (getGesamteStueckliste), wie Direkteingabe sie zeigt
+        If g_projekt.getGesamteStueckliste(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen) IsNot Nothing Then
+            If g_projekt.getGesamteStueckliste(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen).Items IsNot Nothing Then
+                For Each stuecklisteZeile As Galnelio.Stueckliste.BillOfMaterialsItem In g_projekt.getGesamteStueckliste(p_DachID, p_FeldID, p_stuecklisteNeuBerechnen).Items
                     ' Each row adds its negative-option unit price, net total and optional unit
                     ' price, e.g. 0 + 120.50 + 10.00 = 130.50; a missing list or item collection
                     ' yields 0.
