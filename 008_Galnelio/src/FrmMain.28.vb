@@ -77,6 +77,7 @@ Partial Public Class FrmMain
         AddHandler p_receiver.eventWerteSpeichern, AddressOf UserFilterWechselrichter_eventWerteSpeichern
         AddHandler p_receiver.eventTesterAuslegungMoeglich, AddressOf UserFilterWechselrichter_eventTesterAuslegungMoeglich
         AddHandler p_receiver.eventTesterSindBenutzerWechselrichterVorhanden, AddressOf userFilterWechselrichter_eventTesterSindBenutzerWechselrichterVorhanden
+        AddHandler eventUserFilterWechselrichterBerechnungDerKominationenBeendet, AddressOf p_receiver.BerechnungDerKominationenBeendet
 
     End Sub
     ''' <summary>
@@ -92,6 +93,7 @@ Partial Public Class FrmMain
         RemoveHandler p_receiver.eventStartBerechnungDerKominationen, AddressOf UserFilterWechselrichter_eventStartBerechnungDerKominationen
         RemoveHandler p_receiver.eventBerechnungDerKominationenAbbrechen, AddressOf UserFilterWechselrichter_eventBerechnungDerKominationenAbbrechen
         RemoveHandler p_receiver.FilterWechselrichterVorsortieren, AddressOf userFilterWechselrichterAuswerten
+        RemoveHandler eventUserFilterWechselrichterBerechnungDerKominationenBeendet, AddressOf p_receiver.BerechnungDerKominationenBeendet
     End Sub
 #Region "Wechselrichter Neue Werte Laden"
     ''' <summary>

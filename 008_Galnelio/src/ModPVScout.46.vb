@@ -130,6 +130,7 @@ Partial Public Module ModPVscout
             ' Also runs after an exception, so progress display and the general message are never
             ' left in the running state.
             g_dlgMain.resetWaiting()
+            BerechnungDerKominationenBeendet(g_dlgMain)
             StatusMonitor.EventHandling.resetStatusMonitorSub(up(), StatusMonitor.Message.DUMMY.Channel)
         End Try
 

@@ -72,9 +72,12 @@ Partial Public Class UserFilterWechselrichter
         OnClearFilters()
     End Sub
 
-    Private Sub BerechnungDerKominationenBeendet()
+    Friend Sub BerechnungDerKominationenBeendet()
         labAktuellerFilter.Text = "Aktueller Filter"
         m_cbCheckStateChange = False
+        ' die Auswahl wieder frei und der Knopf wieder Start (wie beim Abbrechen)
+        ButtonsAndControlsDerMarkenauswahlhilfeSetzen(False)
+        buAuslegungStarten.Text = "<Start>"
     End Sub
 
     Friend Function getGewaehlteWechselrichter() As List(Of Wechselrichter)
