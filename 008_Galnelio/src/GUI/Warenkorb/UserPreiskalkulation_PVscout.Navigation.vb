@@ -64,7 +64,15 @@ Partial Public Class UserPreiskalkulation_PVscout
         Me.lbl_value13.Text = CStr(ModPVscout.getZusatzzeilenSummeMitAnlagenpreis(True, True))
     End Sub
 
+    ''' <summary>
+    ''' Leert die Zusatzzeilen und die Summe, damit ein neues Projekt die Zeilen des vorigen nicht übernimmt.
+    ''' </summary>
     Public Sub ResetMe() Implements Galnelio.Controls.IReloadable.ResetMe
+        For zeile As Integer = 1 To 5
+            getProduktfeld(zeile).Text = ""
+            getPreisfeld(zeile).Text = ""
+        Next
+        Me.lbl_value13.Text = ""
     End Sub
 
     ''' <summary>
