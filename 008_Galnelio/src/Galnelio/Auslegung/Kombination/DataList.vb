@@ -57,9 +57,9 @@ Namespace Galnelio.Auslegung.Kombination
             Return addKombination(p_Kombination)
         End Function
 
-        ''' <summary>Hängt die Kombination an (wie AddKombination; p_Manuell markiert sie als manuell bearbeitet).</summary>
+        ''' <summary>Hängt die Kombination an, wenn die Liste keine gleiche hält (wie add_check_Kombination; p_Manuell markiert sie als manuell bearbeitet).</summary>
         Public Function addItem(ByVal p_Kombination As Data, ByVal p_Manuell As Boolean) As Integer
-            Return AddKombination(p_Kombination, p_Manuell)
+            Return add_check_Kombination(p_Kombination, p_Manuell)
         End Function
 
         ''' <summary>
