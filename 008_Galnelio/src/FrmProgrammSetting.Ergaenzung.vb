@@ -53,14 +53,14 @@ Partial Public Class FrmProgrammSetting
 
     ''' <summary>
     ''' Zeigt die Spalten 1 bis 6 des Stücklistenexports auf der Seite Stückliste zur Wahl unter den Spalten, die
-    ''' ModPVscout.erzeugeZeileStueckliste schreibt; ein Schlüssel, den der Export nicht kennt, bleibt ohne Wahl.
+    ''' ModPVscout.erzeugeZeileStueckliste schreibt (POSITION gibt er nicht aus); ein Schlüssel, den der Export nicht kennt, bleibt ohne Wahl.
     ''' </summary>
     Private Sub writeValuesStuecklisteSpalten(ByVal p_Settings As Galnelio.Settings)
         Dim combos As Galnelio.Controls.ComboBoxLanguage() = {Me.comboStuecklisteSpalte1, Me.comboStuecklisteSpalte2, Me.comboStuecklisteSpalte3, Me.comboStuecklisteSpalte4, Me.comboStuecklisteSpalte5, Me.comboStuecklisteSpalte6}
         Dim spalten As String() = {p_Settings.StuecklistenExportTextKeySpalte1, p_Settings.StuecklistenExportTextKeySpalte2, p_Settings.StuecklistenExportTextKeySpalte3, p_Settings.StuecklistenExportTextKeySpalte4, p_Settings.StuecklistenExportTextKeySpalte5, p_Settings.StuecklistenExportTextKeySpalte6}
         For i As Integer = 0 To combos.Length - 1
             combos(i).Items.Clear()
-            For Each textKey As String In {"BEZEICHNUNG", "POSITION", "REIHENFOLGE", "ARTIKELNUMMER", "HERSTELLER", "ANZAHL_STK", "BESCHREIBUNG", "EINHEIT"}
+            For Each textKey As String In {"BEZEICHNUNG", "REIHENFOLGE", "ARTIKELNUMMER", "HERSTELLER", "ANZAHL_STK", "BESCHREIBUNG", "EINHEIT"}
                 combos(i).Items.Add(New Galnelio.Controls.ComboBoxItemLanguage(textKey))
                 If textKey = spalten(i) Then combos(i).SelectedIndex = combos(i).Items.Count - 1
             Next
