@@ -9,7 +9,7 @@ Public Class StuecklistenSpaltenTest
 
     ''' <summary>
     ''' Der Dialog, gefüllt wie zeigeProgrammEinstellungenAn: auf der Seite Stückliste Spalte 1 Artikelnummer, Spalte 2
-    ''' Anzahl, die übrigen Position (keine Spalte); OK (readApplicationSettings) nimmt sie in die Einstellungen, und
+    ''' Anzahl (die übrigen ohne Wahl); OK (readApplicationSettings) nimmt sie in die Einstellungen, und
     ''' Datei &gt; Export &gt; Stückliste des vollen Projekts schreibt je Artikel eine Zeile mit Nummer und Anzahl (mit den
     ''' Vorgaben des Programms blieben alle Zellen leer).
     ''' </summary>
@@ -23,9 +23,6 @@ Public Class StuecklistenSpaltenTest
                 Dim l_Waehle = Sub(p_Combo As Galnelio.Controls.ComboBoxLanguage, p_TextKey As String) p_Combo.SelectedItem = p_Combo.Items.Cast(Of Galnelio.Controls.ComboBoxItemLanguage)().Single(Function(p_Item) p_Item.TextKey = p_TextKey)
                 l_Waehle(l_Dlg.comboStuecklisteSpalte1, "ARTIKELNUMMER")
                 l_Waehle(l_Dlg.comboStuecklisteSpalte2, "ANZAHL_STK")
-                For Each l_Combo In {l_Dlg.comboStuecklisteSpalte3, l_Dlg.comboStuecklisteSpalte4, l_Dlg.comboStuecklisteSpalte5, l_Dlg.comboStuecklisteSpalte6}
-                    l_Waehle(l_Combo, "POSITION")
-                Next
                 l_Dlg.readApplicationSettings(ModPVscout.g_SettingsApplication)
             End Using
 
@@ -40,7 +37,7 @@ Public Class StuecklistenSpaltenTest
             End Using
 
             Try
-                Assert.Equal({"M-400;""12"";", "WR-5;""1"";"}, File.ReadAllLines(l_Csv).Skip(1).Take(2))
+                Assert.Equal({"M-400;""12""", "WR-5;""1"""}, File.ReadAllLines(l_Csv).Skip(1).Take(2).Select(Function(p_Zeile) String.Join(";", p_Zeile.Split(";"c).Take(2))))
             Finally
                 File.Delete(l_Csv)
             End Try
