@@ -22,8 +22,11 @@ Partial Class UserAuslegungAlternative
         Me.pDummyScrollingInner = New Galnelio.Controls.Panel() With {.Name = "pDummyScrollingInner"}
         ' the storage pie button (setAktiv places it; shown only with storage, as on the storage result page)
         Me.btnAkkuPie = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnAkkuPie", .Visible = False}
+        ' the yield diagram buttons (zeichneDieGeschriebenenWerte shows them where monthly or daily values are there)
+        Me.btnDiagramm_Monatswerte_Ertrag = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnDiagramm_Monatswerte_Ertrag", .Visible = False}
+        Me.btnDiagramm_Tageswerte_Ertrag = New Galnelio.Controls.ButtonLanguage() With {.Name = "btnDiagramm_Tageswerte_Ertrag", .Visible = False}
         Me.pScrollerForItems.Controls.Add(Me.pDummyScrollingInner)
-        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.pScrollerForItems, Me.btnAkkuPie}
+        For Each feld As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.pScrollerForItems, Me.btnAkkuPie, Me.btnDiagramm_Monatswerte_Ertrag, Me.btnDiagramm_Tageswerte_Ertrag}
             Me.grpAuslegungErgebnis.Controls.Add(feld)
         Next
         Me.Controls.Add(Me.grpAuslegungErgebnis)
