@@ -237,6 +237,8 @@ Partial Module ModPVscout
                     End If
                     setAnzahlModule(nr)
                 Next
+                ' Das gewählte Dach ist das erste des gelesenen Projekts (wie nach loescheDach), nicht das des neuen Projekts, das das Lesen anlegte.
+                SelektiertesDachID = ermittleDachID(g_projekt.Daecherliste)
             End If
 
             ' Each missing project file discards the loaded project and cancels the opening.
