@@ -36,9 +36,10 @@ Partial Public Class RoofElemente
             ' since metres become cm and Y is measured down from the origin. The stored size is
             ' divided by 10.
             m_ListeSchienen.Add(New Rail(New PointF(CSng(tmpLetzteKoordinatx * 100), Me.Origin_cm.Y - CSng(tmpLetzteKoordinaty * 100)), Me.scaleFactor / parentRoof.ScaleFactor, Me, New SizeF(SchieneXMLDaten.Size.Width / 10, SchieneXMLDaten.Size.Height / 10), SchieneXMLDaten.ModulfeldIDList, SchieneXMLDaten.SchienenPosition))
-            ' Count - 1 is the rail just added, so it keeps its saved id and selection.
+            ' Count - 1 is the rail just added, so it keeps its saved id, selection and kind.
             m_ListeSchienen(m_ListeSchienen.Count - 1).SetiId(tmpId)
             m_ListeSchienen(m_ListeSchienen.Count - 1).SetIsSelected(tmpSelected)
+            m_ListeSchienen(m_ListeSchienen.Count - 1).ArtDerSchiene = SchieneXMLDaten.Art
         Next
 
     End Sub

@@ -84,6 +84,7 @@ Namespace GUI.PVGenerator
             'Keine Spannweitenpruefung fuer diese Systeme
             If TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.EinlagigMelvaTo _
                 OrElse TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.AufstaenderungMelvaTo _
+                OrElse TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.Calnovia.Aufstaenderung _
                 OrElse TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.MiveTro.EinlagigesKlemmsystem _
                 OrElse TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.MiveTro.ZweilagigesKlemmsystem _
                 OrElse TypeOf p_re.parentRoof.Data.Gestellsystem Is PVscout.Gestellsystem.Welvotia.Garleren Then

@@ -239,17 +239,26 @@ Partial Class UserDachZeichnung
     End Sub
 
     ''' <summary>
-    ''' Die Aufständerungen der Zeichnung (Modus AufstaenderungBerechnenAlt, aus UserDachZeichnung.10 geschrieben): jede
-    ''' Querschiene steht auf einer Stütze (wie erzeugeBodenschienenFrei sie zählt); ihre Anzahl geht mit den Dachhaken in
-    ''' die Bedarfsliste der Aufständerung (erstelleBedarfsListeAufstaenderung).
+    ''' Die Aufständerungen der Zeichnung (Modus AufstaenderungBerechnenAlt, aus UserDachZeichnung.10 geschrieben): die
+    ''' Module je Reihe (gleiche Unterkante) bekommen ihre Stützen als Querschienen (erzeugeBodenschienenFrei, im Abstand
+    ''' und in der Breite der Stützen des Systems); die Zeichnung liest die Schienen ein, ihre Anzahl geht mit den Dachhaken
+    ''' in die Bedarfsliste der Aufständerung (erstelleBedarfsListeAufstaenderung).
     ''' </summary>
     Private Sub setAufstaenderungenVonPVGenerator(ByVal p_DatenZ As Galnelio.Dachzeichnung.Data.Dachzeichnung)
         Dim anzStuetzen As Integer = 0
-        If p_DatenZ.ListeSchienen IsNot Nothing Then
-            For Each schiene As Galnelio.Dachzeichnung.Data.Rail In p_DatenZ.ListeSchienen
-                If schiene.ArtDerSchiene = Global.Galnelio.Dachzeichnung.enumArtDerSchiene.Querschiene Then anzStuetzen += 1
-            Next
-        End If
+        Dim gestell = CType(CType(p_DatenZ, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem, PVscout.Dachzeichnung.BaseGestellsystem)
+        Dim modulReihen As New SortedDictionary(Of String, List(Of Galnelio.Dachzeichnung.Data.PVModul))
+        For Each modul As Galnelio.Dachzeichnung.Data.PVModul In p_DatenZ.ListePVModule
+            Dim reihe As String = modul.GetGraphicsPath_mm.GetBounds.Top.ToString("0000000000")
+            If Not modulReihen.ContainsKey(reihe) Then modulReihen.Add(reihe, New List(Of Galnelio.Dachzeichnung.Data.PVModul))
+            modulReihen(reihe).Add(modul)
+        Next
+        p_DatenZ.ListeSchienen = New List(Of Galnelio.Dachzeichnung.Data.Rail)
+        p_DatenZ.ListeSchienen.AddRange(Me.erzeugeBodenschienenFrei(p_DatenZ, modulReihen, CDec(gestell.StuetzenAbstand_m * 1000), CDec(gestell.StuetzenBreite_m * 1000), anzStuetzen))
+        For Each schiene As Galnelio.Dachzeichnung.Data.Rail In p_DatenZ.ListeSchienen
+            schiene.Size = schiene.GetGraphicsPath_mm.GetBounds.Size
+        Next
+        Me.Roof1.RoofElemente.LeseSchienenEin(p_DatenZ)
         Me.erstelleBedarfsListeAufstaenderung(p_DatenZ, anzStuetzen)
     End Sub
 
