@@ -37,6 +37,7 @@ class Erzeuge
         ErzeugeWechselrichter(z);
         erzeugeLastgaenge(z);
         erzeugeCalnoviaUnterkonstruktion(z);
+        erzeugeCalnoviaGestell(z);
         erzeugeKabelStrecken(z);
         erzeugeKreditkonditionen(z);
         erzeugeSpeicher(z);
@@ -345,6 +346,30 @@ class Erzeuge
         foreach (var nr in new[] { "AG-MA10", "AG-MA15" })
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Modulauflager " + nr.Substring(5) + "°" });
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
+    }
+
+    // Calnovia (ModDatenbankCalnovia): der Schienentyp des Standardprofils SOLO_05 ("SOLO", TraegerProfilArt.getSchienentyp;
+    // seine Stützweitentabelle liest der Typ aus der Ressource seiner Bezeichnung), dessen Schienen von 4 und 6 m und die
+    // Schiene des AluGrid (TraegerProfilArt.ALUGRID_DURCHLAUFTRAEGER, 6 m), aus denen die Stücklisten zuschneiden; ein
+    // Ziegelhaken (ECO S 135, Artikelnummern.EcoS135), den der Bildschirm dem System gibt.
+    static void erzeugeCalnoviaGestell(string z)
+    {
+        var solo = new global::Calnovia.Typ.Schienentyp { Bezeichnung = "SOLO", Name = new Galnelio.Datentypen.ArtikelText("Solo 05", "Solo 05") };
+        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Typ.Schienentyp>>.startSerialize(z, new List<global::Calnovia.Typ.Schienentyp> { solo }, XT.XML, false);
+
+        var schienen = new List<global::Calnovia.Artikel.Schiene>();
+        foreach (var s in new[] { new { Nr = "41336", Text = "Solo 05 4 m", L = 4000.0, Typ = solo }, new { Nr = "41337", Text = "Solo 05 6 m", L = 6000.0, Typ = solo },
+                                  new { Nr = "KU389 070N", Text = "AluGrid Durchlaufträger 6 m", L = 6000.0, Typ = (global::Calnovia.Typ.Schienentyp)null } })
+        {
+            var a = Artikel(new global::Calnovia.Artikel.Schiene(), s.Nr, s.Text);
+            a.Hersteller = "Calnovia"; a.Schienentyp = s.Typ; a.SchienenLaenge_mm = s.L; a.Laenge_m = (decimal)s.L / 1000; a.IstStange = true;
+            schienen.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
+
+        var haken = Artikel(new global::Calnovia.Artikel.Haken(), global::Calnovia.Artikel.Artikelnummern.EcoS135, "ECO S 135");
+        haken.Hersteller = "Calnovia";
+        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Haken>>.startSerialize(z, new List<global::Calnovia.Artikel.Haken> { haken }, XT.XML, false);
     }
 
     // Kennwerte bei STC; Temperaturkoeffizienten aus typischen Anteilen: Uoc -0,27 %/K, Isc +0,05 %/K, Umpp -0,37 %/K, Impp +0,04 %/K, Pmpp -0,34 %/K.

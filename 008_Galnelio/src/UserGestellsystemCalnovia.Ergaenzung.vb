@@ -11,6 +11,8 @@ Partial Class UserGestellsystemCalnovia
         Me.comboGestellsystemTyp = New Galnelio.Controls.ComboBoxLanguage()
         Me.cBox_Gestellsystem = Me.comboGestellsystemTyp
         Me.cmbGestellsystem = Me.comboGestellsystemTyp
+        ' Ebenso die Hakenauswahl: gefüllt und gewählt als cBox_GestellDachhaken, gelesen als cmbDachbefestigung.
+        Me.cmbDachbefestigung = Me.cBox_GestellDachhaken
 
         Me.labGestellsystemTyp.Location = New System.Drawing.Point(0, 3)
         Me.labGestellsystemTyp.Size = New System.Drawing.Size(316, 23)

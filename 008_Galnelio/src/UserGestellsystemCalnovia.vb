@@ -166,6 +166,8 @@ Partial Class UserGestellsystemCalnovia
                 Me.cBox_Hakenvariante.SelectedItem = CalnoviaGestell.Hakenvariante
             End If
 
+            Me.initDachhaken()
+
             ' With no default hook, the first entry without an article number is chosen, but only
             ' when nothing is selected yet.
             If CalnoviaGestell.Dachhaken Is Nothing Then
@@ -394,6 +396,15 @@ Partial Class UserGestellsystemCalnovia
     Private Sub GestellsystemtypenLaden()
         Me.initGestellsystemtypen(CType(Me.Gestellsystem, FrmGestellsystem).Dachart, ModPVscout.getAktuellesDach().Dacheindeckung)
         If Me.cBox_Gestellsystem.Items.Count > 0 Then Me.cBox_Gestellsystem.SelectedIndex = 0
+    End Sub
+
+    ' Füllt die Hakenauswahl mit den Haken der Calnovia-Tabelle; erstelleGestellsystemVonGUI gibt dem System den gewählten
+    ' (cmbDachbefestigung ist dieselbe Auswahl).
+    Private Sub initDachhaken()
+        Me.cBox_GestellDachhaken.Items.Clear()
+        For Each haken As Calnovia.Artikel.Haken In ModDatenbankCalnovia.getDatabaseHakenCalnovia()
+            Me.cBox_GestellDachhaken.Items.Add(haken)
+        Next
     End Sub
 
     ' Mit SingleFix gilt das Rastermaß.

@@ -289,9 +289,19 @@ Namespace PVscout.BaseGestellsystem
         Public Property MitWindsogsicherung As Boolean
         Public Property MitKlemmenVormontiert As Boolean
 
-        ''' <summary>Die Vorgaben, die erzeugeIGestellsystem an das Klemmsystem weitergibt.</summary>
-        Public Property SchieneEinlagig As Global.Calnovia.Typ.Schienentyp
-        Public Property SchieneZweilagig As Global.Calnovia.Typ.Schienentyp
+        ' Die Vorgaben, die erzeugeIGestellsystem an das Klemmsystem weitergibt.
+        ''' <summary>Der Schienentyp der Modulträgerschiene: der des gewählten Trägerprofils, ohne Wahl der des Standardprofils SOLO_05 (wie setzeStandardWerte… es setzen).</summary>
+        Public ReadOnly Property SchieneEinlagig As Global.Calnovia.Typ.Schienentyp
+            Get
+                Return If(Me.TraegerProfilArt, Global.Calnovia.Typ.TraegerProfilArt.SOLO_05).getSchienentyp()
+            End Get
+        End Property
+        ''' <summary>Der Schienentyp der Grundschiene (zweilagig): der des Trägerprofils der Grundschiene.</summary>
+        Public ReadOnly Property SchieneZweilagig As Global.Calnovia.Typ.Schienentyp
+            Get
+                Return If(Me.TraegerProfilArtGt, Global.Calnovia.Typ.TraegerProfilArt.SOLO_05).getSchienentyp()
+            End Get
+        End Property
         Public Property VerbindetSimsMitDach As Boolean
         Public Property VerbindetZwischensimsMitDach As Boolean
         Public Property VerbindetFirstMitDach As Boolean

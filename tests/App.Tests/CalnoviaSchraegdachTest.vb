@@ -1,0 +1,70 @@
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' Calnovia auf dem Pultdach, wie auf dem Bildschirm: im Schritt "Dachhaken" Calnovia und sein Typ gewählt und OK,
+''' Füllen aus dem Kontextmenü der Dachzeichnung, "Statik berechnen"; mit den mitgelieferten Calnovia-Tabellen
+''' (Schienentyp SOLO, Schienen, Haken ECO S 135) in einem eigenen Anwenderdatenordner.
+''' </summary>
+Public Class CalnoviaSchraegdachTest
+
+    Friend Shared Sub MitCalnoviaTabellen(ByVal p_Lauf As Action)
+        Dim ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "CS1Test_" & Guid.NewGuid().ToString("N"))
+        Dim vorherPfad As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Try
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
+            Dim daten As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar
+            IO.Directory.CreateDirectory(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
+            For Each name In {"Datenbank_Calnovia_Schienentyp.dat", "Datenbank_Calnovia_Schiene.dat", "Datenbank_Calnovia_Haken.dat", "Datenbank_Calnovia_Unterkonstruktion.dat"}
+                IO.File.Copy(daten & name, ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar() & name)
+            Next
+            ModDatenbankCalnovia.resetDatenbanken()
+            p_Lauf()
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", vorherPfad)
+            ModDatenbankCalnovia.resetDatenbanken()
+            If IO.Directory.Exists(ordner) Then IO.Directory.Delete(ordner, True)
+        End Try
+    End Sub
+
+    Private Shared Sub AufDemPultdach(ByVal p_Typ As PVscout.Gestellsystem.Gestellsystemtyp, ByVal p_Danach As Action(Of GUI.PVGenerator.UserDachZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung))
+        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = p_Typ,
+            Sub(hauptfenster, seite, dach)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                p_Danach(seite, dach)
+            End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' Calnovia einlagig: die Seite gibt dem System den Haken ihrer Hakenauswahl (vorher füllte sie nichts, das System
+    ''' hatte keinen Haken, und "Statik berechnen" endete in getHakenProQmTheoretisch), und die Statik legt Schienen
+    ''' des Schienentyps SOLO mit Haken auf den Sparren.
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_legt_Schienen_und_Haken()
+        AufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
+            Sub(seite, dach)
+                Assert.Equal("616.030", DirectCast(DirectCast(dach.BaseGestellsystem, PVscout.BaseGestellsystem.Calnovia).Dachhaken, Calnovia.Artikel.Haken).Artikelnummer)
+                Assert.NotEmpty(seite.Roof1.RoofElemente1.ListeSchienen)
+                Assert.NotEmpty(seite.Roof1.RoofElemente1.RafterPoints)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Calnovia zweilagig: das System hat seine Schienentypen (die des Trägerprofils, SchieneEinlagig/SchieneZweilagig;
+    ''' vorher setzte sie nichts, und das Modulfeld schluckte die NullReference ohne Meldung), und die Statik legt Grund-
+    ''' und Modulträgerschienen.
+    ''' </summary>
+    <Fact>
+    Public Sub Zweilagig_legt_Grund_und_Traegerschienen()
+        AufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG,
+            Sub(seite, dach)
+                Dim schienen = seite.Roof1.RoofElemente1.ListeSchienen
+                Assert.Contains(schienen, Function(s) s.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.GrundSchiene)
+                Assert.Contains(schienen, Function(s) s.ArtDerSchiene <> Galnelio.Dachzeichnung.enumArtDerSchiene.GrundSchiene)
+            End Sub)
+    End Sub
+
+End Class
