@@ -349,23 +349,13 @@ class Erzeuge
     }
 
     // Calnovia (ModDatenbankCalnovia): der Schienentyp des Standardprofils SOLO_05 ("SOLO", TraegerProfilArt.getSchienentyp;
-    // seine Stützweitentabelle liest der Typ aus der Ressource seiner Bezeichnung), dessen Schienen von 4 und 6 m und die
-    // Schiene des AluGrid (TraegerProfilArt.ALUGRID_DURCHLAUFTRAEGER, 6 m), aus denen die Stücklisten zuschneiden; ein
-    // Ziegelhaken (ECO S 135, Artikelnummern.EcoS135), den der Bildschirm dem System gibt.
+    // seine Stützweitentabelle liest der Typ aus der Ressource seiner Bezeichnung); ein Ziegelhaken (ECO S 135,
+    // Artikelnummern.EcoS135), den der Bildschirm dem System gibt. Keine Schienen: Calnovia.Artikel.Schiene.WriteXml
+    // schreibt ihre Felder unter Namen wie "?962", die kein XML-Name sind; eine solche Datei lässt sich nicht lesen.
     static void erzeugeCalnoviaGestell(string z)
     {
         var solo = new global::Calnovia.Typ.Schienentyp { Bezeichnung = "SOLO", Name = new Galnelio.Datentypen.ArtikelText("Solo 05", "Solo 05") };
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Typ.Schienentyp>>.startSerialize(z, new List<global::Calnovia.Typ.Schienentyp> { solo }, XT.XML, false);
-
-        var schienen = new List<global::Calnovia.Artikel.Schiene>();
-        foreach (var s in new[] { new { Nr = "41336", Text = "Solo 05 4 m", L = 4000.0, Typ = solo }, new { Nr = "41337", Text = "Solo 05 6 m", L = 6000.0, Typ = solo },
-                                  new { Nr = "KU389 070N", Text = "AluGrid Durchlaufträger 6 m", L = 6000.0, Typ = (global::Calnovia.Typ.Schienentyp)null } })
-        {
-            var a = Artikel(new global::Calnovia.Artikel.Schiene(), s.Nr, s.Text);
-            a.Hersteller = "Calnovia"; a.Schienentyp = s.Typ; a.SchienenLaenge_mm = s.L; a.Laenge_m = (decimal)s.L / 1000; a.IstStange = true;
-            schienen.Add(a);
-        }
-        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
 
         var haken = Artikel(new global::Calnovia.Artikel.Haken(), global::Calnovia.Artikel.Artikelnummern.EcoS135, "ECO S 135");
         haken.Hersteller = "Calnovia";

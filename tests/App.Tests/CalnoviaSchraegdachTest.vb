@@ -4,7 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' Calnovia auf dem Pultdach, wie auf dem Bildschirm: im Schritt "Dachhaken" Calnovia und sein Typ gewählt und OK,
 ''' Füllen aus dem Kontextmenü der Dachzeichnung, "Statik berechnen"; mit den mitgelieferten Calnovia-Tabellen
-''' (Schienentyp SOLO, Schienen, Haken ECO S 135) in einem eigenen Anwenderdatenordner.
+''' (Schienentyp SOLO, Haken ECO S 135) in einem eigenen Anwenderdatenordner.
 ''' </summary>
 Public Class CalnoviaSchraegdachTest
 
@@ -15,7 +15,7 @@ Public Class CalnoviaSchraegdachTest
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
             Dim daten As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar
             IO.Directory.CreateDirectory(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
-            For Each name In {"Datenbank_Calnovia_Schienentyp.dat", "Datenbank_Calnovia_Schiene.dat", "Datenbank_Calnovia_Haken.dat", "Datenbank_Calnovia_Unterkonstruktion.dat"}
+            For Each name In {"Datenbank_Calnovia_Schienentyp.dat", "Datenbank_Calnovia_Haken.dat", "Datenbank_Calnovia_Unterkonstruktion.dat"}
                 IO.File.Copy(daten & name, ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar() & name)
             Next
             ModDatenbankCalnovia.resetDatenbanken()
