@@ -37,6 +37,7 @@ class Erzeuge
         ErzeugeWechselrichter(z);
         erzeugeLastgaenge(z);
         erzeugeCalnoviaUnterkonstruktion(z);
+        erzeugeCalnoviaGestell(z);
         erzeugeKabelStrecken(z);
         erzeugeKreditkonditionen(z);
         erzeugeSpeicher(z);
@@ -345,6 +346,20 @@ class Erzeuge
         foreach (var nr in new[] { "AG-MA10", "AG-MA15" })
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Modulauflager " + nr.Substring(5) + "°" });
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
+    }
+
+    // Calnovia (ModDatenbankCalnovia): der Schienentyp des Standardprofils SOLO_05 ("SOLO", TraegerProfilArt.getSchienentyp;
+    // seine Stützweitentabelle liest der Typ aus der Ressource seiner Bezeichnung); ein Ziegelhaken (ECO S 135,
+    // Artikelnummern.EcoS135), den der Bildschirm dem System gibt. Keine Schienen: Calnovia.Artikel.Schiene.WriteXml
+    // schreibt ihre Felder unter Namen wie "?962", die kein XML-Name sind; eine solche Datei lässt sich nicht lesen.
+    static void erzeugeCalnoviaGestell(string z)
+    {
+        var solo = new global::Calnovia.Typ.Schienentyp { Bezeichnung = "SOLO", Name = new Galnelio.Datentypen.ArtikelText("Solo 05", "Solo 05") };
+        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Typ.Schienentyp>>.startSerialize(z, new List<global::Calnovia.Typ.Schienentyp> { solo }, XT.XML, false);
+
+        var haken = Artikel(new global::Calnovia.Artikel.Haken(), global::Calnovia.Artikel.Artikelnummern.EcoS135, "ECO S 135");
+        haken.Hersteller = "Calnovia";
+        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Haken>>.startSerialize(z, new List<global::Calnovia.Artikel.Haken> { haken }, XT.XML, false);
     }
 
     // Kennwerte bei STC; Temperaturkoeffizienten aus typischen Anteilen: Uoc -0,27 %/K, Isc +0,05 %/K, Umpp -0,37 %/K, Impp +0,04 %/K, Pmpp -0,34 %/K.
