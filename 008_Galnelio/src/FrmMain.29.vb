@@ -109,6 +109,11 @@ Partial Public Class FrmMain
     Public Sub UserPVSpeicherFilter_SchreibeKombinationInProjekt(sender As Object, p_obj As Galnelio.Auslegung.Kombination.Data)
         ' A Nothing combination is dropped here. The sender must be a UserPVSpeicherFilter, so
         ' wiring this method to another control makes it silent.
+        ' The storage run raises this on its worker thread; the project and its pages are written on the UI thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(Sub() UserPVSpeicherFilter_SchreibeKombinationInProjekt(sender, p_obj)))
+            Return
+        End If
         If p_obj IsNot Nothing AndAlso TypeOf sender Is UserPVSpeicherFilter Then
             RaiseEvent SchreibeKombinationInProjektFrmMain(sender, p_obj)
         End If

@@ -19,7 +19,7 @@ Partial Public Class UserPVSpeicherFilter
 	Implements IControlUserMainFrame, IReloadable
 
     ''' <summary>
-    ''' This runs on the worker thread, so handlers of schreibeKombinationInProjekt run there too.
+    ''' This runs on the worker thread; the main window hands schreibeKombinationInProjekt to the UI thread.
     ''' Any early Exit Sub leaves m_ErfolgreicheAuslegung False, and RunWorkerCompleted then clears
     ''' the results.
     ''' </summary>
