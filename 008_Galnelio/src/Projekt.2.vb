@@ -306,6 +306,10 @@ Partial Public Class Projekt
 
                             BillofMaterialsSpeicher.readXML(p_reader)
 
+                        Case "DiffStueckliste"
+                            m_DiffStueckliste = New Galnelio.Stueckliste.BillOfMaterialsListe
+                            m_DiffStueckliste.ReadXml(p_reader)
+
                         Case "ACAnschlussPlan"
                             '' Reset the invoking state of the current object with bug 7647
                             m_ACAnschlussplan = New Galnelio.ACAnschlussPlan.ACAnschlussPlan

@@ -132,6 +132,13 @@ Partial Public Class Projekt : Implements IXmlSerializable
             Helper.XML.WriteEndElement(writer)
         End If
 
+        ' VON HAND ERGAENZTE ARTIKEL
+        If m_DiffStueckliste IsNot Nothing Then
+            Helper.XML.WriteStartElement(writer, "DiffStueckliste")
+            m_DiffStueckliste.WriteXml(writer)
+            Helper.XML.WriteEndElement(writer)
+        End If
+
         ' AC ANSCHLUSSPLAN
         If m_ACAnschlussplan IsNot Nothing Then
             Helper.XML.WriteStartElement(writer, "ACAnschlussPlan")

@@ -124,12 +124,18 @@ Namespace Galnelio.Helper
         End Function
 
         ''' <summary>
-        ''' Schreibt die Werte als Element List mit je einem Element Item.
+        ''' Schreibt die Werte als Element List mit je einem Element Item (ein Objekt schreibt sein Item selbst).
         ''' </summary>
         Public Sub WriteListToXML(Of T)(ByVal p_writer As XmlWriter, ByVal p_list As IEnumerable(Of T))
             p_writer.WriteStartElement("List")
             For Each l_value As T In p_list
-                p_writer.WriteElementString("Item", ValueToString(l_value))
+                If TypeOf l_value Is Serialization.IXmlSerializable Then
+                    p_writer.WriteStartElement("Item")
+                    CType(l_value, Serialization.IXmlSerializable).WriteXml(p_writer)
+                    p_writer.WriteEndElement()
+                Else
+                    p_writer.WriteElementString("Item", ValueToString(l_value))
+                End If
             Next
             p_writer.WriteEndElement()
         End Sub
@@ -143,7 +149,12 @@ Namespace Galnelio.Helper
             Dim l_data As New List(Of T)
             Do
                 p_reader.MoveToContent()
-                If p_reader.NodeType = XmlNodeType.Element AndAlso p_reader.LocalName = "Item" Then
+                If p_reader.NodeType = XmlNodeType.Element AndAlso p_reader.LocalName = "Item" AndAlso GetType(Serialization.IXmlSerializable).IsAssignableFrom(GetType(T)) Then
+                    ' Ein Objekt liest sein Item-Element selbst.
+                    Dim l_objekt As T = Activator.CreateInstance(Of T)()
+                    CType(CObj(l_objekt), Serialization.IXmlSerializable).ReadXml(p_reader)
+                    l_data.Add(l_objekt)
+                ElseIf p_reader.NodeType = XmlNodeType.Element AndAlso p_reader.LocalName = "Item" Then
                     l_data.Add(StringToValue(Of T)(p_reader.ReadElementString()))
                 ElseIf p_reader.NodeType = XmlNodeType.Element Then
                     If p_reader.IsEmptyElement Then
