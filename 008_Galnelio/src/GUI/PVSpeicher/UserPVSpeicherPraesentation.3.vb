@@ -88,9 +88,6 @@ Partial Public Class UserPVSpeicherPraesentation
         Dim legende As CompositeLegend
         Dim myIntervall As Integer
 
-        ' Layout stays suspended while series and legend are rebuilt, and is resumed at the end.
-        Program.Fenster.SuspendLayout()
-
         UltraChartSpeicher.BorderStyle = BorderStyle.None
         UltraChartSpeicher.Border.Thickness = 0
         UltraChartSpeicher.BackColor = Me.BackColor
@@ -100,6 +97,10 @@ Partial Public Class UserPVSpeicherPraesentation
 
         columnLayer.Series.Clear()
         lineLayer.Series.Clear()
+
+        ' Layout stays suspended while series and legend are rebuilt, and is resumed at the end. It is suspended only once
+        ' the layers are at hand: without them the method stops above, and a window left suspended laid out no page shown later.
+        Program.Fenster.SuspendLayout()
 
         ' The year view passes 500 to the series builders; every other view passes 1.
         myIntervall = CInt(IIf(p_Year, 500, 1))
