@@ -205,7 +205,11 @@ Namespace Galnelio.Controls.Navigation
         Public Sub setMainFrameHelperLabel(ByVal p_Text As String)
             If m_HinweisLabel Is Nothing Then
                 m_HinweisLabel = New System.Windows.Forms.Label() With {.Dock = DockStyle.Bottom, .Height = 20}
+                ' angehalten und mit Layout fortgesetzt: Controls.Add setzt sonst (ResumeLayout(False)) die Abstände jeder
+                ' verborgenen Seite aus ihrer Größe beim Anlegen neu, und jede erst danach gezeigte Seite blieb so klein
+                Me.SuspendLayout()
                 Me.Controls.Add(m_HinweisLabel)
+                Me.ResumeLayout(True)
             End If
             m_HinweisLabel.Text = p_Text
         End Sub
