@@ -304,7 +304,7 @@ class Erzeuge
     static Galnelio.Artikel.PvSpeicher Speicher(string nr, string name, double kapazitaet, double nutzbar, double leistung)
     {
         var s = new Galnelio.Artikel.PvSpeicher();
-        s.Artikelnummer = nr; s.Hersteller = "Allgemein"; s.Name = name;
+        s.Artikelnummer = nr; s.Hersteller = "Allgemein"; s.Name = name; s.Typbezeichnung = name;
         s.Energiespeicher = kapazitaet; s.Nutzkapazitaet = nutzbar; s.Nennleistung = leistung;
         s.Berechnungssystem = Galnelio.Typ.PVSpeicherBerechnungssystem.AC_SYSTEM; s.MaxAnzahlZyklen = 6000;
         return s;

@@ -33,4 +33,27 @@ Public Class SpeicherVerbrauchInfoTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die Übersicht mit Speicher (Knopf "mit Speicher" der zweiten Zeile) nennt Hersteller und Typ des Speichers (vorher
+    ''' blieb der Typ leer: die mitgelieferten Speicher trugen ihren Namen, aber keine Typbezeichnung, die die Übersicht liest).
+    ''' </summary>
+    <Fact>
+    Public Sub Uebersicht_mit_Speicher_nennt_Hersteller_und_Typ()
+        SpeicherergebnisTest.imEntwurf(
+            Sub(hauptfenster As FrmMain)
+                SpeicherergebnisTest.rechne(hauptfenster, 3500D)
+                hauptfenster.ShowUserCtrl("PVSpeicher", False)
+                Dim alternativen As GUI.PVSpeicher.UserPVSpeicherAlternativen = CType(hauptfenster.AktivesModul, GUI.PVSpeicher.UserPVSpeicherAlternativen)
+                Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), ListView)
+                Dim knopf As Control = liste.Controls.Cast(Of Control)().First(Function(c) "MitAkku_2".Equals(c.Tag))
+                GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetMethod("ButtonDetailsMitAkku_Clicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(alternativen, {knopf, EventArgs.Empty})
+                Dim speicher = ModPVscout.g_projekt.AkkuKombinationen.getKombinationen()(1).PVSpeicher
+                Using info As FrmPvSpeicherVerbrauchInfo = CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("m_frmDialogVerbrauchInfoMAkku", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), FrmPvSpeicherVerbrauchInfo)
+                    Assert.Equal("Allgemein", info.labSpeicherHerstellerWert.Text)
+                    Assert.Equal(speicher.Name, info.labSpeicherTypWert.Text)
+                    Assert.StartsWith("Speicher ", info.labSpeicherTypWert.Text)
+                End Using
+            End Sub)
+    End Sub
+
 End Class
