@@ -24,7 +24,9 @@ Public Class SpeicherAuswahlKeineTest
                 Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetField("_lvListe", c_Instanz).GetValue(seite), ListView)
                 Assert.Contains(liste.Items.Cast(Of ListViewItem)(), Function(z) z.Checked)
 
-                GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetMethod("btn_AuswahlKeine_Click", c_Instanz).Invoke(seite, {seite, EventArgs.Empty})
+                ' der Knopf selbst, wie ein Klick des Anwenders (vorher war sein Klick mit nichts verbunden)
+                Dim keine As Control = CType(GetType(GUI.PVSpeicher.UserPVSpeicherFilter).GetField("_btn_AuswahlKeine", c_Instanz).GetValue(seite), Control)
+                GetType(Control).GetMethod("OnClick", c_Instanz).Invoke(keine, {EventArgs.Empty})
                 Assert.DoesNotContain(liste.Items.Cast(Of ListViewItem)(), Function(z) z.Checked)
 
                 Dim gemeldet As New List(Of String)

@@ -71,6 +71,9 @@ Partial Public Class UserPVSpeicherFilter
         ' die Rechnung des Speichers: ihr Hintergrundthread und der Knopf, der sie startet (legte sonst niemand an)
         Me.initBackgroundworker()
         AddHandler Me.btn_AkkuBerechnen.Click, AddressOf Me.btn_AkkuBerechnen_Click
+        ' "Auswahl alle" und "Auswahl keine" haken die Speicher der Liste an oder ab (ihre Klicks waren mit nichts verbunden)
+        AddHandler Me.btn_AuswahlAlle.Click, AddressOf Me.btn_AuswahlAlle_Click
+        AddHandler Me.btn_AuswahlKeine.Click, AddressOf Me.btn_AuswahlKeine_Click
     End Sub
 
     Private Sub InitializeSteuerelemente()
