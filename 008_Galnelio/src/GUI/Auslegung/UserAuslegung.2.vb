@@ -204,6 +204,8 @@ Partial Public Class UserAuslegung
 
                 ' The selected combination is written into the project before the list is redrawn.
                 RaiseEvent schreibeKombinationInProjekt(Me, Me.m_KombinationsList(Me.m_index))
+                ' Die Liste wird neu aufgebaut: die Zeilen des vorigen Zeichnens gehen zuerst.
+                Me.RemoveItems()
                 Me.zeichneDieGeschriebenenWerte()
 
             Else
