@@ -22,9 +22,9 @@ Partial Public Class DaecherListe
         End Set
     End Property
 
-    ' The folder (with separator) and the file name of the roof drawings, held; empty until set.
+    ' The folder (with separator, relative to the program folder) and the file name of the roof drawings: the drawing's assembly beside the program.
     Public Property Pfad As String = String.Empty
-    Public Property Dateiname As String = String.Empty
+    Public Property Dateiname As String = IO.Path.GetFileName(GetType(Dachzeichnung.Data.Dachzeichnung).Assembly.Location)
 
     Public Function getPfad() As String
         Return Pfad
