@@ -90,7 +90,11 @@ class Erzeuge
         // sein Bildschirm auf Dachpfannen vorwählt) unter ihren Artikelnummern sucht (EinlegesystemEinlagig.getStueckliste).
         Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Klemme>>.startSerialize(z, new List<global::LANDANEX.Artikel.Klemme> {
             LANDANEXKlemme("CLICKFIX Mittelklemme mit Normalprofil", Galnelio.Typ.KlemmenArt.MITTELKLEMME),
-            LANDANEXKlemme("CLICKFIX Endklemme mit Normalprofil", Galnelio.Typ.KlemmenArt.ENDKLEMME) }, XT.XML, false);
+            LANDANEXKlemme("CLICKFIX Endklemme mit Normalprofil", Galnelio.Typ.KlemmenArt.ENDKLEMME),
+            // die End- und Mittelklemme, die die Stückliste des zweilagigen Klemmsystems unter ihrer Nummer sucht
+            // (KlemmsystemZweilagig.getStueckliste: "99352", "99344").
+            LANDANEXKlemme("99352", Galnelio.Typ.KlemmenArt.ENDKLEMME),
+            LANDANEXKlemme("99344", Galnelio.Typ.KlemmenArt.MITTELKLEMME) }, XT.XML, false);
         var schraube = Artikel(new global::LANDANEX.Artikel.Schraube(), "CS-ECKKOP*M 8*20*8.8", "CS-ECKKOP*M 8*20*8.8");
         schraube.Hersteller = "LANDANEX";
         Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Schraube>>.startSerialize(z, new List<global::LANDANEX.Artikel.Schraube> { schraube }, XT.XML, false);

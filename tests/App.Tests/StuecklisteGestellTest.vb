@@ -30,4 +30,26 @@ Public Class StuecklisteGestellTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Klemmen zweilagig auf denselben 4 Modulen: die Stückliste hat die End- und Mittelklemme, die sie unter den
+    ''' Nummern 99352 und 99344 sucht (mitgeliefert; vorher fehlten sie, und das zweilagige System hatte keine Zeile): 8 Endklemmen.
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Klemmen_zweilagig_listet_seine_Klemmen()
+        HerstellertabellenTest.MitTabellen(Of PVscout.BaseGestellsystem.LANDANEX, LANDANEX.GUI.UserGestellsystem)("LANDANEX",
+            Sub(b)
+                b.cmbGestellsystemtyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG
+                Dim l_Basis = CType(b, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True)
+                Assert.IsType(Of LANDANEX.Gestellsystem.KlemmsystemZweilagig)(l_Basis.IGestellsystem)
+                Dim l_Liste = HerstellerStueckliste.StuecklisteAufDach(l_Basis)
+                Dim l_Zeilen = l_Liste.Items.ToDictionary(Function(i) i.Artikel.Artikelnummer, Function(i) i.Anzahl)
+                Assert.Equal(8D, l_Zeilen("99352"))
+            End Sub,
+            Sub()
+                Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear()
+                Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseKlemmen().Clear()
+                Global.LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchrauben().Clear()
+            End Sub)
+    End Sub
+
 End Class
