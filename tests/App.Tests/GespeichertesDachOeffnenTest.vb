@@ -4,7 +4,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Ein Pultdach von 9 m x 6 m mit dem auf der Seite gewählten Modul, über das Kontextmenü gefüllt, gespeichert und
-''' wieder geöffnet (OpenProject): die Zeichnung zeigt seine Module wieder.
+''' wieder geöffnet (OpenProject), während die Zeichnung gezeigt wird: sie zeigt seine Module wieder.
 ''' </summary>
 Public Class GespeichertesDachOeffnenTest
 
@@ -46,6 +46,8 @@ Public Class GespeichertesDachOeffnenTest
                     l_Antwort.Start()
                     Assert.True(ModPVscout.OpenProject(l_Datei, False))
                 End Using
+                ' die gezeigte Seite zeigt das geöffnete Dach schon, bevor sie wieder betreten wird (ReloadMe)
+                Assert.Equal(anzahl, seite.Roof1.RoofElemente1.ListePVModule.Count)
                 hauptfenster.ShowUserCtrl("PVGenerator", False)
                 hauptfenster.ShowUserCtrl("FrmDach", False)
                 seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)

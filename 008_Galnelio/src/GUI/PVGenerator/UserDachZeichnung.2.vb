@@ -27,7 +27,8 @@ Partial Public Class UserDachZeichnung
     Public Sub ReloadMe() Implements IReloadable.ReloadMe
 
         Try
-
+            ' Nach dem Öffnen (reloadMainFrame) zeigt die Seite das gewählte Dach des Projekts, wie beim Betreten.
+            zeigeGewaehltesDach()
         Catch ex As Exception
 
         End Try

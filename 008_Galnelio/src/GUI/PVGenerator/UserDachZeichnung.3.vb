@@ -40,9 +40,7 @@ Namespace GUI.PVGenerator
 
             RaiseEvent eventWaitingStatusChanged(True)
 
-            ' The drawing shows the project's chosen roof, as opening a project hands it on.
-            Dim gewaehltesDach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getDatenDachzeichnung()
-            If gewaehltesDach IsNot Nothing AndAlso gewaehltesDach IsNot Me.DatenDachzeichnung Then Me.DatenDachzeichnung = gewaehltesDach
+            zeigeGewaehltesDach()
 
             Try
                 RaiseEvent eventGeneratorDatenHolen(Me, Me, New schreibeWerte(AddressOf schreibeWerteAufGui))
@@ -71,6 +69,12 @@ Namespace GUI.PVGenerator
 
             Galnelio.Controls.Quicktip.EventHandling.toogleSub(Me, New EventArgs, "QuicktipActivateGeneratorDachzeichnung", False, True)
 
+        End Sub
+
+        ''' <summary>Die Zeichnung zeigt das gewählte Dach des Projekts, wie das Öffnen eines Projekts es übergibt.</summary>
+        Private Sub zeigeGewaehltesDach()
+            Dim gewaehltesDach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getDatenDachzeichnung()
+            If gewaehltesDach IsNot Nothing AndAlso gewaehltesDach IsNot Me.DatenDachzeichnung Then Me.DatenDachzeichnung = gewaehltesDach
         End Sub
 
         Public Sub setDeaktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setDeaktiv
