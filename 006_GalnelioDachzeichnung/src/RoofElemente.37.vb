@@ -191,6 +191,9 @@ Partial Public Class RoofElemente
 
             ResetSelection(True)
             m_Marking = False
+
+            ' Die Zeichenebene ist ein Bild: ein Refresh allein zeigte die gelöschten Module weiter.
+            Me.Neuzeichnen()
         End If
 
         RaiseEvent WaitingStatusChanged(False)

@@ -4,7 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' Ein Modul eines Pultdachs von 9 m x 6 m, das ein Feld von 4 x 2 Modulen und sein Modul trägt (so listet es die
 ''' Statuszeile, deren verborgener Membername wirft), wird gelöscht (DeleteAllSelectedModule, wie Entf): die Statuszeile
-''' folgt erst nach dem Schritt, so erreicht er sein Ende, die Zeichnung hat ein Modul weniger.
+''' folgt erst nach dem Schritt, so erreicht er sein Ende, die Zeichnung hat ein Modul weniger und zeigt es nicht mehr.
 ''' </summary>
 Public Class ModuleLoeschenTest
 
@@ -34,10 +34,17 @@ Public Class ModuleLoeschenTest
                 dach.AddModulAb(0, 600, 4, 2, True)
                 DirectCast(ModPVscout.getDaecher()(0), PVscout.Dachzeichnung.DatenDachzeichnung).Modul = modul
 
-                dach.ListePVModule(0).Selected = True
+                dach.Neuzeichnen()
+                Dim geloescht As Galnelio.Dachzeichnung.Controls.PVModul = dach.ListePVModule(0)
+                Dim stelle As New Point(geloescht.Left + seite.Roof1.RoofFrame.AutoScrollPosition.X + 56, geloescht.Top + seite.Roof1.RoofFrame.AutoScrollPosition.Y + 86)
+                Assert.Equal(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(stelle.X, stelle.Y).ToArgb())
+
+                geloescht.Selected = True
                 dach.DeleteAllSelectedModule()
                 Assert.Equal(7, dach.ListePVModule.Count)
                 Assert.Equal(0, dach.AnzahlMakierterModule)
+                ' die Zeichnung zeigt das gelöschte Modul nicht mehr
+                Assert.NotEqual(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(stelle.X, stelle.Y).ToArgb())
             End Using
         End Using
     End Sub
