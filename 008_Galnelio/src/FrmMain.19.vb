@@ -322,13 +322,19 @@ Partial Public Class FrmMain
         RaiseEvent ModuleAnzahlChanged(p_anzModule, roofID, neuBerechnen)
 
         ' The status bar is updated after the subscribers have run. Its third argument is always
-        ' True, whatever neuBerechnen is. It runs once the drawing's step is done, so an error of
-        ' the status line shows in the exception dialog without breaking off the step.
-        ' A window not shown yet (no handle) cannot queue it and updates it at once.
+        ' True, whatever neuBerechnen is.
+        setzeStatusLeiste_PVGeneratorinfosDanach(p_anzModule, roofID, True)
+    End Sub
+
+    ''' <summary>
+    ''' Setzt die Statuszeile, sobald der laufende Schritt fertig ist: ihr Fehler zeigt dann der Ausnahmedialog,
+    ''' ohne den Schritt abzubrechen. Ein noch nicht gezeigtes Fenster (ohne Handle) setzt sie sofort.
+    ''' </summary>
+    Friend Sub setzeStatusLeiste_PVGeneratorinfosDanach(ByVal p_anzModule As Integer, ByVal roofID As Integer, ByVal p_neu As Boolean)
         If Me.IsHandleCreated Then
-            Me.BeginInvoke(New MethodInvoker(Sub() setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, True)))
+            Me.BeginInvoke(New MethodInvoker(Sub() setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, p_neu)))
         Else
-            setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, True)
+            setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, p_neu)
         End If
     End Sub
 

@@ -271,11 +271,7 @@ Partial Module ModPVscout
             CType(g_dlgMain, FrmMain).reloadMainFrame()
             m_Projektdateiname = g_dlgMain.getProjektdateiname(p_str)
             ' Die Statuszeile folgt nach dem Oeffnen (wie nach einem Schritt der Zeichnung): ihr Fehler zeigt der Ausnahmedialog.
-            If g_dlgMain.IsHandleCreated Then
-                g_dlgMain.BeginInvoke(New MethodInvoker(Sub() CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)))
-            Else
-                CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
-            End If
+            CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfosDanach(-1, -1, False)
             g_dlgMain.setAnsichtAktiv(True)
             g_dlgMain.DoPropertyChanged()
             Return True
