@@ -53,6 +53,14 @@ Partial Public Module ModPVscout
         Return Sonnenstand
     End Function
 
+    ''' <summary>
+    ''' Höhenwinkel der Sonne zur Stunde (12 = Mittag) im Monat (12 = Dezember), in der Zählung von BerechneSonnenstand
+    ''' (Solarzeit 18 = Mittag, Monat 3 = tiefster Sonnenstand): Breite 50, 12 Uhr, Dezember gibt 16,55°.
+    ''' </summary>
+    Public Function getSonnenEinfallsWinkel_grad_alt(ByVal p_Breitengrad As Integer, ByVal p_Stunde As Integer, ByVal p_Monat As Integer) As Decimal
+        Return BerechneSonnenstand(p_Breitengrad, p_Stunde + 6, p_Monat - 9)
+    End Function
+
     ' *********************************************************************************
     ' * Die Kontakte und Unternehmen für das Aufmaß und Projekt aufbereiten
     ' ********************************************************************************* 

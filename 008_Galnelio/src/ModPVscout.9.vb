@@ -352,9 +352,9 @@ Partial Public Module ModPVscout
 
         'Berechnung des Einfallswinkels der Sonne
         If p_GeoBreiten_grad < 0 Then
-            Return CInt(Math.Abs(CDec(ModPVscout.BerechneSonnenstand(CInt(p_GeoBreiten_grad), 12, 12))))
+            Return CInt(Math.Abs(CDec(ModPVscout.getSonnenEinfallsWinkel_grad_alt(CInt(p_GeoBreiten_grad), 12, 12))))
         ElseIf p_GeoBreiten_grad >= 44 Then
-            Return CInt(CDec(ModPVscout.BerechneSonnenstand(CInt(p_GeoBreiten_grad), 12, 12)))
+            Return CInt(CDec(ModPVscout.getSonnenEinfallsWinkel_grad_alt(CInt(p_GeoBreiten_grad), 12, 12)))
         Else
             Return Math.Max(CInt(61 - p_GeoBreiten_grad), 1)
         End If
@@ -376,11 +376,11 @@ Partial Public Module ModPVscout
 
         If g_projekt.Geodaten.Geobreite < 0 Then
 
-            Return CInt(Math.Abs(CDec(ModPVscout.BerechneSonnenstand(CInt(g_projekt.Geodaten.Geobreite), 12, 12))))
+            Return CInt(Math.Abs(CDec(ModPVscout.getSonnenEinfallsWinkel_grad_alt(CInt(g_projekt.Geodaten.Geobreite), 12, 12))))
 
         ElseIf g_projekt.Geodaten.Geobreite >= 44 Then
 
-            Return CInt(CDec(ModPVscout.BerechneSonnenstand(CInt(g_projekt.Geodaten.Geobreite), 12, 12)))
+            Return CInt(CDec(ModPVscout.getSonnenEinfallsWinkel_grad_alt(CInt(g_projekt.Geodaten.Geobreite), 12, 12)))
 
         Else
 

@@ -12,7 +12,8 @@ Public Class GestellsystemAuswahlrahmenTest
     ''' Auf der Seite "Spitzenleistung" das Flachdach gewählt und die Seite verlassen, dann der Schritt "Dachhaken"
     ''' geöffnet (wie GestellsystemAuswahlrahmenTest: mit dem Hauptfenster, seine Ereignisse angehängt, setAktiv): die Herstellerliste war leer,
     ''' weil das neue Dach keine Eindeckung bekam (die Eindeckungsliste der Seite wurde nie gefüllt, der Leser las eine
-    ''' zweite, leere Liste); nun hat das Dach Kiesschüttung, und Calnovia ist wählbar.
+    ''' zweite, leere Liste); nun hat das Dach Kiesschüttung, und Calnovia ist wählbar. In Deutschland (Breite 50) zeigt der
+    ''' Dialog den Sonnenwinkel des Wintermittags (vorher 0, außerhalb 1 bis 90: der Dialog öffnete nicht).
     ''' </summary>
     <Fact>
     Public Sub Neues_Flachdach_bietet_Calnovia_im_Dialog_an()
@@ -22,6 +23,7 @@ Public Class GestellsystemAuswahlrahmenTest
             Try
                 ModPVscout.g_projekt = New Projekt()
                 ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                ModPVscout.g_projekt.Standort.GeoBreite_grad = 50
                 Using hauptfenster As New FrmMain()
                     ModPVscout.g_dlgMain = hauptfenster
                     hauptfenster.initialisieren()
@@ -40,6 +42,7 @@ Public Class GestellsystemAuswahlrahmenTest
                     ' Calnovia steht in der Herstellerliste und zeigt gewählt seine Seite
                     dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.Calnovia)().Single()
                     Assert.Single(dialog.Controls.OfType(Of UserGestellsystemCalnovia)())
+                    Assert.Equal(17D, dialog.numSonnenEinfallwinkel_grad.Value)
                     ModPVscout.removeHandlerToWindowsForm(dialog)
                     dialog.Dispose()
                 End Using
