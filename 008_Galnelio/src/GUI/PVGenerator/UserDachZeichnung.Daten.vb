@@ -12,6 +12,8 @@ Partial Class UserDachZeichnung
             ' Set when a project is opened (ModPVscout.19): the drawing shows the project's roof.
             If value Is Nothing Then Return
             Me.Roof1.setDaten(value)
+            ' die Module des Dachs bekommen die Größe seines Moduls, bevor sie eingelesen werden (wie UserStrangverschaltung)
+            Me.Roof1.UpdateModul(value.PVModul, False)
             Me.Roof1.AktualisiereDach(value)
             ' drawn once its data are taken over, as after moving a roof point (RoofElemente.27: AktualisiereDach, then ZeichneDach)
             Me.Roof1.RoofElemente1.ZeichneDach(value)
