@@ -328,18 +328,11 @@ Partial Public Class FrmMain
 
     ''' <summary>
     ''' Setzt die Statuszeile, sobald der laufende Schritt fertig ist: ihr Fehler zeigt dann der Ausnahmedialog,
-    ''' ohne den Schritt abzubrechen (Mono behielte den Fehler eines BeginInvoke im Ergebnis; er geht wie unter .NET
-    ''' an Application.ThreadException). Ein noch nicht gezeigtes Fenster (ohne Handle) setzt sie sofort.
+    ''' ohne den Schritt abzubrechen. Ein noch nicht gezeigtes Fenster (ohne Handle) setzt sie sofort.
     ''' </summary>
     Friend Sub setzeStatusLeiste_PVGeneratorinfosDanach(ByVal p_anzModule As Integer, ByVal roofID As Integer, ByVal p_neu As Boolean)
         If Me.IsHandleCreated Then
-            Me.BeginInvoke(New MethodInvoker(Sub()
-                                                 Try
-                                                     setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, p_neu)
-                                                 Catch ex As Exception
-                                                     Application.OnThreadException(ex)
-                                                 End Try
-                                             End Sub))
+            Me.BeginInvoke(New MethodInvoker(Sub() setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, p_neu)))
         Else
             setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, p_neu)
         End If
