@@ -327,8 +327,8 @@ Partial Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' Setzt die Statuszeile, sobald der laufende Schritt fertig ist: ihr Fehler zeigt dann der Ausnahmedialog,
-    ''' ohne den Schritt abzubrechen. Ein noch nicht gezeigtes Fenster (ohne Handle) setzt sie sofort.
+    ''' Setzt die Statuszeile, sobald der laufende Schritt fertig ist: ihr Fehler bricht den Schritt nicht ab (Mono
+    ''' behält den Fehler eines BeginInvoke in dessen Ergebnis, der Ausnahmedialog zeigt ihn nicht). Ein noch nicht gezeigtes Fenster (ohne Handle) setzt sie sofort.
     ''' </summary>
     Friend Sub setzeStatusLeiste_PVGeneratorinfosDanach(ByVal p_anzModule As Integer, ByVal roofID As Integer, ByVal p_neu As Boolean)
         If Me.IsHandleCreated Then

@@ -270,7 +270,7 @@ Partial Module ModPVscout
             ' Die gezeigte Seite zeigt die Werte des geöffneten Projekts, nicht die alten, die sie beim Verlassen schriebe.
             CType(g_dlgMain, FrmMain).reloadMainFrame()
             m_Projektdateiname = g_dlgMain.getProjektdateiname(p_str)
-            ' Die Statuszeile folgt nach dem Oeffnen (wie nach einem Schritt der Zeichnung): ihr Fehler zeigt der Ausnahmedialog.
+            ' Die Statuszeile folgt nach dem Oeffnen (wie nach einem Schritt der Zeichnung).
             CType(g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfosDanach(-1, -1, False)
             g_dlgMain.setAnsichtAktiv(True)
             g_dlgMain.DoPropertyChanged()
