@@ -326,13 +326,29 @@ Partial Public Class FrmMain
         setzeStatusLeiste_PVGeneratorinfosDanach(p_anzModule, roofID, True)
     End Sub
 
+    ''' <summary>Der letzte noch nicht ausgeführte Aufruf von setzeStatusLeiste_PVGeneratorinfosDanach.</summary>
+    Private m_StatusLeisteDanach As MethodInvoker
+
     ''' <summary>
-    ''' Setzt die Statuszeile, sobald der laufende Schritt fertig ist: ihr Fehler bricht den Schritt nicht ab (Mono
-    ''' behält den Fehler eines BeginInvoke in dessen Ergebnis, der Ausnahmedialog zeigt ihn nicht). Ein noch nicht gezeigtes Fenster (ohne Handle) setzt sie sofort.
+    ''' Setzt die Statuszeile, sobald der laufende Schritt fertig ist: ihr Fehler bricht den Schritt nicht ab und geht
+    ''' wie der eines Ereignisses an Application.ThreadException (Mono behielte ihn im Ergebnis des BeginInvoke). Mehrere
+    ''' Aufrufe eines Schritts setzen sie einmal, mit den letzten Werten (Mono beendet das Programm bei einem zweiten
+    ''' Fehler, während der Ausnahmedialog den ersten zeigt). Ein noch nicht gezeigtes Fenster (ohne Handle) setzt sie sofort.
     ''' </summary>
     Friend Sub setzeStatusLeiste_PVGeneratorinfosDanach(ByVal p_anzModule As Integer, ByVal roofID As Integer, ByVal p_neu As Boolean)
         If Me.IsHandleCreated Then
-            Me.BeginInvoke(New MethodInvoker(Sub() setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, p_neu)))
+            Dim wartet As Boolean = m_StatusLeisteDanach IsNot Nothing
+            m_StatusLeisteDanach = Sub() setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, p_neu)
+            If wartet Then Exit Sub
+            Me.BeginInvoke(New MethodInvoker(Sub()
+                                                 Dim aufruf As MethodInvoker = m_StatusLeisteDanach
+                                                 m_StatusLeisteDanach = Nothing
+                                                 Try
+                                                     aufruf()
+                                                 Catch ex As Exception
+                                                     Application.OnThreadException(ex)
+                                                 End Try
+                                             End Sub))
         Else
             setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, p_neu)
         End If

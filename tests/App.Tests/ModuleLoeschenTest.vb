@@ -4,7 +4,8 @@ Imports Xunit
 ''' <summary>
 ''' Ein Modul eines Pultdachs von 9 m x 6 m, das ein Feld von 4 x 2 Modulen und sein Modul trägt (so listet es die
 ''' Statuszeile, deren verborgener Membername wirft), wird gelöscht (DeleteAllSelectedModule, wie Entf): die Statuszeile
-''' folgt erst nach dem Schritt, so erreicht er sein Ende, die Zeichnung hat ein Modul weniger und zeigt es nicht mehr.
+''' folgt erst nach dem Schritt, so erreicht er sein Ende, die Zeichnung hat ein Modul weniger und zeigt es nicht mehr;
+''' der Fehler der Statuszeile geht danach an Application.ThreadException (den Ausnahmedialog des Starts).
 ''' </summary>
 Public Class ModuleLoeschenTest
 
@@ -40,11 +41,15 @@ Public Class ModuleLoeschenTest
                 Assert.Equal(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(stelle.X, stelle.Y).ToArgb())
 
                 geloescht.Selected = True
+                Testanwenderdaten.Ausnahmen.Clear()
                 dach.DeleteAllSelectedModule()
                 Assert.Equal(7, dach.ListePVModule.Count)
                 Assert.Equal(0, dach.AnzahlMakierterModule)
                 ' die Zeichnung zeigt das gelöschte Modul nicht mehr
                 Assert.NotEqual(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(stelle.X, stelle.Y).ToArgb())
+                System.Windows.Forms.Application.DoEvents()
+                Assert.NotEmpty(Testanwenderdaten.Ausnahmen)
+                Assert.All(Testanwenderdaten.Ausnahmen, Sub(a) Assert.IsType(Of MissingMemberException)(a))
             End Using
         End Using
     End Sub
