@@ -332,8 +332,9 @@ Partial Public Class FrmMain
     ''' <summary>
     ''' Setzt die Statuszeile, sobald der laufende Schritt fertig ist: ihr Fehler bricht den Schritt nicht ab und geht
     ''' wie der eines Ereignisses an Application.ThreadException (Mono behielte ihn im Ergebnis des BeginInvoke). Mehrere
-    ''' Aufrufe eines Schritts setzen sie einmal, mit den letzten Werten (Mono beendet das Programm bei einem zweiten
-    ''' Fehler, während der Ausnahmedialog den ersten zeigt). Ein noch nicht gezeigtes Fenster (ohne Handle) setzt sie sofort.
+    ''' Aufrufe eines Schritts setzen sie einmal, mit den letzten Werten; solange der Ausnahmedialog ihren Fehler zeigt,
+    ''' setzt ein weiterer Aufruf sie nicht (Mono beendet das Programm bei einem zweiten Fehler, während der Dialog den
+    ''' ersten zeigt). Ein noch nicht gezeigtes Fenster (ohne Handle) setzt sie sofort.
     ''' </summary>
     Friend Sub setzeStatusLeiste_PVGeneratorinfosDanach(ByVal p_anzModule As Integer, ByVal roofID As Integer, ByVal p_neu As Boolean)
         If Me.IsHandleCreated Then
@@ -341,12 +342,12 @@ Partial Public Class FrmMain
             m_StatusLeisteDanach = Sub() setzeStatusLeiste_PVGeneratorinfos(p_anzModule, roofID, p_neu)
             If wartet Then Exit Sub
             Me.BeginInvoke(New MethodInvoker(Sub()
-                                                 Dim aufruf As MethodInvoker = m_StatusLeisteDanach
-                                                 m_StatusLeisteDanach = Nothing
                                                  Try
-                                                     aufruf()
+                                                     m_StatusLeisteDanach()
                                                  Catch ex As Exception
                                                      Application.OnThreadException(ex)
+                                                 Finally
+                                                     m_StatusLeisteDanach = Nothing
                                                  End Try
                                              End Sub))
         Else
