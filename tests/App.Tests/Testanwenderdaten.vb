@@ -6,7 +6,7 @@
 ''' <summary>
 ''' Das xunit-Framework der Tests, das vor dem Lauf den Anwenderdatenordner setzt
 ''' (XDG_CONFIG_HOME, woraus Mono den Ordner ApplicationData nimmt) und die Fehler sammelt, die an
-''' Application.ThreadException gehen (wo der Start den Ausnahmedialog zeigt; ohne Empfänger beendet Mono die Anwendung).
+''' Application.ThreadException gehen (wo der Start den Ausnahmedialog zeigt; ohne Empfänger zeigt Mono einen Dialog oder beendet die Anwendung).
 ''' </summary>
 Public Class Testanwenderdaten
     Inherits Xunit.Sdk.XunitTestFramework
