@@ -65,7 +65,7 @@ Public Class VerbrauchTest
                 ' die Frage, ob die Ergebnisse zurückgesetzt werden (Knöpfe: Nein, Ja), beantworten
                 Dim l_Timer As New Timer With {.Interval = 200}
                 AddHandler l_Timer.Tick, Sub()
-                                             Dim l_Frage = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault()
+                                             Dim l_Frage = Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox)().FirstOrDefault(Function(f) f.Modal)
                                              If l_Frage Is Nothing Then Return
                                              l_Timer.Stop()
                                              Dim l_Knoepfe = alleKnoepfe(l_Frage)
