@@ -85,8 +85,8 @@ Partial Public Module ModPVscout
 				If g_projekt.Standortdaten.Kennung <> String.Empty Then
 					str_SLZ = g_projekt.Standortdaten.Kennung
 					Split = str_SLZ.Split("_"c)
-					' Kennung must hold at least three parts separated by "_", because the third
-					' part is taken as the snow load zone. With fewer parts, this index throws.
+					' Kennung holds the ID, the wind and the snow load zone separated by "_"; the third
+					' part is taken as the snow load zone.
 					str_SLZ = Split(2)
 					str_SLZ = Trim(str_SLZ)
 				End If

@@ -285,8 +285,8 @@ Partial Public Module ModPVscout
     ''' Wird aufgerufen, wenn das eventusll vorhanden User-HNN geholt werden soll.
     '''</summary>
     Private Sub g_dlgMain_StandortHoleBenutzerHNN(ByVal sender As Object, ByVal func As Object)
-        ' Any stored height above -3000 is passed on as is. Otherwise the user height is used if
-        ' one exists, and if neither applies, func is not called.
+        ' Any stored height above -3000 is passed on as is. Otherwise (a new project) the page gets
+        ' the location's height, and without a location func is not called.
         If g_projekt.HNN > -3000 Then
             'BeiKlick auf Standort soll die Höhe nur auf Anfrage überschrieben werden
             execute(func, g_projekt.HNN)

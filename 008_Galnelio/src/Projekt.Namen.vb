@@ -1117,11 +1117,11 @@ Partial Public Class Projekt
         End Get
     End Property
 
-    ''' <summary>Die vom Anwender gesetzte Höhe über NN (Nothing ohne).</summary>
+    ''' <summary>Die Höhe über NN, mit der das Projekt rechnet (getHNN_m): ohne eigene die seines Standorts (Nothing ohne Standort).</summary>
     Public ReadOnly Property ERstelltHNN() As Decimal?
         Get
-            If m_BenutzerHNN_m <= -3000D Then Return Nothing
-            Return m_BenutzerHNN_m
+            If m_ortsangabe Is Nothing Then Return Nothing
+            Return getHNN_m()
         End Get
     End Property
 

@@ -604,14 +604,15 @@ Namespace Galnelio.Standort
 
 #End Region
 
-            ''' <summary>
-        ''' Die Kennung des Standorts (seine ID) und der Ort (die Gemeinde), unter den Namen, unter
-        ''' denen die Standortlisten, das Projekt und der Druck sie lesen: Ort, Gemeinde und
-        ''' GemeindeSchluessel sind IDOrt.
+        ''' <summary>
+        ''' Die Kennung des Standorts in der Form, in der setzeStandort sie liest: ID, Windlastzone und
+        ''' Schneelastzone, durch "_" getrennt (der dritte Teil ist die Schneelastzone; gespeichert wird sie
+        ''' nicht, das Projekt schreibt die ID). Der Ort (die Gemeinde) unter den Namen, unter denen die
+        ''' Standortlisten, das Projekt und der Druck ihn lesen: Ort, Gemeinde und GemeindeSchluessel sind IDOrt.
         ''' </summary>
         Public ReadOnly Property Kennung() As String
             Get
-                Return ID
+                Return ID & "_" & Windlast_Zone & "_" & Regelschneelast_Zone
             End Get
         End Property
 
