@@ -13,8 +13,9 @@ Public Class HilfeMenueTest
     ' (id_get_programmupdate_releases) und vergleicht sie mit der Fassung des Programms; nur eine neuere
     ' Fassung holt das Setup (id_get_programmupdate_setupdatei). Der Server steht unter der Vorgabe der
     ' Einstellung UpdateServerAdresse (127.0.0.1:8766), hier ein Server des Tests, der sich die erfragten
-    ' Dateien merkt (der Stand-in stubs/Updateserver darf dann nicht auf diesem Port laufen).
-    Private Shared Function programmlauf(ByVal p_Serverfassung As String) As List(Of String)
+    ' Dateien merkt und das Setup p_Setup ausliefert, wenn es gegeben ist (der Stand-in stubs/Updateserver darf dann nicht
+    ' auf diesem Port laufen).
+    Private Shared Function programmlauf(ByVal p_Serverfassung As String, Optional ByVal p_Setup As Byte() = Nothing) As List(Of String)
         Dim l_Erfragt As New List(Of String)
         Using l_Server As New HttpListener()
             l_Server.Prefixes.Add("http://127.0.0.1:8766/")
@@ -30,6 +31,8 @@ Public Class HilfeMenueTest
                                                              If l_Datei = "id_get_programmupdate_releases" Then
                                                                  Dim l_Inhalt As Byte() = Text.Encoding.ASCII.GetBytes(p_Serverfassung & vbCrLf)
                                                                  l_Kontext.Response.OutputStream.Write(l_Inhalt, 0, l_Inhalt.Length)
+                                                             ElseIf l_Datei = "id_get_programmupdate_setupdatei" AndAlso p_Setup IsNot Nothing Then
+                                                                 l_Kontext.Response.OutputStream.Write(p_Setup, 0, p_Setup.Length)
                                                              Else
                                                                  l_Kontext.Response.StatusCode = 404
                                                              End If
@@ -52,7 +55,7 @@ Public Class HilfeMenueTest
                     Threading.Thread.Sleep(20)
                 End While
                 Assert.Equal(DialogResult.Cancel, dlg.DialogResult)
-                Assert.False(dlg.UpdateDurchgefuehrt)
+                Assert.Equal(p_Setup IsNot Nothing, dlg.UpdateDurchgefuehrt)
             End Using
         End Using
         Return l_Erfragt
@@ -69,6 +72,22 @@ Public Class HilfeMenueTest
     <Fact>
     Public Sub Programmupdate_neuere_Fassung_holt_das_Setup()
         Assert.Equal({"id_get_programmupdate_releases", "id_get_programmupdate_setupdatei"}, programmlauf("99.0.0"))
+    End Sub
+
+    ''' <summary>Der Server liefert das Setup der neueren Fassung: es liegt danach auf dem Desktop, benannt nach Produkt und Fassung.</summary>
+    <Fact>
+    Public Sub Programmupdate_neuere_Fassung_legt_das_Setup_auf_den_Desktop()
+        Dim l_Desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
+        Dim l_Angelegt As Boolean = Not IO.Directory.Exists(l_Desktop)
+        IO.Directory.CreateDirectory(l_Desktop)
+        Dim l_Setup As String = IO.Path.Combine(l_Desktop, GetType(FrmMain).Assembly.GetCustomAttribute(Of AssemblyProductAttribute)().Product & "99.0.0")
+        Try
+            programmlauf("99.0.0", {1, 2, 3})
+            Assert.Equal(New Byte() {1, 2, 3}, IO.File.ReadAllBytes(l_Setup))
+        Finally
+            IO.File.Delete(l_Setup)
+            If l_Angelegt Then IO.Directory.Delete(l_Desktop)
+        End Try
     End Sub
 
     ' Internet-Update: der Dialog, den Hilfe > Internetupdate öffnet (ModPVscout.24 performUpdate),
