@@ -138,7 +138,7 @@ Public Class ProjektSchritteTest
                 Assert.Equal("DE000", ModPVscout.g_projekt.Standort.Land)
                 Assert.Same(ModPVscout.g_projekt.Standort.Schneelastzone, seite.comboSchneelastzone.SelectedItem)
                 ' wie nach Hilfe > Internetupdate (setzeStandortListe): die Maske lädt neu, ohne dass
-                ' der Fehler des Vorgabestandorts (Kennung ohne Zonenteil) das Programm beendet
+                ' das Programm endet
                 seite.ReloadMe()
             End Using
         End Using
