@@ -74,8 +74,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         /// <summary>Faktor auf den Eigenverbrauch bei der Deckelung der Einspeisung</summary>
         public decimal Faktor { get { return 1; } }
 
-        /// <summary>Preis des Netzstroms in EUR/kWh, allgemein und Steigerung je Jahr</summary>
-        public decimal Strompreis { get { return KostenNetzbezugsstrom / 100; } }
+        /// <summary>Preis des Netzstroms in EUR/kWh (KostenNetzbezugsstrom, wie die Eingabe ihn hält), allgemein und Steigerung je Jahr</summary>
+        public decimal Strompreis { get { return KostenNetzbezugsstrom; } }
         public decimal Strompreissteigerung { get { return PreissteigerungNetzbezugsstrom; } }
         public Hashtable StrompreissteigerungProJahr { get { return PreissteigerungDetail; } }
 

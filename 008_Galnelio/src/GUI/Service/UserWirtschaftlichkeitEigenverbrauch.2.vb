@@ -22,6 +22,7 @@ Partial Public Class UserWirtschaftlichkeitEigenverbrauch
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         Me.InitializeComponent()
+        Me.InitializeEingabefelder()
 
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
         Me.m_Groesse = Me.Size

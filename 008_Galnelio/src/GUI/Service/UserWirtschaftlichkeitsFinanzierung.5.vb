@@ -66,6 +66,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         Else
             m_Projekt.Wirtschaftlichkeit.Verguetung.Eigenverbrauchsanteil = CDec(numEigenverbrauch.Text)
         End If
+        m_Projekt.Wirtschaftlichkeit.WirtEigenstromnutzung = Me.UserWirtschaftlichkeitEigenverbrauch1.LeseWerte()
         ' SelectedIndex is zero-based while the month is stored as 1 to 12, so the fourth entry
         ' saves 4; with no selection (-1) the month saves as 0.
         m_Projekt.Wirtschaftlichkeit.Verguetung.Monat = cboMonat.SelectedIndex + 1

@@ -113,6 +113,7 @@ Namespace GUI.Service
             m_ByInit = True
             Me.numEigenverbrauch.Value = CDec(p_Projekt.Wirtschaftlichkeit.Anlage.Eigenverbrauch)
             m_ByInit = False
+            Me.UserWirtschaftlichkeitEigenverbrauch1.SchreibeWerte(p_Projekt.Wirtschaftlichkeit)
 
             ' Monat is 1-based and the list index is 0-based.
             Me.cboMonat.SelectedIndex = p_Projekt.Wirtschaftlichkeit.Anlage.Monat - 1

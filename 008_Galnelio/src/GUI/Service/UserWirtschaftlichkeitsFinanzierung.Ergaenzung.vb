@@ -59,7 +59,9 @@ Namespace GUI.Service
             For l_Jahr As Integer = 2000 To Now.Year + 1
                 Me.cboJahr.Items.Add(l_Jahr.ToString())
             Next
-            Me.numEigenverbrauch = New Galnelio.Controls.NumericUpDown
+            ' der Eigenverbrauchsanteil ist die Direktverbrauchsquote der Eigenverbrauchs-Eingaben, die unter der Anlage stehen
+            Me.UserWirtschaftlichkeitEigenverbrauch1 = New UserWirtschaftlichkeitEigenverbrauch With {.Dock = System.Windows.Forms.DockStyle.Top}
+            Me.numEigenverbrauch = Me.UserWirtschaftlichkeitEigenverbrauch1.nudDirektverbrauchsquote
             Me.txtVerguetungssatz = New Galnelio.Controls.TextBoxMaskedLanguage
             Me.txtVerguetungsdauer = New Galnelio.Controls.TextBoxMaskedLanguage
             Me.cboAnlagenart = New Galnelio.Controls.ComboBox
@@ -79,7 +81,6 @@ Namespace GUI.Service
             Zeile(Me.grpInstallation, "Spezifischer Ertrag (kWh/kWp)", Me.txtSpezifischerErtrag)
             Zeile(Me.grpInstallation, "Inbetriebnahme Monat", Me.cboMonat)
             Zeile(Me.grpInstallation, "Inbetriebnahme Jahr", Me.cboJahr)
-            Zeile(Me.grpInstallation, "Eigenverbrauch (%)", Me.numEigenverbrauch)
             Zeile(Me.grpInstallation, "Vergütungssatz (EUR/kWh)", Me.txtVerguetungssatz)
             Zeile(Me.grpInstallation, "Vergütungsdauer (Jahre)", Me.txtVerguetungsdauer)
             Zeile(Me.grpInstallation, "Anlagenart", Me.cboAnlagenart)
@@ -226,6 +227,7 @@ Namespace GUI.Service
             Me.Controls.Add(Me.grpAbschreibung)
             Me.Controls.Add(Me.grpSteuern)
             Me.Controls.Add(Me.grpkosten)
+            Me.Controls.Add(Me.UserWirtschaftlichkeitEigenverbrauch1)
             Me.Controls.Add(Me.grpInstallation)
             Me.Name = "UserWirtschaftlichkeitsFinanzierung"
             Me.ResumeLayout(False)

@@ -97,6 +97,7 @@ Namespace GUI.Service
         Friend WithEvents txtVerguetungssatz As Galnelio.Controls.TextBoxMaskedLanguage
         Friend WithEvents txtVersicherung As Galnelio.Controls.TextBoxMaskedLanguage
         Friend WithEvents txtWartung As Galnelio.Controls.TextBoxMaskedLanguage
+        Friend WithEvents UserWirtschaftlichkeitEigenverbrauch1 As UserWirtschaftlichkeitEigenverbrauch
 
         ' Die Felder der Ertragsteuern und der Kostenerstattung, die der Code liest und setzt.
         Friend WithEvents GroupBoxErtragsseuern As New Galnelio.Controls.GroupBoxLanguage
