@@ -21,6 +21,9 @@ Partial Public Class UserAuslegungAlternative
         MyBase.setAktiv()
         Call initButtonLocation()
         MyBase.showSperreRichterfilter()
+        ' Raised after the columns and controls are set up and before the list and buttons are
+        ' enabled, so hatKombinationen sees the project's current combinations.
+        RaiseEvent schreibeProjektWerteAufDieGui(Me, New UserAuslegung.schreibeWerte(AddressOf schreibeWerteAufGui))
 
         ' The list and both buttons share one rule: they are enabled only while hatKombinationen
         ' returns True.
@@ -34,9 +37,6 @@ Partial Public Class UserAuslegungAlternative
         If Not hasSpeicher() Then
             setEnabled(MoPvCoutControl.glob.MPII.TiM.cbAuslegungsAnzeige, False)
         End If
-
-        ' Raised last so the host writes project values after the columns and controls are set up.
-        RaiseEvent schreibeProjektWerteAufDieGui(Me, New UserAuslegung.schreibeWerte(AddressOf schreibeWerteAufGui))
 
 
     End Sub
