@@ -83,8 +83,8 @@ Partial Public Class UserPreiskalkulation_PVscout
         Dim summe As Decimal = 0D
 
         For zeile As Integer = 1 To 5
-            ' der Preis als Zahl des Felds (ein leeres 0), wie die Zusatzpreisliste der anderen Kalkulationsseite ihn nimmt: die Summe rechnet mit CDbl
-            zeilenExtras.Add(zeile, New List(Of String) From {getProduktfeld(zeile).Text, CStr(getPreisfeld(zeile).Value)})
+            ' der Preis als Zahl des Felds (ein leeres 0: geleert behält das Feld seinen alten Wert), wie die Zusatzpreisliste der anderen Kalkulationsseite ihn nimmt: die Summe rechnet mit CDbl
+            zeilenExtras.Add(zeile, New List(Of String) From {getProduktfeld(zeile).Text, CStr(If(getPreisfeld(zeile).Text = "", 0D, getPreisfeld(zeile).Value))})
         Next
         Decimal.TryParse(Me.lbl_value13.Text, summe)
         RaiseEvent setPreiskalkulationWerte(Me, zeilenExtras, summe, m_rabatt)
