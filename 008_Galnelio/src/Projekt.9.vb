@@ -88,6 +88,10 @@ Partial Public Class Projekt
             If p_Kombination.Wechselrichterpaket Is Nothing OrElse Not p_Kombination.Wechselrichterpaket.EnthaeltWechselrichter Then
                 ' The inverter is only listed per circuit when the package does not already
                 ' contain one; otherwise it would be counted twice.
+                ' Der Preis ist der der Datenbank (Angebotsdaten), wie beim Öffnen des Projekts, nicht der beim Auslegen kopierte.
+                Dim lWr As PVscout.Artikel.Wechselrichter = p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).Wechselrichter
+                Dim lWrAusDB As PVscout.Artikel.Wechselrichter = If(lWr Is Nothing, Nothing, ModPVscout.getWechselrichterAusDB(lWr.Artikelnummer))
+                If lWrAusDB IsNot Nothing Then lWr.Preis = lWrAusDB.Preis
                 addArtikelZuStueckliste(p_bill, StuecklistenNameKombinationen, p_DachID, p_FeldID, New BillOfMaterialsItem(-1, New Decimal(p_Kombination.m_listVerschaltungenWieOft(lVerschaltungsIndex)), Decimal.One, p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).Wechselrichter, p_DachID), True)
             End If
 
