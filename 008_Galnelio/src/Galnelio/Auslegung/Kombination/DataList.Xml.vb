@@ -5,8 +5,10 @@ Namespace Galnelio.Auslegung.Kombination
         ' Geschrieben nach den Aufrufern (Projekt.2.vb/Projekt.3.vb: die Projektdatei liest und
         ' schreibt ihre Kombinationslisten). Gespeichert wird, woraus die Auslegung eine Kombination
         ' aufbaut: je Verschaltung Wechselrichter und Modul (ihre Artikelnummern, beim Lesen aus den
-        ' Datenbanken geholt), wie oft sie vorkommt, und je Anschlussklemme Module je Strang,
-        ' Stränge und MPP-Tracker. Die Kennwerte (Ertrag, Verhältnisse) rechnet die Auslegung neu.
+        ' Datenbanken geholt), wie oft sie vorkommt, je Anschlussklemme Module je Strang,
+        ' Stränge und MPP-Tracker, und ihre Kabelstrecken (je Streckenliste Start und Ende, je Strecke
+        ' das Kabel aus der Kabeldatenbank, Länge, Anzahl und Dach). Die Kennwerte (Ertrag,
+        ' Verhältnisse) rechnet die Auslegung neu.
 
         Public Sub WriteXml(ByVal p_Writer As System.Xml.XmlWriter)
             For Each kombination As Data In m_listKombinationen
@@ -28,6 +30,25 @@ Namespace Galnelio.Auslegung.Kombination
                                 p_Writer.WriteAttributeString("Strings", klemme.AnzStrings.ToString(System.Globalization.CultureInfo.InvariantCulture))
                                 p_Writer.WriteAttributeString("MPPT", klemme.MPPT.ToString(System.Globalization.CultureInfo.InvariantCulture))
                             End If
+                            p_Writer.WriteEndElement()
+                        Next
+                    End If
+                    If v.Verkabelung IsNot Nothing AndAlso v.Verkabelung.KabelStreckeListeArr IsNot Nothing Then
+                        For Each liste As Galnelio.Auslegung.Verkabelung.StreckeList In v.Verkabelung.KabelStreckeListeArr.StreckeListen
+                            If liste Is Nothing Then Continue For
+                            p_Writer.WriteStartElement("Streckenliste")
+                            p_Writer.WriteAttributeString("Start", liste.StartIndex.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            p_Writer.WriteAttributeString("Ende", liste.EndIndex.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                            For Each strecke As Galnelio.Interface.Elektrik.IStrecke In liste.Strecken
+                                Dim kabel As Galnelio.Artikel.Artikel = If(strecke Is Nothing, Nothing, TryCast(strecke.Kabel, Galnelio.Artikel.Artikel))
+                                If kabel Is Nothing Then Continue For
+                                p_Writer.WriteStartElement("Strecke")
+                                p_Writer.WriteAttributeString("Kabel", kabel.Artikelnummer)
+                                p_Writer.WriteAttributeString("Laenge", strecke.EinfacheLaenge_m.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                                p_Writer.WriteAttributeString("Anzahl", strecke.Anzahl.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                                If TypeOf strecke Is Galnelio.Auslegung.Verkabelung.Strecke Then p_Writer.WriteAttributeString("Dach", CType(strecke, Galnelio.Auslegung.Verkabelung.Strecke).DachID.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                                p_Writer.WriteEndElement()
+                            Next
                             p_Writer.WriteEndElement()
                         Next
                     End If
@@ -62,6 +83,20 @@ Namespace Galnelio.Auslegung.Kombination
                         index += 1
                     Next
                     v.setAnschlussklemmen(klemmen)
+                    For Each lElement As System.Xml.Linq.XElement In vElement.Elements("Streckenliste")
+                        If v.Verkabelung Is Nothing Then v.Verkabelung = New Galnelio.Auslegung.Verkabelung.Data With {.KabelStreckeListeArr = New Galnelio.Auslegung.Verkabelung.StreckeListeArray}
+                        Dim liste As New Galnelio.Auslegung.Verkabelung.StreckeList(CInt(Val(CStr(lElement.Attribute("Start")))), CInt(Val(CStr(lElement.Attribute("Ende")))))
+                        For Each sElement As System.Xml.Linq.XElement In lElement.Elements("Strecke")
+                            Dim kabel As Global.PVscout.Artikel.KabelStrecke = If(Global.ModPVscout.getKabelStreckenDatabase(), New List(Of Global.PVscout.Artikel.KabelStrecke)).Find(Function(k) k IsNot Nothing AndAlso k.Artikelnummer = CStr(sElement.Attribute("Kabel")))
+                            If kabel Is Nothing Then Continue For
+                            Dim strecke As Galnelio.Auslegung.Verkabelung.Strecke = kabel.KonvertiereZuIStrecke()
+                            strecke.EinfacheLaenge_m = CDec(Val(CStr(sElement.Attribute("Laenge"))))
+                            strecke.Anzahl = CInt(Val(CStr(sElement.Attribute("Anzahl"))))
+                            strecke.DachID = CInt(Val(CStr(sElement.Attribute("Dach"))))
+                            liste.addStrecke(strecke)
+                        Next
+                        v.Verkabelung.KabelStreckeListeArr.addStreckeliste(liste)
+                    Next
                     kombination.addVerschaltung(v, CInt(Val(CStr(vElement.Element("WieOft")))))
                 Next
                 m_listKombinationen.Add(kombination)
