@@ -67,4 +67,22 @@ Public Class CalnoviaSchraegdachTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Calnovia einlagig, Seite Stückliste mit verschalteten Modulen: der Haken ECO S 135 (616.030) so oft, wie die Zeichnung
+    ''' Haken gesetzt hat (die Datenkopie des Dachs zählte keinen gesetzten Haken, die Liste nahm 616.030 x 0).
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_Stueckliste_mit_gesetzten_Haken()
+        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
+            Sub(hauptfenster, seite, dach)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Dim gesetzt As Integer = seite.Roof1.RoofElemente1.RafterPoints.Where(Function(p) p.Selected).Count()
+                Assert.True(gesetzt > 0)
+                Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                Assert.Equal(gesetzt.ToString(), zeilen("616.030").SubItems(4).Text)
+            End Sub))
+    End Sub
+
 End Class

@@ -34,4 +34,19 @@ Public Class HerstellerStueckliste
         End Using
     End Function
 
+    ''' <summary>
+    ''' Das Dach als einziges des Projekts, seine Module verschaltet, die Seite Stückliste gezeigt: ihre Zeilen nach Artikelnummer.
+    ''' </summary>
+    Friend Shared Function ZeilenDerSeite(ByVal p_Hauptfenster As FrmMain, ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung) As Dictionary(Of String, ListViewItem)
+        ModPVscout.g_projekt.Daecherliste.Clear()
+        ModPVscout.g_projekt.Daecherliste.Add(p_Dach)
+        p_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
+        For Each l_Modul In p_Dach.ListePVModule
+            l_Modul.IstVerschaltet = True
+        Next
+        p_Hauptfenster.ShowUserCtrl("Stueckliste", False)
+        Return CType(p_Hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().
+            GroupBy(Function(z) z.SubItems(1).Text).ToDictionary(Function(g) g.Key, Function(g) g.First())
+    End Function
+
 End Class
