@@ -241,6 +241,21 @@ class Erzeuge
                 schienen.Add(s);
             }
         Galnelio.Helper.XML.Serialisation<List<global::elmenia.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
+
+        // Die Teile der Süd-Aufständerung unter den Nummern, nach denen ihre Stückliste fragt (SuedAufstaenderung.getStueckliste,
+        // getDatabaseArtikelelmenia(278288) ...), in der Tabelle, die diese Suche zuerst fragt (Schrauben, Schraubentyp
+        // unbekannt): jede spätere vergleicht die Zahl mit den Artikelnummern der Schienen und Haken ("Q-Rail 4400",
+        // "U 50/20/2"), die keine Zahlen sind (InvalidCast).
+        var uk = new List<global::elmenia.Artikel.Schraube>();
+        foreach (var t in new[] { new[] { "278288", "Stielstütze 10°" }, new[] { "278308", "Süd-Aufständerung 10° je Modul" },
+                                  new[] { "278328", "Stielstütze 18°" }, new[] { "278348", "Süd-Aufständerung 18° je Modul" },
+                                  new[] { "278368", "Bautenschutz" }, new[] { "278388", "Bautenschutz Alu" }, new[] { "278408", "Klemmset" } })
+        {
+            var a = Artikel(new global::elmenia.Artikel.Schraube(), t[0], t[1]);
+            a.Hersteller = "elmenia";
+            uk.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::elmenia.Artikel.Schraube>>.startSerialize(z, uk, XT.XML, false);
     }
 
     // ah1 (issue 16): LANNELIA (ModDatenbankLANNELIA, Friend-Modul: über Reflection gerufen) baut seine Tabellen
@@ -341,7 +356,8 @@ class Erzeuge
     // AluGrid_WindsafeBleche (Resources.resx) nennt, als Calnovia-Unterkonstruktion, wie
     // ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia sie liest.
     // z4 (issue 13): dazu die zwei Modulauflager (Tabelle AluGrid_Modulauflage), die die Stückliste
-    // des AluGrid je Mittelklemme nennt.
+    // des AluGrid je Mittelklemme nennt; die Befestigungsklammer des Modultragprofils
+    // (AluGridPlus.c_ArtNrBefestigungsklammerModultragprofil), die die Stückliste des AluGrid Plus je Mittelklemme nennt.
     static void erzeugeCalnoviaUnterkonstruktion(string z)
     {
         var uk = new List<global::Calnovia.Artikel.Unterkonstruktion>();
@@ -349,6 +365,7 @@ class Erzeuge
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Windblech " + nr.Substring(5) + "°" });
         foreach (var nr in new[] { "AG-MA10", "AG-MA15" })
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Modulauflager " + nr.Substring(5) + "°" });
+        uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = "AG-BKMT", Bezeichnung = "Befestigungsklammer Modultragprofil" });
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
     }
 

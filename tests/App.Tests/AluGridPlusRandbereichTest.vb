@@ -23,4 +23,22 @@ Public Class AluGridPlusRandbereichTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' AluGrid Plus, Seite Stückliste mit verschalteten Modulen: je Mittelklemme eine Befestigungsklammer des Modultragprofils
+    ''' (AG-BKMT, Datenbank_Calnovia_Unterkonstruktion.dat; vorher stand unter ihrer Nummer ihr eigener Name, keine Zeile).
+    ''' </summary>
+    <Fact>
+    Public Sub AluGrid_Plus_Stueckliste_mit_Befestigungsklammer()
+        RenvotroTest.MitTabellen("Calnovia", Sub() ModDatenbankCalnovia.resetDatenbanken(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(True,
+                Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID_PLUS,
+                Sub(hauptfenster, seite, dach)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    Dim mittelklemmen As String = dach.BedarfsListe.AnzahlMittelklemmen_St.ToString()
+                    Assert.NotEqual("0", mittelklemmen)
+                    Assert.Equal(mittelklemmen, zeilen("AG-BKMT").SubItems(4).Text)
+                End Sub))
+    End Sub
+
 End Class

@@ -24,4 +24,24 @@ Public Class AufstaenderungFlachdachTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' elmenia Süd-Aufständerung (erster Typ des Flachdachs, 10°), mit den mitgelieferten elmenia-Tabellen: die Seite
+    ''' Stückliste führt die Stielstütze 278288 je Stütze der Bedarfsliste (die Suche nach der Nummer verglich sie vorher mit
+    ''' der Artikelnummer "U 50/20/2": InvalidCast, die Stückliste brach ab).
+    ''' </summary>
+    <Fact>
+    Public Sub Elmenia_Sued_Stueckliste_mit_Stielstuetze()
+        RenvotroTest.MitTabellen("elmenia", Sub() ModDatenbankElmenia.reloadelmeniaDatenbanken(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.elmenia)(True, Sub(dialog)
+                                                                                     End Sub,
+                Sub(hauptfenster, seite, dach)
+                    Assert.IsType(Of PVscout.Gestellsystem.elmenia.SuedAufstaenderung)(dach.Gestellsystem)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    Assert.True(dach.BedarfsListe.AnzahlAufstaenderungsStuetzen_St > 0)
+                    Assert.Contains("278288", zeilen.Keys)
+                    Assert.Equal(dach.BedarfsListe.AnzahlAufstaenderungsStuetzen_St.ToString(), zeilen("278288").SubItems(4).Text)
+                End Sub))
+    End Sub
+
 End Class

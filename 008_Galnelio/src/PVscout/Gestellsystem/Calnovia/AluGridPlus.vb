@@ -4,8 +4,8 @@ Namespace PVscout.Gestellsystem.Calnovia
 ''' </summary>
 Partial Public Class AluGridPlus
     Inherits AluGrid
-    ' Article key of the module-rail fastening bracket; holds its own name.
-    Private Const c_ArtNrBefestigungsklammerModultragprofil As String = "c_ArtNrBefestigungsklammerModultragprofil"
+    ' Artikelnummer der Befestigungsklammer des Modultragprofils (Datenbank_Calnovia_Unterkonstruktion.dat).
+    Private Const c_ArtNrBefestigungsklammerModultragprofil As String = "AG-BKMT"
 
     Public Sub New()
         MyBase.New()
