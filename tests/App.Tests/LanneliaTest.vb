@@ -144,7 +144,8 @@ Public Class LanneliaTest
         ModPVscout.setzeSelektiertesDachID(1)
         CType(l_Dach.PVModul, Galnelio.Artikel.PVModul).ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN
         Dim l_System = p_Rahmen.Controls.OfType(Of Galnelio.IUserGestellsystemTyp)().Single().erstelleGestellsystemVonGUI(True)
-        Return HerstellerStueckliste.StuecklisteAufDach(l_System, True).Items.ToDictionary(Function(i) i.Artikel.Artikelnummer, Function(i) i.Anzahl)
+        Return HerstellerStueckliste.StuecklisteAufDach(l_System, True).Items.GroupBy(Function(i) i.Artikel.Artikelnummer).
+            ToDictionary(Function(g) g.Key, Function(g) g.Sum(Function(i) i.Anzahl))
     End Function
 
     ''' <summary>

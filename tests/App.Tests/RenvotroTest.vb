@@ -24,7 +24,8 @@ Public Class RenvotroTest
     ''' <summary>
     ''' Renvotro auf dem Pultdach der Seite (Ziegel, Sparren): das einlagige System mit dem Haken Triton und dem Schienentyp der
     ''' Schienenliste des Bildschirms; das Füllen legt 40 Module, "Statik berechnen" 8 Schienen und die Haken auf den Sparren unter den Schienen (112).
-    ''' Die Stückliste zeigt die Module, die Mittelklemme, die Zylinderkopfschrauben der Klemmen und die Montageklammern.
+    ''' Die Stückliste zeigt die Module, die Mittelklemme, die Zylinderkopfschrauben der Klemmen, die Montageklammern und die
+    ''' gesetzten Haken.
     ''' </summary>
     <Fact>
     Public Sub Renvotro_gefuellt_berechnet_und_in_der_Stueckliste()
@@ -50,7 +51,7 @@ Public Class RenvotroTest
                     Next
                     hauptfenster.ShowUserCtrl("Stueckliste", False)
                     Dim l_Zeilen = CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().Select(Function(z) z.SubItems(1).Text & " " & z.SubItems(4).Text)
-                    Assert.Equal({"13021046 72", "13021118 16", "KMAMontageklammer 72", "PV-GM-400M 40"}, l_Zeilen.OrderBy(Function(z) z, StringComparer.Ordinal).ToArray())
+                    Assert.Equal({"13021046 72", "13021118 16", "KMAMontageklammer 72", "PV-GM-400M 40", "Triton 112"}, l_Zeilen.OrderBy(Function(z) z, StringComparer.Ordinal).ToArray())
                 End Sub))
     End Sub
 
