@@ -206,11 +206,16 @@ class Erzeuge
     }
 
     // Zenlalio (ModDatenbankZenlalio, Tabellen CSV_File): die vier Schienentypen, wie erzeugeSchienenTypen
-    // sie baut (Friend-Modul, daher über Reflection gerufen); je Typ eine Schiene von 4,4 und 6,0 m.
+    // sie baut (Friend-Modul, daher über Reflection gerufen), und "Rigold Z"; je Typ eine Schiene von 4,4 und 6,0 m.
     static void erzeugeZenlalio(string z)
     {
         var modul = typeof(global::Zenlalio.Typ.Schienentyp).Assembly.GetType("ModDatenbankZenlalio");
         var typen = (List<global::Zenlalio.Typ.Schienentyp>)modul.GetMethod("erzeugeSchienenTypen").Invoke(null, null);
+        // Dazu der Schienentyp, unter dessen Bezeichnung die Stückliste der TRICFbox Süd ihre Bodenschienen sucht
+        // (TRICFBoxSuedAufstaenderung.getStueckliste, "Rigold Z"); als Einlegeprofil, so dass ihn die Listen des
+        // Schrägdach-Bildschirms (Grund- und Modulträgerprofil) nicht führen (eine leere Liste liest die Tabelle als Nothing).
+        typen.Add(new global::Zenlalio.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Einlegeprofil },
+            new Galnelio.Datentypen.ArtikelText("Rigold Z", "", "", "", "", ""), false, "Rigold Z", "Rigold Z"));
         Galnelio.Helper.XML.Serialisation<List<global::Zenlalio.Typ.Schienentyp>>.startSerialize(z, typen, XT.CSV_File, false);
 
         var schienen = new List<global::Zenlalio.Artikel.Schiene>();

@@ -44,4 +44,25 @@ Public Class AufstaenderungFlachdachTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' Zenlalio TRICFbox Süd mit den mitgelieferten Zenlalio-Tabellen: die Seite Stückliste führt ihre Bodenschienen in ganzen
+    ''' Stangen des Schienentyps "Rigold Z" (die Bodenschienen, Art Klickbox, kamen nicht in die Bedarfsliste, und der Typ war
+    ''' nicht in der Tabelle).
+    ''' </summary>
+    <Fact>
+    Public Sub Zenlalio_TRICFbox_Stueckliste_mit_Bodenschienen()
+        RenvotroTest.MitTabellen("Zenlalio", Sub()
+                                                 ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp().Clear()
+                                                 ModDatenbankZenlalio.getDatabaseSchieneZenlalio().Clear()
+                                             End Sub,
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Zenlalio)(True, Sub(dialog)
+                                                                                      End Sub,
+                Sub(hauptfenster, seite, dach)
+                    Assert.IsType(Of PVscout.Gestellsystem.Zenlalio.TRICFboxSuedAufstaenderung)(dach.Gestellsystem)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    Assert.Contains(zeilen.Keys, Function(k) k.StartsWith("Rigold Z"))
+                End Sub))
+    End Sub
+
 End Class

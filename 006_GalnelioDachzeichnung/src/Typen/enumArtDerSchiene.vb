@@ -31,8 +31,9 @@ Public Enum enumArtDerSchiene
     ModuleReihenweise
     BallastSchiene
     Horizintal
-    Klickbox
-    Modulklemmschiene
+    ' Die Bodenschienen der TRICFbox Süd (Zenlalio), die ihre Stückliste aus der Bedarfsliste der Grund-Montageschienen liest.
+    Klickbox = Grundschiene
+    Modulklemmschiene = 26
     Modulschiene
     MontageSchieneVonLinks
     MontageSchieneVonOben
