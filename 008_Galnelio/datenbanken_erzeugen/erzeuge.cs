@@ -549,6 +549,9 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
         var haken = new List<PVscout.Artikel.Haken> { Artikel(new PVscout.Artikel.Haken(), "HakenSchraubeHolzbalken", "Dachhaken mit Holzschraube") };
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Haken>>.startSerialize(z, haken, XT.XML, false);
+        // Die Stütze der Aufständerung auf dem Flachdach, je Stütze der Bedarfsliste (berechneStueckliste, getStuetzenAusDB).
+        var stuetzen = new List<PVscout.Artikel.Stuetzen> { Artikel(new PVscout.Artikel.Stuetzen(), "Stuetze", "Stütze der Aufständerung") };
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Stuetzen>>.startSerialize(z, stuetzen, XT.XML, false);
     }
 
     // cc1 (issue 15): MiveTro (ModDatenbankMiveTro). Sein Schienentyp aus dem eigenen Erbauer (erzeugeSchienenTypen:

@@ -34,8 +34,16 @@ Namespace PVscout.Dachzeichnung
         End Sub
 
 
-        ' Written from its caller (UserDachZeichnung.20, the stand-up frames' needs: supports and fixings): the needs list of the raised mounting, held apart from the roof's BedarfsListe.
+        ' Written from its caller (UserDachZeichnung.20, the stand-up frames' needs: supports and fixings): the needs list of the raised
+        ' mounting is the roof's BedarfsListe, from which its parts list takes the supports (MelvaTo_OneFitsAll.berechneStueckliste).
         Public Property BedarfsListeAufstaenderung As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe
+            Get
+                Return Me.BedarfsListe
+            End Get
+            Set(ByVal value As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
+                Me.BedarfsListe = value
+            End Set
+        End Property
 
     End Class
 
