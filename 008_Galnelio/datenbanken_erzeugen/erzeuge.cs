@@ -183,7 +183,7 @@ class Erzeuge
     // Renvotro (ModDatenbank in Renvotro/Datenbank): die zwei Klemmen, die Klemme.getKlemmen sucht
     // (ModArtikelkonstanten); die Zylinderkopfschrauben der Klemmen je Modulhöhe, die Basis nennt (für die
     // Stückliste; ihr Schraubentyp steht unter einem verborgenen Namen, Schraube.WriteXml U8IPZoo1I(1026),
-    // und bleibt unbekannt).
+    // und bleibt unbekannt); die Teile des Triton Süd.
     static void erzeugeRenvotro(string z)
     {
         var klemmen = new List<global::Renvotro.Artikel.Klemme> {
@@ -194,6 +194,19 @@ class Erzeuge
         foreach (var nr in new[] { "13021046", "13021047", "13086073", "13086074", "13086075", "13021118", "13021119", "13021120" })
             schrauben.Add(Artikel(new global::Renvotro.Artikel.Schraube(), nr, "Zylinderkopfschraube " + nr));
         Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Schraube>>.startSerialize(z, schrauben, XT.exml, false);
+
+        // Die Teile des Triton Süd unter den Nummern, nach denen seine Stückliste fragt (TritonSuedAufstaenderung.getStueckliste:
+        // Dachhaken 10° und 15°, Vorspannelemente, Laufschienen, Mittelklemmen).
+        var uk = new List<global::Renvotro.Artikel.Unterkonstruktion>();
+        foreach (var t in new[] { new[] { "51130-0", "Triton Haken 10°" }, new[] { "51130-2", "Triton Haken 15°" }, new[] { "51130-4", "Triton Endhaken 10°" },
+                                  new[] { "51130-6", "Triton Endhaken 15°" }, new[] { "17390-0", "Triton Vorspannelement" }, new[] { "17390-1", "Triton Laufschiene" },
+                                  new[] { "17390-7", "Triton Mittelklemme" } })
+        {
+            var a = Artikel(new global::Renvotro.Artikel.Unterkonstruktion(), t[0], t[1]);
+            a.Hersteller = "Renvotro";
+            uk.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.exml, false);
     }
 
     static global::Renvotro.Artikel.Klemme RenvotroKlemme(string nr, string text)

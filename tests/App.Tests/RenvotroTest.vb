@@ -215,4 +215,30 @@ Public Class RenvotroTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Renvotro Triton Süd auf dem Flachdach 12 m x 8 m, mit den mitgelieferten Renvotro-Tabellen: die Seite Stückliste führt
+    ''' je Modul eine Laufschiene (17390-1, Datenbank_Renvotro_Unterkonstruktion.dat; vorher hatte sie keine Zeile des Gestells).
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Triton_Sued_Stueckliste_mit_Laufschienen()
+        RenvotroTest.MitTabellen("Renvotro", Sub() Renvotro.Datenbank.ModDatenbank.GetDatabaseUnterkonstruktion().Clear(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(True, Sub(dialog)
+                                                                                      CType(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).PVModul, Galnelio.Artikel.PVModul).Breite_mm = 990D
+                                                                                      Dim offen As New Queue(Of Control)({dialog})
+                                                                                      Do While offen.Count > 0
+                                                                                          Dim c = offen.Dequeue()
+                                                                                          If TypeOf c Is Renvotro.GUI.UserGestellsystem Then CType(c, Renvotro.GUI.UserGestellsystem).comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_SUED
+                                                                                          For Each k As Control In c.Controls : offen.Enqueue(k) : Next
+                                                                                      Loop
+                                                                                  End Sub,
+                Sub(hauptfenster, seite, dach)
+                    Assert.IsType(Of Renvotro.Gestellsystem.TritonSuedAufstaenderung)(dach.Gestellsystem)
+                    FuellenUndBerechnen(hauptfenster, seite)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    Assert.NotEmpty(dach.ListePVModule)
+                    Assert.Contains("17390-1", zeilen.Keys)
+                    Assert.Equal(dach.ListePVModule.Count.ToString(), zeilen("17390-1").SubItems(4).Text)
+                End Sub))
+    End Sub
+
 End Class

@@ -117,7 +117,7 @@ Public Class WarenkorbTest
     ''' Stückliste sie zeigt: ein Satteldach (Sparren) mit 4 Modulen M-1 hochkant, "Statik berechnen" legt 8 Schienen von
     ''' 2,34 m, die Module sind verschaltet (wie die Strangverschaltung sie markiert), die Zeichnung schreibt ihre Daten ins
     ''' Dach (getDatenDachzeichnung, wie SaveMe). Die Liste hat das Modul mit 4 Stück, die Schiene als eine Position mit der
-    ''' Gesamtlänge 8 * 2,34 = 18,72 m, 2 Montageplatten je Schiene = 16 und Mittelklemmen; die Artikel kommen aus den
+    ''' Gesamtlänge 8 * 2,34 = 18,72 m, 2 Montageplatten je Schiene = 16, Mittelklemmen und die gesetzten Dachhaken; die Artikel kommen aus den
     ''' mitgelieferten Tabellen Datenbank_Schiene/_Klemme/_Haken.dat (vorher gab es sie nicht, und addItem ließ die
     ''' Positionen ohne Artikel weg).
     ''' </summary>
@@ -162,7 +162,7 @@ Public Class WarenkorbTest
                 l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
                 l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
                 Dim l_Zeilen = ZurStueckliste(l_Hauptfenster, l_Seite, l_Dach, 0, 110).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
-                Assert.Equal({"AluSchieneLang", "KlemmeMittel", "KlemmeMontageplatte", "M-1"}, l_Zeilen.Keys.OrderBy(Function(k) k, StringComparer.Ordinal).ToArray())
+                Assert.Equal({"AluSchieneLang", "HakenSchraubeHolzbalken", "KlemmeMittel", "KlemmeMontageplatte", "M-1"}, l_Zeilen.Keys.OrderBy(Function(k) k, StringComparer.Ordinal).ToArray())
                 Assert.Equal("4", l_Zeilen("M-1").SubItems(4).Text)
                 Assert.Equal("16", l_Zeilen("KlemmeMontageplatte").SubItems(4).Text)
                 Dim l_Schiene = ModPVscout.g_projekt.getStuecklisteByID(-1, -1).Items.Single(Function(p) p.Artikel.Artikelnummer = "AluSchieneLang")
