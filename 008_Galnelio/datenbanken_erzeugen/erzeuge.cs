@@ -94,10 +94,24 @@ class Erzeuge
             // die End- und Mittelklemme, die die Stückliste des zweilagigen Klemmsystems unter ihrer Nummer sucht
             // (KlemmsystemZweilagig.getStueckliste: "99352", "99344").
             LANDANEXKlemme("99352", Galnelio.Typ.KlemmenArt.ENDKLEMME),
-            LANDANEXKlemme("99344", Galnelio.Typ.KlemmenArt.MITTELKLEMME) }, XT.XML, false);
+            LANDANEXKlemme("99344", Galnelio.Typ.KlemmenArt.MITTELKLEMME),
+            // die Mittel- und Endklemme, die Schraube und die Schienen und Teile, die die Stückliste des Flex Ost-West unter
+            // ihrer Nummer sucht (FlexOstWestAufstaenderung.getStueckliste).
+            LANDANEXKlemme("462512", Galnelio.Typ.KlemmenArt.MITTELKLEMME),
+            LANDANEXKlemme("462528", Galnelio.Typ.KlemmenArt.ENDKLEMME) }, XT.XML, false);
         var schraube = Artikel(new global::LANDANEX.Artikel.Schraube(), "CS-ECKKOP*M 8*20*8.8", "CS-ECKKOP*M 8*20*8.8");
         schraube.Hersteller = "LANDANEX";
-        Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Schraube>>.startSerialize(z, new List<global::LANDANEX.Artikel.Schraube> { schraube }, XT.XML, false);
+        var flexSchraube = Artikel(new global::LANDANEX.Artikel.Schraube(), "471734", "Flex Schraube 471734");
+        flexSchraube.Hersteller = "LANDANEX";
+        Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Schraube>>.startSerialize(z, new List<global::LANDANEX.Artikel.Schraube> { schraube, flexSchraube }, XT.XML, false);
+        var flexTeile = new List<global::LANDANEX.Artikel.Schiene>();
+        foreach (var nr in new[] { "472092", "472036", "472134", "472544", "472560", "472574" })
+        {
+            var t = Artikel(new global::LANDANEX.Artikel.Schiene(), nr, "Flex Ost-West " + nr);
+            t.Hersteller = "LANDANEX";
+            flexTeile.Add(t);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Schiene>>.startSerialize(z, flexTeile, XT.XML, false);
         // Renvotro: "Triton", der Haken des einlagigen Systems auf dem Schrägdach (GestellsystemManager).
         Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Haken>>.startSerialize(z, new List<global::Renvotro.Artikel.Haken> {
             Haken(new global::Renvotro.Artikel.Haken(), "Triton", "Renvotro", ziegel) }, XT.exml, false);

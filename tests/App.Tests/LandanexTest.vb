@@ -155,4 +155,28 @@ Public Class LandanexTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Flex Ost-West auf dem Flachdach, mit den mitgelieferten LANDANEX-Tabellen: gefüllt und "Statik berechnen",
+    ''' die Seite Stückliste führt das Teil, das seine Liste je Modul zählt (472560, Datenbank_LANDANEX_Schiene.dat; vorher
+    ''' hielt keine Tabelle die Nummern seiner Liste, und sie hatte keine Zeile des Gestells).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Flex_OstWest_Stueckliste()
+        RenvotroTest.MitTabellen("LANDANEX", Sub()
+                                                 LANDANEX.Datenbank.ModDatenbank.GetDatabaseKlemmen().Clear()
+                                                 LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchrauben().Clear()
+                                                 LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchiene().Clear()
+                                             End Sub,
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.LANDANEX)(True, Sub(dialog)
+                                                                                      End Sub,
+                Sub(hauptfenster, seite, dach)
+                    Assert.IsType(Of LANDANEX.Gestellsystem.FlexOstWestAufstaenderung)(dach.Gestellsystem)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    Assert.NotEmpty(dach.ListePVModule)
+                    Assert.Contains("472560", zeilen.Keys)
+                    Assert.Equal(dach.ListePVModule.Count.ToString(), zeilen("472560").SubItems(4).Text)
+                End Sub))
+    End Sub
+
 End Class
