@@ -94,10 +94,24 @@ class Erzeuge
             // die End- und Mittelklemme, die die Stückliste des zweilagigen Klemmsystems unter ihrer Nummer sucht
             // (KlemmsystemZweilagig.getStueckliste: "99352", "99344").
             LANDANEXKlemme("99352", Galnelio.Typ.KlemmenArt.ENDKLEMME),
-            LANDANEXKlemme("99344", Galnelio.Typ.KlemmenArt.MITTELKLEMME) }, XT.XML, false);
+            LANDANEXKlemme("99344", Galnelio.Typ.KlemmenArt.MITTELKLEMME),
+            // die Mittel- und Endklemme, die Schraube und die Schienen und Teile, die die Stückliste des Flex Ost-West unter
+            // ihrer Nummer sucht (FlexOstWestAufstaenderung.getStueckliste).
+            LANDANEXKlemme("462512", Galnelio.Typ.KlemmenArt.MITTELKLEMME),
+            LANDANEXKlemme("462528", Galnelio.Typ.KlemmenArt.ENDKLEMME) }, XT.XML, false);
         var schraube = Artikel(new global::LANDANEX.Artikel.Schraube(), "CS-ECKKOP*M 8*20*8.8", "CS-ECKKOP*M 8*20*8.8");
         schraube.Hersteller = "LANDANEX";
-        Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Schraube>>.startSerialize(z, new List<global::LANDANEX.Artikel.Schraube> { schraube }, XT.XML, false);
+        var flexSchraube = Artikel(new global::LANDANEX.Artikel.Schraube(), "471734", "Flex Schraube 471734");
+        flexSchraube.Hersteller = "LANDANEX";
+        Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Schraube>>.startSerialize(z, new List<global::LANDANEX.Artikel.Schraube> { schraube, flexSchraube }, XT.XML, false);
+        var flexTeile = new List<global::LANDANEX.Artikel.Schiene>();
+        foreach (var nr in new[] { "472092", "472036", "472134", "472544", "472560", "472574" })
+        {
+            var t = Artikel(new global::LANDANEX.Artikel.Schiene(), nr, "Flex Ost-West " + nr);
+            t.Hersteller = "LANDANEX";
+            flexTeile.Add(t);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Schiene>>.startSerialize(z, flexTeile, XT.XML, false);
         // Renvotro: "Triton", der Haken des einlagigen Systems auf dem Schrägdach (GestellsystemManager).
         Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Haken>>.startSerialize(z, new List<global::Renvotro.Artikel.Haken> {
             Haken(new global::Renvotro.Artikel.Haken(), "Triton", "Renvotro", ziegel) }, XT.exml, false);
@@ -183,7 +197,7 @@ class Erzeuge
     // Renvotro (ModDatenbank in Renvotro/Datenbank): die zwei Klemmen, die Klemme.getKlemmen sucht
     // (ModArtikelkonstanten); die Zylinderkopfschrauben der Klemmen je Modulhöhe, die Basis nennt (für die
     // Stückliste; ihr Schraubentyp steht unter einem verborgenen Namen, Schraube.WriteXml U8IPZoo1I(1026),
-    // und bleibt unbekannt).
+    // und bleibt unbekannt); die Teile des Triton Süd.
     static void erzeugeRenvotro(string z)
     {
         var klemmen = new List<global::Renvotro.Artikel.Klemme> {
@@ -194,6 +208,19 @@ class Erzeuge
         foreach (var nr in new[] { "13021046", "13021047", "13086073", "13086074", "13086075", "13021118", "13021119", "13021120" })
             schrauben.Add(Artikel(new global::Renvotro.Artikel.Schraube(), nr, "Zylinderkopfschraube " + nr));
         Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Schraube>>.startSerialize(z, schrauben, XT.exml, false);
+
+        // Die Teile des Triton Süd unter den Nummern, nach denen seine Stückliste fragt (TritonSuedAufstaenderung.getStueckliste:
+        // Dachhaken 10° und 15°, Vorspannelemente, Laufschienen, Mittelklemmen).
+        var uk = new List<global::Renvotro.Artikel.Unterkonstruktion>();
+        foreach (var t in new[] { new[] { "51130-0", "Triton Haken 10°" }, new[] { "51130-2", "Triton Haken 15°" }, new[] { "51130-4", "Triton Endhaken 10°" },
+                                  new[] { "51130-6", "Triton Endhaken 15°" }, new[] { "17390-0", "Triton Vorspannelement" }, new[] { "17390-1", "Triton Laufschiene" },
+                                  new[] { "17390-7", "Triton Mittelklemme" } })
+        {
+            var a = Artikel(new global::Renvotro.Artikel.Unterkonstruktion(), t[0], t[1]);
+            a.Hersteller = "Renvotro";
+            uk.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::Renvotro.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.exml, false);
     }
 
     static global::Renvotro.Artikel.Klemme RenvotroKlemme(string nr, string text)
@@ -206,11 +233,16 @@ class Erzeuge
     }
 
     // Zenlalio (ModDatenbankZenlalio, Tabellen CSV_File): die vier Schienentypen, wie erzeugeSchienenTypen
-    // sie baut (Friend-Modul, daher über Reflection gerufen); je Typ eine Schiene von 4,4 und 6,0 m.
+    // sie baut (Friend-Modul, daher über Reflection gerufen), und "Rigold Z"; je Typ eine Schiene von 4,4 und 6,0 m.
     static void erzeugeZenlalio(string z)
     {
         var modul = typeof(global::Zenlalio.Typ.Schienentyp).Assembly.GetType("ModDatenbankZenlalio");
         var typen = (List<global::Zenlalio.Typ.Schienentyp>)modul.GetMethod("erzeugeSchienenTypen").Invoke(null, null);
+        // Dazu der Schienentyp, unter dessen Bezeichnung die Stückliste der TRICFbox Süd ihre Bodenschienen sucht
+        // (TRICFBoxSuedAufstaenderung.getStueckliste, "Rigold Z"); als Einlegeprofil, so dass ihn die Listen des
+        // Schrägdach-Bildschirms (Grund- und Modulträgerprofil) nicht führen (eine leere Liste liest die Tabelle als Nothing).
+        typen.Add(new global::Zenlalio.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Einlegeprofil },
+            new Galnelio.Datentypen.ArtikelText("Rigold Z", "", "", "", "", ""), false, "Rigold Z", "Rigold Z"));
         Galnelio.Helper.XML.Serialisation<List<global::Zenlalio.Typ.Schienentyp>>.startSerialize(z, typen, XT.CSV_File, false);
 
         var schienen = new List<global::Zenlalio.Artikel.Schiene>();
@@ -241,6 +273,21 @@ class Erzeuge
                 schienen.Add(s);
             }
         Galnelio.Helper.XML.Serialisation<List<global::elmenia.Artikel.Schiene>>.startSerialize(z, schienen, XT.XML, false);
+
+        // Die Teile der Süd-Aufständerung unter den Nummern, nach denen ihre Stückliste fragt (SuedAufstaenderung.getStueckliste,
+        // getDatabaseArtikelelmenia(278288) ...), in der Tabelle, die diese Suche zuerst fragt (Schrauben, Schraubentyp
+        // unbekannt): jede spätere vergleicht die Zahl mit den Artikelnummern der Schienen und Haken ("Q-Rail 4400",
+        // "U 50/20/2"), die keine Zahlen sind (InvalidCast).
+        var uk = new List<global::elmenia.Artikel.Schraube>();
+        foreach (var t in new[] { new[] { "278288", "Stielstütze 10°" }, new[] { "278308", "Süd-Aufständerung 10° je Modul" },
+                                  new[] { "278328", "Stielstütze 18°" }, new[] { "278348", "Süd-Aufständerung 18° je Modul" },
+                                  new[] { "278368", "Bautenschutz" }, new[] { "278388", "Bautenschutz Alu" }, new[] { "278408", "Klemmset" } })
+        {
+            var a = Artikel(new global::elmenia.Artikel.Schraube(), t[0], t[1]);
+            a.Hersteller = "elmenia";
+            uk.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::elmenia.Artikel.Schraube>>.startSerialize(z, uk, XT.XML, false);
     }
 
     // ah1 (issue 16): LANNELIA (ModDatenbankLANNELIA, Friend-Modul: über Reflection gerufen) baut seine Tabellen
@@ -341,7 +388,8 @@ class Erzeuge
     // AluGrid_WindsafeBleche (Resources.resx) nennt, als Calnovia-Unterkonstruktion, wie
     // ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia sie liest.
     // z4 (issue 13): dazu die zwei Modulauflager (Tabelle AluGrid_Modulauflage), die die Stückliste
-    // des AluGrid je Mittelklemme nennt.
+    // des AluGrid je Mittelklemme nennt; die Befestigungsklammer des Modultragprofils
+    // (AluGridPlus.c_ArtNrBefestigungsklammerModultragprofil), die die Stückliste des AluGrid Plus je Mittelklemme nennt.
     static void erzeugeCalnoviaUnterkonstruktion(string z)
     {
         var uk = new List<global::Calnovia.Artikel.Unterkonstruktion>();
@@ -349,6 +397,7 @@ class Erzeuge
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Windblech " + nr.Substring(5) + "°" });
         foreach (var nr in new[] { "AG-MA10", "AG-MA15" })
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Modulauflager " + nr.Substring(5) + "°" });
+        uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = "AG-BKMT", Bezeichnung = "Befestigungsklammer Modultragprofil" });
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
     }
 
@@ -527,6 +576,9 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
         var haken = new List<PVscout.Artikel.Haken> { Artikel(new PVscout.Artikel.Haken(), "HakenSchraubeHolzbalken", "Dachhaken mit Holzschraube") };
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Haken>>.startSerialize(z, haken, XT.XML, false);
+        // Die Stütze der Aufständerung auf dem Flachdach, je Stütze der Bedarfsliste (berechneStueckliste, getStuetzenAusDB).
+        var stuetzen = new List<PVscout.Artikel.Stuetzen> { Artikel(new PVscout.Artikel.Stuetzen(), "Stuetze", "Stütze der Aufständerung") };
+        Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Stuetzen>>.startSerialize(z, stuetzen, XT.XML, false);
     }
 
     // cc1 (issue 15): MiveTro (ModDatenbankMiveTro). Sein Schienentyp aus dem eigenen Erbauer (erzeugeSchienenTypen:

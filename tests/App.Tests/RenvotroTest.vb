@@ -24,7 +24,8 @@ Public Class RenvotroTest
     ''' <summary>
     ''' Renvotro auf dem Pultdach der Seite (Ziegel, Sparren): das einlagige System mit dem Haken Triton und dem Schienentyp der
     ''' Schienenliste des Bildschirms; das Füllen legt 40 Module, "Statik berechnen" 8 Schienen und die Haken auf den Sparren unter den Schienen (112).
-    ''' Die Stückliste zeigt die Module, die Mittelklemme, die Zylinderkopfschrauben der Klemmen und die Montageklammern.
+    ''' Die Stückliste zeigt die Module, die Mittelklemme, die Zylinderkopfschrauben der Klemmen, die Montageklammern und die
+    ''' gesetzten Haken.
     ''' </summary>
     <Fact>
     Public Sub Renvotro_gefuellt_berechnet_und_in_der_Stueckliste()
@@ -50,7 +51,7 @@ Public Class RenvotroTest
                     Next
                     hauptfenster.ShowUserCtrl("Stueckliste", False)
                     Dim l_Zeilen = CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().Select(Function(z) z.SubItems(1).Text & " " & z.SubItems(4).Text)
-                    Assert.Equal({"13021046 72", "13021118 16", "KMAMontageklammer 72", "PV-GM-400M 40"}, l_Zeilen.OrderBy(Function(z) z, StringComparer.Ordinal).ToArray())
+                    Assert.Equal({"13021046 72", "13021118 16", "KMAMontageklammer 72", "PV-GM-400M 40", "Triton 112"}, l_Zeilen.OrderBy(Function(z) z, StringComparer.Ordinal).ToArray())
                 End Sub))
     End Sub
 
@@ -212,6 +213,32 @@ Public Class RenvotroTest
                 Assert.Contains(Galnelio.Dachzeichnung.enumArtDerSchiene.Bodenschiene, arten)
                 Assert.Contains(Galnelio.Dachzeichnung.enumArtDerSchiene.Riegel, arten)
             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Renvotro Triton Süd auf dem Flachdach 12 m x 8 m, mit den mitgelieferten Renvotro-Tabellen: die Seite Stückliste führt
+    ''' je Modul eine Laufschiene (17390-1, Datenbank_Renvotro_Unterkonstruktion.dat; vorher hatte sie keine Zeile des Gestells).
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Triton_Sued_Stueckliste_mit_Laufschienen()
+        RenvotroTest.MitTabellen("Renvotro", Sub() Renvotro.Datenbank.ModDatenbank.GetDatabaseUnterkonstruktion().Clear(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(True, Sub(dialog)
+                                                                                      CType(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).PVModul, Galnelio.Artikel.PVModul).Breite_mm = 990D
+                                                                                      Dim offen As New Queue(Of Control)({dialog})
+                                                                                      Do While offen.Count > 0
+                                                                                          Dim c = offen.Dequeue()
+                                                                                          If TypeOf c Is Renvotro.GUI.UserGestellsystem Then CType(c, Renvotro.GUI.UserGestellsystem).comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_SUED
+                                                                                          For Each k As Control In c.Controls : offen.Enqueue(k) : Next
+                                                                                      Loop
+                                                                                  End Sub,
+                Sub(hauptfenster, seite, dach)
+                    Assert.IsType(Of Renvotro.Gestellsystem.TritonSuedAufstaenderung)(dach.Gestellsystem)
+                    FuellenUndBerechnen(hauptfenster, seite)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    Assert.NotEmpty(dach.ListePVModule)
+                    Assert.Contains("17390-1", zeilen.Keys)
+                    Assert.Equal(dach.ListePVModule.Count.ToString(), zeilen("17390-1").SubItems(4).Text)
+                End Sub))
     End Sub
 
 End Class
