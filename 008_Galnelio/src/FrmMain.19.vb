@@ -369,6 +369,16 @@ Partial Public Class FrmMain
     End Sub
 
     ''' <summary>
+    ''' Der Verlauf der Dachzeichnung hat sich geändert: Zurück und Vor der Leiste folgen ihm (setzeSichtbarkeitHistory
+    ''' merkt sich den Zustand auch für das nächste Aktivieren der Leiste).
+    ''' </summary>
+    Private Sub DachZeichnung_VerlaufHatSichGeaendert(sender As Object, e As EventArgs, p_vor As Boolean, p_zurueck As Boolean)
+        If Not Me.navUserMainFrameUserContainer.menuUserDachzeichnung Is Nothing Then
+            Me.navUserMainFrameUserContainer.menuUserDachzeichnung.setzeSichtbarkeitHistory(p_zurueck, p_vor, False)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' UserDach Call: Es wartet etwas , wird innerhalb des ProgressDialog als Anzeige ausgegeben
     ''' </summary>
     ''' <param name="waiting">Gibt an ob gewartet wird bzw der Wartevorgang aufhören soll</param>

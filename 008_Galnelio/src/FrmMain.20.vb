@@ -52,6 +52,7 @@ Partial Public Class FrmMain
         AddHandler p_receiver.WartungsgangChanged, AddressOf userDachZeichnung_WartungsgangChanged
         AddHandler p_receiver.eventGeneratorDatenHolen, AddressOf DachZeichnung_GeneratorDatenHolen
         AddHandler p_receiver.eventSelectedPVDisturbObjectChanged, AddressOf userDachZeichnung_SelectedPVDisturbObjectChanged
+        AddHandler p_receiver.eventUserDachzeichnungVerlaufHatSichGeaendert, AddressOf DachZeichnung_VerlaufHatSichGeaendert
         ' The save handler is attached only in developer mode, and removeHandlers checks the same
         ' flag. If the flag changes between the two calls, the handler stays attached, because
         ' removing a handler that was never added does nothing.
@@ -85,6 +86,7 @@ Partial Public Class FrmMain
 
         RemoveHandler p_receiver.eventGeneratorDatenHolen, AddressOf DachZeichnung_GeneratorDatenHolen
         RemoveHandler p_receiver.eventSelectedPVDisturbObjectChanged, AddressOf userDachZeichnung_SelectedPVDisturbObjectChanged
+        RemoveHandler p_receiver.eventUserDachzeichnungVerlaufHatSichGeaendert, AddressOf DachZeichnung_VerlaufHatSichGeaendert
         If (MyApplication.Projektdaten.IstDeveloperModus) Then
             RemoveHandler p_receiver.eventDachdatenSpeichern, AddressOf DachZeichnung_DachdatenSpeichern
         End If

@@ -85,6 +85,8 @@ Partial Public Class UserDachZeichnung
         Me.intelliDachEinheit.tasteSenden("NumPad2")
     End Sub
     Public Sub DeleteSelectedModulOrAllModul()
+        ' wie buModuleEntfernen_Click: der Rückgängig-Schritt vor dem Löschen
+        Me.speicherSnapShot()
         Me.intelliDachEinheit.RoofElements.deleteSelectedModulOrAllModul()
     End Sub
 #End Region

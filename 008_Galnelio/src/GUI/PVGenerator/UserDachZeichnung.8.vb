@@ -60,9 +60,9 @@ Partial Public Class UserDachZeichnung
 
             ' letzten Schritt entfernen 
             For Each schritt As Verlauf In listDatenDachzeichnungVor
-                ' Matched by ID, not by position. Exit For is required because removing from the
-                ' list inside For Each would throw on the next iteration.
-                If schritt.ID = verlaufSchrittZurueck.ID Then
+                ' Der genommene Schritt selbst: die ID ist die des Dachs, die alle Schritte dieser Seite tragen.
+                ' Exit For is required because removing from the list inside For Each would throw on the next iteration.
+                If schritt Is verlaufSchrittZurueck Then
                     listDatenDachzeichnungVor.Remove(schritt)
                     Exit For
                 End If
@@ -88,7 +88,7 @@ Partial Public Class UserDachZeichnung
 
             ' letzten Schritt entfernen 
             For Each schritt As Verlauf In listDatenDachzeichnungZurueck
-                If schritt.ID = verlaufSchrittZurueck.ID Then
+                If schritt Is verlaufSchrittZurueck Then
                     listDatenDachzeichnungZurueck.Remove(schritt)
                     Exit For
                 End If

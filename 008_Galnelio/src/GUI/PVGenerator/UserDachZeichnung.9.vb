@@ -30,11 +30,10 @@ Partial Public Class UserDachZeichnung
 
 #Region "Ereignisse der Dachzeichnung"
     Private Sub Roof1_ModulAnzahlChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs, ByVal p_anz As Integer, ByVal p_roofID As Integer, ByVal p_neuBerechnen As Boolean) Handles Roof1.eventModulAnzahlChanged
-        ' The new count goes out first. Then the cleared Statik fields and the undo point both
-        ' reflect the changed module layout.
+        ' The new count goes out first, then the Statik fields are cleared. Der Rückgängig-Schritt ist vor der Änderung
+        ' angelegt (speicherSnapShot der Leiste); ein Schritt hier hielte den neuen Stand, den Rückgängig dann wieder einläse.
         RaiseEvent eventModulAnzahlChanged(p_anz, p_roofID, p_neuBerechnen)
         Me.StatikModulfelder.Clear()
-        Me.speicherSnapShot()
         Me.aktualisiereDarstellung()
     End Sub
 

@@ -1,0 +1,39 @@
+Imports Xunit
+
+''' <summary>
+''' Rückgängig der Dachzeichnung (einSchrittZurueck, wie Zurück der Leiste) nach Schritten der Leiste auf dem Pultdach der
+''' Seite "Spitzenleistung": der Schritt liest den Stand vor dem Schritt wieder ein. Vorher legte die Seite nach jeder
+''' geänderten Modulzahl einen Schritt mit dem neuen Stand an, den Rückgängig dann einlas, und nahm den ältesten Schritt
+''' aus der Liste (alle tragen die ID des Dachs); Zurück der Leiste folgte dem Verlauf nicht (setzeSichtbarkeitHistory).
+''' </summary>
+Public Class RueckgaengigTest
+
+    <Fact>
+    Public Sub Rueckgaengig_nach_Ausschneiden_und_Fuellen()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
+
+                menue.menuItemModulAddQuer.PerformClick()
+                Dim belegt As Integer = elemente.ListePVModule.Count
+                Assert.True(belegt > 0)
+                Assert.True(menue.menuItemHistoryBack.Enabled)
+                seite.selectiereAllePVModule()
+                menue.menuItemCut.PerformClick()
+                Assert.Empty(elemente.ListePVModule)
+
+                seite.einSchrittZurueck(Nothing, EventArgs.Empty)
+                Assert.Equal(belegt, elemente.ListePVModule.Count)
+                seite.einSchrittZurueck(Nothing, EventArgs.Empty)
+                Assert.Empty(elemente.ListePVModule)
+                Assert.Equal(4, elemente.parentRoof.DachDaten.ListeDachEckpunkte.Count)
+            End Sub, True)
+    End Sub
+
+End Class
