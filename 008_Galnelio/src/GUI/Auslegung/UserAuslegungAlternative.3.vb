@@ -147,9 +147,9 @@ Partial Public Class UserAuslegungAlternative
     ''' Schreibt die Werte welche von Aussen reingekommen sind auf die GUI
     ''' </summary>
     Public Overrides Sub schreibeWerteAufGui(ByRef p_kombinationListe As Galnelio.Auslegung.Kombination.DataList, ByVal p_aktuelleKombination As Galnelio.Auslegung.Kombination.Data)
-        ' Without a current design the list is cleared, and then the detail buttons do nothing on
-        ' click.
-        If Not p_aktuelleKombination Is Nothing Then
+        ' Without combinations the list is cleared, and then the detail buttons do nothing on
+        ' click. Without a chosen one (straight after a design run) the list shows them all the same.
+        If p_kombinationListe IsNot Nothing AndAlso p_kombinationListe.Count > 0 Then
             ' Stores a new DataList built from the passed list.
             m_KombinationsList = New Galnelio.Auslegung.Kombination.DataList(p_kombinationListe)
             m_maxIndex = m_KombinationsList.getKombinationen().Count

@@ -140,9 +140,13 @@ Partial Public Class UserAuslegungAlternative
 
     End Sub
 
+    Private m_ButtonLocationGesetzt As Boolean
+
     Private Sub initButtonLocation()
-        ' Offsets are taken from the current position, so each call moves these controls another
-        ' 10 pixels down.
+        ' Offsets are taken from the current position, so they are applied once only (each showing
+        ' moved the buttons another 10 pixels down, out of the page).
+        If m_ButtonLocationGesetzt Then Return
+        m_ButtonLocationGesetzt = True
         butDetailsAnzeigen.Location = New System.Drawing.Point(butDetailsAnzeigen.Location.X,
                                                                 butDetailsAnzeigen.Location.Y + 10)
         butUebersichtAnzeigen.Location = New System.Drawing.Point(butUebersichtAnzeigen.Location.X,
