@@ -15,8 +15,9 @@ Public Class RenvotroTest
     ' brach ab.
     Friend Shared Function FuellenUndBerechnen(ByVal p_Hauptfenster As FrmMain, ByVal p_Seite As GUI.PVGenerator.UserDachZeichnung) As Galnelio.Dachzeichnung.Data.Dachzeichnung
         GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(p_Seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+        ' die Kopie des gefüllten Dachs als Rückgängig-Schritt, wie die Seite ihn vor dem nächsten Arbeitsschritt nimmt
+        GetType(GUI.PVGenerator.UserDachZeichnung).GetMethod("speicherSnapShot", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(p_Seite, Nothing)
         StatikBerechnenTest.StatikBerechnen(p_Hauptfenster)
-        ' die Kopie des Dachs im letzten Rückgängig-Schritt
         Dim l_Verlauf = CType(GetType(GUI.PVGenerator.UserDachZeichnung).GetProperty("listDatenDachzeichnungZurueck", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p_Seite), List(Of Galnelio.Dachzeichnung.Data.Verlauf))
         Return l_Verlauf.Last().DatenDachzeichnung
     End Function

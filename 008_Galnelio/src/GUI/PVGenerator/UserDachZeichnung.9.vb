@@ -34,6 +34,8 @@ Partial Public Class UserDachZeichnung
         ' angelegt (speicherSnapShot der Leiste); ein Schritt hier hielte den neuen Stand, den Rückgängig dann wieder einläse.
         RaiseEvent eventModulAnzahlChanged(p_anz, p_roofID, p_neuBerechnen)
         Me.StatikModulfelder.Clear()
+        ' die Daten des Dachs (DachDaten, aus denen Statik und Stückliste lesen) folgen der Zeichnung, ohne Schritt
+        Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True)
         Me.aktualisiereDarstellung()
     End Sub
 
