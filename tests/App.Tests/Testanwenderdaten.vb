@@ -30,10 +30,11 @@ Public Class Testanwenderdaten
 
     ''' <summary>
     ''' Führt den Lauf auf einem eigenen Thread mit dem Synchronisationskontext von Windows Forms aus. Sonst ging xunit
-    ''' nach einem Test, dessen BackgroundWorker (Auslegung, Speicherberechnung) noch nicht fertig gemeldet hatte, auf dem
-    ''' Thread des Workers weiter: Mono bindet jedes Fenster (auch den Elternplatz ungeparkter Controls) an den Thread, der es
-    ''' anlegte, und ein Invoke oder Hide auf ein Fenster des alten Threads wartete dann ohne Ende (der Lauf stand still).
-    ''' Mit dem Kontext kommt das Ende eines Workers wie im Programm auf diesem Thread an, wenn der Test Nachrichten holt.
+    ''' nach einem Test, dessen BackgroundWorker sein Ende noch nicht gemeldet hatte, auf dem Thread des Workers weiter:
+    ''' Mono bindet jedes Fenster, auch das eine Control, über das der Kontext von Windows Forms Arbeit zurückgibt, an den
+    ''' Thread, der es anlegte. Die Tests danach warteten auf das Ende ihrer Worker, das nie kam, und ein Invoke oder Hide
+    ''' auf ein Fenster des alten Threads wartete ohne Ende (der Lauf stand still). Mit dem Kontext kommt das Ende eines
+    ''' Workers wie im Programm auf diesem Thread an, wenn der Test oder der Lauf Nachrichten holt.
     ''' </summary>
     Private Class Oberflaechenthread
         Inherits Xunit.Sdk.XunitTestFrameworkExecutor
