@@ -36,4 +36,30 @@ Public Class RueckgaengigTest
             End Sub, True)
     End Sub
 
+    ''' <summary>
+    ''' Datei > Neu, während die Zeichnung gezeigt wird: das neue Dach beginnt mit leerem Verlauf (vorher leerte ihn nur
+    ''' setDeaktiv, und Zurück las das Dach des alten Projekts in das neue), Zurück der Leiste ist aus.
+    ''' </summary>
+    <Fact>
+    Public Sub Neu_beginnt_mit_leerem_Verlauf()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
+                menue.menuItemModulAddQuer.PerformClick()
+                Assert.NotEmpty(seite.Roof1.RoofElemente1.ListePVModule)
+                Assert.True(menue.menuItemHistoryBack.Enabled)
+
+                hauptfenster.mIDateiProjektNeu.PerformClick()
+                Assert.Empty(seite.Roof1.RoofElemente1.ListePVModule)
+                Assert.False(menue.menuItemHistoryBack.Enabled)
+                seite.einSchrittZurueck(Nothing, EventArgs.Empty)
+                Assert.Empty(seite.Roof1.RoofElemente1.ListePVModule)
+            End Sub, True)
+    End Sub
+
 End Class

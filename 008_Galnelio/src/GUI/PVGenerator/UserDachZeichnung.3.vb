@@ -74,7 +74,13 @@ Namespace GUI.PVGenerator
         ''' <summary>Die Zeichnung zeigt das gewählte Dach des Projekts, wie das Öffnen eines Projekts es übergibt.</summary>
         Private Sub zeigeGewaehltesDach()
             Dim gewaehltesDach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getDatenDachzeichnung()
-            If gewaehltesDach IsNot Nothing AndAlso gewaehltesDach IsNot Me.DatenDachzeichnung Then Me.DatenDachzeichnung = gewaehltesDach
+            If gewaehltesDach IsNot Nothing AndAlso gewaehltesDach IsNot Me.DatenDachzeichnung Then
+                Me.DatenDachzeichnung = gewaehltesDach
+                ' ein anderes Dach (Datei > Neu, Öffnen) beginnt mit leerem Verlauf, Zurück und Vor der Leiste folgen ihm
+                m_listDatenDachzeichnungVor = New List(Of Galnelio.Dachzeichnung.Data.Verlauf)
+                m_listDatenDachzeichnungZurueck = New List(Of Galnelio.Dachzeichnung.Data.Verlauf)
+                RaiseEvent eventUserDachzeichnungVerlaufHatSichGeaendert(Me, New EventArgs, False, False)
+            End If
         End Sub
 
         Public Sub setDeaktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setDeaktiv
