@@ -62,4 +62,31 @@ Public Class RueckgaengigTest
             End Sub, True)
     End Sub
 
+    ''' <summary>
+    ''' Nach Zurück und Vor halten die Daten des Dachs (DachDaten, aus denen Statik und Stückliste lesen) den
+    ''' eingelesenen Schritt; vorher blieben sie beim Stand vor dem Schritt.
+    ''' </summary>
+    <Fact>
+    Public Sub Dachdaten_folgen_Zurueck_und_Vor()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
+                menue.menuItemModulAddQuer.PerformClick()
+                Dim belegt As Integer = seite.Roof1.RoofElemente1.ListePVModule.Count
+                seite.selectiereAllePVModule()
+                menue.menuItemCut.PerformClick()
+                Assert.Empty(seite.Roof1.DachDaten.ListePVModule)
+
+                seite.einSchrittZurueck(Nothing, EventArgs.Empty)
+                Assert.Equal(belegt, seite.Roof1.DachDaten.ListePVModule.Count)
+                seite.einSchrittVor(Nothing, EventArgs.Empty)
+                Assert.Empty(seite.Roof1.DachDaten.ListePVModule)
+            End Sub, True)
+    End Sub
+
 End Class

@@ -50,8 +50,8 @@ Partial Public Class UserDachZeichnung
 
             Dim verlaufSchrittZurueck As Verlauf = listDatenDachzeichnungVor(listDatenDachzeichnungVor.Count - 1)
             ' Snapshot the current roof data before ladeVerlauf overwrites it, so the state being
-            ' left can be pushed onto the undo list.
-            Dim dachDaten As Galnelio.Dachzeichnung.Data.Dachzeichnung = CType(Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung)
+            ' left can be pushed onto the undo list. Eine Kopie: ladeVerlauf schreibt den geladenen Schritt in DachDaten selbst.
+            Dim dachDaten As Galnelio.Dachzeichnung.Data.Dachzeichnung = CType(Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True).Copy, Galnelio.Dachzeichnung.Data.Dachzeichnung)
             Call ladeVerlauf(verlaufSchrittZurueck)
 
             ' Maximal CMaxZurueckSchritte zulassen, danach den ersten Schritt löschen
@@ -82,7 +82,7 @@ Partial Public Class UserDachZeichnung
 
             ' Undo takes the newest entry, the last one in the list.
             Dim verlaufSchrittZurueck As Verlauf = listDatenDachzeichnungZurueck(listDatenDachzeichnungZurueck.Count - 1)
-            Dim dachDaten As Galnelio.Dachzeichnung.Data.Dachzeichnung = CType(Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True), Galnelio.Dachzeichnung.Data.Dachzeichnung)
+            Dim dachDaten As Galnelio.Dachzeichnung.Data.Dachzeichnung = CType(Roof1.Zeichnung.toDatenDachzeichnung(Roof1.DachDaten, False, True).Copy, Galnelio.Dachzeichnung.Data.Dachzeichnung)
             Call ladeVerlauf(verlaufSchrittZurueck)
             Call DatenDachzeichungVorNeuemArbeitsschrittSpeichernVor(verlaufSchrittZurueck.ArbeitsSchritt, dachDaten)
 

@@ -54,6 +54,8 @@ Partial Class UserDachZeichnung
     ''' <summary>Stellt das Dach so her, wie der Verlaufsschritt es gespeichert hat.</summary>
     Private Sub ladeVerlauf(ByVal p_Verlauf As Galnelio.Dachzeichnung.Data.Verlauf)
         Me.Roof1.importDatenAusDatenDachzeichnung(p_Verlauf.DatenDachzeichnung)
+        ' die Daten des Dachs (DachDaten, aus denen Statik und Stückliste lesen) folgen dem eingelesenen Schritt, wie nach einer geänderten Modulzahl
+        Me.Roof1.Zeichnung.toDatenDachzeichnung(Me.Roof1.DachDaten, False, True)
     End Sub
 
     ''' <summary>Zeichnet das Dach neu, nachdem das Gestellsystem berechnet wurde.</summary>
