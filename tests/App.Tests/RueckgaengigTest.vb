@@ -89,4 +89,30 @@ Public Class RueckgaengigTest
             End Sub, True)
     End Sub
 
+    ''' <summary>
+    ''' Module löschen über die Leiste (der Eintrag, den init_menuLeiste an menuItemModulDeselect_Click hängt; vorher
+    ''' an nichts): das gewählte Modul ist weg, Zurück bringt es wieder.
+    ''' </summary>
+    <Fact>
+    Public Sub Modul_Loeschen_ueber_die_Leiste_und_Zurueck()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
+                menue.menuItemModulAddQuer.PerformClick()
+                Dim belegt As Integer = elemente.ListePVModule.Count
+                elemente.ListePVModule(0).Selected = True
+
+                menue.MenueItemModulbelegungStatusMenueLoeschen.PerformClick()
+                Assert.Equal(belegt - 1, elemente.ListePVModule.Count)
+                seite.einSchrittZurueck(Nothing, EventArgs.Empty)
+                Assert.Equal(belegt, elemente.ListePVModule.Count)
+            End Sub, True)
+    End Sub
+
 End Class

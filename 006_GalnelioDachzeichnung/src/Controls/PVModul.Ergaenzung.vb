@@ -377,7 +377,12 @@ Partial Class PVModul
     Public Sub Focus()
     End Sub
 
-    Public Property isActiveModul As Boolean
+    ''' <summary>Das Modul ist gewählt, wie seine Leser es nehmen (istEinModulSelektiert, GetLastSelectedModulID, DeleteSelectedModulOrAllModul).</summary>
+    Public ReadOnly Property isActiveModul As Boolean
+        Get
+            Return Me.Selected
+        End Get
+    End Property
 
     Public Property pvmodul_name As String
 

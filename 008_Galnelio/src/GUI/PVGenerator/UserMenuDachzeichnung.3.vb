@@ -104,6 +104,12 @@ Partial Public Class UserMenuDachzeichnung
                 AddHandler .Click, AddressOf menuItemModulVerschiebenUnten_Click
             End With
 
+            ' Module löschen: die Seite nimmt vorher den Rückgängig-Schritt (FrmMain.menuDachzeichnungModulDelete, DeleteSelectedModulOrAllModul)
+            With MenueItemModulbelegungStatusMenueLoeschen
+                .Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.ModulLoeschen.gif"))
+                AddHandler .Click, AddressOf menuItemModulDeselect_Click
+            End With
+
             ' Modul zeichnen
             menuItemModulAddLaengs.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Galnelio.Artikel.302.gif"))
             SetToolTipUndStatusMonitorLaengs(True)
