@@ -28,4 +28,20 @@ Public Class BedarfsListeTest
         End Using
     End Sub
 
+    ' Eine Dachzeichnung mit Bedarfsliste (wie "Statik berechnen" sie anlegt) wird kopiert, wie jeder Rückgängig-Schritt
+    ' (Verlauf) sie kopiert: die Schiene der Liste kommt mit; vorher schrieb jeder Eintrag ein Element ohne Namen, und
+    ' die Kopie warf.
+    <Fact>
+    Public Sub Dachzeichnung_MitBedarfsliste_Kopiert()
+        Dim daten As New Data.Dachzeichnung()
+        daten.BedarfsListe = New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
+        daten.BedarfsListe.ListeQuerMontageSchienen.Add(New BedarfslisteItem(1, 2, 2000D))
+
+        Dim kopie As Data.Dachzeichnung = New Data.Verlauf(1, Galnelio.Dachzeichnung.Typ.ArbeitsSchritte.MODUL_LOESCHEN, daten).DatenDachzeichnung
+
+        Assert.Equal(1, kopie.BedarfsListe.ListeQuerMontageSchienen.Count)
+        Assert.Equal(2, kopie.BedarfsListe.ListeQuerMontageSchienen(0).Anzahl)
+        Assert.Equal(2000D, kopie.BedarfsListe.ListeQuerMontageSchienen(0).Verpackungseinheit)
+    End Sub
+
 End Class

@@ -56,7 +56,8 @@ Namespace BedarfsListe
         End Sub
 
         Public Sub WriteXml(writer As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml
-            writer.WriteStartElement("")
+            ' das Element, das BedarfsListe.ReadXml als Eintrag der Liste liest (ohne Namen warf das Schreiben, so jede Kopie des Dachs nach "Statik berechnen")
+            writer.WriteStartElement("Eintrag")
             ' The XmlConvert format written here is the format ReadXml parses back.
             writer.WriteElementString("ID", System.Xml.XmlConvert.ToString(m_ID))
             writer.WriteElementString("Anzahl", System.Xml.XmlConvert.ToString(m_Anzahl))
