@@ -78,15 +78,17 @@ Partial Public Class UserVerbrauch
     End Sub
 
     Private Function getSelectedLastgang() As Lastprofil.Lastprofil_Data
-        ' An imported curve returns the stored data. Otherwise a standard profile is looked up by
-        ' profile and year.
-        If New Galnelio.Controls.ComboBoxItemLanguage(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Lastgang.ToString).Equals(Me.comboLastgangTyp.SelectedComboBoxItemLanguage) Then
+        ' An imported curve (the measured kind the list offers) returns the stored data. Otherwise a
+        ' standard profile is looked up by profile and year.
+        If New Galnelio.Controls.ComboBoxItemLanguage(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Gemessen.ToString).Equals(Me.comboLastgangTyp.SelectedComboBoxItemLanguage) Then
             Return Me.m_Lastgang
         End If
         If Me.comboLastprofile.SelectedItem Is Nothing Then
             Return Nothing
         End If
-        Return ModPVscout.getLastgangAusDB(CType(Me.comboLastprofile.SelectedItem, Lastprofil.Profil), CStr(Me.comboLastgangJahr.SelectedItem))
+        Dim l_Vorlage As Lastprofil.Lastprofil_Data = ModPVscout.getLastgangAusDB(CType(Me.comboLastprofile.SelectedItem, Lastprofil.Profil), CStr(Me.comboLastgangJahr.SelectedItem))
+        ' the template scaled to the yearly consumption, as the project uses it (GetLastprofil)
+        Return If(l_Vorlage Is Nothing, Nothing, l_Vorlage.skalieren(CDbl(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)))
     End Function
 
     Private Function getSelectedProfil() As Lastprofil.Profil

@@ -14,8 +14,12 @@ Partial Public Class UserVerbrauch
         ' (a synthetic profile is the typical kind with the profile kept as its XML text)
         If Me.comboLastgangTyp.Items.Count = 0 Then
             initLastgangTypen()
-            ' the profiles of the load-curve templates (without the template database the list stays empty)
-            If ModPVscout.g_projekt.Lastprofil_Data IsNot Nothing Then initStandardProfile()
+            ' the profiles of the load-curve templates and their data years (without the template database
+            ' the lists stay empty)
+            If ModPVscout.g_projekt.Lastprofil_Data IsNot Nothing Then
+                initStandardProfile()
+                initDatenJahre()
+            End If
         End If
         Dim l_Typ As String = ModPVscout.g_projekt.Lastgangtyp
         If l_Typ = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString() Then l_Typ = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Typisch.ToString()
@@ -202,8 +206,10 @@ Partial Public Class UserVerbrauch
 
     ' Written from its caller (UserVerbrauch.5, after the curve of a new type is shown): the options
     ' of the page (panQuoten) follow the choice between the self-consumption ratio and its value,
-    ' as rdbEigenverbrauchsquote_CheckedChanged sets them.
+    ' as rdbEigenverbrauchsquote_CheckedChanged sets them; the page here has no such options (nothing
+    ' creates panQuoten and its quotas), so there is nothing to adjust.
     Private Sub Optionen_Anpassen()
+        If Me.rdbEigenverbrauchsquote Is Nothing Then Return
         rdbEigenverbrauchsquote_CheckedChanged(Me.rdbEigenverbrauchsquote, EventArgs.Empty)
     End Sub
 

@@ -31,15 +31,18 @@ Partial Public Class UserVerbrauch
         AddHandler Me.buDurchsuchenImport.Click, AddressOf buDurchsuchenImport_Click
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.tbImportLastprofil, Me.buDurchsuchenImport, Me.cbLastgang, Me.cbLastgangVerwenden})
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.tbGesamtverbauchJahr, Me.cbAkkuBeachten, Me.uctrlVerbrauch_Jahr, Me.btnHelp_Vorlage_Lastgang, Me.panDiagrammLastgang})
-        ' the kind of load curve (typical, measured ...) and the standard profile of a typical one, with
-        ' their captions (UserVerbrauch.3 fills them, UserVerbrauch.4/.5 react to a choice)
+        ' the kind of load curve (typical, measured ...), the standard profile of a typical one and the
+        ' year of its data (getSelectedLastgang), with their captions (UserVerbrauch.2/.3 fill them,
+        ' UserVerbrauch.4/.5 react to a choice)
         Me.labLastgangTyp = New Galnelio.Controls.LabelLanguage() With {.Name = "labLastgangTyp", .Text = "Lastgang:", .Location = New System.Drawing.Point(20, 498), .Size = New System.Drawing.Size(120, 23)}
         Me.comboLastgangTyp = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "comboLastgangTyp", .DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList, .Location = New System.Drawing.Point(145, 495), .Size = New System.Drawing.Size(150, 23)}
         Me.labLastprofile = New Galnelio.Controls.LabelLanguage() With {.Name = "labLastprofile", .Text = "Lastprofil:", .Location = New System.Drawing.Point(310, 498), .Size = New System.Drawing.Size(120, 23)}
         Me.comboLastprofile = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "comboLastprofile", .DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList, .Location = New System.Drawing.Point(435, 495), .Size = New System.Drawing.Size(150, 23)}
+        Me.labLastgangJahr = New Galnelio.Controls.LabelLanguage() With {.Name = "labLastgangJahr", .Text = "Jahr:", .Location = New System.Drawing.Point(600, 498), .Size = New System.Drawing.Size(50, 23)}
+        Me.comboLastgangJahr = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "comboLastgangJahr", .DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList, .Location = New System.Drawing.Point(655, 495), .Size = New System.Drawing.Size(65, 23)}
         AddHandler Me.comboLastgangTyp.SelectedIndexChanged, AddressOf comboLastgangTyp_SelectedIndexChanged
         AddHandler Me.comboLastprofile.SelectedIndexChanged, AddressOf comboLastprofile_SelectedIndexChanged
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.labLastgangTyp, Me.comboLastgangTyp, Me.labLastprofile, Me.comboLastprofile})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.labLastgangTyp, Me.comboLastgangTyp, Me.labLastprofile, Me.comboLastprofile, Me.labLastgangJahr, Me.comboLastgangJahr})
         ' the consumption chart in the chart area, under its heading (initalizeUltraChart)
         initalizeUltraChart()
     End Sub

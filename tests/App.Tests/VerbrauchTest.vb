@@ -81,7 +81,7 @@ Public Class VerbrauchTest
         End Using
     End Sub
 
-    Private Shared Function alleKnoepfe(ByVal p_Ctrl As Control) As List(Of Button)
+    Friend Shared Function alleKnoepfe(ByVal p_Ctrl As Control) As List(Of Button)
         Dim l_Liste As New List(Of Button)
         For Each l_Ctrl As Control In p_Ctrl.Controls
             If TypeOf l_Ctrl Is Button Then l_Liste.Add(DirectCast(l_Ctrl, Button))
