@@ -6,9 +6,10 @@ Namespace Galnelio.Auslegung.Kombination
         ' schreibt ihre Kombinationslisten). Gespeichert wird, woraus die Auslegung eine Kombination
         ' aufbaut: je Verschaltung Wechselrichter und Modul (ihre Artikelnummern, beim Lesen aus den
         ' Datenbanken geholt), wie oft sie vorkommt, je Anschlussklemme Module je Strang,
-        ' Stränge und MPP-Tracker, und ihre Kabelstrecken (je Streckenliste Start und Ende, je Strecke
-        ' das Kabel aus der Kabeldatenbank, Länge, Anzahl und Dach). Die Kennwerte (Ertrag,
-        ' Verhältnisse) rechnet die Auslegung neu.
+        ' Stränge, MPP-Tracker, Neigung und Ausrichtung, und ihre Kabelstrecken (je Streckenliste Start
+        ' und Ende, je Strecke das Kabel aus der Kabeldatenbank, Länge, Anzahl und Dach). Die berechnete
+        ' Verschaltung entsteht beim Lesen daraus, wie die Auslegung sie baut (KonvertToVerschaltung);
+        ' der Ausdruck der Auslegung, der DC-Plan und die Stränge des Dachs lesen sie.
 
         Public Sub WriteXml(ByVal p_Writer As System.Xml.XmlWriter)
             For Each kombination As Data In m_listKombinationen
@@ -29,6 +30,8 @@ Namespace Galnelio.Auslegung.Kombination
                                 p_Writer.WriteAttributeString("ModuleProString", klemme.AnzModuleProString.ToString(System.Globalization.CultureInfo.InvariantCulture))
                                 p_Writer.WriteAttributeString("Strings", klemme.AnzStrings.ToString(System.Globalization.CultureInfo.InvariantCulture))
                                 p_Writer.WriteAttributeString("MPPT", klemme.MPPT.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                                p_Writer.WriteAttributeString("Neigung", klemme.Neigung.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                                p_Writer.WriteAttributeString("Ausrichtung", klemme.Ausrichtung.ToString(System.Globalization.CultureInfo.InvariantCulture))
                             End If
                             p_Writer.WriteEndElement()
                         Next
@@ -79,7 +82,7 @@ Namespace Galnelio.Auslegung.Kombination
                     Dim index As Integer = 0
                     For Each kl As System.Xml.Linq.XElement In vElement.Elements("Klemme")
                         klemmen.Add(Nothing, index, CInt(Val(CStr(kl.Attribute("ModuleProString")))), CInt(Val(CStr(kl.Attribute("Strings")))),
-                                    CInt(Val(CStr(kl.Attribute("MPPT")))), Nothing, 0.0, 0.0, v.PVModul)
+                                    CInt(Val(CStr(kl.Attribute("MPPT")))), Nothing, Val(CStr(kl.Attribute("Ausrichtung"))), Val(CStr(kl.Attribute("Neigung"))), v.PVModul)
                         index += 1
                     Next
                     v.setAnschlussklemmen(klemmen)
@@ -97,6 +100,13 @@ Namespace Galnelio.Auslegung.Kombination
                         Next
                         v.Verkabelung.KabelStreckeListeArr.addStreckeliste(liste)
                     Next
+                    If v.Wechselrichter IsNot Nothing AndAlso v.PVModul IsNot Nothing AndAlso klemmen.ArrAnschlussklemmen IsNot Nothing AndAlso klemmen.ArrAnschlussklemmen.Length > 0 Then
+                        Dim berechnet As New Galnelio.Verschaltung(v.PVModul, v.Wechselrichter, Nothing, Nothing, 1D, 100, Nothing, Nothing, Nothing, Nothing,
+                                                                   New Global.Datentypen.Anschlussklemmenliste(klemmen.ArrAnschlussklemmen.Select(Function(k) New Global.Datentypen.Anschlussklemme(k.AnzModuleProString, k.AnzStrings, k.MPPT)).ToArray()))
+                        Dim verkabelung As Galnelio.Auslegung.Verkabelung.Data = v.Verkabelung
+                        v = berechnet.KonvertToVerschaltung(klemmen.ArrAnschlussklemmen(0).Neigung, klemmen.ArrAnschlussklemmen(0).Ausrichtung)
+                        v.Verkabelung = verkabelung
+                    End If
                     kombination.addVerschaltung(v, CInt(Val(CStr(vElement.Element("WieOft")))))
                 Next
                 m_listKombinationen.Add(kombination)
