@@ -13,7 +13,7 @@ Public Class HerstellerStueckliste
     ''' auf eine Dachzeichnung von 6 x 4 m (mit p_Klein 1,8 x 1,1 m) mit 4 Modulen hochkant ("Statik berechnen", Seite
     ''' verlassen, Module verschaltet) und gibt die Stückliste des Projekts, wie die Seite Stückliste sie rechnet.
     ''' </summary>
-    Friend Shared Function StuecklisteAufDach(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, Optional ByVal p_Klein As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
+    Friend Shared Function StuecklisteAufDach(ByVal p_Basis As PVscout.Dachzeichnung.BaseGestellsystem, Optional ByVal p_Klein As Boolean = False, Optional ByVal p_Hochkant As Boolean = True) As Galnelio.Stueckliste.BillOfMaterials
         Using l_Start As New Programmstart(), l_Hauptfenster As New FrmMain()
             Dim l_Dach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
             l_Dach.BaseGestellsystem = p_Basis
@@ -29,7 +29,7 @@ Public Class HerstellerStueckliste
             l_Seite.Roof1.setDaten(l_Dach)
             l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
             l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
-            WarenkorbTest.ZurStueckliste(l_Hauptfenster, l_Seite, l_Dach, If(p_Klein, 0, 50), If(p_Klein, 110, 350))
+            WarenkorbTest.ZurStueckliste(l_Hauptfenster, l_Seite, l_Dach, If(p_Klein, 0, 50), If(p_Klein, 110, 350), p_Hochkant)
             Return ModPVscout.g_projekt.getStuecklisteByID(-1, -1)
         End Using
     End Function

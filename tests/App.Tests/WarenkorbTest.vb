@@ -99,8 +99,8 @@ Public Class WarenkorbTest
     ''' Seite Stückliste, die ihre Liste neu rechnet.
     ''' </summary>
     Friend Shared Function ZurStueckliste(ByVal p_Hauptfenster As FrmMain, ByVal p_Seite As GUI.PVGenerator.UserDachZeichnung, ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung,
-                                          ByVal p_X As Integer, ByVal p_Y As Integer) As GUI.Warenkorb.UserStueckliste
-        p_Seite.Roof1.RoofElemente.AddModulAb(p_X, p_Y, 4, 1, True, -1, True)
+                                          ByVal p_X As Integer, ByVal p_Y As Integer, Optional ByVal p_Hochkant As Boolean = True) As GUI.Warenkorb.UserStueckliste
+        p_Seite.Roof1.RoofElemente.AddModulAb(p_X, p_Y, 4, 1, p_Hochkant, -1, True)
         StatikBerechnenTest.StatikBerechnen(p_Hauptfenster)
         ModPVscout.g_projekt.Daecherliste.Clear()
         ModPVscout.g_projekt.Daecherliste.Add(p_Dach)

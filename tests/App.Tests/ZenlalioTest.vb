@@ -35,6 +35,27 @@ Public Class ZenlalioTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Zenlalio zweilagig, wie sein Bildschirm es baut (Sparrendach): 4 Module quer, "Statik berechnen" legt je Feld zwei
+    ''' waagerechte Grundschienen über den Sparren und an jeder Kreuzung einen Haken; die Stückliste zählt sie (4 Felder je 2).
+    ''' Vorher gab der Bildschirm dem Gestell keine Dachkonstruktion, das Feld setzte keinen Punkt und die Liste 0 Haken.
+    ''' </summary>
+    <Fact>
+    Public Sub Zenlalio_Zweilagig_Stueckliste_mit_Haken()
+        HerstellertabellenTest.MitTabellen(Of PVscout.BaseGestellsystem.Zenlalio, Zenlalio.GUI.UserGestellsystem)("Zenlalio",
+            Sub(b)
+                b.FindForm().Show()
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG
+                Dim l_Liste = HerstellerStueckliste.StuecklisteAufDach(CType(b, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True), False, False)
+                Assert.Equal(8D, l_Liste.Items.Single(Function(i) TypeOf i.Artikel Is Zenlalio.Artikel.Haken).Anzahl)
+            End Sub,
+            Sub()
+                ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp().Clear()
+                ModDatenbankZenlalio.getDatabaseSchieneZenlalio().Clear()
+                ModDatenbankZenlalio.getDatabaseHakenZenlalio().Clear()
+            End Sub)
+    End Sub
+
     ' Zenlalio auf dem Flachdach: das System TRICF duo Süd, wie der GestellsystemManager es für
     ' den Hersteller baut (RenvotroTest), legt sein Gestell; seine Modulfelder teilen die Module dabei in Bereiche
     ' (TRICFduoSuedAufstaenderung.4/.6/.7) und ballastieren sie nach dem Bereich (.3).

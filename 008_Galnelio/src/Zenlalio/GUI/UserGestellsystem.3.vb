@@ -39,6 +39,8 @@ Partial Public Class UserGestellsystem
         ' type, pitch and the trapezoid material and overhang all come from it, and it is not
         ' checked for Nothing.
         Dim altGestellsystem As PVscout.Dachzeichnung.DatenDachzeichnung = DirectCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        ' The rack holds the roof's construction (the two-layer field sets its hooks on the rafters by it).
+        g.Dachkonstruktion = altGestellsystem.DachKonstruktion
         Dim AufstaenderungHoehe As Integer = ModPVscout.getStandardAufstaenderungHoehe()
         Dim VerschatWinkel As Double = 10
         Dim EinlagigWindRichtung As Double = 2
@@ -230,7 +232,7 @@ Partial Public Class UserGestellsystem
 #End Region
     ''' <summary>
     ''' Legt in p_Gestellsystem das Gestell mit den Werten der Oberflaeche an (erzeugeIGestellsystem in dessen Reihenfolge):
-    ''' die Dachneigung ist die Neigung, die Dachkonstruktion haelt das Gestell selbst; die Gebaeudehoehe nimmt die Variante nicht auf.
+    ''' die Dachneigung ist die Neigung, die Dachkonstruktion die des Dachs, die das Gestell haelt; die Gebaeudehoehe nimmt die Variante nicht auf.
     ''' </summary>
     Private Sub create_Gestellsystem(ByVal p_Gestellsystem As PVscout.BaseGestellsystem.Zenlalio, ByVal p_Art As Galnelio.Typ.Gestellsystem, ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_Windlast As Decimal, ByVal p_Schneelast As Decimal, ByVal p_GelaendeKat As Galnelio.Standort.Typ.Gelaendekategorie, ByVal p_WindLastzone As Galnelio.Standort.Typ.Windlastzone, ByVal p_SchneeLastzone As Galnelio.Standort.Typ.Schneelastzone, ByVal p_GelVerfeinerung As Galnelio.Standort.Typ.GelaendekategorieVerfeinerung, ByVal p_Gebaeudehoehe As Decimal, ByVal p_Dachneigung As Decimal, ByVal p_akkuAn As Boolean, ByVal p_Haken As Zenlalio.Artikel.Haken, ByVal p_SchienenArtSo As Zenlalio.Typ.Schienentyp, ByVal p_SchienenArtWo As Zenlalio.Typ.Schienentyp, ByVal p_KlemmSys As Zenlalio.Typ.Klemmsystem, ByVal p_AufstaenderungHoehe As Integer, ByVal p_Winkel As Integer, ByVal p_VerschatWinkel As Double, ByVal p_EinlagigWindRichtung As Double, ByVal p_verstaerkt As Boolean, ByVal p_Materialart As Galnelio.Typ.Materialart, ByVal p_Ueberstand As Double, ByVal p_Staenderdistanz As Double, ByVal p_Dacheindeckung As Galnelio.Typ.Dacheindeckung, ByVal p_Dehnungsfuge As Galnelio.Dachzeichnung.Data.Dehnungsfuge)
         p_Gestellsystem.erzeugeIGestellsystem(p_Art, p_PVModul, p_Windlast, p_Schneelast, p_GelaendeKat, p_WindLastzone, p_SchneeLastzone, p_GelVerfeinerung, p_Dachneigung, p_Gestellsystem.Dachkonstruktion, p_akkuAn, p_Haken, p_SchienenArtSo, p_SchienenArtWo, p_KlemmSys, p_AufstaenderungHoehe, p_Winkel, p_VerschatWinkel, p_EinlagigWindRichtung, p_verstaerkt, p_Materialart, p_Ueberstand, p_Staenderdistanz, p_Dacheindeckung, p_Dehnungsfuge)

@@ -67,9 +67,11 @@ Namespace Zenlalio.Modulfeld
             Return p_Lastberechnung IsNot Nothing
         End Function
 
-        ' The fastening points where the ground rails cross the roof members.
+        ' The fastening points where the ground rails cross the roof members, each one a hook: selected, as the
+        ' drawing's hooks count only selected points (the routine sets them unselected).
         Private Sub setzeBefestigungsmittel()
             GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.DatenZeichnung.BreiteDachkonstruktion_cm)
+            Me.BefestigungsPunkte.ForEach(Sub(p) p.Selected = True)
         End Sub
 
         ' The first step of the layout, before the carrier rails: the ground rails under them with the field's own
