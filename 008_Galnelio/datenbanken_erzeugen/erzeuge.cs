@@ -233,7 +233,7 @@ class Erzeuge
     }
 
     // Zenlalio (ModDatenbankZenlalio, Tabellen CSV_File): die vier Schienentypen, wie erzeugeSchienenTypen
-    // sie baut (Friend-Modul, daher über Reflection gerufen), und "Rigold Z"; je Typ eine Schiene von 4,4 und 6,0 m.
+    // sie baut (Friend-Modul, daher über Reflection gerufen), und "Rigold Z"; je Typ eine Schiene von 4,4 und 6,0 m; die Teile der TRICFbox Süd.
     static void erzeugeZenlalio(string z)
     {
         var modul = typeof(global::Zenlalio.Typ.Schienentyp).Assembly.GetType("ModDatenbankZenlalio");
@@ -254,6 +254,18 @@ class Erzeuge
                 schienen.Add(s);
             }
         Galnelio.Helper.XML.Serialisation<List<global::Zenlalio.Artikel.Schiene>>.startSerialize(z, schienen, XT.CSV_File, false);
+
+        // Die Teile der TRICFbox Süd unter den Nummern, nach denen ihre Stückliste fragt (TRICFBoxSuedAufstaenderung.getStueckliste:
+        // Konsole je Stütze, Konsolenelement, Bautenschutz Alu und Standard, Unterkonstruktion je Feld).
+        var uk = new List<global::Zenlalio.Artikel.Unterkonstruktion>();
+        foreach (var t in new[] { new[] { "5151110", "TRICFbox Konsole" }, new[] { "5151400", "TRICFbox Konsolenelement" }, new[] { "5153210", "TRICFbox Bautenschutz Alu" },
+                                  new[] { "5153211", "TRICFbox Bautenschutz" }, new[] { "5900400", "TRICFbox Unterkonstruktion" } })
+        {
+            var a = Artikel(new global::Zenlalio.Artikel.Unterkonstruktion(), t[0], t[1]);
+            a.Hersteller = "Zenlalio";
+            uk.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::Zenlalio.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.CSV_File, false);
     }
 
     // elmenia (ModDatenbankElmenia): die drei Schienentypen, wie erzeugeSchienenTypen sie baut (die Schienenwahl

@@ -65,4 +65,21 @@ Public Class AufstaenderungFlachdachTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' Zenlalio TRICFbox Süd: die Seite Stückliste führt ihre Konsole 5151110 je Stütze (die Nummern, nach denen ihre Liste
+    ''' fragt, standen in keiner Tabelle; jetzt in Datenbank_Zenlalio_Unterkonstruktion.dat).
+    ''' </summary>
+    <Fact>
+    Public Sub Zenlalio_TRICFbox_Stueckliste_mit_Konsolen()
+        RenvotroTest.MitTabellen("Zenlalio", Sub() ModDatenbankZenlalio.getDatabaseUnterkonstruktionZenlalio().Clear(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Zenlalio)(True, Sub(dialog)
+                                                                                      End Sub,
+                Sub(hauptfenster, seite, dach)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    Assert.True(dach.BedarfsListe.AnzahlAufstaenderungsStuetzen_St > 0)
+                    Assert.Equal(dach.BedarfsListe.AnzahlAufstaenderungsStuetzen_St.ToString(), zeilen("5151110").SubItems(4).Text)
+                End Sub))
+    End Sub
+
 End Class
