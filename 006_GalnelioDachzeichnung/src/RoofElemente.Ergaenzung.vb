@@ -2803,9 +2803,13 @@ Partial Public Class RoofElemente
         End If
     End Sub
 
-    ''' <summary>Aendert den Massstab um den Faktor: 1 / ScaleFactor stellt 1:1 her.</summary>
+    ''' <summary>
+    ''' Aendert den Massstab um den Faktor: 1 / ScaleFactor stellt 1:1 her; das Bild wird im neuen Massstab neu gemalt
+    ''' (ZeichneDach), ein Invalidate allein liess das alte Bild stehen, neben dem die Klicks die Module verfehlten.
+    ''' </summary>
     Public Sub zoomen(ByVal p_Faktor As Single)
         Me.SetScale(Me.ScaleFactor * p_Faktor)
+        Me.ZeichneDach(Nothing)
     End Sub
 
     ''' <summary>Das oberste sichtbare Element der Liste, dessen Flaeche den Punkt (Pixel) enthaelt.</summary>

@@ -1,0 +1,50 @@
+Imports System.Drawing
+Imports Xunit
+
+''' <summary>
+''' "Zoom −" der Leiste der Dachzeichnung auf einem Pultdach von 9 m x 6 m mit einem Feld von 4 x 2 Modulen: das Bild der
+''' Zeichnung (Zeichenebene) wird im neuen Maßstab neu gemalt, die Module stehen dort, wo die Klicks sie suchen (vorher
+''' änderte zoomen nur den Maßstab, das Bild blieb im alten stehen).
+''' </summary>
+Public Class ZoomTest
+
+    <Fact>
+    Public Sub ZoomMinus_MaltDasBildImNeuenMassstab()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.Size = New Size(1260, 990)
+                hauptfenster.Show()
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                generator.setAktiv()
+                generator.rbpPultdach.Checked = True
+                generator.NumericUpDownDachlaenge.Value = 9
+                generator.NumericUpDownDachbreite.Value = 6
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                System.Windows.Forms.Application.DoEvents()
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                dach.AddModulAb(0, 600, 4, 2, True)
+                dach.Neuzeichnen()
+                Dim letztes As Galnelio.Dachzeichnung.Controls.PVModul = dach.ListePVModule.OrderBy(Function(m) m.Right + m.Bottom).Last()
+                Dim rechtsVorher As Integer = letztes.Right
+
+                seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single().menuItemZoomMinus.PerformClick()
+                Assert.Equal(0.8F, dach.ScaleFactor, 3)
+                Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
+                Dim bild As Bitmap = DirectCast(dach.Zeichenebene.Image, Bitmap)
+                ' das Modul in seiner neuen Mitte, rechts daneben (wo es vorher lag) kein Modul mehr
+                Assert.True(letztes.Right < rechtsVorher - 50)
+                Assert.Equal(Color.DarkBlue.ToArgb(), bild.GetPixel(letztes.Left + letztes.Width \ 2 + versatz.X, letztes.Top + letztes.Height \ 2 + versatz.Y).ToArgb())
+                Assert.NotEqual(Color.DarkBlue.ToArgb(), bild.GetPixel(letztes.Right + 20 + versatz.X, letztes.Top + letztes.Height \ 2 + versatz.Y).ToArgb())
+            End Using
+        End Using
+    End Sub
+
+End Class
