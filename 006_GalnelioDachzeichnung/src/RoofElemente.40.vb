@@ -46,10 +46,8 @@ Partial Public Class RoofElemente
                         istVerdeckt = True
                     End If
 
-                    ' Transform works on the clone, so the stored shadow region keeps its own
-                    ' coordinates for the next paint.
+                    ' The clone is cut, so the stored shadow region stays as it is for the next paint.
                     Dim schattenRegion As Region = m_arrSchatten(i).SchattenRegion.Clone()
-                    schattenRegion.Transform(GetTransformationsMatrix())
 
                     Dim farbe As Color
                     If IstFesteFarbskala Then
@@ -60,19 +58,33 @@ Partial Public Class RoofElemente
                         farbe = GetSchattenFarbe(m_arrSchatten(i).SolarElevation, m_arrSchatten(0).SolarElevation, m_arrSchatten(m_arrSchatten.Count - 1).SolarElevation)
                     End If
 
-                    ' Cuts the shadow to the roof outline before any obstacles are removed.
-                    schattenRegion.Intersect(dachRegion)
+                    ' Cuts the shadow to the roof outline before any obstacles are removed. libgdiplus holds a shadow as a
+                    ' raster and refuses one of more than 262144 bytes: turned into the drawing's pixels after a zoom step,
+                    ' a shadow reaching far beyond the roof failed, dropping the later shadows, or ended the program in
+                    ' GdipCombineRegionRegion. So the cut is made in cm at a scale that fits (as in GetRegionOutOfRoof),
+                    ' and its rectangles are filled in pixels.
+                    Dim dachSkaliert As Region = dachRegion.Clone()
+                    Dim massstab As Single = AufRasterSkalieren(schattenRegion, dachSkaliert)
+                    schattenRegion.Intersect(dachSkaliert)
 
                     If istVerdeckt Then
                         ' Obstacle regions are taken out only for covered shadows; the others
                         ' are drawn over the obstacles.
                         For Each objektRegion As Region In getAllIShady_Region2D_cm()
-                            objektRegion.Transform(GetTransformationsMatrix())
+                            objektRegion.Transform(New Matrix(massstab, 0, 0, massstab, 0, 0))
                             schattenRegion.Exclude(objektRegion)
                         Next
                     End If
 
-                    p_Graphic.FillRegion(New SolidBrush(farbe), schattenRegion)
+                    Dim rechtecke As RectangleF() = schattenRegion.GetRegionScans(New Matrix())
+                    If rechtecke.Length > 0 Then
+                        Using pfad As New GraphicsPath(), matrix As Matrix = GetTransformationsMatrix()
+                            pfad.AddRectangles(rechtecke)
+                            matrix.Scale(1 / massstab, 1 / massstab)
+                            pfad.Transform(matrix)
+                            p_Graphic.FillPath(New SolidBrush(farbe), pfad)
+                        End Using
+                    End If
                 Next
 
                 ' Modules are framed only inside the shadow branch, so with no shadows none

@@ -1600,7 +1600,7 @@ Partial Public Class RoofElemente
 
     ''' <summary>
     ''' Die Dachfläche, mit der DrawSchatten die Schatten beschneidet: das Vieleck der Eckpunkte der Dachdaten in cm von
-    ''' links unten (wie die Schatten), in die Zeichnung übertragen wie die Schatten vor dem Schnitt; Nothing ohne Dach.
+    ''' links unten (wie die Schatten, geschnitten wird in cm); Nothing ohne Dach.
     ''' </summary>
     Public Function getDachRegion_cm() As Object
         If Me.parentRoof Is Nothing OrElse Me.parentRoof.DatenZeichnung Is Nothing Then Return Nothing
@@ -1608,9 +1608,7 @@ Partial Public Class RoofElemente
         If ecken_m Is Nothing OrElse ecken_m.Length < 3 Then Return Nothing
         Dim pfad As New Drawing2D.GraphicsPath()
         pfad.AddPolygon(ecken_m.Select(Function(p) New PointF(p.X * 100.0F, p.Y * 100.0F)).ToArray())
-        Dim dach As New Region(pfad)
-        dach.Transform(GetTransformationsMatrix())
-        Return dach
+        Return New Region(pfad)
     End Function
 
 

@@ -352,7 +352,7 @@ Partial Public Class RoofElemente
     Private Shared Function AufRasterSkalieren(ByVal p_Region1 As Region, ByVal p_Region2 As Region) As Single
         Using bild As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bild), m As New Matrix()
             Dim bounds As RectangleF = RectangleF.Union(p_Region1.GetBounds(g), p_Region2.GetBounds(g))
-            Dim scale As Single = CSng(Math.Min(1.0, Math.Sqrt(2000000.0 / Math.Max(1.0, bounds.Right * bounds.Bottom))))
+            Dim scale As Single = CSng(Math.Min(1.0, Math.Sqrt(2000000.0 / Math.Max(1.0, (bounds.Right - Math.Min(0, bounds.Left)) * (bounds.Bottom - Math.Min(0, bounds.Top))))))
             m.Scale(scale, scale)
             p_Region1.Transform(m)
             p_Region2.Transform(m)

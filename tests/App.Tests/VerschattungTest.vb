@@ -270,4 +270,37 @@ Public Class VerschattungTest
             End Sub, True)
     End Sub
 
+    ''' <summary>
+    ''' Der Jahresschatten nach zwei Schritten "Zoom +" der Leiste (1,5625 Pixel je cm) auf dem Dach von 8 m x 5 m mit Kamin:
+    ''' DrawSchatten malt jeden Schatten in seiner Farbe (libgdiplus verweigerte die weit über das Dach reichenden Schatten in den
+    ''' Pixeln der Zeichnung, "Maximum size for region is 262144", und das Programm endete).
+    ''' </summary>
+    <Fact>
+    Public Sub Jahresschatten_NachZoomschritten_InAllenFarbenGezeichnet()
+        VerschattungTest.MitKaminDach(
+            Sub(hauptfenster, seite)
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
+                menue.menuItemZoomPlus.PerformClick()
+                menue.menuItemZoomPlus.PerformClick()
+                menue.menuItemJahresschatten.PerformClick()
+
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Dim schatten As List(Of Galnelio.Dachzeichnung.Data.Shadow) = elemente.getSchatten()
+                Dim farben As New HashSet(Of Integer)(schatten.Select(Function(s) elemente.GetSchattenFarbe(s.SolarElevation, schatten(0).SolarElevation, schatten(schatten.Count - 1).SolarElevation).ToArgb()))
+                Dim gemalt As New HashSet(Of Integer)
+                Using bild As New Bitmap(1600, 1100)
+                    Using grafik As Graphics = Graphics.FromImage(bild)
+                        elemente.DrawSchatten(grafik, seite.Roof1.SchattenIndex)
+                    End Using
+                    For x As Integer = 0 To bild.Width - 1 Step 2
+                        For y As Integer = 0 To bild.Height - 1 Step 2
+                            If farben.Contains(bild.GetPixel(x, y).ToArgb()) Then gemalt.Add(bild.GetPixel(x, y).ToArgb())
+                        Next
+                    Next
+                End Using
+                Assert.Equal(1.5625F, elemente.ScaleFactor, 3)
+                Assert.Equal(farben.Count, gemalt.Count)
+            End Sub, True)
+    End Sub
+
 End Class
