@@ -100,6 +100,9 @@ Public Class PVscoutBerechneStueckliste
                 Else
                     PVModul = New Galnelio.Artikel.PVModul
                 End If
+                ' Der Preis ist der der Datenbank (Angebotsdaten), wie bei den Wechselrichterzeilen, nicht der beim Belegen kopierte.
+                Dim lModulAusDB As Galnelio.Artikel.PVModul = ModPVscout.getPVModulAusDB(PVModul.Artikelnummer)
+                If lModulAusDB IsNot Nothing Then PVModul.Preis = lModulAusDB.Preis
 
 
                 If Dach.ListeModulfelder IsNot Nothing Then
@@ -149,6 +152,9 @@ Public Class PVscoutBerechneStueckliste
                 Else
                     PVModul = New Galnelio.Artikel.PVModul
                 End If
+                ' Der Preis ist der der Datenbank (Angebotsdaten), wie bei den Wechselrichterzeilen, nicht der beim Belegen kopierte.
+                Dim lModulAusDB As Galnelio.Artikel.PVModul = ModPVscout.getPVModulAusDB(PVModul.Artikelnummer)
+                If lModulAusDB IsNot Nothing Then PVModul.Preis = lModulAusDB.Preis
 
 
                 If Dach.ListeModulfelder IsNot Nothing Then
