@@ -68,7 +68,7 @@ Partial Class FrmKreditkonditionen
             txbZinsbindung.TextUnit = ""
             txbZinsbindung.WidthDescription = 0
             txbZinsbindung.WidthUnit = 0
-            txbZinsbindung.Maske = Galnelio.Globals.Enums.Maske.ZahlOhneNachkommaStellen
+            txbZinsbindung.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2
             txbZinsbindung.Value = 100D
             txbZinsbindung.ValueAlignRight = True
             txbZinsbindung.ValueOnly = True

@@ -86,9 +86,9 @@ Partial Public Class FrmKreditkonditionen
         lTextBox2.DescriptionText = ""
         lTextBox2.UnitText = ""
         lTextBox2.UnitWidth = 0
-        lTextBox2.DecimalPlaces = 0
-        ' Amounts are entered as whole numbers, and the arrows step by 100.
-        lTextBox2.Maske = Enums.Maske.ZahlOhneNachkommaStellen
+        lTextBox2.DecimalPlaces = 2
+        ' The nominal rate keeps two decimals (4.30 %); a whole-number mask rounded it.
+        lTextBox2.Maske = Enums.Maske.ZahlNachStellen2
         lTextBox2.Increment = 100
 
         lLabel1.BackColor = Color.Transparent

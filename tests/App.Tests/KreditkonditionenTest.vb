@@ -134,4 +134,69 @@ Public Class KreditkonditionenTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Kredite verwalten auf der Finanzierungsseite: der Editor behält die Nachkommastellen des Zinssatzes (die
+    ''' mitgelieferten 4,30 / 4,60 % ohne Änderung, getippte 3,5 %; die Zeile rundete auf ganze Zahlen, 4 / 5 / 4), und der Kreditplan rechnet mit ihm.
+    ''' </summary>
+    <Fact>
+    Public Sub KreditkonditionBehaeltZinsMitNachkommastellen()
+        Dim l_AltCfg As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "c13_" & Guid.NewGuid().ToString("N")))
+        Try
+            Dim l_Repo As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            Do Until IO.Directory.Exists(IO.Path.Combine(l_Repo.FullName, "008_Galnelio"))
+                l_Repo = l_Repo.Parent
+            Loop
+            IO.Directory.CreateDirectory(ModPfadangaben.getPfadWirtschaftlichkeitDaten())
+            IO.File.Copy(IO.Path.Combine(l_Repo.FullName, "008_Galnelio", "data", "Finanzierung"),
+                         IO.Path.Combine(ModPfadangaben.getPfadWirtschaftlichkeitDaten(), "Bank.conv"))
+            Using l_Start As New Programmstart()
+                ' wie KreditzeileWaehltMitgelieferteKondition: 10 kWp, 15.000 EUR, ein Kredit über 10.000 EUR
+                Dim l_Wirt As New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+                l_Wirt.WirtProjektdaten = New Projektdaten With {.Anlagentyp = Typ.Anlagentyp.AufGebaeude, .Anlagengroesse = 10D, .SpezJahresertrag = 950,
+                                                                 .InbetriebnahmeJahr = 2013, .InbetriebnahmeMonat = 1, .Nutzungsdauer = 20,
+                                                                 .EinspeiseverguetungManuell = 0.17D, .EinspeiseverguetungManuellCombo = 20}
+                Dim l_Finanzierung As New Finanzierung
+                l_Finanzierung.Investitionskosten.Berechnungsart = BerechnungInvestitionskosten.Pauschal
+                l_Finanzierung.Investitionskosten.GesamtsummePauschal = 15000D
+                Dim l_Eigene As New Kreditkondition("Annuitätendarlehen", 100D, Typ.Tilgungsart.Annuitaet, Typ.Tilgungsfrequenz.Jaehrlich, False, 0D, "Hausbank",
+                                                    New List(Of Variante) From {New Variante("10 Jahre", 10, 0, 10, 5D)})
+                l_Finanzierung.KreditListe = New List(Of Kredit) From {New Kredit(10000D, l_Eigene, 0, 0)}
+                l_Wirt.WirtFinanzierung = l_Finanzierung
+                l_Wirt.WirtBetriebskosten = New Betriebskosten With {.Betrieskostenart = BetriebskostenAngabe.Pauschal, .PauschalKosten = 1D}
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.WirtProjekt = l_Wirt
+                ModPVscout.g_projekt.Anwenderdaten = New Galnelio.Kontakt.Anwenderdaten With {.Land = "DE"}
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.ShowUserCtrl("Wirtschaftlichkeit", False)
+                    Dim l_Seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsFinanzierung)
+                    ' Der Editor zeigt KfW 270 (4,30 / 4,60 / 4,80 %): in der dritten Zeile wird 3,5 getippt, dann OK.
+                    Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                        AddHandler l_Antwort.Tick, Sub()
+                                                       For Each l_Editor As FrmKreditkonditionen In System.Windows.Forms.Application.OpenForms.OfType(Of FrmKreditkonditionen).ToList()
+                                                           l_Antwort.Stop()
+                                                           DirectCast(l_Editor.Panel1.Controls(22), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text = (3.5D).ToString()
+                                                           klicke(l_Editor, "buFrmBaseOk")
+                                                       Next
+                                                   End Sub
+                        l_Antwort.Start()
+                        l_Seite.buKrediteVerwalten.PerformClick()
+                    End Using
+                    DirectCast(l_Seite.PanelKredite.Controls("ComboKreditFinanzierung1"), Galnelio.Controls.ComboBox).SelectedIndex = 0
+                    DirectCast(l_Seite.PanelKredite.Controls("ComboVarianteFinanzierung1"), Galnelio.Controls.ComboBox).SelectedIndex = 0
+                    l_Seite.SaveMe()
+                    Assert.Equal({4.3D, 4.6D, 3.5D}, ModPVscout.g_projekt.WirtProjekt.WirtFinanzierung.KreditListe(0).Kreditkondition.VariantenListe.Select(Function(v) v.Nominalzins))
+                    hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
+                    Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)
+                    ' der Kreditplan rechnet mit dem Zins der gewählten Variante, 5 Jahre zu 4,30 % (CalcCreditAnnuity: Variant.Interest)
+                    Assert.Equal(4.3D, l_Analyse.pnlTabelle.Project.Financing(0).Variant.Interest)
+                End Using
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltCfg)
+        End Try
+    End Sub
+
 End Class
