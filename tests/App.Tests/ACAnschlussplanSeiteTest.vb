@@ -69,4 +69,47 @@ Public Class ACAnschlussplanSeiteTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Ein Projekt mit AC-Anschlussplan, gespeichert und gelesen, wie OpenProject es liest und die Seiten neu lädt
+    ''' (reloadMainFrame): die Seite zeigt den gelesenen Plan, eine Zeile je Wechselrichter mit ihrer Kabellänge, und das
+    ''' Fehlerprotokoll nennt sie nicht (vorher brach die Zeilenfüllung an den gleich benannten Steuerelementen einer Zeile
+    ''' ab, InvalidCast aus dem spät gebundenen Aufruf, und ließ die Seite gesperrt).
+    ''' </summary>
+    <Fact>
+    Public Sub AC_Anschlussplan_nach_dem_Oeffnen()
+        Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "ACPlan_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Dim protokoll As New IO.StringWriter()
+        Dim konsole As IO.TextWriter = Console.Out
+        Try
+            VerkabelungTest.planeBisVerkabelung(False,
+                Sub(hauptfenster As FrmMain)
+                    hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
+                    Dim seite As GUI.ACAnschlussplan.UserACAnschlussplan = AuslegungStartenTest.finde(Of GUI.ACAnschlussplan.UserACAnschlussplan)(hauptfenster)
+                    ModPVscout.g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem(0).Kabellaenge = 25D
+                    Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                    ModPVscout.g_projekt = New Projekt()
+                    Galnelio.Helper.XML.Serialisation(Of Projekt).startDeSerialize(datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.verschluesselt, False)
+                    ' das Fehlerprotokoll (Galnelio.Log.Log schreibt auf die Konsole)
+                    Console.SetOut(protokoll)
+                    ' Fragen, die eine Seite beim Neuladen stellt, werden geschlossen (ProjektOeffnenMaskeTest).
+                    Using antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                        AddHandler antwort.Tick, Sub()
+                                                     For Each form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+                                                         If form.Modal Then form.Close()
+                                                     Next
+                                                 End Sub
+                        antwort.Start()
+                        hauptfenster.reloadMainFrame()
+                    End Using
+                    Console.SetOut(konsole)
+                    Assert.Equal(ModPVscout.g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count, seite.lvWechselrichter.Items.Count)
+                    Assert.Equal("25", seite.lvWechselrichter.Items(0).SubItems(5).Text)
+                End Sub)
+        Finally
+            Console.SetOut(konsole)
+            IO.File.Delete(datei)
+        End Try
+        Assert.DoesNotContain("UserACAnschlussplan", protokoll.ToString())
+    End Sub
+
 End Class

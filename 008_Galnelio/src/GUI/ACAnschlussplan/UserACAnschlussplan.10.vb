@@ -90,7 +90,7 @@ Partial Public Class UserACAnschlussplan
                 listviewsender = DirectCast(Listview_Ordnungsstufen.Items.Item(working_row).SubItems(8), System.Windows.Forms.ListViewItem.ListViewSubItem)
             End If
         Next
-        Dim zeile As Integer = CInt(Replace(DirectCast(sender, Galnelio.Controls.ComboBox).Name, "", ""))
+        Dim zeile As Integer = CInt(Replace(DirectCast(sender, Galnelio.Controls.ComboBox).Name, "comboSicherungStufeAbWR", ""))
 
         RaiseEvent SicherungStufe_AbWR_Changed(Me, zeile, CType(DirectCast(sender, Galnelio.Controls.ComboBox).SelectedEnumValue, Ordnungsstufe), listviewsender)
 
@@ -109,14 +109,14 @@ Partial Public Class UserACAnschlussplan
                 listviewsender = DirectCast(Listview_Ordnungsstufen.Items.Item(working_row).SubItems(9), System.Windows.Forms.ListViewItem.ListViewSubItem)
             End If
         Next
-        Dim zeile As Integer = CInt(Replace(DirectCast(sender, Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass).Name, "", ""))
+        Dim zeile As Integer = CInt(Replace(DirectCast(sender, Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass).Name, "comboSicherungArtAbWR", ""))
 
         ' This is the fallback when no Sicherungstyp name equals the selected text.
         Dim working_string As Sicherungstyp = Sicherungstyp.SCHMELZSICHERUNG
 
         ' The match compares enum names as strings, so only a selected value whose ToString equals
         ' a Sicherungstyp name is taken over.
-        For Each wert As Sicherungstyp In DirectCast(System.Enum.GetValues(GetType(Sicherungstyp)), Sicherungstyp())
+        For Each wert As Sicherungstyp In Galnelio.Typ.bieteAlleSicherungstypen()
             If wert.ToString() = DirectCast(sender, Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass).SelectedEnumValue.ToString() Then
                 working_string = wert
                 Exit For

@@ -131,6 +131,13 @@ Partial Public Class UserACAnschlussplan
         fillComboboxSicherungsArten(Me.comboArtAnschlusskastenDC, Sicherungstyp.SCHMELZSICHERUNG)
         fillComboboxSicherungsStufen(Me.comboAnschlussSpeicher)
         fillComboboxSicherungsArten(Me.comboAbsicherungSpeicher, Sicherungstyp.SCHMELZSICHERUNG)
+        ' Sicherungen ab Unterverteilung und Hauptverteilung (schreibeWerteAufGui wählt in ihnen die Werte des Plans)
+        fillComboboxSicherungsArten(Me.cbUVTrennschalterTyp, Sicherungstyp.SCHMELZSICHERUNG)
+        fillComboboxSicherungsStufen(Me.cbUVTrennschalter)
+        fillComboboxSicherungsArten(Me.cbUVUeberstromschutzTyp, Sicherungstyp.SCHMELZSICHERUNG)
+        fillComboboxSicherungsStufen(Me.cbUVUeberstromschutz)
+        fillComboboxSicherungsArten(Me.cbHVUeberstromschutzTyp, Sicherungstyp.SCHMELZSICHERUNG)
+        fillComboboxSicherungsStufen(Me.cbHVUeberstromschutz)
 
         m_lookSchreibeWerte = False
 

@@ -104,11 +104,11 @@ Namespace GUI.ACAnschlussplan
                     cbL1 = New Galnelio.Controls.CheckBox
                     cbL2 = New Galnelio.Controls.CheckBox
                     cbL3 = New Galnelio.Controls.CheckBox
-                    ' Every embedded control of a row is named with the same inverter ID. The
-                    ' GetEmbeddedControl lookups below find controls by this name.
-                    cbL1.Name = "" & wrItem.ID.ToString
-                    cbL2.Name = "" & wrItem.ID.ToString
-                    cbL3.Name = "" & wrItem.ID.ToString
+                    ' Each embedded control of a row is named by its kind and the inverter ID (one name for
+                    ' all found the first phase box for every GetEmbeddedControl lookup below).
+                    cbL1.Name = NameCbField_AAnschlussL1 & wrItem.ID.ToString
+                    cbL2.Name = NameCbField_AAnschlussL2 & wrItem.ID.ToString
+                    cbL3.Name = NameCbField_AAnschlussL3 & wrItem.ID.ToString
                     AddHandler cbL1.CheckedChanged, AddressOf ControlNameCbL_CheckedChanged
                     AddHandler cbL2.CheckedChanged, AddressOf ControlNameCbL_CheckedChanged
                     AddHandler cbL3.CheckedChanged, AddressOf ControlNameCbL_CheckedChanged
@@ -239,7 +239,7 @@ Namespace GUI.ACAnschlussplan
                     tbLaenge = New Galnelio.Controls.TextBoxMaskedLanguage
                     tbLaenge.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
                     tbLaenge.Maske = Galnelio.Globals.Enums.Maske.ZahlNachStellen2MitTausendertrennzeichen
-                    tbLaenge.Name = "" & wrItem.ID.ToString
+                    tbLaenge.Name = "tbKabellaengeAbWR" & wrItem.ID.ToString
                     tbLaenge.MaxLength = 12
                     tbLaenge.SelectAllOnFocus = True
                     ' Negative cable lengths are rejected by the minimum of 0.
@@ -256,7 +256,7 @@ Namespace GUI.ACAnschlussplan
                     ' Kabelquerschnitt ab Wechselrichter
                     lvi.SubItems.Add(wrItem.Kabelquerschnitt.ToString(""))
                     cbQuerschnitt = New Galnelio.Controls.ComboBox
-                    cbQuerschnitt.Name = "" & wrItem.ID.ToString
+                    cbQuerschnitt.Name = "comboKabelquerschnittAbWR" & wrItem.ID.ToString
                     cbQuerschnitt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
                     ' Each step is read from a Decimal array and converted to Single before it is
                     ' formatted. Comparisons with the item's cross-section happen on that text.
@@ -295,7 +295,7 @@ Namespace GUI.ACAnschlussplan
                     ' Sicherungsstufe
                     lvi.SubItems.Add("")
                     cbStufe = New Galnelio.Controls.ComboBox
-                    cbStufe.Name = "" & wrItem.ID.ToString
+                    cbStufe.Name = "comboSicherungStufeAbWR" & wrItem.ID.ToString
                     cbStufe.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
                     For Each stufe As Decimal In CType(Galnelio.Elektrotechnik.Konstanten.Sicherungsstufen, Decimal())
                         cbStufe.Items.Add(stufe)
@@ -335,10 +335,10 @@ Namespace GUI.ACAnschlussplan
                     ' Sicherungsart
                     lvi.SubItems.Add("")
                     cbArt = New Galnelio.Controls.ComboBoxLanguageSelfTranslatedClass
-                    cbArt.Name = "" & wrItem.ID.ToString
+                    cbArt.Name = "comboSicherungArtAbWR" & wrItem.ID.ToString
                     cbArt.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-                    ' The entries are the enum member names, in the order GetValues returns them.
-                    For Each typ As Sicherungstyp In CType([Enum].GetValues(GetType(Sicherungstyp)), Sicherungstyp())
+                    ' The entries are the fuse types' names, in the order bieteAlleSicherungstypen gives them.
+                    For Each typ As Sicherungstyp In Galnelio.Typ.bieteAlleSicherungstypen()
                         cbArt.Items.Add(typ.ToString())
                     Next
                     AddHandler cbArt.SelectedIndexChanged, AddressOf comboSicherungArtWR_SelectedIndexChanged
@@ -374,7 +374,7 @@ Namespace GUI.ACAnschlussplan
                     If CDbl(nudAnzahlUnterverteilungen.Text) >= 1 Then
                         lvi.SubItems.Add("")
                         cbUV = New Galnelio.Controls.ComboBox
-                        cbUV.Name = "" & wrItem.ID.ToString
+                        cbUV.Name = "comboUnterverteilungAbWR" & wrItem.ID.ToString
                         cbUV.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
                         For nr As Integer = 1 To CInt(nudAnzahlUnterverteilungen.Text)
                             cbUV.Items.Add(Replace(Translate(""), "", nr.ToString()))

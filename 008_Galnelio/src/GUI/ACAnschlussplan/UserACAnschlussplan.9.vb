@@ -21,7 +21,7 @@ Partial Public Class UserACAnschlussplan
         ' cell it covers.
         Dim emCtrl As Galnelio.Controls.ListView.EmbeddedControl = Me.ListViewUnterverteilungen.GetEmbeddedControl(DirectCast(sender, Galnelio.Controls.ComboBox).Name)
         emCtrl.ItemToWriteText.Text = DirectCast(sender, Galnelio.Controls.ComboBox).SelectedItem.ToString() & ""
-        unterverteilungID = CInt(DirectCast(sender, Galnelio.Controls.ComboBox).Name.Replace("", ""))
+        unterverteilungID = CInt(DirectCast(sender, Galnelio.Controls.ComboBox).Name.Replace("comboUnterverteilungAbWR", ""))
         ' The list row is found by matching its top edge to the cell's top edge. The loop does not
         ' stop early, so the last match wins. If no row matches, Nothing is passed on.
         For index As Integer = 0 To Me.ListViewUnterverteilungen.Items.Count - 1

@@ -236,9 +236,9 @@ Partial Public Class UserACAnschlussplan
 #Region "Zustand der Seite"
     ' Vorsilben der Namen der Phasen-Kästchen je Zeile (Name = Vorsilbe & Wechselrichter-ID, wie
     ' schreibeWerteAufGui sie vergibt).
-    Private Const NameCbField_AAnschlussL1 As String = ""
-    Private Const NameCbField_AAnschlussL2 As String = ""
-    Private Const NameCbField_AAnschlussL3 As String = ""
+    Private Const NameCbField_AAnschlussL1 As String = "cbAnschlussL1_"
+    Private Const NameCbField_AAnschlussL2 As String = "cbAnschlussL2_"
+    Private Const NameCbField_AAnschlussL3 As String = "cbAnschlussL3_"
 
     ''' <summary>True, solange die Seite die aktive ist (setAktiv bis setDeaktiv).</summary>
     Public Property Active As Boolean
