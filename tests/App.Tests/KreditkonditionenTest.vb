@@ -190,8 +190,9 @@ Public Class KreditkonditionenTest
                     Assert.Equal({4.3D, 4.6D, 3.5D}, ModPVscout.g_projekt.WirtProjekt.WirtFinanzierung.KreditListe(0).Kreditkondition.VariantenListe.Select(Function(v) v.Nominalzins))
                     hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
                     Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)
-                    ' der Kreditplan rechnet mit dem Zins der gewählten Variante, 5 Jahre zu 4,30 % (CalcCreditAnnuity: Variant.Interest)
-                    Assert.Equal(4.3D, l_Analyse.pnlTabelle.Project.Financing(0).Variant.Interest)
+                    ' der Kreditplan rechnet mit der gewählten Variante, 5 Jahre zu 4,30 %, vierteljährlich: 4 * 10.000 * q / (1 - (1 + q)^-20),
+                    ' q = 0,043 / 4: 2.233,39 EUR im ersten Jahr (mit 4 %: 2.216,61)
+                    Assert.Equal(2233.39D, Decimal.Round(l_Analyse.pnlTabelle.Project.CreditPayment(0, 1), 2))
                 End Using
             End Using
         Finally
