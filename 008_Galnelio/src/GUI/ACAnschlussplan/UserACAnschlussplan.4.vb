@@ -89,6 +89,8 @@ Namespace GUI.ACAnschlussplan
                 ' Clears the previous rows before new ones are built. Every row's embedded
                 ' controls are later looked up by name, and each name is the inverter ID.
                 loescheListView()
+                ' die Spalten, in denen die Zeilen stehen (nichts rief createListeWechselrichterColumns: die Liste zeigte keine Zeile)
+                createListeWechselrichterColumns()
 
                 ' Eine Zeile je Wechselrichter
                 For i As Integer = 0 To p_Anschlussplan.m_arrACAnschlussplanWechselrichterItem.Count - 1
