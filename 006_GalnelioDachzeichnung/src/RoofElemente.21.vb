@@ -136,9 +136,11 @@ Partial Public Class RoofElemente
 
                 For Each sch As Galnelio.Dachzeichnung.Controls.Rail In ListeSchienen
                     r_datenDachzeichnung.ListeSchienen.Add(New Data.Rail(sch, p_minX_mm, p_maxY_mm))
-                    ' Count - 1 addresses the rail just added. Typ and module field IDs are set
+                    ' Count - 1 addresses the rail just added. Typ, kind (ArtDerSchiene, which the
+                    ' parts lists count by) and module field IDs are set
                     ' there after construction.
                     r_datenDachzeichnung.ListeSchienen(r_datenDachzeichnung.ListeSchienen.Count - 1).typ = sch.typ
+                    r_datenDachzeichnung.ListeSchienen(r_datenDachzeichnung.ListeSchienen.Count - 1).ArtDerSchiene = sch.ArtDerSchiene
                     r_datenDachzeichnung.ListeSchienen(r_datenDachzeichnung.ListeSchienen.Count - 1).ModulfeldIDList = sch.modulfeldIDList
                 Next
             End If

@@ -104,7 +104,9 @@ Public Class AluGridTest
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
                 Dim daten As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar
                 IO.Directory.CreateDirectory(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
-                IO.File.Copy(daten & "Datenbank_Calnovia_Unterkonstruktion.dat", ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar() & "Datenbank_Calnovia_Unterkonstruktion.dat")
+                For Each name In {"Datenbank_Calnovia_Unterkonstruktion.dat", "Datenbank_Calnovia_Schiene.dat"}
+                    IO.File.Copy(daten & name, ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar() & name)
+                Next
                 ModDatenbankCalnovia.resetDatenbanken()
                 Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
                 Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(daten, module_, Galnelio.Helper.XML.enumSerialisationType.XmlVerschluesselt, False)
@@ -163,7 +165,7 @@ Public Class AluGridTest
                         l_Modul.IstVerschaltet = True
                     Next
                     hauptfenster.ShowUserCtrl("Stueckliste", False)
-                    Dim zeilen = CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
+                    Dim zeilen = CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().GroupBy(Function(z) z.SubItems(1).Text).ToDictionary(Function(g) g.Key, Function(g) g.First())
                     Assert.Equal(dach.BedarfsListe.AnzahlMittelklemmen_St.ToString(), zeilen("AG-MA10").SubItems(4).Text)
                 End Using
             Finally

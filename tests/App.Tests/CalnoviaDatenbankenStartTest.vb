@@ -2,7 +2,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Die mitgelieferten Calnovia-Tabellen im Anwenderdatenordner: der Start liest sie (DatenbankenEinlesen) und kommt
-''' durch; Schienen liefert Calnovia keine mit (ihre Feldnamen sind keine XML-Namen, das Lesen lief ohne Ende).
+''' durch, auch die Schienen (ihre Feldnamen waren keine XML-Namen, das Lesen lief ohne Ende; die Schiene schreibt und
+''' liest sie nun unter den Namen ihrer Konstanten).
 ''' </summary>
 Public Class CalnoviaDatenbankenStartTest
 
@@ -12,7 +13,7 @@ Public Class CalnoviaDatenbankenStartTest
             Sub()
                 Assert.Single(ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp())
                 Assert.Single(ModDatenbankCalnovia.getDatabaseHakenCalnovia())
-                Assert.Empty(ModDatenbankCalnovia.getDatabaseSchieneCalnovia())
+                Assert.Equal(6000.0, ModDatenbankCalnovia.getDatabaseSchieneCalnovia("41337").SchienenLaenge_mm)
             End Sub)
     End Sub
 

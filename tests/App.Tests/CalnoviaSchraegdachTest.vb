@@ -4,7 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' Calnovia auf dem Pultdach, wie auf dem Bildschirm: im Schritt "Dachhaken" Calnovia und sein Typ gewählt und OK,
 ''' Füllen aus dem Kontextmenü der Dachzeichnung, "Statik berechnen"; mit den mitgelieferten Calnovia-Tabellen
-''' (Schienentyp SOLO, Haken ECO S 135) in einem eigenen Anwenderdatenordner.
+''' (Schienentyp SOLO, Schienen, Klemmen, Haken ECO S 135, Unterkonstruktion) in einem eigenen Anwenderdatenordner.
 ''' </summary>
 Public Class CalnoviaSchraegdachTest
 
@@ -15,7 +15,7 @@ Public Class CalnoviaSchraegdachTest
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
             Dim daten As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar
             IO.Directory.CreateDirectory(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
-            For Each name In {"Datenbank_Calnovia_Schienentyp.dat", "Datenbank_Calnovia_Haken.dat", "Datenbank_Calnovia_Unterkonstruktion.dat"}
+            For Each name In {"Datenbank_Calnovia_Schienentyp.dat", "Datenbank_Calnovia_Haken.dat", "Datenbank_Calnovia_Unterkonstruktion.dat", "Datenbank_Calnovia_Schiene.dat", "Datenbank_Calnovia_Klemme.dat"}
                 IO.File.Copy(daten & name, ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar() & name)
             Next
             ModDatenbankCalnovia.resetDatenbanken()
@@ -83,6 +83,49 @@ Public Class CalnoviaSchraegdachTest
                 Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
                 Assert.Equal(gesetzt.ToString(), zeilen("616.030").SubItems(4).Text)
             End Sub))
+    End Sub
+
+    Private Shared Sub StuecklisteAufDemPultdach(ByVal p_Typ As PVscout.Gestellsystem.Gestellsystemtyp, ByVal p_Pruefe As Action(Of PVscout.Dachzeichnung.DatenDachzeichnung, Dictionary(Of String, Windows.Forms.ListViewItem)))
+        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = p_Typ,
+            Sub(hauptfenster, seite, dach)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                p_Pruefe(dach, HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach))
+            End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' Calnovia zweilagig, Seite Stückliste: die Liste bleibt (der Verbinder des Grundträgers, SoloVerbinder, und die
+    ''' Endkappe V1KASS0106U04 fehlten in der Unterkonstruktion; die NullReference nahm die ganze Liste), mit den
+    ''' Modulen, den Endklemmen je Grundschiene der Datenkopie, einer Endkappe je Schienenkreuzung und den Schienen.
+    ''' </summary>
+    <Fact>
+    Public Sub Zweilagig_Stueckliste_mit_Klemmen_und_Endkappen()
+        StuecklisteAufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG,
+            Sub(dach, zeilen)
+                Assert.Equal(dach.ListePVModule.Count.ToString(), zeilen("PV-GM-400M").SubItems(4).Text)
+                Assert.Equal((2 * dach.getGrundTraegerSchienen().Count).ToString(), zeilen("Endklemme Alu").SubItems(4).Text)
+                Assert.Equal(dach.BedarfsListe.AnzahlDerSchnittpunkteDerSchienen.ToString(), zeilen("V1KASS0106U04").SubItems(4).Text)
+                Assert.True(zeilen.ContainsKey("41336") OrElse zeilen.ContainsKey("41337"))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Calnovia einlagig, Seite Stückliste: die Datenkopie des Dachs trägt die Art der gezeichneten Schienen
+    ''' (Modulträger), so zählt die Liste ihre Klemmen (zwei Endklemmen je Schiene) und schneidet ihre Schienen aus den
+    ''' mitgelieferten SOLO-Schienen (vorher nur der Haken).
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_Stueckliste_mit_Klemmen_und_Schienen()
+        StuecklisteAufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
+            Sub(dach, zeilen)
+                Dim traeger As Integer = dach.getModulTraegerSchienen().Count
+                Assert.True(traeger > 0)
+                Assert.Equal((2 * traeger).ToString(), zeilen("Endklemme Alu").SubItems(4).Text)
+                Assert.True(zeilen.ContainsKey("41336") OrElse zeilen.ContainsKey("41337"))
+                Assert.True(zeilen.ContainsKey("616.030"))
+            End Sub)
     End Sub
 
 End Class

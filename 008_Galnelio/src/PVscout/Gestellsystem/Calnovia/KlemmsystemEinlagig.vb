@@ -418,13 +418,15 @@ Namespace PVscout.Gestellsystem.Calnovia
 
             Dim Anzahl_klemmen As Integer = 0
             Dim Anzahl_Schienen As Integer = 0
-            ' Only carrying and roof rails count. Each adds 2 to Anzahl_Schienen and adds
+            ' Only carrying and roof rails count, and the module carrier rails (Querschiene) the field
+            ' lays. Each adds 2 to Anzahl_Schienen and adds
             ' floor(rail length / module width) - 1 middle clamps, one per joint between modules
             ' that fit end to end. Example: a 10.5 m rail with 1000 mm modules adds floor(10.5) -
             ' 1 = 9. Module gaps are not part of this division.
             For Each rail As Galnelio.Dachzeichnung.Data.Rail In dz.ListeSchienen
                 If rail.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Tragschiene OrElse _
-                    rail.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Dachschiene Then
+                    rail.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Dachschiene OrElse _
+                    rail.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Querschiene Then
                     Anzahl_Schienen += 2
                     Anzahl_klemmen = CInt(Anzahl_klemmen + (Math.Floor(rail.SchienenLaenge_m / (dz.PVModul.Breite_mm / 1000)) - 1))
                 End If
