@@ -80,13 +80,13 @@ Namespace Calnovia.Artikel
                     ' Reads the nested element's children into this same object, not into a new
                     ' one.
                     Me.ReadXml(p_reader)
-                Case c_XML_ELEMENT_SET
+                Case Xml.XmlConvert.EncodeLocalName("?5046")
                     m_istEinSet = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString, False)
-                Case c_XML_ELEMENT_STANGE
+                Case Xml.XmlConvert.EncodeLocalName("?940")
                     m_IstStange = Galnelio.Helper.XML.XMLStringToBoolean(p_reader.ReadElementString, False)
-                Case c_XML_ELEMENT_LAENGE
+                Case Xml.XmlConvert.EncodeLocalName("?962")
                     m_SchienenLaenge_mm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString, 0)
-                Case c_XML_ELEMENT_SCHIENENTYP
+                Case Xml.XmlConvert.EncodeLocalName("?1000")
                     ' A new instance replaces any earlier Schienentyp and reads its own element.
                     m_Schienentyp = New Typ.Schienentyp
                     m_Schienentyp.ReadXml(p_reader)
@@ -104,14 +104,14 @@ Namespace Calnovia.Artikel
             MyBase.WriteXml(writer)
             ' XmlConvert writes culture-invariant text, so a length of 1500.5 is stored as
             ' "1500.5", not "1500,5", on a German system.
-            writer.WriteElementString(c_XML_ELEMENT_SET, Xml.XmlConvert.ToString(m_istEinSet))
+            writer.WriteElementString(Xml.XmlConvert.EncodeLocalName("?5046"), Xml.XmlConvert.ToString(m_istEinSet))
 
-            writer.WriteElementString(c_XML_ELEMENT_STANGE, Xml.XmlConvert.ToString(m_IstStange))
-            writer.WriteElementString(c_XML_ELEMENT_LAENGE, Xml.XmlConvert.ToString(m_SchienenLaenge_mm))
+            writer.WriteElementString(Xml.XmlConvert.EncodeLocalName("?940"), Xml.XmlConvert.ToString(m_IstStange))
+            writer.WriteElementString(Xml.XmlConvert.EncodeLocalName("?962"), Xml.XmlConvert.ToString(m_SchienenLaenge_mm))
             ' Without a Schienentyp the element is omitted, and reading such a file leaves
             ' Schienentyp as Nothing.
             If Me.Schienentyp Is Nothing = False Then
-                writer.WriteStartElement(c_XML_ELEMENT_SCHIENENTYP)
+                writer.WriteStartElement(Xml.XmlConvert.EncodeLocalName("?1000"))
                 m_Schienentyp.WriteXml(writer)
                 writer.WriteEndElement()
             End If
