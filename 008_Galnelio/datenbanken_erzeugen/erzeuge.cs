@@ -404,6 +404,8 @@ class Erzeuge
         foreach (var v in new[] { new[] { "SoloVerbinder", "Schienenverbinder Solo" }, new[] { "4.133345", "Schienenverbinder AluGrid" },
                                   new[] { "V1KASS0106U04", "Endkappe Kreuzung" }, new[] { "399360", "Endkappe Solo" } })
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = v[0], Bezeichnung = v[1] });
+        // Jedes Teil mit Hersteller und Text (Beschreibung1), die die Stückliste in ihren Spalten zeigt (nur mit Bezeichnung blieben sie leer).
+        foreach (var u in uk) { Artikel(u, u.Artikelnummer, u.Bezeichnung); u.Hersteller = "Calnovia"; }
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
     }
 

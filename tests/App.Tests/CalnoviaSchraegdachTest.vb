@@ -98,14 +98,15 @@ Public Class CalnoviaSchraegdachTest
     ''' <summary>
     ''' Calnovia zweilagig, Seite Stückliste: die Liste bleibt (der Verbinder des Grundträgers, SoloVerbinder, und die
     ''' Endkappe V1KASS0106U04 fehlten in der Unterkonstruktion; die NullReference nahm die ganze Liste), mit den
-    ''' Modulen, den Endklemmen je Grundschiene der Datenkopie, einer Endkappe je Schienenkreuzung und den Schienen.
+    ''' Modulen, den Endklemmen je Modulträgerschiene der oberen Lage (vorher je Grundschiene der unteren Lage, an der
+    ''' keine Modulklemme sitzt), einer Endkappe je Schienenkreuzung und den Schienen.
     ''' </summary>
     <Fact>
     Public Sub Zweilagig_Stueckliste_mit_Klemmen_und_Endkappen()
         StuecklisteAufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG,
             Sub(dach, zeilen)
                 Assert.Equal(dach.ListePVModule.Count.ToString(), zeilen("PV-GM-400M").SubItems(4).Text)
-                Assert.Equal((2 * dach.getGrundTraegerSchienen().Count).ToString(), zeilen("Endklemme Alu").SubItems(4).Text)
+                Assert.Equal((2 * dach.getModulTraegerSchienen().Count).ToString(), zeilen("Endklemme Alu").SubItems(4).Text)
                 Assert.Equal(dach.BedarfsListe.AnzahlDerSchnittpunkteDerSchienen.ToString(), zeilen("V1KASS0106U04").SubItems(4).Text)
                 Assert.True(zeilen.ContainsKey("41336") OrElse zeilen.ContainsKey("41337"))
             End Sub)
@@ -114,7 +115,8 @@ Public Class CalnoviaSchraegdachTest
     ''' <summary>
     ''' Calnovia einlagig, Seite Stückliste: die Datenkopie des Dachs trägt die Art der gezeichneten Schienen
     ''' (Modulträger), so zählt die Liste ihre Klemmen (zwei Endklemmen je Schiene) und schneidet ihre Schienen aus den
-    ''' mitgelieferten SOLO-Schienen (vorher nur der Haken).
+    ''' mitgelieferten SOLO-Schienen (vorher nur der Haken); der Schienenverbinder mit Hersteller und Text (die Zeile
+    ''' war ohne beide).
     ''' </summary>
     <Fact>
     Public Sub Einlagig_Stueckliste_mit_Klemmen_und_Schienen()
@@ -125,6 +127,8 @@ Public Class CalnoviaSchraegdachTest
                 Assert.Equal((2 * traeger).ToString(), zeilen("Endklemme Alu").SubItems(4).Text)
                 Assert.True(zeilen.ContainsKey("41336") OrElse zeilen.ContainsKey("41337"))
                 Assert.True(zeilen.ContainsKey("616.030"))
+                Assert.Equal("Calnovia", zeilen("SoloVerbinder").SubItems(2).Text)
+                Assert.Equal("Schienenverbinder Solo", zeilen("SoloVerbinder").SubItems(3).Text)
             End Sub)
     End Sub
 

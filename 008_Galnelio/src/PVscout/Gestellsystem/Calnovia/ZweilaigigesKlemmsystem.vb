@@ -451,7 +451,8 @@ Namespace PVscout.Gestellsystem.Calnovia
 
             REM Klemmen berechnen
             Dim AnzahlMittelklemmen As Integer = 0
-            ' Only rails of kind 0 or 1 count. Each gets two end clamps plus floor(length / module
+            ' Only the module carrier rails of the upper layer count (OBERSCHIENE, as the field lays them; kinds 0
+            ' and 1 are the ground rails under them). Each gets two end clamps plus floor(length / module
             ' width) − 1 middle clamps. For example, 5.2 m with 1000 mm modules gives 5 − 1 = 4.
             Dim AnzahlEndklemmen As Integer = 0
 
@@ -460,7 +461,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             For Each schiene As Galnelio.Dachzeichnung.Data.Rail In _
                 From schiene1 As Galnelio.Dachzeichnung.Data.Rail _
                     In DatenDachzeichnung.ListeSchienen _
-                    Where schiene1.ArtDerSchiene = 0 OrElse schiene1.ArtDerSchiene = 1
+                    Where schiene1.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.OBERSCHIENE
 
                 'Endklemmen
                 AnzahlEndklemmen += 2
