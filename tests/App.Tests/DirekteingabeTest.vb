@@ -42,6 +42,8 @@ Public Class DirekteingabeTest
             Using l_Hauptfenster As New FrmMain()
                 ModPVscout.g_dlgMain = l_Hauptfenster
                 l_Hauptfenster.initialisieren()
+                ' gezeigt wie im Programm: Mono behält die Auswahl einer Liste erst, wenn sie ihr Fenster hat
+                l_Hauptfenster.Show()
                 l_Hauptfenster.ShowUserCtrl("Stueckliste", False)
                 l_Hauptfenster.ShowUserCtrl("StuecklisteEingabe", False)
                 Dim l_Seite As GUI.Warenkorb.UserManuelleBearbeitung = CType(l_Hauptfenster.AktivesModul, GUI.Warenkorb.UserManuelleBearbeitung)
@@ -117,6 +119,8 @@ Public Class DirekteingabeTest
             GetType(GUI.Warenkorb.UserStueckliste).GetMethod("schreibeWerteAufGui", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(Galnelio.Stueckliste.BillOfMaterials)}, Nothing).Invoke(l_Seite, {l_Liste})
             Dim l_Nummer As String = Nothing
             AddHandler l_Seite.AddArtikelHinzufuegen, Sub(s, n, g, a, f, v) l_Nummer = n
+            ' die Seite mit ihrem Fenster, wie der Anwender die Zeile wählt (ohne Fenster behält Mono keine Auswahl)
+            l_Seite.CreateControl()
             l_Seite.lvListe.Items(1).Selected = True
             bestaetige(Of FrmArtikelAnzahlAendern)(Sub(f) f.tbArtikelanzahl.TextKeyValue = "6",
                                                    Sub() GetType(GUI.Warenkorb.UserManuelleBearbeitung).GetMethod("cmArtikelAnzahlAendern_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Seite, {l_Seite, EventArgs.Empty}))

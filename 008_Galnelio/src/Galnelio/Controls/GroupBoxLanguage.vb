@@ -58,8 +58,8 @@ Public Class GroupBoxLanguage
 
         tmp_string_format.Alignment = StringAlignment.Near
 
-        tmp_grafic = Me.CreateGraphics()
-
+        ' The heading is drawn into a bitmap only: a Graphics of the box itself (CreateGraphics) made its window before the
+        ' box lay on its page, and Mono then kept that window outside the page (not drawn, not clickable).
         'Bitmap erzeugen
         tmp_bitmap = New Bitmap(header.Width, header.Height)
 
