@@ -452,10 +452,12 @@ Public Class UserWirtschaftlichkeitsAnalyse
     ''' </remarks>
     Private Sub setzteTableFinancPlan()
         ' Table views show panScroller and diagram views hide it. Its only role is to widen the
-        ' scroll area of the group box for wide tables.
+        ' scroll area of the group box for wide tables. The diagram is hidden, as the diagram views
+        ' hide the table: under Mono the page's first showing stacked the diagram's window over the table.
         panScroller.Visible = True
         pnlTabelle.Visible = True
         pnlUebersucht.Visible = False
+        pnlDiagram.Visible = False
         pnlTabelle.BringToFront()
         pnlTabelle.TableType = Galnelio.Wirtschaftlichkeit.Controls.TableType.financePlan
     End Sub
@@ -470,6 +472,7 @@ Public Class UserWirtschaftlichkeitsAnalyse
         panScroller.Visible = True
         pnlTabelle.Visible = True
         pnlUebersucht.Visible = False
+        pnlDiagram.Visible = False
         pnlTabelle.BringToFront()
         pnlTabelle.TableType = Galnelio.Wirtschaftlichkeit.Controls.TableType.LiquidityPlan
     End Sub
@@ -484,6 +487,7 @@ Public Class UserWirtschaftlichkeitsAnalyse
         panScroller.Visible = True
         pnlTabelle.Visible = True
         pnlUebersucht.Visible = False
+        pnlDiagram.Visible = False
         pnlTabelle.BringToFront()
         pnlTabelle.TableType = Galnelio.Wirtschaftlichkeit.Controls.TableType.ResultPlan
     End Sub
