@@ -737,11 +737,14 @@ End Namespace
 
 Namespace Galnelio.Controls
 
-    ''' <summary>Ob ein Control beim Speichern seine Werte aus der Oberfläche übernimmt: jedes, das neu laden kann.</summary>
+    ''' <summary>
+    ''' Ob ein Control beim Speichern seine Werte aus der Oberfläche übernimmt: die Seite, die gezeigt wird; die
+    ''' übrigen haben ihre Werte beim Verlassen (setDeaktiv) abgegeben und ihre Felder geleert.
+    ''' </summary>
     Public Module IReloadableAufrufe
         <System.Runtime.CompilerServices.Extension>
         Public Function InitControlsFromGUI(ByVal p_Control As IReloadable) As Boolean
-            Return p_Control IsNot Nothing
+            Return TypeOf p_Control Is System.Windows.Forms.Control AndAlso DirectCast(p_Control, System.Windows.Forms.Control).Visible
         End Function
     End Module
 

@@ -69,8 +69,8 @@ Partial Public Class UserStandort
         m_Ortstyp = p_kompletteStandortID
     End Sub
 
-    ' Written from its callers (setDeaktiv): the screen's values are stored in the project, the
-    ' manual load entry as SaveMe hands it on.
+    ' Written from its callers (setDeaktiv, SaveMe): the screen's values are stored in the project, the
+    ' manual load entry and both loads with LasteingabeChanged.
     Private Sub speichern()
         saveGK()
         If ModPVscout.g_projekt IsNot Nothing AndAlso ModPVscout.g_projekt.Standort IsNot Nothing Then

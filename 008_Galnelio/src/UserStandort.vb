@@ -73,9 +73,10 @@ Partial Public Class UserStandort
         raiseBenutzerHNN()
         suppressRaiseNextChanged = False
 
-        ' Raised after the HNN step, so listeners get the manual-entry switch and both loads after that
-        ' step has run, wind before snow as the event declares them. Each is read with 0.0 as the argument.
-        RaiseEvent LasteingabeChanged(Me, cbx_manuelleLasteingabe.Checked, txtWindlastzone.getValueAsDouble(0.0), txtSchneelastzone.getValueAsDouble(0.0))
+        ' The screen's values go into the project as leaving the page stores them (speichern: coordinates, then
+        ' LasteingabeChanged), after the HNN step, so listeners get the manual-entry switch and both loads after
+        ' that step has run.
+        speichern()
 
         m_raiseBenutzerHnn = False
 
