@@ -57,14 +57,18 @@ Partial Public Class Projekt
         Return ProjektdateiNameMitPfad
     End Function
 
+    ''' <summary>Der Name des Projekts (setName); bis er gesetzt ist, die Projektdatei mit Pfad.</summary>
     Public ReadOnly Property Name() As String
         Get
-            Return ProjektdateiNameMitPfad
+            If String.IsNullOrEmpty(m_Name) Then Return ProjektdateiNameMitPfad
+            Return m_Name
         End Get
     End Property
 
+    Private m_Name As String
+
     Public Sub setName(ByVal p_Name As String)
-        ProjektdateiNameMitPfad = p_Name
+        m_Name = p_Name
     End Sub
 
 #End Region

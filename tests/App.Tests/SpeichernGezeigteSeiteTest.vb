@@ -28,7 +28,7 @@ Public Class SpeichernGezeigteSeiteTest
     ''' <summary>
     ''' Die Wirtschaftlichkeitsseite gezeigt und zur Übersicht verlassen (setDeaktiv leert ihre Kredite), dann gespeichert: kein
     ''' Fehler im Protokoll (vorher speicherte die zuletzt gezeigte Seite, die speichern kann: eine NullReferenceException aus
-    ''' ihrem SaveMe).
+    ''' ihrem SaveMe), und die Datei steht, wo sie gewählt ist (vorher setzte das Verlassen, setName, den Dateinamen ohne Pfad).
     ''' </summary>
     <Fact>
     Public Sub Verlassene_Wirtschaftlichkeitsseite_speichert_ohne_Fehler()
@@ -64,6 +64,7 @@ Public Class SpeichernGezeigteSeiteTest
                     GetType(FrmMain).GetMethod("mIDateiProjektSpeichern_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Hauptfenster, {l_Hauptfenster, EventArgs.Empty})
                     Console.SetOut(l_Konsole)
                 End Using
+                Assert.True(IO.File.Exists(l_Datei))
                 Dim l_Gelesen As Projekt = Nothing
                 Serialisation(Of Projekt).startDeSerialize(l_Datei, l_Gelesen, enumSerialisationType.verschluesselt, False)
                 Return l_Gelesen
