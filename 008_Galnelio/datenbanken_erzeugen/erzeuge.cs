@@ -461,6 +461,20 @@ class Erzeuge
         var haken = Artikel(new global::Calnovia.Artikel.Haken(), global::Calnovia.Artikel.Artikelnummern.EcoS135, "ECO S 135");
         haken.Hersteller = "Calnovia";
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Haken>>.startSerialize(z, new List<global::Calnovia.Artikel.Haken> { haken }, XT.XML, false);
+
+        // Die Aufständerung (Aufstaenderung.getStueckliste) nennt je Stütze die gewählte Stütze (die Seite wählt aus dieser
+        // Tabelle; die Nummer ist die, die ihre Liste nennt, FLUKE_TERMINATOR_KP_STEALTH) und die Schrauben M8_35_Alu und M8_35.
+        var stuetze = Artikel(new global::Calnovia.Artikel.Stuetze(), PVscout.Artikel.ArtikelSchluesselAufstaenderung.FLUKE_TERMINATOR_KP_STEALTH, "Stütze Aufständerung");
+        stuetze.Hersteller = "Calnovia";
+        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Stuetze>>.startSerialize(z, new List<global::Calnovia.Artikel.Stuetze> { stuetze }, XT.XML, false);
+        var schrauben = new List<global::Calnovia.Artikel.Schraube>();
+        foreach (var v in new[] { new[] { PVscout.Artikel.ArtikelSchluesselAufstaenderung.M8_35_Alu, "Schraube M8x35 Alu" }, new[] { PVscout.Artikel.ArtikelSchluesselAufstaenderung.M8_35, "Schraube M8x35" } })
+        {
+            var a = Artikel(new global::Calnovia.Artikel.Schraube(), v[0], v[1]);
+            a.Hersteller = "Calnovia";
+            schrauben.Add(a);
+        }
+        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
     }
 
     // Kennwerte bei STC; Temperaturkoeffizienten aus typischen Anteilen: Uoc -0,27 %/K, Isc +0,05 %/K, Umpp -0,37 %/K, Impp +0,04 %/K, Pmpp -0,34 %/K.

@@ -167,6 +167,9 @@ Partial Class UserGestellsystemCalnovia
             End If
 
             Me.initDachhaken()
+            ' Die Stützen der Aufständerung (alle der Calnovia-Tabelle); ohne Wahl die erste.
+            Me.initStuetzen(Nothing, True)
+            If Me.cmbStuetze.SelectedIndex = -1 AndAlso Me.cmbStuetze.Items.Count > 0 Then Me.cmbStuetze.SelectedIndex = 0
 
             ' With no default hook, the first entry without an article number is chosen, but only
             ' when nothing is selected yet.

@@ -82,4 +82,30 @@ Public Class AufstaenderungFlachdachTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' Calnovia Aufständerung mit den mitgelieferten Calnovia-Tabellen: die Seite Stückliste führt je Stütze, die das Feld legt
+    ''' (Querschiene), die gewählte Stütze, ihre Schrauben M8 und ihr Befestigungsmittel (die Liste suchte die Stützen unter den
+    ''' Grundschienen, fand keine und zählte die Endklemmen an den Stützen), und je Modulträgerschiene der Reihe
+    ''' (SchieneOberSolarmodul) zwei Endklemmen.
+    ''' </summary>
+    <Fact>
+    Public Sub Calnovia_Stueckliste_mit_Stuetzen()
+        CalnoviaSchraegdachTest.MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(True,
+            Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_AUFSTAENDERUNG,
+            Sub(hauptfenster, seite, dach)
+                Assert.IsType(Of PVscout.Gestellsystem.Calnovia.Aufstaenderung)(dach.Gestellsystem)
+                RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                Dim schienen = seite.Roof1.RoofElemente1.ListeSchienen
+                Dim stuetzen As Integer = schienen.FindAll(Function(s) s.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Querschiene).Count
+                Dim traeger As Integer = schienen.FindAll(Function(s) s.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.SchieneOberSolarmodul).Count
+                Assert.True(stuetzen > 0)
+                Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                Assert.Equal(stuetzen.ToString(), zeilen("FLUKE_TERMINATOR_KP_STEALTH").SubItems(4).Text)
+                Assert.Equal(stuetzen.ToString(), zeilen("M8_35").SubItems(4).Text)
+                Assert.Equal(stuetzen.ToString(), zeilen("M8_35_Alu").SubItems(4).Text)
+                Assert.Equal(stuetzen.ToString(), zeilen("616.030").SubItems(4).Text)
+                Assert.Equal((2 * traeger).ToString(), zeilen("Endklemme Alu").SubItems(4).Text)
+            End Sub))
+    End Sub
+
 End Class

@@ -15,7 +15,8 @@ Public Class CalnoviaSchraegdachTest
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", ordner)
             Dim daten As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar
             IO.Directory.CreateDirectory(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar())
-            For Each name In {"Datenbank_Calnovia_Schienentyp.dat", "Datenbank_Calnovia_Haken.dat", "Datenbank_Calnovia_Unterkonstruktion.dat", "Datenbank_Calnovia_Schiene.dat", "Datenbank_Calnovia_Klemme.dat"}
+            For Each name In {"Datenbank_Calnovia_Schienentyp.dat", "Datenbank_Calnovia_Haken.dat", "Datenbank_Calnovia_Unterkonstruktion.dat", "Datenbank_Calnovia_Schiene.dat", "Datenbank_Calnovia_Klemme.dat",
+                             "Datenbank_Calnovia_Stuetze.dat", "Datenbank_Calnovia_Schraube.dat"}
                 IO.File.Copy(daten & name, ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar() & name)
             Next
             ModDatenbankCalnovia.resetDatenbanken()

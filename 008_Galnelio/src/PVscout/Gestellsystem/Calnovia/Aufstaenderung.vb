@@ -234,8 +234,9 @@ Namespace PVscout.Gestellsystem.Calnovia
       Dim l_Liste = MyBase.getStueckliste(p_Dachzeichung)
       Dim l_Dachzeichnung = CType(p_Dachzeichung, Galnelio.Dachzeichnung.Data.Dachzeichnung)
 
+      ' The field lays each row's module carrier rails as SchieneOberSolarmodul (setzteQuerschienen), its stands as Querschiene.
       For Each l_Schiene As Galnelio.Dachzeichnung.Data.Rail In l_Dachzeichnung.ListeSchienen
-        If l_Schiene.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.OBERSCHIENE OrElse
+        If l_Schiene.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.SchieneOberSolarmodul OrElse
            l_Schiene.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.MODULRAHMENTEILER Then
 
           ' Middle clamps per upper rail or frame divider are the modules that fit along the rail
@@ -272,25 +273,26 @@ Namespace PVscout.Gestellsystem.Calnovia
 
       End If
 
-      ' Each ground support rail gets one support, the screws from getAnzahlSchrauben(1) and its
-      ' fastener.
-      For Each l_Schiene As Galnelio.Dachzeichnung.Data.Rail In l_Dachzeichnung.getGrundTraegerSchienen
-        l_Liste.Add(New BillOfMaterialsItem(-1, Decimal.One, Decimal.One, Stuetze, l_Dachzeichnung.ID))
+      ' Each stand the field lays (Querschiene, erzeugeBodenschienenFrei) gets one support, the screws from
+      ' getAnzahlSchrauben and its fastener, each as one row for all stands.
+      Dim l_AnzahlStuetzen As Integer = l_Dachzeichnung.ListeSchienen.FindAll(Function(s) s.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Querschiene).Count
+      If l_AnzahlStuetzen > 0 Then
+        l_Liste.Add(New BillOfMaterialsItem(-1, l_AnzahlStuetzen, Decimal.One, Stuetze, l_Dachzeichnung.ID))
 
         ' zusätzliche Befestigungsmittel hinzufügen.
-        l_Liste.Add(New BillOfMaterialsItem(-1, getAnzahlSchrauben(1), Decimal.One, ModDatenbankCalnovia.getDatabaseSchraubenCalnovia(Artikel.M8_35_Alu), l_Dachzeichnung.ID))
-        l_Liste.Add(New BillOfMaterialsItem(-1, getAnzahlSchrauben(1), Decimal.One, ModDatenbankCalnovia.getDatabaseSchraubenCalnovia(Artikel.M8_35), l_Dachzeichnung.ID))
+        l_Liste.Add(New BillOfMaterialsItem(-1, getAnzahlSchrauben(l_AnzahlStuetzen), Decimal.One, ModDatenbankCalnovia.getDatabaseSchraubenCalnovia(Artikel.M8_35_Alu), l_Dachzeichnung.ID))
+        l_Liste.Add(New BillOfMaterialsItem(-1, getAnzahlSchrauben(l_AnzahlStuetzen), Decimal.One, ModDatenbankCalnovia.getDatabaseSchraubenCalnovia(Artikel.M8_35), l_Dachzeichnung.ID))
         Dim l_Anzahl As Object = 1
         If Stuetze IsNot Nothing AndAlso Befestigungsmittel IsNot Nothing Then
           If Stuetze.Artikelnummer = Artikel.FLUKE_TERMINATOR_KP_STEALTH _
           AndAlso Befestigungsmittel.Artikelnummer = Artikel.SHEETMETAL_TERMINATOR_KP Then
 
-            ' This support and fastener pairing needs two fasteners per rail instead of one.
+            ' This support and fastener pairing needs two fasteners per stand instead of one.
             l_Anzahl = 2
           End If
         End If
-        l_Liste.Add(New BillOfMaterialsItem(-1, CDec(l_Anzahl), Decimal.One, Befestigungsmittel, l_Dachzeichnung.ID))
-      Next
+        l_Liste.Add(New BillOfMaterialsItem(-1, CDec(l_Anzahl) * l_AnzahlStuetzen, Decimal.One, Befestigungsmittel, l_Dachzeichnung.ID))
+      End If
       Return l_Liste
     End Function
 
