@@ -377,8 +377,8 @@ class Erzeuge
     // (LeseKreditkonditionen: XML-serialisierte List(Of Kreditkondition)), als Kreditkonditionen-Datei
     // "Finanzierung" der Installationskopie, die der Start (KreditKonditionenKopieren) kopiert.
     // Zwei Programme: das KfW-Programm 270 (Annuität, vierteljährlich, tilgungsfreie Anlaufjahre)
-    // und ein Ratenkredit der Hausbank; die Zinsen und Darlehenssummen sind Beispielwerte (der
-    // Kreditkonditionen-Editor nimmt nur Varianten mit einer Darlehenssumme über 0 an).
+    // und ein Ratenkredit der Hausbank, vierteljährlich; die Zinsen und Darlehenssummen sind Beispielwerte (der
+    // Kreditkonditionen-Editor nimmt nur Varianten mit einer Darlehenssumme über 0 an, einen Ratenkredit nicht monatlich).
     static void erzeugeKreditkonditionen(string z)
     {
         var kfw = new Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition("KfW 270 Erneuerbare Energien", 100m,
@@ -388,7 +388,7 @@ class Erzeuge
                 new Galnelio.Wirtschaftlichkeit.Konverter.Variante("10 Jahre", 10, 2, 10, 4.60m) { Darlehenssumme = 50000m, Auszahlung = 50000m },
                 new Galnelio.Wirtschaftlichkeit.Konverter.Variante("20 Jahre", 20, 3, 10, 4.80m) { Darlehenssumme = 50000m, Auszahlung = 50000m } }) { Bindungsdauer = 10 };
         var raten = new Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition("Ratenkredit Hausbank", 100m,
-            Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsart.Rate, Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsfrequenz.Monatlich,
+            Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsart.Rate, Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsfrequenz.Vierteljaehrlich,
             false, 0m, "Ratenkredit mit gleichen Tilgungsraten", new List<Galnelio.Wirtschaftlichkeit.Konverter.Variante> {
                 new Galnelio.Wirtschaftlichkeit.Konverter.Variante("10 Jahre", 10, 0, 10, 5.50m) { Darlehenssumme = 20000m, Auszahlung = 20000m },
                 new Galnelio.Wirtschaftlichkeit.Konverter.Variante("15 Jahre", 15, 0, 15, 5.90m) { Darlehenssumme = 20000m, Auszahlung = 20000m } }) { Bindungsdauer = 10 };

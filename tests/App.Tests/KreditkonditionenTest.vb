@@ -124,9 +124,9 @@ Public Class KreditkonditionenTest
                     l_Seite.SaveMe()
                     hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
                     Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)
-                    ' Ratenkredit 10 Jahre zu 5,5 %, monatlich: 1.000 EUR Tilgung im ersten Jahr und
-                    ' 0,055 / 12 * (10.000 + 9.916,67 + ... + 9.083,33) = 524,79 EUR Zinsen
-                    Assert.Equal(1524.79D, Decimal.Round(l_Analyse.pnlTabelle.Project.CreditPayment(0, 1), 2))
+                    ' Ratenkredit 10 Jahre zu 5,5 %, vierteljährlich: 1.000 EUR Tilgung im ersten Jahr und
+                    ' 0,055 / 4 * (10.000 + 9.750 + 9.500 + 9.250) = 529,38 EUR Zinsen
+                    Assert.Equal(1529.38D, Decimal.Round(l_Analyse.pnlTabelle.Project.CreditPayment(0, 1), 2))
                 End Using
             End Using
         Finally
@@ -198,6 +198,137 @@ Public Class KreditkonditionenTest
         Finally
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltCfg)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Eine im Editor geänderte Kondition (KfW 270, 5 Jahre: 3,55 % statt 4,30 %, halbjährlich statt
+    ''' vierteljährlich) bietet die Finanzierungsseite nach einem Neustart an, und der Kreditplan rechnet mit ihr
+    ''' (die Seite las Bank.conv, nicht die Liste des Editors).
+    ''' </summary>
+    <Fact>
+    Public Sub GeaenderteKreditkonditionNachNeustart()
+        Dim l_AltCfg As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "kn_" & Guid.NewGuid().ToString("N")))
+        Try
+            mitgelieferteKonditionen()
+            Using l_Start As New Programmstart()
+                Using hauptfenster As FrmMain = finanzierungsseite()
+                    Dim l_Seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsFinanzierung)
+                    imEditor(l_Seite, Sub(l_Editor)
+                                          DirectCast(l_Editor.Panel1.Controls(2), Galnelio.Controls.TextBoxDescValueUnitLanguage).Text = (3.55D).ToString()
+                                          l_Editor.cboTilgungsfrequenz.SelectedIndex = 2
+                                          klicke(l_Editor, "buFrmBaseOk")
+                                      End Sub)
+                End Using
+            End Using
+
+            ' Neustart
+            Using l_Start As New Programmstart()
+                Using hauptfenster As FrmMain = finanzierungsseite()
+                    Dim l_Seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsFinanzierung)
+                    DirectCast(l_Seite.PanelKredite.Controls("ComboKreditFinanzierung1"), Galnelio.Controls.ComboBox).SelectedIndex = 0
+                    DirectCast(l_Seite.PanelKredite.Controls("ComboVarianteFinanzierung1"), Galnelio.Controls.ComboBox).SelectedIndex = 0
+                    l_Seite.SaveMe()
+                    Dim l_Kondition As Kreditkondition = ModPVscout.g_projekt.WirtProjekt.WirtFinanzierung.KreditListe(0).Kreditkondition
+                    Assert.Equal(Typ.Tilgungsfrequenz.Halbjaehrlich, l_Kondition.Tilgungsfrequenz)
+                    Assert.Equal(3.55D, l_Kondition.VariantenListe(0).Nominalzins)
+                    hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
+                    Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)
+                    ' 5 Jahre zu 3,55 %, halbjährlich: 2 * 10.000 * q / (1 - (1 + q)^-10), q = 0,0355 / 2
+                    Assert.Equal(2200.4D, Decimal.Round(l_Analyse.pnlTabelle.Project.CreditPayment(0, 1), 2))
+                End Using
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltCfg)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' OK auf dem mitgelieferten Ratenkredit der Hausbank, ohne Änderung, schließt den Editor ohne Meldung
+    ''' (CheckKonditionen nimmt keinen monatlichen Ratenkredit an).
+    ''' </summary>
+    <Fact>
+    Public Sub MitgelieferterRatenkreditOhneAenderungMitOk()
+        Dim l_AltCfg As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "ko_" & Guid.NewGuid().ToString("N")))
+        Try
+            mitgelieferteKonditionen()
+            Using l_Start As New Programmstart()
+                Using hauptfenster As FrmMain = finanzierungsseite()
+                    Dim l_Seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsFinanzierung)
+                    Dim l_Offen As Boolean
+                    imEditor(l_Seite, Sub(l_Editor)
+                                          l_Editor.cboKonditionen.SelectedIndex = 1
+                                          klicke(l_Editor, "buFrmBaseOk")
+                                          l_Offen = l_Editor.Visible
+                                      End Sub)
+                    Assert.False(l_Offen)
+                End Using
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltCfg)
+        End Try
+    End Sub
+
+    ' die mitgelieferten Konditionen, wie der Start sie als Bank.conv in die Anwenderdaten kopiert
+    Private Shared Sub mitgelieferteKonditionen()
+        Dim l_Repo As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until IO.Directory.Exists(IO.Path.Combine(l_Repo.FullName, "008_Galnelio"))
+            l_Repo = l_Repo.Parent
+        Loop
+        IO.Directory.CreateDirectory(ModPfadangaben.getPfadWirtschaftlichkeitDaten())
+        IO.File.Copy(IO.Path.Combine(l_Repo.FullName, "008_Galnelio", "data", "Finanzierung"),
+                     IO.Path.Combine(ModPfadangaben.getPfadWirtschaftlichkeitDaten(), "Bank.conv"))
+    End Sub
+
+    ' das Hauptfenster auf der Finanzierungsseite eines neuen Projekts (10 kWp, 15.000 EUR, ein Kredit über 10.000 EUR)
+    Private Shared Function finanzierungsseite() As FrmMain
+        Dim l_Wirt As New Galnelio.Wirtschaftlichkeit.Konverter.Projekt
+        l_Wirt.WirtProjektdaten = New Projektdaten With {.Anlagentyp = Typ.Anlagentyp.AufGebaeude, .Anlagengroesse = 10D, .SpezJahresertrag = 950,
+                                                         .InbetriebnahmeJahr = 2013, .InbetriebnahmeMonat = 1, .Nutzungsdauer = 20,
+                                                         .EinspeiseverguetungManuell = 0.17D, .EinspeiseverguetungManuellCombo = 20}
+        Dim l_Finanzierung As New Finanzierung
+        l_Finanzierung.Investitionskosten.Berechnungsart = BerechnungInvestitionskosten.Pauschal
+        l_Finanzierung.Investitionskosten.GesamtsummePauschal = 15000D
+        Dim l_Eigene As New Kreditkondition("Annuitätendarlehen", 100D, Typ.Tilgungsart.Annuitaet, Typ.Tilgungsfrequenz.Jaehrlich, False, 0D, "Hausbank",
+                                            New List(Of Variante) From {New Variante("10 Jahre", 10, 0, 10, 5D)})
+        l_Finanzierung.KreditListe = New List(Of Kredit) From {New Kredit(10000D, l_Eigene, 0, 0)}
+        l_Wirt.WirtFinanzierung = l_Finanzierung
+        l_Wirt.WirtBetriebskosten = New Betriebskosten With {.Betrieskostenart = BetriebskostenAngabe.Pauschal, .PauschalKosten = 1D}
+        ModPVscout.g_projekt = New Projekt()
+        ModPVscout.g_projekt.WirtProjekt = l_Wirt
+        ModPVscout.g_projekt.Anwenderdaten = New Galnelio.Kontakt.Anwenderdaten With {.Land = "DE"}
+        Dim hauptfenster As New FrmMain()
+        ModPVscout.g_dlgMain = hauptfenster
+        hauptfenster.initialisieren()
+        hauptfenster.ShowUserCtrl("Wirtschaftlichkeit", False)
+        Return hauptfenster
+    End Function
+
+    ' Kredite verwalten auf der Finanzierungsseite: p_Schritt im Editor; eine Meldung (FrmMsgBox) wird
+    ' geschlossen, dann der Editor, und lässt den Test scheitern
+    Private Shared Sub imEditor(ByVal p_Seite As GUI.Service.UserWirtschaftlichkeitsFinanzierung, ByVal p_Schritt As Action(Of FrmKreditkonditionen))
+        Dim l_Meldung As Boolean
+        Using l_Editor As New System.Windows.Forms.Timer With {.Interval = 200}, l_Meldungen As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler l_Editor.Tick, Sub()
+                                          For Each l_Frm As FrmKreditkonditionen In System.Windows.Forms.Application.OpenForms.OfType(Of FrmKreditkonditionen).ToList()
+                                              l_Editor.Stop()
+                                              p_Schritt(l_Frm)
+                                          Next
+                                      End Sub
+            AddHandler l_Meldungen.Tick, Sub()
+                                             Dim l_Offen As List(Of System.Windows.Forms.Form) = System.Windows.Forms.Application.OpenForms.OfType(Of Galnelio.Forms.FrmMsgBox).Cast(Of System.Windows.Forms.Form).ToList()
+                                             If l_Offen.Count = 0 AndAlso l_Meldung Then l_Offen = System.Windows.Forms.Application.OpenForms.OfType(Of FrmKreditkonditionen).Cast(Of System.Windows.Forms.Form).ToList()
+                                             For Each l_Frm As System.Windows.Forms.Form In l_Offen
+                                                 l_Meldung = True
+                                                 l_Frm.Close()
+                                             Next
+                                         End Sub
+            l_Editor.Start()
+            l_Meldungen.Start()
+            p_Seite.buKrediteVerwalten.PerformClick()
+        End Using
+        Assert.False(l_Meldung)
     End Sub
 
 End Class

@@ -179,10 +179,16 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
     End Sub
 
     Private Function LeseKreditkonditionen() As List(Of Konverter.Kreditkondition)
-        ' Bank-Konverter auslesen
+        ' die Liste, die der Kreditkonditionen-Editor gespeichert hat (SpeichereKreditKonditionen)
         Dim konvListe As New List(Of Kreditkondition)
         g_SerializerDatenbanken.startDeSerialize(Of List(Of Konverter.Kreditkondition))(Galnelio.Helper.IO.CombinePathAndFileName(
-                                               getPfadWirtschaftlichkeitDaten(), "Bank.conv"), konvListe, Galnelio.Helper.XML.enumSerialisationType.XML, ExtensionName)
+                                               getPfadDatabase(), "Datenbank_Kreditkonditionen.dat"), konvListe, Galnelio.Helper.XML.enumSerialisationType.binaer)
+
+        ' ohne sie: Bank-Konverter auslesen
+        If konvListe Is Nothing OrElse konvListe.Count = 0 Then
+            g_SerializerDatenbanken.startDeSerialize(Of List(Of Konverter.Kreditkondition))(Galnelio.Helper.IO.CombinePathAndFileName(
+                                                   getPfadWirtschaftlichkeitDaten(), "Bank.conv"), konvListe, Galnelio.Helper.XML.enumSerialisationType.XML, ExtensionName)
+        End If
 
 
         ' Bank auslesen
