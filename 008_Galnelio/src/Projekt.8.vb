@@ -136,6 +136,9 @@ Partial Public Class Projekt
 				' exception here ends the appending, and the rows added so far are returned. addItem
 				' makes the item list, which a new or empty list does not have yet.
 				For Each objWs In m_DiffStueckliste.getStueckliste(p_DachID, p_FeldID).Items
+					' Der Preis ist der der Angebotsdaten, wie beim Einlesen der Datenbanken und bei den Modul- und
+					' Wechselrichterzeilen, nicht der beim Hinzufügen kopierte.
+					If PreiseUndVerfügbarkeitAktiv() Then SetNeuePreiseAusDb({objWs.Artikel}.ToList())
 					objStueckliste.addItem(objWs)
 				Next
 			End If

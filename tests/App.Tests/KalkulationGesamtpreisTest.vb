@@ -64,4 +64,37 @@ Public Class KalkulationGesamtpreisTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Ein Speicher von Hand (SP-10 x 3, beim Hinzufügen 0 EUR) und sein Preis in den Angebotsdaten danach (420 EUR, wie
+    ''' schreibeDbPreiseInDB ihn hinterlässt): die Zeile trägt ihn, 4.200 + 3 x 420 = 5.460 EUR (vorher blieb sie 0 EUR).
+    ''' </summary>
+    <Fact>
+    Public Sub Artikel_von_Hand_traegt_den_Preis_der_Angebotsdaten()
+        Dim lizenz As Reflection.FieldInfo = GetType(ModMelvaToLizenz).GetField("m_Lizenz", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim preise As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_DbPreise", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim lizenzVorher As Object = lizenz.GetValue(Nothing)
+        Dim preiseVorher As Object = preise.GetValue(Nothing)
+        Using l_Start As New Programmstart()
+            Try
+                lizenz.SetValue(Nothing, New Galnelio.Lizenz.Lizenz() With {.SoftwareLevel = 5})
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Daecherliste.Clear()
+                ModPVscout.g_projekt.StueckListe = stueckliste()
+                ModPVscout.g_projekt.DiffStueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
+                ModPVscout.g_projekt.DiffStueckListe.addItemtoStuecklistenListe(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 3D, 1D, New Galnelio.Artikel.PvSpeicher With {.Artikelnummer = "SP-10"}, -1))
+                preise.SetValue(Nothing, New List(Of Galnelio.DbPreise) From {New Galnelio.DbPreise With {.Artikelnummer = "SP-10", .Preis = 420D}})
+                Using l_Hauptfenster As New FrmMain()
+                    ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                    Dim l_Seite As New GUI.Warenkorb.UserPreiskalkulation_PVscout
+                    l_Hauptfenster.addHandlers(l_Seite)
+                    l_Seite.setAktiv()
+                    Assert.Equal(5460D, Decimal.Parse(l_Seite.lbl_value13.Text))
+                End Using
+            Finally
+                lizenz.SetValue(Nothing, lizenzVorher)
+                preise.SetValue(Nothing, preiseVorher)
+            End Try
+        End Using
+    End Sub
+
 End Class
