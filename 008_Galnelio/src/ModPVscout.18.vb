@@ -267,6 +267,10 @@ Partial Module ModPVscout
             ' The path and file name are set only after every file check has passed.
             g_projekt.ProjektdateiNameMitPfad = p_str
             g_dlgMain.setzeProjekt(g_projekt.getDaecherliste_ProjektInfos)
+            ' Die Datei hält die berechnete Stückliste nicht, nur die Artikel von Hand: hier berechnet, wie beim Zeigen der Direkteingabe,
+            ' nicht erst beim Neuladen der Stücklistenseiten, das der Fehler einer Seite davor abbricht; sonst rechnen Kalkulation
+            ' und Druck den Preis ohne sie.
+            g_projekt.recalcStuecklisten(-1, -1)
             ' Die gezeigte Seite zeigt die Werte des geöffneten Projekts, nicht die alten, die sie beim Verlassen schriebe.
             CType(g_dlgMain, FrmMain).reloadMainFrame()
             m_Projektdateiname = g_dlgMain.getProjektdateiname(p_str)

@@ -2,7 +2,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Die Seite Kalkulation, wie das Hauptfenster sie anbindet: ihr Preis mit den Artikeln von Hand (Direkteingabe) und ihre
-''' Zusatzzeilen bei einem neuen Projekt.
+''' Zusatzzeilen bei einem neuen Projekt, und ihr Preis gleich nach dem Öffnen.
 ''' </summary>
 Public Class KalkulationGesamtpreisTest
 
@@ -95,6 +95,54 @@ Public Class KalkulationGesamtpreisTest
                 preise.SetValue(Nothing, preiseVorher)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Ein Projekt mit Auslegung, gespeichert und geöffnet (OpenProject), während die Kalkulation gezeigt wird: sie zeigt
+    ''' gleich seinen Preis (vorher hielt die Datei die berechnete Stückliste nicht, das Neuladen der Seiten brach vor den
+    ''' Stücklistenseiten ab, und die Seite zeigte bis zum Zeigen der Direkteingabe nur die Zusatzzeilen, hier 0 EUR).
+    ''' </summary>
+    <Fact>
+    Public Sub Preis_gleich_nach_dem_Oeffnen()
+        Dim lizenz As Reflection.FieldInfo = GetType(ModMelvaToLizenz).GetField("m_Lizenz", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim preise As Reflection.FieldInfo = GetType(ModPVscout).GetField("Database_DbPreise", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim lizenzVorher As Object = lizenz.GetValue(Nothing)
+        Dim preiseVorher As Object = preise.GetValue(Nothing)
+        Try
+            lizenz.SetValue(Nothing, New Galnelio.Lizenz.Lizenz() With {.SoftwareLevel = 5})
+            VerkabelungTest.planeBisVerkabelung(False,
+                Sub(hauptfenster As FrmMain)
+                    ' die Wechselrichter mit einem Preis der Angebotsdaten (StuecklistePreisWechselrichterTest)
+                    preise.SetValue(Nothing, ModPVscout.g_projekt.getStuecklisteByID(-1, -1, True).Items.Where(Function(z) TypeOf z.Artikel Is PVscout.Artikel.Wechselrichter).Select(Function(z) New Galnelio.DbPreise With {.Artikelnummer = z.Artikel.Artikelnummer, .Preis = 1600D}).ToList())
+                    ModPVscout.reloadDatenbanken()
+                    Dim l_Preis As Decimal = ModPVscout.g_projekt.calcStuecklisteGesamtpreis(-1, -1, True)
+                    Assert.True(l_Preis > 0D)
+                    Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Kalkulation_" & Guid.NewGuid().ToString("N") & ".pvs")
+                    Try
+                        Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                        ' geöffnet, während die Kalkulation gezeigt wird, und sie wieder gewählt
+                        hauptfenster.ShowUserCtrl("Preiskalkulation", False)
+                        ModPVscout.g_projekt = New Projekt()
+                        Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                            AddHandler l_Antwort.Tick, Sub()
+                                                           For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+                                                               If l_Form.Modal Then l_Form.Close()
+                                                           Next
+                                                       End Sub
+                            l_Antwort.Start()
+                            ModPVscout.OpenProject(l_Datei, False)
+                        End Using
+                        hauptfenster.ShowUserCtrl("Preiskalkulation", False)
+                        Assert.Equal(Math.Round(l_Preis, 2), Decimal.Parse(CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserPreiskalkulation_PVscout).lbl_value13.Text))
+                    Finally
+                        IO.File.Delete(l_Datei)
+                    End Try
+                End Sub)
+        Finally
+            lizenz.SetValue(Nothing, lizenzVorher)
+            preise.SetValue(Nothing, preiseVorher)
+            ModPVscout.reloadDatenbanken()
+        End Try
     End Sub
 
 End Class
