@@ -56,6 +56,27 @@ Public Class ZenlalioTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Zenlalio zweilagig mit 4 Modulen hochkant: die Grundschienen liegen auf den Sparren (zwei Felder liegen über einem,
+    ''' je eine Schiene von 60 cm), "Statik berechnen" setzt je Schiene 2 Haken, 18 cm von ihren Enden (Kragarm); die
+    ''' Stückliste zählt 4. Vorher setzte das Feld Punkte nur an Kreuzungen der Schienen mit den Sparren, also keinen.
+    ''' </summary>
+    <Fact>
+    Public Sub Zenlalio_Zweilagig_hochkant_Haken_auf_den_Sparren()
+        HerstellertabellenTest.MitTabellen(Of PVscout.BaseGestellsystem.Zenlalio, Zenlalio.GUI.UserGestellsystem)("Zenlalio",
+            Sub(b)
+                b.FindForm().Show()
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG
+                Dim l_Liste = HerstellerStueckliste.StuecklisteAufDach(CType(b, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True), False, True)
+                Assert.Equal(4D, l_Liste.Items.Single(Function(i) TypeOf i.Artikel Is Zenlalio.Artikel.Haken).Anzahl)
+            End Sub,
+            Sub()
+                ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp().Clear()
+                ModDatenbankZenlalio.getDatabaseSchieneZenlalio().Clear()
+                ModDatenbankZenlalio.getDatabaseHakenZenlalio().Clear()
+            End Sub)
+    End Sub
+
     ' Zenlalio auf dem Flachdach: das System TRICF duo Süd, wie der GestellsystemManager es für
     ' den Hersteller baut (RenvotroTest), legt sein Gestell; seine Modulfelder teilen die Module dabei in Bereiche
     ' (TRICFduoSuedAufstaenderung.4/.6/.7) und ballastieren sie nach dem Bereich (.3).

@@ -67,10 +67,15 @@ Namespace Zenlalio.Modulfeld
             Return p_Lastberechnung IsNot Nothing
         End Function
 
-        ' The fastening points where the ground rails cross the roof members, each one a hook: selected, as the
-        ' drawing's hooks count only selected points (the routine sets them unselected).
+        ' The fastening points, each one a hook: along the ground rails where they lie on the roof members (as
+        ' Abstandshalter lays them; at least the system's hook rate), else where they cross them; selected, as the
+        ' drawing's hooks count only selected points (the routines set them unselected).
         Private Sub setzeBefestigungsmittel()
-            GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.DatenZeichnung.BreiteDachkonstruktion_cm)
+            If Me.DatenZeichnung.GrundschienenParallelZurDk(Me.ModulausrichtungHochkant) Then
+                GestellsystemFunktionen.setzeBefestigungspunkteFreiAufDk(Me.BefestigungsPunkte, Me.GrundSchienen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.BreiteDK_cm, Me.Gestellsystem.KragarmZweidimensional_m, Me.Gestellsystem.HakenProQm, Me.Gestellsystem.MaximalerBefestigungsMittelabstandZweiteDimension_m(Me.ModulausrichtungHochkant), Me.GeneratorFlaeche_m2, Me.getBreiteRandbereichVertikal_m(), Me.getHoeheRandbereichHorizontal_m())
+            Else
+                GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(Me.BefestigungsPunkte, Me.GrundSchienen, Me.DachKonstruktionen, Me.RoofElemente, Me.DachKonstruktionenAusrichtungVertikal, Me.DatenZeichnung.BreiteDachkonstruktion_cm)
+            End If
             Me.BefestigungsPunkte.ForEach(Sub(p) p.Selected = True)
         End Sub
 
@@ -86,8 +91,8 @@ Namespace Zenlalio.Modulfeld
         ' Rail angle and slope: the field holds no rule of its own for them; they change nothing.
         Private Sub sWinkelUndSchienenneigung()
         End Sub
-        ' The last step (also after an extension, which empties the points first): the fastening points where the
-        ' ground rails cross the roof members.
+        ' The last step (also after an extension, which empties the points first): the fastening points on the
+        ' ground rails.
         Private Sub RandAbschließen()
             Me.setzeBefestigungsmittel()
         End Sub
