@@ -184,6 +184,9 @@ Partial Module ModPVscout
 
             ' g_projekt is replaced by the encrypted project read from p_str.
             Serialisation(Of Projekt).startDeSerialize(p_str, g_projekt, Galnelio.Helper.XML.enumSerialisationType.verschluesselt, False)
+            ' Die Wetterdaten des geöffneten Projekts (sein Standort) werden neu geholt, wie nach einem Wechsel des Standorts (resetAktuelleKombination), ohne seinen Entwurf zurückzusetzen.
+            s_Einstrahlung = New Dictionary(Of String, List(Of Double))
+            s_Temperatur = New Dictionary(Of String, List(Of Double))
 
             If (g_projekt IsNot Nothing) AndAlso (g_projekt.Daecherliste IsNot Nothing) Then
                 Dim filepath As String = g_projekt.Daecherliste.getPfad() & g_projekt.Daecherliste.getDateiname()

@@ -608,6 +608,9 @@ Partial Public Class Projekt
                         Case "Lastprofil_Datenjahr"
                             Me.m_Lastprofil_Datenjahr = CStr(p_reader.ReadElementString)
 
+                        Case "LastprofilDaten"
+                            Me.LastprofilDaten = CStr(p_reader.ReadElementString)
+
                         Case "LastprofilImportedDefaultLastProfil", "LastProfil_Gewaehlt", "Lastprofil_Data"
                             Dim xm As New System.Xml.Serialization.XmlSerializer(GetType(Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data))
                             Me.m_LastprofilImported = New Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data

@@ -416,6 +416,9 @@ Partial Public Class Projekt : Implements IXmlSerializable
 
         Helper.XML.WriteString(writer, "Lastprofil_Datenjahr", Me.m_Lastprofil_Datenjahr)
 
+        ' das gewählte synthetische Profil als XML-Text (LastprofilDaten), das getAktuellenLastgang auf den Jahresverbrauch skaliert
+        Helper.XML.WriteString(writer, "LastprofilDaten", Me.LastprofilDaten)
+
         Helper.XML.WriteString(writer, "LastprofilImportedPfad", Me.m_LastprofilImportedPfad)
 
         ' this statement tells the serializer which class it should use

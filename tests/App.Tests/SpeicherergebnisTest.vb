@@ -76,6 +76,59 @@ Public Class SpeicherergebnisTest
     End Sub
 
     ''' <summary>
+    ''' Das Projekt gespeichert und nach einem Neustart (noch keine Wetterdaten geholt) geöffnet (OpenProject): Berechnen
+    ''' rechnet die Speicher mit dem Entwurf und dem Verbrauch der Datei, und das Öffnen protokolliert keinen Fehler beim
+    ''' Neuladen der Seiten (vorher legte nur ein Wechsel des Verbrauchs oder Standorts die Wetterdaten an: NullReference;
+    ''' und die Datei hielt das gewählte Lastprofil nicht: kein Ergebnis).
+    ''' </summary>
+    <Fact>
+    Public Sub Speicher_fuer_ein_geoeffnetes_Projekt()
+        Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Speicher_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Dim protokoll As New IO.StringWriter()
+        Dim konsole As IO.TextWriter = Console.Out
+        Dim modulDb As FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVscout", c_Flags)
+        Dim modulDbVorher As Object = modulDb.GetValue(Nothing)
+        Try
+            imEntwurf(
+                Sub(hauptfenster As FrmMain)
+                    ' der Standort, wie der Start ihn setzt (StandortProjektdateiTest), an den Koordinaten des Entwurfs
+                    GetType(ModPVscout).GetMethod("setDefaultStandort", c_Flags).Invoke(Nothing, Nothing)
+                    ModPVscout.g_projekt.Standort.GeoBreite_grad = 52.5F
+                    ModPVscout.g_projekt.Standort.GeoLaenge_grad = 13.4F
+                    Dim vorher = rechne(hauptfenster, 4000D)
+                    ' das Modul des Entwurfs in der Moduldatenbank, aus der das Öffnen es nach seiner Artikelnummer holt (AuslegungsseiteNachOeffnenTest)
+                    modulDb.SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul) From {ModPVscout.g_projekt.KombinationListe.getKombinationen()(0).getVerschaltungen(False)(0).PVModul})
+                    Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                    ModPVscout.g_projekt = New Projekt()
+                    GetType(ModPVscout).GetField("s_Einstrahlung", c_Flags).SetValue(Nothing, Nothing)
+                    GetType(ModPVscout).GetField("s_Temperatur", c_Flags).SetValue(Nothing, Nothing)
+                    ' Fragen und Meldungen (OpenProject, Berechnen) werden geschlossen (ProjektOeffnenMaskeTest).
+                    Using antwort As New Timer With {.Interval = 200}
+                        AddHandler antwort.Tick, Sub()
+                                                     For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                         If form.Modal Then form.Close()
+                                                     Next
+                                                 End Sub
+                        antwort.Start()
+                        Console.SetOut(protokoll)
+                        ModPVscout.OpenProject(datei, False)
+                        Console.SetOut(konsole)
+                        Assert.Equal(4000D, ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
+
+                        Dim nachher = rechne(hauptfenster, ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
+                        Assert.Equal(vorher("SP-10").Item1, nachher("SP-10").Item1, 6)
+                        Assert.Equal(vorher("SP-5").Item2, nachher("SP-5").Item2, 6)
+                    End Using
+                End Sub)
+        Finally
+            Console.SetOut(konsole)
+            modulDb.SetValue(Nothing, modulDbVorher)
+            IO.File.Delete(datei)
+        End Try
+        Assert.DoesNotContain("Reload GUI Data", protokoll.ToString())
+    End Sub
+
+    ''' <summary>
     ''' Endet die Berechnung mit einem Fehler, meldet die Filterseite ihn in einem Meldungsfenster (vorher übersah
     ''' RunWorkerCompleted e.Error, und der Anwender sah nichts).
     ''' </summary>
