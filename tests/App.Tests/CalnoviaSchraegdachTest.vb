@@ -132,4 +132,25 @@ Public Class CalnoviaSchraegdachTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Calnovia zweilagig, Sparren alle 65 cm, das Dach quer gefüllt: die Statik setzt an den Kreuzungen der Grundschienen
+    ''' mit den Sparren Punkte und wählt davon die Haken; die Bedarfsliste zählt die gewählten, wie die Stückliste (vorher
+    ''' jeden Punkt, auch die nicht gewählten).
+    ''' </summary>
+    <Fact>
+    Public Sub Zweilagig_Bedarfsliste_zaehlt_die_gewaehlten_Haken()
+        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ZWEILAGIG,
+            Sub(hauptfenster, seite, dach)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulQuerformatVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Dim punkte = seite.Roof1.RoofElemente1.RafterPoints
+                Dim gesetzt As Integer = punkte.Where(Function(p) p.Selected).Count()
+                Assert.True(gesetzt > 0 AndAlso gesetzt < punkte.Count, gesetzt & " von " & punkte.Count)
+                Assert.Equal(gesetzt, dach.BedarfsListe.AnzahlBefestigungsmittel_St)
+                Assert.Equal(gesetzt.ToString(), HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)("616.030").SubItems(4).Text)
+            End Sub,
+            Sub(generator) generator.NumericUpDownSparrenabstand.Value = 0.65D))
+    End Sub
+
 End Class

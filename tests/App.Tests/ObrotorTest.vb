@@ -63,10 +63,11 @@ Public Class ObrotorTest
     ''' Das Flachdach der Seite "Spitzenleistung" (a = 12 m, b = 8 m) oder ihr Pultdach (p_Flachdach False, Vorgabemaße) mit dem
     ''' 400-W-Modul der Datenbank, im Schritt "Dachhaken"
     ''' (FrmGestellsystem, wie UserSubNavItem.SetActive ihn öffnet) der Hersteller T gewählt, p_Pruefe sieht den Rahmen, dann OK;
-    ''' p_Danach bekommt Hauptfenster, Dachzeichnung und Dach.
+    ''' p_Danach bekommt Hauptfenster, Dachzeichnung und Dach; p_Generator setzt vorher auf der Seite "Spitzenleistung" weitere Eingaben.
     ''' </summary>
     Friend Shared Sub AufDemDach(Of T As PVscout.Dachzeichnung.BaseGestellsystem)(ByVal p_Flachdach As Boolean, ByVal p_Pruefe As Action(Of FrmGestellsystem),
-            ByVal p_Danach As Action(Of FrmMain, GUI.PVGenerator.UserDachZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung))
+            ByVal p_Danach As Action(Of FrmMain, GUI.PVGenerator.UserDachZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung),
+            Optional ByVal p_Generator As Action(Of UserGeneratorDaten) = Nothing)
         Dim module_ As List(Of Galnelio.Artikel.PVModul) = Nothing
         Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Artikel.PVModul)).startDeSerialize(
             IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank") & IO.Path.DirectorySeparatorChar,
@@ -91,6 +92,7 @@ Public Class ObrotorTest
                     Else
                         generator.rbpPultdach.Checked = True
                     End If
+                    If p_Generator IsNot Nothing Then p_Generator(generator)
                     generator.setDeaktiv()
                     hauptfenster.ShowUserCtrl("FrmDach", False)
                     Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)

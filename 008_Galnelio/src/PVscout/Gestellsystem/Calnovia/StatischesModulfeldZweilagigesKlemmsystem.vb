@@ -179,7 +179,8 @@ Namespace PVscout.Gestellsystem.Calnovia
 
         Public ReadOnly Property anzahlBefestigungsmittel() As Integer
             Get
-                Return Me.BefestigungsPunkte.Count
+                ' Only selected points are hooks; the other crossing points stay unselected in the list.
+                Return Me.BefestigungsPunkte.FindAll(Function(bfp As RafterPoint) bfp.Selected).Count
             End Get
         End Property
 
