@@ -1,5 +1,11 @@
 Partial Public Class FrmDachzeichnungReset
 
+    ' OK, das der Designer auf den Dialog legt (buFrmBaseOk_Click), wird gezeigt: ohne es nahm die Seite geänderte Dachdaten eines belegten Dachs nie an.
+    Public Sub New()
+        InitializeComponent()
+        Me.ShowOkButton = True
+    End Sub
+
     Private Sub buFrmBaseOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles buFrmBaseOk.Click
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()

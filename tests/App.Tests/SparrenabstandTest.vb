@@ -41,4 +41,35 @@ Public Class SparrenabstandTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Auf einem belegten Dach (ein Modul) 1,2 m Sparrenabstand eingegeben: beim Verlassen der Seite fragt FrmDachzeichnungReset,
+    ''' was zurückgesetzt wird; "Dachkonstruktion" und OK geben dem Dach 120 cm (der Dialog stand ohne Ressourcen und ohne OK,
+    ''' die Änderung fiel weg).
+    ''' </summary>
+    <Fact>
+    Public Sub Sparrenabstand_auf_belegtem_Dach_ueber_die_Rueckfrage()
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                ModPVscout.AktuelleDachzeichnung.ListePVModule.Add(New Galnelio.Dachzeichnung.Data.PVModul())
+                generator.NumericUpDownSparrenabstand.Value = 1.2D
+                Dim l_OkGezeigt As Boolean = False
+                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Dialog As FrmDachzeichnungReset In System.Windows.Forms.Application.OpenForms.OfType(Of FrmDachzeichnungReset)().ToList()
+                                                       l_Dialog.chkDachkonstruktion.Checked = True
+                                                       Dim l_Ok = CType(l_Dialog.Controls.Find("buFrmBaseOk", True)(0), Galnelio.Controls.ButtonLanguage)
+                                                       l_OkGezeigt = l_Ok.Visible
+                                                       l_Ok.PerformClick()
+                                                       If l_Dialog.Visible Then l_Dialog.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    generator.setDeaktiv()
+                End Using
+                Assert.True(l_OkGezeigt)
+                Assert.Equal(120D, ModPVscout.AktuelleDachzeichnung.AbstandDachkonstruktion_cm)
+            End Sub)
+    End Sub
+
 End Class
