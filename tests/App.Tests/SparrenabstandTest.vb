@@ -72,4 +72,44 @@ Public Class SparrenabstandTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Pultdach gefüllt (40 Module, Zenlalio zweilagig, Sparren 0,8 m: 15), dann 1,2 m Sparrenabstand, die Rückfrage mit
+    ''' "Dachkonstruktion" und OK: die Zeichnung legt 10 Sparren, "Statik berechnen" setzt die Haken auf sie (die Zeichnung
+    ''' behielt ihre 15 Sparren, da sie die Dachkonstruktion nur beim Zeigen eines anderen Dachs einliest).
+    ''' </summary>
+    <Fact>
+    Public Sub Sparrenabstand_auf_gefuelltem_Dach_legt_die_Sparren_der_Zeichnung_neu()
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Zenlalio)(False, Sub(dialog)
+                                                                          Dim offen As New Queue(Of System.Windows.Forms.Control)({dialog})
+                                                                          Do While offen.Count > 0
+                                                                              Dim c = offen.Dequeue()
+                                                                              If TypeOf c Is Zenlalio.GUI.UserGestellsystem Then CType(c, Zenlalio.GUI.UserGestellsystem).comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG
+                                                                              For Each k As System.Windows.Forms.Control In c.Controls : offen.Enqueue(k) : Next
+                                                                          Loop
+                                                                      End Sub,
+            Sub(hauptfenster, seite, dach)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Assert.Equal(15, seite.Roof1.RoofElemente1.ListeDachkonstruktion.Count)
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                generator.setAktiv()
+                generator.NumericUpDownSparrenabstand.Value = 1.2D
+                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Dialog As FrmDachzeichnungReset In System.Windows.Forms.Application.OpenForms.OfType(Of FrmDachzeichnungReset)().ToList()
+                                                       l_Dialog.chkDachkonstruktion.Checked = True
+                                                       CType(l_Dialog.Controls.Find("buFrmBaseOk", True)(0), Galnelio.Controls.ButtonLanguage).PerformClick()
+                                                       If l_Dialog.Visible Then l_Dialog.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    hauptfenster.ShowUserCtrl("FrmDach", False)
+                End Using
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Assert.Equal(40, dach.ListePVModule.Count)
+                Assert.Equal(10, seite.Roof1.RoofElemente1.ListeDachkonstruktion.Count)
+            End Sub)
+    End Sub
+
 End Class

@@ -349,6 +349,8 @@ Partial Public Module ModPVscout
                             AktuelleDachzeichnung.RandabstandFirst = generatordaten.zbRandabstandOben.Value
                             AktuelleDachzeichnung.RandabstandTraufe = generatordaten.zbRandabstandUnten.Value
                             AktuelleDachzeichnung.BelegungAktuell = False
+                            ' Die Zeichnung liest die Dachkonstruktion nur beim Zeigen eines anderen Dachs ein: sie legt ihre Sparren hier neu.
+                            If ZeichenflaecheDerDachzeichnung() IsNot Nothing Then ZeichenflaecheDerDachzeichnung().LeseDachkonstruktionEin(AktuelleDachzeichnung)
                         End If
 
                         ' Module löschen
