@@ -123,6 +123,8 @@ Partial Public Class UserVerbrauch
     End Function
 
     Public Sub ReloadMe() Implements Galnelio.Controls.IReloadable.ReloadMe
+        ' the project now open (a new one: Datei > Neu) is loaded as when the page is shown
+        setAktiv()
     End Sub
 
     Public Sub SaveMe() Implements Galnelio.Controls.IReloadable.SaveMe

@@ -30,7 +30,14 @@ Partial Public Class UserVerbrauch
             End Using
         End If
         ' a project whose kind the list does not offer (a new one: Standardlastprofil) takes the page's first choice
-        If getLastgangTypIndex(l_Typ) < 0 Then uebernehmeLastgang()
+        If getLastgangTypIndex(l_Typ) < 0 Then
+            Me.comboLastgangTyp.SelectedIndex = 0
+            uebernehmeLastgang()
+        End If
+        ' the imported curve is used (and the yearly consumption comes from it) where the project's kind is the measured one
+        Me.cbLastgang.Checked = ModPVscout.g_projekt.Lastgangtyp = Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.Gemessen.ToString()
+        Me.cbLastgangVerwenden.Checked = Me.cbLastgang.Checked
+        Me.tbGesamtverbauchJahr.ReadOnly = Me.cbLastgang.Checked
         zeigeLastgang()
     End Sub
 

@@ -111,6 +111,61 @@ Public Class VerbrauchLastprofilTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Ein eigener Lastgang (Suchen-Knopf, CSV-Datei) wird "Gemessen", dann Datei > Neu, während die Seite steht: die Seite
+    ''' zeigt das neue Projekt mit "Typisch" (sein Profil, 12 Monatswerte statt der 3 Werte des alten Lastgangs), "Lastgang
+    ''' verwenden" nicht angehakt und den Jahresverbrauch offen. Vorher blieb die Seite auf "Gemessen" mit dem alten Diagramm
+    ''' und machte das neue Projekt zu "Gemessen" ohne Lastgang.
+    ''' </summary>
+    <Fact>
+    Public Sub Neu_nachEigenemLastgang_ZeigtTypisch()
+        Dim l_Feld As FieldInfo = GetType(ModPVscout).GetField("Database_Lastgaenge", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim l_AltAnwenderdaten As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Dim l_Csv As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "lastgang_" & Guid.NewGuid().ToString("N") & ".csv")
+        System.IO.File.WriteAllLines(l_Csv, {"Profil;Messung", "Extern_Profil-Nr;Messung", "Datum;Zeit;Wert", "01.01.2017;00:00;1", "01.01.2017;00:15;2", "01.01.2017;00:30;3"})
+        Using l_Start As New Programmstart()
+            Try
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", System.IO.Path.Combine(System.IO.Path.GetTempPath(), "verbrauch_" & Guid.NewGuid().ToString("N")))
+                Dim l_Db As String = ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar()
+                System.IO.Directory.CreateDirectory(l_Db)
+                Dim l_Ordner As New System.IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+                While Not System.IO.Directory.Exists(System.IO.Path.Combine(l_Ordner.FullName, "008_Galnelio"))
+                    l_Ordner = l_Ordner.Parent
+                End While
+                System.IO.File.Copy(System.IO.Path.Combine(l_Ordner.FullName, "008_Galnelio", "data", "Datenbank", "Datenbank_Lastprofil_Datasets.dat"),
+                                    System.IO.Path.Combine(l_Db, "Datenbank_Lastprofil_Datasets.dat"))
+                l_Feld.SetValue(Nothing, Nothing)
+                Galnelio.Sprache.Sprache.readLanguageFile(ModPVscout.g_SettingsApplication.CultureInfo)
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = 3000D
+
+                Using l_Hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = l_Hauptfenster
+                    l_Hauptfenster.initialisieren()
+                    l_Hauptfenster.ShowUserCtrl("Verbrauch", False)
+                    Dim l_Seite = DirectCast(l_Hauptfenster.m_userFrame.SelectedElement, UserVerbrauch)
+                    Using l_Antwort = DialogAntwort.Timer(l_Csv, Sub(p_Filter)
+                                                                 End Sub)
+                        l_Antwort.Start()
+                        l_Seite.buDurchsuchenImport.PerformClick()
+                    End Using
+                    Assert.True(l_Seite.cbLastgangVerwenden.Checked)
+
+                    l_Hauptfenster.mIDateiProjektNeu.PerformClick()
+                    Assert.Equal("Typisch", l_Seite.comboLastgangTyp.SelectedComboBoxItemLanguage.TextKey)
+                    Assert.Equal(Galnelio.Berechnung.Elektrik.ModAllgemein.LastgangTyp.SynthetischesProfil.ToString(), ModPVscout.g_projekt.Lastgangtyp)
+                    Assert.False(l_Seite.cbLastgangVerwenden.Checked)
+                    Assert.False(l_Seite.tbGesamtverbauchJahr.ReadOnly)
+                    Assert.Equal(12, DirectCast(l_Seite.chartLastgang.DataSource, System.Data.DataTable).Columns.Count)
+                End Using
+            Finally
+                Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltAnwenderdaten)
+                l_Feld.SetValue(Nothing, Nothing)
+                System.IO.File.Delete(l_Csv)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>Wählt die Lastgangart p_Art und bejaht die Frage, ob die Ergebnisse zurückgesetzt werden (Knöpfe: Nein, Ja).</summary>
     Private Shared Sub waehle(ByVal p_Seite As UserVerbrauch, ByVal p_Art As String)
         Using l_Timer As New System.Windows.Forms.Timer With {.Interval = 200}
