@@ -134,6 +134,46 @@ Public Class CalnoviaSchraegdachTest
     End Sub
 
     ''' <summary>
+    ''' Calnovia einlagig gelegt, gerechnet, gespeichert und wieder geöffnet (OpenProject): das Dach hat sein System wieder
+    ''' (es war als Element BaseGestellsystem geschrieben, das der Leser übersprang), Statik und Stückliste zählen wie vorher.
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_geoeffnetes_Projekt_behaelt_sein_System()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "CalnoviaOeffnen_" & Guid.NewGuid().ToString("N") & ".pvs")
+        StuecklisteAufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
+            Sub(dach, zeilen)
+                Dim hauptfenster = ModPVscout.g_dlgMain
+                ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest): er und seine Windlastzone kommen
+                ' nach dem Öffnen wieder (ohne ihn nimmt das Öffnen die Zone eines neuen Standorts)
+                Dim l_Standort = ModPVscout.g_projekt.Standort
+                Dim l_Zone = ModPVscout.g_projekt.Windlastzone
+                ModPVscout.g_projekt.Standort = Nothing
+                Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                hauptfenster.mIDateiProjektNeu.PerformClick()
+                Using l_Antwort As New Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                                                       If l_Form.Modal Then l_Form.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    Assert.True(ModPVscout.OpenProject(l_Datei, False))
+                End Using
+                ModPVscout.g_projekt.Standort = l_Standort
+                ModPVscout.g_projekt.Windlastzone = l_Zone
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Dim geoeffnet = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                Assert.IsType(Of PVscout.BaseGestellsystem.Calnovia)(geoeffnet.BaseGestellsystem)
+                Dim danach = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, geoeffnet)
+                For Each l_Nummer In {"616.030", "Endklemme Alu", "SoloVerbinder"}
+                    Assert.Equal(zeilen(l_Nummer).SubItems(4).Text, danach(l_Nummer).SubItems(4).Text)
+                Next
+            End Sub)
+        IO.File.Delete(l_Datei)
+    End Sub
+
+    ''' <summary>
     ''' Calnovia zweilagig, Sparren alle 65 cm, das Dach quer gefüllt: die Statik setzt an den Kreuzungen der Grundschienen
     ''' mit den Sparren Punkte und wählt davon die Haken; die Bedarfsliste zählt die gewählten, wie die Stückliste (vorher
     ''' jeden Punkt, auch die nicht gewählten).

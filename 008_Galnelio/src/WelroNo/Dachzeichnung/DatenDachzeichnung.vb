@@ -96,7 +96,7 @@ Namespace PVscout.Dachzeichnung
                     ' 22.7 becomes 23.
                     Me.Dachneigung = CInt(Galnelio.Helper.XML.XMLStringToDecimal(p_reader.ReadString(), 0D))
 
-                Case "Gestellsystem", "Gestell" 'Version 3beta3
+                Case "Gestellsystem", "Gestell", "BaseGestellsystem" 'Version 3beta3
                     ' Without the older versions' "Typ" attribute it is the base's own element, written
                     ' with its "Type" attribute (Dachzeichnung.WriteXml): the base reads it.
                     If p_reader.GetAttribute("Typ") Is Nothing Then Return MyBase.ReadXmlSelect(p_reader)
