@@ -128,6 +128,41 @@ Public Class ProjektausdruckTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Geplant wie der Anwender (20 Module, die zweite Alternative übernommen, Strangverschaltung gezeigt), im
+    ''' AC-Anschlussplan eine Unterverteilung (ModPVscout.g_dlgMain_SetMaxAnzahlUV), nur AC-Anschlussplan und
+    ''' Dachzeichnung Strangverschaltung gewählt: Deckblatt und Seite des AC-Plans und das Dach mit seinen Strängen,
+    ''' 3 Seiten. Solange Lageplan und Auslegungsblock des Dachs ungesetzt blieben, ließ allow_Strangverschaltung
+    ''' die Seite des Dachs weg.
+    ''' </summary>
+    <Fact>
+    Public Sub ACPlanUndStrangverschaltung_DreiSeiten()
+        Dim l_Anzahlen As Dictionary(Of Integer, Integer) = Galnelio.PrintEngine.dictAnzahlen
+        Dim l_Datei As String = Path.Combine(Path.GetTempPath(), "sv_druck_" & Guid.NewGuid().ToString("N"))
+        Dim l_Seiten As Integer = -1
+        Try
+            VerkabelungTest.planeBisVerkabelung(False,
+                Sub(p_Hauptfenster As FrmMain)
+                    p_Hauptfenster.ShowUserCtrl("AuslegungStrangverschaltung", False)
+                    p_Hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
+                    ModPVscout.g_dlgMain_SetMaxAnzahlUV(Nothing, 1, Nothing, Nothing, Sub(p_Plan) Return)
+                    ModPVscout.g_projekt.ProjektdateiNameMitPfad = l_Datei
+                    ModPVscout.g_projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeACAnschlussplan, True)
+                    ModPVscout.g_projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungStrangverschaltung, True)
+
+                    ModuleDruck.starteProjektAusdruck(ModPVscout.g_projekt, False, True, False, False)
+
+                    l_Seiten = System.Text.RegularExpressions.Regex.Matches(System.Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(l_Datei) & "*").Single())), "/Type\s*/Page\b").Count
+                End Sub)
+            Assert.Equal(3, l_Seiten)
+        Finally
+            Galnelio.PrintEngine.setAnzahl(l_Anzahlen)
+            For Each l_Pdf In Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(l_Datei) & "*")
+                IO.File.Delete(l_Pdf)
+            Next
+        End Try
+    End Sub
+
     ' Der Projektausdruck als PDF (Menü Drucken: ModuleDruck.starteProjektAusdruck, ModDruck.drucken
     ' mit p_PrintToImgeToPDF): die gewählten Teile werden zu Seitenbildern und über den Report in eine
     ' PDF-Datei neben der Projektdatei geschrieben.

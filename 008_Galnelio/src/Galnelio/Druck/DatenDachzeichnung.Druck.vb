@@ -46,9 +46,21 @@ Namespace PVscout.Dachzeichnung
             Return MasspfeileSchraeg.ToArray()
         End Function
 
-        ''' <summary>Der Lageplan, die Auslegungsblöcke und die Strangverschaltung, die zur Zeichnung gehören.</summary>
-        Public Property Lageplan As Object
-        Public Property Auslegungsblock As IList
+        ''' <summary>Der Lageplan: die Eckpunkte des Dachs (Nothing ohne Eckpunkteliste).</summary>
+        Public ReadOnly Property Lageplan As Object
+            Get
+                Return Me.getDachEckpunkteVonLinksUnten_m()
+            End Get
+        End Property
+
+        ''' <summary>Die Auslegungsblöcke: je Wechselrichter, an den Module des Dachs verschaltet sind, ein Eintrag (getStrangverschaltungWechselrichter).</summary>
+        Public ReadOnly Property Auslegungsblock As IList
+            Get
+                Return Me.getStrangverschaltungWechselrichter()
+            End Get
+        End Property
+
+        ''' <summary>Die Strangverschaltung, die zur Zeichnung gehört.</summary>
         Public Property Strangverschaltung As Object
 
         ''' <summary>Die Sockelhöhe des Gebäudes (mm) und ob die Anlage am Boden steht.</summary>
