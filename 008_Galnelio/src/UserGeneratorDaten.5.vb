@@ -191,13 +191,16 @@ Partial Public Class UserGeneratorDaten
             cmbMaxModulreihenzahl.SelectedIndex = auswahlIndex
         End If
 
-        ' The stored rafter spacing is multiplied by 10, e.g. 80 shows "800".
-        txtSparrenabstand.Text = CStr(p_DDZ.AbstandDachkonstruktion_cm * 10)
-        txtDachlaenge.Text = CStr(p_DDZ.Dachlaenge)
-        txtDachbreite.Text = CStr(p_DDZ.Dachbreite)
+        ' In die Eingaben, die der Leser (ModPVscout.2) nimmt, in Metern: Sparrenabstand (cm), Maße a bis e und Gebäudehöhe (mm).
+        NumericUpDownSparrenabstand.Value = p_DDZ.AbstandDachkonstruktion_cm / 100
+        NumericUpDownDachlaenge.Value = p_DDZ.Dachlaenge / 1000
+        NumericUpDownDachbreite.Value = p_DDZ.Dachbreite / 1000
+        NumericUpDownZusatzlaenge.Value = p_DDZ.DachAbmessung_c_mm / 1000
+        NumericUpDownZusatzhoehe.Value = p_DDZ.DachAbmessung_d_mm / 1000
+        NumericUpDownZusatzbreite.Value = p_DDZ.DachAbmessung_e_mm / 1000
         txtSchneelast.Text = CStr(p_DDZ.Schneelast)
         txtWindlast.Text = CStr(p_DDZ.Windlast)
-        txtGebaeudehoehe.Text = CStr(p_DDZ.Gebaeudehoehe)
+        NumericUpDownGebaeudehoehe.Value = CDec(p_DDZ.Gebaeudehoehe / 1000)
         txtHoeheUeberNN.Text = CStr(p_DDZ.HoeheUeberNN)
 
         If p_DDZ.Windzone IsNot Nothing Then

@@ -112,4 +112,41 @@ Public Class SparrenabstandTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Pultdach 12 m x 8 m mit 1,2 m Sparrenabstand gespeichert; nach Datei > Neu zeigt "Spitzenleistung" die 0,8 m des neuen
+    ''' Dachs, dort 9 m und 1 m eingegeben; das gespeicherte Projekt geöffnet: die Seite zeigt 12 m x 8 m und 1,2 m (ihr Laden
+    ''' schrieb die Werte in verborgene Felder, die Seite zeigte und las die vorigen).
+    ''' </summary>
+    <Fact>
+    Public Sub Geoeffnetes_Dach_auf_der_Seite()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Sparrenabstand_" & Guid.NewGuid().ToString("N") & ".pvs")
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                generator.NumericUpDownSparrenabstand.Value = 1.2D
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest)
+                ModPVscout.g_projekt.Standort = Nothing
+                Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+                                                       If l_Form.Modal Then l_Form.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    hauptfenster.mIDateiProjektNeu.PerformClick()
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Assert.Equal(0.8D, generator.NumericUpDownSparrenabstand.Value)
+                    generator.NumericUpDownDachlaenge.Value = 9
+                    generator.NumericUpDownSparrenabstand.Value = 1D
+                    hauptfenster.ShowUserCtrl("FrmDach", False)
+                    ModPVscout.OpenProject(l_Datei, False)
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                End Using
+                Assert.Equal({12D, 8D, 1.2D}, {generator.NumericUpDownDachlaenge.Value, generator.NumericUpDownDachbreite.Value, generator.NumericUpDownSparrenabstand.Value})
+            End Sub)
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class
