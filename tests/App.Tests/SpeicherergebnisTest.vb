@@ -76,6 +76,30 @@ Public Class SpeicherergebnisTest
     End Sub
 
     ''' <summary>
+    ''' Nach Berechnen zeigt Solarspeicher Ergebnis den Ertrag ohne und mit Speicher und den Eigenverbrauch in Feldern, die
+    ''' sichtbar sind und vor denen nichts liegt (vorher lagen sie 100 x 20 oben links hinter gbxGesamt, man sah dessen Felder).
+    ''' </summary>
+    <Fact>
+    Public Sub Ergebnis_zeigt_seine_Felder_unverdeckt()
+        imEntwurf(
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.Show()
+                rechne(hauptfenster, 4500D)
+                hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+                Dim ergebnis As Control = CType(hauptfenster.AktivesModul, Control)
+                For Each name As String In {"_txtAnlageErtragOhneAkku", "_txtAnlageErtragMitAkku", "_labEigenverbrauch"}
+                    Dim c As Control = CType(GetType(GUI.PVSpeicher.UserPVSpeicherErgebnis).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(ergebnis), Control)
+                    Assert.True(c.Visible, name)
+                    Do Until c Is ergebnis
+                        Dim vorne = c.Parent.Controls.Cast(Of Control)().TakeWhile(Function(s) s IsNot c).ToList()
+                        Assert.DoesNotContain(vorne, Function(s) s.Visible AndAlso s.Bounds.IntersectsWith(c.Bounds))
+                        c = c.Parent
+                    Loop
+                Next
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Das Projekt gespeichert und nach einem Neustart (noch keine Wetterdaten geholt) geöffnet (OpenProject): Berechnen
     ''' rechnet die Speicher mit dem Entwurf und dem Verbrauch der Datei, und das Öffnen protokolliert keinen Fehler beim
     ''' Neuladen der Seiten (vorher legte nur ein Wechsel des Verbrauchs oder Standorts die Wetterdaten an: NullReference;

@@ -3,8 +3,8 @@ Partial Public Class UserPVSpeicherErgebnis
     Inherits Galnelio.UserControl
 
     ' Steuerelemente, die der Code dieses Bildschirms liest und setzt, die aber kein Designer-Teil
-    ' erzeugt. Sie werden hier angelegt und unsichtbar angehängt; die sichtbare Anordnung bleibt
-    ' die von InitializeComponent.
+    ' erzeugt. Sie werden hier angelegt und unsichtbar angehängt; die Ergebnisfelder, die der Code
+    ' füllt, bekommen ihren Platz vor der Anordnung von InitializeComponent.
     Friend WithEvents pnlVerschaltungen As Galnelio.Controls.Panel
     Friend WithEvents pnlDachElemente As Galnelio.Controls.Panel
     Friend WithEvents txtAnlageErtrag As Galnelio.Controls.TextBox
@@ -85,6 +85,14 @@ Partial Public Class UserPVSpeicherErgebnis
         Me.FlowLayoutPanel1 = New System.Windows.Forms.FlowLayoutPanel() With {.Name = "FlowLayoutPanel1", .Visible = False}
         For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.grpAuslegungErgebnis, Me.labHelpMessage, Me.labGesamtLeistung, Me.labPhasenschieflast, Me.labLeistungsverhaeltnis, Me.labPR, Me.labSpezErtrag, Me.labAnzahlWR, Me.labAnzahlModule, Me.labCosPhi, Me.labErtragOhneAriegelung, Me.labAkkuIntegriert, Me.labAutarkiequote, Me.labEigenverbrauchsquote, Me.labAkkuGroesse, Me.labAkkuTyp, Me.labAkkuHersteller, Me.labGesamtertrag, Me.pScrollerForItems, Me.pDummyScrollingInner, Me.panAkkuErgebniss, Me.panAkkuErgebnissDetails, Me.btnDiagramm_Ertrag, Me.btnAkkuPie, Me.btnHelp, Me.btnDetailsMitAkku, Me.btnDetailsOhneAkku, Me.pnlVerschaltungen, Me.pnlDachElemente, Me.txtAnlageErtrag, Me.txtAnlageErtragMitAkku, Me.txtAnlageSpezErtragMitAkku, Me.txtSelbstverbrauchEigenverbrauch, Me.txtAnlageSpezErtragOhneAkku, Me.txtAnlageErtragOhneAkku, Me.txtSelbstverbrauchOhneAkku, Me.labEigenverbrauch, Me.grpEigenverbrach, Me.grpGehaltenesDachgewichtRechts, Me.pgrAnlageErtrag, Me.txtWattProAkkuKapazitaet, Me.txtMaximaleAuslastung, Me.txtMaximalArbeit, Me.txtAkkkuKapazitaetFuerWintersonnenwendtag, Me.txtMaximaleErzeugungsleistung, Me.txtAkkuKapazitaetBeiMaxErzeugungsleistung, Me.FlowLayoutPanel1}
             Me.Controls.Add(ctrl)
+        Next
+        ' Die Ergebnisfelder, die zeichneDieGeschriebenenWerte füllt, stehen untereinander in der Reihenfolge, in der es sie
+        ' füllt, vor gbxGesamt.
+        Dim y As Integer = 8
+        For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.pgrAnlageErtrag, Me.txtAnlageErtrag, Me.txtAnlageErtragMitAkku, Me.labEigenverbrauch, Me.txtAnlageSpezErtragMitAkku, Me.txtSelbstverbrauchEigenverbrauch, Me.labErtragOhneAriegelung, Me.txtAnlageSpezErtragOhneAkku, Me.txtAnlageErtragOhneAkku, Me.txtSelbstverbrauchOhneAkku}
+            ctrl.Location = New System.Drawing.Point(8, y)
+            ctrl.BringToFront()
+            y += ctrl.Height + 4
         Next
     End Sub
 
