@@ -87,10 +87,15 @@ Partial Public Class UserPVSpeicherErgebnis
             Me.Controls.Add(ctrl)
         Next
         ' Die Ergebnisfelder, die zeichneDieGeschriebenenWerte füllt, stehen untereinander in der Reihenfolge, in der es sie
-        ' füllt, vor gbxGesamt.
+        ' füllt, vor gbxGesamt; in zwei Spalten in der Höhe der Liste der Alternativen (8 bis 168), die dort vor ihnen liegt.
+        Dim x As Integer = 8
         Dim y As Integer = 8
         For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.pgrAnlageErtrag, Me.txtAnlageErtrag, Me.txtAnlageErtragMitAkku, Me.labEigenverbrauch, Me.txtAnlageSpezErtragMitAkku, Me.txtSelbstverbrauchEigenverbrauch, Me.labErtragOhneAriegelung, Me.txtAnlageSpezErtragOhneAkku, Me.txtAnlageErtragOhneAkku, Me.txtSelbstverbrauchOhneAkku}
-            ctrl.Location = New System.Drawing.Point(8, y)
+            If y + ctrl.Height > 168 Then
+                x = 188
+                y = 8
+            End If
+            ctrl.Location = New System.Drawing.Point(x, y)
             ctrl.BringToFront()
             y += ctrl.Height + 4
         Next
