@@ -130,7 +130,8 @@ Public Class ProjektausdruckTest
 
     ''' <summary>
     ''' Geplant wie der Anwender (20 Module, die zweite Alternative übernommen, Strangverschaltung gezeigt), im
-    ''' AC-Anschlussplan eine Unterverteilung (ModPVscout.g_dlgMain_SetMaxAnzahlUV), nur AC-Anschlussplan und
+    ''' AC-Anschlussplan eine Unterverteilung (1 in ihr Anzahlfeld, das Feld verlassen: ihre Zeile erscheint, die der
+    ''' Wechselrichter bleiben; das Feld verglich mit seinem ungesetzten Tag und gab keine Anzahl weiter), nur AC-Anschlussplan und
     ''' Dachzeichnung Strangverschaltung gewählt: Deckblatt und Seite des AC-Plans und das Dach mit seinen Strängen,
     ''' 3 Seiten. Solange Lageplan und Auslegungsblock des Dachs ungesetzt blieben, ließ allow_Strangverschaltung
     ''' die Seite des Dachs weg.
@@ -145,7 +146,12 @@ Public Class ProjektausdruckTest
                 Sub(p_Hauptfenster As FrmMain)
                     p_Hauptfenster.ShowUserCtrl("AuslegungStrangverschaltung", False)
                     p_Hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
-                    ModPVscout.g_dlgMain_SetMaxAnzahlUV(Nothing, 1, Nothing, Nothing, Sub(p_Plan) Return)
+                    Dim l_Seite As GUI.ACAnschlussplan.UserACAnschlussplan = AuslegungStartenTest.finde(Of GUI.ACAnschlussplan.UserACAnschlussplan)(p_Hauptfenster)
+                    l_Seite.tbUnterverteilungen.Text = "1"
+                    GetType(System.Windows.Forms.Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(l_Seite.tbUnterverteilungen.txtValue, New Object() {EventArgs.Empty})
+                    Assert.Equal(1, ModPVscout.g_projekt.getAnzahlUV)
+                    Assert.Equal(ModPVscout.g_projekt.ACAnschlussplan.m_arrACAnschlussplanWechselrichterItem.Count, l_Seite.lvWechselrichter.Items.Count)
+                    Assert.Equal(1, l_Seite.lvUnterverteilungen.Items.Count)
                     ModPVscout.g_projekt.ProjektdateiNameMitPfad = l_Datei
                     ModPVscout.g_projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeACAnschlussplan, True)
                     ModPVscout.g_projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungStrangverschaltung, True)

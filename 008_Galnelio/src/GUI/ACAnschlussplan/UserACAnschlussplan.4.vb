@@ -379,7 +379,7 @@ Namespace GUI.ACAnschlussplan
                         cbUV.Name = "comboUnterverteilungAbWR" & wrItem.ID.ToString
                         cbUV.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
                         For nr As Integer = 1 To CInt(nudAnzahlUnterverteilungen.Text)
-                            cbUV.Items.Add(Replace(Translate(""), "", nr.ToString()))
+                            cbUV.Items.Add(Replace(Translate(""), "", nr.ToString()) & "")
                         Next
                         AddHandler cbUV.SelectedIndexChanged, AddressOf comboUnterverteilung_SelectedIndexChanged
                         ListViewAcAnschlussResults.AddEmbeddedControl(cbUV, lvi, lvi.SubItems(10), 10, ListViewAcAnschlussResults.Items.Count)
@@ -398,9 +398,6 @@ Namespace GUI.ACAnschlussplan
                     ' why Items.Count above equals this row's final index.
                     ListViewAcAnschlussResults.Items.Add(lvi)
                 Next
-
-                ' Runs only after every inverter row exists, with the whole plan.
-                schreibeWerteUnterverteilungen(p_Anschlussplan)
 
                 ' Unterverteilung
                 If p_Anschlussplan.Unterverteilung IsNot Nothing Then
@@ -580,6 +577,9 @@ Namespace GUI.ACAnschlussplan
 
             'OK
             m_lookSchreibeWerte = False
+
+            ' Runs only after every inverter row exists, with the whole plan, and after the guard, under which it returns at once.
+            schreibeWerteUnterverteilungen(p_Anschlussplan)
 
             ' The check runs after the guard is released, so it also runs when the inverter array
             ' is Nothing.

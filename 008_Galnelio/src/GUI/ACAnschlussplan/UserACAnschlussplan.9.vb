@@ -64,8 +64,8 @@ Partial Public Class UserACAnschlussplan
         If Me.tbUnterverteilungen.Text = "" Then
             Me.tbUnterverteilungen.Text = CStr(0)
         End If
-        ' A count above the limit kept in Tag is ignored and no event is raised.
-        If CDbl(Me.tbUnterverteilungen.Text) > CDbl(Me.tbUnterverteilungen.Tag) Then
+        ' A count above the limit that the page sets (nudAnzahlUnterverteilungen.Maximum) is ignored and no event is raised.
+        If CDbl(Me.tbUnterverteilungen.Text) > Me.nudAnzahlUnterverteilungen.Maximum Then
             Return
         End If
         ' If either material or laying list is empty, Nothing is passed for both. The delegate
