@@ -57,6 +57,48 @@ Public Class ZenlalioTest
     End Sub
 
     ''' <summary>
+    ''' Zenlalio zweilagig gespeichert und geöffnet wie SaveProject / OpenProject (ProjektdateiDachTest): das Dach hat sein
+    ''' System wieder, mit den Profilarten seiner Schienentypen (der Leser übersprang sie in der Datei ohne Einrückung, dann
+    ''' passte keine Schiene der Tabelle zum Typ); seine Stückliste zählt wie vor dem Speichern 8 Haken und hat ihre Schienen.
+    ''' </summary>
+    <Fact>
+    Public Sub Zenlalio_Zweilagig_gespeichert_und_geoeffnet()
+        HerstellertabellenTest.MitTabellen(Of PVscout.BaseGestellsystem.Zenlalio, Zenlalio.GUI.UserGestellsystem)("Zenlalio",
+            Sub(b)
+                b.FindForm().Show()
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.ZENLALIO_ZWEILAGIG
+                Dim l_Basis As PVscout.Dachzeichnung.BaseGestellsystem = CType(b, Galnelio.IUserGestellsystemTyp).erstelleGestellsystemVonGUI(True)
+                Dim l_Dach = CType(ModPVscout.g_projekt.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung)
+                l_Dach.BaseGestellsystem = l_Basis
+                l_Dach.Gestellsystem = l_Basis.IGestellsystem
+                ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest)
+                Dim l_Standort = ModPVscout.g_projekt.Standort
+                ModPVscout.g_projekt.Standort = Nothing
+                Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "ZenlalioOeffnen_" & Guid.NewGuid().ToString("N") & ".pvs")
+                Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                ModPVscout.g_projekt.Standort = l_Standort
+                Dim l_Gelesen As New Projekt
+                Galnelio.Helper.XML.Serialisation(Of Projekt).startDeSerialize(l_Datei, l_Gelesen, Galnelio.Helper.XML.enumSerialisationType.verschluesselt, False)
+                IO.File.Delete(l_Datei)
+                Dim l_Geoeffnet = CType(l_Gelesen.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung)
+                Assert.IsType(Of Global.PVscout.Gestellsystem.Zenlalio.Zweilagig)(l_Geoeffnet.BaseGestellsystem.IGestellsystem)
+                Assert.Same(l_Geoeffnet.Gestellsystem, l_Geoeffnet.BaseGestellsystem.IGestellsystem)
+                ' das geöffnete Dach im Projekt, wie OpenProject es setzt
+                ModPVscout.g_projekt.Daecherliste.Clear()
+                ModPVscout.g_projekt.Daecherliste.Add(l_Geoeffnet)
+                ModPVscout.setzeSelektiertesDachID(l_Geoeffnet.ID)
+                Dim l_Liste = HerstellerStueckliste.StuecklisteAufDach(l_Geoeffnet.BaseGestellsystem, False, False)
+                Assert.Equal(8D, l_Liste.Items.Single(Function(i) TypeOf i.Artikel Is Zenlalio.Artikel.Haken).Anzahl)
+                Assert.Contains(l_Liste.Items, Function(i) TypeOf i.Artikel Is Zenlalio.Artikel.Schiene)
+            End Sub,
+            Sub()
+                ModDatenbankZenlalio.getDatabase_ZenlalioSchienentyp().Clear()
+                ModDatenbankZenlalio.getDatabaseSchieneZenlalio().Clear()
+                ModDatenbankZenlalio.getDatabaseHakenZenlalio().Clear()
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Zenlalio zweilagig mit 4 Modulen hochkant: die Grundschienen liegen auf den Sparren (zwei Felder liegen über einem,
     ''' je eine Schiene von 60 cm), "Statik berechnen" setzt je Schiene 2 Haken, 18 cm von ihren Enden (Kragarm); die
     ''' Stückliste zählt 4. Vorher setzte das Feld Punkte nur an Kreuzungen der Schienen mit den Sparren, also keinen.

@@ -183,10 +183,9 @@ Partial Public Class Schienentyp
 
             Case c_XML_ELEMENT_LISTE_ARTEN
                 m_Arten = New List(Of Galnelio.Typ.Profilart)
-                ' The first Read moves past the Arten start tag, and the second moves past the
-                ' node after it. The loop then begins at an Art element or at the closing tag.
-                reader.Read()
-                reader.Read()
+                ' Moves past the Arten start tag. The loop then reads each Art element and steps over
+                ' whitespace until the closing tag.
+                reader.ReadStartElement()
                 While reader.NodeType <> XmlNodeType.EndElement
                     If reader.LocalName = c_XML_ELEMENT_ART Then
                         ' Enum.Parse accepts the numeric text that WriteXml writes at 206, so both
