@@ -257,11 +257,12 @@ Partial Public Module ModPVscout
 		StarteAuslegungExtern()
 	End Sub
 
-	' Written from its callers: the project gets the settings' default location, from its first supplier's file.
+	' Written from its callers: the project gets the settings' default location, from its first supplier's file; without
+	' one (no location file found), with the supplier the location choice prefers, as getDefaultStandort gives it (saving writes the supplier).
 	Private Sub setzeStandardStandort()
 		Dim l_ID As String = g_SettingsApplication.DefaultStandortID
 		Dim l_Lieferanten As List(Of Galnelio.Standort.Typ.Lieferant) = getLieferantenVonEinerKonplettenID(l_ID)
-		Dim l_Lieferant As Galnelio.Standort.Typ.Lieferant = Nothing
+		Dim l_Lieferant As Galnelio.Standort.Typ.Lieferant = Galnelio.Standort.Typ.Lieferant.LIEFERANT_SELVOLOR
 		If l_Lieferanten IsNot Nothing AndAlso l_Lieferanten.Count > 0 Then l_Lieferant = l_Lieferanten(0)
 		setzeStandort(l_ID, Nothing, Nothing, ermittleDateiNamenAnhandKomplettenStandortIDUndLeiferanten(l_ID, l_Lieferant), l_Lieferant, True)
 	End Sub

@@ -81,17 +81,7 @@ Public Class StandortProjektdateiTest
                 l_Hauptfenster.Show()
                 klickeSchritt(l_Hauptfenster, "Standort")
                 Dim l_Seite = Assert.IsType(Of UserStandort)(l_Hauptfenster.m_userFrame.SelectedElement)
-                ' Fragen, die OpenProject stellen kann, werden geschlossen.
-                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                    AddHandler l_Antwort.Tick, Sub()
-                                                   For Each l_Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(f) f.Modal).ToList()
-                                                       l_Form.Close()
-                                                   Next
-                                               End Sub
-                    l_Antwort.Start()
-                    Assert.True(ModPVscout.OpenProject(l_Datei, False))
-                End Using
-                IO.File.Delete(l_Datei)
+                oeffne(l_Datei)
 
                 Assert.Equal(6, l_Seite.comboGelaendekategorie.Items.Count)
                 Assert.Equal(Gelaendekategorie.GELAENDEKATEGORIE_DE_2, l_Seite.comboGelaendekategorie.SelectedItem)
@@ -106,6 +96,53 @@ Public Class StandortProjektdateiTest
                 Assert.Equal(1.5D, ModPVscout.g_projekt.SchneelastAmBoden_Manuell)
             End Using
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Eine Projektdatei ohne Standort (wie ein neues Projekt ohne setDefaultStandort sie schreibt) wird ohne Standortdateien
+    ''' geöffnet: die Standortseite gibt ihm den Vorgabestandort, 52,5° N, 13,4° O und UTC+1 werden eingetragen, es speichert und
+    ''' öffnet wieder mit ihnen (vorher bekam der Vorgabestandort ohne Standortdatei keinen Lieferanten, und Standort.WriteXml warf).
+    ''' </summary>
+    <Fact>
+    Public Sub Geoeffnetes_Projekt_ohne_Standort_speichert_den_Vorgabestandort()
+        Using l_Start As New Programmstart()
+            Dim l_Datei As String = speichere(New Projekt())
+            neuesProjekt()
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                l_Hauptfenster.initialisieren()
+                l_Hauptfenster.Show()
+                oeffne(l_Datei)
+                klickeSchritt(l_Hauptfenster, "Standort")
+                Dim l_Seite = Assert.IsType(Of UserStandort)(l_Hauptfenster.m_userFrame.SelectedElement)
+                l_Seite.labBreitengrad.schreibeValue("52.5")
+                l_Seite.labLaengengrad.schreibeValue("13.4")
+                l_Seite.labZeitzone.schreibeValue("1")
+                klickeSchritt(l_Hauptfenster, "Projektdaten")
+                l_Datei = speichere(ModPVscout.g_projekt)
+            End Using
+            Dim l_Gelesen As Projekt = Nothing
+            Serialisation(Of Projekt).startDeSerialize(l_Datei, l_Gelesen, enumSerialisationType.verschluesselt, False)
+            IO.File.Delete(l_Datei)
+            Assert.Equal({52.5F, 13.4F}, {l_Gelesen.Standort.GeoBreite_grad, l_Gelesen.Standort.GeoLaenge_grad})
+            Assert.Equal(1, l_Gelesen.Standort.ZeitZone)
+            Assert.Equal(Lieferant.LIEFERANT_SELVOLOR, l_Gelesen.Standort.Lieferant)
+        End Using
+    End Sub
+
+    ''' <summary>Öffnet p_Datei wie OpenProject und löscht sie; Fragen, die OpenProject stellen kann, werden geschlossen.</summary>
+    Private Shared Sub oeffne(ByVal p_Datei As String)
+        Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler l_Antwort.Tick, Sub()
+                                           For Each l_Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(f) f.Modal).ToList()
+                                               l_Form.Close()
+                                           Next
+                                       End Sub
+            l_Antwort.Start()
+            Assert.True(ModPVscout.OpenProject(p_Datei, False))
+        End Using
+        IO.File.Delete(p_Datei)
     End Sub
 
     ''' <summary>Klickt den Schritt p_Name der Gruppe "Anlage" an, wie der Benutzer es tut (UserSubNavItem_Click).</summary>
