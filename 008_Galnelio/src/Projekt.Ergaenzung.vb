@@ -491,7 +491,7 @@ Partial Public Class Projekt
     End Property
 
     ' GUI/PVSpeicher/UserPVSpeicherAlternativen.3.vb (pvgen13): the project's storage data, whose
-    ' list of storage combinations is the project's (kombinationListeMitAkku).
+    ' list of storage combinations is a copy of the project's (kombinationListeMitAkku).
     Public Class Kombinationsliste
         Public Property DataList As List(Of Galnelio.Auslegung.Kombination.Data)
     End Class
@@ -501,7 +501,7 @@ Partial Public Class Projekt
     Public Function getPVData() As PVDaten
         If m_kombinationListeMitAkku Is Nothing Then m_kombinationListeMitAkku = New Galnelio.Auslegung.Kombination.DataList
         Dim l_Daten As New PVDaten
-        l_Daten.ListKombinationenMitAkku.DataList = m_kombinationListeMitAkku.getKombinationen()
+        l_Daten.ListKombinationenMitAkku.DataList = m_kombinationListeMitAkku.getKombinationen().ToList()
         Return l_Daten
     End Function
 

@@ -100,6 +100,42 @@ Public Class SpeicherergebnisTest
     End Sub
 
     ''' <summary>
+    ''' Beide Speicher angehakt und berechnet: Solarspeicher Ergebnis zeigt den Eigenverbrauch des übernommenen besten; auf
+    ''' der Seite der Alternativen der andere übernommen (Frage mit Ja), zeigt es dessen Eigenverbrauch. (Nach einer
+    ''' Übernahme bietet die Filterseite nur noch den Speicher des Projekts an: so wählt man eine zweite Größe.)
+    ''' </summary>
+    <Fact>
+    Public Sub Zweiter_Speicher_auf_den_Alternativen_uebernommen()
+        imEntwurf(
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.Show()
+                rechne(hauptfenster, 4500D)
+                Dim ergebnisse = ModPVscout.g_projekt.AkkuKombinationen.getKombinationen().ToList()
+                Dim andere As Integer = ergebnisse.FindIndex(Function(k) k.PVSpeicher.Artikelnummer <> ModPVscout.g_projekt.Kombination.getKombination(0).PVSpeicher.Artikelnummer)
+                Dim gezeigt As New List(Of Double)
+                Dim eigenverbrauch As FieldInfo = GetType(GUI.PVSpeicher.UserPVSpeicherErgebnis).GetField("_labEigenverbrauch", BindingFlags.NonPublic Or BindingFlags.Instance)
+                hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+                gezeigt.Add(CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text))
+                Using ja As New Timer With {.Interval = 200}
+                    AddHandler ja.Tick, Sub()
+                                            Dim frage As Form = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "FrmMsgBox")
+                                            If frage IsNot Nothing Then frage.Controls.Cast(Of Control)().SelectMany(Function(p) p.Controls.OfType(Of Button)()).Last().PerformClick()
+                                        End Sub
+                    ja.Start()
+                    hauptfenster.ShowUserCtrl("PVSpeicher", False)
+                    Dim alternativen As Object = hauptfenster.AktivesModul
+                    GetType(GUI.PVSpeicher.UserPVSpeicherErgebnis).GetField("m_index", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(alternativen, andere)
+                    GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetMethod("butAuslegungUebernehmen_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(alternativen, {alternativen, EventArgs.Empty})
+                End Using
+                hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+                gezeigt.Add(CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text))
+                Assert.Equal(ergebnisse(1 - andere).EigenverbrauchsQuote_Absolut, gezeigt(0), 4)
+                Assert.Equal(ergebnisse(andere).EigenverbrauchsQuote_Absolut, gezeigt(1), 4)
+                Assert.NotEqual(gezeigt(0), gezeigt(1))
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Das Projekt gespeichert und nach einem Neustart (noch keine Wetterdaten geholt) geöffnet (OpenProject): Berechnen
     ''' rechnet die Speicher mit dem Entwurf und dem Verbrauch der Datei, und das Öffnen protokolliert keinen Fehler beim
     ''' Neuladen der Seiten (vorher legte nur ein Wechsel des Verbrauchs oder Standorts die Wetterdaten an: NullReference;

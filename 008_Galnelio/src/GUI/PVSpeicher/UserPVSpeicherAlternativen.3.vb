@@ -90,8 +90,7 @@ Partial Class UserPVSpeicherAlternativen
                                          MsgBoxStyle.Question + MsgBoxStyle.YesNo)
 
         If (resultMessageAnswer = MsgBoxResult.Yes) Then
-            ' The project's combination list is emptied before the event fires, so the handler
-            ' receives the chosen combination with no older entries left.
+            ' The storage data's list (a copy of the project's results) is emptied before the event fires.
             ModPVscout.g_projekt.getPVData.ListKombinationenMitAkku.DataList.Clear()
             RaiseEvent schreibeKombinationInProjekt(Me, m_KombinationMitAkkuList.Item(m_index))
         End If
