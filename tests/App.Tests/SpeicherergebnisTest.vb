@@ -101,8 +101,10 @@ Public Class SpeicherergebnisTest
 
     ''' <summary>
     ''' Beide Speicher angehakt und berechnet: Solarspeicher Ergebnis zeigt den Eigenverbrauch des übernommenen besten; auf
-    ''' der Seite der Alternativen der andere übernommen (Frage mit Ja), zeigt es dessen Eigenverbrauch. (Nach einer
-    ''' Übernahme bietet die Filterseite nur noch den Speicher des Projekts an: so wählt man eine zweite Größe.)
+    ''' der Seite der Alternativen die Zeile des anderen doppelt geklickt und übernommen (Frage mit Ja), zeigt es dessen
+    ''' Eigenverbrauch (vorher waren Doppelklick und Knopf mit nichts verbunden, und die Übernahme leerte die Ergebnisliste des
+    ''' Projekts: 0). Nach einer Übernahme bietet die Filterseite nur noch den Speicher des Projekts an: so wählt man eine
+    ''' zweite Größe.
     ''' </summary>
     <Fact>
     Public Sub Zweiter_Speicher_auf_den_Alternativen_uebernommen()
@@ -124,8 +126,11 @@ Public Class SpeicherergebnisTest
                     ja.Start()
                     hauptfenster.ShowUserCtrl("PVSpeicher", False)
                     Dim alternativen As Object = hauptfenster.AktivesModul
-                    GetType(GUI.PVSpeicher.UserPVSpeicherErgebnis).GetField("m_index", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(alternativen, andere)
-                    GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetMethod("butAuslegungUebernehmen_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(alternativen, {alternativen, EventArgs.Empty})
+                    Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), ListView)
+                    liste.SelectedItems.Clear()
+                    liste.Items(andere).Selected = True
+                    GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(liste, {EventArgs.Empty})
+                    CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_butAuslegungUebernehmen", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), IButtonControl).PerformClick()
                 End Using
                 hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
                 gezeigt.Add(CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text))

@@ -25,8 +25,13 @@ Partial Public Class UserPVSpeicherAlternativen
         For Each ctrl As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.lvListe, Me.butDetailsAnzeigen, Me.butAuslegungUebernehmen, Me.butLast, Me.butNext, Me.butUebersichtAnzeigen, Me.grpUebersicht, Me.ListView2, Me.liv_Results_WithBat}
             Me.Controls.Add(ctrl)
         Next
-        ' Die Liste liegt über der Anordnung des Designers der Ergebnisseite.
+        ' Die Liste liegt über der Anordnung des Designers der Ergebnisseite; unter ihr der Knopf, der die doppelt geklickte
+        ' Zeile übernimmt.
         Me.lvListe.BringToFront()
+        Me.butAuslegungUebernehmen.Location = New System.Drawing.Point(8, 176)
+        Me.butAuslegungUebernehmen.BringToFront()
+        AddHandler Me.lvListe.DoubleClick, AddressOf Me.lvListe_DoubleClick
+        AddHandler Me.butAuslegungUebernehmen.Click, AddressOf Me.butAuslegungUebernehmen_Click
     End Sub
 
 End Class
