@@ -102,8 +102,9 @@ Public Class SpeicherergebnisTest
     ''' <summary>
     ''' Beide Speicher angehakt und berechnet: Solarspeicher Ergebnis zeigt den Eigenverbrauch des übernommenen besten; auf
     ''' der Seite der Alternativen die Zeile des anderen doppelt geklickt und übernommen (Frage mit Ja), zeigt es dessen
-    ''' Eigenverbrauch (vorher waren Doppelklick und Knopf mit nichts verbunden, und die Übernahme leerte die Ergebnisliste des
-    ''' Projekts: 0). Nach einer Übernahme bietet die Filterseite nur noch den Speicher des Projekts an: so wählt man eine
+    ''' Eigenverbrauch, dann wieder den des ersten (vorher waren Doppelklick und Knopf mit nichts verbunden, die Übernahme
+    ''' leerte die Ergebnisliste des Projekts: 0, und danach fand die Seite die übernommene Kopie nicht in der Liste des Projekts
+    ''' und blieb leer). Nach einer Übernahme bietet die Filterseite nur noch den Speicher des Projekts an: so wählt man eine
     ''' zweite Größe.
     ''' </summary>
     <Fact>
@@ -124,18 +125,22 @@ Public Class SpeicherergebnisTest
                                             If frage IsNot Nothing Then frage.Controls.Cast(Of Control)().SelectMany(Function(p) p.Controls.OfType(Of Button)()).Last().PerformClick()
                                         End Sub
                     ja.Start()
-                    hauptfenster.ShowUserCtrl("PVSpeicher", False)
-                    Dim alternativen As Object = hauptfenster.AktivesModul
-                    Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), ListView)
-                    liste.SelectedItems.Clear()
-                    liste.Items(andere).Selected = True
-                    GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(liste, {EventArgs.Empty})
-                    CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_butAuslegungUebernehmen", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), IButtonControl).PerformClick()
+                    For Each zeile As Integer In {andere, 1 - andere}
+                        hauptfenster.ShowUserCtrl("PVSpeicher", False)
+                        Dim alternativen As Object = hauptfenster.AktivesModul
+                        Assert.True(CType(alternativen, Control).Visible)
+                        Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), ListView)
+                        liste.SelectedItems.Clear()
+                        liste.Items(zeile).Selected = True
+                        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(liste, {EventArgs.Empty})
+                        CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_butAuslegungUebernehmen", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), IButtonControl).PerformClick()
+                        hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+                        gezeigt.Add(CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text))
+                    Next
                 End Using
-                hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
-                gezeigt.Add(CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text))
                 Assert.Equal(ergebnisse(1 - andere).EigenverbrauchsQuote_Absolut, gezeigt(0), 4)
                 Assert.Equal(ergebnisse(andere).EigenverbrauchsQuote_Absolut, gezeigt(1), 4)
+                Assert.Equal(gezeigt(0), gezeigt(2))
                 Assert.NotEqual(gezeigt(0), gezeigt(1))
             End Sub)
     End Sub

@@ -91,8 +91,12 @@ Namespace Galnelio.Auslegung.Kombination
             Return kopie
         End Function
 
+        ''' <summary>Eine neue Liste mit denselben Kombinationen: die Seite der Alternativen findet die übernommene so in der
+        ''' Liste des Projekts wieder.</summary>
         Public Function Clone() As Object Implements ICloneable.Clone
-            Return Copy()
+            Dim kopie As New DataList
+            kopie.m_listKombinationen.AddRange(m_listKombinationen)
+            Return kopie
         End Function
     End Class
 
