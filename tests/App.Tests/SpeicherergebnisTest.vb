@@ -100,6 +100,52 @@ Public Class SpeicherergebnisTest
     End Sub
 
     ''' <summary>
+    ''' Beide Speicher angehakt und berechnet: Solarspeicher Ergebnis zeigt den Eigenverbrauch des übernommenen besten; auf
+    ''' der Seite der Alternativen die Zeile des anderen doppelt geklickt und übernommen (Frage mit Ja), zeigt es dessen
+    ''' Eigenverbrauch, dann wieder den des ersten (vorher waren Doppelklick und Knopf mit nichts verbunden, die Übernahme
+    ''' leerte die Ergebnisliste des Projekts: 0, und danach fand die Seite die übernommene Kopie nicht in der Liste des Projekts
+    ''' und blieb leer). Nach einer Übernahme bietet die Filterseite nur noch den Speicher des Projekts an: so wählt man eine
+    ''' zweite Größe.
+    ''' </summary>
+    <Fact>
+    Public Sub Zweiter_Speicher_auf_den_Alternativen_uebernommen()
+        imEntwurf(
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.Show()
+                rechne(hauptfenster, 4500D)
+                Dim ergebnisse = ModPVscout.g_projekt.AkkuKombinationen.getKombinationen().ToList()
+                Dim andere As Integer = ergebnisse.FindIndex(Function(k) k.PVSpeicher.Artikelnummer <> ModPVscout.g_projekt.Kombination.getKombination(0).PVSpeicher.Artikelnummer)
+                Dim gezeigt As New List(Of Double)
+                Dim eigenverbrauch As FieldInfo = GetType(GUI.PVSpeicher.UserPVSpeicherErgebnis).GetField("_labEigenverbrauch", BindingFlags.NonPublic Or BindingFlags.Instance)
+                hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+                gezeigt.Add(CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text))
+                Using ja As New Timer With {.Interval = 200}
+                    AddHandler ja.Tick, Sub()
+                                            Dim frage As Form = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "FrmMsgBox")
+                                            If frage IsNot Nothing Then frage.Controls.Cast(Of Control)().SelectMany(Function(p) p.Controls.OfType(Of Button)()).Last().PerformClick()
+                                        End Sub
+                    ja.Start()
+                    For Each zeile As Integer In {andere, 1 - andere}
+                        hauptfenster.ShowUserCtrl("PVSpeicher", False)
+                        Dim alternativen As Object = hauptfenster.AktivesModul
+                        Assert.True(CType(alternativen, Control).Visible)
+                        Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), ListView)
+                        liste.SelectedItems.Clear()
+                        liste.Items(zeile).Selected = True
+                        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(liste, {EventArgs.Empty})
+                        CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_butAuslegungUebernehmen", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), IButtonControl).PerformClick()
+                        hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+                        gezeigt.Add(CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text))
+                    Next
+                End Using
+                Assert.Equal(ergebnisse(1 - andere).EigenverbrauchsQuote_Absolut, gezeigt(0), 4)
+                Assert.Equal(ergebnisse(andere).EigenverbrauchsQuote_Absolut, gezeigt(1), 4)
+                Assert.Equal(gezeigt(0), gezeigt(2))
+                Assert.NotEqual(gezeigt(0), gezeigt(1))
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Das Projekt gespeichert und nach einem Neustart (noch keine Wetterdaten geholt) geöffnet (OpenProject): Berechnen
     ''' rechnet die Speicher mit dem Entwurf und dem Verbrauch der Datei, und das Öffnen protokolliert keinen Fehler beim
     ''' Neuladen der Seiten (vorher legte nur ein Wechsel des Verbrauchs oder Standorts die Wetterdaten an: NullReference;
