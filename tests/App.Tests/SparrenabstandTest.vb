@@ -73,6 +73,33 @@ Public Class SparrenabstandTest
     End Sub
 
     ''' <summary>
+    ''' Ein belegtes Pultdach (ein Modul), die Seite ohne Änderung verlassen: keine Rückfrage (die Seite verglich eine neue
+    ''' Dachzeichnung mit der des Projekts als Objekt, fragte also bei jedem Verlassen, was zurückgesetzt wird).
+    ''' </summary>
+    <Fact>
+    Public Sub Gefuelltes_Dach_ohne_Aenderung_ohne_Rueckfrage()
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                generator.setDeaktiv()
+                generator.setAktiv()
+                ModPVscout.AktuelleDachzeichnung.ListePVModule.Add(New Galnelio.Dachzeichnung.Data.PVModul())
+                Dim l_Gefragt As Boolean = False
+                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Dialog As FrmDachzeichnungReset In System.Windows.Forms.Application.OpenForms.OfType(Of FrmDachzeichnungReset)().ToList()
+                                                       l_Gefragt = True
+                                                       l_Dialog.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    generator.setDeaktiv()
+                End Using
+                Assert.False(l_Gefragt)
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Pultdach gefüllt (40 Module, Zenlalio zweilagig, Sparren 0,8 m: 15), dann 1,2 m Sparrenabstand, die Rückfrage mit
     ''' "Dachkonstruktion" und OK: die Zeichnung legt 10 Sparren, "Statik berechnen" setzt die Haken auf sie (die Zeichnung
     ''' behielt ihre 15 Sparren, da sie die Dachkonstruktion nur beim Zeigen eines anderen Dachs einliest).

@@ -45,6 +45,34 @@ Namespace PVscout.Dachzeichnung
             End Set
         End Property
 
+        ''' <summary>
+        ''' Gleich, wenn p_Dachzeichnung die Werte trägt, die die Seite Spitzenleistung für ein Dach nimmt (Maße, Dach,
+        ''' Konstruktion, Eindeckung, Winkel, Randabstände, Lasten, Startecke); Zahlen auf zwei Stellen gerundet
+        ''' (written from its caller: ModPVscout.2 fragt nur bei geänderten Werten, ob die Belegung zurückgesetzt wird).
+        ''' </summary>
+        Public Overloads Function Equals(ByVal p_Dachzeichnung As DatenDachzeichnung) As Boolean
+            If p_Dachzeichnung Is Nothing Then Return False
+            Dim l_Werte1 As Object() = Me.VergleichsWerte()
+            Dim l_Werte2 As Object() = p_Dachzeichnung.VergleichsWerte()
+            For i As Integer = 0 To l_Werte1.Length - 1
+                If TypeOf l_Werte1(i) Is Decimal Then
+                    l_Werte1(i) = Math.Round(CDec(l_Werte1(i)), 2)
+                    l_Werte2(i) = Math.Round(CDec(l_Werte2(i)), 2)
+                End If
+                If Not Object.Equals(l_Werte1(i), l_Werte2(i)) Then Return False
+            Next
+            Return True
+        End Function
+
+        Private Function VergleichsWerte() As Object()
+            Return New Object() {Me.Dachart, Me.Dachkonstruktion, Me.DachAbmessung_a_mm, Me.DachAbmessung_b_mm, Me.DachAbmessung_c_mm,
+                                 Me.DachAbmessung_d_mm, Me.DachAbmessung_e_mm, CDec(Me.Gebaeudehoehe), Me.Azimut, Me.Neigung, Me.AbstandDachkonstruktion_cm,
+                                 Me.Sparrenbreite, Me.Dacheindeckung, Me.Aufstaenderungswinkel, Me.Modulausrichtungswinkel,
+                                 Me.ModuleDachkantenparallel, Me.RandabstandFirst, Me.RandabstandTraufe, Me.RandabstandOrtgangLinks,
+                                 Me.RandabstandOrtgangRechts, Me.Modulzwischenraum, Me.Materialart, Me.Lastzone, CDec(Me.Schneelast),
+                                 CDec(Me.Windgeschwindigkeit), Me.StartPosition, Me.IstFreiflaeche, Me.IstDachdachflaeche}
+        End Function
+
     End Class
 
 End Namespace
