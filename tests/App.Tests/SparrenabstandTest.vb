@@ -84,6 +84,7 @@ Public Class SparrenabstandTest
                 generator.setDeaktiv()
                 generator.setAktiv()
                 ModPVscout.AktuelleDachzeichnung.ListePVModule.Add(New Galnelio.Dachzeichnung.Data.PVModul())
+                ModPVscout.AktuelleDachzeichnung.ModuleDachkantenparallel = False ' wie nach dem Öffnen: der Schalter wird nicht gespeichert
                 Dim l_Gefragt As Boolean = False
                 Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
                     AddHandler l_Antwort.Tick, Sub()

@@ -47,7 +47,8 @@ Namespace PVscout.Dachzeichnung
 
         ''' <summary>
         ''' Gleich, wenn p_Dachzeichnung die Werte trägt, die die Seite Spitzenleistung für ein Dach nimmt (Maße, Dach,
-        ''' Konstruktion, Eindeckung, Winkel, Randabstände, Lasten, Startecke); Zahlen auf zwei Stellen gerundet
+        ''' Konstruktion, Eindeckung, Winkel, Randabstände, Lasten, Startecke); Zahlen auf zwei Stellen gerundet; Module liegen
+        ''' für die Seite auf jedem Dach außer dem Flachdach dachkantenparallel (gespeichert wird der Schalter nicht)
         ''' (written from its caller: ModPVscout.2 fragt nur bei geänderten Werten, ob die Belegung zurückgesetzt wird).
         ''' </summary>
         Public Overloads Function Equals(ByVal p_Dachzeichnung As DatenDachzeichnung) As Boolean
@@ -68,7 +69,7 @@ Namespace PVscout.Dachzeichnung
             Return New Object() {Me.Dachart, Me.Dachkonstruktion, Me.DachAbmessung_a_mm, Me.DachAbmessung_b_mm, Me.DachAbmessung_c_mm,
                                  Me.DachAbmessung_d_mm, Me.DachAbmessung_e_mm, CDec(Me.Gebaeudehoehe), Me.Azimut, Me.Neigung, Me.AbstandDachkonstruktion_cm,
                                  Me.Sparrenbreite, Me.Dacheindeckung, Me.Aufstaenderungswinkel, Me.Modulausrichtungswinkel,
-                                 Me.ModuleDachkantenparallel, Me.RandabstandFirst, Me.RandabstandTraufe, Me.RandabstandOrtgangLinks,
+                                 Me.ModuleDachkantenparallel OrElse Me.Dachart <> Galnelio.Typ.Dachart.FLACHDACH, Me.RandabstandFirst, Me.RandabstandTraufe, Me.RandabstandOrtgangLinks,
                                  Me.RandabstandOrtgangRechts, Me.Modulzwischenraum, Me.Materialart, Me.Lastzone, CDec(Me.Schneelast),
                                  CDec(Me.Windgeschwindigkeit), Me.StartPosition, Me.IstFreiflaeche, Me.IstDachdachflaeche}
         End Function
