@@ -238,6 +238,9 @@ Partial Public Module ModPVscout
         g_neuesProjektNeuLaden()
         g_projekt = New Projekt()
         setDefaultStandort()
+        ' Die Wetterdaten des neuen Projekts (sein Standort) werden neu geholt, wie nach dem Öffnen eines Projekts.
+        s_Einstrahlung = New Dictionary(Of String, List(Of Double))
+        s_Temperatur = New Dictionary(Of String, List(Of Double))
         ' The pages show the new project, as after opening one.
         g_dlgMain.reloadMainFrame()
         g_dlgMain.setAnsichtAktiv(True)

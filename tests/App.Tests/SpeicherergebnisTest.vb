@@ -199,6 +199,35 @@ Public Class SpeicherergebnisTest
     End Sub
 
     ''' <summary>
+    ''' Nach dem Start (noch keine Wetterdaten geholt) Datei > Neu, der Jahresverbrauch nicht im Feld eingegeben, dessen
+    ''' Verlassen die Ergebnisse zurücksetzt: Berechnen rechnet die Speicher des neuen Projekts (vorher legte für ein neues
+    ''' Projekt nichts die Wetterdaten an: NullReference in getWetterDatenFuenfZehnMinutenWerteFuerMehereDaecher).
+    ''' </summary>
+    <Fact>
+    Public Sub Speicher_fuer_ein_neues_Projekt()
+        imEntwurf(
+            Sub(hauptfenster As FrmMain)
+                Dim entwurf As Projekt = ModPVscout.g_projekt
+                GetType(ModPVscout).GetField("s_Einstrahlung", c_Flags).SetValue(Nothing, Nothing)
+                GetType(ModPVscout).GetField("s_Temperatur", c_Flags).SetValue(Nothing, Nothing)
+                hauptfenster.mIDateiProjektNeu.PerformClick()
+                ' das neue Projekt, geplant wie der Entwurf, sein Dach gewählt
+                ModPVscout.g_projekt = entwurf
+                ModPVscout.setzeSelektiertesDachID(0)
+                ' Meldungen (ein Fehler der Berechnung) werden geschlossen.
+                Using antwort As New Timer With {.Interval = 200}
+                    AddHandler antwort.Tick, Sub()
+                                                 For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                     If form.Modal Then form.Close()
+                                                 Next
+                                             End Sub
+                    antwort.Start()
+                    Assert.Equal({"SP-10", "SP-5"}, rechne(hauptfenster, 4000D).Keys.OrderBy(Function(k) k).ToArray())
+                End Using
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Endet die Berechnung mit einem Fehler, meldet die Filterseite ihn in einem Meldungsfenster (vorher übersah
     ''' RunWorkerCompleted e.Error, und der Anwender sah nichts).
     ''' </summary>
