@@ -11,6 +11,8 @@ Partial Class UserDachZeichnung
         Set(value As PVscout.Dachzeichnung.DatenDachzeichnung)
             ' Set when a project is opened (ModPVscout.19): the drawing shows the project's roof.
             If value Is Nothing Then Return
+            ' gespeicherte Schatten in den Farben der Einstellungen, die die Schattenlegende zeigt (wie UserStrangverschaltung.faerbeDachEin)
+            Me.Roof1.farbEinstellung = ModPVscout.g_FarbeinstellungenDachzeichnung
             Me.Roof1.setDaten(value)
             ' die Module des Dachs bekommen die Größe seines Moduls, bevor sie eingelesen werden (wie UserStrangverschaltung)
             Me.Roof1.UpdateModul(value.PVModul, False)
