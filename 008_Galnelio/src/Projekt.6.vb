@@ -246,9 +246,8 @@ Partial Public Class Projekt
 
     ''' <summary>Stückliste</summary>
     Public Function getStuecklisteAngebot() As Galnelio.Stueckliste.BillOfMaterials
-        ' Both the offer list and the order list are built with identical arguments and force a
-        ' recalculation on each call.
-        Return Me.getStuecklisteByID(-1, -1, True)
+        ' The list is recalculated on each call; the rows added by hand (Direkteingabe) follow.
+        Return Me.getGesamteStueckliste(-1, -1, True)
     End Function
 
     ''' <summary>Stückliste</summary>

@@ -72,6 +72,32 @@ Public Class ProjektausdruckTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Ein Artikel von Hand (Direkteingabe: SP-10 x 3 von Speicher) steht in beiden Materiallisten (ohne und mit Preisen),
+    ''' wie die Bildschirme ihn zeigen: die Zeilen der Auslegung haben keine Bezeichnung, seine steht unter dem Kopf in der
+    ''' Spalte Bezeichnung. Vorher druckten die Listen nur die berechneten Zeilen (getStuecklisteAngebot).
+    ''' </summary>
+    <Fact>
+    Public Sub Materialliste_mit_dem_Artikel_von_Hand()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Start As New Startzustand()
+        Try
+            Dim l_Projekt As Projekt = vollesProjekt(Path.Combine(Path.GetTempPath(), "ml_hand_" & Guid.NewGuid().ToString("N")))
+            ModPVscout.g_projekt = l_Projekt
+            l_Projekt.DiffStueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
+            l_Projekt.DiffStueckListe.addItemtoStuecklistenListe(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 3D, 1D, New Galnelio.Artikel.PvSpeicher With {.Artikelnummer = "SP-10", .Hersteller = "Speicher"}, -1))
+            For Each l_MitPreisen In {False, True}
+                Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, l_Projekt, Galnelio.PrintEngine.dictAnzahlen)
+                l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeMaterialliste(True, l_Projekt.getStuecklisteAngebot(), l_MitPreisen))
+                l_Engine.startPrintingPDF(Nothing, "Materialliste", False, True, Nothing, False, True)
+                Assert.True(dunkelImBereich(DirectCast(l_Engine.PrintToImage.BilderListe(0), Bitmap), 61, 58.5, 90, 62), l_MitPreisen.ToString())
+            Next
+        Finally
+            ModPVscout.g_projekt = vorher
+            l_Start.Dispose()
+        End Try
+    End Sub
+
     ' Der volle Projektausdruck mit der Auslegung, die das Programm selbst rechnet.
 
     ''' <summary>
