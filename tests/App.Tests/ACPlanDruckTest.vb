@@ -46,6 +46,49 @@ Public Class ACPlanDruckTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Das Deckblatt eines Plans mit den Wechselrichtern mit p_DC (DC-Nennleistung in W) als Bild.
+    ''' </summary>
+    Private Shared Function deckblatt(ByVal p_DC As Decimal()) As Bitmap
+        Dim l_Projekt As Projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "kwp_ac_" & Guid.NewGuid().ToString("N")))
+        ModPVscout.g_projekt = l_Projekt
+        l_Projekt.ACAnschlussplan = New Galnelio.ACAnschlussPlan.ACAnschlussPlan()
+        l_Projekt.ACAnschlussplan.HauptleitungAbHV = New Galnelio.ACAnschlussPlan.ItemHauptleitung()
+        For Each l_DC In p_DC
+            l_Projekt.ACAnschlussplan.addWechselrichter(New Galnelio.ACAnschlussPlan.ItemWechselrichter With {
+                .Wechselrichter = New Global.PVscout.Artikel.Wechselrichter() With {.Artikelnummer = "WR-" & l_DC, .NennleistungDC = l_DC, .PacNenn_VA = l_DC, .AnzahlEinspeisephasen = 3}})
+        Next
+        l_Projekt.ACAnschlussplan.aktualisiereWechselrichterListe()
+        l_Projekt.addUnterverteilung(New Galnelio.ACAnschlussPlan.ItemUnterverteilung())
+        Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, l_Projekt, Galnelio.PrintEngine.dictAnzahlen)
+        l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeACPlan(True, l_Projekt))
+        l_Engine.startPrintingPDF(Nothing, "AC-Plan", False, True, Nothing, False, True)
+        Return DirectCast(l_Engine.PrintToImage.BilderListe(0), Bitmap)
+    End Function
+
+    ''' <summary>
+    ''' Der Infokasten des Deckblatts (20 bis 100 mm von links, der Text um 87 mm von oben) nennt die PV-Leistung
+    ''' der Dächer (12 Module zu 400 W: 4,80 kWp): mit Wechselrichtern von 8,8 und 3,3 kW DC steht dort dasselbe wie
+    ''' mit einem von 4,8 kW. Vorher stand dort die Summe der DC-Nennleistungen der Wechselrichter (12,10 kWp).
+    ''' </summary>
+    <Fact>
+    Public Sub Deckblatt_nennt_die_kWp_der_Daecher()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Start As New Startzustand()
+        Try
+            Dim l_Zwei As Bitmap = deckblatt({8800D, 3300D}), l_Eins As Bitmap = deckblatt({4800D})
+            Assert.True(dunkel(l_Eins, 21, 84, 99, 90))
+            For x As Integer = CInt(21 * 150 / 25.4) To CInt(99 * 150 / 25.4)
+                For y As Integer = CInt(84 * 150 / 25.4) To CInt(90 * 150 / 25.4)
+                    Assert.Equal(l_Eins.GetPixel(x, y), l_Zwei.GetPixel(x, y))
+                Next
+            Next
+        Finally
+            ModPVscout.g_projekt = vorher
+            l_Start.Dispose()
+        End Try
+    End Sub
+
     ' Die Seiten des AC-Anschlussplans nach dem Deckblatt (PrintRangeACPlan.drucke_ACPlan ruft für jede
     ' druckeACAnschlussplanSeite): Schienen, die Wechselrichter der Seite mit Leitungen, Sicherungen und Infobox.
 

@@ -85,13 +85,7 @@ Namespace Galnelio.PVscout
 
         ''' <summary>Die PV-Leistung der Dächer (kWp) im Infokasten des Deckblatts.</summary>
         Private Sub DrawPvWpPanels(ByVal p_rahmen As Rectangle)
-            Dim leistung As Decimal = 0D
-            If m_Projekt IsNot Nothing AndAlso m_Projekt.Wechselrichterliste IsNot Nothing Then
-                For Each item As Galnelio.ACAnschlussPlan.ItemWechselrichter In m_Projekt.Wechselrichterliste
-                    If item IsNot Nothing AndAlso item.Wechselrichter IsNot Nothing Then leistung += item.Wechselrichter.NennleistungDC
-                Next
-            End If
-            ZeichneKasten(p_rahmen, Galnelio.Helper.Format.Format2Dezimal(CDbl(leistung / 1000D)) & " kWp")
+            ZeichneKasten(p_rahmen, Galnelio.Helper.Format.Format2Dezimal(m_Projekt.Anlagenleistung_kWp) & " kWp")
         End Sub
 
         ''' <summary>Der Generator oben im Plan, mittig über der Spalte der Wechselrichter.</summary>
