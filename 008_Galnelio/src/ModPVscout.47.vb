@@ -60,6 +60,11 @@ Partial Public Module ModPVscout
         If g_projekt.Standort IsNot Nothing Then g_projekt.Wetterdaten = UserStandort.getWetterdaten(g_projekt.Standort)
         If g_projekt.Standort IsNot Nothing Then g_projekt.StandortBezeichnung = UserStandort.getZielstandortAsUserString(g_projekt.Standort)
         If g_projekt.Standort IsNot Nothing Then g_projekt.FilterWechselrichter = getDefaultWRFilter()
+        ' The project holds the zones its location page shows for the default site: zone 1 each, as the load
+        ' calculation takes them for a project without zones (Konverter.erzeugeStatikStandort).
+        g_projekt.Schneelastzone = Galnelio.Standort.Typ.Schneelastzone.SLZ_DE_1
+        g_projekt.Windlastzone = Galnelio.Standort.Typ.Windlastzone.WLZ_DE_1
+        g_projekt.GelaendeKategorie = Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_1
 
     End Sub
 

@@ -14,9 +14,11 @@ Public Class StandortOhneKoordinatenTest
 
     ''' <summary>Ein Projekt mit dem Standort des Starts (setDefaultStandort), Schneelastzone 2, GK_DE_2, 450 m, 47,9° N, 7,85° O.</summary>
     Private Shared Function projektMitKoordinaten() As Projekt
-        ModPVscout.g_projekt = New Projekt With {.Schneelastzone = Schneelastzone.SLZ_DE_2, .Windlastzone = Windlastzone.WLZ_DE_2,
-                                                 .GelaendeKategorie = Gelaendekategorie.GELAENDEKATEGORIE_DE_2, .BenutzerHNN_m = 450D}
+        ModPVscout.g_projekt = New Projekt With {.BenutzerHNN_m = 450D}
         GetType(ModPVscout).GetMethod("setDefaultStandort", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+        ModPVscout.g_projekt.Schneelastzone = Schneelastzone.SLZ_DE_2
+        ModPVscout.g_projekt.Windlastzone = Windlastzone.WLZ_DE_2
+        ModPVscout.g_projekt.GelaendeKategorie = Gelaendekategorie.GELAENDEKATEGORIE_DE_2
         ModPVscout.g_projekt.Standort.GeoBreite_grad = 47.9F
         ModPVscout.g_projekt.Standort.GeoLaenge_grad = 7.85F
         ModPVscout.g_projekt.Standort.ZeitZone = 1

@@ -16,9 +16,11 @@ Public Class StandortProjektdateiTest
     ''' Windlastzone 2, GK_DE_2, 450 m, 52,52° N, 13,4° O und UTC+1.
     ''' </summary>
     Private Shared Function neuesProjekt() As Projekt
-        ModPVscout.g_projekt = New Projekt With {.Schneelastzone = Schneelastzone.SLZ_DE_2, .Windlastzone = Windlastzone.WLZ_DE_2,
-                                                 .GelaendeKategorie = Gelaendekategorie.GELAENDEKATEGORIE_DE_2, .BenutzerHNN_m = 450D}
+        ModPVscout.g_projekt = New Projekt With {.BenutzerHNN_m = 450D}
         GetType(ModPVscout).GetMethod("setDefaultStandort", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+        ModPVscout.g_projekt.Schneelastzone = Schneelastzone.SLZ_DE_2
+        ModPVscout.g_projekt.Windlastzone = Windlastzone.WLZ_DE_2
+        ModPVscout.g_projekt.GelaendeKategorie = Gelaendekategorie.GELAENDEKATEGORIE_DE_2
         ModPVscout.g_projekt.Standort.GeoBreite_grad = 52.52F
         ModPVscout.g_projekt.Standort.GeoLaenge_grad = 13.4F
         ModPVscout.g_projekt.Standort.ZeitZone = 1
@@ -129,6 +131,42 @@ Public Class StandortProjektdateiTest
             Assert.Equal(1, l_Gelesen.Standort.ZeitZone)
             Assert.Equal(Lieferant.LIEFERANT_SELVOLOR, l_Gelesen.Standort.Lieferant)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Datei &gt; Neu, die Standortseite nicht besucht, die Projektübersicht (Zusammenfassung) gewählt: die PDF-Datei entsteht,
+    ''' und das Projekt hält die Zonen und die Geländekategorie, die seine Standortseite dann zeigt (vorher gab setDefaultStandort
+    ''' ihm keine, die Seite zeigte Zone 1, und die Fußzeile der Zusammenfassung warf: keine Datei).
+    ''' </summary>
+    <Fact>
+    Public Sub Neues_Projekt_druckt_die_Zusammenfassung_mit_den_Zonen_der_Standortseite()
+        Dim l_Anzahlen As Dictionary(Of Integer, Integer) = Galnelio.PrintEngine.dictAnzahlen
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Neu_" & Guid.NewGuid().ToString("N"))
+        Try
+            Using l_Start As New Programmstart(), l_Hauptfenster As New FrmMain()
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                l_Hauptfenster.initialisieren()
+                l_Hauptfenster.Show()
+                l_Hauptfenster.mIDateiProjektNeu.PerformClick()
+                Dim l_Projekt As Projekt = ModPVscout.g_projekt
+                l_Projekt.ProjektdateiNameMitPfad = l_Datei
+                l_Projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeZusammenfassung, True)
+                ModuleDruck.starteProjektAusdruck(l_Projekt, False, True, False, False)
+                Assert.Single(IO.Directory.GetFiles(IO.Path.GetTempPath(), IO.Path.GetFileName(l_Datei) & "*"))
+
+                klickeSchritt(l_Hauptfenster, "Standort")
+                Dim l_Seite = Assert.IsType(Of UserStandort)(l_Hauptfenster.m_userFrame.SelectedElement)
+                Assert.Equal({Schneelastzone.SLZ_DE_1, Windlastzone.WLZ_DE_1, Gelaendekategorie.GELAENDEKATEGORIE_DE_1}, {l_Projekt.Schneelastzone, l_Projekt.Windlastzone, l_Projekt.GK})
+                Assert.Equal({l_Projekt.Schneelastzone, l_Projekt.Windlastzone, l_Projekt.GK}, {l_Seite.comboSchneelastzone.SelectedItem, l_Seite.comboWindlastzone.SelectedItem, l_Seite.comboGelaendekategorie.SelectedItem})
+            End Using
+        Finally
+            Galnelio.PrintEngine.setAnzahl(l_Anzahlen)
+            For Each l_Pdf In IO.Directory.GetFiles(IO.Path.GetTempPath(), IO.Path.GetFileName(l_Datei) & "*")
+                IO.File.Delete(l_Pdf)
+            Next
+        End Try
     End Sub
 
     ''' <summary>Öffnet p_Datei wie OpenProject und löscht sie; Fragen, die OpenProject stellen kann, werden geschlossen.</summary>
