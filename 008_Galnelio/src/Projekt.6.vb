@@ -252,7 +252,7 @@ Partial Public Class Projekt
 
     ''' <summary>Stückliste</summary>
     Public Function getStuecklisteBestellung() As Galnelio.Stueckliste.BillOfMaterials
-        Return Me.getStuecklisteByID(-1, -1, True)
+        Return Me.getGesamteStueckliste(-1, -1, True)
     End Function
 
 #End Region ' API
