@@ -177,4 +177,43 @@ Public Class SparrenabstandTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' Ein Flachdach gespeichert und geöffnet (das Öffnen macht aus seinem Sparrendach ein Betondach, das die Liste der Seite
+    ''' nicht führt: sie liest Sparrendach), mit einem Modul: die Seite ohne Änderung verlassen fragt nichts (sie fragte, was
+    ''' zurückgesetzt wird), mit 20 m Länge fragt sie.
+    ''' </summary>
+    <Fact>
+    Public Sub Geoeffnetes_Flachdach_ohne_Aenderung_ohne_Rueckfrage()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Flachdach_" & Guid.NewGuid().ToString("N") & ".pvs")
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpFlachdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                ModPVscout.g_projekt.Standort = Nothing
+                Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                Dim l_Gefragt As Integer = 0
+                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
+                                                       If TypeOf l_Form Is FrmDachzeichnungReset Then l_Gefragt += 1
+                                                       If l_Form.Modal Then l_Form.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    ModPVscout.OpenProject(l_Datei, False)
+                    Assert.Equal(Galnelio.Typ.Dachkonstruktion.BETONDACH, ModPVscout.AktuelleDachzeichnung.Dachkonstruktion)
+                    ModPVscout.g_projekt.Windlastzone = Galnelio.Standort.Typ.Windlastzone.WLZ_DE_1 ' die Lasten des Flachdachs nehmen die Zone des ungeschriebenen Standorts
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    ModPVscout.AktuelleDachzeichnung.ListePVModule.Add(New Galnelio.Dachzeichnung.Data.PVModul())
+                    generator.setDeaktiv()
+                    Assert.Equal(0, l_Gefragt)
+                    generator.setAktiv()
+                    generator.NumericUpDownDachlaenge.Value = 20
+                    generator.setDeaktiv()
+                End Using
+                Assert.Equal(1, l_Gefragt)
+            End Sub)
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class

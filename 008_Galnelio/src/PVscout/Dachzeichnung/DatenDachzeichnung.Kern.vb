@@ -48,7 +48,8 @@ Namespace PVscout.Dachzeichnung
         ''' <summary>
         ''' Gleich, wenn p_Dachzeichnung die Werte trägt, die die Seite Spitzenleistung für ein Dach nimmt (Maße, Dach,
         ''' Konstruktion, Eindeckung, Winkel, Randabstände, Lasten, Startecke); Zahlen auf zwei Stellen gerundet; Module liegen
-        ''' für die Seite auf jedem Dach außer dem Flachdach dachkantenparallel (gespeichert wird der Schalter nicht)
+        ''' für die Seite auf jedem Dach außer dem Flachdach dachkantenparallel (gespeichert wird der Schalter nicht); ein Betondach
+        ''' (ein geöffnetes Flachdach) ist für die Seite ein Sparrendach, denn ihre Liste der Konstruktionen führt es nicht
         ''' (written from its caller: ModPVscout.2 fragt nur bei geänderten Werten, ob die Belegung zurückgesetzt wird).
         ''' </summary>
         Public Overloads Function Equals(ByVal p_Dachzeichnung As DatenDachzeichnung) As Boolean
@@ -66,7 +67,8 @@ Namespace PVscout.Dachzeichnung
         End Function
 
         Private Function VergleichsWerte() As Object()
-            Return New Object() {Me.Dachart, Me.Dachkonstruktion, Me.DachAbmessung_a_mm, Me.DachAbmessung_b_mm, Me.DachAbmessung_c_mm,
+            Return New Object() {Me.Dachart, If(Me.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.BETONDACH, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, Me.Dachkonstruktion),
+                                 Me.DachAbmessung_a_mm, Me.DachAbmessung_b_mm, Me.DachAbmessung_c_mm,
                                  Me.DachAbmessung_d_mm, Me.DachAbmessung_e_mm, CDec(Me.Gebaeudehoehe), Me.Azimut, Me.Neigung, Me.AbstandDachkonstruktion_cm,
                                  Me.Sparrenbreite, Me.Dacheindeckung, Me.Aufstaenderungswinkel, Me.Modulausrichtungswinkel,
                                  Me.ModuleDachkantenparallel OrElse Me.Dachart <> Galnelio.Typ.Dachart.FLACHDACH, Me.RandabstandFirst, Me.RandabstandTraufe, Me.RandabstandOrtgangLinks,
