@@ -379,6 +379,13 @@
         Me.NumericUpDownSparrenabstand.Width = 60
         Me.NumericUpDownSparrenabstand.Visible = True
         Me.pnlAbmessungen.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label28, Me.NumericUpDownSparrenabstand})
+        ' Die Gebäudehöhe (m, die der Leser ModPVscout.2 dem Dach in mm gibt) in derselben Zeile, unter der Beschriftung des
+        ' Designers (labDachHoehe).
+        Me.labDachHoehe.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.NumericUpDownGebaeudehoehe.DecimalPlaces = 2
+        Me.NumericUpDownGebaeudehoehe.Width = 60
+        Me.NumericUpDownGebaeudehoehe.Visible = True
+        Me.pnlAbmessungen.Controls.AddRange(New System.Windows.Forms.Control() {Me.labDachHoehe, Me.NumericUpDownGebaeudehoehe})
         AddHandler Me.NumericUpDownDachneigung.ValueChanged, Sub(sender As Object, e As EventArgs) Me.txtNeigung.Text = CStr(Me.NumericUpDownDachneigung.Value)
         Me.Controls.Add(Me.pnlAbmessungen)
         Me.pnlAbmessungen.BringToFront()

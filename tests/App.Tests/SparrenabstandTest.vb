@@ -141,9 +141,10 @@ Public Class SparrenabstandTest
     End Sub
 
     ''' <summary>
-    ''' Pultdach 12 m x 8 m mit 1,2 m Sparrenabstand gespeichert; nach Datei > Neu zeigt "Spitzenleistung" die 0,8 m des neuen
-    ''' Dachs, dort 9 m und 1 m eingegeben; das gespeicherte Projekt geöffnet: die Seite zeigt 12 m x 8 m und 1,2 m (ihr Laden
-    ''' schrieb die Werte in verborgene Felder, die Seite zeigte und las die vorigen).
+    ''' Pultdach 12 m x 8 m mit 1,2 m Sparrenabstand und 7,5 m Gebäudehöhe gespeichert; nach Datei > Neu zeigt "Spitzenleistung"
+    ''' die 0,8 m des neuen Dachs, dort 9 m, 1 m und 9 m eingegeben; das gespeicherte Projekt geöffnet: die Seite zeigt 12 m x 8 m,
+    ''' 1,2 m und 7,5 m (ihr Laden schrieb die Werte in verborgene Felder, die Seite zeigte und las die vorigen; die Gebäudehöhe
+    ''' schrieb keiner, das geöffnete Dach hatte 0).
     ''' </summary>
     <Fact>
     Public Sub Geoeffnetes_Dach_auf_der_Seite()
@@ -152,6 +153,7 @@ Public Class SparrenabstandTest
             Sub(hauptfenster, generator)
                 generator.rbpPultdach.Checked = True
                 generator.NumericUpDownSparrenabstand.Value = 1.2D
+                generator.NumericUpDownGebaeudehoehe.Value = 7.5D
                 hauptfenster.ShowUserCtrl("FrmDach", False)
                 ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest)
                 ModPVscout.g_projekt.Standort = Nothing
@@ -168,11 +170,12 @@ Public Class SparrenabstandTest
                     Assert.Equal(0.8D, generator.NumericUpDownSparrenabstand.Value)
                     generator.NumericUpDownDachlaenge.Value = 9
                     generator.NumericUpDownSparrenabstand.Value = 1D
+                    generator.NumericUpDownGebaeudehoehe.Value = 9D
                     hauptfenster.ShowUserCtrl("FrmDach", False)
                     ModPVscout.OpenProject(l_Datei, False)
                     hauptfenster.ShowUserCtrl("PVGenerator", False)
                 End Using
-                Assert.Equal({12D, 8D, 1.2D}, {generator.NumericUpDownDachlaenge.Value, generator.NumericUpDownDachbreite.Value, generator.NumericUpDownSparrenabstand.Value})
+                Assert.Equal({12D, 8D, 1.2D, 7.5D}, {generator.NumericUpDownDachlaenge.Value, generator.NumericUpDownDachbreite.Value, generator.NumericUpDownSparrenabstand.Value, generator.NumericUpDownGebaeudehoehe.Value})
             End Sub)
         IO.File.Delete(l_Datei)
     End Sub

@@ -37,6 +37,7 @@ Partial Public Class Dachzeichnung
         ' ---- Dachneigung und Aurichtung ---
         m_writeToXml(p_writer, "DachNeigung_grad", Helper.GetZahlAlsStr(m_DachNeigung_grad))
         m_writeToXml(p_writer, "Ausrichtung_grad", Helper.GetZahlAlsStr(m_Ausrichtung_grad))
+        m_writeToXml(p_writer, "Gebaeudehoehe_m", XmlConvert.ToString(Gebaeudehoehe_m))
 
         ' Horizontaler Abstand zur ersten Dachkonstruktion
         m_writeToXml(p_writer, "AbstandErsteDachkonstruktion_cm", GetZahlAlsStr(m_AbstandErsteDachkonstruktion_cm))

@@ -38,7 +38,15 @@ Partial Class Dachzeichnung
 
     Public Property Traufhoehe_m As Object
 
-    Public Property Gebaeudehoehe_m As Object
+    ''' <summary>Die Gebaeudehoehe (mm) in Metern, unter dem Namen, den die Datei trägt.</summary>
+    Public Property Gebaeudehoehe_m As Decimal
+        Get
+            Return Me.Gebaeudehoehe / 1000D
+        End Get
+        Set(ByVal value As Decimal)
+            Me.Gebaeudehoehe = CInt(value * 1000D)
+        End Set
+    End Property
 
     ''' <summary>The roof construction under the name the reader uses (DachKonstruktion).</summary>
     Public Property Dachkonstruktionsart As Global.Galnelio.Typ.Dachkonstruktion
