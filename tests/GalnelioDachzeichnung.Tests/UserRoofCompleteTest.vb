@@ -100,6 +100,30 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' A rail of 300 x 4 cm at (100, 50) cm and a roof hook at (400, 200) cm are saved with the
+    ' same corners before and after a zoom step: the rail stays 3 m long (the corners came from
+    ' the drawn place in pixels, so the saved rail grew and moved with the zoom).
+    <Fact>
+    Public Sub Schiene_UndHaken_UnabhaengigVomZoomGespeichert()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim re As RoofElemente = dach.RoofElemente1
+            re.ListeSchienen.Add(New Controls.Rail(New PointF(100, 50), re.ScaleFactor, re, New SizeF(300, 4), New List(Of Integer), Nothing))
+            re.RafterPoints.Add(New Controls.RafterPoint(New PointF(400, 200), re.ScaleFactor, re))
+            Dim vorher As Dachzeichnung = re.toDatenDachzeichnung(New Dachzeichnung(), False, True)
+            dach.zoomIn()
+            Dim nachher As Dachzeichnung = re.toDatenDachzeichnung(New Dachzeichnung(), False, True)
+            Dim ecken As List(Of PointF) = nachher.ListeSchienen(0).ListeEckpunkteVonLinksUnten_m
+            Assert.Equal(3.0F, ecken(1).X - ecken(0).X, 3)
+            Assert.Equal(vorher.ListeSchienen(0).ListeEckpunkteVonLinksUnten_m, ecken)
+            Assert.Equal(vorher.ListeDachhaken(0).ListeEckpunkteVonLinksUnten_m, nachher.ListeDachhaken(0).ListeEckpunkteVonLinksUnten_m)
+        End Using
+    End Sub
+
     ' The drawing switches its views: module view, string wiring and the cabling layer. The
     ' cabling layer of a roof without cables starts in cable drawing mode.
     <Fact>

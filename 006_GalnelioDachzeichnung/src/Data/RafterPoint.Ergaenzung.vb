@@ -6,7 +6,7 @@ Partial Class RafterPoint
 
     ''' <summary>The data of a drawn RafterPoint, its corners in m from the drawing's lower left (p_minX_mm, p_maxY_mm).</summary>
     Public Sub New(ByVal p_Control As Controls.RafterPoint, ByVal p_minX_mm As Decimal, ByVal p_maxY_mm As Decimal)
-        MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(p_Control, p_minX_mm, p_maxY_mm))
+        MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(RectangleF.FromLTRB(p_Control.Left_cm, p_Control.Top_cm, p_Control.Right_cm, p_Control.Bottom_cm), p_minX_mm, p_maxY_mm))
     End Sub
 
     Public Property IsSet As Boolean
