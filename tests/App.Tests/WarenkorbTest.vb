@@ -114,10 +114,10 @@ Public Class WarenkorbTest
 
     ''' <summary>
     ''' Die Stückliste eines Entwurfs mit dem herstellerneutralen Gestellsystem (MelvaTo_OneFitsAll), wie die Seite
-    ''' Stückliste sie zeigt: ein Satteldach (Sparren) mit 4 Modulen M-1 hochkant, "Statik berechnen" legt 8 Schienen von
-    ''' 2,34 m, die Module sind verschaltet (wie die Strangverschaltung sie markiert), die Zeichnung schreibt ihre Daten ins
+    ''' Stückliste sie zeigt: ein Satteldach (Sparren) mit 4 Modulen M-1 hochkant, "Statik berechnen" legt je Modul 2 Schienen von
+    ''' 0,444 m (bei jedem Zoom), die Module sind verschaltet (wie die Strangverschaltung sie markiert), die Zeichnung schreibt ihre Daten ins
     ''' Dach (getDatenDachzeichnung, wie SaveMe). Die Liste hat das Modul mit 4 Stück, die Schiene als eine Position mit der
-    ''' Gesamtlänge 8 * 2,34 = 18,72 m, 2 Montageplatten je Schiene = 16, Mittelklemmen und die gesetzten Dachhaken; die Artikel kommen aus den
+    ''' Gesamtlänge 8 * 0,444 = 3,55 m, 2 Montageplatten je Schiene = 16 und die gesetzten Dachhaken, keine Mittelklemme (eine Schiene trägt ein Modul); die Artikel kommen aus den
     ''' mitgelieferten Tabellen Datenbank_Schiene/_Klemme/_Haken.dat (vorher gab es sie nicht, und addItem ließ die
     ''' Positionen ohne Artikel weg).
     ''' </summary>
@@ -162,11 +162,11 @@ Public Class WarenkorbTest
                 l_Seite.importDatenAusDatenDachzeichnung(l_Dach)
                 l_Seite.Roof1.UpdateModul(l_Dach.PVModul, False)
                 Dim l_Zeilen = ZurStueckliste(l_Hauptfenster, l_Seite, l_Dach, 0, 110).lvListe.Items.Cast(Of ListViewItem)().ToDictionary(Function(z) z.SubItems(1).Text)
-                Assert.Equal({"AluSchieneLang", "HakenSchraubeHolzbalken", "KlemmeMittel", "KlemmeMontageplatte", "M-1"}, l_Zeilen.Keys.OrderBy(Function(k) k, StringComparer.Ordinal).ToArray())
+                Assert.Equal({"AluSchieneLang", "HakenSchraubeHolzbalken", "KlemmeMontageplatte", "M-1"}, l_Zeilen.Keys.OrderBy(Function(k) k, StringComparer.Ordinal).ToArray())
                 Assert.Equal("4", l_Zeilen("M-1").SubItems(4).Text)
                 Assert.Equal("16", l_Zeilen("KlemmeMontageplatte").SubItems(4).Text)
                 Dim l_Schiene = ModPVscout.g_projekt.getStuecklisteByID(-1, -1).Items.Single(Function(p) p.Artikel.Artikelnummer = "AluSchieneLang")
-                Assert.Equal(18.72D, l_Schiene.VerpackungsEinheit * l_Schiene.Anzahl, 2)
+                Assert.Equal(3.55D, l_Schiene.VerpackungsEinheit * l_Schiene.Anzahl, 2)
             End Using
         Finally
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_PfadVorher)
