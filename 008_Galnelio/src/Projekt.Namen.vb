@@ -1175,9 +1175,9 @@ Partial Public Class Projekt
         setAuswahlAusdruck(p_Was, p_Drucken)
     End Sub
 
-    ''' <summary>Die Bestellstückliste (wie getStuecklisteBestellung: die Stückliste des Dachs/Felds).</summary>
+    ''' <summary>Die Bestellstückliste (wie getStuecklisteBestellung: die Stückliste des Dachs/Felds mit den von Hand hinzugefügten Zeilen).</summary>
     Public Function getBestellStuecklisteByID(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, Optional ByVal p_recalc As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
-        Return getStuecklisteByID(p_DachID, p_FeldID, p_recalc)
+        Return getGesamteStueckliste(p_DachID, p_FeldID, p_recalc)
     End Function
 
     ''' <summary>Die Unterverteilungen des AC-Anschlussplans (Nothing ohne Plan).</summary>

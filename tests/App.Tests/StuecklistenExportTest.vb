@@ -71,4 +71,36 @@ Public Class StuecklistenExportTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Datei &gt; Export &gt; Bestellliste (mIDateiExportPVscoutBestellliste, starteStuecklistenExport) für das volle Projekt
+    ''' mit einem von Hand hinzugefügten Artikel (SP-10 x 3): die Datei hat seine Zeile wie getStuecklisteBestellung.
+    ''' </summary>
+    <Fact>
+    Public Sub DateiExportBestellliste_HatDenArtikelVonHand()
+        Dim l_Csv As String = Path.Combine(Path.GetTempPath(), "bl_hand_" & Guid.NewGuid().ToString("N") & "_BL.csv")
+        Using l_Start As New Programmstart()
+            Dim l_Projekt As Projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "bl_hand_" & Guid.NewGuid().ToString("N")))
+            l_Projekt.DiffStueckListe = New Galnelio.Stueckliste.BillOfMaterialsListe
+            l_Projekt.DiffStueckListe.addItemtoStuecklistenListe(-1, -1, New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 3D, 1D, New Galnelio.Artikel.PvSpeicher With {.Artikelnummer = "SP-10", .Hersteller = "Speicher"}, -1))
+            ModPVscout.g_projekt = l_Projekt
+            ModPVscout.g_SettingsApplication = New Galnelio.Settings With {
+                .StuecklistenExportTextKeySpalte1 = "ARTIKELNUMMER", .StuecklistenExportTextKeySpalte2 = "ANZAHL_STK", .StuecklistenExportTextKeySpalte3 = "POSITION",
+                .StuecklistenExportTextKeySpalte4 = "POSITION", .StuecklistenExportTextKeySpalte5 = "POSITION", .StuecklistenExportTextKeySpalte6 = "POSITION"}
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                Using l_Antwort = ProjektausdruckTest.dialogAntwort(l_Csv)
+                    l_Antwort.Start()
+                    l_Hauptfenster.mIDateiExportPVscoutBestellliste.PerformClick()
+                End Using
+            End Using
+
+            Try
+                Assert.Equal({"ARTIKELNUMMER;ANZAHL_STK;", "M-400;""12"";", "WR-5;""1"";", "SP-10;""3"";"}, File.ReadAllLines(l_Csv))
+            Finally
+                File.Delete(l_Csv)
+            End Try
+        End Using
+    End Sub
+
 End Class
