@@ -160,7 +160,7 @@ Partial Public Class RoofElemente
                         ' rounded to Single precision here.
                         Dim rp As New Data.RafterPoint(db, CType(p_minX_mm, Single), CType(p_maxY_mm, Single))
                         rp.typ = db.typ
-                        rp.IsUsed = db.Selected
+                        rp.Selected = db.Selected
                         r_datenDachzeichnung.ListeDachhaken.Add(rp)
                     Next
                 End If

@@ -143,24 +143,7 @@ Public Class CalnoviaSchraegdachTest
         StuecklisteAufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
             Sub(dach, zeilen)
                 Dim hauptfenster = ModPVscout.g_dlgMain
-                ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest): er und seine Windlastzone kommen
-                ' nach dem Öffnen wieder (ohne ihn nimmt das Öffnen die Zone eines neuen Standorts)
-                Dim l_Standort = ModPVscout.g_projekt.Standort
-                Dim l_Zone = ModPVscout.g_projekt.Windlastzone
-                ModPVscout.g_projekt.Standort = Nothing
-                Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
-                hauptfenster.mIDateiProjektNeu.PerformClick()
-                Using l_Antwort As New Windows.Forms.Timer With {.Interval = 200}
-                    AddHandler l_Antwort.Tick, Sub()
-                                                   For Each l_Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
-                                                       If l_Form.Modal Then l_Form.Close()
-                                                   Next
-                                               End Sub
-                    l_Antwort.Start()
-                    Assert.True(ModPVscout.OpenProject(l_Datei, False))
-                End Using
-                ModPVscout.g_projekt.Standort = l_Standort
-                ModPVscout.g_projekt.Windlastzone = l_Zone
+                SpeichernUndOeffnen(l_Datei)
                 hauptfenster.ShowUserCtrl("FrmDach", False)
                 StatikBerechnenTest.StatikBerechnen(hauptfenster)
                 Dim geoeffnet = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
@@ -171,6 +154,45 @@ Public Class CalnoviaSchraegdachTest
                 Next
             End Sub)
         IO.File.Delete(l_Datei)
+    End Sub
+
+    ''' <summary>
+    ''' Calnovia einlagig gelegt, gerechnet, gespeichert und wieder geöffnet: die Stückliste des geöffneten Projekts hat
+    ''' ohne neue Statik die Haken wie vorher (die Datei hielt ihr Selected, das der Export nicht setzte: false für jeden
+    ''' Haken, und die Zeile 616.030 fehlte).
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_geoeffnetes_Projekt_zaehlt_die_Haken_ohne_Statik()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "CalnoviaHaken_" & Guid.NewGuid().ToString("N") & ".pvs")
+        StuecklisteAufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
+            Sub(dach, zeilen)
+                Dim l_Haken As String = zeilen("616.030").SubItems(4).Text
+                SpeichernUndOeffnen(l_Datei)
+                Dim geoeffnet = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                Assert.Equal(l_Haken, HerstellerStueckliste.ZeilenDerSeite(ModPVscout.g_dlgMain, geoeffnet)("616.030").SubItems(4).Text)
+            End Sub)
+        IO.File.Delete(l_Datei)
+    End Sub
+
+    Private Shared Sub SpeichernUndOeffnen(ByVal p_Datei As String)
+        ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest): er und seine Windlastzone kommen
+        ' nach dem Öffnen wieder (ohne ihn nimmt das Öffnen die Zone eines neuen Standorts)
+        Dim l_Standort = ModPVscout.g_projekt.Standort
+        Dim l_Zone = ModPVscout.g_projekt.Windlastzone
+        ModPVscout.g_projekt.Standort = Nothing
+        Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(p_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+        ModPVscout.g_dlgMain.mIDateiProjektNeu.PerformClick()
+        Using l_Antwort As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler l_Antwort.Tick, Sub()
+                                           For Each l_Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                                               If l_Form.Modal Then l_Form.Close()
+                                           Next
+                                       End Sub
+            l_Antwort.Start()
+            Assert.True(ModPVscout.OpenProject(p_Datei, False))
+        End Using
+        ModPVscout.g_projekt.Standort = l_Standort
+        ModPVscout.g_projekt.Windlastzone = l_Zone
     End Sub
 
     ''' <summary>

@@ -11,7 +11,12 @@ Partial Class RafterPoint
 
     Public Property IsSet As Boolean
 
-    Public Property IsUsed As Boolean
+    ''' <summary>The hook is set: its Selected, the drawing's mark that the file keeps.</summary>
+    Public ReadOnly Property IsUsed As Boolean
+        Get
+            Return Me.Selected
+        End Get
+    End Property
 
     Public Property typ As Object
 
