@@ -170,6 +170,8 @@ Public Class CalnoviaSchraegdachTest
                 SpeichernUndOeffnen(l_Datei)
                 Dim geoeffnet = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
                 Assert.Equal(l_Haken, HerstellerStueckliste.ZeilenDerSeite(ModPVscout.g_dlgMain, geoeffnet)("616.030").SubItems(4).Text)
+                ' das Dachhakenraster des Ausdrucks zeichnet dieselben Haken als gesetzt
+                Assert.Equal(l_Haken, geoeffnet.getDachhakenGesetzt().Count(Function(g) g).ToString())
             End Sub)
         IO.File.Delete(l_Datei)
     End Sub

@@ -9,7 +9,12 @@ Partial Class RafterPoint
         MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(RectangleF.FromLTRB(p_Control.Left_cm, p_Control.Top_cm, p_Control.Right_cm, p_Control.Bottom_cm), p_minX_mm, p_maxY_mm))
     End Sub
 
-    Public Property IsSet As Boolean
+    ''' <summary>The hook is set: its Selected, the drawing's mark that the file keeps (the hook grid's print reads it).</summary>
+    Public ReadOnly Property IsSet As Boolean
+        Get
+            Return Me.Selected
+        End Get
+    End Property
 
     ''' <summary>The hook is set: its Selected, the drawing's mark that the file keeps.</summary>
     Public ReadOnly Property IsUsed As Boolean
