@@ -74,9 +74,10 @@ Partial Public Module ModPVscout
 		End If
 
 		If g_projekt.Standort Is Nothing Then
-			' A first location takes its wind and snow zones from the location data, and the
-			' terrain category is reset to the default.
+			' A first location takes its wind and snow zones from the location data and the supplier
+			' handed in, and the terrain category is reset to the default.
 			g_projekt.Standort = New Galnelio.Standort.Standort(getStandortDatenpfad(), CStr(p_kompletteStandortId), CStr(p_filname), "UNREADABLE_VALUE", "UNREADABLE_VALUE")
+			g_projekt.Standort.Lieferant = p_lieferant
 			g_projekt.Windlastzone = g_projekt.Standort.Windlastzone
 			g_projekt.Schneelastzone = g_projekt.Standort.Schneelastzone
 			g_projekt.Gelaendekategorie = getDefaultGelaendekategorie()
@@ -116,8 +117,7 @@ Partial Public Module ModPVscout
 				End If
 			End If
 
-			' A supplier that is already set is kept. The path that creates the first location
-			' never sets one.
+			' A supplier that is already set is kept.
 			If g_projekt.Standort.Lieferant Is Nothing Then
 				g_projekt.Standort.Lieferant = p_lieferant
 			End If

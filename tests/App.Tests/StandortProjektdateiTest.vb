@@ -134,6 +134,30 @@ Public Class StandortProjektdateiTest
     End Sub
 
     ''' <summary>
+    ''' Eine Projektdatei ohne Standort wird geöffnet (OpenProject), und der Rückruf der Standortseite läuft einmal, wie auf dem
+    ''' Schirm nach Datei &gt; Neu (das Hauptfenster ist nicht initialisiert, so ruft das Neuladen ihn nicht; initialisiert ruft es
+    ''' ihn hier zweimal, und der zweite Ruf setzte den Lieferanten auch vorher): er gibt dem Projekt den Vorgabestandort
+    ''' (setzeStandardStandort). Datei &gt; Speichern (SaveProject)
+    ''' schreibt die Datei, und sie öffnet wieder mit dem Lieferanten des Vorgabestandorts (vorher nahm der erste Standort den
+    ''' übergebenen Lieferanten nicht, Standort.WriteXml warf "There was an error generating the XML document", keine Datei).
+    ''' </summary>
+    <Fact>
+    Public Sub Geoeffnete_Datei_ohne_Standort_speichert_und_oeffnet_wieder()
+        Using l_Start As New Programmstart(), l_Hauptfenster As New FrmMain()
+            Dim l_Datei As String = speichere(New Projekt())
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_dlgMain = l_Hauptfenster
+            oeffne(l_Datei)
+            Assert.Null(ModPVscout.g_projekt.Standort)
+            GetType(ModPVscout).GetMethod("g_dlgMain_UserStandort_schreibeWerteAufGui", BindingFlags.NonPublic Or BindingFlags.Static, Nothing, {GetType(Object), GetType(Object)}, Nothing).Invoke(Nothing, {Nothing, Nothing})
+            Assert.True(schliesseFragen(Function() ModPVscout.SaveProject(Nothing)))
+            Assert.True(IO.File.Exists(l_Datei))
+            oeffne(l_Datei)
+            Assert.Equal(Lieferant.LIEFERANT_SELVOLOR, ModPVscout.g_projekt.Standort.Lieferant)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Datei &gt; Neu, die Standortseite nicht besucht, die Projektübersicht (Zusammenfassung) gewählt: die PDF-Datei entsteht,
     ''' und das Projekt hält die Zonen und die Geländekategorie, die seine Standortseite dann zeigt (vorher gab setDefaultStandort
     ''' ihm keine, die Seite zeigte Zone 1, und die Fußzeile der Zusammenfassung warf: keine Datei).
@@ -171,6 +195,12 @@ Public Class StandortProjektdateiTest
 
     ''' <summary>Öffnet p_Datei wie OpenProject und löscht sie; Fragen, die OpenProject stellen kann, werden geschlossen.</summary>
     Private Shared Sub oeffne(ByVal p_Datei As String)
+        Assert.True(schliesseFragen(Function() ModPVscout.OpenProject(p_Datei, False)))
+        IO.File.Delete(p_Datei)
+    End Sub
+
+    ''' <summary>Ruft p_Schritt auf; Fragen und Meldungen, die er zeigt, werden geschlossen.</summary>
+    Private Shared Function schliesseFragen(ByVal p_Schritt As Func(Of Boolean)) As Boolean
         Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
             AddHandler l_Antwort.Tick, Sub()
                                            For Each l_Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(f) f.Modal).ToList()
@@ -178,10 +208,9 @@ Public Class StandortProjektdateiTest
                                            Next
                                        End Sub
             l_Antwort.Start()
-            Assert.True(ModPVscout.OpenProject(p_Datei, False))
+            Return p_Schritt()
         End Using
-        IO.File.Delete(p_Datei)
-    End Sub
+    End Function
 
     ''' <summary>Klickt den Schritt p_Name der Gruppe "Anlage" an, wie der Benutzer es tut (UserSubNavItem_Click).</summary>
     Private Shared Sub klickeSchritt(ByVal p_Hauptfenster As FrmMain, ByVal p_Name As String)
