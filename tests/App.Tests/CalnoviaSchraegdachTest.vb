@@ -184,15 +184,7 @@ Public Class CalnoviaSchraegdachTest
         ModPVscout.g_projekt.Standort = Nothing
         Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(p_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
         ModPVscout.g_dlgMain.mIDateiProjektNeu.PerformClick()
-        Using l_Antwort As New Windows.Forms.Timer With {.Interval = 200}
-            AddHandler l_Antwort.Tick, Sub()
-                                           For Each l_Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
-                                               If l_Form.Modal Then l_Form.Close()
-                                           Next
-                                       End Sub
-            l_Antwort.Start()
-            Assert.True(ModPVscout.OpenProject(p_Datei, False))
-        End Using
+        Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(p_Datei, False)))
         ModPVscout.g_projekt.Standort = l_Standort
         ModPVscout.g_projekt.Windlastzone = l_Zone
     End Sub

@@ -41,15 +41,7 @@ Public Class GespeichertesDachLagenTest
                 ModPVscout.g_dlgMain = hauptfenster
                 hauptfenster.initialisieren()
                 hauptfenster.Show()
-                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                    AddHandler l_Antwort.Tick, Sub()
-                                                   For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
-                                                       If l_Form.Modal Then l_Form.Close()
-                                                   Next
-                                               End Sub
-                    l_Antwort.Start()
-                    Assert.True(ModPVscout.OpenProject(l_Datei, False))
-                End Using
+                Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False)))
                 hauptfenster.ShowUserCtrl("FrmDach", False)
                 Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
                 Assert.Equal(vorher, seite.Roof1.RoofElemente1.ListePVModule.Select(Function(m) m.PositionInMM).ToList())

@@ -37,15 +37,7 @@ Public Class GespeichertesDachOeffnenTest
 
                 hauptfenster.mIDateiProjektNeu.PerformClick()
                 seite.Roof1.RoofElemente1.DeleteAllModule()
-                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                    AddHandler l_Antwort.Tick, Sub()
-                                                   For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
-                                                       If l_Form.Modal Then l_Form.Close()
-                                                   Next
-                                               End Sub
-                    l_Antwort.Start()
-                    Assert.True(ModPVscout.OpenProject(l_Datei, False))
-                End Using
+                Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False)))
                 ' die gezeigte Seite zeigt das geöffnete Dach schon, bevor sie wieder betreten wird (ReloadMe)
                 Assert.Equal(anzahl, seite.Roof1.RoofElemente1.ListePVModule.Count)
                 hauptfenster.ShowUserCtrl("PVGenerator", False)

@@ -41,15 +41,7 @@ Public Class KabelstreckenProjektdateiTest
                     ModPVscout.g_projekt = New Projekt()
                     ' Fragen und Meldungen, die OpenProject zeigen kann, werden geschlossen (die Statuszeile eines Dachs mit Modulen
                     ' wirft nach dem Lesen, README, so gibt OpenProject hier False).
-                    Using antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                        AddHandler antwort.Tick, Sub()
-                                                     For Each form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
-                                                         If form.Modal Then form.Close()
-                                                     Next
-                                                 End Sub
-                        antwort.Start()
-                        ModPVscout.OpenProject(datei, False)
-                    End Using
+                    StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(datei, False))
                     hauptfenster.ShowUserCtrl("userVerkabelung1", False)
                     Assert.Equal(25D, strecke().EinfacheLaenge_m)
                     Assert.Equal(4D, strecke().getQuerschnitt())

@@ -123,15 +123,7 @@ Public Class KalkulationGesamtpreisTest
                         ' geöffnet, während die Kalkulation gezeigt wird, und sie wieder gewählt
                         hauptfenster.ShowUserCtrl("Preiskalkulation", False)
                         ModPVscout.g_projekt = New Projekt()
-                        Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                            AddHandler l_Antwort.Tick, Sub()
-                                                           For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
-                                                               If l_Form.Modal Then l_Form.Close()
-                                                           Next
-                                                       End Sub
-                            l_Antwort.Start()
-                            ModPVscout.OpenProject(l_Datei, False)
-                        End Using
+                        StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False))
                         hauptfenster.ShowUserCtrl("Preiskalkulation", False)
                         Assert.Equal(Math.Round(l_Preis, 2), Decimal.Parse(CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserPreiskalkulation_PVscout).lbl_value13.Text))
                     Finally

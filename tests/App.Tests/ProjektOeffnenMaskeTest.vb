@@ -33,15 +33,7 @@ Public Class ProjektOeffnenMaskeTest
                 l_Maske.ReloadMe()
                 Assert.Equal("", l_Maske.labName.Text & "")
                 ' Fragen, die OpenProject stellen kann (Updates bei fehlender Dachzeichnung), werden geschlossen.
-                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                    AddHandler l_Antwort.Tick, Sub()
-                                                   For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
-                                                       If l_Form.Modal Then l_Form.Close()
-                                                   Next
-                                               End Sub
-                    l_Antwort.Start()
-                    Assert.True(ModPVscout.OpenProject(l_Datei, False))
-                End Using
+                Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False)))
 
                 Assert.Equal("Berger", l_Maske.labName.Text)
                 l_Maske.setDeaktiv()

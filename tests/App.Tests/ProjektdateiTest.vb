@@ -136,15 +136,7 @@ Public Class ProjektdateiTest
             Assert.Equal("", ModPVscout.g_projekt.Projektdaten.Projektname & "")
             ' die Frage nach Updates, die OpenProject stellt, wenn die Datei der Dachzeichnungen
             ' fehlt und ein Netzwerk da ist, wird mit Nein beantwortet (geschlossen)
-            Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                AddHandler l_Antwort.Tick, Sub()
-                                               For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
-                                                   If l_Form.Modal Then l_Form.Close()
-                                               Next
-                                           End Sub
-                l_Antwort.Start()
-                Assert.True(ModPVscout.LoadProject(l_Datei, False))
-            End Using
+            Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.LoadProject(l_Datei, False)))
 
             Assert.Equal("Scheune Nord", ModPVscout.g_projekt.Projektdaten.Projektname)
             Assert.Equal("Süddach", ModPVscout.g_projekt.Daecherliste(0).Name)

@@ -29,15 +29,7 @@ Public Class ProjektdatenVerlassenTest
                 Assert.True(Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
 
                 ModPVscout.g_projekt = New Projekt()
-                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                    AddHandler l_Antwort.Tick, Sub()
-                                                   For Each l_Form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList()
-                                                       If l_Form.Modal Then l_Form.Close()
-                                                   Next
-                                               End Sub
-                    l_Antwort.Start()
-                    Assert.True(ModPVscout.OpenProject(l_Datei, False))
-                End Using
+                Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False)))
                 l_Hauptfenster.ShowUserCtrl("Projektdaten", False)
                 Assert.Equal("Dach Lindenweg", l_Maske.labProjektname.Text)
                 l_Hauptfenster.ShowUserCtrl("Kundendaten", False)

@@ -52,15 +52,7 @@ Public Class SchattenfarbenTest
                 ModPVscout.g_dlgMain = hauptfenster
                 hauptfenster.initialisieren()
                 ' Fragen, die OpenProject stellen kann, werden geschlossen (StandortProjektdateiTest).
-                Using antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                    AddHandler antwort.Tick, Sub()
-                                                 For Each form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(f) f.Modal).ToList()
-                                                     form.Close()
-                                                 Next
-                                             End Sub
-                    antwort.Start()
-                    Assert.True(ModPVscout.OpenProject(datei, False))
-                End Using
+                Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(datei, False)))
                 hauptfenster.ShowUserCtrl("FrmDach", False)
                 Dim elemente As Galnelio.Dachzeichnung.RoofElemente = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente1
                 Dim schatten As List(Of Galnelio.Dachzeichnung.Data.Shadow) = elemente.getSchatten()

@@ -104,15 +104,7 @@ Public Class StandortOhneKoordinatenTest
             Using l_Hauptfenster As New FrmMain()
                 Dim l_Seite As UserStandort = zeigeStandortseite(l_Hauptfenster)
                 ' Fragen, die OpenProject stellen kann, werden geschlossen.
-                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                    AddHandler l_Antwort.Tick, Sub()
-                                                   For Each l_Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(f) f.Modal).ToList()
-                                                       l_Form.Close()
-                                                   Next
-                                               End Sub
-                    l_Antwort.Start()
-                    Assert.True(ModPVscout.OpenProject(l_Datei, False))
-                End Using
+                Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False)))
                 IO.File.Delete(l_Datei)
 
                 Assert.Equal(Schneelastzone.SLZ_DE_3, l_Seite.comboSchneelastzone.SelectedItem)

@@ -200,7 +200,7 @@ Public Class StandortProjektdateiTest
     End Sub
 
     ''' <summary>Ruft p_Schritt auf; Fragen und Meldungen, die er zeigt, werden geschlossen.</summary>
-    Private Shared Function schliesseFragen(ByVal p_Schritt As Func(Of Boolean)) As Boolean
+    Friend Shared Function schliesseFragen(ByVal p_Schritt As Func(Of Boolean)) As Boolean
         Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
             AddHandler l_Antwort.Tick, Sub()
                                            For Each l_Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(f) f.Modal).ToList()
