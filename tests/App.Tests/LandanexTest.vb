@@ -179,4 +179,37 @@ Public Class LandanexTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Klemmen einlagig auf dem Pultdach gefüllt, "Statik berechnen", gespeichert, Datei > Neu und wieder geöffnet
+    ''' (OpenProject): die Stückliste des geöffneten Dachs hat die Haken und Klemmen wie vorher (das gelesene System des Dachs
+    ''' kam nicht an seinen LANDANEX, dessen Liste ohne System keine Zeile des Gestells gab).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Klemmen_einlagig_geoeffnet_listet_Haken_und_Klemmen()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "LandanexOeffnen_" & Guid.NewGuid().ToString("N") & ".pvs")
+        RenvotroTest.MitTabellen("LANDANEX", Sub()
+                                                 LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear()
+                                                 LANDANEX.Datenbank.ModDatenbank.GetDatabaseKlemmen().Clear()
+                                                 LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchrauben().Clear()
+                                             End Sub,
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.LANDANEX)(False,
+                Sub(dialog) dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single().GestellsystemTypComboBox.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_EINLAGIG,
+                Sub(hauptfenster, seite, dach)
+                    Assert.IsType(Of LANDANEX.Gestellsystem.KlemmsystemEinlagig)(dach.Gestellsystem)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    ' der Standort ohne Lieferant ist nicht zu schreiben (CalnoviaSchraegdachTest.SpeichernUndOeffnen)
+                    ModPVscout.g_projekt.Standort = Nothing
+                    Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                    hauptfenster.mIDateiProjektNeu.PerformClick()
+                    Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False)))
+                    Dim danach = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung))
+                    For Each l_Nummer In {"SM Klemmen", "CLICKFIX Endklemme mit Normalprofil", "CLICKFIX Mittelklemme mit Normalprofil"}
+                        Assert.Contains(l_Nummer, danach.Keys)
+                        Assert.Equal(zeilen(l_Nummer).SubItems(4).Text, danach(l_Nummer).SubItems(4).Text)
+                    Next
+                End Sub))
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class

@@ -170,6 +170,9 @@ Namespace PVscout.Dachzeichnung
                 ' not rebuild with the previous type.
                 GestellTypeEinlesen = ""
 
+                ' LANDANEX writes no system of its own (LANDANEX.WriteXml): it takes the roof's system as read.
+                If TypeOf m_BaseGestellsystem Is PVscout.BaseGestellsystem.LANDANEX Then CType(m_BaseGestellsystem, PVscout.BaseGestellsystem.LANDANEX).erzeugeIGestellsystem(Me.Gestellsystem)
+
 
                 ' Defaults are applied only when a module exists, and only when there is no offset
                 ' board that carries its own module.
