@@ -50,4 +50,36 @@ Public Class GespeichertesDachOeffnenTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' Calnovia einlagig gelegt, gerechnet, gespeichert, nach Datei > Neu wieder geöffnet und die Zeichnung verlassen: jeder
+    ''' Haken des Dachs steht an seinem X, wie gelegt (die Datei hielt für jeden Haken Sparren und Balken 0, das Öffnen
+    ''' setzte jeden auf Balken 0 an X = 0).
+    ''' </summary>
+    <Fact>
+    Public Sub Geoeffnetes_Dach_behaelt_die_Lage_seiner_Haken()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "DachHaken_" & Guid.NewGuid().ToString("N") & ".pvs")
+        CalnoviaSchraegdachTest.MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
+            Sub(hauptfenster, seite, dach)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Dim l_Vorher As PointF() = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).getDachhakenpositionen()
+                Assert.True(l_Vorher.Select(Function(p) p.X).Distinct().Count() > 1)
+                ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest)
+                ModPVscout.g_projekt.Standort = Nothing
+                Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                hauptfenster.mIDateiProjektNeu.PerformClick()
+                Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False)))
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Dim l_Nachher As PointF() = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).getDachhakenpositionen()
+                Assert.Equal(l_Vorher.Length, l_Nachher.Length)
+                For i = 0 To l_Vorher.Length - 1
+                    Assert.Equal(l_Vorher(i).X, l_Nachher(i).X, 2)
+                Next
+            End Sub))
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class

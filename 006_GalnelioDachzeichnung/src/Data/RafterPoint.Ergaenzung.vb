@@ -4,9 +4,11 @@ Namespace Data
 
 Partial Class RafterPoint
 
-    ''' <summary>The data of a drawn RafterPoint, its corners in m from the drawing's lower left (p_minX_mm, p_maxY_mm).</summary>
+    ''' <summary>The data of a drawn RafterPoint, its corners in m from the drawing's lower left (p_minX_mm, p_maxY_mm), and the rafter and purlin it sits on (-1: a free hook).</summary>
     Public Sub New(ByVal p_Control As Controls.RafterPoint, ByVal p_minX_mm As Decimal, ByVal p_maxY_mm As Decimal)
         MyBase.New(p_Control.ID, p_Control.Name, EckpunkteAusControl_m(RectangleF.FromLTRB(p_Control.Left_cm, p_Control.Top_cm, p_Control.Right_cm, p_Control.Bottom_cm), p_minX_mm, p_maxY_mm))
+        Me.RafterId = p_Control.rafterId
+        Me.RoofbeamId = p_Control.roofbeamId
     End Sub
 
     ''' <summary>The hook is set: its Selected, the drawing's mark that the file keeps (the hook grid's print reads it).</summary>
