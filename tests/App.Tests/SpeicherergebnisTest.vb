@@ -199,6 +199,43 @@ Public Class SpeicherergebnisTest
     End Sub
 
     ''' <summary>
+    ''' Berechnet (4500 kWh, beide Speicher), gespeichert, Datei > Neu und geöffnet: Solarspeicher Ergebnis zeigt vor
+    ''' einem neuen Berechnen den gespeicherten Eigenverbrauch, die Kombination ihren Speicher (vorher hielt die Datei je Kombination nur die Verschaltung,
+    ''' ohne Speicher und Kennzahlen: 0).
+    ''' </summary>
+    <Fact>
+    Public Sub Geoeffnetes_Projekt_zeigt_den_gespeicherten_Eigenverbrauch()
+        Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Speicher_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Dim modulDb As FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVscout", c_Flags)
+        Dim modulDbVorher As Object = modulDb.GetValue(Nothing)
+        Dim eigenverbrauch As FieldInfo = GetType(GUI.PVSpeicher.UserPVSpeicherErgebnis).GetField("_labEigenverbrauch", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Try
+            imEntwurf(
+                Sub(hauptfenster As FrmMain)
+                    ' der Standort, wie der Start ihn setzt, und das Modul des Entwurfs in der Moduldatenbank (Speicher_fuer_ein_geoeffnetes_Projekt)
+                    GetType(ModPVscout).GetMethod("setDefaultStandort", c_Flags).Invoke(Nothing, Nothing)
+                    rechne(hauptfenster, 4500D)
+                    modulDb.SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul) From {ModPVscout.g_projekt.KombinationListe.getKombinationen()(0).getVerschaltungen(False)(0).PVModul})
+                    hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+                    Dim gespeichert As Double = CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text)
+                    Assert.InRange(gespeichert, 0.01, 0.99)
+                    Dim speicher As String = ModPVscout.g_projekt.Kombination.getKombination(0).PVSpeicher.Artikelnummer
+                    Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                    hauptfenster.mIDateiProjektNeu.PerformClick()
+                    ' Das Öffnen endet in der Statuszeile der Module (ein verborgener Name, CallByName), nachdem es die Seiten neu lud.
+                    StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(datei, False))
+
+                    hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
+                    Assert.Equal(gespeichert, CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text), 6)
+                    Assert.Equal(speicher, ModPVscout.g_projekt.Kombination.getKombination(0).PVSpeicher.Artikelnummer)
+                End Sub)
+        Finally
+            modulDb.SetValue(Nothing, modulDbVorher)
+            IO.File.Delete(datei)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Nach dem Start (noch keine Wetterdaten geholt) Datei > Neu, der Jahresverbrauch nicht im Feld eingegeben, dessen
     ''' Verlassen die Ergebnisse zurücksetzt: Berechnen rechnet die Speicher des neuen Projekts (vorher legte für ein neues
     ''' Projekt nichts die Wetterdaten an: NullReference in getWetterDatenFuenfZehnMinutenWerteFuerMehereDaecher).

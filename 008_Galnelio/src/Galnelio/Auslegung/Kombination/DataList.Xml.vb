@@ -7,7 +7,9 @@ Namespace Galnelio.Auslegung.Kombination
         ' aufbaut: je Verschaltung Wechselrichter und Modul (ihre Artikelnummern, beim Lesen aus den
         ' Datenbanken geholt), wie oft sie vorkommt, je Anschlussklemme Module je Strang,
         ' Stränge, MPP-Tracker, Neigung und Ausrichtung, und ihre Kabelstrecken (je Streckenliste Start
-        ' und Ende, je Strecke das Kabel aus der Kabeldatenbank, Länge, Anzahl und Dach). Die berechnete
+        ' und Ende, je Strecke das Kabel aus der Kabeldatenbank, Länge, Anzahl und Dach), dazu ihr Speicher
+        ' (seine Artikelnummer, beim Lesen aus der Speicherdatenbank geholt) und was die Speicherseiten
+        ' aus seiner Rechnung zeigen: Eigenverbrauchs- und Autarkiequote und Speicherverluste. Die berechnete
         ' Verschaltung entsteht beim Lesen daraus, wie die Auslegung sie baut (KonvertToVerschaltung);
         ' der Ausdruck der Auslegung, der DC-Plan und die Stränge des Dachs lesen sie.
 
@@ -57,6 +59,10 @@ Namespace Galnelio.Auslegung.Kombination
                     End If
                     p_Writer.WriteEndElement()
                 Next
+                If kombination.PVSpeicher IsNot Nothing Then p_Writer.WriteElementString("Speicher", kombination.PVSpeicher.Artikelnummer)
+                p_Writer.WriteElementString("Eigenverbrauchsquote", kombination.Eigenverbrauchsanteil.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                p_Writer.WriteElementString("Autarkiequote", kombination.Autarkiequote.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                p_Writer.WriteElementString("SpeicherVerluste", kombination.SpeicherVerluste_kWh.ToString(System.Globalization.CultureInfo.InvariantCulture))
                 p_Writer.WriteEndElement()
             Next
         End Sub
@@ -109,6 +115,10 @@ Namespace Galnelio.Auslegung.Kombination
                     End If
                     kombination.addVerschaltung(v, CInt(Val(CStr(vElement.Element("WieOft")))))
                 Next
+                If Not String.IsNullOrEmpty(CStr(kElement.Element("Speicher"))) Then kombination.PVSpeicher = Global.ModPVscout.getAkkuAusDB(CStr(kElement.Element("Speicher")))
+                kombination.Eigenverbrauchsanteil = Val(CStr(kElement.Element("Eigenverbrauchsquote")))
+                kombination.Autarkiequote = Val(CStr(kElement.Element("Autarkiequote")))
+                kombination.SpeicherVerluste_kWh = Val(CStr(kElement.Element("SpeicherVerluste")))
                 m_listKombinationen.Add(kombination)
             Next
         End Sub
