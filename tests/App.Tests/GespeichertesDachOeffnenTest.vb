@@ -52,8 +52,9 @@ Public Class GespeichertesDachOeffnenTest
 
     ''' <summary>
     ''' Calnovia einlagig gelegt, gerechnet, gespeichert, nach Datei > Neu wieder geöffnet und die Zeichnung verlassen: jeder
-    ''' Haken des Dachs steht an seinem X, wie gelegt (die Datei hielt für jeden Haken Sparren und Balken 0, das Öffnen
-    ''' setzte jeden auf Balken 0 an X = 0).
+    ''' Haken des Dachs steht an seinem X und Y, wie gelegt (die Datei hielt für jeden Haken Sparren und Balken 0, das Öffnen
+    ''' setzte jeden auf Balken 0 an X = 0; jedes Lesen setzte jeden Haken um seine Größe tiefer), und jede Schiene behält
+    ''' Lage und Größe.
     ''' </summary>
     <Fact>
     Public Sub Geoeffnetes_Dach_behaelt_die_Lage_seiner_Haken()
@@ -66,6 +67,8 @@ Public Class GespeichertesDachOeffnenTest
                 hauptfenster.ShowUserCtrl("PVGenerator", False)
                 Dim l_Vorher As PointF() = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).getDachhakenpositionen()
                 Assert.True(l_Vorher.Select(Function(p) p.X).Distinct().Count() > 1)
+                Dim l_SchienenVorher As PointF() = ModPVscout.getAktuellesDach().ListeSchienen.SelectMany(Function(s) s.ListeEckpunkteVonLinksUnten_m).ToArray()
+                Assert.NotEmpty(l_SchienenVorher)
                 ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest)
                 ModPVscout.g_projekt.Standort = Nothing
                 Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
@@ -74,9 +77,16 @@ Public Class GespeichertesDachOeffnenTest
                 hauptfenster.ShowUserCtrl("FrmDach", False)
                 hauptfenster.ShowUserCtrl("PVGenerator", False)
                 Dim l_Nachher As PointF() = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).getDachhakenpositionen()
+                Dim l_SchienenNachher As PointF() = ModPVscout.getAktuellesDach().ListeSchienen.SelectMany(Function(s) s.ListeEckpunkteVonLinksUnten_m).ToArray()
                 Assert.Equal(l_Vorher.Length, l_Nachher.Length)
                 For i = 0 To l_Vorher.Length - 1
                     Assert.Equal(l_Vorher(i).X, l_Nachher(i).X, 2)
+                    Assert.Equal(l_Vorher(i).Y, l_Nachher(i).Y, 2)
+                Next
+                Assert.Equal(l_SchienenVorher.Length, l_SchienenNachher.Length)
+                For i = 0 To l_SchienenVorher.Length - 1
+                    Assert.Equal(l_SchienenVorher(i).X, l_SchienenNachher(i).X, 2)
+                    Assert.Equal(l_SchienenVorher(i).Y, l_SchienenNachher(i).Y, 2)
                 Next
             End Sub))
         IO.File.Delete(l_Datei)

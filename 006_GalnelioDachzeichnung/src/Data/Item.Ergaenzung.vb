@@ -4,8 +4,10 @@ Partial Class Item
 
     ''' <summary>
     ''' The corners of a drawn item (its unscaled rectangle in cm on the roof, Y downwards) in m
-    ''' from the lower left of the drawing, given by its smallest X and largest Y in mm: lower
-    ''' left, lower right, upper right, upper left.
+    ''' from the lower left of the drawing, given by its smallest X and largest Y in mm: upper
+    ''' left, upper right, lower right, lower left, as the drawn bracket's and flashing's
+    ''' getEckpunkte_m give them (reading the drawing back places a hook, bracket or flashing at
+    ''' corner 0 as its upper left).
     ''' </summary>
     Protected Shared Function EckpunkteAusControl_m(ByVal p_Rechteck_cm As RectangleF, ByVal p_minX_mm As Decimal, ByVal p_maxY_mm As Decimal) As System.Collections.Generic.List(Of PointF)
         Dim links_cm As Single = p_Rechteck_cm.Left
@@ -15,8 +17,8 @@ Partial Class Item
         Dim x As Func(Of Single, Single) = Function(cm) CSng((cm * 10 - p_minX_mm) / 1000)
         Dim y As Func(Of Single, Single) = Function(cm) CSng((p_maxY_mm - cm * 10) / 1000)
         Return New System.Collections.Generic.List(Of PointF) From {
-            New PointF(x(links_cm), y(unten_cm)), New PointF(x(rechts_cm), y(unten_cm)),
-            New PointF(x(rechts_cm), y(oben_cm)), New PointF(x(links_cm), y(oben_cm))}
+            New PointF(x(links_cm), y(oben_cm)), New PointF(x(rechts_cm), y(oben_cm)),
+            New PointF(x(rechts_cm), y(unten_cm)), New PointF(x(links_cm), y(unten_cm))}
     End Function
 
     ''' <summary>
