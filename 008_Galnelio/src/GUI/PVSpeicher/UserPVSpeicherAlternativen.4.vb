@@ -118,7 +118,10 @@ Partial Public Class UserPVSpeicherAlternativen
                     vListe.Add(modulListe)
 
                     vListe.Add(ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi), ModPVscout.getEinstrahlungsHaeufigkeitenarray(), ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()).ToString("0.00"))
-                    vListe.Add(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getEnergieAnteilVerbrauch(True, True, ModPVscout.g_projekt.getSpeicher().isCharge_to_DCSide()).ToString("0.00"))
+                    ' An opened project has no chosen storage until the filter page is saved; the row's
+                    ' own storage (read back with the combination) then tells the charging side.
+                    Dim speicherDerZeile As Galnelio.Artikel.PvSpeicher = If(ModPVscout.g_projekt.getSpeicher(), Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getSpeicher())
+                    vListe.Add(Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getEnergieAnteilVerbrauch(True, True, speicherDerZeile IsNot Nothing AndAlso speicherDerZeile.isCharge_to_DCSide()).ToString("0.00"))
                     vListe.Add((Me.m_KombinationMitAkkuList.getKombinationen()(index_kombi).getAnlagen_GroessenAkkukWh(True) / 1000).ToString("0.00"))
 
                     ' This column is added only when enabled, so the row length differs by one

@@ -88,7 +88,9 @@ Partial Public Class UserPVSpeicherAlternativen
                 ' both unchanged; current not found ends with m_index equal to the count.
                 For Each kombi As Galnelio.Auslegung.Kombination.Data In p_kombinationListe.getKombinationen
 
-                    If kombi IsNot p_aktuelleKombination Then
+                    ' Compared by value, as the result page does: an opened project's selection is
+                    ' read back apart from the list that holds its equal.
+                    If Not kombi.Equals(p_aktuelleKombination) Then
 
                         Me.m_index = i + 1
                         Me.m_indexStart = i
