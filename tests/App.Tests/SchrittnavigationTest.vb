@@ -16,9 +16,6 @@ Public Class SchrittnavigationTest
     ''' </summary>
     <Fact>
     Public Sub Schritt_einer_anderen_Karte_zeigt_ihre_Unternavigation()
-        ' Der Mauszeiger steht abseits: unter Xvfb blieb das Malen beim Überfahren (RadioButtonPicture
-        ' MouseEnter, Graphics.FromImage) im vollen Lauf in libgdiplus hängen.
-        System.Windows.Forms.Cursor.Position = New System.Drawing.Point(0, 0)
         Using l_Start As New Programmstart()
             ModPVscout.g_projekt = New Projekt()
             Using hauptfenster As New FrmMain()

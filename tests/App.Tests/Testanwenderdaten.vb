@@ -47,6 +47,9 @@ Public Class Testanwenderdaten
             Dim l_Thread As New Threading.Thread(
                 Sub()
                     Threading.SynchronizationContext.SetSynchronizationContext(New System.Windows.Forms.WindowsFormsSynchronizationContext())
+                    ' Der Mauszeiger steht für den ganzen Lauf abseits: unter Xvfb blieb das Malen beim Überfahren
+                    ' (RadioButtonPicture MouseEnter/MouseLeave, Graphics.FromImage) im vollen Lauf hängen.
+                    System.Windows.Forms.Cursor.Position = New System.Drawing.Point(0, 0)
                     Using l_Lauf As New Xunit.Sdk.XunitTestAssemblyRunner(TestAssembly, p_Faelle, DiagnosticMessageSink, p_Meldungen, p_Optionen)
                         Dim l_Ende As Threading.Tasks.Task = l_Lauf.RunAsync()
                         Do Until l_Ende.IsCompleted
