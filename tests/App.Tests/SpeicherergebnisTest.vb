@@ -201,7 +201,9 @@ Public Class SpeicherergebnisTest
     ''' <summary>
     ''' Berechnet (4500 kWh, beide Speicher), gespeichert, Datei > Neu und geöffnet: Solarspeicher Ergebnis zeigt vor
     ''' einem neuen Berechnen den gespeicherten Eigenverbrauch, die Kombination ihren Speicher (vorher hielt die Datei je Kombination nur die Verschaltung,
-    ''' ohne Speicher und Kennzahlen: 0).
+    ''' ohne Speicher und Kennzahlen: 0), und die Alternativen listen je Speicher den gespeicherten Eigenverbrauch (vorher blieb
+    ''' die Seite leer: ohne gewählten Speicher des Projekts endete erstelleLvListe in einer NullReference, und die gelesene
+    ''' Auswahl, nicht dasselbe Objekt wie ihr Gleiches in der Liste, wurde nicht gefunden).
     ''' </summary>
     <Fact>
     Public Sub Geoeffnetes_Projekt_zeigt_den_gespeicherten_Eigenverbrauch()
@@ -209,6 +211,7 @@ Public Class SpeicherergebnisTest
         Dim modulDb As FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVscout", c_Flags)
         Dim modulDbVorher As Object = modulDb.GetValue(Nothing)
         Dim eigenverbrauch As FieldInfo = GetType(GUI.PVSpeicher.UserPVSpeicherErgebnis).GetField("_labEigenverbrauch", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim lvListe As FieldInfo = GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance)
         Try
             imEntwurf(
                 Sub(hauptfenster As FrmMain)
@@ -220,6 +223,10 @@ Public Class SpeicherergebnisTest
                     Dim gespeichert As Double = CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text)
                     Assert.InRange(gespeichert, 0.01, 0.99)
                     Dim speicher As String = ModPVscout.g_projekt.Kombination.getKombination(0).PVSpeicher.Artikelnummer
+                    Dim alternativen As New List(Of String)
+                    For Each kombi As Galnelio.Auslegung.Kombination.Data In ModPVscout.g_projekt.AkkuKombinationen.getKombinationen()
+                        alternativen.Add((kombi.getEigenverbrauchsquote() * 100).ToString("0"))
+                    Next
                     Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
                     hauptfenster.mIDateiProjektNeu.PerformClick()
                     ' Das Öffnen endet in der Statuszeile der Module (ein verborgener Name, CallByName), nachdem es die Seiten neu lud.
@@ -228,50 +235,18 @@ Public Class SpeicherergebnisTest
                     hauptfenster.ShowUserCtrl("PVSpeicherErgebnisUebersicht", False)
                     Assert.Equal(gespeichert, CDbl(CType(eigenverbrauch.GetValue(hauptfenster.AktivesModul), Control).Text), 6)
                     Assert.Equal(speicher, ModPVscout.g_projekt.Kombination.getKombination(0).PVSpeicher.Artikelnummer)
-                End Sub)
-        Finally
-            modulDb.SetValue(Nothing, modulDbVorher)
-            IO.File.Delete(datei)
-        End Try
-    End Sub
 
-    ''' <summary>
-    ''' Berechnet (4500 kWh, beide Speicher), gespeichert, Datei > Neu und geöffnet: die Alternativen des Solarspeichers
-    ''' listen vor einem neuen Berechnen je Speicher den gespeicherten Eigenverbrauch (vorher blieb die Seite leer: ohne
-    ''' gewählten Speicher des Projekts endete erstelleLvListe in einer NullReference, und die gelesene Auswahl, nicht
-    ''' dasselbe Objekt wie ihr Gleiches in der Liste, wurde nicht gefunden).
-    ''' </summary>
-    <Fact>
-    Public Sub Geoeffnetes_Projekt_listet_die_Alternativen_mit_dem_gespeicherten_Eigenverbrauch()
-        Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Speicher_" & Guid.NewGuid().ToString("N") & ".pvs")
-        Dim modulDb As FieldInfo = GetType(ModPVscout).GetField("Database_PVModul_PVscout", c_Flags)
-        Dim modulDbVorher As Object = modulDb.GetValue(Nothing)
-        Dim lvListe As FieldInfo = GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Try
-            imEntwurf(
-                Sub(hauptfenster As FrmMain)
-                    GetType(ModPVscout).GetMethod("setDefaultStandort", c_Flags).Invoke(Nothing, Nothing)
-                    rechne(hauptfenster, 4500D)
-                    modulDb.SetValue(Nothing, New List(Of Galnelio.Artikel.PVModul) From {ModPVscout.g_projekt.KombinationListe.getKombinationen()(0).getVerschaltungen(False)(0).PVModul})
-                    Dim gespeichert As New List(Of String)
-                    For Each kombi As Galnelio.Auslegung.Kombination.Data In ModPVscout.g_projekt.AkkuKombinationen.getKombinationen()
-                        gespeichert.Add((kombi.getEigenverbrauchsquote() * 100).ToString("0"))
-                    Next
-                    Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
-                    hauptfenster.mIDateiProjektNeu.PerformClick()
-                    StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(datei, False))
                     ' wie nach dem Öffnen auf dem Schirm: noch kein Speicher des Projekts gewählt
                     ModPVscout.g_projekt.PVSpeicher = Nothing
-
                     hauptfenster.ShowUserCtrl("PVSpeicher", False)
                     Dim liste As ListView = CType(lvListe.GetValue(hauptfenster.AktivesModul), ListView)
-                    Assert.Equal(gespeichert.Count, liste.Items.Count)
-                    For i As Integer = 0 To gespeichert.Count - 1
-                        Assert.Equal(gespeichert(i), liste.Items(i).SubItems(4).Text)
+                    Assert.Equal(alternativen.Count, liste.Items.Count)
+                    For i As Integer = 0 To alternativen.Count - 1
+                        Assert.Equal(alternativen(i), liste.Items(i).SubItems(4).Text)
                     Next
                     ' die Seite steht auf der gewählten Kombination und zeigt sich (vorher lief ihr Index hinter die Liste)
                     Dim index As Integer = CInt(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("m_index", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hauptfenster.AktivesModul))
-                    Assert.InRange(index, 0, gespeichert.Count - 1)
+                    Assert.InRange(index, 0, alternativen.Count - 1)
                 End Sub)
         Finally
             modulDb.SetValue(Nothing, modulDbVorher)
