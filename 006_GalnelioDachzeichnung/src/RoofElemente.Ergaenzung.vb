@@ -3145,8 +3145,9 @@ Partial Public Class RoofElemente
         Me.ListeStoerObjekte.Clear()
     End Sub
 
+    ''' <summary>Die Zeichnung nimmt eine neue, leere Schattenliste; die bisherige hält auch das Dach (setSchatten) und bleibt ihm.</summary>
     Public Sub clearVerschattung()
-        If m_arrSchatten IsNot Nothing Then m_arrSchatten.Clear()
+        Me.m_arrSchatten = New List(Of Data.Shadow)
     End Sub
 
     ''' <summary>Leert die Listen der Module, Dachkonstruktion, Schienen, Haken, Buegel, Verblechungen, Dosen und Kabel.</summary>
