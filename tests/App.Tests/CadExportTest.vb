@@ -39,4 +39,27 @@ Public Class CadExportTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Eine Querschiene des Dachs (die Art, die die Schrägdach-Systeme legen) steht als geschlossene
+    ''' Polylinie auf der Ebene SCHIENEN, mit ihren vier Eckpunkten.
+    ''' </summary>
+    <Fact>
+    Public Sub CadExport_SchreibtDieQuerschienenAufDieEbeneSchienen()
+        Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+        Dim schiene As New Galnelio.Dachzeichnung.Data.Rail()
+        schiene.Art = Galnelio.Dachzeichnung.enumArtDerSchiene.Querschiene
+        schiene.ListeEckpunkteVonLinksUnten_m = New List(Of PointF) From {New PointF(0.5F, 1), New PointF(11.5F, 1), New PointF(11.5F, 1.04F), New PointF(0.5F, 1.04F)}
+        daten.ListeSchienen.Add(schiene)
+        Dim pfad As String = Path.Combine(Path.GetTempPath(), "y12b_" & Guid.NewGuid().ToString("N") & ".dxf")
+        Try
+            ModPVscout.CadExportDach(daten, pfad)
+            Dim zeilen As String() = File.ReadAllLines(pfad)
+            Dim i As Integer = Array.IndexOf(zeilen, "SCHIENEN")
+            Assert.True(i >= 0)
+            Assert.Equal({"LWPOLYLINE", "8", "SCHIENEN", "90", "4", "70", "1", "10", "0.5", "20", "1"}, zeilen.Skip(i - 2).Take(11).ToArray())
+        Finally
+            If File.Exists(pfad) Then File.Delete(pfad)
+        End Try
+    End Sub
+
 End Class

@@ -24,6 +24,8 @@ Namespace Galnelio.CAD
                 schreibePfade(w, "MODULE", p_Dach.getPVModuleEckpunkteVonLinksUnten_m(-1))
                 schreibePfade(w, "DACHOBJEKTE", p_Dach.getStoerobjekteEckpunkteVonLinksUnten_m(-1))
                 schreibePfade(w, "SCHIENEN", p_Dach.getSchienenEckpunkteVonLinksUnten_m(-1))
+                schreibePfade(w, "SCHIENEN", p_Dach.getQuerSchienenEckpunkteVonLinksUnten_m(-1))
+                schreibePfade(w, "SCHIENEN", p_Dach.getMittelQuerSchienenEckpunkteVonLinksUnten_m(-1))
                 schreibePfade(w, "SPARREN", p_Dach.getSparrenEckpunkteVonLinksUnten_m(-1))
                 w.Write("0" & vbLf & "ENDSEC" & vbLf & "0" & vbLf & "EOF" & vbLf)
             End Using
