@@ -63,6 +63,46 @@ Public Class PrintEngineTest
         End Sub
     End Class
 
+    ''' <summary>Eine Seite mit einer zusammengesetzten Region, wie die Schatten der Dachzeichnung: zwei
+    ''' Vielecke bei 50 bis 80 mm vereinigt, ein Loch ausgenommen und mit einem Rechteck geschnitten.</summary>
+    Private Class RegionBereich
+        Inherits PrintRange
+
+        Private m_gedruckt As Boolean
+
+        Public Overrides Function hasMorePages() As Boolean
+            Return Not m_gedruckt
+        End Function
+
+        Public Overrides Function print() As Boolean
+            Dim vieleck As New Drawing2D.GraphicsPath()
+            vieleck.AddPolygon({New PointF(50, 50), New PointF(80, 50), New PointF(80, 65), New PointF(50, 65)})
+            Dim region As New Region(vieleck)
+            vieleck = New Drawing2D.GraphicsPath()
+            vieleck.AddPolygon({New PointF(50, 65), New PointF(80, 65), New PointF(80, 80), New PointF(50, 80)})
+            region.Union(New Region(vieleck))
+            vieleck = New Drawing2D.GraphicsPath()
+            vieleck.AddPolygon({New PointF(70, 70), New PointF(75, 70), New PointF(75, 75), New PointF(70, 75)})
+            region.Exclude(New Region(vieleck))
+            region.Intersect(New Region(New RectangleF(40, 40, 50, 50)))
+            Engine.doPrintRegion(Brushes.Black, region)
+            m_gedruckt = True
+            Return True
+        End Function
+
+        Public Overrides Sub Border(ByRef r_borderLeft_mm As Single, ByRef r_borderTop_mm As Single, ByRef r_borderRight_mm As Single, ByRef r_borderBottom_mm As Single)
+            Engine.DefaultBorder_mm(r_borderLeft_mm, r_borderTop_mm, r_borderRight_mm, r_borderBottom_mm)
+        End Sub
+
+        Public Overrides Function Landscape() As Boolean
+            Return False
+        End Function
+
+        Public Overrides Sub reset()
+            m_gedruckt = False
+        End Sub
+    End Class
+
     Private Shared Function istDunkel(ByVal p_bild As Bitmap, ByVal p_x_mm As Single, ByVal p_y_mm As Single) As Boolean
         ' 150 dpi: 1 mm = 150 / 25.4 = 5.9 Pixel
         Dim farbe As Color = p_bild.GetPixel(CInt(p_x_mm * 150 / 25.4), CInt(p_y_mm * 150 / 25.4))
@@ -102,6 +142,25 @@ Public Class PrintEngineTest
             Next
         Next
         Assert.True(textGefunden)
+    End Sub
+
+    ''' <summary>
+    ''' Die zusammengesetzte Region steht auf dem Seitenbild bei ihren mm: gefüllt bei 60/60 und 78/78 mm, das
+    ''' Loch bei 72/72 mm und das Feld oben links (bei 10/10 mm, wo 50 bis 80 Pixel liegen) bleiben weiß.
+    ''' Vorher füllte Mono sie in Pixeln, als kleine Figur in der Ecke der Seite.
+    ''' </summary>
+    <Fact>
+    Public Sub ZusammengesetzteRegion_StehtBeiIhrenMillimetern()
+        Dim engine As New TestEngine()
+        engine.addPrintRage(New RegionBereich())
+
+        engine.startPrintingPDF(Nothing, "Test", False, True, Nothing, False, True)
+
+        Dim seite As Bitmap = DirectCast(engine.PrintToImage.BilderListe.Single(), Bitmap)
+        Assert.True(istDunkel(seite, 60, 60))
+        Assert.True(istDunkel(seite, 78, 78))
+        Assert.False(istDunkel(seite, 72, 72))
+        Assert.False(istDunkel(seite, 10, 10))
     End Sub
 
     <Fact>

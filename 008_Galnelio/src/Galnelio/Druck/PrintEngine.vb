@@ -670,7 +670,17 @@ Namespace Galnelio.Druck
 
     Public Sub FillRegion(ByVal p_brush As Brush, ByVal p_region As Region)
       If m_g Is Nothing OrElse p_region Is Nothing Then Return
+      If Not (s_Mono AndAlso m_g.PageUnit = GraphicsUnit.Millimeter) Then
+        m_g.FillRegion(p_brush, p_region)
+        Return
+      End If
+      ' Mono füllt eine zusammengesetzte Region ohne die Seiteneinheit mm: in Pixeln über die Welttransformation, wie zeichneText.
+      Dim state As Drawing2D.GraphicsState = m_g.Save()
+      m_g.PageUnit = GraphicsUnit.Pixel
+      m_g.ScaleTransform(m_g.DpiX / 25.4F, m_g.DpiY / 25.4F, MatrixOrder.Append)
       m_g.FillRegion(p_brush, p_region)
+      m_g.Restore(state)
+      m_g.PageUnit = GraphicsUnit.Millimeter
     End Sub
 
     Public Sub doPrintRegion(ByVal p_brush As Brush, ByVal p_region As Region)
