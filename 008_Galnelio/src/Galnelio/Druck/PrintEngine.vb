@@ -552,10 +552,15 @@ Namespace Galnelio.Druck
         m_g.DrawString(p_text, p_font, p_brush, p_rect, p_format)
         Return
       End If
+      zeichneInPixeln(Sub() m_g.DrawString(p_text, schriftInMillimeter(p_font, 1), p_brush, p_rect, p_format))
+    End Sub
+
+    ''' <summary>Zeichnet unter Mono in Pixeln über die auf mm skalierte Welttransformation, danach wieder in mm.</summary>
+    Private Sub zeichneInPixeln(ByVal p_zeichnen As Action)
       Dim state As Drawing2D.GraphicsState = m_g.Save()
       m_g.PageUnit = GraphicsUnit.Pixel
       m_g.ScaleTransform(m_g.DpiX / 25.4F, m_g.DpiY / 25.4F, MatrixOrder.Append)
-      m_g.DrawString(p_text, schriftInMillimeter(p_font, 1), p_brush, p_rect, p_format)
+      p_zeichnen()
       m_g.Restore(state)
       m_g.PageUnit = GraphicsUnit.Millimeter
     End Sub
@@ -675,12 +680,7 @@ Namespace Galnelio.Druck
         Return
       End If
       ' Mono füllt eine zusammengesetzte Region ohne die Seiteneinheit mm: in Pixeln über die Welttransformation, wie zeichneText.
-      Dim state As Drawing2D.GraphicsState = m_g.Save()
-      m_g.PageUnit = GraphicsUnit.Pixel
-      m_g.ScaleTransform(m_g.DpiX / 25.4F, m_g.DpiY / 25.4F, MatrixOrder.Append)
-      m_g.FillRegion(p_brush, p_region)
-      m_g.Restore(state)
-      m_g.PageUnit = GraphicsUnit.Millimeter
+      zeichneInPixeln(Sub() m_g.FillRegion(p_brush, p_region))
     End Sub
 
     Public Sub doPrintRegion(ByVal p_brush As Brush, ByVal p_region As Region)
