@@ -7,8 +7,8 @@ Imports Xunit
 ''' </summary>
 Public Class CadExportTest
     ''' <summary>
-    ''' Ein Dach von 1,8 m x 1,1 m als DXF: seine Kontur steht als geschlossene Polylinie auf der
-    ''' Ebene DACH, mit den vier Eckpunkten in Metern von links unten.
+    ''' Ein Dach von 1,8 m x 1,1 m als DXF: seine Kontur steht als geschlossene POLYLINE (R12) auf der
+    ''' Ebene DACH, mit je Eckpunkt einem VERTEX in Metern von links unten und einem SEQEND.
     ''' </summary>
     <Fact>
     Public Sub CadExport_SchreibtDieDachkonturInMetern()
@@ -24,13 +24,15 @@ Public Class CadExportTest
         Try
             ModPVscout.CadExportDach(daten, pfad)
             Dim zeilen As String() = File.ReadAllLines(pfad)
-            Dim i As Integer = Array.IndexOf(zeilen, "LWPOLYLINE")
+            Dim i As Integer = Array.IndexOf(zeilen, "POLYLINE")
             Assert.True(i >= 0)
-            Assert.Equal({"8", "DACH", "90", "4", "70", "1"}, zeilen.Skip(i + 1).Take(6).ToArray())
+            Assert.Equal({"8", "DACH", "66", "1", "70", "1"}, zeilen.Skip(i + 1).Take(6).ToArray())
             Dim punkte As New List(Of PointF)
-            For k As Integer = i + 7 To i + 7 + 4 * 4 - 1 Step 4
-                punkte.Add(New PointF(Single.Parse(zeilen(k + 1), Globalization.CultureInfo.InvariantCulture), Single.Parse(zeilen(k + 3), Globalization.CultureInfo.InvariantCulture)))
+            For k As Integer = i + 7 To i + 7 + 4 * 8 - 1 Step 8
+                Assert.Equal({"0", "VERTEX", "8", "DACH", "10"}, zeilen.Skip(k).Take(5).ToArray())
+                punkte.Add(New PointF(Single.Parse(zeilen(k + 5), Globalization.CultureInfo.InvariantCulture), Single.Parse(zeilen(k + 7), Globalization.CultureInfo.InvariantCulture)))
             Next
+            Assert.Equal({"0", "SEQEND"}, zeilen.Skip(i + 7 + 4 * 8).Take(2).ToArray())
             Assert.Equal(daten.getDachEckpunkteVonLinksUnten_m(), punkte.ToArray())
             Assert.Contains(New PointF(1.8F, 1.1F), punkte)
             Assert.Equal("EOF", zeilen.Last())
@@ -41,7 +43,7 @@ Public Class CadExportTest
 
     ''' <summary>
     ''' Eine Querschiene des Dachs (die Art, die die Schrägdach-Systeme legen) steht als geschlossene
-    ''' Polylinie auf der Ebene SCHIENEN, mit ihren vier Eckpunkten.
+    ''' POLYLINE auf der Ebene SCHIENEN, mit ihren vier Eckpunkten.
     ''' </summary>
     <Fact>
     Public Sub CadExport_SchreibtDieQuerschienenAufDieEbeneSchienen()
@@ -56,7 +58,7 @@ Public Class CadExportTest
             Dim zeilen As String() = File.ReadAllLines(pfad)
             Dim i As Integer = Array.IndexOf(zeilen, "SCHIENEN")
             Assert.True(i >= 0)
-            Assert.Equal({"LWPOLYLINE", "8", "SCHIENEN", "90", "4", "70", "1", "10", "0.5", "20", "1"}, zeilen.Skip(i - 2).Take(11).ToArray())
+            Assert.Equal({"POLYLINE", "8", "SCHIENEN", "66", "1", "70", "1", "0", "VERTEX", "8", "SCHIENEN", "10", "0.5", "20", "1"}, zeilen.Skip(i - 2).Take(15).ToArray())
         Finally
             If File.Exists(pfad) Then File.Delete(pfad)
         End Try

@@ -38,13 +38,15 @@ Namespace Galnelio.CAD
             Next
         End Sub
 
-        ' Eine geschlossene LWPOLYLINE (Gruppe 70 = 1) auf der Ebene p_Ebene.
+        ' Eine geschlossene POLYLINE (Gruppe 66 = 1: Eckpunkte folgen, 70 = 1: geschlossen) auf der
+        ' Ebene p_Ebene, je Eckpunkt ein VERTEX, dann SEQEND: die Form von R12, die ein Leser auch ohne HEADER und TABLES nimmt.
         Private Shared Sub schreibePolylinie(ByVal w As TextWriter, ByVal p_Ebene As String, ByVal p_Punkte As PointF())
             If p_Punkte.Length = 0 Then Exit Sub
-            w.Write("0" & vbLf & "LWPOLYLINE" & vbLf & "8" & vbLf & p_Ebene & vbLf & "90" & vbLf & p_Punkte.Length & vbLf & "70" & vbLf & "1" & vbLf)
+            w.Write("0" & vbLf & "POLYLINE" & vbLf & "8" & vbLf & p_Ebene & vbLf & "66" & vbLf & "1" & vbLf & "70" & vbLf & "1" & vbLf)
             For Each p As PointF In p_Punkte
-                w.Write("10" & vbLf & p.X.ToString("R", CultureInfo.InvariantCulture) & vbLf & "20" & vbLf & p.Y.ToString("R", CultureInfo.InvariantCulture) & vbLf)
+                w.Write("0" & vbLf & "VERTEX" & vbLf & "8" & vbLf & p_Ebene & vbLf & "10" & vbLf & p.X.ToString("R", CultureInfo.InvariantCulture) & vbLf & "20" & vbLf & p.Y.ToString("R", CultureInfo.InvariantCulture) & vbLf)
             Next
+            w.Write("0" & vbLf & "SEQEND" & vbLf)
         End Sub
 
     End Class
