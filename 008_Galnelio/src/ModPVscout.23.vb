@@ -91,11 +91,11 @@ Partial Module ModPVscout
         '-------------------------------------------------------------------------------
         lstWR = getBenuterWRDatabase()
 
-        strWRNummer = ""
+        strWRNummer = My.Resources.Resource.str_BenutzerdefinierterArtikel
 
         'Suche zuerst die grösste Zahl für den Bereich
         '---------------------------------------------
-        intBereich = -10
+        intBereich = 0
         If lstWR IsNot Nothing AndAlso lstWR.Count > 0 Then
             For Each wr As PVscout.Artikel.Wechselrichter In lstWR
                 Try
@@ -105,7 +105,7 @@ Partial Module ModPVscout
                     If intBereich < CInt(wr.Artikelnummer.Split("_"c)(2)) Then
                         intBereich = CInt(wr.Artikelnummer.Split("_"c)(2))
                     End If
-                Catch ex As Exception
+                Catch ex As System.Exception
 
                 End Try
             Next
@@ -116,7 +116,7 @@ Partial Module ModPVscout
         intBereich += 1
         If intBereich > 0 OrElse (lstWR IsNot Nothing AndAlso lstWR.Count > 0) Then
             ' Every range appends the plain number without zero padding. A value of 1000000 or
-            ' more matches no range and leaves the result empty.
+            ' more matches no range and leaves the prefix alone.
             If intBereich < 10 Then
                 strWRNummer = strWRNummer & "" & intBereich.ToString
             End If
