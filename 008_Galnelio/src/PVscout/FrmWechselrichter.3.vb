@@ -138,7 +138,8 @@ Partial Public Class FrmWechselrichter
         End If
 
         WR.Hersteller = txtHersteller.Text
-        WR.ArtikelText = New Galnelio.Datentypen.ArtikelText(txtBezeichnung.Text, txtHersteller.Text, [String].Empty, [String].Empty, [String].Empty, [String].Empty)
+        ' die Bezeichnung auch im englischen Text: die Übersicht zeigt sie (getBeschreibung1) und Bearbeiten sucht sie dort; der Hersteller steht in Hersteller
+        WR.ArtikelText = New Galnelio.Datentypen.ArtikelText(txtBezeichnung.Text, txtBezeichnung.Text, [String].Empty, [String].Empty, [String].Empty, [String].Empty)
         ' the name field is also the inverter's type name, which schreibeWerte, existiertWR and the storage editor's list read
         WR.Bezeichnung = txtBezeichnung.Text
         WR.PacNenn = txtPacNenn.getValueAsDecimal()
