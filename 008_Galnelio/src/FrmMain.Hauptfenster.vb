@@ -26,8 +26,16 @@ Partial Public Class FrmMain
         End Get
     End Property
 
-    ''' <summary>Das PV-Modul, das die Dachbelegung gerade legt.</summary>
+    ''' <summary>Das PV-Modul, das die Dachbelegung gerade legt: das des Dachs, an dem die Seiten arbeiten (getAktuellesDach).</summary>
     Public Property PVModul As Galnelio.Artikel.PVModul
+        Get
+            If ModPVscout.getAktuellesDach() Is Nothing Then Return Nothing
+            Return TryCast(ModPVscout.getAktuellesDach().PVModul, Galnelio.Artikel.PVModul)
+        End Get
+        Set(ByVal value As Galnelio.Artikel.PVModul)
+            If ModPVscout.getAktuellesDach() IsNot Nothing Then ModPVscout.getAktuellesDach().PVModul = value
+        End Set
+    End Property
 
     ''' <summary>Alle Bereiche des Fensters (zum Neuladen nach dem Öffnen eines Projekts).</summary>
     Public ReadOnly Property Bereiche As Control.ControlCollection

@@ -440,9 +440,9 @@ Partial Public Module ModPVscout
         Return p_Zeichnung.RoofElemente
     End Function
 
-    ''' <summary>Die Dachdaten des Projekts, die jeder Dachansicht zugrunde liegen: die des Hauptdachs.</summary>
+    ''' <summary>Die Dachdaten, die der Dachansicht zugrunde liegen: die des Dachs, an dem die Seite arbeitet (getAktuellesDach).</summary>
     Private Function GetGlobaleDachdaten() As PVscout.Dachzeichnung.DatenDachzeichnung
-        Return TryCast(getHauptdach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Return getAktuellesDach()
     End Function
 
     Private Sub AktualisiereAnsicht(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente)

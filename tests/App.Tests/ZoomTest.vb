@@ -47,4 +47,31 @@ Public Class ZoomTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' "Seite" unter "Ansicht" der Leiste nach "Zoom −": die Zeichnung steht wieder im Maßstab der Seite (1; vorher war der
+    ''' Eintrag an nichts gebunden).
+    ''' </summary>
+    <Fact>
+    Public Sub AnsichtSeite_PasstDasDachInDieSeite()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.Show()
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten).setAktiv()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim leiste = seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
+                leiste.menuItemZoomMinus.PerformClick()
+                Assert.Equal(0.8F, seite.Roof1.RoofElemente1.ScaleFactor, 3)
+
+                leiste.menuItemAnsichtSeite.PerformClick()
+                Assert.Equal(1.0F, seite.Roof1.RoofElemente1.ScaleFactor, 3)
+            End Using
+        End Using
+    End Sub
+
 End Class

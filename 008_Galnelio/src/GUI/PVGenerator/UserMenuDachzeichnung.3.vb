@@ -135,6 +135,8 @@ Partial Public Class UserMenuDachzeichnung
             AddHandler menuItemZoomMinus.Click, AddressOf menuItemZoomMinus_Click
             menuItemZoomMinus.ToolTipText = Galnelio.Sprache.Language.getText(226570)
 
+            AddHandler menuItemAnsichtSeite.Click, AddressOf menuItemAnsichtSeite_Click
+
             If IstDachansichtVerfuegbar() Then
                 m_btToolBarDach.Image = New Bitmap(My.Resources._165)
                 m_btToolBarDach.ToolTipText = Galnelio.Sprache.Language.getText(189550)

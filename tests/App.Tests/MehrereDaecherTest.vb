@@ -1,0 +1,78 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Zwei Dächer in einem Projekt: das Flachdach der Seite (ObrotorTest.AufDemDach, IXRATEC) und ein zweites, in der
+''' Dachauswahl mit Namen und "Dach anlegen" angelegt (es ist danach das gewählte Dach).
+''' </summary>
+Public Class MehrereDaecherTest
+
+    ''' <summary>In der Dachauswahl ein Dach anlegen, wie auf dem Bildschirm (die Nachfrage: Ja); danach "Spitzenleistung" und die Seite der Dachzeichnung.</summary>
+    Private Shared Function ZweitesDach(ByVal p_Hauptfenster As FrmMain, ByVal p_Name As String) As PVscout.Dachzeichnung.DatenDachzeichnung
+        p_Hauptfenster.ShowUserCtrl("userDachAuswahl1", False)
+        Dim l_Auswahl = DirectCast(p_Hauptfenster.AktivesModul, UserDachAuswahl)
+        l_Auswahl.tbDachname.TextKeyValue = p_Name
+        Using l_Nachfrage As New Timer With {.Interval = 200}
+            AddHandler l_Nachfrage.Tick, Sub()
+                                             For Each l_Knopf In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot p_Hauptfenster).SelectMany(Function(f) f.Controls.OfType(Of Button)()).Where(Function(b) b.Text = "Yes").ToList()
+                                                 l_Knopf.PerformClick()
+                                             Next
+                                         End Sub
+            l_Nachfrage.Start()
+            l_Auswahl.btnDachAnlegen.PerformClick()
+        End Using
+        ' "Spitzenleistung": ein Pultdach (die Vorgaben)
+        p_Hauptfenster.ShowUserCtrl("PVGenerator", False)
+        Dim l_Generator = DirectCast(p_Hauptfenster.AktivesModul, UserGeneratorDaten)
+        l_Generator.setAktiv()
+        l_Generator.rbpPultdach.Checked = True
+        l_Generator.setDeaktiv()
+        p_Hauptfenster.ShowUserCtrl("FrmDach", False)
+        Return DirectCast(ModPVscout.g_projekt.Daecherliste.getDachzeichnung(p_Name), PVscout.Dachzeichnung.DatenDachzeichnung)
+    End Function
+
+    ''' <summary>
+    ''' Im Schritt "Dachhaken" des zweiten Dachs Calnovia gewählt und OK: das zweite Dach hat Calnovia, das erste behält
+    ''' IXRATEC (vorher setzte der Wechsel das System auch auf das erste Dach des Projekts).
+    ''' </summary>
+    <Fact>
+    Public Sub Jedes_Dach_behaelt_sein_Gestellsystem()
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.IXRATEC)(True, Sub(dialog)
+                                                                       End Sub,
+            Sub(hauptfenster, seite, dach)
+                Dim zweites = ZweitesDach(hauptfenster, "West")
+                Dim dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                ModPVscout.addHandlerToWindowsForm(dialog)
+                dialog.setAktiv()
+                dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.Calnovia)().Single()
+                GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, New Object() {Nothing, EventArgs.Empty})
+                ModPVscout.removeHandlerToWindowsForm(dialog)
+                dialog.Dispose()
+
+                Assert.IsType(Of PVscout.BaseGestellsystem.Calnovia)(zweites.BaseGestellsystem)
+                Assert.IsType(Of PVscout.BaseGestellsystem.IXRATEC)(dach.BaseGestellsystem)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Das zweite Dach bekommt unter "Benutzermodule" dasselbe Modul wie das erste: es hat das Modul (vorher blieb es ohne,
+    ''' das Modul des Hauptfensters war noch das des ersten Dachs).
+    ''' </summary>
+    <Fact>
+    Public Sub Zweites_Dach_mit_demselben_Modul()
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.IXRATEC)(True, Sub(dialog)
+                                                                       End Sub,
+            Sub(hauptfenster, seite, dach)
+                Dim modul As Galnelio.Artikel.PVModul = SpitzenleistungTest.MitgelieferteModule().Find(Function(m) m.Pmpp_W = 400)
+                ModPVscout.g_dlgMain_UserAuswahlModultyp_holeWerteVonGui(Nothing, modul)
+                Dim zweites = ZweitesDach(hauptfenster, "West")
+                ModPVscout.g_dlgMain_UserAuswahlModultyp_holeWerteVonGui(Nothing, modul)
+
+                Assert.NotNull(zweites.PVModul)
+                Assert.Equal(modul.Bezeichnung, DirectCast(zweites.PVModul, Galnelio.Artikel.PVModul).Bezeichnung)
+                Assert.Equal(modul.Bezeichnung, DirectCast(dach.PVModul, Galnelio.Artikel.PVModul).Bezeichnung)
+            End Sub)
+    End Sub
+
+End Class
