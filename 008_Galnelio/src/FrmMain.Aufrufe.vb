@@ -248,8 +248,13 @@ Partial Public Class FrmMain
         End Get
     End Property
 
-    ''' <summary>Die Orientierung (das Dach), die die Dachauswahl gerade zeigt.</summary>
-    Friend Property aktOrientierung As Integer
+    ''' <summary>Die Orientierung (das Dach), die die Dachauswahl gerade zeigt: die Nummer des gewählten Dachs (-1: keins).</summary>
+    Friend ReadOnly Property aktOrientierung As Integer
+        Get
+            If ModPVscout.getAktuellesDach() Is Nothing Then Return -1
+            Return ModPVscout.getAktuellesDach().ID
+        End Get
+    End Property
 
     ''' <summary>Der Projektbaum der Projektverwaltung.</summary>
     Friend Class ProjektBaum
@@ -363,17 +368,25 @@ Partial Public Class FrmMain
         End Sub
     End Class
 
-    ''' <summary>Die globalen Werte der Dachauswahl: die geöffneten Dachzeichnungen und der Editor, der eine zeigt.</summary>
+    ''' <summary>Die globalen Werte der Dachauswahl: die geöffneten Dachzeichnungen (nach ihrer Nummer, wie das Dachmenü sie einträgt) und der Editor, der eine zeigt.</summary>
     Private NotInheritable Class UserPropertiesGlobal
         Public NotInheritable Class Editor
             Public Property Text As String = String.Empty
-            Public ReadOnly tacMonteurHintergrund As New Control()
+            Public ReadOnly tacMonteurHintergrund As New Hintergrund()
         End Class
-        Public Shared Property GlobusMainFrameMitEditor As Editor
+        ''' <summary>Der Hintergrund des Editors; Tag: die Nummer des Dachs, das er zeigt (das gewählte).</summary>
+        Public NotInheritable Class Hintergrund
+            Public ReadOnly Property Tag As Object
+                Get
+                    If ModPVscout.getAktuellesDach() Is Nothing Then Return -1
+                    Return ModPVscout.getAktuellesDach().ID
+                End Get
+            End Property
+        End Class
+        Public Shared Property GlobusMainFrameMitEditor As New Editor()
         Public Shared Function GeoeffneteDachzeichnung(ByVal p_Index As Integer) As Object
-            Dim l_Daecher = ModPVscout.getDaecher()
-            If l_Daecher Is Nothing OrElse p_Index < 0 OrElse p_Index >= l_Daecher.Count Then Return Nothing
-            Return l_Daecher(p_Index)
+            If ModPVscout.g_projekt Is Nothing Then Return Nothing
+            Return ModPVscout.g_projekt.Daecherliste.getDachzeichnung(p_Index)
         End Function
     End Class
 

@@ -138,7 +138,6 @@ Partial Public Class FrmMain
         Me.miUpdate = neuerHauptmenuePunkt("miUpdate")
         Me.miUpdate.Visible = False
         Me.miDachauswahl = neuerHauptmenuePunkt("miDachauswahl")
-        Me.miDachauswahl.Visible = False
 
         Me.mIDateiExport.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIDateiExport_Quavitec, Me.mIDateiExport_Velterex, Me.mIDateiExport_ZenlalioArtikelstamm, Me.mIDateiExport_Obrotor, Me.mIDateiExportPVscoutStueckliste, Me.mIDateiExportPVscoutBestellliste, Me.mIDateiExportCADDatei, Me.mIDateiExportPVModuleiPad})
         Me.mIDateiImport.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mIDateiImport_pv_web_Projekt, Me.mIDateiImportIpadDaten})
@@ -251,7 +250,7 @@ Partial Public Class FrmMain
         Me.navUserMainFrameUserContainer = New Galnelio.Controls.Navigation.UserMainFrame()
         ' Unternavigation und Inhaltsbereich liegen zusammen in panContentDummy: der
         ' Inhaltsbereich findet das Hauptfenster zwei Ebenen über sich.
-        Me.navUserMainFrameUserContainer.Name = ""
+        Me.navUserMainFrameUserContainer.Name = "InstanzenList"
         Me.navUserMainFrameUserContainer.Dock = DockStyle.Fill
         AddHandler Me.navUserMainFrameUserContainer.SelectedIDChanged, AddressOf navRegisterkarten_SelectedIDChangedUserMainFrame
         AddHandler Me.subNavUserSubNavHistory.doHistoryNextFromHistory, AddressOf doHistoryNext_UserSubNavHistory
@@ -259,7 +258,7 @@ Partial Public Class FrmMain
 
         ' Angedockt wird vom zuletzt hinzugefügten Control an: Menü ganz oben, Statusleiste unten,
         ' der Inhaltsbereich füllt den Rest.
-        Me.panContentDummy = New Galnelio.Controls.Panel()
+        Me.panContentDummy = New Galnelio.Controls.Panel() With {.Name = "pNavi"}
         Me.panContentDummy.Dock = DockStyle.Fill
         AddHandler Me.panContentDummy.SizeChanged, AddressOf panContentDummy_SizeChanged
         Me.panContentDummy.Controls.Add(Me.navUserMainFrameUserContainer)

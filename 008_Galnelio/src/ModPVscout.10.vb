@@ -255,9 +255,11 @@ Partial Public Module ModPVscout
     End Function
 
     ' Written from its callers: the main window reports a screen it has just shown (SelectedIDChanged);
-    ' the step enters the history (DoHistoryNextFrmMain suppresses this while it steps through it).
+    ' the step enters the history (DoHistoryNextFrmMain suppresses this while it steps through it), and the
+    ' roof menu lists the project's roofs, enabled where the screen shows one roof at a time.
     Private Sub G_dlgMain_NeueAuswahl(ByVal p_selectedID As Object)
         addToHistory(CStr(p_selectedID))
+        setMenuMehrereDaecher(TryCast(g_dlgMain.AktivesModul, Galnelio.Navigation.IControlUserMainFrame))
     End Sub
 
     ' Written from its callers (SaveProjektAktuelitaet): the last call named in the save question.

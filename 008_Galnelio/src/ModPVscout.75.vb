@@ -664,6 +664,8 @@ Module ModPVscout
         AddHandler p_frmMain.zeigeProgrammEinstellungenAn, Sub(p_Sender, p_E) zeigeProgrammEinstellungenAn(p_Sender, p_E)
         Add_initFirmenEinstellung(p_frmMain, New FrmMain.initFirmenEinstellungEventHandler(AddressOf g_dlgMain_initFirmenEinstellung))
         Add_SelectedIDChanged(p_frmMain, New FrmMain.SelectedIDChangedEventHandler(AddressOf navRegisterkarten_SelectedIDChanged))
+        ' the roof chosen in the main window's roof menu becomes the current roof (AddEventDachauswahlGeandert was called by nobody)
+        AddEventDachauswahlGeandert(p_frmMain, New FrmMain.eventDachauswahlGeandertEventHandler(AddressOf DachauswahlGeandert))
         AddStandortChanged(p_frmMain, New FrmMain.StandortChangedEventHandler(AddressOf g_dlgMain_UserStandort_schreibeWerteAufGui))
         AddSchreibeStandortAufGui(p_frmMain, New FrmMain.SchreibeStandortAufGuiEventHandler(AddressOf g_dlgMain_UserStandort_schreibeWerteAufGui))
         AddLieferantChanged(p_frmMain, New FrmMain.LieferantChangedEventHandler(AddressOf g_dlgMain_UserStandort_LieferantChanged))

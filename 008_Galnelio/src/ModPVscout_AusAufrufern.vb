@@ -348,9 +348,14 @@ Partial Public Module ModPVscout
         aktualisiereDachAnzeige()
     End Sub
 
-    ' Written from its callers: the roof table shows the roof with that number (the selected one).
+    ' Written from its callers: the roof table shows the roof with that number (the selected one); the page
+    ' shown takes it as on entering it.
     Private Sub SetDachTabelle(ByVal p_DachID As Integer)
         setzeSelektiertesDachID(p_DachID)
+        Dim seite As Galnelio.Navigation.IControlUserMainFrame = TryCast(g_dlgMain.AktivesModul, Galnelio.Navigation.IControlUserMainFrame)
+        If seite Is Nothing Then Return
+        seite.setDeaktiv()
+        seite.setAktiv()
     End Sub
 
     ' Written from its callers: the roof selection shows the roof of that name.

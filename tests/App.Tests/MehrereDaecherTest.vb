@@ -75,4 +75,33 @@ Public Class MehrereDaecherTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Das Dachmenü des Hauptfensters auf der Seite der Dachzeichnung des zweiten Dachs: es nennt beide Dächer, und ein
+    ''' Klick auf das erste macht es zum gewählten Dach, das die Seite zeigt (vorher war das Menü leer und verborgen).
+    ''' </summary>
+    <Fact>
+    Public Sub Dachmenue_nennt_beide_Daecher_und_wechselt_das_Dach()
+        ' die Vollversion, wie nach der Lizenzprüfung (mehrere Dächer sind freigeschaltet)
+        Dim version As FieldInfo = GetType(ModMelvaToLizenz).GetField("VERSION", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim versionVorher As Object = version.GetValue(Nothing)
+        version.SetValue(Nothing, ModMelvaToLizenz.enumVersionstypen.Vollversion)
+        Try
+            ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.IXRATEC)(True, Sub(dialog)
+                                                                           End Sub,
+            Sub(hauptfenster, seite, dach)
+                Dim zweites = ZweitesDach(hauptfenster, "West")
+                Assert.Same(zweites, seite.DatenDachzeichnung)
+                Dim menue = hauptfenster.mnuLayoutDaecher
+                Assert.True(menue.Visible AndAlso menue.Enabled)
+                Assert.Equal({dach.Name, "West"}, menue.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text).ToArray())
+
+                menue.DropDownItems(0).PerformClick()
+                Assert.Same(dach, ModPVscout.getAktuellesDach())
+                Assert.Same(dach, seite.DatenDachzeichnung)
+            End Sub)
+        Finally
+            version.SetValue(Nothing, versionVorher)
+        End Try
+    End Sub
+
 End Class

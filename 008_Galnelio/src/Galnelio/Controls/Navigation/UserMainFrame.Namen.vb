@@ -5,6 +5,36 @@ Namespace Galnelio.Controls.Navigation
     ''' SelectedElement.
     ''' </summary>
     Partial Class UserMainFrame
+        ' Das Dachmenü des Hauptfensters meldet den Inhaltsbereich als die Ansicht, deren Dach gewechselt wird
+        ' (FrmMain.eventDachauswahlGeandert); er steht dabei für die Maske, die er zeigt.
+        Implements Galnelio.Navigation.IControlUserMainFrame
+
+        Private ReadOnly Property GezeigteMaske As Galnelio.Navigation.IControlUserMainFrame
+            Get
+                Return TryCast(Me.SelectedElement, Galnelio.Navigation.IControlUserMainFrame)
+            End Get
+        End Property
+
+        Public Function allowToNavigate() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.allowToNavigate
+            Return GezeigteMaske Is Nothing OrElse GezeigteMaske.allowToNavigate()
+        End Function
+
+        Public Sub setAktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setAktiv
+            If GezeigteMaske IsNot Nothing Then GezeigteMaske.setAktiv()
+        End Sub
+
+        Public Sub setDeaktiv() Implements Galnelio.Navigation.IControlUserMainFrame.setDeaktiv
+            If GezeigteMaske IsNot Nothing Then GezeigteMaske.setDeaktiv()
+        End Sub
+
+        Public Function getDescription() As Galnelio.Controls.StatusMonitor.Message Implements Galnelio.Navigation.IControlUserMainFrame.getDescription
+            If GezeigteMaske Is Nothing Then Return Nothing
+            Return GezeigteMaske.getDescription()
+        End Function
+
+        Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
+            Return GezeigteMaske IsNot Nothing AndAlso GezeigteMaske.showMenuItemMehrereDaecher()
+        End Function
 
         ''' <summary>Die Maske, die im Inhaltsbereich gerade gezeigt wird, wie SelectedElement.</summary>
         Public ReadOnly Property AktuellesControl As Object
