@@ -256,10 +256,16 @@ Partial Public Module ModPVscout
 
     ' Written from its callers: the main window reports a screen it has just shown (SelectedIDChanged);
     ' the step enters the history (DoHistoryNextFrmMain suppresses this while it steps through it), and the
-    ' roof menu lists the project's roofs, enabled where the screen shows one roof at a time.
+    ' roof menu lists the project's roofs, enabled where the screen shows one roof at a time. Its last step,
+    ' the status bar's module line, reads a module value by a hidden name and fails on a roof with modules;
+    ' that is logged and the step is still shown, as UserMainFrame.setAktive does with a page that fails.
     Private Sub G_dlgMain_NeueAuswahl(ByVal p_selectedID As Object)
         addToHistory(CStr(p_selectedID))
-        setMenuMehrereDaecher(TryCast(g_dlgMain.AktivesModul, Galnelio.Navigation.IControlUserMainFrame))
+        Try
+            setMenuMehrereDaecher(TryCast(g_dlgMain.AktivesModul, Galnelio.Navigation.IControlUserMainFrame))
+        Catch ex As Exception
+            Galnelio.Log.Log.Add(ex.ToString())
+        End Try
     End Sub
 
     ' Written from its callers (SaveProjektAktuelitaet): the last call named in the save question.
