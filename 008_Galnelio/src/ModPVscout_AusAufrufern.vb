@@ -200,8 +200,11 @@ Partial Public Module ModPVscout
     ' Written from its callers: the combinations the design search finds for the hand-over parameters. The
     ' multi-roof search has no source here; each roof (DachInfo) goes through the program's own search of
     ' technically sensible combinations (Galnelio.Verschaltung.calcKombinationen: strings per MPP tracker,
-    ' voltage and current limits at the design temperatures, sizing ratio), and its combinations come into
-    ' the design's list with that roof's tilt and orientation (Kombination.KonvertToDataList).
+    ' voltage and current limits at the design temperatures, sizing ratio), its terminals carry the roof
+    ' (InterneVerschaltungsIndex: the key under which the adopted combination files the roof's strings,
+    ' DaecherListe.getStrangIndex), and combination k of the design joins combination k of every roof (a
+    ' roof with fewer its last one), each with that roof's tilt and orientation (Kombination.KonvertToDataList),
+    ' so that every combination takes the modules of all roofs.
     Private Function getKombinationen(ByVal p_Parameter As Object) As Galnelio.Auslegung.Kombination.DataList
         Dim ergebnis As New Galnelio.Auslegung.Kombination.DataList
         Dim parameter As MehrereDaecher.UebergabeParameter.UebergabeParameter_getKombinationen = CType(p_Parameter, MehrereDaecher.UebergabeParameter.UebergabeParameter_getKombinationen)
@@ -212,16 +215,34 @@ Partial Public Module ModPVscout
         Next
         Dim cosPhi As Decimal = 1D
         If g_projekt IsNot Nothing AndAlso g_projekt.FilterWechselrichter IsNot Nothing Then cosPhi = g_projekt.FilterWechselrichter.Leistungsfaktor_CosPhi
+        Dim kombinationenJeDach As New List(Of KeyValuePair(Of MehrereDaecher.UebergabeParameter.DachInfo, List(Of Galnelio.Kombination)))
+        Dim anzahl As Integer = 0
         For Each dach As MehrereDaecher.UebergabeParameter.DachInfo In parameter.m_ListeDachInfo
             Dim liste As Galnelio.KombinationListe = Galnelio.Verschaltung.calcKombinationen(dach.AnzahlModule, CType(dach.IPVModul, Galnelio.Artikel.PVModul), listeWR, Nothing, Nothing, dach.Neigung, dach.Ausrichtung,
                                                                                     CDec(parameter.m_minLeistungsverhaeltinss_prozent), CDec(parameter.m_maxLeistungsverhaeltinss_prozent),
                                                                                     CDec(parameter.m_minTemperatur_gradFuerLeerlauf), CDec(parameter.m_maxTemperatur_grad), 230D,
                                                                                     parameter.m_DCFreischaterVerwenden, parameter.m_SymmetrischeEinspeisungErforderlich, dach.DachID,
                                                                                     Not parameter.m_PhasenSchieflastACseitigignorieren, False, CDec(parameter.m_MaximaleSchwelleACSchieflast_kVA), cosPhi, CDec(parameter.m_Einstrahlung_W_pro_qm))
-            If liste Is Nothing OrElse liste.getKombinationen(dach.DachID) Is Nothing Then Continue For
+            If liste Is Nothing OrElse liste.getKombinationen(dach.DachID) Is Nothing OrElse liste.getKombinationen(dach.DachID).Count = 0 Then Continue For
             For Each kombi As Galnelio.Kombination In liste.getKombinationen(dach.DachID)
-                ergebnis.Add(kombi.KonvertToDataList(dach.Neigung, dach.Ausrichtung))
+                For Each ver As Galnelio.Verschaltung In kombi.Verschaltungen
+                    For Each klemme As Datentypen.Anschlussklemme In ver.Anschlussklemmenliste.ToArray()
+                        If klemme IsNot Nothing Then klemme.InterneVerschaltungsIndex = g_projekt.Dachzeichnung.getStrangIndex(0, dach.DachID)
+                    Next
+                Next
             Next
+            kombinationenJeDach.Add(New KeyValuePair(Of MehrereDaecher.UebergabeParameter.DachInfo, List(Of Galnelio.Kombination))(dach, liste.getKombinationen(dach.DachID)))
+            anzahl = Math.Max(anzahl, liste.getKombinationen(dach.DachID).Count)
+        Next
+        For k As Integer = 0 To anzahl - 1
+            Dim verbunden As New Galnelio.Auslegung.Kombination.Data
+            For Each jeDach As KeyValuePair(Of MehrereDaecher.UebergabeParameter.DachInfo, List(Of Galnelio.Kombination)) In kombinationenJeDach
+                Dim teil As Galnelio.Auslegung.Kombination.Data = jeDach.Value(Math.Min(k, jeDach.Value.Count - 1)).KonvertToDataList(jeDach.Key.Neigung, jeDach.Key.Ausrichtung)
+                For i As Integer = 0 To teil.getVerschaltungen(False).Count - 1
+                    verbunden.addVerschaltung(teil.getVerschaltungen(False)(i), teil.m_listVerschaltungenWieOft(i))
+                Next
+            Next
+            ergebnis.Add(verbunden)
         Next
         Return ergebnis
     End Function

@@ -185,4 +185,51 @@ Public Class WechselrichterAuslegungTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Zwei Dächer: 20 Module zu 256 W (wie oben) und 12 zu 380 W (Uoc 50 V, Umpp 42 V, -0,13 V/K; Impp 9 A,
+    ''' +0,004 A/K), der Wechselrichter mit zwei Trackern (600 V, MPP ab 200 V). Von Hand: Dach 1 wie oben 12 + 8;
+    ''' Dach 2: Uoc(-10) = 54,55 V, höchstens 10 Module je Strang; Umpp(70) = 36,15 V, mindestens 6; also
+    ''' 6 + 6 (4560 W, 99 %). Die Auslegung gibt eine Kombination mit allen 32 Modulen; die Strangverschaltung,
+    ''' die die Übernahme daraus auf die Dächer schreibt, legt Dach 1 die Stränge zu 12 und 8 und Dach 2 die
+    ''' zu 6 und 6 unter ihren Schlüsseln ab (DaecherListe.getStrangIndex).
+    ''' </summary>
+    <Fact>
+    Public Sub Kombinationssuche_fuer_zwei_Daecher_nimmt_alle_Module()
+        Dim wr As Global.PVscout.Artikel.Wechselrichter = erzeugeWechselrichter(600D, 200D)
+        Dim modul1 As New PVModul() With {.Pmpp_W = 256D, .Uoc_V = 40D, .Umpp_V = 32D, .Isc_A = 8.5D, .Impp_A = 8D, .TK_Uoc_VproK = -0.12D, .TK_Isc_AproK = 0.004D, .UmaxSystem_V = 1000D}
+        Dim modul2 As New PVModul() With {.Pmpp_W = 380D, .Uoc_V = 50D, .Umpp_V = 42D, .Isc_A = 9.5D, .Impp_A = 9D, .TK_Uoc_VproK = -0.13D, .TK_Isc_AproK = 0.004D, .UmaxSystem_V = 1000D}
+
+        Dim parameter As New UebergabeParameter_getKombinationen()
+        parameter.m_ListeDachInfo = New List(Of DachInfo) From {New DachInfo With {.DachID = 0, .AnzahlModule = 20, .Neigung = 30, .Ausrichtung = 180, .IPVModul = modul1},
+                                                              New DachInfo With {.DachID = 1, .AnzahlModule = 12, .Neigung = 30, .Ausrichtung = 270, .IPVModul = modul2}}
+        parameter.m_Wechselrichter = New List(Of IWechselrichter) From {wr}
+        parameter.m_MinLeistungsverhaeltnis_prozent = 80
+        parameter.m_MaxLeistungsverhaeltnis_prozent = 120
+        parameter.m_minTemperatur_gradFuerLeerlauf = -10
+        parameter.m_maxTemperatur_grad = 70
+        parameter.m_Einstrahlung_W_pro_qm = 1000
+
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            Dim daecher As New DaecherListe()
+            daecher.Add(New Global.PVscout.Dachzeichnung.DatenDachzeichnung() With {.ID = 0, .Name = "Dach", .PVModul = modul1})
+            daecher.Add(New Global.PVscout.Dachzeichnung.DatenDachzeichnung() With {.ID = 1, .Name = "West", .PVModul = modul2})
+            ModPVscout.g_projekt.Daecherliste = daecher
+
+            Dim suche As System.Reflection.MethodInfo = GetType(ModPVscout).GetMethod("getKombinationen", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
+            Dim liste As Kombination.DataList = CType(suche.Invoke(Nothing, New Object() {parameter}), Kombination.DataList)
+            Dim kombi As Kombination.Data = Assert.Single(liste.getKombinationen())
+            Assert.Equal(32, kombi.getAnzahlPVModule(True))
+
+            Dim straenge As SortedList(Of Integer, List(Of Galnelio.Dachzeichnung.Data.Dachzeichnung.stangVerschaltungKombinationsDetailObjekt)) =
+                Galnelio.Dachzeichnung.Data.Dachzeichnung.erzeugeStrangVerschaltungKombinationsDetails(CType(kombi, Galnelio.Interface.Strangverschaltung.Kombination.IData))
+            Assert.Equal({daecher.getStrangIndex(-1, 0), daecher.getStrangIndex(-1, 1)}, straenge.Keys.ToArray())
+            Assert.Equal({12, 8}, straenge(0).Select(Function(d) d.anzahlModule).ToArray())
+            Assert.Equal({6, 6}, straenge(1).Select(Function(d) d.anzahlModule).ToArray())
+        Finally
+            ModPVscout.g_projekt = vorher
+        End Try
+    End Sub
+
 End Class

@@ -158,14 +158,9 @@ Namespace Datentypen
             End Set
         End Property
 
+        ' The roof whose modules hang at the terminal (0 with one roof); the design of several roofs sets it, and the
+        ' string wiring of a combination files the terminal's strings under it.
         <System.Xml.Serialization.XmlIgnore()> Public Property InterneVerschaltungsIndex As Integer Implements Galnelio.Interface.Strangverschaltung.Anschlussklemme.IData.InterneVerschaltungsIndex
-            Get
-                ' Always reads 0, and assigned values are discarded.
-                Return 0
-            End Get
-            Set(ByVal value As Integer)
-            End Set
-        End Property
 
         Public Property Mppt() As Integer
             Get
@@ -192,7 +187,7 @@ Namespace Datentypen
                 .AnzModuleProString = Me.AnzahlModuleProString
                 .AnzStrings = Me.AnzahlStrings
                 .Ausrichtung = 0
-                .InterneVerschaltungsIndex = 0
+                .InterneVerschaltungsIndex = Me.InterneVerschaltungsIndex
                 .MPPT = 0
                 .Neigung = 0
                 .PVModul = Nothing

@@ -6,7 +6,7 @@ Namespace Galnelio.Auslegung.Kombination
         ' schreibt ihre Kombinationslisten). Gespeichert wird, woraus die Auslegung eine Kombination
         ' aufbaut: je Verschaltung Wechselrichter und Modul (ihre Artikelnummern, beim Lesen aus den
         ' Datenbanken geholt), wie oft sie vorkommt, je Anschlussklemme Module je Strang,
-        ' Stränge, MPP-Tracker, Neigung und Ausrichtung, und ihre Kabelstrecken (je Streckenliste Start
+        ' Stränge, MPP-Tracker, Neigung, Ausrichtung und Dach (InterneVerschaltungsIndex), und ihre Kabelstrecken (je Streckenliste Start
         ' und Ende, je Strecke das Kabel aus der Kabeldatenbank, Länge, Anzahl und Dach), dazu ihr Speicher
         ' (seine Artikelnummer, beim Lesen aus der Speicherdatenbank geholt) und was die Speicherseiten
         ' aus seiner Rechnung zeigen: Eigenverbrauchs- und Autarkiequote und Speicherverluste. Die berechnete
@@ -34,6 +34,7 @@ Namespace Galnelio.Auslegung.Kombination
                                 p_Writer.WriteAttributeString("MPPT", klemme.MPPT.ToString(System.Globalization.CultureInfo.InvariantCulture))
                                 p_Writer.WriteAttributeString("Neigung", klemme.Neigung.ToString(System.Globalization.CultureInfo.InvariantCulture))
                                 p_Writer.WriteAttributeString("Ausrichtung", klemme.Ausrichtung.ToString(System.Globalization.CultureInfo.InvariantCulture))
+                                p_Writer.WriteAttributeString("Dach", klemme.InterneVerschaltungsIndex.ToString(System.Globalization.CultureInfo.InvariantCulture))
                             End If
                             p_Writer.WriteEndElement()
                         Next
@@ -89,6 +90,7 @@ Namespace Galnelio.Auslegung.Kombination
                     For Each kl As System.Xml.Linq.XElement In vElement.Elements("Klemme")
                         klemmen.Add(Nothing, index, CInt(Val(CStr(kl.Attribute("ModuleProString")))), CInt(Val(CStr(kl.Attribute("Strings")))),
                                     CInt(Val(CStr(kl.Attribute("MPPT")))), Nothing, Val(CStr(kl.Attribute("Ausrichtung"))), Val(CStr(kl.Attribute("Neigung"))), v.PVModul)
+                        klemmen.ArrAnschlussklemmen(index).InterneVerschaltungsIndex = CInt(Val(CStr(kl.Attribute("Dach"))))
                         index += 1
                     Next
                     v.setAnschlussklemmen(klemmen)
@@ -108,7 +110,7 @@ Namespace Galnelio.Auslegung.Kombination
                     Next
                     If v.Wechselrichter IsNot Nothing AndAlso v.PVModul IsNot Nothing AndAlso klemmen.ArrAnschlussklemmen IsNot Nothing AndAlso klemmen.ArrAnschlussklemmen.Length > 0 Then
                         Dim berechnet As New Galnelio.Verschaltung(v.PVModul, v.Wechselrichter, Nothing, Nothing, 1D, 100, Nothing, Nothing, Nothing, Nothing,
-                                                                   New Global.Datentypen.Anschlussklemmenliste(klemmen.ArrAnschlussklemmen.Select(Function(k) New Global.Datentypen.Anschlussklemme(k.AnzModuleProString, k.AnzStrings, k.MPPT)).ToArray()))
+                                                                   New Global.Datentypen.Anschlussklemmenliste(klemmen.ArrAnschlussklemmen.Select(Function(k) New Global.Datentypen.Anschlussklemme(k.AnzModuleProString, k.AnzStrings, k.MPPT) With {.InterneVerschaltungsIndex = k.InterneVerschaltungsIndex}).ToArray()))
                         Dim verkabelung As Galnelio.Auslegung.Verkabelung.Data = v.Verkabelung
                         v = berechnet.KonvertToVerschaltung(klemmen.ArrAnschlussklemmen(0).Neigung, klemmen.ArrAnschlussklemmen(0).Ausrichtung)
                         v.Verkabelung = verkabelung
