@@ -134,9 +134,18 @@ Partial Public Class RoofElemente
         Return Nothing
     End Function
 
-    Public Property BereichOben_mm As Single
+    ''' <summary>Das Band, in dem SetDachkonstruktion Pfetten und Latten legt: das Dach von oben bis unten (RoofTop_mm, RoofBottom_mm).</summary>
+    Public ReadOnly Property BereichOben_mm As Single
+        Get
+            Return Me.RoofTop_mm
+        End Get
+    End Property
 
-    Public Property BereichUnten_mm As Single
+    Public ReadOnly Property BereichUnten_mm As Single
+        Get
+            Return Me.RoofBottom_mm
+        End Get
+    End Property
 
     Public Property Bereich As RectangleF
 

@@ -36,7 +36,7 @@ Partial Public Class UserGeneratorDaten
         Me.checkTrapezeindeckung = New Galnelio.Controls.CheckBoxLanguage()
         Me.labModulausrichtung = New Galnelio.Controls.LabelLanguage()
         Me.labDacheindeckung = New Galnelio.Controls.LabelLanguage()
-        Me.comboDacheindeckung = New System.Windows.Forms.ComboBox()
+        Me.comboDacheindeckung = New Galnelio.Controls.ComboBoxLanguage()
         Me.labLattungsHoehe_mm = New Galnelio.Controls.LabelLanguage()
         Me.labDachHoehe = New Galnelio.Controls.LabelLanguage()
         Me.labAusrichtung = New Galnelio.Controls.LabelLanguage()

@@ -191,8 +191,9 @@ Partial Public Class UserGeneratorDaten
             cmbMaxModulreihenzahl.SelectedIndex = auswahlIndex
         End If
 
-        ' In die Eingaben, die der Leser (ModPVscout.2) nimmt, in Metern: Sparrenabstand (cm), Maße a bis e und Gebäudehöhe (mm).
+        ' In die Eingaben, die der Leser (ModPVscout.2) nimmt, in Metern: Sparren- und Pfettenabstand (cm), Maße a bis e und Gebäudehöhe (mm).
         NumericUpDownSparrenabstand.Value = p_DDZ.AbstandDachkonstruktion_cm / 100
+        NumericUpDownAbstandPfetten.Value = p_DDZ.AbstandDachkonstruktion_cm / 100
         NumericUpDownDachlaenge.Value = p_DDZ.Dachlaenge / 1000
         NumericUpDownDachbreite.Value = p_DDZ.Dachbreite / 1000
         NumericUpDownZusatzlaenge.Value = p_DDZ.DachAbmessung_c_mm / 1000

@@ -180,8 +180,10 @@
         Me.chkAutoMontageebene = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkAutoMontageebene", .Visible = False}
         Me.chkDddachFreistellVordergrund = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkDddachFreistellVordergrund", .Visible = False}
         Me.chkbx_Cust_konterlattung = New Galnelio.Controls.CheckBoxLanguage() With {.Name = "chkbx_Cust_konterlattung", .Visible = False}
-        Me.ComboDachdeckung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboDachdeckung", .Visible = False}
-        Me.ComboMaterial = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "ComboMaterial", .Visible = False}
+        ' the covering list of the roof group (comboDacheindeckung), which initDacheindeckung fills and istTrapez reads
+        Me.ComboDachdeckung = CType(Me.comboDacheindeckung, Galnelio.Controls.ComboBoxLanguage)
+        ' the roof group's steel quality list (comboStahlqualitaet), which initStahlUndBlech fills with the kind's materials
+        Me.ComboMaterial = Me.comboStahlqualitaet
         ' the roof construction list the designer shows (ComboDachkonstruktion), under the names the code also calls it
         Me.cbDachkonstruktion = Me.ComboDachkonstruktion
         Me.cbModulausrichtung = New Galnelio.Controls.ComboBoxLanguage() With {.Name = "cbModulausrichtung", .Visible = False}
@@ -216,7 +218,7 @@
         Me.blechDropdown = New Galnelio.Controls.LabelLanguage() With {.Name = "blechDropdown", .Visible = False}
         Me.kantenDropdownGiebelActive = New Galnelio.Controls.LabelLanguage() With {.Name = "kantenDropdownGiebelActive", .Visible = False}
         Me.kantenDropdownTraufeActive = New Galnelio.Controls.LabelLanguage() With {.Name = "kantenDropdownTraufeActive", .Visible = False}
-        Me.NumericUpDownAbstandPfetten = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownAbstandPfetten", .Visible = False}
+        Me.NumericUpDownAbstandPfetten = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownAbstandPfetten", .Visible = False, .DecimalPlaces = 2}
         Me.NumericUpDownAzimut = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownAzimut", .Visible = False, .Maximum = 360D}
         Me.NumericUpDownDachbreite = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachbreite", .Visible = False}
         Me.NumericUpDownDachlaenge = New Galnelio.Controls.NumericUpDown() With {.Name = "NumericUpDownDachlaenge", .Visible = False}
@@ -371,14 +373,18 @@
         Me.NumericUpDownAzimut.Width = 60
         Me.NumericUpDownAzimut.Visible = True
         Me.pnlAbmessungen.Controls.AddRange(New System.Windows.Forms.Control() {Me.labDachNeigung, Me.txtNeigung, Me.labAusrichtung, Me.NumericUpDownAzimut})
-        ' Der Sparrenabstand (m, ab dem Vorgabewert des Dachs 80 cm) in derselben Zeile, unter dem Textschlüssel des Designers
-        ' (labSparrenAbstand); der Handler der Dachkonstruktion blendet ihn beim Pfettendach aus.
+        ' Der Sparrenabstand (m, ab dem Vorgabewert des Dachs 80 cm) unter dem Textschlüssel des Designers (labSparrenAbstand)
+        ' und der Pfettenabstand (m) stehen an einem Platz neben der Dachkonstruktion: deren Handler zeigt den passenden.
         Me.Label28.TextKey = "Allgemeine.Dach.Sparrenabstand"
-        Me.Label28.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.LabelAbstandPfetten.TextKey = "Allgemeine.Dach.Pfettenabstand"
+        For Each abstand As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.Label28, Me.LabelAbstandPfetten}
+            DirectCast(abstand, Galnelio.Controls.LabelLanguage).TextAlign = System.Drawing.ContentAlignment.MiddleRight
+            abstand.SetBounds(330, 20, 130, 21)
+        Next
+        Me.NumericUpDownSparrenabstand.SetBounds(465, 20, 60, 21)
+        Me.NumericUpDownAbstandPfetten.SetBounds(465, 20, 60, 21)
         Me.Label28.Visible = True
-        Me.NumericUpDownSparrenabstand.Width = 60
         Me.NumericUpDownSparrenabstand.Visible = True
-        Me.pnlAbmessungen.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label28, Me.NumericUpDownSparrenabstand})
         ' Die Gebäudehöhe (m, die der Leser ModPVscout.2 dem Dach in mm gibt) in derselben Zeile, unter der Beschriftung des
         ' Designers (labDachHoehe).
         Me.labDachHoehe.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -389,6 +395,37 @@
         AddHandler Me.NumericUpDownDachneigung.ValueChanged, Sub(sender As Object, e As EventArgs) Me.txtNeigung.Text = CStr(Me.NumericUpDownDachneigung.Value)
         Me.Controls.Add(Me.pnlAbmessungen)
         Me.pnlAbmessungen.BringToFront()
+        ' Die Gruppe des Dachs (GroupBoxDach) unter den Maßen, ihre Eingaben in drei Zeilen: Dachkonstruktion mit dem Abstand,
+        ' Eindeckung und Trapezeindeckung, Materialart, Stahlqualität und Blechdicke. Die übrigen Felder der Gruppe liest der
+        ' Leser der Seite nicht, sie bleiben verborgen.
+        For Each feld As System.Windows.Forms.Control In Me.GroupBoxDach.Controls
+            feld.Visible = False
+        Next
+        For Each platz As KeyValuePair(Of System.Windows.Forms.Control, System.Drawing.Rectangle) In New Dictionary(Of System.Windows.Forms.Control, System.Drawing.Rectangle) From {
+                {Me.labDachkonstruktion, New System.Drawing.Rectangle(5, 20, 110, 21)}, {Me.ComboDachkonstruktion, New System.Drawing.Rectangle(120, 20, 200, 21)},
+                {Me.labDacheindeckung, New System.Drawing.Rectangle(5, 50, 110, 21)}, {Me.comboDacheindeckung, New System.Drawing.Rectangle(120, 50, 200, 21)},
+                {Me.checkTrapezeindeckung, New System.Drawing.Rectangle(330, 50, 250, 21)},
+                {Me.labMaterialart, New System.Drawing.Rectangle(5, 80, 110, 21)}, {Me.comboMaterialart, New System.Drawing.Rectangle(120, 80, 200, 21)},
+                {Me.labStahlqualitaet, New System.Drawing.Rectangle(330, 80, 130, 21)}, {Me.comboStahlqualitaet, New System.Drawing.Rectangle(465, 80, 200, 21)},
+                {Me.labBlechdicke, New System.Drawing.Rectangle(675, 80, 110, 21)}, {Me.comboBlechdicke, New System.Drawing.Rectangle(790, 80, 70, 21)},
+                {Me.labBlechdicke_Einheit, New System.Drawing.Rectangle(865, 80, 30, 21)}}
+            Me.GroupBoxDach.Controls.Add(platz.Key)
+            platz.Key.Bounds = platz.Value
+            platz.Key.Visible = True
+            If TypeOf platz.Key Is Galnelio.Controls.LabelLanguage Then DirectCast(platz.Key, Galnelio.Controls.LabelLanguage).TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Next
+        Me.GroupBoxDach.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label28, Me.NumericUpDownSparrenabstand, Me.LabelAbstandPfetten, Me.NumericUpDownAbstandPfetten})
+        Me.GroupBoxDach.Dock = System.Windows.Forms.DockStyle.Top
+        Me.GroupBoxDach.Height = 110
+        Me.GroupBoxDach.BringToFront()
+        ' Die Materialarten (Stahl, Aluminium): ihre Wahl füllt Stahlqualität und Blechdicken (initStahlUndBlech).
+        Me.comboMaterialart.Items.AddRange(New Object() {Galnelio.Typ.Materialart.STAHL, Galnelio.Typ.Materialart.ALUMINIUM})
+        Me.comboMaterialart.SelectedItem = Galnelio.Typ.Materialart.STAHL
+        initStahlUndBlech(True)
+        AddHandler Me.comboMaterialart.SelectedIndexChanged, Sub(sender As Object, e As EventArgs) initStahlUndBlech(True)
+        AddHandler Me.checkTrapezeindeckung.CheckedChanged, AddressOf checkTrapezeindeckung_CheckedChanged
+        ' Die Wahl der Dachkonstruktion zeigt den Sparren- oder den Pfettenabstand (setLanguage hängt den Handler nur neu an).
+        AddHandler Me.ComboDachkonstruktion.SelectedIndexChanged, AddressOf ComboDachkonstruktion_SelectedIndexChanged
     End Sub
 
 End Class

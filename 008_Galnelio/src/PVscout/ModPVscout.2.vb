@@ -210,6 +210,7 @@ Partial Public Module ModPVscout
         neueDachzeichnung.Neigung = neigung
 
         neueDachzeichnung.Materialart = DirectCast(generatordaten.comboMaterialart.SelectedItem, Galnelio.Typ.Materialart)
+        neueDachzeichnung.Blechdicke_mm = CDec(generatordaten.comboBlechdicke.SelectedItem)
         neueDachzeichnung.Lastzone = CDec(generatordaten.cboLastzone.SelectedItem)
         neueDachzeichnung.Modultyp = generatordaten.cboModultyp.Text
 
