@@ -77,6 +77,13 @@ Namespace PVscout.Dachzeichnung
                 p_writer.WriteEndElement()
             End If
 
+            ' Die Art der Dachkonstruktion (Sparren-, Pfetten-, Blechdach ...) unter dem Namen, den der Leser liest.
+            If Not Me.DachKonstruktion Is Nothing Then
+                p_writer.WriteStartElement("Dachkonstruktion")
+                Me.writeXML(Me.DachKonstruktion, p_writer)
+                p_writer.WriteEndElement()
+            End If
+
             If Not m_ModulfeldInfoAluGrid Is Nothing Then
                 p_writer.WriteStartElement("ModulfeldInfoAluGridCollection")
 

@@ -221,8 +221,9 @@ Namespace PVscout.Dachzeichnung
                         Me.DachkonstruktionTyp.ReadXml(p_reader)
 
                         ' The freshly read instance is swapped for the matching predefined value.
-                        ' A text other than the three names here keeps the read instance and
-                        ' leaves AbstandInCM and ErsterAbstandInCM unchanged.
+                        ' A text other than the three names here takes the predefined value with the
+                        ' same text key (the drawing tells the kinds apart by instance) and leaves
+                        ' AbstandInCM and ErsterAbstandInCM unchanged.
                         If (Me.DachkonstruktionTyp.ToString() = "Sparrendach") Then
                             Me.DachkonstruktionTyp = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
                             Me.AbstandInCM = m_RafterAbstandInCM
@@ -239,6 +240,9 @@ Namespace PVscout.Dachzeichnung
                             Me.DachkonstruktionTyp = Galnelio.Typ.Dachkonstruktion.UNBEKANNT
                             Me.AbstandInCM = m_RafterAbstandInCM
                             Me.ErsterAbstandInCM = m_FirstRafterInCM
+
+                        ElseIf Galnelio.Typ.Dachkonstruktion.Values.Contains(Me.DachkonstruktionTyp) Then
+                            Me.DachkonstruktionTyp = Galnelio.Typ.Dachkonstruktion.Values.First(Function(d) d = Me.DachkonstruktionTyp)
                         End If
 
                     Catch ex As Exception
