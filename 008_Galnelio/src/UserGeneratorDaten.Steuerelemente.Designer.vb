@@ -415,6 +415,8 @@
             If TypeOf platz.Key Is Galnelio.Controls.LabelLanguage Then DirectCast(platz.Key, Galnelio.Controls.LabelLanguage).TextAlign = System.Drawing.ContentAlignment.MiddleRight
         Next
         Me.GroupBoxDach.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label28, Me.NumericUpDownSparrenabstand, Me.LabelAbstandPfetten, Me.NumericUpDownAbstandPfetten})
+        ' Die Beschriftung der Paneelausrichtung zeigen die Vorgaben des Flachdachs: rechts in der ersten Zeile.
+        Me.labModulausrichtung.SetBounds(675, 20, 220, 21)
         Me.GroupBoxDach.Dock = System.Windows.Forms.DockStyle.Top
         Me.GroupBoxDach.Height = 110
         Me.GroupBoxDach.BringToFront()
