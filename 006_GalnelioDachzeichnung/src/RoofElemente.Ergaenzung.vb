@@ -1420,7 +1420,12 @@ Partial Public Class RoofElemente
 
     Public Property Zeichung2D_Size_px As Single
 
-    Public Property Zeichung2D_Sqm_cm As Single
+    ''' <summary>Einheiten der Eckpunkte (Dacheckpunkte_cm) je cm: sie stehen in cm.</summary>
+    Public ReadOnly Property Zeichung2D_Sqm_cm As Single
+        Get
+            Return 1
+        End Get
+    End Property
 
     ''' <summary>Der Auswahlrahmen, den die Maus ueber einem Modul aufspannt (Hoehe, Breite in Pixel).</summary>
     Public Sub ZeigeAuswahlrahmen(ByVal p_Hoehe As Integer, ByVal p_Breite As Integer)
@@ -3449,7 +3454,9 @@ Partial Public Class RoofElemente
                 punkt.parentRoofElemente = Me
                 ' Eckpunkte liegen in cm vor: (250, 120) cm sind (2500, 1200) mm.
                 punkt.positionInMM = New Point(CInt(m_Points(i).X * 10), CInt(m_Points(i).Y * 10))
-                punkt.Location = New Point(CInt(m_Points(i).X * Me.ScaleFactor + m_OffsetXTemp_cm), CInt(m_Points(i).Y * Me.ScaleFactor + m_OffsetYTemp_cm))
+                ' Ein Punkt ist ein Kreis von 10 Pixeln um die Ecke: seine Lage ist die Ecke um die halbe Seite versetzt.
+                punkt.PointSize = 10
+                punkt.Location = New Point(CInt(m_Points(i).X * Me.ScaleFactor + m_OffsetXTemp_cm - punkt.PointSize / 2), CInt(m_Points(i).Y * Me.ScaleFactor + m_OffsetYTemp_cm - punkt.PointSize / 2))
                 Me.AddRoofPoint(punkt)
             Next
             ' Die Dachabmessung (m_RoofLeft_mm ...) folgt den neuen Punkten.

@@ -136,8 +136,8 @@ Partial Class UserRoofComplete
     Private m_ColorRoofbeamUnSelected As System.Drawing.Color
     Private m_ColorGrundschieneSelektiert As System.Drawing.Color
     Private m_ColorGrundschieneNichtSelektiert As System.Drawing.Color
-    Private m_ColorRoofPointUnSelected As System.Drawing.Color
-    Private m_ColorRoofPointSelected As System.Drawing.Color
+    Private m_ColorRoofPointUnSelected As System.Drawing.Color = System.Drawing.Color.Black
+    Private m_ColorRoofPointSelected As System.Drawing.Color = System.Drawing.Color.Red
     Private m_listOfErrorTextKeys As System.Collections.Generic.List(Of String)
     Private m_datenZeichnung As New Galnelio.Dachzeichnung.Data.Dachzeichnung
     Private m_Graphics As System.Drawing.Graphics

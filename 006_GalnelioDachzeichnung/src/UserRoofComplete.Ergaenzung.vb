@@ -143,7 +143,12 @@ Partial Public Class UserRoofComplete
     End Sub
 
 
-    Public Property IsInitialized As Boolean
+    ''' <summary>Eingerichtet ist das Dach, sobald es nicht mehr eingerichtet wird (ByInit).</summary>
+    Public ReadOnly Property IsInitialized As Boolean
+        Get
+            Return Not Me.ByInit
+        End Get
+    End Property
 
     Public Property IsLocked As Boolean
 
@@ -402,11 +407,27 @@ Partial Public Class UserRoofComplete
 
     Public Property Auflager As Object
 
-    Public Property DachpunkteBearbeitbar As Boolean
+    ''' <summary>
+    ''' Dachpunkte und Gestellsystem bearbeitet der Anwender auf dem Dach, das in die Gestellsystemansicht wechseln darf
+    ''' (das der Dachzeichnung, nicht das der Strangverschaltung).
+    ''' </summary>
+    Public ReadOnly Property DachpunkteBearbeitbar As Boolean
+        Get
+            Return Me.AllowNavigatToGSysAnsicht
+        End Get
+    End Property
 
-    Public Property DachpunkteVerschiebbar As Boolean
+    Public ReadOnly Property DachpunkteVerschiebbar As Boolean
+        Get
+            Return Me.AllowNavigatToGSysAnsicht
+        End Get
+    End Property
 
-    Public Property GestellsystemBearbeitbar As Boolean
+    Public ReadOnly Property GestellsystemBearbeitbar As Boolean
+        Get
+            Return Me.AllowNavigatToGSysAnsicht
+        End Get
+    End Property
 
     Public Property Modus As Boolean
 
