@@ -1983,7 +1983,9 @@ Partial Public Class RoofElemente
     End Sub
 
 
+    ''' <summary>Nach einer Aenderung der Eckpunkte (m_Points) folgen ihnen das Dach und seine Dachpunkte (Dacheckpunkte_cm).</summary>
     Public Sub pointToRoofPoint(ByVal p1 As Object)
+        Me.Dacheckpunkte_cm = m_Points
     End Sub
 
     Public Property positionInMM As PointF()
@@ -3441,31 +3443,33 @@ Partial Public Class RoofElemente
 
 
     ''' <summary>
-    ''' Legt die Dachpunkte neu an, wenn sie nicht zu den Eckpunkten passen (ihre Zahl oder ihre Lage: ein
-    ''' anderes Dach mit ebenso vielen Ecken, Walm- statt Pultdach), und zeigt oder verbirgt sie.
+    ''' Legt die Dachpunkte an die Eckpunkte: neu (p_Neu: ein neues Dach; sonst, solange noch keine gelegt sind,
+    ''' RoofpointsSet) oder wenn ihre Zahl nicht passt; jeder Punkt folgt seiner Ecke, auch im Massstab der Zeichnung
+    ''' (beim Zoomen, ByScale, werden sie nicht neu angelegt).
     ''' </summary>
-    Public Sub SetRoofpoints(ByVal p_Sichtbar As Boolean)
-        If m_Points IsNot Nothing AndAlso (Me.RoofpointsControls.Count <> m_Points.Length OrElse Enumerable.Range(0, m_Points.Length).Any(
-                Function(i) Me.RoofpointsControls(i).positionInMM <> New Point(CInt(m_Points(i).X * 10), CInt(m_Points(i).Y * 10)))) Then
+    Public Sub SetRoofpoints(ByVal p_Neu As Boolean)
+        If m_Points Is Nothing Then Exit Sub
+        If p_Neu OrElse Me.RoofpointsControls.Count <> m_Points.Length Then
             m_RoofpointsControls.Clear()
             For i As Integer = 0 To m_Points.Length - 1
                 Dim punkt As New Controls.Roofpoint()
                 punkt.ID = i
                 punkt.parentRoofElemente = Me
-                ' Eckpunkte liegen in cm vor: (250, 120) cm sind (2500, 1200) mm.
-                punkt.positionInMM = New Point(CInt(m_Points(i).X * 10), CInt(m_Points(i).Y * 10))
-                ' Ein Punkt ist ein Kreis von 10 Pixeln um die Ecke: seine Lage ist die Ecke um die halbe Seite versetzt.
-                punkt.PointSize = 10
-                punkt.Location = New Point(CInt(m_Points(i).X * Me.ScaleFactor + m_OffsetXTemp_cm - punkt.PointSize / 2), CInt(m_Points(i).Y * Me.ScaleFactor + m_OffsetYTemp_cm - punkt.PointSize / 2))
+                punkt.Visible = True
                 Me.AddRoofPoint(punkt)
             Next
-            ' Die Dachabmessung (m_RoofLeft_mm ...) folgt den neuen Punkten.
-            Me.UpdateRoofAbmessung()
         End If
-        For Each punkt As Controls.Roofpoint In Me.RoofpointsControls
-            punkt.Visible = p_Sichtbar
+        For i As Integer = 0 To m_Points.Length - 1
+            Dim punkt As Controls.Roofpoint = Me.RoofpointsControls(i)
+            ' Eckpunkte liegen in cm vor: (250, 120) cm sind (2500, 1200) mm.
+            punkt.positionInMM = New Point(CInt(m_Points(i).X * 10), CInt(m_Points(i).Y * 10))
+            ' Ein Punkt ist ein Kreis von 10 Pixeln um die Ecke: seine Lage ist die Ecke um die halbe Seite versetzt.
+            punkt.PointSize = 10
+            punkt.Location = New Point(CInt(m_Points(i).X * Me.ScaleFactor + m_OffsetXTemp_cm - punkt.PointSize / 2), CInt(m_Points(i).Y * Me.ScaleFactor + m_OffsetYTemp_cm - punkt.PointSize / 2))
         Next
-        Me.RoofpointsSet = p_Sichtbar
+        ' Die Dachabmessung (m_RoofLeft_mm ...) folgt den Punkten.
+        Me.UpdateRoofAbmessung()
+        Me.RoofpointsSet = True
         Me.Invalidate()
     End Sub
 
