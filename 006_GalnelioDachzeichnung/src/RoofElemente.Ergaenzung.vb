@@ -1986,6 +1986,9 @@ Partial Public Class RoofElemente
     ''' <summary>Nach einer Aenderung der Eckpunkte (m_Points) folgen ihnen das Dach und seine Dachpunkte (Dacheckpunkte_cm).</summary>
     Public Sub pointToRoofPoint(ByVal p1 As Object)
         Me.Dacheckpunkte_cm = m_Points
+        ' Die Zeichnung ist ein Bild: sie wird mit dem neuen Umriss neu gemalt.
+        Me.ZeichneDach(Nothing)
+        Me.UpdateRoofElemente()
     End Sub
 
     Public Property positionInMM As PointF()

@@ -238,6 +238,11 @@ Partial Public Class FrmMain
         Me.subNavUserSubNavHistory.Dock = DockStyle.Top
         Me.subNavUserStatusMonitor = New Galnelio.Controls.StatusMonitor.UserControl()
         Me.subNavUserStatusMonitor.Dock = DockStyle.Top
+        ' Unter ihnen die Positionseingabe der Dachzeichnung, die PVObjektPositionAktivieren hineinlegt (leer ohne Hoehe).
+        Me.PnlDachzeichnung.Dock = DockStyle.Top
+        Me.PnlDachzeichnung.AutoSize = True
+        Me.PnlDachzeichnung.AutoSizeMode = AutoSizeMode.GrowAndShrink
+        Me.navUserHelpFrameUserContainer.Controls.Add(Me.PnlDachzeichnung)
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserStatusMonitor)
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserSubNavHistory)
         Me.navUserMainFrameUserContainer = New Galnelio.Controls.Navigation.UserMainFrame()

@@ -26,6 +26,7 @@ Partial Class Roofpoint
         newLocation = Me.Location
         oldMouselocation = e.Location
         Me.parentRoofElemente.SelectRoofpoint(Me.ID, True)
+        Me.parentRoofElemente.UpdateRoofElemente()
     End Sub
 
     ''' <summary>Ziehen mit gedrueckter Taste: die neue Lage des Punktes (Pixel) folgt der Maus.</summary>
