@@ -3069,7 +3069,8 @@ Partial Public Class RoofElemente
         If m_Points Is Nothing OrElse p_Index < 0 OrElse p_Index >= m_Points.Length Then Exit Sub
         Dim punkte As New List(Of PointF)(m_Points)
         punkte.RemoveAt(p_Index)
-        Me.Dacheckpunkte_cm = punkte.ToArray()
+        m_Points = punkte.ToArray()
+        Me.pointToRoofPoint(Nothing)
     End Sub
 
     Public Function RoofAufgewaehlt() As Boolean
@@ -3464,6 +3465,7 @@ Partial Public Class RoofElemente
         End If
         For i As Integer = 0 To m_Points.Length - 1
             Dim punkt As Controls.Roofpoint = Me.RoofpointsControls(i)
+            punkt.ID = i
             ' Eckpunkte liegen in cm vor: (250, 120) cm sind (2500, 1200) mm.
             punkt.positionInMM = New Point(CInt(m_Points(i).X * 10), CInt(m_Points(i).Y * 10))
             ' Ein Punkt ist ein Kreis von 10 Pixeln um die Ecke: seine Lage ist die Ecke um die halbe Seite versetzt.
