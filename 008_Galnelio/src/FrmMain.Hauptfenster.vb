@@ -238,11 +238,6 @@ Partial Public Class FrmMain
         Me.subNavUserSubNavHistory.Dock = DockStyle.Top
         Me.subNavUserStatusMonitor = New Galnelio.Controls.StatusMonitor.UserControl()
         Me.subNavUserStatusMonitor.Dock = DockStyle.Top
-        ' Unter ihnen die Positionseingabe der Dachzeichnung, die PVObjektPositionAktivieren hineinlegt (leer ohne Hoehe).
-        Me.PnlDachzeichnung.Dock = DockStyle.Top
-        Me.PnlDachzeichnung.AutoSize = True
-        Me.PnlDachzeichnung.AutoSizeMode = AutoSizeMode.GrowAndShrink
-        Me.navUserHelpFrameUserContainer.Controls.Add(Me.PnlDachzeichnung)
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserStatusMonitor)
         Me.navUserHelpFrameUserContainer.Controls.Add(Me.subNavUserSubNavHistory)
         Me.navUserMainFrameUserContainer = New Galnelio.Controls.Navigation.UserMainFrame()
@@ -263,6 +258,11 @@ Partial Public Class FrmMain
         Me.panContentDummy.Controls.Add(Me.navUserSubNavContainer)
         Me.Controls.Add(Me.panContentDummy)
         Me.Controls.Add(Me.navUserHelpFrameUserContainer)
+        ' Links daneben die Positionseingabe der Dachzeichnung, die PVObjektPositionAktivieren hineinlegt (leer ohne Breite).
+        Me.PnlDachzeichnung.Dock = DockStyle.Right
+        Me.PnlDachzeichnung.AutoSize = True
+        Me.PnlDachzeichnung.AutoSizeMode = AutoSizeMode.GrowAndShrink
+        Me.Controls.Add(Me.PnlDachzeichnung)
         ' Die Registerkarten bringen sich beim Zeichnen nach vorn (RegisterkartenScrollable.BringToFront): in einem
         ' eigenen Panel, sonst dockt der Inhaltsbereich vor ihnen und liegt unter ihnen (Klicks kamen nicht an).
         Dim panRegisterkarten As New Galnelio.Controls.Panel() With {.Dock = DockStyle.Top, .Height = Me.navRegisterkarten.Height}
