@@ -265,6 +265,11 @@ Partial Public Class FrmMain
         Me.panContentDummy.Controls.Add(Me.navUserSubNavContainer)
         Me.Controls.Add(Me.panContentDummy)
         Me.Controls.Add(Me.navUserHelpFrameUserContainer)
+        ' Links daneben die Positionseingabe der Dachzeichnung, die PVObjektPositionAktivieren hineinlegt (leer ohne Breite).
+        Me.PnlDachzeichnung.Dock = DockStyle.Right
+        Me.PnlDachzeichnung.AutoSize = True
+        Me.PnlDachzeichnung.AutoSizeMode = AutoSizeMode.GrowAndShrink
+        Me.Controls.Add(Me.PnlDachzeichnung)
         ' Die Registerkarten bringen sich beim Zeichnen nach vorn (RegisterkartenScrollable.BringToFront): in einem
         ' eigenen Panel, sonst dockt der Inhaltsbereich vor ihnen und liegt unter ihnen (Klicks kamen nicht an).
         Dim panRegisterkarten As New Galnelio.Controls.Panel() With {.Dock = DockStyle.Top, .Height = Me.navRegisterkarten.Height}
