@@ -108,6 +108,9 @@ Partial Public Class RoofElemente
                         neueDachkons.mWidth_mm = dk.mWidth_mm
                         neueDachkons.Size = dk.Size
                         neueDachkons.parentRoof = dk.parentRoof
+                        ' The data keeps the member's own ID and kind.
+                        neueDachkons.ID = dk.ID
+                        neueDachkons.ArtDerDachkonstruktion = dk.ArtDerDachkonstruktion
                         dachkons.Add(New Data.Dachkonstruktion(neueDachkons, p_minX_mm, p_maxY_mm))
                     Next
                     ' Assigned only when construction elements exist. Otherwise the list cleared

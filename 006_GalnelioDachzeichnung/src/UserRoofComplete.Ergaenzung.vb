@@ -7,7 +7,15 @@ Partial Public Class UserRoofComplete
 
     Public Property AnzahlModuleGesamt As Integer
 
-    Public Property ArtDerDachkonstruktion As Object
+    ''' <summary>Die Dachkonstruktion des Daches (DachKonstruktion) unter dem Namen, den die Zeichnung liest.</summary>
+    Public Property ArtDerDachkonstruktion As Galnelio.Typ.Dachkonstruktion
+        Get
+            Return Me.DachKonstruktion
+        End Get
+        Set(ByVal value As Galnelio.Typ.Dachkonstruktion)
+            Me.DachKonstruktion = value
+        End Set
+    End Property
 
     Public Property Ausrichtung As Object
 
@@ -82,7 +90,15 @@ Partial Public Class UserRoofComplete
         RaiseEvent roofAusrichtungAnzeigen(Me, EventArgs.Empty, p_Anzeigen)
     End Sub
 
+    ''' <summary>Ob die Dachkonstruktion (Sparren oder Pfetten) angezeigt wird (ZeigeDachkonstruktion).</summary>
     Public Property DachkonstruktionAnzeigen As Boolean
+        Get
+            Return Me.ZeigeDachkonstruktion
+        End Get
+        Set(ByVal value As Boolean)
+            Me.ZeigeDachkonstruktion = value
+        End Set
+    End Property
 
     Public Property DachkonstruktionsTyp As Object
 

@@ -211,9 +211,14 @@ Partial Public Module ModPVscout
         LoescheBelegung(zeichenflaeche)
     End Sub
 
-    ''' <summary>Aktualisiert die Ansicht der Dachzeichnung im Hauptfenster (ModPVscout.2 nach dem Zurücksetzen).</summary>
+    ''' <summary>
+    ''' Aktualisiert die Ansicht der Dachzeichnung im Hauptfenster (ModPVscout.2 nach dem Zurücksetzen): die Zeichnung
+    ''' liest die Daten des Dachs neu ein (ohne die zurückgesetzten Module, Felder und Hindernisse) und zeichnet neu.
+    ''' </summary>
     Private Sub AktualisiereAnsicht()
-        AktualisiereAnsicht(ZeichenflaecheDerDachzeichnung())
+        Dim zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente = ZeichenflaecheDerDachzeichnung()
+        If zeichenflaeche IsNot Nothing AndAlso AktuelleDachzeichnung IsNot Nothing Then zeichenflaeche.parentRoof.AktualisiereDach(AktuelleDachzeichnung)
+        AktualisiereAnsicht(zeichenflaeche)
     End Sub
 
     ''' <summary>Ob die Stufe einen DC-Freischalter hat, nach derselben Regel.</summary>

@@ -4,16 +4,27 @@ Namespace Controls
 
 Partial Class Dachkonstruktion
 
-        ''' <summary>Upper corner of the element in cm (where the data's corners start from).</summary>
+        ''' <summary>
+        ''' The corner of the element in cm that its data's corners are laid from: its place (Position_cm, left edge and
+        ''' lower end from the roof's origin, as the drawing lays it); toDatenDachzeichnungDachkonstruktion gives a copy
+        ''' the upper corner turned from it there.
+        ''' </summary>
         Public Property EckpunktOben As PointF
+            Get
+                Return Me.Position_cm
+            End Get
+            Set(ByVal value As PointF)
+                Me.Position_cm = value
+            End Set
+        End Property
 
-        ''' <summary>The element's size in cm (Size_cm under the name the drawing uses).</summary>
+        ''' <summary>The element's size in cm (DachkonstruktionsSize_cm under the name the drawing uses).</summary>
         Public Property Size As SizeF
             Get
-                Return Me.Size_cm
+                Return Me.DachkonstruktionsSize_cm
             End Get
             Set(ByVal value As SizeF)
-                Me.Size_cm = value
+                Me.DachkonstruktionsSize_cm = value
             End Set
         End Property
 
@@ -61,12 +72,48 @@ Partial Class Dachkonstruktion
             Me.parentRoofElemente = p_Parent
             m_Position_cm = p_Position_cm
             m_DachkonstruktionsSize_cm = p_Size_cm
-            Me.Location = New Point(CInt(p_Position_cm.X), CInt(p_Position_cm.Y))
-            Me.Size_cm = p_Size_cm
             If TypeOf p_Art Is Galnelio.Typ.Dachkonstruktion Then m_ArtDerDachkonstruktion = DirectCast(p_Art, Galnelio.Typ.Dachkonstruktion)
+            Me.MausVerbinden()
+            ' Lage und Groesse im Massstab der Zeichnung, wie beim Zoomen (scaleObject), wie die Haken; ohne Dacheckpunkte
+            ' bleibt es ungezeichnet.
+            Try
+                If p_Parent IsNot Nothing Then Me.scaleObject(p_Massstab, p_Massstab, 0, 0)
+            Catch ex As Exception
+            End Try
         End Sub
 
-    Public Property GetRealPosition As System.Drawing.Point()
+        ''' <summary>Die Mausereignisse, die die Zeichnung an das Element weitergibt, gehen an seine Behandlungen.</summary>
+        Private Sub MausVerbinden()
+            AddHandler Me.MouseDown, AddressOf Me.Dachkonstruktion_MouseDown
+            AddHandler Me.MouseMove, AddressOf Me.Dachkonsturktion_MouseMove
+            AddHandler Me.MouseUp, AddressOf Me.pictureBox_MouseUp
+            AddHandler Me.MouseEnter, AddressOf Me.pictureBox_MouseEnter
+            AddHandler Me.MouseLeave, AddressOf Me.pictureBox_MouseLeave
+        End Sub
+
+        ''' <summary>
+        ''' Linke Maustaste auf dem Element: es wird allein ausgewaehlt und kann gezogen werden; die Lage beim Druck
+        ''' (Pixel der Zeichnung) ist der Bezug der Verschiebung (pictureBox_MouseUp).
+        ''' </summary>
+        Private Sub Dachkonstruktion_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+            If Me.parentRoofElemente Is Nothing OrElse e.Button <> System.Windows.Forms.MouseButtons.Left Then Exit Sub
+            Me.parentRoofElemente.DeselectAlleDachkonstruktion()
+            Me.Selected = True
+            m_Clicked = True
+            oldMouselocation = New Point(Me.Location.X + e.X, Me.Location.Y + e.Y)
+        End Sub
+
+    ''' <summary>
+    ''' Die Ecken des Elements (ObjectPoints, Pixel der Zeichnung) bezogen auf seine Lage, aus denen UpdateRegion seine
+    ''' Flaeche baut: Lage (Location) und Groesse in Pixeln (Size_cm) werden das Rechteck um die Ecken.
+    ''' </summary>
+    Public Function GetRealPosition() As System.Drawing.Point()
+        Dim links As Single = m_Points.Min(Function(p) p.X)
+        Dim oben As Single = m_Points.Min(Function(p) p.Y)
+        Me.Location = New Point(CInt(Math.Floor(links)), CInt(Math.Floor(oben)))
+        Me.Size_cm = New SizeF(CSng(Math.Ceiling(m_Points.Max(Function(p) p.X))) - Me.Location.X, CSng(Math.Ceiling(m_Points.Max(Function(p) p.Y))) - Me.Location.Y)
+        Return m_Points.Select(Function(p) New Point(CInt(p.X) - Me.Location.X, CInt(p.Y) - Me.Location.Y)).ToArray()
+    End Function
 
     Public Shared Property SPARRENDACH As Global.Galnelio.Typ.Dachkonstruktion
 
@@ -121,16 +168,24 @@ Partial Class Dachkonstruktion
     ''' </summary>
     Public Sub Berechnen()
         Me.Left_mm = m_Position_cm.X
-        Me.Right_mm = m_Position_cm.X + Me.Size_cm.Width
-        Me.mWidth_mm = Me.Size_cm.Width
-        Me.mHeight_mm = Me.Size_cm.Height
+        Me.Right_mm = m_Position_cm.X + Me.DachkonstruktionsSize_cm.Width
+        Me.mWidth_mm = Me.DachkonstruktionsSize_cm.Width
+        Me.mHeight_mm = Me.DachkonstruktionsSize_cm.Height
     End Sub
 
     Public Property Left_mm As Single
 
     Public Property Right_mm As Single
 
+    ''' <summary>Das Bild des Elements, das updateImage malt (getImage/setImage).</summary>
     Public Property Image As System.Drawing.Image
+        Get
+            Return Me.getImage()
+        End Get
+        Set(ByVal value As System.Drawing.Image)
+            Me.setImage(value)
+        End Set
+    End Property
 
     Public Property Groesse As System.Drawing.SizeF
 

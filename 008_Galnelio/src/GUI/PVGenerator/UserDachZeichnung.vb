@@ -45,6 +45,7 @@ Partial Public Class UserDachZeichnung
         'Roof1
         '
         Me.Roof1.AllowNavigatToGSysAnsicht = True
+        Me.Roof1.AllowDachManuellVerarbeiten = True
         Me.Roof1.AutoScroll = True
         Me.Roof1.AutoZoom = True
         Me.Roof1.Azimut = 180
