@@ -14,12 +14,14 @@ Public Class SparrenTest
         DachhakenAufSparrenTest.Legen(Of PVscout.BaseGestellsystem.MelvaTo_OneFitsAll)("Haken", p_Pruefe)
     End Sub
 
-    ''' <summary>Jeder Sparren ist zu sehen und hat sein Bild; zwei Sparren liegen 80 cm im Massstab der Zeichnung auseinander.</summary>
+    ''' <summary>Jeder Sparren ist zu sehen und hat sein Bild in seiner Farbe; zwei Sparren liegen 80 cm im Massstab der Zeichnung auseinander.</summary>
     <Fact>
     Public Sub Sparren_sind_im_Massstab_zu_sehen()
         MitSparren(Sub(elemente, dach)
                        Assert.True(elemente.parentRoof.DachkonstruktionAnzeigen)
                        Assert.All(elemente.ListeDachkonstruktion, Sub(s) Assert.True(s.Visible AndAlso s.Image IsNot Nothing))
+                       Dim bild As Bitmap = CType(elemente.ListeDachkonstruktion(0).Image, Bitmap)
+                       Assert.True(Enumerable.Range(0, bild.Width).Any(Function(x) bild.GetPixel(x, bild.Height \ 2).A > 0))
                        Dim abstand As Integer = elemente.ListeDachkonstruktion(1).Location.X - elemente.ListeDachkonstruktion(0).Location.X
                        Assert.InRange(abstand, 80 * elemente.GetFactor - 1, 80 * elemente.GetFactor + 1)
                    End Sub)
