@@ -2419,6 +2419,9 @@ Partial Public Class RoofElemente
         Me.LeseSchattenEin(p_DatenDachzeichnung)
         Me.LeseAnschlussDosenEin(p_DatenDachzeichnung)
         Me.LeseKabelZwischenAnschlussDosenEin(p_DatenDachzeichnung)
+        ' Das Dach ist eingelesen: UpdateRoof zeichnet es von nun an nach jeder Aenderung neu (solange die Sperre stand,
+        ' blieb etwa ein verschobener Sparren an seinem alten Platz gezeichnet).
+        Me.DachInitialisierenSema = False
     End Sub
 
 
@@ -2897,8 +2900,12 @@ Partial Public Class RoofElemente
         Me.Invalidate()
     End Sub
 
+    ''' <summary>
+    ''' Zeichnet das Dach neu (UpdateRoof nach dem Verschieben eines Elements): das Bild des Dachs mit seiner Dachkonstruktion
+    ''' (ZeichneDach) und darauf die Ebenen; ein Invalidate allein liess einen verschobenen Sparren an seinem alten Platz.
+    ''' </summary>
     Public Sub UpdateZeichnung()
-        Me.Invalidate()
+        Me.ZeichneDach(Nothing)
     End Sub
 
     Public Sub ZeichnungAktualisieren()

@@ -212,12 +212,16 @@ Partial Public Module ModPVscout
     End Sub
 
     ''' <summary>
-    ''' Aktualisiert die Ansicht der Dachzeichnung im Hauptfenster (ModPVscout.2 nach dem Zurücksetzen): die Zeichnung
-    ''' liest die Daten des Dachs neu ein (ohne die zurückgesetzten Module, Felder und Hindernisse) und zeichnet neu.
+    ''' Aktualisiert die Ansicht der Dachzeichnung im Hauptfenster (ModPVscout.2 nach dem Zurücksetzen). Die Zeichnung hält
+    ''' eigene Listen (sie schreibt sie beim Verlassen der Seite in die Daten des Dachs): zeigt sie das Dach, leert sie, was
+    ''' das Zurücksetzen in seinen Daten geleert hat (Module mit ihren Feldern, Hindernisse), dann zeichnet sie neu.
     ''' </summary>
     Private Sub AktualisiereAnsicht()
         Dim zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente = ZeichenflaecheDerDachzeichnung()
-        If zeichenflaeche IsNot Nothing AndAlso AktuelleDachzeichnung IsNot Nothing Then zeichenflaeche.parentRoof.AktualisiereDach(AktuelleDachzeichnung)
+        If zeichenflaeche IsNot Nothing AndAlso AktuelleDachzeichnung IsNot Nothing AndAlso zeichenflaeche.parentRoof.Data Is AktuelleDachzeichnung Then
+            If AktuelleDachzeichnung.ListePVModule IsNot Nothing AndAlso AktuelleDachzeichnung.ListePVModule.Count = 0 Then ZuruecksetzenModulbelegung()
+            If AktuelleDachzeichnung.ListeDachobjekte IsNot Nothing AndAlso AktuelleDachzeichnung.ListeDachobjekte.Count = 0 Then zeichenflaeche.clearDachobject()
+        End If
         AktualisiereAnsicht(zeichenflaeche)
     End Sub
 
