@@ -1679,8 +1679,9 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function getQuerlatteArt(ByVal p1 As Object) As Object
-        Return Nothing
+    ''' <summary>Die Art des Elements der Dachdaten (Sparren, Pfette, Blech, Querlatte), mit der die Zeichnung es anlegt.</summary>
+    Public Function getQuerlatteArt(ByVal p_Daten As Data.Dachkonstruktion) As Galnelio.Typ.Dachkonstruktion
+        Return p_Daten.ArtDerDachkonstruktion
     End Function
 
     Public Function getRahmenbreite() As Object

@@ -47,18 +47,26 @@ Public Class SparrenTest
                    End Sub)
     End Sub
 
-    ''' <summary>Die Dachdaten (toDatenDachzeichnung) halten jeden Sparren mit seiner ID, seiner Lage und seiner Art.</summary>
+    ''' <summary>
+    ''' Die Dachdaten (toDatenDachzeichnung) halten jeden Sparren mit seiner ID, seiner Lage und seiner Art, auch nach
+    ''' Speichern und Oeffnen (wie CalnoviaSchraegdachTest), und die Zeichnung legt sie in ihrer Art wieder an.
+    ''' </summary>
     <Fact>
     Public Sub Dachdaten_halten_die_Sparren()
         MitSparren(Sub(elemente, dach)
                        elemente.toDatenDachzeichnung(dach, False, False)
-                       Dim sparren = dach.ListeDachkonstruktion
+                       Dim lagen As Single() = elemente.ListeDachkonstruktion.Select(Function(s) s.Position_cm.X / 100).ToArray()
+                       Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Sparren_" & Guid.NewGuid().ToString("N") & ".pvs")
+                       ModPVscout.g_projekt.Standort = Nothing
+                       Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                       ModPVscout.g_dlgMain.mIDateiProjektNeu.PerformClick()
+                       Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(datei, False)))
+                       IO.File.Delete(datei)
+                       Dim sparren = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).ListeDachkonstruktion
                        Assert.Equal(15, sparren.Count)
                        Assert.Equal(Enumerable.Range(0, 15), sparren.Select(Function(s) s.ID))
-                       Assert.All(sparren, Sub(s) Assert.Equal(Galnelio.Typ.Dachkonstruktion.SPARRENDACH, s.ArtDerDachkonstruktion))
-                       For i As Integer = 0 To 14
-                           Assert.Equal(CDbl(elemente.ListeDachkonstruktion(i).Position_cm.X / 100), CDbl(sparren(i).ListeEckpunkteVonLinksUnten_m.Min(Function(p) p.X)), 3)
-                       Next
+                       Assert.Equal(lagen, sparren.Select(Function(s) CSng(Math.Round(s.ListeEckpunkteVonLinksUnten_m.Min(Function(p) p.X), 3))))
+                       Assert.All(elemente.ListeDachkonstruktion, Sub(s) Assert.Equal(Galnelio.Typ.Dachkonstruktion.SPARRENDACH, s.ArtDerDachkonstruktion))
                    End Sub)
     End Sub
 

@@ -62,6 +62,9 @@ Namespace Data
                 ' earlier one.
                 m_ArtDerDachkonstruktion = New Galnelio.Typ.Dachkonstruktion
                 m_ArtDerDachkonstruktion.ReadXml(reader)
+                ' The kind read is the shared value of the same key, as the drawing's getters compare it by reference
+                ' (getVertikaleDK: Is SPARRENDACH).
+                m_ArtDerDachkonstruktion = If(Galnelio.Typ.Dachkonstruktion.Values.FirstOrDefault(Function(w) w = m_ArtDerDachkonstruktion), m_ArtDerDachkonstruktion)
                 Return True
             End If
 
