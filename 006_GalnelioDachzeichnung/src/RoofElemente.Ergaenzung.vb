@@ -1693,8 +1693,9 @@ Partial Public Class RoofElemente
 
 
 
-    Public Function getQuerlatteArt(ByVal p1 As Object) As Object
-        Return Nothing
+    ''' <summary>Die Art des Elements der Dachdaten (Sparren, Pfette, Blech, Querlatte), mit der die Zeichnung es anlegt.</summary>
+    Public Function getQuerlatteArt(ByVal p_Daten As Data.Dachkonstruktion) As Galnelio.Typ.Dachkonstruktion
+        Return p_Daten.ArtDerDachkonstruktion
     End Function
 
     Public Function getRahmenbreite() As Object
@@ -2438,6 +2439,9 @@ Partial Public Class RoofElemente
         Me.LeseSchattenEin(p_DatenDachzeichnung)
         Me.LeseAnschlussDosenEin(p_DatenDachzeichnung)
         Me.LeseKabelZwischenAnschlussDosenEin(p_DatenDachzeichnung)
+        ' Das Dach ist eingelesen: UpdateRoof zeichnet es von nun an nach jeder Aenderung neu (solange die Sperre stand,
+        ' blieb etwa ein verschobener Sparren an seinem alten Platz gezeichnet).
+        Me.DachInitialisierenSema = False
     End Sub
 
 
@@ -2916,8 +2920,12 @@ Partial Public Class RoofElemente
         Me.Invalidate()
     End Sub
 
+    ''' <summary>
+    ''' Zeichnet das Dach neu (UpdateRoof nach dem Verschieben eines Elements): das Bild des Dachs mit seiner Dachkonstruktion
+    ''' (ZeichneDach) und darauf die Ebenen; ein Invalidate allein liess einen verschobenen Sparren an seinem alten Platz.
+    ''' </summary>
     Public Sub UpdateZeichnung()
-        Me.Invalidate()
+        Me.ZeichneDach(Nothing)
     End Sub
 
     Public Sub ZeichnungAktualisieren()

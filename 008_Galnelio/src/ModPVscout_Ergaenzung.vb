@@ -211,9 +211,18 @@ Partial Public Module ModPVscout
         LoescheBelegung(zeichenflaeche)
     End Sub
 
-    ''' <summary>Aktualisiert die Ansicht der Dachzeichnung im Hauptfenster (ModPVscout.2 nach dem Zurücksetzen).</summary>
+    ''' <summary>
+    ''' Aktualisiert die Ansicht der Dachzeichnung im Hauptfenster (ModPVscout.2 nach dem Zurücksetzen). Die Zeichnung hält
+    ''' eigene Listen (sie schreibt sie beim Verlassen der Seite in die Daten des Dachs): zeigt sie das Dach, leert sie, was
+    ''' das Zurücksetzen in seinen Daten geleert hat (Module mit ihren Feldern, Hindernisse), dann zeichnet sie neu.
+    ''' </summary>
     Private Sub AktualisiereAnsicht()
-        AktualisiereAnsicht(ZeichenflaecheDerDachzeichnung())
+        Dim zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente = ZeichenflaecheDerDachzeichnung()
+        If zeichenflaeche IsNot Nothing AndAlso AktuelleDachzeichnung IsNot Nothing AndAlso zeichenflaeche.parentRoof.Data Is AktuelleDachzeichnung Then
+            If AktuelleDachzeichnung.ListePVModule IsNot Nothing AndAlso AktuelleDachzeichnung.ListePVModule.Count = 0 Then ZuruecksetzenModulbelegung()
+            If AktuelleDachzeichnung.ListeDachobjekte IsNot Nothing AndAlso AktuelleDachzeichnung.ListeDachobjekte.Count = 0 Then zeichenflaeche.clearDachobject()
+        End If
+        AktualisiereAnsicht(zeichenflaeche)
     End Sub
 
     ''' <summary>Ob die Stufe einen DC-Freischalter hat, nach derselben Regel.</summary>
