@@ -197,10 +197,8 @@ Partial Public Class UserGeneratorDaten
     ''' <summary>Die Daten des Dachs, die die Seite zeigt (schreibeWerteAufGui setzt sie); die Eingaben der Dacheindeckung beziehen sich darauf.</summary>
     Private dach As PVscout.Dachzeichnung.DatenDachzeichnung
 
-    ''' <summary>Zeigt die Eingaben der Trapezblecheindeckung (ein- und zweispaltig) oder blendet sie aus (aus setDacheindeckungWeiterEingaben geschrieben).</summary>
+    ''' <summary>Die Eingaben der Trapezblecheindeckung (ein- und zweispaltig, aus setDacheindeckungWeiterEingaben geschrieben): der Leser der Seite (ModPVscout.2) liest nur checkTrapezeindeckung, und die beiden Kästchen haben keinen Platz in der Gruppe des Dachs (gezeigt standen sie oben links über den Dacharten); sie bleiben verborgen.</summary>
     Private Sub setTrapezEingaben(ByVal p_Anzeigen As Boolean, ByVal p_Dach As PVscout.Dachzeichnung.DatenDachzeichnung)
-        Me.CheckBoxTrapezblech.Visible = p_Anzeigen
-        Me.CheckBoxTrapezblechZweispaltig.Visible = p_Anzeigen
     End Sub
 
     ''' <summary>Ob die Eingaben der Welleindeckung gezeigt werden (aus setDacheindeckungWeiterEingaben geschrieben).</summary>
