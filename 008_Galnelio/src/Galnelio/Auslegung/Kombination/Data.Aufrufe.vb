@@ -78,20 +78,26 @@ Namespace Galnelio.Auslegung.Kombination
         ''' <summary>
         ''' Geschrieben nach den Aufrufern (GUI/Auslegung/UserStrangverschaltung.2.vb): die interne
         ''' Verschaltung (ihr Index), an der Module der Leistung p_Leistung_W hängen, in der ersten
-        ''' Kombination; 0, wenn keine Klemme solche Module trägt.
+        ''' Kombination; tragen mehrere Dächer solche Module, die des aktuellen Dachs (die Seite zeigt
+        ''' es); 0, wenn keine Klemme solche Module trägt.
         ''' </summary>
         Public Function ermittleKombinationsIndex(ByVal p_Leistung_W As Integer, ByVal p_Dachflaeche As Object) As Integer
             If getKombinationen() Is Nothing OrElse getKombinationen().Count = 0 OrElse getKombinationen()(0) Is Nothing Then Return 0
             Dim verschaltungen As List(Of Verschaltung) = getKombinationen()(0).getVerschaltungen(False)
             If verschaltungen Is Nothing Then Return 0
+            Dim dachIndex As Integer = -1
+            If ModPVscout.g_projekt IsNot Nothing AndAlso ModPVscout.getAktuelleDachzeichnung() IsNot Nothing Then dachIndex = ModPVscout.g_projekt.Dachzeichnung.getStrangIndex(-1, ModPVscout.getAktuelleDachzeichnung().ID)
+            Dim ersterIndex As Integer = -1
             For Each v As Verschaltung In verschaltungen
                 If v Is Nothing OrElse v.getAnschlussklemmen() Is Nothing OrElse v.getAnschlussklemmen().ArrAnschlussklemmen Is Nothing Then Continue For
                 For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In v.getAnschlussklemmen().ArrAnschlussklemmen
                     Dim modul As Galnelio.Artikel.PVModul = If(klemme Is Nothing, Nothing, TryCast(klemme.PVModul, Galnelio.Artikel.PVModul))
-                    If modul IsNot Nothing AndAlso CInt(modul.Pmpp_W) = p_Leistung_W Then Return klemme.InterneVerschaltungsIndex
+                    If modul Is Nothing OrElse CInt(modul.Pmpp_W) <> p_Leistung_W Then Continue For
+                    If klemme.InterneVerschaltungsIndex = dachIndex Then Return dachIndex
+                    If ersterIndex < 0 Then ersterIndex = klemme.InterneVerschaltungsIndex
                 Next
             Next
-            Return 0
+            Return Math.Max(ersterIndex, 0)
         End Function
 
         ''' <summary>Geschrieben nach dem Aufrufer (FrmMain.16): die Bezeichnung der Auslegung, die die Statuszeile des Projekts zeigt.</summary>
