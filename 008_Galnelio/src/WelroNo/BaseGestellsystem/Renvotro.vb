@@ -523,8 +523,10 @@ Public Class Renvotro
             Return r_bill
         End If
 
-        ' Checks the field, not IGestellSys, so no default variant is created. Without a variant
-        ' set on this object, nothing is added.
+        ' Checks the field, not IGestellSys, so no default variant is created. An opened roof holds its
+        ' variant (its Gestellsystem) while this object reads none (ReadXml keeps nothing), so it takes
+        ' the roof's; without a variant, nothing is added.
+        If Me.m_IGestellsystem Is Nothing Then Me.erzeugeIGestellsystem(TryCast(r_DatenDachzeichnung.Gestellsystem, Galnelio.Interface.Gestellsystem.IGestellsystem))
         If Me.m_IGestellsystem Is Nothing Then Return r_bill
 
         ' The items come from the variant stored in the drawing, not from this object's own
