@@ -232,4 +232,50 @@ Public Class WechselrichterAuslegungTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Dasselbe Modul (256 W) auf beiden Dächern, je 20 Module. Planen > Strangverschaltung verschaltet ein Dach, das
+    ''' unverschaltet eingelesen ist (so nach dem Öffnen), mit der internen Verschaltung, die ermittleKombinationsIndex nach
+    ''' der Modulleistung nennt: für das gewählte zweite Dach dessen Schlüssel (vorher der des ersten Dachs, und das zweite
+    ''' Dach zeigte die Stränge des ersten).
+    ''' </summary>
+    <Fact>
+    Public Sub Strangverschaltung_des_zweiten_Dachs_mit_demselben_Modul()
+        Dim modul As New PVModul() With {.Pmpp_W = 256D, .Uoc_V = 40D, .Umpp_V = 32D, .Isc_A = 8.5D, .Impp_A = 8D, .TK_Uoc_VproK = -0.12D, .TK_Isc_AproK = 0.004D, .UmaxSystem_V = 1000D}
+        Dim parameter As New UebergabeParameter_getKombinationen()
+        parameter.m_ListeDachInfo = New List(Of DachInfo) From {New DachInfo With {.DachID = 0, .AnzahlModule = 20, .Neigung = 30, .Ausrichtung = 180, .IPVModul = modul},
+                                                              New DachInfo With {.DachID = 1, .AnzahlModule = 20, .Neigung = 30, .Ausrichtung = 270, .IPVModul = modul}}
+        parameter.m_Wechselrichter = New List(Of IWechselrichter) From {erzeugeWechselrichter(600D, 200D)}
+        parameter.m_MinLeistungsverhaeltnis_prozent = 80
+        parameter.m_MaxLeistungsverhaeltnis_prozent = 120
+        parameter.m_minTemperatur_gradFuerLeerlauf = -10
+        parameter.m_maxTemperatur_grad = 70
+        parameter.m_Einstrahlung_W_pro_qm = 1000
+        Dim gewaehlt As System.Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim vorherDach As Object = gewaehlt.GetValue(Nothing)
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            Dim daecher As New DaecherListe()
+            daecher.Add(New Global.PVscout.Dachzeichnung.DatenDachzeichnung() With {.ID = 0, .Name = "Dach", .PVModul = modul})
+            daecher.Add(New Global.PVscout.Dachzeichnung.DatenDachzeichnung() With {.ID = 1, .Name = "West", .PVModul = modul})
+            ModPVscout.g_projekt.Daecherliste = daecher
+            Dim suche As System.Reflection.MethodInfo = GetType(ModPVscout).GetMethod("getKombinationen", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)
+            Dim liste As Kombination.DataList = CType(suche.Invoke(Nothing, New Object() {parameter}), Kombination.DataList)
+            ' wie der Leser des Projekts (DataList.ReadXML) gibt jeder Klemme das Modul ihrer Verschaltung
+            For Each v As Verschaltung In liste.getKombinationen()(0).getVerschaltungen(False)
+                For Each klemme As Galnelio.Auslegung.Anschlussklemme.Data In v.getAnschlussklemmen().ArrAnschlussklemmen
+                    klemme.PVModul = modul
+                Next
+            Next
+
+            ModPVscout.setzeSelektiertesDachID(1)
+            Assert.Equal(daecher.getStrangIndex(-1, 1), liste.ermittleKombinationsIndex(256, Nothing))
+            ModPVscout.setzeSelektiertesDachID(0)
+            Assert.Equal(daecher.getStrangIndex(-1, 0), liste.ermittleKombinationsIndex(256, Nothing))
+        Finally
+            ModPVscout.g_projekt = vorher
+            gewaehlt.SetValue(Nothing, vorherDach)
+        End Try
+    End Sub
+
 End Class
