@@ -176,7 +176,7 @@ Public Class CalnoviaSchraegdachTest
         IO.File.Delete(l_Datei)
     End Sub
 
-    Private Shared Sub SpeichernUndOeffnen(ByVal p_Datei As String)
+    Friend Shared Sub SpeichernUndOeffnen(ByVal p_Datei As String)
         ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest): er und seine Windlastzone kommen
         ' nach dem Öffnen wieder (ohne ihn nimmt das Öffnen die Zone eines neuen Standorts)
         Dim l_Standort = ModPVscout.g_projekt.Standort

@@ -57,6 +57,30 @@ Public Class RenvotroTest
     End Sub
 
     ''' <summary>Legt die mitgelieferten Tabellen des Herstellers (Datenbank_&lt;Hersteller&gt;_*.dat) in einen eigenen Datenbankordner für p_Aktion.</summary>
+    ''' <summary>
+    ''' Renvotro gefüllt und gerechnet, gespeichert und wieder geöffnet: die Stückliste des geöffneten Projekts hat die Haken
+    ''' Triton wie vorher (das geöffnete BaseGestellsystem liest keine Variante, und die Liste ließ die Teile des Dachs aus).
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_geoeffnetes_Projekt_behaelt_die_Haken_in_der_Stueckliste()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "RenvotroOeffnen_" & Guid.NewGuid().ToString("N") & ".pvs")
+        RenvotroTest.MitTabellen("Renvotro", Sub()
+                                            Renvotro.Datenbank.ModDatenbank.GetDatabaseKlemmen().Clear()
+                                            Renvotro.Datenbank.ModDatenbank.GetDatabaseHaken().Clear()
+                                            Renvotro.Datenbank.ModDatenbank.GetDatabaseSchrauben().Clear()
+                                        End Sub,
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(False, Sub(dialog)
+                                                                                   End Sub,
+                Sub(hauptfenster, seite, dach)
+                    FuellenUndBerechnen(hauptfenster, seite)
+                    Dim l_Haken As String = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)("Triton").SubItems(4).Text
+                    CalnoviaSchraegdachTest.SpeichernUndOeffnen(l_Datei)
+                    Dim geoeffnet = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                    Assert.Equal(l_Haken, HerstellerStueckliste.ZeilenDerSeite(hauptfenster, geoeffnet)("Triton").SubItems(4).Text)
+                End Sub))
+        IO.File.Delete(l_Datei)
+    End Sub
+
     Friend Shared Sub MitTabellen(ByVal p_Hersteller As String, ByVal p_Leeren As Action, ByVal p_Aktion As Action)
         Dim l_Ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "CA1Test_" & Guid.NewGuid().ToString("N"))
         Dim l_PfadVorher As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
