@@ -74,6 +74,9 @@ Partial Public Class RoofElemente
         ' Otherwise only the position event is raised.
         If Not p_DachNeuInitialisierten Then Exit Sub
 
+        ' Die Dachpunkte folgen den Eckpunkten, aus denen die Daten des Daches geschrieben werden.
+        Me.SetRoofpoints(False)
+
         parentRoof.Dachinformation = Me.toDatenDachzeichnung(parentRoof.tempDach, False, True)
         parentRoof.AktualisiereDach(parentRoof.tempDach)
         Me.ZeichneDach(parentRoof.tempDach)
@@ -96,9 +99,10 @@ Partial Public Class RoofElemente
 
         If Not (newLocation.X < 0) AndAlso Not (newLocation.Y < 0) Then
             If newLocation.X + Me.RoofpointSize_px / 2 <> newPoints(Me.m_SelectedRoofpointID).X Or newLocation.Y + Me.RoofpointSize_px / 2 <> newPoints(Me.m_SelectedRoofpointID).Y Then
-                ' The marker's half square side is added to the offset so the point is taken at
-                ' the marker's centre.
-                newPoints(Me.m_SelectedRoofpointID) = New Point(CInt(PixelToMM(newLocation.X, Me.DrawingOffset.X + roofpointSquareSide / 2)), CInt(PixelToMM(newLocation.Y, Me.DrawingOffset.Y + roofpointSquareSide / 2)))
+                ' The marker lies half its square side before its corner, so the half side comes
+                ' off the offset and the point is taken at the marker's centre; the corners are in
+                ' cm, PixelToMM gives mm.
+                newPoints(Me.m_SelectedRoofpointID) = New Point(CInt(PixelToMM(newLocation.X, Me.DrawingOffset.X - roofpointSquareSide / 2) / 10), CInt(PixelToMM(newLocation.Y, Me.DrawingOffset.Y - roofpointSquareSide / 2) / 10))
 
                 Try
                     If AreRoofpointsClosed(newPoints) Then

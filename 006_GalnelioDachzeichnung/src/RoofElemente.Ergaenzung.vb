@@ -351,7 +351,12 @@ Partial Public Class RoofElemente
 
 
 
-    Public Property DrawingOffset As PointF
+    ''' <summary>Der Versatz der Zeichnung (Pixel), um den die Ecken des Daches auf ihr liegen.</summary>
+    Public ReadOnly Property DrawingOffset As PointF
+        Get
+            Return New PointF(m_OffsetXTemp_cm, m_OffsetYTemp_cm)
+        End Get
+    End Property
 
     Public Sub DrawnDachkonstruktion(ByVal p1 As Object, ByVal p2 As Object)
     End Sub
@@ -679,7 +684,12 @@ Partial Public Class RoofElemente
         Me.Invalidate()
     End Sub
 
-    Public Property MarkierungsLayer As Object
+    ''' <summary>Die Ebene der Markierung eines gezogenen Dachpunktes (PunktEbene, die DrawRoofpointSpur mit der Spur leert).</summary>
+    Public ReadOnly Property MarkierungsLayer As Bildebene
+        Get
+            Return Me.PunktEbene
+        End Get
+    End Property
 
     Public Property MarkingStrangVerschaltung As Object
 
@@ -1154,7 +1164,12 @@ Partial Public Class RoofElemente
         End Set
     End Property
 
-    Public Property SpurLayer As Object
+    ''' <summary>Die Ebene der Spur eines gezogenen Dachpunktes (SpurEbene).</summary>
+    Public ReadOnly Property SpurLayer As Bildebene
+        Get
+            Return Me.SpurEbene
+        End Get
+    End Property
 
     Public Property SpurPinsel As Object
 
@@ -1347,7 +1362,12 @@ Partial Public Class RoofElemente
     End Sub
 
 
-    Public Property ZeichenLayer As Object
+    ''' <summary>Die Ebene, auf der die Zeichnung liegt (Zeichenebene).</summary>
+    Public ReadOnly Property ZeichenLayer As Bildebene
+        Get
+            Return Me.Zeichenebene
+        End Get
+    End Property
 
     Private m_Zeichenebene As Bildebene
 
@@ -3692,6 +3712,13 @@ Partial Public Class RoofElemente
             Get
                 If m_Graphics Is Nothing Then Me.NeuesBild()
                 Return m_Graphics
+            End Get
+        End Property
+
+        ''' <summary>Die Grafik des Bildes der Ebene unter dem Namen, den die Zeichnung nutzt.</summary>
+        Public ReadOnly Property LayerGraphics As Graphics
+            Get
+                Return Me.Graphics
             End Get
         End Property
 

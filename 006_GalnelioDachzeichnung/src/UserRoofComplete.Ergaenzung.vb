@@ -392,7 +392,12 @@ Partial Public Class UserRoofComplete
     Public Sub tasteSenden(ByVal p1 As Object)
     End Sub
 
-    Public Property tempDach As Data.Dachzeichnung
+    ''' <summary>Die Daten des Daches, in die die Zeichnung nach einer geänderten Ecke ihren Stand schreibt und aus denen das Dach ihn liest (DatenZeichnung).</summary>
+    Public ReadOnly Property tempDach As Data.Dachzeichnung
+        Get
+            Return Me.DatenZeichnung
+        End Get
+    End Property
 
     Public Property userOffset_upperLeft_IN_PIXEL As PointF
 

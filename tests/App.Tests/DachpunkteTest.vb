@@ -116,4 +116,22 @@ Public Class DachpunkteTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Eine Ecke, mit der Maus gezogen, liegt, wo sie losgelassen wird, und der Umriss folgt ihr. Vorher brach das
+    ''' Loslassen beim Leeren der Spur ab, und die Ecke blieb, wo sie war.
+    ''' </summary>
+    <Fact>
+    Public Sub Gezogene_Ecke_liegt_wo_sie_losgelassen_wird()
+        InDerGestellsystemansicht(
+            Sub(hauptfenster, zeichnung)
+                zeichnung.RoofElemente_MouseMove(zeichnung, New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0))
+                zeichnung.RoofElemente_MouseDown(zeichnung, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+                zeichnung.RoofElemente_MouseMove(zeichnung, New MouseEventArgs(MouseButtons.Left, 0, 102, 52, 0))
+                zeichnung.RoofElemente_MouseUp(zeichnung, New MouseEventArgs(MouseButtons.Left, 1, 102, 52, 0))
+
+                Assert.Equal(New PointF(100, 50), zeichnung.Dacheckpunkte_cm(1))
+                Assert.True(IstPunkt(zeichnung, 100, 50))
+            End Sub)
+    End Sub
+
 End Class
