@@ -19,17 +19,11 @@ Partial Class UserProjektdaten
     Friend WithEvents tbAnsprechpartner As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbDatumDesProjektes As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbDruckdatum As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbEmail As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbEntfernung As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbFax As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbGrundBezeichnung As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbHandy As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbLand As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbNachname As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbOrt As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbPlz As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbStrasse As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
-    Friend WithEvents tbTelefon As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbVorname As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbZuschlag As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents txtAnsprechpartner As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
@@ -56,14 +50,14 @@ Partial Class UserProjektdaten
         MyBase.New()
         Dim felder As System.Windows.Forms.Control() = {UserBlitzschutz1, cmbLand, cmbSprache, dtpBenutzerdefiniertesDatum, txtMonteurstunden, tsKontaktdaten,
             labErstellDatum, labLandValue, labProjektname, labProjektnummer, lblDatumErsteKontaktaufnahme,
-            tbAnsprechpartner, tbDatumDesProjektes, tbDruckdatum, tbEmail, tbEntfernung, tbFax, tbGrundBezeichnung, tbHandy, tbLand, tbNachname,
-            tbOrt, tbPlz, tbStrasse, tbTelefon, tbVorname, tbZuschlag, txtAnsprechpartner, txtBaustelle, txtBemerkung, txtBreitengrad, txtEmail,
+            tbAnsprechpartner, tbDatumDesProjektes, tbDruckdatum, tbEntfernung, tbFax, tbGrundBezeichnung, tbHandy, tbNachname,
+            tbVorname, tbZuschlag, txtAnsprechpartner, txtBaustelle, txtBemerkung, txtBreitengrad, txtEmail,
             txtLaengengrad, txtLand, txtMonteurstundenSumme, txtNachnameAnsprechpartner, txtOrt, txtPlz, txtTelefon,
             txtDatumAbnahme, txtNachlass, txtProjektnummer, txtProjektverantwortlicher, txtSpracheAngebot, txtStrasse, txtVornameAnsprechpartner}
         Dim namen As String() = {"UserBlitzschutz1", "cmbLand", "cmbSprache", "dtpBenutzerdefiniertesDatum", "txtMonteurstunden", "tsKontaktdaten",
             "labErstellDatum", "labLandValue", "labProjektname", "labProjektnummer", "lblDatumErsteKontaktaufnahme",
-            "tbAnsprechpartner", "tbDatumDesProjektes", "tbDruckdatum", "tbEmail", "tbEntfernung", "tbFax", "tbGrundBezeichnung", "tbHandy", "tbLand", "tbNachname",
-            "tbOrt", "tbPlz", "tbStrasse", "tbTelefon", "tbVorname", "tbZuschlag", "txtAnsprechpartner", "txtBaustelle", "txtBemerkung", "txtBreitengrad", "txtEmail",
+            "tbAnsprechpartner", "tbDatumDesProjektes", "tbDruckdatum", "tbEntfernung", "tbFax", "tbGrundBezeichnung", "tbHandy", "tbNachname",
+            "tbVorname", "tbZuschlag", "txtAnsprechpartner", "txtBaustelle", "txtBemerkung", "txtBreitengrad", "txtEmail",
             "txtLaengengrad", "txtLand", "txtMonteurstundenSumme", "txtNachnameAnsprechpartner", "txtOrt", "txtPlz", "txtTelefon",
             "txtDatumAbnahme", "txtNachlass", "txtProjektnummer", "txtProjektverantwortlicher", "txtSpracheAngebot", "txtStrasse", "txtVornameAnsprechpartner"}
         Me.tsKontaktdaten.Items.Add(Me.txtDatumLetzteKontaktaufnahme)
