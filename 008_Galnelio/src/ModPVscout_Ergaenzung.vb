@@ -219,8 +219,9 @@ Partial Public Module ModPVscout
     Private Sub AktualisiereAnsicht()
         Dim zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente = ZeichenflaecheDerDachzeichnung()
         If zeichenflaeche IsNot Nothing AndAlso AktuelleDachzeichnung IsNot Nothing AndAlso zeichenflaeche.parentRoof.Data Is AktuelleDachzeichnung Then
-            If AktuelleDachzeichnung.ListePVModule IsNot Nothing AndAlso AktuelleDachzeichnung.ListePVModule.Count = 0 Then ZuruecksetzenModulbelegung()
+            ' Erst die Hindernisse: das Zurücksetzen der Module schreibt die Zeichnung in die Daten des Dachs zurück.
             If AktuelleDachzeichnung.ListeDachobjekte IsNot Nothing AndAlso AktuelleDachzeichnung.ListeDachobjekte.Count = 0 Then zeichenflaeche.clearDachobject()
+            If AktuelleDachzeichnung.ListePVModule IsNot Nothing AndAlso AktuelleDachzeichnung.ListePVModule.Count = 0 Then ZuruecksetzenModulbelegung()
         End If
         AktualisiereAnsicht(zeichenflaeche)
     End Sub

@@ -73,6 +73,38 @@ Public Class SparrenabstandTest
     End Sub
 
     ''' <summary>
+    ''' Pultdach ohne Module mit einem Kamin, 1,2 m Sparrenabstand, die Rückfrage mit "Sperrflächen" und OK: der Kamin ist
+    ''' aus der Zeichnung und den Dachdaten (das Zurücksetzen der Module schrieb ihn vorher aus der Zeichnung in die Daten zurück).
+    ''' </summary>
+    <Fact>
+    Public Sub Sperrflaechen_zuruecksetzen_auf_Dach_ohne_Module()
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.AddPVDisturbObject(New PVscout.Dachzeichnung.DatenDachzeichnung().createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 80, 30, 0.3D, 0.3D, 0, 1.5D, 0))
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                generator.setAktiv()
+                Assert.Single(ModPVscout.AktuelleDachzeichnung.ListeDachobjekte)
+                generator.NumericUpDownSparrenabstand.Value = 1.2D
+                Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                    AddHandler l_Antwort.Tick, Sub()
+                                                   For Each l_Dialog As FrmDachzeichnungReset In System.Windows.Forms.Application.OpenForms.OfType(Of FrmDachzeichnungReset)().ToList()
+                                                       l_Dialog.chkSperrflaechen.Checked = True
+                                                       CType(l_Dialog.Controls.Find("buFrmBaseOk", True)(0), Galnelio.Controls.ButtonLanguage).PerformClick()
+                                                       If l_Dialog.Visible Then l_Dialog.Close()
+                                                   Next
+                                               End Sub
+                    l_Antwort.Start()
+                    hauptfenster.ShowUserCtrl("FrmDach", False)
+                End Using
+                Assert.Empty(seite.Roof1.RoofElemente1.ListeStoerObjekte)
+                Assert.Empty(ModPVscout.AktuelleDachzeichnung.ListeDachobjekte)
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Ein belegtes Pultdach (ein Modul), die Seite ohne Änderung verlassen: keine Rückfrage (die Seite verglich eine neue
     ''' Dachzeichnung mit der des Projekts als Objekt, fragte also bei jedem Verlassen, was zurückgesetzt wird).
     ''' </summary>
