@@ -191,6 +191,24 @@ Public Class SpitzenleistungTest
     End Sub
 
     ''' <summary>
+    ''' Die Notiz eines Pultdachs (Report > Dachnotizen) bleibt nach einem Besuch der Seite "Spitzenleistung" (ihr Verlassen
+    ''' ersetzt das Dach ohne Module durch die neue Dachzeichnung der Seite, die sie nicht trug).
+    ''' </summary>
+    <Fact>
+    Public Sub Dachnotiz_bleibt_nach_Spitzenleistung()
+        AufSpitzenleistung(
+            Sub(hauptfenster, seite)
+                seite.rbpPultdach.Checked = True
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                ModPVscout.AktuelleDachzeichnung.DruckDatenDachNotizen = "Leiter an der Nordseite"
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                seite.setAktiv()
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Assert.Equal("Leiter an der Nordseite", ModPVscout.g_projekt.Daecherliste(0).DruckDatenDachNotizen)
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Ein Dach mit Modulen wird ohne Rückfrage (FrmDachzeichnungReset) ersetzt, wenn die Seite "Spitzenleistung"
     ''' zwischen Flachdach und geneigtem Dach wechselt (ModPVscout.2): vom belegten Walmdach zum Flachdach steht danach
     ''' das neue, leere Flachdach im Projekt.

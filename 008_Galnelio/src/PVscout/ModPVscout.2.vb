@@ -228,6 +228,8 @@ Partial Public Module ModPVscout
         neueDachzeichnung.StartPosition = DirectCast(generatordaten.cbo_startposziegelraster.SelectedItem, Galnelio.Dachzeichnung.Typ.StartPosition)
 
         neueDachzeichnung.Bezeichnung = AktuelleDachzeichnung.Bezeichnung
+        ' The roof's note (Report > Dachnotizen) is on no page: it stays with the roof when the new drawing replaces it.
+        neueDachzeichnung.DruckDatenDachNotizen = AktuelleDachzeichnung.DruckDatenDachNotizen
         ' This changes the current drawing before the Equals comparison, whichever branch
         ' follows.
         AktuelleDachzeichnung.Dacheindeckung = neueDachzeichnung.Dacheindeckung
