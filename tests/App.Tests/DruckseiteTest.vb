@@ -60,6 +60,15 @@ Public Class DruckseiteTest
     End Sub
 
     ''' <summary>
+    ''' Die vier Bemaßungsseiten (Rahmen Dachzeichnung: innen, außen, Außenabmessungen, Kettenmaß) gewählt: je eine Seite
+    ''' des Dachs, 4 Seiten. Vorher lag keines ihrer Kästchen auf einem Rahmen der Seite.
+    ''' </summary>
+    <Fact>
+    Public Sub Bemassungsseiten_AufDerSeiteGewaehlt_VierSeiten()
+        Assert.Equal(4, druckeVonDerSeite(projekt("bm"), {"cbDachzeichnungBemassungInnen", "cbDachzeichnungBemassungAussen", "cbDachzeichnungBemassung", "cbDachzeichnungBemassungKettenmass"}))
+    End Sub
+
+    ''' <summary>
     ''' Ertragsminderung und Materialliste gewählt, das Projekt noch ohne Standort: createPrintRangeErtragsminderung
     ''' gibt dann Nothing, die Seite entfällt und die Materialliste wird gedruckt (1 Seite). Solange die Funktion Object
     ''' zurückgab, fand der spät gebundene Aufruf von addPrintRage zu Nothing keine Überladung, und der ganze Ausdruck
