@@ -30,6 +30,22 @@ Public Class ACAnschlussplanSeiteTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die Sicherungsart der Hauptleitung (vor dem Zähler) auf der Seite gewählt: der Plan des Projekts hält sie, so
+    ''' schreibt ihn das Speichern (vorher warf die Suche der gewählten Art, Sicherungstyp ist keine Enum, und die Wahl
+    ''' erreichte den Plan nie).
+    ''' </summary>
+    <Fact>
+    Public Sub Sicherungsart_der_Hauptleitung_erreicht_den_Plan()
+        VerkabelungTest.planeBisVerkabelung(False,
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
+                Dim seite As GUI.ACAnschlussplan.UserACAnschlussplan = AuslegungStartenTest.finde(Of GUI.ACAnschlussplan.UserACAnschlussplan)(hauptfenster)
+                seite.comboSicherungArtHV.SelectedItem = Galnelio.Typ.Sicherungstyp.SICHERUNGSAUTOMAT.ToString()
+                Assert.Equal(Galnelio.Typ.Sicherungstyp.SICHERUNGSAUTOMAT, ModPVscout.g_projekt.ACAnschlussplan.Hauptleitung.SicherungArtVorZaehler)
+            End Sub)
+    End Sub
+
     ''' <summary>Der kleinste Querschnitt ab Wechselrichter, der Spannungsfall und Belastbarkeit einhält, von Hand.</summary>
     <Fact>
     Public Sub Mindestquerschnitt_ab_Wechselrichter_von_Hand()

@@ -59,7 +59,7 @@ Partial Public Class UserACAnschlussplan
             Dim l_sich As Sicherungstyp = Sicherungstyp.SCHMELZSICHERUNG
             ' The combo text is matched against the enum names; if none matches, SCHMELZSICHERUNG
             ' is sent.
-            For Each l_currSicherung As Sicherungstyp In System.Enum.GetValues(GetType(Sicherungstyp))
+            For Each l_currSicherung As Sicherungstyp In Galnelio.Typ.bieteAlleSicherungstypen()
                 If l_currSicherung.ToString = comboSicherungArtHV.SelectedItem.ToString Then
                     l_sich = l_currSicherung
                     Exit For
@@ -88,7 +88,7 @@ Partial Public Class UserACAnschlussplan
     Private Sub comboSicherungArtZaehler_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comboSicherungArtZaehler.SelectedIndexChanged
         If Not m_lookSchreibeWerte Then
             Dim l_sich As Sicherungstyp = Sicherungstyp.SCHMELZSICHERUNG
-            For Each l_currSicherung As Sicherungstyp In System.Enum.GetValues(GetType(Sicherungstyp))
+            For Each l_currSicherung As Sicherungstyp In Galnelio.Typ.bieteAlleSicherungstypen()
                 If l_currSicherung.ToString = comboSicherungArtAbZaehler.SelectedItem.ToString Then
                     l_sich = l_currSicherung
                     Exit For
@@ -116,7 +116,7 @@ Partial Public Class UserACAnschlussplan
         If Not m_lookSchreibeWerte Then
             Dim l_sich As Sicherungstyp = Sicherungstyp.SCHMELZSICHERUNG
 
-            For Each l_currSicherung As Sicherungstyp In System.Enum.GetValues(GetType(Sicherungstyp))
+            For Each l_currSicherung As Sicherungstyp In Galnelio.Typ.bieteAlleSicherungstypen()
                 ' This handler reads the inverter combo and reports it as the type after the
                 ' meter.
                 If l_currSicherung.ToString = comboSicherungArtWR.SelectedItem.ToString Then
