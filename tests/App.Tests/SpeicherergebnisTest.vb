@@ -76,6 +76,32 @@ Public Class SpeicherergebnisTest
     End Sub
 
     ''' <summary>
+    ''' Berechnet (4500 kWh); ein zweiter Verbrauch setzt die Auswahl auf einen Entwurf ohne Speicher zurück, die Alternativen
+    ''' (Schritt Modulauswahl) finden ihn nicht in ihrer Liste; dann 6000 kWh und wieder Berechnen: die Alternativen zeigen
+    ''' sich mit dem Eigenverbrauch je Speicher (vorher blieb ihr Index hinter dem Ende der Liste, die Seite verborgen).
+    ''' </summary>
+    <Fact>
+    Public Sub Alternativen_nach_einem_zweiten_Verbrauch()
+        imEntwurf(
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.Show()
+                rechne(hauptfenster, 4500D)
+                ModPVscout.g_projekt.Kombination = New Kombination.DataList
+                ModPVscout.g_projekt.Kombination.Add(ModPVscout.g_projekt.KombinationListe.getKombinationen()(0).Copy())
+                ModPVscout.g_projekt.Kombination.getKombination(0).PVSpeicher = Nothing
+                For Each seite As String In {"PVSpeicherErgebnisUebersicht", "PVSpeicher"}
+                    hauptfenster.ShowUserCtrl(seite, False)
+                Next
+                rechne(hauptfenster, 6000D)
+                hauptfenster.ShowUserCtrl("PVSpeicher", False)
+                Dim alternativen As Control = CType(hauptfenster.AktivesModul, Control)
+                Dim liste As ListView = CType(GetType(GUI.PVSpeicher.UserPVSpeicherAlternativen).GetField("_lvListe", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(alternativen), ListView)
+                Assert.True(alternativen.Visible)
+                Assert.Equal(ModPVscout.g_projekt.AkkuKombinationen.getKombinationen().Select(Function(k) (k.EigenverbrauchsQuote_Absolut * 100).ToString("0")), liste.Items.Cast(Of ListViewItem)().Select(Function(z) z.SubItems(4).Text))
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Nach Berechnen zeigt Solarspeicher Ergebnis den Ertrag ohne und mit Speicher und den Eigenverbrauch in Feldern, die
     ''' sichtbar sind und vor denen nichts liegt (vorher lagen sie 100 x 20 oben links hinter gbxGesamt, man sah dessen Felder).
     ''' </summary>

@@ -69,8 +69,10 @@ Partial Public Class UserPVSpeicherAlternativen
         End If
 
         m_maxIndex = Me.m_KombinationMitAkkuList.getKombinationen.Count
+        ' Die Suche beginnt an der ersten Kombination der neuen Liste, nicht am Index einer früheren.
+        Me.m_index = 0
 
-        ' With zero or one combination, m_index keeps its previous value.
+        ' With zero or one combination, m_index stays 0.
         If Me.m_KombinationMitAkkuList.getKombinationen.Count > 1 Then
 
             If Not Me.m_KombinationMitAkkuList Is Nothing AndAlso Me.m_KombinationMitAkkuList Is p_kombinationListe Then
@@ -85,7 +87,7 @@ Partial Public Class UserPVSpeicherAlternativen
                 ' Walks the list up to the current combination. Each earlier, different entry sets
                 ' m_index to its position plus one and m_indexStart to its position. Example:
                 ' current at position 2 gives m_index = 2, m_indexStart = 1. Current first leaves
-                ' both unchanged; current not found ends with m_index equal to the count.
+                ' m_index at 0 and m_indexStart unchanged; current not found ends with m_index equal to the count.
                 For Each kombi As Galnelio.Auslegung.Kombination.Data In p_kombinationListe.getKombinationen
 
                     ' Compared by value, as the result page does: an opened project's selection is
