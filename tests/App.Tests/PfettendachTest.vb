@@ -25,4 +25,27 @@ Public Class PfettendachTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Das Pfettendach der Dachzeichnung (Pultdach 12 m x 8 m, Pfetten alle 1,2 m): jede der 7 Pfetten hat ihr Bild in der
+    ''' Farbe der Pfetten (die Seite gab dem Dach nur die Farben der Sparren, die Pfetten blieben durchsichtig).
+    ''' </summary>
+    <Fact>
+    Public Sub Pfetten_sind_zu_sehen()
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.MelvaTo_OneFitsAll)(False, Sub(dialog)
+                                                                                   End Sub,
+            Sub(hauptfenster, seite, dach)
+                Dim pfetten = seite.Roof1.RoofElemente1.ListeDachkonstruktion
+                Assert.Equal(7, pfetten.Count)
+                Assert.All(pfetten, Sub(p)
+                                        Dim bild As Drawing.Bitmap = CType(p.Image, Drawing.Bitmap)
+                                        Assert.True(Enumerable.Range(0, bild.Width).Any(Function(x) bild.GetPixel(x, bild.Height \ 2).A > 0))
+                                    End Sub)
+            End Sub, AddressOf Pfettendach)
+    End Sub
+
+    Friend Shared Sub Pfettendach(ByVal p_Generator As UserGeneratorDaten)
+        p_Generator.ComboDachkonstruktion.SelectedItem = Galnelio.Typ.Dachkonstruktion.PFETTENDACH
+        p_Generator.NumericUpDownAbstandPfetten.Value = 1.2D
+    End Sub
+
 End Class

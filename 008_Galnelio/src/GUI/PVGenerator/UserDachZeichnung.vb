@@ -59,6 +59,8 @@ Partial Public Class UserDachZeichnung
         Me.Roof1.ColorModulNichtOK = System.Drawing.Color.FromArgb(227, 0, 0)
         Me.Roof1.ColorRafterSelected = System.Drawing.Color.FromArgb(162, 162, 202)
         Me.Roof1.ColorRafterUnSelected = System.Drawing.Color.FromArgb(59, 67, 86)
+        Me.Roof1.ColorRoofbeamSelected = System.Drawing.Color.FromArgb(162, 162, 202)
+        Me.Roof1.ColorRoofbeamUnSelected = System.Drawing.Color.FromArgb(59, 67, 86)
         Me.Roof1.ColorUeberlappung = System.Drawing.Color.FromArgb(227, 0, 0)
         Me.Roof1.Dachart = Galnelio.Typ.Dachart.SATTELDACH
         Me.Roof1.Dacheindeckung = Nothing
