@@ -139,8 +139,9 @@ Partial Public Class RoofElemente
 
                 GraphicsPathSparren.AddPolygon(DatenDachkonstruktion.ListeEckpunkteVonLinksUnten_m.ToArray())
 
-                ' Bounds are scaled by 100, so a left edge of 2.5 in the _m points becomes 250.
-                tempListeDachkonstruktion.Add(New Controls.Dachkonstruktion(DatenDachkonstruktion.ID, New PointF(GraphicsPathSparren.GetBounds().X * 100, GraphicsPathSparren.GetBounds().Y * 100), getPixelProsm_x, Me, New SizeF(GraphicsPathSparren.GetBounds().Width * 100, GraphicsPathSparren.GetBounds().Height * 100), getQuerlatteArt(DatenDachkonstruktion)))
+                ' Bounds are scaled by 100, so a left edge of 2.5 in the _m points becomes 250. A horizontal
+                ' member's Position_cm lies 10 cm above its lower edge (as toDatenDachzeichnungDachkonstruktion takes it).
+                tempListeDachkonstruktion.Add(New Controls.Dachkonstruktion(DatenDachkonstruktion.ID, New PointF(GraphicsPathSparren.GetBounds().X * 100, GraphicsPathSparren.GetBounds().Y * 100 + If(GraphicsPathSparren.GetBounds().Width > GraphicsPathSparren.GetBounds().Height, 10, 0)), getPixelProsm_x, Me, New SizeF(GraphicsPathSparren.GetBounds().Width * 100, GraphicsPathSparren.GetBounds().Height * 100), getQuerlatteArt(DatenDachkonstruktion)))
                 tempListeDachkonstruktion(tempListeDachkonstruktion.Count - 1).ReCreateGraphicsPath_inPixel_zurAenderungDerTitelzeileRelativZumVaterelement()
                 tempListeDachkonstruktion(tempListeDachkonstruktion.Count - 1).updateLocation(False)
                 ' The path is rebuilt again after updateLocation so it matches the position just

@@ -102,8 +102,9 @@ Partial Public Class RoofElemente
                         neueDachkons = New Controls.Dachkonstruktion
                         ' Only the corner at index 1 of the generated points becomes the new top
                         ' corner. It is rotated by the parent roof's Drehwinkel, so parentRoof
-                        ' must be set before this runs.
-                        neueDachkons.EckpunktOben = Me.erzeugeEckpunkteEinesObjekts(dk.EckpunktOben.X, dk.EckpunktOben.Y, dk.Size.Height, dk.Size.Width, parentRoof.Drehwinkel, False, 180)(1)
+                        ' must be set before this runs. A horizontal member (purlin, batten) starts
+                        ' 10 cm below its Position_cm, as scaleObject draws it (its Y is the upper edge).
+                        neueDachkons.EckpunktOben = Me.erzeugeEckpunkteEinesObjekts(dk.EckpunktOben.X, dk.EckpunktOben.Y - If(dk.Size.Width > dk.Size.Height, 10, 0), dk.Size.Height, dk.Size.Width, parentRoof.Drehwinkel, False, 180)(1)
                         neueDachkons.mHeight_mm = dk.mHeight_mm
                         neueDachkons.mWidth_mm = dk.mWidth_mm
                         neueDachkons.Size = dk.Size

@@ -56,8 +56,6 @@ Partial Public Class PrintRangeDachzeichnung
         Dim abstandHinten As Single
         Dim rectArea As RectangleF                              'Um einfacher zu arbeiten wird eine Variable vom Typ RectangleF eingeführt.
         Dim ptOffset As PointF
-        Dim p_matrix As Matrix
-        Dim p_art As GraphicsPath
         Dim printingFactor As Single
         Dim abstandKontur As Single
         Dim zeichneRand As Boolean
@@ -112,16 +110,6 @@ Partial Public Class PrintRangeDachzeichnung
         ExportPointArray = p_DDZ.getDachEckpunkteVonLinksUnten_m()
         arraySparren = p_DDZ.getSparrenEckpunkteVonLinksUnten_m(-1)
         arrayPfetten = p_DDZ.getPfettenEckpunkteVonLinksUnten_m(-1)
-
-        ' The purlin paths are moved 0.1 upward in place before drawing. GraphicsPath.Transform
-        ' changes the path itself, so the shift applies to the paths returned by getPfetten.
-        If arrayPfetten IsNot Nothing Then
-            p_matrix = New Matrix()
-            p_matrix.Translate(0, -0.1F)
-            For Each p_art In arrayPfetten
-                p_art.Transform(p_matrix)
-            Next
-        End If
 
         arrayModulFelder = p_DDZ.getPVModulfelderEckpunkteVonLinksUnten_m(-1)
         arraySchienen = p_DDZ.getSchienenEckpunkteVonLinksUnten_m(-1)

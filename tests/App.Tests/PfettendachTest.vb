@@ -43,6 +43,35 @@ Public Class PfettendachTest
             End Sub, AddressOf Pfettendach)
     End Sub
 
+    ''' <summary>
+    ''' Auf demselben Pfettendach gefuellt und "Statik berechnen" (wie DachhakenAufSparrenTest), gespeichert und geoeffnet: jeder
+    ''' Haken der Dachdaten liegt auf einer Pfette (die Daten legten die Pfetten 10 cm ueber die gezeichneten, die Haken
+    ''' hingen unter ihnen).
+    ''' </summary>
+    <Fact>
+    Public Sub Haken_liegen_auf_ihren_Pfetten()
+        Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Pfetten_" & Guid.NewGuid().ToString("N") & ".pvs")
+        RenvotroTest.MitTabellen("Haken", Sub()
+                                          End Sub,
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.MelvaTo_OneFitsAll)(False, Sub(dialog)
+                                                                                         End Sub,
+                Sub(hauptfenster, seite, dach)
+                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                    StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                    seite.Roof1.RoofElemente1.toDatenDachzeichnung(dach, False, False)
+                    CalnoviaSchraegdachTest.SpeichernUndOeffnen(datei)
+                    Dim geoeffnet = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                    Dim pfetten = geoeffnet.getPfettenEckpunkteVonLinksUnten_m(-1).Select(Function(p) p.GetBounds()).ToList()
+                    Assert.Equal(7, pfetten.Count)
+                    Assert.Equal(120, geoeffnet.ListeDachhaken.Count)
+                    Assert.All(geoeffnet.ListeDachhaken, Sub(h)
+                                                             Dim y As Single = h.ListeEckpunkteVonLinksUnten_m.Average(Function(q) q.Y)
+                                                             Assert.Contains(pfetten, Function(b) b.Top < y AndAlso y < b.Bottom)
+                                                         End Sub)
+                End Sub, AddressOf Pfettendach))
+        IO.File.Delete(datei)
+    End Sub
+
     Friend Shared Sub Pfettendach(ByVal p_Generator As UserGeneratorDaten)
         p_Generator.ComboDachkonstruktion.SelectedItem = Galnelio.Typ.Dachkonstruktion.PFETTENDACH
         p_Generator.NumericUpDownAbstandPfetten.Value = 1.2D
