@@ -207,6 +207,8 @@ Partial Module ModPVscout
                     If (zeichnung Is Nothing) Then
                         Continue For
                     End If
+                    ' der Zähler der Dach-IDs geht über die gelesenen IDs hinaus: ein neues Dach (neuesDachErstellen) nimmt keine von ihnen
+                    If zeichnung.ID > m_DachIDGeneriert Then setIDGenerator(zeichnung.ID)
                     ' nr is a running total over all non-empty roofs. Because setAnzahlModule is
                     ' called inside the loop, the last call receives the sum over all roofs.
                     nr += zeichnung.getAnteilAnDachzeichnung()

@@ -16,7 +16,11 @@ Partial Class UserDachZeichnung
             Me.Roof1.setDaten(value)
             ' die Module des Dachs bekommen die Größe seines Moduls, bevor sie eingelesen werden (wie UserStrangverschaltung)
             Me.Roof1.UpdateModul(value.PVModul, False)
+            ' eingelesen mit inWork (wie das Legen der Schienen): die Spannweitenprüfung, die jede als gewählt gelesene Schiene
+            ' auslöst, wartet, bis alle Schienen des Dachs gelesen sind (sonst brach das Einlesen ab, Hindernisse und Schienen fehlten)
+            Me.inWork = True
             Me.Roof1.AktualisiereDach(value)
+            Me.inWork = False
             ' drawn once its data are taken over, as after moving a roof point (RoofElemente.27: AktualisiereDach, then ZeichneDach)
             Me.Roof1.RoofElemente1.ZeichneDach(value)
         End Set
