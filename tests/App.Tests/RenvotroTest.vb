@@ -172,6 +172,20 @@ Public Class RenvotroTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Renvotro auf dem Trapezblech-Satteldach: Einlagig Trapez CHRONOS steht als eigene Art in der Liste (beide Trapez-Arten
+    ''' trugen denselben Textschlüssel, standen zweimal gleich da und waren gleich) und baut das Trapez-System mit CHRONOS.
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Trapez_CHRONOS_ist_eine_eigene_Art()
+        MiveTroTest.MitBildschirm(Of PVscout.BaseGestellsystem.Renvotro, Renvotro.GUI.UserGestellsystem)(Galnelio.Typ.Dachart.SATTELDACH, Galnelio.Typ.Dacheindeckung.TRAPEZBLECH,
+            Sub(b)
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS
+                Dim gestell = Assert.IsType(Of PVscout.BaseGestellsystem.Renvotro)(b.erstelleGestellsystemVonGUI(True))
+                Assert.True(Assert.IsType(Of Renvotro.Gestellsystem.EinlagigTrapez)(gestell.IGestellsystem).istChronos)
+            End Sub)
+    End Sub
+
     ' Renvotro im Auswahlrahmen gewählt (wie ElmeniaTest für elmenia und Zenlalio): sein
     ' Bildschirm füllt die Schienenlisten aus Schienentyp.GetSchienentypen (die drei Typen unter den
     ' Datenbank-Schlüsseln, die der Typ nennt), baut das einlagige System, dessen Modulfelder legen die Schienen.

@@ -226,7 +226,7 @@ Namespace PVscout.Gestellsystem
             RENVOTRO_OSTWEST = New Gestellsystemtyp("Renvotro Ost-West", Hersteller.Renvotro, alleFlachdaecher, PVscout.Typ.Dacheindeckung.alleDacheindeckungenFlachdach, BerechnungsModus.StatischesModulfeld)
 
             RENVOTRO_EINLAGIG_TRAPEZ = New Gestellsystemtyp("Renvotro Einlagig Trapez", Hersteller.Renvotro, alleSchraegdaecher, New List(Of Galnelio.Typ.Dacheindeckung) From {Galnelio.Typ.Dacheindeckung.TRAPEZBLECH}, BerechnungsModus.StatischesModulfeld)
-            RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS = New Gestellsystemtyp("Renvotro Einlagig Trapez", Hersteller.Renvotro, alleSchraegdaecher, New List(Of Galnelio.Typ.Dacheindeckung) From {Galnelio.Typ.Dacheindeckung.TRAPEZBLECH}, BerechnungsModus.StatischesModulfeld)
+            RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS = New Gestellsystemtyp("Renvotro Einlagig Trapez CHRONOS", Hersteller.Renvotro, alleSchraegdaecher, New List(Of Galnelio.Typ.Dacheindeckung) From {Galnelio.Typ.Dacheindeckung.TRAPEZBLECH}, BerechnungsModus.StatischesModulfeld)
 
 
             LANDANEX_EINLEGE_EINLAGIG = New Gestellsystemtyp("Landanex Einlegeklemmsystem Einlagig", Hersteller.LANDANEX, alleSchraegdaecher, PVscout.Typ.Dacheindeckung.alleDacheindeckungenSchraegdach, BerechnungsModus.StatischesModulfeld)
