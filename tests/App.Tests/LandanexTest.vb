@@ -212,4 +212,22 @@ Public Class LandanexTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Einlegeklemmsystem zweilagig auf dem Pultdach (Sparren) gefüllt, "Statik berechnen": die Spannweitenprüfung
+    ''' des zweilagigen Systems findet seine obere und untere Lage (sie las Schienen der Art Oberschiene, die das Feld nicht
+    ''' legte: "Index was out of range"), und das Feld legt seine Grundschienen auf den Sparren unter den Einlegeschienen.
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Einlege_zweilagig_berechnet_beide_Lagen()
+        RenvotroTest.MitTabellen("LANDANEX", Sub() LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.LANDANEX)(False,
+                Sub(dialog) dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single().GestellsystemTypComboBox.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_EINLEGE_ZWEILAGIG,
+                Sub(hauptfenster, seite, dach)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim schienen = seite.Roof1.RoofElemente1.ListeSchienen
+                    Assert.Contains(schienen, Function(s) s.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.OBERSCHIENE AndAlso s.IstHorizontal)
+                    Assert.Contains(schienen, Function(s) s.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Unterschiene AndAlso s.IstVertikal)
+                End Sub))
+    End Sub
+
 End Class

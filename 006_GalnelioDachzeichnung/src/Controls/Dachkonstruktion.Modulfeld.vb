@@ -55,7 +55,8 @@ Namespace Controls
         Public ReadOnly Property XBelegung As New Belegung
         Public ReadOnly Property YBelegung As New Belegung
         Public Property istBelegbarEingabe As Boolean
-        Public Property fellRails As Boolean
+        ' Whether the member takes ground rails: every member does until told otherwise (no occupancy is computed).
+        Public Property fellRails As Boolean = True
         Public Function getXBelegung(ByVal p_mitEingabe As Boolean) As Belegung
             Return Me.XBelegung
         End Function

@@ -34,16 +34,19 @@ Public Enum enumArtDerSchiene
     ' Die Bodenschienen der TRICFbox Süd (Zenlalio), die ihre Stückliste aus der Bedarfsliste der Grund-Montageschienen liest.
     Klickbox = Grundschiene
     Modulklemmschiene = 26
-    Modulschiene
-    MontageSchieneVonLinks
+    ' Die Einlegeschienen des zweilagigen LANDANEX-Einlegefelds (die obere Lage, die seine Stückliste aus den Quer-Montageschienen
+    ' liest) und die Modulträgerschienen des zweilagigen RALLATIX-Klemmfelds (KlemmenZweilagig.6).
+    Modulschiene = Querschiene
+    MontageSchieneVonLinks = 28
     MontageSchieneVonOben
     StockSchiene
     Stuetze
     Traverse
     Untergrund
     Modultragschiene
-    Gestellsystem
-    LangsSchiene
+    ' Die Grundschienen des zweilagigen LANDANEX-Einlegefelds (die untere Lage; so liest das Feld sie wieder ein).
+    Gestellsystem = Grundschiene
+    LangsSchiene = 36
     ' Die Modulträgerschienen des zweilagigen RALLATIX-Klemmfelds (KlemmenZweilagig.3).
     OhneVerbindung = Querschiene
     Traeger = 38

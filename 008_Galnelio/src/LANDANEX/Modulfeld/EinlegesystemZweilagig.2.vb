@@ -79,7 +79,7 @@ Namespace LANDANEX.Modulfeld
                     ' Shifted by half the rail width so the rail is centred on the row edge.
                     Dim pk As New PointF(CSng(sv.Start / 10), CSng(k.Key / 10 - Me.Roofelemente.SchienenBreite * 0.5)) ''< in Zentimeter
                     Dim groesse As New SizeF(CSng(sv.Laenge / 10), CSng(Me.Gestellsystem.EinlegeschienenBreite * 100))
-                    Dim gk As New Rail(pk, Me.Massstab, Me.Roofelemente, groesse, New List(Of Integer), enumArtDerSchiene.Einlegeschiene)
+                    Dim gk As New Rail(pk, Me.Massstab, Me.Roofelemente, groesse, New List(Of Integer), enumArtDerSchiene.Modulschiene)
                     gk.checkAlways = True
 
                     Me.EinlegeSchienen.Add(gk)
