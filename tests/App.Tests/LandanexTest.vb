@@ -215,7 +215,8 @@ Public Class LandanexTest
     ''' <summary>
     ''' LANDANEX Einlegeklemmsystem zweilagig auf dem Pultdach (Sparren) gefüllt, "Statik berechnen": die Spannweitenprüfung
     ''' des zweilagigen Systems findet seine obere und untere Lage (sie las Schienen der Art Oberschiene, die das Feld nicht
-    ''' legte: "Index was out of range"), und das Feld legt seine Grundschienen auf den Sparren unter den Einlegeschienen.
+    ''' legte: "Index was out of range"), und das Feld legt seine Grundschienen auf den Sparren unter den Einlegeschienen
+    ''' und seine Haken längs der Grundschienen (sie suchte Kreuzungen der Grundschienen mit den Sparren, auf denen sie liegen).
     ''' </summary>
     <Fact>
     Public Sub LANDANEX_Einlege_zweilagig_berechnet_beide_Lagen()
@@ -227,6 +228,11 @@ Public Class LandanexTest
                     Dim schienen = seite.Roof1.RoofElemente1.ListeSchienen
                     Assert.Contains(schienen, Function(s) s.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.OBERSCHIENE AndAlso s.IstHorizontal)
                     Assert.Contains(schienen, Function(s) s.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Unterschiene AndAlso s.IstVertikal)
+                    ' die Haken längs der Grundschienen auf den Sparren, in der Stückliste
+                    Dim haken = seite.Roof1.RoofElemente1.RafterPoints.FindAll(Function(p) p.Selected)
+                    Assert.NotEmpty(haken)
+                    Assert.All(haken, Sub(p) Assert.Contains(schienen, Function(s) s.IstVertikal AndAlso s.Left_cm <= p.Left_cm AndAlso p.Left_cm <= s.Right_cm))
+                    Assert.Equal(haken.Count.ToString(), HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)("SM Klemmen").SubItems(4).Text)
                 End Sub))
     End Sub
 

@@ -17,13 +17,14 @@ Namespace LANDANEX.Modulfeld
             End Get
         End Property
 
-        ' The system's fastener: free to place when it fastens directly on the roof covering; its
+        ' The system's fastener: free to place when it fastens directly on the roof covering, or on a rafter
+        ' roof, where the field lays its ground rails on the rafters (GrundschieneParallelDachkonstruktion); its
         ' width in cm from the system's fastener size.
         Public Class Befestigungsmitteldaten
             Public Property Haken As LANDANEX.Artikel.Haken
             Public Property Breite As Double
             Public Function istFreiPositionierbar(ByVal p_Dachtyp As Galnelio.Typ.Dachkonstruktion) As Boolean
-                Return Me.Haken IsNot Nothing AndAlso Me.Haken.istBefestigungDirektAufDacheindeckung()
+                Return p_Dachtyp = Galnelio.Typ.Dachkonstruktion.SPARRENDACH OrElse (Me.Haken IsNot Nothing AndAlso Me.Haken.istBefestigungDirektAufDacheindeckung())
             End Function
         End Class
         Private ReadOnly Property Befestigungsmittel As Befestigungsmitteldaten
@@ -72,7 +73,12 @@ Namespace LANDANEX.Modulfeld
         End Class
 
         Public Property MinRandabstand As Double
-        Public Property GrundschienenVertikal As Boolean
+        ' Whether the ground rails run down the roof (the fastening points then go down each rail).
+        Private ReadOnly Property GrundschienenVertikal As Boolean
+            Get
+                Return Me.GrundSchienen.Exists(Function(s) s.IstVertikal)
+            End Get
+        End Property
         Public Property istNachtraeglichesEinlegemodulFeld As Boolean
         Public Property anzahlSchienenverbinder As Integer
         Public Property anzahlKreuzverbinder As Integer
