@@ -216,7 +216,8 @@ Public Class LandanexTest
     ''' LANDANEX Einlegeklemmsystem zweilagig auf dem Pultdach (Sparren) gefüllt, "Statik berechnen": die Spannweitenprüfung
     ''' des zweilagigen Systems findet seine obere und untere Lage (sie las Schienen der Art Oberschiene, die das Feld nicht
     ''' legte: "Index was out of range"), und das Feld legt seine Grundschienen auf den Sparren unter den Einlegeschienen
-    ''' und seine Haken längs der Grundschienen (sie suchte Kreuzungen der Grundschienen mit den Sparren, auf denen sie liegen).
+    ''' und seine Haken längs der Grundschienen (sie suchte Kreuzungen der Grundschienen mit den Sparren, auf denen sie liegen);
+    ''' seine Endklemmen stehen in der Bedarfsliste, die seine Stückliste liest.
     ''' </summary>
     <Fact>
     Public Sub LANDANEX_Einlege_zweilagig_berechnet_beide_Lagen()
@@ -233,6 +234,7 @@ Public Class LandanexTest
                     Assert.NotEmpty(haken)
                     Assert.All(haken, Sub(p) Assert.Contains(schienen, Function(s) s.IstVertikal AndAlso s.Left_cm <= p.Left_cm AndAlso p.Left_cm <= s.Right_cm))
                     Assert.Equal(haken.Count.ToString(), HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)("SM Klemmen").SubItems(4).Text)
+                    Assert.True(dach.BedarfsListe.AnzahlEndklemmen_St > 0)
                 End Sub))
     End Sub
 

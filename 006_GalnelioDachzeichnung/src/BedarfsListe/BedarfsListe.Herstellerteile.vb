@@ -36,8 +36,23 @@ Namespace BedarfsListe
         Public Property VerbinderEinlegeSystemGrundSchiene As Integer
         Public Property VerbinderGleichRailModulAndererGestell As Integer
         Public Property VerbinderEinlegeSystemSchieneVonEinlegeSystemEinlegeSchiene As Integer
+        ' Die Klemmen des zweilagigen LANDANEX-Einlegefelds sind die Klemmen der Liste, die seine Stückliste liest.
         Public Property Kg_Mittelklemmen As Double
+            Get
+                Return Me.AnzahlMittelklemmen_St
+            End Get
+            Set(ByVal value As Double)
+                Me.AnzahlMittelklemmen_St = CInt(value)
+            End Set
+        End Property
         Public Property Kg_Endklemmen As Double
+            Get
+                Return Me.AnzahlEndklemmen_St
+            End Get
+            Set(ByVal value As Double)
+                Me.AnzahlEndklemmen_St = CInt(value)
+            End Set
+        End Property
         Public Property Kg_Schienenverbinder As Double
         Public Property Kg_Kreuzverbinder As Double
         Public Property TotalLaenge As Double
