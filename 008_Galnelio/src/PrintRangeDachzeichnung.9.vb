@@ -158,6 +158,41 @@ Partial Public Class PrintRangeDachzeichnung
 
         Next
 
+        If p_Bemassung Then drucke_Dachzeichnung_Bemassung(p_startPT, p_faktor, p_arrDachpunkte, p_arrYWertJederWertNurEinmal, p_hashArrYMaxWerteDerItemRange, p_BemassungsArt)
+
+    End Sub
+
+    ''' <summary>
+    ''' Bemaßt die gesammelten Kanten der Teile senkrecht (m von unten): absolut vom unteren Dachrand aus, relativ
+    ''' (Kettenmaß) von der vorigen Kante aus; außerhalb links neben dem Dach, je Kante eine Spalte, innerhalb an der
+    ''' rechten Kante der Teile auf dieser Höhe.
+    ''' </summary>
+    Private Sub drucke_Dachzeichnung_Bemassung(ByVal p_startPT As PointF, ByVal p_faktor As Single, ByVal p_arrDachpunkte() As PointF, ByVal p_arrYWerte As List(Of Single), ByVal p_hashMaxRechts As Hashtable, ByVal p_BemassungsArt As BemassungsArtenDachzeichnung)
+        Dim stift As New Pen(Color.Black, 0.25F)
+        Dim schrift As New Font("", 5.0F, FontStyle.Regular)
+        Dim innerhalb As Boolean = p_BemassungsArt = BemassungsArtenDachzeichnung.AbsolutInnerhalb OrElse p_BemassungsArt = BemassungsArtenDachzeichnung.RelativInnerhalb
+        Dim relativ As Boolean = p_BemassungsArt = BemassungsArtenDachzeichnung.RelativAusserhalb OrElse p_BemassungsArt = BemassungsArtenDachzeichnung.RelativInnerhalb
+        Dim dachLinks As Single = p_arrDachpunkte.Min(Function(p) p.X)
+        Dim von As Single = 0
+        Dim spalte As Integer = 0
+        Dim x As Single
+        Dim unten As Single
+        Dim oben As Single
+        Dim textHoehe As Single = Me.Graphics.MeasureString("0", schrift).Height
+
+        For Each y As Single In p_arrYWerte
+            If innerhalb Then
+                x = p_startPT.X + CSng(p_hashMaxRechts(y)) * p_faktor + textHoehe
+            Else
+                spalte += 1
+                x = p_startPT.X + dachLinks * p_faktor - 3 * spalte
+            End If
+            unten = p_startPT.Y - von * p_faktor
+            oben = p_startPT.Y - y * p_faktor
+            Me.PrintEngine.DrawDimensionArrow(stift, New PointF(x, oben), DimensionArrowHeadDirection.Up, New PointF(x, unten), DimensionArrowHeadDirection.Down, stift, 0.8F, 2)
+            Me.printBeschriftungSenkrecht(x - textHoehe, unten, (y - von).ToString("0.00"), schrift, CInt(Math.Max(unten - oben, 1)), CInt(textHoehe))
+            If relativ Then von = y
+        Next
     End Sub
 
     Private Sub drucke_Dachzeichnung_Objekt_Spezial(ByVal p_startPT As PointF _

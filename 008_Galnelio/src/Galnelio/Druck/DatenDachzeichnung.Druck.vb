@@ -29,21 +29,19 @@ Namespace PVscout.Dachzeichnung
             Return Me.getPVModuleQuerEckpunkteVonLinksUnten_m(p_wunschIndex)
         End Function
 
-        ''' <summary>Die Maßpfeile, die zur Zeichnung gesetzt sind (seitlich, unten, schräg).</summary>
-        Public Property MasspfeileSeite As New List(Of PointF)
-        Public Property MasspfeileUnten As New List(Of PointF)
-        Public Property MasspfeileSchraeg As New List(Of PointF)
-
-        Public Function getMasspfeileSeite() As PointF()
-            Return MasspfeileSeite.ToArray()
+        ''' <summary>Die Maßpfeile an der Seite: die senkrechten Maßpfeile der Zeichnung und die seitlich bemaßten Pfade, wie druckeMasspfeile sie zeichnet.</summary>
+        Public Function getMasspfeileSeite() As GraphicsPath()
+            Return Me.PfadeVertikal.Concat(Me.PfadeSeite).ToArray()
         End Function
 
-        Public Function getMasspfeileUnten() As PointF()
-            Return MasspfeileUnten.ToArray()
+        ''' <summary>Die Maßpfeile unten: die waagerechten Maßpfeile der Zeichnung (die Maßkette unter dem Dach).</summary>
+        Public Function getMasspfeileUnten() As GraphicsPath()
+            Return Me.PfadeHorizontal
         End Function
 
-        Public Function getMasspfeileSchraeg() As PointF()
-            Return MasspfeileSchraeg.ToArray()
+        ''' <summary>Die schrägen Maßpfeile: die Zeichnung hält keine.</summary>
+        Public Function getMasspfeileSchraeg() As GraphicsPath()
+            Return New GraphicsPath() {}
         End Function
 
         ''' <summary>Der Lageplan: die Eckpunkte des Dachs (Nothing ohne Eckpunkteliste).</summary>
