@@ -172,8 +172,8 @@ Module ModDruck
                                          CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungGestellsystem), _
                                          CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungVerschattung), _
                                          CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungInfobloecke), _
-                                         CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungAussen), _
                                          CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungInnen), _
+                                         CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungAussen), _
                                          CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungAussenabmessungen), _
                                          CType(p_Project, Projekt).getAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungKettenmass), _
                                          False, _

@@ -34,4 +34,32 @@ Public Class BemassungDruckTest
             l_Start.Dispose()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Auf der Druckseite nur Bemaßung innen gewählt (ModDruck.drucken, der PDF-Weg): die eine Seite bemaßt das
+    ''' Modulfeld innerhalb des Dachs (rechts am Feld), links neben dem Dach steht nichts. Solange ModDruck die Wahl
+    ''' außen und innen vertauscht weitergab, kam die Seite mit den Maßpfeilen außen.
+    ''' </summary>
+    <Fact>
+    Public Sub BemassungInnen_DruecktDieSeiteInnen()
+        Dim l_Anzahlen As Dictionary(Of Integer, Integer) = Galnelio.PrintEngine.dictAnzahlen
+        Dim l_Start As New Programmstart()
+        Dim l_Projekt As Projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "bm_in_" & Guid.NewGuid().ToString("N")))
+        Try
+            ModPVscout.g_projekt = l_Projekt
+            l_Projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungBemassungInnen, True)
+            ModuleDruck.starteProjektAusdruck(l_Projekt, False, True, False, False)
+            Dim l_Bild As PdfSharp.Pdf.PdfDictionary = CType(CType(PdfSharp.Pdf.IO.PdfReader.Open(Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(l_Projekt.ProjektdateiNameMitPfad) & "*").Single(), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import).Pages(0).Resources.Elements.GetDictionary("/XObject").Elements.Values.First(), PdfSharp.Pdf.Advanced.PdfReference).Value, PdfSharp.Pdf.PdfDictionary)
+            Dim l_Breite As Integer = l_Bild.Elements.GetInteger("/Width"), l_Roh As Byte() = l_Bild.Stream.UnfilteredValue
+            Dim dunkel = Function(x1 As Integer, y1 As Integer, x2 As Integer, y2 As Integer) Enumerable.Range(x1, x2 - x1).Any(Function(x) Enumerable.Range(y1, y2 - y1).Any(Function(y) l_Roh((y * l_Breite + x) * 3) < 128))
+            Assert.False(dunkel(410, 1020, 436, 1090))
+            Assert.True(dunkel(1290, 1020, 1320, 1090))
+        Finally
+            Galnelio.PrintEngine.setAnzahl(l_Anzahlen)
+            l_Start.Dispose()
+            For Each l_Datei In Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(l_Projekt.ProjektdateiNameMitPfad) & "*")
+                File.Delete(l_Datei)
+            Next
+        End Try
+    End Sub
 End Class
