@@ -43,6 +43,14 @@ Partial Public Class UserRoofComplete
 
     End Sub
 
+    'Abstand zwischen den Modulen: die Frage der Dachelemente an den Besitzer des Dachs weitergeben (Neigung und Modul dieses Dachs)
+    Private Sub RoofElemente1_AbstandZwischenDenPVModulenBerechnen(p_sender As Object, p_IstHochkant As Boolean, ByRef r_AbstandZwischenDenModulen As System.Drawing.Size, p_ManuellerAbstand As Single) Handles RoofElemente1.AbstandZwischenDenPVModulenBerechnen
+        Dim l_Horizontal_mm As Single = r_AbstandZwischenDenModulen.Width
+        Dim l_Vertikal_mm As Single = r_AbstandZwischenDenModulen.Height
+        RaiseEvent AbstandZwischenDenPVModulenBerechnen(p_sender, Me.DachNeigung_grad, l_Horizontal_mm, l_Vertikal_mm, p_IstHochkant, Me.PVModul)
+        r_AbstandZwischenDenModulen = New System.Drawing.Size(CInt(l_Horizontal_mm), CInt(l_Vertikal_mm))
+    End Sub
+
     'Wenn Module aktualisiert werden Spannweten prüfen
     Private Sub RoofElemente1_eventSpannWeitenPruefen(p_sender As Object, e As EventArgs) Handles RoofElemente1.eventSpannWeitenPruefen
 

@@ -186,6 +186,40 @@ Public Class RenvotroTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Renvotro Einlagig Trapez auf dem Pultdach der Seite als Blechdach mit Trapezblech, der Besitzer des Dachs gibt 20 mm
+    ''' Modulabstand: das Füllen legt die Module so (die Frage der Dachelemente erreichte ihn nicht), "Statik berechnen"
+    ''' findet ihre Nachbarn (der Abstand ging in m an die Felder, Renvotros war leer), die Stückliste führt Mittelklemmen.
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Trapez_listet_die_Mittelklemmen()
+        MitTabellen("Renvotro", Sub() Renvotro.Datenbank.ModDatenbank.GetDatabaseKlemmen().Clear(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(False, Sub(dialog)
+                                                                                       Dim offen As New Queue(Of Control)({dialog})
+                                                                                       Do While offen.Count > 0
+                                                                                           Dim c = offen.Dequeue()
+                                                                                           If TypeOf c Is Renvotro.GUI.UserGestellsystem Then CType(c, Renvotro.GUI.UserGestellsystem).comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ
+                                                                                           For Each k As Control In c.Controls : offen.Enqueue(k) : Next
+                                                                                       Loop
+                                                                                   End Sub,
+                Sub(hauptfenster, seite, dach)
+                    Assert.IsType(Of Renvotro.Gestellsystem.EinlagigTrapez)(dach.Gestellsystem)
+                    AddHandler seite.Roof1.AbstandZwischenDenPVModulenBerechnen, AddressOf Abstand20mm
+                    FuellenUndBerechnen(hauptfenster, seite)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    Assert.Contains("KMAMontageklammer", zeilen.Keys)
+                End Sub,
+                Sub(generator)
+                    generator.ComboDachkonstruktion.SelectedItem = Galnelio.Typ.Dachkonstruktion.BLECHDACH
+                    generator.ComboDachdeckung.SelectedItem = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH
+                    generator.checkTrapezeindeckung.Checked = True
+                End Sub))
+    End Sub
+
+    Private Shared Sub Abstand20mm(ByVal p_sender As Object, ByVal p_Dachneigung_grad As Integer, ByRef r_Horizontal_mm As Single, ByRef r_Vertikal_mm As Single, ByVal p_IstHochkant As Boolean, ByVal p_PVModul As Galnelio.Interface.Zeichnung.IPVModul)
+        r_Horizontal_mm = 20
+    End Sub
+
     ' Renvotro im Auswahlrahmen gewählt (wie ElmeniaTest für elmenia und Zenlalio): sein
     ' Bildschirm füllt die Schienenlisten aus Schienentyp.GetSchienentypen (die drei Typen unter den
     ' Datenbank-Schlüsseln, die der Typ nennt), baut das einlagige System, dessen Modulfelder legen die Schienen.

@@ -92,13 +92,14 @@ Partial Public Class UserDachZeichnung
         ' The frame system hands its module field over IGestellsystem.IModulfeld.
         modulfeldAusDachzeichnung = CType(CType(daten.Gestellsystem, Galnelio.Interface.Gestellsystem.IGestellsystem).IModulfeld, IModulFeld)
 
-        ' Spacings are read in mm and passed in metres, e.g. 20 mm becomes 0.02. The True pair
-        ' comes first, then the False pair, each as vertical then horizontal.
+        ' Spacings are read and passed in mm, as the fields compare them with the modules'
+        ' positions in mm. The True pair comes first, then the False pair, each as vertical then
+        ' horizontal.
         StatikModulfelder = modulfeldAusDachzeichnung.erzeugeZusammenGefassteModulFelder(RoofComplete.RoofElements.ListePVModule,
-                                                                       daten.BaseGestellsystem.getAbstandPVModuleVertikal_mm(True, TryCast(daten.Modul, Galnelio.Artikel.PVModul)) / 1000,
-                                                                       daten.BaseGestellsystem.getAbstandPVModuleHorizontal_mm(True, TryCast(daten.Modul, Galnelio.Artikel.PVModul)) / 1000,
-                                                                       daten.BaseGestellsystem.getAbstandPVModuleVertikal_mm(False, TryCast(daten.Modul, Galnelio.Artikel.PVModul)) / 1000,
-                                                                       daten.BaseGestellsystem.getAbstandPVModuleHorizontal_mm(False, TryCast(daten.Modul, Galnelio.Artikel.PVModul)) / 1000,
+                                                                       daten.BaseGestellsystem.getAbstandPVModuleVertikal_mm(True, TryCast(daten.Modul, Galnelio.Artikel.PVModul)),
+                                                                       daten.BaseGestellsystem.getAbstandPVModuleHorizontal_mm(True, TryCast(daten.Modul, Galnelio.Artikel.PVModul)),
+                                                                       daten.BaseGestellsystem.getAbstandPVModuleVertikal_mm(False, TryCast(daten.Modul, Galnelio.Artikel.PVModul)),
+                                                                       daten.BaseGestellsystem.getAbstandPVModuleHorizontal_mm(False, TryCast(daten.Modul, Galnelio.Artikel.PVModul)),
                                                                        RoofComplete, gestellsystemhoehe)
     End Sub
 

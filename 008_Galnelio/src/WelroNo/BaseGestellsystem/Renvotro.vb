@@ -233,7 +233,7 @@ Public Class Renvotro
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Overrides Function getAbstandPVModuleHorizontal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
-
+        Return m_AbstandPVModuleHorizontal_mm
     End Function
 
     ''' <summary>
@@ -244,7 +244,7 @@ Public Class Renvotro
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Overrides Function getAbstandPVModuleVertikal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
-
+        Return m_AbstandPVModuleVertikal_mm
     End Function
 
     Public Overrides Function getErrorTextKeyNeigung() As String
