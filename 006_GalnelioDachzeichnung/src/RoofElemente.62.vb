@@ -15,16 +15,16 @@ Partial Public Class RoofElemente
 
     Public Sub ShowEinteilung(ByVal sender As Object, ByVal e As EventArgs)
         parentRoof.ShowEinteilung = True
-        Me.Refresh()
+        Me.ZeichneDach(Nothing)
     End Sub
     Public Sub HideEinteilung(ByVal sender As Object, ByVal e As EventArgs)
         parentRoof.ShowEinteilung = False
-        Me.Refresh()
+        Me.ZeichneDach(Nothing)
     End Sub
     Private Sub EinteilungsItemAnzeigen(ByVal sender As Object, ByVal e As EventArgs)
         ' This toggles rather than sets, so repeated calls alternate the display.
         parentRoof.ShowEinteilung = Not parentRoof.ShowEinteilung
-        Me.Refresh()
+        Me.ZeichneDach(Nothing)
     End Sub
     Public Sub drawLineBetween2Points(ByRef r_Graphic As Graphics, ByVal p_p1 As PointF, ByVal p_p2 As PointF, ByVal p_color As Color)
         ' The pen width is fixed at 5 whatever the scale.
