@@ -46,6 +46,26 @@ Public Class ACAnschlussplanSeiteTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die Sicherungsart, die die Seite für die Hauptleitung eines neu angelegten Plans zeigt (ohne Wahl die erste der
+    ''' Auswahl), zeigt sie nach Speichern und Öffnen wieder (vorher schrieb der Plan eine leere Art, und die Seite zeigte
+    ''' danach die Schmelzsicherung).
+    ''' </summary>
+    <Fact>
+    Public Sub Gezeigte_Sicherungsart_der_Hauptleitung_nach_dem_Oeffnen()
+        VerkabelungTest.planeBisVerkabelung(False,
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
+                Dim gezeigt As Object = AuslegungStartenTest.finde(Of GUI.ACAnschlussplan.UserACAnschlussplan)(hauptfenster).comboSicherungArtHV.SelectedItem
+                Dim datei As String = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pvs")
+                Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                ModPVscout.g_projekt = New Projekt()
+                StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(datei, False))
+                ' die Art, nach der die Seite ihre Auswahl trifft (schreibeWerteAufGui)
+                Assert.Equal(gezeigt, ModPVscout.g_projekt.ACAnschlussplan.Hauptverteilung.UeberstromschutzTyp.ToString())
+            End Sub)
+    End Sub
+
     ''' <summary>Der kleinste Querschnitt ab Wechselrichter, der Spannungsfall und Belastbarkeit einhält, von Hand.</summary>
     <Fact>
     Public Sub Mindestquerschnitt_ab_Wechselrichter_von_Hand()

@@ -12,8 +12,12 @@ Namespace Galnelio.Typ
         Public Shared SCHMELZSICHERUNG As New Sicherungstyp("SICHERUNGSTYP_SCHMELZSICHERUNG")
         Public Shared SICHERUNGSAUTOMAT As New Sicherungstyp("SICHERUNGSTYP_SICHERUNGSAUTOMAT")
 
+        ''' <summary>
+        ''' Ein neuer Wert ist der erste der Auswahl (keine Sicherung): so zeigt die Seite des AC-Anschlussplans eine
+        ''' fehlende Art, und so schreibt ItemHauptleitung eine fehlende Art vor dem Zähler.
+        ''' </summary>
         Public Sub New()
-            MyBase.New()
+            MyBase.New("SICHERUNGSTYP_KEINESICHERUNG")
         End Sub
 
         Public Sub New(ByVal p_TextKey As String)
