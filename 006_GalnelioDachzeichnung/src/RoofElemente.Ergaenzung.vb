@@ -2459,8 +2459,6 @@ Partial Public Class RoofElemente
         Me.LeseSchattenEin(p_DatenDachzeichnung)
         Me.LeseAnschlussDosenEin(p_DatenDachzeichnung)
         Me.LeseKabelZwischenAnschlussDosenEin(p_DatenDachzeichnung)
-        ' Alle Elemente im Massstab der Zeichnung, wie nach dem Legen des Gestells (RoofScale(1)).
-        Me.setRoofScale(1)
         ' Das Dach ist eingelesen: UpdateRoof zeichnet es von nun an nach jeder Aenderung neu (solange die Sperre stand,
         ' blieb etwa ein verschobener Sparren an seinem alten Platz gezeichnet).
         Me.DachInitialisierenSema = False
@@ -2538,43 +2536,41 @@ Partial Public Class RoofElemente
     Public Property getSelectedRaceway As Controls.Kabel
 
     ''' <summary>
-    ''' Setzt den Zoom der Zeichnung und rechnet alle Elemente auf ihren Massstab um (GetFactor: Pixel je cm, wie Sparren,
-    ''' Lineal und das Gestellsystem sie legen).
+    ''' Setzt den Massstab der Zeichnung (Pixel je cm) und rechnet alle Elemente auf ihn um.
     ''' </summary>
     Public Sub SetScale(ByVal p_ScaleFactor As Single)
         m_ScaleFactor = p_ScaleFactor
-        Dim faktor As Single = Me.GetFactor()
         Dim x As Single = m_OffsetXTemp_cm
         Dim y As Single = m_OffsetYTemp_cm
         For Each modul As Controls.PVModul In Me.ListePVModule
             ' PVModul.scaleObject scales the position it finds: that is the module's place on the roof in mm
             ' (as LesePVModuleEin places a module), not its last place in the picture.
             modul.Location = modul.PositionInMM
-            ScaleModul(modul, faktor, faktor, x + Me.OffsetPixel / 2, y + Me.OffsetPixel / 2)
+            ScaleModul(modul, p_ScaleFactor, p_ScaleFactor, x + Me.OffsetPixel / 2, y + Me.OffsetPixel / 2)
         Next
         For Each objekt As Controls.Dachobjekt In Me.ListeStoerObjekte
-            ScaleDachobjekt(objekt, faktor, faktor, x, y)
+            ScaleDachobjekt(objekt, p_ScaleFactor, p_ScaleFactor, x, y)
         Next
         For Each schiene As Controls.Rail In Me.ListeSchienen
-            ScaleRail(schiene, faktor, faktor, x, y)
+            ScaleRail(schiene, p_ScaleFactor, p_ScaleFactor, x, y)
         Next
         For Each haken As Controls.RafterPoint In Me.RafterPoints
-            ScaleRafterPoint(haken, faktor, faktor, x, y)
+            ScaleRafterPoint(haken, p_ScaleFactor, p_ScaleFactor, x, y)
         Next
         For Each dk As Controls.Dachkonstruktion In Me.ListeDachkonstruktion
-            ScaleDachkonstruktion(dk, faktor, faktor, x, y)
+            ScaleDachkonstruktion(dk, p_ScaleFactor, p_ScaleFactor, x, y)
         Next
         For Each buegel As Controls.Buegel In Me.ListeBuegel
-            ScaleBuegel(buegel, faktor, faktor, x, y)
+            ScaleBuegel(buegel, p_ScaleFactor, p_ScaleFactor, x, y)
         Next
         For Each blech As Controls.Verblechung In Me.ListeVerblechungen
-            ScaleVerblechung(blech, faktor, faktor, x, y)
+            ScaleVerblechung(blech, p_ScaleFactor, p_ScaleFactor, x, y)
         Next
         For Each dose As Controls.AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
-            ScaleAnschlussDose(dose, faktor, faktor, x, y)
+            ScaleAnschlussDose(dose, p_ScaleFactor, p_ScaleFactor, x, y)
         Next
         For Each kabel As Controls.Kabel In Me.listeKabel
-            ScaleKabel(kabel, faktor, faktor, x, y)
+            ScaleKabel(kabel, p_ScaleFactor, p_ScaleFactor, x, y)
         Next
         Me.Invalidate()
     End Sub
