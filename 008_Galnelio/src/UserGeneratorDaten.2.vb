@@ -160,7 +160,8 @@ Partial Public Class UserGeneratorDaten
         Return Message.DESCGENERATORDATEN
     End Function
     Public Sub ReloadMe() Implements Galnelio.Controls.IReloadable.ReloadMe
-
+        ' Nach dem Öffnen eines Projekts (reloadMainFrame) zeigt die Seite das Dach des geöffneten Projekts, wie beim Betreten.
+        RaiseEvent generatorDatenHolen(Me, New schreibeWerte(AddressOf schreibeWerteAufGui))
     End Sub
 
 End Class

@@ -64,4 +64,34 @@ Public Class GeoeffnetesProjektTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' Ein Projekt über die Liste der zuletzt geöffneten (OpenProject, reloadMainFrame) geöffnet, während die Seite
+    ''' "Spitzenleistung" zeigt: sie zeigt das Dach des geöffneten Projekts (sie behielt die Werte des vorigen, und das
+    ''' Verlassen stellte die Rückfrage FrmDachzeichnungReset).
+    ''' </summary>
+    <Fact>
+    Public Sub Spitzenleistung_zeigt_das_geoeffnete_Dach()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Spitze_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Using l_Start As New Programmstart(), hauptfenster As New FrmMain()
+            ModPVscout.g_dlgMain = hauptfenster
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            hauptfenster.initialisieren()
+            hauptfenster.ShowUserCtrl("PVGenerator", False)
+            Dim seite = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+            seite.NumericUpDownDachlaenge.Value = 11
+            hauptfenster.ShowUserCtrl("FrmDach", False)
+            Dim l_Standort = ModPVscout.g_projekt.Standort
+            ModPVscout.g_projekt.Standort = Nothing
+            Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+            hauptfenster.ShowUserCtrl("PVGenerator", False)
+            seite.NumericUpDownDachlaenge.Value = 9
+            Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False)))
+            ModPVscout.g_projekt.Standort = l_Standort
+            hauptfenster.reloadMainFrame()
+            Assert.Equal(11D, seite.NumericUpDownDachlaenge.Value)
+        End Using
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class

@@ -236,6 +236,7 @@ Public Class SparrenabstandTest
                                                End Sub
                     l_Antwort.Start()
                     ModPVscout.OpenProject(l_Datei, False)
+                    ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
                     Assert.Equal(Galnelio.Typ.Dachkonstruktion.BETONDACH, ModPVscout.AktuelleDachzeichnung.Dachkonstruktion)
                     ModPVscout.g_projekt.Windlastzone = Galnelio.Standort.Typ.Windlastzone.WLZ_DE_1 ' die Lasten des Flachdachs nehmen die Zone des ungeschriebenen Standorts
                     hauptfenster.ShowUserCtrl("PVGenerator", False)
