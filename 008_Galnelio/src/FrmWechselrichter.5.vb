@@ -44,6 +44,7 @@ Partial Public Class FrmWechselrichter
         txtAusgangsstromMax.Text = DatenUmrechnung.ArrToStr(p_wr.IAusgangsstromMaximal)
         txtIMaximalAusgangsstrom_3_Wert.Text = DatenUmrechnung.ArrToStr(p_wr.Maximaler_Ausgangsstrom(2))
         txtPacNenn.Text = DatenUmrechnung.ArrToStr(p_wr.PacNenn)
+        TextBoxMaxACLeistung.Text = DatenUmrechnung.ArrToStr(p_wr.PacMax_VA)
         txtPnNennleistung3phasig.Text = DatenUmrechnung.ArrToStr(p_wr.Nennleistung(1))
         txtEigenverbrNacht.Text = DatenUmrechnung.ArrToStr(p_wr.PEigenverbrauchNacht)
 

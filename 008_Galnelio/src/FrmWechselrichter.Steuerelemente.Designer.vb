@@ -882,7 +882,7 @@ Partial Public Class FrmWechselrichter
             Me.txtWirkungsgradMax, Me.txtWirkungsgradMaxStern, Me.txtZusammenschaltbar, Me.txtZweiterMPPeingang, Me.cmbAnzahlPhasen, Me.cmbTechnologie}
         ' Die Seiten der Basis tragen, was ihre Routinen bedienen (wie im Speicher-Editor): die Übersicht ihre Liste mit
         ' Bearbeiten, Löschen, Kopieren; Import/Export und Kopieren ihre Listen; "Bearbeiten" die Maske, die schreibeWerte
-        ' (.5) füllt und getBenutzerWechslerichter/checkPflichteingaben lesen (die txt-Felder, beschriftet mit ihrem Namen),
+        ' (.5) füllt und getBenutzerWechslerichter/checkPflichteingaben lesen (die txt-Felder, beschriftet mit ihrem Namen, und tb_PacMax, die maximale AC-Leistung),
         ' mit Speichern. Neu und Bearbeiten der anderen Fassung (p_Overview) sind Bearbeiten der Übersicht. Die übrigen
         ' Steuerelemente (anderer Fassungen) bleiben verborgen.
         Me.buNeu.Visible = False
@@ -911,7 +911,7 @@ Partial Public Class FrmWechselrichter
         l_Steuerelemente = l_Vorn.Concat(l_Steuerelemente.Except(l_Vorn)).ToArray()
         Dim l_Platz As New System.Collections.Generic.Dictionary(Of System.Windows.Forms.Control, Integer)
         For Each l_Steuerelement As System.Windows.Forms.Control In l_Steuerelemente
-            If l_Steuerelement.Name.StartsWith("txt") AndAlso TypeOf l_Steuerelement Is Galnelio.Controls.TextBoxDescValueUnitLanguage Then
+            If (l_Steuerelement.Name.StartsWith("txt") OrElse l_Steuerelement Is Me.tb_PacMax) AndAlso TypeOf l_Steuerelement Is Galnelio.Controls.TextBoxDescValueUnitLanguage Then
                 l_Seiten(l_Steuerelement) = Me.pEdit
                 DirectCast(l_Steuerelement, Galnelio.Controls.TextBoxDescValueUnitLanguage).TextKeyDescription = l_Steuerelement.Name.Substring(3)
                 DirectCast(l_Steuerelement, Galnelio.Controls.TextBoxDescValueUnitLanguage).TextUnit = String.Empty

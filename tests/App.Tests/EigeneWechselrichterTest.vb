@@ -8,8 +8,8 @@ Imports Xunit
 ''' </summary>
 Public Class EigeneWechselrichterTest
 
-    ' Der Editor wie g_dlgMain_SetzeDatenbankenWechselrichter ihn anlegt, p_Anzahl Wechselrichter (Hersteller H15) gespeichert.
-    Private Shared Function speichere(ByVal p_Anzahl As Integer) As FrmWechselrichter
+    ' Der Editor wie g_dlgMain_SetzeDatenbankenWechselrichter ihn anlegt, p_Anzahl Wechselrichter (Hersteller H15, maximale AC-Leistung p_PacMax) gespeichert.
+    Private Shared Function speichere(ByVal p_Anzahl As Integer, Optional ByVal p_PacMax As String = "") As FrmWechselrichter
         Dim l_Frm As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
         Dim l_Ereignis As EventInfo = GetType(FrmWechselrichter).GetEvent("schreibeWRInBenutzerDatenbank")
         l_Ereignis.AddEventHandler(l_Frm, [Delegate].CreateDelegate(l_Ereignis.EventHandlerType, GetType(ModPVscout).GetMethod("schreibeBenutzerWRInDB", BindingFlags.NonPublic Or BindingFlags.Static)))
@@ -17,6 +17,7 @@ Public Class EigeneWechselrichterTest
         For i As Integer = 1 To p_Anzahl
             l_Frm.txtBezeichnung.Text = "WR-" & i
             l_Frm.txtHersteller.Text = "H15"
+            l_Frm.tb_PacMax.Text = p_PacMax
             For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {l_Frm.txtPacNenn, l_Frm.txtEingangsspannungMin, l_Frm.txtEingangsspannungMax, l_Frm.txtEingangsspannungMPPmin, l_Frm.txtAusgangsspannung, l_Frm.txtNennspannungMax, l_Frm.txtFrequenz, l_Frm.txtMaxWirkungsgrad, l_Frm.txtAnzahlMPPI, l_Frm.txtPdcMaximalMPP}
                 l_Feld.Text = "2"
             Next
@@ -51,6 +52,22 @@ Public Class EigeneWechselrichterTest
                 Dim l_Nummern As List(Of String) = ModPVscout.getBenuterWRDatabase().Select(Function(p_WR) p_WR.Artikelnummer).ToList()
                 Assert.Equal(3, l_Nummern.Count)
                 Assert.Equal(3, l_Nummern.Where(Function(p_Nr) p_Nr <> "").Distinct().Count())
+            End Sub)
+    End Sub
+
+    ' Die maximale AC-Leistung der Maske, nach der die Auslegung den Wechselrichter bemisst, bleibt über einen Neustart und kommt mit Bearbeiten zurück.
+    <Fact>
+    Public Sub MaximaleACLeistung_NachNeustartBearbeiten()
+        mitLeererBenutzerdatenbank(
+            Sub()
+                speichere(1, "10000").Dispose()
+                Assert.Equal(10000D, Assert.Single(ModPVscout.getBenuterWRDatabase()).PacMax_VA)
+                Using l_Frm As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
+                    l_Frm.Show()
+                    l_Frm.lvListeOverview.Items(0).Selected = True
+                    l_Frm.buEdit.PerformClick()
+                    Assert.Equal(10000D, l_Frm.tb_PacMax.getValueAsDecimal())
+                End Using
             End Sub)
     End Sub
 

@@ -143,6 +143,7 @@ Partial Public Class FrmWechselrichter
         ' the name field is also the inverter's type name, which schreibeWerte, existiertWR and the storage editor's list read
         WR.Bezeichnung = txtBezeichnung.Text
         WR.PacNenn = txtPacNenn.getValueAsDecimal()
+        WR.PacMax_VA = TextBoxMaxACLeistung.getValueAsDecimal()
         ' The remaining numeric fields are not checked above, so empty or non-positive entries go
         ' through unchanged as getValueAsDecimal returns them.
         WR.PDCMax = txtPdcMax.getValueAsDecimal()
