@@ -238,4 +238,27 @@ Public Class LandanexTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' Dasselbe Feld quer gefüllt: seine Einlegeschienen laufen wie hochkant waagrecht, also legt es seine Grundschienen
+    ''' auf dem Sparrendach wie hochkant auf die Sparren (es nahm die Regel der Klemmsysteme, nach der quer liegende Module
+    ''' keine Grundschienen längs der Sparren haben, und legte keine und keinen Haken); die Haken sitzen auf den Sparren,
+    ''' und die Stückliste zählt sie.
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Einlege_zweilagig_quer_legt_Grundschienen_und_Haken()
+        RenvotroTest.MitTabellen("LANDANEX", Sub() LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.LANDANEX)(False,
+                Sub(dialog) dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single().GestellsystemTypComboBox.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_EINLEGE_ZWEILAGIG,
+                Sub(hauptfenster, seite, dach)
+                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulQuerformatVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                    StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                    Dim elemente = seite.Roof1.RoofElemente1
+                    Assert.Contains(elemente.ListeSchienen, Function(s) s.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Unterschiene AndAlso s.IstVertikal)
+                    Dim haken = elemente.RafterPoints.FindAll(Function(p) p.Selected)
+                    Assert.NotEmpty(haken)
+                    Assert.All(haken, Sub(p) Assert.Contains(elemente.ListeDachkonstruktion, Function(d) d.IstVertikal AndAlso d.Left_cm <= p.Left_cm + 1 AndAlso p.Left_cm <= d.Right_cm + 1))
+                    Assert.Equal(haken.Count.ToString(), HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)("SM Klemmen").SubItems(4).Text)
+                End Sub))
+    End Sub
+
 End Class

@@ -65,10 +65,11 @@ Namespace LANDANEX.Modulfeld
             Me.fehlerhafteModuleAufVerlaengernPruefen()
         End Sub
 
-        ' Whether the ground rails run along the roof members, as the drawing gives it.
+        ' Whether the ground rails run along the roof members: the field's own rule (.5), on every rafter roof
+        ' whichever way the modules lie, as its insertion rails always run across the slope.
         Private Class CalculationHelper
             Public Shared Function isGrundschienenParalellZurDk(ByVal p_DatenZeichnung As PVscout.Dachzeichnung.DatenDachzeichnung, ByVal p_Hochkant As Boolean) As Boolean
-                Return p_DatenZeichnung.GrundschienenParallelZurDk(p_Hochkant)
+                Return GrundschieneParallelDachkonstruktion(p_DatenZeichnung, p_Hochkant)
             End Function
         End Class
 
