@@ -252,7 +252,7 @@ Partial Public Class RoofElemente
     ''' </summary>
     Friend Sub InitRoof(ByVal pts() As PointF, Optional ByVal setrafter As Boolean = True, Optional eingelesen As Boolean = False)
         'Zoom und Offset reset
-        Me.m_ScaleFactor = 1.0F
+        Me.m_ScaleFactor = parentRoof.ZoomPassend
         Me.m_zoomCounts = 0
         ' -1 is the value the copied obstruction ID gets on every roof init.
         Me.m_copiedStoerobjektId = -1

@@ -67,7 +67,7 @@ Partial Public Class RoofElemente
             ' Objects that do not fit are never shown, but they are removed from the data only
             ' when p_deleteWennEsNichtPasst is set. With the check off, every object reaches the
             ' size test.
-            If p_checkPasstAufsDach = False OrElse PasstAufsDach(ControlDachobjekt.GetRealRegion(0, 0), getDachRegion()) Then
+            If p_checkPasstAufsDach = False OrElse PasstAufsDach(ControlDachobjekt.GetRealRegion(0, 0), ScaleRegion(getDachRegion())) Then
                 If ControlDachobjekt.GetGraphicsPath_mm(0, 0, 0).GetBounds().Width > 0 AndAlso ControlDachobjekt.GetGraphicsPath_mm(0, 0, 0).GetBounds().Height > 0 Then
                     ControlDachobjekt.BringToFront()
                     m_ListeStoerObjekte.Add(ControlDachobjekt)

@@ -121,7 +121,7 @@ Partial Public Class RoofElemente
         ' count from 0 again.
         Me.m_ScaleFactor = 1.0F 'Minimale Zoom stufe 1:1
         Me.m_zoomCounts = 0
-        SetScale(1.0F)
+        SetScale(parentRoof.ZoomPassend)
     End Sub
 
     Private Sub zoomFit_ContextMenueClick(ByVal sender As Object, ByVal e As EventArgs)

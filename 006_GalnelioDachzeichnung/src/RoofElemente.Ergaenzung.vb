@@ -1026,9 +1026,9 @@ Partial Public Class RoofElemente
         Return skaliert
     End Function
 
-    ''' <summary>Laenge in cm in Pixel der aktuellen Skalierung, hoechstens so gross wie der verfuegbare Platz.</summary>
+    ''' <summary>Laenge in cm in Pixel der aktuellen Skalierung; der Rahmen rollt ueber eine groessere Zeichenflaeche.</summary>
     Public Function ScaleToPixel(ByVal p_Laenge_cm As Single, ByVal p_Verfuegbar_px As Integer) As Single
-        Return System.Math.Min(p_Laenge_cm * Me.ScaleFactor, p_Verfuegbar_px)
+        Return p_Laenge_cm * Me.ScaleFactor
     End Function
 
     ''' <summary>Nach einer Aenderung am Dach: Schatten von Objekten, die es nicht mehr gibt, entfallen.</summary>
@@ -2437,9 +2437,10 @@ Partial Public Class RoofElemente
             For Each eckpunkt As Data.RoofPoint In p_DatenDachzeichnung.ListeDachEckpunkte
                 punkte_cm.Add(New PointF(eckpunkt.DirektePosition_mm.X / 10.0F, (hoechstesY_mm - eckpunkt.DirektePosition_mm.Y) / 10.0F))
             Next
+            ' Die Groesse zuerst: InitRoof beginnt im Zoom, in dem das Dach in den Rahmen passt.
+            parentRoof.SizeInCM = New Size(CInt(punkte_cm.Max(Function(p) p.X)), CInt(punkte_cm.Max(Function(p) p.Y)))
             Me.InitRoof(punkte_cm.ToArray(), True, True)
             Me.Origin_cm = New PointF(0, hoechstesY_mm / 10.0F)
-            parentRoof.SizeInCM = New Size(roof_width_cm, roof_height_cm)
         End If
 
         Me.LeseDachkonstruktionEin(p_DatenDachzeichnung)
@@ -2540,6 +2541,8 @@ Partial Public Class RoofElemente
     ''' </summary>
     Public Sub SetScale(ByVal p_ScaleFactor As Single)
         m_ScaleFactor = p_ScaleFactor
+        ' Die Zeichenflaeche hat die Groesse des Dachs im neuen Massstab (wie SetRoof sie setzt).
+        Me.Size = New Size(CInt(ScaleToPixel(roof_width_cm + m_RoofpointSize_cm / 2, 0)), CInt(ScaleToPixel(roof_height_cm + m_RoofpointSize_cm / 2, 0)))
         Dim x As Single = m_OffsetXTemp_cm
         Dim y As Single = m_OffsetYTemp_cm
         For Each modul As Controls.PVModul In Me.ListePVModule

@@ -243,7 +243,7 @@ Partial Public Class RoofElemente
     Private m_RoofBottom_mm As Single
     Private m_RoofWidth_cm As Integer
     Private m_RoofHeight_cm As Integer
-    Private m_ScaleFactor As Single
+    Private m_ScaleFactor As Single = 1.0F
     Public ByScale As Boolean
     Private ByShift As Boolean
 

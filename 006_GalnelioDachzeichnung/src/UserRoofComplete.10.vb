@@ -110,9 +110,9 @@ Partial Public Class UserRoofComplete
     Public Sub zoomFit()
         RaiseEvent WaitingStatusChanged(True)
         If Me.ScaleFactor <> 0.0F Then
-            ' The factor is the reciprocal of the current scaling. For example, a Skalierung of
-            ' 2.0 passes 0.5 and a Skalierung of 0.5 passes 2.0.
-            zoomen(1.0F / RoofElemente1.ScaleFactor)
+            ' The factor brings the zoom back to the roof's fit into the frame. For example, a fit
+            ' of 0.8 at a zoom of 1.0 passes 0.8.
+            zoomen(Me.ZoomPassend / RoofElemente1.ScaleFactor)
         End If
         RaiseEvent WaitingStatusChanged(False)
     End Sub

@@ -389,11 +389,19 @@ Partial Public Class UserRoofComplete
 
 
     ''' <summary>
-    ''' Read-only here. It only changes through UpdateFactor, which the two size setters call.
+    ''' Held at 1: the drawing has one scale, the zoom (RoofElemente1.ScaleFactor). The roof's fit into the frame,
+    ''' in cm per pixel as UpdateFactor reckons it (m_ScaleFactor), goes into the zoom.
     ''' </summary>
     Public ReadOnly Property ScaleFactor() As Single
         Get
-            Return Me.m_ScaleFactor
+            Return 1.0F
+        End Get
+    End Property
+
+    ''' <summary>Der Zoom (Pixel je cm), in dem das Dach in den Rahmen passt; 1, solange keine Groesse gesetzt ist.</summary>
+    Friend ReadOnly Property ZoomPassend() As Single
+        Get
+            Return If(Me.m_ScaleFactor > 0, 1.0F / Me.m_ScaleFactor, 1.0F)
         End Get
     End Property
 

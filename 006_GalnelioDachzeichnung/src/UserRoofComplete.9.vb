@@ -107,7 +107,7 @@ Partial Public Class UserRoofComplete
     ''' Rescales the drawing to the new size and repaints it at once, so it never shows a frame
     ''' drawn at the old scale.
     ''' </summary>
-    Private Sub Roof_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Roof_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         ' A height of zero or less, as when the form is minimized, has nothing to scale to, so
         ' the factor is left unchanged.
         If Me.Height <= 0 Then
@@ -124,6 +124,8 @@ Partial Public Class UserRoofComplete
             Me.RoofElemente1.Enabled = False
         End If
 
+        ' The frame fills the control beside the rulers (50 pixels left and below, DrawCoordinate).
+        Me.RoofFrame.Size = Me.ClientSize - New Size(50, 50)
         Me.UpdateFactor(True)
         Me.RoofElemente1.Refresh()
 

@@ -579,7 +579,7 @@ Partial Public Class UserRoofComplete
         If gefunden.Length > 0 Then gefunden(0).Focus()
     End Sub
 
-    ''' <summary>Massstab 1:1 und Ansicht an den Anfang gerollt.</summary>
+    ''' <summary>Massstab der Seite (das Dach passt in den Rahmen) und Ansicht an den Anfang gerollt.</summary>
     Public Sub ResetAnsichtAuf0()
         Me.RoofElemente1.RoofZoomBack()
         Me.RoofFrame.AutoScrollPosition = Point.Empty

@@ -216,6 +216,7 @@ Public Class VerschattungTest
                 dach.AddModulAb(dach.Origin_cm.X, dach.Origin_cm.Y, 5, 2, True, -1, False)
 
                 GetType(FrmMain).GetMethod("calcVerschattungJahresschatten", c_Privat).Invoke(hauptfenster, New Object() {Nothing, EventArgs.Empty})
+                seite.Roof1.zoomen(1.0F / seite.Roof1.RoofElemente1.ScaleFactor)
 
                 Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
                 Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
@@ -280,6 +281,7 @@ Public Class VerschattungTest
         VerschattungTest.MitKaminDach(
             Sub(hauptfenster, seite)
                 Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
+                Dim seitenZoom As Single = seite.Roof1.RoofElemente1.ScaleFactor
                 menue.menuItemZoomPlus.PerformClick()
                 menue.menuItemZoomPlus.PerformClick()
                 menue.menuItemJahresschatten.PerformClick()
@@ -298,7 +300,7 @@ Public Class VerschattungTest
                         Next
                     Next
                 End Using
-                Assert.Equal(1.5625F, elemente.ScaleFactor, 3)
+                Assert.Equal(1.5625F * seitenZoom, elemente.ScaleFactor, 3)
                 Assert.Equal(farben.Count, gemalt.Count)
             End Sub, True)
     End Sub

@@ -34,13 +34,14 @@ Public Class ZoomTest
                 dach.Neuzeichnen()
                 Dim letztes As Galnelio.Dachzeichnung.Controls.PVModul = dach.ListePVModule.OrderBy(Function(m) m.Right + m.Bottom).Last()
                 Dim rechtsVorher As Integer = letztes.Right
+                Dim seitenZoom As Single = dach.ScaleFactor
 
                 seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single().menuItemZoomMinus.PerformClick()
-                Assert.Equal(0.8F, dach.ScaleFactor, 3)
+                Assert.Equal(0.8F * seitenZoom, dach.ScaleFactor, 3)
                 Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
                 Dim bild As Bitmap = DirectCast(dach.Zeichenebene.Image, Bitmap)
                 ' das Modul in seiner neuen Mitte, rechts daneben (wo es vorher lag) kein Modul mehr
-                Assert.True(letztes.Right < rechtsVorher - 50)
+                Assert.True(letztes.Right < rechtsVorher - 50 * seitenZoom)
                 Assert.Equal(Color.DarkBlue.ToArgb(), bild.GetPixel(letztes.Left + letztes.Width \ 2 + versatz.X, letztes.Top + letztes.Height \ 2 + versatz.Y).ToArgb())
                 Assert.NotEqual(Color.DarkBlue.ToArgb(), bild.GetPixel(letztes.Right + 20 + versatz.X, letztes.Top + letztes.Height \ 2 + versatz.Y).ToArgb())
             End Using
@@ -65,11 +66,12 @@ Public Class ZoomTest
                 hauptfenster.ShowUserCtrl("FrmDach", False)
                 Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
                 Dim leiste = seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
+                Dim seitenZoom As Single = seite.Roof1.RoofElemente1.ScaleFactor
                 leiste.menuItemZoomMinus.PerformClick()
-                Assert.Equal(0.8F, seite.Roof1.RoofElemente1.ScaleFactor, 3)
+                Assert.Equal(0.8F * seitenZoom, seite.Roof1.RoofElemente1.ScaleFactor, 3)
 
                 leiste.menuItemAnsichtSeite.PerformClick()
-                Assert.Equal(1.0F, seite.Roof1.RoofElemente1.ScaleFactor, 3)
+                Assert.Equal(seitenZoom, seite.Roof1.RoofElemente1.ScaleFactor, 3)
             End Using
         End Using
     End Sub
