@@ -57,9 +57,9 @@ Partial Public Class RoofElemente
                         ' added, but the undo step below is still raised. The module type is
                         ' taken from the first selected module.
                         If zeilenanzahl * spaltenanzahl = m_listSelektiertePVModuleDieKopiertWerdenSollen.Count Then
-                            ' Integer division by skalierungsgrad turns the mouse position on
-                            ' the roof into unscaled roof coordinates.
-                            AddModulAb(m_MousePositionOnRoof.X \ ScaleFactor, m_MousePositionOnRoof.Y \ ScaleFactor, spaltenanzahl, zeilenanzahl, m_listSelektiertePVModuleDieKopiertWerdenSollen(0).Modultyp, -1.0F, False)
+                            ' Division by the zoom turns the mouse position on the roof into
+                            ' unscaled roof coordinates.
+                            AddModulAb(m_MousePositionOnRoof.X / ScaleFactor, m_MousePositionOnRoof.Y / ScaleFactor, spaltenanzahl, zeilenanzahl, m_listSelektiertePVModuleDieKopiertWerdenSollen(0).Modultyp, -1.0F, False)
                         End If
 
                         RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, ArbeitsSchritte.MODUL_PLATZIEREN, event_dach)

@@ -286,7 +286,7 @@ Public Class DachzeichnungTest
                 ' die Zeichenebene zeigt das Feld (Modulfarbe des Dachs, wie DachzeichnungTest)
                 Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
                 Dim bild As Bitmap = DirectCast(seite.Roof1.RoofElemente1.Zeichenebene.Image, Bitmap)
-                Assert.Equal(Color.DarkBlue.ToArgb(), bild.GetPixel(gelegt(0).Left + versatz.X + 56, gelegt(0).Top + versatz.Y + 86).ToArgb())
+                Assert.Equal(Color.DarkBlue.ToArgb(), bild.GetPixel(gelegt(0).Left + versatz.X + gelegt(0).Width \ 2, gelegt(0).Top + versatz.Y + gelegt(0).Height \ 2).ToArgb())
             End Using
           Finally
             gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
