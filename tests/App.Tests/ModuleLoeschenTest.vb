@@ -37,7 +37,7 @@ Public Class ModuleLoeschenTest
 
                 dach.Neuzeichnen()
                 Dim geloescht As Galnelio.Dachzeichnung.Controls.PVModul = dach.ListePVModule(0)
-                Dim stelle As New Point(geloescht.Left + seite.Roof1.RoofFrame.AutoScrollPosition.X + 56, geloescht.Top + seite.Roof1.RoofFrame.AutoScrollPosition.Y + 86)
+                Dim stelle As New Point(geloescht.Left + seite.Roof1.RoofFrame.AutoScrollPosition.X + geloescht.Width \ 2, geloescht.Top + seite.Roof1.RoofFrame.AutoScrollPosition.Y + geloescht.Height \ 2)
                 Assert.Equal(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(stelle.X, stelle.Y).ToArgb())
 
                 geloescht.Selected = True
