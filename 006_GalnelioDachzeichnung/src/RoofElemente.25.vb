@@ -274,7 +274,8 @@ Partial Public Class RoofElemente
     End Sub
 
     Private Sub AddRoofpointItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        AddRoofPoint(CType(m_MousePosition, PointF), -1)
+        ' Die Ecken sind in cm, die Maus in Pixeln der Zeichnung im Zoom.
+        AddRoofPoint(New PointF(CInt(PixelToMM(m_MousePosition.X, Me.DrawingOffset.X) / 10), CInt(PixelToMM(m_MousePosition.Y, Me.DrawingOffset.Y) / 10)), -1)
         RaiseDachelementChangedEvent(True)
     End Sub
 

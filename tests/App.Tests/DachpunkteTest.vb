@@ -1,10 +1,10 @@
-Imports System.Drawing
+﻿Imports System.Drawing
 Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
 ''' Die Eckpunkte des Dachumrisses in der Gestellsystemansicht der Seite "Dachmaße" (Pultdach 12 m x 8 m der Seite
-''' "Spitzenleistung", Eckpunkte in cm (0,800) (0,0) (1200,0) (1200,800), 1 Pixel je cm).
+''' "Spitzenleistung", Eckpunkte in cm (0,800) (0,0) (1200,0) (1200,800), gezeichnet im Zoom der Seite).
 ''' </summary>
 Public Class DachpunkteTest
 
@@ -37,6 +37,11 @@ Public Class DachpunkteTest
         End Using
     End Sub
 
+    ''' <summary>Die Pixel einer Länge in cm im Zoom der Zeichnung.</summary>
+    Private Shared Function Px(ByVal p_Zeichnung As Galnelio.Dachzeichnung.RoofElemente, ByVal p_cm As Single) As Integer
+        Return CInt(p_cm * p_Zeichnung.ScaleFactor)
+    End Function
+
     ''' <summary>Ein Klick mit der linken Taste auf die Zeichnung (Pixel), wie die Zeichenebene ihn weitergibt.</summary>
     Private Shared Sub Klick(ByVal p_Zeichnung As Galnelio.Dachzeichnung.RoofElemente, ByVal p_X As Integer, ByVal p_Y As Integer)
         p_Zeichnung.RoofElemente_MouseMove(p_Zeichnung, New MouseEventArgs(MouseButtons.None, 0, p_X, p_Y, 0))
@@ -59,7 +64,7 @@ Public Class DachpunkteTest
     Public Sub Eckpunkt_ist_gezeichnet_und_zeigt_beim_Klick_seine_Lage()
         InDerGestellsystemansicht(
             Sub(hauptfenster, zeichnung)
-                Assert.True(IstPunkt(zeichnung, 1, 799))
+                Assert.True(IstPunkt(zeichnung, 1, Px(zeichnung, 800) - 1))
 
                 Klick(zeichnung, 2, 2)
 
@@ -86,7 +91,7 @@ Public Class DachpunkteTest
 
                 Assert.Equal(New PointF(100, 100), zeichnung.Dacheckpunkte_cm(1))
                 Assert.Equal(New Point(1000, 1000), zeichnung.RoofpointsControls(1).positionInMM)
-                Assert.Equal(Color.Red.ToArgb(), DirectCast(zeichnung.Zeichenebene.Image, Bitmap).GetPixel(100, 100).ToArgb())
+                Assert.Equal(Color.Red.ToArgb(), DirectCast(zeichnung.Zeichenebene.Image, Bitmap).GetPixel(Px(zeichnung, 100), Px(zeichnung, 100)).ToArgb())
                 Dim daten As Galnelio.Dachzeichnung.Data.Dachzeichnung = zeichnung.toDatenDachzeichnung(New Galnelio.Dachzeichnung.Data.Dachzeichnung(), False, False)
                 Assert.Contains(daten.ListeDachEckpunkte, Function(p) p.DirektePosition_mm = New PointF(1000, 7000))
             End Sub)
@@ -102,17 +107,17 @@ Public Class DachpunkteTest
             Sub(hauptfenster, zeichnung)
                 Dim menue As Func(Of String, Reflection.MethodInfo) = Function(n) GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Klick(zeichnung, 2, 2)
-                zeichnung.RoofElemente_MouseMove(zeichnung, New MouseEventArgs(MouseButtons.None, 0, 400, 300, 0))
+                zeichnung.RoofElemente_MouseMove(zeichnung, New MouseEventArgs(MouseButtons.None, 0, Px(zeichnung, 400), Px(zeichnung, 300), 0))
                 menue("AddRoofpointItem_Click").Invoke(zeichnung, New Object() {Nothing, EventArgs.Empty})
 
                 Assert.Equal(5, zeichnung.RoofpointsControls.Count)
-                Assert.True(IstPunkt(zeichnung, 400, 300))
+                Assert.True(IstPunkt(zeichnung, Px(zeichnung, 400), Px(zeichnung, 300)))
 
-                Klick(zeichnung, 400, 300)
+                Klick(zeichnung, Px(zeichnung, 400), Px(zeichnung, 300))
                 menue("DeleteRoofpointItem_Click").Invoke(zeichnung, New Object() {Nothing, EventArgs.Empty})
 
                 Assert.Equal(4, zeichnung.RoofpointsControls.Count)
-                Assert.False(IstPunkt(zeichnung, 400, 300))
+                Assert.False(IstPunkt(zeichnung, Px(zeichnung, 400), Px(zeichnung, 300)))
             End Sub)
     End Sub
 
@@ -126,11 +131,13 @@ Public Class DachpunkteTest
             Sub(hauptfenster, zeichnung)
                 zeichnung.RoofElemente_MouseMove(zeichnung, New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0))
                 zeichnung.RoofElemente_MouseDown(zeichnung, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
-                zeichnung.RoofElemente_MouseMove(zeichnung, New MouseEventArgs(MouseButtons.Left, 0, 102, 52, 0))
-                zeichnung.RoofElemente_MouseUp(zeichnung, New MouseEventArgs(MouseButtons.Left, 1, 102, 52, 0))
+                zeichnung.RoofElemente_MouseMove(zeichnung, New MouseEventArgs(MouseButtons.Left, 0, 2 + Px(zeichnung, 100), 2 + Px(zeichnung, 50), 0))
+                zeichnung.RoofElemente_MouseUp(zeichnung, New MouseEventArgs(MouseButtons.Left, 1, 2 + Px(zeichnung, 100), 2 + Px(zeichnung, 50), 0))
 
-                Assert.Equal(New PointF(100, 50), zeichnung.Dacheckpunkte_cm(1))
-                Assert.True(IstPunkt(zeichnung, 100, 50))
+                ' auf ein Pixel genau
+                Assert.InRange(zeichnung.Dacheckpunkte_cm(1).X, 100 - 1 / zeichnung.ScaleFactor, 100 + 1 / zeichnung.ScaleFactor)
+                Assert.InRange(zeichnung.Dacheckpunkte_cm(1).Y, 50 - 1 / zeichnung.ScaleFactor, 50 + 1 / zeichnung.ScaleFactor)
+                Assert.True(IstPunkt(zeichnung, Px(zeichnung, 100), Px(zeichnung, 50)))
             End Sub)
     End Sub
 
