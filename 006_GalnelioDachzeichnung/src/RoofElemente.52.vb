@@ -269,33 +269,33 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
                     ' only touches the span is skipped. Example: p_refKanteLinks_cm 100,
                     ' tolerance 30. Left 125 gives 25 and qualifies; Left 131 gives 31 and
                     ' does not.
-                    If Math.Abs(__tmpPV.Left - p_refKanteLinks_cm) <= p_toleranz_cm AndAlso
-                       __tmpPV.Bottom > p_refKanteOben_cm AndAlso
-                       __tmpPV.Top < p_refKanteUnten_cm AndAlso
+                    If Math.Abs(__tmpPV.Left_cm - p_refKanteLinks_cm) <= p_toleranz_cm AndAlso
+                       __tmpPV.Bottom_cm > p_refKanteOben_cm AndAlso
+                       __tmpPV.Top_cm < p_refKanteUnten_cm AndAlso
                        getPVModulLautRichtungVonReferenzModul(p_richtung, __tmpPV, r_ListePVModule) Is Nothing Then
                         l_ListePVModuleAussenkanten.Add(__tmpPV)
                     End If
 
                 Case Richtung.RECHTS
-                    If Math.Abs(__tmpPV.Right - p_refKanteRechts_cm) <= p_toleranz_cm AndAlso
-                       __tmpPV.Bottom > p_refKanteOben_cm AndAlso
-                       __tmpPV.Top < p_refKanteUnten_cm AndAlso
+                    If Math.Abs(__tmpPV.Right_cm - p_refKanteRechts_cm) <= p_toleranz_cm AndAlso
+                       __tmpPV.Bottom_cm > p_refKanteOben_cm AndAlso
+                       __tmpPV.Top_cm < p_refKanteUnten_cm AndAlso
                        getPVModulLautRichtungVonReferenzModul(p_richtung, __tmpPV, r_ListePVModule) Is Nothing Then
                         l_ListePVModuleAussenkanten.Add(__tmpPV)
                     End If
 
                 Case Richtung.OBEN
-                    If Math.Abs(__tmpPV.Top - p_refKanteOben_cm) <= p_toleranz_cm AndAlso
-                       __tmpPV.Right > p_refKanteLinks_cm AndAlso
-                       __tmpPV.Left < p_refKanteRechts_cm AndAlso
+                    If Math.Abs(__tmpPV.Top_cm - p_refKanteOben_cm) <= p_toleranz_cm AndAlso
+                       __tmpPV.Right_cm > p_refKanteLinks_cm AndAlso
+                       __tmpPV.Left_cm < p_refKanteRechts_cm AndAlso
                        getPVModulLautRichtungVonReferenzModul(p_richtung, __tmpPV, r_ListePVModule) Is Nothing Then
                         l_ListePVModuleAussenkanten.Add(__tmpPV)
                     End If
 
                 Case Richtung.UNTEN
-                    If Math.Abs(__tmpPV.Bottom - p_refKanteUnten_cm) <= p_toleranz_cm AndAlso
-                       __tmpPV.Right > p_refKanteLinks_cm AndAlso
-                       __tmpPV.Left < p_refKanteRechts_cm AndAlso
+                    If Math.Abs(__tmpPV.Bottom_cm - p_refKanteUnten_cm) <= p_toleranz_cm AndAlso
+                       __tmpPV.Right_cm > p_refKanteLinks_cm AndAlso
+                       __tmpPV.Left_cm < p_refKanteRechts_cm AndAlso
                        getPVModulLautRichtungVonReferenzModul(p_richtung, __tmpPV, r_ListePVModule) Is Nothing Then
                         l_ListePVModuleAussenkanten.Add(__tmpPV)
                     End If
