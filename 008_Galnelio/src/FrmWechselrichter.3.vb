@@ -80,6 +80,8 @@ Partial Public Class FrmWechselrichter
         cbAnzahlBelegung.Items.Clear()
         cbMPPTracker.Items.Clear()
         cbMPPTracker.Items.Clear()
+        combo_minEingangsquerschnitt.Items.Clear()
+        combo_maxEingangsquerschnitt.Items.Clear()
 
         Dim tracker As Decimal
         For Each tracker In Me.m_arrQuerschnitte
@@ -87,6 +89,9 @@ Partial Public Class FrmWechselrichter
             cbAnzahlBelegung.Items.Add(tracker)
             cbMPPTracker.Items.Add(tracker)
             cbLaender.Items.Add(tracker)
+            ' die DC-Eingangsquerschnitte der Maske (ohne Vorwahl), die getBenutzerWechslerichter liest
+            combo_minEingangsquerschnitt.Items.Add(tracker)
+            combo_maxEingangsquerschnitt.Items.Add(tracker)
         Next
 
         ' The default is the second-to-last entry: with 5 cross-sections the upper bound is 4, so

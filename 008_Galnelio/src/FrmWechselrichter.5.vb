@@ -45,6 +45,11 @@ Partial Public Class FrmWechselrichter
         txtIMaximalAusgangsstrom_3_Wert.Text = DatenUmrechnung.ArrToStr(p_wr.Maximaler_Ausgangsstrom(2))
         txtPacNenn.Text = DatenUmrechnung.ArrToStr(p_wr.PacNenn)
         TextBoxMaxACLeistung.Text = DatenUmrechnung.ArrToStr(p_wr.PacMax_VA)
+        TextBoxNennDCLeistung.Text = DatenUmrechnung.ArrToStr(p_wr.PdcNenn_W)
+        ' Einspeisephasen und DC-Eingangsquerschnitte: der gleiche Eintrag der Listen, ohne ihn keiner.
+        cmbAnzahlPhasen.SelectedIndex = cmbAnzahlPhasen.Items.IndexOf(p_wr.AnzahlPhasen)
+        combo_minEingangsquerschnitt.SelectedIndex = combo_minEingangsquerschnitt.Items.IndexOf(p_wr.minEingangsquerschnitt_qmm)
+        combo_maxEingangsquerschnitt.SelectedIndex = combo_maxEingangsquerschnitt.Items.IndexOf(p_wr.maxEingangsquerschnitt_qmm)
         txtPnNennleistung3phasig.Text = DatenUmrechnung.ArrToStr(p_wr.Nennleistung(1))
         txtEigenverbrNacht.Text = DatenUmrechnung.ArrToStr(p_wr.PEigenverbrauchNacht)
 

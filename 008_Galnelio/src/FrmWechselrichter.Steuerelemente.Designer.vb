@@ -882,13 +882,16 @@ Partial Public Class FrmWechselrichter
             Me.txtWirkungsgradMax, Me.txtWirkungsgradMaxStern, Me.txtZusammenschaltbar, Me.txtZweiterMPPeingang, Me.cmbAnzahlPhasen, Me.cmbTechnologie}
         ' Die Seiten der Basis tragen, was ihre Routinen bedienen (wie im Speicher-Editor): die Übersicht ihre Liste mit
         ' Bearbeiten, Löschen, Kopieren; Import/Export und Kopieren ihre Listen; "Bearbeiten" die Maske, die schreibeWerte
-        ' (.5) füllt und getBenutzerWechslerichter/checkPflichteingaben lesen (die txt-Felder, beschriftet mit ihrem Namen, und tb_PacMax, die maximale AC-Leistung),
+        ' (.5) füllt und getBenutzerWechslerichter/checkPflichteingaben lesen (die txt-Felder, beschriftet mit ihrem Namen, tb_PacMax und tb_PdcNenn, die maximale
+        ' AC- und die DC-Nennleistung, und die Auswahllisten der Einspeisephasen und der DC-Eingangsquerschnitte hinter ihrer Beschriftung),
         ' mit Speichern. Neu und Bearbeiten der anderen Fassung (p_Overview) sind Bearbeiten der Übersicht. Die übrigen
         ' Steuerelemente (anderer Fassungen) bleiben verborgen.
         Me.buNeu.Visible = False
         Me.buBearbeiten.Visible = False
         Me.buNeu = Me.buEdit
         Me.buBearbeiten = Me.buEdit
+        ' Die Phasenliste, die fillcomboboxen füllt (1 bis 3), ist die Einspeisephasen-Auswahl, die getBenutzerWechslerichter liest.
+        Me.cbPhasen = Me.cmbAnzahlPhasen
         For Each feld As Object() In New Object()() {
             New Object() {Me.buEdit, "Bearbeiten"}, New Object() {Me.buLoeschen, "Loeschen"}, New Object() {Me.buCopy, "Kopieren"},
             New Object() {Me.buSave, "Speichern"}, New Object() {Me.buReset, "Zuruecksetzen"}, New Object() {Me.budefault, "Standard"},
@@ -898,6 +901,9 @@ Partial Public Class FrmWechselrichter
         Next
         Me.chkTransformator.TextKey = "Transformator"
         Me.rbEigenverbrNachtAusschalten_ja.TextKey = "Eigenverbrauch nachts aus"
+        Me.labEinspeisePhasen.TextKey = "EinspeisePhasen"
+        Me.lab_minEingangsquerschnitt.TextKey = "minEingangsquerschnitt"
+        Me.lab_maxEingangsquerschnitt.TextKey = "maxEingangsquerschnitt"
         Dim l_Seiten As New System.Collections.Generic.Dictionary(Of System.Windows.Forms.Control, System.Windows.Forms.Control) From {
             {Me.lvListeOverview, Me.pOverview}, {Me.buEdit, Me.pOverview}, {Me.buLoeschen, Me.pOverview}, {Me.buCopy, Me.pOverview},
             {Me.lvListeImportExport, Me.pImportExport}, {Me.buImport, Me.pImportExport}, {Me.buExport, Me.pImportExport},
@@ -908,10 +914,14 @@ Partial Public Class FrmWechselrichter
         Dim l_Vorn As System.Windows.Forms.Control() = {Me.buSave, Me.buReset, Me.budefault, Me.buLaenderfreigabe, Me.txtHersteller, Me.txtBezeichnung, Me.txtPacNenn,
             Me.txtEingangsspannungMin, Me.txtEingangsspannungMax, Me.txtEingangsspannungMPPmin, Me.txtAusgangsspannung, Me.txtNennspannungMax,
             Me.txtFrequenz, Me.txtMaxWirkungsgrad, Me.txtAnzahlMPPI, Me.txtPdcMaximalMPP}
-        l_Steuerelemente = l_Vorn.Concat(l_Steuerelemente.Except(l_Vorn)).ToArray()
+        Dim l_Listen As System.Windows.Forms.Control() = {Me.labEinspeisePhasen, Me.cmbAnzahlPhasen, Me.lab_minEingangsquerschnitt, Me.combo_minEingangsquerschnitt, Me.lab_maxEingangsquerschnitt, Me.combo_maxEingangsquerschnitt}
+        For Each l_Liste As System.Windows.Forms.Control In l_Listen
+            l_Seiten(l_Liste) = Me.pEdit
+        Next
+        l_Steuerelemente = l_Vorn.Concat(l_Listen).Concat(l_Steuerelemente.Except(l_Vorn).Except(l_Listen)).ToArray()
         Dim l_Platz As New System.Collections.Generic.Dictionary(Of System.Windows.Forms.Control, Integer)
         For Each l_Steuerelement As System.Windows.Forms.Control In l_Steuerelemente
-            If (l_Steuerelement.Name.StartsWith("txt") OrElse l_Steuerelement Is Me.tb_PacMax) AndAlso TypeOf l_Steuerelement Is Galnelio.Controls.TextBoxDescValueUnitLanguage Then
+            If (l_Steuerelement.Name.StartsWith("txt") OrElse l_Steuerelement Is Me.tb_PacMax OrElse l_Steuerelement Is Me.tb_PdcNenn) AndAlso TypeOf l_Steuerelement Is Galnelio.Controls.TextBoxDescValueUnitLanguage Then
                 l_Seiten(l_Steuerelement) = Me.pEdit
                 DirectCast(l_Steuerelement, Galnelio.Controls.TextBoxDescValueUnitLanguage).TextKeyDescription = l_Steuerelement.Name.Substring(3)
                 DirectCast(l_Steuerelement, Galnelio.Controls.TextBoxDescValueUnitLanguage).TextUnit = String.Empty

@@ -145,6 +145,8 @@ Partial Public Class FrmWechselrichter
                         If wr.getBeschreibung1().Equals(Me.lvListeOverview.SelectedItems(0).SubItems(2).Text) Then
                             m_aktuelzuEditierendesWR = wr
                             FrmWechselrichterEdit(wr)
+                            ' Bearbeiten zeigt die Maske mit dem geladenen Wechselrichter
+                            userRegisterkarten.SelectRegisterkarte("pEdit")
                             zeigeDetails(wr.details)
                             Me.statusAnzeige.setText(My.Resources.MsgBoxWR7)
                             Exit Sub

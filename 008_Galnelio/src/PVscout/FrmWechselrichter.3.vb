@@ -144,6 +144,7 @@ Partial Public Class FrmWechselrichter
         WR.Bezeichnung = txtBezeichnung.Text
         WR.PacNenn = txtPacNenn.getValueAsDecimal()
         WR.PacMax_VA = TextBoxMaxACLeistung.getValueAsDecimal()
+        WR.PdcNenn_W = TextBoxNennDCLeistung.getValueAsDecimal()
         ' The remaining numeric fields are not checked above, so empty or non-positive entries go
         ' through unchanged as getValueAsDecimal returns them.
         WR.PDCMax = txtPdcMax.getValueAsDecimal()
@@ -157,9 +158,12 @@ Partial Public Class FrmWechselrichter
         WR.UAusgangsspannung = txtAusgangsspannung.getValueAsDecimal()
         WR.IAusgangsstromMaximal = txtAusgangsstromMax.getValueAsDecimal()
         WR.PEigenverbrauchNacht = txtEigenverbrNacht.getValueAsDecimal()
-        ' UNBEKANNT is passed as the default value for the phase count; the count is the number the
-        ' chosen entry's text starts with (0 for UNBEKANNT).
-        WR.AnzahlPhasen = CInt(Val(cmbAnzahlPhasen.getValueAsEnum(Galnelio.Typ.Anschluss.UNBEKANNT).ToString()))
+        ' UNBEKANNT stands for no chosen entry; the count is the number the chosen entry's text
+        ' starts with (1 to 3 as fillcomboboxen fills the list, 0 for UNBEKANNT).
+        WR.AnzahlPhasen = CInt(Val(If(cmbAnzahlPhasen.SelectedItem, Galnelio.Typ.Anschluss.UNBEKANNT).ToString()))
+        ' the chosen DC input cross-sections in mm² (0 without a chosen entry)
+        WR.minEingangsquerschnitt_qmm = CDec(combo_minEingangsquerschnitt.SelectedItem)
+        WR.maxEingangsquerschnitt_qmm = CDec(combo_maxEingangsquerschnitt.SelectedItem)
         WR.Nennspannung = txtNennspannung.getValueAsDecimal()
         WR.UNennspannungMax = txtNennspannungMax.getValueAsDecimal()
         WR.FrequenzNenn = txtFrequenz.getValueAsDecimal()
