@@ -234,6 +234,8 @@ Partial Module ModPVscout
                 p_itemWechselrichter.Wechselrichter = CType(m_einzelnerWR.Wechselrichter.Clone(), PVscout.Artikel.Wechselrichter)
                 ' Sicherungsart als Start (wie Hauptleitung und Zählerleitung); WriteXml schreibt sie
                 p_itemWechselrichter.SicherungArt = Galnelio.Typ.Sicherungstyp.SCHMELZSICHERUNG
+                ' Sicherungsstufe als Start: die zum AC-Strom je Phase passende (ohne sie zeigte die Seite die Stufe 0)
+                p_itemWechselrichter.SicherungStufe = p_itemWechselrichter.SicherungsstufeEmpfohlen
 
                 'minimaler Querschnitt als Start
                 p_itemWechselrichter.Kabelquerschnitt_qmm = GetMinimalerQuerschnittAbWR(p_itemWechselrichter)

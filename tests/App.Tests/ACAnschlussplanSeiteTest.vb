@@ -12,7 +12,7 @@ Public Class ACAnschlussplanSeiteTest
     ''' <summary>
     ''' Planen > AC-Anschlussplan: die Seite zeigt die Steuerelemente ihres Designers unter den Namen ihres Codes, und
     ''' das Hauptfenster beantwortet ihre Frage nach den Projektwerten: ModPVscout.60 legt den Plan mit einem
-    ''' Wechselrichter je Verschaltung der Auslegung an, jeder mit seinem Mindestquerschnitt.
+    ''' Wechselrichter je Verschaltung der Auslegung an, jeder mit seinem Mindestquerschnitt und seiner Sicherung.
     ''' </summary>
     <Fact>
     Public Sub AC_Anschlussplan_legt_den_Plan_der_Auslegung_an()
@@ -26,6 +26,8 @@ Public Class ACAnschlussplanSeiteTest
                 Assert.Equal(ModPVscout.g_projekt.Kombination(0).getVerschaltungen(False).Count, plan.m_arrACAnschlussplanWechselrichterItem.Count)
                 For Each wr As Galnelio.ACAnschlussPlan.ItemWechselrichter In plan.m_arrACAnschlussplanWechselrichterItem
                     Assert.True(wr.Kabelquerschnitt_qmm > 0D)
+                    ' die Sicherung, die zum Strom je Phase passt
+                    Assert.True(wr.SicherungStufe > 0D AndAlso wr.SicherungStufe = wr.SicherungsstufeEmpfohlen)
                 Next
             End Sub)
     End Sub

@@ -8,8 +8,8 @@ Imports Xunit
 ''' </summary>
 Public Class EigeneWechselrichterTest
 
-    ' Der Editor wie g_dlgMain_SetzeDatenbankenWechselrichter ihn anlegt, p_Anzahl Wechselrichter (Hersteller H15, maximale AC-Leistung p_PacMax) gespeichert.
-    Private Shared Function speichere(ByVal p_Anzahl As Integer, Optional ByVal p_PacMax As String = "") As FrmWechselrichter
+    ' Der Editor wie g_dlgMain_SetzeDatenbankenWechselrichter ihn anlegt, p_Anzahl Wechselrichter (Hersteller H15, maximale AC-Leistung p_PacMax, dazu die Eingaben p_Maske) gespeichert.
+    Private Shared Function speichere(ByVal p_Anzahl As Integer, Optional ByVal p_PacMax As String = "", Optional ByVal p_Maske As Action(Of FrmWechselrichter) = Nothing) As FrmWechselrichter
         Dim l_Frm As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
         Dim l_Ereignis As EventInfo = GetType(FrmWechselrichter).GetEvent("schreibeWRInBenutzerDatenbank")
         l_Ereignis.AddEventHandler(l_Frm, [Delegate].CreateDelegate(l_Ereignis.EventHandlerType, GetType(ModPVscout).GetMethod("schreibeBenutzerWRInDB", BindingFlags.NonPublic Or BindingFlags.Static)))
@@ -21,8 +21,18 @@ Public Class EigeneWechselrichterTest
             For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {l_Frm.txtPacNenn, l_Frm.txtEingangsspannungMin, l_Frm.txtEingangsspannungMax, l_Frm.txtEingangsspannungMPPmin, l_Frm.txtAusgangsspannung, l_Frm.txtNennspannungMax, l_Frm.txtFrequenz, l_Frm.txtMaxWirkungsgrad, l_Frm.txtAnzahlMPPI, l_Frm.txtPdcMaximalMPP}
                 l_Feld.Text = "2"
             Next
+            If p_Maske IsNot Nothing Then p_Maske(l_Frm)
             l_Frm.buSave.PerformClick()
         Next
+        Return l_Frm
+    End Function
+
+    ' Nach einem Neustart (die Benutzerdatenbank neu gelesen) im neuen Editor den ersten Wechselrichter bearbeiten.
+    Private Shared Function bearbeite() As FrmWechselrichter
+        Dim l_Frm As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
+        l_Frm.Show()
+        l_Frm.lvListeOverview.Items(0).Selected = True
+        l_Frm.buEdit.PerformClick()
         Return l_Frm
     End Function
 
@@ -62,11 +72,65 @@ Public Class EigeneWechselrichterTest
             Sub()
                 speichere(1, "10000").Dispose()
                 Assert.Equal(10000D, Assert.Single(ModPVscout.getBenuterWRDatabase()).PacMax_VA)
-                Using l_Frm As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
-                    l_Frm.Show()
-                    l_Frm.lvListeOverview.Items(0).Selected = True
-                    l_Frm.buEdit.PerformClick()
+                Using l_Frm As FrmWechselrichter = bearbeite()
                     Assert.Equal(10000D, l_Frm.tb_PacMax.getValueAsDecimal())
+                End Using
+            End Sub)
+    End Sub
+
+    ' Die DC-Nennleistung der Maske, aus der die Auslegung das Leistungsverhältnis rechnet, bleibt über einen Neustart und kommt mit Bearbeiten zurück.
+    <Fact>
+    Public Sub NennDCLeistung_NachNeustartBearbeiten()
+        mitLeererBenutzerdatenbank(
+            Sub()
+                speichere(1, "10000", Sub(p_Frm) p_Frm.tb_PdcNenn.Text = "10300").Dispose()
+                Assert.Equal(10300D, Assert.Single(ModPVscout.getBenuterWRDatabase()).PdcNenn_W)
+                Using l_Frm As FrmWechselrichter = bearbeite()
+                    Assert.Equal(10300D, l_Frm.tb_PdcNenn.getValueAsDecimal())
+                End Using
+            End Sub)
+    End Sub
+
+    ' Die DC-Eingangsquerschnitte der Maske, nach denen die Kabelwegsuche (ModPVscout.55) das Kabel wählt, bleiben und kommen mit Bearbeiten zurück.
+    <Fact>
+    Public Sub Eingangsquerschnitte_NachNeustartBearbeiten()
+        mitLeererBenutzerdatenbank(
+            Sub()
+                speichere(1, "10000", Sub(p_Frm)
+                                          p_Frm.combo_minEingangsquerschnitt.SelectedItem = 2.5D
+                                          p_Frm.combo_maxEingangsquerschnitt.SelectedItem = 6D
+                                      End Sub).Dispose()
+                Dim l_WR As PVscout.Artikel.Wechselrichter = Assert.Single(ModPVscout.getBenuterWRDatabase())
+                Assert.Equal({2.5D, 6D}, {l_WR.minEingangsquerschnitt_qmm, l_WR.maxEingangsquerschnitt_qmm})
+                Using l_Frm As FrmWechselrichter = bearbeite()
+                    Assert.Equal(New Object() {2.5D, 6D}, {l_Frm.combo_minEingangsquerschnitt.SelectedItem, l_Frm.combo_maxEingangsquerschnitt.SelectedItem})
+                End Using
+            End Sub)
+    End Sub
+
+    ' Die Einspeisephasen der Maske: der AC-Plan teilt den Strom des Wechselrichters auf sie auf (10000 VA auf 3 Phasen) und Bearbeiten zeigt sie wieder.
+    <Fact>
+    Public Sub Einspeisephasen_StromProPhaseImACPlan()
+        mitLeererBenutzerdatenbank(
+            Sub()
+                speichere(1, "10000", Sub(p_Frm) p_Frm.cmbAnzahlPhasen.SelectedItem = 3).Dispose()
+                Dim l_Item As New Galnelio.ACAnschlussPlan.ItemWechselrichter With {.Wechselrichter = Assert.Single(ModPVscout.getBenuterWRDatabase())}
+                Assert.Equal(10000D / 3D / Galnelio.ACAnschlussPlan.ACAnschlussPlan.c_AusenleitungsSpannung_V, l_Item.getWechselrichterACStromProPhase())
+                Using l_Frm As FrmWechselrichter = bearbeite()
+                    Assert.Equal(3, l_Frm.cmbAnzahlPhasen.SelectedItem)
+                End Using
+            End Sub)
+    End Sub
+
+    ' Bearbeiten zeigt die Maske mit dem geladenen Wechselrichter, nicht weiter die Übersicht.
+    <Fact>
+    Public Sub Bearbeiten_ZeigtDieMaske()
+        mitLeererBenutzerdatenbank(
+            Sub()
+                speichere(1).Dispose()
+                Using l_Frm As FrmWechselrichter = bearbeite()
+                    Assert.True(l_Frm.pEdit.Visible)
+                    Assert.False(l_Frm.pOverview.Visible)
                 End Using
             End Sub)
     End Sub
