@@ -118,10 +118,12 @@ Partial Public Class RoofElemente
 
     Public Sub RoofZoomBack()
         ' The scale and the zoom step counter are reset together, so the zoom menu limits
-        ' count from 0 again.
+        ' count from 0 again. The picture is painted anew at that zoom (as zoomen does): its
+        ' layers were made at the page's early size, before the page was laid out.
         Me.m_ScaleFactor = 1.0F 'Minimale Zoom stufe 1:1
         Me.m_zoomCounts = 0
         SetScale(parentRoof.ZoomPassend)
+        ZeichneDach(Nothing)
     End Sub
 
     Private Sub zoomFit_ContextMenueClick(ByVal sender As Object, ByVal e As EventArgs)

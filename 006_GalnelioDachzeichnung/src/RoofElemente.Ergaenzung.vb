@@ -2575,6 +2575,8 @@ Partial Public Class RoofElemente
         For Each kabel As Controls.Kabel In Me.listeKabel
             ScaleKabel(kabel, p_ScaleFactor, p_ScaleFactor, x, y)
         Next
+        ' Die Dachpunkte folgen ihren Ecken in den neuen Massstab.
+        Me.SetRoofpoints(False)
         Me.Invalidate()
     End Sub
 

@@ -99,9 +99,9 @@ Partial Public Class UserRoofComplete
 				Exit Sub
 			End If
 
-			' The region is copied so that Intersect and Translate leave the element's own region
-			' unchanged.
-			regionElement = New System.Drawing.Region(RoofElemente1.RoofRegion.GetRegionData())
+			' The region, in cm, is copied at the zoom (ScaleRegion), so that Intersect and
+			' Translate leave the element's own region unchanged.
+			regionElement = RoofElemente1.ScaleRegion(RoofElemente1.RoofRegion)
 			' The clip rectangle is in scrolled content coordinates. The translate moves the
 			' result back into client coordinates. Scrolled 300 right, content x 350 lands at 50.
 			cliprect = New Rectangle(New Point(0 - RoofFrame.AutoScrollPosition.X, 0 - RoofFrame.AutoScrollPosition.Y), RoofFrame.ClientRectangle.Size)

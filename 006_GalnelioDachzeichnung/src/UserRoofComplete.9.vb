@@ -127,6 +127,7 @@ Partial Public Class UserRoofComplete
         ' The frame fills the control beside the rulers (50 pixels left and below, DrawCoordinate).
         Me.RoofFrame.Size = Me.ClientSize - New Size(50, 50)
         Me.UpdateFactor(True)
+        Me.UpdateBackground()
         Me.RoofElemente1.Refresh()
 
         ' Re-enabled in the same order, after Refresh has finished painting.

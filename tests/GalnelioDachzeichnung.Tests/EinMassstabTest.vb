@@ -56,6 +56,44 @@ Public Class EinMassstabTest
         End Using
     End Sub
 
+    ' Gelesen, bevor die Seite ausgelegt ist: nach dem Auslegen und dem Besuch (RoofZoomBack) ist das Bild so gross wie der
+    ' Rahmen und zeigt das Dach im Zoom der Seite (die Ebenen blieben im fruehen Bild).
+    <Fact>
+    Public Sub Bild_NachAuslegenUndBesuch_ImZoomDerSeite()
+        Using fenster As New Form(), dach As UserRoofComplete = Zeichnung(fenster)
+            dach.ColorRoof = Color.Green
+            dach.Size = New Size(1100, 800)
+            Assert.Equal(dach.RoofFrame.ClientSize, dach.RoofFrame.BackgroundImage.Size)
+            dach.RoofElemente1.RoofZoomBack()
+            Dim zoom As Single = dach.RoofElemente1.ScaleFactor
+            Assert.Equal(dach.ColorRoof.ToArgb(), CType(dach.RoofFrame.BackgroundImage, Bitmap).GetPixel(CInt(990 * zoom), CInt(590 * zoom)).ToArgb())
+        End Using
+    End Sub
+
+    ' Die Dachflaeche ist im Zoom gefuellt, nach einem Zoom - nicht in cm ueber das Dach hinaus.
+    <Fact>
+    Public Sub Dachflaeche_ImZoomGefuellt()
+        Using fenster As New Form(), dach As UserRoofComplete = Zeichnung(fenster)
+            dach.ColorRoof = Color.Green
+            dach.zoomOut()
+            Dim zoom As Single = dach.RoofElemente1.ScaleFactor
+            Dim bild As Bitmap = CType(dach.RoofFrame.BackgroundImage, Bitmap)
+            Assert.Equal(dach.ColorRoof.ToArgb(), bild.GetPixel(CInt(990 * zoom), CInt(300 * zoom)).ToArgb())
+            Assert.NotEqual(dach.ColorRoof.ToArgb(), bild.GetPixel(CInt(1000 * zoom) + 20, CInt(300 * zoom)).ToArgb())
+        End Using
+    End Sub
+
+    ' Die Dachpunkte sitzen nach einem Zoomschritt auf ihren Ecken (ein Kreis von 10 Pixeln um die Ecke).
+    <Fact>
+    Public Sub Dachpunkte_NachZoomschritt_AufDenEcken()
+        Using fenster As New Form(), dach As UserRoofComplete = Zeichnung(fenster)
+            dach.zoomIn()
+            Dim ecke As PointF = dach.RoofElemente1.Dacheckpunkte_cm(2)
+            Dim punkt As Rectangle = New Rectangle(dach.RoofElemente1.RoofpointsControls(2).Location, New Size(10, 10))
+            Assert.True(punkt.Contains(CInt(ecke.X * dach.RoofElemente1.ScaleFactor), CInt(ecke.Y * dach.RoofElemente1.ScaleFactor)))
+        End Using
+    End Sub
+
     ' Der Rahmen bleibt im Steuerelement, wenn es kleiner wird.
     <Fact>
     Public Sub Rahmen_LiegtImSteuerelement()
