@@ -219,8 +219,8 @@ Partial Public Class RoofElemente
             For I = 0 To ListeModulfelder.Length - 1
 
                 feldDaten = ListeModulfelder(I)
-                ' Fields are appended to the existing list. It is not cleared, so loading twice
-                ' duplicates fields, and the list must already exist.
+                ' Fields are appended to the existing list, which the import emptied before
+                ' (resetDachelemente, clearLists); the list must already exist.
                 Me.m_ListeModulFelder.Add(New Controls.ModulField)
 
                 ' ID

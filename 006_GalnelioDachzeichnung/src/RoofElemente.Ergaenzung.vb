@@ -3201,9 +3201,10 @@ Partial Public Class RoofElemente
         Me.m_arrSchatten = New List(Of Data.Shadow)
     End Sub
 
-    ''' <summary>Leert die Listen der Module, Dachkonstruktion, Schienen, Haken, Buegel, Verblechungen, Dosen und Kabel.</summary>
+    ''' <summary>Leert die Listen der Module, Modulfelder, Dachkonstruktion, Schienen, Haken, Buegel, Verblechungen, Dosen und Kabel.</summary>
     Public Sub clearLists()
         Me.ListePVModule.Clear()
+        Me.ListeModulFelder.Clear()
         Me.ListeDachkonstruktion.Clear()
         Me.listeQuerlattung.Clear()
         Me.ListeSchienen.Clear()

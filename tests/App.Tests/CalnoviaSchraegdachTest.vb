@@ -176,6 +176,33 @@ Public Class CalnoviaSchraegdachTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' Calnovia einlagig gelegt, gerechnet, Strangverschaltung, gespeichert, geöffnet, Dachmaße und Strangverschaltung
+    ''' besucht, gespeichert und geöffnet: die Modulfelder, die die Bemaßungsseiten zeichnen, liegen wie vorher (das Feld
+    ''' der Daten trug Lage und Größe nicht, die Zeichnung las es mit der Größe 0 ein und schrieb es so zurück, und die
+    ''' Strangverschaltung hängte die Felder des geöffneten Dachs an die des vorigen), die Datei hält die Abmessungen der
+    ''' Statik und den Haken des Systems.
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_geoeffnet_behaelt_nach_den_Dachmassen_seine_Modulfelder()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "CalnoviaFelder_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Dim felder = Function(d As PVscout.Dachzeichnung.DatenDachzeichnung) String.Join(";", d.getPVModulfelderEckpunkteVonLinksUnten_m(-1).Select(Function(g) g.GetBounds().ToString()))
+        StuecklisteAufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
+            Sub(dach, zeilen)
+                Dim hauptfenster = ModPVscout.g_dlgMain, vorher As String = felder(dach)
+                hauptfenster.ShowUserCtrl("AuslegungStrangverschaltung", False)
+                SpeichernUndOeffnen(l_Datei)
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                hauptfenster.ShowUserCtrl("AuslegungStrangverschaltung", False)
+                SpeichernUndOeffnen(l_Datei)
+                Dim geoeffnet = CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+                Assert.Equal(vorher, felder(geoeffnet))
+                Assert.NotNull(geoeffnet.AbmessungenStatikModulfelder_m)
+                Assert.NotNull(DirectCast(geoeffnet.BaseGestellsystem, PVscout.BaseGestellsystem.Calnovia).Dachhaken)
+            End Sub)
+        IO.File.Delete(l_Datei)
+    End Sub
+
     Friend Shared Sub SpeichernUndOeffnen(ByVal p_Datei As String)
         ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest): er und seine Windlastzone kommen
         ' nach dem Öffnen wieder (ohne ihn nimmt das Öffnen die Zone eines neuen Standorts)

@@ -11,6 +11,11 @@ Partial Class Modulfield
             New PointF(CSng((p_Control.RightNachSchienenVerlaengerung_mm - p_minX_mm) / 1000), CSng((p_maxY_mm - p_Control.BottomNachSchienenVerlaengerung_mm) / 1000)),
             New PointF(CSng((p_Control.RightNachSchienenVerlaengerung_mm - p_minX_mm) / 1000), CSng((p_maxY_mm - p_Control.TopNachSchienenVerlaengerung_mm) / 1000)),
             New PointF(CSng((p_Control.LeftNachSchienenVerlaengerung_mm - p_minX_mm) / 1000), CSng((p_maxY_mm - p_Control.TopNachSchienenVerlaengerung_mm) / 1000))})
+        ' Lage und Größe des Felds, aus denen das Einlesen (LesePVModulFelderEin) es wieder zeichnet
+        Me.Left_m = CSng((p_Control.Left_mm - p_minX_mm) / 1000)
+        Me.Width_m = CSng((p_Control.Right_mm - p_Control.Left_mm) / 1000)
+        Me.Bottom_m = CSng((p_maxY_mm - p_Control.Bottom_mm) / 1000)
+        Me.Height_m = CSng((p_Control.Bottom_mm - p_Control.Top_mm) / 1000)
     End Sub
 
     Public Property Modultyp As Object

@@ -171,7 +171,7 @@ Namespace PVscout.BaseGestellsystem
                             Case NameOf(AnzahlSchienenLagen)
                                 m_AnzahlSchienenLagen = CInt(reader.ReadString())
 
-                            Case GetType(Global.Calnovia.Artikel.Haken).Name
+                            Case GetType(Global.Calnovia.Artikel.Haken).Name, "Dachhaken"
                                 ' A fresh object is created for each occurrence; its own ReadXml
                                 ' consumes the whole subtree, including the end tag.
                                 m_Dachhaken = New Global.Calnovia.Artikel.Haken()

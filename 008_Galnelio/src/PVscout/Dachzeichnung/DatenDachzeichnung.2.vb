@@ -97,7 +97,10 @@ Namespace PVscout.Dachzeichnung
 
             ' An empty list is still written here; only Nothing is skipped.
             If Not m_AbmessungenStatikModulfelder_m Is Nothing Then
-                Me.writeXMLarrayOfClass(Me.m_AbmessungenStatikModulfelder_m, p_writer, "AbmessungenStatikModulfelder_m")
+                ' als Point mit Items, wie der Leser (XMLtoPointFArray) sie liest
+                p_writer.WriteStartElement("AbmessungenStatikModulfelder_m")
+                Galnelio.Helper.XML.AddPointFArrayToXML(p_writer, Me.m_AbmessungenStatikModulfelder_m.ToArray())
+                p_writer.WriteEndElement()
             End If
 
             'Die Pfeile müssen besonders geschrieben werden
