@@ -154,6 +154,9 @@ End Sub
 
 			Me.Hintergrundebene.Visible = False
 			gr = System.Drawing.Graphics.FromImage(Me.Zeichenebene.Image)
+			' The background picture and the elements are drawn at the frame's scroll position (the
+			' visible part); the layer scrolls with the panel, so they are moved back to the panel.
+			gr.TranslateTransform(-parentRoof.RoofFrame.AutoScrollPosition.X, -parentRoof.RoofFrame.AutoScrollPosition.Y)
 			gr.DrawImage(Me.Hintergrundebene.Image, 0, 0)
 
 			Try

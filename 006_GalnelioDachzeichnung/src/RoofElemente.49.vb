@@ -212,7 +212,7 @@ Partial Public Class RoofElemente
                                     Optional ByVal p_Height As Single = 0F)
 
         ' Drawing happens only while the roof's display flag is on. Each image is shifted by the
-        ' PaintArea location.
+        ' offset passed in (the frame's scroll position, as the roof's fill is).
         If Me.parentRoof.DachkonstruktionAnzeigen AndAlso _
            Not Me.ListeDachkonstruktion Is Nothing AndAlso _
            Me.ListeDachkonstruktion.Count > 0 Then
@@ -222,8 +222,8 @@ Partial Public Class RoofElemente
                 If Not Me.ListeDachkonstruktion(i).Image Is Nothing Then
 
                     p_Graphic.DrawImageUnscaled(Me.ListeDachkonstruktion(i).Image, _
-                                                New Point(Me.ListeDachkonstruktion(i).Location.X + Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.X, _
-                                                          Me.ListeDachkonstruktion(i).Location.Y + Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
+                                                New Point(CInt(Me.ListeDachkonstruktion(i).Location.X + p_OffsetX), _
+                                                          CInt(Me.ListeDachkonstruktion(i).Location.Y + p_OffsetY)))
 
                 End If
 
@@ -245,7 +245,7 @@ Partial Public Class RoofElemente
                             Optional ByVal p_OffsetX As Single = 0F, Optional ByVal p_OffsetY As Single = 0F, _
                             Optional ByVal p_Height As Single = 0F)
 
-        ' Each batten image is shifted by the PaintArea location, the same way the construction
+        ' Each batten image is shifted by the offset passed in, the same way the construction
         ' images are.
         If Not Me.listeQuerlattung Is Nothing AndAlso Me.listeQuerlattung.Count > 0 Then
 
@@ -254,8 +254,8 @@ Partial Public Class RoofElemente
                 If Not Me.listeQuerlattung(i).Image Is Nothing Then
 
                     p_Graphic.DrawImageUnscaled(Me.listeQuerlattung(i).Image, _
-                                                New Point(Me.listeQuerlattung(i).Location.X + Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.X, _
-                                                          Me.listeQuerlattung(i).Location.Y + Me.parentRoof.RoofElemente1.pictureBoxRoof.Location.Y))
+                                                New Point(CInt(Me.listeQuerlattung(i).Location.X + p_OffsetX), _
+                                                          CInt(Me.listeQuerlattung(i).Location.Y + p_OffsetY)))
 
                 End If
 

@@ -2906,7 +2906,7 @@ Partial Public Class RoofElemente
     End Sub
 
     Public Sub UpdateScreen(ByVal p_Dach As UserRoofComplete)
-        If Me.Hintergrundebene.Image IsNot Nothing Then Me.Zeichenebene.Groesse = Me.Hintergrundebene.Image.Size
+        If Me.Hintergrundebene.Image IsNot Nothing Then Me.Zeichenebene.Groesse = Me.Size
         Me.UpdateRoofElemente()
     End Sub
 

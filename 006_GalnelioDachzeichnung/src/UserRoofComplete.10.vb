@@ -21,13 +21,13 @@ Partial Public Class UserRoofComplete
         End If
     End Sub
 
-    Private Sub RoofFrame_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub RoofFrame_MouseWheel(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles RoofFrame.MouseWheel
         ' The busy flag is cleared after the Try block, so it is reset even when an exception is
         ' shown in the message box.
         RaiseEvent WaitingStatusChanged(True)
         Try
             Me.Refresh()
-            RoofElemente1.Invalidate()
+            UpdateBackground()
             DrawCoordinate(True)
         Catch ex As Exception
             MsgBox("" & ex.Message & "" & ex.StackTrace)
@@ -35,11 +35,11 @@ Partial Public Class UserRoofComplete
         RaiseEvent WaitingStatusChanged(False)
     End Sub
 
-    Private Sub RoofFrame_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub RoofFrame_Scroll(sender As Object, e As System.Windows.Forms.ScrollEventArgs) Handles RoofFrame.Scroll
         RaiseEvent WaitingStatusChanged(True)
         Try
             Me.Refresh()
-            RoofElemente1.Invalidate()
+            UpdateBackground()
             DrawCoordinate(True)
         Catch ex As Exception
             MsgBox("" & ex.Message & "" & ex.StackTrace)

@@ -30,6 +30,7 @@ Partial Class UserRoofComplete
         '
         'RoofFrame
         '
+        Me.RoofFrame.AutoScroll = True
         Me.RoofFrame.DoubleBuffered = True
         Me.RoofFrame.Controls.Add(Me.RoofElemente1)
         Me.RoofFrame.Location = New System.Drawing.Point(50, 0)

@@ -76,4 +76,51 @@ Public Class ZoomTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Zweimal "Zoom +" auf dem Pultdach 9 m x 6 m, dann das Mausrad auf dem Rahmen bis nach unten: der Rahmen rollt bis an
+    ''' die untere Kante des Dachs, das Lineal wird neu gezeichnet, die Sparren stehen im Bild der Zeichenebene an ihrer
+    ''' Stelle (vorher einer doppelt), weder die Zeichenflaeche noch das Steuerelement zeigt eigene Bildlaufleisten.
+    ''' </summary>
+    <Fact>
+    Public Sub ZoomPlus_RahmenRolltBisZurDachecke()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.Size = New Size(1260, 990)
+                hauptfenster.Show()
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                generator.setAktiv()
+                generator.rbpPultdach.Checked = True
+                generator.NumericUpDownDachlaenge.Value = 9
+                generator.NumericUpDownDachbreite.Value = 6
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim leiste = seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Assert.Equal(dach.ClientSize, dach.DisplayRectangle.Size)
+                leiste.menuItemZoomPlus.PerformClick()
+                leiste.menuItemZoomPlus.PerformClick()
+                Dim rahmen = seite.Roof1.RoofFrame
+                Dim lineal As Image = seite.Roof1.BackgroundImage
+                Dim rad = GetType(System.Windows.Forms.Control).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                For i As Integer = 1 To 20
+                    rad.Invoke(rahmen, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.None, 0, 100, 100, -120)})
+                Next
+                Assert.True(-rahmen.AutoScrollPosition.Y + rahmen.ClientSize.Height >= dach.Height)
+                Assert.NotSame(lineal, seite.Roof1.BackgroundImage)
+                Dim sparren = dach.ListeDachkonstruktion(1)
+                Dim oben As Integer = 2 - rahmen.AutoScrollPosition.Y
+                Dim bild As Bitmap = DirectCast(dach.Zeichenebene.Image, Bitmap)
+                Dim farbe As Integer = DirectCast(sparren.Image, Bitmap).GetPixel(sparren.Image.Width \ 2, sparren.Image.Height \ 2).ToArgb()
+                Assert.Equal(farbe, bild.GetPixel(sparren.Location.X + sparren.Image.Width \ 2, oben).ToArgb())
+                Assert.NotEqual(farbe, bild.GetPixel(sparren.Location.X - sparren.Image.Width, oben).ToArgb())
+                Assert.Equal(seite.Roof1.ClientSize, seite.Roof1.DisplayRectangle.Size)
+            End Using
+        End Using
+    End Sub
+
 End Class
