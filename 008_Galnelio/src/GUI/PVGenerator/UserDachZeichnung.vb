@@ -78,7 +78,7 @@ Partial Public Class UserDachZeichnung
         Me.Roof1.Name = "Roof1"
         Me.Roof1.UserOrigin = New System.Drawing.Point(0, 0)
         Me.Roof1.Size = New System.Drawing.Size(450, 627)
-        Me.Roof1.AutoScrollMinSize = New System.Drawing.Size(0, 0) ' the frame inside scrolls the roof; a bar of its own moved the frame away from its ruler
+        Me.Roof1.AutoScrollMinSize = New System.Drawing.Size(0, 0) ' the roof scrolls in its frame (RoofFrame), beside the ruler
         Me.Roof1.AutoScrollMargin = New System.Drawing.Size(0, 0)
         Me.Roof1.TabIndex = 0
         Me.Roof1.Text = ""
