@@ -45,8 +45,8 @@ Partial Public Class RoofElemente
         moduleSizeY = Me.ScaleFactor
 
         ' Both free-area regions are taken once before the loop and are not recomputed after each
-        ' added module.
-        freier_Dach_extern = Me.GetRegionValid()
+        ' added module; both are in mm, as the module positions (the free one without the modules and obstacles).
+        freier_Dach_extern = Me.GetRegionFreeVirtual()
         freier_Dachbereich = Me.GetRegionValidReal(0, False)
         grafik = Me.Graphics
 

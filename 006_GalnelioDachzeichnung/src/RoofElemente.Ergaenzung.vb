@@ -988,6 +988,8 @@ Partial Public Class RoofElemente
     End Sub
 
     Public Sub RoofElemente_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseDown
+        ' Ein Klick auf die Zeichnung gibt ihrem Rahmen den Fokus: dessen Tasten (RoofFrame_KeyDown) gehen an die Zeichnung.
+        parentRoof.RoofFrame.Focus()
         Me.pictureBoxRoof_MouseDown(sender, e)
     End Sub
 

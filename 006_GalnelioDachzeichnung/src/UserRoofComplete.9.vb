@@ -87,7 +87,7 @@ Partial Public Class UserRoofComplete
     ''' <summary>
     ''' Passes focus on to the frame, so key presses reach RoofFrame_KeyDown.
     ''' </summary>
-    Private Sub UserRoofComplete_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UserRoofComplete_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
         Me.RoofFrame.Focus()
     End Sub
 
@@ -140,11 +140,11 @@ Partial Public Class UserRoofComplete
     End Sub
 
     ''' <summary>
-    ''' Maps keys to drawing commands by the names passed to InnerFocus. Delete and Back act
-    ''' without modifiers; A, C, V, X and M act only while Ctrl is held. RoofFrame_KeyDown holds
+    ''' Maps keys to drawing commands: Delete and Back delete, Tab selects the next module, the arrow and
+    ''' number pad keys move (tasteSenden); A, C, V, X and M act only while Ctrl is held, by the names passed to InnerFocus. RoofFrame_KeyDown holds
     ''' the same table, so change both together.
     ''' </summary>
-    Private Sub UserRoofComplete_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UserRoofComplete_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         ' In Strangverschaltung mode every shortcut is ignored, Delete included.
         If Me.RoofElemente1.DachModus = enumDachModus.Strangverschaltung Then
@@ -153,7 +153,9 @@ Partial Public Class UserRoofComplete
 
         Select Case e.KeyCode
             Case Keys.Delete, Keys.Back
-                Me.InnerFocus("sfparallelschSETDEL")
+                Me.tasteSenden("Delete")
+            Case Keys.Tab, Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.NumPad4, Keys.NumPad6, Keys.NumPad8, Keys.NumPad2
+                Me.tasteSenden(e.KeyCode.ToString())
             Case Keys.A
                 If My.Computer.Keyboard.CtrlKeyDown Then
                     Me.InnerFocus("sfParallelSchaltungAKTIV")
@@ -180,7 +182,7 @@ Partial Public Class UserRoofComplete
     ''' <summary>
     ''' Same key table as UserRoofComplete_KeyDown; keep both in step.
     ''' </summary>
-    Private Sub RoofFrame_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub RoofFrame_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RoofFrame.KeyDown
 
         If Me.RoofElemente1.DachModus = enumDachModus.Strangverschaltung Then
             Exit Sub
@@ -188,7 +190,9 @@ Partial Public Class UserRoofComplete
 
         Select Case e.KeyCode
             Case Keys.Delete, Keys.Back
-                Me.InnerFocus("sfparallelschSETDEL")
+                Me.tasteSenden("Delete")
+            Case Keys.Tab, Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.NumPad4, Keys.NumPad6, Keys.NumPad8, Keys.NumPad2
+                Me.tasteSenden(e.KeyCode.ToString())
             Case Keys.A
                 If My.Computer.Keyboard.CtrlKeyDown Then
                     Me.InnerFocus("sfParallelSchaltungAKTIV")

@@ -405,7 +405,18 @@ Partial Public Class UserRoofComplete
     End Sub
 
 
+    ''' <summary>
+    ''' Gibt eine Taste (ihr Name wie in Keys) als Tastenkuerzel an die Zeichnung (HotKeyHandlung): Ziffernblock 6, 4, 8, 2
+    ''' und die Pfeiltasten verschieben nach rechts, links, oben, unten, Entf loescht, Tab waehlt das naechste Modul.
+    ''' </summary>
     Public Sub tasteSenden(ByVal p1 As Object)
+        Select Case CStr(p1)
+            Case "NumPad6", "Right" : Me.HotKeyHandlung(HotKeys.MoveRight)
+            Case "NumPad4", "Left" : Me.HotKeyHandlung(HotKeys.MoveLeft)
+            Case "NumPad8", "Up" : Me.HotKeyHandlung(HotKeys.MoveUp)
+            Case "NumPad2", "Down" : Me.HotKeyHandlung(HotKeys.MoveDown)
+            Case "Delete", "Tab" : Me.HotKeyHandlung(CStr(p1))
+        End Select
     End Sub
 
     ''' <summary>Die Daten des Daches, in die die Zeichnung nach einer geänderten Ecke ihren Stand schreibt und aus denen das Dach ihn liest (DatenZeichnung).</summary>

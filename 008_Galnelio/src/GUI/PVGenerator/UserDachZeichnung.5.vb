@@ -71,17 +71,22 @@ Partial Public Class UserDachZeichnung
 #Region "EVENTHANDLER"
     ''' <summary>
     ''' Moves go through the same path as the number pad keys: 6 right, 4 left, 8 up, 2 down.
+    ''' Each takes the undo step first (speicherSnapShot), as the delete below does.
     ''' </summary>
     Public Sub ShiftRightSelectedModul()
+        Me.speicherSnapShot()
         Me.intelliDachEinheit.tasteSenden("NumPad6")
     End Sub
     Public Sub ShiftLeftSelectedModul()
+        Me.speicherSnapShot()
         Me.intelliDachEinheit.tasteSenden("NumPad4")
     End Sub
     Public Sub ShiftUpSelectedModul()
+        Me.speicherSnapShot()
         Me.intelliDachEinheit.tasteSenden("NumPad8")
     End Sub
     Public Sub ShiftDownSelectedModul()
+        Me.speicherSnapShot()
         Me.intelliDachEinheit.tasteSenden("NumPad2")
     End Sub
     Public Sub DeleteSelectedModulOrAllModul()

@@ -67,27 +67,27 @@ Namespace GUI.PVGenerator
 
         Private Sub menuItemModulAnbauenLinks_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulAnbauenLinks.Click, contextMenuDachzeichnungModulAnbauenLinks.Click
             RaiseEvent eventWaitingStatusChanged(True)
-            ' The add events pass menuToolNewLayout.Checked as read at click time. The move events
-            ' carry no such flag.
-            RaiseEvent eventMenuDachzeichnungModulAnbauenLinks(Me, p_e, menuToolNewLayout.Checked)
+            ' The add events pass the count typed into the bar's count box (menuItemModuleAnbauenAnzahl) as read at
+            ' click time, an empty box as 0. The move events carry no count.
+            RaiseEvent eventMenuDachzeichnungModulAnbauenLinks(Me, p_e, CInt(Val(Me.menuItemModuleAnbauenAnzahl.Text)))
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
         Private Sub menuItemModulAnbauenRechts_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulAnbauenRechts.Click, contextMenuDachzeichnungModulAnbauenRechts.Click
             RaiseEvent eventWaitingStatusChanged(True)
-            RaiseEvent eventMenuDachzeichnungModulAnbauenRechts(Me, p_e, menuToolNewLayout.Checked)
+            RaiseEvent eventMenuDachzeichnungModulAnbauenRechts(Me, p_e, CInt(Val(Me.menuItemModuleAnbauenAnzahl.Text)))
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
         Private Sub menuItemModulAnbauenOben_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulAnbauenOben.Click, contextMenuDachzeichnungModulAnbauenOben.Click
             RaiseEvent eventWaitingStatusChanged(True)
-            RaiseEvent eventMenuDachzeichnungModulAnbauenOben(Me, p_e, menuToolNewLayout.Checked)
+            RaiseEvent eventMenuDachzeichnungModulAnbauenOben(Me, p_e, CInt(Val(Me.menuItemModuleAnbauenAnzahl.Text)))
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 
         Private Sub menuItemModulAnbauenUnten_Click(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles menuToolModulAnbauenUnten.Click, contextMenuDachzeichnungModulAnbauenUnten.Click
             RaiseEvent eventWaitingStatusChanged(True)
-            RaiseEvent eventMenuDachzeichnungModulAnbauenUnten(Me, p_e, menuToolNewLayout.Checked)
+            RaiseEvent eventMenuDachzeichnungModulAnbauenUnten(Me, p_e, CInt(Val(Me.menuItemModuleAnbauenAnzahl.Text)))
             RaiseEvent eventWaitingStatusChanged(False)
         End Sub
 

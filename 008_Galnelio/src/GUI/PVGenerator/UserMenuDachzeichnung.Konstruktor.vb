@@ -46,6 +46,8 @@ Partial Class UserMenuDachzeichnung
         Me.menuItemHistoryPre = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuItemHistoryPre"}
         Me.menuItemLabAnbauen = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuItemLabAnbauen"}
         Me.menuItemModuleAnbauenAnzahl = New System.Windows.Forms.ToolStripTextBox() With {.Name = "menuItemModuleAnbauenAnzahl"}
+        ' das Anzahlfeld des Anbauens: ohne Mindestbreite legt die Leiste es unter Mono 0 Pixel breit an
+        Me.menuItemModuleAnbauenAnzahl.TextBox.MinimumSize = New System.Drawing.Size(40, 0)
         Me.menuItemModulAnbauenAnzahlEinheit = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuItemModulAnbauenAnzahlEinheit"}
         Me.menuItemJahresschatten = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuItemJahresschatten"}
         Me.menuItemMonatsschatten = New Galnelio.Controls.Menue.ToolStripMenuItemLanguage() With {.Name = "menuItemMonatsschatten"}

@@ -53,6 +53,14 @@ Public Class Panel
         End Set
     End Property
 
+    ''' <summary>
+    ''' Die Pfeiltasten und Tab sind Tasten des Rahmens der Zeichnung (sein KeyDown verschiebt oder waehlt das naechste
+    ''' Modul), sie wechseln nicht den Fokus.
+    ''' </summary>
+    Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+        Return {Keys.Left, Keys.Right, Keys.Up, Keys.Down, Keys.Tab}.Contains(keyData) OrElse MyBase.IsInputKey(keyData)
+    End Function
+
     Private Sub Panel_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
         ' TabStop follows Visible, so a hidden panel is skipped by tab navigation and becomes a
         ' tab stop again once shown. Any TabStop set by hand is replaced at the next visibility

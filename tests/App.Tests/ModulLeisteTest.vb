@@ -1,0 +1,97 @@
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' Die Modul-Einträge der Leiste der Dachzeichnung und die Tasten der Zeichnung, auf einem Pultdach von 11 m x 7 m mit
+''' einem Feld von 3 x 2 Modulen (370 W) unten links (AddModulAb, wie OK des Felddialogs).
+''' </summary>
+Public Class ModulLeisteTest
+
+    Private Shared Sub MitFeld(ByVal p_Test As Action(Of GUI.PVGenerator.UserMenuDachzeichnung, GUI.PVGenerator.UserDachZeichnung, Galnelio.Dachzeichnung.RoofElemente))
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.Size = New Size(1260, 990)
+                hauptfenster.Show()
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                generator.setAktiv()
+                generator.rbpPultdach.Checked = True
+                generator.NumericUpDownDachlaenge.Value = 11
+                generator.NumericUpDownDachbreite.Value = 7
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Application.DoEvents()
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 370), False)
+                seite.Roof1.RoofElemente1.AddModulAb(0, 700, 3, 2, True)
+                p_Test(hauptfenster.MainFrame.menuUserDachzeichnung, seite, seite.Roof1.RoofElemente1)
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Function Rechts(ByVal p_Dach As Galnelio.Dachzeichnung.RoofElemente) As Integer
+        Return p_Dach.ListePVModule.Max(Function(m) m.PositionInMM.X)
+    End Function
+
+    ''' <summary>Verschieben rechts/links: um den Schritt (1 cm), nicht auf das Nachbarmodul; Zurück nimmt es zurück.</summary>
+    <Fact>
+    Public Sub Verschieben_UmDenSchritt_NichtAufsNachbarmodul_Zurueck()
+        MitFeld(Sub(leiste, seite, dach)
+                    Dim x As Integer = Rechts(dach)
+                    dach.ListePVModule.First(Function(m) m.PositionInMM.X = x).Selected = True
+                    leiste.menuItemModulVerschiebenRechts.PerformClick()
+                    Assert.Equal(x + 10, Rechts(dach))
+                    leiste.menuItemModulVerschiebenLinks.PerformClick()
+                    leiste.menuItemModulVerschiebenLinks.PerformClick()
+                    Assert.Equal(x, Rechts(dach))
+                    leiste.menuItemHistoryBack.PerformClick()
+                    leiste.menuItemHistoryBack.PerformClick()
+                    Assert.Equal(x + 10, Rechts(dach))
+                End Sub)
+    End Sub
+
+    ''' <summary>Anbauen rechts mit 2 im Anzahlfeld der Leiste: 2 Module neben dem gewählten; leeres Feld: keines.</summary>
+    <Fact>
+    Public Sub Anbauen_NachDerAnzahlDerLeiste()
+        MitFeld(Sub(leiste, seite, dach)
+                    Dim x As Integer = Rechts(dach)
+                    dach.ListePVModule.First(Function(m) m.PositionInMM.X = x).Selected = True
+                    Testanwenderdaten.Ausnahmen.Clear()
+                    leiste.menuItemModuleAnbauenAnzahl.Text = "2"
+                    leiste.menuItemModulAnbauenRechts.PerformClick()
+                    Assert.Equal(8, dach.ListePVModule.Count)
+                    Assert.Equal(x + 2 * 1038, Rechts(dach))
+                    leiste.menuItemModuleAnbauenAnzahl.Text = ""
+                    leiste.menuItemModulAnbauenRechts.PerformClick()
+                    Assert.Equal(8, dach.ListePVModule.Count)
+                    Assert.Empty(Testanwenderdaten.Ausnahmen)
+                    Assert.True(leiste.menuItemModuleAnbauenAnzahl.Width > 0)
+                End Sub)
+    End Sub
+
+    ''' <summary>Nach einem Klick auf die Zeichnung: Pfeil rechts verschiebt, Tab wählt das nächste Modul, Entf löscht es.</summary>
+    <Fact>
+    Public Sub Tasten_NachEinemKlickAufDieZeichnung()
+        MitFeld(Sub(leiste, seite, dach)
+                    Dim x As Integer = Rechts(dach)
+                    dach.ListePVModule.First(Function(m) m.PositionInMM.X = x).Selected = True
+                    dach.RoofElemente_MouseDown(dach, New MouseEventArgs(MouseButtons.None, 1, 5, 5, 0))
+                    Dim rahmen As Control = seite.Roof1.RoofFrame
+                    Assert.True(rahmen.Focused)
+                    Dim taste As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    taste.Invoke(rahmen, {New KeyEventArgs(Keys.Right)})
+                    Assert.Equal(x + 10, Rechts(dach))
+                    Dim gewaehlt As Integer = dach.ListePVModule.FindIndex(Function(m) m.Selected)
+                    taste.Invoke(rahmen, {New KeyEventArgs(Keys.Tab)})
+                    Assert.Equal((gewaehlt + 1) Mod 6, dach.ListePVModule.FindIndex(Function(m) m.Selected))
+                    taste.Invoke(rahmen, {New KeyEventArgs(Keys.Delete)})
+                    Assert.Equal(5, dach.ListePVModule.Count)
+                End Sub)
+    End Sub
+
+End Class
