@@ -158,8 +158,9 @@ Partial Public Class RoofElemente
                         End Try
                     End If
                 ElseIf Not Me.istVerschaltungsModus Then
+                    ' Y waechst in der Zeichnung nach unten (mm von oben, wie beim Ziehen): unten ist +Spacing.
                     If getSelectedPVModule().Count > 0 Then
-                        Me.SelectedModulShiftStart(0, -parentRoof.Spacing, 0, 0, Nothing)
+                        Me.SelectedModulShiftStart(0, parentRoof.Spacing, 0, 0, Nothing)
                     ElseIf Me.GestellObjekt IsNot Nothing Then
                         Me.selectedRoofIndexshiftStart(0, -parentRoof.Spacing)
                     End If
@@ -176,7 +177,7 @@ Partial Public Class RoofElemente
                     End If
                 ElseIf Not Me.istVerschaltungsModus Then
                     If getSelectedPVModule().Count > 0 Then
-                        Me.SelectedModulShiftStart(0, parentRoof.Spacing, 0, 0, Nothing)
+                        Me.SelectedModulShiftStart(0, -parentRoof.Spacing, 0, 0, Nothing)
                     ElseIf Me.GestellObjekt IsNot Nothing Then
                         Me.selectedRoofIndexshiftStart(0, parentRoof.Spacing)
                     End If

@@ -38,7 +38,7 @@ Public Class ModulLeisteTest
         Return p_Dach.ListePVModule.Max(Function(m) m.PositionInMM.X)
     End Function
 
-    ''' <summary>Verschieben rechts/links: um den Schritt (1 cm), nicht auf das Nachbarmodul; Zurück nimmt es zurück.</summary>
+    ''' <summary>Verschieben rechts/unten/oben/links: um den Schritt (1 cm), nicht auf das Nachbarmodul; Zurück nimmt es zurück.</summary>
     <Fact>
     Public Sub Verschieben_UmDenSchritt_NichtAufsNachbarmodul_Zurueck()
         MitFeld(Sub(leiste, seite, dach)
@@ -46,6 +46,13 @@ Public Class ModulLeisteTest
                     dach.ListePVModule.First(Function(m) m.PositionInMM.X = x).Selected = True
                     leiste.menuItemModulVerschiebenRechts.PerformClick()
                     Assert.Equal(x + 10, Rechts(dach))
+                    Dim modul = dach.ListePVModule.First(Function(m) m.Selected)
+                    Dim y As Integer = modul.PositionInMM.Y
+                    leiste.menuItemModulVerschiebenUnten.PerformClick()
+                    Assert.Equal(y + 10, modul.PositionInMM.Y)
+                    leiste.menuItemModulVerschiebenOben.PerformClick()
+                    leiste.menuItemModulVerschiebenOben.PerformClick()
+                    Assert.Equal(y, modul.PositionInMM.Y)
                     leiste.menuItemModulVerschiebenLinks.PerformClick()
                     leiste.menuItemModulVerschiebenLinks.PerformClick()
                     Assert.Equal(x, Rechts(dach))
