@@ -108,9 +108,10 @@ Partial Public Class RoofElemente
                             Me.parentRoof.getMaxDistanceY, _
                             Me.HoeheInMM)
 
-            'Startposition festlegen
-            k.positionInPixel = New Point(CInt(p_ReferenzModul.positionXInPixel + counter * vorzeichenX_Richtung * moduleSizeX / 10), _
-                                          CInt(p_ReferenzModul.positionYInPixel + counter * vorzeichenY_Richtung * moduleSizeY / 10))
+            'Startposition festlegen (in Pixeln der Zeichnung neben dem Referenzmodul, in seiner Groesse: so zeichnet die Zeichnung es)
+            k.Location = New Point(CInt(p_ReferenzModul.Left + counter * vorzeichenX_Richtung * moduleSizeX / 10), _
+                                          CInt(p_ReferenzModul.Top + counter * vorzeichenY_Richtung * moduleSizeY / 10))
+            k.Size = p_ReferenzModul.Size
             k.sizeInMM = p_ReferenzModul.sizeInMM
             k.positionInMM = New Point(CInt(p_ReferenzModul.positionInMM.X + counter * vorzeichenX_Richtung), _
                                        CInt(p_ReferenzModul.positionInMM.Y + counter * vorzeichenY_Richtung))
@@ -132,10 +133,11 @@ Partial Public Class RoofElemente
             End If
         Next
 
-        ' The monitor update and repaint happen only when at least one module was added.
+        ' The monitor update and repaint happen only when at least one module was added; the modules are drawn into the
+        ' drawing's picture (Neuzeichnen), a Refresh alone did not show them.
         If moduleAdded > 0 Then
             UpdateProjektMonitor12(False, False, True)
-            Me.Refresh()
+            Me.Neuzeichnen()
         End If
 
         ' This must mirror the earlier increase exactly, or the offsets drift with every call.

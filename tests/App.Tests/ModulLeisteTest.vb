@@ -73,6 +73,10 @@ Public Class ModulLeisteTest
                     leiste.menuItemModulAnbauenRechts.PerformClick()
                     Assert.Equal(8, dach.ListePVModule.Count)
                     Assert.Equal(x + 2 * 1038, Rechts(dach))
+                    ' gezeichnet (die Zeichenebene zeigt das äußere neue Modul in der Modulfarbe, wie ModuleLoeschenTest)
+                    Dim neu = dach.ListePVModule.Last()
+                    Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
+                    Assert.Equal(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(neu.Left + versatz.X + neu.Width \ 2, neu.Top + versatz.Y + neu.Height \ 2).ToArgb())
                     leiste.menuItemModuleAnbauenAnzahl.Text = ""
                     leiste.menuItemModulAnbauenRechts.PerformClick()
                     Assert.Equal(8, dach.ListePVModule.Count)
