@@ -125,14 +125,14 @@ Partial Public Class UserMenuDachzeichnung
     End Function
 
 
-    Private Sub menuItemModuleAnbauenAnzahl_KeyPress(ByVal p_sender As Object, ByVal p_e As System.Windows.Forms.KeyPressEventArgs) Handles menuItemModuleAnbauenAnzahl.KeyPress
+    Private Sub menuItemModuleAnbauenAnzahl_KeyPress(ByVal p_sender As Object, ByVal p_e As System.Windows.Forms.KeyPressEventArgs)
         ' Only numeric input is let through to the count box.
         Galnelio.Helper.Tester.testNumericEingabe(CType(p_sender, WinForms.ToolStripTextBox).Text, _
                                                        CType(p_sender, WinForms.ToolStripTextBox).SelectedText, _
                                                        p_e, False, False, False)
     End Sub
 
-    Private Sub menuItemLabAnbauen_EnabledChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles menuItemLabAnbauen.EnabledChanged
+    Private Sub menuItemLabAnbauen_EnabledChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
         ' The count box always follows the enabled state of its button.
         Me.menuItemModuleAnbauenAnzahl.Enabled = Me.menuItemLabAnbauen.Enabled
     End Sub
