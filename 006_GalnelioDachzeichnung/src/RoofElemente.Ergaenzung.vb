@@ -3610,7 +3610,8 @@ Partial Public Class RoofElemente
             modul.Selektiert = False
         Next
         m_ListePVModule((index + 1) Mod m_ListePVModule.Count).Selektiert = True
-        Me.Invalidate()
+        ' in das Bild der Zeichnung (ein Invalidate allein zeigte weiter das vorher gewaehlte Modul)
+        Me.Neuzeichnen()
     End Sub
 
     ''' <summary>Waehlt das Dachobjekt nach dem ausgewaehlten aus (nach dem letzten wieder das erste).</summary>

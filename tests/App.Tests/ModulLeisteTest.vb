@@ -100,6 +100,9 @@ Public Class ModulLeisteTest
                     Dim gewaehlt As Integer = dach.ListePVModule.FindIndex(Function(m) m.Selected)
                     taste.Invoke(rahmen, {New KeyEventArgs(Keys.Tab)})
                     Assert.Equal((gewaehlt + 1) Mod 6, dach.ListePVModule.FindIndex(Function(m) m.Selected))
+                    Dim naechstes = dach.ListePVModule((gewaehlt + 1) Mod 6)
+                    Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
+                    Assert.NotEqual(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(naechstes.Left + versatz.X + naechstes.Width \ 2, naechstes.Top + versatz.Y + naechstes.Height \ 2).ToArgb())
                     taste.Invoke(rahmen, {New KeyEventArgs(Keys.Delete)})
                     Assert.Equal(5, dach.ListePVModule.Count)
                 End Sub)
