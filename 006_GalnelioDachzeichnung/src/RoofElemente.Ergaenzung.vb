@@ -988,6 +988,8 @@ Partial Public Class RoofElemente
     End Sub
 
     Public Sub RoofElemente_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseDown
+        ' Ein Klick auf die Zeichnung gibt ihrem Rahmen den Fokus: dessen Tasten (RoofFrame_KeyDown) gehen an die Zeichnung.
+        parentRoof.RoofFrame.Focus()
         Me.pictureBoxRoof_MouseDown(sender, e)
     End Sub
 
@@ -3611,7 +3613,8 @@ Partial Public Class RoofElemente
             modul.Selektiert = False
         Next
         m_ListePVModule((index + 1) Mod m_ListePVModule.Count).Selektiert = True
-        Me.Invalidate()
+        ' in das Bild der Zeichnung (ein Invalidate allein zeigte weiter das vorher gewaehlte Modul)
+        Me.Neuzeichnen()
     End Sub
 
     ''' <summary>Waehlt das Dachobjekt nach dem ausgewaehlten aus (nach dem letzten wieder das erste).</summary>
