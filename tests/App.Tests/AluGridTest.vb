@@ -167,6 +167,16 @@ Public Class AluGridTest
                     hauptfenster.ShowUserCtrl("Stueckliste", False)
                     Dim zeilen = CType(hauptfenster.AktivesModul, GUI.Warenkorb.UserStueckliste).lvListe.Items.Cast(Of ListViewItem)().GroupBy(Function(z) z.SubItems(1).Text).ToDictionary(Function(g) g.Key, Function(g) g.First())
                     Assert.Equal(dach.BedarfsListe.AnzahlMittelklemmen_St.ToString(), zeilen("AG-MA10").SubItems(4).Text)
+
+                    ' gespeichert und geöffnet behält das Dach sein AluGrid-Feld (der Leser kannte die geschriebenen Namen nicht);
+                    ' das Öffnen endet in der Statusleiste am verborgenen Namen 119924 (MissingMember), nachdem es das Dach gelesen hat
+                    Dim datei As String = IO.Path.Combine(ordner, "AluGrid.pvs")
+                    ModPVscout.g_projekt.Standort = Nothing
+                    Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                    hauptfenster.mIDateiProjektNeu.PerformClick()
+                    StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(datei, False))
+                    feld = Assert.Single(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).ModulfeldInfoAluGrid)
+                    Assert.Equal({6, 6}, {feld.PVModuleNebeneinander, feld.PVModuleUebereinander})
                 End Using
             Finally
                 Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", vorherPfad)

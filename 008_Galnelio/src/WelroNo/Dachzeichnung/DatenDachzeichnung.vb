@@ -625,7 +625,7 @@ Namespace PVscout.Dachzeichnung
                     m_Materialart = New Galnelio.Typ.Materialart
                     m_Materialart.ReadXml(p_reader)
 
-                Case "Alucraster"
+                Case "Alucraster", "ModulfeldInfoAluGridCollection"
                     If p_reader.IsEmptyElement Then
                         p_reader.Read()
                     Else
@@ -638,7 +638,7 @@ Namespace PVscout.Dachzeichnung
                         Do Until (p_reader.LocalName = nodeAluGrid) And (p_reader.NodeType = XmlNodeType.EndElement)
                             If (p_reader.NodeType = XmlNodeType.Element) Then
                                 Select Case p_reader.LocalName
-                                    Case "Modulfeld"
+                                    Case "Modulfeld", "ModulfeldInfoAluGrid"
                                         ' Unlike Modulfelder, Alucraster entries are read straight
                                         ' into the Galnelio Modulfield type with no
                                         ' ToNetzElement conversion and no Nothing check. The same
