@@ -129,8 +129,8 @@ Partial Public Class RoofElemente
             l_PenModulfeld.DashStyle = DashStyle.Dot
 
             ' Skalierungsfaktor ermitteln
-            l_Sizefactor_X = Me.Width
-            l_Sizefactor_Y = Me.Width
+            l_Sizefactor_X = Me.ScaleFactor
+            l_Sizefactor_Y = Me.ScaleFactor
 
             If ListePVModule IsNot Nothing AndAlso ListePVModule.Count > 0 Then
                 If ListeModulFelder IsNot Nothing OrElse ListeModulFelder.Count = 0 Then
@@ -156,8 +156,8 @@ Partial Public Class RoofElemente
                 ' Field bounds in mm are divided by 10 and multiplied by the size factor, then the
                 ' temporary offsets and the offsets passed in are added. CInt rounds each result
                 ' to the nearest integer.
-                l_ModulfeldRectangleReal = New Rectangle(CInt(m_ListeModulFelder.Item(l_IndexFeld).Left_mm / 10 * l_Sizefactor_X + Me.Height / 2 + m_OffsetXTemp_cm + p_OffsetX), _
-                                                         CInt(m_ListeModulFelder.Item(l_IndexFeld).Top_mm / 10 * l_Sizefactor_Y + Me.Height / 2 + m_OffsetYTemp_cm + p_OffsetY), _
+                l_ModulfeldRectangleReal = New Rectangle(CInt(m_ListeModulFelder.Item(l_IndexFeld).Left_mm / 10 * l_Sizefactor_X + m_OffsetXTemp_cm + p_OffsetX), _
+                                                         CInt(m_ListeModulFelder.Item(l_IndexFeld).Top_mm / 10 * l_Sizefactor_Y + m_OffsetYTemp_cm + p_OffsetY), _
                                                          CInt((m_ListeModulFelder.Item(l_IndexFeld).Right_mm / 10 - m_ListeModulFelder.Item(l_IndexFeld).Left_mm / 10) * l_Sizefactor_X), _
                                                          CInt((m_ListeModulFelder.Item(l_IndexFeld).Bottom_mm / 10 - m_ListeModulFelder.Item(l_IndexFeld).Top_mm / 10) * l_Sizefactor_Y))
 

@@ -103,4 +103,22 @@ Public Class EinMassstabTest
         End Using
     End Sub
 
+    ' Ein Modulfeld wird im Zoom an seiner Lage gefuellt, nicht von der halben Hoehe der Flaeche bis ueber das Dach hinaus.
+    <Fact>
+    Public Sub Modulfeld_ImZoomAnSeinerLage()
+        Using fenster As New Form(), dach As UserRoofComplete = Zeichnung(fenster), bild As New Bitmap(1100, 800)
+            Dim feld As New Galnelio.Dachzeichnung.Controls.ModulField()
+            feld.Right_mm = 3000 : feld.Bottom_mm = 2000
+            dach.RoofElemente1.ListeModulFelder.Add(feld)
+            Dim zoom As Single = dach.RoofElemente1.ScaleFactor
+            Dim versatz As PointF = dach.RoofElemente1.DrawingOffset
+            Using g As Graphics = Graphics.FromImage(bild)
+                g.Clear(Color.Green)
+                dach.RoofElemente1.DrawModulFelder(g)
+            End Using
+            Assert.Equal(Color.White.ToArgb(), bild.GetPixel(CInt(150 * zoom + versatz.X), CInt(100 * zoom + versatz.Y)).ToArgb())
+            Assert.Equal(Color.Green.ToArgb(), bild.GetPixel(CInt(990 * zoom + versatz.X), CInt(590 * zoom + versatz.Y)).ToArgb())
+        End Using
+    End Sub
+
 End Class
