@@ -75,8 +75,7 @@ Public Class ModulLeisteTest
                     Assert.Equal(x + 2 * 1038, Rechts(dach))
                     ' gezeichnet (die Zeichenebene zeigt das äußere neue Modul in der Modulfarbe, wie ModuleLoeschenTest)
                     Dim neu = dach.ListePVModule.Last()
-                    Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
-                    Assert.Equal(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(neu.Left + versatz.X + neu.Width \ 2, neu.Top + versatz.Y + neu.Height \ 2).ToArgb())
+                    Assert.Equal(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(neu.Left + neu.Width \ 2, neu.Top + neu.Height \ 2).ToArgb())
                     leiste.menuItemModuleAnbauenAnzahl.Text = ""
                     leiste.menuItemModulAnbauenRechts.PerformClick()
                     Assert.Equal(8, dach.ListePVModule.Count)
@@ -101,8 +100,7 @@ Public Class ModulLeisteTest
                     taste.Invoke(rahmen, {New KeyEventArgs(Keys.Tab)})
                     Assert.Equal((gewaehlt + 1) Mod 6, dach.ListePVModule.FindIndex(Function(m) m.Selected))
                     Dim naechstes = dach.ListePVModule((gewaehlt + 1) Mod 6)
-                    Dim versatz As Point = seite.Roof1.RoofFrame.AutoScrollPosition
-                    Assert.NotEqual(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(naechstes.Left + versatz.X + naechstes.Width \ 2, naechstes.Top + versatz.Y + naechstes.Height \ 2).ToArgb())
+                    Assert.NotEqual(Color.DarkBlue.ToArgb(), DirectCast(dach.Zeichenebene.Image, Bitmap).GetPixel(naechstes.Left + naechstes.Width \ 2, naechstes.Top + naechstes.Height \ 2).ToArgb())
                     taste.Invoke(rahmen, {New KeyEventArgs(Keys.Delete)})
                     Assert.Equal(5, dach.ListePVModule.Count)
                 End Sub)
