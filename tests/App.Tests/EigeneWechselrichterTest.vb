@@ -148,4 +148,19 @@ Public Class EigeneWechselrichterTest
             End Sub)
     End Sub
 
+    ' Die Wirkungsgradkurve der Maske (Punkte bei 5, 10, 20 und 30 % Last), mit der die Auslegung den Wirkungsgrad rechnet, bleibt über einen Neustart.
+    <Fact>
+    Public Sub Wirkungsgradkurve_NachNeustart()
+        mitLeererBenutzerdatenbank(
+            Sub()
+                speichere(1, "10000", Sub(p_Frm)
+                                          p_Frm.txtSpannungI11.Text = "90"
+                                          p_Frm.txtSpannungI12.Text = "93"
+                                          p_Frm.txtSpannungI13.Text = "95"
+                                          p_Frm.txtSpannungI14.Text = "96"
+                                      End Sub).Dispose()
+                Assert.Equal(95D, Assert.Single(ModPVscout.getBenuterWRDatabase()).calcWirkungsgrad_Prozent(20D, 2D, 1))
+            End Sub)
+    End Sub
+
 End Class

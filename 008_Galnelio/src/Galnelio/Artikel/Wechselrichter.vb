@@ -604,6 +604,14 @@ Namespace Galnelio.Artikel
                         Loop
                         p_reader.ReadEndElement()
                     End If
+                Case "Wirkungsgradkurve"
+                    ' Eingangsspannung, dann je Punkt Last und Wirkungsgrad in % (wie WriteXml sie schreibt)
+                    Dim l_Werte As String() = p_reader.ReadElementString().Split(";"c)
+                    Dim l_Punkte As New List(Of System.Drawing.PointF)
+                    For i As Integer = 1 To l_Werte.Length - 2 Step 2
+                        l_Punkte.Add(New System.Drawing.PointF(Galnelio.Helper.XML.XMLStringToSingle(l_Werte(i), 0), Galnelio.Helper.XML.XMLStringToSingle(l_Werte(i + 1), 0)))
+                    Next
+                    Wirkungsgradkurve = New WechselrichterWirkungsgradkurve(Galnelio.Helper.XML.XMLStringToDecimal(l_Werte(0), 0), l_Punkte.ToArray())
                 ' Gesamtwerte älterer Dateien
                 Case "AnzahlMppTracker" : r_tmpAnzahlMppTracker = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
                 Case "AnzahlAnschlussklemmen" : r_tmpAnzahlAnschlussklemmen = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
@@ -652,6 +660,10 @@ Namespace Galnelio.Artikel
                 Next
             End If
             p_writer.WriteEndElement()
+            ' je Wirkungsgradkurve ein Element: Eingangsspannung, dann je Punkt Last und Wirkungsgrad, durch ";" getrennt
+            For Each l_Kurve As WechselrichterWirkungsgradkurve In ListWirkungsgradkurve
+                p_writer.WriteElementString("Wirkungsgradkurve", String.Join(";", {XmlConvert.ToString(l_Kurve.Eingangsspannung_V)}.Concat(l_Kurve.arrPunkte.SelectMany(Function(p) {XmlConvert.ToString(p.X), XmlConvert.ToString(p.Y)}))))
+            Next
             schreibeImportwerte(p_writer)
         End Sub
 #End Region
