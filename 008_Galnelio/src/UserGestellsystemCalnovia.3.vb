@@ -111,7 +111,8 @@ Partial Class UserGestellsystemCalnovia
 			For Each lHakenvariante As Haken.Variante In lHakenVarianten
 				.Items.Add(lHakenvariante)
 			Next
-			cmbHaken.SelectedIndex = 0
+			' Passt kein Haken zur Eindeckung, bleibt die Liste leer und ohne Wahl.
+			If .Items.Count > 0 Then cmbHaken.SelectedIndex = 0
 		End With
 	End Sub
 

@@ -71,7 +71,7 @@ Partial Public Class UserGestellsystemCalnovia
         Next
     End Sub
 
-    Private Sub comboModulKlemmen_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub comboModulKlemmen_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comboModulKlemmen.SelectedIndexChanged
         If comboModulKlemmen.SelectedIndex = -1 Then
             Exit Sub
         End If
@@ -101,7 +101,7 @@ Partial Public Class UserGestellsystemCalnovia
         End Try
     End Sub
 
-    Private Sub comboTraegerProfilArt_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub comboTraegerProfilArt_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comboTraegerProfilArt.SelectedIndexChanged
         ' Do nothing until the control has been placed in a parent.
         If comboTraegerProfilArt.SelectedIndex = -1 OrElse Me.Parent Is Nothing Then Exit Sub
         Try
@@ -121,7 +121,7 @@ Partial Public Class UserGestellsystemCalnovia
         End Try
     End Sub
 
-    Private Sub cbHolzschrauben_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub cbHolzschrauben_CheckedChanged(sender As Object, e As EventArgs) Handles cbHolzschrauben.CheckedChanged
         Select Case cbHolzschrauben.Checked
             Case True
                 comboHolzschrauben.Enabled = True
@@ -134,7 +134,7 @@ Partial Public Class UserGestellsystemCalnovia
     End Sub
 
 
-    Private Sub labHolzschrauben_Click(sender As Object, e As EventArgs)
+    Private Sub labHolzschrauben_Click(sender As Object, e As EventArgs) Handles labHolzschrauben.Click
         If cbHolzschrauben.Checked Then Exit Sub
         cbHolzschrauben.Checked = True
     End Sub

@@ -11,7 +11,7 @@ Partial Public Class UserGestellsystemCalnovia : Inherits Galnelio.UserControl :
     ''' Trägerprofil und Artikelbild an den ausgewählten Dachhaken anpassen
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub comboDachhaken_SelectedIndexChanged(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs)
+    Private Sub comboDachhaken_SelectedIndexChanged(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles comboDachhaken.SelectedIndexChanged
 
         ' An exception stops the remaining steps silently; controls already changed keep their new
         ' state, and the hook picture is then not updated.
@@ -135,7 +135,7 @@ Partial Public Class UserGestellsystemCalnovia : Inherits Galnelio.UserControl :
 #End Region
 
 #Region " Steuerelement: HakenVariante "
-    Private Sub comboDacheindeckung_SelectedIndexChanged(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs)
+    Private Sub comboDacheindeckung_SelectedIndexChanged(ByVal p_sender As System.Object, ByVal p_e As System.EventArgs) Handles comboDacheindeckung.SelectedIndexChanged
     End Sub
 
 #End Region

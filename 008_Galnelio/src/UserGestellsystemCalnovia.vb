@@ -32,6 +32,15 @@ Partial Class UserGestellsystemCalnovia
                 CalnoviaGestell.SonnenEinfallwinkel_grad = p_SonnenEinfallwinkelGrad
             End If
             Me.GestellsystemtypenLaden()
+            ' Die Listen der Seite, wie ihre Routinen sie füllen (die Modulklemmen füllt die Hakenauswahl, initKlemmen), die
+            ' Trägerprofile wie die Auslastungsseite; gewählt das Profil und die Holzschraube des Systems (ohne Profil SOLO_05).
+            Me.initDacheindeckung(p_VorGewaehlteDacheineckung IsNot Nothing)
+            Me.initHakenVariante()
+            Me.initHolzschrauben()
+            Me.comboTraegerProfilArt.Items.AddRange(Calnovia.Typ.TraegerProfilArt.getTraegerProfilArten())
+            Me.comboTraegerProfilArt.SelectedItem = If(CalnoviaGestell.TraegerProfilArt, Calnovia.Typ.TraegerProfilArt.SOLO_05)
+            Me.comboHolzschrauben.SelectedItem = CalnoviaGestell.Holzschraube
+            Me.cbHolzschrauben.Checked = CalnoviaGestell.Holzschraube IsNot Nothing
 
             ' This reads the selection left by GestellsystemtypenLaden, before the rack's own type
             ' is selected further down.
@@ -58,6 +67,7 @@ Partial Class UserGestellsystemCalnovia
             klb_Dachhaken.Visible = Not IstFlachdach
             cBox_Hakenvariante.Visible = Not IstFlachdach
             cBox_GestellDachhaken.Visible = Not IstFlachdach
+            labBefestigungsmittel.Visible = Not IstFlachdach
 
             klb_Montagezeit.Visible = IstFlachdach
             Montagezeit.Visible = IstFlachdach
@@ -167,8 +177,9 @@ Partial Class UserGestellsystemCalnovia
             End If
 
             Me.initDachhaken()
-            ' Die Stützen der Aufständerung (alle der Calnovia-Tabelle); ohne Wahl die erste.
+            ' Die Stützen der Aufständerung (alle der Calnovia-Tabelle); gewählt die des Systems, ohne sie die erste.
             Me.initStuetzen(Nothing, True)
+            Me.cmbStuetze.SelectedItem = CalnoviaGestell.Stuetze
             If Me.cmbStuetze.SelectedIndex = -1 AndAlso Me.cmbStuetze.Items.Count > 0 Then Me.cmbStuetze.SelectedIndex = 0
 
             ' With no default hook, the first entry without an article number is chosen, but only

@@ -54,6 +54,29 @@ Public Class CalnoviaSchraegdachTest
     End Sub
 
     ''' <summary>
+    ''' Calnovia einlagig: die Seite zeigt die Modulklemmen und das Trägerprofil (je eine Liste unter den Namen, unter denen
+    ''' ihre Teile sie füllen und lesen; vorher stand nur die Typliste auf der Seite), und OK gibt dem System die gewählten.
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_nimmt_Klemmen_und_Traegerprofil_der_Seite()
+        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog)
+                Dim seite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
+                seite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
+                Assert.Contains(seite.comboModulKlemmen, seite.Controls.Cast(Of Windows.Forms.Control)())
+                Assert.Contains(seite.comboTraegerProfilArt, seite.Controls.Cast(Of Windows.Forms.Control)())
+                seite.comboModulKlemmen.SelectedItem = Calnovia.Typ.Klemmsystem.RAPID
+                seite.comboTraegerProfilArt.SelectedItem = Calnovia.Typ.TraegerProfilArt.PROFI_05
+            End Sub,
+            Sub(hauptfenster, seite, dach)
+                Dim gestell = DirectCast(dach.BaseGestellsystem, PVscout.BaseGestellsystem.Calnovia)
+                Assert.Same(Calnovia.Typ.Klemmsystem.RAPID, gestell.Klemmsystem)
+                Assert.True(gestell.RapidKlemmeVerwenden)
+                Assert.Same(Calnovia.Typ.TraegerProfilArt.PROFI_05, gestell.TraegerProfilArt)
+            End Sub))
+    End Sub
+
+    ''' <summary>
     ''' Calnovia zweilagig: das System hat seine Schienentypen (die des Trägerprofils, SchieneEinlagig/SchieneZweilagig;
     ''' vorher setzte sie nichts, und das Modulfeld schluckte die NullReference ohne Meldung), und die Statik legt Grund-
     ''' und Modulträgerschienen.
