@@ -108,4 +108,43 @@ Public Class AufstaenderungFlachdachTest
             End Sub))
     End Sub
 
+    ''' <summary>
+    ''' Calnovia Aufständerung mit 15° im Schritt "Dachhaken", mit Holzschraube, Grundträgerprofil, Stützenbreite und
+    ''' Hakenvariante, gefüllt, gerechnet, gespeichert und geöffnet: das geöffnete System hat sie wieder (die Datei schrieb sie
+    ''' unter anderen Namen, als das Öffnen sie las), und der Schritt "Dachhaken" beginnt mit seinem Winkel: sein OK baut die
+    ''' Aufständerung wieder mit 15° (vorher mit 0°).
+    ''' </summary>
+    <Fact>
+    Public Sub Calnovia_geoeffnet_behaelt_Anstellwinkel_und_Teile()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "CalnoviaAufst_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Dim teile = Function(g As PVscout.BaseGestellsystem.Calnovia) String.Join("|", g.Anstellwinkel_grad, g.Holzschraube?.Artikelnummer, g.TraegerProfilArtGt?.ToString(), g.StuetzenBreite_m, g.HakenVariante)
+        Dim calnovia = Function() DirectCast(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem, PVscout.BaseGestellsystem.Calnovia)
+        CalnoviaSchraegdachTest.MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(True,
+            Sub(dialog)
+                Dim calnoviaSeite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
+                calnoviaSeite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_AUFSTAENDERUNG
+                calnoviaSeite.uneAnstellwinkel.Value = 15
+            End Sub,
+            Sub(hauptfenster, seite, dach)
+                Dim system = calnovia()
+                system.Holzschraube = ModDatenbankCalnovia.getDatabaseSchraubenCalnovia().First()
+                system.TraegerProfilArtGt = Global.Calnovia.Typ.TraegerProfilArt.PROFI_05
+                system.StuetzenBreite_m = 0.12F
+                system.HakenVariante = Global.Calnovia.Artikel.Haken.Variante.Rapid
+                RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                Dim vorher As String = teile(system)
+                Assert.StartsWith("15|", vorher)
+                CalnoviaSchraegdachTest.SpeichernUndOeffnen(l_Datei)
+                Assert.Equal(vorher, teile(calnovia()))
+                Dim dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                ModPVscout.addHandlerToWindowsForm(dialog)
+                dialog.setAktiv()
+                GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, New Object() {Nothing, EventArgs.Empty})
+                ModPVscout.removeHandlerToWindowsForm(dialog)
+                dialog.Dispose()
+                Assert.Equal(15D, DirectCast(calnovia().IGestellsystem, PVscout.Gestellsystem.Calnovia.Aufstaenderung).Aufstaenderungswinkel_Grad)
+            End Sub))
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class

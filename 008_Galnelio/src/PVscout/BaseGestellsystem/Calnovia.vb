@@ -162,7 +162,7 @@ Namespace PVscout.BaseGestellsystem
                             Case c_XML_ABSTANDPVMODULEVERTIKAL_CM
                                 m_AbstandPVModuleVertikal_mm = CSng(reader.ReadString())
 
-                            Case NameOf(AnstellwinkelInGradOderSchienenhoeheInMm)
+                            Case NameOf(AnstellwinkelInGradOderSchienenhoeheInMm), "Anstellwinkel_grad"
                                 m_Anstellwinkel_grad = CInt(reader.ReadString())
 
                             ' Keys built with NameOf follow the property name. Renaming the
@@ -184,7 +184,7 @@ Namespace PVscout.BaseGestellsystem
                                 m_Klemmsystem = New Global.Calnovia.Typ.Klemmsystem()
                                 m_Klemmsystem.ReadXml(reader)
 
-                            Case GetType(Global.Calnovia.Artikel.Schraube).Name
+                            Case GetType(Global.Calnovia.Artikel.Schraube).Name, "Holzschraube"
                                 m_Holzschraube = New Global.Calnovia.Artikel.Schraube()
                                 m_Holzschraube.ReadXml(reader)
 
@@ -194,14 +194,14 @@ Namespace PVscout.BaseGestellsystem
 
                             ' The same type name is used twice. The suffix keeps the base rail
                             ' profile apart from the module rail profile.
-                            Case GetType(Global.Calnovia.Typ.TraegerProfilArt).Name & "Grundtraeger"
+                            Case GetType(Global.Calnovia.Typ.TraegerProfilArt).Name & "Grundtraeger", "TraegerProfilArtGt"
                                 m_TraegerProfilArtGt = New Global.Calnovia.Typ.TraegerProfilArt()
                                 m_TraegerProfilArtGt.ReadXml(reader)
 
                             Case c_XML_STUETZENABSTAND_CM
                                 m_StuetzenAbstand_m = CSng(reader.ReadString())
 
-                            Case NameOf(StuetzenBreite_m)
+                            Case NameOf(StuetzenBreite_m), "StuetzenbreiteAdapter_m"
                                 m_StuetzenBreite_m = CSng(reader.ReadString())
 
                             Case c_XML_SCHIENEN6METERVERWENDEN
@@ -272,7 +272,7 @@ Namespace PVscout.BaseGestellsystem
                                 m_CalnoviaDacheindeckung = New Global.Calnovia.Typ.Befestigungsmittel()
                                 m_CalnoviaDacheindeckung.ReadXml(reader)
 
-                            Case c_XML_HAKENVARIANTE
+                            Case c_XML_HAKENVARIANTE, "HakenVariante"
                                 ' The saved text must match a member name of Haken.Variante
                                 ' exactly.
                                 m_HakenVariante = CType([Enum].Parse(GetType(Global.Calnovia.Artikel.Haken.Variante), reader.ReadString()), Global.Calnovia.Artikel.Haken.Variante)
