@@ -112,7 +112,7 @@ Public Class AufstaenderungFlachdachTest
     ''' Calnovia Aufständerung mit 15° im Schritt "Dachhaken", mit Holzschraube, Grundträgerprofil, Stützenbreite und
     ''' Hakenvariante, gefüllt, gerechnet, gespeichert und geöffnet: das geöffnete System hat sie wieder (die Datei schrieb sie
     ''' unter anderen Namen, als das Öffnen sie las), und der Schritt "Dachhaken" beginnt mit seinem Winkel: sein OK baut die
-    ''' Aufständerung wieder mit 15° (vorher mit 0°).
+    ''' Aufständerung wieder mit 15° (vorher mit 0°), und "Statik berechnen" stellt so viele Stützen wie vor dem Speichern.
     ''' </summary>
     <Fact>
     Public Sub Calnovia_geoeffnet_behaelt_Anstellwinkel_und_Teile()
@@ -132,6 +132,7 @@ Public Class AufstaenderungFlachdachTest
                 system.StuetzenBreite_m = 0.12F
                 system.HakenVariante = Global.Calnovia.Artikel.Haken.Variante.Rapid
                 RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                Dim stuetzen As Integer = dach.BedarfsListe.AnzahlAufstaenderungsStuetzen_St
                 Dim vorher As String = teile(system)
                 Assert.StartsWith("15|", vorher)
                 CalnoviaSchraegdachTest.SpeichernUndOeffnen(l_Datei)
@@ -143,6 +144,10 @@ Public Class AufstaenderungFlachdachTest
                 ModPVscout.removeHandlerToWindowsForm(dialog)
                 dialog.Dispose()
                 Assert.Equal(15D, DirectCast(calnovia().IGestellsystem, PVscout.Gestellsystem.Calnovia.Aufstaenderung).Aufstaenderungswinkel_Grad)
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Assert.True(stuetzen > 0)
+                Assert.Equal(stuetzen, CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).BedarfsListe.AnzahlAufstaenderungsStuetzen_St)
             End Sub))
         IO.File.Delete(l_Datei)
     End Sub
