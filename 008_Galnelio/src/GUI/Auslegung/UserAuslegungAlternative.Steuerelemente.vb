@@ -10,14 +10,16 @@ Partial Class UserAuslegungAlternative
         MyBase.New()
         Me.grpAuslegungErgebnis = New Galnelio.Controls.GroupBoxLanguage() With {.Name = "grpAuslegungErgebnis"}
         Me.labHelpMessage = New Galnelio.Controls.LabelLanguage() With {.Name = "labHelpMessage"}
-        Me.labGesamtLeistung = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labGesamtLeistung"}
-        Me.labPhasenschieflast = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labPhasenschieflast"}
-        Me.labLeistungsverhaeltnis = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labLeistungsverhaeltnis"}
-        Me.labPR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labPR"}
-        Me.labSpezErtrag = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labSpezErtrag"}
-        Me.labAnzahlWR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAnzahlWR"}
-        Me.labAnzahlModule = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAnzahlModule"}
-        Me.labCosPhi = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labCosPhi"}
+        ' Die Werte stehen in zwei Spalten; wer hinter der Liste pScrollerForItems liegt (zeichneDieGeschriebenenWerte setzt sie
+        ' auf Top 50), steht über ihr (labCosPhi füllt diese Seite nicht).
+        Me.labGesamtLeistung = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labGesamtLeistung", .Location = New System.Drawing.Point(435, 52), .TextKeyDescription = "63872", .TextKeyUnit = "kWp"}
+        Me.labPhasenschieflast = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labPhasenschieflast", .Location = New System.Drawing.Point(435, 26)}
+        Me.labLeistungsverhaeltnis = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labLeistungsverhaeltnis", .Location = New System.Drawing.Point(20, 52), .TextKeyDescription = "9250"}
+        Me.labPR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labPR", .Location = New System.Drawing.Point(20, 26), .TextKeyDescription = "63419"}
+        Me.labSpezErtrag = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labSpezErtrag", .Location = New System.Drawing.Point(20, 75), .TextKeyDescription = "3194", .TextKeyUnit = "kWh/kW"}
+        Me.labAnzahlWR = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAnzahlWR", .Location = New System.Drawing.Point(20, 3), .TextKeyDescription = "8961"}
+        Me.labAnzahlModule = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labAnzahlModule", .Location = New System.Drawing.Point(435, 3), .TextKeyDescription = "9092"}
+        Me.labCosPhi = New Galnelio.Controls.LabelDescriptionValueUnitLanguage() With {.Name = "labCosPhi", .Location = New System.Drawing.Point(435, 75)}
         Me.pScrollerForItems = New Galnelio.Controls.Panel() With {.Name = "pScrollerForItems", .AutoScroll = True}
         Me.pDummyScrollingInner = New Galnelio.Controls.Panel() With {.Name = "pDummyScrollingInner"}
         ' the storage pie button (setAktiv places it; shown only with storage, as on the storage result page)
