@@ -91,7 +91,7 @@ Partial Public Class FrmWechselrichter
         ' The article holds one maximum and one European efficiency (no star-connection pair): the Stern boxes stay empty.
         txtMaxWirkungsgrad.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradMax)
         txtWirkungsgradMaxStern.Text = String.Empty
-        txtEuroWirkungsgrad.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradEuro)
+        txtEuroWirkungsgrad.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradEuro * 100)
         txtWirkungsgradEuroStern.Text = String.Empty
         txtWirkungsgradCec.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradCec(0))
         txtWirkungsgradMPPT.Text = DatenUmrechnung.ArrToStr(p_wr.WirkungsgradMPPT(0))

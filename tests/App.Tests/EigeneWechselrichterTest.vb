@@ -122,6 +122,24 @@ Public Class EigeneWechselrichterTest
             End Sub)
     End Sub
 
+    ' Der europäische Wirkungsgrad der Maske in Prozent (leer: der maximale, 97,5): der Ertrag (Verschaltung.10 über calcWirkungsgrad_Prozent) rechnet mit ihm, und Bearbeiten zeigt ihn nach einem Neustart wieder.
+    <Theory>
+    <InlineData(96.5, 96.5)>
+    <InlineData(0, 97.5)>
+    Public Sub EuropaeischerWirkungsgrad_ImErtragUndNachNeustartBearbeiten(ByVal p_Euro As Double, ByVal p_Erwartet As Double)
+        mitLeererBenutzerdatenbank(
+            Sub()
+                speichere(1, "10000", Sub(p_Frm)
+                                          p_Frm.txtMaxWirkungsgrad.Text = 97.5.ToString()
+                                          p_Frm.txtEuroWirkungsgrad.Text = If(p_Euro > 0, p_Euro.ToString(), "")
+                                      End Sub).Dispose()
+                Assert.Equal(CDec(p_Erwartet), Assert.Single(ModPVscout.getBenuterWRDatabase()).calcWirkungsgrad_Prozent(50, 500, 10))
+                Using l_Frm As FrmWechselrichter = bearbeite()
+                    Assert.Equal(CDec(p_Erwartet), l_Frm.txtEuroWirkungsgrad.getValueAsDecimal())
+                End Using
+            End Sub)
+    End Sub
+
     ' Bearbeiten zeigt die Maske mit dem geladenen Wechselrichter, nicht weiter die Übersicht.
     <Fact>
     Public Sub Bearbeiten_ZeigtDieMaske()

@@ -168,7 +168,8 @@ Partial Public Class FrmWechselrichter
         WR.UNennspannungMax = txtNennspannungMax.getValueAsDecimal()
         WR.FrequenzNenn = txtFrequenz.getValueAsDecimal()
         WR.Wirkungsgradmaximum = txtMaxWirkungsgrad.getValueAsDecimal()
-        WR.WirkungsgradEuro = txtEuroWirkungsgrad.getValueAsDecimal()
+        ' Typed in percent, kept as a fraction (96.5 gives 0.965), as the import sets it and the yield reads it.
+        WR.WirkungsgradEuro = txtEuroWirkungsgrad.getValueAsDecimal() / 100
         WR.ML = txtML.getValueAsDecimal()
         ' Names in VB are case-insensitive, so this is the local anzahlMPPTracker. It is 0 when
         ' txtPdcMaximalMPP was empty.
@@ -179,8 +180,8 @@ Partial Public Class FrmWechselrichter
         WR.Einheit = Galnelio.Typ.Unit.STUECK
         WR.Transformator = chkTransformator.Checked
         ' A zero or negative Euro efficiency falls back to the maximum efficiency. For example,
-        ' maximum 97.5 and Euro 0 give Euro 97.5.
-        If WR.WirkungsgradEuro <= 0 Then WR.WirkungsgradEuro = WR.Wirkungsgradmaximum
+        ' maximum 97.5 and Euro 0 give Euro 0.975.
+        If WR.WirkungsgradEuro <= 0 Then WR.WirkungsgradEuro = WR.Wirkungsgradmaximum / 100
 
         ' The curve lists are created above and never set to Nothing, so these checks always pass
         ' and every curve is added, even with an empty point array. Each curve carries a reference
