@@ -270,10 +270,13 @@ Partial Public Class RoofElemente
         RegionRealValid.Dispose()
         RegionRealValid = Nothing
 
-        ' Alle Störungen, welche reell sind abziehen
+        ' Alle Störungen, welche reell sind abziehen: ihr Umriss in cm (GetRegion) als Streifen in mm wie die Dachfläche
+        ' (ein Umriss als Pfad neben dem Rechteck in mm überschritte die Flächengrenze von Mono's GDI+)
         For IndexStoerung = 0 To Me.m_ListeStoerObjekte.Count - 1
 
-            RegionFreeVirtual.Exclude(Me.m_ListeStoerObjekte(IndexStoerung).GetRealRegion(0, 0))
+            For Each Streifen As RectangleF In Me.m_ListeStoerObjekte(IndexStoerung).GetRegion(0, 0).GetRegionScans(New System.Drawing.Drawing2D.Matrix())
+                RegionFreeVirtual.Exclude(New RectangleF(Streifen.X * 10, Streifen.Y * 10, Streifen.Width * 10, Streifen.Height * 10))
+            Next
 
         Next
 

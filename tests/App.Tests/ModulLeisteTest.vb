@@ -84,6 +84,27 @@ Public Class ModulLeisteTest
                 End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Anbauen rechts mit 2 neben einen Kamin von 0,8 x 0,8 m bei X 5 m / Y 3 m (wie die Hindernis-Maske): kein Fehler (vorher
+    ''' schloss die freie Fläche in mm den Kamin in Pixeln aus, was Mono's GDI+ ablehnte); die untere Reihe bekommt 2 Module,
+    ''' die obere nur eines, das zweite stünde auf dem Kamin.
+    ''' </summary>
+    <Fact>
+    Public Sub Anbauen_NebenEinemKamin()
+        MitFeld(Sub(leiste, seite, dach)
+                    seite.AddPVDisturbObject(New PVscout.Dachzeichnung.DatenDachzeichnung().createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 500, 300, 0.8D, 0.8D, 0, 1.5D, 0))
+                    Testanwenderdaten.Ausnahmen.Clear()
+                    leiste.menuItemModuleAnbauenAnzahl.Text = "2"
+                    For Each reihe As Integer In dach.ListePVModule.Select(Function(m) m.PositionInMM.Y).Distinct().ToList()
+                        Dim x As Integer = dach.ListePVModule.Where(Function(m) m.PositionInMM.Y = reihe).Max(Function(m) m.PositionInMM.X)
+                        dach.ListePVModule.ForEach(Sub(m) m.Selected = m.PositionInMM.X = x AndAlso m.PositionInMM.Y = reihe)
+                        leiste.menuItemModulAnbauenRechts.PerformClick()
+                    Next
+                    Assert.Empty(Testanwenderdaten.Ausnahmen)
+                    Assert.Equal(9, dach.ListePVModule.Count)
+                End Sub)
+    End Sub
+
     ''' <summary>Nach einem Klick auf die Zeichnung: Pfeil rechts verschiebt, Tab wählt das nächste Modul, Entf löscht es.</summary>
     <Fact>
     Public Sub Tasten_NachEinemKlickAufDieZeichnung()
