@@ -116,6 +116,7 @@ Partial Public Class RoofElemente
             k.positionInMM = New Point(CInt(p_ReferenzModul.positionInMM.X + counter * vorzeichenX_Richtung), _
                                        CInt(p_ReferenzModul.positionInMM.Y + counter * vorzeichenY_Richtung))
             k.Modulabstand = p_ReferenzModul.Modulabstand
+            k.Hochkant = p_ReferenzModul.Hochkant
 
             ' A module outside the free roof area is skipped and the loop goes on, so later,
             ' farther modules can still be placed.

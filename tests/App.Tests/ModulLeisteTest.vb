@@ -105,6 +105,30 @@ Public Class ModulLeisteTest
                 End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Anbauen rechts mit 2 neben einem hochkant liegenden Modul, gespeichert und geöffnet: die neuen Module liegen
+    ''' hochkant wie das Feld (vorher kamen sie quer wieder, 1755 mm breit, und überlappten).
+    ''' </summary>
+    <Fact>
+    Public Sub Anbauen_Hochkant_nach_dem_Oeffnen()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Anbauen_" & Guid.NewGuid().ToString("N") & ".pvs")
+        MitFeld(Sub(leiste, seite, dach)
+                    Dim x As Integer = Rechts(dach)
+                    dach.ListePVModule.First(Function(m) m.PositionInMM.X = x).Selected = True
+                    leiste.menuItemModuleAnbauenAnzahl.Text = "2"
+                    leiste.menuItemModulAnbauenRechts.PerformClick()
+                    Assert.Equal(8, dach.ListePVModule.Count)
+                    ModPVscout.g_dlgMain.ShowUserCtrl("PVGenerator", False)
+                    CalnoviaSchraegdachTest.SpeichernUndOeffnen(l_Datei)
+                    ModPVscout.g_dlgMain.ShowUserCtrl("PVGenerator", False)
+                    ModPVscout.g_dlgMain.ShowUserCtrl("FrmDach", False)
+                    Dim l_Zeichnung = DirectCast(ModPVscout.g_dlgMain.AktivesModul, GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente1
+                    Assert.Equal(8, l_Zeichnung.ListePVModule.Count)
+                    Assert.All(l_Zeichnung.ListePVModule, Sub(m) Assert.True(m.Hochkant))
+                End Sub)
+        IO.File.Delete(l_Datei)
+    End Sub
+
     ''' <summary>Nach einem Klick auf die Zeichnung: Pfeil rechts verschiebt, Tab wählt das nächste Modul, Entf löscht es.</summary>
     <Fact>
     Public Sub Tasten_NachEinemKlickAufDieZeichnung()
