@@ -84,6 +84,51 @@ Public Class ModulLeisteTest
                 End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Anbauen rechts mit 2 neben einen Kamin von 0,8 x 0,8 m bei X 5 m / Y 3 m (wie die Hindernis-Maske): kein Fehler (vorher
+    ''' schloss die freie Fläche in mm den Kamin in Pixeln aus, was Mono's GDI+ ablehnte); die untere Reihe bekommt 2 Module,
+    ''' die obere nur eines, das zweite stünde auf dem Kamin.
+    ''' </summary>
+    <Fact>
+    Public Sub Anbauen_NebenEinemKamin()
+        MitFeld(Sub(leiste, seite, dach)
+                    seite.AddPVDisturbObject(New PVscout.Dachzeichnung.DatenDachzeichnung().createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 500, 300, 0.8D, 0.8D, 0, 1.5D, 0))
+                    Testanwenderdaten.Ausnahmen.Clear()
+                    leiste.menuItemModuleAnbauenAnzahl.Text = "2"
+                    For Each reihe As Integer In dach.ListePVModule.Select(Function(m) m.PositionInMM.Y).Distinct().ToList()
+                        Dim x As Integer = dach.ListePVModule.Where(Function(m) m.PositionInMM.Y = reihe).Max(Function(m) m.PositionInMM.X)
+                        dach.ListePVModule.ForEach(Sub(m) m.Selected = m.PositionInMM.X = x AndAlso m.PositionInMM.Y = reihe)
+                        leiste.menuItemModulAnbauenRechts.PerformClick()
+                    Next
+                    Assert.Empty(Testanwenderdaten.Ausnahmen)
+                    Assert.Equal(9, dach.ListePVModule.Count)
+                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Anbauen rechts mit 2 neben einem hochkant liegenden Modul, gespeichert und geöffnet: die neuen Module liegen
+    ''' hochkant wie das Feld (vorher kamen sie quer wieder, 1755 mm breit, und überlappten).
+    ''' </summary>
+    <Fact>
+    Public Sub Anbauen_Hochkant_nach_dem_Oeffnen()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Anbauen_" & Guid.NewGuid().ToString("N") & ".pvs")
+        MitFeld(Sub(leiste, seite, dach)
+                    Dim x As Integer = Rechts(dach)
+                    dach.ListePVModule.First(Function(m) m.PositionInMM.X = x).Selected = True
+                    leiste.menuItemModuleAnbauenAnzahl.Text = "2"
+                    leiste.menuItemModulAnbauenRechts.PerformClick()
+                    Assert.Equal(8, dach.ListePVModule.Count)
+                    ModPVscout.g_dlgMain.ShowUserCtrl("PVGenerator", False)
+                    CalnoviaSchraegdachTest.SpeichernUndOeffnen(l_Datei)
+                    ModPVscout.g_dlgMain.ShowUserCtrl("PVGenerator", False)
+                    ModPVscout.g_dlgMain.ShowUserCtrl("FrmDach", False)
+                    Dim l_Zeichnung = DirectCast(ModPVscout.g_dlgMain.AktivesModul, GUI.PVGenerator.UserDachZeichnung).Roof1.RoofElemente1
+                    Assert.Equal(8, l_Zeichnung.ListePVModule.Count)
+                    Assert.All(l_Zeichnung.ListePVModule, Sub(m) Assert.True(m.Hochkant))
+                End Sub)
+        IO.File.Delete(l_Datei)
+    End Sub
+
     ''' <summary>Nach einem Klick auf die Zeichnung: Pfeil rechts verschiebt, Tab wählt das nächste Modul, Entf löscht es.</summary>
     <Fact>
     Public Sub Tasten_NachEinemKlickAufDieZeichnung()
