@@ -410,10 +410,11 @@ class Erzeuge
         foreach (var nr in new[] { "AG-MA10", "AG-MA15" })
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = nr, Bezeichnung = "Modulauflager " + nr.Substring(5) + "°" });
         uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = "AG-BKMT", Bezeichnung = "Befestigungsklammer Modultragprofil" });
-        // Die Verbinder der Schienentypen (Schienentyp.getVerbinder: TraegerProfilArt.SOLO_05 "SoloVerbinder", des AluGrid
-        // "4.133345") und die Endkappen, die das zweilagige Klemmsystem nennt (je Schienenkreuzung "V1KASS0106U04", je Ende
+        // Die Verbinder der Schienentypen (Schienentyp.getVerbinder: TraegerProfilArt.SOLO_05 und PROFIPLUS "SoloVerbinder",
+        // ECO_05 "ecoVerbinder", PROFI_05 "ProfiVerbinder", des AluGrid "4.133345") und die Endkappen, die das zweilagige Klemmsystem nennt (je Schienenkreuzung "V1KASS0106U04", je Ende
         // der Modulträgerschiene Schienentyp.getEndkappe "399360").
-        foreach (var v in new[] { new[] { "SoloVerbinder", "Schienenverbinder Solo" }, new[] { "4.133345", "Schienenverbinder AluGrid" },
+        foreach (var v in new[] { new[] { "SoloVerbinder", "Schienenverbinder Solo" }, new[] { "ecoVerbinder", "Schienenverbinder eco" },
+                                  new[] { "ProfiVerbinder", "Schienenverbinder Profi" }, new[] { "4.133345", "Schienenverbinder AluGrid" },
                                   new[] { "V1KASS0106U04", "Endkappe Kreuzung" }, new[] { "399360", "Endkappe Solo" } })
             uk.Add(new global::Calnovia.Artikel.Unterkonstruktion { Artikelnummer = v[0], Bezeichnung = v[1] });
         // Jedes Teil mit Hersteller und Text (Beschreibung1), die die Stückliste in ihren Spalten zeigt (nur mit Bezeichnung blieben sie leer).
@@ -421,20 +422,27 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
     }
 
-    // Calnovia (ModDatenbankCalnovia): der Schienentyp des Standardprofils SOLO_05 ("SOLO", TraegerProfilArt.getSchienentyp;
-    // seine Stützweitentabelle liest der Typ aus der Ressource seiner Bezeichnung); ein Ziegelhaken (ECO S 135,
-    // Artikelnummern.EcoS135), den der Bildschirm dem System gibt. Die Schienen, aus denen die Stücklisten zuschneiden:
-    // SOLO 4 und 6 m (TraegerProfilArt.SOLO_05), der AluGrid-Durchlaufträger 6 m (ALUGRID_DURCHLAUFTRAEGER) und die
+    // Calnovia (ModDatenbankCalnovia): die Schienentypen der Trägerprofile, die die Seite anbietet (TraegerProfilArt.getSchienentyp:
+    // SOLO_05 "SOLO", ECO_05 "ECO", PROFI_05 "PROFI", PROFIPLUS "PROFIPLUS"; seine Stützweitentabelle liest der Typ aus der
+    // Ressource seiner Bezeichnung); ein Ziegelhaken (ECO S 135, Artikelnummern.EcoS135), den der Bildschirm dem System gibt.
+    // Die Schienen, aus denen die Stücklisten zuschneiden: je Schienentyp 4 und 6 m (die Stangen des Trägerprofils,
+    // TraegerProfilArt.ArtikelNummerStange4m/6m), der AluGrid-Durchlaufträger 6 m (ALUGRID_DURCHLAUFTRAEGER) und die
     // Modultragprofile des AluGrid Plus (Tabelle AluGrid_Modultragprofil, Modultragprofil.Artikel); die Klemmen, die die
-    // Klemmsysteme nach Rahmen und Modulhöhe suchen (Aluminium, End- und Mittelklemme), und die Modulklemmen des AluGrid
+    // Klemmsysteme nach Rahmen und Modulhöhe suchen (Aluminium und Rapid, je End- und Mittelklemme), und die Modulklemmen des AluGrid
     // für die Modulhöhen der mitgelieferten Module (Berechnungen.ArtNrModulklemme: 30 und 35 mm).
     static void erzeugeCalnoviaGestell(string z)
     {
         var solo = new global::Calnovia.Typ.Schienentyp { Bezeichnung = "SOLO", Name = new Galnelio.Datentypen.ArtikelText("Solo 05", "Solo 05") };
-        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Typ.Schienentyp>>.startSerialize(z, new List<global::Calnovia.Typ.Schienentyp> { solo }, XT.XML, false);
+        var eco = new global::Calnovia.Typ.Schienentyp { Bezeichnung = "ECO", Name = new Galnelio.Datentypen.ArtikelText("eco 05", "eco 05") };
+        var profi = new global::Calnovia.Typ.Schienentyp { Bezeichnung = "PROFI", Name = new Galnelio.Datentypen.ArtikelText("Profi 05", "Profi 05") };
+        var profiPlus = new global::Calnovia.Typ.Schienentyp { Bezeichnung = "PROFIPLUS", Name = new Galnelio.Datentypen.ArtikelText("ProfiPlus", "ProfiPlus") };
+        Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Typ.Schienentyp>>.startSerialize(z, new List<global::Calnovia.Typ.Schienentyp> { solo, eco, profi, profiPlus }, XT.XML, false);
 
         var schienen = new List<global::Calnovia.Artikel.Schiene>();
         foreach (var s in new[] { new { Nr = "41336", Text = "Solo 05 4 m", L = 4000.0, Typ = solo }, new { Nr = "41337", Text = "Solo 05 6 m", L = 6000.0, Typ = solo },
+                                  new { Nr = "4.159.1-001", Text = "eco 05 4 m", L = 4000.0, Typ = eco }, new { Nr = "4.159.1-002", Text = "eco 05 6 m", L = 6000.0, Typ = eco },
+                                  new { Nr = "361724", Text = "Profi 05 4 m", L = 4000.0, Typ = profi }, new { Nr = "361725", Text = "Profi 05 6 m", L = 6000.0, Typ = profi },
+                                  new { Nr = "4.99714", Text = "ProfiPlus 4 m", L = 4000.0, Typ = profiPlus }, new { Nr = "4.99715", Text = "ProfiPlus 6 m", L = 6000.0, Typ = profiPlus },
                                   new { Nr = "KU389 070N", Text = "AluGrid Durchlaufträger 6 m", L = 6000.0, Typ = (global::Calnovia.Typ.Schienentyp)null },
                                   new { Nr = "AG-MT10", Text = "Modultragprofil 10°", L = 0.0, Typ = (global::Calnovia.Typ.Schienentyp)null },
                                   new { Nr = "AG-MT15", Text = "Modultragprofil 15°", L = 0.0, Typ = (global::Calnovia.Typ.Schienentyp)null } })
@@ -448,10 +456,12 @@ class Erzeuge
         var klemmen = new List<global::Calnovia.Artikel.Klemme>();
         foreach (var k in new[] { new { Nr = "Endklemme Alu", Art = Galnelio.Typ.KlemmenArt.ENDKLEMME, System = global::Calnovia.Typ.Klemmsystem.ALUMINIUM, Min = 30m, Max = 50m },
                                   new { Nr = "Mittelklemme Alu", Art = Galnelio.Typ.KlemmenArt.MITTELKLEMME, System = global::Calnovia.Typ.Klemmsystem.ALUMINIUM, Min = 30m, Max = 50m },
+                                  new { Nr = "Endklemme Rapid", Art = Galnelio.Typ.KlemmenArt.ENDKLEMME, System = global::Calnovia.Typ.Klemmsystem.RAPID, Min = 30m, Max = 50m },
+                                  new { Nr = "Mittelklemme Rapid", Art = Galnelio.Typ.KlemmenArt.MITTELKLEMME, System = global::Calnovia.Typ.Klemmsystem.RAPID, Min = 30m, Max = 50m },
                                   new { Nr = "397132", Art = Galnelio.Typ.KlemmenArt.MITTELKLEMME, System = global::Calnovia.Typ.Klemmsystem.ALUGRID, Min = 30m, Max = 30m },
                                   new { Nr = "397252", Art = Galnelio.Typ.KlemmenArt.MITTELKLEMME, System = global::Calnovia.Typ.Klemmsystem.ALUGRID, Min = 35m, Max = 35m } })
         {
-            var a = Artikel(new global::Calnovia.Artikel.Klemme(), k.Nr, k.Nr.EndsWith(" Alu") ? k.Nr.Replace(" Alu", " Aluminium") + " " + k.Min + "-" + k.Max + " mm" : "AluGrid Modulklemme " + k.Min + " mm");
+            var a = Artikel(new global::Calnovia.Artikel.Klemme(), k.Nr, k.System != global::Calnovia.Typ.Klemmsystem.ALUGRID ? k.Nr.Replace(" Alu", " Aluminium") + " " + k.Min + "-" + k.Max + " mm" : "AluGrid Modulklemme " + k.Min + " mm");
             a.Hersteller = "Calnovia"; a.KlemmenArt = k.Art; a.KlemmSystem = k.System; a.RahmenArt = Galnelio.Typ.PVModulrahmen.RAHMEN;
             a.MinModulDicke_mm = k.Min; a.MaxModulDicke_mm = k.Max;
             klemmen.Add(a);

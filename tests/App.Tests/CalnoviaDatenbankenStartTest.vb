@@ -11,7 +11,8 @@ Public Class CalnoviaDatenbankenStartTest
     Public Sub Mitgelieferte_Tabellen_werden_gelesen()
         CalnoviaSchraegdachTest.MitCalnoviaTabellen(
             Sub()
-                Assert.Single(ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp())
+                ' je Trägerprofil der Seite sein Schienentyp
+                Assert.All(Calnovia.Typ.TraegerProfilArt.getTraegerProfilArten(), Sub(p) Assert.NotNull(p.getSchienentyp()))
                 Assert.Single(ModDatenbankCalnovia.getDatabaseHakenCalnovia())
                 Assert.Equal(6000.0, ModDatenbankCalnovia.getDatabaseSchieneCalnovia("41337").SchienenLaenge_mm)
             End Sub)

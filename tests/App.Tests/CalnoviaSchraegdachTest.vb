@@ -4,7 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' Calnovia auf dem Pultdach, wie auf dem Bildschirm: im Schritt "Dachhaken" Calnovia und sein Typ gewählt und OK,
 ''' Füllen aus dem Kontextmenü der Dachzeichnung, "Statik berechnen"; mit den mitgelieferten Calnovia-Tabellen
-''' (Schienentyp SOLO, Schienen, Klemmen, Haken ECO S 135, Unterkonstruktion) in einem eigenen Anwenderdatenordner.
+''' (Schienentypen, Schienen, Klemmen, Haken ECO S 135, Unterkonstruktion) in einem eigenen Anwenderdatenordner.
 ''' </summary>
 Public Class CalnoviaSchraegdachTest
 
@@ -154,6 +154,32 @@ Public Class CalnoviaSchraegdachTest
                 Assert.Equal("Calnovia", zeilen("SoloVerbinder").SubItems(2).Text)
                 Assert.Equal("Schienenverbinder Solo", zeilen("SoloVerbinder").SubItems(3).Text)
             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Calnovia einlagig mit dem Trägerprofil Profi05 der Seite, Seite Stückliste: die gesetzten Haken, die Profi05-Schienen
+    ''' und ihr Verbinder (vorher lieferten die Calnovia-Tabellen nur den Schienentyp SOLO: das System hatte keinen
+    ''' Schienentyp, und die Liste hielt nur die Module).
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_Stueckliste_mit_Traegerprofil_Profi05()
+        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog)
+                Dim seite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
+                seite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
+                seite.comboTraegerProfilArt.SelectedItem = Calnovia.Typ.TraegerProfilArt.PROFI_05
+            End Sub,
+            Sub(hauptfenster, seite, dach)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Dim gesetzt As Integer = seite.Roof1.RoofElemente1.RafterPoints.Where(Function(p) p.Selected).Count()
+                Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                Assert.True(gesetzt > 0)
+                Assert.Equal(gesetzt.ToString(), zeilen("616.030").SubItems(4).Text)
+                Assert.True(zeilen.ContainsKey("361724") OrElse zeilen.ContainsKey("361725"))
+                Assert.False(zeilen.ContainsKey("41336") OrElse zeilen.ContainsKey("41337"))
+                Assert.True(zeilen.ContainsKey("ProfiVerbinder"))
+            End Sub))
     End Sub
 
     ''' <summary>

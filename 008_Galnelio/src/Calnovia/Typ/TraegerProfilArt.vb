@@ -368,9 +368,9 @@ Partial Public Class TraegerProfilArt
         If Me.TextKey = ECO_05.TextKey Then
             Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("ECO")
         ElseIf Me.TextKey = PROFI_05.TextKey Then
-            Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("ProfiFuss")
+            Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("PROFI")
         ElseIf Me.TextKey = PROFIPLUS.TextKey Then
-            Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("Profiplus")
+            Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("PROFIPLUS")
         ElseIf Me.TextKey = SOLO_05.TextKey Then
             Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("SOLO")
         ElseIf Me.TextKey = SOLO_LIGHT.TextKey Then
@@ -387,9 +387,9 @@ Partial Public Class TraegerProfilArt
             Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("Z15_unten")
         End If
 
-        ' Any key that matches no branch, an empty one included, falls back to the ProfiFuss rail
+        ' Any key that matches no branch, an empty one included, falls back to the PROFI rail
         ' type.
-        Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("ProfiFuss")
+        Return ModDatenbankCalnovia.getDatabase_CalnoviaSchienentyp("PROFI")
     End Function
     ' Aus den Aufrufern: ein Sonderfall des Profils mit eigener Schiene; ohne Sonderfall ist Schiene Nothing.
     Public Class SonderfallDaten
