@@ -152,4 +152,28 @@ Public Class AufstaenderungFlachdachTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' Calnovia AluGrid mit 15° im Schritt "Dachhaken": OK baut das AluGrid mit 15° (es nahm dafür die Neigung des Dachs, auf
+    ''' dem Flachdach 0°, und baute jedes AluGrid mit 10°); gespeichert und geöffnet zeigt der Schritt 15°, und sein OK baut
+    ''' das AluGrid wieder mit 15°.
+    ''' </summary>
+    <Fact>
+    Public Sub Calnovia_AluGrid_mit_15_Grad()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "CalnoviaAluGrid_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Dim winkel = Function() DirectCast(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem, PVscout.Gestellsystem.Calnovia.AluGrid).Berechnungen.Aufstaenderungswinkel_Grad
+        CalnoviaSchraegdachTest.MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(True,
+            Sub(dialog)
+                Dim calnoviaSeite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
+                calnoviaSeite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_ALUGRID
+                calnoviaSeite.rbAluGrid15.Checked = True
+            End Sub,
+            Sub(hauptfenster, seite, dach)
+                Assert.Equal(Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.FUENFZEHN, winkel())
+                CalnoviaSchraegdachTest.SpeichernUndOeffnen(l_Datei)
+                CalnoviaSchraegdachTest.DachhakenSchritt(hauptfenster, Sub(calnoviaSeite) Assert.True(calnoviaSeite.rbAluGrid15.Checked))
+                Assert.Equal(Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.FUENFZEHN, winkel())
+            End Sub))
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class

@@ -226,6 +226,17 @@ Public Class CalnoviaSchraegdachTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>Der Schritt "Dachhaken" noch einmal, wie das Programm ihn öffnet: die Calnovia-Seite geprüft, dann OK.</summary>
+    Friend Shared Sub DachhakenSchritt(ByVal p_Hauptfenster As FrmMain, ByVal p_Pruefe As Action(Of UserGestellsystemCalnovia))
+        Dim dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), p_Hauptfenster), FrmGestellsystem)
+        ModPVscout.addHandlerToWindowsForm(dialog)
+        dialog.setAktiv()
+        p_Pruefe(dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single())
+        GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, New Object() {Nothing, EventArgs.Empty})
+        ModPVscout.removeHandlerToWindowsForm(dialog)
+        dialog.Dispose()
+    End Sub
+
     Friend Shared Sub SpeichernUndOeffnen(ByVal p_Datei As String)
         ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest): er und seine Windlastzone kommen
         ' nach dem Öffnen wieder (ohne ihn nimmt das Öffnen die Zone eines neuen Standorts)

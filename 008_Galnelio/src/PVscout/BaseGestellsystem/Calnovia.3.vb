@@ -103,8 +103,8 @@ Namespace PVscout.BaseGestellsystem
 
             ElseIf p_Art = Global.Calnovia.Typ.Gestellsystem.AluGrid Then
                 mySonnenEinfallwinkel_grad = m_SonnenEinfallwinkel_grad
-                ' The tilt depends on getDachneigungInGrad(), not p_Neigung_Grad. Only a pitch of
-                ' exactly 15 gives FUENFZEHN; 12 or 20, for example, both give ZEHN.
+                ' The tilt depends on getDachneigungInGrad() (the system's own tilt, which the page's
+                ' 10/15 choice sets), not p_Neigung_Grad. Only exactly 15 gives FUENFZEHN; 12 or 20 give ZEHN.
                 myAufstaenderungsWinkelAluGrid = Global.Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.ZEHN
                 If getDachneigungInGrad() = 15 Then
                     myAufstaenderungsWinkelAluGrid = Global.Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.FUENFZEHN
@@ -430,9 +430,9 @@ Namespace PVscout.BaseGestellsystem
             Return r_bill
         End Function
 
-        ''' <summary>Die Neigung des aktuellen Dachs in Grad (wie MiveTro sie beim Erzeugen liest).</summary>
+        ''' <summary>Die Neigung des Systems in Grad, d.h. sein Anstellwinkel (die 10/15-Wahl der Seite).</summary>
         Private Function getDachneigungInGrad() As Integer
-            Return PVscout.Dachzeichnung.DatenDachzeichnung.getInstanz().Dachneigung
+            Return Me.Neigung_grad
         End Function
 
 #End Region 'Methods
