@@ -33,12 +33,13 @@ Partial Class UserGestellsystemCalnovia
             End If
             Me.GestellsystemtypenLaden()
             ' Die Listen der Seite, wie ihre Routinen sie füllen (die Modulklemmen füllt die Hakenauswahl, initKlemmen), die
-            ' Trägerprofile wie die Auslastungsseite; gewählt das Profil und die Holzschraube des Systems (ohne Profil SOLO_05).
+            ' Trägerprofile wie die Auslastungsseite; gewählt das Profil und die Holzschraube des Systems (ohne Profil SOLO_05;
+            ' das Profil nach seinem Wert, ein geöffnetes Projekt hat ein eigenes Objekt).
             Me.initDacheindeckung(p_VorGewaehlteDacheineckung IsNot Nothing)
             Me.initHakenVariante()
             Me.initHolzschrauben()
             Me.comboTraegerProfilArt.Items.AddRange(Calnovia.Typ.TraegerProfilArt.getTraegerProfilArten())
-            Me.comboTraegerProfilArt.SelectedItem = If(CalnoviaGestell.TraegerProfilArt, Calnovia.Typ.TraegerProfilArt.SOLO_05)
+            Me.comboTraegerProfilArt.SelectedItem = Me.comboTraegerProfilArt.Items.Cast(Of Calnovia.Typ.TraegerProfilArt)().FirstOrDefault(Function(p) p = If(CalnoviaGestell.TraegerProfilArt, Calnovia.Typ.TraegerProfilArt.SOLO_05))
             Me.comboHolzschrauben.SelectedItem = CalnoviaGestell.Holzschraube
             Me.cbHolzschrauben.Checked = CalnoviaGestell.Holzschraube IsNot Nothing
 

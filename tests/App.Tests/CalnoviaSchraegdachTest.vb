@@ -226,6 +226,43 @@ Public Class CalnoviaSchraegdachTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' Calnovia einlagig mit Eindeckung Trapezblech, Klemmen Aluminium mit Erdung und Trägerprofil Profi05 im Schritt
+    ''' "Dachhaken", gefüllt, gerechnet, gespeichert und geöffnet: das System hat Eindeckung und Erdung wieder (die Datei schrieb
+    ''' die Eindeckung nicht, das Öffnen las MitErdung nicht), der Schritt zeigt dieselbe Wahl (das geöffnete Profil ist ein
+    ''' eigenes Objekt, die Liste wählte keines, und OK nahm Solo05), und nach seinem OK setzt die Statik so viele Haken wie vorher.
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_geoeffnet_zeigt_die_Wahl_der_Seite()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "CalnoviaWahl_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Dim wahl = Function(s As UserGestellsystemCalnovia) String.Join("|", s.comboDacheindeckung.SelectedItem, s.comboDachhaken.SelectedItem, s.comboHakenVariante.SelectedItem, s.comboModulKlemmen.SelectedItem, s.comboTraegerProfilArt.SelectedItem)
+        Dim dach = Function() CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim vorher As String = Nothing
+        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog)
+                Dim seite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
+                seite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
+                seite.comboDacheindeckung.SelectedItem = Calnovia.Typ.Befestigungsmittel.TRAPEZBLECH
+                seite.comboModulKlemmen.SelectedItem = Calnovia.Typ.Klemmsystem.ALUMINIUM_MIT_ERDUNG
+                seite.comboTraegerProfilArt.SelectedItem = Calnovia.Typ.TraegerProfilArt.PROFI_05
+                vorher = wahl(seite)
+            End Sub,
+            Sub(hauptfenster, seite, d)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Dim haken As Integer = d.BedarfsListe.AnzahlBefestigungsmittel_St
+                SpeichernUndOeffnen(l_Datei)
+                Dim gestell = DirectCast(dach().BaseGestellsystem, PVscout.BaseGestellsystem.Calnovia)
+                Assert.Equal("TRAPEZBLECH|True", gestell.CalnoviaDacheindeckung?.TextKey & "|" & gestell.MitErdung)
+                DachhakenSchritt(hauptfenster, Sub(s) Assert.Equal(vorher, wahl(s)))
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Assert.True(haken > 0)
+                Assert.Equal(haken, dach().BedarfsListe.AnzahlBefestigungsmittel_St)
+            End Sub))
+        IO.File.Delete(l_Datei)
+    End Sub
+
     ''' <summary>Der Schritt "Dachhaken" noch einmal, wie das Programm ihn öffnet: die Calnovia-Seite geprüft, dann OK.</summary>
     Friend Shared Sub DachhakenSchritt(ByVal p_Hauptfenster As FrmMain, ByVal p_Pruefe As Action(Of UserGestellsystemCalnovia))
         Dim dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), p_Hauptfenster), FrmGestellsystem)

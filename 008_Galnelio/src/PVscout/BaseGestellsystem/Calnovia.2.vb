@@ -35,6 +35,11 @@ Namespace PVscout.BaseGestellsystem
                 m_Klemmsystem.WriteXml(writer)
                 writer.WriteEndElement()
             End If
+            If m_CalnoviaDacheindeckung IsNot Nothing Then
+                writer.WriteStartElement("Befestigungsmittel")
+                m_CalnoviaDacheindeckung.WriteXml(writer)
+                writer.WriteEndElement()
+            End If
             If m_Holzschraube IsNot Nothing Then
                 writer.WriteStartElement("Holzschraube")
                 m_Holzschraube.writeXML(writer)
@@ -65,6 +70,8 @@ Namespace PVscout.BaseGestellsystem
             writer.WriteElementString("UnterstuetzteModulType", CInt(m_UnterstuetzterModultyp).ToString)
             writer.WriteElementString("MitSchneefang", Me.MitSchneefang.ToString)
             writer.WriteElementString("MitErdung", Me.MitErdung.ToString)
+            writer.WriteElementString("RapidKlemmeVerwenden", m_RapidKlemmeVerwenden.ToString)
+            writer.WriteElementString("KralleKlemmeVerwenden", m_KralleKlemmeVerwenden.ToString)
             writer.WriteElementString("MitKabelkanal", Me.MitKabelkanal.ToString)
             writer.WriteElementString("MitDachhakenUnterlage", Me.MitDachhakenUnterlage.ToString)
             writer.WriteElementString("MitWindsogsicherung", Me.MitWindsogsicherung.ToString)

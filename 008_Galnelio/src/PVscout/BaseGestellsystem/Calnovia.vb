@@ -221,6 +221,9 @@ Namespace PVscout.BaseGestellsystem
                             Case NameOf(Erdungsmittelklemme)
                                 Erdungsmittelklemme = CBool(reader.ReadString())
 
+                            Case NameOf(MitErdung)
+                                MitErdung = CBool(reader.ReadString())
+
                             Case NameOf(RapidKlemmeVerwenden)
                                 m_RapidKlemmeVerwenden = CBool(reader.ReadString())
 
