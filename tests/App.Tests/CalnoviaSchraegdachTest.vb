@@ -157,9 +157,9 @@ Public Class CalnoviaSchraegdachTest
     End Sub
 
     ''' <summary>
-    ''' Calnovia einlagig mit dem Trägerprofil Profi05 der Seite, Seite Stückliste: die gesetzten Haken, die Profi05-Schienen
-    ''' und ihr Verbinder (vorher lieferten die Calnovia-Tabellen nur den Schienentyp SOLO: das System hatte keinen
-    ''' Schienentyp, und die Liste hielt nur die Module).
+    ''' Calnovia einlagig mit dem Trägerprofil Profi05 und den Rapid-Klemmen der Seite, Seite Stückliste: die gesetzten Haken,
+    ''' die Profi05-Schienen, ihr Verbinder und die Rapid-Klemmen (vorher lieferten die Calnovia-Tabellen nur den Schienentyp
+    ''' SOLO: das System hatte keinen Schienentyp, und die Liste hielt nur die Module; das erzeugte System suchte Aluklemmen).
     ''' </summary>
     <Fact>
     Public Sub Einlagig_Stueckliste_mit_Traegerprofil_Profi05()
@@ -168,6 +168,7 @@ Public Class CalnoviaSchraegdachTest
                 Dim seite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
                 seite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
                 seite.comboTraegerProfilArt.SelectedItem = Calnovia.Typ.TraegerProfilArt.PROFI_05
+                seite.comboModulKlemmen.SelectedItem = Calnovia.Typ.Klemmsystem.RAPID
             End Sub,
             Sub(hauptfenster, seite, dach)
                 GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
@@ -179,6 +180,7 @@ Public Class CalnoviaSchraegdachTest
                 Assert.True(zeilen.ContainsKey("361724") OrElse zeilen.ContainsKey("361725"))
                 Assert.False(zeilen.ContainsKey("41336") OrElse zeilen.ContainsKey("41337"))
                 Assert.True(zeilen.ContainsKey("ProfiVerbinder"))
+                Assert.True(zeilen.ContainsKey("Mittelklemme Rapid") AndAlso Not zeilen.ContainsKey("Endklemme Alu"))
             End Sub))
     End Sub
 
