@@ -97,7 +97,7 @@ Partial Public Class RoofElemente
 
             If verschiebenMoeglich Then
                 Dim PathBoard_trans As Drawing2D.GraphicsPath = Me.getSelektiertePVModuleGraphicsPath(p_OffsetX_cm, p_OffsetY_cm, False)
-                Dim region_board_trans As New Region(Me.getSelektiertePVModuleGraphicsPath(p_OffsetX_cm, p_OffsetY_cm, False))
+                Dim region_board_trans As Region = Me.getSelektiertePVModuleRegion(p_OffsetX_cm, p_OffsetY_cm)
 
                 Dim PathBoard As Drawing2D.GraphicsPath = Me.getSelektiertePVModulePfad()
                 Dim Board_Region As New Region(PathBoard)

@@ -1746,6 +1746,18 @@ Partial Public Class RoofElemente
         Return pfad
     End Function
 
+    ''' <summary>
+    ''' Die Flaeche (cm) der ausgewaehlten Module, um den Versatz verschoben, aus Rechtecken: die rechnet libgdiplus genau;
+    ''' eine Flaeche aus einem Pfad rastert es in ganzen Einheiten und kuerzt ihre Hoehe (436,8 bis 612,3 cm deckt die Zeilen 437 bis 610).
+    ''' </summary>
+    Public Function getSelektiertePVModuleRegion(ByVal p_OffsetX_cm As Single, ByVal p_OffsetY_cm As Single) As Region
+        Dim flaeche As New Region(RectangleF.Empty)
+        For Each modul As Controls.PVModul In Me.getSelectedPVModule()
+            flaeche.Union(New RectangleF(modul.PositionInMM.X / 10.0F + p_OffsetX_cm, modul.PositionInMM.Y / 10.0F + p_OffsetY_cm, modul.sizeInMM.Width / 10.0F, modul.sizeInMM.Height / 10.0F))
+        Next
+        Return flaeche
+    End Function
+
     ''' <summary>Umriss (cm) der ausgewaehlten Module an ihrer jetzigen Lage.</summary>
     Public Function getSelektiertePVModulePfad() As Drawing2D.GraphicsPath
         Return Me.getSelektiertePVModuleGraphicsPath(0, 0, Nothing)
@@ -1773,6 +1785,13 @@ Partial Public Class RoofElemente
             umrechnung.Scale(0.1F, 0.1F)
             frei.Transform(umrechnung)
         End Using
+        ' Die Dachflaeche wird aus den Zeilen ihres Rasters (ganze cm) eine Rechteckflaeche, von der die Module genau abgehen:
+        ' von einer Pfadflaeche zoege libgdiplus ein Modul mit gekuerzter Hoehe ab (262,3 bis 437,8 cm nur bis Zeile 436).
+        Dim zeilen As RectangleF() = frei.GetRegionScans(New Drawing2D.Matrix())
+        frei = New Region(RectangleF.Empty)
+        For Each zeile As RectangleF In zeilen
+            frei.Union(zeile)
+        Next
         For Each modul As Controls.PVModul In Me.ListePVModule
             If Not modul.Selected Then
                 frei.Exclude(New RectangleF(modul.PositionInMM.X / 10.0F, modul.PositionInMM.Y / 10.0F, modul.sizeInMM.Width / 10.0F, modul.sizeInMM.Height / 10.0F))

@@ -62,6 +62,27 @@ Public Class ModulLeisteTest
                 End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Verschieben oben/unten auf dem gefüllten Dach (Module bei 31 cm / 437,8 cm, 1038 x 1755 mm): ein Modul der unteren Reihe
+    ''' tritt nicht auf seinen oberen Nachbarn und nicht über die untere Dachkante (700 cm), wie rechts und links (vorher je 1 cm).
+    ''' </summary>
+    <Fact>
+    Public Sub VerschiebenObenUnten_NichtAufsNachbarmodul_NichtUeberDieKante()
+        MitFeld(Sub(leiste, seite, dach)
+                    seite.Roof1.AddModulQuerOderLaengs(True)
+                    Dim modul = dach.ListePVModule.OrderBy(Function(m) m.PositionInMM.X).ThenByDescending(Function(m) m.PositionInMM.Y).First()
+                    modul.Selected = True
+                    Dim y As Integer = modul.PositionInMM.Y
+                    Assert.Contains(dach.ListePVModule, Function(m) m.PositionInMM.X = modul.PositionInMM.X AndAlso m.PositionInMM.Y + m.sizeInMM.Height = y)
+                    leiste.menuItemModulVerschiebenOben.PerformClick()
+                    Assert.Equal(y, modul.PositionInMM.Y)
+                    For i As Integer = 1 To 100
+                        leiste.menuItemModulVerschiebenUnten.PerformClick()
+                    Next
+                    Assert.InRange(modul.PositionInMM.Y + modul.sizeInMM.Height, 7000 - 9, 7000)
+                End Sub)
+    End Sub
+
     ''' <summary>Anbauen rechts mit 2 im Anzahlfeld der Leiste: 2 Module neben dem gewählten; leeres Feld: keines.</summary>
     <Fact>
     Public Sub Anbauen_NachDerAnzahlDerLeiste()
