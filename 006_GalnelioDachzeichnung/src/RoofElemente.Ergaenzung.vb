@@ -1893,7 +1893,15 @@ Partial Public Class RoofElemente
 
     ''' <summary>True, wenn die verschobenen Module nicht ganz in der freien Flaeche liegen (dort liegt schon etwas).</summary>
     Public Function istModuleAnPosition(ByVal p_RegionVerschoben As Region, ByVal p_RegionFrei As Region) As Boolean
-        Return Not Me.IsRegionInRegion(p_RegionVerschoben, p_RegionFrei)
+        ' Beide sind Rechteckflaechen (getSelektiertePVModuleRegion, getValidRegionOhneSelektierteModule), die libgdiplus genau
+        ' rechnet; eine Flaeche aus mehreren Rechtecken zieht es aber nicht verlaesslich von einer anderen ab (ein gleiches
+        ' Rechteck bleibt stehen): geprueft wird, ob die Module den Rest eines Rahmens um beide ohne die freie Flaeche schneiden.
+        Dim rahmen As RectangleF = RectangleF.Union(p_RegionVerschoben.GetBounds(Me.Graphics), p_RegionFrei.GetBounds(Me.Graphics))
+        rahmen.Inflate(1, 1)
+        Dim belegt As New Region(rahmen)
+        belegt.Exclude(p_RegionFrei)
+        belegt.Intersect(p_RegionVerschoben)
+        Return Not belegt.IsEmpty(Me.Graphics)
     End Function
 
     ''' <summary>

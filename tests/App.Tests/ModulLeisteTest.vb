@@ -64,7 +64,8 @@ Public Class ModulLeisteTest
 
     ''' <summary>
     ''' Verschieben oben/unten auf dem gefüllten Dach (Module bei 31 cm / 437,8 cm, 1038 x 1755 mm): ein Modul der unteren Reihe
-    ''' tritt nicht auf seinen oberen Nachbarn und nicht über die untere Dachkante (700 cm), wie rechts und links (vorher je 1 cm).
+    ''' tritt nicht auf seinen oberen Nachbarn und nicht über die untere Dachkante (700 cm), wie rechts und links (vorher je 1 cm),
+    ''' und kommt von dort wieder bis an den Nachbarn.
     ''' </summary>
     <Fact>
     Public Sub VerschiebenObenUnten_NichtAufsNachbarmodul_NichtUeberDieKante()
@@ -80,6 +81,10 @@ Public Class ModulLeisteTest
                         leiste.menuItemModulVerschiebenUnten.PerformClick()
                     Next
                     Assert.InRange(modul.PositionInMM.Y + modul.sizeInMM.Height, 7000 - 9, 7000)
+                    For i As Integer = 1 To 100
+                        leiste.menuItemModulVerschiebenOben.PerformClick()
+                    Next
+                    Assert.Equal(y, modul.PositionInMM.Y)
                 End Sub)
     End Sub
 
