@@ -49,6 +49,41 @@ Public Class ZoomTest
     End Sub
 
     ''' <summary>
+    ''' "Zoom −" auf dem Pultdach 11 m x 7 m (Sparren alle 80 cm): jeder Sparren reicht von der oberen bis zur unteren Dachecke
+    ''' (Mitte der Eckmarken; vorher stand er 10 cm tiefer und lief über die untere Kante hinaus).
+    ''' </summary>
+    <Fact>
+    Public Sub ZoomMinus_SparrenVonDerOberenBisZurUnterenDachkante()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Using hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = hauptfenster
+                hauptfenster.initialisieren()
+                hauptfenster.Size = New Size(1260, 990)
+                hauptfenster.Show()
+                hauptfenster.ShowUserCtrl("PVGenerator", False)
+                Dim generator = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                generator.setAktiv()
+                generator.rbpPultdach.Checked = True
+                generator.NumericUpDownDachlaenge.Value = 11
+                generator.NumericUpDownDachbreite.Value = 7
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite As GUI.PVGenerator.UserDachZeichnung = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                Dim dach As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single().menuItemZoomMinus.PerformClick()
+                Dim oben As Integer = dach.RoofpointsControls.Min(Function(p) p.Top + p.Height \ 2)
+                Dim unten As Integer = dach.RoofpointsControls.Max(Function(p) p.Top + p.Height \ 2)
+                Assert.NotEmpty(dach.ListeDachkonstruktion)
+                Assert.All(dach.ListeDachkonstruktion, Sub(s)
+                                                           Assert.Equal(oben, s.Top)
+                                                           Assert.InRange(s.Bottom, unten - 1, unten + 1)
+                                                       End Sub)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' "Seite" unter "Ansicht" der Leiste nach "Zoom −": die Zeichnung steht wieder im Maßstab der Seite (1; vorher war der
     ''' Eintrag an nichts gebunden).
     ''' </summary>

@@ -57,7 +57,7 @@ Namespace Controls
             End If
 
             '1. Scale
-            myNewPoints = Me.parentRoofElemente.erzeugeEckpunkteEinesObjekts(Me.Position_cm.X, Me.Position_cm.Y - 10, Me.DachkonstruktionsSize_cm.Height, Me.DachkonstruktionsSize_cm.Width, Me.parentRoofElemente.parentRoof.Ausrichtung_grad, False, 180)
+            myNewPoints = Me.parentRoofElemente.erzeugeEckpunkteEinesObjekts(Me.Position_cm.X, Me.Position_cm.Y - offsetY, Me.DachkonstruktionsSize_cm.Height, Me.DachkonstruktionsSize_cm.Width, Me.parentRoofElemente.parentRoof.Ausrichtung_grad, False, 180)
 
             'Faktor und Offset anwenden
             For i = 0 To myNewPoints.Count - 1
