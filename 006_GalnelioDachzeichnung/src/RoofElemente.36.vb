@@ -97,7 +97,7 @@ Partial Public Class RoofElemente
 
             If verschiebenMoeglich Then
                 Dim PathBoard_trans As Drawing2D.GraphicsPath = Me.getSelektiertePVModuleGraphicsPath(p_OffsetX_cm, p_OffsetY_cm, False)
-                Dim region_board_trans As Region = Me.getSelektiertePVModuleRegion(p_OffsetX_cm, p_OffsetY_cm)
+                Dim region_board_trans As New Region(Me.getSelektiertePVModuleGraphicsPath(p_OffsetX_cm, p_OffsetY_cm, False))
 
                 Dim PathBoard As Drawing2D.GraphicsPath = Me.getSelektiertePVModulePfad()
                 Dim Board_Region As New Region(PathBoard)
@@ -105,7 +105,7 @@ Partial Public Class RoofElemente
 
                 ' Überprüfung ob Modul sich überlappt, wen die Spur verlässt
                 If Me.istAusserhalbDach(Me.Graphics, PathBoard, PathBoard_trans, False) _
-                OrElse Me.istModuleAnPosition(region_board_trans.Clone(), region_board_valid.Clone()) Then
+                OrElse Me.istVerschiebungBelegt(p_OffsetX_cm, p_OffsetY_cm) Then
                     RaiseEvent verschiebenNichtMoeglich()
                     returnValue = False
                 Else

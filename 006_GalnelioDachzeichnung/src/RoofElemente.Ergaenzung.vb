@@ -1747,15 +1747,28 @@ Partial Public Class RoofElemente
     End Function
 
     ''' <summary>
-    ''' Die Flaeche (cm) der ausgewaehlten Module, um den Versatz verschoben, aus Rechtecken: die rechnet libgdiplus genau;
-    ''' eine Flaeche aus einem Pfad rastert es in ganzen Einheiten und kuerzt ihre Hoehe (436,8 bis 612,3 cm deckt die Zeilen 437 bis 610).
+    ''' True, wenn ein ausgewaehltes Modul, um den Versatz (cm) verschoben, ein anderes Modul ueberdeckt oder nicht ganz auf der
+    ''' gueltigen Dachflaeche liegt (ein Modul bei 437,8 cm, 1 cm hoeher, auf seinem oberen Nachbarn bis 437,8 cm). Gerechnet in mm:
+    ''' libgdiplus rastert Flaechen in ganzen Einheiten und kuerzt dabei ihre Hoehe, Flaechen aus Rechtecken zieht es nicht
+    ''' verlaesslich voneinander ab; die Dachflaeche kommt aus den Zeilen ihres Rasters (ganze cm).
     ''' </summary>
-    Public Function getSelektiertePVModuleRegion(ByVal p_OffsetX_cm As Single, ByVal p_OffsetY_cm As Single) As Region
-        Dim flaeche As New Region(RectangleF.Empty)
+    Public Function istVerschiebungBelegt(ByVal p_OffsetX_cm As Single, ByVal p_OffsetY_cm As Single) As Boolean
+        Dim dachZeilen As RectangleF()
+        Using umrechnung As New Drawing2D.Matrix()
+            umrechnung.Scale(0.1F, 0.1F)
+            dachZeilen = Me.GetRegionValidReal(0.1D, False).GetRegionScans(umrechnung)
+        End Using
         For Each modul As Controls.PVModul In Me.getSelectedPVModule()
-            flaeche.Union(New RectangleF(modul.PositionInMM.X / 10.0F + p_OffsetX_cm, modul.PositionInMM.Y / 10.0F + p_OffsetY_cm, modul.sizeInMM.Width / 10.0F, modul.sizeInMM.Height / 10.0F))
+            Dim lage As New Rectangle(modul.PositionInMM.X + CInt(p_OffsetX_cm * 10), modul.PositionInMM.Y + CInt(p_OffsetY_cm * 10), modul.sizeInMM.Width, modul.sizeInMM.Height)
+            If Me.ListePVModule.Exists(Function(m) Not m.Selected AndAlso lage.IntersectsWith(New Rectangle(m.PositionInMM, m.sizeInMM))) Then Return True
+            Dim gedeckt As Long = 0
+            For Each zeile As RectangleF In dachZeilen
+                Dim teil As Rectangle = Rectangle.Intersect(lage, Rectangle.Round(New RectangleF(zeile.X * 10, zeile.Y * 10, zeile.Width * 10, zeile.Height * 10)))
+                gedeckt += CLng(teil.Width) * teil.Height
+            Next
+            If gedeckt < CLng(lage.Width) * lage.Height Then Return True
         Next
-        Return flaeche
+        Return False
     End Function
 
     ''' <summary>Umriss (cm) der ausgewaehlten Module an ihrer jetzigen Lage.</summary>
@@ -1785,13 +1798,6 @@ Partial Public Class RoofElemente
             umrechnung.Scale(0.1F, 0.1F)
             frei.Transform(umrechnung)
         End Using
-        ' Die Dachflaeche wird aus den Zeilen ihres Rasters (ganze cm) eine Rechteckflaeche, von der die Module genau abgehen:
-        ' von einer Pfadflaeche zoege libgdiplus ein Modul mit gekuerzter Hoehe ab (262,3 bis 437,8 cm nur bis Zeile 436).
-        Dim zeilen As RectangleF() = frei.GetRegionScans(New Drawing2D.Matrix())
-        frei = New Region(RectangleF.Empty)
-        For Each zeile As RectangleF In zeilen
-            frei.Union(zeile)
-        Next
         For Each modul As Controls.PVModul In Me.ListePVModule
             If Not modul.Selected Then
                 frei.Exclude(New RectangleF(modul.PositionInMM.X / 10.0F, modul.PositionInMM.Y / 10.0F, modul.sizeInMM.Width / 10.0F, modul.sizeInMM.Height / 10.0F))
@@ -1893,15 +1899,7 @@ Partial Public Class RoofElemente
 
     ''' <summary>True, wenn die verschobenen Module nicht ganz in der freien Flaeche liegen (dort liegt schon etwas).</summary>
     Public Function istModuleAnPosition(ByVal p_RegionVerschoben As Region, ByVal p_RegionFrei As Region) As Boolean
-        ' Beide sind Rechteckflaechen (getSelektiertePVModuleRegion, getValidRegionOhneSelektierteModule), die libgdiplus genau
-        ' rechnet; eine Flaeche aus mehreren Rechtecken zieht es aber nicht verlaesslich von einer anderen ab (ein gleiches
-        ' Rechteck bleibt stehen): geprueft wird, ob die Module den Rest eines Rahmens um beide ohne die freie Flaeche schneiden.
-        Dim rahmen As RectangleF = RectangleF.Union(p_RegionVerschoben.GetBounds(Me.Graphics), p_RegionFrei.GetBounds(Me.Graphics))
-        rahmen.Inflate(1, 1)
-        Dim belegt As New Region(rahmen)
-        belegt.Exclude(p_RegionFrei)
-        belegt.Intersect(p_RegionVerschoben)
-        Return Not belegt.IsEmpty(Me.Graphics)
+        Return Not Me.IsRegionInRegion(p_RegionVerschoben, p_RegionFrei)
     End Function
 
     ''' <summary>
