@@ -63,28 +63,31 @@ Public Class ModulLeisteTest
     End Sub
 
     ''' <summary>
-    ''' Verschieben oben/unten auf dem gefüllten Dach (Module bei 31 cm / 437,8 cm, 1038 x 1755 mm): ein Modul der unteren Reihe
-    ''' tritt nicht auf seinen oberen Nachbarn und nicht über die untere Dachkante (700 cm), wie rechts und links (vorher je 1 cm),
-    ''' und kommt von dort wieder bis an den Nachbarn.
+    ''' Verschieben oben/unten auf dem gefüllten Dach (Module ab 31 cm / 86,8 cm, 1038 x 1755 mm): das erste und das letzte Modul der unteren Reihe
+    ''' treten nicht auf ihren oberen Nachbarn und nicht über die untere Dachkante (700 cm), wie rechts und links (vorher je 1 cm),
+    ''' und kommen von dort wieder bis an den Nachbarn.
     ''' </summary>
     <Fact>
     Public Sub VerschiebenObenUnten_NichtAufsNachbarmodul_NichtUeberDieKante()
         MitFeld(Sub(leiste, seite, dach)
                     seite.Roof1.AddModulQuerOderLaengs(True)
-                    Dim modul = dach.ListePVModule.OrderBy(Function(m) m.PositionInMM.X).ThenByDescending(Function(m) m.PositionInMM.Y).First()
-                    modul.Selected = True
-                    Dim y As Integer = modul.PositionInMM.Y
-                    Assert.Contains(dach.ListePVModule, Function(m) m.PositionInMM.X = modul.PositionInMM.X AndAlso m.PositionInMM.Y + m.sizeInMM.Height = y)
-                    leiste.menuItemModulVerschiebenOben.PerformClick()
-                    Assert.Equal(y, modul.PositionInMM.Y)
-                    For i As Integer = 1 To 100
-                        leiste.menuItemModulVerschiebenUnten.PerformClick()
-                    Next
-                    Assert.InRange(modul.PositionInMM.Y + modul.sizeInMM.Height, 7000 - 9, 7000)
-                    For i As Integer = 1 To 100
+                    Dim unten = dach.ListePVModule.Where(Function(m) m.PositionInMM.Y = dach.ListePVModule.Max(Function(n) n.PositionInMM.Y)).OrderBy(Function(m) m.PositionInMM.X).ToList()
+                    For Each modul In {unten.First(), unten.Last()}
+                        dach.DisableAllModule()
+                        modul.Selected = True
+                        Dim y As Integer = modul.PositionInMM.Y
+                        Assert.Contains(dach.ListePVModule, Function(m) m.PositionInMM.X = modul.PositionInMM.X AndAlso m.PositionInMM.Y + m.sizeInMM.Height = y)
                         leiste.menuItemModulVerschiebenOben.PerformClick()
+                        Assert.Equal(y, modul.PositionInMM.Y)
+                        For i As Integer = 1 To 100
+                            leiste.menuItemModulVerschiebenUnten.PerformClick()
+                        Next
+                        Assert.InRange(modul.PositionInMM.Y + modul.sizeInMM.Height, 7000 - 9, 7000)
+                        For i As Integer = 1 To 100
+                            leiste.menuItemModulVerschiebenOben.PerformClick()
+                        Next
+                        Assert.Equal(y, modul.PositionInMM.Y)
                     Next
-                    Assert.Equal(y, modul.PositionInMM.Y)
                 End Sub)
     End Sub
 
