@@ -105,7 +105,7 @@ Partial Public Class RoofElemente
 
                 ' Überprüfung ob Modul sich überlappt, wen die Spur verlässt
                 If Me.istAusserhalbDach(Me.Graphics, PathBoard, PathBoard_trans, False) _
-                OrElse Me.istModuleAnPosition(region_board_trans.Clone(), region_board_valid.Clone()) Then
+                OrElse Me.istVerschiebungBelegt(p_OffsetX_cm, p_OffsetY_cm) Then
                     RaiseEvent verschiebenNichtMoeglich()
                     returnValue = False
                 Else

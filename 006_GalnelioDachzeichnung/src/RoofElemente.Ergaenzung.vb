@@ -1746,6 +1746,31 @@ Partial Public Class RoofElemente
         Return pfad
     End Function
 
+    ''' <summary>
+    ''' True, wenn ein ausgewaehltes Modul, um den Versatz (cm) verschoben, ein anderes Modul ueberdeckt oder nicht ganz auf der
+    ''' gueltigen Dachflaeche liegt (ein Modul bei 437,8 cm, 1 cm hoeher, auf seinem oberen Nachbarn bis 437,8 cm). Gerechnet in mm:
+    ''' libgdiplus rastert Flaechen in ganzen Einheiten und kuerzt dabei ihre Hoehe, Flaechen aus Rechtecken zieht es nicht
+    ''' verlaesslich voneinander ab; die Dachflaeche kommt aus den Zeilen ihres Rasters (ganze cm).
+    ''' </summary>
+    Public Function istVerschiebungBelegt(ByVal p_OffsetX_cm As Single, ByVal p_OffsetY_cm As Single) As Boolean
+        Dim dachZeilen As RectangleF()
+        Using umrechnung As New Drawing2D.Matrix()
+            umrechnung.Scale(0.1F, 0.1F)
+            dachZeilen = Me.GetRegionValidReal(0.1D, False).GetRegionScans(umrechnung)
+        End Using
+        For Each modul As Controls.PVModul In Me.getSelectedPVModule()
+            Dim lage As New Rectangle(modul.PositionInMM.X + CInt(p_OffsetX_cm * 10), modul.PositionInMM.Y + CInt(p_OffsetY_cm * 10), modul.sizeInMM.Width, modul.sizeInMM.Height)
+            If Me.ListePVModule.Exists(Function(m) Not m.Selected AndAlso lage.IntersectsWith(New Rectangle(m.PositionInMM, m.sizeInMM))) Then Return True
+            Dim gedeckt As Long = 0
+            For Each zeile As RectangleF In dachZeilen
+                Dim teil As Rectangle = Rectangle.Intersect(lage, Rectangle.Round(New RectangleF(zeile.X * 10, zeile.Y * 10, zeile.Width * 10, zeile.Height * 10)))
+                gedeckt += CLng(teil.Width) * teil.Height
+            Next
+            If gedeckt < CLng(lage.Width) * lage.Height Then Return True
+        Next
+        Return False
+    End Function
+
     ''' <summary>Umriss (cm) der ausgewaehlten Module an ihrer jetzigen Lage.</summary>
     Public Function getSelektiertePVModulePfad() As Drawing2D.GraphicsPath
         Return Me.getSelektiertePVModuleGraphicsPath(0, 0, Nothing)
