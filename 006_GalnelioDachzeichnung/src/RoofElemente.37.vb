@@ -291,7 +291,9 @@ Partial Public Class RoofElemente
             ' cm before scaling, so Location already reflects the new position.
             ' The module's place on the drawing moves by the shift in pixels (cm times the scale): the factor handed in is
             ' the module transparency, which is no scale, and the drawing lays modules from its offsets alone (no half width).
-            m_ListePVModule(Index).Location = New Point(CInt(m_ListePVModule(Index).Location.X + p_OffsetX_cm * Me.ScaleFactor), CInt(m_ListePVModule(Index).Location.Y + p_Offsety_cm * Me.ScaleFactor))
+            ' The pixels are those between the old and the new place on the roof, each rounded as the zoom lays them, so the
+            ' rounding of many steps does not add up (a 1 cm step rounded to 1 px at 1.39 px/cm left the module 0.39 px short).
+            m_ListePVModule(Index).Location = New Point(m_ListePVModule(Index).Location.X + CInt((m_ListePVModule(Index).PositionInMM.X / 10 + p_OffsetX_cm) * Me.ScaleFactor) - CInt(m_ListePVModule(Index).PositionInMM.X / 10 * Me.ScaleFactor), m_ListePVModule(Index).Location.Y + CInt((m_ListePVModule(Index).PositionInMM.Y / 10 + p_Offsety_cm) * Me.ScaleFactor) - CInt(m_ListePVModule(Index).PositionInMM.Y / 10 * Me.ScaleFactor))
 
             ' This must run after Location, because Location reads the old PositionInMM.
             ' Swapping the two lines would apply the offset twice on screen.

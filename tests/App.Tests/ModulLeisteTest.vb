@@ -91,6 +91,37 @@ Public Class ModulLeisteTest
                 End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Gefüllt wie mit "Dach belegen" des Kontextmenüs (Module ab 0/0), zweimal "Zoom +" (0,66 px/cm): ein Modul der unteren Reihe,
+    ''' 200 x unten bis an die Dachkante, steht auch in der Zeichnung dort, wo sein Platz auf dem Dach im Massstab liegt (vorher
+    ''' rückte es je Schritt um 1 px statt 0,66 px, auf dem Schirm bei 1,39 px/cm um 1 px statt 1,39 px und blieb sichtbar vor der
+    ''' Kante stehen), und 200 x oben wieder neben dem Nachbarn.
+    ''' </summary>
+    <Fact>
+    Public Sub VerschiebenUnten_NachZoomPlus_ZeichnungFolgtDerLageAufDemDach()
+        MitFeld(Sub(leiste, seite, dach)
+                    GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dach, New Object() {Nothing, EventArgs.Empty})
+                    leiste.menuItemZoomPlus.PerformClick()
+                    leiste.menuItemZoomPlus.PerformClick()
+                    Dim unten = dach.ListePVModule.Where(Function(m) m.PositionInMM.Y = dach.ListePVModule.Max(Function(n) n.PositionInMM.Y)).OrderBy(Function(m) m.PositionInMM.X).ToList()
+                    Dim modul = unten(0)
+                    Dim y As Integer = modul.PositionInMM.Y
+                    dach.DisableAllModule()
+                    modul.Selected = True
+                    For i As Integer = 1 To 200
+                        leiste.menuItemModulVerschiebenUnten.PerformClick()
+                    Next
+                    Assert.InRange(modul.PositionInMM.Y + modul.sizeInMM.Height, 7000 - 9, 7000)
+                    Dim weg_px As Integer = CInt((modul.PositionInMM.Y - y) / 10 * dach.ScaleFactor)
+                    Assert.InRange(modul.Top - unten(1).Top, weg_px - 1, weg_px + 1)
+                    For i As Integer = 1 To 200
+                        leiste.menuItemModulVerschiebenOben.PerformClick()
+                    Next
+                    Assert.Equal(y, modul.PositionInMM.Y)
+                    Assert.Equal(unten(1).Top, modul.Top)
+                End Sub)
+    End Sub
+
     ''' <summary>Anbauen rechts mit 2 im Anzahlfeld der Leiste: 2 Module neben dem gewählten; leeres Feld: keines.</summary>
     <Fact>
     Public Sub Anbauen_NachDerAnzahlDerLeiste()
