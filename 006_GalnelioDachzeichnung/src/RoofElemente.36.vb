@@ -97,11 +97,9 @@ Partial Public Class RoofElemente
 
             If verschiebenMoeglich Then
                 Dim PathBoard_trans As Drawing2D.GraphicsPath = Me.getSelektiertePVModuleGraphicsPath(p_OffsetX_cm, p_OffsetY_cm, False)
-                Dim region_board_trans As New Region(Me.getSelektiertePVModuleGraphicsPath(p_OffsetX_cm, p_OffsetY_cm, False))
 
                 Dim PathBoard As Drawing2D.GraphicsPath = Me.getSelektiertePVModulePfad()
                 Dim Board_Region As New Region(PathBoard)
-                Dim region_board_valid As Region = Me.getValidRegionOhneSelektierteModule(GetRegionValidReal(0.1D, False))
 
                 ' Überprüfung ob Modul sich überlappt, wen die Spur verlässt
                 If Me.istAusserhalbDach(Me.Graphics, PathBoard, PathBoard_trans, False) _

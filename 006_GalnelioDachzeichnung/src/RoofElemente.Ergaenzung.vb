@@ -1788,24 +1788,6 @@ Partial Public Class RoofElemente
         Return rechteck
     End Function
 
-    ''' <summary>
-    ''' Die Flaeche (cm), in die die ausgewaehlten Module geschoben werden duerfen: die gueltige
-    ''' Dachflaeche (mm, in cm umgerechnet) ohne die Flaechen der nicht ausgewaehlten Module.
-    ''' </summary>
-    Public Function getValidRegionOhneSelektierteModule(ByVal p_RegionValid_mm As Region) As Region
-        Dim frei As New Region(p_RegionValid_mm.GetRegionData())
-        Using umrechnung As New Drawing2D.Matrix()
-            umrechnung.Scale(0.1F, 0.1F)
-            frei.Transform(umrechnung)
-        End Using
-        For Each modul As Controls.PVModul In Me.ListePVModule
-            If Not modul.Selected Then
-                frei.Exclude(New RectangleF(modul.PositionInMM.X / 10.0F, modul.PositionInMM.Y / 10.0F, modul.sizeInMM.Width / 10.0F, modul.sizeInMM.Height / 10.0F))
-            End If
-        Next
-        Return frei
-    End Function
-
     Public Property getXMax As Object
 
     Public Property getXMin As Object
@@ -1895,11 +1877,6 @@ Partial Public Class RoofElemente
 
     Public Function istModulVerkabelt(ByVal p1 As Object) As Boolean
         Return False
-    End Function
-
-    ''' <summary>True, wenn die verschobenen Module nicht ganz in der freien Flaeche liegen (dort liegt schon etwas).</summary>
-    Public Function istModuleAnPosition(ByVal p_RegionVerschoben As Region, ByVal p_RegionFrei As Region) As Boolean
-        Return Not Me.IsRegionInRegion(p_RegionVerschoben, p_RegionFrei)
     End Function
 
     ''' <summary>
