@@ -94,14 +94,14 @@ Partial Public Class RoofElemente
                     End Try
                 Else
                     ' The two deletes have separate Try blocks, so a failure deleting modules
-                    ' still lets the selected roof element be deleted.
+                    ' still lets the selected obstacles be deleted.
                     Try
                         Me.DeleteAllSelectedModule()
                     Catch ex As Exception
                         MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
                     End Try
                     Try
-                        Me.DeleteRoofElement()
+                        Me.DeleteAllSelectedStoerObjekte()
                     Catch ex As Exception
                         MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
                     End Try

@@ -211,4 +211,24 @@ Public Class ModulLeisteTest
                 End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Entf nach einem Klick auf ein Modul neben einem Kamin von 0,8 x 0,8 m bei X 5 m / Y 3 m: nur das Modul geht, der Kamin
+    ''' bleibt in der Liste der Hindernisse (vorher leerte Entf alle Hindernisse der Zeichnung); ein gewählter Kamin geht mit Entf.
+    ''' </summary>
+    <Fact>
+    Public Sub Entf_LoeschtDasModul_DerKaminBleibt()
+        MitFeld(Sub(leiste, seite, dach)
+                    seite.AddPVDisturbObject(New PVscout.Dachzeichnung.DatenDachzeichnung().createDachobjekt(1, Galnelio.Dachzeichnung.enumDisturbObjektType.KaminEckig, "Kamin", 500, 300, 0.8D, 0.8D, 0, 1.5D, 0))
+                    dach.ListePVModule(0).Selected = True
+                    dach.RoofElemente_MouseDown(dach, New MouseEventArgs(MouseButtons.None, 1, 5, 5, 0))
+                    Dim taste As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    taste.Invoke(seite.Roof1.RoofFrame, {New KeyEventArgs(Keys.Delete)})
+                    Assert.Equal(5, dach.ListePVModule.Count)
+                    Assert.Single(dach.ListeStoerObjekte)
+                    dach.ListeStoerObjekte(0).Selected = True
+                    taste.Invoke(seite.Roof1.RoofFrame, {New KeyEventArgs(Keys.Delete)})
+                    Assert.Empty(dach.ListeStoerObjekte)
+                End Sub)
+    End Sub
+
 End Class
