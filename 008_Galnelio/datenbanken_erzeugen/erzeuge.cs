@@ -428,7 +428,8 @@ class Erzeuge
     // Die Schienen, aus denen die Stücklisten zuschneiden: je Schienentyp 4 und 6 m (die Stangen des Trägerprofils,
     // TraegerProfilArt.ArtikelNummerStange4m/6m), der AluGrid-Durchlaufträger 6 m (ALUGRID_DURCHLAUFTRAEGER) und die
     // Modultragprofile des AluGrid Plus (Tabelle AluGrid_Modultragprofil, Modultragprofil.Artikel); die Klemmen, die die
-    // Klemmsysteme nach Rahmen und Modulhöhe suchen (Aluminium und Rapid, je End- und Mittelklemme), und die Modulklemmen des AluGrid
+    // Klemmsysteme nach Rahmen und Modulhöhe suchen (Aluminium und Rapid, je End- und Mittelklemme; die Aluminium-Mittelklemme
+    // auch mit Erdung, die die Klemmsysteme mit Erdung als Erdungsmittelklemme suchen), und die Modulklemmen des AluGrid
     // für die Modulhöhen der mitgelieferten Module (Berechnungen.ArtNrModulklemme: 30 und 35 mm).
     static void erzeugeCalnoviaGestell(string z)
     {
@@ -456,6 +457,7 @@ class Erzeuge
         var klemmen = new List<global::Calnovia.Artikel.Klemme>();
         foreach (var k in new[] { new { Nr = "Endklemme Alu", Art = Galnelio.Typ.KlemmenArt.ENDKLEMME, System = global::Calnovia.Typ.Klemmsystem.ALUMINIUM, Min = 30m, Max = 50m },
                                   new { Nr = "Mittelklemme Alu", Art = Galnelio.Typ.KlemmenArt.MITTELKLEMME, System = global::Calnovia.Typ.Klemmsystem.ALUMINIUM, Min = 30m, Max = 50m },
+                                  new { Nr = "Mittelklemme Alu Erdung", Art = Galnelio.Typ.KlemmenArt.MITTELKLEMME, System = global::Calnovia.Typ.Klemmsystem.ALUMINIUM, Min = 30m, Max = 50m },
                                   new { Nr = "Endklemme Rapid", Art = Galnelio.Typ.KlemmenArt.ENDKLEMME, System = global::Calnovia.Typ.Klemmsystem.RAPID, Min = 30m, Max = 50m },
                                   new { Nr = "Mittelklemme Rapid", Art = Galnelio.Typ.KlemmenArt.MITTELKLEMME, System = global::Calnovia.Typ.Klemmsystem.RAPID, Min = 30m, Max = 50m },
                                   new { Nr = "397132", Art = Galnelio.Typ.KlemmenArt.MITTELKLEMME, System = global::Calnovia.Typ.Klemmsystem.ALUGRID, Min = 30m, Max = 30m },
@@ -463,7 +465,7 @@ class Erzeuge
         {
             var a = Artikel(new global::Calnovia.Artikel.Klemme(), k.Nr, k.System != global::Calnovia.Typ.Klemmsystem.ALUGRID ? k.Nr.Replace(" Alu", " Aluminium") + " " + k.Min + "-" + k.Max + " mm" : "AluGrid Modulklemme " + k.Min + " mm");
             a.Hersteller = "Calnovia"; a.KlemmenArt = k.Art; a.KlemmSystem = k.System; a.RahmenArt = Galnelio.Typ.PVModulrahmen.RAHMEN;
-            a.MinModulDicke_mm = k.Min; a.MaxModulDicke_mm = k.Max;
+            a.MinModulDicke_mm = k.Min; a.MaxModulDicke_mm = k.Max; a.MitErdung = k.Nr.EndsWith(" Erdung");
             klemmen.Add(a);
         }
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);

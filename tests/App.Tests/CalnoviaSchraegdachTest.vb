@@ -185,6 +185,26 @@ Public Class CalnoviaSchraegdachTest
     End Sub
 
     ''' <summary>
+    ''' Calnovia einlagig mit den Klemmen Aluminium mit Erdung der Seite, Seite Stückliste: die Mittelklemme mit Erdung statt
+    ''' der ohne (das erzeugte System bekam die Erdung der Seite nicht, und die Klemmentabelle hielt keine Klemme mit Erdung).
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_Stueckliste_mit_Erdungsmittelklemme()
+        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog)
+                Dim seite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
+                seite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
+                seite.comboModulKlemmen.SelectedItem = Calnovia.Typ.Klemmsystem.ALUMINIUM_MIT_ERDUNG
+            End Sub,
+            Sub(hauptfenster, seite, dach)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                Assert.True(zeilen.ContainsKey("Mittelklemme Alu Erdung") AndAlso Not zeilen.ContainsKey("Mittelklemme Alu"))
+            End Sub))
+    End Sub
+
+    ''' <summary>
     ''' Calnovia einlagig gelegt, gerechnet, gespeichert und wieder geöffnet (OpenProject): das Dach hat sein System wieder
     ''' (es war als Element BaseGestellsystem geschrieben, das der Leser übersprang), Statik und Stückliste zählen wie vorher.
     ''' </summary>

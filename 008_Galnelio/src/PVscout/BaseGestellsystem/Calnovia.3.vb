@@ -163,10 +163,11 @@ Namespace PVscout.BaseGestellsystem
             ' The system is assigned only after the branch is chosen. Every later query works on
             ' whatever ends up here.
             m_IGestellsystem = iGSys
-            ' Die Klemmenwahl der Seite (Rapid, Kralle) gilt auch für das erzeugte System, das die Klemmen sucht
+            ' Die Klemmenwahl der Seite (Rapid, Kralle, Erdung) gilt auch für das erzeugte System, das die Klemmen sucht
             If TypeOf iGSys Is BasisGestellCalnovia Then
                 DirectCast(iGSys, BasisGestellCalnovia).RapidKlemmeVerwenden = Me.RapidKlemmeVerwenden
                 DirectCast(iGSys, BasisGestellCalnovia).KralleKlemmeVerwenden = Me.KralleKlemmeVerwenden
+                DirectCast(iGSys, BasisGestellCalnovia).Erdungsmittelklemme = Me.MitErdung
             End If
 
         End Sub
