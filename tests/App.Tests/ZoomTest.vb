@@ -158,4 +158,42 @@ Public Class ZoomTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' "Zoom −" auf dem Pultdach 13 m x 7 m mit Modulen, dann Zurück, wieder "Zoom −" und Vor der Leiste: die Zeichnung
+    ''' steht wieder im Maßstab der Seite und das Lineal mit ihr, es zeigt dasselbe wie vor dem Zoom (vorher blieb es im
+    ''' Maßstab des Zooms und las die Kanten des Dachs nicht mehr).
+    ''' </summary>
+    <Fact>
+    Public Sub ZoomMinus_ZurueckUndVor_LinealFolgtDemMassstab()
+        Dim module_ As List(Of Galnelio.Artikel.PVModul) = SpitzenleistungTest.MitgelieferteModule()
+        SpitzenleistungTest.AufSpitzenleistung(
+            Sub(hauptfenster, generator)
+                generator.rbpPultdach.Checked = True
+                generator.NumericUpDownDachlaenge.Value = 13
+                generator.NumericUpDownDachbreite.Value = 7
+                hauptfenster.ShowUserCtrl("FrmDach", False)
+                Dim seite = DirectCast(hauptfenster.AktivesModul, GUI.PVGenerator.UserDachZeichnung)
+                seite.Roof1.UpdateModul(module_.Find(Function(m) m.Pmpp_W = 400), False)
+                Dim leiste = seite.Controls.OfType(Of GUI.PVGenerator.UserMenuDachzeichnung)().Single()
+                leiste.menuItemModulAddQuer.PerformClick()
+                ' das Lineal links und unter dem Dach bis vor seine rechte Kante
+                Dim bereich As New Rectangle(0, 0, 50 + seite.Roof1.RoofElemente1.Width - 1, seite.Roof1.Height)
+                Dim lineal As Func(Of Byte()) = Function()
+                                                    Using bild As Bitmap = DirectCast(seite.Roof1.BackgroundImage, Bitmap).Clone(bereich, Imaging.PixelFormat.Format32bppArgb), daten As New IO.MemoryStream()
+                                                        bild.Save(daten, Imaging.ImageFormat.Bmp)
+                                                        Return daten.ToArray()
+                                                    End Using
+                                                End Function
+                Dim seitenLineal As Byte() = lineal()
+
+                leiste.menuItemZoomMinus.PerformClick()
+                Assert.NotEqual(seitenLineal, lineal())
+                leiste.menuItemHistoryBack.PerformClick()
+                Assert.Equal(seitenLineal, lineal())
+                leiste.menuItemZoomMinus.PerformClick()
+                leiste.menuItemHistoryPre.PerformClick()
+                Assert.Equal(seitenLineal, lineal())
+            End Sub, True)
+    End Sub
+
 End Class

@@ -62,6 +62,8 @@ Partial Class UserDachZeichnung
         Me.Roof1.importDatenAusDatenDachzeichnung(p_Verlauf.DatenDachzeichnung)
         ' die Daten des Dachs (DachDaten, aus denen Statik und Stückliste lesen) folgen dem eingelesenen Schritt, wie nach einer geänderten Modulzahl
         Me.Roof1.Zeichnung.toDatenDachzeichnung(Me.Roof1.DachDaten, False, True)
+        ' das Bild des Dachs und das Lineal im Maßstab, in dem der Schritt das Dach einliest (dem der Seite), neu, wie nach einem Zoom (zoomen)
+        Me.Roof1.RoofElemente1.ZeichneDach(Nothing)
     End Sub
 
     ''' <summary>Zeichnet das Dach neu, nachdem das Gestellsystem berechnet wurde.</summary>
