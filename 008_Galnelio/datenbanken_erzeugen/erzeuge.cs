@@ -484,6 +484,11 @@ class Erzeuge
             a.Hersteller = "Calnovia";
             schrauben.Add(a);
         }
+        // Die Holzschraube, die die Seite (initHolzschrauben: Schraubentyp HolzSchraube) anbietet und die Voreinstellungen
+        // des Systems (setzeStandardWerte*) unter ihrem Schlüssel suchen.
+        var holzschraube = Artikel(new global::Calnovia.Artikel.Schraube(), "StdHolzschraube", "Holzschraube Standard");
+        holzschraube.Hersteller = "Calnovia"; holzschraube.Schraubentyp = global::Calnovia.Artikel.Schraube.enumSchraubenTyp.HolzSchraube;
+        schrauben.Add(holzschraube);
         Galnelio.Helper.XML.Serialisation<List<global::Calnovia.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
     }
 

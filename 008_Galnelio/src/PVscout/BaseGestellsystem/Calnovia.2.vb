@@ -327,7 +327,6 @@ Namespace PVscout.BaseGestellsystem
         Public Property Auflastberechnung As System.Xml.Serialization.IXmlSerializable
         Public Property Druckspannungsfestigkeit_Nmm As Decimal
         Public Property Stuetzenhoehe_mm As Decimal
-        Public Property Schraube As Global.Calnovia.Artikel.Schraube
         Public Property Farbe As String
         Public Property Schwarz As Boolean
         Public Property Schneelastzuschlag_kg_m2 As Decimal

@@ -55,7 +55,7 @@ Namespace PVscout.BaseGestellsystem
 
             iGSys = Nothing
             ' CType passes Nothing through, but throws InvalidCastException if Haken holds a hook
-            ' of another type. The same applies to Schraube and Stuetze.
+            ' of another type. The same applies to Stuetze.
             myHaken = CType(Dachhaken, Global.Calnovia.Artikel.Haken)
             myModul = p_modul
             myWinddruck_kN_m2 = p_Winddruck_kN_m2
@@ -64,7 +64,7 @@ Namespace PVscout.BaseGestellsystem
             myMitAufliegen = p_MitAufliegen
             mySchieneEinlagig = SchieneEinlagig
             mySchieneZweilagig = SchieneZweilagig
-            mySchraube = CType(Schraube, Global.Calnovia.Artikel.Schraube)
+            mySchraube = Holzschraube
             myVerbindetSimsMitDach = VerbindetSimsMitDach
             myVerbindetZwischensimsMitDach = VerbindetZwischensimsMitDach
             myVerbindetFirstMitDach = VerbindetFirstMitDach
