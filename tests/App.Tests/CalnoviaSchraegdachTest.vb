@@ -157,27 +157,6 @@ Public Class CalnoviaSchraegdachTest
     End Sub
 
     ''' <summary>
-    ''' Calnovia einlagig mit angehakten Holzschrauben und der Holzschraube der Seite, Seite Stückliste: die Holzschrauben
-    ''' (vorher bot die Liste keine an, die Calnovia-Tabelle hielt keine Holzschraube, und das erzeugte System nahm statt der
-    ''' Holzschraube der Seite eine Schraube, die nichts setzte).
-    ''' </summary>
-    <Fact>
-    Public Sub Einlagig_Stueckliste_mit_Holzschrauben()
-        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
-            Sub(dialog)
-                Dim seite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
-                seite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
-                seite.cbHolzschrauben.Checked = True
-                seite.comboHolzschrauben.SelectedIndex = 0
-            End Sub,
-            Sub(hauptfenster, seite, dach)
-                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
-                StatikBerechnenTest.StatikBerechnen(hauptfenster)
-                Assert.True(HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach).ContainsKey("StdHolzschraube"))
-            End Sub))
-    End Sub
-
-    ''' <summary>
     ''' Calnovia einlagig mit dem Trägerprofil Profi05 und den Rapid-Klemmen der Seite, Seite Stückliste: die gesetzten Haken,
     ''' die Profi05-Schienen, ihr Verbinder und die Rapid-Klemmen (vorher lieferten die Calnovia-Tabellen nur den Schienentyp
     ''' SOLO: das System hatte keinen Schienentyp, und die Liste hielt nur die Module; das erzeugte System suchte Aluklemmen).
@@ -206,22 +185,26 @@ Public Class CalnoviaSchraegdachTest
     End Sub
 
     ''' <summary>
-    ''' Calnovia einlagig mit den Klemmen Aluminium mit Erdung der Seite, Seite Stückliste: die Mittelklemme mit Erdung statt
-    ''' der ohne (das erzeugte System bekam die Erdung der Seite nicht, und die Klemmentabelle hielt keine Klemme mit Erdung).
+    ''' Calnovia einlagig mit den Klemmen Aluminium mit Erdung und den angehakten Holzschrauben der Seite, Seite Stückliste: die
+    ''' Mittelklemme mit Erdung statt der ohne und die Holzschraube (das erzeugte System bekam weder die Erdung noch die Holzschraube
+    ''' der Seite, es nahm eine Schraube, die nichts setzte; die Tabellen hielten keine Klemme mit Erdung und keine Holzschraube).
     ''' </summary>
     <Fact>
-    Public Sub Einlagig_Stueckliste_mit_Erdungsmittelklemme()
+    Public Sub Einlagig_Stueckliste_mit_Erdungsmittelklemme_und_Holzschrauben()
         MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
             Sub(dialog)
                 Dim seite = dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single()
                 seite.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG
                 seite.comboModulKlemmen.SelectedItem = Calnovia.Typ.Klemmsystem.ALUMINIUM_MIT_ERDUNG
+                seite.cbHolzschrauben.Checked = True
+                seite.comboHolzschrauben.SelectedIndex = 0
             End Sub,
             Sub(hauptfenster, seite, dach)
                 GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
                 StatikBerechnenTest.StatikBerechnen(hauptfenster)
                 Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
                 Assert.True(zeilen.ContainsKey("Mittelklemme Alu Erdung") AndAlso Not zeilen.ContainsKey("Mittelklemme Alu"))
+                Assert.True(zeilen.ContainsKey("StdHolzschraube"))
             End Sub))
     End Sub
 
