@@ -1,7 +1,11 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+
 ' Die Tests einer Klasse nach der anderen: sie teilen den Zustand der Module (g_projekt, die
 ' Benutzerdatenbanken, die Navigation), und libgdiplus zeichnet nicht aus mehreren Threads zugleich.
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 <Assembly: Xunit.TestCollectionOrderer("App.Tests.Testablauf", "App.Tests")>
+<Assembly: App.Tests.FensterNachDemTest>
 
 ''' <summary>
 ''' Die Klassen in einer festen Reihenfolge, in jedem Lauf derselben: der eines Laufs, in dem alle Tests bestanden. xunit
@@ -70,5 +74,32 @@ Public Class Testablauf
         Dim l_Platz As Integer = Array.IndexOf(s_Reihenfolge, p_Sammlung.DisplayName.Substring(p_Sammlung.DisplayName.LastIndexOf("."c) + 1))
         Return If(l_Platz < 0, Integer.MaxValue, l_Platz)
     End Function
+
+End Class
+
+''' <summary>
+''' Nach jedem Test werden die Menüs, Kontextmenüs, Tooltips und Kalender geschlossen, die noch ein Handle haben und in
+''' keinem Fenster liegen, und die Listen der mehrsprachigen Controls geleert: unter Mono schließt das Schließen eines
+''' Hauptfensters diese Fenster nicht, und mit ihnen, den Listen (UiCtrlSprache, ToolStripMenuItemLanguage,
+''' UnitConverterContextMenuStrip) und dem Tooltip des Programms (g_infoTip) hielte
+''' jedes Hauptfenster eines Tests seinen Speicher bis zum Ende des Laufs (rund 30 MB je Test: der Testprozess wuchs auf
+''' fast 16 GB, der Lauf brauchte 31 statt 8 Minuten). Die eigenen Controls des Programms ohne Fenster (etwa die Tabelle der Wirtschaftlichkeit) und das
+''' Control, über das der Synchronisationskontext von Windows Forms ruft, bleiben.
+''' </summary>
+<AttributeUsage(AttributeTargets.Assembly)>
+Public NotInheritable Class FensterNachDemTest
+    Inherits Xunit.Sdk.BeforeAfterTestAttribute
+
+    Public Overrides Sub After(ByVal p_Methode As System.Reflection.MethodInfo)
+        Dim l_Handles As Hashtable = CType(GetType(NativeWindow).GetField("window_collection", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable)
+        Dim l_Fenster As List(Of Control) = l_Handles.Keys.Cast(Of IntPtr)().Select(Function(h) Control.FromHandle(h)).Where(Function(c) c IsNot Nothing AndAlso c.Parent Is Nothing AndAlso Not c.IsDisposed AndAlso c.GetType().Namespace = "System.Windows.Forms" AndAlso c.GetType() IsNot GetType(Control)).ToList()
+        For Each l_Control As Control In l_Fenster
+            l_Control.Dispose()
+        Next
+        CType(GetType(PVscout.Sprache.UiCtrlSprache).GetField("s_Controls", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), IList).Clear()
+        Galnelio.Controls.Menue.ToolStripMenuItemLanguage.MenuItemsContainer.Clear()
+        CType(GetType(Galnelio.Controls.UnitConverterContextMenuStrip).GetField("ListControls", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), IList)?.Clear()
+        ModPVscout.g_infoTip?.RemoveAll()
+    End Sub
 
 End Class
