@@ -79,18 +79,18 @@ End Class
 
 ''' <summary>
 ''' Nach jedem Test werden die Menüs, Kontextmenüs, Tooltips und Kalender geschlossen, die noch ein Handle haben und in
-''' keinem Fenster liegen, und die Listen der mehrsprachigen Controls geleert: unter Mono schließt das Schließen eines
-''' Hauptfensters diese Fenster nicht, und mit ihnen, den Listen (UiCtrlSprache, ToolStripMenuItemLanguage,
-''' UnitConverterContextMenuStrip) und dem Tooltip des Programms (g_infoTip) hielte
-''' jedes Hauptfenster eines Tests seinen Speicher bis zum Ende des Laufs (rund 30 MB je Test: der Testprozess wuchs auf
-''' fast 16 GB, der Lauf brauchte 31 statt 8 Minuten). Die eigenen Controls des Programms ohne Fenster (etwa die Tabelle der Wirtschaftlichkeit) und das
-''' Control, über das der Synchronisationskontext von Windows Forms ruft, bleiben.
+''' keinem Fenster liegen, die Listen der Controls (UiCtrlSprache, ToolStripMenuItemLanguage, UnitConverterContextMenuStrip)
+''' geleert und der Tooltip des Programms (g_infoTip) geräumt: unter Mono schließt das Schließen eines Hauptfensters diese
+''' Fenster nicht, und mit ihnen, den Listen und dem Tooltip hielte jedes Hauptfenster eines Tests seinen Speicher bis zum
+''' Ende des Laufs (rund 30 MB je Test: der Testprozess wuchs auf fast 16 GB, der Lauf brauchte 31 statt 8 Minuten). Die
+''' eigenen Controls des Programms ohne Fenster (etwa die Tabelle der Wirtschaftlichkeit) und das Control, über das der
+''' Synchronisationskontext von Windows Forms ruft, bleiben.
 ''' </summary>
 <AttributeUsage(AttributeTargets.Assembly)>
 Public NotInheritable Class FensterNachDemTest
     Inherits Xunit.Sdk.BeforeAfterTestAttribute
 
-    Public Overrides Sub After(ByVal p_Methode As System.Reflection.MethodInfo)
+    Public Overrides Sub After(ByVal p_Methode As MethodInfo)
         Dim l_Handles As Hashtable = CType(GetType(NativeWindow).GetField("window_collection", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Hashtable)
         Dim l_Fenster As List(Of Control) = l_Handles.Keys.Cast(Of IntPtr)().Select(Function(h) Control.FromHandle(h)).Where(Function(c) c IsNot Nothing AndAlso c.Parent Is Nothing AndAlso Not c.IsDisposed AndAlso c.GetType().Namespace = "System.Windows.Forms" AndAlso c.GetType() IsNot GetType(Control)).ToList()
         For Each l_Control As Control In l_Fenster
