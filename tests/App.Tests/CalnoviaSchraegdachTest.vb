@@ -360,4 +360,33 @@ Public Class CalnoviaSchraegdachTest
             Sub(generator) generator.NumericUpDownSparrenabstand.Value = 0.65D))
     End Sub
 
+    ''' <summary>
+    ''' Calnovia einlagig auf dem Pultdach 9 x 6, mit der Leiste gefüllt, ein Modul ausgeschnitten und Zurück: der Schritt bringt
+    ''' das Modul wieder, das Dach behält seine Maße (vorher hielt jede Kopie des Verlaufs ein leeres Dach von 10 x 10 m).
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_Ausschneiden_und_Zurueck_bringt_das_Modul_wieder()
+        MitCalnoviaTabellen(Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Calnovia)(False,
+            Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single().comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
+            Sub(hauptfenster, seite, dach)
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                Dim menue As GUI.PVGenerator.UserMenuDachzeichnung = hauptfenster.MainFrame.menuUserDachzeichnung
+                menue.menuItemModulAddLaengs.PerformClick()
+                Dim belegt As Integer = elemente.ListePVModule.Count
+                Dim masse As Drawing.SizeF = seite.Roof1.DachDaten.getDachabmessungen_mm()
+                elemente.ListePVModule(0).Selected = True
+                menue.menuItemCut.PerformClick()
+                Assert.Equal(belegt - 1, elemente.ListePVModule.Count)
+
+                seite.einSchrittZurueck(Nothing, EventArgs.Empty)
+                Assert.Equal(belegt, elemente.ListePVModule.Count)
+                Assert.Equal(New Drawing.SizeF(9000, 6000), masse)
+                Assert.Equal(masse, seite.Roof1.DachDaten.getDachabmessungen_mm())
+            End Sub,
+            Sub(generator)
+                generator.NumericUpDownDachlaenge.Value = 9
+                generator.NumericUpDownDachbreite.Value = 6
+            End Sub))
+    End Sub
+
 End Class

@@ -59,20 +59,27 @@ Partial Class Dachzeichnung
     End Property
 
     ''' <summary>
-    ''' Copy through the drawing's own XML, so the copy shares no list or object with the original.
+    ''' Copy through the drawing's own XML, so the copy shares no list or object with the original. Only this class's
+    ''' WriteXml writes it, as this class's reader reads only that: a derived record's own elements (a mounting system's
+    ''' nested Gestellsystem without a Type) would stop the read and leave the copy empty; a derived class copies its own data.
     ''' </summary>
     Public Sub New(ByVal p_Dachzeichnung As Dachzeichnung)
         Me.New()
         Dim text As New System.Text.StringBuilder()
         Using writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(text)
             writer.WriteStartElement("Dachzeichnung")
-            p_Dachzeichnung.WriteXml(writer)
+            p_Dachzeichnung.WriteXmlDerZeichnung(writer)
             writer.WriteEndElement()
         End Using
         Using reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New System.IO.StringReader(text.ToString()))
             reader.MoveToContent()
             Me.ReadXml(reader)
         End Using
+    End Sub
+
+    ''' <summary>Writes the drawing with this class's WriteXml alone, whatever class the record is.</summary>
+    Private Sub WriteXmlDerZeichnung(ByVal p_writer As System.Xml.XmlWriter)
+        MyClass.WriteXml(p_writer)
     End Sub
 
     Public Property AusrichtungIgnorieren As Boolean
