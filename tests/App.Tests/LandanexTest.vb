@@ -261,4 +261,32 @@ Public Class LandanexTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Klemmen zweilagig gefüllt, "Statik berechnen", ein Modul ausgeschnitten und Zurück: die Module, Schienen und Haken
+    ''' kommen wieder (das Einlesen des Schritts lief in die Spannweitenprüfung, die ohne gelesene obere Schiene abbrach: 1 Schiene,
+    ''' kein Haken, und der Verlauf wurde geleert).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Klemmen_zweilagig_nach_der_Statik_Ausschneiden_und_Zurueck()
+        RenvotroTest.MitTabellen("LANDANEX", Sub() LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.LANDANEX)(False,
+                Sub(dialog) dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single().GestellsystemTypComboBox.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG,
+                Sub(hauptfenster, seite, dach)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim elemente = seite.Roof1.RoofElemente1
+                    Dim module_ As Integer = elemente.ListePVModule.Count
+                    Dim schienen As Integer = elemente.ListeSchienen.Count
+                    Dim haken As Integer = elemente.RafterPoints.FindAll(Function(p) p.Selected).Count
+                    Assert.True(schienen > 1 AndAlso haken > 0)
+                    elemente.ListePVModule(0).Selected = True
+                    hauptfenster.MainFrame.menuUserDachzeichnung.menuItemCut.PerformClick()
+                    Assert.Equal(module_ - 1, elemente.ListePVModule.Count)
+
+                    seite.einSchrittZurueck(Nothing, EventArgs.Empty)
+                    Assert.Equal(module_, elemente.ListePVModule.Count)
+                    Assert.Equal(schienen, elemente.ListeSchienen.Count)
+                    Assert.Equal(haken, elemente.RafterPoints.FindAll(Function(p) p.Selected).Count)
+                End Sub))
+    End Sub
+
 End Class

@@ -237,7 +237,10 @@ Partial Public Class UserDachZeichnung
         ' before the drawing is updated.
         RaiseEvent eventDachobjektAnzahlChanged(_datenDachzeichnung.ListeDachobjekte.Count())
 
+        ' read with inWork set, as an opened roof is (DatenDachzeichnung)
+        Me.inWork = True
         Me.Roof1.importDatenAusDatenDachzeichnung(_datenDachzeichnung)
+        Me.inWork = False
 
         Me.doRaiseEventIShadyAnzahlChanged()
 

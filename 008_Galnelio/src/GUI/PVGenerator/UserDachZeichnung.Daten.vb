@@ -59,7 +59,11 @@ Partial Class UserDachZeichnung
 
     ''' <summary>Stellt das Dach so her, wie der Verlaufsschritt es gespeichert hat.</summary>
     Private Sub ladeVerlauf(ByVal p_Verlauf As Galnelio.Dachzeichnung.Data.Verlauf)
+        ' eingelesen mit inWork wie ein geöffnetes Dach (DatenDachzeichnung): sonst bricht die Spannweitenprüfung eines zweilagigen
+        ' Systems das Einlesen an der ersten Schiene ab
+        Me.inWork = True
         Me.Roof1.importDatenAusDatenDachzeichnung(p_Verlauf.DatenDachzeichnung)
+        Me.inWork = False
         ' die Daten des Dachs (DachDaten, aus denen Statik und Stückliste lesen) folgen dem eingelesenen Schritt, wie nach einer geänderten Modulzahl
         Me.Roof1.Zeichnung.toDatenDachzeichnung(Me.Roof1.DachDaten, False, True)
         ' das Bild des Dachs und das Lineal im Maßstab, in dem der Schritt das Dach einliest (dem der Seite), neu, wie nach einem Zoom (zoomen)
