@@ -317,6 +317,31 @@ Partial Public Class UserGestellsystemMiveTro
         Me.initSchrauben()
         Me.initBautenschutz()
         Me.initGestellbelegung()
+
+        ' Die Werte des übergebenen Systems in die Listen: jeder nur, wo das System ihn hält und die Liste ihn führt
+        ' (sonst bleibt der erste Eintrag). Das System, das der Rahmen für ein neues Dach baut, hat keinen Haken.
+        Dim gestell As PVscout.BaseGestellsystem.MiveTro = TryCast(p_Gestellsystem, PVscout.BaseGestellsystem.MiveTro)
+        If gestell Is Nothing OrElse gestell.IGestellsystem Is Nothing Then Return
+        Dim waehle As Action(Of Object, Object, Func(Of Object, Object, Boolean)) =
+            Sub(p_Liste, p_Wert, p_Gleich)
+                Dim eintraege As Object = GetComboItems(p_Liste)
+                For i As Integer = 0 To GetItemsCount(eintraege) - 1
+                    If p_Gleich(p_Wert, GetItemAt(eintraege, i)) Then
+                        SetComboSelectedIndex(p_Liste, i)
+                        Return
+                    End If
+                Next
+            End Sub
+        If IstAufstaenderung(gestell) OrElse IstAufstaenderungOstWest(gestell) Then
+            SetNumericValue(Me.numAufstaenderungswinkel, GetAufstaenderungswinkel(gestell))
+            If IstAufstaenderung(gestell) Then SetCheckBoxChecked(Me.cbSeitenblech, GetSeitenblech(gestell))
+            waehle(Me.comboBautenschutz, GetBautenSchutz(gestell), AddressOf BautenschutzEquals)
+        ElseIf GetDachhaken(gestell) IsNot Nothing Then
+            waehle(Me.comboDachhaken, GetDachhaken(gestell), AddressOf HakenEquals)
+            If GetHolzschraube(gestell) IsNot Nothing Then waehle(Me.comboHolzschrauben, GetHolzschraube(gestell), AddressOf SchraubeEquals)
+            SetCheckBoxChecked(Me.cbHolzschraube, GetHolzschraubeAktiv(gestell))
+            waehle(Me.comboGestellbelegung, GetGestellsystemBelegung(gestell), AddressOf GestellBelegungEquals)
+        End If
     End Sub
 
 End Class

@@ -197,6 +197,54 @@ Public Class MiveTroTest
         Assert.Equal("3", l_Zeilen("CRP/A4/A4 6.3/19 (20mm)"))
     End Sub
 
+    ''' <summary>
+    ''' Schritt "Dachhaken" (geöffnet wie die Navigation ihn öffnet) auf dem Ziegel-Satteldach: MiveTro Zweilagig mit dem
+    ''' zweiten Haken und "jede 2. DK", OK; der Schritt noch einmal geöffnet zeigt Typ, Haken und Belegung des Systems auf
+    ''' dem Dach, und OK behält sie (vorher zeigte er den ersten Haken und "automatisch", und OK baute das System damit).
+    ''' </summary>
+    <Fact>
+    Public Sub MiveTro_Dachhaken_noch_einmal_geoeffnet_zeigt_und_behaelt_Haken_und_Belegung()
+        RenvotroTest.MitTabellen("MiveTro", Sub() ModDatenbankMiveTro.getDatabaseHakenMiveTro().Clear(),
+            Sub()
+                Using l_Start As New Programmstart(), hauptfenster As New FrmMain()
+                    ModPVscout.g_projekt = New Projekt()
+                    Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung() With {.Dachart = Galnelio.Typ.Dachart.SATTELDACH, .DachNeigung_grad = 30,
+                        .Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE, .DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH,
+                        .PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}}
+                    ModPVscout.g_projekt.Daecherliste.Add(dach)
+                    ModPVscout.setzeSelektiertesDachID(dach.ID)
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    Dim haken As Object = Nothing
+                    For Each l_Wahl In {True, False}
+                        Using dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                            ModPVscout.addHandlerToWindowsForm(dialog)
+                            dialog.Show()
+                            If l_Wahl Then dialog.comboGestellsystemHersteller.SelectedItem = dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.MiveTro)().Single()
+                            Dim b = dialog.Controls.OfType(Of UserGestellsystemMiveTro)().Single()
+                            Dim belegung = CType(UserGestellsystemMiveTro.GetComboGestellbelegung(b), ComboBox)
+                            If l_Wahl Then
+                                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.MiveTro_ZWEILAGIG
+                                b.comboDachhaken.SelectedIndex = 1
+                                haken = b.comboDachhaken.SelectedItem
+                                belegung.SelectedItem = Galnelio.Typ.GestellBelegung.JEDE_ZWEITE_DK
+                            Else
+                                Assert.Equal(PVscout.Gestellsystem.GestellsystemManager.MiveTro_ZWEILAGIG, b.comboGestellsystemTyp.SelectedItem)
+                                Assert.Same(haken, b.comboDachhaken.SelectedItem)
+                                Assert.Same(Galnelio.Typ.GestellBelegung.JEDE_ZWEITE_DK, belegung.SelectedItem)
+                            End If
+                            GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, {Nothing, EventArgs.Empty})
+                            ModPVscout.removeHandlerToWindowsForm(dialog)
+                        End Using
+                        Dim gestell = Assert.IsType(Of PVscout.BaseGestellsystem.MiveTro)(dach.BaseGestellsystem)
+                        Assert.True(gestell.istZweilagig())
+                        Assert.Same(haken, gestell.Dachhaken)
+                        Assert.Equal(2, gestell.IGestellSys.jedeXteDk)
+                    Next
+                End Using
+            End Sub)
+    End Sub
+
     Friend Shared Sub RALLATIXLeeren()
         ModDatenbankRALLATIX.getDatabaseHakenRALLATIX().Clear()
         ModDatenbankRALLATIX.getDatabase_RALLATIXSchienentyp().Clear()
