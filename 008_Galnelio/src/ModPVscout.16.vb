@@ -235,6 +235,9 @@ Partial Public Module ModPVscout
         If blNeuBelegung Then
             LoescheModulfelder(GetZeichenflaeche(GetZeichnung(userZeichnung)))
             LoescheBelegung(GetZeichenflaeche(GetZeichnung(userZeichnung)))
+            ' The roof's data and the static module fields that Statik lays again lose the old layout too.
+            dachzeichnung.setzeGestellsystemZurueck(True)
+            If userZeichnung IsNot Nothing Then userZeichnung.StatikModulfelder.Clear()
             AktualisiereAnsicht(GetZeichenflaeche(GetZeichnung(userZeichnung)))
             ' The mode is only set when it differs, so no redundant mode switch is triggered.
             If GetDachModus(GetZeichenflaeche(GetZeichnung(userZeichnung))) <> Galnelio.Dachzeichnung.enumDachModus.GRUNDFLAECHE Then
@@ -650,9 +653,12 @@ Partial Public Module ModPVscout
         p_Zeichenflaeche.deleteAllModulFields()
     End Sub
 
+    ''' <summary>Entfernt die Module mit den Schienen und Befestigungspunkten, die für sie gelegt sind.</summary>
     Private Sub LoescheBelegung(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente)
         If p_Zeichenflaeche Is Nothing Then Return
         p_Zeichenflaeche.LoescheModule()
+        p_Zeichenflaeche.ListeSchienen.Clear()
+        p_Zeichenflaeche.RafterPoints.Clear()
     End Sub
 
     Private Sub SetzeNeuberechnung(ByVal p_Zeichenflaeche As Galnelio.Dachzeichnung.RoofElemente, ByVal p_Notwendig As Boolean)
