@@ -4,11 +4,9 @@ Namespace LANDANEX.GUI
 ''' Wo ein Teil sie im InitializeComponent erzeugt, stehen sie hier nur deklariert; die übrigen entstehen mit dem Objekt.
 ''' </summary>
 Partial Class UserGestellsystem
-    Friend WithEvents AufstaenderverkuerzungCheckBox As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cbSchieneDoppelt As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents cmbSchiene As New Galnelio.Controls.ComboBox
     Friend WithEvents GrundtraegerComboBox As New Galnelio.Controls.ComboBox
-    Friend WithEvents ModuleQuerCheckBox As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents pnlAufstaenderung As New Galnelio.Controls.Panel
     Friend WithEvents VerbinderCheckBox As New Galnelio.Controls.CheckBoxLanguage
 
@@ -55,6 +53,18 @@ Partial Class UserGestellsystem
     End Property
 
     Friend ReadOnly Property cbKurzeSchienenVerwenden As Galnelio.Controls.CheckBoxLanguage
+        Get
+            Return cbModulTragerkurzVerwenden
+        End Get
+    End Property
+
+    Friend ReadOnly Property AufstaenderverkuerzungCheckBox As Galnelio.Controls.CheckBoxLanguage
+        Get
+            Return cbGrundTragerkurzVerwenden
+        End Get
+    End Property
+
+    Friend ReadOnly Property ModuleQuerCheckBox As Galnelio.Controls.CheckBoxLanguage
         Get
             Return cbModulTragerkurzVerwenden
         End Get
