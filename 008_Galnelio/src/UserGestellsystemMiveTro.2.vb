@@ -86,6 +86,7 @@ Partial Public Class UserGestellsystemMiveTro
             Me.pAufstaenderung.BringToFront()
             Me.lblBautenschutz.Visible = True
             Me.comboBautenschutz.Visible = True
+            Me.chkBautenschutz.Visible = True
             Me.lblBautenschutz.BringToFront()
             Me.comboBautenschutz.BringToFront()
             Me.cbSeitenblech.Checked = False
@@ -97,6 +98,7 @@ Partial Public Class UserGestellsystemMiveTro
             Me.pAufstaenderung.BringToFront()
             Me.lblBautenschutz.Visible = False
             Me.comboBautenschutz.Visible = False
+            Me.chkBautenschutz.Visible = False
             ' Ost-West always checks the side sheet, and the plain elevation always clears it,
             ' overriding the user's last choice.
             Me.cbSeitenblech.Checked = True
