@@ -181,9 +181,9 @@ Partial Public Class UserGestellsystem
         Next
     End Sub
 
-    ' Aus den Aufrufern: kurze Schienen werden nur mit gewählter Schiene angeboten.
+    ' Aus den Aufrufern: kurze Schienen werden mit gewählter Schiene angeboten, und immer, wo die Seite keine Schienen zur Wahl führt.
     Private Sub OptionenAktualisieren()
-        Me.cbKurzeSchienenVerwenden.Enabled = Me.cmbSchiene.SelectedItem IsNot Nothing
+        Me.cbKurzeSchienenVerwenden.Enabled = Me.cmbSchiene.Items.Count = 0 OrElse Me.cmbSchiene.SelectedItem IsNot Nothing
     End Sub
 
     ' Aus den Aufrufern: die Dachzeichnung, für die der Bildschirm das System erstellt, ist das aktuelle Dach.
