@@ -235,9 +235,8 @@ Partial Public Module ModPVscout
         If blNeuBelegung Then
             LoescheModulfelder(GetZeichenflaeche(GetZeichnung(userZeichnung)))
             LoescheBelegung(GetZeichenflaeche(GetZeichnung(userZeichnung)))
-            ' The roof's data and the static module fields that Statik lays again lose the old layout too.
+            ' The roof's data loses the old layout too (the drawing copied it there when its modules went).
             dachzeichnung.setzeGestellsystemZurueck(True)
-            If userZeichnung IsNot Nothing Then userZeichnung.StatikModulfelder.Clear()
             AktualisiereAnsicht(GetZeichenflaeche(GetZeichnung(userZeichnung)))
             ' The mode is only set when it differs, so no redundant mode switch is triggered.
             If GetDachModus(GetZeichenflaeche(GetZeichnung(userZeichnung))) <> Galnelio.Dachzeichnung.enumDachModus.GRUNDFLAECHE Then
