@@ -289,4 +289,68 @@ Public Class LandanexTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Klemmen zweilagig gefüllt, "Statik berechnen", dann der Schritt "Dachhaken" noch einmal geöffnet und unverändert
+    ''' OK (jedes OK von LANDANEX belegt neu): mit den Modulen gehen die Schienen und Haken der alten Belegung, und "Statik
+    ''' berechnen" legt keine wieder; auch die Daten des Dachs halten keine (vorher blieben sie auf der Seite, in den Daten und im Speichern).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Klemmen_zweilagig_Dachhaken_OK_nimmt_Schienen_und_Haken_mit()
+        RenvotroTest.MitTabellen("LANDANEX", Sub() LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.LANDANEX)(False,
+                Sub(dialog) dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single().GestellsystemTypComboBox.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG,
+                Sub(hauptfenster, seite, dach)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Dim elemente = seite.Roof1.RoofElemente1
+                    Assert.True(elemente.ListeSchienen.Count > 1 AndAlso elemente.RafterPoints.Exists(Function(p) p.Selected))
+                    ' der Schritt "Dachhaken", wie ObrotorTest.AufDemDach ihn öffnet, unverändert OK
+                    Using dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                        ModPVscout.addHandlerToWindowsForm(dialog)
+                        dialog.setAktiv()
+                        GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, New Object() {Nothing, EventArgs.Empty})
+                        ModPVscout.removeHandlerToWindowsForm(dialog)
+                    End Using
+                    For Each l_Statik In {False, True}
+                        If l_Statik Then StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                        Assert.Empty(elemente.ListePVModule)
+                        Assert.Empty(elemente.ListeSchienen)
+                        Assert.Empty(elemente.RafterPoints)
+                        Assert.Empty(dach.ListeSchienen)
+                        Assert.Empty(dach.ListeDachhaken)
+                    Next
+                End Sub))
+    End Sub
+
+    ''' <summary>
+    ''' LANDANEX im Schritt "Dachhaken" (FrmGestellsystem): Klemmen zweilagig mit "Grundträger kurz verwenden", Einlege einlagig
+    ''' mit "Modulträger kurz verwenden" angehakt, OK: das System des Dachs hält die kurze Grund- bzw. Modulträgerschiene
+    ''' (erstelleGestellsystemVonGUI las zwei Kästchen, die nichts platzierte, und beide blieben False), und der wieder
+    ''' geöffnete Bildschirm zeigt das Kästchen angehakt.
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_kurze_Schienen_vom_Bildschirm_im_System_des_Dachs()
+        For Each l_Grund In {True, False}
+            Dim grund = l_Grund
+            Dim kaestchen = Function(b As LANDANEX.GUI.UserGestellsystem) If(grund, b.cbGrundTragerkurzVerwenden, b.cbModulTragerkurzVerwenden)
+            ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.LANDANEX)(False,
+                Sub(dialog)
+                    Dim b = dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single()
+                    b.GestellsystemTypComboBox.SelectedItem = If(grund, PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG, PVscout.Gestellsystem.GestellsystemManager.LANDANEX_EINLEGE_EINLAGIG)
+                    Assert.True(kaestchen(b).Enabled)
+                    kaestchen(b).Checked = True
+                End Sub,
+                Sub(hauptfenster, seite, dach)
+                    Dim system = DirectCast(dach.Gestellsystem, LANDANEX.Gestellsystem.Basis)
+                    Assert.Equal({grund, Not grund}, {system.m_GrundTraegerKurzeSchieneVerwenden, system.m_ModultragerTraegerKurzeSchieneVerwenden})
+                    Using dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                        ModPVscout.addHandlerToWindowsForm(dialog)
+                        dialog.setAktiv()
+                        Dim b = dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single()
+                        Assert.True(kaestchen(b).Checked)
+                        ModPVscout.removeHandlerToWindowsForm(dialog)
+                    End Using
+                End Sub)
+        Next
+    End Sub
+
 End Class

@@ -245,6 +245,45 @@ Public Class MiveTroTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' MiveTro-Aufständerung auf dem Flachdach der Seite (ObrotorTest.AufDemDach) mit den mitgelieferten MiveTro-Tabellen: im
+    ''' Schritt "Dachhaken" (gezeigt) das Häkchen Bautenschutz im Feld der Aufständerung gesetzt und der zweite Bautenschutz
+    ''' gewählt, OK, gefüllt, "Statik berechnen": das System des Dachs hält ihn, die Stückliste führt seine Matte (eine je
+    ''' Grundschiene) und nicht die erste, und der Schritt noch einmal geöffnet zeigt Häkchen und Wahl (vorher lag das
+    ''' Häkchen nirgends, und der gewählte Bautenschutz kam nie ins System).
+    ''' </summary>
+    <Fact>
+    Public Sub MiveTro_Aufstaenderung_mit_Bautenschutz_in_der_Stueckliste()
+        Dim zweiter As MiveTro.Typ.Bautenschutz = Nothing
+        RenvotroTest.MitTabellen("MiveTro", AddressOf MiveTroLeeren,
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.MiveTro)(True,
+                Sub(dialog)
+                    dialog.Show()
+                    Dim b = dialog.Controls.OfType(Of UserGestellsystemMiveTro)().Single()
+                    b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.MiveTro_AUFSTAENDERUNG
+                    LiegtAuf(b.pAufstaenderung, b.chkBautenschutz)
+                    Assert.True(b.chkBautenschutz.Visible)
+                    b.chkBautenschutz.Checked = True
+                    b.comboBautenschutz.SelectedIndex = 1
+                    zweiter = CType(b.comboBautenschutz.SelectedItem, MiveTro.Typ.Bautenschutz)
+                End Sub,
+                Sub(hauptfenster, seite, dach)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Assert.Equal(zweiter.Artikelnummer, CType(dach.BaseGestellsystem, PVscout.BaseGestellsystem.MiveTro).BautenSchutz?.Artikelnummer)
+                    Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
+                    Assert.Equal(zeilen("4.931.030").SubItems(4).Text, zeilen(zweiter.Artikelnummer).SubItems(4).Text)
+                    Assert.DoesNotContain(MiveTro.Typ.Bautenschutz.getBautenschutze()(0).Artikelnummer, zeilen.Keys)
+                    Using dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                        ModPVscout.addHandlerToWindowsForm(dialog)
+                        dialog.Show()
+                        Dim b = dialog.Controls.OfType(Of UserGestellsystemMiveTro)().Single()
+                        Assert.True(b.chkBautenschutz.Checked)
+                        Assert.Same(zweiter, b.comboBautenschutz.SelectedItem)
+                        ModPVscout.removeHandlerToWindowsForm(dialog)
+                    End Using
+                End Sub))
+    End Sub
+
     Friend Shared Sub RALLATIXLeeren()
         ModDatenbankRALLATIX.getDatabaseHakenRALLATIX().Clear()
         ModDatenbankRALLATIX.getDatabase_RALLATIXSchienentyp().Clear()
