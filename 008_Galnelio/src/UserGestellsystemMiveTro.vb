@@ -336,7 +336,8 @@ Partial Public Class UserGestellsystemMiveTro
             SetNumericValue(Me.numAufstaenderungswinkel, GetAufstaenderungswinkel(gestell))
             If IstAufstaenderung(gestell) Then SetCheckBoxChecked(Me.cbSeitenblech, GetSeitenblech(gestell))
             waehle(Me.comboBautenschutz, GetBautenSchutz(gestell), AddressOf BautenschutzEquals)
-            SetCheckBoxChecked(Me.chkBautenschutz, GetBautenSchutz(gestell) IsNot Nothing)
+            ' Ohne Bautenschutz gibt das System einen leeren (ohne Textschlüssel).
+            SetCheckBoxChecked(Me.chkBautenschutz, CType(GetBautenSchutz(gestell), MiveTro.Typ.Bautenschutz).TextKey <> String.Empty)
         ElseIf GetDachhaken(gestell) IsNot Nothing Then
             waehle(Me.comboDachhaken, GetDachhaken(gestell), AddressOf HakenEquals)
             If GetHolzschraube(gestell) IsNot Nothing Then waehle(Me.comboHolzschrauben, GetHolzschraube(gestell), AddressOf SchraubeEquals)

@@ -249,8 +249,8 @@ Public Class MiveTroTest
     ''' MiveTro-Aufständerung auf dem Flachdach der Seite (ObrotorTest.AufDemDach) mit den mitgelieferten MiveTro-Tabellen: im
     ''' Schritt "Dachhaken" (gezeigt) das Häkchen Bautenschutz im Feld der Aufständerung gesetzt und der zweite Bautenschutz
     ''' gewählt, OK, gefüllt, "Statik berechnen": das System des Dachs hält ihn, die Stückliste führt seine Matte (eine je
-    ''' Grundschiene) und nicht die erste, und der Schritt noch einmal geöffnet zeigt Häkchen und Wahl (vorher lag das
-    ''' Häkchen nirgends, und der gewählte Bautenschutz kam nie ins System).
+    ''' Grundschiene) und nicht die erste, und der Schritt noch einmal geöffnet zeigt Häkchen und Wahl; ohne Häkchen bestätigt,
+    ''' zeigt er es danach nicht (vorher lag das Häkchen nirgends, und der gewählte Bautenschutz kam nie ins System).
     ''' </summary>
     <Fact>
     Public Sub MiveTro_Aufstaenderung_mit_Bautenschutz_in_der_Stueckliste()
@@ -273,14 +273,21 @@ Public Class MiveTroTest
                     Dim zeilen = HerstellerStueckliste.ZeilenDerSeite(hauptfenster, dach)
                     Assert.Equal(zeilen("4.931.030").SubItems(4).Text, zeilen(zweiter.Artikelnummer).SubItems(4).Text)
                     Assert.DoesNotContain(MiveTro.Typ.Bautenschutz.getBautenschutze()(0).Artikelnummer, zeilen.Keys)
-                    Using dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
-                        ModPVscout.addHandlerToWindowsForm(dialog)
-                        dialog.Show()
-                        Dim b = dialog.Controls.OfType(Of UserGestellsystemMiveTro)().Single()
-                        Assert.True(b.chkBautenschutz.Checked)
-                        Assert.Same(zweiter, b.comboBautenschutz.SelectedItem)
-                        ModPVscout.removeHandlerToWindowsForm(dialog)
-                    End Using
+                    ' wieder geöffnet das Häkchen genommen, OK: noch einmal geöffnet ohne Häkchen
+                    For Each l_Bautenschutz In {True, False}
+                        Using dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                            ModPVscout.addHandlerToWindowsForm(dialog)
+                            dialog.Show()
+                            Dim b = dialog.Controls.OfType(Of UserGestellsystemMiveTro)().Single()
+                            Assert.Equal(l_Bautenschutz, b.chkBautenschutz.Checked)
+                            If l_Bautenschutz Then
+                                Assert.Same(zweiter, b.comboBautenschutz.SelectedItem)
+                                b.chkBautenschutz.Checked = False
+                                GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, New Object() {Nothing, EventArgs.Empty})
+                            End If
+                            ModPVscout.removeHandlerToWindowsForm(dialog)
+                        End Using
+                    Next
                 End Sub))
     End Sub
 
