@@ -170,7 +170,7 @@ Public Class AufstaenderungFlachdachTest
             Sub(hauptfenster, seite, dach)
                 Assert.Equal(Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.FUENFZEHN, winkel())
                 CalnoviaSchraegdachTest.SpeichernUndOeffnen(l_Datei)
-                CalnoviaSchraegdachTest.DachhakenSchritt(hauptfenster, Sub(calnoviaSeite) Assert.True(calnoviaSeite.rbAluGrid15.Checked))
+                CalnoviaSchraegdachTest.DachhakenSchritt(Of UserGestellsystemCalnovia)(hauptfenster, Sub(calnoviaSeite) Assert.True(calnoviaSeite.rbAluGrid15.Checked))
                 Assert.Equal(Calnovia.Montagesysteme.AluGrid.Berechnungen.Aufstaenderungswinkel.FUENFZEHN, winkel())
             End Sub))
         IO.File.Delete(l_Datei)

@@ -306,7 +306,7 @@ Public Class CalnoviaSchraegdachTest
                 SpeichernUndOeffnen(l_Datei)
                 Dim gestell = DirectCast(dach().BaseGestellsystem, PVscout.BaseGestellsystem.Calnovia)
                 Assert.Equal("TRAPEZBLECH|True", gestell.CalnoviaDacheindeckung?.TextKey & "|" & gestell.MitErdung)
-                DachhakenSchritt(hauptfenster, Sub(s) Assert.Equal(vorher, wahl(s)))
+                DachhakenSchritt(Of UserGestellsystemCalnovia)(hauptfenster, Sub(s) Assert.Equal(vorher, wahl(s)))
                 hauptfenster.ShowUserCtrl("FrmDach", False)
                 StatikBerechnenTest.StatikBerechnen(hauptfenster)
                 Assert.True(haken > 0)
@@ -315,12 +315,12 @@ Public Class CalnoviaSchraegdachTest
         IO.File.Delete(l_Datei)
     End Sub
 
-    ''' <summary>Der Schritt "Dachhaken" noch einmal, wie das Programm ihn öffnet: die Calnovia-Seite geprüft, dann OK.</summary>
-    Friend Shared Sub DachhakenSchritt(ByVal p_Hauptfenster As FrmMain, ByVal p_Pruefe As Action(Of UserGestellsystemCalnovia))
+    ''' <summary>Der Schritt "Dachhaken" noch einmal, wie das Programm ihn öffnet: die Seite des Herstellers geprüft, dann OK.</summary>
+    Friend Shared Sub DachhakenSchritt(Of T As System.Windows.Forms.Control)(ByVal p_Hauptfenster As FrmMain, ByVal p_Pruefe As Action(Of T))
         Dim dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), p_Hauptfenster), FrmGestellsystem)
         ModPVscout.addHandlerToWindowsForm(dialog)
         dialog.setAktiv()
-        p_Pruefe(dialog.Controls.OfType(Of UserGestellsystemCalnovia)().Single())
+        p_Pruefe(dialog.Controls.OfType(Of T)().Single())
         GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, New Object() {Nothing, EventArgs.Empty})
         ModPVscout.removeHandlerToWindowsForm(dialog)
         dialog.Dispose()

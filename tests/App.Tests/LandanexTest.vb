@@ -303,13 +303,9 @@ Public Class LandanexTest
                     RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
                     Dim elemente = seite.Roof1.RoofElemente1
                     Assert.True(elemente.ListeSchienen.Count > 1 AndAlso elemente.RafterPoints.Exists(Function(p) p.Selected))
-                    ' der Schritt "Dachhaken", wie ObrotorTest.AufDemDach ihn öffnet, unverändert OK
-                    Using dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
-                        ModPVscout.addHandlerToWindowsForm(dialog)
-                        dialog.setAktiv()
-                        GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, New Object() {Nothing, EventArgs.Empty})
-                        ModPVscout.removeHandlerToWindowsForm(dialog)
-                    End Using
+                    ' der Schritt "Dachhaken" noch einmal, unverändert OK
+                    CalnoviaSchraegdachTest.DachhakenSchritt(Of LANDANEX.GUI.UserGestellsystem)(hauptfenster,
+                        Sub(b) Assert.Same(PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_ZWEILAGIG, b.GestellsystemTypComboBox.SelectedItem))
                     For Each l_Statik In {False, True}
                         If l_Statik Then StatikBerechnenTest.StatikBerechnen(hauptfenster)
                         Assert.Empty(elemente.ListePVModule)
@@ -342,13 +338,7 @@ Public Class LandanexTest
                 Sub(hauptfenster, seite, dach)
                     Dim system = DirectCast(dach.Gestellsystem, LANDANEX.Gestellsystem.Basis)
                     Assert.Equal({grund, Not grund}, {system.m_GrundTraegerKurzeSchieneVerwenden, system.m_ModultragerTraegerKurzeSchieneVerwenden})
-                    Using dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
-                        ModPVscout.addHandlerToWindowsForm(dialog)
-                        dialog.setAktiv()
-                        Dim b = dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single()
-                        Assert.True(kaestchen(b).Checked)
-                        ModPVscout.removeHandlerToWindowsForm(dialog)
-                    End Using
+                    CalnoviaSchraegdachTest.DachhakenSchritt(Of LANDANEX.GUI.UserGestellsystem)(hauptfenster, Sub(b) Assert.True(kaestchen(b).Checked))
                 End Sub)
         Next
     End Sub
