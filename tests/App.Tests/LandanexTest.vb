@@ -343,4 +343,28 @@ Public Class LandanexTest
         Next
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Klemmen einlagig auf dem Pultdach, dann die Seite "Spitzenleistung" besucht und unverändert verlassen (ihr Leser
+    ''' ersetzt das Dach ohne Module durch seine neue Dachzeichnung mit dem Vorgabesystem): das neue Dach und sein System haben das
+    ''' Modul des Dachs, und Füllen und "Statik berechnen" legen Schienen und Haken (vorher trug die neue Dachzeichnung kein
+    ''' Modul, und die Statik brach am System ohne Modul ab).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Klemmen_einlagig_nach_Spitzenleistung_behaelt_das_Modul()
+        RenvotroTest.MitTabellen("LANDANEX", Sub() LANDANEX.Datenbank.ModDatenbank.GetDatabaseHaken().Clear(),
+            Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.LANDANEX)(False,
+                Sub(dialog) dialog.Controls.OfType(Of LANDANEX.GUI.UserGestellsystem)().Single().GestellsystemTypComboBox.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.LANDANEX_KLEMMEN_EINLAGIG,
+                Sub(hauptfenster, seite, dach)
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten).setAktiv()
+                    hauptfenster.ShowUserCtrl("FrmDach", False)
+                    Dim neu = ModPVscout.AktuelleDachzeichnung
+                    Assert.NotSame(dach, neu)
+                    Assert.Same(dach.PVModul, neu.PVModul)
+                    RenvotroTest.FuellenUndBerechnen(hauptfenster, seite)
+                    Assert.NotEmpty(seite.Roof1.RoofElemente1.ListeSchienen)
+                    Assert.True(seite.Roof1.RoofElemente1.RafterPoints.Exists(Function(p) p.Selected))
+                End Sub))
+    End Sub
+
 End Class

@@ -230,6 +230,8 @@ Partial Public Module ModPVscout
         neueDachzeichnung.Bezeichnung = AktuelleDachzeichnung.Bezeichnung
         ' The roof's note (Report > Dachnotizen) is on no page: it stays with the roof when the new drawing replaces it.
         neueDachzeichnung.DruckDatenDachNotizen = AktuelleDachzeichnung.DruckDatenDachNotizen
+        ' So does its module; the default mounting system below is built for it.
+        neueDachzeichnung.PVModul = AktuelleDachzeichnung.PVModul
         ' This changes the current drawing before the Equals comparison, whichever branch
         ' follows.
         AktuelleDachzeichnung.Dacheindeckung = neueDachzeichnung.Dacheindeckung
