@@ -112,6 +112,7 @@ Partial Public Class UserVerbrauch
         If result IsNot Nothing AndAlso result.Item3 Then
             'lastgang automatically selected by import
             m_Lastgang = result.Item1
+            Me.calcAndwriteGesamtverbrauch(m_Lastgang)
             Me.tbImportLastprofil.Text = result.Item2
             Me.cbLastgang.Checked = True
         ElseIf result Is Nothing Then

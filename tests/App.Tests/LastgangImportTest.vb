@@ -38,6 +38,37 @@ Public Class LastgangImportTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Die Verbrauchsseite im Hauptfenster importiert einen eigenen Stundenlastgang (24 Werte 1 bis 24 kWh): der
+    ''' Jahresverbrauch zeigt seine Summe, 300 kWh, und die Seite gibt sie dem Projekt. Vorher blieb er bei 0.
+    ''' </summary>
+    <Fact>
+    Public Sub Verbrauchsseite_ImportierterLastgang_GibtSeineSummeAlsJahresverbrauch()
+        Dim l_Csv As String = Path.Combine(Path.GetTempPath(), "lastgang_" & Guid.NewGuid().ToString("N") & ".csv")
+        File.WriteAllLines(l_Csv, {"Profil;Messung", "Extern_Profil-Nr;Messung", "Datum;Zeit;Wert"}.Concat(Enumerable.Range(0, 24).Select(Function(h) String.Format("01.01.2025;{0:00}:00;{1}", h, h + 1))))
+        Using l_Start As New Programmstart()
+            Try
+                Galnelio.Sprache.Sprache.readLanguageFile(ModPVscout.g_SettingsApplication.CultureInfo)
+                ModPVscout.g_projekt = New Projekt()
+                Using l_Hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = l_Hauptfenster
+                    l_Hauptfenster.initialisieren()
+                    l_Hauptfenster.ShowUserCtrl("Verbrauch", False)
+                    Dim l_Seite = DirectCast(l_Hauptfenster.m_userFrame.SelectedElement, UserVerbrauch)
+                    Using l_Antwort = DialogAntwort.Timer(l_Csv, Sub(p_Filter)
+                                                                 End Sub)
+                        l_Antwort.Start()
+                        l_Seite.buDurchsuchenImport.PerformClick()
+                    End Using
+                    Assert.Equal(300.0, l_Seite.tbGesamtverbauchJahr.getValueAsDouble(0))
+                    Assert.Equal(300D, ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
+                End Using
+            Finally
+                File.Delete(l_Csv)
+            End Try
+        End Using
+    End Sub
+
 End Class
 
 ''' <summary>Beantwortet einen Datei-Dialog (unter Mono ein Formular): meldet seinen ersten Dateityp, trägt den Namen ein und bestätigt.</summary>

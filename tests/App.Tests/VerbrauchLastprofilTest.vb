@@ -56,7 +56,7 @@ Public Class VerbrauchLastprofilTest
     ''' <summary>
     ''' Dasselbe Projekt: ein eigener Lastgang (Suchen-Knopf, CSV-Datei) wird "Gemessen", dann wird wieder "Typisch"
     ''' gewählt und die Frage bejaht: das Diagramm zeigt das Haushaltsprofil des Datenjahrs, das die Liste neben dem Profil
-    ''' anbietet (2010), auf die 3000 kWh skaliert (Januar 416,37 W), und "Gemessen" wieder den eigenen Lastgang. Vorher gab es die Jahresliste nicht, und die Wahl
+    ''' anbietet (2010), auf den Jahresverbrauch des eigenen Lastgangs skaliert (6 kWh: Januar 0,83 W), und "Gemessen" wieder den eigenen Lastgang. Vorher gab es die Jahresliste nicht, und die Wahl
     ''' "Typisch" endete in einer NullReferenceException (getSelectedLastgang).
     ''' </summary>
     <Fact>
@@ -98,7 +98,7 @@ Public Class VerbrauchLastprofilTest
                     Assert.Equal("2010", l_Seite.comboLastgangJahr.SelectedItem)
                     Dim l_Typisch = DirectCast(l_Seite.chartLastgang.DataSource, System.Data.DataTable)
                     Assert.Equal(12, l_Typisch.Columns.Count)
-                    Assert.Equal(416.37, CDbl(l_Typisch.Rows(0)(0)), 2)
+                    Assert.Equal(0.83, CDbl(l_Typisch.Rows(0)(0)), 2)
 
                     waehle(l_Seite, "Gemessen")
                     Assert.Equal(3, DirectCast(l_Seite.chartLastgang.DataSource, System.Data.DataTable).Columns.Count)
