@@ -155,6 +155,7 @@ Partial Class FrmAusdruckErweiterung
     Public Sub New(ByVal p_parent As FrmMain)
         MyBase.New(p_parent, String.Empty)
         InitializeComponent()
+        Me.ShowOkButton = True
         init()
         initDaten()
         For l_Platz As Integer = 1 To 16

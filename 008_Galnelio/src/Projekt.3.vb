@@ -379,6 +379,13 @@ Partial Public Class Projekt : Implements IXmlSerializable
 
         Helper.XML.WriteString(writer, "BenutzeUserBeschreibung", Galnelio.Helper.XML.ConvertToString(Me.m_BenutzeUserBeschreibung))
 
+        ' Eigene Seiten
+        If Me.m_DruckdatenEigeneSeiten IsNot Nothing Then
+            Helper.XML.WriteStartElement(writer, "DruckdatenEigeneSeiten")
+            Me.m_DruckdatenEigeneSeiten.WriteXml(writer)
+            Helper.XML.WriteEndElement(writer)
+        End If
+
         ''''''''''
         ' LASTPROFIL 
         ''''''''''

@@ -32,6 +32,52 @@ Public Class DruckdatenEigeneSeitenTest
         Assert.Equal(String.Empty, ohneLogo.LogoPfad)
     End Sub
 
+    ''' <summary>
+    ''' Report > Eigene Seiten: ein Bild mit Text im Dialog, mit seinem OK übernommen, das Projekt gespeichert und geöffnet
+    ''' (OpenProject): der Dialog zeigt Bild und Text wieder. Vorher blieb OK verborgen, und die Projektdatei schrieb die
+    ''' Druckdaten der eigenen Seiten nicht.
+    ''' </summary>
+    <Fact>
+    Public Sub Bild_ueber_OK_gespeichert_und_geoeffnet()
+        Dim l_Datei As String = Path.Combine(Path.GetTempPath(), "EigeneSeiten_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Dim l_OkSichtbar As Boolean = False
+        Using l_Start As New Programmstart(), l_Hauptfenster As New FrmMain(), l_Seite As New GUI.Report.UserPraesentation(), l_Bild As New Bitmap(40, 30)
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_dlgMain = l_Hauptfenster
+            ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+            l_Seite.setAktiv()
+            Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                AddHandler l_Antwort.Tick, Sub()
+                                               For Each l_Dialog In System.Windows.Forms.Application.OpenForms.OfType(Of FrmAusdruckErweiterung)().ToList()
+                                                   l_Antwort.Stop()
+                                                   Platz(Of Galnelio.Controls.PictureBox)(l_Dialog, "PicGruppe1_1").Image = l_Bild
+                                                   Platz(Of Galnelio.Controls.TextBox)(l_Dialog, "TboGruppe1_1").Text = "Zählerschrank"
+                                                   l_OkSichtbar = Platz(Of Galnelio.Controls.ButtonLanguage)(l_Dialog, "buFrmBaseOk").Visible
+                                                   Platz(Of Galnelio.Controls.ButtonLanguage)(l_Dialog, "buFrmBaseOk").PerformClick()
+                                               Next
+                                           End Sub
+                l_Antwort.Start()
+                Platz(Of Galnelio.Controls.ButtonLanguage)(l_Seite, "buEigeneAusdruckseite").PerformClick()
+            End Using
+            Assert.True(l_OkSichtbar)
+            Try
+                Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                ModPVscout.g_projekt = New Projekt()
+                StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False))
+                Using l_Dialog As New FrmAusdruckErweiterung(l_Hauptfenster)
+                    Assert.Equal(40, Platz(Of Galnelio.Controls.PictureBox)(l_Dialog, "PicGruppe1_1").Image.Width)
+                    Assert.Equal("Zählerschrank", Platz(Of Galnelio.Controls.TextBox)(l_Dialog, "TboGruppe1_1").Text)
+                End Using
+            Finally
+                File.Delete(l_Datei)
+            End Try
+        End Using
+    End Sub
+
+    Private Shared Function Platz(Of T As System.Windows.Forms.Control)(ByVal p_Fenster As System.Windows.Forms.Control, ByVal p_Name As String) As T
+        Return DirectCast(p_Fenster.Controls.Find(p_Name, True).Single(), T)
+    End Function
+
     Private Shared Function Geschrieben(ByVal p_daten As DruckdatenEigeneSeiten) As String
         Dim sw As New StringWriter()
         Using w As XmlWriter = XmlWriter.Create(sw, New XmlWriterSettings() With {.Indent = False})
