@@ -51,12 +51,26 @@ Public Class DruckseiteTest
     ''' </summary>
     <Fact>
     Public Sub Zusammenfassung_AufDerSeiteGewaehlt_ZweiSeiten()
-        Dim l_Projekt As Projekt = projekt("zf")
+        Assert.Equal(2, druckeVonDerSeite(projektMitStandort("zf"), {"cbProjektUebersicht"}))
+    End Sub
+
+    ''' <summary>Ein Projekt mit einem von Hand eingegebenen Standort, dessen Zonen gewählt sind.</summary>
+    Private Shared Function projektMitStandort(ByVal p_Name As String) As Projekt
+        Dim l_Projekt As Projekt = projekt(p_Name)
         l_Projekt.Standort = New Galnelio.Standort.Standort("")
         l_Projekt.Windlastzone = Galnelio.Standort.Typ.Windlastzone.WLZ_DE_2
         l_Projekt.Schneelastzone = Galnelio.Standort.Typ.Schneelastzone.SLZ_DE_2
         l_Projekt.Gelaendekategorie = Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_2
-        Assert.Equal(2, druckeVonDerSeite(l_Projekt, {"cbProjektUebersicht"}))
+        Return l_Projekt
+    End Function
+
+    ''' <summary>
+    ''' Die Zusammenfassung eines Projekts mit einem zweiten Dach "Carport" (wie die Dachliste es anlegt): 2 Seiten wie mit
+    ''' einem Dach. Vorher las der Blitzschutzblock den Namen jedes Dachs an seiner Dachform, die keinen hat: keine Datei.
+    ''' </summary>
+    <Fact>
+    Public Sub Zusammenfassung_ZweiDaecher_PdfEntsteht()
+        Assert.Equal(2, druckeVonDerSeite(projektMitStandort("zd"), {"cbProjektUebersicht"}, Sub(l_Seite) ModPVscout.neuesDachErstellen("Carport")))
     End Sub
 
     ''' <summary>

@@ -74,10 +74,13 @@ Namespace Galnelio.PVscout
             Return p_printingArea
         End Function
 
-        ''' <summary>Der Name eines Dachs, wie es heißt.</summary>
+        ''' <summary>
+        ''' The name of the roof whose form p_Dach is: the record the lightning-protection block prints now
+        ''' (a roof form has no name and is made anew on each read).
+        ''' </summary>
         Private Function getDachname(ByVal p_Dach As Object, ByVal p_mitNummer As Boolean) As String
             If p_Dach Is Nothing Then Return String.Empty
-            Return CStr(p_Dach.Dachname)
+            Return m_DDZ(m_AktuellerBlitzschutzIndex).Dachname
         End Function
 
         ''' <summary>Ein Text in der Sprache des Ausdrucks: der Name des Anwenders bleibt, wie er ist.</summary>
