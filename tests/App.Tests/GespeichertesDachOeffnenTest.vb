@@ -92,4 +92,56 @@ Public Class GespeichertesDachOeffnenTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' MiveTro Zweilagig auf dem Pultdach der Seite, im Schritt "Dachhaken" mit dem zweiten Haken und "jede 2. DK" gewählt,
+    ''' LANNELIA auf einem zweiten Dach (MehrereDaecherTest.ZweitesDach), gespeichert, nach Datei > Neu wieder geöffnet: das
+    ''' System jedes Dachs hält Modul und Haken, MiveTro auch Belegung und Neigung (die Leser beider hielten am ersten Wert
+    ''' an, und die Systeme kamen ohne Modul und Haken).
+    ''' </summary>
+    <Fact>
+    Public Sub Geoeffnete_MiveTro_und_LANNELIA_Daecher_behalten_Modul_und_Haken()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "DachMiveTro_" & Guid.NewGuid().ToString("N") & ".pvs")
+        RenvotroTest.MitTabellen("MiveTro", Sub()
+                                                  ModDatenbankMiveTro.getDatabaseHakenMiveTro().Clear()
+                                                  LanneliaTest.LeereLANNELIA()
+                                              End Sub, Sub() ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.MiveTro)(False,
+            Sub(dialog)
+                Dim b = dialog.Controls.OfType(Of UserGestellsystemMiveTro)().Single()
+                b.comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.MiveTro_ZWEILAGIG
+                b.comboDachhaken.SelectedIndex = 1
+                CType(UserGestellsystemMiveTro.GetComboGestellbelegung(b), Windows.Forms.ComboBox).SelectedItem = Galnelio.Typ.GestellBelegung.JEDE_ZWEITE_DK
+            End Sub,
+            Sub(hauptfenster, seite, dach)
+                Dim l_Vorher = CType(dach.BaseGestellsystem, PVscout.BaseGestellsystem.MiveTro).IGestellSys
+                For Each l_Tabelle In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "008_Galnelio", "data", "Datenbank"), "Datenbank_LANNELIA_*.dat")
+                    IO.File.Copy(l_Tabelle, ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar() & IO.Path.GetFileName(l_Tabelle))
+                Next
+                Dim l_Zweites = MehrereDaecherTest.ZweitesDach(hauptfenster, "West")
+                ModPVscout.g_dlgMain_UserAuswahlModultyp_holeWerteVonGui(Nothing, dach.PVModul)
+                Using l_Dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                    ModPVscout.addHandlerToWindowsForm(l_Dialog)
+                    l_Dialog.setAktiv()
+                    l_Dialog.comboGestellsystemHersteller.SelectedItem = l_Dialog.comboGestellsystemHersteller.Items.OfType(Of PVscout.BaseGestellsystem.LANNELIA)().Single()
+                    GetType(FrmGestellsystem).GetMethod("buFrmBaseOk_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(l_Dialog, New Object() {Nothing, EventArgs.Empty})
+                    ModPVscout.removeHandlerToWindowsForm(l_Dialog)
+                End Using
+                Dim l_LANNELIA = CType(l_Zweites.BaseGestellsystem, PVscout.BaseGestellsystem.LANNELIA).IGestellSys
+                ' der Standort ohne Lieferant ist nicht zu schreiben (ProjektdateiDachTest)
+                ModPVscout.g_projekt.Standort = Nothing
+                Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+                hauptfenster.mIDateiProjektNeu.PerformClick()
+                Assert.True(StandortProjektdateiTest.schliesseFragen(Function() ModPVscout.OpenProject(l_Datei, False)))
+                Dim l_Gestell = Assert.IsType(Of PVscout.BaseGestellsystem.MiveTro)(CType(ModPVscout.g_projekt.Daecherliste.getDachzeichnung(dach.ID), PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem)
+                Assert.True(l_Gestell.istZweilagig())
+                Assert.Equal(l_Vorher.Modul.Artikelnummer, l_Gestell.IGestellSys.Modul?.Artikelnummer)
+                Assert.Equal(l_Vorher.Befestigungsmittel.Artikelnummer, l_Gestell.Dachhaken?.Artikelnummer)
+                Assert.Equal(2, l_Gestell.IGestellSys.jedeXteDk)
+                Assert.Equal(l_Vorher.Dachneigung_Grad, l_Gestell.IGestellSys.Dachneigung_Grad)
+                Dim l_Zurueck = CType(CType(ModPVscout.g_projekt.Daecherliste.getDachzeichnung("West"), PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem, PVscout.BaseGestellsystem.LANNELIA).IGestellSys
+                Assert.Equal(l_LANNELIA.Modul.Artikelnummer, l_Zurueck.Modul?.Artikelnummer)
+                Assert.Equal(l_LANNELIA.Befestigungsmittel.Artikelnummer, l_Zurueck.Befestigungsmittel?.Artikelnummer)
+            End Sub))
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class

@@ -9,7 +9,7 @@ Imports Xunit
 Public Class MehrereDaecherTest
 
     ''' <summary>In der Dachauswahl ein Dach anlegen, wie auf dem Bildschirm (die Nachfrage: Ja); danach "Spitzenleistung" und die Seite der Dachzeichnung.</summary>
-    Private Shared Function ZweitesDach(ByVal p_Hauptfenster As FrmMain, ByVal p_Name As String) As PVscout.Dachzeichnung.DatenDachzeichnung
+    Friend Shared Function ZweitesDach(ByVal p_Hauptfenster As FrmMain, ByVal p_Name As String) As PVscout.Dachzeichnung.DatenDachzeichnung
         p_Hauptfenster.ShowUserCtrl("userDachAuswahl1", False)
         Dim l_Auswahl = DirectCast(p_Hauptfenster.AktivesModul, UserDachAuswahl)
         l_Auswahl.tbDachname.TextKeyValue = p_Name

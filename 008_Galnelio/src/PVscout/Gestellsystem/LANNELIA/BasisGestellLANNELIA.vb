@@ -432,13 +432,13 @@ Namespace PVscout.Gestellsystem.LANNELIA
                     Me.Modul.ReadXml(p_reader)
 
                 Case c_XML_ELEMENT_WINDDRUCK_KN_PRO_M2
-                    Me.Winddruck_kN_pro_m2 = Xml.XmlConvert.ToDecimal(p_reader.ReadElementString().Replace("", ""))
+                    Me.Winddruck_kN_pro_m2 = Xml.XmlConvert.ToDecimal(p_reader.ReadElementString())
 
                 Case c_XML_ELEMENT_SCHNEELASTAMBODEN_KN_PRO_M2
-                    Me.SchneelastAmBoden_kN_pro_m2 = Xml.XmlConvert.ToDecimal(p_reader.ReadElementString().Replace("", ""))
+                    Me.SchneelastAmBoden_kN_pro_m2 = Xml.XmlConvert.ToDecimal(p_reader.ReadElementString())
 
                 Case c_XML_ELEMENT_NEIGUNG_GRAD
-                    Me.Dachneigung_Grad = Xml.XmlConvert.ToDecimal(p_reader.ReadElementString().Replace("", ""))
+                    Me.Dachneigung_Grad = Xml.XmlConvert.ToDecimal(p_reader.ReadElementString())
 
                 Case c_XML_ELEMENT_ELOXIERTE_KLEMMEN_VERWENDEN
                     Me.m_EloxierteKlemmenVerwenden = Xml.XmlConvert.ToBoolean(p_reader.ReadElementString())

@@ -672,12 +672,12 @@ Namespace PVscout.Gestellsystem.MiveTro
 					Me.Modul.ReadXml(p_reader)
 				Case c_XML_ELEMENT_SCHNEELASTAMBODEN_KN_PRO_M2
 					strSchneelast = p_reader.ReadElementString()
-					Me.SchneelastAmBoden_kN_pro_m2 = XmlConvert.ToDecimal(strSchneelast.Replace("", ""))
+					Me.SchneelastAmBoden_kN_pro_m2 = XmlConvert.ToDecimal(strSchneelast)
 				Case c_XML_ELEMENT_WINDDRUCK_KN_PRO_M2
 					strWinddruck = p_reader.ReadElementString()
-					Me.Winddruck_kN_pro_m2 = XmlConvert.ToDecimal(strWinddruck.Replace("", ""))
+					Me.Winddruck_kN_pro_m2 = XmlConvert.ToDecimal(strWinddruck)
 				Case c_XML_ELEMENT_NEIGUNG_GRAD
-					Me.Dachneigung_Grad = XmlConvert.ToDecimal(p_reader.ReadElementString().Replace("", ""))
+					Me.Dachneigung_Grad = XmlConvert.ToDecimal(p_reader.ReadElementString())
 				Case c_XML_ELEMENT_ELOXIERTE_KLEMMEN_VERWENDEN
 					m_EloxierteKlemmenVerwenden = XmlConvert.ToBoolean(p_reader.ReadElementString())
 				Case c_XML_ELEMENT_HOLZSCHRAUBE
