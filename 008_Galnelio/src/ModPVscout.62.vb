@@ -169,6 +169,9 @@ Partial Module ModPVscout
     ''' </summary>
     Public Sub setSpannungsabfallUV(ByVal p_UnterverteilungID As Integer)
         'Spannungsabfall in UV
+        ' -1 marks a rated current that is not set: each sub-distribution holds the plan's standard values, as the page gives the first.
+        If g_projekt.getUnterverteilungByID(p_UnterverteilungID).UeberstromschutzNennstrom = -1D Then g_projekt.getUnterverteilungByID(p_UnterverteilungID).UeberstromschutzNennstrom = g_projekt.ACAnschlussplan.StandardUeberstromschutzNennstrom
+        If g_projekt.getUnterverteilungByID(p_UnterverteilungID).TrennschalterNennstrom = -1D Then g_projekt.getUnterverteilungByID(p_UnterverteilungID).TrennschalterNennstrom = g_projekt.ACAnschlussplan.StandardTrennschalterNennstrom
 
         'Punkt 9 + 10
         Dim u_leitung As Decimal = Galnelio.Elektrotechnik.Leitungswiderstand.getLeitungswiderstand_Ohm(g_projekt.getUnterverteilungByID(p_UnterverteilungID).KabelLaenge_m, g_projekt.getUnterverteilungByID(p_UnterverteilungID).KabelQuerschnitt_qmm, g_projekt.getUnterverteilungByID(p_UnterverteilungID).KabelMaterial, New Decimal(20))

@@ -150,4 +150,32 @@ Public Class ACAnschlussplanSeiteTest
         Assert.DoesNotContain("UserACAnschlussplan", protokoll.ToString())
     End Sub
 
+    ''' <summary>
+    ''' Zwei Unterverteilungen (2 in ihr Anzahlfeld, das Feld verlassen): die Länge der ersten getippt, der Querschnitt
+    ''' der zweiten gewählt und der letzte Wechselrichter auf die zweite gelegt, durch die Felder der Seite, erreichen den
+    ''' Plan; jede Unterverteilung hat ihren Spannungsfall (vorher warfen Länge und Querschnitt, die Wahl des Wechselrichters
+    ''' suchte in der falschen Liste, und eine neue Unterverteilung blieb ohne Nennstrom bei 0 %).
+    ''' </summary>
+    <Fact>
+    Public Sub Zwei_Unterverteilungen_Laenge_Querschnitt_und_Wechselrichter()
+        VerkabelungTest.planeBisVerkabelung(False,
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
+                Dim seite As GUI.ACAnschlussplan.UserACAnschlussplan = AuslegungStartenTest.finde(Of GUI.ACAnschlussplan.UserACAnschlussplan)(hauptfenster)
+                seite.tbUnterverteilungen.Text = "2"
+                GetType(System.Windows.Forms.Control).GetMethod("OnLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.tbUnterverteilungen.txtValue, New Object() {EventArgs.Empty})
+                Dim plan As Galnelio.ACAnschlussPlan.ACAnschlussPlan = ModPVscout.g_projekt.ACAnschlussplan
+                Dim abfall10m As Decimal = plan.GetUnterverteilungItem(0).Spannungsabfall_prozent
+                seite.lvUnterverteilungen.GetEmbeddedControl("tbKabellaengeAbUV_0").Control.Text = "25"
+                CType(seite.lvUnterverteilungen.GetEmbeddedControl("cbKabelquerschnittAbUV_1").Control, System.Windows.Forms.ComboBox).SelectedIndex = Array.IndexOf(CType(Galnelio.Elektrotechnik.Konstanten.KabelQuerschnittStufen, Decimal()), 16D)
+                Dim wr As Galnelio.ACAnschlussPlan.ItemWechselrichter = plan.m_arrACAnschlussplanWechselrichterItem.Last()
+                CType(seite.lvWechselrichter.GetEmbeddedControl("comboUnterverteilungAbWR" & wr.ID).Control, System.Windows.Forms.ComboBox).SelectedIndex = 1
+                Assert.Equal(25D, plan.GetUnterverteilungItem(0).KabelLaenge_m)
+                Assert.Equal(Math.Round(2.5D * abfall10m, 6), Math.Round(plan.GetUnterverteilungItem(0).Spannungsabfall_prozent, 6))
+                Assert.Equal(16D, plan.GetUnterverteilungItem(1).KabelQuerschnitt_qmm)
+                Assert.True(plan.GetUnterverteilungItem(1).Spannungsabfall_prozent > 0D)
+                Assert.Equal(1, wr.Unterverteilung)
+            End Sub)
+    End Sub
+
 End Class

@@ -40,6 +40,10 @@ Namespace GUI.ACAnschlussplan
             lvWechselrichter.Columns.Add(New Galnelio.Controls.ColumnHeader(My.Resources.ACAnschlussplan_UserACAnschlussplan_Spannungsabfall, 100, HorizontalAlignment.Center))
             lvWechselrichter.Columns.Add(New Galnelio.Controls.ColumnHeader(My.Resources.ACAnschlussplan_UserACAnschlussplan_KABELLAENGEN, 100, HorizontalAlignment.Center))
             lvWechselrichter.Columns.Add(New Galnelio.Controls.ColumnHeader(My.Resources.ACAnschlussplan_UserACAnschlussplan_SchutzIds, 100, HorizontalAlignment.Center))
+            ' Column 10 holds each row's sub-distribution choice, made where the plan has sub-distributions.
+            If CDbl(nudAnzahlUnterverteilungen.Text) >= 1 Then
+                lvWechselrichter.Columns.Add(New Galnelio.Controls.ColumnHeader("Unterverteilung", 100, HorizontalAlignment.Center))
+            End If
 
             If Not IsNothing(m_objPlanungsvariante.ACAnschlussplan) Then
                 ' The serial number column is added last, so the fixed indexes 5 (length) and 7

@@ -19,16 +19,16 @@ Partial Public Class UserACAnschlussplan
         Dim listViewSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem = Nothing
         ' The embedded combo is found by its name, and its chosen text is mirrored into the list
         ' cell it covers.
-        Dim emCtrl As Galnelio.Controls.ListView.EmbeddedControl = Me.ListViewUnterverteilungen.GetEmbeddedControl(DirectCast(sender, Galnelio.Controls.ComboBox).Name)
+        Dim emCtrl As Galnelio.Controls.ListView.EmbeddedControl = Me.ListViewAcAnschlussResults.GetEmbeddedControl(DirectCast(sender, Galnelio.Controls.ComboBox).Name)
         emCtrl.ItemToWriteText.Text = DirectCast(sender, Galnelio.Controls.ComboBox).SelectedItem.ToString() & ""
         unterverteilungID = CInt(DirectCast(sender, Galnelio.Controls.ComboBox).Name.Replace("comboUnterverteilungAbWR", ""))
         ' The list row is found by matching its top edge to the cell's top edge. The loop does not
         ' stop early, so the last match wins. If no row matches, Nothing is passed on.
-        For index As Integer = 0 To Me.ListViewUnterverteilungen.Items.Count - 1
-            Dim sichtbar As Rectangle = Me.ListViewUnterverteilungen.Items(index).Bounds
+        For index As Integer = 0 To Me.ListViewAcAnschlussResults.Items.Count - 1
+            Dim sichtbar As Rectangle = Me.ListViewAcAnschlussResults.Items(index).Bounds
             If sichtbar.Top = emCtrl.ItemToWriteText.Bounds.Top Then
-                ' Column 8 of the board list holds the inverter assignment.
-                listViewSubItem = Me.ListViewUnterverteilungen.Items(index).SubItems(8)
+                ' Column 10 of the inverter list holds the inverter's sub-distribution.
+                listViewSubItem = Me.ListViewAcAnschlussResults.Items(index).SubItems(10)
             End If
         Next
         Dim selectedIndex As Integer = DirectCast(sender, Galnelio.Controls.ComboBox).SelectedIndex
@@ -96,7 +96,7 @@ Partial Public Class UserACAnschlussplan
                     listViewSubItem = Me.ListViewUnterverteilungen.Items(index).SubItems(1)
                 End If
             Next index
-            unterverteilungID = CInt(DirectCast(sender, Galnelio.Controls.TextBoxMaskedLanguage).Name.Replace("", ""))
+            unterverteilungID = CInt(DirectCast(sender, Galnelio.Controls.TextBoxMaskedLanguage).Name.Replace("tbKabellaengeAbUV_", ""))
             untenTemp = New Decimal()
             ' Text that is not a number is reported as a length of zero.
             If (Not Decimal.TryParse(DirectCast(sender, Galnelio.Controls.TextBoxMaskedLanguage).Text, untenTemp)) Then
@@ -155,7 +155,7 @@ Partial Public Class UserACAnschlussplan
                     listViewSubItem = Me.ListViewUnterverteilungen.Items(index).SubItems(2)
                 End If
             Next index
-            unterverteilungID = CInt(DirectCast(sender, Galnelio.Controls.ComboBox).Name.Replace("", ""))
+            unterverteilungID = CInt(DirectCast(sender, Galnelio.Controls.ComboBox).Name.Replace("cbKabelquerschnittAbUV_", ""))
             RaiseEvent Kabelquerschnitt_AbUV_Changed(Me, unterverteilungID, CDec(DirectCast(sender, Galnelio.Controls.ComboBox).SelectedItem), listViewSubItem)
             Me.setSpannungsabfallLVUV(sender, emCtrl, unterverteilungID, listViewSubItem)
         End If
