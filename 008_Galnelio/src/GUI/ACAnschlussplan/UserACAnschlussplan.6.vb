@@ -40,9 +40,11 @@ Namespace GUI.ACAnschlussplan
             lvWechselrichter.Columns.Add(New Galnelio.Controls.ColumnHeader(My.Resources.ACAnschlussplan_UserACAnschlussplan_Spannungsabfall, 100, HorizontalAlignment.Center))
             lvWechselrichter.Columns.Add(New Galnelio.Controls.ColumnHeader(My.Resources.ACAnschlussplan_UserACAnschlussplan_KABELLAENGEN, 100, HorizontalAlignment.Center))
             lvWechselrichter.Columns.Add(New Galnelio.Controls.ColumnHeader(My.Resources.ACAnschlussplan_UserACAnschlussplan_SchutzIds, 100, HorizontalAlignment.Center))
-            ' Column 10 holds each row's sub-distribution choice, made where the plan has sub-distributions.
+            ' Column 10 holds each row's sub-distribution choice, made where the plan has sub-distributions;
+            ' it is shown third, in view beside the inverter's name.
             If CDbl(nudAnzahlUnterverteilungen.Text) >= 1 Then
                 lvWechselrichter.Columns.Add(New Galnelio.Controls.ColumnHeader("Unterverteilung", 100, HorizontalAlignment.Center))
+                lvWechselrichter.Columns(10).DisplayIndex = 2
             End If
 
             If Not IsNothing(m_objPlanungsvariante.ACAnschlussplan) Then
