@@ -40,26 +40,12 @@ Public Class DruckdatenEigeneSeitenTest
     <Fact>
     Public Sub Bild_ueber_OK_gespeichert_und_geoeffnet()
         Dim l_Datei As String = Path.Combine(Path.GetTempPath(), "EigeneSeiten_" & Guid.NewGuid().ToString("N") & ".pvs")
-        Dim l_OkSichtbar As Boolean = False
         Using l_Start As New Programmstart(), l_Hauptfenster As New FrmMain(), l_Seite As New GUI.Report.UserPraesentation(), l_Bild As New Bitmap(40, 30)
             ModPVscout.g_projekt = New Projekt()
             ModPVscout.g_dlgMain = l_Hauptfenster
             ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
             l_Seite.setAktiv()
-            Using l_Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
-                AddHandler l_Antwort.Tick, Sub()
-                                               For Each l_Dialog In System.Windows.Forms.Application.OpenForms.OfType(Of FrmAusdruckErweiterung)().ToList()
-                                                   l_Antwort.Stop()
-                                                   Platz(Of Galnelio.Controls.PictureBox)(l_Dialog, "PicGruppe1_1").Image = l_Bild
-                                                   Platz(Of Galnelio.Controls.TextBox)(l_Dialog, "TboGruppe1_1").Text = "Zählerschrank"
-                                                   l_OkSichtbar = Platz(Of Galnelio.Controls.ButtonLanguage)(l_Dialog, "buFrmBaseOk").Visible
-                                                   Platz(Of Galnelio.Controls.ButtonLanguage)(l_Dialog, "buFrmBaseOk").PerformClick()
-                                               Next
-                                           End Sub
-                l_Antwort.Start()
-                Platz(Of Galnelio.Controls.ButtonLanguage)(l_Seite, "buEigeneAusdruckseite").PerformClick()
-            End Using
-            Assert.True(l_OkSichtbar)
+            Assert.True(DruckseiteTest.EigeneSeiteUeberOk(l_Seite, l_Bild))
             Try
                 Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
                 ModPVscout.g_projekt = New Projekt()

@@ -105,24 +105,33 @@ Public Class DruckseiteTest
         Dim l_Projekt As Projekt = projekt("es")
         Using l_Bild As New Drawing.Bitmap(400, 300)
             l_Bild.SetResolution(96, 96) ' wie ein Bild aus einer Datei (der Klick auf den Platz lädt es von dort)
-            Assert.Equal(1, druckeVonDerSeite(l_Projekt, {"cbEigeneSeiten"},
-                Sub(l_Seite)
-                    Using l_Antwort As New Timer With {.Interval = 200}
-                        AddHandler l_Antwort.Tick, Sub()
-                                                       For Each l_Dialog In Application.OpenForms.OfType(Of FrmAusdruckErweiterung)().ToList()
-                                                           l_Antwort.Stop()
-                                                           DirectCast(l_Dialog.Controls.Find("PicGruppe1_1", True).Single(), Galnelio.Controls.PictureBox).Image = l_Bild
-                                                           DirectCast(l_Dialog.Controls.Find("TboGruppe1_1", True).Single(), Galnelio.Controls.TextBox).Text = "Zählerschrank"
-                                                           DirectCast(l_Dialog.Controls.Find("buFrmBaseOk", True).Single(), Galnelio.Controls.ButtonLanguage).PerformClick()
-                                                           If l_Dialog.Visible Then l_Dialog.Close()
-                                                       Next
-                                                   End Sub
-                        l_Antwort.Start()
-                        DirectCast(l_Seite.Controls.Find("buEigeneAusdruckseite", True).Single(), Galnelio.Controls.ButtonLanguage).PerformClick()
-                    End Using
-                End Sub))
+            Assert.Equal(1, druckeVonDerSeite(l_Projekt, {"cbEigeneSeiten"}, Sub(l_Seite) EigeneSeiteUeberOk(l_Seite, l_Bild)))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Der Knopf Eigene Seiten der Seite p_Seite: im Dialog p_Bild mit dem Text "Zählerschrank" auf Platz 1, mit OK
+    ''' übernommen. Gibt zurück, ob OK sichtbar war.
+    ''' </summary>
+    Friend Shared Function EigeneSeiteUeberOk(ByVal p_Seite As Control, ByVal p_Bild As Drawing.Image) As Boolean
+        Dim l_OkSichtbar As Boolean = False
+        Using l_Antwort As New Timer With {.Interval = 200}
+            AddHandler l_Antwort.Tick, Sub()
+                                           For Each l_Dialog In Application.OpenForms.OfType(Of FrmAusdruckErweiterung)().ToList()
+                                               l_Antwort.Stop()
+                                               DirectCast(l_Dialog.Controls.Find("PicGruppe1_1", True).Single(), Galnelio.Controls.PictureBox).Image = p_Bild
+                                               DirectCast(l_Dialog.Controls.Find("TboGruppe1_1", True).Single(), Galnelio.Controls.TextBox).Text = "Zählerschrank"
+                                               Dim l_Ok = DirectCast(l_Dialog.Controls.Find("buFrmBaseOk", True).Single(), Galnelio.Controls.ButtonLanguage)
+                                               l_OkSichtbar = l_Ok.Visible
+                                               l_Ok.PerformClick()
+                                               If l_Dialog.Visible Then l_Dialog.Close()
+                                           Next
+                                       End Sub
+            l_Antwort.Start()
+            DirectCast(p_Seite.Controls.Find("buEigeneAusdruckseite", True).Single(), Galnelio.Controls.ButtonLanguage).PerformClick()
+        End Using
+        Return l_OkSichtbar
+    End Function
 
     ''' <summary>
     ''' Monitoring gewählt (die Seite bietet es nicht an; das Projekt trägt die Wahl, wie eine geladene Projektdatei):
