@@ -270,8 +270,8 @@ Partial Public Class FrmMain
     ''' </summary>
     Private Function AnfrageSpeichern() As Boolean
         Dim isAborted As Boolean = False
-        ' With no handler attached, isAborted stays False, so callers go on to open the project
-        ' without asking about unsaved changes.
+        ' The handler (ModPVscout.SaveProjektAktuelitaet) asks whether to save the open project;
+        ' Cancel sets isAborted.
         RaiseEvent pruefeProjektAufAktualitaet(Me, New saveAktivePanel(AddressOf Me.saveMainFrame), isAborted)
         Return isAborted
     End Function

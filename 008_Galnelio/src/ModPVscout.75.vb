@@ -618,6 +618,8 @@ Module ModPVscout
         Add_testeIpadImport(p_frmMain, New FrmMain.testeIpadImportEventHandler(AddressOf g_dlgMain_testeIpadImport))
         Add_testeEigeneSeiten(p_frmMain, New FrmMain.testeEigeneSeitenEventHandler(AddressOf g_dlgMain_testeEigeneSeiten))
         Add_GestellsystemChanged(p_frmMain, New FrmMain.GestellsystemChangedEventHandler(AddressOf g_dlgMain_GestellsystemChanged))
+        ' Datei > Öffnen and the recent-projects list ask whether to save the open project first (attached by nobody)
+        Add_pruefeProjektAufAktualitaet(p_frmMain, New FrmMain.pruefeProjektAufAktualitaetEventHandler(AddressOf SaveProjektAktuelitaet))
         Add_testStueckliste(p_frmMain, New FrmMain.testStuecklisteEventHandler(AddressOf g_dlgMain_testStueckliste))
         Add_testGeneratorInfo(p_frmMain, New FrmMain.testGeneratorInfoEventHandler(AddressOf g_dlgMain_testGeneratorInfo))
         Add_testeAuslegung(p_frmMain, New FrmMain.testeAuslegungEventHandler(AddressOf g_dlgMain_testeAuslegung))

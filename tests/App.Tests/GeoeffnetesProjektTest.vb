@@ -94,4 +94,30 @@ Public Class GeoeffnetesProjektTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' Ein geändertes Projekt, dann ein Eintrag der Liste der zuletzt geöffneten gewählt (Datei, mIProjektVerlaufDateiProjektOpem_Click):
+    ''' die Frage nach dem Speichern kommt, ihr Abbruch (sie wird geschlossen) öffnet nichts, das Projekt bleibt, wie es war
+    ''' (vorher hing niemand die Frage an, und das gewählte Projekt trat ohne ein Wort an seine Stelle).
+    ''' </summary>
+    <Fact>
+    Public Sub Abbruch_der_Frage_nach_dem_Speichern_oeffnet_nichts()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "Verlauf_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Using l_Start As New Programmstart(), hauptfenster As New FrmMain()
+            ModPVscout.g_dlgMain = hauptfenster
+            ModPVscout.g_projekt = New Projekt()
+            hauptfenster.initialisieren()
+            ModPVscout.g_projekt.Projektdaten.Projektname = "Scheune Nord"
+            Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+            ModPVscout.g_projekt.Projektdaten.Projektname = "Berger"
+            ' der Eintrag, wie LoadProjektVerlauf ihn anlegt: sein Tag ist der Pfad
+            Dim l_Eintrag As New Galnelio.Controls.Menue.ToolStripMenuItemProjektverlauf With {.Tag = l_Datei}
+            Assert.True(StandortProjektdateiTest.schliesseFragen(Function()
+                                                                     GetType(FrmMain).GetMethod("mIProjektVerlaufDateiProjektOpem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(hauptfenster, {l_Eintrag, EventArgs.Empty})
+                                                                     Return True
+                                                                 End Function))
+            Assert.Equal("Berger", ModPVscout.g_projekt.Projektdaten.Projektname)
+        End Using
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class
