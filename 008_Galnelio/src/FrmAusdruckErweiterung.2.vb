@@ -85,6 +85,7 @@ Partial Public Class FrmAusdruckErweiterung
     End If
 
     Me.tbLogoPfad.Text = l_daten.LogoPfad
+    Me.tboBeschreibung.Text = l_daten.Freitext
 
     ' The counter is the 1-based slot number, so the first list entry goes to slot 1.
     I = 1
@@ -196,6 +197,7 @@ Partial Public Class FrmAusdruckErweiterung
     Dim tbBilderText As Galnelio.Controls.TextBox
 
     l_daten.LogoPfad = Me.tbLogoPfad.Text
+    l_daten.Freitext = Me.tboBeschreibung.Text
     l_daten.Bilderliste = New List(Of Image)
     l_daten.Bildertextliste = New List(Of String)
 

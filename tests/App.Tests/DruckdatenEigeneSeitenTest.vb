@@ -33,9 +33,9 @@ Public Class DruckdatenEigeneSeitenTest
     End Sub
 
     ''' <summary>
-    ''' Report > Eigene Seiten: ein Bild mit Text im Dialog, mit seinem OK übernommen, das Projekt gespeichert und geöffnet
-    ''' (OpenProject): der Dialog zeigt Bild und Text wieder. Vorher blieb OK verborgen, und die Projektdatei schrieb die
-    ''' Druckdaten der eigenen Seiten nicht.
+    ''' Report > Eigene Seiten: ein Bild mit Text und ein Freitext aus zwei Absätzen im Dialog, mit seinem OK übernommen,
+    ''' das Projekt gespeichert und geöffnet (OpenProject): der Dialog zeigt Bild, Text und Freitext wieder. Vorher blieb
+    ''' OK verborgen, die Projektdatei schrieb die Druckdaten der eigenen Seiten nicht, und OK übernahm den Freitext nicht.
     ''' </summary>
     <Fact>
     Public Sub Bild_ueber_OK_gespeichert_und_geoeffnet()
@@ -45,7 +45,7 @@ Public Class DruckdatenEigeneSeitenTest
             ModPVscout.g_dlgMain = l_Hauptfenster
             ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
             l_Seite.setAktiv()
-            Assert.True(DruckseiteTest.EigeneSeiteUeberOk(l_Seite, l_Bild))
+            Assert.True(DruckseiteTest.EigeneSeiteUeberOk(l_Seite, l_Bild, "Dach Süd" & vbCrLf & vbCrLf & "Zählerschrank im Keller"))
             Try
                 Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
                 ModPVscout.g_projekt = New Projekt()
@@ -53,6 +53,7 @@ Public Class DruckdatenEigeneSeitenTest
                 Using l_Dialog As New FrmAusdruckErweiterung(l_Hauptfenster)
                     Assert.Equal(40, Platz(Of Galnelio.Controls.PictureBox)(l_Dialog, "PicGruppe1_1").Image.Width)
                     Assert.Equal("Zählerschrank", Platz(Of Galnelio.Controls.TextBox)(l_Dialog, "TboGruppe1_1").Text)
+                    Assert.Equal({"Dach Süd", "", "Zählerschrank im Keller"}, Platz(Of Galnelio.Controls.TextBox)(l_Dialog, "tboBeschreibung").Lines)
                 End Using
             Finally
                 File.Delete(l_Datei)

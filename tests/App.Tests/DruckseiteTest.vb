@@ -97,23 +97,23 @@ Public Class DruckseiteTest
     End Sub
 
     ''' <summary>
-    ''' Eigene Seiten: ein Bild mit Text über den Knopf Eigene Seiten im Dialog abgelegt, das Kästchen Eigene Seiten
-    ''' (Rahmen Optionale Ausdrucke) gewählt: die Fotoseite, 1 Seite.
+    ''' Eigene Seiten: ein Freitext und ein Bild mit Text über den Knopf Eigene Seiten im Dialog abgelegt, das Kästchen
+    ''' Eigene Seiten (Rahmen Optionale Ausdrucke) gewählt: die Freitextseite und die Fotoseite, 2 Seiten.
     ''' </summary>
     <Fact>
-    Public Sub EigeneSeiten_AufDerSeiteGewaehlt_Fotoseite()
+    Public Sub EigeneSeiten_AufDerSeiteGewaehlt_FreitextUndFotoseite()
         Dim l_Projekt As Projekt = projekt("es")
         Using l_Bild As New Drawing.Bitmap(400, 300)
             l_Bild.SetResolution(96, 96) ' wie ein Bild aus einer Datei (der Klick auf den Platz lädt es von dort)
-            Assert.Equal(1, druckeVonDerSeite(l_Projekt, {"cbEigeneSeiten"}, Sub(l_Seite) EigeneSeiteUeberOk(l_Seite, l_Bild)))
+            Assert.Equal(2, druckeVonDerSeite(l_Projekt, {"cbEigeneSeiten"}, Sub(l_Seite) EigeneSeiteUeberOk(l_Seite, l_Bild, "Angebot")))
         End Using
     End Sub
 
     ''' <summary>
-    ''' Der Knopf Eigene Seiten der Seite p_Seite: im Dialog p_Bild mit dem Text "Zählerschrank" auf Platz 1, mit OK
-    ''' übernommen. Gibt zurück, ob OK sichtbar war.
+    ''' Der Knopf Eigene Seiten der Seite p_Seite: im Dialog p_Bild mit dem Text "Zählerschrank" auf Platz 1 und
+    ''' p_Freitext (wo angegeben) im Freitext, mit OK übernommen. Gibt zurück, ob OK sichtbar war.
     ''' </summary>
-    Friend Shared Function EigeneSeiteUeberOk(ByVal p_Seite As Control, ByVal p_Bild As Drawing.Image) As Boolean
+    Friend Shared Function EigeneSeiteUeberOk(ByVal p_Seite As Control, ByVal p_Bild As Drawing.Image, Optional ByVal p_Freitext As String = Nothing) As Boolean
         Dim l_OkSichtbar As Boolean = False
         Using l_Antwort As New Timer With {.Interval = 200}
             AddHandler l_Antwort.Tick, Sub()
@@ -121,6 +121,7 @@ Public Class DruckseiteTest
                                                l_Antwort.Stop()
                                                DirectCast(l_Dialog.Controls.Find("PicGruppe1_1", True).Single(), Galnelio.Controls.PictureBox).Image = p_Bild
                                                DirectCast(l_Dialog.Controls.Find("TboGruppe1_1", True).Single(), Galnelio.Controls.TextBox).Text = "Zählerschrank"
+                                               If p_Freitext IsNot Nothing Then DirectCast(l_Dialog.Controls.Find("tboBeschreibung", True).Single(), Galnelio.Controls.TextBox).Text = p_Freitext
                                                Dim l_Ok = DirectCast(l_Dialog.Controls.Find("buFrmBaseOk", True).Single(), Galnelio.Controls.ButtonLanguage)
                                                l_OkSichtbar = l_Ok.Visible
                                                l_Ok.PerformClick()
