@@ -61,6 +61,29 @@ Public Class DruckdatenEigeneSeitenTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Die Freitextseite (PrintRangeEigeneSeite) zeigt ihren Text auf dem Seitenbild, oben im Rahmen (20 bis 100 mm
+    ''' breit, 38 bis 50 mm hoch). Vorher zeichnete Mono (libgdiplus) nichts in die 9999999 mm breiten Rechtecke des
+    ''' Blocksatzes, die Seite blieb leer.
+    ''' </summary>
+    <Fact>
+    Public Sub Freitextseite_zeigt_den_Text()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Start As New Startzustand()
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.DruckdatenEigeneSeiten = New DruckdatenEigeneSeiten() With {.Freitext = String.Join(" ", Enumerable.Repeat("Zählerschrank", 40))}
+            Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, ModPVscout.g_projekt, Galnelio.PrintEngine.dictAnzahlen)
+            l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeEigeneSeite())
+            l_Engine.startPrintingPDF(Nothing, "Freitext", False, True, Nothing, False, True)
+            Dim l_Seite As Bitmap = DirectCast(l_Engine.PrintToImage.BilderListe(0), Bitmap)
+            Assert.Contains(Enumerable.Range(118, 590), Function(x) Enumerable.Range(224, 71).Any(Function(y) l_Seite.GetPixel(x, y).GetBrightness() < 0.5))
+        Finally
+            ModPVscout.g_projekt = vorher
+            l_Start.Dispose()
+        End Try
+    End Sub
+
     Private Shared Function Platz(Of T As System.Windows.Forms.Control)(ByVal p_Fenster As System.Windows.Forms.Control, ByVal p_Name As String) As T
         Return DirectCast(p_Fenster.Controls.Find(p_Name, True).Single(), T)
     End Function

@@ -552,6 +552,9 @@ Namespace Galnelio.Druck
         m_g.DrawString(p_text, p_font, p_brush, p_rect, p_format)
         Return
       End If
+      ' libgdiplus lays out nothing in a rectangle wider than its layout width can hold (the block print's
+      ' 9999999 mm); such a width is drawn as no width, unbroken, as GDI+ draws it.
+      If p_rect.Width > 10000 Then p_rect.Width = 0
       zeichneInPixeln(Sub() m_g.DrawString(p_text, schriftInMillimeter(p_font, 1), p_brush, p_rect, p_format))
     End Sub
 
