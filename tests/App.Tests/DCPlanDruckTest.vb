@@ -8,7 +8,7 @@ Imports Xunit
 ''' die der Plan für ihren Aufbau hat.
 ''' </summary>
 Public Class DCPlanDruckTest
-    Private Shared Function dunkelImBereich(ByVal p_bild As Bitmap, ByVal p_x1_mm As Single, ByVal p_y1_mm As Single, ByVal p_x2_mm As Single, ByVal p_y2_mm As Single) As Boolean
+    Friend Shared Function dunkelImBereich(ByVal p_bild As Bitmap, ByVal p_x1_mm As Single, ByVal p_y1_mm As Single, ByVal p_x2_mm As Single, ByVal p_y2_mm As Single) As Boolean
         ' 150 dpi: 1 mm = 5.9 Pixel
         For x As Integer = CInt(p_x1_mm * 150 / 25.4) To CInt(p_x2_mm * 150 / 25.4)
             For y As Integer = CInt(p_y1_mm * 150 / 25.4) To CInt(p_y2_mm * 150 / 25.4)

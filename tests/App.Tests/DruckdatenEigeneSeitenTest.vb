@@ -62,7 +62,7 @@ Public Class DruckdatenEigeneSeitenTest
     End Sub
 
     ''' <summary>
-    ''' Die Freitextseite (PrintRangeEigeneSeite) zeigt ihren Text auf dem Seitenbild, oben im Rahmen (20 bis 100 mm
+    ''' Die Freitextseite (PrintRangeEigeneSeite) zeigt ihren Text auf dem Seitenbild, oben im Rahmen (20 bis 120 mm
     ''' breit, 38 bis 50 mm hoch). Vorher zeichnete Mono (libgdiplus) nichts in die 9999999 mm breiten Rechtecke des
     ''' Blocksatzes, die Seite blieb leer.
     ''' </summary>
@@ -77,7 +77,7 @@ Public Class DruckdatenEigeneSeitenTest
             l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeEigeneSeite())
             l_Engine.startPrintingPDF(Nothing, "Freitext", False, True, Nothing, False, True)
             Dim l_Seite As Bitmap = DirectCast(l_Engine.PrintToImage.BilderListe(0), Bitmap)
-            Assert.Contains(Enumerable.Range(118, 590), Function(x) Enumerable.Range(224, 71).Any(Function(y) l_Seite.GetPixel(x, y).GetBrightness() < 0.5))
+            Assert.True(DCPlanDruckTest.dunkelImBereich(l_Seite, 20, 38, 120, 50))
         Finally
             ModPVscout.g_projekt = vorher
             l_Start.Dispose()
