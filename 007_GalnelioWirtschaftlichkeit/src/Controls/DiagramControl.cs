@@ -278,6 +278,10 @@ namespace Galnelio.Wirtschaftlichkeit.Controls
 			{
 				components.Dispose ();
 			}
+			if(disposing && toolTip!=null)
+			{
+				toolTip.Dispose ();
+			}
 			base.Dispose (disposing);
 		}
 		#endregion
