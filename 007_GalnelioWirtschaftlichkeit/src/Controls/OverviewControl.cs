@@ -130,31 +130,31 @@ namespace Galnelio.Wirtschaftlichkeit.Controls
 				// Data is bound before GetSize so the measurement reflects the current figures of
 				// the chosen layout.
 				overviewS.Data = overviewShort;
-				size = overviewS.GetSize( this.CreateGraphics() );
+				using ( System.Drawing.Graphics g = this.CreateGraphics() ) size = overviewS.GetSize( g );
 				paint_done = true;
 			}
 			if ( !paint_done && type == Galnelio.Wirtschaftlichkeit.Controls.OverviewType.Long )
 			{
 				overviewL.Data = overviewLong;
-				size = overviewL.GetSize( this.CreateGraphics() );
+				using ( System.Drawing.Graphics g = this.CreateGraphics() ) size = overviewL.GetSize( g );
 				paint_done = true;
 			}
 			if ( !paint_done && type == Galnelio.Wirtschaftlichkeit.Controls.OverviewType.Medium )
 			{
 				overviewM.Data = overviewMedium;
-				size = overviewM.GetSize( this.CreateGraphics() );
+				using ( System.Drawing.Graphics g = this.CreateGraphics() ) size = overviewM.GetSize( g );
 				paint_done = true;
 			}
 			if ( !paint_done && type == Galnelio.Wirtschaftlichkeit.Controls.OverviewType.Lorsatix )
 			{
 				m_overviewLorsatix.Data = overviewLorsatix;
-				size = m_overviewLorsatix.GetSize( this.CreateGraphics() );
+				using ( System.Drawing.Graphics g = this.CreateGraphics() ) size = m_overviewLorsatix.GetSize( g );
 				paint_done = true;
 			}
 			if ( !paint_done && type == Galnelio.Wirtschaftlichkeit.Controls.OverviewType.PVscout )
 			{
 				m_overviewPVscout.Data = overviewPVscout;
-				size = m_overviewPVscout.GetSize( this.CreateGraphics() );
+				using ( System.Drawing.Graphics g = this.CreateGraphics() ) size = m_overviewPVscout.GetSize( g );
 				paint_done = true;
 			}
 			if ( !paint_done )
