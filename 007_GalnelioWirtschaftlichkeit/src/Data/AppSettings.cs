@@ -302,6 +302,12 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 			}
 			catch (Exception)
 			{             
+				if (sourceFile != null) sourceFile.Close();
+				if (destinationFile != null)
+				{
+					destinationFile.Close();
+					File.Delete(p_path + "\\" + fileName);
+				}
 			}
 		}
 		/// <summary>
