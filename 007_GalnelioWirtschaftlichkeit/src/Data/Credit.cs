@@ -321,7 +321,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
 		private decimal Annuitaet() {
 			// Constant payment per period from the standard annuity formula q^n · i / (q^n - 1),
 			// with i the loan rate per period and n the number of periods, times SummeDarlehen.
-			// Any exception, for instance division by zero when the rate is 0 and q^n - 1 is 0, is
+			// With a rate of 0 the loan is split evenly over the n periods. Any other exception is
 			// caught and yields 0.
 			decimal tmp = 0;
 			if (this.Condition != null) {
@@ -331,6 +331,10 @@ namespace Galnelio.Wirtschaftlichkeit.Data {
 					decimal tmp2 = 0;
 					tmp2 = (decimal)Math.Pow((double)(Darlehensvariante.Interest / 100 / (1 / this.Condition.AmortisationFreq) + 1), (double)(Darlehensvariante.Period * (1 / this.Condition.AmortisationFreq)));
 					try {
+						if (Darlehensvariante.Interest == 0) {
+							tmp = this.SummeDarlehen() / (Darlehensvariante.Period * (1 / this.Condition.AmortisationFreq));
+							return tmp;
+						}
 						tmp = (tmp2 * Darlehensvariante.Interest / 100 / (1 / this.Condition.AmortisationFreq) / (tmp2 - 1));
 						tmp = (tmp * this.SummeDarlehen());
 						return tmp;
