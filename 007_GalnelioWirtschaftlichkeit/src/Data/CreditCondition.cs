@@ -147,9 +147,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 			get { return programCredit; }
 			set 
 			{ 
-				// Unlike the other setters this one neither marks the object modified nor stamps
-				// the date, so toggling it alone leaves IsModified unchanged.
 				programCredit = value;
+				DataChanged(true);
 			}
 		}
 
