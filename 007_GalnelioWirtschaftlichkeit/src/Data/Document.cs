@@ -17,7 +17,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         /// <summary>
         /// Kontrollliste
         /// </summary>
-        private ArrayList controls = null;
+        private ArrayList controls = new ArrayList();
 
         #endregion
 
