@@ -381,13 +381,13 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 					hasCreditInterest = XmlConvert.ToBoolean(reader.ReadElementString(Strings.FinancingHasCreditInterestXML));
 				else if (reader.IsStartElement(Strings.FinancingCreditInterestXML))
 					creditInterest = XmlConvert.ToDecimal(reader.ReadElementString(Strings.FinancingCreditInterestXML));
-				else if (reader.IsStartElement(Strings.FinancingTuraServiceLevelXML))
+				else if (reader.IsStartElement(Strings.FinancingCreditInterestDetailXML) || reader.IsStartElement(Strings.FinancingTuraServiceLevelXML))
 				{
 					sl = XmlConvert.ToInt32(reader.GetAttribute(Strings.FinancingTuraServiceLevelNumberXML));
-                    rate = XmlConvert.ToDecimal(reader.ReadElementString(Strings.FinancingTuraServiceLevelXML));
+                    rate = XmlConvert.ToDecimal(reader.ReadElementString());
 					// Entries for creditInterestDetail are recognised by the
-					// FinancingTuraServiceLevelXML element name, with the number in the same
-					// attribute as the interest details.
+					// FinancingCreditInterestDetailXML or FinancingTuraServiceLevelXML element name,
+					// with the number in the same attribute as the interest details.
 					creditInterestDetail.Add(sl, rate);
 				}
 				else
