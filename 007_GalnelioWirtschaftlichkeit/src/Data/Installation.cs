@@ -973,9 +973,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                     tmpKey = XmlConvert.ToInt32(reader.GetAttribute("hit_Data_Anlage_Year"));
                     tmpValue = XmlConvert.ToDecimal(reader.ReadElementString("hit_Einspeiseverguetung_nach_EEG_Monatsweise"));
                     // Rows of the per-month payment after own consumption are added to
-                    // profitDetail here, not to paymentAfterEegDetails, so a key that already came
-                    // from a profit row makes Add throw.
-                    profitDetail.Add(tmpKey, tmpValue);
+                    // paymentAfterEegDetails here.
+                    paymentAfterEegDetails.Add(tmpKey, tmpValue);
                 }
                 else if (reader.IsStartElement("hit_Data_Anlage_Power_Loss"))
                 {
