@@ -74,8 +74,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 
         /// <summary>
         /// The cache is assigned before the file is read. If reading throws, the exception is
-        /// swallowed and the cache keeps whatever was filled so far. Since it is then no longer
-        /// null, the read is not tried again.
+        /// swallowed and the cache is set back to null, so the read is tried again on the next
+        /// access.
         /// </summary>
         private static void InitMeineEinspeiseverguetungsdaten()
         {
@@ -93,6 +93,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
             }
             catch(Exception)
             {
+                m_MeineEinspeiseverguetungsdatenRev = null;
             }
         }
 
@@ -399,6 +400,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
             paymentEegYear.Payment1000Until10000_April2012 = GetVerguetungsSatz(p_jahrDerInbetriebnahme, p_monatDerInbetriebnahme, AnlagenTyp.bis10000kWp_April2012);
             paymentEegYear.PaymentOver10000_April2012 = GetVerguetungsSatz(p_jahrDerInbetriebnahme, p_monatDerInbetriebnahme, AnlagenTyp.Groesser10000kWp_April2012);
             paymentEegYear.PaymentBase = GetVerguetungsSatz(p_jahrDerInbetriebnahme, p_monatDerInbetriebnahme, AnlagenTyp.Mindesverguetung);
+            paymentEegYear.PaymentAckerflaeche = GetVerguetungsSatz(p_jahrDerInbetriebnahme, p_monatDerInbetriebnahme, AnlagenTyp.Ackerflaeche);
             paymentEegYear.PaymentKonversionsflaeche = GetVerguetungsSatz(p_jahrDerInbetriebnahme, p_monatDerInbetriebnahme, AnlagenTyp.Konversionsflaeche);
             paymentEegYear.PaymentSonstigeFlaeche = GetVerguetungsSatz(p_jahrDerInbetriebnahme, p_monatDerInbetriebnahme, AnlagenTyp.Sonstiges);
             paymentEegYear.PaymentFacade = GetVerguetungsSatz(p_jahrDerInbetriebnahme, p_monatDerInbetriebnahme, AnlagenTyp.Fasade);
@@ -604,15 +606,6 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                         break;
                     }
                 default: return paymentBase;
-            }
-
-            if (p_jahrDerInbetriebnahme == 2010)
-            {
-                if (p_monatDerInbetriebnahme >= 7)
-                    payment *= 0.87M;
-
-                if (p_monatDerInbetriebnahme >= 10)
-                    payment *= 0.97M;
             }
 
             return payment;
