@@ -228,8 +228,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                         return GetPayment(p_jahrDerInbetriebnahme, p_monatDerInbetriebnahme, InstallationType.RoofInstallation, size) + PaymentFacade;
                     break;
                 case InstallationType.FreiflaecheAckerflaeche: 
-                    // Arable-land plants always get zero here, whatever PaymentAckerflaeche holds.
-                    return 0;
+                    // Arable-land plants get the stored PaymentAckerflaeche rate.
+                    return PaymentAckerflaeche;
                 case InstallationType.FreiflaecheKonversionsflaeche:
                     return PaymentKonversionsflaeche;
                 case InstallationType.FreiflaecheSonstige:
