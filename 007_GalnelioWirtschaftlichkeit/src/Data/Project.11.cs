@@ -139,9 +139,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
             {
                 if (year == 1)
                 {
-                    // With yearly rates, year 1 returns the first list entry itself rather than
-                    // the base price.
-                    return (decimal)eigenstromnutzung.StrompreissteigerungProJahr[0];
+                    // With yearly rates, year 1 returns the base price.
+                    return ret;
                 }
                 // Growth is compounded from the start year; with offset 0 and 3 % each year, year
                 // 3 gives price * 1.03 * 1.03. The list must hold at least year - 1 entries.
@@ -166,9 +165,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
         {
             decimal ret = 0;
             int i = 0;
-            // Sums years 0 to LastYear - 1; year 0 always yields 0, so the final year is not
-            // included.
-            while (i < LastYear)
+            // Sums years 0 to LastYear; year 0 always yields 0.
+            while (i <= LastYear)
             {
                 ret = ret + VermiedeneStrombezugskosten(i);
                 i++;
@@ -193,7 +191,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                 // From calendar year 2012 on, VAT is added on the avoided price unless exempt;
                 // earlier years with input tax deduction subtract the VAT on UStBemessungsanteil
                 // for the self-used amount.
-                if (installation.InbetriebnahmeJahr + year >= 2012)
+                if (installation.InbetriebnahmeJahr + year - 1 >= 2012)
                 {
                     if (Befreit == EnumJaNein.Nein)
                     {
