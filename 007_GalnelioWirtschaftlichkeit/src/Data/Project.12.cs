@@ -276,7 +276,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                 // = 11.2.
                 result = (EigenverbrauchKleiner30kWp * 30 + EigenverbrauchGroeßer30Kleiner100kWp * (installation.Leistung - 30)) / installation.Leistung;
             }
-            else if (installation.Leistung < 500)
+            else if (installation.Leistung <= 500)
             {
                 // Full bands count as 30 and 70 kWp; only the part above 100 kWp takes the third
                 // rate.
@@ -290,8 +290,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
             }
             else
             {
-                // Reached only at exactly 500 kWp, which therefore gets the whole first-band rate
-                // rather than a blend.
+                // Not reached by any power value; falls back to the first-band rate.
                 result = EigenverbrauchKleiner30kWp;
             }
             return result;
