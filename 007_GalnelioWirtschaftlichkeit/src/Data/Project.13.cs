@@ -45,6 +45,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 
         // Before the cap applies, everything not used on site counts as fed in, so 30 % self-use
         // gives 70 %.
+        if( !eigenstromnutzung.Aktiv )
+          return 100;
         if( eigenstromnutzung.Verlauf != null && eigenstromnutzung.Verlauf.MaxJahr > 0 && eigenstromnutzung.Verlauf.MaxJahr >= p_Year )
           return 100 - (decimal) eigenstromnutzung.Verlauf.Selbstnutzung(p_Year);
 
@@ -73,7 +75,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
       zuschlag = eigenstromnutzung.GetDirektVermarktungsPreis(installation.Year, installation.Month);
 
       if( p_Year == 1 )
-        return preis;
+        return preis + zuschlag;
 
       decimal result = preis;
 
