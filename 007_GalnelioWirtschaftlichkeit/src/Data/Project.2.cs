@@ -35,9 +35,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                     {
                         Description = reader.GetAttribute("Description");
                         reader.ReadStartElement("Rechnung");
-                        // Anlage, Kunde and Investition are each checked in turn on every pass, so
-                        // they can appear in any order. An unknown child here does not advance the
-                        // reader, so this loop only ends if each child is one of these three.
+                        // Anlage, Kunde and Investition are checked on every pass, so they can
+                        // appear in any order. Any other child is skipped.
                         while (reader.NodeType != XmlNodeType.EndElement)
                         {
                             if (reader.IsStartElement("Anlage"))
@@ -94,7 +93,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                                 }
                                 reader.Skip();
                             }
-                            if (reader.IsStartElement("Kunde"))
+                            else if (reader.IsStartElement("Kunde"))
                             {
                                 customer = new Address(this, isDemo);
                                 // The attributes are read before ReadStartElement, because
@@ -137,15 +136,16 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                                     }
                                     else
                                     {
-                                        // Unknown children are consumed with ReadString so that
-                                        // the loop keeps advancing.
-                                        reader.ReadString();
+                                        // Unknown children are skipped so that the loop keeps
+                                        // advancing.
+                                        if (reader.NodeType != XmlNodeType.EndElement)
+                                            reader.Skip();
                                     }
                                 }
                                 // Steps past the closing Kunde tag.
                                 reader.Read();
                             }
-                            if (reader.IsStartElement("Investition"))
+                            else if (reader.IsStartElement("Investition"))
                             {
                                 reader.ReadStartElement("Investition");
                                 while (reader.NodeType != XmlNodeType.EndElement)
@@ -217,7 +217,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                                     }
                                     else
                                     {
-                                        reader.ReadString();
+                                        if (reader.NodeType != XmlNodeType.EndElement)
+                                            reader.Skip();
                                     }
                                 }
                                 // Steps past the closing Investition tag. Betriebskosten is only
@@ -274,16 +275,23 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                                         }
                                         else
                                         {
-                                            reader.ReadString();
+                                            if (reader.NodeType != XmlNodeType.EndElement)
+                                                reader.Skip();
                                         }
                                     }
+                                    // Steps past the closing Betriebskosten tag.
+                                    reader.Read();
                                 }
                                 else
                                 {
-                                    // If no Betriebskosten follows, the current node is consumed
-                                    // so the Rechnung loop can continue.
-                                    reader.ReadString();
+                                    // If no Betriebskosten follows, the current node is left
+                                    // for the Rechnung loop to handle.
+                                    reader.MoveToContent();
                                 }
+                            }
+                            else if (reader.NodeType != XmlNodeType.EndElement)
+                            {
+                                reader.Skip();
                             }
                         }
                     }
