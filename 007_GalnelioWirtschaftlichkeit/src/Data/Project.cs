@@ -290,9 +290,11 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 		/// </summary>
 		public override void WriteToFile()
 		{
-			// Encoding is UTF-8 and the file is overwritten at path + fileName; the writer is not
-			// closed if WriteProject throws.
+			// Encoding is UTF-8 and the file is overwritten at path + fileName; the writer is
+			// closed even if WriteProject throws.
 			XmlTextWriter xtw = new XmlTextWriter(path + fileName, new UTF8Encoding());
+			try
+			{
 
 			// pretty printing ensures nice readable XML structure 
 			xtw.Formatting = Formatting.Indented;
@@ -310,7 +312,11 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 			xtw.WriteEndDocument();
 
             xtw.Flush();
+			}
+			finally
+			{
             xtw.Close();
+			}
 
 			isNew = false;
         }
@@ -344,12 +350,17 @@ namespace Galnelio.Wirtschaftlichkeit.Data
             this.FileName = fileName;
 
             XmlTextReader xmlReader = new XmlTextReader( path + this.fileName );
+            try
+            {
             xmlReader.XmlResolver = null;
             xmlReader.WhitespaceHandling = WhitespaceHandling.None;
             
             this.ReadProject(xmlReader);
-
+            }
+            finally
+            {
             xmlReader.Close();
+            }
 
             isNew = false;
 		}
