@@ -391,7 +391,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
 						reader.ReadElementString(Constants.tag_customerType),true);
 				}
 				else if (reader.IsStartElement(Constants.tag_incomeTax))
-					IncomeTax = XmlConvert.ToDecimal(reader.ReadElementString(Constants.tag_incomeTax));
+					incomeTax = XmlConvert.ToDecimal(reader.ReadElementString(Constants.tag_incomeTax));
 				else if (reader.IsStartElement(Constants.tag_incomeTaxDetail))
 				{
 					// Keys are read back as Int32, so only integer keys survive a save and reload;
