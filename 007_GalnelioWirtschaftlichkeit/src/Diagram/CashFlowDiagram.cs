@@ -76,9 +76,9 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
             get
             {
                 if( step == 0) return 0;
-                // Integer division drops a partial last step, e.g. begin 1, end 20, step 3 gives
-                // 20 / 3 = 6 points; the zero check keeps an unset step from dividing by zero.
-                return (end-begin+1) / step;
+                // Counts every reachable year, e.g. begin 1, end 20, step 3 gives
+                // 19 / 3 + 1 = 7 points; the zero check keeps an unset step from dividing by zero.
+                return (end-begin) / step + 1;
             }
         }
 
