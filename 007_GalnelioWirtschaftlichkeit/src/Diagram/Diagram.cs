@@ -109,7 +109,7 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
             {
                 yStep = yStep / 2;
             }
-            return Math.Floor(yStep);
+            return yStep >= 1 ? Math.Floor(yStep) : yStep;
         }
 
         [MethodImpl(MethodImplOptions.NoInlining)]
@@ -243,7 +243,7 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
             for (yValue = Math.Ceiling((double)yRangeMin / yStep) * yStep; yValue < (double)yRangeMax; yValue += yStep)
             {
                 p1.Y = (int)GetYPos((decimal)yValue);
-                unit = Galnelio.Wirtschaftlichkeit.Helper.Helper.Decimal2String((decimal)yValue, 0);
+                unit = Galnelio.Wirtschaftlichkeit.Helper.Helper.Decimal2String((decimal)yValue, yStep < 1 ? 2 : 0);
                 DrawUnit(graphics, pos, p1, unit, Axis.YAxis);
             }
 
@@ -253,11 +253,11 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
 
             // zweite Skala
             p1.X = (int)GetXPos(this.data.XCount) + 20;
-            p1.Y = (int)GetYPos(yRangeMin);
+            p1.Y = (int)GetYPos(0);
             unit = Galnelio.Wirtschaftlichkeit.Helper.Helper.Decimal2String(new decimal(0), 0);
             DrawUnit(graphics, pos, p1, unit + r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(14526), Axis.YAxisRight);
 
-            // The labels are fixed at 0, 50 and 100. They are placed at yRangeMin, half of
+            // The labels are fixed at 0, 50 and 100. They are placed at zero, half of
             // yRangeMax and yRangeMax.
             p1.Y = (int)GetYPos(yRangeMax / 2);
             unit = Galnelio.Wirtschaftlichkeit.Helper.Helper.Decimal2String(new decimal(50), 0);
@@ -486,7 +486,7 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
 
             for (element = 0; element < data.LineCountZweiteSkala; element++)
             {
-                rect.Y = LegendRect.Y + pos.Y + element * height;
+                rect.Y = LegendRect.Y + pos.Y + (element + data.LineCount) * height;
                 PaintLegendElement(graphics, data.GetLineTitleZweiteSkala(element), element, rect, true);
                 zweiteElements++;
             }
@@ -504,6 +504,8 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
 
             // Rounds to the nearest x slot, the inverse of GetXPos without the paint offset.
             xValue = (int)(((float)xPos - (float)origin.X) / factorX + 0.5f);
+            if (xValue >= data.XCount)
+                xValue = data.XCount - 1;
             return xValue;
         }
 
@@ -570,6 +572,8 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
                 {
                     nextXValue = xValue - 1;
                 }
+                if (nextXValue < 0 || nextXValue >= data.XCount)
+                    continue;
                 p2.X = (int)GetXPos(nextXValue) - this.pos.X;
                 p2.Y = (int)GetYPos(data.GetLineData(line, nextXValue)) - this.pos.Y;
                 if (PosOnLine(pos, p1, p2, 5))
@@ -609,6 +613,8 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
                 {
                     nextXValue = xValue - 1;
                 }
+                if (nextXValue < 0 || nextXValue >= data.XCount)
+                    continue;
                 p2.X = (int)GetXPos(nextXValue) - this.pos.X;
                 p2.Y = (int)GetYPos(yRangeMax * data.GetLineDataZweiteSkala(line, nextXValue)) - this.pos.Y;
                 if (PosOnLine(pos, p1, p2, 5))
@@ -637,6 +643,19 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
 
             xValue = GetXValue(pos.X);
             val = GetVal(pos.Y);
+            if (data.BloeckeNebeneinanderZeichnen && data.BlockCount > 1)
+            {
+                int halfWidth = ((int)factorX - 10) / 2;
+                if (halfWidth <= 0)
+                    return -1;
+                block = (int)Math.Floor((pos.X - (GetXPos(xValue) - this.pos.X) + halfWidth) / halfWidth);
+                if (block < 0 || block >= data.BlockCount)
+                    return -1;
+                dataValue = data.GetBlockData(block, xValue);
+                if ((val < 0 && dataValue < val) || (val > 0 && val < dataValue))
+                    return block;
+                return -1;
+            }
             for (block = 0; block < data.BlockCount; ++block)
             {
                 dataValue = data.GetBlockData(block, xValue);
@@ -724,7 +743,9 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
             {
                 r = new RectangleF(pos.X, startYFooter, size.Width, size.Height);
             }
-            graphics.DrawString(data.Info, GuiSettings.FontPrintSmall, new SolidBrush(GuiSettings.ColorStd), r, format);
+            using (SolidBrush brush = new SolidBrush(GuiSettings.ColorStd))
+                graphics.DrawString(data.Info, GuiSettings.FontPrintSmall, brush, r, format);
+            format.Dispose();
         }
         [MethodImpl(MethodImplOptions.NoInlining)]
         public DiagramData GetValueAtPos(Point pos)
