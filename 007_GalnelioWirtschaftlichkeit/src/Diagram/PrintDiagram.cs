@@ -134,6 +134,14 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
                     format.Alignment = StringAlignment.Far;
                     format.LineAlignment = StringAlignment.Center;
                     break;
+                case Axis.YAxisRight:
+                    // Right Y units end two pixels right of the point, in the gap before the
+                    // legend, right-aligned and vertically centred on it.
+                    point.X = pos.X + 2;
+                    point.Y = pos.Y;
+                    format.Alignment = StringAlignment.Far;
+                    format.LineAlignment = StringAlignment.Center;
+                    break;
             }
 
             graphics.DrawString(unit, fontUnit, brushUnit, (PointF)point, format);
@@ -167,13 +175,14 @@ namespace Galnelio.Wirtschaftlichkeit.Diagram
             // Block indices past the end of the palette wrap around, so the colours repeat
             // cyclically. Each palette entry needs at least two colours: fill first, edge second.
             int colorIndex = block % colorsBlock.Length;
-            SolidBrush brush = new SolidBrush(colorsBlock[colorIndex][0]);
-            Pen pen = new Pen(new SolidBrush(colorsBlock[colorIndex][1]), 1f);
-
-            graphics.FillRectangle(brush, rect);
-            // Only the right edge is outlined, starting one pixel above the bottom, which
-            // separates adjacent bars of the same fill.
-            graphics.DrawLine(pen, rect.Right, rect.Bottom - 1, rect.Right, rect.Top);
+            using (SolidBrush brush = new SolidBrush(colorsBlock[colorIndex][0]))
+            using (Pen pen = new Pen(colorsBlock[colorIndex][1], 1f))
+            {
+                graphics.FillRectangle(brush, rect);
+                // Only the right edge is outlined, starting one pixel above the bottom, which
+                // separates adjacent bars of the same fill.
+                graphics.DrawLine(pen, rect.Right, rect.Bottom - 1, rect.Right, rect.Top);
+            }
         }
     }
 }
