@@ -158,6 +158,7 @@ Helper.Helper.NewPen(Color.FromArgb(20, 0, 155))
             // only, not the whole image.
             brushBackground = new LinearGradientBrush(rect, colorBegin, colorEnd, 45f);
             graphics.FillRectangle(brushBackground, rect);
+            brushBackground.Dispose();
         }
 
         /// <summary>
@@ -291,8 +292,8 @@ Helper.Helper.NewPen(Color.FromArgb(20, 0, 155))
                     break;
 
                 case Axis.YAxisRight:
-                    // Right y-axis labels start 2 px right of the point but keep the far alignment
-                    // of the left axis.
+                    // Right y-axis labels end 2 px right of the point, right-aligned in the gap
+                    // between the diagram area and the legend, and vertically centred on it.
                     p.X = pos.X + 2;
                     p.Y = pos.Y;
                     format.Alignment = StringAlignment.Far;
@@ -366,11 +367,13 @@ Helper.Helper.NewPen(Color.FromArgb(20, 0, 155))
                 // already gets the start colour. It runs top to bottom, from the first colour of
                 // the set to the second.
                 brush = new LinearGradientBrush(new Point(rect.Left, rect.Top - 1), new Point(rect.Left, rect.Bottom), colorsBlock[index][0], colorsBlock[index][1]);
-                pen = new Pen(new SolidBrush(colorsBlock[index][2]), 1);
+                pen = new Pen(colorsBlock[index][2], 1);
                 graphics.FillRectangle(brush, rect);
                 // Only the right edge is outlined, one pixel short of the bottom, with the third
                 // colour of the set.
                 graphics.DrawLine(pen, rect.Right, rect.Bottom - 1, rect.Right, rect.Top);
+                pen.Dispose();
+                brush.Dispose();
             }
         }
     }
