@@ -201,7 +201,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
                     if (ReadXmlSelect(reader))
                         continue;
 
-                    reader.ReadElementString();
+                    reader.Skip();
                 }
 
                 // Read End element from above
@@ -402,6 +402,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             if (p_objA.PauschalKosten != p_objB.PauschalKosten) return false;
             if (p_objA.Betiebskostensteigerung != p_objB.Betiebskostensteigerung) return false;
             if (p_objA.Reparaturrueckstellung != p_objB.Reparaturrueckstellung) return false;
+            if (p_objA.BetriebskostenProzentual != p_objB.BetriebskostenProzentual) return false;
 
             return true;
         }
