@@ -370,7 +370,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
             {
               // Unknown elements are consumed so the loop can move on. This keeps files with extra
               // elements loadable.
-              p_XmlReader.ReadElementString();
+              p_XmlReader.Skip();
             }
           }
           p_XmlReader.ReadEndElement();
@@ -382,9 +382,10 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
       }
       catch (Exception e)
       {
-        // Any exception is written to the console and then swallowed. The object keeps the fields
+        // Any exception is written to the console and then passed on to the caller. The object keeps the fields
         // already read, and the remaining ones keep their previous values.
         Console.WriteLine(e.Message + "\n" + e.StackTrace);
+        throw;
       }
     }
 
@@ -425,6 +426,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
           {
             if (!p_XmlReader.HasAttributes)
             {
+              p_XmlReader.Skip();
               break;
             }
             // The table is replaced only when the element carries attributes. An element with no
@@ -466,6 +468,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
           {
             if (!p_XmlReader.HasAttributes)
             {
+              p_XmlReader.Skip();
               break;
             }
             this.m_EinmaligeKostenDetail = new Hashtable();
@@ -493,6 +496,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
           {
             if (!p_XmlReader.HasAttributes)
             {
+              p_XmlReader.Skip();
               break;
             }
             this.m_EEGUmlage_CtProkWhDetail = new Hashtable();
@@ -530,6 +534,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
           {
             if (!p_XmlReader.HasAttributes)
             {
+              p_XmlReader.Skip();
               break;
             }
             this.m_PreissteigerungDetail = new Hashtable();
@@ -571,6 +576,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
           {
             if (!p_XmlReader.HasAttributes)
             {
+              p_XmlReader.Skip();
               break;
             }
             this.m_RegelmaessigeKostenDetail = new Hashtable();
@@ -799,14 +805,14 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         return false;
       }
 
-      // The detail tables are compared by reference, not by content. Two instances loaded
-      // separately from the same XML hold different tables and compare unequal.
-      if ((object)p_ObjA.m_PreissteigerungDetail != (object)p_ObjB.m_PreissteigerungDetail)
+      // The detail tables are compared by content, not by reference. Two instances loaded
+      // separately from the same XML hold different tables with equal entries and compare equal.
+      if (!DetailGleich(p_ObjA.m_PreissteigerungDetail, p_ObjB.m_PreissteigerungDetail))
       {
         return false;
       }
 
-      if ((object)p_ObjA.m_EEGUmlage_CtProkWhDetail != (object)p_ObjB.m_EEGUmlage_CtProkWhDetail)
+      if (!DetailGleich(p_ObjA.m_EEGUmlage_CtProkWhDetail, p_ObjB.m_EEGUmlage_CtProkWhDetail))
       {
         return false;
       }
@@ -816,17 +822,17 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         return false;
       }
 
-      if ((object)p_ObjA.m_DirektverbrauchDetail != (object)p_ObjB.m_DirektverbrauchDetail)
+      if (!DetailGleich(p_ObjA.m_DirektverbrauchDetail, p_ObjB.m_DirektverbrauchDetail))
       {
         return false;
       }
 
-      if ((object)p_ObjA.m_RegelmaessigeKostenDetail != (object)p_ObjB.m_RegelmaessigeKostenDetail)
+      if (!DetailGleich(p_ObjA.m_RegelmaessigeKostenDetail, p_ObjB.m_RegelmaessigeKostenDetail))
       {
         return false;
       }
 
-      if ((object)p_ObjA.m_EinmaligeKostenDetail != (object)p_ObjB.m_EinmaligeKostenDetail)
+      if (!DetailGleich(p_ObjA.m_EinmaligeKostenDetail, p_ObjB.m_EinmaligeKostenDetail))
       {
         return false;
       }
@@ -856,6 +862,29 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         return false;
       }
 
+      return true;
+    }
+
+    /// <summary>
+    /// True bei gleichem Inhalt zweier Detailtabellen
+    /// </summary>
+    private static bool DetailGleich(Hashtable p_TabA, Hashtable p_TabB)
+    {
+      if ((object)p_TabA == (object)p_TabB)
+      {
+        return true;
+      }
+      if ((object)p_TabA == null || (object)p_TabB == null || p_TabA.Count != p_TabB.Count)
+      {
+        return false;
+      }
+      foreach (DictionaryEntry eintrag in p_TabA)
+      {
+        if (!p_TabB.ContainsKey(eintrag.Key) || !object.Equals(eintrag.Value, p_TabB[eintrag.Key]))
+        {
+          return false;
+        }
+      }
       return true;
     }
 
