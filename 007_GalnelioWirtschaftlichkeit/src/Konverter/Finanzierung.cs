@@ -52,7 +52,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 
       if (p_Finanzierung.KreditListe != null)
       {
-        KreditListe = p_Finanzierung.KreditListe;
+        KreditListe = new List<Kredit>(p_Finanzierung.KreditListe);
       }
 
       UmsatzsteuerZzglBeruecksichtigen = p_Finanzierung.UmsatzsteuerZzglBeruecksichtigen;
@@ -334,8 +334,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
       }
 
       // Loans are compared by position, so the same loans in a different order count as unequal.
-      if (p_objA.KreditListe != null
-        && (p_objB.KreditListe == null || p_objA.KreditListe.Count != p_objB.KreditListe.Count))
+      if ((p_objA.KreditListe == null ? 0 : p_objA.KreditListe.Count)
+        != (p_objB.KreditListe == null ? 0 : p_objB.KreditListe.Count))
       {
         return false;
       }
