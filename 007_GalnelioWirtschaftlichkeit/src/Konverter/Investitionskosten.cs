@@ -148,10 +148,9 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 						{
 							continue;
 						}
-						// Unknown elements are read and discarded so that files with extra tags
-						// still load. An unknown element with child elements makes
-						// ReadElementString throw, which ends reading through the catch below.
-						reader.ReadElementString();
+						// Unknown elements, with any child elements, are skipped so that files
+						// with extra tags still load.
+						reader.Skip();
 					}
 					else if (!reader.Read())
 					{
@@ -390,9 +389,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 			writer.WriteElementString("InstallateurMaterial", XmlConvert.ToString(this.InstallateurMaterial));
 			writer.WriteElementString("Sonstiges", XmlConvert.ToString(this.Sonstiges));
 			writer.WriteElementString("GesamtsummePauschal", XmlConvert.ToString(this.GesamtsummePauschal));
-			// The value is cast to int before writing, so any fractional part is not written to
-			// the file.
-			writer.WriteElementString("GesamtsummeSpezifisch", XmlConvert.ToString((int)this.GesamtsummeSpezifisch));
+			// The value is written as a decimal, so any fractional part is kept in the file.
+			writer.WriteElementString("GesamtsummeSpezifisch", XmlConvert.ToString(this.GesamtsummeSpezifisch));
 			writer.WriteElementString("Zuschuesse", XmlConvert.ToString(this.Zuschuesse));
 			writer.WriteElementString("Restwert", XmlConvert.ToString(this.Restwert));
 			writer.WriteElementString("RueckstellungEinmalbetrag", XmlConvert.ToString(this.RueckstellungEinmalbetrag));
@@ -403,9 +401,9 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 			writer.WriteElementString("Ueberwachungssysteme", XmlConvert.ToString(this.Ueberwachungssysteme));
 			writer.WriteElementString("Berechnungsart", XmlConvert.ToString((int)this.Berechnungsart));
 			writer.WriteElementString("AngabeKostenRueckbau", XmlConvert.ToString((int)this.AngabeKostenRueckbau));
-			// These two values are also cast to int and lose their fractional part when written.
-			writer.WriteElementString("MaterialkostenElektro", XmlConvert.ToString((int)this.MaterialkostenElektro));
-			writer.WriteElementString("MaterialkostenGestell", XmlConvert.ToString((int)this.MaterialkostenGestell));
+			// These two values are also written as decimals and keep their fractional part.
+			writer.WriteElementString("MaterialkostenElektro", XmlConvert.ToString(this.MaterialkostenElektro));
+			writer.WriteElementString("MaterialkostenGestell", XmlConvert.ToString(this.MaterialkostenGestell));
 			
 			#endregion
 		}
@@ -487,6 +485,12 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 
 			// Objekte ungleich?
 			if(p_objA.GesamtsummePauschal != p_objB.GesamtsummePauschal)
+			{
+				return false;
+			}
+			
+			// Objekte ungleich?
+			if(p_objA.GesamtsummeSpezifisch != p_objB.GesamtsummeSpezifisch)
 			{
 				return false;
 			}
