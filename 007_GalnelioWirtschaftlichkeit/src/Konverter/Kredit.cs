@@ -38,8 +38,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         this.KreditKonditionen = (Kreditkondition)p_Kredit.KreditKonditionen;
         this.Jahr = p_Kredit.Jahr;
         this.Auszahlunsbetrag = p_Kredit.Auszahlunsbetrag;
+        this.Variante = p_Kredit.Variante;
       }
-      this.Variante = p_Kredit.Variante;
 
     }
 
@@ -92,6 +92,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
       }
       catch (Exception ex)
       {
+        throw;
       }
     }
 
