@@ -287,7 +287,16 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 
 		public override int GetHashCode()
 		{
-			return base.GetHashCode();
+			unchecked
+			{
+				int hash = 17;
+				hash = hash * 31 + (Bezeichnung == null ? 0 : Bezeichnung.GetHashCode());
+				hash = hash * 31 + Auszahlungskurs.GetHashCode();
+				hash = hash * 31 + Zinssteigerung.GetHashCode();
+				hash = hash * 31 + ZinssteigerungsRate.GetHashCode();
+				hash = hash * 31 + (Beschreibung == null ? 0 : Beschreibung.GetHashCode());
+				return hash;
+			}
 		}
 
 		public string Bezeichnung
