@@ -73,7 +73,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
                                     // Unknown child elements are consumed whole so that the loop
                                     // can continue past them.
                                     default:
-                                        p_reader.ReadElementString();
+                                        p_reader.Skip();
                                         break;
                                 }
                             }
@@ -454,8 +454,12 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         public decimal GetBenoetigtesEigenkapitalInProzent()
         {
             decimal num = 0M;
-            // A Finanzierungsbedarf of 0 makes this decimal division throw DivideByZeroException.
-            num = (this.GetBenoetigtesEigenkapitalInEuro() * 100M) / this.GetFinanzierungsbedarf();
+            // A Finanzierungsbedarf of 0 leaves the percentage at 0.
+            decimal bedarf = this.GetFinanzierungsbedarf();
+            if (bedarf != 0M)
+            {
+                num = (this.GetBenoetigtesEigenkapitalInEuro() * 100M) / bedarf;
+            }
             return Math.Min(num, 100M);
         }
 
