@@ -88,7 +88,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 
       this.Betreiberdaten = (Kontakt)p_Projektdaten.Betreiberdaten;
 
-      // Verguetungsdetail is not set in this constructor and stays null in the copy.
+      // Verguetungsdetail is copied into a new table, so the copy keeps the same tariff details.
+      this.Verguetungsdetail = p_Projektdaten.Verguetungsdetail == null ? null : (Hashtable)p_Projektdaten.Verguetungsdetail.Clone();
       this.EinspeiseverguetungManuellCombo = p_Projektdaten.EinspeiseverguetungManuellCombo;
       this.EinspeiseverguetungVoreinstellungenCombo = p_Projektdaten.EinspeiseverguetungVoreinstellungenCombo;
       this.EinspeiseverguetungNachEEGZeitraumCombo = p_Projektdaten.EinspeiseverguetungNachEEGZeitraumCombo;
@@ -139,7 +140,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
     /// <param name="reader">XmlReader</param>
     public void ReadXml(XmlReader reader)
     {
-      // Any exception while reading is swallowed. Fields read before the failure keep their new
+      // Any exception while reading is passed on to the caller. Fields read before the failure keep their new
       // values; the rest keep what they had before.
       try
       {
@@ -162,9 +163,9 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         {
           if (reader.NodeType == XmlNodeType.Element)
           {
-            // Unknown elements are read and discarded so the loop does not stall on them.
+            // Unknown elements are skipped with their children so the loop does not stall on them.
             if (!ReadXmlSelect(reader))
-              reader.ReadElementString();
+              reader.Skip();
           }
           else if (!reader.Read())
             return;
@@ -175,7 +176,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
       // Fehler beim lesen der XML-Datei
       catch (Exception)
       {
-        
+        throw;
       }
 
     }
@@ -378,17 +379,13 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
         {
           writer.WriteStartElement("vg_detail_value");
 
-          // Keys are written as 0 to Count-1 and looked up by those numbers. Each such key must
-          // hold a boxed decimal, or the cast fails. For example, a table with keys 1 to 20 has
-          // Count 20 and is looked up at 0 to 19. Exceptions here are only printed to the console,
-          // and writing goes on with Betreiberdaten.
-          int i = 0;
-          while (i < withBlock.Verguetungsdetail.Count)
+          // Each key is written with its own number, e.g. key 3 gives "vg_detail_key3". Each value
+          // is converted to decimal, so a whole number (e.g. 0 from the tariff steps) is written
+          // too. Exceptions here are printed to the console and then passed on to the caller.
+          foreach (DictionaryEntry entry in withBlock.Verguetungsdetail)
           {
-            writer.WriteAttributeString("vg_detail_key" + i,
-                System.Xml.XmlConvert.ToString((decimal)withBlock.Verguetungsdetail[i]));
-
-            i = i + 1;
+            writer.WriteAttributeString("vg_detail_key" + entry.Key,
+                System.Xml.XmlConvert.ToString(Convert.ToDecimal(entry.Value)));
           }
 
           writer.WriteEndElement();
@@ -397,6 +394,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
       catch (Exception ex)
       {
         Console.WriteLine(ex.Message + " : " + ex.StackTrace);
+        throw;
       }
 
       // Betreiberdaten is written only when not null.
@@ -725,8 +723,23 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 
     public override int GetHashCode()
     {
-      // The hash stays the base object hash and does not use the fields compared in Equals.
-      return base.GetHashCode();
+      // The hash uses value fields compared in Equals, so equal objects give equal hashes.
+      unchecked
+      {
+        int hash = 17;
+        hash = hash * 31 + this.Anlagengroesse.GetHashCode();
+        hash = hash * 31 + this.SpezJahresertrag.GetHashCode();
+        hash = hash * 31 + this.EinspeiseverguetungManuell.GetHashCode();
+        hash = hash * 31 + this.EinspeiseverguetungVoreinstellungen.GetHashCode();
+        hash = hash * 31 + this.EinspeiseverguetungNachEEGZeitraum.GetHashCode();
+        hash = hash * 31 + this.LeistungsminderungGesamt.GetHashCode();
+        hash = hash * 31 + this.InbetriebnahmeMonat.GetHashCode();
+        hash = hash * 31 + this.InbetriebnahmeJahr.GetHashCode();
+        hash = hash * 31 + this.Nutzungsdauer.GetHashCode();
+        hash = hash * 31 + (this.Projektbezeichnung == null ? 0 : this.Projektbezeichnung.GetHashCode());
+        hash = hash * 31 + ((int)this.VerguetungBerechnenAus).GetHashCode();
+        return hash;
+      }
     }
 
     public override string ToString()
