@@ -136,7 +136,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
                         // newer tags do not stop the load.
                         if (!ReadXmlSelect(reader))
                         {
-                            reader.ReadElementString();
+                            reader.Skip();
                         }
                     }
                     else if (!reader.Read())
@@ -238,9 +238,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
                         }
                         else if (!reader.Read())
                         {
-                            // Returning false sends the caller to ReadElementString on a reader
-                            // that is already at the end, which throws and is swallowed by
-                            // ReadXml.
+                            // Returning false sends the caller to Skip on a reader that is
+                            // already at the end, after which ReadXml stops.
                             return false;
                         }
                     }
