@@ -76,7 +76,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter.Typ
                     }
                     else if (this.ReadXMLSelect(reader) == false)
                     {
-                        reader.ReadElementString();
+                        reader.Skip();
                     }
                 }
 
@@ -84,7 +84,7 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter.Typ
             }
             catch (Exception)
             {
-                
+                throw;
             }
         }
 
