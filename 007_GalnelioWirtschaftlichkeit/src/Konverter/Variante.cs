@@ -56,8 +56,8 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
 
     public void ReadXml(XmlReader reader)
     {
-      // Any exception while reading is swallowed, so fields parsed before the failure keep their
-      // new values and the rest keep their old ones; the reader may be left mid-element.
+      // An exception while reading restores the previous values and is passed on to the caller.
+      Variante vorher = (Variante)this.MemberwiseClone();
       try
       {
         string localname;
@@ -82,15 +82,24 @@ namespace Galnelio.Wirtschaftlichkeit.Konverter
           }
           if (!(this.ReadXmlSelect(reader)))
           {
-            // Unknown child elements are consumed and dropped so newer or foreign input still
-            // loads; a child with nested elements makes ReadElementString throw, which ends the
-            // read.
-            reader.ReadElementString();
+            // Unknown child elements, including any nested elements, are skipped so newer or
+            // foreign input still loads.
+            reader.Skip();
           }
         }
         reader.ReadEndElement();
       }
-      catch (Exception) { }
+      catch (Exception)
+      {
+        this.Name = vorher.Name;
+        this.Laufzeit = vorher.Laufzeit;
+        this.Anlaufjahre = vorher.Anlaufjahre;
+        this.Zinsbindungsfrist = vorher.Zinsbindungsfrist;
+        this.Nominalzins = vorher.Nominalzins;
+        this.Auszahlung = vorher.Auszahlung;
+        this.Darlehenssumme = vorher.Darlehenssumme;
+        throw;
+      }
     }
     /// <summary>
     /// Returns true only if it consumed the current element; false leaves the reader on it so the
