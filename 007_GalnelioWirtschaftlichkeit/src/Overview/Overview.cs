@@ -274,7 +274,7 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
                     maxHeightVal = (tmpHeight > measures[1].Height) ? curPos.Y : curPos.Y + measures[1].Height - tmpHeight;
                     rectVal = new RectangleF(curPos.X + this.widthCaption + this.marginCapVal, maxHeightVal, measures[2].Width, measures[2].Height);
                     maxWidthVal = (int)(this.widthValue - this.marginValUnit - measures[2].Width);
-                    rectUnit = new RectangleF(curPos.X + this.widthCaption + this.marginCapVal + measures[2].Width, maxHeightVal, (float)maxWidthVal, measures[3].Height);
+                    rectUnit = new RectangleF(curPos.X + this.widthCaption + this.marginCapVal + measures[2].Width + this.marginValUnit, maxHeightVal, (float)maxWidthVal, measures[3].Height);
                 }
                 else
                 {
