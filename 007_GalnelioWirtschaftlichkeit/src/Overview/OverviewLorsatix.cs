@@ -84,9 +84,8 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
 				// deconstruction and no residual the line starts with a comma.
 				info = info + "," + string.Format(StringTable.GetString("Galnelio.Wirtschaftlichkeit.calcLorsatix.ts.lbResDeconstr_Text"), value, amount);
 			}
-			// This condition differs from the two above. With deconstruction spread over exactly
-			// one year and no residual, info stays empty and an empty info line is still added.
-			if (Project.HasResidual() || Project.HasDeconstruction())
+			// This condition matches the two above, so info is set whenever the line is added.
+			if (Project.HasResidual() || (Project.HasDeconstruction() && Project.DeconstrYears() != 1))
 			{
 				back.AddItem(new OverviewInfo(info));
 			}
