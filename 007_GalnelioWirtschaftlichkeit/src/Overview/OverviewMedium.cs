@@ -70,7 +70,7 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
       }
       // The info item is added only if at least one of the two parts applies, so an empty
       // explanation is never added.
-      if (Project.HasResidual() || Project.HasDeconstruction()) {
+      if (Project.HasResidual() || (Project.HasDeconstruction() && 1 != Project.DeconstrYears())) {
         b.AddItem(new OverviewInfo(explanation));
       }
 
