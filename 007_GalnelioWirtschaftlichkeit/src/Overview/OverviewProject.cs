@@ -558,7 +558,7 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
             // and "Jahr 1-2" is emitted at 10. The next run starts at year 3, and at the last
             // index "Jahr 3-20" is emitted at 8. A null entry counts as equal, so it continues the
             // current run.
-            for (int i = 0; i < project.Installation.PaymentDetail.Count; i++)
+            for (int i = 0; project.Installation.PaymentDetail != null && i < project.Installation.PaymentDetail.Count; i++)
             {
                 if (project.Installation.PaymentDetail[i] != null && vPaymentDetail != (decimal)project.Installation.PaymentDetail[i])
                 {
@@ -573,7 +573,6 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
                     // year shown as the start of the next range.
                     vPaymentBeginning = i;
                 }
-                else
                 {
                     if (i == project.Installation.PaymentDetail.Count - 1)
                     {
