@@ -112,6 +112,8 @@ namespace Galnelio.Wirtschaftlichkeit
             table = new StringTable();
             // Writes to the current working directory and overwrites any existing file.
             TextWriter ts = new StreamWriter("Strings.txt");
+            try
+            {
             var tmp = table.strings[language].GetEnumerator();
                 while (tmp.MoveNext())
                 {
@@ -120,7 +122,11 @@ namespace Galnelio.Wirtschaftlichkeit
                     // Hashtable enumeration gives no fixed key order.
                     ts.WriteLine("{0} = {1} \"#_#_#_0\";", ((DictionaryEntry)tmp.Current).Key, def);
                 }
-            ts.Close();
+            }
+            finally
+            {
+                ts.Close();
+            }
             return "";
         }
     }
