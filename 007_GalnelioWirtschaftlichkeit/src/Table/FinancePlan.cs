@@ -74,13 +74,17 @@ namespace Galnelio.Wirtschaftlichkeit.Table
         /// <param name="p_row">Row for which the tooltip should appear. Usually determined from the cell under the mouse cursor.</param>
         public override Credit getToolTipCredit(int p_row)
         {
-            // h is the row index taken as the first credit row. Two extra rows are assumed when
-            // Direktverbrauch is on. This offset has to follow any change to the row order in
+            // h is the row index taken as the first credit row. The optional rows are added under
+            // the same conditions as in CalculatePlan. This offset has to follow any change to the row order in
             // CalculatePlan.
-            int h = 10;
-            if (Project.Eigenstromnutzung.Direktverbrauch)
+            int h = 9;
+            if (Project.Eigenstromnutzung.Direktverbrauch || InitKlasse.Init.NichtgefuellteTabellenzeilenSichtbar())
             {
-                h += 2;
+                h += 3;
+            }
+            if (DirektvermarktungEinblenden() || InitKlasse.Init.NichtgefuellteTabellenzeilenSichtbar())
+            {
+                h += 1;
             }
             // The check rows > h stops a tooltip being given before the table has been calculated,
             // while rows is still 0.
@@ -88,8 +92,8 @@ namespace Galnelio.Wirtschaftlichkeit.Table
             {
                 for (int c = 0; c < Project.CreditCount; c++)
                 {
-                    // Credit c is taken to sit at row h + c. For example, with h = 10 the second
-                    // credit (c = 1) is matched at row 11.
+                    // Credit c is taken to sit at row h + c. For example, with h = 9 the second
+                    // credit (c = 1) is matched at row 10.
                     if (h + c == p_row)
                     {
                         return Project.GetCredit(c);
