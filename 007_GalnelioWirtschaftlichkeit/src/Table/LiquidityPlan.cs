@@ -55,9 +55,13 @@ namespace Galnelio.Wirtschaftlichkeit.Table
 
         override public Credit getToolTipCredit(int p_row)
         {
-            // Row p_row maps to credit index p_row - 6, so a row gets a credit only when it lies
-            // within 6 to 6 + CreditCount - 1.
-            int firstCreditRow = 6;
+            // Row p_row maps to credit index p_row - firstCreditRow, so a row gets a credit only
+            // when it lies within firstCreditRow to firstCreditRow + CreditCount - 1.
+            int firstCreditRow = 5;
+            if (Project.Eigenstromnutzung.Direktverbrauch == true || InitKlasse.Init.NichtgefuellteTabellenzeilenSichtbar())
+                firstCreditRow += 3;
+            if (DirektvermarktungEinblenden() || InitKlasse.Init.NichtgefuellteTabellenzeilenSichtbar())
+                firstCreditRow++;
             if (Project.CreditCount > 0 && rows > firstCreditRow)
             {
                 int i = 0;
