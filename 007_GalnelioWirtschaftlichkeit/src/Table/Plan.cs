@@ -130,7 +130,7 @@ namespace Galnelio.Wirtschaftlichkeit.Table
 
         /// <summary>
         /// Gets or sets the year display beginning.
-        /// Values are ignored without a project or if they aren't positive.
+        /// Values are ignored without a project, if they aren't positive or if they are bigger than the project's LastYear.
         /// If it's bigger than YearEnd then YearEnd is set to it.
         /// And recalculates the plan.
         /// </summary>
@@ -145,7 +145,7 @@ namespace Galnelio.Wirtschaftlichkeit.Table
                     return;
                 // Zero is rejected here and can only be restored through resetYearBegin. Negative
                 // values are rejected as well.
-                if (value <= 0)
+                if (value <= 0 || value > project.LastYear)
                     return;
                 yearBegin = value;
                 // End >= Begin, else we have an empty table with just a 0 year column
@@ -702,10 +702,10 @@ namespace Galnelio.Wirtschaftlichkeit.Table
             }
 
             name = Project.GetCreditName(credit);
-            // A non-empty credit name replaces the whole numbered label.
+            // A non-empty credit name replaces the number in the label.
             if (name != "")
             {
-                v[0].str = name + ")";
+                v[0].str = StringTable.GetString("PLAN_CREDIT_REPAYMENT") + " " + name + ")";
             }
 
             return v;
@@ -877,9 +877,9 @@ namespace Galnelio.Wirtschaftlichkeit.Table
             v[0].valueType = ValueType.String;
             // The label depends on HasAccountInterest, while the values do not.
             if (project.HasAccountInterest())
-                v[0].str = StringTable.GetString("PLAN_ACCOUNT_BALANCE_AFTER_INT_TAX_WIHOUT_EIGENSTROMNUTZUNG");
-            else
                 v[0].str = StringTable.GetString("PLAN_ACCOUNT_BALANCE_AFTER_INT_TAX");
+            else
+                v[0].str = StringTable.GetString("PLAN_ACCOUNT_BALANCE_AFTER_INT_TAX_WIHOUT_EIGENSTROMNUTZUNG");
 
             for (int c = 1; c < Columns; c++)
             {
