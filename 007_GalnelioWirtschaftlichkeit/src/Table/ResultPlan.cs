@@ -127,10 +127,10 @@ namespace Galnelio.Wirtschaftlichkeit.Table
         /// </summary>
         public override Galnelio.Wirtschaftlichkeit.Data.Credit getToolTipCredit(int p_row)
         {
-            // Row index of the first credit row when none of residual, repair reserve or
-            // deconstruction is shown. Each of these rows present moves the first credit row down
-            // by one.
-            int offset = 7;
+            // Row index of the first credit row when none of the optional rows is shown: year,
+            // period, income, income for tax, empty row and running costs come before it. Each
+            // optional row present moves the first credit row down by one.
+            int offset = 6;
             int kreditNrDarstellung = 0;
 
             if (Project.HasResidual())
@@ -148,6 +148,18 @@ namespace Galnelio.Wirtschaftlichkeit.Table
                 ++offset;
             }
 
+            if (Project.Eigenstromnutzung.Direktverbrauch ||
+                InitKlasse.Init.NichtgefuellteTabellenzeilenSichtbar())
+            {
+                offset = offset + 3;
+            }
+
+            if (DirektvermarktungEinblenden() ||
+                InitKlasse.Init.NichtgefuellteTabellenzeilenSichtbar())
+            {
+                ++offset;
+            }
+
             // If the table has no rows beyond that offset, there are no credit rows to match.
             if (m_Rows <= offset)
             {
@@ -155,7 +167,7 @@ namespace Galnelio.Wirtschaftlichkeit.Table
             }
             else
             {
-                // Credit i sits at row offset + i. With offset 7, row 8 gives credit 1 and row 6
+                // Credit i sits at row offset + i. With offset 6, row 7 gives credit 1 and row 5
                 // gives null.
                 for (int rows = 0 ; rows < Project.CreditCount; rows++)
                 {
