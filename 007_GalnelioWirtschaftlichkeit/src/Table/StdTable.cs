@@ -119,9 +119,10 @@ namespace Galnelio.Wirtschaftlichkeit.Table
 			//Hintergrund Ausmalen
 			RectangleF gradientRect = new RectangleF(rect.X + cellMargin - 1, rect.Y + cellMargin - 1,
 				rect.Width - cellMargin - 1, rect.Height - cellMargin - 1);
-			Brush brush = new System.Drawing.Drawing2D.LinearGradientBrush(gradientRect, colorHeading1, colorHeading2, 90);
-			DrawStdCell(graphics, str, brushHeading, brush, fontNormal, rect, format);
-			graphics.DrawRectangle(new Pen(colorHeading3, 1), new Rectangle((int)gradientRect.X + 1, (int)gradientRect.Y + 1, (int)gradientRect.Width, (int)gradientRect.Height));
+			using (Brush brush = new System.Drawing.Drawing2D.LinearGradientBrush(gradientRect, colorHeading1, colorHeading2, 90))
+				DrawStdCell(graphics, str, brushHeading, brush, fontNormal, rect, format);
+			using (Pen pen = new Pen(colorHeading3, 1))
+				graphics.DrawRectangle(pen, new Rectangle((int)gradientRect.X + 1, (int)gradientRect.Y + 1, (int)gradientRect.Width, (int)gradientRect.Height));
 		}
 
 		protected void DrawStdCell(Graphics graphics, string str, Brush brush, Brush backBrush, Font font, RectangleF rect, StringFormat format)
