@@ -133,9 +133,9 @@ namespace Galnelio.Wirtschaftlichkeit.Table
                 c = data.GetCellData(row, i);
                 DrawCell(graphics, row, i, c, rect);
                 rect.X = rect.Right;
-                // Unlike the fixed loop, this reloads the width of the column just drawn rather
-                // than the next one, so the next cell's width is checked as if it were column i.
-                rect.Width = this.GetColumnWidth(i);
+                // Like the fixed loop, this looks ahead to the width of column i+1, so the next
+                // cell's width is checked with its own column width.
+                rect.Width = this.GetColumnWidth(i + 1);
             }
 
         }
@@ -210,9 +210,9 @@ namespace Galnelio.Wirtschaftlichkeit.Table
                 }
                 PaintRow(graphics, row, rect, data);
                 rect.Y = rect.Bottom;
-                // This reloads the height of the row just drawn, not the next one, so the fit
-                // check uses that row's height.
-                rect.Height = this.GetRowHeight(row);
+                // This loads the height of the next row, so the fit check uses that row's own
+                // height.
+                rect.Height = this.GetRowHeight(row + 1);
             }
 
             row = Math.Max(data.FixRows, startRow);
@@ -222,7 +222,7 @@ namespace Galnelio.Wirtschaftlichkeit.Table
                 }
                 PaintRow(graphics, row, rect, data);
                 rect.Y = rect.Bottom;
-                rect.Height = this.GetRowHeight(row);
+                rect.Height = this.GetRowHeight(row + 1);
             }
 
             // Info is placed at the top of the first row that did not fit or at the end of the
@@ -288,7 +288,7 @@ namespace Galnelio.Wirtschaftlichkeit.Table
                 }
                 PaintRow(graphics, row, rect, data);
                 rect.Y = rect.Bottom;
-                rect.Height = this.GetRowHeight(row);
+                rect.Height = this.GetRowHeight(row + 1);
             }
 
             row = Math.Max(data.FixRows, startRow);
@@ -298,7 +298,7 @@ namespace Galnelio.Wirtschaftlichkeit.Table
                 }
                 PaintRow(graphics, row, rect, data);
                 rect.Y = rect.Bottom;
-                rect.Height = this.GetRowHeight(row);
+                rect.Height = this.GetRowHeight(row + 1);
             }
 
             // Identical to PaintTable(Rectangle) except for the info block variant.
