@@ -357,7 +357,7 @@ namespace Galnelio.Wirtschaftlichkeit.Table
 			stdTable.fontNormal = GuiSettings.FontPrintSmall;
 			stdTable.fontItalic = new Font(GuiSettings.FontPrintSmall, FontStyle.Italic);
 			stdTable.fontInfo = new Font(GuiSettings.FontPrintStd, FontStyle.Bold);
-			stdTable.fontSum = new Font(GuiSettings.FontSmall, FontStyle.Bold);
+			stdTable.fontSum = new Font(GuiSettings.FontPrintSmall, FontStyle.Bold);
 			stdTable.formatHeader = CreateStrFormat(StringAlignment.Center, StringAlignment.Center);
 			stdTable.formatCaption = CreateStrFormat(StringAlignment.Near, StringAlignment.Center);
 			stdTable.formatStd = CreateStrFormat(StringAlignment.Far, StringAlignment.Center);
