@@ -83,7 +83,9 @@ namespace Galnelio.Wirtschaftlichkeit.adapter
 
             // Subscribers receive the list instance itself, so they see every message added during
             // the read.
-            Eingelesen(m_Logging);
+            if (Eingelesen != null) {
+                Eingelesen(m_Logging);
+            }
         }
 
         /// <summary>
@@ -875,9 +877,13 @@ namespace Galnelio.Wirtschaftlichkeit.adapter
         /// <param name="p_ListeSchwellen">Die Liste die gefüllt werden muss.</param>
         private static void FillListeSchwellenFromXml(XmlReader p_XmlReader, List<ISchwelle> p_ListeSchwellen) {
             // This helper is shared by every threshold list and by MaximaleProzentsaetze. It must
-            // be called on the list's start tag and returns on its end tag.
+            // be called on the list's start tag and returns on its end tag, or on the element
+            // itself when it is empty.
             string MaximalerProzentsatzDerFoerderungNode = p_XmlReader.LocalName; //merken für Ende der erlaubten Wert
 
+            if (p_XmlReader.IsEmptyElement) {
+                return;
+            }
             p_XmlReader.ReadStartElement(MaximalerProzentsatzDerFoerderungNode);
 
             while (!(p_XmlReader.LocalName == MaximalerProzentsatzDerFoerderungNode && p_XmlReader.NodeType == XmlNodeType.EndElement)) {
