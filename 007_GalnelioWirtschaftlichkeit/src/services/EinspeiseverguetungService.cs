@@ -25,9 +25,16 @@ namespace Galnelio.Wirtschaftlichkeit.services
         /// </summary>
         public static EinspeiseverguetungService Instance
         {
-            // Lazy creation without a lock; two threads on first access may each create an
-            // instance, and only one is kept.
-            get { return s_Instance ?? (s_Instance = new EinspeiseverguetungService()); }
+            // Lazy creation without a lock; the first instance stored atomically is kept and
+            // returned to every caller.
+            get
+            {
+                if (s_Instance == null)
+                {
+                    System.Threading.Interlocked.CompareExchange(ref s_Instance, new EinspeiseverguetungService(), null);
+                }
+                return s_Instance;
+            }
         }
         #endregion
 
@@ -378,11 +385,12 @@ namespace Galnelio.Wirtschaftlichkeit.services
         // ReSharper disable once InconsistentNaming
         private void Laender_Eingelesen(List<string> p_Logging)
         {
-            // Reads the field twice; a concurrent remove between the check and the call can leave
-            // it null.
-            if (this._Eingelesen != null)
+            // Reads the field once into a local, so a concurrent remove cannot make it null
+            // between the check and the call.
+            Action<List<string>> handler = this._Eingelesen;
+            if (handler != null)
             {
-                this._Eingelesen(p_Logging);
+                handler(p_Logging);
             }
         }
 
