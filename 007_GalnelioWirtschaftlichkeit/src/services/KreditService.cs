@@ -434,10 +434,10 @@ namespace Galnelio.Wirtschaftlichkeit.services
                   else
                      ergebnis.TilgungsRaten[monatsindex] = 0;
 
-                  // Unlike the annuity branch, this uses <=, so the month exactly at the end of
-                  // the fixed-rate period still takes the original rate.
+                  // As in the annuity branch, the first month after the fixed-rate period already
+                  // takes the follow-up rate.
                   ergebnis.Zinszahlung[monatsindex] = ergebnis.Darlehensstand[monatsindex] *
-                                                      ((monatsindex <= monateBisZinsumstellung
+                                                      ((monatsindex < monateBisZinsumstellung
                                                           ? p_KreditZinssatzInProzent
                                                           : p_KreditZinssatzNachZinsbindungInProzent) / 100) / divisor;
 
