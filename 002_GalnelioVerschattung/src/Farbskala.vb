@@ -138,7 +138,9 @@ Public Class Farbskala
                     ' The loop counter is in pixels, and dividing by the unit width turns it back
                     ' into degrees from 0 to 90. At a width of 270 each degree is 3 pixels wide
                     ' and 91 strips are drawn.
-                    g.FillRectangle(New SolidBrush(getColor(dMaximum / dEinheitBreite, Me.MinimumSunHeight, Me.MaximumSunHeight)), New RectangleF(dPosX, 0, dEinheitBreite, Me.Height))
+                    Using brush As New SolidBrush(getColor(dMaximum / dEinheitBreite, Me.MinimumSunHeight, Me.MaximumSunHeight))
+                        g.FillRectangle(brush, New RectangleF(dPosX, 0, dEinheitBreite, Me.Height))
+                    End Using
 
                     dPosX += dEinheitBreite
                 Next
@@ -146,10 +148,18 @@ Public Class Farbskala
                 'Die verbleibende Breite mit der Farbe des Höchstwerts füllen
                 If dPosX < Me.Width Then
                     ' Covers any width the strips did not reach.
-                    g.FillRectangle(New SolidBrush(getColor(Me.MaximumSunHeight, Me.MinimumSunHeight, Me.MaximumSunHeight)), New RectangleF(dPosX, 0, Me.Width - dPosX, Me.Height))
+                    Using brush As New SolidBrush(getColor(Me.MaximumSunHeight, Me.MinimumSunHeight, Me.MaximumSunHeight))
+                        g.FillRectangle(brush, New RectangleF(dPosX, 0, Me.Width - dPosX, Me.Height))
+                    End Using
                 End If
 
+                g.Dispose()
+
+                Dim oldImage As Image = Me.BackgroundImage
                 Me.BackgroundImage = bitmap1
+                If oldImage IsNot Nothing AndAlso oldImage IsNot bitmap1 Then
+                    oldImage.Dispose()
+                End If
             End If
         End If
 
