@@ -89,10 +89,10 @@ Namespace Sonnenstandsalgorithmus
             secondNum = p_td.Second
 
             If p_timezone < -12.0 Then
-                p_timezone += 12.0
+                p_timezone += 24.0
             End If
-            If p_timezone > 12.0 Then
-                p_timezone -= 12.0
+            If p_timezone > 14.0 Then
+                p_timezone -= 24.0
             End If
 
             ' Refraction always assumes 25 °C and 1013 hPa, whatever the location.
@@ -155,7 +155,7 @@ Namespace Sonnenstandsalgorithmus
                 eclong += 360.0
             End If
 
-            ecobli = 23.439 + 0.0000004 * ectime
+            ecobli = 23.439 - 0.0000004 * ectime
 
             ' Deklination und Rektaszension
             declin = Galnelio.Helper.Math.grad(Math.Asin(Math.Sin(Galnelio.Helper.Math.rad(ecobli)) * Math.Sin(Galnelio.Helper.Math.rad(eclong))))
