@@ -12,7 +12,7 @@ Friend Class FormFaktor
     Public Overrides Function berechne() As Decimal
         If m_Dach.Neigung_Grad > 60 Then
             Return 0
-        ElseIf m_Dach.Neigung_Grad < 32 Then
+        ElseIf m_Dach.Neigung_Grad < 30 Then
             Return CDec(0.8)
         Else
             ' Linear falloff that reaches 0 at 60°; at 45° it gives 0.8·15/30 = 0.4.
