@@ -76,7 +76,7 @@ Friend Class FormFaktor
                     ' therefore gives c_Faktor + 0.2.
                     Return CDec(Convert.ToDouble(c_Faktor) + (0.2 * Convert.ToDouble(m_Dach.Neigung_Grad - c_UntereGrenze) / Convert.ToDouble(c_UntereGrenze)))
                 Case Else
-                    Return 1D * (c_ObereGrenze - m_Dach.Neigung_Grad) / c_MittlereGrenze
+                    Return Math.Max(0D, 1D * (c_ObereGrenze - m_Dach.Neigung_Grad) / c_MittlereGrenze)
             End Select
         End If
 
