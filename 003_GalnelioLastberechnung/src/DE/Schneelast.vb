@@ -123,7 +123,7 @@ Namespace DE
                 grund_Schneelast426_Zone_3_ek = New Decimal(0.31 + 2.91 * _
                      ((p_HNN_m + New Decimal(140)) / New Decimal(760)) ^ 2)
             End If
-            If p_HNN_m < New Decimal(286) Then
+            If p_HNN_m < New Decimal(256) Then
                 grund_Schneelast426_Zone_3_ek = New Decimal(1.1)
             End If
 
