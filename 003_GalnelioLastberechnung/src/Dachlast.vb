@@ -131,9 +131,10 @@ Public Class Dachlast
                 If m_e Is Nothing Then
                     ReDim m_e(1)
                 End If
-                m_e(0) = CDec(XmlConvert.ToDouble(p_reader.GetAttribute("")))
-                m_e(1) = CDec(XmlConvert.ToDouble(p_reader.GetAttribute("")))
+                m_e(0) = XmlConvert.ToDecimal(p_reader.GetAttribute(""))
+                m_e(1) = XmlConvert.ToDecimal(p_reader.GetAttribute(""))
             Catch ex As Exception
+                m_e = Nothing
             End Try
 
             m_WinddruckMassgebendRandbereich_kN_pro_m2 = XmlConvert.ToDouble(p_reader.GetAttribute(""))
