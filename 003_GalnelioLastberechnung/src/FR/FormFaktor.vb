@@ -38,12 +38,12 @@ Namespace FR
             ' Pitches below 30.01 degrees get the full factor 0.8.
             If m_Dach.Neigung_Grad < Galnelio.Lastberechnung.FormFaktor.c_MittlereGrenze + 0.01 Then
                 ergebnis = Galnelio.Lastberechnung.FormFaktor.c_Faktor
-            ElseIf m_Dach.Neigung_Grad < Galnelio.Lastberechnung.FormFaktor.c_ObereGrenze + 0.04 Then
+            ElseIf m_Dach.Neigung_Grad < Galnelio.Lastberechnung.FormFaktor.c_ObereGrenze Then
                 ' Linear falloff over 30 degrees. For example, a pitch of 45 gives 0.8 * (60 - 45)
                 ' / 30 = 0.4, and a pitch of 30 gives 0.8.
                 ergebnis = Galnelio.Lastberechnung.FormFaktor.c_Faktor * (Galnelio.Lastberechnung.FormFaktor.c_ObereGrenze - m_Dach.Neigung_Grad) / Galnelio.Lastberechnung.FormFaktor.c_MittlereGrenze
             End If
-            ' From a pitch of 60.04 degrees upward the result stays 0.
+            ' From a pitch of 60 degrees upward the result stays 0.
             Return ergebnis
         End Function
 
