@@ -64,7 +64,7 @@ Namespace FR
 
                 ' Each narrower altitude band overwrites the wider one set before it, so the order
                 ' of these Ifs must stay high to low. At 700 m: 0.3 + 0.15·2 = 0.6.
-                If (p_HNN_m < 2000) Then
+                If (p_HNN_m <= 2000) Then
                     k_Faktor = CDec(1.05 + 0.35 * Convert.ToDouble(p_HNN_m - 1000) / 100)
                 End If
 
@@ -89,8 +89,8 @@ Namespace FR
 
                 ' This steeper curve is used only for the last zone. At 700 m: 0.45 + 0.35·2 =
                 ' 1.15.
-                If (p_HNN_m < 2000) Then
-                    k_FaktorMax = CDec(2.22 + 0.7 * Convert.ToDouble(p_HNN_m - 1000) / 100)
+                If (p_HNN_m <= 2000) Then
+                    k_FaktorMax = CDec(2.2 + 0.7 * Convert.ToDouble(p_HNN_m - 1000) / 100)
                 End If
 
                 If (p_HNN_m < 1000) Then
