@@ -157,7 +157,9 @@ Partial Public MustInherit Class FormFaktor
 
             End If
         Catch ex As System.ArgumentNullException
+            Throw
         Catch ex As System.FormatException
+            Throw
         End Try
 
     End Sub
@@ -174,7 +176,7 @@ Partial Public MustInherit Class FormFaktor
         ' obere Grenze
         p_writer.WriteAttributeString(FormFaktor.c_XML_AttributName_obereGrenze, System.Xml.XmlConvert.ToString(FormFaktor.c_ObereGrenze))
 
-        p_writer.WriteAttributeString(FormFaktor.c_XML_AttributName_untereGrenze, System.Xml.XmlConvert.ToString(FormFaktor.c_MittlereGrenze))
+        p_writer.WriteAttributeString(FormFaktor.c_XML_AttributName_untereGrenze, System.Xml.XmlConvert.ToString(FormFaktor.c_UntereGrenze))
 
         If Not m_Dach Is Nothing Then
 
@@ -319,8 +321,8 @@ Partial Public MustInherit Class FormFaktor
         If Not p_ObjA Is Nothing And p_ObjB Is Nothing Then Return False
         If p_ObjA Is Nothing And Not p_ObjB Is Nothing Then Return False
 
-        ' Reached only with both objects set. p_ObjA.m_Dach must not be Nothing here.
-        If Not p_ObjA.m_Dach.Equals(p_ObjB.m_Dach) Then Return False
+        ' Reached only with both objects set. Either m_Dach may be Nothing here.
+        If Not Object.Equals(p_ObjA.m_Dach, p_ObjB.m_Dach) Then Return False
 
         Return True
 
@@ -343,9 +345,9 @@ Partial Public MustInherit Class FormFaktor
         ' Calls the parameterless constructor of the runtime type, so every subclass needs
         ' one.
         obj = CType(ArtDesObjektes.InvokeMember(Nothing, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), FormFaktor)
-        ' The Dach is cloned so the copy and the original never share it. m_Dach must not be
-        ' Nothing.
-        obj.m_Dach = CType(p_ObjA.m_Dach.Clone, Dach)
+        ' The Dach is cloned so the copy and the original never share it. A Nothing m_Dach
+        ' stays Nothing.
+        If Not p_ObjA.m_Dach Is Nothing Then obj.m_Dach = CType(p_ObjA.m_Dach.Clone, Dach)
 
         Return obj
     End Function
