@@ -50,7 +50,7 @@ Class Windlast
                     Case 50 To 300
                         velocityPressure = 2.1 * CDbl(p_Qref) * (CDbl(p_BezugsHoehe / 10) ^ 0.24)
                     Case Else
-                        velocityPressure = CDbl(100 * p_Qref) * (CDbl(p_BezugsHoehe / 10) ^ 0.24)
+                        velocityPressure = 2.1 * CDbl(p_Qref) * (CDbl(p_BezugsHoehe / 10) ^ 0.24)
                 End Select
 
             Case 3, 4
@@ -62,7 +62,7 @@ Class Windlast
                     Case 50 To 300
                         velocityPressure = 2.6 * CDbl(p_Qref) * (CDbl(p_BezugsHoehe / 10) ^ 0.19)
                     Case Else
-                        velocityPressure = CDbl(100 * p_Qref) * (CDbl(p_BezugsHoehe / 10) ^ 0.19)
+                        velocityPressure = 2.6 * CDbl(p_Qref) * (CDbl(p_BezugsHoehe / 10) ^ 0.19)
                 End Select
 
         End Select
