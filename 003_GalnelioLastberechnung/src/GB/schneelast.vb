@@ -114,21 +114,21 @@ Class Schneelast
       If p_HNN_m < 286 Then
          Select Case p_schneelastTyp
             Case 0
-               v_Schneelast1 = 0.2
+               v_Schneelast2 = 0.2
             Case 1
-               v_Schneelast1 = 0.3
+               v_Schneelast2 = 0.3
             Case 2
-               v_Schneelast1 = 0.4
+               v_Schneelast2 = 0.4
             Case 3
-               v_Schneelast1 = 0.5
+               v_Schneelast2 = 0.5
             Case 4
-               v_Schneelast1 = 0.6
+               v_Schneelast2 = 0.6
             Case 5
-               v_Schneelast1 = 0.7
+               v_Schneelast2 = 0.7
             Case 6
-               v_Schneelast1 = 0.8
+               v_Schneelast2 = 0.8
             Case 7
-               v_Schneelast1 = 0.9
+               v_Schneelast2 = 0.9
          End Select
       End If
 
@@ -140,21 +140,21 @@ Class Schneelast
       If p_HNN_m < 286 Then
          Select Case p_schneelastTyp
             Case 0
-               v_Schneelast1 = 0.2
+               v_Schneelast3 = 0.2
             Case 1
-               v_Schneelast1 = 0.3
+               v_Schneelast3 = 0.3
             Case 2
-               v_Schneelast1 = 0.4
+               v_Schneelast3 = 0.4
             Case 3
-               v_Schneelast1 = 0.5
+               v_Schneelast3 = 0.5
             Case 4
-               v_Schneelast1 = 0.6
+               v_Schneelast3 = 0.6
             Case 5
-               v_Schneelast1 = 0.7
+               v_Schneelast3 = 0.7
             Case 6
-               v_Schneelast1 = 0.8
+               v_Schneelast3 = 0.8
             Case 7
-               v_Schneelast1 = 0.9
+               v_Schneelast3 = 0.9
          End Select
       End If
 
