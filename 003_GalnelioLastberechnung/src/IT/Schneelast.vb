@@ -33,7 +33,7 @@ Namespace IT
                 sk02 = 1.15 + (2.6 * Convert.ToDouble(m_Standort.HNN_m - 200) / 1000)
                 sk033 = 0.75 + (2.2 * Convert.ToDouble(m_Standort.HNN_m - 200) / 1000)
             Else
-                sk05 = 3.23 + (8.5 * Convert.ToDouble(m_Standort.HNN_m - 750) / 1000)
+                sk05 = 3.25 + (8.5 * Convert.ToDouble(m_Standort.HNN_m - 750) / 1000)
                 sk02 = 2.58 + (8.5 * Convert.ToDouble(m_Standort.HNN_m - 750) / 1000)
                 sk033 = 1.96 + (8.5 * Convert.ToDouble(m_Standort.HNN_m - 750) / 1000)
             End If
