@@ -199,6 +199,8 @@ Public Class LastberechnungAllgemein
 		If p_objA.FormFaktor <> p_objB.FormFaktor Then Return False
 		If Global.Galnelio.Lastberechnung.SchneeLast.op_Inequality(p_objA.SchneeLast, p_objB.SchneeLast) Then Return False
 		If p_objA.Windlast <> p_objB.Windlast Then Return False
+		If p_objA.m_SchneelastWert_kN_pro_m2 <> p_objB.m_SchneelastWert_kN_pro_m2 Then Return False
+		If p_objA.m_WindlastWert_kN_pro_m2 <> p_objB.m_WindlastWert_kN_pro_m2 Then Return False
 		If p_objA.m_Norm <> p_objB.m_Norm Then Return False
 		If Not Object.Equals(p_objA.m_Dach, p_objB.m_Dach) Then Return False
 		If Not Object.Equals(p_objA.m_Standort, p_objB.m_Standort) Then Return False
@@ -224,9 +226,9 @@ Public Class LastberechnungAllgemein
 
 	Public Overrides Function ToString() As String
 		Dim output As String
-		output = "LastberechnungAllgemein:" & Environment.NewLine & "CultureInfo: " & m_CultureInfo.ToString & Environment.NewLine & "Norm: " & Norm & Environment.NewLine & "Schneelast: " & CStr(m_SchneelastWert_kN_pro_m2) & " kN/m^2" & Environment.NewLine & "Windlast: " & CStr(m_WindlastWert_kN_pro_m2) & " kN/m^2" & Environment.NewLine
+		output = "LastberechnungAllgemein:" & Environment.NewLine & "CultureInfo: " & Convert.ToString(m_CultureInfo) & Environment.NewLine & "Norm: " & Norm & Environment.NewLine & "Schneelast: " & CStr(m_SchneelastWert_kN_pro_m2) & " kN/m^2" & Environment.NewLine & "Windlast: " & CStr(m_WindlastWert_kN_pro_m2) & " kN/m^2" & Environment.NewLine
 		If m_Standort IsNot Nothing Then
-			output = output & "Standort: " & m_Standort.ToString & "FormFaktor: " & m_FormFaktor.ToString & Environment.NewLine & "Schneelast: " & m_SchneeLast.ToString & Environment.NewLine & "Windlast: " & m_Windlast.ToString & Environment.NewLine & " " & m_Dach.ToString
+			output = output & "Standort: " & m_Standort.ToString & "FormFaktor: " & Convert.ToString(m_FormFaktor) & Environment.NewLine & "Schneelast: " & Convert.ToString(m_SchneeLast) & Environment.NewLine & "Windlast: " & Convert.ToString(m_Windlast) & Environment.NewLine & " " & Convert.ToString(m_Dach)
 		End If
 		Return output
 	End Function
@@ -434,6 +436,10 @@ Public Class LastberechnungAllgemein
 				Return -1
 			ElseIf Me > objB Then
 				Return 1
+			Else
+				Dim result As Integer = m_SchneelastWert_kN_pro_m2.CompareTo(objB.m_SchneelastWert_kN_pro_m2)
+				If result = 0 Then result = m_WindlastWert_kN_pro_m2.CompareTo(objB.m_WindlastWert_kN_pro_m2)
+				Return result
 			End If
 		Else
 			Return 1
@@ -478,27 +484,33 @@ Public Class LastberechnungAllgemein
 			End If
 
 			strNameFormFaktor = p_reader.GetAttribute("FormFaktor")
-			myTypeFormFaktor = Type.GetType(strNameFormFaktor)
-			If myTypeFormFaktor Is Nothing Then
-				strNameFormFaktor = strNameFormFaktor.Replace(".", "")
+			If strNameFormFaktor IsNot Nothing Then
 				myTypeFormFaktor = Type.GetType(strNameFormFaktor)
-				If myTypeFormFaktor Is Nothing Then Throw New NotImplementedException(strNameFormFaktor)
+				If myTypeFormFaktor Is Nothing Then
+					strNameFormFaktor = strNameFormFaktor.Replace(".", "")
+					myTypeFormFaktor = Type.GetType(strNameFormFaktor)
+					If myTypeFormFaktor Is Nothing Then Throw New NotImplementedException(strNameFormFaktor)
+				End If
 			End If
 
 			strNameSchneeLast = p_reader.GetAttribute("Schneelast")
-			myTypeSchneeLast = Type.GetType(strNameSchneeLast)
-			If myTypeSchneeLast Is Nothing Then
-				strNameSchneeLast = strNameSchneeLast.Replace(".", "")
+			If strNameSchneeLast IsNot Nothing Then
 				myTypeSchneeLast = Type.GetType(strNameSchneeLast)
-				If myTypeSchneeLast Is Nothing Then Throw New NotImplementedException(strNameSchneeLast)
+				If myTypeSchneeLast Is Nothing Then
+					strNameSchneeLast = strNameSchneeLast.Replace(".", "")
+					myTypeSchneeLast = Type.GetType(strNameSchneeLast)
+					If myTypeSchneeLast Is Nothing Then Throw New NotImplementedException(strNameSchneeLast)
+				End If
 			End If
 
 			strNameWindlast = p_reader.GetAttribute("Windlast")
-			myTypeWindlast = Type.GetType(strNameWindlast)
-			If myTypeWindlast Is Nothing Then
-				strNameWindlast = strNameWindlast.Replace(".", "")
+			If strNameWindlast IsNot Nothing Then
 				myTypeWindlast = Type.GetType(strNameWindlast)
-				If myTypeWindlast Is Nothing Then Throw New NotImplementedException(strNameWindlast)
+				If myTypeWindlast Is Nothing Then
+					strNameWindlast = strNameWindlast.Replace(".", "")
+					myTypeWindlast = Type.GetType(strNameWindlast)
+					If myTypeWindlast Is Nothing Then Throw New NotImplementedException(strNameWindlast)
+				End If
 			End If
 
 			myCultureInfo = p_reader.GetAttribute("CultureInfo")
