@@ -11,10 +11,10 @@ Namespace PL
         End Sub
 
         Public Overrides Function berechne() As Decimal
-            ' Between 32° and 60° the factor falls linearly from 0.8 to 0; e.g. 45° gives 0.8 * 15
+            ' Between 30° and 60° the factor falls linearly from 0.8 to 0; e.g. 45° gives 0.8 * 15
             ' / 30 = 0.4.
-            If m_Dach.Neigung_Grad <= 60 Then ' 32° ≤  α  ≤ 60°: Formfaktor  = 0,8*(60°-  α )/ 30°,
-                If m_Dach.Neigung_Grad < 32 Then ' 0° ≤  α <32°: Formfaktor=0,8
+            If m_Dach.Neigung_Grad <= 60 Then ' 30° ≤  α  ≤ 60°: Formfaktor  = 0,8*(60°-  α )/ 30°,
+                If m_Dach.Neigung_Grad < 30 Then ' 0° ≤  α <30°: Formfaktor=0,8
                     Return 0.8
                 Else
                     Return 0.8 * CDbl(60 - m_Dach.Neigung_Grad) / 30
