@@ -13,8 +13,11 @@ Namespace PL
         Public Overrides Function berechne() As Decimal
             If m_Standort.GelaendeKategorie = -1 Then Return -1
 
-            ' Neither helper's -1 is checked here, so the caller gets a negative product.
-            berechne = berechneStaudruck(m_Standort.WindlastZone, m_Standort.GelaendeKategorie, m_Standort.HNN_m) * getCe(m_Dach, m_Standort)
+            ' A -1 from either helper is passed on to the caller as -1.
+            Dim staudruck As Decimal = berechneStaudruck(m_Standort.WindlastZone, m_Standort.GelaendeKategorie, m_Standort.HNN_m)
+            Dim ce As Decimal = getCe(m_Dach, m_Standort)
+            If staudruck = -1 OrElse ce = -1 Then Return -1
+            berechne = staudruck * ce
         End Function
 
         ''' <summary>
