@@ -75,9 +75,13 @@ Friend MustInherit Class SchneeLast
         ' whatever the namespace prefix.
         Dim strDummy As String
         Try
+            'Attribut "Formfaktor" lesen
+            If p_reader.GetAttribute("FormFaktorWert") IsNot Nothing Then
+                m_FormFaktorWert = Xml.XmlConvert.ToDecimal(p_reader.GetAttribute("FormFaktorWert"))
+            End If
             'Wenn das Element leer ist
             If p_reader.IsEmptyElement Then
-                ' An empty element has no end tag; reading it moves past it, and the fields keep
+                ' An empty element has no end tag; reading it moves past it, and the other fields keep
                 ' their defaults.
                 p_reader.ReadElementString()
                 Return
@@ -118,8 +122,10 @@ Friend MustInherit Class SchneeLast
             End If
         Catch ex As ArgumentNullException
             'Catch-Block für eventuell auftretende Exeptions
+            Throw
         Catch ex As FormatException
             'Catch-Block für eventuell auftretende Exeptions
+            Throw
         End Try
     End Sub
 
@@ -130,7 +136,7 @@ Friend MustInherit Class SchneeLast
     ''' <remarks>Achtung in diesem Code wird nicht die erschöpfende Überprüfung aller Felder der Klasse durchgeführt, so ist es möglich das inkonsistente Daten gespeichert/gelesen werden.</remarks>
     Public Sub WriteXml(ByVal p_writer As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml
         'Tag schreiben "Formfaktor"
-        p_writer.WriteAttributeString("FormFaktorWert", Xml.XmlConvert.ToString(berechne()))
+        p_writer.WriteAttributeString("FormFaktorWert", Xml.XmlConvert.ToString(m_FormFaktorWert))
 
         ' The attribute above must come before this child element, because an XmlWriter accepts
         ' attributes only while the start tag is still open. Without a site only the attribute is
@@ -345,8 +351,10 @@ Friend MustInherit Class SchneeLast
         'Object kopieren
         p_ObjB.m_FormFaktorWert = CType(p_ObjA, SchneeLast).m_FormFaktorWert
         'Kopie
-        p_ObjB.m_Standort = CType(CType(CType(p_ObjA, SchneeLast).m_Standort, Statik.Standort).Clone(), Statik.Standort)
-        ' The source must have a site, because its Clone is called in the step above.
+        If CType(p_ObjA, SchneeLast).m_Standort IsNot Nothing Then
+            p_ObjB.m_Standort = CType(CType(CType(p_ObjA, SchneeLast).m_Standort, Statik.Standort).Clone(), Statik.Standort)
+        End If
+        ' A site is copied only if the source has one.
         Return (p_ObjB)
     End Function
 #End Region
