@@ -99,9 +99,10 @@ Public Class AnschlussDosePVModul
         g = Graphics.FromImage(tmpImg)
         ' True clears the new bitmap to transparent, so only the box, lines and labels are
         ' visible.
-        Call drawAnschlussDosePVModul(g, True)
+        Call drawAnschlussDosePVModul(g, True, -Me.Location.X, -Me.Location.Y)
 
         Me.setImage(tmpImg)
+        g.Dispose()
         g = Nothing
     End Sub
 
@@ -253,6 +254,7 @@ Public Class AnschlussDosePVModul
             'Rand bei selected weiss
             LeiterPen = New Pen(Color.White, 1)
             r_Graphic.DrawRectangle(LeiterPen, tmpRectanglePunkt)
+            LeiterPen.Dispose()
 
             'Kleinen roten Punkt (bei selected) unten links zeichnen
             r_Graphic.FillEllipse(Brushes.Red, New Rectangle(New Point(-1, Me.Height - 5), New Size(5, 5)))
@@ -278,6 +280,10 @@ Public Class AnschlussDosePVModul
             r_Graphic.DrawString("1", tmpFont, BrushFuerText, Me.PosPlusPol.X + p_OffsetX - 6, CSng(CDec(Me.PosPlusPol.Y + p_OffsetY) + tmpLegendenSchriftGroesse))
             r_Graphic.DrawString("3", tmpFont, BrushFuerText, Me.PosMinusPol.X + p_OffsetX + 2, CSng(CDec(Me.PosMinusPol.Y + p_OffsetY) + tmpLegendenSchriftGroesse))
         End If
+
+        LeiterEckenPen.Dispose()
+        tmpFont.Dispose()
+        BrushFuerText.Dispose()
 
     End Sub
 
