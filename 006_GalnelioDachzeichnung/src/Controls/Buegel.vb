@@ -175,12 +175,11 @@ Namespace Controls
       Try
         ' Bitmap rejects a zero width or height, so a collapsed control still gets a 1×1 image.
         Dim nBit As New Bitmap(Math.Max(Me.Width, 1), Math.Max(Me.Height, 1))
-        Dim g As Graphics
+        Using g As Graphics = Graphics.FromImage(nBit)
 
-        g = Graphics.FromImage(nBit)
-
-        '--  Hindergrundfarbe mit Muster füllen
-        g.FillRectangle(Me.parentRoofElemente.parentRoof.getBrushBuegel(Me.ArtDeBuegels), New RectangleF(New Point(0, 0), Me.Size_cm))
+          '--  Hindergrundfarbe mit Muster füllen
+          g.FillRectangle(Me.parentRoofElemente.parentRoof.getBrushBuegel(Me.ArtDeBuegels), New RectangleF(New Point(0, 0), Me.Size_cm))
+        End Using
 
         Me.setImage(nBit)
 
