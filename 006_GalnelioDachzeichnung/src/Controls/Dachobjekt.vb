@@ -187,9 +187,13 @@ Namespace Controls
                     Case enumDisturbObjektType.GaubeKreis, enumDisturbObjektType.GaubeDreieck, enumDisturbObjektType.GaubeRechteck
                         ' Dormers are underlaid with the roof tile colour and other obstacles with
                         ' white, before the picture is drawn on top.
-                        gr.FillRegion(New SolidBrush(Me.parentRoofElemente.parentRoof.farbEinstellung.ZiegelModulebene), Me.Region)
+                        Using fuellBrush As New SolidBrush(Me.parentRoofElemente.parentRoof.farbEinstellung.ZiegelModulebene)
+                            gr.FillRegion(fuellBrush, Me.Region)
+                        End Using
                     Case Else
-                        gr.FillRegion(New SolidBrush(Color.FromArgb(255, 255, 255)), Me.Region)
+                        Using fuellBrush As New SolidBrush(Color.FromArgb(255, 255, 255))
+                            gr.FillRegion(fuellBrush, Me.Region)
+                        End Using
                 End Select
 
                 ' On flat roofs and facades the picture is turned to match the roof orientation
@@ -293,6 +297,7 @@ Namespace Controls
                         rectVerschoben = New Rectangle(rect.X - Me.Left, rect.Y - Me.Top, rect.Width, rect.Height)
                         br = New LinearGradientBrush(rectVerschoben, Color.Transparent, Color.Transparent, LinearGradientMode.Horizontal)
                         gr.FillRegion(br, Me.Region)
+                        br.Dispose()
 
                         punktOben = Me.ObjectPointsInCM(0)
                         For Each punkt As PointF In Me.m_Points
@@ -346,6 +351,8 @@ Namespace Controls
                 img.MakeTransparent(transparentFarbe)
             End If
 
+            gr.Dispose()
+
             'Bild erzeugen
             Me.setImage(img)
         End Sub
@@ -371,12 +378,10 @@ Namespace Controls
                         maxY = Me.m_Points(i).Y
                     Else
                         If maxY < Me.m_Points(i).Y Then
-                            minY = maxY
                             maxY = Me.m_Points(i).Y
-                        ElseIf minY = maxY Then
-                            If minY > Me.m_Points(i).Y Then
-                                minY = Me.m_Points(i).Y
-                            End If
+                        End If
+                        If minY > Me.m_Points(i).Y Then
+                            minY = Me.m_Points(i).Y
                         End If
 
                         If minX > Me.m_Points(i).X Then
@@ -600,8 +605,8 @@ Namespace Controls
             End Set
         End Property
         ''' <summary>
-        ''' Every point is compared only with the first one, since xPositionMin and yPositionMax are
-        ''' never updated. The result is the last point left of and below point 0, or point 0
+        ''' Every point is compared with the best candidate so far, which is updated on each match.
+        ''' The result is the last point left of and below all earlier candidates, or point 0
         ''' itself. With no points, the swallowed index error leaves the result at (0, 0).
         ''' </summary>
         Public ReadOnly Property PositionInCM() As System.Drawing.PointF
@@ -618,6 +623,8 @@ Namespace Controls
                         yPositionMin = 0
                     ElseIf (Me.ObjectPointsInCM(i).X <= xPositionMin) And (Me.ObjectPointsInCM(i).Y >= yPositionMax) Then
                         yPositionMin = i
+                        xPositionMin = Me.ObjectPointsInCM(i).X
+                        yPositionMax = Me.ObjectPointsInCM(i).Y
                     End If
                 Next
 
@@ -677,13 +684,16 @@ Namespace Controls
                     End If
                 Next
 
+                gPath.Dispose()
                 gPath = New GraphicsPath
                 gPath.AddPolygon(P_Points)
             End If
 
             newRand = New Region(gPath)
+            gPath.Dispose()
             Me.Region = newRand
 
+            If Me.m_OutOfRegion IsNot Nothing Then Me.m_OutOfRegion.Dispose()
             Me.m_OutOfRegion = New Region(New RectangleF(New Point(0, 0), Me.Size_cm))
             Me.m_OutOfRegion.Exclude(Me.Region)
 
@@ -693,6 +703,7 @@ Namespace Controls
             ' inner shapes are the same.
             Me.SetRandRegion(newRand)
             Me.UpdateRahmenRegion(newRand)
+            If Me.m_Rand_cm > 0 Then newRand.Dispose()
         End Sub
 
         ''' <summary>
@@ -745,7 +756,9 @@ Namespace Controls
             regionOben.Dispose()
             schnittHorizontal.Dispose()
             schnittVertikal.Dispose()
+            tregion.Dispose()
 
+            If Me.m_RahmenRegion IsNot Nothing Then Me.m_RahmenRegion.Dispose()
             Me.m_RahmenRegion = rahmen
         End Sub
 
@@ -765,12 +778,15 @@ Namespace Controls
                 P_Points = Me.GetRealPosition
                 gPath.AddPolygon(P_Points)
                 newRegion = New Region(gPath)
+                gPath.Dispose()
+                If Me.m_RandRegion IsNot Nothing Then Me.m_RandRegion.Dispose()
                 Me.m_RandRegion = New Region(p_Region.GetRegionData)
                 Me.m_RandRegion.Exclude(newRegion)
                 p_Region = New Region(newRegion.GetRegionData)
                 newRegion.Dispose()
                 newRegion = Nothing
             Else
+                If Me.m_RandRegion IsNot Nothing Then Me.m_RandRegion.Dispose()
                 Me.m_RandRegion = New Region()
                 Me.m_RandRegion.MakeEmpty()
             End If
@@ -849,7 +865,7 @@ Namespace Controls
             Try
                 Me.parentRoofElemente.cutSelection()
             Catch ex As Exception
-
+                System.Windows.Forms.MessageBox.Show(ex.Message)
             End Try
 
         End Sub
@@ -957,9 +973,12 @@ Namespace Controls
                     'Verschieben nur auslösen, wenn nicht bereits verschoben wird
                     If Not m_Shiftflag AndAlso (deltaX <> 0 Or deltaY <> 0) Then
                         m_Shiftflag = True
-                        Me.parentRoofElemente.SelectedStoerObjektShiftStart(deltaX, deltaY)
-                        Me.setToolTipText("")
-                        m_Shiftflag = False
+                        Try
+                            Me.parentRoofElemente.SelectedStoerObjektShiftStart(deltaX, deltaY)
+                            Me.setToolTipText("")
+                        Finally
+                            m_Shiftflag = False
+                        End Try
                     End If
 
                 Catch ex As Exception
@@ -982,7 +1001,7 @@ Namespace Controls
             Try
                 Me.parentRoofElemente.MoveCoordinateToRealPosition(Me.PositionInCM)
             Catch ex As Exception
-
+                System.Windows.Forms.MessageBox.Show(ex.Message)
             End Try
 
         End Sub
