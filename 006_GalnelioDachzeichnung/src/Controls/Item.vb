@@ -128,10 +128,9 @@ Public MustInherit Class Item
 
                 Else
 
-                    ' Without a Gestellsystem the item stays selected even when False was
-                    ' assigned. The image and the SelectionChanged event have already gone out
-                    ' with the assigned value.
-                    m_Selected = True
+                    ' Without a Gestellsystem the span check is skipped. The image and the
+                    ' SelectionChanged event have already gone out with the assigned value.
+                    m_Selected = value
 
                     setContextMenuBySelctionChanged()
 
@@ -248,10 +247,11 @@ Public MustInherit Class Item
     Private Sub ShowCoordinateItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
 
-            ' Exceptions are swallowed so that a menu click never escapes into the UI.
+            ' Exceptions are caught and shown so that a menu click never escapes into the UI.
             parentRoofElemente.StartMessen(Nothing, Nothing)
         Catch ex As Exception
             Dim myEx As Exception = ex
+            MessageBox.Show(myEx.Message)
         End Try
 
 
@@ -261,6 +261,7 @@ Public MustInherit Class Item
             parentRoofElemente.StopMessen(Nothing, Nothing)
         Catch ex As Exception
             Dim myEx As Exception = ex
+            MessageBox.Show(myEx.Message)
         End Try
 
     End Sub
@@ -271,6 +272,7 @@ Public MustInherit Class Item
             parentRoofElemente.MoveCoordinateTo(New Point(Location.X + m_MousePosition.X - 50, Location.Y + m_MousePosition.Y))
         Catch ex As Exception
             Dim myEx As Exception = ex
+            MessageBox.Show(myEx.Message)
         End Try
 
     End Sub
