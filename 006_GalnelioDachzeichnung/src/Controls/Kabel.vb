@@ -104,6 +104,7 @@ Partial Public Class Kabel
 
             setImage(bitMapPaint)
 
+            newGraphic.Dispose()
             newGraphic = Nothing
         End If
 
@@ -214,8 +215,6 @@ Partial Public Class Kabel
         For Each punkt In listeVerlaufKabel_mm
             Kabelkopieren.listeVerlaufKabel_mm.Add(punkt)
         Next
-
-        Kabelkopieren.listeVerlaufKabel_mm = Me.listeVerlaufKabel_mm
 
         Kabelkopieren.FormDesKabels = Me.FormDesKabels
 
@@ -418,6 +417,7 @@ Partial Public Class Kabel
 
 
                 Next
+                strichpen.Dispose()
             End If
 
         End If
