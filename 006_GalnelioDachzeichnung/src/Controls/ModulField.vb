@@ -361,6 +361,8 @@ Public Class ModulField
       .IstHakenVerstaerkt = IstHakenVerstaerkt
       .Stuetzenname = Stuetzenname
       .AnzahlDachhakenProM2Mitte = AnzahlDachhakenProM2Mitte
+      .AnzahlDachhakenProM2Rand = AnzahlDachhakenProM2Rand
+      .AnzahlDachhakenProM2Eck = AnzahlDachhakenProM2Eck
       .MaxAbstandZwischenHaken_m = MaxAbstandZwischenHaken_m
       .MitAufsitz = MitAufsitz
       .ModulAbstand_mm = ModulAbstand_mm
