@@ -153,7 +153,7 @@ Namespace Controls
             Dim aktuellesModul As PVModul = oberesModul
             ' Follows the UntereNachbarn(0) chain rather than m_Module. The result is the top
             ' edge, one value per gap, then the bottom edge, so n modules give n + 1 values.
-            While (aktuellesModul.hatUnterenNachbar)
+            While (aktuellesModul.hatUnterenNachbar AndAlso m_Module.Contains(aktuellesModul.UntereNachbarn(0)))
                 ' Midpoint of the gap between this module's bottom edge and the top of its first
                 ' lower neighbour. Example: Y 0, height 1700, neighbour at 1720 gives (0 + 1700 +
                 ' 1720) / 2 = 1710.
