@@ -98,6 +98,7 @@ Namespace Controls
                         ' The mounting overlay is drawn only in the mounting-system mode, inset by
                         ' the frame pen width plus 2 pixels.
                         grafic1_prepare.DrawImage(parentRoofElemente.parentRoof.X_Obj, New Rectangle(New Point(1, 1), New Size(CInt(Me.Width - myPen.Width - 2), CInt(Me.Height - myPen.Width - 2))))
+                        grafic1_prepare.Dispose()
 
                     End If
                 End If
@@ -120,6 +121,9 @@ Namespace Controls
                     If Me.gFKategorie = enumGFKategorie.Undefiniert Then grafic1.DrawImage(My.Resources.Compass, New Rectangle(New Point(-1, Me.Height - 5), New Size(5, 5)))
                 End If
 
+
+                grafic1.Dispose()
+                myPen.Dispose()
 
                 Me.repaint = True
 
