@@ -152,10 +152,10 @@ Namespace Controls
                                         menuItem.Enabled = False
                                     End If
                                     If menuItem.Text = My.Resources.resMenuItemOrientationLeftDown Then
-                                        ' When the item is not selected, the Calculate entry is
-                                        ' never touched here. It keeps whatever state the last
-                                        ' selected call gave it.
                                         menuItem.Enabled = True
+                                    End If
+                                    If menuItem.Text = My.Resources.resMenuItemOrientationCalculate Then
+                                        menuItem.Enabled = False
                                     End If
                                     If menuItem.Text = My.Resources.resMenuItemTemplate Then
                                         menuItem.Enabled = False
