@@ -23,19 +23,23 @@ Namespace Controls
                     ' With the grid active and snapping on, these deltas are replaced further down
                     ' by the distance to the grid slot.
                     If parentRoofElemente.ModulRasterAktiv Then
-                        If Not parentRoofElemente.SnapToModulRaster Then
+                        If Not parentRoofElemente.SnapToModulRaster OrElse pvmPositionForRaster.IsEmpty Then
                             deltaX = Me.Location.X + e.X - oldMouselocation.X
                             deltaY = Me.Location.Y + e.Y - oldMouselocation.Y
                         End If
                     ElseIf parentRoofElemente.SnapToModulRaster Then
                         'snaps mouseposition to modulraster
-                        If oldMouselocationInRaster.X > Me.Location.X Then
+                        If pvmPositionForRaster.IsEmpty Then
+                            deltaX = 0
+                        ElseIf oldMouselocationInRaster.X > Me.Location.X Then
                             deltaX = pvmPositionForRaster.X - Me.Location.X
                         ElseIf oldMouselocationInRaster.X < Me.Location.X Then
                             deltaX = pvmPositionForRaster.X - Me.Location.X
                         End If
 
-                        If oldMouselocationInRaster.Y > Me.Location.Y Then
+                        If pvmPositionForRaster.IsEmpty Then
+                            deltaY = 0
+                        ElseIf oldMouselocationInRaster.Y > Me.Location.Y Then
                             deltaY = pvmPositionForRaster.Y - Me.Location.Y
                         ElseIf oldMouselocationInRaster.Y < Me.Location.Y Then
                             deltaY = pvmPositionForRaster.Y - Me.Location.Y
@@ -45,7 +49,7 @@ Namespace Controls
                         deltaY = Me.Location.Y + e.Y - oldMouselocation.Y
                     End If
 
-                    If parentRoofElemente.ModulRasterAktiv AndAlso parentRoofElemente.SnapToModulRaster Then
+                    If parentRoofElemente.ModulRasterAktiv AndAlso parentRoofElemente.SnapToModulRaster AndAlso Not pvmPositionForRaster.IsEmpty Then
                         'Modul auf die Rasterposition setzen
                         parentRoofElemente.hasLastMouseActionOnlyMoved = False
                         ' Both the pixel and the mm location are set together so they describe the
