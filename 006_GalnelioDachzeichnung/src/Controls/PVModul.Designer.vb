@@ -23,7 +23,7 @@ Partial Public Class PVModul
         For Each punkt As PointF In punkteListe
             korrigierteModulflaeche.Add(New PointF(CSng(Math.Round(punkt.X * Me.parentRoofElemente.ScaleFactor / 10)), CSng(Math.Round(punkt.Y * Me.parentRoofElemente.ScaleFactor / 10))))
         Next
-        modulPfad.AddPolygon(punkteListe.ToArray)
+        modulPfad.AddPolygon(korrigierteModulflaeche.ToArray)
         GetGraphicsPathSkaliert = modulPfad
     End Function
 #Region "Kontextmenü"
