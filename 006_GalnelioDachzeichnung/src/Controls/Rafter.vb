@@ -141,7 +141,7 @@ Public Class Rafter
       Try
          ' In string-wiring view the image is redrawn without the checks below, so Visible keeps
          ' its current value.
-         If parentRoofElemente.istDachzeichnungStrangverschaltung Then
+         If parentRoofElemente IsNot Nothing AndAlso parentRoofElemente.istDachzeichnungStrangverschaltung Then
             Me.RedrawImage()
             Exit Sub
          End If
@@ -198,10 +198,13 @@ notvisible:
             Region = New Region(Rectangle)
             randRegion = parentRoofElemente.GetRandRegion(Region, 1, 1, 1, 1)
             grafik.FillRegion(Brushes.LightGreen, randRegion)
+            randRegion.Dispose()
+            Region.Dispose()
          End If
 
          Me.setImage(myImage)
          myImage = Nothing
+         grafik.Dispose()
          grafik = Nothing
       Catch ex As Exception
       End Try
