@@ -111,13 +111,13 @@ Namespace Controls
         ''' </summary>
         Public Overrides Sub scaleObject(ByVal factorX As Single, ByVal factorY As Single, ByVal offsetX As Single, ByVal offsetY As Single)
             If Not (parentRoofElemente Is Nothing) Then
-                ' With a rafter, only Y comes from positionInCM and X is set to 0. With only a
-                ' roof beam, only X is computed and Y is set to 0.
+                ' With a rafter, X comes from the rafter and Y from positionInCM. With only a
+                ' roof beam, X comes from positionInCM and Y from the roof beam.
                 If (rafterId >= 0) Then
-                    Location = New Point(0, CInt(positionInCM.Y * factorY - PointSize * factorY / 2 + offsetY))
+                    Location = New Point(CInt(Left_cm * factorX + offsetX), CInt(positionInCM.Y * factorY - PointSize * factorY / 2 + offsetY))
                 Else
                     If (roofbeamId >= 0) Then
-                        Location = New Point(CInt(positionInCM.X * factorX - PointSize * factorX / 2 + offsetX), 0)
+                        Location = New Point(CInt(positionInCM.X * factorX - PointSize * factorX / 2 + offsetX), CInt(Top_cm * factorY + offsetY))
                     Else
                         Location = New Point(CInt(positionInCM.X * factorX - PointSize * factorX / 2 + offsetX), CInt(positionInCM.Y * factorY - PointSize * factorY / 2 + offsetY))
                     End If
@@ -186,6 +186,9 @@ Namespace Controls
                         End If
                         Me.setImage(v_image)
                         v_image = Nothing
+                        r.Dispose()
+                        gr.Dispose()
+                        v_Graphic.Dispose()
                         v_Graphic = Nothing
                     End If
                 End If
