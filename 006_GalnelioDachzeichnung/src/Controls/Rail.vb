@@ -289,6 +289,7 @@ Namespace Controls
                 g = Graphics.FromImage(bmp)
                 g.FillRectangle(Me.parentRoofElemente.parentRoof.getBrushRail(Me.Selected, Me.ArtDerSchiene), _
                     New RectangleF(New Point(0, 0), Me.Size_cm))
+                g.Dispose()
 
                 Me.setImage(bmp)
             Catch ex As Exception
@@ -549,20 +550,26 @@ Namespace Controls
         ''' The comparison is strict, so a square rail is neither horizontal nor vertical.
         ''' </summary>
         Public Function istHorizontal() As Boolean
-            Dim recRoof As RectangleF = Me.GetGraphicsPath_mm.GetBounds
+            Dim recRoof As RectangleF
+            Using path As Drawing2D.GraphicsPath = Me.GetGraphicsPath_mm
+                recRoof = path.GetBounds
+            End Using
 
 
-            If (recRoof.Width > Me.GetGraphicsPath_mm.GetBounds.Height) Then
+            If (recRoof.Width > recRoof.Height) Then
                 Return True
             End If
 
             Return False
         End Function
         Public Function IstVertikal() As Boolean
-            Dim recRoof As RectangleF = Me.GetGraphicsPath_mm.GetBounds
+            Dim recRoof As RectangleF
+            Using path As Drawing2D.GraphicsPath = Me.GetGraphicsPath_mm
+                recRoof = path.GetBounds
+            End Using
 
 
-            If (recRoof.Height > Me.GetGraphicsPath_mm.GetBounds.Width) Then
+            If (recRoof.Height > recRoof.Width) Then
                 Return True
             End If
 
