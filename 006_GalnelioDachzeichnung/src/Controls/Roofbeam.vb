@@ -203,17 +203,25 @@ Namespace Controls
                 If Me.Selected Then
                     Dim region1 As Region
                     Dim region As Region = New Region(New RectangleF(New Point(0, 0), Me.Size_cm))
-                    ' The region returned for the margins 1, 1, 1, 1 is painted light green only
-                    ' while the purlin is selected.
-                    region1 = Me.ParentRoofElemente.GetRandRegion(region, 1, 1, 1, 1)
-                    grafik.FillRegion(Brushes.LightGreen, region1)
+                    Try
+                        ' The region returned for the margins 1, 1, 1, 1 is painted light green only
+                        ' while the purlin is selected.
+                        region1 = Me.ParentRoofElemente.GetRandRegion(region, 1, 1, 1, 1)
+                        grafik.FillRegion(Brushes.LightGreen, region1)
+                    Finally
+                        If region1 IsNot Nothing Then region1.Dispose()
+                        region.Dispose()
+                    End Try
                 End If
                 MyBase.setImage(grafic)
                 grafic = Nothing
+                grafik.Dispose()
                 grafik = Nothing
 
             Catch ex As Exception
 
+            Finally
+                If grafik IsNot Nothing Then grafik.Dispose()
             End Try
 
         End Sub
