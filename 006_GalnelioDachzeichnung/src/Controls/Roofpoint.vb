@@ -77,6 +77,9 @@ Public Class Roofpoint
             End If
             Me.setImage(bmp)
             bmp = Nothing
+            myRegion.Dispose()
+            myPath.Dispose()
+            g.Dispose()
             g = Nothing
         Catch ex As Exception
 
