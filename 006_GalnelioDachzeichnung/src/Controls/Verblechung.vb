@@ -200,6 +200,9 @@ Namespace Controls
 
                 g.DrawRectangle(myPen, rect.X, rect.Y, rect.Width, rect.Height)
 
+                myPen.Dispose()
+                g.Dispose()
+
                 Me.setImage(B)
 
 
