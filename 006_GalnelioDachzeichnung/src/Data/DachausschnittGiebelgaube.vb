@@ -215,9 +215,9 @@ Partial Public Class DachausschnittGiebelgaube
     Public Function calcHoehe_m() As Decimal
 
         ' Height of the side wall from slant and half width: Sqrt(b² − (a/2)²), e.g. a = 3, b =
-        ' 2.5 gives Sqrt(6.25 − 2.25) = 2. If b is shorter than a/2, Sqrt yields NaN, and
-        ' converting NaN to Decimal throws an OverflowException.
-        Return Sqrt(((System.Math.Pow(Me.m_b_Schraege_m, 2)) - (System.Math.Pow((Me.m_a_Breite_m / 2), 2))))
+        ' 2.5 gives Sqrt(6.25 − 2.25) = 2. If b is shorter than a/2, the difference is taken
+        ' as zero, so the height is 0.
+        Return Sqrt(System.Math.Max(0.0, ((System.Math.Pow(Me.m_b_Schraege_m, 2)) - (System.Math.Pow((Me.m_a_Breite_m / 2), 2)))))
 
     End Function
     Public Shared Function calcSchraegeD_m(ByVal p_a_Breite_m As Decimal, ByVal p_GaubenDachneigungAlpha_grad As Decimal) As Decimal
