@@ -44,13 +44,13 @@ Namespace Data
                         ' A True result means the element was consumed. Unknown elements fall
                         ' through and are skipped whole.
                         If Me.ReadXmlSelect(reader) Then Continue While
-                        reader.ReadElementString()
+                        reader.Skip()
                     End While
 
                     reader.ReadEndElement()
                 End If
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
 
