@@ -74,9 +74,11 @@ Namespace Data
         Protected Overridable Function getTempListePunkte3DOhneZ_m(ByVal p_DachEckpunkte As List(Of RoofPoint)) As List(Of Point3D)
             Dim tempListePunkte3D As List(Of Point3D) = New List(Of Point3D)
 
-            For Each tempPunkt As PointF In getEckpunkteVonLinksUnten_m.PathPoints
-                tempListePunkte3D.Add(New Point3D(CDec(tempPunkt.X), CDec(tempPunkt.Y), 0))
-            Next
+            Using eckpunktePath As GraphicsPath = getEckpunkteVonLinksUnten_m()
+                For Each tempPunkt As PointF In eckpunktePath.PathPoints
+                    tempListePunkte3D.Add(New Point3D(CDec(tempPunkt.X), CDec(tempPunkt.Y), 0))
+                Next
+            End Using
 
             Return tempListePunkte3D
         End Function
