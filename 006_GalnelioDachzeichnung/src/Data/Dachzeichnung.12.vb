@@ -44,7 +44,7 @@ Partial Public Class Dachzeichnung
                 Return New Dachfenster(p_ID, p_Name, p_Bild, m_sindUeberstaende, p_pos_x_cm / 100, p_pos_y_cm / 100, p_objektBreite_a_m, p_objektTiefe_b_m, p_objektHoehe_H_m)
 
             Case enumDisturbObjektType.GaubeDreieck
-                Return New Dreiecksgaube(p_ID, p_Name, p_Bild, m_sindUeberstaende, p_pos_x_cm / 100, p_pos_y_cm / 100, CDec(Math.PI * CType(Me.ModulNeigung_Grad, Double) / 180), p_objektBreite_a_m, p_objektTiefe_b_m)
+                Return New Dreiecksgaube(p_ID, p_Name, p_Bild, m_sindUeberstaende, p_pos_x_cm / 100, p_pos_y_cm / 100, CDec(Math.PI * CType(p_GaubeDachneigung_grad, Double) / 180), p_objektBreite_a_m, p_objektTiefe_b_m)
 
             Case enumDisturbObjektType.GaubeRechteck
                 Return New Schleppgaube(p_ID, p_Name, p_Bild, m_sindUeberstaende, p_pos_x_cm / 100, p_pos_y_cm / 100, p_objektBreite_a_m, p_objektTiefe_b_m, p_objektHoehe_H_m)
