@@ -117,7 +117,7 @@ Namespace Data
 
         ' Boxes are grouped per module position, so each group holds all connector boxes that
         ' belong to one module.
-        Key = String.Concat(anlgPVM.X, anlgPVM.Y)
+        Key = String.Concat(anlgPVM.X, ";", anlgPVM.Y)
         If hashAnleg.ContainsKey(Key) = True Then
           anzlg = CType(hashAnleg.Item(Key), List(Of AnschlussDosePVModul))
           anzlg.Add(ANlg)
