@@ -115,7 +115,7 @@ Partial Public Class Dachzeichnung : Implements IXmlSerializable
 
 			'vertikaler Abstand nach unten
 			If neuUp IsNot Nothing Then AbstBots = bsPP.Y - (neuUp.getLinkeUntereEckeBezogenAufUntenLinks_m.Y + reihenAbstand)
-			If neuUp IsNot Nothing Then AbstBots = neuUp.getLinkeUntereEckeBezogenAufUntenLinks_m.Y - (bsPP.Y - reihenAbstand)
+			If neuUp IsNot Nothing Then AbstBots = bsPP.Y - reihenAbstand - neuUp.getLinkeUntereEckeBezogenAufUntenLinks_m.Y
 
 			If newRytCp IsNot Nothing Then AbstGg = newRytCp.getLinkeUntereEckeBezogenAufUntenLinks_m.X - (bsPP.X + reihenAbstandv)
 			If newA IsNot Nothing Then AbstOb = newA.getLinkeUntereEckeBezogenAufUntenLinks_m.Y - (bsPP.Y + reihenAbstand)
@@ -609,7 +609,7 @@ Partial Public Class Dachzeichnung : Implements IXmlSerializable
 		Dim hM As PVModul = Nothing
 		For Each modul As PVModul In p_ModuleGleicherAusrichtung
 			If modul.getLinkeUntereEckeBezogenAufUntenLinks_m.Y <= leftY Then
-				If modul.getLinkeUntereEckeBezogenAufUntenLinks_m.X <= leftX Then
+				If modul.getLinkeUntereEckeBezogenAufUntenLinks_m.Y < leftY OrElse modul.getLinkeUntereEckeBezogenAufUntenLinks_m.X <= leftX Then
 					leftY = modul.getLinkeUntereEckeBezogenAufUntenLinks_m.Y
 					leftX = modul.getLinkeUntereEckeBezogenAufUntenLinks_m.X
 					hM = modul
@@ -673,7 +673,7 @@ Partial Public Class Dachzeichnung : Implements IXmlSerializable
 
 		For Each m As PVModul In p_Module
 			If m.getLinkeUntereEckeBezogenAufUntenLinks_m.Y <= maxY Then
-				If m.getLinkeUntereEckeBezogenAufUntenLinks_m.X >= maxX Then
+				If m.getLinkeUntereEckeBezogenAufUntenLinks_m.Y < maxY OrElse m.getLinkeUntereEckeBezogenAufUntenLinks_m.X >= maxX Then
 					If Not m.IstStrangverschaltet Then
 						maxY = m.getLinkeUntereEckeBezogenAufUntenLinks_m.Y
 						maxX = m.getLinkeUntereEckeBezogenAufUntenLinks_m.X
