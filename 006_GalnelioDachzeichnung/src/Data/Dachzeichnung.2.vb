@@ -135,9 +135,11 @@ Namespace Data
                     m_Dachart = New Galnelio.Typ.Dachart
                     m_Dachart.ReadXml(p_reader)
                 Case "Gestellsystem"
-                    ' Type.GetType returns Nothing for a name it cannot resolve. Such an element
-                    ' is skipped whole, and any previous m_Gestellsystem is kept.
-                    l_typeHakenSystem = System.Type.GetType(p_reader.GetAttribute("Type"))
+                    ' Type.GetType returns Nothing for a name it cannot resolve. Such an element,
+                    ' like one without a name, is skipped whole, and any previous m_Gestellsystem
+                    ' is kept.
+                    l_typeHakenSystem = Nothing
+                    If Not String.IsNullOrEmpty(p_reader.GetAttribute("Type")) Then l_typeHakenSystem = System.Type.GetType(p_reader.GetAttribute("Type"))
                     If l_typeHakenSystem Is Nothing Then
                         p_reader.Skip()
                     Else
@@ -260,7 +262,7 @@ Namespace Data
                     l_typeNextPvModule = System.Type.GetType(l_PvModulTypeName)
                     ' An unresolved module type leaves m_PVModul unchanged.
                     If l_typeNextPvModule Is Nothing Then
-                        p_reader.Read()
+                        p_reader.Skip()
                     Else
                         m_PVModul = ErzeugeInstanz(Of IPVModul)(l_typeNextPvModule)
                         m_PVModul.ReadXml(p_reader)
@@ -323,13 +325,20 @@ Namespace Data
                                         ' from the previous entry.
                                         l_newSolarGenerator = Nothing
                                         l_GeneratorTypeName = p_reader.GetAttribute("Type")
-                                        l_typeNextGeneratorEinheit = System.Type.GetType(l_GeneratorTypeName)
-                                        ' The created unit must implement IGeneratoreinheit,
-                                        ' otherwise ErzeugeInstanz throws before anything is
-                                        ' added.
-                                        l_newSolarGenerator = ErzeugeInstanz(Of IGeneratoreinheit)(l_typeNextGeneratorEinheit)
-                                        l_newSolarGenerator.ReadXml(p_reader)
-                                        m_ListePvGeneratorEinheiten.Add(l_newSolarGenerator)
+                                        l_typeNextGeneratorEinheit = Nothing
+                                        If Not String.IsNullOrEmpty(l_GeneratorTypeName) Then
+                                            l_typeNextGeneratorEinheit = System.Type.GetType(l_GeneratorTypeName)
+                                        End If
+                                        If l_typeNextGeneratorEinheit Is Nothing Then
+                                            p_reader.Skip()
+                                        Else
+                                            ' The created unit must implement IGeneratoreinheit,
+                                            ' otherwise ErzeugeInstanz throws before anything is
+                                            ' added.
+                                            l_newSolarGenerator = ErzeugeInstanz(Of IGeneratoreinheit)(l_typeNextGeneratorEinheit)
+                                            l_newSolarGenerator.ReadXml(p_reader)
+                                            m_ListePvGeneratorEinheiten.Add(l_newSolarGenerator)
+                                        End If
                                     Case Else
                                         ' Unlike the other lists, an unknown entry here is dropped
                                         ' with Skip. Skip also accepts unknown entries that have
