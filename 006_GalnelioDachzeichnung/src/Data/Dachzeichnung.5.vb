@@ -478,13 +478,13 @@ Partial Public Class Dachzeichnung
 
     Public ReadOnly Property dachAbmessungen_mm As SizeF
         Get
-            Dim l_path As GraphicsPath
-            l_path = New GraphicsPath
-            ' The size is that of the axis-aligned bounding box of the polygon, not its edge
-            ' lengths. For corners (0,0), (6000,0), (3000,4000) the result is 6000 x 4000. The
-            ' points come from getDachPunkteFuerDachabmessungen_mm, not from ListeDachEckpunkte.
-            l_path.AddPolygon(Me.getDachPunkteFuerDachabmessungen_mm.ToArray)
-            Return New SizeF(l_path.GetBounds.Width, l_path.GetBounds.Height)
+            Using l_path As New GraphicsPath
+                ' The size is that of the axis-aligned bounding box of the polygon, not its edge
+                ' lengths. For corners (0,0), (6000,0), (3000,4000) the result is 6000 x 4000. The
+                ' points come from getDachPunkteFuerDachabmessungen_mm, not from ListeDachEckpunkte.
+                l_path.AddPolygon(Me.getDachPunkteFuerDachabmessungen_mm.ToArray)
+                Return New SizeF(l_path.GetBounds.Width, l_path.GetBounds.Height)
+            End Using
         End Get
     End Property
 
