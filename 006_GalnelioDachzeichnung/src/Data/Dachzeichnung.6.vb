@@ -117,10 +117,12 @@ Namespace Data
             If objA.m_DachKonstruktion <> objB.m_DachKonstruktion Then Return False
             If objA.m_AttikaHoehe_m <> objB.m_AttikaHoehe_m Then Return False
             ' If both images are Nothing, this check passes. Otherwise A's image decides through
-            ' its own Equals.
+            ' its own Equals, and an image on B alone makes them unequal.
             If Not (objA.ModulBild Is Nothing AndAlso objB.ModulBild Is Nothing) Then
                 If objA.ModulBild IsNot Nothing Then
                     If Not objA.ModulBild.Equals(objB.ModulBild) Then Return False
+                Else
+                    Return False
                 End If
             End If
             If objA.m_AbstandErsteDachkonstruktion_cm <> objB.m_AbstandErsteDachkonstruktion_cm Then Return False
@@ -198,7 +200,9 @@ Namespace Data
             ' The bounds are axis-aligned. For example, points (0,0), (5000,0), (5000,3000) and
             ' (0,3000) give 5000 x 3000 mm. A slanted outline gives its enclosing box, not its
             ' edge lengths.
-            Return New SizeF(path.GetBounds.Width, path.GetBounds.Height)
+            Dim abmessungen As New SizeF(path.GetBounds.Width, path.GetBounds.Height)
+            path.Dispose()
+            Return abmessungen
         End Function
 
 #End Region
