@@ -138,7 +138,9 @@ Namespace Data
                 farbeLinie = fe.getFarbeFassadeLinie
             End If
 
-            g.FillPath(New SolidBrush(c), path)
+            Using brDach As New SolidBrush(c)
+                g.FillPath(brDach, path)
+            End Using
             farbeDachkonstruktion = fe.getFarbeDachkonstruktion
 
             For Each dk As Dachkonstruktion In Me.ListeDachkonstruktion
@@ -157,7 +159,11 @@ Namespace Data
                 ' Clips the structure to the roof outline, so any structure outside the roof is
                 ' not drawn.
                 rgn.Intersect(path)
-                g.FillRegion(New SolidBrush(farbeDachkonstruktion), rgn)
+                Using brDk As New SolidBrush(farbeDachkonstruktion)
+                    g.FillRegion(brDk, rgn)
+                End Using
+                rgn.Dispose()
+                path_dk.Dispose()
             Next
 
             For Each pv As PVModul In ListePVModule
@@ -167,12 +173,16 @@ Namespace Data
                     list.Add(New PointF((punkt.X * 100 + offsetY) * pro_px_mm, p_height - (punkt.Y * 100 + offsetX) * pro_px_mm))
                 Next
                 path_Modul.AddPolygon(list.ToArray)
-                g.FillPath(New SolidBrush(fe.getFarbePV), path_Modul)
+                Using brPV As New SolidBrush(fe.getFarbePV)
+                    g.FillPath(brPV, path_Modul)
+                End Using
                 Dim Einstellungen_Dachumriss = New Pen(fe.getFarbePVLinie)
                 ' Pen widths scale with pro_px_mm, so lines thicken as the zoom grows.
                 Einstellungen_Dachumriss.Width = 1 * pro_px_mm
                 Einstellungen_Dachumriss.DashStyle = DashStyle.Solid
                 g.DrawPath(Einstellungen_Dachumriss, path_Modul)
+                Einstellungen_Dachumriss.Dispose()
+                path_Modul.Dispose()
             Next
 
             For Each dk As Dachobjekt In Me.ListeDachobjekte
@@ -182,11 +192,15 @@ Namespace Data
                     list.Add(New PointF((punkt.X * 100 + offsetY) * pro_px_mm, p_height - (punkt.Y * 100 + offsetX) * pro_px_mm))
                 Next
                 path_dk.AddPolygon(list.ToArray)
-                g.FillPath(New SolidBrush(fe.getFarbeDachobjekt), path_dk)
+                Using brObj As New SolidBrush(fe.getFarbeDachobjekt)
+                    g.FillPath(brObj, path_dk)
+                End Using
                 Dim Einstellungen_Dachumriss = New Pen(fe.getFarbeDachobjekt)
                 Einstellungen_Dachumriss.Width = 1 * pro_px_mm
                 Einstellungen_Dachumriss.DashStyle = DashStyle.Solid
                 g.DrawPath(Einstellungen_Dachumriss, path_dk)
+                Einstellungen_Dachumriss.Dispose()
+                path_dk.Dispose()
             Next
 
             Einstellungen = New Pen(farbeLinie)
@@ -194,6 +208,9 @@ Namespace Data
             Einstellungen.Width = Math.Max(3, 15 * pro_px_mm)
             Einstellungen.DashStyle = DashStyle.Solid
             g.DrawPath(Einstellungen, path)
+            Einstellungen.Dispose()
+            path.Dispose()
+            g.Dispose()
 
             Return bmp
         End Function
