@@ -68,7 +68,7 @@ Partial Public Class Dachzeichnung
                 ListeDachEckpunkteOhneAusrichtung.Add(New PointF(0, 0))
                 ListeDachEckpunkteOhneAusrichtung.Add(New PointF(p_DachAbmessungen_a_mm, 0))
                 ListeDachEckpunkteOhneAusrichtung.Add(New PointF(p_DachAbmessungen_a_mm, p_DachAbmessungen_b_mm))
-                ListeDachEckpunkteOhneAusrichtung.Add(New PointF(0, p_DachAbmessungen_b_mm * Math.Cos(Ausrichtungsfaktor * Math.PI)))
+                ListeDachEckpunkteOhneAusrichtung.Add(New PointF(0, p_DachAbmessungen_b_mm))
 
             Else
                 'Rechteck
