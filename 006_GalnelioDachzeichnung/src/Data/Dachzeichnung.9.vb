@@ -367,7 +367,7 @@ Namespace Data
         Dim buegelindexliste As New List(Of Single)
 
         'Ebene des Bügels von oben(+y) ermitteln, die für das Dachprofil interessant ist.
-        If Me.BuegelProfil.Count = 0 Then
+        If buegelprofilliste.Count = 1 Then
           'hier sind bügel mit minimaler höhe gemeint
           For buegelprofilindex As Integer = 0 To buegelprofilliste.Keys.Count - 1
             buegelindexliste.Add(buegelprofilliste.Keys(buegelprofilindex))
