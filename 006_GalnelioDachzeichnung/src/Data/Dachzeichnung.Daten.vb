@@ -426,10 +426,10 @@ Namespace Data
                     ' Immer beginnend beim Index 0
 
                     If p_wunschIndex = -1 OrElse p_wunschIndex = index Then
-                        GrpEckpunkte = New Drawing2D.GraphicsPath
                         ' Items without corner points are skipped. The position of a path in the
                         ' result then no longer matches the item's index in the source list.
                         If ListeAlleDachkonstruktionen(index).ListeEckpunkteVonLinksUnten_m IsNot Nothing Then
+                            GrpEckpunkte = New Drawing2D.GraphicsPath
                             GrpEckpunkte.AddLines(ListeAlleDachkonstruktionen(index).ListeEckpunkteVonLinksUnten_m.ToArray())
                             Liste.Add(GrpEckpunkte)
                         End If
