@@ -254,9 +254,8 @@ Partial Public Class Dachzeichnung
     Private Shared Function getNaechstesNichtBlindmodulDasInKeinemStrangIst _
        (ByVal p_Modul As Object, p_ModuleGleicherAusrichtung As List(Of PVModul)) As PVModul
 
-        ' Without a reference module this starts at the first unstrung module. It switches only to
-        ' one that is both strictly higher and strictly further left, so a module that is higher
-        ' but not further left never replaces it.
+        ' Without a reference module this starts at the first unstrung module. It switches to one
+        ' that is strictly higher, or in the same row and strictly further left.
         If p_Modul Is Nothing Then
             Dim PositionOberstesLinkesModul As PointF = New PointF
             Dim UntersuchtesModul As PVModul = Nothing
@@ -268,8 +267,9 @@ Partial Public Class Dachzeichnung
                     UntersuchtesModul = pvm
                     bFirst = False
                 Else
-                    If PositionOberstesLinkesModul.Y < pvm.getLinkeUntereEckeBezogenAufUntenLinks_m.Y Then
-                        If PositionOberstesLinkesModul.X > pvm.getLinkeUntereEckeBezogenAufUntenLinks_m.X AndAlso
+                    If PositionOberstesLinkesModul.Y <= pvm.getLinkeUntereEckeBezogenAufUntenLinks_m.Y Then
+                        If (PositionOberstesLinkesModul.Y < pvm.getLinkeUntereEckeBezogenAufUntenLinks_m.Y OrElse
+                            PositionOberstesLinkesModul.X > pvm.getLinkeUntereEckeBezogenAufUntenLinks_m.X) AndAlso
                          Not pvm.IstStrangverschaltet Then
                             PositionOberstesLinkesModul = New PointF(pvm.getLinkeUntereEckeBezogenAufUntenLinks_m.X,
                                                                      pvm.getLinkeUntereEckeBezogenAufUntenLinks_m.Y)
@@ -397,9 +397,9 @@ Partial Public Class Dachzeichnung
         Dim FaktorG = 255 / (MaxG - MinG + 1)
         Dim FaktorB = 255 / (MaxB - MinB + 1)
 
-        For Each farbe As Color In r_farbTabelle
-
-            farbe = Color.FromArgb(255,
+        For i As Integer = 0 To r_farbTabelle.Count - 1
+            Dim farbe As Color = r_farbTabelle(i)
+            r_farbTabelle(i) = Color.FromArgb(255,
                                    Int(((farbe.R - MinR) * FaktorR Mod 255)),
                                    Int((farbe.G - MinG) * FaktorG Mod 255),
                                    Int((farbe.B - MinB) * FaktorB Mod 255))
