@@ -245,7 +245,7 @@ Namespace Data
             Dim l_x_m As Decimal = CType(Me.getLinkeUntereEckeBezogenAufUntenLinks_m.X, Decimal)
             Dim l_y_m As Decimal = CType(Me.getLinkeUntereEckeBezogenAufUntenLinks_m.Y, Decimal)
             Dim l_H As Decimal = h_Hoehe_m 'Dreiecksseite Höhe
-            Dim l_D As Decimal = Me.m_d_Schraege_m 'Dreiecksseite Schräge auf Daches der Gaube bis Gipfelpunkt der Gaube
+            Dim l_D As Decimal = Me.calcHoehe_m 'Höhe des Gaubengiebels bis Gipfelpunkt der Gaube
             ' Splits the wall height into a vertical part of H * cos(pitch) and, below, a part
             ' along the slope of H * sin(pitch). For example, at 30° with H = 1 these are 0.866
             ' and 0.5.
@@ -253,10 +253,10 @@ Namespace Data
             Dim l_yD As Decimal = CType(CType(l_H + l_D, Double) * Math.Sin(Helper.Math.rad(90.0) - p_DachneigungInBogenmass), Decimal) '90°-DNI
 
             Dim l_xH As Decimal = CType(Math.Sqrt(Math.Pow(CType(l_H, Double), 2) - Math.Pow(CType(l_yH, Double), 2)), Decimal)
-            Dim l_xD As Decimal = CType(CType(l_yH, Double) / Math.Tan(p_DachneigungInBogenmass), Decimal)
+            Dim l_xD As Decimal = If(Math.Sin(p_DachneigungInBogenmass) = 0, 0D, CType(CType(l_yH, Double) / Math.Tan(p_DachneigungInBogenmass), Decimal))
             ' This is the same split for the apex, using H + D.
             Dim l_zH As Decimal = CType(Math.Sqrt(Math.Pow(CType(l_H + l_D, Double), 2) - Math.Pow(CType(l_yD, Double), 2)), Decimal)
-            Dim l_zD As Decimal = CType(CType(l_yD, Double) / Math.Sin(p_DachneigungInBogenmass), Decimal)
+            Dim l_zD As Decimal = If(Math.Sin(p_DachneigungInBogenmass) = 0, 0D, CType(CType(l_yD, Double) / Math.Sin(p_DachneigungInBogenmass), Decimal))
 
             ' These points are appended after the base points, and the face indices in
             ' getTempListeEckpunkteIndicies refer to the resulting positions. Changing this order
@@ -358,10 +358,9 @@ Namespace Data
         ''' <returns></returns>
         ''' <remarks></remarks>
         Public Function calcHoehe_m() As Decimal
-            ' Needs d_Schraege_m >= a_Breite_m / 2. Otherwise the root is NaN and the Decimal
-            ' conversion throws OverflowException. For example, a = 2 and d = 1.25 give
-            ' sqrt(1.5625 - 1) = 0.75 m.
-            Return CType(Math.Sqrt(Math.Pow(CType(Me.m_d_Schraege_m, Double), 2) - Math.Pow(CType(Me.m_a_Breite_m / 2D, Double), 2)), Decimal)
+            ' For example, a = 2 and d = 1.25 give sqrt(1.5625 - 1) = 0.75 m. If d_Schraege_m is
+            ' shorter than a_Breite_m / 2, the difference is taken as zero, so the height is 0.
+            Return CType(Math.Sqrt(Math.Max(0, Math.Pow(CType(Me.m_d_Schraege_m, Double), 2) - Math.Pow(CType(Me.m_a_Breite_m / 2D, Double), 2))), Decimal)
         End Function
         ''' <summary>
         ''' Berechnet die Schrägseite d der Gaube aus der Breite a und dem Winkel alpha
