@@ -143,8 +143,12 @@ Public Partial Class Item
         End If
 
         GP = New Drawing2D.GraphicsPath
-        GP.AddPolygon(ListeEckpunkteVonLinksUnten_m.ToArray)
-        bounds = GP.GetBounds()
+        Try
+            GP.AddPolygon(ListeEckpunkteVonLinksUnten_m.ToArray)
+            bounds = GP.GetBounds()
+        Finally
+            GP.Dispose()
+        End Try
         ' The bounds are in metres, so a 3.5 m by 2 m outline gives 3500 x 2000.
         abmessung_mm = New SizeF(bounds.Width * 1000, bounds.Height * 1000)
 
@@ -165,7 +169,14 @@ Public Partial Class Item
             listPoints_mm.Add(New PointF(pointF_m.X * 1000, pointF_m.Y * 1000))
         Next
 
-        graphicsPath.AddPolygon(listPoints_mm.ToArray)
+        If listPoints_mm.Count > 0 Then
+            Try
+                graphicsPath.AddPolygon(listPoints_mm.ToArray)
+            Catch
+                graphicsPath.Dispose()
+                Throw
+            End Try
+        End If
 
         Return graphicsPath
     End Function
