@@ -32,7 +32,7 @@ Public Partial Class Kabel
                     If Not ReadXmlSelect(p_reader) Then
                         ' Unknown child elements are skipped whole, so extra elements from other
                         ' versions of the file are ignored.
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 ElseIf Not p_reader.Read() Then
                     Exit Sub
@@ -40,6 +40,7 @@ Public Partial Class Kabel
             End While
             p_reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
