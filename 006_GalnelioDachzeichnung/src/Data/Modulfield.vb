@@ -659,15 +659,18 @@ Public Class Modulfield
         'prüfen ob Fläche aller PV-Module in Fläche Modulfeld liegt.
         Dim modulfeldRect As RectangleF = Me.GetGraphicsPath_mm.GetBounds
         ' The Control is created only to get a Graphics object for the containment test.
-        Dim c As New System.Windows.Forms.Control
+        Using c As New System.Windows.Forms.Control
 
-        For Each pvModul As PVModul In p_listeModule
-            ' A module is kept when its outline lies in the field's outline as tested by
-            ' IsGraphicsPathInGraphicsPath. The field's path is rebuilt on every pass.
-            If modDachzeichnung.IsGraphicsPathInGraphicsPath(c.CreateGraphics, Me.GetGraphicsPath_mm, pvModul.GetGraphicsPath_mm, False) Then
-                listeModuleImFeld.Add(pvModul)
-            End If
-        Next
+            For Each pvModul As PVModul In p_listeModule
+                ' A module is kept when its outline lies in the field's outline as tested by
+                ' IsGraphicsPathInGraphicsPath. The field's path is rebuilt on every pass.
+                Using g As Graphics = c.CreateGraphics, feldPath As System.Drawing.Drawing2D.GraphicsPath = Me.GetGraphicsPath_mm, modulPath As System.Drawing.Drawing2D.GraphicsPath = pvModul.GetGraphicsPath_mm
+                    If modDachzeichnung.IsGraphicsPathInGraphicsPath(g, feldPath, modulPath, False) Then
+                        listeModuleImFeld.Add(pvModul)
+                    End If
+                End Using
+            Next
+        End Using
         Return listeModuleImFeld
     End Function
 
@@ -731,6 +734,10 @@ Public Class Modulfield
         If d1.m_Right_mm <> d2.m_Right_mm Then Return False
         If d1.m_Bottom_mm <> d2.m_Bottom_mm Then Return False
         If d1.m_DachID <> d2.m_DachID Then Return False
+        If d1.m_IstHochformat <> d2.m_IstHochformat Then Return False
+        If d1.m_ModulAbmessungen_mm <> d2.m_ModulAbmessungen_mm Then Return False
+        If d1.m_MitAufsitz <> d2.m_MitAufsitz Then Return False
+        If d1.Spannweite_m <> d2.Spannweite_m Then Return False
 
         Return True
     End Function
@@ -816,6 +823,7 @@ Public Class Modulfield
         d.m_Right_mm = Me.m_Right_mm
         d.m_Bottom_mm = Me.m_Bottom_mm
         d.m_DachID = Me.m_DachID
+        d.Spannweite_m = Me.Spannweite_m
 
         Return d
     End Function
