@@ -827,6 +827,11 @@ Namespace Data
             l_PVModul.VerlaengernMoeglich = Me.VerlaengernMoeglich
             l_PVModul.Ballastierung = Me.Ballastierung
             l_PVModul.BallastierungZweiterWert = Me.BallastierungZweiterWert
+            l_PVModul.Neigung_Grad = Me.m_Neigung_Grad
+            l_PVModul.IDAnschlussDose = Me.m_IDAnschlussDose
+            l_PVModul.PvGeneratorEinheit = Me.m_PvGeneratorEinheit
+            l_PVModul.m_ID_PvGeneratorEinheit = Me.m_ID_PvGeneratorEinheit
+            l_PVModul.IstVerschaltet = Me.m_IstVerschaltet
 
             Return l_PVModul
 
