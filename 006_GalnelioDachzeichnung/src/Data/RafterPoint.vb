@@ -40,7 +40,7 @@ Namespace Data
                     If reader.NodeType = XmlNodeType.Element Then
                         ' Elements that neither this class nor Item recognizes are skipped whole.
                         If Not ReadXmlSelect(reader) Then
-                            reader.ReadElementString()
+                            reader.Skip()
                         End If
                     ElseIf Not reader.Read() Then
                         Return
@@ -48,6 +48,7 @@ Namespace Data
                 Loop
                 reader.ReadEndElement()
             Catch ex As Exception
+                Throw
 
             End Try
         End Sub
@@ -58,8 +59,8 @@ Namespace Data
                 Selected = Helper.XML.XMLStringToBoolean(reader.ReadElementString(), False)
 
             ElseIf (sElement = "ModulfeldId") Then
-                ' Text that is not a valid integer makes XmlConvert throw, which ends ReadXml with
-                ' the fields read so far.
+                ' Text that is not a valid integer makes XmlConvert throw, and ReadXml passes the
+                ' exception on to its caller.
                 m_ModulfeldId = (XmlConvert.ToInt32(reader.ReadElementString()))
 
             ElseIf (sElement = "RafterId") Then
