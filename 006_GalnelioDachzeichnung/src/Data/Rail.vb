@@ -32,8 +32,8 @@ Namespace Data
     ''' </summary>
     ''' <param name="p_reader"></param>
     Public Overrides Sub ReadXml(p_reader As System.Xml.XmlReader)
-      ' Any exception ends reading silently. Fields read before the failure keep their new values,
-      ' and the rest keep their previous ones.
+      ' Any exception ends reading and is passed on to the caller. Fields read before the failure
+      ' keep their new values, and the rest keep their previous ones.
       Try
         Dim IsEmpty As Boolean = p_reader.IsEmptyElement
 
@@ -58,7 +58,7 @@ Namespace Data
           If p_reader.NodeType = System.Xml.XmlNodeType.Element Then
             If Not Me.ReadXmlSelect(p_reader) Then
               ' Unknown child elements are consumed and skipped so the loop can move on.
-              p_reader.ReadElementString()
+              p_reader.Skip()
             End If
           Else
             If Not p_reader.Read() Then
@@ -69,6 +69,7 @@ Namespace Data
         Loop
 
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
@@ -120,7 +121,7 @@ Namespace Data
                 ' Child elements with other names inside the list are skipped.
                 Me.ModulfeldIDList.Add(XmlConvert.ToInt32(p_reader.ReadElementString()))
               Else
-                p_reader.ReadElementString()
+                p_reader.Skip()
               End If
             Else
               If Not p_reader.Read() Then
@@ -131,7 +132,7 @@ Namespace Data
 
         Case RailXMLCodes.ArtDerSchiene
           ' The enum is parsed by its name, which WriteXml writes with getEnumName. An unknown
-          ' name throws, and ReadXml catches it.
+          ' name throws, and ReadXml passes it on to its caller.
           m_ArtDerSchiene = CType(System.Enum.Parse(GetType(enumArtDerSchiene), p_reader.ReadElementString()), enumArtDerSchiene)
 
         Case Else
