@@ -41,7 +41,7 @@ Namespace Data
             Return Nothing
         End Function
         Public Overrides Sub ReadXml(ByVal reader As XmlReader)
-            ' Any error while reading is swallowed. The point keeps whatever was read up to then.
+            ' Any error while reading is passed on to the caller.
             Try
                 'Alte Liste löschen
                 If ListeEckpunkteVonLinksUnten_m IsNot Nothing AndAlso ListeEckpunkteVonLinksUnten_m.Count > 0 Then
@@ -65,7 +65,7 @@ Namespace Data
                 While reader.LocalName <> element Or reader.NodeType <> XmlNodeType.EndElement
                     If reader.NodeType = XmlNodeType.Element Then
                         If Not Me.ReadXmlSelect(reader) Then
-                            reader.ReadElementString()
+                            reader.Skip()
                         End If
                     Else
                         ' At the end of the stream, this returns with the points read so far and
@@ -103,6 +103,7 @@ Namespace Data
 
                 End If
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
