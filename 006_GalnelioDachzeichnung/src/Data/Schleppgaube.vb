@@ -166,9 +166,9 @@ Partial Public Class Schleppgaube
 
         ' Equals h·Sin(slope), the run along the roof slope. Example: height 1 m at 30° gives 0.5.
         Dim mitte_d_m As Decimal = System.Math.Sqrt(h_Dach_m ^ 2 - mitte_b_m ^ 2)
-        Dim mitte_c_m As Decimal = mitte_b_m / System.Math.Tan(p_DachneigungInBogenmass)
+        Dim mitte_c_m As Double = mitte_b_m / System.Math.Tan(p_DachneigungInBogenmass)
         Dim mitte_d2_m As Decimal = System.Math.Sqrt((h_Dach_m + h_m) ^ 2 - mitte_b2_m ^ 2)
-        Dim mitte_c2_m As Decimal = mitte_b2_m / System.Math.Sin(p_DachneigungInBogenmass)
+        Dim mitte_c2_m As Double = mitte_b2_m / System.Math.Sin(p_DachneigungInBogenmass)
 
         ' The two appended points are the raised top edge. The face index lists refer to positions
         ' 0 to 5, so this list must end up with at least six points.
