@@ -63,7 +63,7 @@ Public Class Shadow
                         m_SunPos_zd = XmlConvert.ToDouble(reader.ReadElementString)
                     ' Unknown elements are skipped, so files with extra fields still load.
                     Case Else
-                        reader.ReadElementString()
+                        reader.Skip()
                 End Select
             Else
                 ' If the input ends before the closing element, reading stops without consuming an
@@ -272,6 +272,7 @@ Public Class Shadow
                     points(3) = All2DPoints.Item(3)
                     pthTempShadow.AddPolygon(points)
                     m_regShadow_cm = New Region(pthTempShadow)
+                    pthTempShadow.Dispose()
 
                     'Quadripoints
                     For i As Integer = 1 To m_ShadyObjectPoints3DAnticlockwise_m.Count - 1
@@ -284,7 +285,10 @@ Public Class Shadow
                         points(2) = All2DPoints.Item(i * 4 + 2)
                         points(3) = All2DPoints.Item(i * 4 + 3)
                         pthTempShadow.AddPolygon(points)
-                        m_regShadow_cm.Union(New Region(pthTempShadow))
+                        Using regTemp As New Region(pthTempShadow)
+                            m_regShadow_cm.Union(regTemp)
+                        End Using
+                        pthTempShadow.Dispose()
                     Next
 
                     'Füllen der All2DObjectsPoints
@@ -297,7 +301,10 @@ Public Class Shadow
                     pthTempShadow = New GraphicsPath
                     pthTempShadow.AddPolygon(All2DObjectsPoints.ToArray)
                     ' Removes the object's own footprint, so only the cast shadow remains.
-                    m_regShadow_cm.Exclude(New Region(pthTempShadow))
+                    Using regTemp As New Region(pthTempShadow)
+                        m_regShadow_cm.Exclude(regTemp)
+                    End Using
+                    pthTempShadow.Dispose()
                 End If
 
                 ' A new Region is infinite, so it must be emptied before it can stand for no
