@@ -51,7 +51,7 @@ Public Class Strangverschaltung
                         m_StrangFarbe = Helper.XML.ReadListFromXML(Of Drawing.Color)(reader)
                     Else
                         ' Unknown child elements are consumed and ignored.
-                        reader.ReadElementString()
+                        reader.Skip()
                     End If
                 ElseIf (reader.Read() = False) Then
                     Exit Sub
@@ -59,6 +59,7 @@ Public Class Strangverschaltung
             Loop
             reader.ReadEndElement()
         Catch ex As Exception
+            Throw
 
         End Try
     End Sub
