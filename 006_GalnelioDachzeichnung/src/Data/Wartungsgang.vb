@@ -61,7 +61,7 @@ Namespace Data
                                 Case Else
                                     ' Unknown child elements are skipped whole, so XML with extra
                                     ' elements still loads the known fields.
-                                    p_reader.ReadElementString()
+                                    p_reader.Skip()
                             End Select
                         Else
                             ' If the input ends before the closing tag, reading stops early.
@@ -73,6 +73,7 @@ Namespace Data
                     p_reader.ReadEndElement()
                 End If
             Catch ex As Exception
+                Throw
 
             End Try
         End Sub
