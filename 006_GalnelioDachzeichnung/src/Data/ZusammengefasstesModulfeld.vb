@@ -50,7 +50,7 @@ Public Class ZusammengefasstesModulfeld
                 Do Until .LocalName = WurzelElement And .NodeType = XmlNodeType.EndElement
                     If .NodeType = XmlNodeType.Element Then
                         If Me.ReadXmlSelect(p_reader) = False Then
-                            .ReadElementString()
+                            .Skip()
                         End If
                     Else
                         ' Text, whitespace and comments between child elements are stepped over
@@ -310,7 +310,17 @@ Public Class ZusammengefasstesModulfeld
                 Return False
             ElseIf obj1.m_HatIndachverblechung <> obj2.m_HatIndachverblechung Then
                 Return False
-            ElseIf Helper.Compare.Equals(obj1.ModulfelderID.ToArray, obj2.ModulfelderID.ToArray) = False Then
+            ElseIf obj1.m_Breite_m <> obj2.m_Breite_m Then
+                Return False
+            ElseIf obj1.m_Tiefe_m <> obj2.m_Tiefe_m Then
+                Return False
+            ElseIf obj1.m_PVModuleNebeneinander <> obj2.m_PVModuleNebeneinander Then
+                Return False
+            ElseIf obj1.m_PVModuleUebereinander <> obj2.m_PVModuleUebereinander Then
+                Return False
+            ElseIf (obj1.ModulfelderID Is Nothing) <> (obj2.ModulfelderID Is Nothing) Then
+                Return False
+            ElseIf obj1.ModulfelderID IsNot Nothing AndAlso Helper.Compare.Equals(obj1.ModulfelderID.ToArray, obj2.ModulfelderID.ToArray) = False Then
                 Return False
             End If
 
