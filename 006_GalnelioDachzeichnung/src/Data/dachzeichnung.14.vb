@@ -112,9 +112,11 @@ Partial Public Class Dachzeichnung
             ' True only for the first step of each string, and passed on as the new-string flag.
             Dim erstes As Boolean = True
             Dim anzahlModuleEinesStranges As Integer = 0
-            ' Always exactly anzahlModule search steps per string, whether or not a step yields a
-            ' module not yet written.
+            ' Up to anzahlModule search steps per string, whether or not a step yields a module not
+            ' yet written.
             For zaehlend As Integer = 1 To verschaltungsdetail.anzahlModule
+                ' With no unwired module left, the search has nothing to find.
+                If Not p_ModuleGleicherAusrichtung.Any(Function(m) Not m.IstStrangverschaltet()) Then Exit For
                 Select Case p_Richtung
                     Case Galnelio.Typ.Richtung.UNTEN
                         aktuellesModul = getNextModulFuerStrangVonLinksUntenNachOben(aktuellesModul, erstes, p_PVModulLaenge_mm, p_PVModulBreite_mm, p_ModuleGleicherAusrichtung)
@@ -128,7 +130,7 @@ Partial Public Class Dachzeichnung
                 erstes = False
 
                 '-- Schreiben der Strangverschaltungsinformation in das PV-Modul
-                If idStang.IndexOf(aktuellesModul.ID) < 0 Then
+                If Not aktuellesModul Is Nothing AndAlso idStang.IndexOf(aktuellesModul.ID) < 0 Then
                     idStang.Add(aktuellesModul.ID)
                     ' The colour is stored as its ARGB integer. anzahlModuleEinesStranges is the
                     ' 0-based position of the module within its string.
@@ -557,7 +559,7 @@ Partial Public Class Dachzeichnung
         '--
         If Not DirectCast(p_Modul, PVModul).Hochkant Then
             If Not pvModulUnterhalb Is Nothing Then abstandN = basisPt.Y - (pvModulUnterhalb.getLinkeUntereEckeBezogenAufUntenLinks_m.Y + schrittnachY)
-            If Not pvModulUnterhalb Is Nothing Then abstandN = pvModulUnterhalb.getLinkeUntereEckeBezogenAufUntenLinks_m.Y - (basisPt.Y - schrittnachY)
+            If Not pvModulLinksDaneben Is Nothing Then abstandL = basisPt.X - schrittnachX - pvModulLinksDaneben.getLinkeUntereEckeBezogenAufUntenLinks_m.X
             If Not pvModulRechtsDaneben Is Nothing Then abstandO = pvModulRechtsDaneben.getLinkeUntereEckeBezogenAufUntenLinks_m.X - (basisPt.X + schrittnachX)
             If Not pvModulOberhalb Is Nothing Then abstandR = pvModulOberhalb.getLinkeUntereEckeBezogenAufUntenLinks_m.Y - (basisPt.Y + schrittnachY)
 
