@@ -116,7 +116,7 @@ Public Class Dachart
                         Case Global.Galnelio.Dachzeichnung.My.Resources.XML_ATTRIBUT_TEXTKEY : m_TextKey = reader.ReadElementString()
                         ' Unknown child elements are read past so the loop can reach the closing
                         ' tag.
-                        Case Else : reader.ReadElementString()
+                        Case Else : reader.Skip()
                     End Select
                 Else
                     ' Read returns False only at the end of the input.
@@ -128,7 +128,7 @@ Public Class Dachart
             reader.ReadEndElement()
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
