@@ -36,10 +36,10 @@ Public Module Compare
 
         Dim l_flagFound As Boolean = False
         Dim l_flagFoundDone As Boolean = False
-        ' Holds the p_list2 entries already paired, so one entry cannot satisfy two equal entries
-        ' of p_list1. For example, {A, A} against {A, B} pairs the first A, finds nothing unused
-        ' for the second and returns False. IndexOf looks entries up through their Equals(Object),
-        ' which is reference identity unless the type overrides it.
+        ' Holds the positions of the p_list2 entries already paired, so one entry cannot satisfy
+        ' two equal entries of p_list1. For example, {A, A} against {A, B} pairs the first A, finds
+        ' nothing unused for the second and returns False. Positions are kept rather than entries,
+        ' so repeated or equal entries in p_list2 are told apart.
         Dim l_arrFound As New ArrayList
 
 
@@ -47,12 +47,13 @@ Public Module Compare
             l_flagFound = False
             ' Pairing is greedy: the first unused equal entry is taken and never revisited. This
             ' costs up to n×n Equals calls, so 200 items give up to 40,000.
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (Dachobjekt.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         ' Stop at the first partner so each p_list1 entry uses up only one p_list2
                         ' entry.
                         Exit For
@@ -102,12 +103,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (Shadow.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
@@ -155,12 +157,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (Item.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
@@ -207,12 +210,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (Modulfield.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
@@ -259,12 +263,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (PVModul.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
@@ -311,12 +316,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (Dachkonstruktion.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
@@ -363,12 +369,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (RafterPoint.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
@@ -415,12 +422,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (Rail.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
@@ -467,12 +475,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (RoofPoint.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
@@ -519,12 +528,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (Buegel.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
@@ -572,12 +582,13 @@ Public Module Compare
 
         For Each l_object1 In p_list1
             l_flagFound = False
-            For Each l_object2 In p_list2
-                If (l_arrFound.IndexOf(l_object2) = -1) Then
+            For l_index2 As Integer = 0 To p_list2.Count - 1
+                Dim l_object2 = p_list2(l_index2)
+                If (l_arrFound.IndexOf(l_index2) = -1) Then
 
                     If (Verblechung.Equals(l_object1, l_object2)) Then
                         l_flagFound = True
-                        l_arrFound.Add(l_object2)
+                        l_arrFound.Add(l_index2)
                         Exit For
                     End If
                 End If
