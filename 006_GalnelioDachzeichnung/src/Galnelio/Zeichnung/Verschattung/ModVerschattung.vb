@@ -296,10 +296,13 @@ Namespace Global.Galnelio.Zeichnung.Verschattung
 						resultGesamt.Add(shade)
 						' Region.Transform changes the region in place, so a clone is transformed
 						' and ShadowRegion_cm of the stored shadow stays in centimetres.
-						Dim shadowRegion_px As System.Drawing.Region = shade.ShadowRegion_cm.Clone()
-						shadowRegion_px.Transform(transformMatrix_px_per_cm)
-						' The colour is scaled by SolarHeight over the range 0 to 90.
-						gMind.FillRegion(New System.Drawing.SolidBrush(Galnelio.Verschattung.Farbskala.getColor(shade.SolarHeight, 0, 90)), shadowRegion_px)
+						Using shadowRegion_px As System.Drawing.Region = shade.ShadowRegion_cm.Clone()
+							shadowRegion_px.Transform(transformMatrix_px_per_cm)
+							' The colour is scaled by SolarHeight over the range 0 to 90.
+							Using shadowBrush As New System.Drawing.SolidBrush(Galnelio.Verschattung.Farbskala.getColor(shade.SolarHeight, 0, 90))
+								gMind.FillRegion(shadowBrush, shadowRegion_px)
+							End Using
+						End Using
 					End If
 				Next
 				aktuellZeitpunkt = DateAdd(DateInterval.Minute, p_VerschattungSchrittweiteInMinuten, aktuellZeitpunkt)
