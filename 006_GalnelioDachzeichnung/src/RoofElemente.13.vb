@@ -104,7 +104,7 @@ Partial Public Class RoofElemente
             pvModule.ModulAussparungOben_cm = pvModulticket.ModulAussparungOben_cm
 
             '------------------------------------------------------------------------------------------------------
-            x_cm = (-Origin_cm.X + pvModulticket.Position_m.X * 100) * 10   ' mm
+            x_cm = (Origin_cm.X + pvModulticket.Position_m.X * 100) * 10   ' mm
             ' Stored positions are metres from Origin_cm with Y pointing up. This converts them to
             ' mm with Y pointing down, and subtracts the module height so the stored point is the
             ' module's lower-left corner. Example: Origin_cm.Y=500, Position_m.Y=1.2, height 1000
