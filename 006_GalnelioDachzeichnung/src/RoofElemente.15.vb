@@ -130,10 +130,10 @@ Partial Public Class RoofElemente
                 End If
 
                 ' Converts to the box's own units: metres times 1000, origin cm times 10. Example:
-                ' Origin_cm.X = 30 and Location_m.X = 2.5 give -300 + 2500 = 2200. The stored
+                ' Origin_cm.X = 30 and Location_m.X = 2.5 give 300 + 2500 = 2800. The stored
                 ' location is the lower edge, so the rounded height is subtracted to reach the top
                 ' in the flipped Y.
-                dummyDose = New AnschlussDosePVModul(New PointF(((-Origin_cm.X * 10) + (DosenDaten.Location_m.X * 1000)), CSng(Origin_cm.Y * 10 - DosenDaten.Location_m.Y * 1000 - Math.Round(DosenDaten.Size.Height))), CSng(maxWidth), Me, New SizeF(CSng(Math.Round(DosenDaten.Size.Width)), CSng(Math.Round(DosenDaten.Size.Height))), istModulPassendPositioniert)
+                dummyDose = New AnschlussDosePVModul(New PointF(((Origin_cm.X * 10) + (DosenDaten.Location_m.X * 1000)), CSng(Origin_cm.Y * 10 - DosenDaten.Location_m.Y * 1000 - Math.Round(DosenDaten.Size.Height))), CSng(maxWidth), Me, New SizeF(CSng(Math.Round(DosenDaten.Size.Width)), CSng(Math.Round(DosenDaten.Size.Height))), istModulPassendPositioniert)
 
                 dummyDose.SetiId((DosenDaten.GetiId))
 
@@ -177,6 +177,7 @@ Partial Public Class RoofElemente
                 End If
 
             Next
+            projektionPfad.Dispose()
 
             ' All or nothing: unless every module in ListePVModule ended up with an accepted box,
             ' every box read is discarded and the list is left empty.
