@@ -84,6 +84,10 @@ Partial Public Class RoofElemente
             RoofShape.Region = ScaleRegion(New Region(roofRegion.GetRegionData()))
             m_RoofRegion = New Region(roofRegion.GetRegionData())
             m_RoofRegionValid = New Region(m_RoofRegion.GetRegionData())
+            roofRegion.Dispose()
+            boundsRegion.Dispose()
+            roofPath.Dispose()
+            boundsPath.Dispose()
 
             Try
                 ClearRoofShape()
