@@ -13,16 +13,16 @@ Partial Public Class RoofElemente
             ' An empty or Nothing list leaves all four bounds at their previous values.
             For iRoofpoint As Integer = 0 To m_RoofpointsControls.Count() - 1
                 If iRoofpoint = 0 Then
-                    ' Left and top are rounded with CInt(x + 0.5), but right and bottom keep their
+                    ' Left and top are rounded down with CInt(Math.Floor(x)), but right and bottom keep their
                     ' exact values. Later points are compared against the rounded left and top.
-                    m_RoofLeft_mm = CInt(m_RoofpointsControls(iRoofpoint).positionInMM.X + 0.5)
+                    m_RoofLeft_mm = CInt(Math.Floor(m_RoofpointsControls(iRoofpoint).positionInMM.X))
                     m_RoofRight_mm = m_RoofpointsControls(iRoofpoint).positionInMM.X
-                    m_RoofTop_mm = CInt(m_RoofpointsControls(iRoofpoint).positionInMM.Y + 0.5)
+                    m_RoofTop_mm = CInt(Math.Floor(m_RoofpointsControls(iRoofpoint).positionInMM.Y))
                     m_RoofBottom_mm = m_RoofpointsControls(iRoofpoint).positionInMM.Y
                 Else
                     If m_RoofpointsControls(iRoofpoint).positionInMM.X < m_RoofLeft_mm Then
                         'Wenn X kleiner als die Roof.RoofLeft ist (Muss der Punkt sein der am weitesten links ist)
-                        m_RoofLeft_mm = CInt(m_RoofpointsControls(iRoofpoint).positionInMM.X + 0.5)
+                        m_RoofLeft_mm = CInt(Math.Floor(m_RoofpointsControls(iRoofpoint).positionInMM.X))
                     End If
                     If m_RoofpointsControls(iRoofpoint).positionInMM.X > m_RoofRight_mm Then
                         'Wenn X größer als die Roof.RoofRight ist (Muss der Punkt sein der am weitesten rechts ist)
@@ -30,7 +30,7 @@ Partial Public Class RoofElemente
                     End If
                     If m_RoofpointsControls(iRoofpoint).positionInMM.Y < m_RoofTop_mm Then
                         'Wenn Y kleiner als die Roof.RoofTop ist  (Muss der Punkt sein der am weitesten oben ist)
-                        m_RoofTop_mm = CInt(m_RoofpointsControls(iRoofpoint).positionInMM.Y + 0.5)
+                        m_RoofTop_mm = CInt(Math.Floor(m_RoofpointsControls(iRoofpoint).positionInMM.Y))
                     End If
                     If m_RoofpointsControls(iRoofpoint).positionInMM.Y > m_RoofBottom_mm Then
                         'Wenn Y größer als die Roof.RoofBottom ist (Muss der Punkt sein der am weitesten unten ist)
@@ -56,7 +56,7 @@ Partial Public Class RoofElemente
         Dim t As Double
         Dim X, Y As Double
         Dim G1, G2 As Double
-        Dim sng1, sng2 As Single
+        Dim sng1, sng2 As Double
         Dim toleranz As Double
 
         Try
@@ -83,13 +83,13 @@ Partial Public Class RoofElemente
                 'Linie 1: Punkte tauschen
                 sng1 = L1_X1
                 sng2 = L1_X2
-                SwapValues(sng1, sng2)
+                SwapDoubleValues(sng1, sng2)
                 L1_X2 = sng2
                 L1_X1 = sng1
 
                 sng1 = L1_Y1
                 sng2 = L1_Y2
-                SwapValues(sng1, sng2)
+                SwapDoubleValues(sng1, sng2)
                 L1_Y2 = sng2
                 L1_Y1 = sng1
             End If
@@ -98,13 +98,13 @@ Partial Public Class RoofElemente
                 'Linie 2: Punkte tauschen
                 sng1 = L2_X1
                 sng2 = L2_X2
-                SwapValues(sng1, sng2)
+                SwapDoubleValues(sng1, sng2)
                 L2_X2 = sng2
                 L2_X1 = sng1
 
                 sng1 = L2_Y1
                 sng2 = L2_Y2
-                SwapValues(sng1, sng2)
+                SwapDoubleValues(sng1, sng2)
                 L2_Y2 = sng2
                 L2_Y1 = sng1
             End If
@@ -115,13 +115,13 @@ Partial Public Class RoofElemente
                 'Linie 1 ist senkrecht: Punkte tauschen
                 sng1 = L1_X1
                 sng2 = L1_X2
-                SwapValues(sng1, sng2)
+                SwapDoubleValues(sng1, sng2)
                 L1_X2 = sng2
                 L1_X1 = sng1
 
                 sng1 = L1_Y1
                 sng2 = L1_Y2
-                SwapValues(sng1, sng2)
+                SwapDoubleValues(sng1, sng2)
                 L1_Y2 = sng2
                 L1_Y1 = sng1
             End If
@@ -132,13 +132,13 @@ Partial Public Class RoofElemente
                 'wird das Programm nie zutreffen und kann die Liefern Kollision so nicht feststellen
                 sng1 = L2_X1
                 sng2 = L2_X2
-                SwapValues(sng1, sng2)
+                SwapDoubleValues(sng1, sng2)
                 L2_X2 = sng2
                 L2_X1 = sng1
 
                 sng1 = L2_Y1
                 sng2 = L2_Y2
-                SwapValues(sng1, sng2)
+                SwapDoubleValues(sng1, sng2)
                 L2_Y2 = sng2
                 L2_Y1 = sng1
             End If
@@ -233,9 +233,9 @@ Partial Public Class RoofElemente
                 If G2 = G1 Then
                     'Die Linien sind parallel
                     If MitBeruehrung Then
-                        B = (G1 * L1_X1 + A1 = G2 * L1_X1 + A2) And L1_X1 >= L2_X1 And L1_X1 <= L2_X2
+                        B = (G1 * L1_X1 + A1 = G2 * L1_X1 + A2) And ((L1_X1 >= L2_X1 And L1_X1 <= L2_X2) Or (L2_X1 >= L1_X1 And L2_X1 <= L1_X2))
                     Else
-                        B = (G1 * L1_X1 + A1 = G2 * L1_X1 + A2) And L1_X1 > L2_X1 And L1_X1 < L2_X2
+                        B = (G1 * L1_X1 + A1 = G2 * L1_X1 + A2) And ((L1_X1 > L2_X1 And L1_X1 < L2_X2) Or (L2_X1 >= L1_X1 And L2_X1 < L1_X2))
                     End If
                 Else
                     ' t is the X where G1*x + A1 = G2*x + A2. Example: y = x and y = -x + 10 give
@@ -262,6 +262,12 @@ Partial Public Class RoofElemente
         Return B
 
     End Function
+
+    Private Shared Sub SwapDoubleValues(ByRef a As Double, ByRef b As Double)
+        Dim tmp As Double = a
+        a = b
+        b = tmp
+    End Sub
 
 #End Region
 
