@@ -53,10 +53,10 @@ Partial Public Class RoofElemente
         'Verschattungsobjekte in Data.Dachzeichnung aktualisieren
         If Not ListeStoerObjekte Is Nothing Then
             If (r_datenDachzeichnung IsNot Nothing) Then
-                r_datenDachzeichnung.ListeDachobjekte.Clear()
                 If r_datenDachzeichnung.ListeDachobjekte Is Nothing Then
                     r_datenDachzeichnung.ListeDachobjekte = New List(Of Data.Dachobjekt)
                 End If
+                r_datenDachzeichnung.ListeDachobjekte.Clear()
                 'schreiben der Dachobjekte in daten
                 If ListeStoerObjekte.Count > 0 Then
                     For Each o As Controls.Dachobjekt In ListeStoerObjekte
