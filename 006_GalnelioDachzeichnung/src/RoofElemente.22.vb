@@ -45,10 +45,10 @@ Partial Public Class RoofElemente
 
         ' These sentinels let the first point set all four bounds. With no points, none of the
         ' loops below matches and 0 is returned.
-        Dim minX As Integer = System.Int32.MaxValue
-        Dim maxX As Integer = System.Int32.MinValue
-        Dim minY As Integer = System.Int32.MaxValue
-        Dim maxY As Integer = System.Int32.MinValue
+        Dim minX As Single = System.Single.MaxValue
+        Dim maxX As Single = System.Single.MinValue
+        Dim minY As Single = System.Single.MaxValue
+        Dim maxY As Single = System.Single.MinValue
 
         For i As Integer = 0 To RoofpointsControls.Count - 1
             If RoofpointsControls.Item(i).positionInMM.X < minX Then
