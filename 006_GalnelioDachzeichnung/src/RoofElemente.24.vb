@@ -86,7 +86,6 @@ Partial Public Class RoofElemente
                     Me.m_ModulUnterMaus = Me.GetModulAtPosition(m_MousePositionOnRoof)
 
                     If Me.m_ModulUnterMaus IsNot Nothing Then
-                        Me.m_DachobjektUnterMaus = Nothing
                         If Not m_ModulRasterAktiv Then
                             If Me.m_DachobjektUnterMaus IsNot Nothing Then
                                 Me.m_DachobjektUnterMaus.RaiseMouseLeave(New EventArgs())
@@ -100,6 +99,7 @@ Partial Public Class RoofElemente
                                 Me.SetElementUnterMaus(Me.m_ModulUnterMaus)
                             End If
                         End If
+                        Me.m_DachobjektUnterMaus = Nothing
                     Else
                         ' Records whether an object was already under the cursor, so MouseEnter is
                         ' raised only when coming from empty space.
