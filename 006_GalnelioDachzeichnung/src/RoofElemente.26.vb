@@ -248,7 +248,7 @@ Partial Public Class RoofElemente
 
         SetDachkonstruktion(True)
 
-        Return False
+        Return True
 
     End Function
 
