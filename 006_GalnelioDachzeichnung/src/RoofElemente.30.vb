@@ -149,10 +149,10 @@ Partial Public Class RoofElemente
         For Each Feld As ModulField In m_ListeModulFelder
             ' Clearing first makes each shift move only the modules of the current field.
             ClearModulSelection()
-            SelectModulfeld(Feld.ID)
+            SelectModulfeld(m_ListeModulFelder.IndexOf(Feld))
 
             Dim feldLinks = New Decimal(ModulfeldX(Feld.ID))
-            Dim feldRechts = New Decimal(GetModulfeldBreite_mm(Feld.ID))
+            Dim feldRechts = New Decimal(GetModulfeldBreite_mm(m_ListeModulFelder.IndexOf(Feld)))
 
             ' Equals (X + Breite) / 2, e.g. X = 100 and Breite = 40 give 100 - (100 - 40) / 2
             ' = 70, then rounded to one decimal.
@@ -161,10 +161,6 @@ Partial Public Class RoofElemente
 
             SelectedModulShiftStart(CSng(verschiebung), 0.0F, 0, 0, Nothing)
         Next
-
-        ' After aligning, the field list is empty, so later calls find no fields to select or
-        ' shift.
-        m_ListeModulFelder.Clear()
 
     End Sub
 
