@@ -83,7 +83,7 @@ Partial Public Class RoofElemente
             ' the first matching field in list order.
             For mf_i As Integer = 0 To m_ListeModulFelder.Count - 1
                'prüfen, ob es in der Zeile vorhanden ist und die Modultypen gleich sind
-               If pvm.Location.Y = m_ListeModulFelder(mf_i).Top_mm AndAlso pvm.ModulTyp = m_ListeModulFelder(mf_i).ModulTyp Then
+               If pvm.Location.Y = m_ListeModulFelder(mf_i).Top_mm AndAlso pvm.ModulTyp = m_ListeModulFelder(mf_i).ModulTyp AndAlso ModulfeldGleichModulgroesse(pvm.sizeInMM, m_ListeModulFelder(mf_i).ModulAbmessungen_mm) = True Then
                   'wenn die Modulgröße der Modulgröße der Modulfelder entspricht
                   If ModulfeldGleichModulgroesse(pvm.sizeInMM, m_ListeModulFelder(mf_i).ModulAbmessungen_mm) = True Then
                      'Modul schließt rechts an das Modulfeld an
