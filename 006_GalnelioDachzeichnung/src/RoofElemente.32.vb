@@ -88,13 +88,12 @@ Partial Public Class RoofElemente
                 ' the start.
                 For k As Integer = 0 To m_ListeModulFelder.Count - 1
                     If pvmdl.Pos_mm.Y = m_ListeModulFelder.Item(k).Top_mm Then
-                        If pvmdl.sizeInMM.Equals(m_ListeModulFelder.Item(k).ModulAbmessungen_mm) Then
                             ' A module joins field k only if its X equals exactly the field's
                             ' left edge plus Counter steps of module width plus gap width. For
                             ' example, Left 1000, width 1700, gap 20 and Counter 2 expect X =
                             ' 1000 + 1720 * 2 = 4440. Any other X, including a gap, starts a
                             ' new field.
-                            If pvmdl.Pos_mm.X = m_ListeModulFelder.Item(k).Left_mm + (pvmdl.sizeInMM.Width + pvmdl.Modulabstand_mm.Width) * m_ListeModulFelder.Item(k).Counter Then
+                            If pvmdl.sizeInMM.Equals(m_ListeModulFelder.Item(k).ModulAbmessungen_mm) AndAlso pvmdl.Pos_mm.X = m_ListeModulFelder.Item(k).Left_mm + (pvmdl.sizeInMM.Width + pvmdl.Modulabstand_mm.Width) * m_ListeModulFelder.Item(k).Counter Then
                                 'Modul schließt an das Feld an
                                 m_ListeModulFelder.Item(k).AddModul(pvmdl)
                                 ' Counter must stay equal to the number of modules in this
@@ -116,7 +115,6 @@ Partial Public Class RoofElemente
                                 neuesFeld.Orientierung = pvmdl.Orientierung
                                 m_ListeModulFelder.Add(neuesFeld)
                             End If
-                        End If
                     ElseIf k = m_ListeModulFelder.Count - 1 Then
                         'Neues Feld in einer neuen Reihe
                         Dim neueReihe As New ModulField
