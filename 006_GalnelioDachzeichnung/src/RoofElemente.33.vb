@@ -92,12 +92,12 @@ Partial Public Class RoofElemente
                     ' Only fields starting at exactly the same X are candidates. Modules are
                     ' never added sideways, so Spalten stays 1.
                     If PVmod.positionInMM.X = m_ListeModulFelder(FeldIndex).Left_mm Then
-                        If PVmod.sizeInMM = m_ListeModulFelder(FeldIndex).ModulAbmessungen_mm Then
+                        If PVmod.sizeInMM = m_ListeModulFelder(FeldIndex).ModulAbmessungen_mm OrElse FeldIndex = m_ListeModulFelder.Count - 1 Then
                             ' This is an exact match with no tolerance: the module must sit
                             ' one pitch below the last row. Example: Top 0, height 1700, gap
                             ' 20 and Reihen 2 give Y = 3440. A module at 3441 does not extend
                             ' the field.
-                            If PVmod.positionInMM.Y = m_ListeModulFelder(FeldIndex).Top_mm + (PVmod.sizeInMM.Height + GetAbstand_mm(PVmod).Height) * m_ListeModulFelder(FeldIndex).Reihen Then
+                            If PVmod.sizeInMM = m_ListeModulFelder(FeldIndex).ModulAbmessungen_mm AndAlso PVmod.positionInMM.Y = m_ListeModulFelder(FeldIndex).Top_mm + (PVmod.sizeInMM.Height + GetAbstand_mm(PVmod).Height) * m_ListeModulFelder(FeldIndex).Reihen Then
                                 'Das PV-Modul liegt direkt unter dem Feld
                                 m_ListeModulFelder(FeldIndex).AddModul(PVmod)
                                 m_ListeModulFelder(FeldIndex).Reihen = m_ListeModulFelder(FeldIndex).Reihen + 1
