@@ -105,9 +105,12 @@ Partial Public Class RoofElemente
 
                 ' Anpassen der offsets der PV-Modules des aktuellen Feldes
                 SelectedModulShiftStart(l_PosX_Differenz, l_PosY_Differenz, 0, 0, Nothing)
+                l_Graphic.Dispose()
+                l_Region.Dispose()
                 Return
             End If
         Next
+        l_Region.Dispose()
         '--------
     End Sub
 
@@ -133,7 +136,7 @@ Partial Public Class RoofElemente
             l_Sizefactor_Y = Me.ScaleFactor
 
             If ListePVModule IsNot Nothing AndAlso ListePVModule.Count > 0 Then
-                If ListeModulFelder IsNot Nothing OrElse ListeModulFelder.Count = 0 Then
+                If ListeModulFelder Is Nothing OrElse ListeModulFelder.Count = 0 Then
                     Me.Invalidate(False)
                 End If
             End If
@@ -161,12 +164,15 @@ Partial Public Class RoofElemente
                                                          CInt((m_ListeModulFelder.Item(l_IndexFeld).Right_mm / 10 - m_ListeModulFelder.Item(l_IndexFeld).Left_mm / 10) * l_Sizefactor_X), _
                                                          CInt((m_ListeModulFelder.Item(l_IndexFeld).Bottom_mm / 10 - m_ListeModulFelder.Item(l_IndexFeld).Top_mm / 10) * l_Sizefactor_Y))
 
-                p_Graphic.FillRectangle(New SolidBrush(l_farbe), l_ModulfeldRectangleReal)
+                Using l_Brush As New SolidBrush(l_farbe)
+                    p_Graphic.FillRectangle(l_Brush, l_ModulfeldRectangleReal)
+                End Using
 
                 ' Standartmodulfeld zeichnen
                 p_Graphic.DrawRectangle(l_PenModulfeld, l_ModulfeldRectangleReal)
 
             Next
+            l_PenModulfeld.Dispose()
 
         Catch ex As Exception
             MessageBox.Show("Fehler: " & ex.Message & ":" & vbCrLf & ex.StackTrace)
