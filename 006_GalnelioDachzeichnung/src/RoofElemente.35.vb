@@ -26,6 +26,7 @@ Partial Public Class RoofElemente
     Private Sub ZusammengefassteModulfelderBerechnen()
 
         ListeZusammengefassteModulfelder = New List(Of ZusammengefasstesModulFeld)
+        Dim naechsteNummer As Integer = 0
 
         For i As Integer = 0 To ListeModulFelder.Count - 1
             Dim PositionsnummerEigenesZusammengefasstesModulfeld As Integer = -1
@@ -37,9 +38,10 @@ Partial Public Class RoofElemente
                 End If
             Next
             If PositionsnummerEigenesZusammengefasstesModulfeld = -1 Then
-                ' The new combined field is numbered Count + 1. Removing a combined field later
-                ' does not renumber the others, so the numbers can have gaps.
-                ListeZusammengefassteModulfelder.Add(New ZusammengefasstesModulFeld(ListeZusammengefassteModulfelder.Count + 1, ListeModulFelder(i).DachID))
+                ' The new combined field takes the next number of a running counter. Removing a
+                ' combined field later does not renumber the others, so the numbers can have gaps.
+                naechsteNummer += 1
+                ListeZusammengefassteModulfelder.Add(New ZusammengefasstesModulFeld(naechsteNummer, ListeModulFelder(i).DachID))
                 PositionsnummerEigenesZusammengefasstesModulfeld = ListeZusammengefassteModulfelder.Count - 1
                 ListeZusammengefassteModulfelder(PositionsnummerEigenesZusammengefasstesModulfeld).AddModulFeld(ListeModulFelder(i))
             End If
@@ -69,11 +71,13 @@ Partial Public Class RoofElemente
                     If PositionsnummerVorhandenesZusammengefasstesModulfeld = -1 Then
                         ListeZusammengefassteModulfelder(PositionsnummerEigenesZusammengefasstesModulfeld).AddModulFeld(ListeModulFelder(j))
                     ElseIf PositionsnummerEigenesZusammengefasstesModulfeld = ListeZusammengefassteModulfelder.Count - 1 Then
-                        ListeZusammengefassteModulfelder(PositionsnummerVorhandenesZusammengefasstesModulfeld).AddModulFeld(ListeModulFelder(i))
+                        For Each eigenesModulfeld As ModulField In ListeZusammengefassteModulfelder(PositionsnummerEigenesZusammengefasstesModulfeld).Modulfelder
+                            ListeZusammengefassteModulfelder(PositionsnummerVorhandenesZusammengefasstesModulfeld).AddModulFeld(eigenesModulfeld)
+                        Next
                         ListeZusammengefassteModulfelder.Remove(ListeZusammengefassteModulfelder(PositionsnummerEigenesZusammengefasstesModulfeld))
-                        ' After a Remove the stored positions can point at a different group, so
-                        ' the scan for field i has to stop here.
-                        Exit For
+                        ' The removed group was the last one, so the other positions stay valid and
+                        ' field i now belongs to j's group.
+                        PositionsnummerEigenesZusammengefasstesModulfeld = PositionsnummerVorhandenesZusammengefasstesModulfeld
                     Else
                         ' Merges j's whole group into the group of field i, then removes j's
                         ' group.
@@ -81,7 +85,9 @@ Partial Public Class RoofElemente
                             ListeZusammengefassteModulfelder(PositionsnummerEigenesZusammengefasstesModulfeld).AddModulFeld(vorhandenesModulfeld)
                         Next
                         ListeZusammengefassteModulfelder.Remove(ListeZusammengefassteModulfelder(PositionsnummerVorhandenesZusammengefasstesModulfeld))
-                        Exit For
+                        If PositionsnummerVorhandenesZusammengefasstesModulfeld < PositionsnummerEigenesZusammengefasstesModulfeld Then
+                            PositionsnummerEigenesZusammengefasstesModulfeld -= 1
+                        End If
                     End If
                 End If
 
@@ -104,7 +110,8 @@ Partial Public Class RoofElemente
                 If gefunden Then Exit For
             Next
             If Not gefunden Then
-                ListeZusammengefassteModulfelder.Add(New ZusammengefasstesModulFeld(ListeZusammengefassteModulfelder.Count + 1, modulFeld.DachID))
+                naechsteNummer += 1
+                ListeZusammengefassteModulfelder.Add(New ZusammengefasstesModulFeld(naechsteNummer, modulFeld.DachID))
                 ListeZusammengefassteModulfelder(ListeZusammengefassteModulfelder.Count - 1).AddModulFeld(modulFeld)
             End If
         Next
