@@ -58,8 +58,8 @@ Partial Public Class RoofElemente
 
         Dim realRegion As Region = GetRegionValidReal(0, False)
 
-        Dim pvm As PVModul
-        pvm = getSelectedPVModule()(0)
+        Dim pvm As PVModul = Nothing
+        If getSelectedPVModule().Count > 0 Then pvm = getSelectedPVModule()(0)
         If pvm IsNot Nothing Then
             ' The shift in cm is the target minus the current position. For Y the module
             ' height is also subtracted. For example, target (100, 200), position (500, 1000)
@@ -208,6 +208,7 @@ Partial Public Class RoofElemente
         'Die Bilder der deselektierten Module werden zwischengespeichert und für gleichartige Module wiederverwendet.
         Dim imgDeselectedHochformat As Image = Nothing
         Dim imgDeselectedQuerformat As Image = Nothing
+        Dim querformatAltHasError As Boolean = False
 
         RaiseEvent SelectedModulChanged(Nothing, System.EventArgs.Empty, 0)
 
@@ -230,12 +231,13 @@ Partial Public Class RoofElemente
                         m_ModulAltHasError = m_ListePVModule(i).HasError
                     End If
                 Else
-                    If imgDeselectedQuerformat IsNot Nothing Then
+                    If imgDeselectedQuerformat IsNot Nothing AndAlso querformatAltHasError = m_ListePVModule(i).HasError Then
                         m_ListePVModule(i).SetSelectedOhneBildUpdate(False)
                         m_ListePVModule(i).Bild = imgDeselectedQuerformat
                     Else
                         m_ListePVModule(i).Selected = False
                         imgDeselectedQuerformat = CType(m_ListePVModule(i).Bild, Image)
+                        querformatAltHasError = m_ListePVModule(i).HasError
                     End If
                 End If
 
