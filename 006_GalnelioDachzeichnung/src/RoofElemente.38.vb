@@ -157,6 +157,7 @@ Partial Public Class RoofElemente
                     modulRect = New RectangleF(m_ListePVModule(i).Location, m_ListePVModule(i).ModulSize)
                     spurRegion = New Region(modulRect)
                     Me.DrawSpur(spurRegion, p_offsetX, p_offsetY)
+                    spurRegion.Dispose()
                 End If
             Next
         Catch ex As Exception
@@ -194,6 +195,7 @@ Partial Public Class RoofElemente
                 p_Graphic.DrawLine(kantenPen, kantenPunkte.Item1, kantenPunkte.Item2)
             End If
         Next
+        kantenPen.Dispose()
     End Sub
 
 End Class
