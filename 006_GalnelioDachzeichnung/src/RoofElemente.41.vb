@@ -30,6 +30,7 @@ Partial Public Class RoofElemente
         ' raised, but Name and Hoehe were already copied.
         If RegionIsInRegion(pvoNew.GetRealRegion(0.0F, 0.0F), RegionSave) Then
 
+            Dim tagOld_ As Object = pvoOld.Tag
             pvoOld.Location = pvoNew.Location
             pvoOld.Size = pvoNew.Size
             pvoOld.Region = pvoNew.Region
@@ -43,23 +44,18 @@ Partial Public Class RoofElemente
             Me.Invalidate()
             Me.Update()
 
-            ' Starting from (MaxValue, MinValue), the first point always qualifies. A later point
-            ' replaces it only if it is both further left and larger in Y. For (0,0) then (5,10),
-            ' the result stays (0,0). Tag must hold a PointF array, or DirectCast throws.
+            ' The reference point is the corner with the smallest X and the largest Y of all
+            ' points, independent of their order. Tag must hold a PointF array, or DirectCast throws.
             Dim pointOld_ As New PointF(Single.MaxValue, Single.MinValue)
 
-            For Each point_ As PointF In DirectCast(pvoOld.Tag, PointF())
-                If point_.X < pointOld_.X AndAlso point_.Y > pointOld_.Y Then
-                    pointOld_ = point_
-                End If
+            For Each point_ As PointF In DirectCast(tagOld_, PointF())
+                pointOld_ = New PointF(Math.Min(pointOld_.X, point_.X), Math.Max(pointOld_.Y, point_.Y))
             Next
 
             Dim pointNew_ As New PointF(Single.MaxValue, Single.MinValue)
 
             For Each point_ As PointF In DirectCast(pvoNew.Tag, PointF())
-                If point_.X < pointNew_.X AndAlso point_.Y > pointNew_.Y Then
-                    pointNew_ = point_
-                End If
+                pointNew_ = New PointF(Math.Min(pointNew_.X, point_.X), Math.Max(pointNew_.Y, point_.Y))
             Next
 
             ' A changed reference point counts as a move; an unchanged one counts as a size change
@@ -74,6 +70,8 @@ Partial Public Class RoofElemente
             End If
 
         End If
+
+        RegionSave.Dispose()
 
         Try
             UpdateRegion()
@@ -108,6 +106,7 @@ Partial Public Class RoofElemente
         Me.Update()
 
         If p_pvo Is Nothing Then
+            RaiseEvent WaitingStatusChanged(False)
             Return False
         End If
 
@@ -149,8 +148,8 @@ Partial Public Class RoofElemente
                 End If
             End If
 
-            ' The ID is the list count before adding.
-            p_pvo.ID = m_ListeStoerObjekte.Count
+            ' The ID is one more than the highest ID in the list.
+            p_pvo.ID = getNextIDPVDisturbObject()
             m_ListeStoerObjekte.Add(p_pvo)
 
             ' Event raisen...
