@@ -132,6 +132,7 @@ Partial Public Class RoofElemente
                 Else
                     Me.UpdateSelectedDachobjektChanged(m_ListeStoerObjekte(j))
                 End If
+                Bereich.Dispose()
 
             End If
         Next
