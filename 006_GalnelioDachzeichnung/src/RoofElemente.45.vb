@@ -24,15 +24,14 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
         '=> Ermitteln, welches Objekt angeklicket wurde und dann an das gefundene Objekt einen Aufruf zur Berechnung der Startposition leiten
         For v1 As Integer = 0 To m_ListeStoerObjekte.Count - 1
 
-            ' The move call runs once for every selected roof object, each time with offsets
-            ' measured from that object's own corner.
+            ' The move call runs once, with offsets measured from the corner of the first
+            ' selected roof object.
             If m_ListeStoerObjekte(v1).istSelektiert() Then
 
                 ' With five corner points the origin X is added, with four it is negated. Example
                 ' with five points: origin (100, 200) and Eckpunkte(3) = (30, 50) give (130, 150),
                 ' and a click at (140, 160) then gives offsets (10, 10). With any other point
-                ' count, positionOnRoofXY keeps the value from the previous selected object, or
-                ' (0, 0) for the first one.
+                ' count, positionOnRoofXY stays (0, 0).
                 If m_ListeStoerObjekte(v1).Eckpunkte.Length = 5 Then
                     'Tecklicher Ursprung ist oben links, astronomischer Ursprung ist oben rechts => Ursprung X plus die X-Koordinate
                     positionOnRoofXY = New PointF(Origin_cm.X + m_ListeStoerObjekte(v1).Eckpunkte(3).X, Origin_cm.Y - m_ListeStoerObjekte(v1).Eckpunkte(3).Y)
@@ -48,6 +47,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
                 offsetY = p_RealPosition_cm.Y - positionOnRoofXY.Y
 
                 Me.MoveSelectedPVDisturbObjects(offsetX, offsetY)
+                Exit For
             End If
 
         Next
@@ -87,8 +87,10 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
 
                     'Einzeichen des Rechtecks:
                     Me.scapeBorder(reg, offsetX, offsetY)
+                    reg.Dispose()
                 End If
             Next
+            currentTCPPaint.Dispose()
 
         Catch ex As Exception
             ERW.Log.WriteLog("Dachzeichnungsfehler: " & ex.Message & "" & ex.StackTrace)
@@ -212,8 +214,8 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
             End If
         Catch ex As Exception
             ERW.Log.WriteLog("Dachzeichnungsfehler: " & ex.Message)
-            ' After an exception the result is still True; only a refused add yields False.
-            Return True
+            ' An exception or a refused add yields False.
+            Return False
         End Try
 
         Return True
@@ -241,7 +243,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel
             RaiseEvent DatenDachzeichungVorNeuemArbeitsschrittSpeichern(Me, Typ.ArbeitsSchritte.STOEROBJEKT_PLATZIEREN, stromeching)
         Catch ex As Exception
             ERW.Log.WriteLog("Dachzeichnungsfehler: " & ex.Message)
-            Return True
+            Return False
         End Try
 
         Return True
