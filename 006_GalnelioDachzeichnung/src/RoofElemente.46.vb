@@ -180,7 +180,7 @@ Partial Public Class RoofElemente
                 copyAndPasteObjekt(m_MousePositionOnRoof, m_zwischenablageDachobjekt)
 
                 For x As Integer = 1 To p_anzahlX
-                    copyAndPasteObjekt(New PointF(m_MousePositionOnRoof.X + m_zwischenablageDachobjekt.getBoundingRechteckXInRoof + p_abstandX_px, m_MousePositionOnRoof.Y), m_zwischenablageDachobjekt)
+                    copyAndPasteObjekt(New PointF(m_MousePositionOnRoof.X + x * (m_zwischenablageDachobjekt.getBoundingRechteckXInRoof + p_abstandX_px), m_MousePositionOnRoof.Y), m_zwischenablageDachobjekt)
                 Next x
 
             ElseIf Not wiederholenAufXAchse And wiederholenAufYAchse Then
@@ -188,7 +188,7 @@ Partial Public Class RoofElemente
                 copyAndPasteObjekt(m_MousePositionOnRoof, m_zwischenablageDachobjekt)
 
                 For y As Integer = 1 To p_anzahlY
-                    copyAndPasteObjekt(New PointF(m_MousePositionOnRoof.X, m_MousePositionOnRoof.Y + m_zwischenablageDachobjekt.getBoundingRechteckYInRoof + p_abstandY_px), m_zwischenablageDachobjekt)
+                    copyAndPasteObjekt(New PointF(m_MousePositionOnRoof.X, m_MousePositionOnRoof.Y + y * (m_zwischenablageDachobjekt.getBoundingRechteckYInRoof + p_abstandY_px)), m_zwischenablageDachobjekt)
                 Next y
 
             ElseIf wiederholenAufXAchse And wiederholenAufYAchse Then
@@ -298,7 +298,7 @@ Partial Public Class RoofElemente
                 copyAndPasteObjekt(m_MousePositionOnRoof, m_zwischenablageDachobjekt)
 
                 For x As Integer = 1 To p_anzahlX
-                    copyAndPasteStoerobjekt(New PointF(m_MousePositionOnRoof.X + m_zwischenablageDachobjekt.getBoundingRechteckXInRoof + p_abstandX_px, m_MousePositionOnRoof.Y))
+                    copyAndPasteStoerobjekt(New PointF(m_MousePositionOnRoof.X + x * (m_zwischenablageDachobjekt.getBoundingRechteckXInRoof + p_abstandX_px), m_MousePositionOnRoof.Y))
                 Next x
 
             ElseIf Not wiederholenAufXAchse And wiederholenAufYAchse Then
@@ -306,7 +306,7 @@ Partial Public Class RoofElemente
                 copyAndPasteObjekt(m_MousePositionOnRoof, m_zwischenablageDachobjekt)
 
                 For y As Integer = 1 To p_anzahlY
-                    copyAndPasteStoerobjekt(New PointF(m_MousePositionOnRoof.X, m_MousePositionOnRoof.Y + m_zwischenablageDachobjekt.getBoundingRechteckYInRoof + p_abstandY_px))
+                    copyAndPasteStoerobjekt(New PointF(m_MousePositionOnRoof.X, m_MousePositionOnRoof.Y + y * (m_zwischenablageDachobjekt.getBoundingRechteckYInRoof + p_abstandY_px)))
                 Next y
 
             ElseIf wiederholenAufXAchse And wiederholenAufYAchse Then
