@@ -17,13 +17,17 @@ Partial Public Class RoofElemente
         Dim weitereZeile As Boolean
 
         If (periodischAufXAchse = True And periodischAufYAchse = False) Then
+            breite_cm = m_MousePositionOnRoof.X
             Do
-            Loop While SolarCalc.isDachkonstruktionFrei(Me, New PointF(m_MousePositionOnRoof.X + m_zwischenablageDachobjekt.Width + p_abstandX_px, m_MousePositionOnRoof.Y))
+                breite_cm += m_zwischenablageDachobjekt.Width + p_abstandX_px
+            Loop While SolarCalc.isDachkonstruktionFrei(Me, New PointF(breite_cm, m_MousePositionOnRoof.Y))
 
         ElseIf (periodischAufXAchse = False And periodischAufYAchse = True) Then
 
+            hoehe_cm = m_MousePositionOnRoof.Y
             Do
-            Loop While SolarCalc.isDachkonstruktionFrei(Me, New PointF(m_MousePositionOnRoof.X, m_MousePositionOnRoof.Y + m_zwischenablageDachobjekt.Height + p_abstandY_px))
+                hoehe_cm += m_zwischenablageDachobjekt.Height + p_abstandY_px
+            Loop While SolarCalc.isDachkonstruktionFrei(Me, New PointF(m_MousePositionOnRoof.X, hoehe_cm))
 
         ElseIf (periodischAufXAchse = True And periodischAufYAchse = True) Then
 
@@ -132,10 +136,12 @@ Partial Public Class RoofElemente
 
             Next
 
-            ' For a roof type other than the three handled, nothing was added, so the list ends up
-            ' empty here.
-            ListeDachkonstruktion.Clear()
-            ListeDachkonstruktion.AddRange(sortierteListeDachkonstruktionen.Values)
+            ' For a roof type other than the three handled, nothing was added, so the list is
+            ' left in its current order.
+            If (sortierteListeDachkonstruktionen.Count > 0) Then
+                ListeDachkonstruktion.Clear()
+                ListeDachkonstruktion.AddRange(sortierteListeDachkonstruktionen.Values)
+            End If
 
         End If
 
@@ -167,10 +173,10 @@ Partial Public Class RoofElemente
 
             If (arrDk = Galnelio.Typ.Dachkonstruktion.SPARRENDACH) Then
 
-                ' Only the two edges of the new span are tested, and both comparisons are
-                ' inclusive, so touching counts. Example: an existing member spans 100–110 and the
-                ' new X is 90 with width 10. The right edge is 100, which gives True.
-                If (ListeDachkonstruktion(i).Left <= p_NeuLocation.X) Then
+                ' The spans are compared with inclusive bounds, so touching counts. Example: an
+                ' existing member spans 100–110 and the new X is 90 with width 10. The right edge
+                ' is 100, which gives True.
+                If (ListeDachkonstruktion(i).Left <= (p_NeuLocation.X + p_Dachkonstruktion.Width)) Then
                     If (ListeDachkonstruktion(i).Right >= p_NeuLocation.X) Then
 
                         Return True
@@ -188,7 +194,7 @@ Partial Public Class RoofElemente
 
                 ' Purlin roofs test the vertical span the same way. Every other roof type always
                 ' returns False.
-                If (ListeDachkonstruktion(i).Top <= p_NeuLocation.Y) Then
+                If (ListeDachkonstruktion(i).Top <= (p_NeuLocation.Y + p_Dachkonstruktion.Height)) Then
                     If (ListeDachkonstruktion(i).Bottom >= p_NeuLocation.Y) Then
 
                         Return True
@@ -301,13 +307,13 @@ Partial Public Class RoofElemente
             ' otherwise.
             If (p_HochsickenAnzeigen) Then
 
-                If (dk.ArtDerDachkonstruktion Is Galnelio.Typ.Dachkonstruktion.BLECHDACH) Then
+                If (dk.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.BLECHDACH) Then
                     liste.Add(dk)
                 End If
 
             Else
 
-                If (dk.ArtDerDachkonstruktion Is Galnelio.Typ.Dachkonstruktion.SPARRENDACH) Then
+                If (dk.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH) Then
                     liste.Add(dk)
                 End If
 
@@ -325,7 +331,7 @@ Partial Public Class RoofElemente
 
         For Each dk In p_DKs
 
-            If (dk.ArtDerDachkonstruktion Is Galnelio.Typ.Dachkonstruktion.PFETTENDACH) Then
+            If (dk.ArtDerDachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH) Then
                 liste.Add(dk)
             End If
 
