@@ -228,9 +228,9 @@ Partial Public Class RoofElemente
                     'nur untere
                 ElseIf Me.ListeDachkonstruktion.Item(n).getUntererSchnittPunkt_cm < p_MousePosition.Y Then
                     'nur obere
-                ElseIf Me.ListeDachkonstruktion.Item(n).getLinkerSchnittPunkt_cm < p_MousePosition.X Then
+                ElseIf Me.ListeDachkonstruktion.Item(n).getLinkerSchnittPunkt_cm > p_MousePosition.X Then
                     'nur rechte
-                ElseIf Me.ListeDachkonstruktion.Item(n).getRechterSchnittPunkt_cm > p_MousePosition.X Then
+                ElseIf Me.ListeDachkonstruktion.Item(n).getRechterSchnittPunkt_cm < p_MousePosition.X Then
                     'nur nur linke
                 Else
                     Return Me.ListeDachkonstruktion.Item(n)
