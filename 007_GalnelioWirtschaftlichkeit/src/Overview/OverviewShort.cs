@@ -57,9 +57,8 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
                 value2 = Decimal2String(this.Project.Deconstruction(), 0);
                 d = d + "<LF>" + string.Format(StringTable.GetString("LABEL_RUECKBAUKOSTEN"), value, value2);
             }
-            // Added when either residual or dismantling is present, so with dismantling present
-            // but DeconstrYears() equal to 1 this adds an empty info item.
-            if (this.Project.HasResidual() || this.Project.HasDeconstruction())
+            // Added only when one of the two texts above was set, so no empty info item is added.
+            if (this.Project.HasResidual() || (this.Project.HasDeconstruction() && this.Project.DeconstrYears() != 1))
             {
                 retVal.AddItem(new OverviewInfo(d));
             }
