@@ -82,8 +82,7 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
 				sI = Decimal2String(Project.Installation.InvestmentCosts.Residual,0);
 				s = String.Format(StringTable.GetString("o0Mij0f1I7iz3qDK8ng"),sI);
 			}
-			// A deconstruction spanning exactly one year adds no sentence, but the item is still
-			// added. If nothing else was written, that item is empty.
+			// A deconstruction spanning exactly one year adds no sentence.
 			if (Project.HasDeconstruction() && (Project.DeconstrYears() != 1)) {
 				iYdiff = Project.DeconstrYears();
 				sR = Decimal2String(Project.Deconstruction(),0);
@@ -91,7 +90,7 @@ namespace Galnelio.Wirtschaftlichkeit.Overview
 				                         iYdiff.ToString(),
 				                         sR);
 			}
-			if (Project.HasResidual() || Project.HasDeconstruction())
+			if (Project.HasResidual() || (Project.HasDeconstruction() && (Project.DeconstrYears() != 1)))
 				block.AddItem(new OverviewInfo(s));
 			
 			s = StringTable.GetString("e2xRP3PJ8vuQmuoeFVF");
