@@ -88,6 +88,32 @@ namespace GalnelioWirtschaftlichkeit.Tests
             }
         }
 
+        /// <summary>
+        /// Each plan gives the credit for the row its own calculation writes the credit to, and
+        /// none for the row above it.
+        /// </summary>
+        [Fact]
+        public void TooltipGibtDenKreditSeinerZeile()
+        {
+            Project project = Projekt();
+            string name = project.GetCreditName(0);
+            Assert.NotEqual("", name);
+            foreach (Plan plan in new Plan[] { new FinancePlan(), new ResultPlan(), new LiquidityPlan() })
+            {
+                plan.Project = project;
+                plan.YearEnd = project.LastYear;
+                int zeile = -1;
+                for (int r = 0; r < plan.Rows; r++)
+                {
+                    string caption = plan.GetCellData(r, 0).str;
+                    if (caption != null && caption.Contains(name)) zeile = r;
+                }
+                Assert.True(zeile > 0, plan.GetType().Name);
+                Assert.Same(project.GetCredit(0), plan.getToolTipCredit(zeile));
+                Assert.Null(plan.getToolTipCredit(zeile - 1));
+            }
+        }
+
         [Fact]
         public void JedeUebersichtZeichnetSich()
         {
