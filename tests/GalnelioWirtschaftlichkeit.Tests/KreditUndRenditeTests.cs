@@ -42,6 +42,18 @@ namespace GalnelioWirtschaftlichkeit.Tests
         }
 
         [Fact]
+        public void RatenkreditZinstNachDerZinsbindungZumNeuenSatz()
+        {
+            // 12,000 EUR over 2 years, monthly 500 EUR repayment, 6 % fixed for one year, 12 %
+            // after. Month index 11 is the last fixed month: 6500 * 6 % / 12 = 32.50 EUR. Index 12
+            // is the first month after: 6000 * 12 % / 12 = 60 EUR.
+            var kredit = KreditService.Instance.BerechneRatenkredit(12000, 2, 6, 1, 12, 0, Typ.Tilgungsfrequenz.Monatlich, 1);
+
+            Assert.Equal(32.5, kredit.Zinszahlung[11], 6);
+            Assert.Equal(60, kredit.Zinszahlung[12], 6);
+        }
+
+        [Fact]
         public void InternerZinsfuss()
         {
             // 1000 invested, 600 back in each of two years:
