@@ -49,6 +49,33 @@ namespace GalnelioWirtschaftlichkeit.Tests
         }
 
         /// <summary>
+        /// A tariff that changes in the last listed year: the overview lists the earlier tariff
+        /// and the last one, which runs to the end of the term.
+        /// </summary>
+        [Fact]
+        public void UebersichtListetDieLetzteVerguetungsstufe()
+        {
+            Projekt projekt = ProjektTests.ZehnKWpAnlage();
+            projekt.WirtProjektdaten.Verguetungsdetail = new System.Collections.Hashtable { { 0, 0.17M }, { 1, 0.17M }, { 2, 0.10M } };
+
+            var uebersicht = new OverviewShort();
+            uebersicht.Project = projekt.GetDataProject(false);
+
+            var stufen = new List<OverviewValue>();
+            for (int b = 0; b < uebersicht.BlockCount(OverviewSection.Main); b++)
+            {
+                OverviewBlock block = uebersicht.GetBlock(OverviewSection.Main, b);
+                for (int i = 0; i < block.ItemCount; i++)
+                {
+                    if (block.GetItem(i) is OverviewValue wert && wert.Caption.StartsWith("EEG-Vergütung (Jahr")) stufen.Add(wert);
+                }
+            }
+            Assert.Equal(2, stufen.Count);
+            Assert.EndsWith("-20)", stufen[1].Caption);
+            Assert.Equal(10M, decimal.Parse(stufen[1].Val.Replace(',', '.'), System.Globalization.CultureInfo.InvariantCulture));
+        }
+
+        /// <summary>
         /// The overview as the analysis page shows it (OverviewControl, Long_PV: CreateStdOverview(22, 4, 3)) lays its
         /// values in columns of 22 lines: for a plant with investment and running costs the control is some columns
         /// wide and many lines high. While the 22 counted as pixels, every value began a column of its own, one
