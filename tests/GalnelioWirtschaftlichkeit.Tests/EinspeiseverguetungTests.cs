@@ -110,6 +110,27 @@ namespace GalnelioWirtschaftlichkeit.Tests
         }
 
         [Fact]
+        public void LeereSchwellenlisteWirdGelesen()
+        {
+            string datei = Path.GetTempFileName();
+            try
+            {
+                int anfang = TarifXml.IndexOf("<SchwelleNetzeinspeisung>");
+                int ende = TarifXml.IndexOf("</SchwelleNetzeinspeisung>") + "</SchwelleNetzeinspeisung>".Length;
+                File.WriteAllText(datei, TarifXml.Substring(0, anfang) + "<SchwelleNetzeinspeisung />" + TarifXml.Substring(ende));
+
+                var lesen = System.Threading.Tasks.Task.Run(() => Lese(datei, false));
+                Assert.True(lesen.Wait(10000), "Einlesen endet nicht");
+                IAnlagentyp typ = Assert.Single(Assert.Single(Assert.Single(lesen.Result.Laender).Jahre).Anlagentypen);
+                Assert.Empty(typ.SchwellenNetzeinspeisung);
+            }
+            finally
+            {
+                File.Delete(datei);
+            }
+        }
+
+        [Fact]
         public void FehlendeTarifdateiWirftFileNotFound()
         {
             Assert.Throws<FileNotFoundException>(() => Lese(Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".dat"), true));
