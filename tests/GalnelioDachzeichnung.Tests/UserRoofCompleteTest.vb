@@ -124,6 +124,25 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' A rail of a drawing without a mounting system is selected and deselected again: it ends
+    ' unselected.
+    <Fact>
+    Public Sub Schiene_OhneGestellsystem_Abwaehlen()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim re As RoofElemente = dach.RoofElemente1
+            Dim schiene As New Controls.Rail(New PointF(100, 50), re.ScaleFactor, re, New SizeF(300, 4), New List(Of Integer), Nothing)
+            re.ListeSchienen.Add(schiene)
+            schiene.Selected = True
+            schiene.Selected = False
+            Assert.False(schiene.Selected)
+        End Using
+    End Sub
+
     ' The drawing switches its views: module view, string wiring and the cabling layer. The
     ' cabling layer of a roof without cables starts in cable drawing mode.
     <Fact>
