@@ -130,4 +130,28 @@ Public Class LastberechnungAllgemeinTest
         Assert.Equal(0D, ohneRegeln.WindlastWert_kN_pro_m2)
     End Sub
 
+    ' Ground snow and shape factor follow the standards' curves across their band limits.
+    ' DE zone 3 (index 4) at 270 m: 0.31 + 2.91 * (410/760)² = 1.156903; the 1.1 minimum ends
+    ' at 256 m. IT zone index 0 at 1000 m: 3.25 + 8.5 * 250/1000 = 5.375 (3.25 at 750 m).
+    ' FR zone index 0 at 2000 m: 0.45 + 1.05 + 0.35 * 10 = 5.0. BE and PL at 31°: the falloff
+    ' 0.8 * (60 - 31) / 30 = 0.773333 starts at 30°.
+    <Fact>
+    Public Sub Lasten_StetigAnDenBandgrenzen()
+        Dim faelle As Object(,) = {
+            {"de", 4, 270, 1.156903},
+            {"it", 0, 1000, 5.375},
+            {"fr", 0, 2000, 5.0}}
+        For i As Integer = 0 To faelle.GetUpperBound(0)
+            Dim standort As New Standort(2, CDec(faelle(i, 2)), 5, CInt(faelle(i, 1)), 1, 50, False)
+            Dim last As New LastberechnungAllgemein(New Kultur(CStr(faelle(i, 0))), standort, Satteldach30(), True, False)
+            Assert.Equal(CDbl(faelle(i, 3)), CDbl(last.SchneelastAmBodenWert_kN_pro_m2), 5)
+        Next
+
+        Dim dach31 As New Dach(31, 12, 8, 10, 0, 0, Dachtyp.Satteldach, 10, TraufbereichTyp.TYP2UND3)
+        For Each name As String In {"be-BE", "pl"}
+            Dim last As New LastberechnungAllgemein(New Kultur(name), New Standort(2, 110, 5, 1, 1, 50, False), dach31, True, False)
+            Assert.Equal(0.773333, CDbl(last.FormFaktorWert), 5)
+        Next
+    End Sub
+
 End Class
