@@ -48,4 +48,18 @@ Public Class SonnenstandTest
         p_Algorithmus.SunPosition(azimut, hoehe, New Date(2026, 6, 21, 8, 0, 0), 50, 15, 1)
         Assert.InRange(azimut, 95.5, 97.5)
     End Sub
+
+    ' Auckland (36.85° S, 174.76° E) in summer time, UTC+13: 21 December 13:00 is 00:00 UTC and
+    ' about 11:41 true solar time, so the sun stands near 90 - 36.85 - 23.44 = 29.7° from the
+    ' zenith, north of the site; DIN5034Teil2 takes the offset as given.
+    <Fact>
+    Public Sub SolPos_ZeitzoneUeberZwoelfStunden()
+        Dim azimut, hoehe, azimutDIN, hoeheDIN As Double
+        Dim zeit As New Date(2026, 12, 21, 13, 0, 0)
+        SonnenstandsalgorithmusEnum.SOLPOS.SunPosition(azimut, hoehe, zeit, -36.85, 174.76, 13)
+        SonnenstandsalgorithmusEnum.DIN5034TEIL2.SunPosition(azimutDIN, hoeheDIN, zeit, -36.85, 174.76, 13)
+        Assert.InRange(hoehe, 74.0, 77.0)
+        Assert.InRange(hoehe - hoeheDIN, -0.3, 0.3)
+        Assert.InRange(azimut - azimutDIN, -1.0, 1.0)
+    End Sub
 End Class
