@@ -14,10 +14,10 @@ Friend Class FormFaktor
         ' Double.
         If CDbl(m_Dach.Neigung_Grad) < CDbl(c_MittlereGrenze) + 0.01 Then
             Return c_Faktor
-        ElseIf CDbl(m_Dach.Neigung_Grad) < CDbl(c_ObereGrenze) + 0.01 Then
+        ElseIf CDbl(m_Dach.Neigung_Grad) < CDbl(c_ObereGrenze) Then
             Return c_Faktor * ((c_ObereGrenze - m_Dach.Neigung_Grad) / c_MittlereGrenze)
         Else
-            ' At or above the upper bound plus 0.01° no shape factor applies.
+            ' At or above the upper bound no shape factor applies.
             Return 0
         End If
     End Function
