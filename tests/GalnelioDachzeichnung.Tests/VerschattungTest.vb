@@ -43,6 +43,18 @@ Public Class VerschattungTest
         Assert.True(anteilDezember > anteilJuni)
     End Sub
 
+    ' A shed dormer 2 m wide, 1 m deep and 1 m high on a roof without slope (a flat roof) gives its
+    ' corners for the shading, the raised top edge at its height.
+    <Fact>
+    Public Sub Schleppgaube_OhneDachneigung_PunkteMitHoehe()
+        Dim gaube As New Galnelio.Dachzeichnung.Data.Schleppgaube(1, "", Nothing, False, 1D, 1D, 2D, 1D, 1D)
+
+        Dim punkte As List(Of Point3D) = gaube.getTempListePunkte3DMitZ_m(Nothing, 0)
+
+        Assert.True(punkte.Count >= 6)
+        Assert.Equal(1D, punkte(punkte.Count - 1).Z)
+    End Sub
+
     Private Shared Function Verschattungsanteil(p_Zeitpunkt As Date) As Double
         Dim kamin As IShady = Nothing
         Dim dach As Galnelio.Dachzeichnung.Data.Dachzeichnung = DachMitKamin(kamin)
