@@ -41,6 +41,20 @@ Public Class DatenXmlTest
         Assert.Equal(New PointF(10.5F, 80), gelesen.listeVerlaufKabel_mm(1))
     End Sub
 
+    ' An element of another version that holds elements itself is skipped whole, and the cable's
+    ' fields after it are still read.
+    <Fact>
+    Public Sub Kabel_UnbekanntesElementMitInhalt_Uebersprungen()
+        Dim kabel As New Kabel(enumFormDesKabels.BogenNachOben, enumAnlegeArtDesKabels.Benutzerdefiniert,
+                               New List(Of PointF) From {New PointF(10, 20), New PointF(60, 80)}, 123.5)
+        Dim xml As String = Speichern("Kabel", kabel).Replace("<Kabel>", "<Kabel><Neu><Point Count=""1""><Item x=""1"" y=""2"" /></Point></Neu>")
+
+        Dim gelesen As New Kabel(enumFormDesKabels.keine, enumAnlegeArtDesKabels.Automatisch, Nothing, 0)
+        Lesen(xml, gelesen)
+
+        Assert.True(Kabel.Equals(kabel, gelesen))
+    End Sub
+
     ' A roof corner keeps its ID and its direct position: the position is written under its own
     ' names, so reading it back does not overwrite the ID.
     <Fact>
