@@ -139,9 +139,10 @@ namespace Galnelio.Wirtschaftlichkeit.Data
             // only.
             decimal q = (decimal)Math.Pow((double)(z + 1), (double)n);
 
-            // q is 1 when z or n is 0. Returning 0 avoids dividing by zero.
+            // q is 1 when z or n is 0. Without interest the debt is split evenly over the n
+            // periods; with n = 0 it returns 0, which avoids dividing by zero.
             if (q == 1)
-                return 0;
+                return (n != 0) ? 1 / n : 0;
             else
                 return z * q / (q - 1);
         }
