@@ -22,6 +22,18 @@ namespace GalnelioWirtschaftlichkeit.Tests
             Assert.Equal(0M, eeg.GetPayment(2010, 8, InstallationType.FreiflaecheAckerflaeche, 100M));
         }
 
+        [Fact]
+        public void EegVerguetungMitZubaugrenzenUndAufAckerflaechen()
+        {
+            var eeg = new PaymentEeg(null);
+            var ohne = PaymentEegRestrictionAfter2009.None;
+
+            // The July 2010 cut of 13 % is taken once: 0.3914 * 0.87 = 0.340518.
+            Assert.Equal(0.340518M, eeg.GetPayment(2010, 7, InstallationType.RoofInstallation, ohne, ohne, ohne, 10M));
+            // Field plants on farmland get the open-field rate of 2009, 0.3194 EUR/kWh.
+            Assert.Equal(0.3194M, eeg.GetPayment(2009, 1, InstallationType.FreiflaecheAckerflaeche, 100M));
+        }
+
         private static Credit Bausparvertrag()
         {
             // Home-savings contract of 10,000 EUR (payout 100 %), 40 % saved over 5 years at
