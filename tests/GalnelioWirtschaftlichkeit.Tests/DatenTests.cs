@@ -34,7 +34,7 @@ namespace GalnelioWirtschaftlichkeit.Tests
             Assert.Equal(0.3194M, eeg.GetPayment(2009, 1, InstallationType.FreiflaecheAckerflaeche, 100M));
         }
 
-        private static Credit Bausparvertrag()
+        private static Credit Bausparvertrag(decimal darlehenszins = 3M)
         {
             // Home-savings contract of 10,000 EUR (payout 100 %), 40 % saved over 5 years at
             // 1 % credit interest while the whole sum is bridged at 4 %; the remaining 6,000 EUR
@@ -46,7 +46,7 @@ namespace GalnelioWirtschaftlichkeit.Tests
             condition.Ansparanteil = 40M;
             condition.AmortisationFreq = 1M;
             var sparen = new CreditVariant(condition) { Period = 5, Interest = 4M, Guthabenzins = 1M };
-            var darlehen = new CreditVariant(condition) { Period = 10, Interest = 3M };
+            var darlehen = new CreditVariant(condition) { Period = 10, Interest = darlehenszins };
             condition.AddVariant(sparen);
             condition.AddVariant(darlehen);
 
@@ -74,6 +74,17 @@ namespace GalnelioWirtschaftlichkeit.Tests
             // interest in year 6 is 6000 * 3 % = 180, so 523.38 is repaid.
             Assert.Equal(180M, credit.GetZinszahlungBausparer(6, 1), 2);
             Assert.Equal(523.38M, decimal.Round(credit.GetTilgung(6, 1), 2));
+        }
+
+        [Fact]
+        public void BausparvertragOhneDarlehenszins()
+        {
+            Credit credit = Bausparvertrag(0M);
+
+            // Without interest the 6,000 EUR loan is repaid in ten equal rates of 600 EUR.
+            Assert.Equal(0M, credit.GetZinszahlungBausparer(6, 1));
+            Assert.Equal(600M, credit.GetTilgung(6, 1));
+            Assert.Equal(600M, credit.GetTilgung(15, 1));
         }
     }
 }
