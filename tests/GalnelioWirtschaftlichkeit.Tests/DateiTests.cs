@@ -44,5 +44,46 @@ namespace GalnelioWirtschaftlichkeit.Tests
                 Directory.Delete(verzeichnis, true);
             }
         }
+
+        [Fact]
+        public void KreditzinsenUndVerguetungNachEegUeberstehenSpeichernUndLaden()
+        {
+            var finanzierung = new Financing(null);
+            finanzierung.CreditInterestDetail.Add(3, 4.5M);
+            var anlage = new Installation(null, false);
+            anlage.ProfitDetail.Add(1, 100M);
+            anlage.PaymentAfterEegDetails.Add(1, 0.12M);
+
+            var text = new StringWriter();
+            using (var writer = new XmlTextWriter(text))
+            {
+                writer.WriteStartElement("Daten");
+                writer.WriteStartElement("Finanzierung");
+                finanzierung.Write(writer);
+                writer.WriteEndElement();
+                writer.WriteStartElement("Anlage");
+                anlage.Write(writer);
+                writer.WriteEndElement();
+                writer.WriteEndElement();
+            }
+
+            var finanzierungGelesen = new Financing(null);
+            var anlageGelesen = new Installation(null, false);
+            using (var reader = new XmlTextReader(new StringReader(text.ToString())))
+            {
+                reader.WhitespaceHandling = WhitespaceHandling.None;
+                reader.MoveToContent();
+                reader.ReadStartElement("Daten");
+                reader.ReadStartElement("Finanzierung");
+                finanzierungGelesen.Read(reader);
+                reader.ReadEndElement();
+                reader.ReadStartElement("Anlage");
+                anlageGelesen.Read(reader);
+                reader.ReadEndElement();
+            }
+            Assert.Equal(4.5M, finanzierungGelesen.CreditInterestDetail[3]);
+            Assert.Equal(100M, anlageGelesen.ProfitDetail[1]);
+            Assert.Equal(0.12M, anlageGelesen.PaymentAfterEegDetails[1]);
+        }
     }
 }
