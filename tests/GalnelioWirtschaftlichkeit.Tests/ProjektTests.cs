@@ -137,5 +137,32 @@ namespace GalnelioWirtschaftlichkeit.Tests
             Assert.Equal(0M, person.TaxBusiness(2));
             Assert.Equal(178.75M, decimal.Round(person.TaxIncome(2), 2));
         }
+
+        [Fact]
+        public void VermiedeneStrombezugskostenMitPreissteigerungJeJahr()
+        {
+            Project project = OhneKredit(false, Typ.Steuerzahler.Einzelperson);
+            var eigen = project.Eigenstromnutzung;
+            eigen.Direktverbrauch = true;
+            eigen.DirektverbrauchJahr = 2013;
+            eigen.DirektverbrauchsQuote = 30M;
+            eigen.KostenNetzbezugsstrom = 0.25M;
+            for (int i = 0; i < 20; i++)
+            {
+                eigen.PreissteigerungDetail.Add(i, 3M);
+            }
+
+            // Year 1 pays the grid price itself; year 3 has risen twice by 3 %: 0.25 * 1.03^2.
+            Assert.Equal(0.25M, project.KostenNetzbezugsStromProKWH(1));
+            Assert.Equal(0.265225M, project.KostenNetzbezugsStromProKWH(3));
+            // The total takes every year up to the last one.
+            decimal summe = 0;
+            for (int i = 1; i <= 20; i++)
+            {
+                summe += project.VermiedeneStrombezugskosten(i);
+            }
+            Assert.NotEqual(0M, project.VermiedeneStrombezugskosten(20));
+            Assert.Equal(summe, project.VermiedeneStrombezugskostenTotal());
+        }
     }
 }
