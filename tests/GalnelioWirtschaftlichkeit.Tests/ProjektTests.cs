@@ -76,6 +76,21 @@ namespace GalnelioWirtschaftlichkeit.Tests
             Assert.Equal(169.95M, decimal.Round(project.NetCashFlow(2), 2));
         }
 
+        [Fact]
+        public void KreditOhneZinsenWirdGleichmaessigGetilgt()
+        {
+            Projekt projekt = ZehnKWpAnlage();
+            var kondition = new Kreditkondition("Annuitätendarlehen", 100M, Typ.Tilgungsart.Annuitaet, Typ.Tilgungsfrequenz.Jaehrlich, false, 0M, string.Empty,
+                new List<Variante> { new Variante("10 Jahre", 10, 0, 10, 0M) });
+            projekt.WirtFinanzierung.KreditListe = new List<Kredit> { new Kredit(10000M, kondition, 0, 0) };
+            Project project = projekt.GetDataProject(false);
+
+            // Without interest the 10,000 EUR are repaid at 1,000 EUR a year.
+            Assert.Equal(1000M, decimal.Round(project.CreditPayment(0, 1), 2));
+            Assert.Equal(1000M, decimal.Round(project.CreditAmortisation(0, 1), 2));
+            Assert.Equal(9000M, decimal.Round(project.CreditResidualDebt(0, 2), 2));
+        }
+
         private static Project OhneKredit(bool p_Ertragssteuer, Typ.Steuerzahler p_Steuerzahler)
         {
             Projekt projekt = ZehnKWpAnlage();
