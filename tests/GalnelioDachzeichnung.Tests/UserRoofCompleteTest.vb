@@ -214,6 +214,30 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' A chimney 1 m x 1 m at x 8 m is copied three times along X with 0.5 m spacing, starting
+    ' 7.5 m to its left: the copies land at 0.5, 2, 3.5 and 5 m, so the roof holds 5 chimneys
+    ' at 5 different places (every copy after the first went to the same place).
+    <Fact>
+    Public Sub Hindernis_NachAnzahlKopieren()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            daten.ListeDachobjekte.Add(CType(daten.createDachobjekt(1, enumDisturbObjektType.KaminEckig, "Kamin", 800, 100, 1, 1, 0, 1.5D, 0), Data.Dachobjekt))
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim re As RoofElemente = dach.RoofElemente1
+            Dim kamin As Controls.Dachobjekt = re.ListeStoerObjekte(0)
+            re.CopyDachobjekt(kamin)
+            re.MousePositionOnRoof = New Point(CInt(kamin.LocationRelativeToFormOriginInUnit.X - 750 * re.ScaleFactor), CInt(kamin.LocationRelativeToFormOriginInUnit.Y))
+            re.multicopySelection(3, 0, 0.5F, 0, True, False, False, False)
+
+            Dim gespeichert As Dachzeichnung = re.toDatenDachzeichnung(New Dachzeichnung(), False, True)
+            Assert.Equal(5, gespeichert.ListeDachobjekte.Count)
+            Assert.Equal(5, gespeichert.ListeDachobjekte.Select(Function(o) Math.Round(o.ListeEckpunkteVonLinksUnten_m(0).X, 1)).Distinct().Count())
+        End Using
+    End Sub
+
     ' The program redraws the roof's background (after showing shadows) with UpdateBackground:
     ' the picture lands on the background layer.
     <Fact>
