@@ -238,6 +238,36 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' Two portrait modules 1000 x 1700 mm and one landscape module 1700 x 1000 mm lie in one row
+    ' without module fields: the fields rebuilt row by row hold all 3 modules (the landscape one
+    ' matched no field of its row and was left out).
+    <Fact>
+    Public Sub Modulfelder_ReihenweiseMitZweiGroessen()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            For Each feldDaten As Tuple(Of Integer, Size, Integer) In {Tuple.Create(500, New Size(1000, 1700), 2), Tuple.Create(4000, New Size(1700, 1000), 1)}
+                Dim feld As New Controls.ModulField()
+                feld.Left_mm = feldDaten.Item1
+                feld.Top_mm = 500
+                feld.ModulAbmessungen_mm = feldDaten.Item2
+                feld.ModulGroesse = New Size(20, 20)
+                feld.IstModulFeld = True
+                feld.Zeilenanzahl = 1
+                feld.Spaltenanzahl = feldDaten.Item3
+                dach.RoofElemente1.AddModulFeld(feld)
+            Next
+            Assert.Equal(3, dach.RoofElemente1.ListePVModule.Count)
+
+            dach.RoofElemente1.ListeModulFelder.Clear()
+            dach.RoofElemente1.loescheModulfelder(True)
+            Assert.Equal(3, dach.RoofElemente1.ListeModulFelder.Sum(Function(f) f.arrPVmodule.Count))
+        End Using
+    End Sub
+
     ' The program redraws the roof's background (after showing shadows) with UpdateBackground:
     ' the picture lands on the background layer.
     <Fact>
