@@ -179,5 +179,15 @@ namespace GalnelioWirtschaftlichkeit.Tests
             Assert.NotEqual(0M, project.VermiedeneStrombezugskosten(20));
             Assert.Equal(summe, project.VermiedeneStrombezugskostenTotal());
         }
+
+        [Fact]
+        public void EigenkapitalanteilOhneInvestitionskosten()
+        {
+            // Nothing entered yet: no investment costs and no loan, so nothing is to be financed.
+            Projekt projekt = ZehnKWpAnlage();
+            projekt.WirtFinanzierung.Investitionskosten.GesamtsummePauschal = 0M;
+            projekt.WirtFinanzierung.KreditListe = null;
+            Assert.Equal(0M, projekt.GetBenoetigtesEigenkapitalInProzent());
+        }
     }
 }
