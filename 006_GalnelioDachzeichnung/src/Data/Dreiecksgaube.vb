@@ -213,11 +213,11 @@ Partial Public Class Dreiecksgaube
 
     ''' <summary>
     ''' Height of the triangle from slope side d and half width a/2, e.g. d = 1.5 m, a = 1.8 m gives
-    ''' sqrt(2.25 - 0.81) = 1.2 m; d must be at least a/2, otherwise the root is NaN and CDec
-    ''' throws.
+    ''' sqrt(2.25 - 0.81) = 1.2 m; if d is shorter than a/2, the difference is taken as zero, so
+    ''' the height is 0.
     ''' </summary>
     Public Function calcHoehe_m() As Decimal
-        Return CDec(System.Math.Sqrt((CDbl(Me.m_d_Schraege_m) ^ 2) - (CDbl(Me.m_a_Breite_m / 2) ^ 2)))
+        Return CDec(System.Math.Sqrt(System.Math.Max(0, (CDbl(Me.m_d_Schraege_m) ^ 2) - (CDbl(Me.m_a_Breite_m / 2) ^ 2))))
     End Function
 
     Public Shared Function calcSchraegeD_m(ByVal p_a_Breite_m As Decimal, ByVal p_GaubenDachneigungAlpha_grad As Decimal) As Decimal
