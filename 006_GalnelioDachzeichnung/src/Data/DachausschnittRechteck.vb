@@ -313,10 +313,10 @@ Namespace Data
         ''' </remarks>
         Public Function calcHoehe_m() As Decimal
             ' This is b² minus (a/2)², rooted; with a = 2 and b = 1.25 it gives √(1.5625 − 1) =
-            ' 0.75. If b is less than a/2, Math.Sqrt returns NaN and CDec throws an
-            ' OverflowException.
-            Return CDec(Math.Sqrt(CDbl(m_b_Tiefe_m) ^ 2 _
-                      - (CDbl(m_a_Breite_m / 2) ^ 2)))
+            ' 0.75. If b is less than a/2, the difference is taken as zero, so the height
+            ' is 0.
+            Return CDec(Math.Sqrt(Math.Max(0, CDbl(m_b_Tiefe_m) ^ 2 _
+                      - (CDbl(m_a_Breite_m / 2) ^ 2))))
         End Function
 
         ''' <summary>
