@@ -137,4 +137,19 @@ Public Class DachzeichnungXmlTest
         Assert.Equal(kamin.ListeEckpunkteVonLinksUnten_m, gelesenerKamin.ListeEckpunkteVonLinksUnten_m)
     End Sub
 
+    ' A module element whose type cannot be resolved and a generator entry without a type are
+    ' dropped whole on reading: the drawing keeps its name and reads what follows them.
+    <Fact>
+    Public Sub Dachzeichnung_UnbekannteTypen_WerdenUebersprungen()
+        Dim xml As String = Speichern(Dach())
+        xml = xml.Insert(xml.IndexOf("<Dachzeichnung>") + "<Dachzeichnung>".Length,
+                         "<ListePvGeneratoreinheiten><Generatoren><ID>1</ID></Generatoren></ListePvGeneratoreinheiten>")
+        xml = xml.Insert(xml.LastIndexOf("</Dachzeichnung>"), "<PVModul Type=""Unbekannt.Modul""><Name>Modul</Name></PVModul>")
+
+        Dim gelesen As Dachzeichnung = Lesen(xml)
+
+        Assert.Equal("Hauptdach", gelesen.Name)
+        Assert.Equal(35, gelesen.DachNeigung_grad)
+    End Sub
+
 End Class
