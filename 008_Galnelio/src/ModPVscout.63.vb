@@ -168,10 +168,10 @@ Partial Public Module ModPVscout
         Dim ld_bMultiplicator As Double = Convert.ToDouble(255 / (lmdu_MaximumB - lmdu_MinimumB + 1))
 
         Dim ltmp_farbe As Color
-        For Each item As Color In r_farbTabelle
-            ltmp_farbe = item
+        For i As Integer = 0 To r_farbTabelle.Count - 1
+            ltmp_farbe = r_farbTabelle(i)
 
-            item = Color.FromArgb(255, Math.Abs((ltmp_farbe.R - lmdu_MinimumR) * ld_rMultiplicator Mod 256), Math.Abs((ltmp_farbe.G - lmdu_MinimumG) * ld_gMultiplicator Mod 256), Math.Abs((ltmp_farbe.B - lmdu_MinimumB) * ld_bMultiplicator Mod 256))
+            r_farbTabelle(i) = Color.FromArgb(255, Math.Abs((ltmp_farbe.R - lmdu_MinimumR) * ld_rMultiplicator Mod 256), Math.Abs((ltmp_farbe.G - lmdu_MinimumG) * ld_gMultiplicator Mod 256), Math.Abs((ltmp_farbe.B - lmdu_MinimumB) * ld_bMultiplicator Mod 256))
         Next
 
     End Sub
