@@ -71,6 +71,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
         ' Assigned up front so the obstacle loop always has a path, even for a direction that
         ' no case below handles.
         pathOfRailInLengthenDirection = New GraphicsPath() ' will be overwritten or discarded later on.
+        Try
 
         ' parentRoof is read without a Nothing check and must be set before this is called.
         relevanteDK = parentRoof.DachkonstruktionsTyp
@@ -101,6 +102,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
 
                     ' The origin moves left by the extension and the width grows by the same
                     ' amount, so the module's right edge stays where it was.
+                    pathOfRailInLengthenDirection.Dispose()
                     pathOfRailInLengthenDirection = RailFuncTyp.getRailPath(p_refModul, New PointF(CSng(p_refModul.Location.X - extensionLeft_cm), CSng(p_refModul.Location.Y)), New SizeF(CSng(p_refModul.sizeInMM.Width + extensionLeft_cm), CSng(p_refModul.sizeInMM.Height)))
                 ElseIf parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                     Return False
@@ -122,6 +124,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
 
                     ' No shifted origin is passed here, unlike LINKS; only the width grows by
                     ' the extension.
+                    pathOfRailInLengthenDirection.Dispose()
                     pathOfRailInLengthenDirection = RailFuncTyp.getRailPath(p_refModul, New SizeF(CSng(p_refModul.sizeInMM.Width + extensionRight_cm), CSng(p_refModul.sizeInMM.Height)))
                 ElseIf parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
                     Return False
@@ -143,6 +146,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
 
                     ' The origin moves up by the extension and the height grows by the same
                     ' amount, so the bottom edge stays where it was.
+                    pathOfRailInLengthenDirection.Dispose()
                     pathOfRailInLengthenDirection = RailFuncTyp.getRailPath(p_refModul, New PointF(p_refModul.Location.X, CSng(p_refModul.Location.Y - extensionUp_cm)), New SizeF(CSng(p_refModul.sizeInMM.Width), CSng(p_refModul.sizeInMM.Height + extensionUp_cm)))
                 Else
                     Return False
@@ -152,7 +156,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
                 If parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH Then
                     Return False
                 ElseIf parentRoof.Statik.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH Then
-                    refDKUnten = getReferenzDachkonstruktion(p_refModul.Top, False, False, relevanteDK)
+                    refDKUnten = getReferenzDachkonstruktion(p_refModul.Bottom, False, False, relevanteDK)
                     If refDKUnten Is Nothing Then
                         Return False
                     End If
@@ -162,6 +166,7 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
                     ' refDKUnten(True) 230 gives |2500 - 2400| = 100.
                     extensionDown_cm = Math.Abs(refModuleAreaInMMx10.Bottom - (refDKUnten.top_cm(True) + 10) * 10)
 
+                    pathOfRailInLengthenDirection.Dispose()
                     pathOfRailInLengthenDirection = RailFuncTyp.getRailPath(p_refModul, New SizeF(CSng(p_refModul.sizeInMM.Width), CSng(p_refModul.sizeInMM.Height + extensionDown_cm)))
                 Else
                     Return False
@@ -184,12 +189,18 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
             stoerPath.AddPolygon(stoerPoints.ToArray())
 
             If pfadeUeberschneidenSich(Zeichenflaeche, pathOfRailInLengthenDirection, stoerPath, False) Then
+                stoerPath.Dispose()
                 Return False
             End If
+            stoerPath.Dispose()
         Next
 
         ' Reached only when no obstacle intersects the extended rail path.
         Return True
+
+        Finally
+            pathOfRailInLengthenDirection.Dispose()
+        End Try
 
     End Function
 
@@ -222,12 +233,12 @@ Partial Public Class RoofElemente : Inherits System.Windows.Forms.Panel : Implem
                 ' is checked; one at X 90 gives 40 and is not.
                 listePvZuBetrachten = p_ListePVModule.FindAll(Function(a) (a.Location.X - p_Kante_cm < p_toleranz_cm))
             Case Richtung.RECHTS
-                listePvZuBetrachten = p_ListePVModule.FindAll(Function(a) (a.RightBottom.X + p_Kante_cm > p_toleranz_cm))
+                listePvZuBetrachten = p_ListePVModule.FindAll(Function(a) (p_Kante_cm - a.RightBottom.X < p_toleranz_cm))
 
             Case Richtung.OBEN
                 listePvZuBetrachten = p_ListePVModule.FindAll(Function(a) (a.Location.Y - p_Kante_cm < p_toleranz_cm))
             Case Richtung.UNTEN
-                listePvZuBetrachten = p_ListePVModule.FindAll(Function(a) (a.RightBottom.Y + p_Kante_cm > p_toleranz_cm))
+                listePvZuBetrachten = p_ListePVModule.FindAll(Function(a) (p_Kante_cm - a.RightBottom.Y < p_toleranz_cm))
         End Select
 
         ' HasError is only ever set to True here, never reset. Flags from earlier runs stay on
