@@ -76,6 +76,7 @@ Partial Public Class RoofElemente
             ' p_relevanteDkAusrichtungVertikal it picks one of four branches for all rails. If
             ' that rail reports neither istHorizontal nor IstVertikal, no branch runs and nothing
             ' is marked.
+            If listeUnterSchienen.Count = 0 Then Exit Sub
             If listeUnterSchienen(0).istHorizontal = True AndAlso Not p_relevanteDkAusrichtungVertikal Then
 
                 ' zu jeder Hauptschiene (zweidimensionales Gestellsystem) die direkt darunter liegenden Unterschienen ermitteln
@@ -597,11 +598,12 @@ Abschluss:
 
         ' Both paths are converted to filled regions, so overlap is judged by area, not by outline
         ' crossings.
-        Dim test As New Drawing.Region(p_path1)
-        test.Intersect(New Drawing.Region(p_path2))
-        ' IsEmpty is evaluated in the coordinate context of p_g, so both paths must be given in
-        ' the coordinates that p_g refers to.
-        Ergebnis = Not (test.IsEmpty(p_g))
+        Using test As New Drawing.Region(p_path1), region2 As New Drawing.Region(p_path2)
+            test.Intersect(region2)
+            ' IsEmpty is evaluated in the coordinate context of p_g, so both paths must be given in
+            ' the coordinates that p_g refers to.
+            Ergebnis = Not (test.IsEmpty(p_g))
+        End Using
 
         Return Ergebnis
     End Function
