@@ -102,7 +102,7 @@ Partial Public Class RoofElemente
 		Dim returnvalue As New Region
 		Dim indexPVModul As Integer
 		Dim index As Integer
-		Dim freeRegion As Region = Me.GetRegionValidReal
+		Dim freeRegion As Region = Me.GetRegionValidRealInclusiveRand
 
 		returnvalue = New Region(freeRegion.GetRegionData)
 
