@@ -318,7 +318,9 @@ Partial Public Class RoofElemente
         rgModulOriginal.Exclude(rgModul)
 
         ' IsEmpty needs a Graphics to evaluate the region in device space.
-        Return rgModulOriginal.IsEmpty(Me.CreateGraphics)
+        Using g As Graphics = Me.CreateGraphics
+            Return rgModulOriginal.IsEmpty(g)
+        End Using
     End Function
 
     Private Function IsRegionOnRoof(ByVal p_zuPruefendeRegion As Region, ByVal region As Region) As Boolean
@@ -330,7 +332,9 @@ Partial Public Class RoofElemente
         rgModul.Intersect(rgModulOriginal)
         rgModulOriginal.Exclude(rgModul)
 
-        Return rgModulOriginal.IsEmpty(Me.CreateGraphics)
+        Using g As Graphics = Me.CreateGraphics
+            Return rgModulOriginal.IsEmpty(g)
+        End Using
     End Function
 
 End Class
