@@ -45,14 +45,16 @@ Partial Public Class RoofElemente
 
         ' The bare module without any spacing must lie completely inside the roof. Otherwise no
         ' arrangement of spacings can help, so the free area is not checked at all.
-        If Not Me.IsRegionInRegion(Me.GetModulRealRegionOnRoof(modul.locationInMM, modul.sizeInMM, New Size(), True), regionRoof) Then
-            Return False
-        End If
+        Using regionBare As Region = Me.GetModulRealRegionOnRoof(modul.locationInMM, modul.sizeInMM, New Size(), True)
+            If Not Me.IsRegionInRegion(regionBare, regionRoof) Then
+                Return False
+            End If
+        End Using
 
         ' With both flags set, no spacing is added. With one flag set, only the other spacing is
         ' added: the bottom spacing to the height, or the right spacing to the width.
         If OhneRechtsAbstand And OhneUntenAbstand Then
-            regionModul = modul.getRegionRealOnRoof()
+            regionModul = modul.getRegionRealOnRoof().Clone()
         ElseIf OhneRechtsAbstand Then
             modulRect = New Rectangle(modul.locationInMM, New Size(modul.sizeInMM.Width, modul.sizeInMM.Height + modul.modulAbstandInMM.Height))
             regionModul = New Region(modulRect)
@@ -131,6 +133,7 @@ Partial Public Class RoofElemente
         tmp = New Region(Me.RegionFreeUnselect.GetRegionData)
         tmp.Intersect(reg)
         reg.Xor(tmp)
+        tmp.Dispose()
         tmp = Nothing
         Return reg.IsEmpty(Me.Graphics)
 
@@ -160,9 +163,11 @@ Partial Public Class RoofElemente
 
         ' Offsets are in cm and are turned into mm by multiplying by 10. CInt rounds half to even,
         ' so 1.25 cm gives 12.5 mm, which becomes 12.
-        If Not Me.IsRegionInRegion(Me.GetModulRealRegionOnRoof(New Point(CInt(modul.locationInMM.X + offsetX_cm * 10), CInt(modul.locationInMM.Y + offsetY_cm * 10)), modul.sizeInMM, New Size(), True), regionRoof) Then
-            Return False
-        End If
+        Using regionBare As Region = Me.GetModulRealRegionOnRoof(New Point(CInt(modul.locationInMM.X + offsetX_cm * 10), CInt(modul.locationInMM.Y + offsetY_cm * 10)), modul.sizeInMM, New Size(), True)
+            If Not Me.IsRegionInRegion(regionBare, regionRoof) Then
+                Return False
+            End If
+        End Using
 
         If ohneRechtsAbstand And ohneUntenAbstand Then
             modulRect = New Rectangle(New Point(CInt(modul.locationInMM.X + offsetX_cm * 10), CInt(modul.locationInMM.Y + offsetY_cm * 10)), modul.sizeInMM)
@@ -184,6 +189,7 @@ Partial Public Class RoofElemente
         regionFree = New Region(regionUnselectedFreeVirtual.GetRegionData)
         regionFree.Intersect(regionModul)
         regionModul.Xor(regionFree)
+        regionFree.Dispose()
         regionFree = Nothing
         If g Is Nothing Then
             g = Me.Graphics
@@ -192,9 +198,11 @@ Partial Public Class RoofElemente
         ' so lange das aktuelle Modul an eine freie Stelle gesetzt wird, ist das OK.
         ' nur wenn auf der Dachfläche keine freie Stelle zu finden ist, muss geprüft werden, ob das Modul evt. den unteren Modulabstand verletzt oder auf einem benachbarten Controls liegt
         If regionModul.IsEmpty(g) Then
+            regionModul.Dispose()
             regionModul = Nothing
             Return True
         End If
+        regionModul.Dispose()
         regionModul = Nothing
 
         ' auf diesem Dach existiert keine freie Fläche mehr
@@ -238,7 +246,10 @@ Partial Public Class RoofElemente
         onlyFree = New Region(region1.GetRegionData)
         withoutFree = New Region(region2.GetRegionData)
         onlyFree.Intersect(withoutFree)
-        Return Not onlyFree.IsEmpty(Me.Graphics)
+        withoutFree.Dispose()
+        Dim isOn As Boolean = Not onlyFree.IsEmpty(Me.Graphics)
+        onlyFree.Dispose()
+        Return isOn
 
 
     End Function
@@ -258,9 +269,11 @@ Partial Public Class RoofElemente
             If name <> m_ListePVModule(i).Name Then
                 ' This compares in pixels, using Location and sizeInPixel. The spacing stays in mm
                 ' and is converted inside GetModulRegionOnRoof.
-                If Me.IsRegionOnRegion(region, Me.GetModulRegionOnRoof(m_ListePVModule(i).Location, m_ListePVModule(i).sizeInPixel, m_ListePVModule(i).modulAbstandInMM, False)) Then
-                    Return True
-                End If
+                Using regionModul As Region = Me.GetModulRegionOnRoof(m_ListePVModule(i).Location, m_ListePVModule(i).sizeInPixel, m_ListePVModule(i).modulAbstandInMM, False)
+                    If Me.IsRegionOnRegion(region, regionModul) Then
+                        Return True
+                    End If
+                End Using
             End If
 
             i = i + 1
@@ -281,9 +294,11 @@ Partial Public Class RoofElemente
             If name <> m_ListePVModule.Item(i).Name Then
                 ' This compares in mm, using locationInMM and sizeInMM, so region must be in mm
                 ' too.
-                If Me.IsRegionOnRegion(region, Me.GetModulRealRegionOnRoof(m_ListePVModule.Item(i).locationInMM, m_ListePVModule.Item(i).sizeInMM, m_ListePVModule.Item(i).modulAbstandInMM, False)) Then
-                    Return True
-                End If
+                Using regionModul As Region = Me.GetModulRealRegionOnRoof(m_ListePVModule.Item(i).locationInMM, m_ListePVModule.Item(i).sizeInMM, m_ListePVModule.Item(i).modulAbstandInMM, False)
+                    If Me.IsRegionOnRegion(region, regionModul) Then
+                        Return True
+                    End If
+                End Using
             End If
             i = i + 1
         Loop
@@ -303,9 +318,11 @@ Partial Public Class RoofElemente
             If Not name = m_ListePVModule.Item(i).Name _
             And Not m_ListePVModule.Item(i).isSpecialObject Then
                 ' die region liegt auf einem modul
-                If Me.IsRegionOnRegion(region, Me.GetModulRegionOnRoof(m_ListePVModule.Item(i).Location, m_ListePVModule.Item(i).sizeInPixel, m_ListePVModule.Item(i).modulAbstandInMM, False)) Then
-                    Return True
-                End If
+                Using regionModul As Region = Me.GetModulRegionOnRoof(m_ListePVModule.Item(i).Location, m_ListePVModule.Item(i).sizeInPixel, m_ListePVModule.Item(i).modulAbstandInMM, False)
+                    If Me.IsRegionOnRegion(region, regionModul) Then
+                        Return True
+                    End If
+                End Using
             End If
             i = i + 1
         Loop
