@@ -52,8 +52,12 @@ Partial Public Class RoofElemente
             ' Uhrzeigersinn!
             gp.AddPolygon(newRoofpts)
 
+            reg.Dispose()
             reg = New Region(gp)
-            reg.Exclude(GetInvertRegion(reg))
+            gp.Dispose()
+            Dim invReg As Region = GetInvertRegion(reg)
+            reg.Exclude(invReg)
+            invReg.Dispose()
 
             ' A repaint is requested before the result is known, so the panel is redrawn
             ' whether the check passes or fails.
@@ -61,7 +65,9 @@ Partial Public Class RoofElemente
 
             ' Modules and obstacles are both tested against the roof region, so one obstacle
             ' outside the outline is enough to return False.
-            Return AreGraphicsPathOfAllModulOnRoof(GetListeAllerObjekte(), reg)
+            Dim result As Boolean = AreGraphicsPathOfAllModulOnRoof(GetListeAllerObjekte(), reg)
+            reg.Dispose()
+            Return result
         End If
 
         ' wenn es keine Module gibt, ist es doch richtig
@@ -371,6 +377,7 @@ Partial Public Class RoofElemente
             ' connect = False keeps every trapezoid a separate closed figure instead of
             ' joining it to the previous one.
             returnGraphicsPath.AddPath(newGraphicsPath, False)
+            newGraphicsPath.Dispose()
         Next
 
         Return returnGraphicsPath
