@@ -29,10 +29,10 @@ Partial Public Class RoofElemente
             Dim TempRegion = New Region(reg.GetRegionData) 'Nimmt den aktuellen Inhalt des RegionObjektes auf (also die Kontur)
 
             Dim linkerDachRand As New Region(reg.GetRegionData)
-            linkerDachRand.Transform(New Drawing2D.Matrix(1, 0, 0, 1, linksrand, 0))
+            linkerDachRand.Translate(linksrand, 0)
             Dim rechterDachRand As New Region(reg.GetRegionData)
 
-            rechterDachRand.Transform(New Drawing2D.Matrix(1, 0, 0, 1, -rechtsrand, 0))
+            rechterDachRand.Translate(-rechtsrand, 0)
 
             Dim DachOhneRand As New Region(reg.GetRegionData)
             TempRegion.Exclude(rechterDachRand) 'danach wird der rechte Rand wieder herausgenommen
@@ -42,18 +42,24 @@ Partial Public Class RoofElemente
             Dim DachZwischenergebnis As New Region(reg.GetRegionData)
             ' A positive Y shift moves the copy down on screen, so the top band is what survives
             ' the exclude.
-            DachZwischenergebnis.Transform(New Drawing2D.Matrix(1, 0, 0, 1, horizontalerRand, obenrand))
+            DachZwischenergebnis.Translate(horizontalerRand, obenrand)
 
             TempRegion.Exclude(DachZwischenergebnis)
 
             Dim RandOhneDach As New Region(reg.GetRegionData)
-            RandOhneDach.Transform(New Drawing2D.Matrix(1, 0, 0, 1, horizontalerRand, -untenrand))
+            RandOhneDach.Translate(horizontalerRand, -untenrand)
 
             retRegion = New Region(reg.GetRegionData)
 
             If RandOhneDach.IsEmpty(Me.Graphics) = False Then
             End If
 
+            linkerDachRand.Dispose()
+            rechterDachRand.Dispose()
+            DachOhneRand.Dispose()
+            DachZwischenergebnis.Dispose()
+            RandOhneDach.Dispose()
+            retRegion.Dispose()
             retRegion = TempRegion
         End If
 
@@ -141,7 +147,7 @@ Partial Public Class RoofElemente
                 End If
             Next
 
-            xyPosition = New PointF(xyPosition.X + CSng(minimalerOffsetx), xyPosition.Y)
+            If minimalerOffsetx < Decimal.MaxValue Then xyPosition = New PointF(xyPosition.X + CSng(minimalerOffsetx), xyPosition.Y)
         End If
 
         ' AutoScrollPosition is negative when scrolled, so adding it keeps the arrows fixed to the
@@ -204,6 +210,11 @@ Partial Public Class RoofElemente
         ' Clears every transform on the caller's Graphics, including any that was set before this
         ' call.
         p_Graphic.ResetTransform()
+
+        ps.Dispose()
+        pen.Dispose()
+        DrawBrush.Dispose()
+        DrawFont.Dispose()
 
     End Sub
 
