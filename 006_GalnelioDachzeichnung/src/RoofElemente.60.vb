@@ -63,7 +63,9 @@ Partial Public Class RoofElemente
                 ' The label is drawn only when the frame has a size. For example, width 300 and
                 ' height 400 give 500 px, which is 5 m at ratio 1.
                 schraegBemassungInMeter = Math.Sqrt(height * height + width * width) / ZoomEinflussZeichnen / 100
-                g.DrawString("Schrägmaß " & schraegBemassungInMeter.ToString("") & " m", New Font(Font.FontFamily, 10, FontStyle.Regular), Brushes.Black, New Point(CInt(m_MarkStartpoint.X + width / 2), CInt(m_MarkStartpoint.Y + height / 2)))
+                Using fontSchraegmass As New Font(Font.FontFamily, 10, FontStyle.Regular)
+                    g.DrawString("Schrägmaß " & schraegBemassungInMeter.ToString("") & " m", fontSchraegmass, Brushes.Black, New Point(CInt(m_MarkStartpoint.X + width / 2), CInt(m_MarkStartpoint.Y + height / 2)))
+                End Using
             End If
 
             ' waagerechte Maßangabe ------------------------------------------------------
@@ -221,6 +223,8 @@ Partial Public Class RoofElemente
                     ' The roof region is scaled by the zone width and height, and a new Region is
                     ' built from its data.
                     rngR = New Region(SkaliereRegion(m_RoofRegion, CDec(ZEF2D.ZoneBreite), CDec(ZEF2D.ZoneHoehe)).GetRegionData())
+                    rngR.Intersect(New Rectangle(New Point(CInt(-p_OffsetX), CInt(-p_OffsetY)), parentRoof.RoofFrame.Bounds.Size))
+                    rngR.Translate(p_OffsetX, p_OffsetY)
 
                     p_Graphic.FillRegion(parentRoof.BrushFlaeche, rngR)
                     Return
