@@ -28,7 +28,9 @@ Partial Public Class RoofElemente
     End Sub
     Public Sub drawLineBetween2Points(ByRef r_Graphic As Graphics, ByVal p_p1 As PointF, ByVal p_p2 As PointF, ByVal p_color As Color)
         ' The pen width is fixed at 5 whatever the scale.
-        r_Graphic.DrawLine(New Pen(p_color, 5), p_p1, p_p2)
+        Using linePen As New Pen(p_color, 5)
+            r_Graphic.DrawLine(linePen, p_p1, p_p2)
+        End Using
     End Sub
     Public Sub drawFirst(ByRef r_Graphic As Graphics, Optional ByVal p_OffsetX As Single = 0, Optional ByVal p_OffsetY As Single = 0)
 
