@@ -30,9 +30,8 @@ Partial Public Class RoofElemente
         parentRoof.UpdateFactor(True)
 
         Dim scaleFactor As Decimal
-        ' A Neigungswinkel of zero makes the Single division infinite, and CDec then throws an
-        ' OverflowException.
-        scaleFactor = CDec(m_ScaleFactor / parentRoof.Neigungswinkel)
+        ' The points are drawn with the drawing scale.
+        scaleFactor = CDec(m_ScaleFactor)
 
         ' Only crosswise racking with an orientation above 225 or below 136 draws an east or
         ' west edge. Values up to 45 or from 316 match neither inner branch, so both ends stay
@@ -142,6 +141,7 @@ Partial Public Class RoofElemente
 
         gp.AddPolygon(points.ToArray)
         Dim rect As RectangleF = gp.GetBounds
+        gp.Dispose()
 
         ' The bounds are in millimetres, so 6500 mm of height returns 6.5 m.
         Return rect.Height / 1000
@@ -172,7 +172,7 @@ Partial Public Class RoofElemente
         'linke Umschalttaste
         Dim keyLShift As IntPtr = New IntPtr(160)
 
-        If GetAsyncKeyState(CType(keyLShift.ToInt32(), Keys)) = New IntPtr(-1L) Then
+        If (GetAsyncKeyState(CType(keyLShift.ToInt32(), Keys)).ToInt64() And &H8000L) <> 0 Then
 
             Dim modulOderStoerObjektSelected As Boolean = False
 
