@@ -27,7 +27,7 @@ Partial Public Class RoofElemente
 
         Dim pt As Point = New Point(CInt(Me.Width / 2 + MessStartpoint.X * m_PixelProM), CInt(Me.Width / 2 + MessStartpoint.Y * m_PixelProM))
         Dim ptn As Point = Me.PointToClient(MousePosition)
-        Dim messpunkt As Point = New Point(CInt((ptn.X - Me.Width / 2 - m_OffsetXTemp_cm - Me.Left) / m_PixelProM), CInt((ptn.Y - Me.Width / 2 - m_OffsetYTemp_cm) / m_PixelProM))
+        Dim messpunkt As Point = New Point(CInt((ptn.X - Me.Width / 2 - m_OffsetXTemp_cm) / m_PixelProM), CInt((ptn.Y - Me.Width / 2 - m_OffsetYTemp_cm) / m_PixelProM))
         ' Y is Origin minus point, so upward counts as positive. Example: Origin (100,200) and
         ' point (150,180) give "X: 50 cm / Y: 20 cm".
         ToolTipRoofElement.Show("X: " & CInt(messpunkt.X - Origin_cm.X) & " cm / Y: " & CInt(Origin_cm.Y - messpunkt.Y) & " cm", ctrl)
