@@ -130,6 +130,7 @@ Implements IControlMultiLanguage
         ' submenu.
         BallastItem.MenuItems.Add(BallastErhoehenItem)
         BallastItem.MenuItems.Add(BallastVerringernItem)
+        p_ContextMenu.MenuItems.Add(BallastSep)
         p_ContextMenu.MenuItems.Add(BallastItem)
         BallastSep.Text = CConst.MenuSeparator
         BallastSep.Name = "BallastSep"
