@@ -222,12 +222,12 @@ Partial Public Class RoofElemente
                 Return pointX
 
             ElseIf p_richtung = StartPosition.RECHTSUNTEN Then
-                minYUnten = Integer.MaxValue
+                minYUnten = Integer.MinValue
                 maxXUnten = Integer.MinValue
 
                 For Each rp_XY As Roofpoint In Me.m_RoofpointsControls
                     pointX = rp_XY.getLocation
-                    If pointX.Y < minYUnten Then
+                    If pointX.Y > minYUnten Then
                         pointY = rp_XY.getLocation
                         minYUnten = pointY.Y
                     End If
