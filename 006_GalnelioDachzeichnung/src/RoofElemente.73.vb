@@ -105,7 +105,7 @@ Partial Public Class RoofElemente
 
         ' Reverses the conversion of the mouse position so the module is drawn exactly on its grid
         ' cell.
-        neuesModul.Location = New Point(CInt(rasterX_mm * zoomFaktor / 10.0F + m_OffsetXTemp_cm + Me.rahmenBreite / 2.0F), CInt(rasterY_mm * zoomFaktor / 10.0F + m_OffsetYTemp_cm + Me.rahmenBreite / 2.0F))
+        neuesModul.Location = New Point(CInt(rasterX_mm * zoomFaktor / 10.0F + m_OffsetXTemp_cm + Me.dachZeichnung.versatzLinks + Me.rahmenBreite / 2.0F), CInt(rasterY_mm * zoomFaktor / 10.0F + m_OffsetYTemp_cm + Me.rahmenBreite / 2.0F))
         neuesModul.sizeInMM = m_ModulRasterBasisModul.sizeInMM
         neuesModul.abstandInMM = abstand
         neuesModul.positionInMM = New Point(CInt(rasterX_mm), CInt(rasterY_mm))
@@ -137,6 +137,10 @@ Partial Public Class RoofElemente
             UpdateProjektMonitor12(False, False, True)
 
         End If
+
+        grafik.Dispose()
+        regionDach.Dispose()
+        regionGueltig.Dispose()
 
     End Sub
 
