@@ -53,7 +53,7 @@ Partial Public Class RoofElemente
         If listeAnschlussDosenPVModul Is Nothing Then Return Nothing
 
         Const k_StrokeWidth As Integer = 2
-        Dim myGraphicspath As New GraphicsPath(FillMode.Winding)
+        Using myGraphicspath As New GraphicsPath(FillMode.Winding)
 
         'Herausfinden auf welcher Anschlussdose ich mich position
         For i As Integer = 0 To listeAnschlussDosenPVModul.Count - 1
@@ -65,6 +65,7 @@ Partial Public Class RoofElemente
             If (listeAnschlussDosenPVModul(i).Top + listeAnschlussDosenPVModul(i).Height) < p_MousePosition.Y Then Continue For
             Return listeAnschlussDosenPVModul.Item(i)
         Next
+        End Using
 
         'Es wurde nichts gefunden
         Return Nothing
@@ -95,7 +96,7 @@ Partial Public Class RoofElemente
         ' dose.X - 90 and Y = dose.Y - 57 + 40. The added 40 is the box height of 200 scaled the
         ' same way.
         Return New Rectangle(CInt(p_dose.Location.X - Math.Round(posInMM.X / 10 * factor, 0)), CInt(p_dose.Location.Y - Math.Round(posInMM.Y / 10 * factor, 0) + Math.Round(sizeDose.Height / 10 * factor, 0)) _
-               , CInt(p_pvm.sizeInMM.Width), CInt(p_pvm.sizeInMM.Height))
+               , CInt(Math.Round(p_pvm.sizeInMM.Width / 10 * factor, 0)), CInt(Math.Round(p_pvm.sizeInMM.Height / 10 * factor, 0)))
     End Function
 #End Region
 
@@ -264,6 +265,7 @@ Partial Public Class RoofElemente
         neueBez.WRNummer = p_WRNummer
         neueBez.Bezeichnung = p_WRBez
 
+        m_listeStrangverschaltungWechelrichterBezeichnungen.RemoveAll(Function(b) b.WRNummer = p_WRNummer)
         ' The check depends on the = operator of BezeichnungWechselrichterUndStrang, and only
         ' entries it reports as new are added.
         If Not istBezeichnungSchonInListe(m_listeStrangverschaltungWechelrichterBezeichnungen, neueBez) Then
