@@ -94,6 +94,9 @@ Partial Public Class RoofElemente
                             Me.kabelNachUntenErzeugen(pvmodul1.reihenFolge, pvmodul1.PVModulIdentifikation.UNTID)
                         End If
 
+                    Case Richtung.UNTEN
+                        Me.kabelNachUntenErzeugen(pvmodul1.reihenFolge, pvmodul1.PVModulIdentifikation.UNTID)
+
                     ' Every other requested direction builds to the right, whatever the current
                     ' direction is.
                     Case Else
