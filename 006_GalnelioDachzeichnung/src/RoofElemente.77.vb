@@ -67,8 +67,8 @@ Partial Public Class RoofElemente
 
             ' Pairing happens only when both units hold more than one module. Items 0 and 1 are
             ' the only ones used, so further modules in a unit are not swapped.
-            If CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module IsNot Nothing AndAlso CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module.Count > 1 AndAlso CType(momModulEmpfaenger.parentRect, Controls.IGeneratorEinheit).PV_Module.Count > 1 Then
-                If CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module(0).Spalte <= CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module(0).Spalte Then
+            If p_sender.parentRect IsNot Nothing AndAlso CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module IsNot Nothing AndAlso CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module.Count > 1 AndAlso CType(momModulEmpfaenger.parentRect, Controls.IGeneratorEinheit).PV_Module.Count > 1 Then
+                If CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module(1).Spalte <= CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module(0).Spalte Then
                     momModulSenderMatrix0_0 = CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module.Item(1)
                     momModulSenderMatrix0_1 = CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module.Item(0)
                 Else
@@ -76,7 +76,7 @@ Partial Public Class RoofElemente
                     momModulSenderMatrix0_1 = CType(p_sender.parentRect, Controls.IGeneratorEinheit).PV_Module.Item(1)
                 End If
 
-                If CType(momModulEmpfaenger.parentRect, Controls.IGeneratorEinheit).PV_Module(0).Spalte <= CType(momModulEmpfaenger.parentRect, Controls.IGeneratorEinheit).PV_Module(0).Spalte Then
+                If CType(momModulEmpfaenger.parentRect, Controls.IGeneratorEinheit).PV_Module(1).Spalte <= CType(momModulEmpfaenger.parentRect, Controls.IGeneratorEinheit).PV_Module(0).Spalte Then
                     momModulEmpfaengerMatrix0_0 = CType(momModulEmpfaenger.parentRect, Controls.IGeneratorEinheit).PV_Module.Item(1)
                     momModulEmpfaengerMatrix0_1 = CType(momModulEmpfaenger.parentRect, Controls.IGeneratorEinheit).PV_Module.Item(0)
                 Else
@@ -84,6 +84,8 @@ Partial Public Class RoofElemente
                     momModulEmpfaengerMatrix0_1 = CType(momModulEmpfaenger.parentRect, Controls.IGeneratorEinheit).PV_Module.Item(1)
                 End If
             End If
+
+            If momModulSenderMatrix0_0 Is Nothing OrElse momModulEmpfaengerMatrix0_0 Is Nothing Then Exit Sub
 
             ' Each Matrix0_0 slot is swapped with the other Matrix0_0 slot, and each Matrix0_1
             ' slot with the other Matrix0_1 slot.
@@ -137,7 +139,9 @@ Partial Public Class RoofElemente
 
         'eine Liste mit allen Wechselrichter aufhäufen
         For Each momModul As Controls.PVModul In Me.getSelectedPVModule()
-            listeIntNummernPVModule.Add(momModul.fi_internNumberWR)
+            If Not listeIntNummernPVModule.Contains(momModul.fi_internNumberWR) Then
+                listeIntNummernPVModule.Add(momModul.fi_internNumberWR)
+            End If
         Next
         ' Ascending inverter numbers let the loop below add the selected modules grouped by
         ' inverter.
