@@ -45,12 +45,19 @@ Partial Public Class RoofElemente
             Me.menuItemsPictureBox = Me.DachKontextMenu
             Me.SimuBildFrei.ContextMenu = Me.DachKontextMenu
         Else
-            ' A new menu is built on each call, so the entries added below appear once and do not
+            ' The menu is emptied on each call, so the entries added below appear once and do not
             ' pile up across popups.
-            Me.menuItemsPictureBox = New System.Windows.Forms.ContextMenu
+            If Me.menuItemsPictureBox Is Nothing OrElse Me.menuItemsPictureBox Is Me.DachKontextMenu Then
+                Me.menuItemsPictureBox = New System.Windows.Forms.ContextMenu
+            End If
             Me.SimuBildFrei.ContextMenu = Me.menuItemsPictureBox
-            ' The handler is attached to the newly built menu, so every popup of it runs this
-            ' method again and replaces the menu with a fresh one.
+            For i As Integer = Me.menuItemsPictureBox.MenuItems.Count - 1 To 0 Step -1
+                Me.menuItemsPictureBox.MenuItems(i).Dispose()
+            Next
+            Me.menuItemsPictureBox.MenuItems.Clear()
+            ' The handler is attached once to the menu, so every popup of it runs this
+            ' method again and refills the menu.
+            RemoveHandler Me.menuItemsPictureBox.Popup, AddressOf checkContextMenuOutOfRoof
             AddHandler Me.menuItemsPictureBox.Popup, AddressOf checkContextMenuOutOfRoof
 
             'falls sich alle Schichten in einem Gestellsystem befinden, soll Gestellsystem in das Kontextmenü eintragen.
