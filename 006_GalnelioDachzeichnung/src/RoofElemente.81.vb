@@ -180,7 +180,7 @@ Partial Public Class RoofElemente
 
             ' From here on, True comes only when the box above has a smaller Y than box 1 and lies
             ' strictly left of it. Every other path returns False.
-            If locAnschlussDoseModul2oben.Y <= AnschlussDoseModul_ob.Location.Y Then
+            If locAnschlussDoseModul2oben.Y > AnschlussDoseModul_ob.Location.Y Then
 
                 locAnschlussDoseModul2oben = AnschlussDoseModul_ob.Location
 
