@@ -103,7 +103,7 @@ Partial Public Class RoofElemente
         ElseIf Not p_AnschlussDose.PlusPolBelegt Then
             endPunkt = New PointF(p_AnschlussDose.PositionPlusPol.X + 5, p_AnschlussDose.PositionPlusPol.Y)
             endKabelListe = New List(Of PointF)
-            endKabelListe.Add(p_AnschlussDose.PositionMinusPol)
+            endKabelListe.Add(p_AnschlussDose.PositionPlusPol)
             endKabelListe.Add(endPunkt)
             endKabelListe.Add(New PointF(endPunkt.X, CSng(endPunkt.Y - 2.5)))
             endKabelListe.Add(New PointF(endPunkt.X, CSng(endPunkt.Y + 2.5)))
