@@ -262,12 +262,11 @@ Partial Public Class RoofElemente
             If m_mitem Is Nothing Then Continue For
 
             'Kleinster X-Wert und größter Y-Wert
-            If m_mitem.PositionInMM.X <= m_NiedrigerWert Then
-                If m_mitem.PositionInMM.Y >= m_GroessterWert Then
+            If m_mitem.PositionInMM.X < m_NiedrigerWert OrElse
+                (m_mitem.PositionInMM.X = m_NiedrigerWert AndAlso m_mitem.PositionInMM.Y >= m_GroessterWert) Then
                     m_Modul = m_mitem
                     m_NiedrigerWert = m_mitem.PositionInMM.X
                     m_GroessterWert = m_mitem.PositionInMM.Y
-                End If
             End If
         Next
         Return m_Modul
