@@ -212,7 +212,7 @@ Partial Public Class RoofElemente
 
                 parentRoof.modusKabelZeichnen = enumModusKabelZeichnen.Wegpunkte
 
-                If listeSelectiereAnschlussDosen IsNot Nothing AndAlso listeSelectiereAnschlussDosen.Count <> 0 Then
+                If listeSelectiereAnschlussDosen IsNot Nothing AndAlso listeSelectiereAnschlussDosen.Count <> 0 AndAlso Not listeSelectiereAnschlussDosen(0).istVerbunden Then
                     l_AnschlussDose = listeSelectiereAnschlussDosen(0)
                 Else
                     l_AnschlussDose = m_AnschlussDoseUnterMaus
