@@ -24,7 +24,7 @@ Partial Public Class RoofElemente
             ' second. If it is above but not to the left, the result is False.
             If firstAnschlussDose.Location.Y < lastAnschlussDose.Location.Y Then
                 If firstAnschlussDose.Location.X < lastAnschlussDose.Location.X Then Return True
-            ElseIf firstAnschlussDose.Location.X = lastAnschlussDose.Location.X AndAlso Me.getKabelUeberID(firstAnschlussDose.IDErstesKabel).FormDesKabels = enumFormDesKabels.Linie Then
+            ElseIf firstAnschlussDose.Location.X = lastAnschlussDose.Location.X AndAlso firstAnschlussDose.IDErstesKabel > -1 AndAlso Me.getKabelUeberID(firstAnschlussDose.IDErstesKabel).FormDesKabels = enumFormDesKabels.Linie Then
                 Return True
             End If
         ElseIf firstAnschlussDose.Location.Y < lastAnschlussDose.Location.Y Then
