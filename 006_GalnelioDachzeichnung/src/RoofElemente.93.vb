@@ -35,6 +35,11 @@ Partial Public Class RoofElemente
             ' Only user-defined cables are kept, so every automatic cable is dropped.
             If eKabel.AnlegeArt = enumAnlegeArtDesKabels.Benutzerdefiniert Then
                 tempListeNachherigerKabel.Add(eKabel)
+            Else
+                For Each eAnschlussDose As Controls.AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
+                    If eAnschlussDose.PlusPolIDKabel = eKabel.ID Then eAnschlussDose.PlusPolIDKabel = -1
+                    If eAnschlussDose.MinusPolIDKabel = eKabel.ID Then eAnschlussDose.MinusPolIDKabel = -1
+                Next
             End If
         Next
         ' Assigning a new list leaves the old List object, which listeners received, holding the
@@ -57,6 +62,11 @@ Partial Public Class RoofElemente
             ' Only automatic cables are kept, so every user-defined cable is dropped.
             If eKabel.AnlegeArt = enumAnlegeArtDesKabels.Automatisch Then
                 tempKabeln.Add(eKabel)
+            Else
+                For Each eAnschlussDose As Controls.AnschlussDosePVModul In Me.listeAnschlussDosenPVModul
+                    If eAnschlussDose.PlusPolIDKabel = eKabel.ID Then eAnschlussDose.PlusPolIDKabel = -1
+                    If eAnschlussDose.MinusPolIDKabel = eKabel.ID Then eAnschlussDose.MinusPolIDKabel = -1
+                Next
             End If
         Next
         listeKabel = New List(Of Kabel)
