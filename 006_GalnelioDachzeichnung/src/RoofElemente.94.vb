@@ -19,7 +19,9 @@ Partial Public Class RoofElemente
 
         ' Raised before anything changes, so listeners receive the cable and socket lists in
         ' their state before the deletion.
-        RaiseEvent StrangVerschaltungVerkabelungVorManuellerBearbeitungSpeichern(Me, enumArbeitsSchrittStrangverschaltung.KabelLoeschen, Me.listeKabel, Me.listeAnschlussDosenPVModul, p_kabel)
+        If p_wurdeDieKabelManuellGeloescht Then
+            RaiseEvent StrangVerschaltungVerkabelungVorManuellerBearbeitungSpeichern(Me, enumArbeitsSchrittStrangverschaltung.KabelLoeschen, Me.listeKabel, Me.listeAnschlussDosenPVModul, p_kabel)
+        End If
 
         zuLoeschendeKabel = New List(Of Controls.Kabel)
 
