@@ -38,7 +38,7 @@ Partial Public Class RoofElemente
                 If tmp_begininingOffset <> -1 Then
                     ' The strict < keeps the first of several fields at equal distance. The second
                     ' pass collects all the fields at that distance.
-                    If Math.Abs(m_ListeModulFelder(feldid).Top_mm - m_ListeModulFelder(i).Bottom_mm) < Math.Abs(m_ListeModulFelder(feldid).Top_mm - m_ListeModulFelder(tmp_begininingOffset).Bottom_mm) Then
+                    If Math.Abs(m_ListeModulFelder(i).Top_mm - m_ListeModulFelder(feldid).Bottom_mm) < Math.Abs(m_ListeModulFelder(tmp_begininingOffset).Top_mm - m_ListeModulFelder(feldid).Bottom_mm) Then
                         tmp_begininingOffset = i
                     End If
                 Else : tmp_begininingOffset = i
@@ -60,7 +60,7 @@ Partial Public Class RoofElemente
                 End If
                 'prüfen, ob feld gleich weit weg wie tmp_begin-Feld ist, wenn ja, zum rückgabewert hinzufügen
                 If tmp_begininingOffset <> -1 Then
-                    If Math.Abs(m_ListeModulFelder(feldid).Top_mm - m_ListeModulFelder(i).Bottom_mm) = Math.Abs(m_ListeModulFelder(feldid).Top_mm - m_ListeModulFelder(tmp_begininingOffset).Bottom_mm) Then
+                    If Math.Abs(m_ListeModulFelder(i).Top_mm - m_ListeModulFelder(feldid).Bottom_mm) = Math.Abs(m_ListeModulFelder(tmp_begininingOffset).Top_mm - m_ListeModulFelder(feldid).Bottom_mm) Then
                         If feldid = i Then
                             tmp_list.Add(-1)
                         Else
@@ -101,9 +101,10 @@ Partial Public Class RoofElemente
         End If
         ' This call also recalculates the module fields when the module height is positive.
         Dim tmp_shadows As List(Of IShady) = Me.getAllIShady(False)
-        ' With no shady objects at all, the stored shadows are kept unchanged and only a redraw
+        ' With no shady objects at all, every stored shadow is removed and a redraw
         ' happens.
         If tmp_shadows Is Nothing OrElse tmp_shadows.Count <= 0 Then
+            m_arrSchatten.Clear()
             Me.Refresh()
             Return
         End If
@@ -192,7 +193,7 @@ Partial Public Class RoofElemente
         'jeder schatten hat per default den wert minimal, dieser muss überall gleich dem maximal sein, sonst: GelbeFelder nötig, aho false
 
         If Not (m_arrSchatten Is Nothing) Then
-            If Not (m_arrSchatten.Count = 1) Then
+            If m_arrSchatten.Count > 1 Then
                 ' Only the first and last entries are compared. Entries in between are not
                 ' examined. Nothing or a single shadow gives True.
                 If (m_arrSchatten(0).HeightStart_m = m_arrSchatten(m_arrSchatten.Count - 1).HeightStart_m) Then
@@ -323,9 +324,10 @@ Partial Public Class RoofElemente
                         ' Metres become centimetres (×100), and Z is dropped.
                         tmp_pointFs.Add(New PointF(point3D.X * 100, point3D.Y * 100))
                     Next
-                    Dim gP As New System.Drawing.Drawing2D.GraphicsPath
-                    gP.AddPolygon(tmp_pointFs.ToArray)
-                    tmp_regionCurr = New Region(gP)
+                    Using gP As New System.Drawing.Drawing2D.GraphicsPath
+                        gP.AddPolygon(tmp_pointFs.ToArray)
+                        tmp_regionCurr = New Region(gP)
+                    End Using
                 End If
                 tmp_return.Add(tmp_regionCurr)
             Next
