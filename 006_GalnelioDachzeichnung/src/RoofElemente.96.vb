@@ -90,6 +90,8 @@ Partial Public Class RoofElemente
                 Dim Stift As New Pen(Color.Black)
                 Stift.DashStyle = System.Drawing.Drawing2D.DashStyle.Dot
                 p_Graphic.DrawRectangle(Stift, r3.X, r3.Y, r3.Width, r3.Height)
+                Stift.Dispose()
+                gP.Dispose()
             Next
         End If
     End Sub
@@ -184,6 +186,8 @@ Partial Public Class RoofElemente
                 Else
                     p_Graphic.FillRegion(parentRoof.getBrushRafterpunkt(m_Rafterpoints(i).IsActive, m_Rafterpoints(i).ClipID), r3)
                 End If
+                r3.Dispose()
+                gP.Dispose()
 
             Next
         End If
