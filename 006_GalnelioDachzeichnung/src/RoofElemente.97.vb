@@ -120,7 +120,7 @@ Partial Public Class RoofElemente
                     End If
 
                     ' untere nachbarn
-                    If andereYOben - BahnAbstand.Height <= yUnten AndAlso andereYOben > yOben Then
+                    If andereYOben - BahnAbstand.Height <= yUnten AndAlso andereYOben > yUnten Then
                         If (andereXLinks >= xLinks AndAlso andereXLinks <= xRechts) OrElse _
                             (andereXRechts >= xLinks AndAlso andereXRechts <= xRechts) Then
                             If Not pvmodul.UntereNachbarn.Contains(controlPVModul) Then
