@@ -295,7 +295,9 @@ Partial Public Class RoofElemente
 
         ' This is True as soon as any part of the rafter overlaps the roof without the edge. The
         ' rafter does not have to lie fully inside.
-        Return Not roofReg.IsEmpty(Me.CreateGraphics)
+        Using g As System.Drawing.Graphics = Me.CreateGraphics
+            Return Not roofReg.IsEmpty(g)
+        End Using
     End Function
 
     Private Function IsPfetteOnRoof(ByVal rb As Roofbeam) As Boolean
@@ -313,7 +315,9 @@ Partial Public Class RoofElemente
         roofReg.Exclude(randReg)
         roofReg.Intersect(rfRegion)
 
-        Return Not roofReg.IsEmpty(Me.CreateGraphics)
+        Using g As System.Drawing.Graphics = Me.CreateGraphics
+            Return Not roofReg.IsEmpty(g)
+        End Using
     End Function
 
     ''' <summary>
