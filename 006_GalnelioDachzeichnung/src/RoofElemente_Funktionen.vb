@@ -50,8 +50,8 @@ Partial Public Class RoofElemente
         ' Info zu selektiertem Modul ausgeben:
         If AnzSelectedModule > 0 AndAlso Me.Modus <> enumDachModus.GestellsystemEbene Then
             Me.markierterBereich = RectangleF.Empty
-            ' Focus goes to the first hit module only when more than one was selected.
-            If AnzSelectedModule > 1 Then
+            ' Focus goes to the hit module only when exactly one was selected.
+            If AnzSelectedModule = 1 Then
                 SelectedModul.Focus()
             End If
             RaiseEvent SelectedModulChanged(SelectedModul, EventArgs.Empty, AnzSelectedModule)
