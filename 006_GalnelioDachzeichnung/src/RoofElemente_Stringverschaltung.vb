@@ -48,9 +48,9 @@ Partial Public Class RoofElemente
                 End If
             Next
         End If
-        ' With no stored entry the fallback is the number itself, so strand 2 gives "2", not the
-        ' "3" that the default label would give.
-        Return p_StrangNr.ToString
+        ' With no stored entry the fallback matches the default label, one above the index, so
+        ' strand 2 gives "3".
+        Return (p_StrangNr + 1).ToString
     End Function
 
     Public Function getNummerStrangAusListe(ByVal p_WRNummer As Integer, ByVal p_StrangBez As String) As Integer
