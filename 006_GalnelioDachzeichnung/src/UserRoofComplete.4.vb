@@ -281,12 +281,21 @@ Partial Public Class UserRoofComplete
         Get
             ' Created on first access and then reused. Every later read returns the same
             ' Graphics object.
-            If Me.m_Graphics Is Nothing Then
+            ' A new Graphics object is created when the handle or the client size has changed.
+            If Me.m_Graphics Is Nothing OrElse Me.m_GraphicsHandle <> Me.Handle OrElse Me.m_GraphicsSize <> Me.ClientSize Then
+                If Me.m_Graphics IsNot Nothing Then
+                    Me.m_Graphics.Dispose()
+                End If
                 Me.m_Graphics = Me.CreateGraphics()
+                Me.m_GraphicsHandle = Me.Handle
+                Me.m_GraphicsSize = Me.ClientSize
             End If
             Return Me.m_Graphics
         End Get
     End Property
+
+    Private m_GraphicsHandle As IntPtr
+    Private m_GraphicsSize As Size
 
     Public Property ModusKabelZeichnen As enumModusKabelZeichnen
         Get
