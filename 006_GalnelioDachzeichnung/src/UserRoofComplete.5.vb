@@ -381,22 +381,19 @@ Partial Public Class UserRoofComplete
     ''' <returns>Ein Divisor der Summe</returns>
     ''' <remarks></remarks>
     Private Function GetBasicSize(ByVal sum As Integer, ByVal minSize As Integer) As Integer
-        ' Keeps the difference between sum and minSize constant, so it stops at the first k >=
-        ' minSize that divides that difference. Example: sum 20, minSize 3 gives difference 17 and
-        ' returns 17 (sum 34). Sum equal to minSize returns at once, minSize 0 throws
-        ' DivideByZeroException, and a nonzero difference with no such divisor loops until the
-        ' Integer overflows.
+        ' Counts minSize up to the first divisor of sum, and gives sum itself once minSize reaches
+        ' or exceeds it. Example: sum 20, minSize 3 returns 4. minSize 0 throws
+        ' DivideByZeroException.
         Do
             'Bestimmt finden wir der MinSize ganzzahlig die Summe:
-            If sum Mod minSize = 0 Then
+            If minSize >= sum OrElse sum Mod minSize = 0 Then
                 Exit Do
             Else
                 minSize += 1
-                sum += 1
             End If
         Loop
         'Nun suchen wir die ganzzahl die McD ist:
-        Return minSize
+        Return Math.Min(minSize, sum)
     End Function
 
 #End Region
