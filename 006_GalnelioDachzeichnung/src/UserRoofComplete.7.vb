@@ -37,6 +37,7 @@ Partial Public Class UserRoofComplete
         ' A hidden control still gets a bitmap with background only; no axes or grid are drawn.
         If Not Me.Visible Then
             Me.Repaint(bmp)
+            g.Dispose()
             Return
         End If
 
@@ -124,7 +125,7 @@ Partial Public Class UserRoofComplete
                 '-----------------------------------------------------
                 If _Z = sr Then
                     'die Strichlinie hat Priorität. Also den letzen Text nur zeichnen, wenn er passt
-                    If Me.CreateGraphics().MeasureString(CStr(helfe_Width * _Z * 10), Me.Font).Width + _i - 15 <= _Rest Then
+                    If g.MeasureString(CStr(helfe_Width * _Z * 10), Me.Font).Width + _i - 15 <= _Rest Then
                         ' Reached only for the last tick, and only when its measured label fits
                         ' before _Rest; otherwise that tick stays without a label.
                         If _Z = 0 Then
@@ -227,6 +228,7 @@ Partial Public Class UserRoofComplete
             ' images, so a later failure leaves the axes already repainted.
             Me.Repaint(bmp)
             bmp = Nothing
+            g.Dispose()
             g = Nothing
 
             '--------------------------------------------------------
@@ -334,6 +336,7 @@ Partial Public Class UserRoofComplete
                     Next
 
                     g_s.RotateTransform(-winkel)
+                    g_s.Dispose()
                     Me.RoofElemente1.PictureBoxHintergrund.Invalidate()
 
                 End If
@@ -379,6 +382,7 @@ Partial Public Class UserRoofComplete
                     _Z += 1
                 Next
             End If
+            g_Hintergrund.Dispose()
             g_Hintergrund = Nothing
 
             Dim g_Drehung As Graphics = Graphics.FromImage(Me.RoofElemente1.PictureBoxDrehung.Image)
@@ -407,6 +411,7 @@ Partial Public Class UserRoofComplete
                     _Z += 1
                 Next
             End If
+            g_Drehung.Dispose()
             g_Drehung = Nothing
 
             Dim g_Generator As Graphics = Graphics.FromImage(Me.RoofElemente1.PictureBoxGenerator.Image)
@@ -435,6 +440,7 @@ Partial Public Class UserRoofComplete
                     _Z += 1
                 Next
             End If
+            g_Generator.Dispose()
             g_Generator = Nothing
 
             ' Lines here span roof.Width and roof.Height rather than the image's own size.
@@ -464,12 +470,17 @@ Partial Public Class UserRoofComplete
                     _Z += 1
                 Next
             End If
+            g_PVModul.Dispose()
             g_PVModul = Nothing
 
         Catch ex As Exception
             ' Any exception stops the remaining drawing and is shown to the user with its message
             ' and stack trace.
             MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
+        Finally
+            If g IsNot Nothing Then g.Dispose()
+            _Pen.Dispose()
+            _PenDot.Dispose()
         End Try
 
     End Sub
