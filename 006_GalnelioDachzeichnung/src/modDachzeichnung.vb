@@ -40,12 +40,12 @@ Public Module modDachzeichnung
     End Class
 
     Public Function IsGraphicsPathInGraphicsPath(ByVal p_g As System.Drawing.Graphics, ByVal p_path1 As System.Drawing.Drawing2D.GraphicsPath, ByVal p_path2 As System.Drawing.Drawing2D.GraphicsPath, ByVal p_bildAusgeben As Boolean) As Boolean
-        Dim region1 As New System.Drawing.Region(p_path1)
-        Dim region2 As New System.Drawing.Region(p_path2)
-        region1.Intersect(region2)
-        ' Outlines that only share a border have an empty intersection and count as not
-        ' overlapping.
-        Return Not (region1.IsEmpty(p_g)) ' Wenn region1 leer ist, dann sind sie disjoint, also nicht überlappt.
+        Using region1 As New System.Drawing.Region(p_path1), region2 As New System.Drawing.Region(p_path2)
+            region1.Intersect(region2)
+            ' Outlines that only share a border have an empty intersection and count as not
+            ' overlapping.
+            Return Not (region1.IsEmpty(p_g)) ' Wenn region1 leer ist, dann sind sie disjoint, also nicht überlappt.
+        End Using
     End Function
 
     ' Screenwechsel sollen so schnell wie möglich gehen, wenn eine Verschattungssimulation gerade im Gange ist.
