@@ -24,7 +24,7 @@ Namespace Calnovia.Artikel
                     Do Until ((p_reader.LocalName = rootElement And p_reader.NodeType = XmlNodeType.EndElement))
                         If p_reader.NodeType = XmlNodeType.Element Then
                             If Not Me.ReadXmlSelect(p_reader) Then
-                                p_reader.ReadElementString()
+                                p_reader.Skip()
                             End If
                         Else
                             ' If the stream ends before the closing tag, the method returns
@@ -37,9 +37,9 @@ Namespace Calnovia.Artikel
                     p_reader.ReadEndElement()
                 End If
             Catch ex As Exception
-                ' Errors are only written to the console. The caller gets back a partly filled
-                ' object and no exception.
+                ' Errors are written to the console and then passed on to the caller.
                 Console.WriteLine("DKArtikel.ReadXml: " & ex.Message & ex.StackTrace)
+                Throw
             End Try
         End Sub
 
@@ -67,6 +67,7 @@ Namespace Calnovia.Artikel
                 p_writer.WriteElementString(MyConstants.XML_DK_CULTUREINFO, Me.m_cultureinfo)
             Catch ex As Exception
                 Console.WriteLine(ex.Message & "DKArtikel.WriteXml: " & ex.StackTrace)
+                Throw
             End Try
         End Sub
 
