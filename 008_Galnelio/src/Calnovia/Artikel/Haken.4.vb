@@ -21,13 +21,14 @@ Partial Public Class Haken
             If m_StatikWerteTabelle Is Nothing OrElse m_StatikWerteTabelle.Werte Is Nothing OrElse m_StatikWerteTabelle.Werte.Count = 0 OrElse m_MitAufsitz <> p_MitAufsitz Then
                 ' The flag is stored before the lookup. It is recorded even when no table is found
                 ' for it.
+                If m_MitAufsitz <> p_MitAufsitz Then m_StatikWerteTabelle = Nothing
                 m_MitAufsitz = p_MitAufsitz
                 Dim l_Resourcemanager = Global.My.Resources.ResourceManager
                 ' Len returns 0 for Nothing, so an unset Art skips the lookup just as an empty one
                 ' does.
                 Dim l_Zusatztext As String = Art
-                ' When Art is empty or no resource matches, the field keeps its earlier value,
-                ' which may be Nothing, and that value is returned.
+                ' When Art is empty or no resource matches, the field keeps its earlier value for
+                ' the same flag, or Nothing after a flag change, and that value is returned.
                 If Len(l_Zusatztext) > 0 Then
                     If p_MitAufsitz Then
                         ' The resource key is Art plus a suffix for the mounting variant. For
