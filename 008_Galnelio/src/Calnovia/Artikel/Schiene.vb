@@ -243,7 +243,7 @@ Namespace Calnovia.Artikel
         ''' </summary>
         Public Property Hoehe_m As Decimal Implements IProfil.Hoehe_m
             Get
-                Return CDec(m_Schienentyp.H_mm)
+                Return CDec(m_Schienentyp.H_mm / 1000)
             End Get
             Set(value As Decimal)
                 Throw New NotImplementedException()
