@@ -50,7 +50,7 @@ Namespace Calnovia.Artikel
 
                 p_reader.ReadEndElement()
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
 
@@ -101,7 +101,7 @@ Namespace Calnovia.Artikel
             destSchraube = TryCast(p_obj, Schraube)
             If Not destSchraube Is Nothing Then
                 MyBase.CopyTo((p_obj), onlyBaseClass)
-
+                destSchraube.m_Schraubentyp = m_Schraubentyp
             End If
         End Sub
 
