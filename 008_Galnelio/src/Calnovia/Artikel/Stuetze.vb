@@ -41,6 +41,7 @@ Namespace Calnovia.Artikel
 
                 p_reader.ReadEndElement()
             Catch ex As Exception
+                Throw
 
             End Try
         End Sub
