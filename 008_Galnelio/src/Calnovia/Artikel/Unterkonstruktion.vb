@@ -28,9 +28,8 @@ Partial Public Class Unterkonstruktion
     ''' Der XmlReader endet auf dem gleichen Element wo er begonnen wurde</remarks>
     <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
     Public Overrides Sub ReadXml(ByVal p_reader As System.Xml.XmlReader)
-        ' Any exception while reading is caught here and not passed on, so the article keeps
-        ' whatever was read before the failure and the caller gets no signal that reading stopped
-        ' early.
+        ' Any exception while reading is passed on to the caller, so the caller learns that
+        ' reading stopped early and the article may hold only what was read before the failure.
         Try
             ' An empty element such as a self-closing tag has no end tag to wait for.
             ' ReadElementString consumes it so the reader still ends past this element, as the
@@ -67,6 +66,7 @@ Partial Public Class Unterkonstruktion
                 ''do ... while Construct ist notwendig, weil der Reader nach Read() ein Element gefunden haben kann
             End While
         Catch ex As Exception
+            Throw
         End Try
     End Sub ' ReadXml
 
