@@ -64,7 +64,7 @@ Public Class SchienenzuschnittCalnovia
                 Else
 
                     ' Without cutting, the shortest stock rail that covers the rest is added,
-                    ' scanning from the short end. If none covers it, the rest is dropped.
+                    ' scanning from the short end. If none covers it, the longest is added and the rest continues.
                     Dim index As Integer
                     If schienenListe.Count > 0 Then
                         For index = (schienenListe.Count - 1) To 0 Step -1
@@ -74,7 +74,12 @@ Public Class SchienenzuschnittCalnovia
                             End If
                         Next
 
-                        NenngroesseGeschlossen = 0 ' Not found
+                        If index < 0 Then
+                            listeSchienen.Add(schienenListe(0))
+                            NenngroesseGeschlossen -= CDbl(schienenListe(0).Laenge_m)
+                        Else
+                            NenngroesseGeschlossen = 0
+                        End If
                     Else
                         ' With no stock lengths the whole rail is returned as one piece.
                         listeSchienen.Add(p_Schiene)
