@@ -43,8 +43,8 @@ Namespace Calnovia
 
             ''' <summary>
             ''' Reads this hook from its own element. The reader must sit on that element's start
-            ''' tag and is left after its end tag. Any exception stops the read silently, and fields
-            ''' set before it keep their values.
+            ''' tag and is left after its end tag. Any exception stops the read and is passed on to
+            ''' the caller, and fields set before it keep their values.
             ''' </summary>
             Public Overrides Sub ReadXml(ByVal p_reader As XmlReader)
                 Dim tag As String
@@ -72,6 +72,7 @@ Namespace Calnovia
                     Loop
                     p_reader.ReadEndElement()
                 Catch ex As Exception
+                    Throw
                 End Try
             End Sub
 
@@ -130,8 +131,8 @@ Namespace Calnovia
                     m_Schnitt1EAussen_mm = CDblOrDefault(p_reader.ReadElementString(), 0.0)
                 Case "KlickTopVariante"
                     ' Enum.Parse is case-sensitive and throws for empty text or a name that is no
-                    ' Variante member. The catch in ReadXml then ends the read, and later elements
-                    ' are not read.
+                    ' Variante member. The exception then leaves ReadXml and ends the read, and later
+                    ' elements are not read.
                     m_KlickTopVariante = CType([Enum].Parse(GetType(Variante), p_reader.ReadElementString()), Variante)
                 Case "KlickTopArtikelnummer"
                     m_KlickTopArtikelnummer = p_reader.ReadElementString()
