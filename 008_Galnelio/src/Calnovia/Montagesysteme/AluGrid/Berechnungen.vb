@@ -338,9 +338,10 @@ Public NotInheritable Class Berechnungen
             Loop
             reader.ReadEndElement()
         Catch p_Exception As Exception
-            ' Errors are only written to the console. Fields read before the error keep their new
-            ' values, and the caller gets no exception.
+            ' Errors are written to the console and passed on. Fields read before the error keep their new
+            ' values, and the caller gets the exception.
             Console.WriteLine(p_Exception.Message & " " & p_Exception.StackTrace)
+            Throw
         End Try
 
     End Sub
