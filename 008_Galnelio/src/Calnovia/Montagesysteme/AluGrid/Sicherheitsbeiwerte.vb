@@ -74,7 +74,7 @@ Public Class Sicherheitsbeiwerte
 
         Dim Grenzhoehe As Double = 999999
         If bestandteile(7) IsNot String.Empty Then
-          Grenzhoehe = Double.Parse(bestandteile(7))
+          Grenzhoehe = Double.Parse(bestandteile(7), ci.NumberFormat)
         End If
 
         ' Constructor order matters here: column 6 (id) is passed as Grenzhoehe and column 7 as
