@@ -173,8 +173,9 @@ Namespace Calnovia.Statik.Aufstaenderung
             Catch ex As Exception
                 ' Double math gives Infinity or NaN instead of throwing, but CDec throws
                 ' OverflowException on those values. Such inputs, for example a tangent of 0, end
-                ' here and return 0.
+                ' here and the exception is passed on to the caller.
                 Console.WriteLine(ex.Message + ":" + ex.StackTrace)
+                Throw
             End Try
 
             Return m_MindestAbstand
