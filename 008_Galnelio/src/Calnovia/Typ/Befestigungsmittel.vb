@@ -173,6 +173,7 @@ Namespace Calnovia.Typ
                 Loop
                 reader.ReadEndElement()
             Catch ex As Exception
+                Throw
             End Try
         End Sub
         ''' <summary>
@@ -200,6 +201,7 @@ Namespace Calnovia.Typ
             Try
                 Dim tmp As New Befestigungsmittel
                 tmp.m_TextKey = Me.m_TextKey
+                tmp.m_Dachform = Me.m_Dachform
                 Return tmp
             Catch ex As Exception
                 Console.WriteLine("Befestigungsmittel.Copy: " + ex.Message + vbCrLf + ex.StackTrace)
