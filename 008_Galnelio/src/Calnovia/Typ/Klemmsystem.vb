@@ -88,7 +88,7 @@ Namespace Calnovia.Typ
                             ' Unknown elements are skipped, so XML with extra fields can still be
                             ' loaded.
                             Case Else
-                                reader.ReadElementString()
+                                reader.Skip()
                         End Select
                     Else
                         ' Whitespace, comments and other non-element nodes are stepped over. If
@@ -101,9 +101,10 @@ Namespace Calnovia.Typ
                 ' the caller expects it.
                 reader.ReadEndElement() ' </xxx>
             Catch ex As Exception
-                ' Errors are only written to the console. The object keeps whatever fields were
-                ' read before the failure.
+                ' Errors are written to the console and passed on to the caller. The object keeps
+                ' whatever fields were read before the failure.
                 Console.WriteLine("[" & MethodBase.GetCurrentMethod.DeclaringType.Name & "." & MethodBase.GetCurrentMethod.Name & "]" & ex.Message & vbCrLf & ex.StackTrace)
+                Throw
             End Try
         End Sub
 
@@ -299,8 +300,8 @@ Namespace Calnovia.Typ
                 End If
             End If
             ' Part numbers are compared after Trim, so "ALUVIER_SP3 " matches "ALUVIER_SP3".
-            If String.Equals(p_objA.m_ArtikelNummerVierkantmutterM8.Trim, p_objB.m_ArtikelNummerVierkantmutterM8.Trim) = False Then Return False
-            If String.Equals(p_objA.m_ArtikelNummerSperrkantring8.Trim, p_objB.m_ArtikelNummerSperrkantring8.Trim) = False Then Return False
+            If String.Equals(Trim(p_objA.m_ArtikelNummerVierkantmutterM8), Trim(p_objB.m_ArtikelNummerVierkantmutterM8)) = False Then Return False
+            If String.Equals(Trim(p_objA.m_ArtikelNummerSperrkantring8), Trim(p_objB.m_ArtikelNummerSperrkantring8)) = False Then Return False
             If p_objA.m_InbusschraubeM8Noetig <> p_objB.m_InbusschraubeM8Noetig Then Return False
 
             Return True
