@@ -47,8 +47,8 @@ Partial Public Class TraegerProfilArt
         FIXZ7_OBEN = New TraegerProfilArt("Schnellmontageplatte Z7 oben", "", "4.92240", "4.92244", "4.92243", "SoloVerbinder", "", True)
         FIXZ7_UNTEN = New TraegerProfilArt("Schnellmontageplatte Z7 oben", "", "4.92240", "4.92241", "4.92242", "SoloVerbinder", "", True)
         FIXZ15_OBEN = New TraegerProfilArt("Schnellmontageplatte Z15 oben", "", "4.89162", "4.92656", "4.92657", "SoloVerbinder", "", True)
-        FIXZ15_UNTEN20 = New TraegerProfilArt("Schnellmontageplatte Z15 oben", "", "4.89162", "4.89164", "4.89165", "SoloVerbinder", "", True)
-        FIXZ15_UNTEN25 = New TraegerProfilArt("Schnellmontageplatte Z15 oben", "", "4.133308", "4.133307", "4.133306", "SoloVerbinder", "", True)
+        FIXZ15_UNTEN20 = New TraegerProfilArt("Schnellmontageplatte Z15 unten", "", "4.89162", "4.89164", "4.89165", "SoloVerbinder", "", True)
+        FIXZ15_UNTEN25 = New TraegerProfilArt("Schnellmontageplatte Z15 unten", "", "4.133308", "4.133307", "4.133306", "SoloVerbinder", "", True)
     End Sub
 
     ''' <summary>
@@ -122,7 +122,7 @@ Partial Public Class TraegerProfilArt
                             Me.m_ArtikelNummerKunststoffEndkappe = reader.ReadElementString
                         Case "KlickInSchraubKanalVorhanden"
                             ' XmlConvert.ToBoolean accepts "true"/"false" and also "1"/"0". Any
-                            ' other text throws and ends the read in the catch below.
+                            ' other text throws, is logged in the catch below and passed on.
                             Me.m_KlickInSchraubKanalVorhanden = System.Xml.XmlConvert.ToBoolean(reader.ReadElementString)
                         Case Else
                             reader.ReadElementString()
@@ -138,6 +138,7 @@ Partial Public Class TraegerProfilArt
             reader.ReadEndElement()
         Catch ex As Exception
             Console.WriteLine("TraegerProfilArt.ReadXml " + ex.Message + " " + ex.StackTrace)
+            Throw
         End Try
     End Sub
 
