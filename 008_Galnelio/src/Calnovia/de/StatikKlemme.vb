@@ -285,12 +285,12 @@ Public Class StatikKlemme
                     p_anzahlModulfelder = c_MaximaleAnzahlVonModulfelder
                 End If
 
-                ' After the clamp above, p_anzahlModulfelder - 1 is at most 2, so Math.Max always
-                ' picks index 2 and the result does not vary with the number of module fields.
-                lastA_Senkrecht_kN = getLastkombinationX_kN(data, p_zone, p_lastkombination, Bereich.A, False)(Math.Max(p_anzahlModulfelder - 1, c_MaximaleAnzahlVonModulfelder - 1))
-                lastA_Waagrecht_kN = getLastkombinationX_kN(data, p_zone, p_lastkombination, Bereich.A, True)(Math.Max(p_anzahlModulfelder - 1, c_MaximaleAnzahlVonModulfelder - 1))
-                lastB_Senkrecht_kN = getLastkombinationX_kN(data, p_zone, p_lastkombination, Bereich.B, False)(Math.Max(p_anzahlModulfelder - 1, c_MaximaleAnzahlVonModulfelder - 1))
-                lastB_Waagrecht_kN = getLastkombinationX_kN(data, p_zone, p_lastkombination, Bereich.B, True)(Math.Max(p_anzahlModulfelder - 1, c_MaximaleAnzahlVonModulfelder - 1))
+                ' After the clamp above, p_anzahlModulfelder - 1 is at most 2, so Math.Min picks
+                ' the index that belongs to the number of module fields.
+                lastA_Senkrecht_kN = getLastkombinationX_kN(data, p_zone, p_lastkombination, Bereich.A, False)(Math.Min(p_anzahlModulfelder - 1, c_MaximaleAnzahlVonModulfelder - 1))
+                lastA_Waagrecht_kN = getLastkombinationX_kN(data, p_zone, p_lastkombination, Bereich.A, True)(Math.Min(p_anzahlModulfelder - 1, c_MaximaleAnzahlVonModulfelder - 1))
+                lastB_Senkrecht_kN = getLastkombinationX_kN(data, p_zone, p_lastkombination, Bereich.B, False)(Math.Min(p_anzahlModulfelder - 1, c_MaximaleAnzahlVonModulfelder - 1))
+                lastB_Waagrecht_kN = getLastkombinationX_kN(data, p_zone, p_lastkombination, Bereich.B, True)(Math.Min(p_anzahlModulfelder - 1, c_MaximaleAnzahlVonModulfelder - 1))
 
                 Dim res(3) As Decimal
                 res(0) = lastA_Senkrecht_kN
@@ -412,8 +412,8 @@ Public Class StatikKlemme
 
                 'Lastverteilung Vollast
                 ReDim c_KraftFaktorenAVollLast(2)
-                ' Indices 0 to 2 match the loop in getLastkombinationX_kN; only index 2 reaches
-                ' the clamp check.
+                ' Indices 0 to 2 match the loop in getLastkombinationX_kN; the number of module
+                ' fields picks the index that reaches the clamp check.
                 c_KraftFaktorenAVollLast(0) = 0.5
                 c_KraftFaktorenAVollLast(1) = 0.375
                 c_KraftFaktorenAVollLast(2) = 0.4
@@ -674,13 +674,13 @@ Public Class StatikKlemme
                                                                                                  p_direktmontage)
 
             'Wie viel Klemme
-            Dim WieVielKlemmen_kommtInDas_Feld As Decimal = Math.Max(CInt(p_modulefeldTiefe * p_rasterabstand * p_anzahlKlemmen_ProQuadratmeter + _
+            Dim WieVielKlemmen_kommtInDas_Feld As Decimal = Math.Max(Math.Ceiling(p_modulefeldTiefe * p_rasterabstand * p_anzahlKlemmen_ProQuadratmeter + _
                                                                       c_sicherheitsKlemme), _
                                                                       langeGrundTrager_m / minimalsterAbstandAufDerSchiene_m + 1)
 
-            ' The count is the larger of the rounded area times density (CInt rounds 2.5 to 2) and
+            ' The count is the larger of the area times density rounded up (2.5 becomes 3) and
             ' rail length / minimum spacing + 1. Example: depth 4, raster 1.0, density 1.3 gives
-            ' 5; a rail of 4.0 m with a 1.0 m spacing also gives 5.
+            ' 6; a rail of 4.0 m with a 1.0 m spacing gives 5.
             Return WieVielKlemmen_kommtInDas_Feld
         End Function
 
