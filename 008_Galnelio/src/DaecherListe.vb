@@ -34,9 +34,11 @@ Public Class DaecherListe
             If m_Elemente Is Nothing Then
                 m_Elemente = New List(Of Dachzeichnung.Data.Dachzeichnung)
             End If
-            ' Sorting on every access keeps the list ascending by ID, so indexes from Item,
+            ' Sorting when needed on every access keeps the list ascending by ID, so indexes from Item,
             ' IndexOf and getErsteDachID follow ID order, not insertion order.
-            m_Elemente.Sort(DachzeichnungenSortieren.getInstanz)
+            If Not IstSortiert(m_Elemente) Then
+                m_Elemente.Sort(DachzeichnungenSortieren.getInstanz)
+            End If
             Return m_Elemente
         End Get
         Set(value As List(Of Dachzeichnung.Data.Dachzeichnung))
@@ -44,6 +46,14 @@ Public Class DaecherListe
         End Set
     End Property
     Private m_Elemente As List(Of Dachzeichnung.Data.Dachzeichnung)
+    Private Shared Function IstSortiert(liste As List(Of Dachzeichnung.Data.Dachzeichnung)) As Boolean
+        For i As Integer = 1 To liste.Count - 1
+            If DachzeichnungenSortieren.getInstanz.Compare(liste(i - 1), liste(i)) > 0 Then
+                Return False
+            End If
+        Next
+        Return True
+    End Function
     ''' <summary>
     ''' The roof limit is checked before duplicates. IDs and names must both be unique; names are
     ''' compared case-sensitively.
@@ -194,7 +204,7 @@ Public Class DaecherListe
                 If item.ID = dach.ID Then
 
                 ElseIf String.Equals(item.Name, dach.Name) Then
-                    Throw New Exception("15072")
+                    Throw New Exception(Sprache.Sprache.getText("15072"))
                 End If
             Next
             Elemente.Item(IndexOf(dach)) = dach
@@ -235,7 +245,7 @@ Public Class DaecherListe
 
     Public Function getDachInfoListe() As List(Of Auslegung.MehrereDaecher.UebergabeParameter.DachInfo)
         Dim _Liste As New List(Of Auslegung.MehrereDaecher.UebergabeParameter.DachInfo)
-        For Each dach As PVscout.Dachzeichnung.DatenDachzeichnung In Me.m_Elemente
+        For Each dach As PVscout.Dachzeichnung.DatenDachzeichnung In Me.Elemente
             If dach Is Nothing Then
 
             ElseIf dach.ModulAusrichtungen Is Nothing Then
@@ -288,7 +298,7 @@ Public Class DaecherListe
     ''' </summary>
     Public Function getDachInfoListeMaxAnzahlModule() As List(Of Auslegung.MehrereDaecher.UebergabeParameter.DachInfo)
         Dim _Liste As New List(Of Auslegung.MehrereDaecher.UebergabeParameter.DachInfo)
-        For Each dach As PVscout.Dachzeichnung.DatenDachzeichnung In Me.m_Elemente
+        For Each dach As PVscout.Dachzeichnung.DatenDachzeichnung In Me.Elemente
             Dim DachInfo As New Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo
             DachInfo.AnzahlModule = dach.getPrognostizierteModulanzahl
             If DachInfo.AnzahlModule = 0 Then
