@@ -43,6 +43,7 @@ Namespace Datentypen
 
             Catch ex As Exception
                 Console.WriteLine("Deserialisierung fehlgeschlagen: " & ex.Message & " " & ex.StackTrace)
+                Throw
             End Try
 
         End Sub
@@ -188,7 +189,7 @@ Namespace Datentypen
                 .AnzStrings = Me.AnzahlStrings
                 .Ausrichtung = 0
                 .InterneVerschaltungsIndex = Me.InterneVerschaltungsIndex
-                .MPPT = 0
+                .MPPT = Me.Mppt
                 .Neigung = 0
                 .PVModul = Nothing
             End With
