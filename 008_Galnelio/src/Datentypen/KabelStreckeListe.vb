@@ -112,9 +112,10 @@ Namespace Datentypen
                 reader.ReadEndElement()
 
             Catch ex As Exception
-                ' Errors are only written to the console and are not rethrown. Any index already
+                ' Errors are written to the console and then rethrown. Any index already
                 ' read before the error keeps its new value.
                 Console.WriteLine("Fehler in: " + "KabelStrecke.KabelstreckeFehelrListe.vb-ReadXML: " + ex.Message + " " + ex.StackTrace)
+                Throw
             End Try
         End Sub
 
@@ -126,9 +127,9 @@ Namespace Datentypen
             ' a KabelStrecke, so the outer loop then reads them.
             writer.WriteStartElement("length:")
             ' The count is the upper bound plus one, so 3 entries (upper bound 2) write "3".
-            writer.WriteAttributeString("Length: ", (UBound(m_arrVerkableungStreckeListe) + 1).ToString())
+            writer.WriteAttributeString("Length: ", (UBound(If(m_arrVerkableungStreckeListe, New KabelStrecke() {})) + 1).ToString())
 
-            For Each Streck In m_arrVerkableungStreckeListe
+            For Each Streck In If(m_arrVerkableungStreckeListe, New KabelStrecke() {})
                 writer.WriteStartElement("KabelStrecke")
                 Streck.WriteXml(writer)
                 writer.WriteEndElement()
