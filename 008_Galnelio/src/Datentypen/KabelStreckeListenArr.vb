@@ -49,7 +49,7 @@ Namespace Datentypen
                                 Else
                                     reader.ReadElementString()
                                     m_arrVerkableungStreckeListeArr = arr
-                                    Exit Sub
+                                    Exit Select
                                 End If
 
                             Case Else
@@ -66,6 +66,7 @@ Namespace Datentypen
 
             Catch ex As Exception
                 System.Console.WriteLine("Type: " + ex.Message + " " + ex.StackTrace)
+                Throw
             End Try
         End Sub
 
@@ -73,20 +74,23 @@ Namespace Datentypen
             Dim item As KabelStreckeListe
 
             writer.WriteStartElement("arrVerkableungStreckeListe")
-            ' getLength needs the array to be set. On Nothing, GetLength throws.
+            ' getLength returns 0 when the array is Nothing.
             writer.WriteAttributeString("Count", getLength().ToString)
 
-            For Each item In m_arrVerkableungStreckeListeArr
-                ' The name ELEMENT_NAME must match the name ReadXml looks for.
-                writer.WriteStartElement("ELEMENT_NAME")
-                item.WriteXml(writer)
-                writer.WriteEndElement()
-            Next
+            If m_arrVerkableungStreckeListeArr IsNot Nothing Then
+                For Each item In m_arrVerkableungStreckeListeArr
+                    ' The name ELEMENT_NAME must match the name ReadXml looks for.
+                    writer.WriteStartElement("ELEMENT_NAME")
+                    item.WriteXml(writer)
+                    writer.WriteEndElement()
+                Next
+            End If
 
             writer.WriteEndElement()
         End Sub
 
         Public Function getLength() As Integer
+            If m_arrVerkableungStreckeListeArr Is Nothing Then Return 0
             Return m_arrVerkableungStreckeListeArr.GetLength(0)
         End Function
 
@@ -171,7 +175,7 @@ Namespace Datentypen
         Public Sub Clear()
             ReDim Preserve m_arrVerkableungStreckeListeArr(0)
 
-            ' After Clear the array is Nothing, so getLength and WriteXml fail until a list is
+            ' After Clear the array is Nothing, so getLength returns 0 until a list is
             ' added again.
             m_arrVerkableungStreckeListeArr = Nothing
         End Sub
@@ -192,7 +196,7 @@ Namespace Datentypen
 
         ''' <summary>
         ''' The comparison is by position, so the same lists in another order count as different.
-        ''' When both objects are set, both arrays must be set too.
+        ''' An array that is Nothing counts as empty.
         ''' </summary>
         Public Overloads Shared Function Equals(ByVal objA As KabelStreckeListenArr, ByVal objB As KabelStreckeListenArr) As Boolean
             If objA Is Nothing And Not (objB Is Nothing) Then Return False
