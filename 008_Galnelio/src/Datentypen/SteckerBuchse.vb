@@ -267,9 +267,9 @@ Namespace Datentypen
 
                 p_reader.ReadEndElement()
             Catch ex As Exception
-                ' Errors are only written to the console and not rethrown, so the caller may get
-                ' an object filled only up to the failing element.
+                ' Errors are written to the console and then passed on to the caller.
                 Console.WriteLine("Fehler beim Lesen in " & ex.Message & " " & ex.StackTrace)
+                Throw
             End Try
         End Sub
 
