@@ -66,9 +66,9 @@ Public Class SteckerBuchseListe
                         If reader.IsEmptyElement Then
                             reader.ReadElementString()
                             ' An empty AnzahlBuchsen element gives an empty array, not Nothing,
-                            ' and the method returns here.
+                            ' and reading goes on with the next element.
                             m_arrSteckerBuchseListe = p_lstVerkabelung.ToArray()
-                            Return
+                            Continue While
                         End If
 
                         p_iPos = 0 'Start array mit 0 beginnen...
@@ -85,6 +85,8 @@ Public Class SteckerBuchseListe
                                     p_varSteckerBuchse.ReadXml(reader)
                                     p_lstVerkabelung.Add(p_varSteckerBuchse)
                                     p_iPos += 1
+                                Else
+                                    reader.Skip()
                                 End If
                             ElseIf Not reader.Read() Then
                                 Exit While
@@ -121,13 +123,15 @@ Public Class SteckerBuchseListe
         writer.WriteStartElement("AnzahlBuchsen")
         ' Three sockets give UBound 2, so value="3". ReadXml rejects more Buchse elements than
         ' this count.
-        writer.WriteAttributeString("value", (UBound(m_arrSteckerBuchseListe) + 1).ToString())
+        writer.WriteAttributeString("value", If(m_arrSteckerBuchseListe Is Nothing, 0, UBound(m_arrSteckerBuchseListe) + 1).ToString())
 
-        For Each p_varSteckerBuchse In m_arrSteckerBuchseListe
-            writer.WriteStartElement("Buchse")
-            p_varSteckerBuchse.WriteXml(writer)
-            writer.WriteEndElement()
-        Next
+        If m_arrSteckerBuchseListe IsNot Nothing Then
+            For Each p_varSteckerBuchse In m_arrSteckerBuchseListe
+                writer.WriteStartElement("Buchse")
+                p_varSteckerBuchse.WriteXml(writer)
+                writer.WriteEndElement()
+            Next
+        End If
 
         writer.WriteEndElement()
     End Sub
@@ -217,6 +221,9 @@ Public Class SteckerBuchseListe
 #Region "BasisFunktionen"
 
     Public Function getLength() As Integer
+        If m_arrSteckerBuchseListe Is Nothing Then
+            Return 0
+        End If
         Return m_arrSteckerBuchseListe.GetLength(0)
 
     End Function
