@@ -38,6 +38,7 @@ Public Class Bausatz
                 End If
             Loop
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
