@@ -14,9 +14,9 @@ Public Class Gestellsystem
     ''' member is read. Each variant is identified only by its text key.
     ''' </summary>
     Shared Sub New()
-        FENRIMEX_SUNFIX_SINGLE = New Gestellsystem("KTYP.Fenrimex.Typ.Gestellsystem.sunFIX.Aero_LCT")
+        FENRIMEX_SUNFIX_SINGLE = New Gestellsystem("KTYP.Fenrimex.Typ.Gestellsystem.sunFIX.Aero_Single")
         FENRIMEX_SUNFIX_DOUBLE = New Gestellsystem("KTYP.Fenrimex.Typ.Gestellsystem.sunFIX.Aero_Double")
-        FENRIMEX_SUNFIX_AERO = New Gestellsystem("KTYP.Fenrimex.Typ.Gestellsystem.sunFIX.Aero_Single")
+        FENRIMEX_SUNFIX_AERO = New Gestellsystem("KTYP.Fenrimex.Typ.Gestellsystem.sunFIX.Aero_LCT")
         FENRIMEX_SUNFIX_AERO_DUO = New Gestellsystem("KTYP.Fenrimex.Typ.Gestellsystem.sunFIX.Aero_Duo")
     End Sub
 
