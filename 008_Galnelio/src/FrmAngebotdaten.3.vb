@@ -201,8 +201,8 @@ Partial Public Class FrmAngebotdaten
 
     Private Sub addOrSetToBenutzerartikelnummer(ByVal p_EditArtikelArtikelnummer As String, ByVal p_ArtikelnummerNeu As String)
 
-        ' An empty own number is neither stored nor reported.
-        If p_ArtikelnummerNeu = String.Empty Then Return
+        ' An empty own number is stored as the article number itself, which is shown blank.
+        If p_ArtikelnummerNeu = String.Empty Then p_ArtikelnummerNeu = p_EditArtikelArtikelnummer
 
         Dim lEintrag As KeyValuePair(Of String, List(Of String)) = New KeyValuePair(Of String, List(Of String))(p_EditArtikelArtikelnummer, New List(Of String)(New String() {p_EditArtikelArtikelnummer, p_ArtikelnummerNeu}))
 
