@@ -112,7 +112,9 @@ Partial Public Class FrmAngebotdaten
 
     Protected Sub lvListeOverview_SelectedIndexChanged(sender As Object, e As EventArgs)
         If m_EditingArtikel IsNot Nothing Then
-            If m_EditingArtikel.getPreis() <> CDec(tb_Preis.Text) _
+            Dim preis As Decimal
+            Dim preisGueltig = Decimal.TryParse(tb_Preis.Text, preis)
+            If Not preisGueltig OrElse m_EditingArtikel.getPreis() <> preis _
                 OrElse (BenutzerArtikelnummernKonverter.getBenutzerArtikelnummer(m_EditingArtikel.getArtikelnummer(), "") <> tb_Artikelnummer.Text AndAlso tb_Artikelnummer.Text <> String.Empty) _
                 OrElse (Not m_EditingArtikel.getVerfuegbar() AndAlso CType(cbVerfuegbar.SelectedItem, Galnelio.Typ.Base) = Galnelio.Typ.Entscheidung.JA) _
                 OrElse (m_EditingArtikel.getVerfuegbar() AndAlso CType(cbVerfuegbar.SelectedItem, Galnelio.Typ.Base) = Galnelio.Typ.Entscheidung.NEIN) Then
@@ -141,11 +143,15 @@ Partial Public Class FrmAngebotdaten
         If m_unsavedData Then
             m_unsavedData = False
 
-            ' Yes closes without writing. Any other answer cancels closing and sets the flag
+            ' Yes writes the data and closes. Any other answer cancels closing and sets the flag
             ' again.
             If MessageBox.Show(Me, Language.get_String(73610), Language.get_String(73672), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
                 e.Cancel = True
                 m_unsavedData = True
+            Else
+                m_unsavedData = True
+                saveDataOut()
+                schreibeAngebotdaten()
             End If
         End If
     End Sub
