@@ -138,6 +138,7 @@ Partial Public Class FrmAnsprechpartner
                 Serialisation(Of List(Of Ansprechpartner)).startSerialize(sfdExport.FileName, p_ansprechpartnerListe, enumSerialisationType.XML, False)
             Catch ex As Exception
                 beendeWarten(Wartestatus)
+                MessageBox.Show(ex.Message, sfdExport.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 ' Finally always runs, so the wait state ends whether or not serialisation throws.
                 beendeWarten(Wartestatus)
@@ -177,6 +178,8 @@ Partial Public Class FrmAnsprechpartner
                 Serialisation(Of List(Of Ansprechpartner)).startDeSerialize(ofdImport.FileName, p_liste, enumSerialisationType.XML, False)
             Catch ex As Exception
                 beendeWarten(Wartestatus)
+                MessageBox.Show(ex.Message, ofdImport.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             Finally
                 beendeWarten(Wartestatus)
                 If Not pFile Is Nothing Then pFile.Dispose()
