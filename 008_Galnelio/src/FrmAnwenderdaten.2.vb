@@ -4,6 +4,8 @@ Imports Galnelio.Kontakt.Anwenderdaten
 Partial Public Class FrmAnwenderdaten
     Inherits FrmBase
 
+    Private m_tooltipLogo As ToolTip
+
     ''' ----------------------------------------------------------------------------------------------------
     ''' <summary>
     ''' Der für die grafische Benutzeroberfläche benötigte init-Teil wird hier ausgelagert.
@@ -146,7 +148,8 @@ Partial Public Class FrmAnwenderdaten
         If s_logodatei.ShowDialog = Windows.Forms.DialogResult.OK Then
 
             ' ToolTip zur Beschreibung
-            t_tooltipWaehleLogodatei = New ToolTip
+            If m_tooltipLogo Is Nothing Then m_tooltipLogo = New ToolTip
+            t_tooltipWaehleLogodatei = m_tooltipLogo
             ' The tooltip shows the chosen path even if the file later fails to load.
             t_tooltipWaehleLogodatei.SetToolTip(Me.picFirmenlogo, s_logodatei.FileName)
 
@@ -154,7 +157,7 @@ Partial Public Class FrmAnwenderdaten
             ' shown stays in the box.
             Try
                 ' bild gefunden
-                Dim bmp_temp As New Bitmap(CStr(s_logodatei.FileName))
+                Using bmp_temp As New Bitmap(CStr(s_logodatei.FileName))
 
                 ' bild an die Größe der PictureBox anpassen
                 h_resizeFaktor = CSng(Me.picFirmenlogo.Width / bmp_temp.Width)
@@ -173,10 +176,12 @@ Partial Public Class FrmAnwenderdaten
                 g_resizedImage.Clear(Me.picFirmenlogo.BackColor)
 
                 ' verhältnismäßig das bild im pictureBox platzieren.
-                g_resizedImage.DrawImage(bmp_temp, Me.picFirmenlogo.Width - bmp_temp.Width * h_resizeFaktor, (Me.picFirmenlogo.Height - bmp_temp.Height * h_resizeFaktor) / 2.0F, bmp_temp.Width * h_resizeFaktor, bmp_temp.Height * h_resizeFaktor)
+                g_resizedImage.DrawImage(bmp_temp, (Me.picFirmenlogo.Width - bmp_temp.Width * h_resizeFaktor) / 2.0F, (Me.picFirmenlogo.Height - bmp_temp.Height * h_resizeFaktor) / 2.0F, bmp_temp.Width * h_resizeFaktor, bmp_temp.Height * h_resizeFaktor)
+                g_resizedImage.Dispose()
 
                 Me.picFirmenlogo.Image = b_resizedBitmap
                 Me.enableLogoPostition(True)
+                End Using
 
             Catch ex As Exception
             End Try
