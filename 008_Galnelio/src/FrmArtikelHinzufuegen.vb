@@ -218,7 +218,8 @@ Partial Public Class FrmArtikelHinzufuegen
 
                     intCount = intCount + 1
 
-                    ' The Tag keeps the article number for when getArtikelnummer finds no match.
+                    ' The Tag keeps the article number of this row. getArtikelnummer is only used
+                    ' when it is empty.
                     lviAeKelt.Tag = kAeKelt.Artikelnummer
                     lvArtikel.Items.Add(lviAeKelt)
                 Next
@@ -343,12 +344,12 @@ Partial Public Class FrmArtikelHinzufuegen
 
         If lvArtikel.SelectedIndices.Count > 0 Then
 
-            ' The row is matched by sub-item 1 and sub-item 2 against m_Artikel. The Tag is the
-            ' fallback.
-            l_Artikelnummer = getArtikelnummer(lvArtikel.SelectedItems(0).SubItems(1).Text, lvArtikel.SelectedItems(0).SubItems(2).Text)
+            ' The row's Tag gives the article number. Matching sub-item 1 and sub-item 2 against
+            ' m_Artikel is the fallback.
+            l_Artikelnummer = CStr(lvArtikel.SelectedItems(0).Tag)
 
-            If l_Artikelnummer = String.Empty Then
-                l_Artikelnummer = CStr(lvArtikel.SelectedItems(0).Tag)
+            If String.IsNullOrEmpty(l_Artikelnummer) Then
+                l_Artikelnummer = getArtikelnummer(lvArtikel.SelectedItems(0).SubItems(1).Text, lvArtikel.SelectedItems(0).SubItems(2).Text)
             End If
 
             'Verpackungseinheit ermitteln und prüfen !
@@ -388,10 +389,10 @@ Partial Public Class FrmArtikelHinzufuegen
         ' Unlike OK, Apply does not check whether the search field has focus.
         If lvArtikel.SelectedIndices.Count > 0 Then
 
-            l_Artikelnummer = getArtikelnummer(lvArtikel.SelectedItems(0).SubItems(1).Text, lvArtikel.SelectedItems(0).SubItems(2).Text)
+            l_Artikelnummer = CStr(lvArtikel.SelectedItems(0).Tag)
 
-            If l_Artikelnummer = String.Empty Then
-                l_Artikelnummer = CStr(lvArtikel.SelectedItems(0).Tag)
+            If String.IsNullOrEmpty(l_Artikelnummer) Then
+                l_Artikelnummer = getArtikelnummer(lvArtikel.SelectedItems(0).SubItems(1).Text, lvArtikel.SelectedItems(0).SubItems(2).Text)
             End If
 
             'Verpackungseinheit ermitteln und prüfen !
@@ -433,10 +434,10 @@ Partial Public Class FrmArtikelHinzufuegen
             Exit Sub
         End If
 
-        l_Artikelnummer = getArtikelnummer(lvArtikel.SelectedItems(0).SubItems(1).Text, lvArtikel.SelectedItems(0).SubItems(2).Text)
+        l_Artikelnummer = CStr(lvArtikel.SelectedItems(0).Tag)
 
-        If l_Artikelnummer = String.Empty Then
-            l_Artikelnummer = CStr(lvArtikel.SelectedItems(0).Tag)
+        If String.IsNullOrEmpty(l_Artikelnummer) Then
+            l_Artikelnummer = getArtikelnummer(lvArtikel.SelectedItems(0).SubItems(1).Text, lvArtikel.SelectedItems(0).SubItems(2).Text)
         End If
 
         ' If no article is found, the packaging field keeps its previous state.
