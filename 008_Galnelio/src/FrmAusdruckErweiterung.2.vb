@@ -139,6 +139,9 @@ Partial Public Class FrmAusdruckErweiterung
     End If
 
     Dim l_bildvorhanden As Boolean = False
+    If DruckdatenEigeneSeitenGlobal Is Nothing OrElse DruckdatenEigeneSeitenGlobal.Bilderliste Is Nothing Then
+      Return l_liste.ToArray()
+    End If
     ' A photo list of only empty slots, as leseWerte writes for an untouched form, adds no photo
     ' section.
     For Each i_bild As Bitmap In DruckdatenEigeneSeitenGlobal.Bilderliste
@@ -178,6 +181,7 @@ Partial Public Class FrmAusdruckErweiterung
     Dim destRect As New Rectangle(0, 0, p_zielBreite_px, p_zielHoehe_px)
     ' The whole source area, in pixels, is drawn into the target rectangle.
     retGraphics.DrawImage(bild, destRect, 0, 0, bild.Width, bild.Height, GraphicsUnit.Pixel)
+    retGraphics.Dispose()
     Return retBitmap
   End Function
 #End Region
