@@ -112,7 +112,9 @@ Partial Public Class FrmAusdruckErweiterung
                     ' 2048x600 is scaled because its width alone exceeds the limit, while 1024x768
                     ' is kept as is.
                     If img.Width > 1024 OrElse img.Height > 768 Then
-                        img = resizeImage(img, 1024, 768)
+                        Dim original As Image = img
+                        img = resizeImage(original, 1024, 768)
+                        If img IsNot original Then original.Dispose()
                     End If
                     ' The sender is the clicked picture box, reached late-bound, so this handler
                     ' must only be wired to picture boxes.
