@@ -10,11 +10,11 @@ Partial Public Class FrmAuslegung
     InitializeComponent()
 
     ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
-    labAnzahlWR.TextValue = ProjektClass.Leistungs_Faktor
-    labAnzahlModule.TextValue = ModPVscout.getAbriegelungsfaktor
-    labLeistungsverhaeltnis.TextValue = kombination.getGesamtPVLeistung_W(False)
+    labAnzahlWR.TextValue = kombination.getAnzahlWechselrichter
+    labAnzahlModule.TextValue = kombination.getAnzahlPVModule(False)
+    labLeistungsverhaeltnis.TextValue = kombination.getLeistungsverhaeltnis_prozent(False, True, -1)
     labPR.TextValue = kombination.getLeistungsverhaeltnis_prozent(False, True, -1)
-    labGesamtLeistung.TextValue = kombination.getAnzahlPVModule(False)
+    labGesamtLeistung.TextValue = kombination.getGesamtPVLeistung_W(False) / 1000
     labSpezErtrag.TextValue = kombination.getAnzahlWechselrichter
   End Sub
 End Class
