@@ -67,6 +67,7 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
                 If Me.comboModulhersteller.Items.Count > 0 Then
                     Me.comboModulhersteller.SelectedIndex = 0
                 End If
+                Me.schreibeModuldetails()
             End If
 
             ' A missing list fails here and ends up in the warning below.
@@ -303,11 +304,13 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
 
                     Me.textMaxModulhoehe.Text = CStr(groesse(0).Height)
                 Else
-                    ' With no computed size, only the mask is switched to text and the previous
-                    ' text is kept.
+                    ' With no computed size, the mask is switched to text and the fields are
+                    ' cleared.
                     Me.textMaxModulbreite.Maske = Enums.Maske.Text
+                    Me.textMaxModulbreite.Text = String.Empty
 
                     Me.textMaxModulhoehe.Maske = Enums.Maske.Text
+                    Me.textMaxModulhoehe.Text = String.Empty
                 End If
 
 
