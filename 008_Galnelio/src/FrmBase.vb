@@ -252,12 +252,18 @@ Public Class FrmBase
 
         LGBrush = New LinearGradientBrush(rect, orange, orange2, mode)
         g.FillPolygon(CType(LGBrush, Brush), pointsUp)
-        g.DrawPolygon(New Pen(orange3, 1), pointsUp)
+        CType(LGBrush, Brush).Dispose()
+        Using borderPen As New Pen(orange3, 1)
+            g.DrawPolygon(borderPen, pointsUp)
+        End Using
 
         sf = New StringFormat
         sf.Alignment = StringAlignment.Near
         sf.LineAlignment = StringAlignment.Center
-        g.DrawString(Me.Title, Style.Font.Allgemein.getHeaderTitelFont, New SolidBrush(Style.Color.Allgemein.getHeaderTitelForecolor), New Rectangle(5, 0, Me.pHeader.Width, Me.pHeader.Height), sf)
+        Using titleBrush As New SolidBrush(Style.Color.Allgemein.getHeaderTitelForecolor)
+            g.DrawString(Me.Title, Style.Font.Allgemein.getHeaderTitelFont, titleBrush, New Rectangle(5, 0, Me.pHeader.Width, Me.pHeader.Height), sf)
+        End Using
+        sf.Dispose()
 
         ' The corner arrow is drawn only outside the PVscout20 design. Every point is relative to
         ' (Width - m_offsetEckeRechterRand, Height - m_offsetEckeObererRand), which is (690,15) in
@@ -290,23 +296,30 @@ Public Class FrmBase
             pointsFill(9) = pointsTop(2)
             pointsFill(10) = pointsTop(0)
 
-            g.FillPolygon(New SolidBrush(b), pointsFill, FillMode.Alternate)
+            Using arrowBrush As New SolidBrush(b)
+                g.FillPolygon(arrowBrush, pointsFill, FillMode.Alternate)
+            End Using
 
             ' These lines draw the arrow edges in the border colour on top of the fill.
-            g.DrawLine(New Pen(w, 1), pointsTop(0), pointsTop(1))
-            g.DrawLine(New Pen(w, 1), pointsTop(0), pointsTop(2))
-            g.DrawLine(New Pen(w, 1), pointsTop(1), pointsTop(3))
-            g.DrawLine(New Pen(w, 1), pointsTop(4), pointsTop(6))
-            g.DrawLine(New Pen(w, 1), pointsTop(5), pointsTop(7))
-            g.DrawLine(New Pen(w, 1), pointsTop(4), pointsTop(8))
-            g.DrawLine(New Pen(w, 1), pointsTop(5), pointsTop(9))
-            g.DrawLine(New Pen(w, 1), pointsTop(8), pointsTop(2))
-            g.DrawLine(New Pen(w, 1), pointsTop(9), pointsTop(3))
+            Using arrowPen As New Pen(w, 1)
+                g.DrawLine(arrowPen, pointsTop(0), pointsTop(1))
+                g.DrawLine(arrowPen, pointsTop(0), pointsTop(2))
+                g.DrawLine(arrowPen, pointsTop(1), pointsTop(3))
+                g.DrawLine(arrowPen, pointsTop(4), pointsTop(6))
+                g.DrawLine(arrowPen, pointsTop(5), pointsTop(7))
+                g.DrawLine(arrowPen, pointsTop(4), pointsTop(8))
+                g.DrawLine(arrowPen, pointsTop(5), pointsTop(9))
+                g.DrawLine(arrowPen, pointsTop(8), pointsTop(2))
+                g.DrawLine(arrowPen, pointsTop(9), pointsTop(3))
+            End Using
         End If
+        g.Dispose()
 
         ' The finished bitmap replaces the header background. Every call builds a new one, so the
         ' header follows the current width, title and colours.
+        Dim oldImage As Image = Me.pHeader.BackgroundImage
         Me.pHeader.BackgroundImage = bm
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -446,7 +459,12 @@ Public Class FrmBase
     Private Sub buFrmBaseClose_Click(sender As System.Object, e As System.EventArgs) Handles buFrmBaseClose.Click
         ' DialogResult is set before the event so handlers can already read it as Cancel.
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
-        RaiseEvent Closing(sender, New System.ComponentModel.CancelEventArgs)
+        Dim closingArgs As New System.ComponentModel.CancelEventArgs
+        RaiseEvent Closing(sender, closingArgs)
+        If closingArgs.Cancel Then
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
+        End If
         Me.Close()
     End Sub
 
