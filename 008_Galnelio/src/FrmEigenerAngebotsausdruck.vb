@@ -38,16 +38,17 @@ Public Class FrmEigenerAngebotsausdruck
     End Function
 
     ''' <summary>
-    ''' The path is stored before loading, so it stays saved even when LoadDocument throws; any
-    ''' exception returns False.
+    ''' The path is stored only after LoadDocument succeeds; any exception is shown to the user
+    ''' and returns False.
     ''' </summary>
     Private Function setAndLoadVorlage(ByVal p_VorlageFileName As String) As Boolean
         Try
+            rpfDesignerControl.LoadDocument(p_VorlageFileName)
             'pfad abspeichern
             ModReportPrinting.setVorlagenpath(p_VorlageFileName)
-            rpfDesignerControl.LoadDocument(p_VorlageFileName)
             Return True
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
             Return False
         End Try
     End Function
@@ -55,8 +56,7 @@ Public Class FrmEigenerAngebotsausdruck
 #Region "load save"
 
     Private Sub FrmEigenerAngebotsausdruck_VorlageLaden(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim dialog As OpenFileDialog
-        dialog = New OpenFileDialog
+        Using dialog As New OpenFileDialog
         dialog.Filter = Sprache.Sprache.getText("FilterDruckVorlage")
         dialog.FileName = ModReportPrinting.getVorlagenpath()
         dialog.Multiselect = False
@@ -71,6 +71,7 @@ Public Class FrmEigenerAngebotsausdruck
         Else
             Return
         End If
+        End Using
     End Sub
 
     Private Sub FrmEigenerAngebotsausdruck_VorlageSpeichern(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -85,6 +86,7 @@ Public Class FrmEigenerAngebotsausdruck
 
             If dialog.ShowDialog = DialogResult.OK Then
                 rpfDesignerControl.SaveAsDocument(dialog.FileName)
+                ModReportPrinting.setVorlagenpath(dialog.FileName)
             End If
             dialog.Dispose()
         Else
