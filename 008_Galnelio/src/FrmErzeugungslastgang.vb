@@ -276,6 +276,7 @@ Partial Public Class FrmErzeugungslastgang
 	Private Function getKompletteStandortID() As String
 		' The city item's ID carries the complete location ID, from which the continent, country,
 		' region and city parts are derived.
+		If Me.cbStadt.SelectedItem Is Nothing Then Return String.Empty
 		Return CType(Me.cbStadt.SelectedItem.ID, String)
 	End Function
 
@@ -286,10 +287,10 @@ Partial Public Class FrmErzeugungslastgang
 	Private Sub cbPVMHersteller_SelectedIndexChanged(ByVal p_sender As Object, ByVal p_e As System.EventArgs) Handles cbPVMHersteller.SelectedIndexChanged
 		Me.fillComboboxPVModultypNachHersteller()
 
-		' This replaces the index 0 that the fill just set. It only applies when the maker has at
+		' This keeps the first type, index 0, that the fill just set. It only applies when the maker has at
 		' least two types.
 		If Me.cbPVMTyp.Items.Count > 1 Then
-			Me.cbPVMTyp.SelectedIndex = 1
+			Me.cbPVMTyp.SelectedIndex = 0
 		End If
 	End Sub
 
@@ -348,9 +349,9 @@ Partial Public Class FrmErzeugungslastgang
 		Dim p_Modulanzahl As Decimal
 		Dim p_MaxValueMultiplikator As Integer
 
-		' Index 0 returns early. When the maker has no available modules, this entry is the
+		' No selected module returns early. When the maker has no available modules, the only entry is the
 		' placeholder text, which has no Pmpp_W.
-		If Me.cbPVMTyp.SelectedIndex = 0 Then
+		If Me.getSelectedPVModul Is Nothing Then
 			Exit Sub
 		End If
 
@@ -360,6 +361,9 @@ Partial Public Class FrmErzeugungslastgang
 		End If
 
 		p_Modulleistung = Convert.ToInt32(Me.getSelectedPVModul.Pmpp_W)
+		If p_Modulleistung = 0 Then
+			Exit Sub
+		End If
 		p_Modulanzahl = CType(Me.txtNennleistung, Galnelio.Controls.TextBoxDescValueUnitLanguage).getValueAsDecimal(0) / p_Modulleistung
 
 		' Decimal Mod 1 gives the fractional module count, so power is rounded up to whole
