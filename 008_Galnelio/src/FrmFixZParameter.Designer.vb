@@ -178,7 +178,7 @@ Partial Class FrmFixZParameter
         Me.labAbstandModulkante.Location = New System.Drawing.Point(484, 52)
         Me.labAbstandModulkante.Margin = New System.Windows.Forms.Padding(10, 5, 10, 0)
         Me.labAbstandModulkante.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.labAbstandModulkante.Name = "labEinrueckabstand"
+        Me.labAbstandModulkante.Name = "labAbstandModulkante"
         Me.labAbstandModulkante.Size = New System.Drawing.Size(350, 20)
         Me.labAbstandModulkante.TabIndex = 4
         Me.labAbstandModulkante.TextAlignmentValue = System.Drawing.ContentAlignment.MiddleRight
@@ -198,7 +198,7 @@ Partial Class FrmFixZParameter
         Me.labAufstellwinkel.Location = New System.Drawing.Point(12, 77)
         Me.labAufstellwinkel.Margin = New System.Windows.Forms.Padding(10, 5, 10, 0)
         Me.labAufstellwinkel.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.labAufstellwinkel.Name = "labEinrueckabstand"
+        Me.labAufstellwinkel.Name = "labAufstellwinkel"
         Me.labAufstellwinkel.Size = New System.Drawing.Size(350, 20)
         Me.labAufstellwinkel.TabIndex = 4
         Me.labAufstellwinkel.TextAlignmentValue = System.Drawing.ContentAlignment.MiddleRight
@@ -218,7 +218,7 @@ Partial Class FrmFixZParameter
         Me.labModulneigungGesamt.Location = New System.Drawing.Point(12, 102)
         Me.labModulneigungGesamt.Margin = New System.Windows.Forms.Padding(10, 5, 10, 0)
         Me.labModulneigungGesamt.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.labModulneigungGesamt.Name = "labEinrueckabstand"
+        Me.labModulneigungGesamt.Name = "labModulneigungGesamt"
         Me.labModulneigungGesamt.Size = New System.Drawing.Size(350, 20)
         Me.labModulneigungGesamt.TabIndex = 4
         Me.labModulneigungGesamt.TextAlignmentValue = System.Drawing.ContentAlignment.MiddleRight
