@@ -156,7 +156,7 @@ Partial Class FrmFotoaufmassCheck
         Me.labDachNeigung.TextKeyDescription = ""
         Me.labDachNeigung.setValueInBaseUnit(New Decimal(New Integer() {30, 0, 0, 0}))
         Me.labDachNeigung.TextUnit = ""
-        Me.labDachNeigung.Unit = Galnelio.Controls.UnitConverterCollection.UnitConverterEnum.Laengeneinheiten
+        Me.labDachNeigung.Unit = Galnelio.Controls.UnitConverterCollection.UnitConverterEnum.Unbekannt
         Me.labDachNeigung.WidthDescription = 120
         Me.labDachNeigung.WidthUnit = 30
         Me.labDachNeigung.WidthValue = 90
