@@ -45,10 +45,10 @@ Public Class FrmGarlerenLegende
         Focus()
     End Sub
     Private Sub FrmStatik_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Only a close caused by the owner form goes through. Every other close, including the
-        ' user's, is cancelled and the window is just hidden, so Instanz keeps returning the same
-        ' form.
-        If e.CloseReason = CloseReason.FormOwnerClosing Then Exit Sub
+        ' A close caused by the owner form, application exit or system shutdown goes through.
+        ' Every other close, including the user's, is cancelled and the window is just hidden,
+        ' so Instanz keeps returning the same form.
+        If e.CloseReason = CloseReason.FormOwnerClosing OrElse e.CloseReason = CloseReason.ApplicationExitCall OrElse e.CloseReason = CloseReason.WindowsShutDown Then Exit Sub
         ' Formular schließen
         Schliessen()
         e.Cancel = True
