@@ -9,6 +9,7 @@ Partial Public Class FrmInternetUpdate
 	Inherits FrmBase
 
 	Private m_meldung As String
+	Private ReadOnly m_meldungLock As New Object()
 	Private m_setFehlervorhanden As Boolean
 	Private m_remoteVersionsString As String
 
@@ -32,9 +33,11 @@ Partial Public Class FrmInternetUpdate
 	''' </summary>
 	Private Sub addFehlermeldung(ByVal p_meldung As String, ByVal p_FehlerNummer As Integer, ByVal p_setFehlervorhanden As Boolean)
 
-		Me.m_meldung = p_meldung
-		Me.m_FehlerNummer = p_FehlerNummer
-		Me.m_setFehlervorhanden = p_setFehlervorhanden
+		SyncLock Me.m_meldungLock
+			Me.m_meldung = p_meldung
+			Me.m_FehlerNummer = p_FehlerNummer
+			Me.m_setFehlervorhanden = p_setFehlervorhanden
+		End SyncLock
 
 	End Sub
 
@@ -56,6 +59,7 @@ Partial Public Class FrmInternetUpdate
 
 		Me.Cursor = Cursors.WaitCursor
 
+		SyncLock Me.m_meldungLock
 		If Me.m_meldung <> String.Empty Then
 			If Me.m_FehlerNummer <> 0 Then
 				' The newest entry is put in front, so the status log reads newest first.
@@ -79,6 +83,7 @@ Partial Public Class FrmInternetUpdate
 			Me.m_FehlerNummer = 0
 			Me.m_setFehlervorhanden = False
 		End If
+		End SyncLock
 
 		If Me.m_remoteVersionsString IsNot String.Empty Then
 			Me.lblRemoteVersion.Text = Me.m_remoteVersionsString
