@@ -180,7 +180,7 @@ Partial Public Class FrmInternetUpdate
                 If lstUpdates.Count > 0 Then
                     Dim i As Integer = 0
                     For Each dbFile In lstUpdates
-                        sErrorFile = dbFile
+                        sErrorFile = IO.Path.Combine(m_LocalDirDatenbank, dbFile)
                         m_filenameDatenbank = IO.Path.Combine(m_LocalDirDatenbank, dbFile)
                         fiErr = New IO.FileInfo(Me.m_filenameDatenbank)
                         ModFileAndPath.CreateDirectory(fiErr.DirectoryName, True)
