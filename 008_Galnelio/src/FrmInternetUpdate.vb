@@ -156,7 +156,7 @@ Partial Class FrmInternetUpdate
         Me.cRTbExt.BackColor = System.Drawing.Color.White
         Me.cRTbExt.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.cRTbExt.ForeColor = System.Drawing.Color.FromArgb(108, 111, 112)
-        Me.cRTbExt.Location = New System.Drawing.Point(-846, 102)
+        Me.cRTbExt.Location = New System.Drawing.Point(3, 16)
         Me.cRTbExt.Name = "cRTbExt"
         Me.cRTbExt.ReadOnly = True
         Me.cRTbExt.ScrollBars = System.Windows.Forms.RichTextBoxScrollBars.Vertical
