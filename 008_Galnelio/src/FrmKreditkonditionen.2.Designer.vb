@@ -17,12 +17,12 @@ Partial Class FrmKreditkonditionen
         End If
         m_VariantenControls = New List(Of List(Of Control))
         m_Varianten = New List(Of Galnelio.Wirtschaftlichkeit.Konverter.Variante)
-        m_ZuentfernendenControls = New List(Of Control)
         If m_ZuentfernendenControls IsNot Nothing Then
             For iEntfernen = 0 To m_ZuentfernendenControls.Count - 1
                 m_ZuentfernendenControls(iEntfernen).Dispose()
             Next
         End If
+        m_ZuentfernendenControls = New List(Of Control)
 
         For iZeile = 0 To m_listeKonditionen(m_SelectedConditionIndex).VariantenListe.Count - 1
             Dim lblZinsbindungEinheit As Galnelio.Controls.LabelLanguage = New Galnelio.Controls.LabelLanguage
