@@ -272,9 +272,9 @@ Partial Public Class FrmKreditkonditionen
         End If
 
         'wurde die tilgung schon angegeben? beim annuitätendarlehen sowieso nicht zwingend
-        If m_listeKonditionen(m_SelectedConditionIndex).Tilgungsart <> Galnelio.Wirtschaftlichkeit.Konverter.Typ.Tilgungsart.Annuitaet Then
-            ' For non-annuity loans the first frequency entry, monthly, is rejected.
-            If Me.cboTilgungsfrequenz.SelectedIndex = 0 Then
+        If Me.cboTypKredit.SelectedIndex <> 0 Then
+            ' For non-annuity loans a repayment frequency must be selected.
+            If Me.cboTilgungsfrequenz.SelectedIndex < 0 Then
                 ModMsgBox.MsgBox(Galnelio.Interface.Ressources.Kredit.msgAllEntriesCorrectTypes, MsgBoxStyle.Exclamation)
                 Return False
             End If

@@ -244,8 +244,7 @@ Public Class KreditkonditionenTest
     End Sub
 
     ''' <summary>
-    ''' OK auf dem mitgelieferten Ratenkredit der Hausbank, ohne Änderung, schließt den Editor ohne Meldung
-    ''' (CheckKonditionen nimmt keinen monatlichen Ratenkredit an).
+    ''' OK auf dem mitgelieferten Ratenkredit der Hausbank, ohne Änderung, schließt den Editor ohne Meldung.
     ''' </summary>
     <Fact>
     Public Sub MitgelieferterRatenkreditOhneAenderungMitOk()
