@@ -29,6 +29,7 @@ Partial Public Class FrmKreditkonditionen
                 ' Controls hidden by the previous delete are discarded only now. The loop runs
                 ' backwards so RemoveAt never shifts entries not yet visited.
                 Info.removeInfo(m_ZuentfernendenControls(i))
+                m_ZuentfernendenControls(i).Dispose()
                 m_ZuentfernendenControls.RemoveAt(i)
             Next
 
