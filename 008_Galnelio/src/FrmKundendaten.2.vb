@@ -206,8 +206,8 @@ Partial Public Class FrmKundendaten
     ''' reset der Modulanzeige
     ''' </summary>
     Private Sub resetErrorModulBereitsVorhanden()
-        Me.labTitel.ErrorBackColor = Drawing.Color.Red
-        Me.labAnrede.ErrorBackColor = Drawing.Color.Red
+        Me.labTitel.ErrorBackColor = Me.labTitel.BackColor
+        Me.labAnrede.ErrorBackColor = Me.labAnrede.BackColor
     End Sub
 
     ''' <summary>
