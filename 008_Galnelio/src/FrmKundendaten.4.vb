@@ -41,6 +41,7 @@ Partial Public Class FrmKundendaten
                 Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.Kontakt.Kundendaten)).startDeSerialize(ofdKundendaten.FileName, kunde, Galnelio.Helper.XML.enumSerialisationType.Kundendaten, False)
             Catch ex As Exception
                 System.Windows.Forms.Cursor.Current = Cursors.Default
+                MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 System.Windows.Forms.Cursor.Current = Cursors.Default
                 If Not fileStreamKunde Is Nothing Then
