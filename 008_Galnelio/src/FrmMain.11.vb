@@ -13,9 +13,11 @@ Partial Class FrmMain
         RaiseEvent initFirmenEinstellung(Me, EventArgs.Empty, einstellungen)
         m_FirmenEinstellungen = einstellungen
         Me.Projekt.FirmenEinstellungen = m_FirmenEinstellungen
-        Me.pnlAllgemein.Logo = m_FirmenEinstellungen.Logo
-        Me.PnlMain2.Firmenfarbe = m_FirmenEinstellungen.Firmenfarbe
-        m_FirmenEinstellungen.Adresse.Laden()
+        If m_FirmenEinstellungen IsNot Nothing Then
+            Me.pnlAllgemein.Logo = m_FirmenEinstellungen.Logo
+            Me.PnlMain2.Firmenfarbe = m_FirmenEinstellungen.Firmenfarbe
+            m_FirmenEinstellungen.Adresse.Laden()
+        End If
 
         standardLayout = False
         ' Without a user name or company name the standard layout is used. Only the non-standard
