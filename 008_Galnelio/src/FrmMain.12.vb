@@ -83,6 +83,7 @@ Partial Public Class FrmMain
         RemoveHandler p_receiver.gelaendeKategorieChanged, AddressOf userStandort1_GelaendeKategorieChanged
         RemoveHandler p_receiver.StandortHoleBenutzerHNN, AddressOf userStandort1_StandortHoleBenutzerHNNAusProjekt
         RemoveHandler p_receiver.OrtChanged, AddressOf userStandort1_OrtChanged
+        RemoveHandler p_receiver.standortSetzeLandUndOrt, AddressOf userStandort1_StandortSetzeLandUndOrt
 
     End Sub
     Private Sub userStandort1_KuestenabstandChanged(ByVal p_Value As Double)
