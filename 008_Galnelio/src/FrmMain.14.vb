@@ -42,9 +42,9 @@ Partial Public Class FrmMain : Inherits Form
             If Localize.IsFremdsprache() Then
                 xOffset = -61
 
-                Call pnlBanner.TopLevelControl.PointToScreen(New Point(CInt(Me.Width - pnlBanner.TopLevelControl.Width / 2 + xOffset), yPoint))
+                pnlBanner.Location = pnlBanner.TopLevelControl.PointToScreen(New Point(CInt(Me.Width - pnlBanner.TopLevelControl.Width / 2 + xOffset), yPoint))
             Else
-                Call pnlBanner.Parent.PointToScreen(New Point(Me.Width - pnlBanner.Parent.Width + xOffset, yPoint))
+                pnlBanner.Location = pnlBanner.Parent.PointToScreen(New Point(Me.Width - pnlBanner.Parent.Width + xOffset, yPoint))
             End If
 
         End If
