@@ -124,6 +124,9 @@ Partial Public Class FrmMain
     Public Sub ShowHide_RoofPoints(ByVal sender As Object, ByVal e As EventArgs, ByVal p_show As Boolean)
         If p_show Then
             ' A new position control is created on every show, and the field is repointed to it.
+            If Me.ucRoofPointPosition IsNot Nothing Then
+                Me.ucRoofPointPosition.Dispose()
+            End If
             Me.ucRoofPointPosition = New Galnelio.Controls.PVObjektPosition
             Me.pnlInputPos.Controls.Add(Me.ucRoofPointPosition)
             Me.ucRoofPointPosition.Doku = Me.CurrentSessionData.DokuData
@@ -140,6 +143,11 @@ Partial Public Class FrmMain
 
             ' The hide path uses the control left in the field by an earlier show. It must not be
             ' Nothing at this point.
+            For Each Ctrl As Control In Me.pnlInput.Controls
+                If Not (TypeOf Ctrl Is UserModulfeld OrElse TypeOf Ctrl Is UserAuswahlModul OrElse (TypeOf Ctrl Is UserStoerobjekt)) Then
+                    Ctrl.Visible = Not p_show
+                End If
+            Next
             Me.ucRoofPointPosition.Visible = p_show
             ' If the control already sits in pnlInput, it has been moved before and there is
             ' nothing more to do.
@@ -163,7 +171,9 @@ Partial Public Class FrmMain
     End Sub
 
     Public Sub Schliesse_Dachzeichnung(ByVal sender As Object, ByVal e As System.EventArgs)
-        For Each Ctrl As Control In Me.pnlInput.Controls
+        Dim inputControls(Me.pnlInput.Controls.Count - 1) As Control
+        Me.pnlInput.Controls.CopyTo(inputControls, 0)
+        For Each Ctrl As Control In inputControls
             If TypeOf Ctrl Is UserAuswahlModul Then
                 Ctrl.Visible = False
                 Me.pnlInput.Controls.Remove(Ctrl)
