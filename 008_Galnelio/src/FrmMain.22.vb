@@ -340,25 +340,38 @@ Partial Public Class FrmMain
 
         RemoveHandler p_receiver.schreibeKombinationInProjekt, AddressOf userVorschlagWRAuslegung1_WRFilterAufGuiSchreiben
         RemoveHandler p_receiver.schreibeProjektWerteAufDieGui, AddressOf userVorschlagWRAuslegung1_schreibeProjektWerteAufDieGui
+        RemoveHandler p_receiver.setStatusMonitorErtragProjekt_kWh, AddressOf setProjektMonitorErtragFrmMainSub_kWh
         RemoveHandler p_receiver.ansichtWechselrichterFilterAendern, AddressOf ansichtWechselrichterFilterAendern
 
     End Sub
 
 
     ''' <summary>
-    ''' Every call builds a new UserFilterWechselrichter and adds it to TabPage_Filter_WR; panels
-    ''' added by earlier calls stay in the tab page's Controls, under the newest one.
+    ''' Every call removes and disposes the panels added by earlier calls; when p_show is True it
+    ''' builds a new UserFilterWechselrichter and adds it to TabPage_Filter_WR.
     ''' </summary>
     Private Sub ansichtWechselrichterFilterAendern(sender As Object, e As System.EventArgs, p_show As Boolean)
 
 
         Dim comp As GUI.Auslegung.UserFilterWechselrichter
 
+        For i As Integer = Me.TabPage_Filter_WR.Controls.Count - 1 To 0 Step -1
+            Dim alt As GUI.Auslegung.UserFilterWechselrichter = TryCast(Me.TabPage_Filter_WR.Controls(i), GUI.Auslegung.UserFilterWechselrichter)
+            If alt IsNot Nothing Then
+                RemoveHandler alt.FilterWechselrichterVorsortieren, AddressOf userFilterWechselrichterAuswerten
+                Me.TabPage_Filter_WR.Controls.Remove(alt)
+                alt.Dispose()
+            End If
+        Next
+
+        If Not p_show Then
+            Return
+        End If
+
         comp = New GUI.Auslegung.UserFilterWechselrichter(Me)
 
-        ' The panel is placed 150 pixels above the tab page's own Location, e.g. a tab page at (4,
-        ' 22) puts the panel at (4, -128) inside that tab page.
-        comp.Location = New System.Drawing.Point(TabPage_Filter_WR.Location.X, TabPage_Filter_WR.Location.Y - 150)
+        ' The panel is placed at the top left of the tab page's display area.
+        comp.Location = TabPage_Filter_WR.DisplayRectangle.Location
 
         ' The handler is attached before SimpleInit, so a FilterWechselrichterVorsortieren raised
         ' during initialisation already reaches userFilterWechselrichterAuswerten.
