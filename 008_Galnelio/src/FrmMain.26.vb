@@ -66,7 +66,7 @@ Partial Public Class FrmMain
     Private Sub mIHilfeLinksWebShop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
 
-        If LBezeichnung.getLanguageKey(actualLanguageKey) <> "DE" Then
+        If LBezeichnung.getLanguageKey(actualLanguageKey) = "DE" Then
 
             openURLInDefaultBrowser(URL_AKTIVIERUNG_LANDANEX_DE)
 
