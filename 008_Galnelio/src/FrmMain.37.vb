@@ -165,6 +165,9 @@ Partial Public Class FrmMain
         'HNN Daten sollen in Projekt geschrieben werden!
         RemoveHandler Standort.StandortSchreibeBenutzerHNN, AddressOf standortBenutzerHNNInProjekt
 
+        'Einstellen der Standortdaten aus der Eigenschaft in die Maske
+        RemoveHandler Standort.StandortSetzeLandUndOrt, AddressOf setzeStandortOrtLandInMaske
+
         'Dies ist nur für die Triguellweiche in der gesamten Navigation, sie birgt einige Tücken
         RemoveHandler Standort.isOnLoading, AddressOf standortEingabeVorgangAktiv
     End Sub
