@@ -70,6 +70,11 @@ Partial Public Class FrmMain
         RemoveHandler p_receiver.eventMenuDachzeichnungModulAddQuer, AddressOf menuDachzeichnungModulAddQuer
         RemoveHandler p_receiver.eventMenuDachzeichnungHistoryBack, AddressOf menuDachzeichnungHistoryBack
         RemoveHandler p_receiver.eventMenuDachzeichnungHistoryPre, AddressOf menuDachzeichnungHistoryPre
+        RemoveHandler p_receiver.eventMenuDachzeichnungZoomIn, AddressOf menuDachzeichnungZoomIn
+        RemoveHandler p_receiver.eventMenuDachzeichnungZoomOut, AddressOf menuDachzeichnungZoomOut
+        RemoveHandler p_receiver.eventMenuDachzeichnungJahresschatten, AddressOf calcVerschattungJahresschatten
+        RemoveHandler p_receiver.eventMenuDachzeichnungMonatsschatten, AddressOf calcVerschattungMonatsschatten
+        RemoveHandler p_receiver.eventLoescheSchatten, AddressOf LoescheSchatten
         RemoveHandler p_receiver.eventMenuDachzeichnungModulAnbauenLinks, AddressOf menuDachzeichnungModulAnbauenLinks
         RemoveHandler p_receiver.eventMenuDachzeichnungModulAnbauenRechts, AddressOf menuDachzeichnungModulAnbauenRechts
         RemoveHandler p_receiver.eventMenuDachzeichnungModulAnbauenOben, AddressOf menuDachzeichnungModulAnbauenOben
