@@ -271,7 +271,7 @@ Partial Public Class FrmMain
         '
         Me.spMain.BackColor = System.Drawing.Color.FromArgb(CType(CType(241, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(236, Byte), Integer))
         Me.spMain.ForeColor = System.Drawing.Color.Black
-        Me.spMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuTop1, Me.mnuTop2, Me.mnuServer, Me.mnuLizenz, Me.mnuKonfiguration, Me.mnuWurzel, Me.mnuFenster, Me.mnuTestpunkt, Me.HilfeToolStripMenuItem, Me.testToolStripMenuItem, Me.mnuBeenden, Me.mnuServerDwn, Me.mnuAnfahrtsskizze, Me.mnuBestandsdach, Me.mnu3D, Me.mnuTopTestpunkt})
+        Me.spMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuTop1, Me.mnuTop2, Me.mnuLizenzview, Me.mnuWurzel, Me.mnuFenster, Me.mnuTestpunkt, Me.HilfeToolStripMenuItem, Me.testToolStripMenuItem, Me.mnuBeenden, Me.mnuServerDwn, Me.mnuAnfahrtsskizze, Me.mnuBestandsdach, Me.mnu3D, Me.mnuTopTestpunkt})
         Me.spMain.Location = New System.Drawing.Point(0, 684)
         Me.spMain.Name = "spMain"
         Me.spMain.RightToLeft = System.Windows.Forms.RightToLeft.No
