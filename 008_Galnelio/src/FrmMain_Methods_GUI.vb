@@ -33,7 +33,7 @@ Partial Public Class FrmMain
 
 		paneWidth = Me.staFrame1.Width
 
-		newHeight = Me.ContentArea.Height - getStatusmonitorOffest2ndObject()
+		newHeight = Me.ContentArea.Height - paneHeight
 
 		Me.staFrame1.Size = New Size(CInt(paneWidth), CInt(paneHeight))
 		Me.staFrame1.Refresh()
