@@ -50,7 +50,9 @@ Partial Public Class FrmMsgBox
             p_parentForm.RemoveOwnedForm(dlgMsgBox)
         End If
 
-        Return dlgMsgBox.MsgBoxResult
+        Dim msgResult As MsgBoxResult = dlgMsgBox.MsgBoxResult
+        dlgMsgBox.Dispose()
+        Return msgResult
     End Function
 
     '########## Blinken wenn MSgBox hier im Control genutzt wird! #########################
@@ -70,7 +72,7 @@ Partial Public Class FrmMsgBox
 
     Public Overridable Sub setTitel()
         If m_TimeToClose_sec > 0 Then
-            Me.Text = m_Titel & " (" & m_TimeToClose_sec.ToString
+            Me.Text = m_Titel & " (" & m_TimeToClose_sec.ToString & ")"
         Else
             Me.Text = m_Titel
         End If
