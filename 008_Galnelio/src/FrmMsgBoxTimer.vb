@@ -47,7 +47,9 @@ Partial Public Class FrmMsgBoxTimer
         End If
 
         ' Retrieve the result of the message box and returns it
-        Return msgBox.MsgBoxResult
+        Dim result As MsgBoxResult = msgBox.MsgBoxResult
+        msgBox.Dispose()
+        Return result
     End Function
 #End Region
 
