@@ -138,7 +138,7 @@ Partial Public Class FrmPVModule
         If Me.m_PVModuleListBenutzer Is Nothing Then
             Exit Sub
         End If
-        If Me.lvListeOverview.SelectedItems(0) Is Nothing Then
+        If Me.lvListeOverview.SelectedItems.Count = 0 Then
             Exit Sub
         End If
 
@@ -175,7 +175,7 @@ Partial Public Class FrmPVModule
         End If
 
         'Exit IF kein Element ausgewählt
-        If Me.lvListeOverview.SelectedItems(0) Is Nothing Then
+        If Me.lvListeOverview.SelectedItems.Count = 0 Then
             Exit Sub
         End If
 
