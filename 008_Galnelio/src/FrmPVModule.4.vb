@@ -11,7 +11,7 @@ Partial Public Class FrmPVModule
 
         If m_PVModuleListBenutzer Is Nothing Then Exit Sub
 
-        If Me.dgvPVModule.SelectedRows(0) Is Nothing Then Exit Sub
+        If Me.dgvPVModule.SelectedRows.Count = 0 OrElse Me.dgvPVModule.SelectedRows(0) Is Nothing Then Exit Sub
 
         ' Cleared first, so the field stays Nothing when no user module matches the selected row.
         m_aktuelzuEditierendesPvModul = Nothing
