@@ -82,11 +82,13 @@ Partial Public Class FrmPVModule
         neuePVModul.Dicke_mm = Me.TextBoxHoehe.getValueAsDecimal(0)
 
         If String.IsNullOrEmpty(Me.TextBoxWirkungsgrad.Text) Then
-            neuePVModul.Wirkungsgrad = (Me.TextBoxImpp.getValueAsDecimal(0) * Me.TextBoxVmpp.getValueAsDecimal(0)) / (Me.TextBoxLaenge.getValueAsDecimal(0) / 1000 * Me.TextBoxBreite.getValueAsDecimal(0) / 1000 * 1000)
+            If Me.TextBoxLaenge.getValueAsDecimal(0) <> 0 AndAlso Me.TextBoxBreite.getValueAsDecimal(0) <> 0 Then
+                neuePVModul.Wirkungsgrad = (Me.TextBoxImpp.getValueAsDecimal(0) * Me.TextBoxVmpp.getValueAsDecimal(0)) / (Me.TextBoxLaenge.getValueAsDecimal(0) / 1000 * Me.TextBoxBreite.getValueAsDecimal(0) / 1000 * 1000)
+            End If
         Else
             If Me.TextBoxWirkungsgrad.getValueAsDecimal(0) > 0 Then
                 neuePVModul.Wirkungsgrad = Me.TextBoxWirkungsgrad.getValueAsDecimal(0) / 100
-            Else
+            ElseIf Me.TextBoxLaenge.getValueAsDecimal(0) <> 0 AndAlso Me.TextBoxBreite.getValueAsDecimal(0) <> 0 Then
                 neuePVModul.Wirkungsgrad = (Me.TextBoxImpp.getValueAsDecimal(0) * Me.TextBoxVmpp.getValueAsDecimal(0)) / (Me.TextBoxLaenge.getValueAsDecimal(0) / 1000 * Me.TextBoxBreite.getValueAsDecimal(0) / 1000 * 1000)
             End If
         End If
