@@ -13,7 +13,9 @@ Partial Public Class FrmPVModule
         Dim isc_impp As Decimal
         Dim b As Boolean
         b = True
-        isc_impp = txtIsc.getValueAsDecimal(Decimal.Zero) / txtImpp.getValueAsDecimal(Decimal.Zero)
+        If txtImpp.getValueAsDecimal(Decimal.Zero) <> 0D Then
+            isc_impp = txtIsc.getValueAsDecimal(Decimal.Zero) / txtImpp.getValueAsDecimal(Decimal.Zero)
+        End If
 
         ' Accepts Isc/Impp only from 1.0014 to 1.61 inclusive. Example: Isc 9.5 and Impp 9.0 give
         ' 1.0556 and pass. Isc 9.0 and Impp 9.0 give 1.0 and fail.
@@ -70,6 +72,9 @@ Partial Public Class FrmPVModule
         If String.IsNullOrEmpty(txtImpp.Text) OrElse String.IsNullOrEmpty(txtIsc.Text) Then
             If String.IsNullOrEmpty(txtImpp.Text) Then
                 txtImpp.BackColor = Color.Red
+            End If
+            If String.IsNullOrEmpty(txtIsc.Text) Then
+                txtIsc.BackColor = Color.Red
             End If
             Return False
         End If
