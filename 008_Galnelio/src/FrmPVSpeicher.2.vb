@@ -161,7 +161,7 @@ Partial Class FrmPVSpeicher
                     muster = DirectCast(batTMP.Clone(), PvSpeicher)
                     ' Set only for the calls below and cleared before returning.
                     m_aktuelzuEditierendesPVSpeicher = batTMP
-                    m_aktuelzuEditierendesPVSpeicher.Benutzer = getAktuellerBenutzer()
+                    muster.Benutzer = getAktuellerBenutzer()
 
                     TextProvider = muster
                     TextProvider.Bezeichnung = TextProvider.Bezeichnung & " " & getCopy & " "
