@@ -149,6 +149,8 @@ Partial Public Class FrmPVSpeicher
                 End If
             Next
 
+            lv_WRKompatiblitaet.Items.AddRange(lvi_tmpWechselrichterCollection.ToArray())
+
             ' MelvaTo-WR die kompatibel sind
             For Each melvatoWr As PVscout.Artikel.Wechselrichter In _
                     m_WechselrichterListMelvaTo
