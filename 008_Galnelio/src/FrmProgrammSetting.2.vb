@@ -4,6 +4,9 @@ Imports Galnelio
 Partial Public Class FrmProgrammSetting
     Inherits FrmBase
 
+    Private m_toolTipPfade As ToolTip
+    Private m_toolTipPfadDB As ToolTip
+
 #Region "public Methoden"
     ''' <summary>
     ''' Fills every settings tab from stored application settings. The language, print, unit-system,
@@ -171,7 +174,9 @@ Partial Public Class FrmProgrammSetting
             End If
         End If
 
+        disposeToolTips()
         Dim toolTip1 As New ToolTip()
+        m_toolTipPfade = toolTip1
 
         ' ShowAlways shows the path tooltips even when the dialog is not the active window.
         toolTip1.ShowAlways = True
@@ -219,6 +224,7 @@ Partial Public Class FrmProgrammSetting
             ' PathToCentralDB
             If ModStyleVerwaltung.AngebotsdatenAktiv() Then
                 Dim toolTip2 As New ToolTip
+                m_toolTipPfadDB = toolTip2
                 labPfadDB.TextKey = "TextPfadKundendatenbank"
 
                 ' An empty stored path leaves the database controls in their designer state.
@@ -298,6 +304,21 @@ Partial Public Class FrmProgrammSetting
 #End Region
 
 #Region "private Methoden"
+    Private Sub disposeToolTips()
+        If m_toolTipPfade IsNot Nothing Then
+            m_toolTipPfade.Dispose()
+            m_toolTipPfade = Nothing
+        End If
+        If m_toolTipPfadDB IsNot Nothing Then
+            m_toolTipPfadDB.Dispose()
+            m_toolTipPfadDB = Nothing
+        End If
+    End Sub
+
+    Private Sub FrmProgrammSetting_ToolTipsDisposed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Disposed
+        disposeToolTips()
+    End Sub
+
     ''' <summary>
     ''' Creates the tabs in display order. The general and shading tabs always exist. Layout, roof
     ''' drawing and parts-list tabs exist only when the calculation software is active.
