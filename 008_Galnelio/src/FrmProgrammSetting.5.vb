@@ -91,9 +91,8 @@ Partial Public Class FrmProgrammSetting
     Private Sub buPfadauswahlzuProjektdateien_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim myFolderDialog As New FolderBrowserDialog()
         myFolderDialog.SelectedPath = ModPVscout.g_SettingsApplication.PfadProjektdateien
-        ' The dialog result is ignored. On Cancel, SelectedPath keeps its preset value, so the
-        ' text box receives the stored default folder.
-        myFolderDialog.ShowDialog()
+        ' On Cancel the text box keeps its current value.
+        If myFolderDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return
         Try
             ' Guards against an unset default folder with no selection, which would otherwise
             ' blank the text box.
@@ -113,7 +112,7 @@ Partial Public Class FrmProgrammSetting
     Private Sub buPfadauswahlzuStuecklistenexporten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim myFolderDialog As New FolderBrowserDialog()
         myFolderDialog.SelectedPath = ModPVscout.g_SettingsApplication.PfadStuecklistenexport
-        ' As above, Cancel writes the preset export folder into the text box.
+        ' Cancel writes the preset export folder into the text box.
         myFolderDialog.ShowDialog()
         Try
             If Not String.IsNullOrEmpty(myFolderDialog.SelectedPath) Then
@@ -181,8 +180,8 @@ Partial Public Class FrmProgrammSetting
     ''' <remarks></remarks>
     Private Sub resetMainFrame(ByVal p_ctrl As System.Windows.Forms.Control.ControlCollection)
         Try
-            ' Only IReloadable controls are searched for children, so an IReloadable inside a
-            ' plain container such as a Panel is never reached.
+            ' Every control is searched for children, so an IReloadable inside a plain
+            ' container such as a Panel is reached as well.
             For Each ctrl As Control In p_ctrl
 
                 If TypeOf ctrl Is Galnelio.Controls.IReloadable Then
@@ -191,9 +190,10 @@ Partial Public Class FrmProgrammSetting
                         DirectCast(ctrl, Galnelio.Controls.IReloadable).ReloadMe()
                     End If
 
-                    If ctrl.Controls.Count > 0 Then
-                        Call resetMainFrame(ctrl.Controls)
-                    End If
+                End If
+
+                If ctrl.Controls.Count > 0 Then
+                    Call resetMainFrame(ctrl.Controls)
                 End If
             Next
         Catch ex As Exception
