@@ -51,7 +51,10 @@ Partial Public Class FrmProgrammSetting
 
         If texturDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim tt As ToolTip
-            tt = New ToolTip
+            If m_ToolTip Is Nothing Then
+                m_ToolTip = New System.Windows.Forms.ToolTip()
+            End If
+            tt = m_ToolTip
             tt.SetToolTip(p_pic, texturDialog.FileName)
             Try
                 Dim bm As Bitmap
@@ -74,13 +77,14 @@ Partial Public Class FrmProgrammSetting
                 Dim bm2 As Bitmap
                 bm2 = New Bitmap(p_pic.Width, p_pic.Height)
 
-                Dim g As Graphics
-                g = Graphics.FromImage(bm2)
+                Using g As Graphics = Graphics.FromImage(bm2)
 
                 g.Clear(p_pic.BackColor)
                 ' The scaled image is centred, and the leftover strips keep the box's back colour.
                 ' In the 200x100 example the 100x100 image is drawn at x = 50, y = 0.
                 g.DrawImage(bm, (p_pic.Width - bm.Width * ScaleX) / 2, (p_pic.Height - bm.Height * ScaleX) / 2, bm.Width * ScaleX, bm.Height * ScaleX)
+                End Using
+                bm.Dispose()
 
                 p_pic.Image = bm2
                 p_pic.Visible = True
