@@ -68,13 +68,13 @@ Public Class FrmPvSpeicherVerbrauchInfo
         If p_Kombination Is Nothing Then Exit Sub
         ' Any exception ends filling silently; labels written before it keep their new values.
         Try
-            Dim txt As String = p_Kombination.PVSpeicher.Typbezeichnung
+            Dim txt As String = If(p_Kombination.PVSpeicher.Typbezeichnung, String.Empty)
             ' Names over 30 characters are cut to their first 29.
             If txt.Length > 30 Then
                 txt = txt.Substring(0, 29)
             End If
             labSpeicherTypWert.Text = txt
-            txt = p_Kombination.PVSpeicher.Hersteller
+            txt = If(p_Kombination.PVSpeicher.Hersteller, String.Empty)
             If txt.Length > 30 Then
                 txt = txt.Substring(0, 29)
             End If
