@@ -390,7 +390,7 @@ Partial Public Class FrmStandort
     ''' </summary>
     Private Function sucheBekannteFarbeWindLast(ByVal bmp As Bitmap, ByVal x As Integer, ByVal y As Integer) As Integer
 
-        Dim suchX As Integer = x
+        Dim suchX As Integer = Math.Max(x, 1)
         Dim currentPixelColor As Color
         Dim nullpunktFarbe As Color
         Dim nachbarFarbe As Color
@@ -405,9 +405,7 @@ Partial Public Class FrmStandort
         Do While suchX < bmp.Width AndAlso suchX < x + maxSuchXOffset
 
             currentPixelColor = bmp.GetPixel(suchX, y)
-            ' With x = 0 this reads column -1 and GetPixel throws. There is no Try here, so the
-            ' exception reaches the caller's Catch, which leaves the label unchanged or raises no
-            ' event.
+            ' Column 0 has no left neighbour, so the right scan starts at column 1 at the earliest.
             nullpunktFarbe = bmp.GetPixel(suchX - 1, y)
 
             If currentPixelColor <> nullpunktFarbe Then
