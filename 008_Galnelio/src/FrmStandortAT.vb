@@ -365,7 +365,7 @@ Partial Public Class FrmStandortAT
             ' Each pixel is compared with its left neighbour and only counts when both are equal.
             ' A lone blended pixel on a boundary is skipped, so the zone needs at least two equal
             ' pixels in a row.
-            vorPntColor = bmp.GetPixel(x - 1, p_start_y)
+            vorPntColor = bmp.GetPixel(Math.Max(x - 1, 0), p_start_y)
             If aktPntColor <> vorPntColor Then
                 x += 1
             Else
