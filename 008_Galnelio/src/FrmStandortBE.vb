@@ -198,19 +198,19 @@ Partial Public Class FrmStandortBE
                 Exit Sub
             ElseIf farbeWL.Equals(m_WLZ2Color) Then
                 Me.Cursor = System.Windows.Forms.Cursors.Hand
-                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Windlastzone.WLZ_BE_2.ToString())
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_BE_2.ToString())
                 Exit Sub
             ElseIf farbeWL.Equals(m_WLZ3Color) Then
                 Me.Cursor = System.Windows.Forms.Cursors.Hand
-                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Windlastzone.WLZ_BE_3.ToString())
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_BE_3.ToString())
                 Exit Sub
             ElseIf farbeWL.Equals(m_WLZ4Color) Then
                 Me.Cursor = System.Windows.Forms.Cursors.Hand
-                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Windlastzone.WLZ_BE_4.ToString())
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_BE_4.ToString())
                 Exit Sub
             ElseIf farbeWL.Equals(m_WLZBackGround) = True Then
                 Me.Cursor = System.Windows.Forms.Cursors.Default
-                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Windlastzone.WLZ_BE_UNBEKANNT.ToString())
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_BE_UNBEKANNT.ToString())
                 Exit Sub
             End If
 
@@ -278,8 +278,8 @@ Partial Public Class FrmStandortBE
     End Sub
 
     ''' <summary>
-    ''' Same idea as the snow search, with a 30-column window and a neighbour check. It only
-    ''' compares against the zone-1 colour, so it returns 1 or -1.
+    ''' Same idea as the snow search, with a 30-column window and a neighbour check. It
+    ''' compares against the four zone colours, so it returns 1 to 4 or -1.
     ''' </summary>
     Private Function sucheBekannteFarbeWindLast(ByVal bmp As Bitmap, ByVal x As Integer, ByVal y As Integer) As Integer
         Dim farbe As System.Drawing.Color
@@ -288,15 +288,14 @@ Partial Public Class FrmStandortBE
         Dim breite As Integer
         Const c_breite As Integer = 30
 
-        cnt = x
+        cnt = Math.Max(x, 1)
         breite = c_breite
         Do While cnt < bmp.Width
             If cnt < x + breite Then
                 farbe = bmp.GetPixel(cnt, y)
                 ' Pixels that differ from their left neighbour sit on a colour edge and are
                 ' skipped, so only a pixel inside a run of at least two equal pixels can match.
-                ' This read needs cnt >= 1, and this function has no handler, so an out-of-range
-                ' read reaches the calling event handler.
+                ' This read needs cnt >= 1, which the start value of cnt ensures.
                 farbe0Links = bmp.GetPixel(cnt - 1, y)
                 If farbe <> farbe0Links Then
                     cnt += 1
@@ -304,6 +303,12 @@ Partial Public Class FrmStandortBE
                 End If
                 If farbe.Equals(m_WLZ1Color) Then
                     Return 1
+                ElseIf farbe.Equals(m_WLZ2Color) Then
+                    Return 2
+                ElseIf farbe.Equals(m_WLZ3Color) Then
+                    Return 3
+                ElseIf farbe.Equals(m_WLZ4Color) Then
+                    Return 4
                 End If
                 cnt += 1
             Else
@@ -323,6 +328,12 @@ Partial Public Class FrmStandortBE
                 End If
                 If farbe.Equals(m_WLZ1Color) Then
                     Return 1
+                ElseIf farbe.Equals(m_WLZ2Color) Then
+                    Return 2
+                ElseIf farbe.Equals(m_WLZ3Color) Then
+                    Return 3
+                ElseIf farbe.Equals(m_WLZ4Color) Then
+                    Return 4
                 End If
                 cnt -= 1
             Else
