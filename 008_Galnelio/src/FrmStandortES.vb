@@ -374,10 +374,9 @@ Partial Public Class FrmStandortES
 
         'ermittelt vom Punkt aus nach rechts
         While tempX < bmp.Width AndAlso tempX < x + mMaxSpanne
-            ' At x = 0 the first step reads column -1 and throws. There is no Try here, so the
-            ' caller's Catch handles it and leaves the label and cursor unchanged.
+            ' At x = 0 there is no column to the left, so column 0 is compared with itself.
             mFarbe = bmp.GetPixel(tempX, y)
-            mFarbe1 = bmp.GetPixel(tempX - 1, y)
+            mFarbe1 = bmp.GetPixel(Math.Max(tempX - 1, 0), y)
 
             If mFarbe <> mFarbe1 Then
                 tempX += 1
