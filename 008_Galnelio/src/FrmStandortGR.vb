@@ -247,7 +247,7 @@ Partial Public Class FrmStandortGR
             ElseIf color.Equals(m_WLZBackGround) Then
                 'Hintergrund (weiß).
                 Me.Cursor = Cursors.Default
-                Me.labAktuelleZone.Text = String.Format(Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Windlastzone.WLZ_GR_UNBEKANNT.ToString())
+                Me.labAktuelleZone.Text = String.Format(Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_GR_UNBEKANNT.ToString())
             Else
 
                 'Hintergrund suchen
@@ -320,9 +320,8 @@ Partial Public Class FrmStandortGR
         ' pixel 0.
         Do While i < bmp.Width AndAlso i < x + rand
             color = bmp.GetPixel(i, y)
-            ' At x=0 this reads pixel -1 and throws. This function has no Try, so the caller's
-            ' Catch handles it and the label and cursor keep their old state.
-            Dim color_alt As Color = bmp.GetPixel(i - 1, y)
+            ' At pixel 0 there is no left neighbour, so the pixel is compared with itself.
+            Dim color_alt As Color = If(i > 0, bmp.GetPixel(i - 1, y), color)
 
             'Versuch der Schattenumrandung zu begegnen:
             If color <> color_alt Then
