@@ -366,15 +366,15 @@ Partial Public Class FrmStandortIT
     ''' neighbours are skipped.
     ''' </summary>
     Private Function sucheBekannteFarbeWindLast(ByVal bmp As Bitmap, ByVal x As Integer, ByVal y As Integer) As Integer
-        Dim mX As Integer = x
+        Dim mX As Integer = Math.Max(x, 1)
         Dim iSuchweite As Integer = 30
         Dim iarbkannt As Color
         Dim iarbVor As Color
         ' For x = 200, this checks columns 200 to 229, then 200 down to 171.
         While mX < bmp.Width AndAlso mX < x + iSuchweite
             iarbkannt = bmp.GetPixel(mX, y)
-            ' This reads column mX - 1, so at x = 0 GetPixel throws. There is no Try in this
-            ' function, so the caller's Catch receives the exception.
+            ' This reads column mX - 1. mX starts at column 1 or more, so this read stays in the
+            ' bitmap. There is no Try in this function, so the caller's Catch receives any exception.
             iarbVor = bmp.GetPixel(mX - 1, y)
             If iarbkannt <> iarbVor Then
                 mX += 1
