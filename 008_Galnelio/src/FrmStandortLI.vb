@@ -195,7 +195,7 @@ Partial Public Class FrmStandortLI
 
             If c.Equals(m_WLZBackGround) Then
                 Me.Cursor = Cursors.Default
-                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(14), Galnelio.Standort.Typ.Windlastzone.WLZ_LI_UNBEKANNT.ToString())
+                labAktuelleZone.Text = String.Format(PVscout.Sprache.Sprache.getText(13), Galnelio.Standort.Typ.Windlastzone.WLZ_LI_UNBEKANNT.ToString())
                 Return
             End If
 
