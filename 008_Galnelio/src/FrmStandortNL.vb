@@ -339,7 +339,7 @@ Partial Public Class FrmStandortNL
   ''' <param name="bmp">Bitmap image</param>
   ''' <param name="x">coordinate x</param>
   ''' <param name="y">coordinate y</param>
-  ''' <returns>1 if found, -1 if not found</returns>
+  ''' <returns>1, 2 or 3 for the zone found, -1 if not found</returns>
   Private Function sucheBekannteFarbeWindLast(ByVal bmp As System.Drawing.Bitmap, ByVal x As Integer, ByVal y As Integer) As Integer
     Dim color As Color
     Dim newx As Integer = x
@@ -364,6 +364,10 @@ Partial Public Class FrmStandortNL
       ' Windlastzone 1 NL
       If color.Equals(m_WLZ1Color) Then
         Return 1
+      ElseIf color.Equals(m_WLZ2Color) Then
+        Return 2
+      ElseIf color.Equals(m_WLZ3Color) Then
+        Return 3
       End If
       newx += 1
     End While
@@ -384,11 +388,15 @@ Partial Public Class FrmStandortNL
       ' Windlastzone 1 NL
       If color.Equals(m_WLZ1Color) Then
         Return 1
+      ElseIf color.Equals(m_WLZ2Color) Then
+        Return 2
+      ElseIf color.Equals(m_WLZ3Color) Then
+        Return 3
       End If
       newx -= 1
 
     End While
-    ' Only the zone 1 colour is searched, so only 1 or -1 is returned.
+    ' No zone colour was found nearby, so -1 is returned.
     Return -1
 
   End Function
