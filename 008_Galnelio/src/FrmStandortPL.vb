@@ -439,7 +439,7 @@ Public Class FrmStandortPL
       ' This function has no Try block. A failed pixel read goes to the caller's handler, which
       ' leaves the label and cursor as they were.
       Dim farbe As Color
-      Dim posX As Integer = x
+      Dim posX As Integer = Math.Max(x, 1)
       ' Narrower than the 100 columns used for the snow map, so a click on the wind map must be
       ' closer to a zone to resolve.
       Dim suchBreite As Integer = 30
@@ -448,7 +448,7 @@ Public Class FrmStandortPL
 
       ' A colour counts here only if the pixel to its left has the same colour. Single odd pixels
       ' that happen to match a zone colour are therefore stepped over. The reach is suchBreite
-      ' columns each way, x to x+29 and then x down to x-29.
+      ' columns each way, x (but not below column 1) to x+29 and then x down to x-29.
       While posX < bmp.Width AndAlso posX < x + suchBreite
          farbe = bmp.GetPixel(posX, y)
          linkeFarbe = bmp.GetPixel(posX - 1, y)
