@@ -341,13 +341,13 @@ Partial Public Class FrmStandortTR
 
         Dim vorActColor As Color
 
-        Dim x2 = x
+        Dim x2 = Math.Max(x, 1)
         Dim width = 30
 
         While x2 < bmp.Width AndAlso x2 < x + width
 
             actColor = bmp.GetPixel(x2, y)
-            ' At x2 = 0 this reads column -1 and throws.
+            ' x2 starts at 1 or more here, so column x2 - 1 always exists.
             vorActColor = bmp.GetPixel(x2 - 1, y)
 
             If actColor <> vorActColor Then
