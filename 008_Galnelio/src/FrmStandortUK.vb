@@ -419,9 +419,8 @@ Public Class FrmStandortUK
     End Sub
 
     ''' <summary>
-    ''' Only zones 1 to 4 are tested directly here. A pixel of zones 5 to 10 or of the background
-    ''' goes to the search. If that pixel matches its left neighbour, the search returns its zone at
-    ''' the first step.
+    ''' Zones 1 to 10 are tested directly here. A pixel of the background or of any other colour
+    ''' goes to the search.
     ''' </summary>
     Private Sub pWindlastzonenKarte_MouseUp(sender As Object, e As MouseEventArgs) Handles pWindlastzonenKarteUK.MouseUp
         Try
@@ -437,8 +436,20 @@ Public Class FrmStandortUK
                 RaiseEvent WindlastzoneChanged(sender, Galnelio.Standort.Typ.Windlastzone.WLZ_UK_3)
             ElseIf (color.Equals(Me.m_WLZ4Color)) Then
                 RaiseEvent WindlastzoneChanged(sender, Galnelio.Standort.Typ.Windlastzone.WLZ_UK_4)
+            ElseIf (color.Equals(Me.m_WLZ5Color)) Then
+                RaiseEvent WindlastzoneChanged(sender, Galnelio.Standort.Typ.Windlastzone.WLZ_UK_5)
+            ElseIf (color.Equals(Me.m_WLZ6Color)) Then
+                RaiseEvent WindlastzoneChanged(sender, Galnelio.Standort.Typ.Windlastzone.WLZ_UK_6)
+            ElseIf (color.Equals(Me.m_WLZ7Color)) Then
+                RaiseEvent WindlastzoneChanged(sender, Galnelio.Standort.Typ.Windlastzone.WLZ_UK_7)
+            ElseIf (color.Equals(Me.m_WLZ8Color)) Then
+                RaiseEvent WindlastzoneChanged(sender, Galnelio.Standort.Typ.Windlastzone.WLZ_UK_8)
+            ElseIf (color.Equals(Me.m_WLZ9Color)) Then
+                RaiseEvent WindlastzoneChanged(sender, Galnelio.Standort.Typ.Windlastzone.WLZ_UK_9)
+            ElseIf (color.Equals(Me.m_WLZ10Color)) Then
+                RaiseEvent WindlastzoneChanged(sender, Galnelio.Standort.Typ.Windlastzone.WLZ_UK_10)
             Else
-                ' Exceptions thrown inside the search, for example at x = 0, end up in this
+                ' Exceptions thrown inside the search end up in this
                 ' handler's Catch and no event is raised.
                 Select Case Me.sucheBekannteFarbeWindLast(bmp, e.X, e.Y)
                     Case 1
@@ -485,11 +496,11 @@ Public Class FrmStandortUK
         ' it scans columns 100..129, then 100..71.
         Dim scope As Integer = 30
 
-        ' Each step reads xMid - 1, so x must be at least 1. With x = 0 GetPixel throws, and there
-        ' is no Try in this function.
+        ' Each step reads the left neighbour xMid - 1; in column 0 the pixel itself is used
+        ' instead. There is no Try in this function.
         While (xMid < bmp.Width AndAlso xMid < x + scope)
             color = bmp.GetPixel(xMid, y)
-            startColor = bmp.GetPixel(xMid - 1, y)
+            startColor = bmp.GetPixel(Math.Max(xMid - 1, 0), y)
 
             ' A pixel counts only when its left neighbour has the same colour. Single-pixel runs,
             ' such as antialiased edges, are skipped even when their colour equals a zone colour.
