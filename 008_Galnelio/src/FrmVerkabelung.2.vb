@@ -69,11 +69,14 @@ Partial Public Class FrmVerkabelung
             'Panel 
             Dim bm As New Bitmap(panStandardVerkabelung.Width, panStandardVerkabelung.Height)
             Dim grap As Graphics = Graphics.FromImage(bm)
-            grap.FillRectangle(New SolidBrush(colorHintergrund), 0, 0, panStandardVerkabelung.Width, panStandardVerkabelung.Height)
-            grap.DrawLine(New Pen(colorRahmen), 0, 0, panStandardVerkabelung.Width, 0)
+            Using brushHintergrund As New SolidBrush(colorHintergrund), penRahmen As New Pen(colorRahmen)
+            grap.FillRectangle(brushHintergrund, 0, 0, panStandardVerkabelung.Width, panStandardVerkabelung.Height)
+            grap.DrawLine(penRahmen, 0, 0, panStandardVerkabelung.Width, 0)
             ' The lower line sits at Height - 1 because a line at Height would fall outside the
             ' bitmap.
-            grap.DrawLine(New Pen(colorRahmen), 0, panStandardVerkabelung.Height - 1, panStandardVerkabelung.Width, panStandardVerkabelung.Height - 1)
+            grap.DrawLine(penRahmen, 0, panStandardVerkabelung.Height - 1, panStandardVerkabelung.Width, panStandardVerkabelung.Height - 1)
+            End Using
+            grap.Dispose()
             panStandardVerkabelung.BackgroundImage = bm
         End With
     End Sub
