@@ -163,19 +163,19 @@ Partial Public Class FrmWechselrichter
 
                 Dim art = CType(p_Wechselrichter, IArtikelText)
 
-                art.Bezeichnung &= " " & m_counter.ToString
-
                 checkNameExists(p_Wechselrichter)
+
+                art.Bezeichnung &= " " & m_counter.ToString
 
                 'p_Wechselrichter, der als Bearbeitung abgespeichert wurde - leeren
                 m_aktuelzuEditierendesWR = Nothing
 
+                ' This runs before BezeichnungFileName is set, so both the display name and the
+                ' file name lose their line breaks.
+                art.Bezeichnung = art.Bezeichnung.Replace(vbCr, "").Replace(vbLf, "").Replace(ascii13, "").Replace(ascii10, "")
+
                 ' Slashes and backslashes are removed so the name can serve as a file name.
                 p_Wechselrichter.BezeichnungFileName = art.Bezeichnung.Replace("/", "").Replace("\", "")
-
-                ' This runs after BezeichnungFileName is set, so only the display name loses its
-                ' line breaks.
-                art.Bezeichnung = art.Bezeichnung.Replace(vbCr, "").Replace(vbLf, "").Replace(ascii13, "").Replace(ascii10, "")
 
                 ' The article holds its maker as text: the maker entry "Other" is compared by its name.
                 If String.Equals(p_Wechselrichter.Hersteller, "Other") Then
@@ -184,10 +184,9 @@ Partial Public Class FrmWechselrichter
                     p_Wechselrichter.BezHersteller = cboBenutzerHersteller.SelectedItem.ToString
                 End If
 
-                ' VB binds AndAlso tighter than OrElse, so this reads "ObjectID is Nothing, or
-                ' (ObjectID <= 0 and Netz.ObjectID < 2 and already present)"; a missing ObjectID
-                ' alone leads here.
-                If p_Wechselrichter.ObjectID Is Nothing OrElse p_Wechselrichter.ObjectID.Value <= 0 AndAlso
+                ' This reads "(ObjectID is Nothing or ObjectID <= 0) and Netz.ObjectID < 2 and
+                ' already present"; a missing ObjectID alone does not lead here.
+                If (p_Wechselrichter.ObjectID Is Nothing OrElse p_Wechselrichter.ObjectID.Value <= 0) AndAlso
                    p_Wechselrichter.Netz.ObjectID < 2 AndAlso testeObWrSchonVorhandenIst(p_Wechselrichter) = True Then
                     ' If ObjectID is Nothing, "= 0" yields Nothing, which If treats as False, so
                     ' that inverter is neither asked about nor saved.
