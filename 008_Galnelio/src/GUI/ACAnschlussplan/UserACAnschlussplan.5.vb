@@ -180,10 +180,10 @@ Namespace GUI.ACAnschlussplan
                 'gewöhnliche Liste
                 listAnschlussplanUnterverteilungen.Columns.Add(New Galnelio.Controls.ColumnHeader("", 680, HorizontalAlignment.Left))
             Else
-                listAnschlussplanUnterverteilungen.Columns.Add(New Galnelio.Controls.ColumnHeader("Anzahl", 100, HorizontalAlignment.Left))
-                listAnschlussplanUnterverteilungen.Columns.Add(New Galnelio.Controls.ColumnHeader("Legen unter", 100, HorizontalAlignment.Center))
+                listAnschlussplanUnterverteilungen.Columns.Add(New Galnelio.Controls.ColumnHeader("Unterverteilung", 100, HorizontalAlignment.Left))
                 listAnschlussplanUnterverteilungen.Columns.Add(New Galnelio.Controls.ColumnHeader("Länge in Meter", 100, HorizontalAlignment.Center))
                 listAnschlussplanUnterverteilungen.Columns.Add(New Galnelio.Controls.ColumnHeader("Kabelquerschnitt mm²", 100, HorizontalAlignment.Center))
+                listAnschlussplanUnterverteilungen.Columns.Add(New Galnelio.Controls.ColumnHeader("Spannungsabfall in %", 100, HorizontalAlignment.Center))
             End If
         End Sub
 
