@@ -32,6 +32,7 @@ Namespace GUI.ACAnschlussplan
             ' nested calls return at once so only the user's click is processed.
             If m_LockCbChange Then Exit Sub
             m_LockCbChange = True
+            Try
 
             ' Anlage- und Generatornummer bestimmen
             Dim ANANummer As Integer = -1
@@ -244,7 +245,9 @@ Namespace GUI.ACAnschlussplan
                 Me.AktualisiereEinspeisepunkte(GetANO(sender))
             End If
 
-            m_LockCbChange = False
+            Finally
+                m_LockCbChange = False
+            End Try
         End Sub
 
 #End Region
