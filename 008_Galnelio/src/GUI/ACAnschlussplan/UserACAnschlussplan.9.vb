@@ -15,6 +15,7 @@ Partial Public Class UserACAnschlussplan
             Return
         End If
         Me.m_LockCbChange = True
+        Try
         Dim unterverteilungID As Integer = -1
         Dim listViewSubItem As System.Windows.Forms.ListViewItem.ListViewSubItem = Nothing
         ' The embedded combo is found by its name, and its chosen text is mirrored into the list
@@ -36,7 +37,9 @@ Partial Public Class UserACAnschlussplan
         Me.setSpannungsabfallFuerAlleFelder_UV(sender)
         ' The lock is released only after the event and the refresh have finished, so changes they
         ' cause are ignored.
-        Me.m_LockCbChange = False
+        Finally
+            Me.m_LockCbChange = False
+        End Try
     End Sub
 
     'Kabelmaterial Set WR->UV
