@@ -26,7 +26,7 @@ Partial Public Class UserAbfrageParameter
     End Sub
 
     ''' <summary>
-    ''' p_obj and its Montageort must not be Nothing, since both are dereferenced.
+    ''' p_obj must not be Nothing, since it is dereferenced.
     ''' </summary>
     Public Sub schreibeWerteAufDieGui(ByVal p_obj As Galnelio.PVGenerator.Filter)
 
@@ -50,7 +50,7 @@ Partial Public Class UserAbfrageParameter
 
             ' Items are matched by their text, not by reference, so an equal mount location from
             ' the plan finds its list entry. If none matches, the previous selection is kept.
-            If montageort.ToString = filter.Montageort.ToString Then
+            If filter.Montageort IsNot Nothing AndAlso montageort.ToString = filter.Montageort.ToString Then
                 Me.comboMontagort.SelectedIndex = i
 
                 Exit For
