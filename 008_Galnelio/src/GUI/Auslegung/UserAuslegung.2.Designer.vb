@@ -63,6 +63,8 @@ Partial Class UserAuslegung
         Me.GroupBoxAuslegung.Controls.Add(Me.PanelDetails)
         Me.GroupBoxAuslegung.Controls.Add(Me.LabelWertRechts2)
         Me.GroupBoxAuslegung.Controls.Add(Me.ButtonRechts1)
+        Me.GroupBoxAuslegung.Controls.Add(Me.ButtonRechts2)
+        Me.GroupBoxAuslegung.Controls.Add(Me.ButtonRechts3)
         Me.GroupBoxAuslegung.Controls.Add(Me.LabelWertLinks4)
         Me.GroupBoxAuslegung.Expandable = False
         Me.GroupBoxAuslegung.Location = New System.Drawing.Point(0, 0)
