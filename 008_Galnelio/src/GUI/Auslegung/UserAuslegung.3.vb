@@ -41,7 +41,7 @@ Partial Public Class UserAuslegung
 
                     Dim le_speicher As Galnelio.Artikel.PvSpeicher = Nothing
                     ' Storage is passed on only when its count is not the text "0".
-                    If (Not kmb.PvSpeicher Is Nothing) AndAlso (kmb.PvSpeicher.getAnzahl <> "0") AndAlso (untenAnzeigen = False) Then
+                    If (Not kmb Is Nothing) AndAlso (Not kmb.PvSpeicher Is Nothing) AndAlso (kmb.PvSpeicher.getAnzahl <> "0") AndAlso (untenAnzeigen = False) Then
                         le_speicher = DirectCast(kmb.PvSpeicher, Galnelio.Artikel.PvSpeicher)
                     End If
 
@@ -100,7 +100,7 @@ Partial Public Class UserAuslegung
                 End If
             End If
 
-            If (Not m_KombinationsList Is Nothing) AndAlso Not (m_KombinationsList(m_index) Is Nothing) Then
+            If (Not m_KombinationsList Is Nothing) AndAlso (m_index >= 0) AndAlso (m_index < m_maxIndex) AndAlso Not (m_KombinationsList(m_index) Is Nothing) Then
                 lbl_wirkungsgrad.Visible = True
                 lbl_wirkungsgrad.Text = Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(DirectCast(m_KombinationsList(m_index), Galnelio.Auslegung.Kombination.Data), getEinstrahlungsHaeufigkeitenarray(), getTemperatrurarray(), getAlbedoModul())
                 lbl_ertragMax.Visible = True
@@ -229,6 +229,8 @@ Partial Public Class UserAuslegung
             Next
         Catch ex As Exception
             MessageBox.Show(ex.ToString() & vbNewLine & vbNewLine & ex.StackTrace & vbNewLine & vbNewLine & ex.Message)
+            Me.LayoutPanel_AuslegungNeu.ResumeLayout(False)
+            Me.ResumeLayout(False)
         End Try
 
     End Sub
