@@ -133,7 +133,9 @@ p_kombination, -1)
 
         ' The form takes the size of the diagram drawn for its current picture size, so the
         ' picture fits the chart.
-        frm.SetPicSize(ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frm.picWidth, frm.picHeight).Size)
+        Using bmp = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frm.picWidth, frm.picHeight)
+            frm.SetPicSize(bmp.Size)
+        End Using
 
         frm.Show()
 
@@ -221,6 +223,7 @@ p_kombination, -1)
             Me.SetNewGuiPaintSub(ctl)
 
         Catch ex As Exception
+            Messaging.ShowHandledException(NO_CATCH_EXP_01, ex)
         End Try
 
     End Sub
