@@ -148,12 +148,15 @@ Partial Public Class UserAuslegung
 
                 End If
 
-                If Not m_KombinationsList Is Nothing Then
+                If Not m_KombinationsList Is Nothing AndAlso Not m_KombinationsList(m_index) Is Nothing Then
                     ' The label holds the project value, then a separator, then the combination's
                     ' ratio times 100. Both numbers use the same format string, e.g. a ratio of
                     ' 0.63 is shown as 63.
                     Me.labAutarkiequote.Text = g_Projekt.Autarkiequote.ToString(LOCMAN4.String(56520)) & LOCMAN4.String(36360) & (m_KombinationsList(m_index).Autarkiequote * 100).ToString(LOCMAN4.String(56520))
                     Me.labPR.Text = g_Projekt.PR.ToString(LOCMAN4.String(56520)) & LOCMAN4.String(36360) & (m_KombinationsList(m_index).PR * 100).ToString(LOCMAN4.String(56520))
+                ElseIf Not m_KombinationsList Is Nothing Then
+                    Me.labAutarkiequote.Text = CStr(0) & LOCMAN4.String(36360) & CStr(0)
+                    Me.labPR.Text = CStr(0) & LOCMAN4.String(36360) & CStr(0)
                 End If
 
             Else
