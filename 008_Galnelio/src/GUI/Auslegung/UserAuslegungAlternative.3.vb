@@ -144,19 +144,27 @@ Partial Public Class UserAuslegungAlternative
     End Function 'checkItemsExist
 
     ''' <summary>
+    ''' The list last passed to schreibeWerteAufGui (m_KombinationsList holds a copy of it).
+    ''' </summary>
+    Private m_uebergebeneListe As Galnelio.Auslegung.Kombination.DataList
+
+    ''' <summary>
     ''' Schreibt die Werte welche von Aussen reingekommen sind auf die GUI
     ''' </summary>
     Public Overrides Sub schreibeWerteAufGui(ByRef p_kombinationListe As Galnelio.Auslegung.Kombination.DataList, ByVal p_aktuelleKombination As Galnelio.Auslegung.Kombination.Data)
         ' Without combinations the list is cleared, and then the detail buttons do nothing on
         ' click. Without a chosen one (straight after a design run) the list shows them all the same.
         If p_kombinationListe IsNot Nothing AndAlso p_kombinationListe.Count > 0 Then
+            ' m_KombinationsList is a copy, so the list passed last time is remembered separately.
+            Dim gleicheListe As Boolean = Not m_uebergebeneListe Is Nothing AndAlso m_uebergebeneListe Is p_kombinationListe
+            m_uebergebeneListe = p_kombinationListe
             ' Stores a new DataList built from the passed list.
             m_KombinationsList = New Galnelio.Auslegung.Kombination.DataList(p_kombinationListe)
             m_maxIndex = m_KombinationsList.getKombinationen().Count
 
             ' The start position is only searched when there is more than one design.
             If m_KombinationsList.getKombinationen().Count > 1 Then
-                If Not m_KombinationsList Is Nothing AndAlso m_KombinationsList Is p_kombinationListe Then
+                If gleicheListe Then
                     m_index = 0
                 Else
                     Dim index As Integer = 0
@@ -177,6 +185,7 @@ Partial Public Class UserAuslegungAlternative
             End If
         Else
             m_KombinationsList = Nothing
+            m_uebergebeneListe = Nothing
         End If
         ' Die Übersicht zeigt die geschriebenen Alternativen (eine Zeile je Kombination).
         erstelleLvListe()
