@@ -36,7 +36,7 @@ Namespace GUI.Auslegung
 
             rand = 20
 
-            If m_Speicher IsNot Nothing AndAlso m_Verschaltung.WechselrichterTyp = m_Speicher.WechselrichterTyp Then
+            If m_Speicher IsNot Nothing AndAlso m_Verschaltung IsNot Nothing AndAlso m_Verschaltung.WechselrichterTyp = m_Speicher.WechselrichterTyp Then
                 rand = 40
             End If
 
@@ -65,7 +65,7 @@ Namespace GUI.Auslegung
             ' Diagonal from the top-right to the bottom-left corner.
             grafik.DrawLine(stift, halbRand + breite, mitteY - halbeBreite, halbRand, mitteY + halbeBreite - 1)
 
-            If m_Speicher IsNot Nothing AndAlso m_Verschaltung.WechselrichterTyp = m_Speicher.WechselrichterTyp Then
+            If m_Speicher IsNot Nothing AndAlso m_Verschaltung IsNot Nothing AndAlso m_Verschaltung.WechselrichterTyp = m_Speicher.WechselrichterTyp Then
 
                 If m_Speicher.Berechnungssystem.Equals(Galnelio.Typ.PVSpeicherBerechnungssystem.AC_SYSTEM) Then
 
@@ -106,31 +106,40 @@ Namespace GUI.Auslegung
             strF.Alignment = StringAlignment.Near
             strF.LineAlignment = StringAlignment.Near
 
-            grafik.DrawString("", _
-                              New Font(m_fontFamily, 9), _
-                              New SolidBrush(p_Color), _
-                              New Rectangle(CInt(rahmen.X + halbRand / 2), CInt(rahmen.Y), CInt(rahmen.Width), CInt(rahmen.Height)), _
-                              strF)
+            Using schrift As New Font(m_fontFamily, 9), pinsel As New SolidBrush(p_Color)
+                grafik.DrawString("", _
+                                  schrift, _
+                                  pinsel, _
+                                  New Rectangle(CInt(rahmen.X + halbRand / 2), CInt(rahmen.Y), CInt(rahmen.Width), CInt(rahmen.Height)), _
+                                  strF)
+            End Using
 
             ' The same StringFormat is reused, so the second label moves to the bottom-right
             ' corner.
             strF.Alignment = StringAlignment.Far
             strF.LineAlignment = StringAlignment.Far
 
-            grafik.DrawString("", _
-                              New Font("", 9), _
-                              New SolidBrush(p_Color), _
-                              New Rectangle(CInt(rahmen.X), CInt(rahmen.Y), CInt(rahmen.Width - halbRand / 2), CInt(rahmen.Height)), _
-                              strF)
+            Using schrift As New Font("", 9), pinsel As New SolidBrush(p_Color)
+                grafik.DrawString("", _
+                                  schrift, _
+                                  pinsel, _
+                                  New Rectangle(CInt(rahmen.X), CInt(rahmen.Y), CInt(rahmen.Width - halbRand / 2), CInt(rahmen.Height)), _
+                                  strF)
+            End Using
 
             ' The gray caption is only drawn when a circuit is set.
             If m_Verschaltung IsNot Nothing Then
-                grafik.DrawString("", _
-                                  New Font(m_fontFamily, 6), _
-                                  New SolidBrush(Color.Gray), _
-                                  New Rectangle(halbRand, 0, breite, hoehe + 3), _
-                                  m_strF)
+                Using schrift As New Font(m_fontFamily, 6), pinsel As New SolidBrush(Color.Gray)
+                    grafik.DrawString("", _
+                                      schrift, _
+                                      pinsel, _
+                                      New Rectangle(halbRand, 0, breite, hoehe + 3), _
+                                      m_strF)
+                End Using
             End If
+
+            CType(stift, Pen).Dispose()
+            grafik.Dispose()
 
             pbZeichnung.Image = image
 
