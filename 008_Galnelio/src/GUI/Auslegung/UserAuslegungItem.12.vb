@@ -93,7 +93,12 @@ Namespace GUI.Auslegung
         G.DrawString(str, New Font(m_fontFamily, 6), New SolidBrush(Color.Black), rectKomponente, m_strF)
       End If
 
+      G.Dispose()
+      CType(pen, Pen).Dispose()
+
+      Dim oldImage As Image = pnlStufe3.BackgroundImage
       pnlStufe3.BackgroundImage = bm
+      If oldImage IsNot Nothing AndAlso oldImage IsNot bm Then oldImage.Dispose()
 
     End Sub
 
