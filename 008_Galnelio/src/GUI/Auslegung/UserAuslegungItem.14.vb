@@ -46,16 +46,16 @@ Namespace GUI.Auslegung
                 ' Centres the chevron, which is 2 * yStecker wide. Example: width 40 and yStecker
                 ' 5 give x = 15.
                 x = CInt((picWidth - 2 * yStecker) / 2)
-                grf_Nochmal.DrawLine(penGrafik, x, y - m_LeitungsabstandWennYStecker - yStecker, 2 * yStecker, 2 * yStecker)
+                grf_Nochmal.DrawLine(penGrafik, x, y - m_LeitungsabstandWennYStecker - yStecker, x + 2 * yStecker, y - m_LeitungsabstandWennYStecker - yStecker)
                 grf_Nochmal.DrawLine(penGrafik, x, y - m_LeitungsabstandWennYStecker - yStecker, x + yStecker, y - m_LeitungsabstandWennYStecker)
                 grf_Nochmal.DrawLine(penGrafik, x + yStecker, y - m_LeitungsabstandWennYStecker, x + 2 * yStecker, y - m_LeitungsabstandWennYStecker - yStecker)
-                grf_Nochmal.DrawLine(penGrafik, x, y + m_LeitungsabstandWennYStecker - yStecker, 2 * yStecker, 2 * yStecker)
+                grf_Nochmal.DrawLine(penGrafik, x, y + m_LeitungsabstandWennYStecker - yStecker, x + 2 * yStecker, y + m_LeitungsabstandWennYStecker - yStecker)
                 grf_Nochmal.DrawLine(penGrafik, x, y + m_LeitungsabstandWennYStecker - yStecker, x + yStecker, y + m_LeitungsabstandWennYStecker)
                 grf_Nochmal.DrawLine(penGrafik, x + yStecker, y + m_LeitungsabstandWennYStecker, x + 2 * yStecker, y + m_LeitungsabstandWennYStecker - yStecker)
                 grf_Nochmal.DrawLine(penGrafik, picWidth, y + m_LeitungsabstandWennYStecker, x + 2 * yStecker, y + m_LeitungsabstandWennYStecker)
                 grf_Nochmal.DrawLine(penGrafik, picWidth, y - m_LeitungsabstandWennYStecker, x + 2 * yStecker, y - m_LeitungsabstandWennYStecker)
             Else
-                grf_Nochmal.DrawLine(penGrafik, 0, y - widthSymbolErzeuger, picWidth, picWidth)
+                grf_Nochmal.DrawLine(penGrafik, 0, y - widthSymbolErzeuger, picWidth, y - widthSymbolErzeuger)
                 ' These two lines run from the top corners and meet at the centre point
                 ' (widthSymbolErzeuger, y).
                 grf_Nochmal.DrawLine(penGrafik, 0, y - widthSymbolErzeuger, widthSymbolErzeuger, y)
@@ -67,13 +67,23 @@ Namespace GUI.Auslegung
                     ' m_strF is shared, so it is centred only for this call and then set to Far.
                     ' The single-line branch uses whatever alignment m_strF already has.
                     m_strF.Alignment = StringAlignment.Center
-                    grf_Nochmal.DrawString(m_anzModule & "", New Font(m_fontFamily, 6), New SolidBrush(Color.Black), New Rectangle(0, 0, picWidth, heightPic + 3), m_strF)
+                    Using fntAnzahl As New Font(m_fontFamily, 6), brsAnzahl As New SolidBrush(Color.Black)
+                        grf_Nochmal.DrawString(m_anzModule & "", fntAnzahl, brsAnzahl, New Rectangle(0, 0, picWidth, heightPic + 3), m_strF)
+                    End Using
                     m_strF.Alignment = StringAlignment.Far
                 Else
-                    grf_Nochmal.DrawString(m_anzModule & "", New Font(m_fontFamily, 6), New SolidBrush(Color.Black), New Rectangle(0, 0, picWidth, heightPic + 3), m_strF)
+                    Using fntAnzahl As New Font(m_fontFamily, 6), brsAnzahl As New SolidBrush(Color.Black)
+                        grf_Nochmal.DrawString(m_anzModule & "", fntAnzahl, brsAnzahl, New Rectangle(0, 0, picWidth, heightPic + 3), m_strF)
+                    End Using
                 End If
             End If
+            grf_Nochmal.Dispose()
+            CType(penGrafik, Pen).Dispose()
+            Dim bmp_alt As Image = pic_Erzeuger.BackgroundImage
             pic_Erzeuger.BackgroundImage = bmp_nochmal
+            If bmp_alt IsNot Nothing AndAlso bmp_alt IsNot bmp_nochmal Then
+                bmp_alt.Dispose()
+            End If
         End Sub
 
         Private Sub drawBorder(ByVal p_picStufe As String)
@@ -94,6 +104,8 @@ Namespace GUI.Auslegung
             grf_InitStufe.DrawLine(penBorder, 0, 0, 0, Y)
             grf_InitStufe.DrawLine(penBorder, X - 1, 0, X - 1, Y)
             Me.Controls(p_picStufe).BackgroundImage = bmp_InitStufe
+            grf_InitStufe.Dispose()
+            penBorder.Dispose()
         End Sub
 
         Protected Sub openAuslegung_click(sender As Object, e As EventArgs)
