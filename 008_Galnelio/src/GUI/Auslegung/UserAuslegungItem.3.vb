@@ -197,7 +197,7 @@ Partial Public Class UserAuslegungItem
         t_userControl.lblInfo1.Visible = False
         t_userControl.lblInfo2.Visible = False
         t_userControl.lblInfo3.Visible = False
-        t_userControl.lblInfo3.Visible = False
+        t_userControl.lblInfo4.Visible = False
         t_userControl.lblInfo5.Visible = False
         t_userControl.lblInfo0.Visible = False
 
