@@ -88,13 +88,21 @@ Partial Public Class UserAuslegungItem
 
             ' Inverter and generator handlers are attached in every variant. Only the handlers for
             ' the optional parts depend on the variant.
-            AddHandler .picWechselrichter.Click, AddressOf .openVerkabelungWR_click
-            AddHandler .picWechselrichter.MouseEnter, AddressOf .openVerkabelungWR_MouseEnter
-            AddHandler .picWechselrichter.MouseLeave, AddressOf .openVerkabelungWR_MouseLeave
+            If p_addhandlerFlag Then
+                RemoveHandler .picWechselrichter.Click, AddressOf .openVerkabelungWR_click
+                RemoveHandler .picWechselrichter.MouseEnter, AddressOf .openVerkabelungWR_MouseEnter
+                RemoveHandler .picWechselrichter.MouseLeave, AddressOf .openVerkabelungWR_MouseLeave
+                AddHandler .picWechselrichter.Click, AddressOf .openVerkabelungWR_click
+                AddHandler .picWechselrichter.MouseEnter, AddressOf .openVerkabelungWR_MouseEnter
+                AddHandler .picWechselrichter.MouseLeave, AddressOf .openVerkabelungWR_MouseLeave
 
-            AddHandler .picPVGenerator.Click, AddressOf .openVerkabelungPV_click
-            AddHandler .picPVGenerator.MouseEnter, AddressOf .openVerkabelungPV_MouseEnter
-            AddHandler .picPVGenerator.MouseLeave, AddressOf .openVerkabelungPV_MouseLeave
+                RemoveHandler .picPVGenerator.Click, AddressOf .openVerkabelungPV_click
+                RemoveHandler .picPVGenerator.MouseEnter, AddressOf .openVerkabelungPV_MouseEnter
+                RemoveHandler .picPVGenerator.MouseLeave, AddressOf .openVerkabelungPV_MouseLeave
+                AddHandler .picPVGenerator.Click, AddressOf .openVerkabelungPV_click
+                AddHandler .picPVGenerator.MouseEnter, AddressOf .openVerkabelungPV_MouseEnter
+                AddHandler .picPVGenerator.MouseLeave, AddressOf .openVerkabelungPV_MouseLeave
+            End If
         End With
     End Sub
 
