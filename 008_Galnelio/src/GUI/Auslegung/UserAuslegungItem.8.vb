@@ -37,6 +37,7 @@ Partial Class UserAuslegungItem
 
             ' AddHandler adds another subscription on every call, so calling a drawing method
             ' twice on the same control runs each click and hover handler twice.
+            If p_addhandlerFlag Then
             AddHandler .picWR.Click, AddressOf openVerkabelungWR_click
             AddHandler .picWR.MouseEnter, AddressOf openVerkabelungWR_MouseEnter
             AddHandler .picWR.MouseLeave, AddressOf openVerkabelungWR_MouseLeave
@@ -52,6 +53,7 @@ Partial Class UserAuslegungItem
             AddHandler .picPV.Click, AddressOf openVerkabelungPV_click
             AddHandler .picPV.MouseEnter, AddressOf openVerkabelungPV_MouseEnter
             AddHandler .picPV.MouseLeave, AddressOf openVerkabelungPV_MouseLeave
+            End If
         End With
     End Sub
 
@@ -86,6 +88,7 @@ Partial Class UserAuslegungItem
             ' entries keep their state.
             .m_MV2Item.Enabled = False
 
+            If p_addhandlerFlag Then
             AddHandler .picWR.Click, AddressOf openVerkabelungWR_click
             AddHandler .picWR.MouseEnter, AddressOf openVerkabelungWR_MouseEnter
             AddHandler .picWR.MouseLeave, AddressOf openVerkabelungWR_MouseLeave
@@ -106,6 +109,7 @@ Partial Class UserAuslegungItem
             AddHandler .picPV.Click, AddressOf openVerkabelungPV_click
             AddHandler .picPV.MouseEnter, AddressOf openVerkabelungPV_MouseEnter
             AddHandler .picPV.MouseLeave, AddressOf openVerkabelungPV_MouseLeave
+            End If
         End With
     End Sub
 
@@ -142,6 +146,7 @@ Partial Class UserAuslegungItem
             .m_YSteckerItem.Enabled = False
             .m_DCFItem.Enabled = False
 
+            If p_addhandlerFlag Then
             AddHandler .picWR.Click, AddressOf openVerkabelungWR_click
             AddHandler .picWR.MouseEnter, AddressOf openVerkabelungWR_MouseEnter
             AddHandler .picWR.MouseLeave, AddressOf openVerkabelungWR_MouseLeave
@@ -161,6 +166,7 @@ Partial Class UserAuslegungItem
             AddHandler .picPV.Click, AddressOf openVerkabelungPV_click
             AddHandler .picPV.MouseEnter, AddressOf openVerkabelungPV_MouseEnter
             AddHandler .picPV.MouseLeave, AddressOf openVerkabelungPV_MouseLeave
+            End If
         End With
     End Sub
 
