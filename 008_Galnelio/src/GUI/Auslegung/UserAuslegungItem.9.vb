@@ -58,6 +58,7 @@ Namespace GUI.Auslegung
                 ' call must stay ahead of the AddHandler lines.
                 .entferneVerkabelungHandler()
 
+                If p_addhandlerFlag Then
                 ' Each cabling picture box gets Click, MouseEnter and MouseLeave together.
                 AddHandler .pbVerkabelungWR.Click, AddressOf openVerkabelungWR_click
                 AddHandler .pbVerkabelungWR.MouseEnter, AddressOf openVerkabelungWR_MouseEnter
@@ -82,6 +83,7 @@ Namespace GUI.Auslegung
                 AddHandler .pbVerkabelungPV.Click, AddressOf openVerkabelungPV_click
                 AddHandler .pbVerkabelungPV.MouseEnter, AddressOf openVerkabelungPV_MouseEnter
                 AddHandler .pbVerkabelungPV.MouseLeave, AddressOf openVerkabelungPV_MouseLeave
+                End If
             End With
         End Sub
 
