@@ -19,8 +19,10 @@ Partial Public Class UserFilterWechselrichter
             Return
         End If
         ' Empty fields skip the check, so a half-filled range keeps its old colour. Non-numeric
-        ' text makes CType throw.
-        If CType(tbDCNennLeistungBis.Text, Decimal) >= CType(tbDCNennLeistungVon.Text, Decimal) Then
+        ' text skips the check as well.
+        Dim decBis, decVon As Decimal
+        If Not Decimal.TryParse(tbDCNennLeistungBis.Text, decBis) OrElse Not Decimal.TryParse(tbDCNennLeistungVon.Text, decVon) Then Return
+        If decBis >= decVon Then
             tbDCNennLeistungBis.BackColor = Color.White
             ' A valid pair clears the red from the other field too, because that red came from the
             ' same comparison.
