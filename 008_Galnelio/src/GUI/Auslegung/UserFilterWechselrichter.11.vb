@@ -69,7 +69,7 @@ Partial Public Class UserFilterWechselrichter
     End Sub
 
     Private Sub lvListe_KeyDown(sender As Object, e As KeyEventArgs)
-        If e.KeyCode = System.Windows.Forms.Keys.Space Then
+        If e.KeyCode = System.Windows.Forms.Keys.Space AndAlso Me.lvListe.FocusedItem IsNot Nothing Then
             ' m_ListeWR must hold the rows in the same order as lvListe, because the focused row's
             ' index is used to look up its entry.
             If isLVDetailsSelektiert(m_ListeWR.Item(Me.lvListe.FocusedItem.Index)) Then
@@ -131,6 +131,7 @@ Partial Public Class UserFilterWechselrichter
                 RaiseEvent eventWerteSpeichern(Me, m_GespeicherteFilter, GetUserFilterWR, getGewaehlteWechselrichterArtikelnummern(), Me.cbWRMitAkku.Checked)
             End If
             Me.pnlBearbeitenKnoepfe.Visible = True
+            Me.lblAkkuVerbindung.Visible = False
             Me.ComboAkkuVerbindung.Visible = False
         End If
     End Sub
