@@ -102,10 +102,11 @@ Namespace GUI.Auslegung
 
             Me.Cursor = Cursors.WaitCursor
 
-            If p_arrWechselrichter Is Nothing OrElse p_arrWechselrichter.GetLength(0) > 0 Then
+            If p_arrWechselrichter IsNot Nothing AndAlso p_arrWechselrichter.GetLength(0) > 0 Then
                 Me.StatusEntfernen(Me.msg_objKeinWechselrichter)
             Else
                 Me.StatusHinzufuegen(Me.msg_objKeinWechselrichter)
+                If p_arrWechselrichter Is Nothing Then p_arrWechselrichter = New PVscout.Artikel.Wechselrichter() {}
             End If
 
             Me.Loeschen()
@@ -146,6 +147,8 @@ Namespace GUI.Auslegung
                             ' still built and added.
                             ModMsgBox.MsgBox(ex.Message, MsgBoxStyle.Information, "", 0UI, 0US, 0)
                         End Try
+                    Else
+                        sub_Items.Add(String.Empty)
                     End If
 
                     sub_Items.Add(CStr(Galnelio.Sprache.language.getEnumText(wechselrichter.Ausgangsart.ToString())))
