@@ -157,8 +157,8 @@ Namespace GUI.Auslegung
             'DC
             If p_FilterWechselrichter IsNot Nothing Then
                 m_DCLeistungAktiv.Checked = p_FilterWechselrichter.DCLeistungAktiv
-                ' CStr uses the current culture. The Val check below reads only a period as
-                ' decimal separator.
+                ' CStr uses the current culture. The check below reads the text with the
+                ' current culture as well.
                 m_MinDCLeistung.Text = CStr(p_FilterWechselrichter.MinDCLeistung)
                 m_MaxDCLeistung.Text = CStr(p_FilterWechselrichter.MaxDCLeistung)
             Else
@@ -167,13 +167,13 @@ Namespace GUI.Auslegung
                 m_MaxDCLeistung.Text = String.Empty
             End If
 
-            ' Val returns 0 for text that does not start with a number, so "abc", "0" or an empty
+            ' Text that is not a number counts as 0, so "abc", "0" or an empty
             ' field fall back to the range limit.
-            If String.IsNullOrEmpty(m_MinDCLeistung.Text) OrElse Val(m_MinDCLeistung.Text) <= 0 Then
+            If String.IsNullOrEmpty(m_MinDCLeistung.Text) OrElse leseLeistungswert(m_MinDCLeistung.Text) <= 0 Then
                 m_MinDCLeistung.Text = m_minValueDCNennleistung.ToString(cBase.ZV.FORMATPRICE)
             End If
 
-            If String.IsNullOrEmpty(m_MaxDCLeistung.Text) OrElse Val(m_MaxDCLeistung.Text) <= 0 Then
+            If String.IsNullOrEmpty(m_MaxDCLeistung.Text) OrElse leseLeistungswert(m_MaxDCLeistung.Text) <= 0 Then
                 m_MaxDCLeistung.Text = m_maxValueDCNennleistung.ToString(cBase.ZV.FORMATPRICE)
             End If
 
@@ -188,11 +188,11 @@ Namespace GUI.Auslegung
                 m_MaxACLeistung.Text = String.Empty
             End If
 
-            If String.IsNullOrEmpty(m_MinACLeistung.Text) OrElse Val(m_MinACLeistung.Text) <= 0 Then
+            If String.IsNullOrEmpty(m_MinACLeistung.Text) OrElse leseLeistungswert(m_MinACLeistung.Text) <= 0 Then
                 m_MinACLeistung.Text = m_minValueACNennleistung.ToString(cBase.ZV.FORMATPRICE)
             End If
 
-            If String.IsNullOrEmpty(m_MaxACLeistung.Text) OrElse Val(m_MaxACLeistung.Text) <= 0 Then
+            If String.IsNullOrEmpty(m_MaxACLeistung.Text) OrElse leseLeistungswert(m_MaxACLeistung.Text) <= 0 Then
                 m_MaxACLeistung.Text = m_maxValueACNennleistung.ToString(cBase.ZV.FORMATPRICE)
             End If
 
@@ -422,8 +422,8 @@ Namespace GUI.Auslegung
                     ' CDbl both use the current culture, so a decimal comma round-trips.
                     m_CosPhiDefaultValue = CDbl(m_CosPhiGleichzeitigkeit.Text)
 
-                    ' Requires g_projekt.Standort to be set.
-                    If ModPVscout.g_projekt.Standort.Land = "" Then
+                    ' Without g_projekt.Standort the filter stays inactive.
+                    If ModPVscout.g_projekt.Standort IsNot Nothing AndAlso ModPVscout.g_projekt.Standort.Land = "" Then
                         m_CosPhiAktiv.Checked = True
                     Else
                         m_CosPhiAktiv.Checked = False
@@ -451,6 +451,14 @@ Namespace GUI.Auslegung
             Next
 
         End Sub
+
+        Private Function leseLeistungswert(p_Text As String) As Double
+            Dim wert As Double
+            If Double.TryParse(p_Text, wert) Then
+                Return wert
+            End If
+            Return 0
+        End Function
 
 #End Region
 
