@@ -48,10 +48,6 @@ Partial Public Class UserFilterWechselrichter
 		Dim maxAnzahl As Integer
 		Dim auslegungMoeglich As Boolean
 
-		' Cleared first so the flag stays False on every early exit; it becomes True only once all
-		' checks have passed.
-		m_auslegungsberechnung_wurde_gestartet = False
-
 		If buAuslegungStarten.Text <> "<Start>" Then
 
 			' While running, only a real click on this button may cancel; calls with any other
@@ -63,11 +59,16 @@ Partial Public Class UserFilterWechselrichter
 			End If
 
 			RaiseEvent eventBerechnungDerKominationenAbbrechen(Me)
+			m_auslegungsberechnung_wurde_gestartet = False
 			ButtonsAndControlsDerMarkenauswahlhilfeSetzen(False)
 			System.Windows.Forms.Cursor.Current = Cursors.Default
 			buAuslegungStarten.Text = "<Start>"
 
 		Else
+
+			' Cleared first so the flag stays False on every early exit; it becomes True only once all
+			' checks have passed.
+			m_auslegungsberechnung_wurde_gestartet = False
 
 			' Preset to True so the start goes ahead when no handler resets it.
 			auslegungMoeglich = True
