@@ -41,13 +41,13 @@ Partial Public Class UserFilterWechselrichter
         ' below reads it).
         If filterWechselrichter Is Nothing OrElse m_ListeWR Is Nothing Then
             If ModPVscout.g_projekt.Standort.Land <> "XX" OrElse Not ModPVscout.istDimensionierungsfilterAktiv() Then
-                setWechselrichterListe(ModPVscout.getWechselrichterDatabase().ToArray())
-            Else
                 If Not ModPVscout.istDimensionierungsfilterAktiv() Then
                     pnlDimensionierungsfaktor.Visible = False
                     lblDimensionierungsfaktor.Visible = False
                     lblDimensionierungsfaktorHinweis.Visible = False
                 End If
+                setWechselrichterListe(ModPVscout.getWechselrichterDatabase().ToArray())
+            Else
                 Dim lstWechselrichter As List(Of PVscout.Artikel.Wechselrichter) = ModPVscout.getWechselrichterDatabase()
                 setWechselrichterListe(lstWechselrichter.Where(Function(wr) passtZumFaktor(wr, faktor)).ToArray())
             End If
@@ -130,6 +130,7 @@ Partial Public Class UserFilterWechselrichter
             ckbxStromspeicherTauglich.Enabled = False
         Else
             ckbxStromspeicherTauglich.Visible = True
+            ckbxStromspeicherTauglich.Enabled = True
         End If
 
         setAktiv4ct(True)
