@@ -21,7 +21,7 @@ Partial Public Class UserManuelleNachverschaltung
             If l_PvSpeicher Is Nothing Then
                 If m_GewaehlteKombination.HasPvSpeicher Then
                     If Not m_GewaehlteKombination.Equals(m_AngepassteKombination) Then
-                        If ModMsgBox.MsgBox(anmeldung.Language.Uebersetze("Wollen Sie den Kombination überschreiben. Änderungen dabei gehen verlohren?"), MsgBoxStyle.YesNo, "", 0UI, 0US, 0) = MsgBoxResult.Yes Then
+                        If ModMsgBox.MsgBox(anmeldung.Language.Uebersetze("Wollen Sie den Kombination überschreiben. Änderungen dabei gehen verlohren?"), MsgBoxStyle.YesNo, "", 0UI, 0US, 0) <> MsgBoxResult.Yes Then
                             Exit Sub
                         End If
                     End If
