@@ -245,9 +245,14 @@ Partial Public Class UserManuelleNachverschaltung
         ' Uses the wiring index stored by the last wiring selection.
         fillMppTrackerListView(Me.m_AktuelleGewählterVerschaltungsIndex)
 
-        ' changedIndex must still exist in the refilled tracker list. If the tracker at
-        ' changedIndex was removed, this index can be out of range.
-        Me.updateAufSelectedVerschaltung(CType(Me.lvMppTracker.Items(changedIndex).Tag, Galnelio.Auslegung.Verschaltung), changedIndex, mOnIndexChange, mOnWrHerstellertChange, mOnWrTypChange)
+        ' If the tracker at changedIndex was removed, the last remaining tracker in the
+        ' refilled list is used instead.
+        If changedIndex >= Me.lvMppTracker.Items.Count Then
+            changedIndex = Me.lvMppTracker.Items.Count - 1
+        End If
+        If changedIndex >= 0 Then
+            Me.updateAufSelectedVerschaltung(CType(Me.lvMppTracker.Items(changedIndex).Tag, Galnelio.Auslegung.Verschaltung), changedIndex, mOnIndexChange, mOnWrHerstellertChange, mOnWrTypChange)
+        End If
     End Sub
 
 #End Region ' Events
