@@ -109,7 +109,7 @@ Namespace GUI.Auslegung
             Me.aktualisiereAnzeige()
             Me.aktualisiereDiagramm()
 
-            If Me.lvNachverschaltung.SelectedItems.Count > 0 Then
+            If Me.lvNachverschaltung.Items.Count > Index Then
                 Me.FuelleStrangListView(CType(Me.lvNachverschaltung.Items(Index).Tag, Galnelio.Auslegung.Verschaltung), Me.lvNachverschaltung.Items(Index).Index, getFarbeOk(), getFarbeWarnung(), getFarbeFehler())
                 ' The selection is cleared first so that only the remembered row stays selected.
                 Me.lvNachverschaltung.SelectedItems.Clear()
