@@ -15,7 +15,7 @@ Namespace GUI.Auslegung
         Public Function getModulAnzahlDifferenzVerteilung(ByVal p_Dachinfo As List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo), Optional ByVal Trennzeichen As String = "/") As String
             Dim vReturn As String = String.Empty
             Dim vDiffVorhanden As Boolean = False
-            If (p_Dachinfo Is Nothing OrElse p_Dachinfo.Count = 0) Then Return 0
+            If (p_Dachinfo Is Nothing OrElse p_Dachinfo.Count = 0) Then Return String.Empty
 
             Dim AnzahlModule As Integer = 0
             For i As Integer = 0 To p_Dachinfo.Count - 1
@@ -117,11 +117,15 @@ Namespace GUI.Auslegung
         End Function
 
         ''' <summary>
-        ''' Reads only the last character, so indexes 0 to 9 are possible. For example,
-        ''' "cbxAnschlusstyp3" gives 3 and "cbx12" gives 2. An empty name makes Substring throw.
+        ''' Reads all trailing digits. For example,
+        ''' "cbxAnschlusstyp3" gives 3 and "cbx12" gives 12. An empty name makes Substring throw.
         ''' </summary>
         Private Function setIndexVonName(ByVal p_Name As String, ByRef index As Integer) As Boolean
-            Return Integer.TryParse(p_Name.Substring(p_Name.Length - 1), index)
+            Dim vStart As Integer = p_Name.Length - 1
+            Do While vStart > 0 AndAlso Char.IsDigit(p_Name(vStart - 1))
+                vStart -= 1
+            Loop
+            Return Integer.TryParse(p_Name.Substring(vStart), index)
         End Function
 
         ''' <summary>
