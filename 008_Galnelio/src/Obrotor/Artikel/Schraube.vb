@@ -99,6 +99,7 @@ Public Class Schraube
         If TypeOf p_obj Is Schraube Then
             obj = DirectCast(p_obj, Schraube)
             MyBase.CopyTo((p_obj), onlyBaseClass)
+            obj.m_Schraubentyp = m_Schraubentyp
         End If
     End Sub
 
