@@ -97,6 +97,7 @@ Public Class Schraube
         Dim p_schraube As Schraube = TryCast(p_obj, Schraube)
         If p_schraube IsNot Nothing Then
             MyBase.CopyTo(p_obj, onlyBaseClass)
+            p_schraube.m_Schraubentyp = m_Schraubentyp
         End If
     End Sub
 
