@@ -94,6 +94,7 @@ Namespace MiveTro.Artikel
             ' untouched.
             If lo_Kopie IsNot Nothing Then
                 MyBase.CopyTo(p_obj, onlyBaseClass)
+                lo_Kopie.m_Schraubentyp = m_Schraubentyp
             End If
         End Sub
 
