@@ -126,6 +126,7 @@ Public Class Schraube
         End If
 
         MyBase.CopyTo(p_Obj, p_OnlyBaseClass)
+        Target.m_Schraubentyp = Me.m_Schraubentyp
 
     End Sub
 
