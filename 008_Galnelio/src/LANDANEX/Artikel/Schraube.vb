@@ -89,6 +89,7 @@ Public Class Schraube
         cast = TryCast(p_Obj, Schraube)
         If cast Is Nothing Then Exit Sub
         MyBase.CopyTo(p_Obj, p_OnlyBaseClass)
+        cast.m_Schraubentyp = m_Schraubentyp
     End Sub
 #End Region
 
