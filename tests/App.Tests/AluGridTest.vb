@@ -245,4 +245,24 @@ Public Class AluGridTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Die Sicherheitsbeiwerte des AluGrid stehen im deutschen Zahlenformat: psi_s2 "0,7" gilt 0,7 auch unter einer
+    ''' englischen Kultur (vorher las die letzte Spalte in der Kultur des Rechners und gab 7).
+    ''' </summary>
+    <Fact>
+    Public Sub Sicherheitsbeiwerte_lesen_psi_s2_im_deutschen_Format()
+        Dim liste As Reflection.FieldInfo = GetType(Calnovia.Montagesysteme.AluGrid.Sicherheitsbeiwerte).GetField("m_ListeSicherheitsbeiwerte", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim vorherKultur As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("en-US")
+            liste.SetValue(Nothing, Nothing)
+            Dim werte = Calnovia.Montagesysteme.AluGrid.Sicherheitsbeiwerte.getSicherheitsbeiwerte("Deutschland")
+            Assert.Equal(1.35, werte.gamma_g)
+            Assert.Equal(0.7, werte.psi_s2)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = vorherKultur
+            liste.SetValue(Nothing, Nothing)
+        End Try
+    End Sub
+
 End Class
