@@ -265,4 +265,25 @@ Public Class AluGridTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Schienenzuschnitt nur aus Stangenware: eine Schiene von 4,1 m bei Stangen von 4 m bekommt zwei Stangen (vorher
+    ''' blieb der Rest über der längsten Stange ohne Stange und die Liste leer).
+    ''' </summary>
+    <Fact>
+    Public Sub Stangenware_deckt_eine_Schiene_laenger_als_die_laengste_Stange()
+        Dim vorherListe = Calnovia.Gestellsystem.SchienenzuschnittCalnovia.schienenListe
+        Dim vorherZuschnitt = Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt
+        Try
+            Dim stange As New Calnovia.Artikel.Schiene With {.Laenge_m = 4D}
+            Calnovia.Gestellsystem.SchienenzuschnittCalnovia.schienenListe = New List(Of Galnelio.Interface.Statik.IProfil) From {stange}
+            Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = New Calnovia.Artikel.Schiene()
+            Dim teile = Calnovia.Gestellsystem.SchienenzuschnittCalnovia.getSchienenzuschnitt(New Calnovia.Artikel.Schiene With {.Laenge_m = 4.1D}, True, 0.3, Nothing)
+            Assert.Equal(2, teile.Count)
+            Assert.All(teile, Sub(t) Assert.Same(stange, t))
+        Finally
+            Calnovia.Gestellsystem.SchienenzuschnittCalnovia.schienenListe = vorherListe
+            Calnovia.Gestellsystem.SchienenzuschnittCalnovia.zuschnitt = vorherZuschnitt
+        End Try
+    End Sub
+
 End Class
