@@ -389,4 +389,14 @@ Public Class CalnoviaSchraegdachTest
             End Sub))
     End Sub
 
+    ''' <summary>
+    ''' Winddruck auf dem Pultdach, Spalte 0 zwischen 15° (-2,4) und 30° (-2,1) gerade verbunden: 20° gibt -2,3 und 29°
+    ''' -2,12 (vorher -2,12 und -1,75).
+    ''' </summary>
+    <Fact>
+    Public Sub Winddruck_Pultdach_zwischen_15_und_30_Grad()
+        Assert.Equal(-2.3, Calnovia.[Const].WindDruck.GetDruckAusPultdach2(20, 0))
+        Assert.Equal(-2.12, Calnovia.[Const].WindDruck.GetDruckAusPultdach2(29, 0))
+    End Sub
+
 End Class
