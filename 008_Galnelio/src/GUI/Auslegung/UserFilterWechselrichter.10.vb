@@ -41,7 +41,9 @@ Partial Public Class UserFilterWechselrichter
         If String.IsNullOrEmpty(tbACNennleistungVon.Text) Then
             Return
         End If
-        If CType(tbACNennleistungBis.Text, Decimal) >= CType(tbACNennleistungVon.Text, Decimal) Then
+        Dim decBis, decVon As Decimal
+        If Not Decimal.TryParse(tbACNennleistungBis.Text, decBis) OrElse Not Decimal.TryParse(tbACNennleistungVon.Text, decVon) Then Return
+        If decBis >= decVon Then
             tbACNennleistungBis.BackColor = Color.White
             If tbACNennleistungVon.BackColor = Color.Red Then
                 tbACNennleistungVon.BackColor = Color.White
@@ -60,7 +62,9 @@ Partial Public Class UserFilterWechselrichter
         End If
         ' Mirror of the upper-bound check, so the pair is checked whichever field loses focus
         ' last.
-        If CType(tbACNennleistungVon.Text, Decimal) <= CType(tbACNennleistungBis.Text, Decimal) Then
+        Dim decVon, decBis As Decimal
+        If Not Decimal.TryParse(tbACNennleistungVon.Text, decVon) OrElse Not Decimal.TryParse(tbACNennleistungBis.Text, decBis) Then Return
+        If decVon <= decBis Then
             tbACNennleistungVon.BackColor = Color.White
             If tbACNennleistungBis.BackColor = Color.Red Then
                 tbACNennleistungBis.BackColor = Color.White
