@@ -280,7 +280,9 @@ Partial Public Class UserFilterWechselrichter
 
 		' A lower bound above the upper bound is shown in red, e.g. 10 to 5; a valid range also
 		' returns a red upper bound to black.
-		If CDec(tbDCNennLeistungVon.Text) > CDec(tbDCNennLeistungBis.Text) Then
+		Dim decVon, decBis As Decimal
+		If Not Decimal.TryParse(tbDCNennLeistungVon.Text, decVon) OrElse Not Decimal.TryParse(tbDCNennLeistungBis.Text, decBis) Then Exit Sub
+		If decVon > decBis Then
 			tbDCNennLeistungVon.ForeColor = Color.Red
 		Else
 			tbDCNennLeistungVon.ForeColor = Color.Black
