@@ -139,6 +139,7 @@ Partial Public Class UserAuslegungItem
             .m_MV2Item.Visible = False
             .m_DCFItem.Visible = False
 
+            If p_addhandlerFlag Then
             AddHandler .picWechselrichter.Click, AddressOf .openVerkabelungWR_click
             AddHandler .picWechselrichter.MouseEnter, AddressOf .openVerkabelungWR_MouseEnter
             AddHandler .picWechselrichter.MouseLeave, AddressOf .openVerkabelungWR_MouseLeave
@@ -150,6 +151,7 @@ Partial Public Class UserAuslegungItem
             AddHandler .picPVGenerator.Click, AddressOf .openVerkabelungPV_click
             AddHandler .picPVGenerator.MouseEnter, AddressOf .openVerkabelungPV_MouseEnter
             AddHandler .picPVGenerator.MouseLeave, AddressOf .openVerkabelungPV_MouseLeave
+            End If
         End With
     End Sub
 
@@ -186,6 +188,7 @@ Partial Public Class UserAuslegungItem
             .m_MV2Item.Visible = False
             .m_YSteckerItem.Visible = False
 
+            If p_addhandlerFlag Then
             AddHandler .picWechselrichter.Click, AddressOf .openVerkabelungWR_click
             AddHandler .picWechselrichter.MouseEnter, AddressOf .openVerkabelungWR_MouseEnter
             AddHandler .picWechselrichter.MouseLeave, AddressOf .openVerkabelungWR_MouseLeave
@@ -198,6 +201,7 @@ Partial Public Class UserAuslegungItem
             AddHandler .picPVGenerator.Click, AddressOf .openVerkabelungPV_click
             AddHandler .picPVGenerator.MouseEnter, AddressOf .openVerkabelungPV_MouseEnter
             AddHandler .picPVGenerator.MouseLeave, AddressOf .openVerkabelungPV_MouseLeave
+            End If
         End With
 
 
@@ -238,6 +242,7 @@ Partial Public Class UserAuslegungItem
             .m_MV1Item.Visible = False
             .m_MV2Item.Visible = False
 
+            If p_addhandlerFlag Then
             AddHandler .picWechselrichter.Click, AddressOf .openVerkabelungWR_click
             AddHandler .picWechselrichter.MouseEnter, AddressOf .openVerkabelungWR_MouseEnter
             AddHandler .picWechselrichter.MouseLeave, AddressOf .openVerkabelungWR_MouseLeave
@@ -254,6 +259,7 @@ Partial Public Class UserAuslegungItem
             AddHandler .picPVGenerator.Click, AddressOf .openVerkabelungPV_click
             AddHandler .picPVGenerator.MouseEnter, AddressOf .openVerkabelungPV_MouseEnter
             AddHandler .picPVGenerator.MouseLeave, AddressOf .openVerkabelungPV_MouseLeave
+            End If
         End With
 
     End Sub
