@@ -147,4 +147,20 @@ Public Class NachverschaltungTest
         End Using
     End Sub
 
+    ''' <summary>Die Zeile eines Feldes steht hinter dem Unterstrich seines Namens (UserManuelleNachverschaltung.10): ab der elften Verschaltung hat sie zwei Ziffern.</summary>
+    <Fact>
+    Public Sub ZeileAusDemNamen_LiestAlleZiffern()
+        Dim methode As Reflection.MethodInfo = GetType(GUI.Auslegung.UserManuelleNachverschaltung).GetMethod("setIndexVonName", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            Using seite As New GUI.Auslegung.UserManuelleNachverschaltung()
+                For Each fall As KeyValuePair(Of String, Integer) In {New KeyValuePair(Of String, Integer)("Anzahl_An_Strang_3", 3), New KeyValuePair(Of String, Integer)("Anzahl_An_Strang_12", 12), New KeyValuePair(Of String, Integer)("Wechselrichter_10", 10)}
+                    Dim argumente As Object() = {fall.Key, 0}
+                    Assert.True(CBool(methode.Invoke(seite, argumente)))
+                    Assert.Equal(fall.Value, CInt(argumente(1)))
+                Next
+            End Using
+        End Using
+    End Sub
+
 End Class
