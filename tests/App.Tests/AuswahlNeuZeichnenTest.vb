@@ -21,4 +21,22 @@ Public Class AuswahlNeuZeichnenTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Eine Zeile der Auswahl mit Speicher, aber noch ohne Verschaltung (UserAuslegungItem.10): der Wechselrichter
+    ''' (Stufe 0) wird ohne Speichersymbol gezeichnet, statt mit einer NullReference abzubrechen.
+    ''' </summary>
+    <Fact>
+    Public Sub Zeile_mit_Speicher_ohne_Verschaltung_zeichnet_den_Wechselrichter()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            Using zeile As New GUI.Auslegung.UserAuslegungItem()
+                Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                GetType(GUI.Auslegung.UserAuslegungItem).GetField("m_Speicher", flags).SetValue(zeile, New Galnelio.Artikel.PvSpeicher())
+                GetType(GUI.Auslegung.UserAuslegungItem).GetMethod("zeichneStufe0", flags).Invoke(zeile, New Object() {System.Drawing.Color.Black})
+                Dim bild As Galnelio.Controls.PictureBox = CType(GetType(GUI.Auslegung.UserAuslegungItem).GetProperty("pbZeichnung", flags).GetValue(zeile), Galnelio.Controls.PictureBox)
+                Assert.NotNull(bild.Image)
+            End Using
+        End Using
+    End Sub
+
 End Class
