@@ -37,6 +37,12 @@ Partial Public Class FrmMain
         ' the handler method of that name.
         RemoveHandler p_receiver.SicherungStufe_AbZaehler_Changed, AddressOf UserACanschlussplan_SicherungStufeZaehler_Changed
         RemoveHandler p_receiver.SicherungArt_AbZaehler_Changed, AddressOf UserACanschlussplan_SicherungArtZaehler_Changed
+        RemoveHandler p_receiver.SicherungArt_AbWR_Changed, AddressOf UserACanschlussplan_SicherungArtWR_Changed
+        RemoveHandler p_receiver.SicherungStufe_AbWR_Changed, AddressOf UserACanschlussplan_SicherungStufeWR_Changed
+        RemoveHandler p_receiver.SicherungStufe_AbHV_Changed, AddressOf UserACanschlussplan_SicherungStufeHV_Changed
+        RemoveHandler p_receiver.SicherungArt_AbHV_Changed, AddressOf UserACanschlussplan_SicherungArtHV_Changed
+        RemoveHandler p_receiver.SicherungStufe_NachZaehler_Changed, AddressOf UserACanschlussplan_SicherungStufeNachZaehler_Changed
+        RemoveHandler p_receiver.SicherungArt_NachZaehler_Changed, AddressOf UserACanschlussplan_SicherungArtNachZaehler_Changed
         RemoveHandler p_receiver.NASchutz_Changed, AddressOf UserACAnschlussplan_NASchutz_Changed
     End Sub
 
