@@ -269,6 +269,38 @@ Public Class KreditkonditionenTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Der mitgelieferte Ratenkredit der Hausbank, auf monatliche Tilgung gestellt: OK schließt den Editor
+    ''' ohne Meldung und die Kondition tilgt monatlich (vorher wies CheckKonditionen monatlich ab).
+    ''' </summary>
+    <Fact>
+    Public Sub RatenkreditMonatlichMitOk()
+        Dim l_AltCfg As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "km_" & Guid.NewGuid().ToString("N")))
+        Try
+            mitgelieferteKonditionen()
+            Using l_Start As New Programmstart()
+                Using hauptfenster As FrmMain = finanzierungsseite()
+                    Dim l_Seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsFinanzierung)
+                    Dim l_Offen As Boolean
+                    imEditor(l_Seite, Sub(l_Editor)
+                                          l_Editor.cboKonditionen.SelectedIndex = 1
+                                          l_Editor.cboTilgungsfrequenz.SelectedIndex = 0
+                                          klicke(l_Editor, "buFrmBaseOk")
+                                          l_Offen = l_Editor.Visible
+                                      End Sub)
+                    Assert.False(l_Offen)
+                    DirectCast(l_Seite.PanelKredite.Controls("ComboKreditFinanzierung1"), Galnelio.Controls.ComboBox).SelectedIndex = 1
+                    DirectCast(l_Seite.PanelKredite.Controls("ComboVarianteFinanzierung1"), Galnelio.Controls.ComboBox).SelectedIndex = 0
+                    l_Seite.SaveMe()
+                    Assert.Equal(Typ.Tilgungsfrequenz.Monatlich, ModPVscout.g_projekt.WirtProjekt.WirtFinanzierung.KreditListe(0).Kreditkondition.Tilgungsfrequenz)
+                End Using
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltCfg)
+        End Try
+    End Sub
+
     ' die mitgelieferten Konditionen, wie der Start sie als Bank.conv in die Anwenderdaten kopiert
     Private Shared Sub mitgelieferteKonditionen()
         Dim l_Repo As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
