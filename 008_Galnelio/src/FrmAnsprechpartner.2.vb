@@ -205,8 +205,8 @@ Partial Public Class FrmAnsprechpartner
 		Me.labNachName.BackColor = Farben.Fehler
 	End Sub
 	Private Sub resetErrorAnsprechpartnerBereitsVorhanden()
-		Me.labVorName.BackColor = Farben.Fehler
-		Me.labNachName.BackColor = Farben.Fehler
+		Me.labVorName.BackColor = SystemColors.Window
+		Me.labNachName.BackColor = SystemColors.Window
 	End Sub
 
 	''' <summary>
