@@ -37,6 +37,31 @@ Public Class AnsprechpartnerEditorTest
         End Try
     End Sub
 
+    ' Ein neuer Kontakt, auf der Seite Bearbeiten gespeichert, ist kein doppelter: Nach- und Vorname bleiben
+    ' ohne Fehlerfarbe (vorher färbte das Zurücksetzen sie wie einen schon vorhandenen Kontakt rot).
+    <Fact>
+    Public Sub Neuer_Ansprechpartner_ohne_Fehlerfarbe_gespeichert()
+        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Start As New Startzustand()
+        Try
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            Using l_Frm As New FrmAnsprechpartner(Nothing, "", New List(Of Galnelio.Kontakt.Ansprechpartner), Function(p_Text) p_Text, True)
+                l_Frm.Show()
+                l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pEdit))
+                l_Frm.labNachName.Text = "Berg"
+                l_Frm.labVorName.Text = "Eva"
+                l_Frm.buSave.PerformClick()
+
+                Assert.Equal(1, l_Frm.lsvAnsprechpartner.Items.Count)
+                Assert.Equal(System.Drawing.SystemColors.Window, l_Frm.labNachName.BackColor)
+                Assert.Equal(System.Drawing.SystemColors.Window, l_Frm.labVorName.BackColor)
+            End Using
+        Finally
+            l_Start.Dispose()
+            ModPVscout.g_infoTip = l_Tip
+        End Try
+    End Sub
+
     ' Bearbeiten → Datenbanken → Ansprechpartner (FrmAnsprechpartner, wie g_dlgMain_SetzeDatenbankenAnsprechpartner es
     ' anlegt): ein Kontakt, in die fünf Felder des Designers auf der Seite Bearbeiten eingegeben und gespeichert, steht mit
     ' Telefon, Mobil und E-Mail in der Benutzerdatenbank; nach einem neuen Öffnen zeigt Bearbeiten ihn in der Maske, und
