@@ -342,7 +342,7 @@ Partial Public Class FrmStandortNL
   ''' <returns>1, 2 or 3 for the zone found, -1 if not found</returns>
   Private Function sucheBekannteFarbeWindLast(ByVal bmp As System.Drawing.Bitmap, ByVal x As Integer, ByVal y As Integer) As Integer
     Dim color As Color
-    Dim newx As Integer = x
+    Dim newx As Integer = Math.Max(x, 1)
     ' For x = 50 the scan checks columns 50 to 79, then 50 down to 21.
     Dim maxHeight As Integer = 30
 
@@ -350,8 +350,7 @@ Partial Public Class FrmStandortNL
     While newx < bmp.Width AndAlso newx < x + maxHeight
 
       color = bmp.GetPixel(newx, y)
-      ' When x is 0 this reads column -1 and throws. There is no Catch here, so the exception
-      ' reaches the caller's Catch.
+      ' newx starts at column 1 or more, so column newx - 1 always exists.
       Dim left As Color = bmp.GetPixel(newx - 1, y)
 
       ' A pixel only counts if it equals its left neighbour, so a single zone-coloured pixel at an
