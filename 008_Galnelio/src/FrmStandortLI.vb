@@ -243,12 +243,12 @@ Partial Public Class FrmStandortLI
     ''' <summary>
     ''' This uses a 30 px window: x = 100 scans 100 to 129, then 100 down to 71. A pixel counts only
     ''' when it matches its left neighbour, so single zone-coloured pixels are skipped. There is no
-    ''' Try here, and a failing GetPixel, such as at x = 0, reaches the caller's Catch.
+    ''' Try here, and a failing GetPixel reaches the caller's Catch.
     ''' </summary>
     Private Function sucheBekannteFarbeWindLast(ByVal bmp As Bitmap, ByVal x As Integer, ByVal y As Integer) As Integer
         Dim neighbour As Color
         Dim neighbourLeft As Color
-        Dim tempX As Integer = x
+        Dim tempX As Integer = Math.Max(x, 1)
 
         Dim umfang As Integer = 30
 
