@@ -342,13 +342,12 @@ Partial Public Class FrmStandortCH
   ''' </summary>
   Private Function sucheBekannteFarbeWindLast(ByVal bmp As Bitmap, ByVal x As Integer, ByVal y As Integer) As Integer
     Dim currentPointColor, newColor, newColorOld As Color
-    Dim xCount As Integer = x
+    Dim xCount As Integer = Math.Max(x, 1)
     Dim abstand As Integer = 30
     ' Stops at the image's right edge or 30 px past x, whichever comes first.
     While xCount < bmp.Width AndAlso xCount < x + abstand
       currentPointColor = bmp.GetPixel(xCount, y)
-      ' At x = 0 this reads column -1 and throws. There is no Try in this function, so the
-      ' exception reaches the mouse handler's Catch.
+      ' xCount starts at column 1 or more, so column xCount - 1 always exists.
       newColor = bmp.GetPixel(xCount - 1, y)
       If currentPointColor <> newColor Then
         xCount = xCount + 1
