@@ -146,7 +146,9 @@ p_kombination, -1)
 
         frm = New Frm.Diagram.FrmErtragsDiagram(Me.RootMain, ApplicationText.DIAGRAMM_TITLE_ENERGIEVERTEILUNG_TAGESWERTE)
 
-        frm.SetPicSize(ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frm.picWidth, frm.picHeight).Size)
+        Using bmp = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frm.picWidth, frm.picHeight)
+            frm.SetPicSize(bmp.Size)
+        End Using
 
         frm.Show()
 
