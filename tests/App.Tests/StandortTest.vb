@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Globalization
 Imports System.Threading
 Imports Galnelio.Standort.Typ
@@ -44,5 +45,49 @@ Public Class StandortTest
             Thread.CurrentThread.CurrentCulture = alteKultur
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Die Suche der Windlastzonenkarten, wenn die Maus in der linken Spalte (0) auf einem Pixel ohne Zonenfarbe
+    ''' steht: sie liest keine Spalte -1 und gibt -1 (vorher warf GetPixel, die Maus-Handler fingen es, und es gab
+    ''' weder Anzeige noch Zone). Belgien und die Niederlande finden dabei auch die Zone 2 (vorher nur Zone 1).
+    ''' </summary>
+    <Fact>
+    Public Sub Windlastzonenkarten_Suche_am_linken_Rand()
+        Dim weiss As Color = Color.FromArgb(255, 255, 255)
+        Dim zone2 As Color = Color.FromArgb(200, 10, 10)
+        Using bild As New Bitmap(40, 1)
+            For x As Integer = 0 To 39
+                bild.SetPixel(x, 0, weiss)
+            Next
+            For Each karte As Type In {GetType(FrmStandort), GetType(FrmStandortAT), GetType(FrmStandortBE), GetType(FrmStandortCH), GetType(FrmStandortES),
+                                       GetType(FrmStandortGR), GetType(FrmStandortIT), GetType(FrmStandortLI), GetType(FrmStandortNL), GetType(FrmStandortPL),
+                                       GetType(FrmStandortTR), GetType(FrmStandortUK)}
+                Assert.Equal(-1, sucheWindlastzone(karte, bild, Color.Empty))
+            Next
+
+            ' Zone 2 beginnt bei Spalte 5.
+            For x As Integer = 5 To 9
+                bild.SetPixel(x, 0, zone2)
+            Next
+            Assert.Equal(2, sucheWindlastzone(GetType(FrmStandortBE), bild, zone2))
+            Assert.Equal(2, sucheWindlastzone(GetType(FrmStandortNL), bild, zone2))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' sucheBekannteFarbeWindLast der Karte für Spalte 0 von p_Bild; die Zone 2 der Karte hat die Farbe p_Zone2 (leer: keine).
+    ''' </summary>
+    Private Shared Function sucheWindlastzone(ByVal p_Karte As Type, ByVal p_Bild As Bitmap, ByVal p_Zone2 As Color) As Integer
+        Const c_Instanz As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim karte As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(p_Karte)
+        GC.SuppressFinalize(karte)
+        Dim feld As Reflection.FieldInfo = p_Karte.GetField("m_WLZ2Color", c_Instanz)
+        If feld IsNot Nothing AndAlso Not p_Zone2.IsEmpty Then feld.SetValue(karte, p_Zone2)
+        Try
+            Return CInt(p_Karte.GetMethod("sucheBekannteFarbeWindLast", c_Instanz).Invoke(karte, New Object() {p_Bild, 0, 0}))
+        Catch ex As Reflection.TargetInvocationException
+            Throw New Exception(p_Karte.Name & ": " & ex.InnerException.Message, ex.InnerException)
+        End Try
+    End Function
 
 End Class
