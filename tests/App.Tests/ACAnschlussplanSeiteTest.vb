@@ -178,4 +178,24 @@ Public Class ACAnschlussplanSeiteTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Zwei Unterverteilungen: die Spalten ihrer Liste tragen die Überschriften der Werte in ihren Zeilen (Name, Länge,
+    ''' Querschnitt, Spannungsabfall); vorher stand "Anzahl" über dem Namen, "Legen unter" über der Länge usw.
+    ''' </summary>
+    <Fact>
+    Public Sub Unterverteilungen_Spaltenueberschriften_passen_zu_den_Werten()
+        VerkabelungTest.planeBisVerkabelung(False,
+            Sub(hauptfenster As FrmMain)
+                hauptfenster.ShowUserCtrl("ACAnschlussplan", False)
+                Dim seite As GUI.ACAnschlussplan.UserACAnschlussplan = AuslegungStartenTest.finde(Of GUI.ACAnschlussplan.UserACAnschlussplan)(hauptfenster)
+                seite.tbUnterverteilungen.Text = "2"
+                GetType(System.Windows.Forms.Control).GetMethod("OnLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.tbUnterverteilungen.txtValue, New Object() {EventArgs.Empty})
+                Assert.Equal({"Unterverteilung", "Länge in Meter", "Kabelquerschnitt mm²", "Spannungsabfall in %"},
+                             seite.lvUnterverteilungen.Columns.Cast(Of System.Windows.Forms.ColumnHeader)().Select(Function(c) c.Text).ToArray())
+                Dim zeile As System.Windows.Forms.ListViewItem = seite.lvUnterverteilungen.Items(0)
+                Assert.Equal(4, zeile.SubItems.Count)
+                Assert.EndsWith(" %", zeile.SubItems(3).Text)
+            End Sub)
+    End Sub
+
 End Class
