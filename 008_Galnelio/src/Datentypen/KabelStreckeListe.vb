@@ -146,8 +146,8 @@ Namespace Datentypen
 #Region "methods"
 
         Public Function getLength() As Integer
-            ' Needs a list that is not Nothing. After the default constructor or Clear, this
-            ' throws.
+            ' A list that is Nothing, as after the default constructor or Clear, has length 0.
+            If m_arrVerkableungStreckeListe Is Nothing Then Return 0
             Return m_arrVerkableungStreckeListe.GetLength(0)
         End Function
 
