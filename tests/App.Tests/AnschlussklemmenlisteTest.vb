@@ -36,4 +36,18 @@ Public Class AnschlussklemmenlisteTest
         Assert.Equal(8, v.getAnzahlModuleAnMPPT(1))
     End Sub
 
+    ''' <summary>
+    ''' Ohne MPPT-Verteilung behält jede Klemme als Datensatz ihren eigenen MPP-Tracker: Klemme 1 hängt an Tracker 1.
+    ''' </summary>
+    <Fact>
+    Public Sub Datensatz_ohne_Verteilung_behaelt_den_MPP_Tracker_der_Klemme()
+        Dim liste As New Datentypen.Anschlussklemmenliste()
+        liste.Add(1, 0, 10, 2, 0)
+        liste.Add(1, 1, 8, 1, 1)
+
+        Dim daten As Galnelio.Auslegung.Anschlussklemme.DataList = liste.KonvertToDataList(New List(Of Integer)())
+        Assert.Equal(0, daten.ArrAnschlussklemmen(0).MPPT)
+        Assert.Equal(1, daten.ArrAnschlussklemmen(1).MPPT)
+    End Sub
+
 End Class
