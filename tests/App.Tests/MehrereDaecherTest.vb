@@ -104,4 +104,25 @@ Public Class MehrereDaecherTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Die Dächer der Liste durchlaufen und dabei Count und Contains fragen (wie Aufrufer es tun): die Liste sortiert sich
+    ''' dabei nicht neu, der Durchlauf läuft zu Ende, in der Reihenfolge der IDs.
+    ''' </summary>
+    <Fact>
+    Public Sub Daecherliste_durchlaufen_und_dabei_zaehlen()
+        Dim daecher As New DaecherListe()
+        For Each id As Integer In {2, 1}
+            Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            dach.ID = id
+            dach.Name = "Dach " & id
+            daecher.Add(dach)
+        Next
+
+        Dim ids As New List(Of Integer)
+        For Each dach In daecher
+            If daecher.Count = 2 AndAlso daecher.Contains(dach) Then ids.Add(dach.ID)
+        Next
+        Assert.Equal({1, 2}, ids)
+    End Sub
+
 End Class
