@@ -51,4 +51,33 @@ Public Class KabelstreckenProjektdateiTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Eine Verkabelung mit neuer (leerer) Streckenliste und Stecker-Buchsen-Liste wird geschrieben und gelesen: beide
+    ''' kommen leer zurück (Länge 0), und der Leser steht danach am folgenden Element (vorher warf das Schreiben, und das
+    ''' Lesen einer leeren Liste ließ ihr Ende stehen).
+    ''' </summary>
+    <Fact>
+    Public Sub Leere_Verkabelung_schreiben_und_lesen()
+        Dim verkabelung As New Global.Galnelio.Verkabelung(New Datentypen.KabelStreckeListenArr(), New Datentypen.SteckerBuchseListe())
+        Dim text As New IO.StringWriter()
+        Using schreiber As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(text)
+            schreiber.WriteStartElement("Projekt")
+            schreiber.WriteStartElement("Verkabelung")
+            verkabelung.WriteXml(schreiber)
+            schreiber.WriteEndElement()
+            schreiber.WriteElementString("Danach", "1")
+            schreiber.WriteEndElement()
+        End Using
+
+        Using leser As System.Xml.XmlReader = System.Xml.XmlReader.Create(New IO.StringReader(text.ToString()))
+            leser.MoveToContent()
+            leser.ReadStartElement("Projekt")
+            Dim gelesen As New Global.Galnelio.Verkabelung()
+            gelesen.ReadXml(leser)
+            Assert.Equal("Danach", leser.LocalName)
+            Assert.Equal(0, gelesen.KabelStreckeListeArr.getLength())
+            Assert.Equal(0, gelesen.SteckerBuchseListe.getLength())
+        End Using
+    End Sub
+
 End Class
