@@ -175,4 +175,25 @@ Public Class KombinationDataTest
         Assert.Equal(2, liste.Count)
     End Sub
 
+    ''' <summary>
+    ''' Der Auslegungsdialog (FrmAuslegung) zeigt die Werte der Kombination: 2 Wechselrichter, 2 * 10 + 1 * 5 = 25 Module,
+    ''' 25 * 400 W = 10 kWp; ohne DC-Nennleistung der Wechselrichter ist das Leistungsverhältnis 0 %.
+    ''' </summary>
+    <Fact>
+    Public Sub AuslegungsdialogZeigtAnzahlenUndLeistungDerKombination()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            Dim kombi As New Kombination.Data()
+            kombi.addVerschaltung(verschaltung(wr("WR-A", 5000D, 3), 2, 10), 1)
+            kombi.addVerschaltung(verschaltung(wr("WR-B", 3000D, 1), 1, 5), 1)
+
+            Using dialog As New FrmAuslegung(Nothing, Nothing, kombi, 1)
+                Assert.Equal("2", dialog.labAnzahlWR.TextValue)
+                Assert.Equal("25", dialog.labAnzahlModule.TextValue)
+                Assert.Equal("0", dialog.labLeistungsverhaeltnis.TextValue)
+                Assert.Equal("10", dialog.labGesamtLeistung.TextValue)
+            End Using
+        End Using
+    End Sub
+
 End Class
