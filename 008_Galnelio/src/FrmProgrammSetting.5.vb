@@ -112,8 +112,8 @@ Partial Public Class FrmProgrammSetting
     Private Sub buPfadauswahlzuStuecklistenexporten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim myFolderDialog As New FolderBrowserDialog()
         myFolderDialog.SelectedPath = ModPVscout.g_SettingsApplication.PfadStuecklistenexport
-        ' Cancel writes the preset export folder into the text box.
-        myFolderDialog.ShowDialog()
+        ' On Cancel the text box keeps its current value.
+        If myFolderDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return
         Try
             If Not String.IsNullOrEmpty(myFolderDialog.SelectedPath) Then
                 tbPfadStuecklistenexport.Text = myFolderDialog.SelectedPath
