@@ -78,18 +78,15 @@ Partial Class FrmProgrammSetting
 
         dlg = New FolderBrowserDialog
 
-        ' The dialog opens at the current application path. If the user cancels, SelectedPath
-        ' keeps this preset value, so the box still receives g_SettingsApplication.PathToCentralDB.
+        ' The dialog opens at the current application path.
         dlg.SelectedPath = g_SettingsApplication.PathToCentralDB
 
-        ' The dialog result is not checked. Accepting and cancelling both fall through to the same
-        ' copy below.
-        dlg.ShowDialog()
+        ' On Cancel the text box keeps its current value.
+        If dlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Return
 
         Try
 
-            ' An empty selection leaves the existing text untouched rather than blanking it. This
-            ' happens when the preset path was empty and the user cancelled.
+            ' An empty selection leaves the existing text untouched rather than blanking it.
             If Not String.IsNullOrEmpty(dlg.SelectedPath) Then
 
                 tbPfadDB.Text = dlg.SelectedPath
