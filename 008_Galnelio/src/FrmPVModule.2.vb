@@ -63,7 +63,7 @@ Partial Public Class FrmPVModule
         setEditModus(False)
 
         If m_PVModuleListMelvaTo IsNot Nothing Then
-            If lvListeCopy.SelectedItems(0) IsNot Nothing Then
+            If lvListeCopy.SelectedItems.Count > 0 Then
                 For Each pvModule As PVModul In m_PVModuleListMelvaTo
                     ' A row matches a module by user name (column 1) and manufacturer name (column
                     ' 2). The first match wins.
