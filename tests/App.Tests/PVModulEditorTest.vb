@@ -123,4 +123,52 @@ Public Class PVModulEditorTest
         End Try
     End Sub
 
+    ' Der PV-Modul-Editor (FrmPVModule, wie ModPVscout.21 ihn anlegt) ohne gewählte Zeile: Löschen und Kopieren der
+    ' Übersicht (FrmPVModule.3), Bearbeiten (FrmPVModule.4) und der Knopf der Kopierseite (FrmPVModule.2).
+
+    ''' <summary>
+    ''' Ohne gewählte Zeile tun Löschen, Kopieren, Bearbeiten und der Kopierknopf der Kopierseite nichts; die eigenen
+    ''' Module bleiben, wie sie waren (vorher warf der Zugriff auf die erste gewählte Zeile).
+    ''' </summary>
+    <Fact>
+    Public Sub OhneGewaehlteZeile_TunDieKnoepfeNichts()
+        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Start As New Startzustand()
+        Dim l_Frm As FrmPVModule = Nothing
+        Try
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            Dim l_Eigenes As New Galnelio.Artikel.PVModul() With {.Artikelnummer = "G6-1", .Hersteller = "Hersteller G6"}
+            l_Eigenes.Bezeichnung.Text_DE = "Modul G6"
+            Dim l_Mitgeliefert As New Galnelio.Artikel.PVModul() With {.Artikelnummer = "G6-2", .Hersteller = "Hersteller G7", .BenutzerName = "Lieferant"}
+            Dim l_Eigene As New List(Of Galnelio.Artikel.PVModul) From {l_Eigenes}
+            l_Frm = New FrmPVModule(Nothing, "", l_Eigene, New List(Of Galnelio.Artikel.PVModul) From {l_Mitgeliefert}, New Galnelio.Artikel.PVModul, Function(p_Text) p_Text)
+            l_Frm.Show()
+            l_Frm.dgvPVModule.ClearSelection()
+            ' die Kopierliste mit Fenster-Handle, wie der Dialog sie auf der Kopierseite zeigt
+            l_Frm.lvListeCopy.Handle.ToString()
+            Assert.Equal(0, l_Frm.lvListeOverview.SelectedItems.Count)
+            Assert.Equal(0, l_Frm.lvListeCopy.SelectedItems.Count)
+
+            Dim l_OnClick As MethodInfo = GetType(System.Windows.Forms.Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+            ' die Kopierseite schaltet ihren Knopf ein, auch ohne gewählte Zeile (p_Copy)
+            l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pCopy))
+            Assert.True(l_Frm.buEditNichtEigeneModul.Enabled)
+            l_OnClick.Invoke(l_Frm.buEditNichtEigeneModul, {EventArgs.Empty})
+            ' die Übersicht schaltet Löschen und Kopieren ein, auch ohne gewählte Zeile (p_Overview)
+            l_Frm.userRegisterkarten.setAktive(NameOf(l_Frm.pOverview))
+            Assert.True(l_Frm.buLoeschen.Enabled)
+            Assert.True(l_Frm.buCopy.Enabled)
+            For Each l_Knopf As System.Windows.Forms.Control In New System.Windows.Forms.Control() {l_Frm.buLoeschen, l_Frm.buCopy, l_Frm.buEdit}
+                l_OnClick.Invoke(l_Knopf, {EventArgs.Empty})
+            Next
+
+            Assert.Same(l_Eigenes, l_Eigene.Single())
+            Assert.Equal("Modul G6", l_Eigenes.Bezeichnung.Text_DE)
+        Finally
+            If l_Frm IsNot Nothing Then l_Frm.Dispose()
+            l_Start.Dispose()
+            ModPVscout.g_infoTip = l_Tip
+        End Try
+    End Sub
+
 End Class
