@@ -171,4 +171,36 @@ Public Class PVModulEditorTest
         End Try
     End Sub
 
+    ' Der PV-Modul-Editor (FrmPVModule, wie ModPVscout.21 ihn anlegt): das Modul aus der Maske (FrmPVModule.7, wie
+    ' "Speichern" es liest).
+
+    ''' <summary>
+    ''' Ohne Wirkungsgrad und mit leerer Breite liest "Speichern" das Modul aus der Maske; der Wirkungsgrad bleibt ungesetzt
+    ''' (vorher warf die Berechnung aus Impp, Umpp und Fläche die Division durch null).
+    ''' </summary>
+    <Fact>
+    Public Sub OhneWirkungsgradUndBreite_LiestDasModulAusDerMaske()
+        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
+        Dim l_Start As New Startzustand()
+        Dim l_Frm As FrmPVModule = Nothing
+        Try
+            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
+            l_Frm = New FrmPVModule(Nothing, "", New List(Of Galnelio.Artikel.PVModul), New List(Of Galnelio.Artikel.PVModul), New Galnelio.Artikel.PVModul, Function(p_Text) p_Text)
+            l_Frm.tb_Impp.Text = "9"
+            l_Frm.tb_Umpp.Text = "33"
+            l_Frm.tb_Laenge.Text = "1700"
+            l_Frm.tb_Breite.Text = ""
+            l_Frm.tb_EtaSTC.Text = ""
+
+            Dim l_Modul As Galnelio.Artikel.PVModul = CType(GetType(FrmPVModule).GetMethod("getBenutzerPVModul", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Frm, Nothing), Galnelio.Artikel.PVModul)
+
+            Assert.Equal(1700D, l_Modul.Laenge)
+            Assert.Equal(0D, l_Modul.Wirkungsgrad)
+        Finally
+            If l_Frm IsNot Nothing Then l_Frm.Dispose()
+            l_Start.Dispose()
+            ModPVscout.g_infoTip = l_Tip
+        End Try
+    End Sub
+
 End Class
