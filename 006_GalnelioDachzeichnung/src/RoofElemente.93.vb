@@ -166,7 +166,9 @@ Partial Public Class RoofElemente
     End Sub
 
     Public Sub alleKabelEinesStrangsLoeschen(ByVal p_listeSelectierterModule As List(Of Controls.PVModul), ByVal p_wurdeDieKabelManuellGeloescht As Boolean)
-        RaiseEvent StrangVerschaltungVerkabelungVorManuellerBearbeitungSpeichern(Me, enumArbeitsSchrittStrangverschaltung.KabelLoeschen, Me.listeKabel, Me.listeAnschlussDosenPVModul, Me.tempKabel)
+        If p_wurdeDieKabelManuellGeloescht Then
+            RaiseEvent StrangVerschaltungVerkabelungVorManuellerBearbeitungSpeichern(Me, enumArbeitsSchrittStrangverschaltung.KabelLoeschen, Me.listeKabel, Me.listeAnschlussDosenPVModul, Me.tempKabel)
+        End If
 
         Dim tempAnschlussdose As Controls.AnschlussDosePVModul
 
