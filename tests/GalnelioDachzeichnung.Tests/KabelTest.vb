@@ -44,4 +44,42 @@ Public Class KabelTest
         End Using
     End Sub
 
+    ' A 10 m x 6 m roof with an empty cable list; the cable ends' bars are 20 long.
+    Private Shared Function DachMitKabelliste(ByVal p_Fenster As Form, ByVal p_Dach As UserRoofComplete) As RoofElemente
+        p_Fenster.Controls.Add(p_Dach)
+        Dim daten As New Data.Dachzeichnung()
+        daten.ListeDachEckpunkte = New List(Of Data.RoofPoint) From {
+            New Data.RoofPoint(0, "", New PointF(0, 0)),
+            New Data.RoofPoint(1, "", New PointF(10000, 0)),
+            New Data.RoofPoint(2, "", New PointF(10000, 6000)),
+            New Data.RoofPoint(3, "", New PointF(0, 6000))}
+        p_Dach.DatenZeichnung = daten
+        p_Dach.importDatenAusDatenDachzeichnung(daten)
+        p_Dach.SizeInCM = New Size(1000, 600)
+        Dim zeichnung As RoofElemente = p_Dach.RoofElemente1
+        zeichnung.listeKabel = New List(Of Controls.Kabel)()
+        zeichnung.decAnschlussDoseAbstandDurchmesser = 20
+        Return zeichnung
+    End Function
+
+    ' The cable end at the box of an upright module ends in an upright bar (its last point lies
+    ' below the one before), at the box of a module lying flat in a level bar: the module counts
+    ' as upright only in the first case.
+    <Fact>
+    Public Sub Kabelende_HochkantOderQuer()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            Dim zeichnung As RoofElemente = DachMitKabelliste(fenster, dach)
+            Dim dose As New Controls.AnschlussDosePVModul() With {.IDAnschlussDose = 1}
+            zeichnung.listeAnschlussDosenPVModul = New List(Of Controls.AnschlussDosePVModul) From {dose}
+            Dim modul As New Controls.PVModul() With {.IDAnschlussDose = 1}
+
+            zeichnung.EndKabelErzeugen(dose, True, enumAnlegeArtDesKabels.Automatisch)
+            Assert.True(zeichnung.istModulHochkant(modul))
+
+            zeichnung.listeKabel.Clear()
+            zeichnung.EndKabelErzeugen(dose, False, enumAnlegeArtDesKabels.Automatisch)
+            Assert.False(zeichnung.istModulHochkant(modul))
+        End Using
+    End Sub
+
 End Class
