@@ -82,4 +82,28 @@ Public Class KabelTest
         End Using
     End Sub
 
+    ' Deleting the automatic cables, here the cable end at a box's minus pole, leaves the pole
+    ' free; a user-defined cable end stays, and deleting the user-defined cables frees its pole.
+    <Fact>
+    Public Sub KabelLoeschen_PolWirdFrei()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            Dim zeichnung As RoofElemente = DachMitKabelliste(fenster, dach)
+            Dim dose As New Controls.AnschlussDosePVModul() With {.IDAnschlussDose = 1}
+            zeichnung.listeAnschlussDosenPVModul = New List(Of Controls.AnschlussDosePVModul) From {dose}
+
+            zeichnung.EndKabelErzeugen(dose, True, enumAnlegeArtDesKabels.Automatisch)
+            Assert.True(dose.MinusPolBelegt)
+            zeichnung.automatischErzeugteKabelLoeschen(True)
+            Assert.Empty(zeichnung.listeKabel)
+            Assert.False(dose.MinusPolBelegt)
+
+            zeichnung.EndKabelErzeugen(dose, True, enumAnlegeArtDesKabels.Benutzerdefiniert)
+            zeichnung.automatischErzeugteKabelLoeschen(True)
+            Assert.True(dose.MinusPolBelegt)
+            zeichnung.benutzerDefinierteKabelLoeschen(True)
+            Assert.Empty(zeichnung.listeKabel)
+            Assert.False(dose.MinusPolBelegt)
+        End Using
+    End Sub
+
 End Class
