@@ -283,6 +283,25 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' A shadow is stored for a chimney that is no longer on the roof, and the roof holds nothing
+    ' else that casts one: the stale shadow is dropped, and the print legend's check on the
+    ' emptied list answers that every shadow is at its default height.
+    <Fact>
+    Public Sub Schatten_OhneHindernis_Entfernt()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim re As RoofElemente = dach.RoofElemente1
+            re.setSchatten(New List(Of Shadow) From {New Shadow() With {.ShadyID = "Kamin 1"}}, "", "")
+            re.clearUeberfluessigenSchatten()
+            Assert.Empty(re.getSchatten())
+            Assert.True(re.checkLegendeOnlyDefaultMinToMax())
+        End Using
+    End Sub
+
     Private Shared Function RechteckDach() As Dachzeichnung
         Dim daten As New Dachzeichnung()
         daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
