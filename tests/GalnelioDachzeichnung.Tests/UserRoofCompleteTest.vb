@@ -302,6 +302,38 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' A two-dimensional rack (a base rail, no mounting system chosen) whose support rails are
+    ' not laid: the overhang check of a 1 x 1 module field runs through, clears the module's
+    ' earlier error mark and marks nothing.
+    <Fact>
+    Public Sub Kragarm_GrundschieneOhneTragschienen()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim re As RoofElemente = dach.RoofElemente1
+            Dim feld As New Controls.ModulField()
+            feld.Left_mm = 500
+            feld.Top_mm = 500
+            feld.ModulAbmessungen_mm = New Size(1000, 1700)
+            feld.ModulGroesse = New Size(20, 20)
+            feld.IstModulFeld = True
+            feld.Zeilenanzahl = 1
+            feld.Spaltenanzahl = 1
+            re.AddModulFeld(feld)
+            Dim pvModule As List(Of Controls.PVModul) = re.ListePVModule
+            pvModule(0).HasError = True
+            Dim schienen As New List(Of Controls.Rail) From {
+                New Controls.Rail(New PointF(50, 50), re.ScaleFactor, re, New SizeF(300, 4), Nothing, enumArtDerSchiene.Grundschiene)}
+
+            RoofElemente.UeberschrittenenKragarmPruefen(400D, 100D, pvModule, schienen, New List(Of Controls.RafterPoint), re, False)
+
+            Assert.False(pvModule(0).HasError)
+        End Using
+    End Sub
+
     Private Shared Function RechteckDach() As Dachzeichnung
         Dim daten As New Dachzeichnung()
         daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
