@@ -334,6 +334,38 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' A new module 1000 x 1700 mm with 20 mm gaps, not yet on the roof (as when it snaps into
+    ' the grid), whose free area is just its own place and which has no neighbour: it fits only
+    ' without both gaps, and checking it a second time gives True again.
+    <Fact>
+    Public Sub ModulPasst_OhneAbstaende_ZweimalGeprueft()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim re As RoofElemente = dach.RoofElemente1
+            Dim feld As New Controls.ModulField()
+            feld.Left_mm = 500
+            feld.Top_mm = 500
+            feld.ModulAbmessungen_mm = New Size(1000, 1700)
+            feld.ModulGroesse = New Size(20, 20)
+            feld.IstModulFeld = True
+            feld.Zeilenanzahl = 1
+            feld.Spaltenanzahl = 1
+            re.AddModulFeld(feld)
+            Dim modul As Controls.PVModul = re.ListePVModule(0)
+            modul.modulAbstandInMM = New Size(20, 20)
+            re.ListePVModule.Remove(modul)
+            Dim frei As New Region(New Rectangle(modul.locationInMM, modul.sizeInMM))
+            Dim dachflaeche As New Region(New Rectangle(0, 0, 10000, 6000))
+
+            Assert.True(re.ModulPasst(True, True, modul, frei, dachflaeche))
+            Assert.True(re.ModulPasst(True, True, modul, frei, dachflaeche))
+        End Using
+    End Sub
+
     Private Shared Function RechteckDach() As Dachzeichnung
         Dim daten As New Dachzeichnung()
         daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
