@@ -366,6 +366,36 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' The south edge of a 10 m x 6 m roof whose pitch is not set (0 degrees) is drawn with the
+    ' drawing's scale: one line 5 px thick along the lower edge, as long as the roof is wide,
+    ' 1000 cm x ScaleFactor.
+    <Fact>
+    Public Sub Suedkante_OhneNeigung_Gezeichnet()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Using bild As New Bitmap(800, 500), grafik As Graphics = Graphics.FromImage(bild)
+                grafik.Clear(Color.White)
+                dach.RoofElemente1.drawSueden(grafik)
+                Dim minX As Integer = Integer.MaxValue, maxX As Integer = -1, minY As Integer = Integer.MaxValue, maxY As Integer = -1
+                For x As Integer = 0 To bild.Width - 1
+                    For y As Integer = 0 To bild.Height - 1
+                        If bild.GetPixel(x, y).ToArgb() <> Color.White.ToArgb() Then
+                            minX = Math.Min(minX, x) : maxX = Math.Max(maxX, x)
+                            minY = Math.Min(minY, y) : maxY = Math.Max(maxY, y)
+                        End If
+                    Next
+                Next
+                Dim breite As Integer = CInt(1000 * dach.RoofElemente1.ScaleFactor)
+                Assert.InRange(maxX - minX, breite - 2, breite + 2)
+                Assert.InRange(maxY - minY, 0, 5)
+            End Using
+        End Using
+    End Sub
+
     Private Shared Function RechteckDach() As Dachzeichnung
         Dim daten As New Dachzeichnung()
         daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
