@@ -152,30 +152,4 @@ Public Class DachzeichnungXmlTest
         Assert.Equal(35, gelesen.DachNeigung_grad)
     End Sub
 
-    ' A string laid out from the lower left, or from the lower right, starts in the lowest row
-    ' whatever the order of the modules: of a module at 0 m / 2 m listed before one at 2 m / 0 m,
-    ' LINKS wires the lower one first, and of 2 m / 2 m before 0 m / 0 m RECHTS does too.
-    <Theory>
-    <InlineData(Galnelio.Typ.Richtung.LINKS, 0F)>
-    <InlineData(Galnelio.Typ.Richtung.RECHTS, 2F)>
-    Public Sub Strang_BeginntInDerUnterstenReihe(p_Richtung As Galnelio.Typ.Richtung, p_ObenX_m As Single)
-        Dim oben As PVModul = Modul(1, p_ObenX_m, 2)
-        Dim unten As PVModul = Modul(2, 2 - p_ObenX_m, 0)
-        Dim strang As New Dachzeichnung.stangVerschaltungKombinationsDetailObjekt With {
-            .stangFarbe = Color.Red, .StrangFortlaufend = 1, .strangWr = 0, .wrNummer = 0, .anzahlModule = 1}
-
-        Dachzeichnung.strangVerschaltungSchreibeKombination(New List(Of Dachzeichnung.stangVerschaltungKombinationsDetailObjekt) From {strang},
-                                                            p_Richtung, New List(Of PVModul) From {oben, unten}, 1000, 1000)
-
-        Assert.True(unten.IstStrangverschaltet())
-        Assert.False(oben.IstStrangverschaltet())
-    End Sub
-
-    Private Shared Function Modul(p_ID As Integer, p_X_m As Single, p_Y_m As Single) As PVModul
-        Dim ergebnis As New PVModul With {.ID = p_ID, .ListeEckpunkteVonLinksUnten_m = New List(Of PointF) From {
-            New PointF(p_X_m, p_Y_m), New PointF(p_X_m + 1, p_Y_m), New PointF(p_X_m + 1, p_Y_m + 1), New PointF(p_X_m, p_Y_m + 1)}}
-        ergebnis.resetStrangverschaltung()
-        Return ergebnis
-    End Function
-
 End Class

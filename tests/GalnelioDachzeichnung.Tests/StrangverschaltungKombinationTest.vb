@@ -49,4 +49,20 @@ Public Class StrangverschaltungKombinationTest
                                  l_Links.StrangVerschaltungFortlaufendeModulnummer})
     End Sub
 
+    ' A string laid out from the lower left, or from the lower right, starts in the lowest row
+    ' whatever the order of the modules: of a module at 0 m / 2 m listed before one at 2 m / 0 m,
+    ' LINKS wires the lower one first, and of 2 m / 2 m before 0 m / 0 m RECHTS does too.
+    <Theory>
+    <InlineData(Galnelio.Typ.Richtung.LINKS, 0F)>
+    <InlineData(Galnelio.Typ.Richtung.RECHTS, 2F)>
+    Public Sub Strang_BeginntInDerUnterstenReihe(p_Richtung As Galnelio.Typ.Richtung, p_ObenX_m As Single)
+        Dim oben As PVModul = Modul(1, p_ObenX_m, 2)
+        Dim unten As PVModul = Modul(2, 2 - p_ObenX_m, 0)
+
+        Verschalten(New List(Of PVModul) From {oben, unten}, p_Richtung, 1)
+
+        Assert.True(unten.IstStrangverschaltet())
+        Assert.False(oben.IstStrangverschaltet())
+    End Sub
+
 End Class
