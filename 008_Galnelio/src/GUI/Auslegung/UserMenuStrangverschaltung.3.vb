@@ -73,6 +73,8 @@ Partial Public Class UserMenuStrangverschaltung
         ' edge and the bottom colour at its bottom edge.
         LinBrush = New System.Drawing.Drawing2D.LinearGradientBrush(Rec, Darstellung.FarbeVerlaufOben(), Darstellung.FarbeVerlaufUnten(), System.Drawing.Drawing2D.LinearGradientMode.Vertical)
         Graph.FillRectangle(LinBrush, New Rectangle(Me.Panel1.Location, Me.Panel1.Size))
+        LinBrush.Dispose()
+        Graph.Dispose()
         ' Stretch makes the bitmap fit the panel if its size changes after painting.
         Me.Panel1.BackgroundImageLayout = ImageLayout.Stretch
         Me.Panel1.BackgroundImage = Bild
