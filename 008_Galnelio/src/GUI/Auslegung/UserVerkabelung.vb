@@ -270,6 +270,9 @@ Public Class UserVerkabelung
             Console.WriteLine("" & ex.StackTrace & "" & ex.Message)
             Exit Sub
 
+        Finally
+            Me.grpVerkabelung.ResumeLayout(False)
+            Me.ResumeLayout(False)
         End Try
     End Sub
 
