@@ -104,7 +104,8 @@ Partial Public Class UserVerkabelungitem
             Else
                 Exit Sub
             End If
-            AddToolTipp(Me.openInverkabelungMV1zuPV.Name, msg)
+            RemoveToolTip(m_tt12)
+            m_tt12 = AddToolTipp(Me.openInverkabelungMV1zuPV.Name, msg)
 
 
             drawBorder(openInverkabelungMV1zuMV1.Name, openVerkabelungMV1bisMV2.Name)
@@ -156,7 +157,8 @@ Partial Public Class UserVerkabelungitem
 
         Me.PictureBox3.BackColor = m_ColorHighlighting
 
-        AddToolTipp(Me.openVerkabelungMV1bisYStecker.Name, msg)
+        RemoveToolTip(m_tt23)
+        m_tt23 = AddToolTipp(Me.openVerkabelungMV1bisYStecker.Name, msg)
 
         If mouseIsInside(sender) Then
             If Not (m_reset Is Nothing) Then
@@ -175,6 +177,7 @@ Partial Public Class UserVerkabelungitem
         RemoveToolTip(m_tt3)
 
         m_tt3 = addToolTipp(Me.openInverkabelungMV1zuYStecker.Name, msg)
+        RemoveToolTip(m_tt23)
         m_tt23 = addToolTipp(Me.openVerkabelungMV1bisYStecker.Name, msg)
 
         drawBorder(openInverkabelungMV1zuMV1.Name, openVerkabelungMV1bisYStecker.Name)
