@@ -8,8 +8,8 @@ Partial Public Class UserVerkabelungitem
 
 
     Public Overrides Sub zeichneWrMitGeneratorUndDCFUndZweiMVUndYStecker(Optional ByVal p_addhandlerFlag As Boolean = True)
-        ' Passes False to the base, and this override attaches all handlers itself below, whatever
-        ' p_addhandlerFlag holds.
+        ' Passes False to the base, and this override attaches all handlers itself below when
+        ' p_addhandlerFlag is True.
         MyBase.zeichneWrMitGeneratorUndDCFUndZweiMVUndYStecker(False)
 
         With Me
@@ -23,6 +23,7 @@ Partial Public Class UserVerkabelungitem
             .m_kabelStrecke4Item.Visible = True
             .m_kabelStrecke5Item.Visible = True
 
+            If p_addhandlerFlag Then
             ' Menüeinträge der Kabelstrecken
             AddHandler .m_kabelStrecke1Item.Click, AddressOf openVerkabelungWRbisDCTrennschalter_click
             AddHandler .m_kabelStrecke1Item.MouseEnter, AddressOf openVerkabelungWRbisDCTrennschalter_MouseEnter
@@ -59,6 +60,7 @@ Partial Public Class UserVerkabelungitem
             AddHandler .picKabelStrecke5.Click, AddressOf openVerkabelungYSteckerbisPV_click
             AddHandler .picKabelStrecke5.MouseEnter, AddressOf openVerkabelungYSteckerbisPV_MouseEnter
             AddHandler .picKabelStrecke5.MouseLeave, AddressOf openVerkabelungYSteckerbisPV_MouseLeave
+            End If
 
             ' Kabel zeichnen
             .zeichneWRtoDCKabel(m_Color)
@@ -89,6 +91,7 @@ Partial Public Class UserVerkabelungitem
         eintragen = 0
 
         If Me.m_Verschaltung.getMV1ToPV Is Nothing Then
+            DirectCast(Pen1, Pen).Dispose()
             Exit Sub
         End If
 
@@ -119,11 +122,15 @@ Partial Public Class UserVerkabelungitem
         ' The label box starts 2 px left of the slash's right end, with its bottom 2 px above the
         ' slash top, e.g. centre (20,20), half offsets 5 and text height 8 give the box (23,5) of
         ' size 50x8.
-        g.DrawString(CStr(eintragen), New Font(Me.m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(x_left + Me.m_offsetStrichHalbeX - 2, y_top - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR) ' in eine Zeile
+        Using font1 As New Font(Me.m_fontFamily, 6), brush1 As New SolidBrush(p_color)
+            g.DrawString(CStr(eintragen), font1, brush1, New Rectangle(x_left + Me.m_offsetStrichHalbeX - 2, y_top - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR) ' in eine Zeile
+        End Using
         ' m_strfWR is shared by all labels, so Center is restored after each left-aligned label.
         Me.m_strfWR.Alignment = StringAlignment.Center
 
         Me.picKabelStrecke4.Image = bmp1
+        g.Dispose()
+        DirectCast(Pen1, Pen).Dispose()
 
     End Sub
 
