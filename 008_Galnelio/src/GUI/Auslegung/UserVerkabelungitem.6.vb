@@ -52,13 +52,17 @@ Partial Public Class UserVerkabelungitem
             m_strfWR.Alignment = StringAlignment.Near
             ' The label box sits 2 pixels left of and above the stroke's upper end, one font size
             ' tall and ten half offsets wide.
-            g.DrawString(CStr(m_Verschaltung.invPosMV1.StrangAnzahl), New Font(m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+            Using f As New Font(m_fontFamily, 6), b As New SolidBrush(p_color)
+                g.DrawString(CStr(m_Verschaltung.invPosMV1.StrangAnzahl), f, b, New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+            End Using
             ' The shared format is reset to Center because other drawing on it expects centred
             ' text.
             m_strfWR.Alignment = StringAlignment.Center
+            g.Dispose()
 
             Me.picDCtoMV1Kabel.Image = bmp
         End If
+        CType(pen, Pen).Dispose()
 
     End Sub
 
@@ -94,11 +98,15 @@ Partial Public Class UserVerkabelungitem
             g.DrawLine(pen, xstart + m_offsetStrichHalbeX, ystart - m_offsetStrichHalbeY, xstart - m_offsetStrichHalbeX, ystart + m_offsetStrichHalbeY)
 
             m_strfWR.Alignment = StringAlignment.Near
-            g.DrawString(CStr(m_Verschaltung.invPosDC.StrangAnzahl), New Font(m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+            Using f As New Font(m_fontFamily, 6), b As New SolidBrush(p_color)
+                g.DrawString(CStr(m_Verschaltung.invPosDC.StrangAnzahl), f, b, New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+            End Using
             m_strfWR.Alignment = StringAlignment.Center
+            g.Dispose()
 
             Me.picWRtoDCKabel.Image = bmp
         End If
+        CType(pen, Pen).Dispose()
 
     End Sub
     ''' <summary>
@@ -151,8 +159,11 @@ Partial Public Class UserVerkabelungitem
                     g.DrawLine(pen, xstart + m_offsetStrichHalbeX, ystart - m_offsetStrichHalbeY, xstart - m_offsetStrichHalbeX, ystart + m_offsetStrichHalbeY)
 
                     m_strfWR.Alignment = StringAlignment.Near
-                    g.DrawString(CStr(anzahl), New Font(m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+                    Using f As New Font(m_fontFamily, 6), b As New SolidBrush(p_color)
+                        g.DrawString(CStr(anzahl), f, b, New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+                    End Using
                     m_strfWR.Alignment = StringAlignment.Center
+                    g.Dispose()
                 End If
 
                 ' The image is assigned back even when there is no cabling, so the picture then
@@ -160,6 +171,7 @@ Partial Public Class UserVerkabelungitem
                 Me.picWRtoYStecker.Image = bmp
             End If
         End If
+        CType(pen, Pen).Dispose()
 
     End Sub
     ''' <summary>
@@ -211,13 +223,17 @@ Partial Public Class UserVerkabelungitem
             g.DrawLine(pen, xstart + m_offsetStrichHalbeX, ystart - m_offsetStrichHalbeY + m_LeitungsabstandWennYStecker, xstart - m_offsetStrichHalbeX, ystart + m_offsetStrichHalbeY + m_LeitungsabstandWennYStecker)
 
             m_strfWR.Alignment = StringAlignment.Near
-            g.DrawString(CStr(anzahlOben), New Font(m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2 - m_LeitungsabstandWennYStecker, 10 * m_offsetStrichHalbeX + 2, c_fontSizeDescriptionKabel), m_strfWR)
-            g.DrawString(CStr(anzahlUnten), New Font(m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2 + m_LeitungsabstandWennYStecker, 10 * m_offsetStrichHalbeX + 2, c_fontSizeDescriptionKabel), m_strfWR)
+            Using f As New Font(m_fontFamily, 6), b As New SolidBrush(p_color)
+                g.DrawString(CStr(anzahlOben), f, b, New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2 - m_LeitungsabstandWennYStecker, 10 * m_offsetStrichHalbeX + 2, c_fontSizeDescriptionKabel), m_strfWR)
+                g.DrawString(CStr(anzahlUnten), f, b, New Rectangle(xstart + m_offsetStrichHalbeX - 2, ystart - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2 + m_LeitungsabstandWennYStecker, 10 * m_offsetStrichHalbeX + 2, c_fontSizeDescriptionKabel), m_strfWR)
+            End Using
+            g.Dispose()
         End If
 
         m_strfWR.Alignment = StringAlignment.Center
 
         Me.picYSteckerPVKabel.Image = bmp
+        CType(pen, Pen).Dispose()
 
     End Sub
 End Class
