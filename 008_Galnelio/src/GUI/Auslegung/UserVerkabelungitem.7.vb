@@ -75,14 +75,18 @@ Partial Public Class UserVerkabelungitem
                 ' end and its bottom is 2 px above it. The box is 10 half-strokes wide and
                 ' c_fontSizeDescriptionKabel high, while the font size stays at 6 whatever that
                 ' height is.
-                g.DrawString(CStr(n), New Drawing.Font(Me.m_fontFamily, 6), New Drawing.SolidBrush(p_color), New Drawing.Rectangle(x + Me.m_offsetStrichHalbeX - 2, y - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR)
+                Using fnt As New Drawing.Font(Me.m_fontFamily, 6), brush As New Drawing.SolidBrush(p_color)
+                    g.DrawString(CStr(n), fnt, brush, New Drawing.Rectangle(x + Me.m_offsetStrichHalbeX - 2, y - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR)
+                End Using
                 Me.m_strfWR.Alignment = Drawing.StringAlignment.Center
+                g.Dispose()
 
             End If
 
             Me.picStufe23.Image = objBild
 
         End If
+        CType(pen, Drawing.Pen).Dispose()
 
 
     End Sub
@@ -129,12 +133,16 @@ Partial Public Class UserVerkabelungitem
             Next
 
             Me.m_strfWR.Alignment = Drawing.StringAlignment.Near
-            g.DrawString(CStr(anzahlKabel), New Drawing.Font(Me.m_fontFamily, 6), New Drawing.SolidBrush(p_color), New Drawing.Rectangle(x + Me.m_offsetStrichHalbeX - 2, y - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR)
+            Using fnt As New Drawing.Font(Me.m_fontFamily, 6), brush As New Drawing.SolidBrush(p_color)
+                g.DrawString(CStr(anzahlKabel), fnt, brush, New Drawing.Rectangle(x + Me.m_offsetStrichHalbeX - 2, y - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR)
+            End Using
             Me.m_strfWR.Alignment = Drawing.StringAlignment.Center
+            g.Dispose()
 
             Me.picStufe3.Image = objBild
 
         End If
+        CType(pen, Drawing.Pen).Dispose()
 
     End Sub
 
@@ -175,12 +183,16 @@ Partial Public Class UserVerkabelungitem
             g.DrawLine(pen, x + Me.m_offsetStrichHalbeX, y - Me.m_offsetStrichHalbeY, x - Me.m_offsetStrichHalbeX, y + Me.m_offsetStrichHalbeY)
 
             Me.m_strfWR.Alignment = Drawing.StringAlignment.Near
-            g.DrawString(CStr(anzahlKabel), New Drawing.Font(Me.m_fontFamily, 6), New Drawing.SolidBrush(p_color), New Drawing.Rectangle(x + Me.m_offsetStrichHalbeX - 2, y - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR)
+            Using fnt As New Drawing.Font(Me.m_fontFamily, 6), brush As New Drawing.SolidBrush(p_color)
+                g.DrawString(CStr(anzahlKabel), fnt, brush, New Drawing.Rectangle(x + Me.m_offsetStrichHalbeX - 2, y - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR)
+            End Using
             Me.m_strfWR.Alignment = Drawing.StringAlignment.Center
+            g.Dispose()
 
             Me.picStufe34.Image = objBild
 
         End If
+        CType(pen, Drawing.Pen).Dispose()
 
     End Sub
 
@@ -233,12 +245,16 @@ Partial Public Class UserVerkabelungitem
             g.DrawLine(pen, x + Me.m_offsetStrichHalbeX, y - Me.m_offsetStrichHalbeY, x - Me.m_offsetStrichHalbeX, y + Me.m_offsetStrichHalbeY)
 
             Me.m_strfWR.Alignment = Drawing.StringAlignment.Near
-            g.DrawString(CStr(n), New Drawing.Font(Me.m_fontFamily, 6), New Drawing.SolidBrush(p_color), New Drawing.Rectangle(x + Me.m_offsetStrichHalbeX - 2, y - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR)
+            Using fnt As New Drawing.Font(Me.m_fontFamily, 6), brush As New Drawing.SolidBrush(p_color)
+                g.DrawString(CStr(n), fnt, brush, New Drawing.Rectangle(x + Me.m_offsetStrichHalbeX - 2, y - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR)
+            End Using
             Me.m_strfWR.Alignment = Drawing.StringAlignment.Center
+            g.Dispose()
 
             Me.picStufe34.Image = objBild
 
         End If
+        CType(pen, Drawing.Pen).Dispose()
 
     End Sub
 
