@@ -226,9 +226,9 @@ Partial Public Class UserVerkabelungitem
             .m_kabelStrecke2Item.Visible = True
 
             AddHandler .m_kabelStrecke1Item.Click, AddressOf openVerkabelungWRbisYStecker_click
-            AddHandler .m_kabelStrecke1Item.MouseEnter, AddressOf openVerkabelungWRbisYStecker_MouseLeave
+            AddHandler .m_kabelStrecke1Item.MouseEnter, AddressOf openVerkabelungWRbisYStecker_MouseEnter
             AddHandler .m_kabelStrecke2Item.Click, AddressOf openVerkabelungYSteckerbisPV_click
-            AddHandler .m_kabelStrecke2Item.MouseEnter, AddressOf openVerkabelungYSteckerbisPV_MouseLeave
+            AddHandler .m_kabelStrecke2Item.MouseEnter, AddressOf openVerkabelungYSteckerbisPV_MouseEnter
 
             AddHandler .labKombination.Click, AddressOf openVerkabelungWRbisYStecker_click
             AddHandler .labKombination.MouseEnter, AddressOf openVerkabelungWRbisYStecker_MouseEnter
