@@ -183,7 +183,7 @@ Partial Public Class UserDachZeichnung
 
         '--------------------------------------------------------------------------------- Dachart bestimmen:
 
-        If r_aktuelleDaten.ModulfelderSindTrapezblech AndAlso r_aktuelleDaten.GestellInfo.IstTrapezblech Then
+        If r_aktuelleDaten.ModulfelderSindTrapezblech AndAlso r_aktuelleDaten.GestellInfo IsNot Nothing AndAlso r_aktuelleDaten.GestellInfo.IstTrapezblech Then
             art_d_dach = Galnelio.Typ.Dachkonstruktion.BLECHDACH
             an_EW_oder_Sparren = True
         ElseIf r_aktuelleDaten.Dachart.Equals(Galnelio.Typ.Dachkonstruktion.SPARRENDACH) Then
