@@ -56,7 +56,7 @@ Partial Public Class UserDachZeichnung
                 ' Start at an existing support if one lies within a fifth of the maximum spacing,
                 ' otherwise a fifth in from the left edge. For example, a spacing of 1000 mm gives
                 ' 200 mm.
-                If naechsteStuetzPos > 0 AndAlso naechsteStuetzPos < (p_maxStuetzAbstand_mm / 5) Then
+                If naechsteStuetzPos > 0 AndAlso naechsteStuetzPos - xPos_mm < (p_maxStuetzAbstand_mm / 5) Then
                     xPos_mm = naechsteStuetzPos
                 Else
                     xPos_mm = xPos_mm + p_maxStuetzAbstand_mm / 5
@@ -95,7 +95,7 @@ Partial Public Class UserDachZeichnung
                         ' The loop adds the step after this, so the next rail lands on the
                         ' existing support. For example, a support at 2300 with a spacing of 1000
                         ' sets x to 1300, and the next x is 2300.
-                        x = Math.Abs(naechsteStuetzPos - p_maxStuetzAbstand_mm)
+                        x = naechsteStuetzPos - p_maxStuetzAbstand_mm
                     End If
                 Next
 
@@ -104,7 +104,7 @@ Partial Public Class UserDachZeichnung
                 If Math.Abs(hilfsPfad.GetBounds.Right - letzteNeuePos) > p_maxStuetzAbstand_mm / 5 Then
                     Dim ecke As New PointF(hilfsPfad.GetBounds.Right - p_maxStuetzAbstand_mm / 5, hilfsPfad.GetBounds.Top)
                     neueSchiene = New Dachzeichnung.Data.Rail
-                    neueSchiene.ID = p_DatenZ.ListeSchienen.Count - 1
+                    neueSchiene.ID = dicNeueSchienen.Count + p_DatenZ.ListeSchienen.Count - 1
                     neueSchiene.ListeEckpunkteVonLinksUnten_m = getEckpunkteDachParalell_m(ecke, sizeSchiene_mm)
                     neueSchiene.ModulfeldIDList = New List(Of Integer)
                     neueSchiene.Name = "Schiene" & neueSchiene.ID
