@@ -281,6 +281,7 @@ Partial Public Class UserDachZeichnung
             RaiseEvent eventWaitingStatusChanged(False)
 
         Catch ex As Exception
+            RaiseEvent eventWaitingStatusChanged(False)
         End Try
     End Sub
 
@@ -292,6 +293,7 @@ Partial Public Class UserDachZeichnung
 
             RaiseEvent eventWaitingStatusChanged(False)
         Catch ex As Exception
+            RaiseEvent eventWaitingStatusChanged(False)
         End Try
     End Sub
 
