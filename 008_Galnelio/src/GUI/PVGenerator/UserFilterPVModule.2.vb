@@ -241,9 +241,14 @@ Partial Public Class UserFilterPVModule : Inherits Galnelio.UserControl : Implem
 
         ' The separator runs from m_offset to m_offset short of the right edge; with a width of
         ' 400 and an offset of 10 it spans 10 to 390.
-        g.DrawLine(New Pen(SystemColors.ControlDark), m_offset, 0, Me.Width - m_offset, 0)
+        Using p As New Pen(SystemColors.ControlDark)
+            g.DrawLine(p, m_offset, 0, Me.Width - m_offset, 0)
+        End Using
+        g.Dispose()
 
+        Dim altesBild As Image = Me.BackgroundImage
         Me.BackgroundImage = bmp
+        If altesBild IsNot Nothing Then altesBild.Dispose()
 
         Me.ResumeLayout(False)
         Me.PerformLayout()
