@@ -280,7 +280,7 @@ Partial Public Class UserFilterPVModule
 
         ' Unlike loescheFilter, the CheckedChanged handler stays attached here, so a change of
         ' value raises it.
-        Me.cbArtdesFilters.Checked = p_VorhandeneFilterAuswaehlen
+        Me.cbArtdesFilters.Checked = p_VorhandeneFilterAuswaehlen AndAlso Me.comboFilterWaehlen.Items.Count > 0
 
         If Me.comboFilterWaehlen.Items.Count > 0 Then
             Me.cbArtdesFilters.Enabled = True
