@@ -40,7 +40,7 @@ Partial Public Class UserMenuDachzeichnung
   End Function
 
   ''' <summary>
-  ''' This is not part of IControlUserMainFrame and always returns True.
+  ''' This is part of IControlUserMainFrame and always returns True.
   ''' </summary>
   Public Function showMenuItemMehrereDaecher() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.showMenuItemMehrereDaecher
 
