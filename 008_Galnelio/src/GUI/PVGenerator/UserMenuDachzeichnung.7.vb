@@ -72,7 +72,7 @@ Partial Public Class UserMenuDachzeichnung
             Me.menuItemModulAddLaengs.Enabled = False
         End If
 
-        If Not TypeOf ModPVscout.getAktiveDachzeichnung().BaseGestellsystem Is BaseGS.Velterex Then
+        If ModPVscout.getAktiveDachzeichnung() Is Nothing OrElse Not TypeOf ModPVscout.getAktiveDachzeichnung().BaseGestellsystem Is BaseGS.Velterex Then
             Me.SetToolTipUndStatusMonitorLaengs(False)
             Me.SetToolTipUndStatusMonitorQuer(False)
         End If
@@ -220,8 +220,11 @@ Partial Public Class UserMenuDachzeichnung
 
         bmpPic = New System.Drawing.Bitmap(16, 16)
         gr = Graphics.FromImage(bmpPic)
-        gr.FillRectangle(New SolidBrush(p_col), 0, 0, _
-                         bmpPic.Width, bmpPic.Height)
+        Using br As New SolidBrush(p_col)
+            gr.FillRectangle(br, 0, 0, _
+                             bmpPic.Width, bmpPic.Height)
+        End Using
+        gr.Dispose()
 
         Return bmpPic
     End Function
