@@ -62,11 +62,11 @@ Partial Public Class UserPVSpeicherAlternativen
 
         'den Button für die Übersicht sperren.
         Me.btnDiagramm_Ertrag.Enabled = False
-        ' The view is hidden before the base activation and hidden again after it, so it ends up
-        ' hidden whatever the base call changes.
+        ' The view is hidden before the base activation and shown again after it, so it ends up
+        ' visible whatever the base call changes.
         Me.Visible = False
         MyBase.setAktiv()
-        Me.Visible = False
+        Me.Visible = True
         Me.pScrollerForItems.Visible = False
         Me.butUebersichtAnzeigen.Visible = True
         ' Handlers receive schreibeWerteAufGui to fill in project values before the list is
