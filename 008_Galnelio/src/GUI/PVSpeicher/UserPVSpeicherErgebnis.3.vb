@@ -22,11 +22,16 @@ Namespace GUI.PVSpeicher
 
             'Alle Logs schließen
             If lv IsNot Nothing Then
-                ' lv and lu are closed, disposed and cleared here so the next click builds a new
-                ' form. lx is not touched and stays open.
+                ' lv, lu and lx are closed, disposed and cleared here so the next click builds a new
+                ' form.
                 lv.Close()
                 lv.Dispose()
                 lv = Nothing
+            End If
+            If lx IsNot Nothing Then
+                lx.Close()
+                lx.Dispose()
+                lx = Nothing
             End If
             If lu IsNot Nothing Then
                 lu.Close()
@@ -110,6 +115,8 @@ Namespace GUI.PVSpeicher
             ' new modal form; none is kept.
             frmDiagramm.pbDiagram.BackgroundImage = ModPVscout.GetDiagrammMonatsverteilungDesErtrages(frmDiagramm.pbDiagram.Width, frmDiagramm.pbDiagram.Height)
             frmDiagramm.ShowDialog()
+            If frmDiagramm.pbDiagram.BackgroundImage IsNot Nothing Then frmDiagramm.pbDiagram.BackgroundImage.Dispose()
+            frmDiagramm.Dispose()
 
         End Sub
 
@@ -193,7 +200,8 @@ Namespace GUI.PVSpeicher
                     m_maxIndex = p_kombination.getKombinationen.Count
 
                     m_KombinationMitAkkuList = p_kombination
-                    ' If no entry equals p_aktuelleKombination, m_index keeps its previous value.
+                    ' If no entry equals p_aktuelleKombination, m_index keeps its previous value,
+                    ' unless that value lies past the end of the list.
                     If p_aktuelleKombination Is Nothing Then
                         m_index = 0
                     Else
@@ -203,6 +211,7 @@ Namespace GUI.PVSpeicher
                                 Exit For
                             End If
                         Next
+                        If m_index >= m_maxIndex Then m_index = 0
                     End If
 
                     'Aktualisierung Verschattungsverlust
