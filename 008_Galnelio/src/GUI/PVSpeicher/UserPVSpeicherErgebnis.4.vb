@@ -22,6 +22,7 @@ Partial Public Class UserPVSpeicherErgebnis
     ''' figures and this control when there is none.
     ''' </summary>
     Protected Overridable Sub zeichneDieGeschriebenenWerte()
+        Dim layoutAngehalten As Boolean = False
         Try
             Dim index As Integer = 1 'verschaltungsindex
             Dim x As Integer = 0
@@ -37,6 +38,7 @@ Partial Public Class UserPVSpeicherErgebnis
 
             Me.SuspendLayout()
             Me.grpAuslegungErgebnis.SuspendLayout()
+            layoutAngehalten = True
 
             'hier die grafiken zeichnen
             Me.pnlVerschaltungen.Controls.Clear()
@@ -114,10 +116,10 @@ Partial Public Class UserPVSpeicherErgebnis
                 End If
             End If
 
-            ' Unlike the drawing block above, this check does not test m_index against 0 and
-            ' m_maxIndex. An exception from Item() or from any call below ends in the empty Catch,
-            ' and the remaining steps, including the warning labels, are skipped.
-            If Not Me.m_KombinationMitAkkuList Is Nothing AndAlso Not Me.m_KombinationMitAkkuList.Item(m_index) Is Nothing Then
+            ' Like the drawing block above, this check keeps m_index within the list. An exception
+            ' from any call below is traced in the Catch, which resumes the layout, and the
+            ' remaining steps, including the warning labels, are skipped.
+            If Not Me.m_KombinationMitAkkuList Is Nothing AndAlso m_index >= 0 AndAlso m_index < Me.m_KombinationMitAkkuList.Count AndAlso Not Me.m_KombinationMitAkkuList.Item(m_index) Is Nothing Then
 
                 Me.pgrAnlageErtrag.Visible = True
                 Me.pgrAnlageErtrag.Text = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.Item(m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()))
@@ -209,6 +211,7 @@ Partial Public Class UserPVSpeicherErgebnis
             ' ResumeLayout() calls run it once the panel sizes are set.
             Me.grpAuslegungErgebnis.ResumeLayout(False)
             Me.ResumeLayout(False)
+            layoutAngehalten = False
 
             ' m_startY now holds the bottom of the last item plus one gap, so the panel covers
             ' every drawn item.
@@ -237,6 +240,11 @@ Partial Public Class UserPVSpeicherErgebnis
             Next
 
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError(ex.ToString())
+            If layoutAngehalten Then
+                Me.grpAuslegungErgebnis.ResumeLayout()
+                Me.ResumeLayout()
+            End If
         End Try
     End Sub
 
