@@ -35,9 +35,9 @@ Partial Public Class UserPVSpeicherFilter
 
             .Columns.Clear()
 
-            ' Widths are in units of a 21st of the list width, e.g. width 420 gives 20 per unit
-            ' and a 120 wide model column.
-            Dim colWidth As Integer = CInt(Me.lvHersteller.Width / 21)
+            ' Widths are in units of a 30th of the list width, e.g. width 420 gives 14 per unit
+            ' and an 84 wide model column.
+            Dim colWidth As Integer = Me.lvHersteller.Width \ 30
 
             .Columns.Add(New Galnelio.Controls.ColumnHeader(DEFAULT_, 2 * colWidth, HorizontalAlignment.Right))
             .Columns.Add(New Galnelio.Controls.ColumnHeader(AUSWAHL_, 4 * colWidth, HorizontalAlignment.Left))
