@@ -110,9 +110,10 @@ Partial Public Class UserPVSpeicherFilter
             End If
 
         Catch ex As Exception
+            Throw
         End Try
-        ' If building the filter throws, or no branch produced one, an unconfigured default filter
-        ' is returned, so callers never receive Nothing.
+        ' If building the filter throws, the exception reaches the caller. If no branch produced a
+        ' filter, an unconfigured default filter is returned, so callers never receive Nothing.
         If pvSpeicherFilter Is Nothing Then
             Return New Galnelio.PVGenerator.FilterPVSpeicher()
         End If
