@@ -45,10 +45,12 @@ Namespace GUI.PVSpeicher
             End If
 
             'Zeitraum aus Lastgang holen
-            dtpLastgangTag.MinDate = m_Lastgang.Tageswerte(0).Datum
-            ' MaxDate is set only after MinDate, so the picker ends up limited to exactly the
-            ' profile's first and last day.
-            dtpLastgangTag.MaxDate = m_Lastgang.Tageswerte(m_Lastgang.Tageswerte.Length - 1).Datum
+            If m_Lastgang IsNot Nothing AndAlso m_Lastgang.Tageswerte(0) IsNot Nothing Then
+                dtpLastgangTag.MinDate = m_Lastgang.Tageswerte(0).Datum
+                ' MaxDate is set only after MinDate, so the picker ends up limited to exactly the
+                ' profile's first and last day.
+                dtpLastgangTag.MaxDate = m_Lastgang.Tageswerte(m_Lastgang.Tageswerte.Length - 1).Datum
+            End If
             ' This is the same call as the year-overview button, so each activation opens in that
             ' state and not on a single day.
             ValueChangedLastgangTag(True)
