@@ -110,7 +110,7 @@ Partial Public Class UserPVSpeicherPraesentation
         compositeLegend = Me.ultraChart1.CompositeChart.Legends(0)
         Me.ultraChart1.CompositeChart.Legends.Remove(compositeLegend)
 
-        Me.ultraChart1.CompositeChart.ChartAreas(0).BoundsMeasureType = MeasureType.Percentage
+        Me.ultraChart1.CompositeChart.ChartAreas(0).BoundsMeasureType = MeasureType.Pixels
         l_RectLabels = New Rectangle(0, 0, Me.panDiagramm.Width - 35, Me.panDiagramm.Height - 35)
         Me.ultraChart1.CompositeChart.ChartAreas(0).Bounds = l_RectLabels
 
