@@ -51,12 +51,13 @@ Partial Public Class UserPraesentation
     End Sub
 
     Private Sub btnBuildAngebotsAusdruck_Click(sender As System.Object, e As System.EventArgs)
-        ' The mail client is opened only if printing the copies did not throw; any exception ends
-        ' the click without further action.
+        ' The mail client is opened only if printing the copies did not throw; any exception is
+        ' shown to the user and ends the click.
         Try
             Me.mPresenter.DruckeCopiesAusdrucken()
             Me.OpenMailClient()
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message, String.Empty, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub
 #End Region
