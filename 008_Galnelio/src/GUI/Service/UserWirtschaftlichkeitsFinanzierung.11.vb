@@ -183,9 +183,9 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             End If
 
             ' The growth runs from the top of the last control shown, minus the label height.
-            ' Index 1 shows down to the Kapitalertrag control. For example, Top 200 and label
+            ' Any index above 0 shows down to the Kapitalertrag control. For example, Top 200 and label
             ' height 20 add 180.
-            If Me.ComboBoxErtragsseuern_Rechtsform.SelectedIndex = 1 Then
+            If Me.ComboBoxErtragsseuern_Rechtsform.SelectedIndex > 0 Then
                 HoeheEingeblendet += Me.NumericUpDown_Kapitalertrag_Euro_kStpfl_Erstatt.Top - Me.LabelErtragsseuer_Anerkennung_Empfaenger.Height
             Else
                 HoeheEingeblendet += Me.NumericUpDown_Betrag_brutto.Top - Me.LabelErtragsseuer_Anerkennung_Empfaenger.Height
@@ -223,7 +223,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
             ' This uses the same formula as the show branch. The removed height only matches the
             ' added height if the Rechtsform index is the same as when the box was shown.
-            If Me.ComboBoxErtragsseuern_Rechtsform.SelectedIndex = 1 Then
+            If Me.ComboBoxErtragsseuern_Rechtsform.SelectedIndex > 0 Then
                 HoeheAusgeblendet += Me.NumericUpDown_Kapitalertrag_Euro_kStpfl_Erstatt.Top - Me.LabelErtragsseuer_Anerkennung_Empfaenger.Height
             Else
                 HoeheAusgeblendet += Me.NumericUpDown_Betrag_brutto.Top - Me.LabelErtragsseuer_Anerkennung_Empfaenger.Height
