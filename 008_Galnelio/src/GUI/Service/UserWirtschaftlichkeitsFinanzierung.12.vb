@@ -58,9 +58,13 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             LabelSonderabschreibungJahre.Visible = True
             NumericUpDownSonderabschreibungJahre.Visible = True
             LabelSonderabschreibungJahreEinheit.Visible = True
+            LabelSonderabschreibungHinweis.Visible = True
             LabelSonderabschreibungVerteilung.Visible = True
+            LabelSonderabschreibungVerteilungInfo.Visible = True
             ComboBoxSonderabschreibungVerteilung.Visible = True
+            LabelSonderabschreibungBeginn.Visible = True
             NumericUpDownSonderabschreibungBeginn.Visible = True
+            LabelSonderabschreibungBeginnEinheit.Visible = True
 
             LabelSonderabschreibungSatz.Enabled = True
             NumericUpDownSonderabschreibungSatz.Enabled = True
