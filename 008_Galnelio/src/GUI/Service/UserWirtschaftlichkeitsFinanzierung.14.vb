@@ -58,6 +58,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
                 Me.TxtJahr7.Enabled = False
                 Me.TxtJahr7.Value = 0
                 Me.TxtJahr8.Enabled = False
+                Me.TxtJahr8.Minimum = 0
                 Me.TxtJahr8.Value = 0
             Else
                 Me.TxtJahr5.Enabled = True
@@ -73,6 +74,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
                 Me.TxtJahr7.Enabled = False
                 Me.TxtJahr7.Value = 0
                 Me.TxtJahr8.Enabled = False
+                Me.TxtJahr8.Minimum = 0
                 Me.TxtJahr8.Value = 0
             End If
         Catch ex As System.Exception
