@@ -251,7 +251,9 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
         'Anlagengroesse: Get
         '----------------------------------------------------------------------------------------------------
-        gewuenschteAnlagengroesse = CInt(getText(tbAnlagengroesse_kWp))
+        Dim groesseWert As Double
+        If Not Double.TryParse(getText(tbAnlagengroesse_kWp), groesseWert) Then Exit Sub
+        gewuenschteAnlagengroesse = CInt(groesseWert)
 
         ' A size of zero or less ends the method and leaves the forecast label as it was.
         If gewuenschteAnlagengroesse <= 0 Then Exit Sub
@@ -263,7 +265,9 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         bAnlagengroesse_kWp = 0
         Double.TryParse(getText(tbSpezifischerErtrag_kWh_pro_kWp), bAnlagengroesse_kWp)
 
-        EigenverbrauchsFaktor = CInt(getText(tbErtraegeDirekt))
+        Dim faktorWert As Double
+        If Not Double.TryParse(getText(tbErtraegeDirekt), faktorWert) Then Exit Sub
+        EigenverbrauchsFaktor = CInt(faktorWert)
         ' The label only shows a factor other than 100, e.g. 80 gives text 346 followed by ": 80"
         ' and text 103; at 100 it is cleared.
         If (EigenverbrauchsFaktor <> 100) Then
@@ -299,7 +303,8 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         ' in der config abgebildet wird. Dann muss das Auswahljahr dem in der Einspeisungsvergütung gespeicherten Wert entsprechen.
 
         Dim aktuelleJahr As Integer = m_Projekt.Wirtschaftlichkeit.AktuellerPreis.Einspeisung.Jahr
-        Integer.TryParse(comboInbetriebnahmeJahr.SelectedItem, aktuelleJahr)
+        Dim auswahlWert As Integer
+        If Integer.TryParse(comboInbetriebnahmeJahr.SelectedItem, auswahlWert) Then aktuelleJahr = auswahlWert
         Return aktuelleJahr
     End Function
 
