@@ -202,7 +202,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         ' A stored year outside the rebuilt range leaves the list without a selection.
         If p_Projekt.Eigenstromnutzung.ProjektBeginn > 0 Then
             cboProjektzinsenProjektBeginn.SelectedItem = p_Projekt.Eigenstromnutzung.ProjektBeginn
-        Else
+        ElseIf cboProjektzinsenProjektBeginn.Items.Count > 0 Then
             cboProjektzinsenProjektBeginn.SelectedIndex = 0
         End If
 
