@@ -38,7 +38,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         m_Projekt = p_Projekt
         If m_KreditControls Is Nothing Then
             m_KreditControls = New List(Of List(Of Control))
-        Else
+        ElseIf m_Credits Is Nothing OrElse m_Credits.Count = 0 Then
             For i As Integer = 0 To m_KreditControls.Count - 1
                 For j As Integer = 0 To m_KreditControls(i).Count - 1
                     m_KreditControls(i)(j).Dispose()
