@@ -76,6 +76,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
     ''' </summary>
     Private Sub SetAmount(creditIndex As Integer, ByRef numericUpDown As Galnelio.Controls.NumericUpDown, ByRef textBox As Galnelio.Controls.TextBoxDescValueUnitLanguage)
         Me.SuspendLayout()
+        Try
         Dim betrag As Decimal = 0
         If textBox.Text <> "" Then
             betrag = CDec(textBox.Text)
@@ -105,7 +106,9 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             End If
         End If
         numericUpDown.Value = anteil
+        Finally
         Me.ResumeLayout()
+        End Try
     End Sub
 
     Public Sub InitComboAbschreibungsmethode()
