@@ -119,6 +119,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung : Inherits Galnelio.Use
         ' enumerating it. Every child of the panel is removed, not only credit controls.
         For Each ctrl As Control In m_ZuentfernendenControls
             pnlNebenkosten.Controls.Remove(ctrl)
+            ctrl.Dispose()
         Next
     End Sub
 
