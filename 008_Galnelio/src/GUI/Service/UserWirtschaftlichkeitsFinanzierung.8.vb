@@ -86,7 +86,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
                                 (1 - m_Projekt.Wirtschaftlichkeit.KaufmaennischeDaten.ReduzierungProzent / 100)
         End If
 
-        Eigenkapital = Investitionssumme * m_Projekt.Wirtschaftlichkeit.KaufmaennischeDaten.EigenkapitalProzent.Value / 100
+        Eigenkapital = Investitionssumme * m_Projekt.Wirtschaftlichkeit.KaufmaennischeDaten.EigenkapitalProzent.GetValueOrDefault() / 100
 
         ' With a set equity percentage, any overshoot of the investment sum counts as an error.
         ' Otherwise the equity amount is allowed as headroom.
@@ -288,6 +288,8 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
                     For i As Integer = 0 To Me.m_Kreditliste.Count - 1
 
                         If Me.m_Kreditliste(i) Is Nothing Then Continue For
+
+                        If Me.m_Kreditliste(i).VariantenListe Is Nothing Then Continue For
 
                         For k As Integer = 0 To Me.m_Kreditliste(i).VariantenListe.Count - 1
 
