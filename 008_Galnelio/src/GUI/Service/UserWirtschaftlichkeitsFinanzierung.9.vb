@@ -47,9 +47,9 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         cmbKredit.Font = Galnelio.Globals.Fonts.Standard
         cmbKredit.Items.AddRange(New Object() {"", "", "", "", "", "", "", "", "", "", "", ""})
         ' Rows are 28 pixels apart, so row ix = 2 starts at y = 5 + 56 = 61. AutoScrollPosition.X
-        ' is zero or negative, so adding it lines a new row up with rows already shifted by
-        ' horizontal scrolling.
-        cmbKredit.Location = New Point(0 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28)
+        ' and .Y are zero or negative, so adding them lines a new row up with rows already shifted by
+        ' horizontal and vertical scrolling.
+        cmbKredit.Location = New Point(0 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28 + PanelKredite.AutoScrollPosition.Y)
         ' Name suffixes are 1-based, so row ix = 0 gets the suffix "1".
         cmbKredit.Name = c_NameComboKredit & CStr(ix + 1)
         cmbKredit.Size = New Size(210, 23)
@@ -61,7 +61,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         cmbVariante.DropDownWidth = 88
         cmbVariante.Font = Galnelio.Globals.Fonts.Standard
         cmbVariante.Items.AddRange(New Object() {"", "", "", "", "", ""})
-        cmbVariante.Location = New Point(cmbKredit.Width + 3 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28)
+        cmbVariante.Location = New Point(cmbKredit.Width + 3 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28 + PanelKredite.AutoScrollPosition.Y)
         cmbVariante.Name = c_NameComboVariante & CStr(ix + 1)
         cmbVariante.Size = New Size(88, 23)
         cmbVariante.TabIndex = 89
@@ -75,7 +75,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         ' Each control starts 3 pixels after the one before it, using widths already set through
         ' Size. The variant combo sits at 210 + 3 = 213 and this one at 213 + 88 + 3 = 304. The
         ' amount box follows at 433 and the share field at 561.
-        cmbAuszahlung.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28)
+        cmbAuszahlung.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28 + PanelKredite.AutoScrollPosition.Y)
         cmbAuszahlung.Name = c_NameComboAuszahlung & CStr(ix + 1)
         cmbAuszahlung.Size = New Size(126, 23)
         cmbAuszahlung.TabIndex = 90
@@ -86,7 +86,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         txtAuszahlen.DescWidth = 10
         txtAuszahlen.DescText = ""
         txtAuszahlen.LineHeight = 23
-        txtAuszahlen.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + cmbAuszahlung.Width + 3 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28)
+        txtAuszahlen.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + cmbAuszahlung.Width + 3 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28 + PanelKredite.AutoScrollPosition.Y)
         txtAuszahlen.Name = c_NameLabAuszahlungsbetrag & CStr(ix + 1)
         txtAuszahlen.Size = New Size(125, 23)
         txtAuszahlen.TabIndex = 12
@@ -104,7 +104,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         numFinanzierungsanteil = New Galnelio.Controls.NumericUpDown
         ' A y offset of 6 instead of 5 centres this 20-pixel field beside the 23-pixel combos. The
         ' label uses 9 for the same reason.
-        numFinanzierungsanteil.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + cmbAuszahlung.Width + 3 + txtAuszahlen.Width + 3 + PanelKredite.AutoScrollPosition.X, 6 + ix * 28)
+        numFinanzierungsanteil.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + cmbAuszahlung.Width + 3 + txtAuszahlen.Width + 3 + PanelKredite.AutoScrollPosition.X, 6 + ix * 28 + PanelKredite.AutoScrollPosition.Y)
         numFinanzierungsanteil.Name = c_NameNumericUpDownFinanzierungsanteil & CStr(ix + 1)
         numFinanzierungsanteil.Value = 0D
         numFinanzierungsanteil.Size = New Size(106, 20)
@@ -117,7 +117,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
         ' add Label "Finanzierungsanteil"
         lbFinanzierungsanteil = New Label
         lbFinanzierungsanteil.AutoSize = True
-        lbFinanzierungsanteil.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + cmbAuszahlung.Width + 3 + txtAuszahlen.Width + 3 + numFinanzierungsanteil.Width + 3 + PanelKredite.AutoScrollPosition.X, 9 + ix * 28)
+        lbFinanzierungsanteil.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + cmbAuszahlung.Width + 3 + txtAuszahlen.Width + 3 + numFinanzierungsanteil.Width + 3 + PanelKredite.AutoScrollPosition.X, 9 + ix * 28 + PanelKredite.AutoScrollPosition.Y)
         lbFinanzierungsanteil.Name = c_NameNumericUpDownFinanzierungsanteil & " Label" & CStr(ix + 1)
         lbFinanzierungsanteil.Size = New Size(15, 13)
         lbFinanzierungsanteil.TabIndex = 93
@@ -125,7 +125,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
 
         ' add delete button for each Kredit
         btnDelete = New Galnelio.Controls.ButtonLanguage
-        btnDelete.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + cmbAuszahlung.Width + 3 + txtAuszahlen.Width + 3 + numFinanzierungsanteil.Width + 3 + lbFinanzierungsanteil.Width + 3 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28)
+        btnDelete.Location = New Point(cmbKredit.Width + 3 + cmbVariante.Width + 3 + cmbAuszahlung.Width + 3 + txtAuszahlen.Width + 3 + numFinanzierungsanteil.Width + 3 + lbFinanzierungsanteil.Width + 3 + PanelKredite.AutoScrollPosition.X, 5 + ix * 28 + PanelKredite.AutoScrollPosition.Y)
         btnDelete.Name = c_NameButtonDelete & CStr(ix + 1)
         btnDelete.Size = New Size(23, 23)
         btnDelete.TabIndex = 168
