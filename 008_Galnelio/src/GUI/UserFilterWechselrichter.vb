@@ -78,9 +78,8 @@ Namespace GUI
                     'WR_Bevorzugen End
                     ModPVscout.g_projekt.Auslegungsokorrigierer2_auslegungsdiff_faktor = frmAG.auslegungsdiff.getValueAsDecimal
                     ModPVscout.g_projekt.Auslegungsokorrigierer2_aufrunden_faktor = frmAG.aufrunden.getValueAsDecimal
-                Else
-                    frmAG.Dispose()
                 End If
+                frmAG.Dispose()
 
             End Sub
 
