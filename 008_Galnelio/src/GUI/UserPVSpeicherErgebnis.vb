@@ -88,6 +88,12 @@ Partial Public Class UserPVSpeicherErgebnis
                 Me.txtMaximaleAuslastung.Text = String.Empty
             End If
         Catch
+            Me.txtMaximaleErzeugungsleistung.Text = ErrorString
+            Me.txtWattProAkkuKapazitaet.Text = ErrorString
+            Me.txtAkkkuKapazitaetFuerWintersonnenwendtag.Text = ErrorString
+            Me.txtAkkuKapazitaetBeiMaxErzeugungsleistung.Text = ErrorString
+            Me.txtMaximalArbeit.Text = ErrorString
+            Me.txtMaximaleAuslastung.Text = ErrorString
         End Try
     End Sub
 
