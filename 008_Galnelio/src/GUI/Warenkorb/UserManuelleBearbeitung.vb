@@ -182,12 +182,12 @@ Public Class UserManuelleBearbeitung
             ' CInt and CDec throw if columns 4 or 5 hold text that is not a number.
             Dim l_dlgFrmArtikelAnzahlAendern As FrmArtikelAnzahlAendern = New FrmArtikelAnzahlAendern(Me.ParentForm, (PVscout.Sprache.Sprache.getText(249756)), Me.lvListe.SelectedItems.Item(0).SubItems.Item(1).Text, Me.lvListe.SelectedItems.Item(0).SubItems.Item(3).Text, Me.lvListe.SelectedItems.Item(0).SubItems.Item(6).Text, CInt(Me.lvListe.SelectedItems.Item(0).SubItems.Item(4).Text), CDec(Me.lvListe.SelectedItems.Item(0).SubItems.Item(5).Text), AddressOf Me.fireEventAddArtikelHinzufuegen, l_artikelnummer)
             If l_dlgFrmArtikelAnzahlAendern.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                l_dlgFrmArtikelAnzahlAendern.Dispose()
                 ' After a confirmed change, both possible error messages are cleared.
                 Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, Me.m_fehlermeldungStuecklisteNichtSelectiert)
                 Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, Me.m_fehlermeldungStuecklisteNichtVorhanden)
                 m_addartikel = True
             End If
+            l_dlgFrmArtikelAnzahlAendern.Dispose()
         Else
             ' A missing list is reported before a missing selection.
             If Not Me.m_Stuecklistevorhanden Then
