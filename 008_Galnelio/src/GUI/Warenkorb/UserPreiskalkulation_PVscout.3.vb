@@ -114,7 +114,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             If schiene1 IsNot Nothing Then
                 Dim neueSchiene1 As Calnovia.Artikel.Schiene = DirectCast(ModDatenbankCalnovia.getDatabaseSchieneCalnovia(schiene1.Artikelnummer), Calnovia.Artikel.Schiene)
                 If neueSchiene1 IsNot Nothing AndAlso neueSchiene1.Preis <> schiene1.Preis Then
-                    schiene1 = DirectCast(neueSchiene1.Clone(), Calnovia.Artikel.Schiene)
+                    CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Schiene1 = DirectCast(neueSchiene1.Clone(), Calnovia.Artikel.Schiene)
                 End If
             End If
 
@@ -123,7 +123,7 @@ Partial Public Class UserPreiskalkulation_PVscout
             If schiene2 IsNot Nothing Then
                 Dim neueSchiene2 As Calnovia.Artikel.Schiene = DirectCast(ModDatenbankCalnovia.getDatabaseSchieneCalnovia(schiene2.Artikelnummer), Calnovia.Artikel.Schiene)
                 If neueSchiene2 IsNot Nothing AndAlso neueSchiene2.Preis <> schiene2.Preis Then
-                    schiene2 = DirectCast(neueSchiene2.Clone(), Calnovia.Artikel.Schiene)
+                    CType(datenDachzeichnung.BasisGestellsystem, PVscout.BaseGestellsystem.Calnovia).Schiene2 = DirectCast(neueSchiene2.Clone(), Calnovia.Artikel.Schiene)
                 End If
             End If
 
