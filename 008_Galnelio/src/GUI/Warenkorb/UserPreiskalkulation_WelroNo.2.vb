@@ -24,16 +24,19 @@ Partial Public Class UserPreiskalkulation_WelroNo
     ''' now on screen. The dialog is shown only if it initialised, but it is disposed either way.
     ''' </summary>
     Private Sub btnBuildAngebotsAusdruck_Click(sender As System.Object, e As System.EventArgs)
+        Dim frm As FrmEigenerAngebotsausdruck = Nothing
+        ModWelroNo.g_frmMain.SuspendLayout()
         Try
-            ModWelroNo.g_frmMain.SuspendLayout()
             Me.speichereAngebotsdaten()
-            Dim frm As FrmEigenerAngebotsausdruck = New FrmEigenerAngebotsausdruck(ModWelroNo.g_frmMain)
+            frm = New FrmEigenerAngebotsausdruck(ModWelroNo.g_frmMain)
             If frm.IstInitialisiert Then
                 frm.ShowDialog()
             End If
-            ModWelroNo.g_frmMain.ResumeLayout()
-            frm.Dispose()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        Finally
+            ModWelroNo.g_frmMain.ResumeLayout()
+            If frm IsNot Nothing Then frm.Dispose()
         End Try
     End Sub
 
