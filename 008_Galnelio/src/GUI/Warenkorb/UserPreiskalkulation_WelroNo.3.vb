@@ -384,7 +384,7 @@ Partial Public Class UserPreiskalkulation_WelroNo
 
                 If g_projekt.getKombinationen() IsNot Nothing Then
                     For Each dach In getDaecher()
-                        For Each kom As Galnelio.Kombination In DirectCast(g_projekt.getVerschaltungen(), Galnelio.Auslegung.Kombination.DataList).getKombinationen()(dach.getID())
+                        For Each kom As Galnelio.Kombination In DirectCast(g_projekt.getKombinationen(), Galnelio.Auslegung.Kombination.DataList).getKombinationen()(dach.getID())
                             If kom IsNot Nothing Then
                                 For Each vs In kom.Verschaltungen
                                     If Not vs Is Nothing Then
