@@ -227,15 +227,15 @@ Partial Public Class UserStueckliste
                             columns.Add(tempItem.Artikel.Einheit.ToString())
                             If ModStyleVerwaltung.zeigePreiseBeiStuecklisteAn AndAlso ModStyleVerwaltung.AngebotsdatenAktiv Then
                                 If Not (tempItem.Artikel Is Nothing) AndAlso Not (tempItem.Artikel.Einheit Is Nothing) AndAlso tempItem.Artikel.Einheit.TextKeyKurz = Galnelio.Typ.Unit.METER_ZWEI_NKST.TextKeyKurz Then
-                                    ' The unit price is shown without decimals in both branches.
+                                    ' Here the unit price is shown without decimals.
                                     columns.Add(tempItem.Artikel.Preis.ToString("#,##0") & " € / " & tempItem.Artikel.Einheit.ToString())
                                     ' For this unit the packaging unit is included in the total,
                                     ' e.g. 12 × 3 × 1.5 = "54.00 €". The other branch shows Preis
-                                    ' × Anzahl without decimals.
+                                    ' × Anzahl with two decimals.
                                     columns.Add((tempItem.Artikel.Preis * tempItem.Anzahl * tempItem.VerpackungsEinheit).ToString("#,##0.00") & " €")
                                 Else
-                                    columns.Add(tempItem.Artikel.Preis.ToString("#,##0") & " € / " & tempItem.Artikel.Einheit.ToString())
-                                    columns.Add((tempItem.Artikel.Preis * tempItem.Anzahl).ToString("#,##0") & " €")
+                                    columns.Add(tempItem.Artikel.Preis.ToString("#,##0.00") & " € / " & tempItem.Artikel.Einheit.ToString())
+                                    columns.Add((tempItem.Artikel.Preis * tempItem.Anzahl).ToString("#,##0.00") & " €")
                                 End If
                             End If
                             columns = Nothing
@@ -246,13 +246,19 @@ Partial Public Class UserStueckliste
                             Me.lvListe.Items.Add(tempLvItem)
                         End If
                     Next
-                    Me.lvListe.EndUpdate()
                 Catch ex As Exception
                     ' An exception stops the loop and leaves the rows added so far in the list.
                     Console.WriteLine(ex.StackTrace)
                 Finally
                     Me.lvListe.EndUpdate()
                 End Try
+                If Me.Visible Then
+                    If Me.lvListe.Items.Count <= 0 Then
+                        Galnelio.Controls.StatusMonitor.EventHandling.setStatusMonitorSub(Me, Me.m_fehlermeldungStuecklisteLeer)
+                    Else
+                        Galnelio.Controls.StatusMonitor.EventHandling.resetStatusMonitorSub(Me, Me.m_fehlermeldungStuecklisteLeer)
+                    End If
+                End If
             End If
         Else
             ' The list was cleared above, so the count is always zero here and the empty message
