@@ -65,6 +65,8 @@ Partial Public Class PrintRangeDachzeichnung
                 If CSng(yMin_m) > ptf.Y Then yMin_m = CDec(ptf.Y)
             Next
 
+            objModulPath.Dispose()
+
             'Breite und Höhe Modul
             modulbreite_m = xMax_m - xMin_m
             modulhoehe_m = yMax_m - yMin_m
@@ -200,6 +202,7 @@ Partial Public Class PrintRangeDachzeichnung
 
                 End If
             End If
+            objSchriftart.Dispose()
         Next
 #End Region
 
