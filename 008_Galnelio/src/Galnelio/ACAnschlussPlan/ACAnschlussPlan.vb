@@ -235,6 +235,9 @@ Public Class ACAnschlussPlan
         If objA.m_GesamtSpannungsabfall <> objB.m_GesamtSpannungsabfall Then
             Return False
         End If
+        If objA.m_NASchutz <> objB.m_NASchutz Then
+            Return False
+        End If
         If Not Compare.Equals(Of ItemWechselrichter)(objA.m_arrACAnschlussplanWechselrichterItem, objB.m_arrACAnschlussplanWechselrichterItem) Then
             Return False
         End If
@@ -257,6 +260,8 @@ Public Class ACAnschlussPlan
     Public Function Copy() As ACAnschlussPlan
         Dim result = New ACAnschlussPlan
         result.maxAnzahlUnterverteilungen = maxAnzahlUnterverteilungen
+        result.GesamtSpannungsabfall = GesamtSpannungsabfall
+        result.NASchutz = NASchutz
         If m_arrACAnschlussplanWechselrichterItem IsNot Nothing Then
             result.m_arrACAnschlussplanWechselrichterItem = New List(Of ItemWechselrichter)
             For Each elem As ItemWechselrichter In m_arrACAnschlussplanWechselrichterItem
@@ -379,9 +384,10 @@ Public Class ACAnschlussPlan
 #Region "Hauptsicherungen"
     ''' <summary>
     ''' Three cases. A single inverter without sub-distributions uses that inverter's own fuse step.
-    ''' Without sub-distributions, the fuse is made selective to the largest sub-distribution fuse
-    ''' and covers the worst-phase sum of the directly connected inverters. Otherwise the upstream
-    ''' value is 0, and only the worst-phase sum of all inverters decides.
+    ''' Without sub-distributions, the fuse is made selective to the largest inverter fuse and
+    ''' covers the worst-phase sum of the directly connected inverters. Otherwise it is made
+    ''' selective to the largest sub-distribution fuse and covers the worst-phase sum of all
+    ''' inverters.
     ''' </summary>
     Public Function getHauptACSicherungVorZaeler() As Decimal
         If maxAnzahlUnterverteilungen = 0 And getAnzahlBenutzterWechselrichter() = 1 Then
@@ -389,7 +395,7 @@ Public Class ACAnschlussPlan
         ElseIf maxAnzahlUnterverteilungen = 0 Then
             Return getSelectiveSicherung(getMaxHauptSicherungInUVS(), getSummeMaximumPhaseWRsicherunginUV(-1))
         Else
-            Return getSelectiveSicherung(Decimal.Zero, getSummeMaximumPhaseWRsicherungAnHV())
+            Return getSelectiveSicherung(getMaxHauptSicherungInUVS(), getSummeMaximumPhaseWRsicherungAnHV())
         End If
     End Function
 
@@ -799,17 +805,16 @@ Public Class ACAnschlussPlan
 
 #Region "Extract Calculation"
     ''' <summary>
-    ''' If the inverter list is already Nothing, the method returns before the sub-distribution list
-    ''' is touched.
+    ''' Both item lists are set to Nothing, also when the inverter list is already Nothing.
     ''' </summary>
     Public Sub clear()
         maxAnzahlUnterverteilungen = 0
 
-        If m_arrACAnschlussplanWechselrichterItem Is Nothing Then Exit Sub
-
-        For Each item As ItemWechselrichter In m_arrACAnschlussplanWechselrichterItem
-            item = Nothing
-        Next
+        If m_arrACAnschlussplanWechselrichterItem IsNot Nothing Then
+            For Each item As ItemWechselrichter In m_arrACAnschlussplanWechselrichterItem
+                item = Nothing
+            Next
+        End If
 
         m_arrACAnschlussplanWechselrichterItem = Nothing
 
@@ -1012,7 +1017,7 @@ Public Class ACAnschlussPlan
                     result = getHauptsicherungInUV(haupsicherung)
                 End If
             ElseIf getHauptsicherungInUV(haupsicherung) > result Then
-                result = getMaximaleWRsicherunginUV(haupsicherung)
+                result = getHauptsicherungInUV(haupsicherung)
             End If
         Next
 
