@@ -10,8 +10,8 @@ Public Class ItemHauptleitung
         Return Nothing
     End Function
     ''' <summary>
-    ''' Any exception while reading is only written to the console and swallowed, so the item keeps
-    ''' whatever fields were read before the failure.
+    ''' Any exception while reading is written to the console and passed on to the caller, so a
+    ''' malformed element is not taken as a partially read item.
     ''' </summary>
     Public Overrides Sub ReadXml(ByVal reader As System.Xml.XmlReader)
         Dim parentNodeName As String
@@ -61,6 +61,7 @@ Public Class ItemHauptleitung
             reader.ReadEndElement()
         Catch ex As Exception
             Console.WriteLine("Struktur: " & ex.Message & " " & ex.StackTrace)
+            Throw
         End Try
     End Sub
 
