@@ -49,9 +49,9 @@ Public Class ItemUnterverteilung
             Loop
 
         Catch ex As Exception
-            ' Read errors are logged and not rethrown, so the object keeps whatever was read
-            ' before the failure.
+            ' Read errors are logged and rethrown to the caller.
             Console.WriteLine("Fehler beim Lesen von ItemUnterverteilung: " & ex.Message & vbCrLf & ex.StackTrace)
+            Throw
         End Try
 
     End Sub
