@@ -66,7 +66,7 @@ Public Class ItemWechselrichter
                     m_SicherungArt.ReadXml(reader)
                 Case Else
                     ' Unknown elements are skipped so older or newer files still load.
-                    reader.ReadElementString()
+                    reader.Skip()
             End Select
         End While
 
@@ -141,9 +141,9 @@ Public Class ItemWechselrichter
         cloneItem.Unterverteilung = Me.Unterverteilung
         cloneItem.Dachname = Me.Dachname
         cloneItem.ID = Me.ID
-        ' Wechselrichter, KabelMaterial and KabelVerlegeart must all be set, because each is
-        ' copied through its own Copy call.
-        cloneItem.Wechselrichter = DirectCast(Me.Wechselrichter.Copy(), Wechselrichter)
+        ' KabelMaterial and KabelVerlegeart must both be set, because each is copied through its
+        ' own Copy call. Wechselrichter may be Nothing and then stays Nothing in the copy.
+        If Me.Wechselrichter IsNot Nothing Then cloneItem.Wechselrichter = DirectCast(Me.Wechselrichter.Copy(), Wechselrichter)
         cloneItem.KabelMaterial = Me.KabelMaterial.Copy()
         cloneItem.KabelVerlegeart = Me.KabelVerlegeart.Copy()
         cloneItem.SicherungStufe = Me.SicherungStufe
