@@ -194,7 +194,7 @@ Public Class Abwicklung
         For Each Item As String In Me.m_List
 
             ' Entries are numbered from 1 in list order.
-            writer.WriteElementString("Option " & i, Item)
+            writer.WriteElementString("Option" & i, Item)
             i += 1
         Next
 
