@@ -28,10 +28,9 @@ Namespace Galnelio.Akku
         Private Shared Function ReadLastgangSingleCsv(ByVal p_dateiName As Object, ByVal p_InitImport As Boolean, Optional ByVal p_Jahr As String = "") As Lastprofil_Data
             Try
                 ' The BOM check lets a marked file override the UTF-8 default.
-                Dim objStream As New StreamReader(DirectCast(p_dateiName, String), System.Text.Encoding.UTF8, True)
-                ReadLastgangSingleCsv = buildLastgangAusCsv(objStream, p_InitImport, p_Jahr)
-                objStream.Close()
-                objStream.Dispose()
+                Using objStream As New StreamReader(DirectCast(p_dateiName, String), System.Text.Encoding.UTF8, True)
+                    ReadLastgangSingleCsv = buildLastgangAusCsv(objStream, p_InitImport, p_Jahr)
+                End Using
             Catch ex As System.Exception
             End Try
         End Function
@@ -197,6 +196,7 @@ Namespace Galnelio.Akku
                 obj_lp = ReadLastgangSingleCsv(str_dateiName, False)
                 If obj_lp Is Nothing Then
                     ModPVscout.g_dlgMain.UseWaitCursor = False
+                    dlg.Dispose()
                     Return Nothing
                 End If
                 r_ret = New Tuple(Of Lastprofil_Data, String, Boolean)(obj_lp, New System.IO.FileInfo(dlg.FileName).Name, True)
@@ -242,11 +242,13 @@ Namespace Galnelio.Akku
                         End If
                     Next
 
-                    ' At least one selected file must parse, or indexing the empty list throws.
+                    ' A year whose selected files all fail to parse is skipped.
                     ' The year comes from the first profile's end date, not from jahr_current.
-                    ar_lastgang_akku.Jahr = CStr(ar_lastgang(0).LastprofilBasics.Profilwerte_BisDatum.Year)
-                    ar_lastgang_akku.Lastprofil = ar_lastgang.ToArray()
-                    ar_lastgaenge_ger.Add(ar_lastgang_akku)
+                    If ar_lastgang.Count > 0 Then
+                        ar_lastgang_akku.Jahr = CStr(ar_lastgang(0).LastprofilBasics.Profilwerte_BisDatum.Year)
+                        ar_lastgang_akku.Lastprofil = ar_lastgang.ToArray()
+                        ar_lastgaenge_ger.Add(ar_lastgang_akku)
+                    End If
                 End If
             Next
 
