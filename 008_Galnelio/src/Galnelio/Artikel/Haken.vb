@@ -126,6 +126,7 @@ Namespace Galnelio.Artikel
                     reader.ReadEndElement()
                 End If
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
@@ -194,8 +195,12 @@ Namespace Galnelio.Artikel
         End Function
 
         Public Overloads Function Equals(other As Galnelio.Interface.Statik.IDachbefestigung) As Boolean Implements System.IEquatable(Of Galnelio.Interface.Statik.IDachbefestigung).Equals
-            ' CType throws InvalidCastException if other is not a Haken.
-            Return Equals(Me, CType(other, Haken))
+            ' A fastening that is not a Haken is never equal to this one.
+            Dim otherHaken As Haken = TryCast(other, Haken)
+            If otherHaken Is Nothing Then
+                Return False
+            End If
+            Return Equals(Me, otherHaken)
         End Function
 
         ''' <summary>
