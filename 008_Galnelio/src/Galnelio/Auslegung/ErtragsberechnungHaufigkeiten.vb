@@ -79,6 +79,9 @@ Module ErtragsberechnungHaufigkeiten
 		Next
 
 		' Total kWh divided by kWp. For example, 9500 kWh on 10000 W gives 950 kWh per kW.
+		If p_Kombination.getGesamtPVLeistung_W(False) = 0 Then
+			Return 0
+		End If
 		Return dblRueck / (p_Kombination.getGesamtPVLeistung_W(False) / 1000)
 	End Function
 
@@ -210,8 +213,10 @@ Module ErtragsberechnungHaufigkeiten
 
 			'temperaturen
 			If p_Temperaturen.ContainsKey(CStr(p_Verschaltung.getNeigungAnMPPT(mppt)) & "|" & CStr(p_Verschaltung.getAusrichtungAnMPPT(mppt))) Then
-				' Unlike the irradiance, no entry is added when the key is missing.
+				' Like the irradiance, a missing key still adds an empty list to keep tracker order.
 				temperaturen.Add(p_Temperaturen(CStr(p_Verschaltung.getNeigungAnMPPT(mppt)) & "|" & CStr(p_Verschaltung.getAusrichtungAnMPPT(mppt))))
+			Else
+				temperaturen.Add(New List(Of Double))
 			End If
 
 
