@@ -38,7 +38,7 @@ Public Module ModAllgemein
 		r_maxAnzModuleProString = Math.Min(r_maxAnzModuleProString, CInt(Math.Floor(p_PVModul.UmaxSystem_V / p_PVModul.getUoc_V(p_minTemperatur_grad, p_Einstrahlung_W_pro_qm, False))))
 
 		'Upmp immer bei Tmin:
-		r_maxAnzModuleProString = Math.Min(r_maxAnzModuleProString, CInt(Math.Floor(p_Wechselrichter.UmppMax_V / p_PVModul.getUmpp_V(p_minTemperatur_grad, p_Einstrahlung_W_pro_qm, False))))
+		r_maxAnzModuleProString = Math.Min(r_maxAnzModuleProString, CInt(Math.Floor((p_Wechselrichter.UmppMax_V + If(p_MaxUmppPlus20VbeiSunnyMiniCentralOkay, 20D, 0D)) / p_PVModul.getUmpp_V(p_minTemperatur_grad, p_Einstrahlung_W_pro_qm, False))))
 
 		'r_minAnzModuleProString bestimmen
 		r_minAnzModuleProString = Math.Ceiling(p_Wechselrichter.UmppMin_V / p_PVModul.getUmpp_V(p_maxTemperatur_grad, p_Einstrahlung_W_pro_qm, False))
