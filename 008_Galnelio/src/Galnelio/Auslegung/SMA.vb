@@ -56,6 +56,8 @@ Namespace Galnelio.Auslegung
                 wr = p_arrWechselrichter(i)
                 If wr IsNot Nothing Then
                     AnzahlSuchIterationen = 0
+                    AnzahlMoeglichkeiten = 0
+                    Verschaltungen = Nothing
                     ' Limits depend on both module and inverter, so they are rebuilt for each
                     ' inverter.
                     TechnischeGrenzen = getTechnischeGrenzen(p_PVModul, wr)
