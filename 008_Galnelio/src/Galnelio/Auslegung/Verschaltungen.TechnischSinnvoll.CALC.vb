@@ -154,9 +154,11 @@ Public Class VerschaltungenTechnischSinnvoll
 
             If verGespeichert IsNot Nothing Then
                 ' When the stored wiring has exactly the wished module count, it is pushed one
-                ' position down and the new wiring takes this slot.
+                ' position down (or dropped at p_MaxPosition) and the new wiring takes this slot.
                 If p_WunschAnzahlPVModule = verGespeichert.berechneAnzahlPVModule Then
-                    fillHashtable(p_WunschAnzahlPVModule, p_SymmetrischeEinspeisungErforderlich, p_position + 1, p_MaxPosition, p_htab, verGespeichert)
+                    If p_position < p_MaxPosition Then
+                        fillHashtable(p_WunschAnzahlPVModule, p_SymmetrischeEinspeisungErforderlich, p_position + 1, p_MaxPosition, p_htab, verGespeichert)
+                    End If
                     p_htab(KeyString) = p_ver.Copy
                 ElseIf verGespeichert.calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent < p_ver.calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent Then
                     ' The displaced wiring moves to position + 1 and competes there by the same
