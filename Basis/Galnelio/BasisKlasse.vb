@@ -65,9 +65,9 @@ Public Class BasisKlasse
                 reader.ReadEndElement()
             End If
         Catch ex As Exception
-            ' Load errors are only written to the console. The caller gets a partly filled object
-            ' and no exception.
+            ' Load errors are written to the console and passed on to the caller.
             System.Console.WriteLine(ex.Message & ex.StackTrace)
+            Throw
         End Try
     End Sub
 
