@@ -46,7 +46,7 @@ Partial Public Class ButtonHelp
 
 #Region "Events"
 
-    Private Sub Button_Click(sender As Object, e As EventArgs)
+    Private Sub Button_Click(sender As Object, e As EventArgs) Handles MyBase.Click
         If (Me.Enabled) Then
             ' Click shadows the base event, so listeners hear it only while the control is
             ' enabled.
