@@ -105,8 +105,8 @@ Namespace Galnelio.Controls.Diagramm
             cols = getReihenfolge(4)
             properties = Me.GetType().GetProperties()
 
-            For Each property_ In properties
-                For i = 0 To 4
+            For i = 0 To 4
+                For Each property_ In properties
                     If property_.Name = "Kennlinie" & (cols(i) + 1).ToString() & "Punkte" Then
                         format = ""
                         ' Curves with no points or an empty array add nothing to the text.
@@ -224,7 +224,11 @@ Namespace Galnelio.Controls.Diagramm
                     ' Pixel Y is subtracted from the origin because pixels grow downward. For
                     ' example, origin 200, mouse 150 and factor 0.5 give Y = 25. The text sits 9
                     ' px right of and 13 px above the cursor.
-                    g.DrawString("X: " & ((p_mouseEventX - m_xUrsprung) * m_xFaktor).ToString(Me.NumberFormat) & "  Y: " & ((m_yUrsprung - p_mouseEventY) * p_yFaktor).ToString(p_AchseFormatString) & " ", Me.Font, New SolidBrush(Me.ForeColor), CSng(p_mouseEventX + 9), CSng(p_mouseEventY - 13))
+                    Using sb As New SolidBrush(Me.ForeColor)
+                        g.DrawString("X: " & ((p_mouseEventX - m_xUrsprung) * m_xFaktor).ToString(Me.NumberFormat) & "  Y: " & ((m_yUrsprung - p_mouseEventY) * p_yFaktor).ToString(p_AchseFormatString) & " ", Me.Font, sb, CSng(p_mouseEventX + 9), CSng(p_mouseEventY - 13))
+                    End Using
+                    g.Dispose()
+                    gb.Dispose()
                     ' Centered layout keeps the bitmap unscaled, so the drawn lines stay on the
                     ' mouse position.
                     Me.BackgroundImageLayout = ImageLayout.Center
