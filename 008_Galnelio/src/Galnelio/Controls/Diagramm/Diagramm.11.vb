@@ -45,6 +45,7 @@ Namespace Galnelio.Controls.Diagramm
                 ' Screen y grows downward, so the point's height is subtracted from the axis
                 ' position.
                 g.DrawLine(stiftBezugslinie, New PointF(xUrsprung + pts(p - 1).X * faktorXAchse, yUrsprung), New PointF(xUrsprung + pts(p - 1).X * faktorXAchse, yUrsprung - pts(p - 1).Y * faktorY))
+                stiftBezugslinie.Dispose()
             End If
 
             ' The last point is never reached as pts(p - 1). It gets its line only when p is the
@@ -54,6 +55,7 @@ Namespace Galnelio.Controls.Diagramm
                 stiftPunkteNachher = New Pen(farbe, DickeDerLinie)
                 stiftPunkteNachher.DashStyle = style
                 g.DrawLine(stiftPunkteNachher, New PointF(xUrsprung + pts(p).X * faktorXAchse, yUrsprung), New PointF(xUrsprung + pts(p).X * faktorXAchse, yUrsprung - pts(p).Y * faktorY))
+                stiftPunkteNachher.Dispose()
             End If
         End Sub
 
@@ -95,30 +97,32 @@ Namespace Galnelio.Controls.Diagramm
                                         ByVal yUrsprung As Integer, _
                                         ByVal faktorXAchse As Decimal, _
                                         ByVal faktorY As Decimal)
-            Select Case marker
-                Case enumMarker.KreisLeer
-                    ' The offset Marker_Breite / 2 is a Double, and CInt rounds halves to even.
-                    ' With width 7 and a screen x of 100, 100 - 3.5 = 96.5 becomes 96.
-                    g.DrawEllipse(New Pen(farbe, 2), New Rectangle(CInt(xUrsprung + p.X * faktorXAchse - Me.Marker_Breite / 2), CInt(yUrsprung - p.Y * faktorY - Me.Marker_Breite / 2), Me.Marker_Breite, Me.Marker_Breite))
-                Case enumMarker.KreiseGefüllt
-                    g.FillEllipse(New SolidBrush(farbe), New Rectangle(CInt(xUrsprung + p.X * faktorXAchse - Me.Marker_Breite / 2), CInt(yUrsprung - p.Y * faktorY - Me.Marker_Breite / 2), Me.Marker_Breite, Me.Marker_Breite))
-                Case enumMarker.QuadratLeer
-                    g.DrawRectangle(New Pen(farbe, 2), New Rectangle(CInt(xUrsprung + p.X * faktorXAchse - Me.Marker_Groesse / 2), CInt(yUrsprung - p.Y * faktorY - Me.Marker_Groesse / 2), Me.Marker_Groesse, Me.Marker_Groesse))
-                Case enumMarker.QuadratGefüllt
-                    g.FillRectangle(New SolidBrush(farbe), New Rectangle(CInt(xUrsprung + p.X * faktorXAchse - Me.Marker_Groesse / 2), CInt(yUrsprung - p.Y * faktorY - Me.Marker_Groesse / 2), Me.Marker_Groesse, Me.Marker_Groesse))
-                Case enumMarker.HorizontalerStrich
-                    ' This draws a vertical segment centred on the point, 2 × Marker_HalbeGroesse
-                    ' long.
-                    g.DrawLine(New Pen(farbe, 2), New PointF(xUrsprung + p.X * faktorXAchse, yUrsprung - p.Y * faktorY - Me.Marker_HalbeGroesse), New PointF(xUrsprung + p.X * faktorXAchse, yUrsprung - p.Y * faktorY + Me.Marker_HalbeGroesse))
-                Case enumMarker.KreuzQuerr
-                    g.DrawLine(New Pen(farbe, 2), New PointF(xUrsprung + p.X * faktorXAchse + Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY - Me.Marker_HalbeGroesse), New PointF(xUrsprung + p.X * faktorXAchse - Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY + Me.Marker_HalbeGroesse))
-                    g.DrawLine(New Pen(farbe, 2), New PointF(xUrsprung + p.X * faktorXAchse + Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY + Me.Marker_HalbeGroesse), New PointF(xUrsprung + p.X * faktorXAchse - Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY - Me.Marker_HalbeGroesse))
-                Case enumMarker.KreuzNormal
-                    g.DrawLine(New Pen(farbe, 2), New PointF(xUrsprung + p.X * faktorXAchse, yUrsprung - p.Y * faktorY - Me.Marker_HalbeGroesse), New PointF(xUrsprung + p.X * faktorXAchse, yUrsprung - p.Y * faktorY + Me.Marker_HalbeGroesse))
-                    g.DrawLine(New Pen(farbe, 2), New PointF(xUrsprung + p.X * faktorXAchse - Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY), New PointF(xUrsprung + p.X * faktorXAchse + Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY))
-                Case enumMarker.Strich
-                    g.DrawLine(New Pen(farbe, 2), New PointF(xUrsprung + p.X * faktorXAchse - Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY), New PointF(xUrsprung + p.X * faktorXAchse + Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY))
-            End Select
+            Using stift As New Pen(farbe, 2), pinsel As New SolidBrush(farbe)
+                Select Case marker
+                    Case enumMarker.KreisLeer
+                        ' The offset Marker_Breite / 2 is a Double, and CInt rounds halves to even.
+                        ' With width 7 and a screen x of 100, 100 - 3.5 = 96.5 becomes 96.
+                        g.DrawEllipse(stift, New Rectangle(CInt(xUrsprung + p.X * faktorXAchse - Me.Marker_Breite / 2), CInt(yUrsprung - p.Y * faktorY - Me.Marker_Breite / 2), Me.Marker_Breite, Me.Marker_Breite))
+                    Case enumMarker.KreiseGefüllt
+                        g.FillEllipse(pinsel, New Rectangle(CInt(xUrsprung + p.X * faktorXAchse - Me.Marker_Breite / 2), CInt(yUrsprung - p.Y * faktorY - Me.Marker_Breite / 2), Me.Marker_Breite, Me.Marker_Breite))
+                    Case enumMarker.QuadratLeer
+                        g.DrawRectangle(stift, New Rectangle(CInt(xUrsprung + p.X * faktorXAchse - Me.Marker_Groesse / 2), CInt(yUrsprung - p.Y * faktorY - Me.Marker_Groesse / 2), Me.Marker_Groesse, Me.Marker_Groesse))
+                    Case enumMarker.QuadratGefüllt
+                        g.FillRectangle(pinsel, New Rectangle(CInt(xUrsprung + p.X * faktorXAchse - Me.Marker_Groesse / 2), CInt(yUrsprung - p.Y * faktorY - Me.Marker_Groesse / 2), Me.Marker_Groesse, Me.Marker_Groesse))
+                    Case enumMarker.HorizontalerStrich
+                        ' This draws a vertical segment centred on the point, 2 × Marker_HalbeGroesse
+                        ' long.
+                        g.DrawLine(stift, New PointF(xUrsprung + p.X * faktorXAchse, yUrsprung - p.Y * faktorY - Me.Marker_HalbeGroesse), New PointF(xUrsprung + p.X * faktorXAchse, yUrsprung - p.Y * faktorY + Me.Marker_HalbeGroesse))
+                    Case enumMarker.KreuzQuerr
+                        g.DrawLine(stift, New PointF(xUrsprung + p.X * faktorXAchse + Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY - Me.Marker_HalbeGroesse), New PointF(xUrsprung + p.X * faktorXAchse - Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY + Me.Marker_HalbeGroesse))
+                        g.DrawLine(stift, New PointF(xUrsprung + p.X * faktorXAchse + Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY + Me.Marker_HalbeGroesse), New PointF(xUrsprung + p.X * faktorXAchse - Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY - Me.Marker_HalbeGroesse))
+                    Case enumMarker.KreuzNormal
+                        g.DrawLine(stift, New PointF(xUrsprung + p.X * faktorXAchse, yUrsprung - p.Y * faktorY - Me.Marker_HalbeGroesse), New PointF(xUrsprung + p.X * faktorXAchse, yUrsprung - p.Y * faktorY + Me.Marker_HalbeGroesse))
+                        g.DrawLine(stift, New PointF(xUrsprung + p.X * faktorXAchse - Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY), New PointF(xUrsprung + p.X * faktorXAchse + Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY))
+                    Case enumMarker.Strich
+                        g.DrawLine(stift, New PointF(xUrsprung + p.X * faktorXAchse - Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY), New PointF(xUrsprung + p.X * faktorXAchse + Me.Marker_HalbeGroesse, yUrsprung - p.Y * faktorY))
+                End Select
+            End Using
         End Sub
 
         ''' <summary>
@@ -141,28 +145,30 @@ Namespace Galnelio.Controls.Diagramm
             GroesseKreisMarker = 8
             GroesseHalbergroessererMarker = 4
 
-            Select Case marker
-                Case enumMarker.QuadratLeer
-                    ' Example: p = (10, 5) with both factors 2 gives centre (20, 10) and the
-                    ' rectangle (16, 6, 8, 8).
-                    g.DrawRectangle(New Pen(farbe, 2), New Rectangle(CInt(p.X * faktorXAchse - GroesseMarker / 2), CInt(p.Y * faktorY - GroesseMarker / 2), CInt(GroesseMarker), CInt(GroesseMarker)))
-                Case enumMarker.KreisLeer
-                    g.DrawEllipse(New Pen(farbe, 2), New Rectangle(CInt(p.X * faktorXAchse - GroesseKreisMarker / 2), CInt(p.Y * faktorY - GroesseKreisMarker / 2), CInt(GroesseKreisMarker), CInt(GroesseKreisMarker)))
-                Case enumMarker.KreuzQuerr
-                    g.DrawLine(New Pen(farbe, 2), New PointF(p.X * faktorXAchse + GroesseHalbergroessererMarker, p.Y * faktorY - GroesseHalbergroessererMarker), New PointF(p.X * faktorXAchse - GroesseHalbergroessererMarker, p.Y * faktorY + GroesseHalbergroessererMarker))
-                    g.DrawLine(New Pen(farbe, 2), New PointF(p.X * faktorXAchse + GroesseHalbergroessererMarker, p.Y * faktorY + GroesseHalbergroessererMarker), New PointF(p.X * faktorXAchse - GroesseHalbergroessererMarker, p.Y * faktorY - GroesseHalbergroessererMarker))
-                Case enumMarker.QuadratGefüllt
-                    g.FillRectangle(New SolidBrush(farbe), New Rectangle(CInt(p.X * faktorXAchse - GroesseMarker / 2), CInt(p.Y * faktorY - GroesseMarker / 2), CInt(GroesseMarker), CInt(GroesseMarker)))
-                Case enumMarker.HorizontalerStrich
-                    g.DrawLine(New Pen(farbe, 2), New PointF(p.X * faktorXAchse, p.Y * faktorY - GroesseHalbergroessererMarker), New PointF(p.X * faktorXAchse, p.Y * faktorY + GroesseHalbergroessererMarker))
-                Case enumMarker.KreuzNormal
-                    g.DrawLine(New Pen(farbe, 2), New PointF(p.X * faktorXAchse, p.Y * faktorY - GroesseHalbergroessererMarker), New PointF(p.X * faktorXAchse, p.Y * faktorY + GroesseHalbergroessererMarker))
-                    g.DrawLine(New Pen(farbe, 2), New PointF(p.X * faktorXAchse - GroesseHalbergroessererMarker, p.Y * faktorY), New PointF(p.X * faktorXAchse + GroesseHalbergroessererMarker, p.Y * faktorY))
-                Case enumMarker.Strich
-                    g.DrawLine(New Pen(farbe, 2), New PointF(p.X * faktorXAchse - GroesseHalbergroessererMarker, p.Y * faktorY), New PointF(p.X * faktorXAchse + GroesseHalbergroessererMarker, p.Y * faktorY))
-                Case enumMarker.KreiseGefüllt
-                    g.FillEllipse(New SolidBrush(farbe), New Rectangle(CInt(p.X * faktorXAchse - GroesseKreisMarker / 2), CInt(p.Y * faktorY - GroesseKreisMarker / 2), CInt(GroesseKreisMarker), CInt(GroesseKreisMarker)))
-            End Select
+            Using stift As New Pen(farbe, 2), pinsel As New SolidBrush(farbe)
+                Select Case marker
+                    Case enumMarker.QuadratLeer
+                        ' Example: p = (10, 5) with both factors 2 gives centre (20, 10) and the
+                        ' rectangle (16, 6, 8, 8).
+                        g.DrawRectangle(stift, New Rectangle(CInt(p.X * faktorXAchse - GroesseMarker / 2), CInt(p.Y * faktorY - GroesseMarker / 2), CInt(GroesseMarker), CInt(GroesseMarker)))
+                    Case enumMarker.KreisLeer
+                        g.DrawEllipse(stift, New Rectangle(CInt(p.X * faktorXAchse - GroesseKreisMarker / 2), CInt(p.Y * faktorY - GroesseKreisMarker / 2), CInt(GroesseKreisMarker), CInt(GroesseKreisMarker)))
+                    Case enumMarker.KreuzQuerr
+                        g.DrawLine(stift, New PointF(p.X * faktorXAchse + GroesseHalbergroessererMarker, p.Y * faktorY - GroesseHalbergroessererMarker), New PointF(p.X * faktorXAchse - GroesseHalbergroessererMarker, p.Y * faktorY + GroesseHalbergroessererMarker))
+                        g.DrawLine(stift, New PointF(p.X * faktorXAchse + GroesseHalbergroessererMarker, p.Y * faktorY + GroesseHalbergroessererMarker), New PointF(p.X * faktorXAchse - GroesseHalbergroessererMarker, p.Y * faktorY - GroesseHalbergroessererMarker))
+                    Case enumMarker.QuadratGefüllt
+                        g.FillRectangle(pinsel, New Rectangle(CInt(p.X * faktorXAchse - GroesseMarker / 2), CInt(p.Y * faktorY - GroesseMarker / 2), CInt(GroesseMarker), CInt(GroesseMarker)))
+                    Case enumMarker.HorizontalerStrich
+                        g.DrawLine(stift, New PointF(p.X * faktorXAchse, p.Y * faktorY - GroesseHalbergroessererMarker), New PointF(p.X * faktorXAchse, p.Y * faktorY + GroesseHalbergroessererMarker))
+                    Case enumMarker.KreuzNormal
+                        g.DrawLine(stift, New PointF(p.X * faktorXAchse, p.Y * faktorY - GroesseHalbergroessererMarker), New PointF(p.X * faktorXAchse, p.Y * faktorY + GroesseHalbergroessererMarker))
+                        g.DrawLine(stift, New PointF(p.X * faktorXAchse - GroesseHalbergroessererMarker, p.Y * faktorY), New PointF(p.X * faktorXAchse + GroesseHalbergroessererMarker, p.Y * faktorY))
+                    Case enumMarker.Strich
+                        g.DrawLine(stift, New PointF(p.X * faktorXAchse - GroesseHalbergroessererMarker, p.Y * faktorY), New PointF(p.X * faktorXAchse + GroesseHalbergroessererMarker, p.Y * faktorY))
+                    Case enumMarker.KreiseGefüllt
+                        g.FillEllipse(pinsel, New Rectangle(CInt(p.X * faktorXAchse - GroesseKreisMarker / 2), CInt(p.Y * faktorY - GroesseKreisMarker / 2), CInt(GroesseKreisMarker), CInt(GroesseKreisMarker)))
+                End Select
+            End Using
         End Sub
 
 #End Region
