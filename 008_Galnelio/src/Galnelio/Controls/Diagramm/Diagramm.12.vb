@@ -262,8 +262,10 @@ Namespace Galnelio.Controls.Diagramm
                     ' For example, a text 14 high gives an offset of 7.
                     textOffset = CSng(New Decimal(akSize.Height) / 2)
 
-                    g.DrawLine(New Pen(CType(efarbe(index(y)), Color)) _
-                        , CSng(x_start), CSng(y_start) + textOffset, CSng(x_start + LegendeLinienLaenge), CSng(y_start) + textOffset)
+                    Using linienPen As New Pen(CType(efarbe(index(y)), Color))
+                        g.DrawLine(linienPen _
+                            , CSng(x_start), CSng(y_start) + textOffset, CSng(x_start + LegendeLinienLaenge), CSng(y_start) + textOffset)
+                    End Using
 
                     If LegendeHorizontal Then
                         x_start += LegendeLinienLaenge
@@ -279,7 +281,9 @@ Namespace Galnelio.Controls.Diagramm
                     End If
 
                     ' The label starts right where the line ends.
-                    Me.MultiLingualDrawString(g, CStr(ehname(index(y))), legendeFont, New SolidBrush(LegenTitelFarbe), CSng(x_start), CSng(y_start))
+                    Using titelBrush As New SolidBrush(LegenTitelFarbe)
+                        Me.MultiLingualDrawString(g, CStr(ehname(index(y))), legendeFont, titelBrush, CSng(x_start), CSng(y_start))
+                    End Using
 
                     If LegendeHorizontal Then
                         ' In a horizontal legend the next entry starts after this label's width
