@@ -289,7 +289,7 @@ Partial Public Class Diagramm
     End Set
   End Property
 
-  <Browsable(True), DefaultValue(GetType(Decimal), "1000D"), Category("X-Achse"), Description("Maximum der X-Achse. Achtung kann wenn Automatik aktiv ist überschrieben werden!")>
+  <Browsable(True), DefaultValue(GetType(Decimal), "1000"), Category("X-Achse"), Description("Maximum der X-Achse. Achtung kann wenn Automatik aktiv ist überschrieben werden!")>
   Public Property XAchseMaximum() As Decimal
     Get
       ' Mirrors the minimum getter, with Decimal.MinValue as the "nothing found yet" marker and
