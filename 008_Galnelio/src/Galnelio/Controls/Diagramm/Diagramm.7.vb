@@ -139,7 +139,7 @@ Partial Public Class Diagramm
         Get
             If Not m_DatenpunktenreihenFarbe Is Nothing Then
                 If Not m_DatenpunktenreihenFarbe(4) Is Nothing Then
-                    Return CType(m_DatenpunktenreihenFarbe(4), Color)
+                    Return Color.FromArgb(CInt(m_DatenpunktenreihenFarbe(4)))
                 End If
             End If
         End Get
