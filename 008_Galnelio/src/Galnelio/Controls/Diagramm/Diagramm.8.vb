@@ -19,12 +19,13 @@ Partial Public Class Diagramm
         ' they were.
         If Initialisation Then Exit Sub
         Me.Fehlerstatus = Errors.OK
+        Dim gr As Graphics = Nothing
         Try
-            ' The Bitmap constructor throws for a zero dimension, so a zero height ends the pass
-            ' before allocation. A zero width is not checked and ends in the Catch block.
-            If Me.Height = 0 Then Exit Sub
+            ' The Bitmap constructor throws for a zero dimension, so a zero height or width ends
+            ' the pass before allocation.
+            If Me.Height = 0 OrElse Me.Width = 0 Then Exit Sub
             Dim bmp As New Bitmap(Me.Width, Me.Height)
-            Dim gr As Graphics = Graphics.FromImage(bmp)
+            gr = Graphics.FromImage(bmp)
             gr.Clear(Me.BackColor)
 
             Dim groesse, groesseMax As SizeF
@@ -188,9 +189,11 @@ Partial Public Class Diagramm
                                     ' Maps value to pixel as x = ursprungX + X * faktorX, y =
                                     ' ursprungY - Y * faktorY. Example: origin (60, 300), both
                                     ' factors 5, point (10, 20) → (110, 200).
-                                    gr.DrawLine(New Pen(CType(Me.GetType().GetProperty("" & (reihen(reihe) + 1).ToString() & "").GetValue(Me, Nothing), Color)), _
-                                        ursprungX + punkte(i - 1).X * CSng(faktorX), ursprungY - punkte(i - 1).Y * CSng(faktorY), _
-                                        ursprungX + punkte(i).X * CSng(faktorX), ursprungY - punkte(i).Y * CSng(faktorY))
+                                    Using linienStift As New Pen(CType(Me.GetType().GetProperty("" & (reihen(reihe) + 1).ToString() & "").GetValue(Me, Nothing), Color))
+                                        gr.DrawLine(linienStift, _
+                                            ursprungX + punkte(i - 1).X * CSng(faktorX), ursprungY - punkte(i - 1).Y * CSng(faktorY), _
+                                            ursprungX + punkte(i).X * CSng(faktorX), ursprungY - punkte(i).Y * CSng(faktorY))
+                                    End Using
                                 End If
                                 If CInt(Me.GetType().GetProperty("" & (reihen(reihe) + 1).ToString() & "").GetValue(Me, Nothing)) <> 0 Then
                                     zeichneMarker(gr, reihen(reihe), punkte, i, ursprungX, ursprungY, faktorX, faktorY)
@@ -210,17 +213,22 @@ Partial Public Class Diagramm
 
             ' Paints over everything above the frame, cutting off series that rise past yOben.
             ' This must run after the series and before the title, or it would erase the title.
-            gr.FillRectangle(New SolidBrush(Me.BackColor), 0, 0, Me.Width, yOben)
+            Using hintergrundPinsel As New SolidBrush(Me.BackColor)
+                gr.FillRectangle(hintergrundPinsel, 0, 0, Me.Width, yOben)
+            End Using
 
             '---- Titel
             If Me.TitelAnzeigen Then
                 Dim sfTitel As New StringFormat
                 sfTitel.Alignment = StringAlignment.Center
                 sfTitel.LineAlignment = StringAlignment.Near
-                Me.ZeichneText(gr, Me.Titel, Me.TitelFont, New SolidBrush(Me.TitelFarbe), New Rectangle(0, Me.Rand, CInt(Me.DiagrammBreite), titelHoehe), sfTitel)
+                Using titelPinsel As New SolidBrush(Me.TitelFarbe)
+                    Me.ZeichneText(gr, Me.Titel, Me.TitelFont, titelPinsel, New Rectangle(0, Me.Rand, CInt(Me.DiagrammBreite), titelHoehe), sfTitel)
+                End Using
             End If
 
             '---- Die X-Achse beschreiben
+            Dim wertePinsel As New SolidBrush(Me.WerteFarbe)
             Dim sfX As New StringFormat
             sfX.Alignment = StringAlignment.Center
             sfX.LineAlignment = StringAlignment.Far
@@ -234,6 +242,7 @@ Partial Public Class Diagramm
                 For j As Integer = 0 To posXSchritte - 1
                     gr.DrawLine(gitterStift, ursprungX + j * xZellenBreite, yUnten, ursprungX + j * xZellenBreite, yOben)
                 Next
+                gitterStift.Dispose()
             End If
             ' Starting at 1 omits the zero label when NullwertBeschriften is off.
             For j As Integer = CInt(IIf(Me.NullwertBeschriften, 0, 1)) To negXSchritte
@@ -248,7 +257,7 @@ Partial Public Class Diagramm
                 If textGroesse.Width > rect.Width Or gr.MeasureString(beschriftung, Me.WerteFont).Height > rect.Height Then
                     Me.Fehlerstatus = Errors.TextZuGrossFuerRechteck_WerteXAchse
                 End If
-                gr.DrawString(beschriftung, Me.WerteFont, New SolidBrush(Me.WerteFarbe), rect, sfX)
+                gr.DrawString(beschriftung, Me.WerteFont, wertePinsel, rect, sfX)
             Next
             For j As Integer = CInt(IIf(Me.NullwertBeschriften, 0, 1)) To posXSchritte - 1
                 Dim wert As Decimal = (Me.XMax - Me.XMin) / Me.XSchritte * j
@@ -258,7 +267,7 @@ Partial Public Class Diagramm
                 If textGroesse.Width > rect.Width Or gr.MeasureString(beschriftung, Me.WerteFont).Height > rect.Height Then
                     Me.Fehlerstatus = Errors.TextZuGrossFuerRechteck_WerteXAchse
                 End If
-                gr.DrawString(beschriftung, Me.WerteFont, New SolidBrush(Me.WerteFarbe), rect, sfX)
+                gr.DrawString(beschriftung, Me.WerteFont, wertePinsel, rect, sfX)
             Next
 
             '---- Die Y1-Achse beschreiben
@@ -274,6 +283,7 @@ Partial Public Class Diagramm
                 For j As Integer = 0 To posYSchritte - 1
                     gr.DrawLine(gitterStiftY, xLinks, ursprungY - j * yZellenHoehe, xRechts, ursprungY - j * yZellenHoehe)
                 Next
+                gitterStiftY.Dispose()
             End If
             If Me.AnzahlDatenreihenY1 > 0 Then
                 sfY.Alignment = StringAlignment.Far
@@ -284,20 +294,20 @@ Partial Public Class Diagramm
                     ' title strip.
                     Dim rect As New Rectangle(Me.Rand + y1TitelHoehe + Me.TextAbstand, CInt(ursprungY - yZellenHoehe / 2 + j * yZellenHoehe), y1WerteBreite, yZellenHoehe)
                     Dim textGroesse As SizeF = gr.MeasureString(beschriftung, Me.WerteFont)
-                    If textGroesse.Width > rect.Width And gr.MeasureString(beschriftung, Me.WerteFont).Height > rect.Height Then
+                    If textGroesse.Width > rect.Width Or gr.MeasureString(beschriftung, Me.WerteFont).Height > rect.Height Then
                         Me.Fehlerstatus = Errors.TextZuGrossFuerRechteck_WerteY1Achse
                     End If
-                    gr.DrawString(beschriftung, Me.WerteFont, New SolidBrush(Me.WerteFarbe), rect, sfY)
+                    gr.DrawString(beschriftung, Me.WerteFont, wertePinsel, rect, sfY)
                 Next
                 For j As Integer = CInt(IIf(Me.NullwertBeschriften, 0, 1)) To posYSchritte - 1
                     Dim wert As Decimal = (Me.Y1Max - Me.Y1Min) / Me.Y1Schritte * j
                     Dim beschriftung As String = wert.ToString(Me.Y1Format)
                     Dim rect As New Rectangle(Me.Rand + y1TitelHoehe + Me.TextAbstand, CInt(ursprungY - yZellenHoehe / 2 - j * yZellenHoehe), y1WerteBreite, yZellenHoehe)
                     Dim textGroesse As SizeF = gr.MeasureString(beschriftung, Me.WerteFont)
-                    If textGroesse.Width > rect.Width And gr.MeasureString(beschriftung, Me.WerteFont).Height > rect.Height Then
+                    If textGroesse.Width > rect.Width Or gr.MeasureString(beschriftung, Me.WerteFont).Height > rect.Height Then
                         Me.Fehlerstatus = Errors.TextZuGrossFuerRechteck_WerteY1Achse
                     End If
-                    gr.DrawString(beschriftung, Me.WerteFont, New SolidBrush(Me.WerteFarbe), rect, sfY)
+                    gr.DrawString(beschriftung, Me.WerteFont, wertePinsel, rect, sfY)
                 Next
             End If
 
@@ -305,59 +315,63 @@ Partial Public Class Diagramm
             If Me.AnzahlDatenreihenY2 > 0 Then
                 sfY.Alignment = StringAlignment.Far
                 For j As Integer = CInt(IIf(Me.NullwertBeschriften, 0, 1)) To negYSchritte
-                    Dim wert As Decimal = -j * (Me.Y2Max - Me.Y2Min) / Me.Y2Schritte
+                    Dim wert As Decimal = -j * (Me.Y2Max - Me.Y2Min) / Me.Y1Schritte
                     Dim beschriftung As String = wert.ToString(Me.Y2Format)
                     Dim rect As New Rectangle(xRechts + Me.TextAbstand, CInt(ursprungY - yZellenHoehe / 2 + j * yZellenHoehe), y2WerteBreite, yZellenHoehe)
                     Dim textGroesse As SizeF = gr.MeasureString(beschriftung, Me.WerteFont)
                     If textGroesse.Width > rect.Width Or gr.MeasureString(beschriftung, Me.WerteFont).Height > rect.Height Then
                         Me.Fehlerstatus = Errors.TextZuGrossFuerRechteck_WerteY2Achse
                     End If
-                    gr.DrawString(beschriftung, Me.WerteFont, New SolidBrush(Me.WerteFarbe), rect, sfY)
+                    gr.DrawString(beschriftung, Me.WerteFont, wertePinsel, rect, sfY)
                 Next
                 For j As Integer = CInt(IIf(Me.NullwertBeschriften, 0, 1)) To posYSchritte - 1
-                    Dim wert As Decimal = (Me.Y2Max - Me.Y2Min) / Me.Y2Schritte * j
+                    Dim wert As Decimal = (Me.Y2Max - Me.Y2Min) / Me.Y1Schritte * j
                     Dim beschriftung As String = wert.ToString(Me.Y2Format)
                     Dim rect As New Rectangle(xRechts + Me.TextAbstand, CInt(ursprungY - yZellenHoehe / 2 - j * yZellenHoehe), y2WerteBreite, yZellenHoehe)
                     Dim textGroesse As SizeF = gr.MeasureString(beschriftung, Me.WerteFont)
                     If textGroesse.Width > rect.Width Or gr.MeasureString(beschriftung, Me.WerteFont).Height > rect.Height Then
                         Me.Fehlerstatus = Errors.TextZuGrossFuerRechteck_WerteY2Achse
                     End If
-                    gr.DrawString(beschriftung, Me.WerteFont, New SolidBrush(Me.WerteFarbe), rect, sfY)
+                    gr.DrawString(beschriftung, Me.WerteFont, wertePinsel, rect, sfY)
                 Next
             End If
+            wertePinsel.Dispose()
 
             '---- Achsen und Achsentitel
             If Me.AchsenAnzeigen Then
                 Dim sfAchse As New StringFormat
                 Dim titelRect As Rectangle
+                Dim achsenStift As New Pen(Me.AchsenFarbe, Me.AchsenBreite)
+                Dim achsenTitelPinsel As New SolidBrush(Me.AchsenTitelFarbe)
                 sfAchse.Alignment = StringAlignment.Center
                 sfAchse.LineAlignment = StringAlignment.Far
-                gr.DrawLine(New Pen(Me.AchsenFarbe, Me.AchsenBreite), xLinks, yUnten, xRechts, yUnten)
+                gr.DrawLine(achsenStift, xLinks, yUnten, xRechts, yUnten)
                 titelRect = New Rectangle(xLinks, CInt(Me.DiagrammHoehe - Me.Rand - xTitelHoehe), xRechts - xLinks, xTitelHoehe)
-                Me.ZeichneText(gr, Me.XAchsenTitel, Me.AchsenTitelFont, New SolidBrush(Me.AchsenTitelFarbe), titelRect, sfAchse)
+                Me.ZeichneText(gr, Me.XAchsenTitel, Me.AchsenTitelFont, achsenTitelPinsel, titelRect, sfAchse)
                 sfAchse.LineAlignment = StringAlignment.Near
                 If Me.AnzahlDatenreihenY1 > 0 Then
-                    gr.DrawLine(New Pen(Me.AchsenFarbe, Me.AchsenBreite), xLinks, yUnten, xLinks, yOben)
+                    gr.DrawLine(achsenStift, xLinks, yUnten, xLinks, yOben)
                     ' A 270° rotation maps (x, y) to (y, -x). The rectangle starting at x =
                     ' -yUnten with width yUnten - yOben therefore spans the frame height, and the
                     ' text reads bottom to top.
                     gr.RotateTransform(270)
                     titelRect = New Rectangle(-yUnten, 0 + Me.Rand, yUnten - yOben, y1TitelHoehe)
-                    Me.ZeichneText(gr, Me.Y1AchsenTitel, Me.AchsenTitelFont, New SolidBrush(Me.AchsenTitelFarbe), titelRect, sfAchse)
+                    Me.ZeichneText(gr, Me.Y1AchsenTitel, Me.AchsenTitelFont, achsenTitelPinsel, titelRect, sfAchse)
                     ' The rotation must be undone before any further drawing.
                     gr.RotateTransform(-270)
                 End If
                 sfAchse.LineAlignment = StringAlignment.Far
                 If Me.AnzahlDatenreihenY2 > 0 Then
-                    gr.DrawLine(New Pen(Me.AchsenFarbe, Me.AchsenBreite), xRechts, yUnten, xRechts, yOben)
+                    gr.DrawLine(achsenStift, xRechts, yUnten, xRechts, yOben)
                     gr.RotateTransform(270)
                     ' The Y2 title strip sits right of the Y2 values: xRechts + gap + value width
                     ' + gap.
                     titelRect = New Rectangle(-yUnten, xRechts + Me.TextAbstand + y2WerteBreite + Me.TextAbstand, yUnten - yOben, y2TitelHoehe)
-                    gr.DrawRectangle(Pens.Black, titelRect)
-                    Me.ZeichneText(gr, Me.Y2AchsenTitel, Me.AchsenTitelFont, New SolidBrush(Me.AchsenTitelFarbe), titelRect, sfAchse)
+                    Me.ZeichneText(gr, Me.Y2AchsenTitel, Me.AchsenTitelFont, achsenTitelPinsel, titelRect, sfAchse)
                     gr.RotateTransform(-270)
                 End If
+                achsenStift.Dispose()
+                achsenTitelPinsel.Dispose()
             End If
 
             '---- Nulllinien
@@ -368,6 +382,7 @@ Partial Public Class Diagramm
                 ' they stay on top.
                 gr.DrawLine(nullStift, ursprungX, yUnten, ursprungX, yOben)
                 gr.DrawLine(nullStift, xLinks, ursprungY, xRechts, ursprungY)
+                nullStift.Dispose()
             End If
 
             '---- Legende
@@ -376,8 +391,10 @@ Partial Public Class Diagramm
             End If
 
             ' The bitmap has the control's own size, so centring shows it unscaled.
+            Dim altesBild As Image = Me.BackgroundImage
             Me.BackgroundImageLayout = ImageLayout.Center
             Me.BackgroundImage = bmp
+            If altesBild IsNot Nothing Then altesBild.Dispose()
 
             ' These fields are only updated after a complete pass; after an exception they keep
             ' the previous values.
@@ -393,6 +410,8 @@ Partial Public Class Diagramm
         Catch ex As Exception
             ' Any failure is only reported. The old background image and fields stay in place.
             MessageBox.Show("Error D1: " & ex.Message & "" & ex.StackTrace)
+        Finally
+            If gr IsNot Nothing Then gr.Dispose()
         End Try
     End Sub
 End Class
