@@ -78,7 +78,7 @@ Partial Public Class Diagramm
                 getHeightLegende += 2 * getObererRandLegende
             Catch ex As Exception
                 ' On an exception the height summed so far is returned.
-                MsgBox("")
+                MsgBox(ex.Message)
             End Try
         Else
             Try
@@ -106,6 +106,7 @@ Partial Public Class Diagramm
         End If
 
         grafik.Dispose()
+        bild.Dispose()
     End Function
 
     ''' <summary>
@@ -147,6 +148,7 @@ Partial Public Class Diagramm
             Try
                 For i As Integer = 0 To 4
                     For Each eigenschaft As Reflection.PropertyInfo In Me.GetType().GetProperties()
+                        If eigenschaft.Name = "Daten" & (index(i) + 1).ToString() Then
                         Dim daten() As PointF = TryCast(eigenschaft.GetValue(Me, Nothing), PointF())
                         If Not daten Is Nothing Then
                             If daten.Length > 0 Then
@@ -154,6 +156,7 @@ Partial Public Class Diagramm
                                     getWidthLegende = CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Daten" & (index(i) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Width)
                                 End If
                             End If
+                        End If
                         End If
                     Next
                 Next
@@ -163,10 +166,12 @@ Partial Public Class Diagramm
                 getWidthLegende += 2 * getLinkerRandLegende
             Catch ex As Exception
                 ' On an exception the width summed so far is returned.
-                MsgBox("")
+                MsgBox(ex.Message)
             End Try
         End If
 
+        grafik.Dispose()
+        bild.Dispose()
     End Function
 
     ''' <summary>
