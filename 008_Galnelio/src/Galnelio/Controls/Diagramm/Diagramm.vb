@@ -501,7 +501,7 @@ Namespace Galnelio.Controls.Diagramm
         End Property
 
         Private m_HilfsLinienKlickArt As System.Drawing.Drawing2D.DashStyle
-        <DefaultValue(GetType(System.Drawing.Drawing2D.DashStyle), "Black")> _
+        <DefaultValue(GetType(System.Drawing.Drawing2D.DashStyle), "Solid")> _
         <Browsable(True)> _
         <Description("Lienen Art der Hilflinien bei Klick ")> _
         <Category("Diagramm Hilflinien Klick")> _
