@@ -10,14 +10,14 @@ Partial Public Class LabelDescValueUnitLanguage
 
     Public Event Click(p_sender As Object, e As System.EventArgs)
 
-    Private m_hoehe As Integer
+    Private m_hoehe As Integer = 23
     Private m_locationDesc As Point
 
     ''' <summary>
     ''' Holds the gap in pixels between description and value, not a coordinate.
     ''' </summary>
-    Private m_locationValue As Integer
-    Private m_visible As Boolean
+    Private m_locationValue As Integer = 10
+    Private m_visible As Boolean = True
 
 #Region "Ableger der Value-Textbox"
     <Browsable(True)>
@@ -157,7 +157,7 @@ Partial Public Class LabelDescValueUnitLanguage
     End Property
 
     <Browsable(True)> _
-        <DefaultValue(GetType(Integer), "200")> _
+        <DefaultValue(GetType(Integer), "100")> _
         <Category("Galnelio")> _
         <Description("Laenge der Textbox der Description")> _
         Public Property WidthDescription() As Integer
