@@ -70,6 +70,7 @@ Namespace Galnelio.Controls
                     End If
                 End If
 
+                m_Maske = value
                 If (value <> Maske.Text) Then
                     If (value <> Maske.KommunikationsNummer) Then
                         If (value <> Maske.EmailAdresse) Then
@@ -77,7 +78,6 @@ Namespace Galnelio.Controls
                         End If
                     End If
                 End If
-                m_Maske = value
             End Set
         End Property
 
@@ -140,9 +140,9 @@ Namespace Galnelio.Controls
 
             Select Case Me.Maske
                 Case Galnelio.Globals.Enums.Maske.ZahlNachStellen1
-                    ' "N" applies the culture's default decimals and group separators, e.g. 1234.5
-                    ' under de-DE gives "1.234,50".
-                    tmpstring = Me.Value.ToString("N", myCultureInfo)
+                    ' "N1" applies one decimal place and the culture's group separators, e.g. 1234.5
+                    ' under de-DE gives "1.234,5".
+                    tmpstring = Me.Value.ToString("N1", myCultureInfo)
 
                 Case Galnelio.Globals.Enums.Maske.ZahlNachStellen2
                     tmpstring = Me.Value.ToString("", myCultureInfo)
@@ -183,9 +183,9 @@ Namespace Galnelio.Controls
             ' Den formatierten Text wieder als Value übernehmen
             If (tmpstring <> String.Empty) Then
                 Dim tmpdec As Decimal = 0
-                ' Only decimal point and thousands separators are allowed. If parsing fails,
+                ' Only a leading sign, decimal point and thousands separators are allowed. If parsing fails,
                 ' TryParse sets tmpdec to 0 and Value becomes 0.
-                Decimal.TryParse(tmpstring, Globalization.NumberStyles.AllowDecimalPoint Or Globalization.NumberStyles.AllowThousands, myCultureInfo, tmpdec)
+                Decimal.TryParse(tmpstring, Globalization.NumberStyles.AllowLeadingSign Or Globalization.NumberStyles.AllowDecimalPoint Or Globalization.NumberStyles.AllowThousands, myCultureInfo, tmpdec)
                 Me.Value = tmpdec
                 ' The lock is still set, so this only stores the text and does not mask again.
                 Me.Text = tmpstring
