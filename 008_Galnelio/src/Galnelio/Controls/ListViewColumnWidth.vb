@@ -50,9 +50,10 @@ Namespace Galnelio.Controls
 #End Region
 
         Public Function Copy() As ListViewColumnWidth
-            ' A DefaultWidth of -1 is replaced by Width here, e.g. Width 100 and DefaultWidth -1
-            ' give a copy with DefaultWidth 100 that is not Equal to its source.
-            Return New ListViewColumnWidth(m_NameListView, m_ColumnIndex, m_Width, m_DefaultWidth)
+            ' DefaultWidth is copied as it is, including -1, so the copy is Equal to its source.
+            Dim copyResult As New ListViewColumnWidth(m_NameListView, m_ColumnIndex, m_Width, m_DefaultWidth)
+            copyResult.m_DefaultWidth = m_DefaultWidth
+            Return copyResult
         End Function
 
 #Region "IEquatable(Of ListViewColumnWidth)"
