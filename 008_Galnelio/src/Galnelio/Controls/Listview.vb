@@ -307,6 +307,7 @@ Namespace Galnelio.Controls
 
             If Not i = -1 Then
                 If Not ct Is Nothing Then
+                    RemoveHandler ct.Click, AddressOf Me._embeddedControl_Click
                     Me.Controls.Remove(ct)
                     m_embeddedControls.RemoveAt(i)
                 End If
@@ -338,7 +339,9 @@ Namespace Galnelio.Controls
             End If
 
             For i As Integer = 0 To m_embeddedControls.Count - 1
-                Me.Controls.Remove(CType(m_embeddedControls.Item(i), EmbeddedControl).Control)
+                Dim ctl As Control = CType(m_embeddedControls.Item(i), EmbeddedControl).Control
+                RemoveHandler ctl.Click, AddressOf Me._embeddedControl_Click
+                Me.Controls.Remove(ctl)
             Next
 
             m_embeddedControls.Clear()
