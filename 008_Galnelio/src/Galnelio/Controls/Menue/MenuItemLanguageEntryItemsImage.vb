@@ -163,23 +163,35 @@ Namespace Galnelio.Controls.Menue
 
         Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
             If m_Seperator Then
-                e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), 0, 0, Me.Width, Me.Height)
+                Using l_Back As New SolidBrush(Me.BackColor)
+                    e.Graphics.FillRectangle(l_Back, 0, 0, Me.Width, Me.Height)
+                End Using
                 ' A separator is drawn as a bar in the foreground colour, inset 3 pixels.
-                e.Graphics.FillRectangle(New SolidBrush(Me.ForeColor), 3, 3, Me.Width - 4, Me.Height - 6)
+                Using l_Fore As New SolidBrush(Me.ForeColor)
+                    e.Graphics.FillRectangle(l_Fore, 3, 3, Me.Width - 4, Me.Height - 6)
+                End Using
             Else
                 Dim S As New StringFormat
                 S.LineAlignment = StringAlignment.Center
                 S.Alignment = StringAlignment.Center
-                e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), 0, 0, Me.Width, Me.Height)
+                Using l_Back As New SolidBrush(Me.BackColor)
+                    e.Graphics.FillRectangle(l_Back, 0, 0, Me.Width, Me.Height)
+                End Using
                 ' The flag is stretched to fill the item, leaving a 1-pixel border.
-                e.Graphics.DrawImage(m_Img, 1, 1, Me.Width - 2, Me.Height - 2)
+                If m_Img IsNot Nothing Then e.Graphics.DrawImage(m_Img, 1, 1, Me.Width - 2, Me.Height - 2)
             End If
+        End Sub
+
+        Private Sub setImg(ByVal p_Img As Image)
+            Dim l_Alt As Image = m_Img
+            m_Img = p_Img
+            If l_Alt IsNot Nothing Then l_Alt.Dispose()
         End Sub
 
         Private Sub MenuItemLanguageEntryItemsImage_AktivChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.CheckedChanged
             ' Separators never get a flag image.
             If m_Seperator Then Exit Sub
-            m_Img = getCurrentCutureImage(Me.Checked)
+            setImg(getCurrentCutureImage(Me.Checked))
             Me.set_BackColor()
 
         End Sub
@@ -205,7 +217,7 @@ Namespace Galnelio.Controls.Menue
                 ModPVscout.SetToolTip(l_Parent, l_Current.ToLower)
             End If
             ' Hover always shows the coloured flag, even when the item is unchecked.
-            m_Img = getCurrentCutureImage(True)
+            setImg(getCurrentCutureImage(True))
 
         End Sub
 
@@ -217,7 +229,7 @@ Namespace Galnelio.Controls.Menue
 
             If m_Seperator Then Exit Sub
             Me.set_BackColor()
-            m_Img = getCurrentCutureImage(Me.Checked)
+            setImg(getCurrentCutureImage(Me.Checked))
         End Sub
 
 
