@@ -9,8 +9,8 @@ Public Class ToolStripMenuItemLanguage
 
     Public Sub New()
         MyBase.new()
-        ' Every instance is kept in this shared list. Disposal removes it only from UiCtrlSprache,
-        ' not from here.
+        ' Every instance is kept in this shared list. Disposal removes it from here and from
+        ' UiCtrlSprache.
         m_MenuItemsContainer.Add(Me)
 
         If TypeOf (Me) Is IControlMultiLanguage Then
@@ -28,6 +28,7 @@ Public Class ToolStripMenuItemLanguage
     End Property
 
     Private Sub UserControlDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        m_MenuItemsContainer.Remove(Me)
         If TypeOf (Me) Is IControlMultiLanguage Then
             UiCtrlSprache.Remove(Me)
         End If
@@ -56,11 +57,10 @@ Public Class ToolStripMenuItemLanguage
 
     Private m_toolTipTextKey As String
     ''' <summary>
-    ''' The designer leaves this key out of generated code when it equals "WR".
+    ''' The designer leaves this key out of generated code when it is not set.
     ''' </summary>
     <System.ComponentModel.Category("Galnelio"), _
-    System.ComponentModel.DefaultValue(GetType(String), _
-       "WR"), _
+    System.ComponentModel.DefaultValue(CType(Nothing, String)), _
     System.ComponentModel.Browsable(True), _
     System.ComponentModel.Description("Der ToolTipTextKey")> _
     Public Property ToolTipTextKey() As String
