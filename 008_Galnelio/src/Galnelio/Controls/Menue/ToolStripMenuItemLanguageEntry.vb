@@ -41,6 +41,9 @@ Partial Public Class ToolStripMenuItemLanguageEntry
 
         ' The entries are rebuilt on each opening so the tick and the colours follow the current
         ' state. Clearing first prevents duplicate entries.
+        For i As Integer = DropDownItems.Count - 1 To 0 Step -1
+            DropDownItems(i).Dispose()
+        Next
         DropDownItems.Clear()
 
         For Each _CultureInfo As Global.System.Globalization.CultureInfo In Galnelio.Sprache.Sprache.getCultureInfos
