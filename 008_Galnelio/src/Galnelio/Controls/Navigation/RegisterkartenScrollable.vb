@@ -187,6 +187,8 @@ Public Class RegisterkartenScrollable
             Dim imgQuelle As Bitmap = imgBanner
             Dim grScroller As Graphics = Graphics.FromImage(imgScroller)
             grScroller.DrawImage(imgQuelle, 0, 0, PanScroller.Width, PanScroller.Height)
+            grScroller.Dispose()
+            imgBanner.Dispose()
             PanScroller.BackColor = Color.Transparent
             BackColor = Color.Transparent
             PanScroller.BackgroundImage = imgScroller
@@ -237,7 +239,11 @@ Public Class RegisterkartenScrollable
         ' Leaves the first and last pixel row of the panel bitmap unfilled. For a 37-pixel panel,
         ' rows 1 to 35 are filled.
         grScroller.FillRectangle(lgb, 0, 1, PanScroller.Width, PanScroller.Height - 2)
+        lgb.Dispose()
+        grScroller.Dispose()
+        Dim imgScrollerAlt As Image = PanScroller.BackgroundImage
         PanScroller.BackgroundImage = imgScroller
+        If imgScrollerAlt IsNot Nothing Then imgScrollerAlt.Dispose()
         ' Must be set before the arrow bitmaps are cleared, because they are cleared with this
         ' colour.
         Me.BackColor = Color.FromArgb(219, 225, 240)
@@ -261,15 +267,20 @@ Public Class RegisterkartenScrollable
                 pts(2) = New PointF(imgOben.Width - 2 - 1, CSng(imgOben.Height / 2))
                 Dim my_pts() As PointF = pts
 
-                grOben.FillPolygon(New SolidBrush(m_ColPfeilOben), my_pts)
-                ' The outline uses the fill colour, unlike the old style, which outlines with
-                ' m_ColBorder.
-                grOben.DrawLine(New Pen(m_ColPfeilOben), my_pts(0), my_pts(1))
-                grOben.DrawLine(New Pen(m_ColPfeilOben), my_pts(1), my_pts(2))
-                grOben.DrawLine(New Pen(m_ColPfeilOben), my_pts(2), my_pts(0))
+                Using brPfeil As New SolidBrush(m_ColPfeilOben), penPfeil As New Pen(m_ColPfeilOben)
+                    grOben.FillPolygon(brPfeil, my_pts)
+                    ' The outline uses the fill colour, unlike the old style, which outlines with
+                    ' m_ColBorder.
+                    grOben.DrawLine(penPfeil, my_pts(0), my_pts(1))
+                    grOben.DrawLine(penPfeil, my_pts(1), my_pts(2))
+                    grOben.DrawLine(penPfeil, my_pts(2), my_pts(0))
+                End Using
             End If
+            grOben.Dispose()
 
+            Dim imgObenAlt As Image = ScrollOben.BackgroundImage
             ScrollOben.BackgroundImage = imgOben
+            If imgObenAlt IsNot Nothing Then imgObenAlt.Dispose()
             Me.BringToFront()
             ScrollOben.BringToFront()
         End If
@@ -291,11 +302,14 @@ Public Class RegisterkartenScrollable
 
                 setToolTip()
 
-                grUnten.FillPolygon(New SolidBrush(m_ColPfeilUnten), my_pts)
-                grUnten.DrawLine(New Pen(m_ColPfeilUnten), my_pts(0), my_pts(1))
-                grUnten.DrawLine(New Pen(m_ColPfeilUnten), my_pts(1), my_pts(2))
-                grUnten.DrawLine(New Pen(m_ColPfeilUnten), my_pts(2), my_pts(0))
+                Using brPfeil As New SolidBrush(m_ColPfeilUnten), penPfeil As New Pen(m_ColPfeilUnten)
+                    grUnten.FillPolygon(brPfeil, my_pts)
+                    grUnten.DrawLine(penPfeil, my_pts(0), my_pts(1))
+                    grUnten.DrawLine(penPfeil, my_pts(1), my_pts(2))
+                    grUnten.DrawLine(penPfeil, my_pts(2), my_pts(0))
+                End Using
             End If
+            grUnten.Dispose()
 
             ScrollUnten.BackgroundImage = imgUnten
         End If
@@ -325,11 +339,14 @@ Public Class RegisterkartenScrollable
                 pts(2) = New PointF(imgOben.Width - 2 - 1, CSng(imgOben.Height / 2))
                 Dim my_pts() As PointF = pts
 
-                grOben.FillPolygon(New SolidBrush(m_ColPfeilOben), my_pts)
-                grOben.DrawLine(New Pen(m_ColBorder), my_pts(0), my_pts(1))
-                grOben.DrawLine(New Pen(m_ColBorder), my_pts(1), my_pts(2))
-                grOben.DrawLine(New Pen(m_ColBorder), my_pts(2), my_pts(0))
+                Using brPfeil As New SolidBrush(m_ColPfeilOben), penPfeil As New Pen(m_ColBorder)
+                    grOben.FillPolygon(brPfeil, my_pts)
+                    grOben.DrawLine(penPfeil, my_pts(0), my_pts(1))
+                    grOben.DrawLine(penPfeil, my_pts(1), my_pts(2))
+                    grOben.DrawLine(penPfeil, my_pts(2), my_pts(0))
+                End Using
             End If
+            grOben.Dispose()
 
             ScrollOben.BackgroundImage = imgOben
         End If
@@ -348,10 +365,12 @@ Public Class RegisterkartenScrollable
                 pts(2) = New PointF(imgUnten.Width - 2 - 1, imgUnten.Height - 2 - 1)
                 Dim my_pts() As PointF = pts
 
-                grUnten.FillPolygon(New SolidBrush(m_ColPfeilUnten), my_pts)
-                grUnten.DrawLine(New Pen(m_ColBorder), my_pts(0), my_pts(1))
-                grUnten.DrawLine(New Pen(m_ColBorder), my_pts(1), my_pts(2))
-                grUnten.DrawLine(New Pen(m_ColBorder), my_pts(2), my_pts(0))
+                Using brPfeil As New SolidBrush(m_ColPfeilUnten), penPfeil As New Pen(m_ColBorder)
+                    grUnten.FillPolygon(brPfeil, my_pts)
+                    grUnten.DrawLine(penPfeil, my_pts(0), my_pts(1))
+                    grUnten.DrawLine(penPfeil, my_pts(1), my_pts(2))
+                    grUnten.DrawLine(penPfeil, my_pts(2), my_pts(0))
+                End Using
             End If
 
             ' Untere Randlinie
@@ -359,6 +378,8 @@ Public Class RegisterkartenScrollable
             ' Drawn after the arrow, so it lies on top of it. With a 1-pixel pen on an 18-pixel
             ' box, the line is at y = 17, the last row.
             grUnten.DrawLine(penRand, 0, ScrollUnten.Height - penRand.Width, ScrollUnten.Width, ScrollUnten.Height - penRand.Width)
+            penRand.Dispose()
+            grUnten.Dispose()
 
             ScrollUnten.BackgroundImage = imgUnten
         End If
