@@ -169,10 +169,12 @@ Public Class UserNavWizard
                                                         New PointF(CType(img.width - 18, Single), CType(img.height / 2 + 9.0, Single)), _
                                                         New PointF(CType(img.width - 2, Single), CType(img.height / 2, Single))}
 
-                g.FillPolygon(New SolidBrush(m_pfeilBackcolor), xPoints)
-                g.DrawLine(New Pen(Style.Color.Wizard.getWizardBordercolor), xPoints(0), xPoints(1))
-                g.DrawLine(New Pen(Style.Color.Wizard.getWizardBordercolor), xPoints(1), xPoints(2))
-                g.DrawLine(New Pen(Style.Color.Wizard.getWizardBordercolor), xPoints(2), xPoints(0))
+                Using pfeilBrush As New SolidBrush(m_pfeilBackcolor), borderPen As New Pen(Style.Color.Wizard.getWizardBordercolor)
+                    g.FillPolygon(pfeilBrush, xPoints)
+                    g.DrawLine(borderPen, xPoints(0), xPoints(1))
+                    g.DrawLine(borderPen, xPoints(1), xPoints(2))
+                    g.DrawLine(borderPen, xPoints(2), xPoints(0))
+                End Using
 
                 Dim sf As New StringFormat()
                 sf.Alignment = StringAlignment.Near
@@ -181,7 +183,9 @@ Public Class UserNavWizard
                 sf.LineAlignment = StringAlignment.Center
 
                 'add the string to the area.
-                g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.TextKey), Me.Font, New SolidBrush(Me.ForeColor), New Rectangle(0, 0, Me.Width - 18 - 3, Me.Height), sf)
+                Using textBrush As New SolidBrush(Me.ForeColor)
+                    g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.TextKey), Me.Font, textBrush, New Rectangle(0, 0, Me.Width - 18 - 3, Me.Height), sf)
+                End Using
             End If
 
             Dim cpen As Pen = New Pen(Style.Color.Registerkarten.getRegisterkartenBottomBorderColor)
@@ -189,9 +193,13 @@ Public Class UserNavWizard
             ' The pen has the default width of 1, so the border lands on the last pixel row,
             ' Height - 1.
             g.DrawLine(cpen, 0, Me.Height - cpen.Width, Me.Width, Me.Height - cpen.Width)
+            cpen.Dispose()
+            g.Dispose()
 
             'Add the picture object to the Topmost Panel
+            Dim oldImg As Image = Me.BackgroundImage
             Me.BackgroundImage = img
+            If oldImg IsNot Nothing AndAlso oldImg IsNot img Then oldImg.Dispose()
 
             Me.ResumeLayout(False)
             Me.PerformLayout()
@@ -234,6 +242,7 @@ Public Class UserNavWizard
             Dim br As New LinearGradientBrush(rect, Color.FromArgb(219, 225, 240), Color.FromArgb(219, 225, 240), LinearGradientMode.Vertical)
 
             g.FillRectangle(br, 0, 0, Me.Width, Me.Height)
+            br.Dispose()
 
             If Me.m_WizardSichtbar Then
                 m_Text = g.MeasureString(Global.PVscout.Sprache.Sprache.getText(Me.TextKey), Me.Font)
@@ -246,10 +255,12 @@ Public Class UserNavWizard
                                                              New PointF(CInt(m_Text.Width + 28), CInt(img.Height / 2 + 9)), _
                                                              New PointF(CInt(m_Text.Width + 36), CInt(img.Height / 2))}
 
-                g.FillPolygon(New SolidBrush(m_pfeilBackcolor), pfeileWizard)
-                g.DrawLine(New Pen(m_pfeilBackcolor), pfeileWizard(0), pfeileWizard(1))
-                g.DrawLine(New Pen(m_pfeilBackcolor), pfeileWizard(1), pfeileWizard(2))
-                g.DrawLine(New Pen(m_pfeilBackcolor), pfeileWizard(2), pfeileWizard(0))
+                Using pfeilBrush As New SolidBrush(m_pfeilBackcolor), pfeilPen As New Pen(m_pfeilBackcolor)
+                    g.FillPolygon(pfeilBrush, pfeileWizard)
+                    g.DrawLine(pfeilPen, pfeileWizard(0), pfeileWizard(1))
+                    g.DrawLine(pfeilPen, pfeileWizard(1), pfeileWizard(2))
+                    g.DrawLine(pfeilPen, pfeileWizard(2), pfeileWizard(0))
+                End Using
 
                 sf = New StringFormat
                 sf.Alignment = StringAlignment.Near
@@ -261,7 +272,10 @@ Public Class UserNavWizard
                 textBrush = New SolidBrush(Me.ForeColor)
                 rect = New Rectangle(0, 0, Me.Width - 18 - 3, Me.Height)
                 g.DrawString(Global.PVscout.Sprache.Sprache.getText(Me.TextKey), Me.Font, textBrush, rect, sf)
+                textBrush.Dispose()
             End If
+
+            g.Dispose()
 
             ' Every repaint raises the control above its siblings.
             Me.BringToFront()
