@@ -5,6 +5,7 @@ Public Class UserSubNav
 
     Private m_UserSubNavItemGroups As New List(Of UserSubNavItemGroup)
     Private m_SelectedGroup As UserSubNavItemGroup
+    Private m_NavigationAbgelehnt As Boolean
 
     Public ReadOnly Property UserSubNavItemGroups() As List(Of UserSubNavItemGroup)
         Get
@@ -38,6 +39,12 @@ Public Class UserSubNav
     Public Sub SetActive(ByVal p_GroupName As String, ByVal p_ItemName As String, ByVal p_VonHistory As Boolean)
         Try
             Dim i As Integer
+            Dim groupName As String = p_GroupName
+            ' If no name matched, the previously selected group is activated again.
+            If Me.IndexOfUserSubNavItemGroup(p_GroupName) = -1 Then groupName = m_SelectedGroup.Name
+            Me.SetHauptbereichActive(groupName, p_VonHistory)
+            If m_NavigationAbgelehnt Then Return
+
             ' The loop does not stop at a match, so with duplicate names the last group wins.
             For i = 0 To m_UserSubNavItemGroups.Count - 1
                 If (m_UserSubNavItemGroups.Item(i).Name = p_GroupName) Then
@@ -47,12 +54,10 @@ Public Class UserSubNav
                 End If
             Next
 
-            ' If no name matched, the previously selected group is activated again.
-            Me.SetHauptbereichActive(m_SelectedGroup.Name, p_VonHistory)
-
             Me.SetUnterbereichActive(p_ItemName)
 
         Catch ex As Exception
+            Throw
 
         End Try
     End Sub
@@ -71,7 +76,8 @@ Public Class UserSubNav
         main = TryCast(Me.ParentForm, FrmMain)
         ' The main form may refuse the switch; then visibility, selection and the tab strip stay
         ' unchanged.
-        If Not main.isCurrentControlAllowToNavigate(selectedTemplateHasToBeDone) Then
+        m_NavigationAbgelehnt = Not main.isCurrentControlAllowToNavigate(selectedTemplateHasToBeDone)
+        If m_NavigationAbgelehnt Then
             Return
         End If
 
@@ -142,6 +148,7 @@ Public Class UserSubNav
         Else
             Me.ClientSize = New Size((Me.Parent.Parent.Width) + (Me.Location.X * (-1)), p_size.Height)
         End If
+        If m_SelectedGroup Is Nothing Then Exit Sub
         m_SelectedGroup.Size = Me.ClientSize
         ' The items take their size in their own paint (doUpdate); the group places them by it.
         For Each usni As UserSubNavItem In m_SelectedGroup.ItemList
@@ -180,7 +187,7 @@ Public Class UserSubNav
                     ' searched.
                     If m_UserSubNavItemGroups.Item(i).ItemList.Item(j).userControlName = p_ItemName Then
                         Me.SetActive(m_UserSubNavItemGroups.Item(i).Name, m_UserSubNavItemGroups.Item(i).ItemList.Item(j).userControlName, p_VonHistory)
-                        TryCast(Me.ParentForm, FrmMain).navRegisterkarten.SelectedID = m_UserSubNavItemGroups.Item(i).Name
+                        If Not m_NavigationAbgelehnt Then TryCast(Me.ParentForm, FrmMain).navRegisterkarten.SelectedID = m_UserSubNavItemGroups.Item(i).Name
                         Return
                     End If
                 Next
