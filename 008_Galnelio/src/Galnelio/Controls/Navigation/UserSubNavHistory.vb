@@ -86,14 +86,21 @@ Public Class UserSubNavHistory
                 iggBackground.Clear(Backcolor)
 
                 If zeichne Then
-                    iggBackground.DrawLine(New Drawing.Pen(Style.Color.NavHistory.getNavHistoryLineBackcolor()), m_offset, 0, Me.Width - m_offset, 0)
+                    Using linienPen As New Drawing.Pen(Style.Color.NavHistory.getNavHistoryLineBackcolor())
+                        iggBackground.DrawLine(linienPen, m_offset, 0, Me.Width - m_offset, 0)
+                    End Using
                 Else
                     ' With no arrow visible, the line is drawn in the sub navigation back colour
                     ' instead of the history line colour.
-                    iggBackground.DrawLine(New Drawing.Pen(Style.Color.SubNav.getSubNavBackColor()), m_offset, 0, Me.Width - m_offset, 0)
+                    Using linienPen As New Drawing.Pen(Style.Color.SubNav.getSubNavBackColor())
+                        iggBackground.DrawLine(linienPen, m_offset, 0, Me.Width - m_offset, 0)
+                    End Using
                 End If
+                iggBackground.Dispose()
 
+                Dim altesBild As Image = Me.BackgroundImage
                 Me.BackgroundImage = imgBackground
+                If altesBild IsNot Nothing Then altesBild.Dispose()
                 Me.ResumeLayout(False)
                 Me.PerformLayout()
 
@@ -172,16 +179,24 @@ Public Class UserSubNavHistory
 
             If highlighting Then
 
-                iggBackground.DrawString(str, Style.Font.NavHistory.getNavHistoryFont(), New SolidBrush(Style.Color.NavHistory.getNavHistoryHighlightForecolor()), New Rectangle(0, 0, imgBackground.Width, imgBackground.Height), sfRight)
-                iggBackground.FillPolygon(New SolidBrush(Style.Color.NavHistory.getNavHistoryHighlightBackcolor()), pPfeil)
-                iggBackground.DrawPolygon(New Pen(Style.Color.NavHistory.getNavHistoryPfeilBodercolor()), pPfeil)
+                Using textBrush As New SolidBrush(Style.Color.NavHistory.getNavHistoryHighlightForecolor()), fillBrush As New SolidBrush(Style.Color.NavHistory.getNavHistoryHighlightBackcolor()), randPen As New Pen(Style.Color.NavHistory.getNavHistoryPfeilBodercolor())
+                    iggBackground.DrawString(str, Style.Font.NavHistory.getNavHistoryFont(), textBrush, New Rectangle(0, 0, imgBackground.Width, imgBackground.Height), sfRight)
+                    iggBackground.FillPolygon(fillBrush, pPfeil)
+                    iggBackground.DrawPolygon(randPen, pPfeil)
+                End Using
             Else
-                iggBackground.DrawString(str, Style.Font.NavHistory.getNavHistoryFont(), New SolidBrush(Style.Color.NavHistory.getNavHistoryForeColor()), New Rectangle(0, 0, imgBackground.Width, imgBackground.Height), sfRight)
-                iggBackground.FillPolygon(New SolidBrush(Style.Color.NavHistory.getNavHistoryPfeilBackColor()), pPfeil)
-                iggBackground.DrawPolygon(New Pen(Style.Color.NavHistory.getNavHistoryPfeilBodercolor()), pPfeil)
+                Using textBrush As New SolidBrush(Style.Color.NavHistory.getNavHistoryForeColor()), fillBrush As New SolidBrush(Style.Color.NavHistory.getNavHistoryPfeilBackColor()), randPen As New Pen(Style.Color.NavHistory.getNavHistoryPfeilBodercolor())
+                    iggBackground.DrawString(str, Style.Font.NavHistory.getNavHistoryFont(), textBrush, New Rectangle(0, 0, imgBackground.Width, imgBackground.Height), sfRight)
+                    iggBackground.FillPolygon(fillBrush, pPfeil)
+                    iggBackground.DrawPolygon(randPen, pPfeil)
+                End Using
             End If
+            iggBackground.Dispose()
+            sfRight.Dispose()
 
+            Dim altesBild As Image = ctrl.BackgroundImage
             ctrl.BackgroundImage = imgBackground
+            If altesBild IsNot Nothing Then altesBild.Dispose()
             ' Pre (x 8 to 91) and Next (x 77 to 171) overlap between x 77 and 91, so Pre is kept
             ' on top in that band after each redraw.
             userHistoryPre.BringToFront()
@@ -229,16 +244,24 @@ Public Class UserSubNavHistory
             iggBackground.Clear(Backcolor)
 
             If highlighting Then
-                iggBackground.DrawString(str, Style.Font.NavHistory.getNavHistoryFont(), New SolidBrush(Style.Color.Allgemein.getRegKartenTopBackColor()), New Rectangle(0, 0, imgBackground.Width, imgBackground.Height), sfRight)
-                iggBackground.FillPolygon(New SolidBrush(Style.Color.Allgemein.getRegKartenTopBackColor()), pPfeil)
-                iggBackground.DrawPolygon(New Pen(Style.Color.Allgemein.getRegKartenTopBackColor()), pPfeil)
+                Using farbBrush As New SolidBrush(Style.Color.Allgemein.getRegKartenTopBackColor()), farbPen As New Pen(Style.Color.Allgemein.getRegKartenTopBackColor())
+                    iggBackground.DrawString(str, Style.Font.NavHistory.getNavHistoryFont(), farbBrush, New Rectangle(0, 0, imgBackground.Width, imgBackground.Height), sfRight)
+                    iggBackground.FillPolygon(farbBrush, pPfeil)
+                    iggBackground.DrawPolygon(farbPen, pPfeil)
+                End Using
             Else
-                iggBackground.DrawString(str, Style.Font.NavHistory.getNavHistoryFont(), New SolidBrush(Style.Color.Allgemein.getRegKartenSubBackColor()), New Rectangle(0, 0, imgBackground.Width, imgBackground.Height), sfRight)
-                iggBackground.FillPolygon(New SolidBrush(Style.Color.Allgemein.getRegKartenSubBackColor()), pPfeil)
-                iggBackground.DrawPolygon(New Pen(Style.Color.Allgemein.getRegKartenSubBackColor()), pPfeil)
+                Using farbBrush As New SolidBrush(Style.Color.Allgemein.getRegKartenSubBackColor()), farbPen As New Pen(Style.Color.Allgemein.getRegKartenSubBackColor())
+                    iggBackground.DrawString(str, Style.Font.NavHistory.getNavHistoryFont(), farbBrush, New Rectangle(0, 0, imgBackground.Width, imgBackground.Height), sfRight)
+                    iggBackground.FillPolygon(farbBrush, pPfeil)
+                    iggBackground.DrawPolygon(farbPen, pPfeil)
+                End Using
             End If
+            iggBackground.Dispose()
+            sfRight.Dispose()
 
+            Dim altesBild As Image = ctrl.BackgroundImage
             ctrl.BackgroundImage = imgBackground
+            If altesBild IsNot Nothing Then altesBild.Dispose()
             userHistoryPre.BringToFront()
 
             ResumeLayout(False)
