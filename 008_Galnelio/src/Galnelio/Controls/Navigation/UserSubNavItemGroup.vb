@@ -96,8 +96,13 @@ Public Class UserSubNavItemGroup
         ParentSize = Me.ClientSize
         Dim halfHeight As Object = ParentSize.Height / 2
 
-        g.DrawLine(New Pen(Style.Color.SubNav.getSubNavDefaulteBorderColor()), 0, CInt(halfHeight / 2), Me.Width, CInt(halfHeight / 2))
+        Using linePen As New Pen(Style.Color.SubNav.getSubNavDefaulteBorderColor())
+            g.DrawLine(linePen, 0, CInt(halfHeight / 2), Me.Width, CInt(halfHeight / 2))
+        End Using
+        g.Dispose()
+        Dim oldImage As Image = Me.BackgroundImage
         Me.BackgroundImage = bmp
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
         ParentSize = Me.ClientSize
         Dim itemTop As Integer = ParentSize.Height / 2
@@ -130,8 +135,13 @@ Public Class UserSubNavItemGroup
                     If (m_UserSubNavItems(i).UserSubNavItems.Count > 0) Then
                         bmp = New Bitmap(Me.BackgroundImage)
                         g = Graphics.FromImage(bmp)
-                        g.DrawLine(New Pen(Style.Color.SubNav.getSubNavDefaulteBorderColor()), 0, CInt(Me.Height - halfHeight / 2), Me.Width, CInt(Me.Height - halfHeight / 2))
+                        Using linePen As New Pen(Style.Color.SubNav.getSubNavDefaulteBorderColor())
+                            g.DrawLine(linePen, 0, CInt(Me.Height - halfHeight / 2), Me.Width, CInt(Me.Height - halfHeight / 2))
+                        End Using
+                        g.Dispose()
+                        oldImage = Me.BackgroundImage
                         Me.BackgroundImage = bmp
+                        If oldImage IsNot Nothing Then oldImage.Dispose()
                     End If
 
                     ' When set, the child row starts at m_OffsetLeft, left-aligned, instead of
@@ -184,8 +194,12 @@ Public Class UserSubNavItemGroup
         Dim halfHeight As Object = ParentSize.Height / 2
 
         ' Only the top half gets the tab background colour. The lower half keeps BackColor.
-        g.FillRectangle(New SolidBrush(Style.Color.Allgemein.getRegKartenSubBackColor()), 0, 0, Me.Width, CInt(halfHeight))
+        Using backBrush As New SolidBrush(Style.Color.Allgemein.getRegKartenSubBackColor())
+            g.FillRectangle(backBrush, 0, 0, Me.Width, CInt(halfHeight))
+        End Using
+        Dim oldImage As Image = Me.BackgroundImage
         Me.BackgroundImage = bmp
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         ' The bitmap is drawn unscaled at the origin, so its pixel coordinates match the child
         ' control coordinates.
         Me.BackgroundImageLayout = ImageLayout.None
@@ -211,9 +225,11 @@ Public Class UserSubNavItemGroup
                     ' Entries are spaced by m_OffsetLeft/2, so Right + m_OffsetLeft/2 is the next
                     ' entry's left edge. The separator sits 2 px before it and runs from Height/8
                     ' to 3·Height/8, for example 8 to 24 at height 64.
-                    g.DrawLine(New Pen(Style.Color.Allgemein.getRegKartenDefaultForeColor()),
-                               New PointF(m_UserSubNavItems(i).Right + CInt(m_OffsetLeft / 2) - 2, CSng(lineTop)),
-                               New PointF(m_UserSubNavItems(i).Right + CInt(m_OffsetLeft / 2) - 2, CSng(lineTop + lineLength)))
+                    Using sepPen As New Pen(Style.Color.Allgemein.getRegKartenDefaultForeColor())
+                        g.DrawLine(sepPen,
+                                   New PointF(m_UserSubNavItems(i).Right + CInt(m_OffsetLeft / 2) - 2, CSng(lineTop)),
+                                   New PointF(m_UserSubNavItems(i).Right + CInt(m_OffsetLeft / 2) - 2, CSng(lineTop + lineLength)))
+                    End Using
                 End If
 
                 suspos = penpos
@@ -231,9 +247,11 @@ Public Class UserSubNavItemGroup
                         penpos = penpos + (m_UserSubNavItems(i).UserSubNavItems(b_counter).Width + m_OffsetLeft / 2)
 
                         If b_counter < m_UserSubNavItems(i).UserSubNavItems.Count - 1 Then
-                            g.DrawLine(New Pen(Style.Color.Allgemein.getRegKartenSubBackColor()),
-                                       New PointF(CSng(penpos - m_UserSubNavItems(i).Width / 2 - 2), CSng(Me.Height - halfHeight / 2 - m_UserSubNavItems(i).UserSubNavItems(b_counter).Height / 2 + lineTop)),
-                                       New PointF(CSng(penpos - m_UserSubNavItems(i).Width / 2 - 2), CSng(Me.Height - halfHeight / 2 - m_UserSubNavItems(i).UserSubNavItems(b_counter).Height / 2 + lineTop + lineLength)))
+                            Using childPen As New Pen(Style.Color.Allgemein.getRegKartenSubBackColor())
+                                g.DrawLine(childPen,
+                                           New PointF(CSng(penpos - m_UserSubNavItems(i).Width / 2 - 2), CSng(Me.Height - halfHeight / 2 - m_UserSubNavItems(i).UserSubNavItems(b_counter).Height / 2 + lineTop)),
+                                           New PointF(CSng(penpos - m_UserSubNavItems(i).Width / 2 - 2), CSng(Me.Height - halfHeight / 2 - m_UserSubNavItems(i).UserSubNavItems(b_counter).Height / 2 + lineTop + lineLength)))
+                            End Using
                         End If
                     Next
 
@@ -242,6 +260,7 @@ Public Class UserSubNavItemGroup
             End If
 
         Next
+        g.Dispose()
         If m_UserSubNavItems.Count > 0 Then
             m_StartXvomLetztenHauptElement = m_UserSubNavItems(m_UserSubNavItems.Count - 1).Location.X
         End If
