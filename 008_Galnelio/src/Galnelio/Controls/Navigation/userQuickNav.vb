@@ -15,6 +15,12 @@ Partial Public Class UserQuickNav
 
 #End Region
 
+    Private Shared Sub replaceBackgroundImage(ByVal p_control As Control, ByVal p_image As Image)
+        Dim oldImage As Image = p_control.BackgroundImage
+        p_control.BackgroundImage = p_image
+        If oldImage IsNot Nothing AndAlso oldImage IsNot p_image Then oldImage.Dispose()
+    End Sub
+
     ''' <summary>
     ''' Draws the control frame and the minimize icon, which is shown while the control is large.
     ''' </summary>
@@ -29,23 +35,31 @@ Partial Public Class UserQuickNav
         tempgrafic = Graphics.FromImage(tempimage)
         tempgrafic.Clear(Me.BackColor)
         ' Only the top, left and right edges are drawn; the bottom edge stays open.
-        tempgrafic.DrawLine(New Pen(Style.Color.Registerkarten.getRegisterkartenTopBordercolor), 0, 0, Me.Width - 1, 0)
-        tempgrafic.DrawLine(New Pen(Style.Color.Registerkarten.getRegisterkartenTopBordercolor), 0, 0, 0, Me.Height - 1)
-        tempgrafic.DrawLine(New Pen(Style.Color.Registerkarten.getRegisterkartenTopBordercolor), Me.Width - 1, 0, Me.Width - 1, Me.Height - 1)
-        Me.BackgroundImage = tempimage
+        Using framePen As New Pen(Style.Color.Registerkarten.getRegisterkartenTopBordercolor)
+            tempgrafic.DrawLine(framePen, 0, 0, Me.Width - 1, 0)
+            tempgrafic.DrawLine(framePen, 0, 0, 0, Me.Height - 1)
+            tempgrafic.DrawLine(framePen, Me.Width - 1, 0, Me.Width - 1, Me.Height - 1)
+        End Using
+        tempgrafic.Dispose()
+        replaceBackgroundImage(Me, tempimage)
 
         tempimage = New Bitmap(Me.panBannerShow.Width, Me.panBannerShow.Height)
         tempgrafic = Graphics.FromImage(tempimage)
         If p_highlight = True Then
-            tempgrafic.DrawRectangle(New Pen(Style.Color.ButtonMinMax.getMaxMinButtonAktiveBordercolor), New Rectangle(0, 0, Me.panBannerShow.Width - 1, Me.panBannerShow.Height - 1))
-            ' Minimize glyph: a low bar near the bottom. For a 13 px button it starts at (2, 6)
-            ' and is 8 wide and 4 high.
-            tempgrafic.DrawRectangle(New Pen(Style.Color.ButtonMinMax.getMaxMinButtonAktiveBordercolor), New Rectangle(2, Me.panBannerShow.Height - 7, Me.panBannerShow.Width - 5, Me.panBannerShow.Height - 9))
+            Using glyphPen As New Pen(Style.Color.ButtonMinMax.getMaxMinButtonAktiveBordercolor)
+                tempgrafic.DrawRectangle(glyphPen, New Rectangle(0, 0, Me.panBannerShow.Width - 1, Me.panBannerShow.Height - 1))
+                ' Minimize glyph: a low bar near the bottom. For a 13 px button it starts at (2, 6)
+                ' and is 8 wide and 4 high.
+                tempgrafic.DrawRectangle(glyphPen, New Rectangle(2, Me.panBannerShow.Height - 7, Me.panBannerShow.Width - 5, Me.panBannerShow.Height - 9))
+            End Using
         Else
-            tempgrafic.DrawRectangle(New Pen(Style.Color.ButtonMinMax.getMaxMinButtonDefaultBordercolor), New Rectangle(0, 0, Me.panBannerShow.Width - 1, Me.panBannerShow.Height - 1))
-            tempgrafic.DrawRectangle(New Pen(Style.Color.ButtonMinMax.getMaxMinButtonDefaultBordercolor), New Rectangle(2, Me.panBannerShow.Height - 7, Me.panBannerShow.Width - 5, Me.panBannerShow.Height - 9))
+            Using glyphPen As New Pen(Style.Color.ButtonMinMax.getMaxMinButtonDefaultBordercolor)
+                tempgrafic.DrawRectangle(glyphPen, New Rectangle(0, 0, Me.panBannerShow.Width - 1, Me.panBannerShow.Height - 1))
+                tempgrafic.DrawRectangle(glyphPen, New Rectangle(2, Me.panBannerShow.Height - 7, Me.panBannerShow.Width - 5, Me.panBannerShow.Height - 9))
+            End Using
         End If
-        Me.panBannerShow.BackgroundImage = tempimage
+        tempgrafic.Dispose()
+        replaceBackgroundImage(Me.panBannerShow, tempimage)
         Me.panBannerShow.BringToFront()
 
     End Sub
@@ -61,22 +75,30 @@ Partial Public Class UserQuickNav
         tempimage = New Bitmap(Me.Width, Me.Height)
         tempgrafic = Graphics.FromImage(tempimage)
         tempgrafic.Clear(Me.BackColor)
-        tempgrafic.DrawLine(New Pen(Style.Color.Registerkarten.getRegisterkartenTopBordercolor), 0, 0, Me.Width - 1, 0)
-        tempgrafic.DrawLine(New Pen(Style.Color.Registerkarten.getRegisterkartenTopBordercolor), 0, 0, 0, Me.Height - 1)
-        tempgrafic.DrawLine(New Pen(Style.Color.Registerkarten.getRegisterkartenTopBordercolor), Me.Width - 1, 0, Me.Width - 1, Me.Height - 1)
-        Me.BackgroundImage = tempimage
+        Using framePen As New Pen(Style.Color.Registerkarten.getRegisterkartenTopBordercolor)
+            tempgrafic.DrawLine(framePen, 0, 0, Me.Width - 1, 0)
+            tempgrafic.DrawLine(framePen, 0, 0, 0, Me.Height - 1)
+            tempgrafic.DrawLine(framePen, Me.Width - 1, 0, Me.Width - 1, Me.Height - 1)
+        End Using
+        tempgrafic.Dispose()
+        replaceBackgroundImage(Me, tempimage)
 
         tempimage = New Bitmap(Me.panBannerShow.Width, Me.panBannerShow.Height)
         tempgrafic = Graphics.FromImage(tempimage)
         If p_highlight = True Then
-            tempgrafic.DrawRectangle(New Pen(Style.Color.ButtonMinMax.getMaxMinButtonAktiveBordercolor), New Rectangle(0, 0, Me.panBannerShow.Width - 1, Me.panBannerShow.Height - 1))
-            ' Maximize glyph: an inner square. For a 13 px button it is 8 by 8 at (2, 2).
-            tempgrafic.DrawRectangle(New Pen(Style.Color.ButtonMinMax.getMaxMinButtonAktiveBordercolor), New Rectangle(2, 2, Me.panBannerShow.Width - 5, Me.panBannerShow.Height - 5))
+            Using glyphPen As New Pen(Style.Color.ButtonMinMax.getMaxMinButtonAktiveBordercolor)
+                tempgrafic.DrawRectangle(glyphPen, New Rectangle(0, 0, Me.panBannerShow.Width - 1, Me.panBannerShow.Height - 1))
+                ' Maximize glyph: an inner square. For a 13 px button it is 8 by 8 at (2, 2).
+                tempgrafic.DrawRectangle(glyphPen, New Rectangle(2, 2, Me.panBannerShow.Width - 5, Me.panBannerShow.Height - 5))
+            End Using
         Else
-            tempgrafic.DrawRectangle(New Pen(Style.Color.ButtonMinMax.getMaxMinButtonDefaultBordercolor), New Rectangle(0, 0, Me.panBannerShow.Width - 1, Me.panBannerShow.Height - 1))
-            tempgrafic.DrawRectangle(New Pen(Style.Color.ButtonMinMax.getMaxMinButtonDefaultBordercolor), New Rectangle(2, 2, Me.panBannerShow.Width - 5, Me.panBannerShow.Height - 5))
+            Using glyphPen As New Pen(Style.Color.ButtonMinMax.getMaxMinButtonDefaultBordercolor)
+                tempgrafic.DrawRectangle(glyphPen, New Rectangle(0, 0, Me.panBannerShow.Width - 1, Me.panBannerShow.Height - 1))
+                tempgrafic.DrawRectangle(glyphPen, New Rectangle(2, 2, Me.panBannerShow.Width - 5, Me.panBannerShow.Height - 5))
+            End Using
         End If
-        Me.panBannerShow.BackgroundImage = tempimage
+        tempgrafic.Dispose()
+        replaceBackgroundImage(Me.panBannerShow, tempimage)
         Me.panBannerShow.BringToFront()
 
     End Sub
