@@ -212,9 +212,10 @@ Public Class NumericUpDownDecimal
             Me.ForeColor = Style.Color.Allgemein.getRegKartenDefaultForeColor()
             Me.BackColor = Style.Color.Numeric.getNumericDefaultBackColor()
             Me.Font = Style.Font.Allgemein.getDefaultLargeRegularFont()
+        Else
+            Me.ForeColor = Color.Black
+            Me.BackColor = Color.FromArgb(245, 245, 245)
         End If
-        Me.ForeColor = Color.Black
-        Me.BackColor = Color.FromArgb(245, 245, 245)
         Me.ContextMenuStrip = New ContextMenuStrip
     End Sub
 
