@@ -144,6 +144,7 @@ Partial Public Class PVObjektPosition
             End If
 
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
     ''' <summary>
