@@ -7,6 +7,7 @@ Public Class UserControl
 
     Overrides Sub setLanguage()
         If Not String.IsNullOrEmpty(TextKey) Then
+            m_picName = String.Empty
             toogle(Me, Nothing, TextKey, False, True)
         End If
     End Sub
@@ -40,9 +41,14 @@ Public Class UserControl
                 Dim rm As System.ComponentModel.ComponentResourceManager
                 Dim desc As String
                 Dim str As IO.Stream
+                Dim altesBild As Image = Me.BackgroundImage
                 g.Clear(Me.BackColor)
-                g.DrawLine(New Pen(Style.Color.ProjektMonitor.getProjektMonitorLineBackcolor()), Me.m_offset, 0, Me.Width - Me.m_offset, 0)
+                Using linienStift As New Pen(Style.Color.ProjektMonitor.getProjektMonitorLineBackcolor())
+                    g.DrawLine(linienStift, Me.m_offset, 0, Me.Width - Me.m_offset, 0)
+                End Using
+                g.Dispose()
                 Me.BackgroundImage = image
+                If altesBild IsNot Nothing Then altesBild.Dispose()
 
                 If p_uebersetzen Then
                     ' Text before "%" is the translation key, and the key without "%" is the image
@@ -57,6 +63,7 @@ Public Class UserControl
                     desc = p_Key
                 End If
 
+                picBildFreigeben()
                 rm = New System.ComponentModel.ComponentResourceManager(GetType(UserControl))
                 ' The resx is tried first, then the manifest stream. If neither exists, the text
                 ' fallback below runs.
@@ -81,7 +88,7 @@ Public Class UserControl
                 ' With p_RessxAndKey, the text is drawn on a copy so the resource image stays
                 ' unchanged.
                 If pic.BackgroundImage Is Nothing Or p_RessxAndKey Then
-                    If Not p_RessxAndKey Then
+                    If pic.BackgroundImage Is Nothing Then
                         image = New Bitmap(Me.pic.Width, Me.pic.Height)
                         g = Graphics.FromImage(image)
                         g.Clear(pic.BackColor)
@@ -89,10 +96,14 @@ Public Class UserControl
                         image = New Bitmap(pic.BackgroundImage)
                         g = Graphics.FromImage(image)
                     End If
-                    g.DrawString(desc, Style.Font.Quicktip.getFont(), New SolidBrush(Style.Color.QuickTip.getQuickTipForecolor()), New RectangleF(0, 0, Me.Width - 20, pic.Height))
+                    Using textPinsel As New SolidBrush(Style.Color.QuickTip.getQuickTipForecolor())
+                        g.DrawString(desc, Style.Font.Quicktip.getFont(), textPinsel, New RectangleF(0, 0, Me.Width - 20, pic.Height))
+                    End Using
+                    g.Dispose()
                     ' TextKey is non-empty only while a drawn text is shown, which is what
                     ' setLanguage re-renders.
-                    Me.TextKey = p_Key
+                    Me.TextKey = m_picName
+                    picBildFreigeben()
                     pic.BackgroundImage = image
                 End If
 
@@ -102,14 +113,14 @@ Public Class UserControl
         Else
             m_picName = String.Empty
             Me.Visible = False
-            pic.BackgroundImage = Nothing
+            picBildFreigeben()
         End If
     End Sub
 
     Public Sub Hide(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.Visible Then
             Me.Visible = False
-            pic.BackgroundImage = Nothing
+            picBildFreigeben()
             m_picName = String.Empty
         End If
     End Sub
@@ -127,10 +138,16 @@ Public Class UserControl
                 Dim rm As System.ComponentModel.ComponentResourceManager
                 Dim desc As String
                 Dim str As IO.Stream
+                Dim altesBild As Image = Me.BackgroundImage
                 g.Clear(Me.BackColor)
-                g.DrawLine(New Pen(Style.Color.ProjektMonitor.getProjektMonitorLineBackcolor()), Me.m_offset, 0, Me.Width - Me.m_offset, 0)
+                Using linienStift As New Pen(Style.Color.ProjektMonitor.getProjektMonitorLineBackcolor())
+                    g.DrawLine(linienStift, Me.m_offset, 0, Me.Width - Me.m_offset, 0)
+                End Using
+                g.Dispose()
                 Me.BackgroundImage = image
+                If altesBild IsNot Nothing Then altesBild.Dispose()
                 desc = p_Key
+                picBildFreigeben()
                 rm = New System.ComponentModel.ComponentResourceManager(GetType(UserControl))
                 If CType(rm.GetObject(p_Key), Image) IsNot Nothing Then
                     pic.BackgroundImage = CType(rm.GetObject(p_Key), Image)
@@ -147,7 +164,10 @@ Public Class UserControl
                     image = New Bitmap(Me.pic.Width, Me.pic.Height)
                     g = Graphics.FromImage(image)
                     g.Clear(pic.BackColor)
-                    g.DrawString(desc, Style.Font.Quicktip.getFont(), New SolidBrush(Style.Color.QuickTip.getQuickTipForecolor()), New RectangleF(0, 0, Me.Width - 20, 100))
+                    Using textPinsel As New SolidBrush(Style.Color.QuickTip.getQuickTipForecolor())
+                        g.DrawString(desc, Style.Font.Quicktip.getFont(), textPinsel, New RectangleF(0, 0, Me.Width - 20, 100))
+                    End Using
+                    g.Dispose()
                     Me.TextKey = p_Key
                     pic.BackgroundImage = image
                 End If
@@ -155,6 +175,12 @@ Public Class UserControl
 
             End Try
         End If
+    End Sub
+
+    Private Sub picBildFreigeben()
+        Dim alt As Image = pic.BackgroundImage
+        pic.BackgroundImage = Nothing
+        If alt IsNot Nothing Then alt.Dispose()
     End Sub
 
 End Class
