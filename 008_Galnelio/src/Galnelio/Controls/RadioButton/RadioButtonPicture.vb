@@ -43,6 +43,8 @@ Namespace Galnelio.Controls.RadioButton
     Private WithEvents tmpPictureBox As System.Windows.Forms.PictureBox
     Private tmpPictureBoxDisabled As System.Windows.Forms.PictureBox
     Private picOrginal As Bitmap
+    Private m_handlersAdded As Boolean
+    Private m_paintedBackground As Bitmap
     Public Shadows Property TabStop() As Boolean
         Get
             Return MyBase.TabStop
@@ -53,6 +55,8 @@ Namespace Galnelio.Controls.RadioButton
     End Property
     Public Shadows Property Image() As Image
         Get
+            ' While the veil is shown, callers get the original picture, not its grey copy.
+            If picOrginal IsNot Nothing Then Return picOrginal
             Return tmpPictureBox.Image
         End Get
         Set(ByVal value As Image)
@@ -217,7 +221,9 @@ Namespace Galnelio.Controls.RadioButton
             Dim g As Graphics
             Dim bm As New Bitmap(Me.Width, Me.Height)
             g = Graphics.FromImage(bm)
-            g.FillRectangle(New SolidBrush(m_frameBackColor), New Rectangle(0, 0, Me.Width, Me.Height))
+            Dim br As New SolidBrush(m_frameBackColor)
+            g.FillRectangle(br, New Rectangle(0, 0, Me.Width, Me.Height))
+            br.Dispose()
 
             'einfacher Rahmen
             For Each c As Control In Me.Controls
@@ -237,8 +243,12 @@ Namespace Galnelio.Controls.RadioButton
             ' The pen becomes 3 px wide, so the outer frame is drawn thicker than the inner one.
             p.Width = p.Width + 2
             g.DrawRectangle(p, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            p.Dispose()
+            g.Dispose()
 
             Me.setBackgroundImage(bm)
+            If m_paintedBackground IsNot Nothing Then m_paintedBackground.Dispose()
+            m_paintedBackground = bm
             If p_Schleier = True Then
                 Me.setSchleier()
             Else
@@ -257,7 +267,9 @@ Namespace Galnelio.Controls.RadioButton
             Dim g As Graphics
             Dim bm As New Bitmap(Me.Width, Me.Height)
             g = Graphics.FromImage(bm)
-            g.FillRectangle(New SolidBrush(m_frameBackColor), New Rectangle(0, 0, Me.Width, Me.Height))
+            Dim br As New SolidBrush(m_frameBackColor)
+            g.FillRectangle(br, New Rectangle(0, 0, Me.Width, Me.Height))
+            br.Dispose()
 
             'einfacher Rahmen
             For Each c As Control In Me.Controls
@@ -266,8 +278,11 @@ Namespace Galnelio.Controls.RadioButton
                 End If
 
             Next
-            g.DrawRectangle(New Pen(m_frameBorderColor), New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
-            g.DrawRectangle(New Pen(m_frameBorderColor), New Rectangle(4 + m_offsetTopAndLeft, 4 + m_offsetTopAndLeft, Me.Width - 8 - 1, Me.Height - 8 - 1))
+            Dim p As New Pen(m_frameBorderColor)
+            g.DrawRectangle(p, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            g.DrawRectangle(p, New Rectangle(4 + m_offsetTopAndLeft, 4 + m_offsetTopAndLeft, Me.Width - 8 - 1, Me.Height - 8 - 1))
+            p.Dispose()
+            g.Dispose()
             Me.setBackgroundImage(bm)
 
             ' In the old design the normal picture is always put on top, over the grey copy.
@@ -312,9 +327,9 @@ Namespace Galnelio.Controls.RadioButton
             Me.Height = p_img.Size.Height + 10
 
             tmpPictureBox.Location = New Point(5, 5)
-            tmpPictureBox.Size = New Size(Me.Size.Width - 10, Me.Size.Width - 10)
+            tmpPictureBox.Size = New Size(Me.Size.Width - 10, Me.Size.Height - 10)
             tmpPictureBoxDisabled.Location = New Point(5, 5)
-            tmpPictureBoxDisabled.Size = New Size(Me.Size.Width - 10, Me.Size.Width - 10)
+            tmpPictureBoxDisabled.Size = New Size(Me.Size.Width - 10, Me.Size.Height - 10)
 
             tmpPictureBox.BackColor = Me.BackColor
             tmpPictureBox.Image = p_img
@@ -327,6 +342,7 @@ Namespace Galnelio.Controls.RadioButton
             tmpPictureBox.BringToFront()
             tmpPictureBox.TabStop = True
 
+            If Not m_handlersAdded Then
             AddHandler tmpPictureBox.Click,
                 AddressOf PictureRadioButton_Click
             AddHandler tmpPictureBox.MouseEnter,
@@ -345,6 +361,8 @@ Namespace Galnelio.Controls.RadioButton
                 AddressOf RadioButtonPicture_MouseDown
             AddHandler tmpPictureBoxDisabled.MouseLeave,
                 AddressOf RadioButtonPicture_MouseLeave
+            m_handlersAdded = True
+            End If
 
             Me.Controls.Add(Me.tmpPictureBox)
             Me.Controls.Add(Me.tmpPictureBoxDisabled)
@@ -364,8 +382,8 @@ Namespace Galnelio.Controls.RadioButton
 
     Private Sub RadioButtonPicture_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.Enabled = True Then
-            m_frameBackColor = c_defaultBackColor
-            m_frameBorderColor = c_defaultBorderColor
+            m_frameBackColor = If(m_checked, c_aktiveBackColor, c_defaultBackColor)
+            m_frameBorderColor = If(m_checked, c_aktiveBorderColor, c_defaultBorderColor)
             ' Only the new design swaps which picture is on top. The old design keeps its fixed
             ' order.
             If ModStyleVerwaltung.PVscout20Design() = True Then Me.tmpPictureBox.BringToFront()
@@ -407,13 +425,14 @@ Namespace Galnelio.Controls.RadioButton
         If Not picOrginal Is Nothing Then Exit Sub
         If Me.Image Is Nothing Then Exit Sub
 
-        If Not Me.Image Is Nothing Then bildGrau = CType(Me.Image.Clone(), Bitmap)
+        If Not Me.Image Is Nothing Then bildGrau = getSchleierBild(Me.Image)
 
         ' picOrginal must be set before Image is assigned: the Image setter repaints, which calls
         ' setSchleier again, and this non-Nothing check ends that nested call.
-        picOrginal = CType(bildGrau.Clone(), Bitmap)
+        picOrginal = CType(Me.Image.Clone(), Bitmap)
 
         Dim grafik As Graphics = Graphics.FromImage(bildGrau)
+        grafik.Dispose()
 
         Me.Image = bildGrau
     End Sub
