@@ -49,10 +49,11 @@ Public Class RichTextBox
 
     Private Sub RichTextBox_EnabledChanged(sender As Object, e As System.EventArgs) Handles Me.EnabledChanged
         ' Focus highlighting applies only while the box is enabled and editable.
-        If Enabled AndAlso Not [ReadOnly] Then
+        If Enabled Then
             AddHandler GotFocus, AddressOf Me.RichTextBox_GotFocus
             AddHandler LostFocus, AddressOf Me.RichTextBox_LostFocus
         Else
+            If Not [ReadOnly] Then MyBase.BackColor = getRichTextDefaultBackColor()
             RemoveHandler GotFocus, AddressOf Me.RichTextBox_GotFocus
             RemoveHandler LostFocus, AddressOf Me.RichTextBox_LostFocus
         End If
