@@ -29,7 +29,7 @@ Partial Public Class Farbe
                         Case (DirectCast(reader.LocalName, String) = "ColorKey")
                             Me.m_ColorKey = DirectCast(reader.ReadElementString, String)
                         Case Else
-                            reader.ReadElementString()
+                            reader.Skip()
                     End Select
                 ElseIf Not reader.Read() Then
                     ' At the end of the input the end tag is never consumed and the key keeps
@@ -40,6 +40,7 @@ Partial Public Class Farbe
             reader.ReadEndElement()
         Catch ex As Exception
             Console.WriteLine("Fehler im Namespace: ReadXml: " & ex.Message & vbNewLine & ex.StackTrace)
+            Throw
         End Try
     End Sub
 
