@@ -737,8 +737,8 @@ Partial Public Class Message
             ' Start reading the elements
 
             Do
-                ' Stop at the wrapper's end tag. Nested elements are consumed whole by
-                ' ReadElementString, so they never stop the loop early.
+                ' Stop at the wrapper's end tag. Nested elements are consumed whole, so they
+                ' never stop the loop early.
                 If reader.LocalName = strTmp And reader.NodeType = XmlNodeType.EndElement Then Exit Do
                 If reader.NodeType = XmlNodeType.Element Then
                     strElementName = reader.LocalName
@@ -756,8 +756,8 @@ Partial Public Class Message
                         m_TextKey = reader.ReadElementString()
                     Case "IsMultiToString"
                         ' This pairs with CStr in WriteXml, which writes True or False. Text that
-                        ' CBool cannot convert raises an exception, and the Catch below handles
-                        ' it, so later elements stay unread.
+                        ' CBool cannot convert raises an exception, which the Catch below logs
+                        ' and passes on to the caller.
                         m_Multilingual = CBool(reader.ReadElementString)
                     Case "Link"
                         m_Link = reader.ReadElementString
@@ -770,7 +770,7 @@ Partial Public Class Message
                     ' Unknown elements are consumed and dropped, so extra elements in stored data
                     ' do not stop loading.
                     Case Else
-                        reader.ReadElementString()
+                        reader.Skip()
                 End Select
             Loop
 
@@ -779,10 +779,10 @@ Partial Public Class Message
             reader.ReadEndElement()
 
         Catch ex As Exception
-            ' Errors are not passed to the caller. The message keeps whatever fields were read
-            ' before the failure, and the reader may be left partway inside the element.
+            ' Errors are logged and passed to the caller, so a partly read message is not
+            ' taken as complete.
             Console.WriteLine("Fehler in Message.ReadXml: " & ex.Message & vbCrLf & ex.StackTrace)
-            Exit Sub
+            Throw
 
         End Try
     End Sub
