@@ -76,7 +76,7 @@ Namespace Galnelio.Controls.StatusMonitor
                                     .m_Show = New Show()
                                     .m_Show.ReadXml(reader)
                                 Case Else
-                                    reader.ReadElementString() 'unknown element or attribute get rid of it
+                                    reader.Skip() 'unknown element or attribute get rid of it
                             End Select
                         Else
                             ' Text, whitespace and comment nodes are stepped over. At end of input
@@ -88,6 +88,7 @@ Namespace Galnelio.Controls.StatusMonitor
                 reader.ReadEndElement()
             Catch ex As Exception
                 Console.WriteLine("Error in Objekt.ReadXml: " + ex.Message + " at" + ex.StackTrace)
+                Throw
             End Try
         End Sub
 
@@ -132,12 +133,12 @@ Namespace Galnelio.Controls.StatusMonitor
             Try
                 Dim newobj As New Objekt()
                 With Me
-                    ' If copying any member fails, the error is logged and Nothing is returned
-                    ' instead of a partial copy.
-                    newobj.m_Message = .m_Message.Copy()
+                    ' A member that is Nothing stays Nothing in the copy. If copying a member
+                    ' fails, the error is logged and Nothing is returned instead of a partial copy.
+                    If Not .m_Message Is Nothing Then newobj.m_Message = .m_Message.Copy()
                     newobj.m_MessageStr = .m_MessageStr
-                    newobj.m_Farbe = .m_Farbe.Copy()
-                    newobj.m_Show = .m_Show.Copy()
+                    If Not .m_Farbe Is Nothing Then newobj.m_Farbe = .m_Farbe.Copy()
+                    If Not .m_Show Is Nothing Then newobj.m_Show = .m_Show.Copy()
                 End With
                 Return newobj
             Catch ex As Exception
