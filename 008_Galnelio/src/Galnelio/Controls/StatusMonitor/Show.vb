@@ -54,9 +54,9 @@ Namespace Galnelio.Controls.StatusMonitor
                reader.ReadEndElement()
             End If
          Catch ex As Exception
-            ' Read errors are only written to the console, and the object keeps whatever was read
-            ' before the error.
+            ' Read errors are written to the console and then passed on to the caller.
             Console.WriteLine("Show.ReadXml: " + ex.Message + "\n" + ex.StackTrace)
+            Throw
          End Try
 
       End Sub
