@@ -84,9 +84,11 @@ Namespace Galnelio.Controls.StatusMonitor
          End Get
          Set(Value As Objekt)
             m_obj = Value
-            ' Setting Objekt replaces the shown text with its MessageStr, and later Text changes
+            ' Setting a non-Nothing Objekt replaces the shown text with its MessageStr, and later Text changes
             ' are not written back to the object.
-            Me.Text = Value.MessageStr.ToString()
+            If Value IsNot Nothing Then
+               Me.Text = Value.MessageStr.ToString()
+            End If
          End Set
       End Property
    End Class
