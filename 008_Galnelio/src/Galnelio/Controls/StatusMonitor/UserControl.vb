@@ -253,6 +253,7 @@ Public Class UserControl
                     If Galnelio.Controls.StatusMonitor.Show.Equals(CType(ctrl1, StatusMonitorLabelLanguage).Objekt.Show, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS) Then
                         p_Control.panSpacer.Controls.Remove(ctrl1)
                         Me.RemoveHandlerToLabel(CType(ctrl1, Label))
+                        ctrl1.Dispose()
                         override_ = True
                     End If
                 End If
@@ -260,6 +261,7 @@ Public Class UserControl
                     If Galnelio.Controls.StatusMonitor.Show.Equals(CType(ctrl1, StatusMonitorLabel).Objekt.Show, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS) Then
                         p_Control.panSpacer.Controls.Remove(ctrl1)
                         Me.RemoveHandlerToLabel(CType(ctrl1, Label))
+                        ctrl1.Dispose()
                         override_ = True
                     End If
                 End If
@@ -517,6 +519,8 @@ Public Class UserControl
             End If
             If override_ Then
                 Me.panSpacer.Controls.Remove(CType(obj, Control))
+                Me.RemoveHandlerToLabel(CType(obj, Label))
+                CType(obj, Control).Dispose()
             End If
         Next
         ' The remaining controls are restacked with errors first.
@@ -543,6 +547,8 @@ Public Class UserControl
             End If
             If override_ Then
                 Me.panSpacer.Controls.Remove(CType(obj, Control))
+                Me.RemoveHandlerToLabel(CType(obj, Label))
+                CType(obj, Control).Dispose()
             End If
         Next
         Me.reorder_Items()
@@ -615,11 +621,18 @@ Public Class UserControl
                 ' A line is drawn across the top edge, inset by m_offsetLeft and m_offsetRight.
                 ' Active uses the status-monitor line colour and inactive uses the sub-navigation
                 ' back colour.
-                g.DrawLine(New Pen(Style.Color.StatusMonitor.getStatusMonitorLineBackColor), Me.m_offsetLeft, 0, p_Control.Width - Me.m_offsetRight, 0)
+                Using linePen As New Pen(Style.Color.StatusMonitor.getStatusMonitorLineBackColor)
+                    g.DrawLine(linePen, Me.m_offsetLeft, 0, p_Control.Width - Me.m_offsetRight, 0)
+                End Using
             Else
-                g.DrawLine(New Pen(Style.Color.SubNav.getSubNavBackColor), Me.m_offsetLeft, 0, p_Control.Width - Me.m_offsetRight, 0)
+                Using linePen As New Pen(Style.Color.SubNav.getSubNavBackColor)
+                    g.DrawLine(linePen, Me.m_offsetLeft, 0, p_Control.Width - Me.m_offsetRight, 0)
+                End Using
             End If
+            g.Dispose()
+            Dim oldImage As Image = p_Control.BackgroundImage
             p_Control.BackgroundImage = bmp
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             p_Control.ResumeLayout(False)
             p_Control.PerformLayout()
         Catch ex As Exception
