@@ -732,6 +732,7 @@ Namespace Galnelio.Controls
         End Sub
 
         Private Sub prepareTooltip()
+            If m_tt IsNot Nothing Then m_tt.Dispose()
             m_tt = New System.Windows.Forms.ToolTip
             With m_tt
                 ' The tooltip shows after 500 ms and stays 10 s. It reappears after 200 ms when
