@@ -36,6 +36,7 @@ Namespace Galnelio.Controls
             If String.IsNullOrEmpty(Me.Text) Then Exit Sub
             If Me.Maske <> Enums.Maske.EmailAdresse And _
                Me.Maske <> Enums.Maske.KommunikationsNummer And _
+               Me.Maske <> Enums.Maske.Postleitzahl And _
                Me.Maske <> Enums.Maske.Text Then
                 ' Hides the text change from the TextChanged handler. That handler then exits
                 ' early, so this control's own TextChanged event is not raised for a language
@@ -320,8 +321,8 @@ Namespace Galnelio.Controls
                 Dim d As Decimal
                 ' Parse the formatted text back so Value holds the rounded number that is shown.
                 ' For example, 3.14159 with "f2" shows "3.14", and Value becomes 3.14. These
-                ' styles allow no sign, so text with a minus sign does not parse and d stays 0.
-                Decimal.TryParse(myText, Globalization.NumberStyles.AllowThousands Or Globalization.NumberStyles.AllowDecimalPoint, myCulture, d)
+                ' styles allow a leading sign, so text with a minus sign keeps its negative value.
+                Decimal.TryParse(myText, Globalization.NumberStyles.AllowThousands Or Globalization.NumberStyles.AllowDecimalPoint Or Globalization.NumberStyles.AllowLeadingSign, myCulture, d)
 
                 Me.Value = d
                 Me.Text = myText
@@ -335,7 +336,7 @@ Namespace Galnelio.Controls
                 If myText = "" Then
                     myText = "0"
                 ElseIf myText(0) <> "0"c Then
-                    If myText.Length >= MaxLength - 1 Then
+                    If myText.Length >= MaxLength Then
                         myText = "0" & myText.Substring(1, Math.Min(MaxLength - 1, myText.Length))
                     Else
                         myText = "0" & myText
