@@ -64,8 +64,8 @@ Namespace Galnelio.Controls
 			msg_objZuGross = New Galnelio.Controls.StatusMonitor.Objekt(StatusMonitor.Message.FALSCHEEINGABE_NUMMER_ZU_GROSS, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
 			msg_objEingabe_Ueberpruefen = New Galnelio.Controls.StatusMonitor.Objekt(StatusMonitor.Message.EINGABE_PRUEFEN, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, StatusMonitor.Show.NOTALWAYS)
 
-			' A new box needs a value and accepts zero until the designer sets otherwise.
-			m_notEmpty = True
+			' A new box accepts an empty value and zero until the designer sets otherwise.
+			m_notEmpty = False
 			m_ZeroIsAllowed = True
 			' The maximum starts at its designer default (99999, DefaultValue below), which the designers leave out: at 0 every
 			' count typed into a box without its own maximum was cut to 0 on leaving it (TextboxDescValueUnitConverterLanguage.LostFocus).
