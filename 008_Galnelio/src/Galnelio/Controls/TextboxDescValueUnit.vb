@@ -17,7 +17,7 @@ Partial Public Class TextboxDescValueUnit
 	Private m_hoehe As Integer
 	Private m_locationDesc As Point
 	Private m_locationValue As Integer
-	Private m_visible As Boolean
+	Private m_visible As Boolean = True
 
 
 	'TextboxStandard Eigenschaften
@@ -312,8 +312,8 @@ System.ComponentModel.DefaultValue(GetType(Boolean), "true"), _
 System.ComponentModel.Description("Sichtbarkeit"), System.ComponentModel.Category("Galnelio")> _
 		Public Property Visible() As Boolean
 		Get
-			' Returns the stored field, not the children's state, so it reads False until the
-			' setter has run once.
+			' Returns the stored field, not the children's state; it starts as True like the
+			' children.
 			Return m_visible
 		End Get
 		Set(ByVal value As Boolean)
@@ -334,9 +334,9 @@ System.ComponentModel.Description("Sichtbarkeit"), System.ComponentModel.Categor
 		End Get
 		Set(ByVal value As Boolean)
 			txtValue.ReadOnly = value
-			' Setting ReadOnly also sets TabStop to the same value. Set TabStop after ReadOnly if
-			' they should differ.
-			TabStop = value
+			' Setting ReadOnly also sets TabStop to the opposite value. Set TabStop after ReadOnly
+			' to choose otherwise.
+			TabStop = Not value
 		End Set
 	End Property
 #End Region
