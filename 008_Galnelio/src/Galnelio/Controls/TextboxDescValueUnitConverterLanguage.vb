@@ -94,7 +94,7 @@ Public Class TextboxDescValueUnitConverterLanguage
     ''' !!!!!!!!!! Variable muss direkt hier sein. Grund:überschriebene Property OHNE Backingvariable!!!!!
     Dim m_FactorFromBaseUnitToDisplyUnit As Decimal
 
-    Private m_MaxValueInBaseUnit As Decimal
+    Private m_MaxValueInBaseUnit As Decimal = 99999
     Private m_MinValueInBaseUnit As Decimal
 
     ''' <summary>
@@ -361,11 +361,10 @@ Public Class TextboxDescValueUnitConverterLanguage
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function getValueInBaseUnit() As Decimal
-        ' Without a converter the text already is the base value. CDec throws on empty or
-        ' non-numeric text.
+        ' Without a converter the text already is the base value.
         If Me.m_UnitConverter Is Nothing = True Then
             'Wird aufgerufen zum speichern der Datei. Also wird gewährleistet, dass immer mit den richtigen Grundeinheiten gespeichert wird.
-            Return CDec(Me.txtValue.Text)
+            Return Galnelio.Helper.Converter.ToDecimal(Me.txtValue.Text)
         Else
             Return Me.m_UnitConverter.convertValueToBaseUnit(Galnelio.Helper.Converter.ToDecimal(Me.txtValue.Text))
         End If
@@ -408,10 +407,10 @@ Public Class TextboxDescValueUnitConverterLanguage
         dValueNew = Me.m_UnitConverter.convertValueToDisplayUnit(dValueOld)
 
         ' The factor is derived from the two values rather than taken from the converter. A
-        ' displayed value of 0 skips this, so the factor and the base-class limits keep their
+        ' base value of 0 skips this, so the factor and the base-class limits keep their
         ' previous values.
-        If dValueAnzeige <> 0 Then
-            Me.m_FactorFromBaseUnitToDisplyUnit = dValueNew / dValueAnzeige
+        If dValueOld <> 0 Then
+            Me.m_FactorFromBaseUnitToDisplyUnit = dValueNew / dValueOld
 
             'Die Min Max Value anpassen
             MyBase.MinValue = Me.m_MinValueInBaseUnit * Me.m_FactorFromBaseUnitToDisplyUnit
@@ -447,11 +446,11 @@ Public Class TextboxDescValueUnitConverterLanguage
         StatusMonitor.EventHandling.resetStatusMonitorSub(Me, Me.txtValue.msg_objZuGross)
 
         'Sicherheitshalber, falls die Überprüfung falsch sein sollte.
-        If Me.MinValueInBaseUnit = Me.MaxValueInBaseUnit Then
+        If Me.MinValueInBaseUnit = Me.MaxValueInBaseUnit AndAlso Me.m_FactorFromBaseUnitToDisplyUnit <> 0 Then
             ' When both limits are equal (for example both 0), they are taken over from the
-            ' base-class values.
-            Me.MinValueInBaseUnit = MyBase.MinValue
-            Me.MaxValueInBaseUnit = MyBase.MaxValue
+            ' base-class values, converted back into the base unit.
+            Me.MinValueInBaseUnit = MyBase.MinValue / Me.m_FactorFromBaseUnitToDisplyUnit
+            Me.MaxValueInBaseUnit = MyBase.MaxValue / Me.m_FactorFromBaseUnitToDisplyUnit
         End If
 
         'Vergleichen des aktuellen Wertes mit Max und Min in base_Unit
