@@ -17,7 +17,7 @@ Public Class ToolStripStatusLabelMaskedLanguage
 
     Private m_decimalSeperatorAllowed As Boolean
     Private m_plusMinusAllowed As Boolean
-    Private m_MaxLength As Integer
+    Private m_MaxLength As Integer = 4
 
     Public Sub setLanguage() Implements Galnelio.Language.IControlMultiLanguage.setLanguage, Galnelio.Sprache.IControlMultiLanguage.setLanguage
         ' An empty label skips both the status refresh and the masking.
@@ -193,9 +193,9 @@ Public Class ToolStripStatusLabelMaskedLanguage
         If maskedText <> String.Empty Then
             ' Wert abfangen
             Dim decVal As Decimal = 0
-            ' Only a decimal point and group separators are accepted, so a leading minus sign or
-            ' unparsable text sets Value to 0.
-            Decimal.TryParse(maskedText, System.Globalization.NumberStyles.AllowDecimalPoint Or System.Globalization.NumberStyles.AllowThousands, ci, decVal)
+            ' A leading sign, a decimal point and group separators are accepted, so unparsable
+            ' text sets Value to 0.
+            Decimal.TryParse(maskedText, System.Globalization.NumberStyles.AllowLeadingSign Or System.Globalization.NumberStyles.AllowDecimalPoint Or System.Globalization.NumberStyles.AllowThousands, ci, decVal)
             Me.Value = decVal
             Me.Text = maskedText
         End If
