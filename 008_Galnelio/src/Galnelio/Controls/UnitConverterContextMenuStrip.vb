@@ -12,8 +12,8 @@ Public Class UnitConverterContextMenuStrip
     Public Event UnitChange(ByVal p_sender As Object, ByVal p_Unit As Galnelio.Typ.Unit)
 
     ''' <summary>
-    ''' Holds every control a menu was created for, across all instances. Entries are only added,
-    ''' never removed.
+    ''' Holds every control a menu was created for, across all instances. Entries are removed
+    ''' when their control is disposed.
     ''' </summary>
     Private Shared ListControls As List(Of Control)
     ''' <summary>
@@ -39,7 +39,17 @@ Public Class UnitConverterContextMenuStrip
         End If
 
         If (ListControls IsNot Nothing) Then
-            ListControls.Add(CType(p_ctrl, Control))
+            Dim l_ctrl As Control = CType(p_ctrl, Control)
+            ListControls.Add(l_ctrl)
+            If (l_ctrl IsNot Nothing) Then
+                AddHandler l_ctrl.Disposed, AddressOf handleControlDisposed
+            End If
+        End If
+    End Sub
+
+    Private Shared Sub handleControlDisposed(ByVal sender As Object, ByVal e As EventArgs)
+        If (ListControls IsNot Nothing) Then
+            ListControls.Remove(TryCast(sender, Control))
         End If
     End Sub
 
@@ -114,15 +124,14 @@ Public Class UnitConverterContextMenuStrip
 
             Dim l_ToolStripStatusLabel As New ToolStripStatusLabel
             ' The first pair in Units only triggers the header line and never becomes a button.
-            ' The header always shows the base unit of the length converter, whatever this
-            ' converter holds.
+            ' The header shows the base unit of this converter.
             If (Not ctrlItem) Then
                 l_nameMenue = New String(5) {}
                 l_nameMenue(0) = Global.PVscout.Sprache.Sprache.getText("UnitsContextMenuStrip")
                 l_nameMenue(1) = " "
-                l_nameMenue(2) = UnitConverterCollection.Laengeneinheiten.BaseUnit.toString_KurzText
+                l_nameMenue(2) = Me.m_UnitConverter.BaseUnit.toString_KurzText
                 l_nameMenue(3) = " ("
-                l_nameMenue(4) = UnitConverterCollection.Laengeneinheiten.BaseUnit.toString_LangText
+                l_nameMenue(4) = Me.m_UnitConverter.BaseUnit.toString_LangText
                 l_nameMenue(5) = ")"
                 l_ToolStripStatusLabel.Text = String.Concat(l_nameMenue)
                 Me.Items.Add(l_ToolStripStatusLabel)
