@@ -34,7 +34,7 @@ Partial Class UserBanner
         'picLogo
         '
         Me.picLogo.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+            Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.picLogo.BackColor = System.Drawing.Color.Transparent
         Me.picLogo.Image = Global.My.Resources.Resources.PVscoutLogo
         Me.picLogo.Location = New System.Drawing.Point(0, 0)
