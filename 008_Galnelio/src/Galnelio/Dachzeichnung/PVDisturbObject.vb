@@ -57,12 +57,10 @@ Partial Public Class PVDisturbObject
                 lh = m_Points(i).Y
             Else
                 If lh < m_Points(i).Y Then
-                    myY = lh
                     lh = m_Points(i).Y
-                ElseIf myY = lh Then
-                    If myY > m_Points(i).Y Then
-                        myY = m_Points(i).Y
-                    End If
+                End If
+                If myY > m_Points(i).Y Then
+                    myY = m_Points(i).Y
                 End If
                 If myX > m_Points(i).X Then
                     myX = m_Points(i).X
@@ -230,14 +228,17 @@ Partial Public Class PVDisturbObject
             Next
 
             'Der Graphicspath wird neu gebildet, auf Basis der Punkte
+            GP.Dispose()
             GP = New Drawing2D.GraphicsPath
             GP.AddPolygon(oPoints)
         End If
 
         myRegion = New Region(GP)
+        GP.Dispose()
         Me.Region = myRegion
 
         'die Fläche außerhalb des Objekts
+        If m_OutOfRegion IsNot Nothing Then m_OutOfRegion.Dispose()
         m_OutOfRegion = New Region(New Rectangle(New Point(0, 0), Me.Size))
         m_OutOfRegion.Exclude(Me.Region)
 
@@ -246,6 +247,7 @@ Partial Public Class PVDisturbObject
         ' shape, so this call must stay after them.
         SetRandRegion(myRegion)
         UpdateRahmenRegion(myRegion)
+        If myRegion IsNot Me.Region Then myRegion.Dispose()
 
     End Sub
 
@@ -306,6 +308,7 @@ Partial Public Class PVDisturbObject
         myHorizontalRegion.Dispose()
         myVerticalRegion.Dispose()
 
+        If m_RahmenRegion IsNot Nothing Then m_RahmenRegion.Dispose()
         m_RahmenRegion = myFrameRegion
 
     End Sub
@@ -322,6 +325,8 @@ Partial Public Class PVDisturbObject
         Dim myOldRegion As Region
         Dim pointArray() As Point
 
+        If m_RandRegion IsNot Nothing Then m_RandRegion.Dispose()
+
         If m_Rand_cm > 0 Then
             'Region aus den realen Punkten des Objekts bilden
             myGP = New Drawing2D.GraphicsPath
@@ -329,6 +334,7 @@ Partial Public Class PVDisturbObject
             myGP.AddPolygon(pointArray)
 
             myOldRegion = New Region(myGP)
+            myGP.Dispose()
 
             'der Rand ist die vergrößerte Region abzüglich der Fläche des Objekts
             m_RandRegion = New Region(p_Region.GetRegionData)
