@@ -121,13 +121,16 @@ Public Class Rafter
             If Me.Selected Then
                 p = New Point(0, 0)
                 r = New Rectangle(p, Me.Size)
-                reg = New Region(r)
-                reg = parentRoofElemente.GetRandRegion(reg, 1, 1, 1, 1)
+                Dim regBasis As Region = New Region(r)
+                reg = parentRoofElemente.GetRandRegion(regBasis, 1, 1, 1, 1)
                 g.FillRegion(Brushes.LightGreen, reg)
+                reg.Dispose()
+                regBasis.Dispose()
             End If
 
             Me.setPictureBoxImage(bmp)
             bmp = Nothing
+            g.Dispose()
             g = Nothing
         Catch ex As Exception
         End Try
