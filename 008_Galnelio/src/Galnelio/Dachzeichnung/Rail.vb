@@ -23,7 +23,7 @@ Partial Public Class Rail
         Me.Location = New Point(pt.X * factor, pt.Y * factor + parentRoofElemente.RoofpointSize_cm / 2 + parentRoofElemente.OffsetYTemp_cm)
 
         'Save the point in locaton in cm
-        Me.positionInCM = New Point(pt.X, pt.Y)
+        Me.positionInCM = New PointF(pt.X, pt.Y)
         ' The setter scales with GetFactor(), but the Size assignment below overrides it, so the
         ' constructor's factor decides the pixel size.
         Me.RailSize = s
@@ -106,6 +106,7 @@ Partial Public Class Rail
             Dim g As Graphics
             g = Graphics.FromImage(i)
             g.FillRectangle(MyBase.parentRoofElemente.parentRoof.getBrushRail(MyBase.Selected, enumArtDerSchiene.IViaSolarschraube), New Rectangle(New Point(0, 0), MyBase.Size))
+            g.Dispose()
             Me.setPictureBoxImage(i)
 
         Catch ex As Exception
