@@ -36,7 +36,12 @@ Partial Public Class DbPreise
 
                         Case "Preis"
 
-                            m_Preis = reader.ReadElementString
+                            Dim preisText As String = reader.ReadElementString
+                            Try
+                                m_Preis = System.Xml.XmlConvert.ToDecimal( preisText )
+                            Catch fe As FormatException
+                                m_Preis = CDec( preisText )
+                            End Try
 
                         Case Else
 
@@ -75,7 +80,7 @@ Partial Public Class DbPreise
     Public Sub WriteXml(ByVal writer As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml
 
         writer.WriteElementString("Artikelnummer", m_Artikelnummer)
-        writer.WriteElementString("Preis", m_Preis)
+        writer.WriteElementString("Preis", System.Xml.XmlConvert.ToString(m_Preis))
 
     End Sub
 
