@@ -76,6 +76,19 @@ Namespace Galnelio.Druck
 
 		Private Sub initPaintObjects()
 
+			freigeben(Me.m_fontSehrSehrGrossBold)
+			freigeben(Me.m_fontGross)
+			freigeben(Me.m_fontGrossBold)
+			freigeben(Me.m_fontNormal)
+			freigeben(Me.m_fontKlein)
+			freigeben(Me.m_fontSehrKlein)
+			freigeben(Me.m_fontSuperKlein)
+			freigeben(Me.m_blackBrush)
+			freigeben(Me.m_whiteBrush)
+			freigeben(Me.m_blackPen)
+			freigeben(Me.m_blackPenDotted)
+			freigeben(Me.m_blackPenDottedErdung)
+
 			Me.m_fontSehrSehrGrossBold = New Font(Drucken._FONT, 32, FontStyle.Bold)
 			Me.m_fontGross = New Font(Drucken._FONT, 16, FontStyle.Regular)
 			Me.m_fontGrossBold = New Font(Drucken._FONT, 16, FontStyle.Bold)
@@ -94,6 +107,12 @@ Namespace Galnelio.Druck
 
 			Me.m_blackPenDottedErdung.DashStyle = Drawing2D.DashStyle.DashDot
 
+		End Sub
+
+		Private Sub freigeben(ByVal p_obj As IDisposable)
+			If Not p_obj Is Nothing Then
+				p_obj.Dispose()
+			End If
 		End Sub
 
 		''' <summary>
