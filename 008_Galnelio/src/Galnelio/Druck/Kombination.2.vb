@@ -116,8 +116,8 @@ Partial Public Class Kombination
                 End If
 
                 ' A Y connector labels two strings at once, so i, stringNr and j advance one
-                ' extra. This needs at least one more string both overall and at this terminal.
-                If sindYSteckereVorhanden And (p_AnzahlStrings - stringNr > 0 And anzStringsKlemme - j > 0) Then
+                ' extra. This needs at least one more string overall, at this terminal and in this block.
+                If sindYSteckereVorhanden And (p_AnzahlStrings - stringNr > 0 And anzStringsKlemme - j > 0 And h - i > 0) Then
                     If i = 1 Then
                         string_pos.Y = string_pos.Y + 4
                     Else
@@ -168,7 +168,7 @@ Partial Public Class Kombination
 
             End If
 
-            If i = 1 And trafolos Then
+            If (i = 1 Or (i = 2 And sindYSteckereVorhanden)) And trafolos Then
                 linieNachOben_x = CSng(1.5 * m_einheitX - 1)
                 ' ... bis zu dieser Höhe
                 linieNachOben_y = m_Height + m_randOben - letzterStringPos.Y - 20
@@ -247,9 +247,9 @@ Partial Public Class Kombination
         neuX = myX + (System.Math.Cos(((steigung * System.Math.PI) / 180)) * width)
         neuY = myY - (System.Math.Sin(((steigung * System.Math.PI) / 180)) * width)
 
-        ' Only the drawn coordinates are divided by the unit sizes. The stored cursor stays
+        ' The drawn coordinates and the stored cursor are both
         ' unscaled, so cursor-based calls keep passing unscaled values.
-        m_g.DrawLine(myPen, myX / m_einheitX, myY / m_einheitY, neuX / m_einheitX, neuY / m_einheitY)
+        m_g.DrawLine(myPen, myX, myY, neuX, neuY)
 
         If positionierung Then
             m_CursorX = neuX
