@@ -235,6 +235,7 @@ Partial Public Class Kombination
         strChar.Alignment = StringAlignment.Center
         strChar.LineAlignment = StringAlignment.Center
         m_g.DrawString(sBuf, m_fontKlein, m_blackBrush, New RectangleF(startPosMV1.X, startPosMV1.Y, Breite1Rechteck, Hoehe1Rechteck / 2), strChar)
+        strChar.Dispose()
 
         '--- Nr. Modulverteiler 1. Stufe darstellen
         posX = Int(m_CursorX + Breite1Rechteck / 2 - m_g.MeasureString(klemme.ToString(), m_fontGross).Width / 2)
@@ -308,6 +309,10 @@ Partial Public Class Kombination
 
             For nrMV2 = 1 To AnzahlStufenMV2Stufe
 
+                If nrOffsetMV2 + nrMV2 > p_AnzahlModulverteiler2Stufe Then
+                    Exit For
+                End If
+
                 If nrMV2 <= anzahlMV2Gross Then
                     anzStringsMV2 = stringsProMV2Gross
                 Else
@@ -324,7 +329,7 @@ Partial Public Class Kombination
 
                     '--- ausgelassene Modulverteiler andeuten
                     m_CursorY = startPosMV1.Y + Hoehe1Rechteck / 2 - punkteHoehe / 2 + 2
-                    sBuf = "ModulVerteiler 2. Stufe"
+                    sBuf = "."
                     DrawString(sBuf, m_CursorX, m_CursorY, m_fontGross)
                     m_CursorY += 3
                     DrawString(sBuf, m_CursorX, m_CursorY, m_fontGross)
