@@ -156,6 +156,7 @@ Partial Public Class UserVerkabelungitem
         eintragen = 0
 
         If Me.m_Verschaltung.getMV1 Is Nothing OrElse Me.m_Verschaltung.getMV1.getVerlauf Is Nothing Then
+            DirectCast(Pen1, Pen).Dispose()
             Exit Sub
         End If
 
@@ -198,10 +199,14 @@ Partial Public Class UserVerkabelungitem
         ' Anzahl über dem Strich eintragen
         Me.m_strfWR.Alignment = StringAlignment.Near
         ' Unlike the other labels, this one shows a count of runs, not a length.
-        g.DrawString(CStr(eintragen), New Font(Me.m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(x_left + Me.m_offsetStrichHalbeX - 2, y_top - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR) ' in eine Zeile
+        Using font1 As New Font(Me.m_fontFamily, 6), brush1 As New SolidBrush(p_color)
+            g.DrawString(CStr(eintragen), font1, brush1, New Rectangle(x_left + Me.m_offsetStrichHalbeX - 2, y_top - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR) ' in eine Zeile
+        End Using
         Me.m_strfWR.Alignment = StringAlignment.Center
 
         Me.picKabelMV1toYStecker.Image = bmp1
+        g.Dispose()
+        DirectCast(Pen1, Pen).Dispose()
 
     End Sub
 
@@ -222,6 +227,7 @@ Partial Public Class UserVerkabelungitem
         Dim eintragen As Integer = 0
 
         If Me.m_Verschaltung.getKWRToMV1 Is Nothing Then
+            DirectCast(Pen1, Pen).Dispose()
             Exit Sub
         End If
 
@@ -241,10 +247,14 @@ Partial Public Class UserVerkabelungitem
         ' Länge über dem Strich eintragen
         Me.m_strfWR.Alignment = StringAlignment.Near
         ' A single run, so its length is written without summing.
-        g.DrawString(CStr(Me.m_Verschaltung.getKWRToMV1.getLaenge), New Font(Me.m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(x_left + Me.m_offsetStrichHalbeX - 2, y_top - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR) ' in eine Zeile
+        Using font1 As New Font(Me.m_fontFamily, 6), brush1 As New SolidBrush(p_color)
+            g.DrawString(CStr(Me.m_Verschaltung.getKWRToMV1.getLaenge), font1, brush1, New Rectangle(x_left + Me.m_offsetStrichHalbeX - 2, y_top - Me.m_offsetStrichHalbeY - Me.c_fontSizeDescriptionKabel - 2, 10 * Me.m_offsetStrichHalbeX, Me.c_fontSizeDescriptionKabel), Me.m_strfWR) ' in eine Zeile
+        End Using
         Me.m_strfWR.Alignment = StringAlignment.Center
 
         Me.picKabelWRtoMV1.Image = bmp1
+        g.Dispose()
+        DirectCast(Pen1, Pen).Dispose()
 
     End Sub
 
