@@ -39,6 +39,7 @@ Namespace GUI.Auslegung
             row = 0
 
             If m_Verschaltung.KabelMV1zuMV2 Is Nothing Then
+                CType(strich_stufe, Pen).Dispose()
                 Exit Sub
             End If
 
@@ -60,8 +61,12 @@ Namespace GUI.Auslegung
             ' The label box sits above the upper end of the slash: from x1 + offsetX - 2, fontSize
             ' + 2 pixels higher. With offsetX 5 and font size 8 it starts at x1 + 3, at y1 -
             ' offsetY - 10, and is 50 wide and 8 high.
-            g.DrawString(CStr(m_Verschaltung.KabelMV1zuMV2.Laenge), New Font(m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(x1 + m_offsetStrichHalbeX - 2, y1 - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+            Using f As New Font(m_fontFamily, 6), b As New SolidBrush(p_color)
+                g.DrawString(CStr(m_Verschaltung.KabelMV1zuMV2.Laenge), f, b, New Rectangle(x1 + m_offsetStrichHalbeX - 2, y1 - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+            End Using
             m_strfWR.Alignment = StringAlignment.Center
+            g.Dispose()
+            CType(strich_stufe, Pen).Dispose()
 
             picStufe23.Image = bmWR
 
@@ -91,6 +96,7 @@ Namespace GUI.Auslegung
             summeLaenge = 0
 
             If m_Verschaltung.KabelMV2zuPV Is Nothing Then
+                CType(strich_stufe, Pen).Dispose()
                 Exit Sub
             End If
 
@@ -112,8 +118,12 @@ Namespace GUI.Auslegung
             g.DrawLine(strich_stufe, x1 + m_offsetStrichHalbeX, y1 - m_offsetStrichHalbeY, x1 - m_offsetStrichHalbeX, y1 + m_offsetStrichHalbeY)
 
             m_strfWR.Alignment = StringAlignment.Near
-            g.DrawString(CStr(summeLaenge), New Font(m_fontFamily, 6), New SolidBrush(p_color), New Rectangle(x1 + m_offsetStrichHalbeX - 2, y1 - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+            Using f As New Font(m_fontFamily, 6), b As New SolidBrush(p_color)
+                g.DrawString(CStr(summeLaenge), f, b, New Rectangle(x1 + m_offsetStrichHalbeX - 2, y1 - m_offsetStrichHalbeY - c_fontSizeDescriptionKabel - 2, 10 * m_offsetStrichHalbeX, c_fontSizeDescriptionKabel), m_strfWR)
+            End Using
             m_strfWR.Alignment = StringAlignment.Center
+            g.Dispose()
+            CType(strich_stufe, Pen).Dispose()
 
             picStufe45.Image = bmPV
 
@@ -178,6 +188,9 @@ Namespace GUI.Auslegung
                     CType(Me.Controls(p_picStufeRight), Galnelio.Controls.PictureBox).Image = pic_stufeRight
 
                 End If
+                g1.Dispose()
+                If g2 IsNot Nothing Then g2.Dispose()
+                p.Dispose()
 
             Catch ex As Exception
                 MessageBox.Show("" & ex.Message & "" & ex.StackTrace)
