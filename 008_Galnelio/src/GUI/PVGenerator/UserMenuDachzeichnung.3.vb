@@ -245,6 +245,8 @@ Partial Public Class UserMenuDachzeichnung
                 LGB = New Drawing2D.LinearGradientBrush(New Rectangle(iconLeiste.Location, iconLeiste.Size), BackgroundColor, ContrastColor, Drawing2D.LinearGradientMode.Vertical)
 
                 g.FillRectangle(LGB, New Rectangle(iconLeiste.Location, iconLeiste.Size))
+                LGB.Dispose()
+                g.Dispose()
 
                 ' Stretch scales the fixed-size bitmap if the strip is resized later.
                 iconLeiste.BackgroundImageLayout = ImageLayout.Stretch
