@@ -89,6 +89,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
                 Me.TxtJahr7.Enabled = False
                 Me.TxtJahr7.Value = 0
                 Me.TxtJahr8.Enabled = False
+                Me.TxtJahr8.Minimum = 0
                 Me.TxtJahr8.Value = 0
             Else
                 Me.Txtjahr6.Enabled = True
@@ -99,6 +100,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
                 Me.TxtJahr7.Enabled = False
                 Me.TxtJahr7.Value = 0
                 Me.TxtJahr8.Enabled = False
+                Me.TxtJahr8.Minimum = 0
                 Me.TxtJahr8.Value = 0
             End If
         Catch ex As System.Exception
@@ -110,6 +112,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
                 Me.TxtJahr7.Enabled = False
                 Me.TxtJahr7.Value = 0
                 Me.TxtJahr8.Enabled = False
+                Me.TxtJahr8.Minimum = 0
                 Me.TxtJahr8.Value = 0
             Else
                 Me.TxtJahr7.Enabled = True
@@ -117,6 +120,7 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
                 Me.TxtJahr7.Value = 100 - Me.NumericUpDownJahr1.Value - Me.TxtJahr5.Value - Me.Txtjahr6.Value
                 Me.TxtJahr7.Maximum = 100 - Me.NumericUpDownJahr1.Value - Me.TxtJahr5.Value - Me.Txtjahr6.Value
                 Me.TxtJahr8.Enabled = False
+                Me.TxtJahr8.Minimum = 0
                 Me.TxtJahr8.Value = 0
             End If
         Catch ex As System.Exception
