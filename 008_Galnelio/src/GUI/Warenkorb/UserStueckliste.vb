@@ -227,8 +227,8 @@ Partial Public Class UserStueckliste
                             columns.Add(tempItem.Artikel.Einheit.ToString())
                             If ModStyleVerwaltung.zeigePreiseBeiStuecklisteAn AndAlso ModStyleVerwaltung.AngebotsdatenAktiv Then
                                 If Not (tempItem.Artikel Is Nothing) AndAlso Not (tempItem.Artikel.Einheit Is Nothing) AndAlso tempItem.Artikel.Einheit.TextKeyKurz = Galnelio.Typ.Unit.METER_ZWEI_NKST.TextKeyKurz Then
-                                    ' Here the unit price is shown without decimals.
-                                    columns.Add(tempItem.Artikel.Preis.ToString("#,##0") & " € / " & tempItem.Artikel.Einheit.ToString())
+                                    ' The unit price is shown with two decimals in both branches.
+                                    columns.Add(tempItem.Artikel.Preis.ToString("#,##0.00") & " € / " & tempItem.Artikel.Einheit.ToString())
                                     ' For this unit the packaging unit is included in the total,
                                     ' e.g. 12 × 3 × 1.5 = "54.00 €". The other branch shows Preis
                                     ' × Anzahl with two decimals.
