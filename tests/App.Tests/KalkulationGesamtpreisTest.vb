@@ -137,4 +137,32 @@ Public Class KalkulationGesamtpreisTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Eine Schiene des Calnovia-Gestells mit altem Preis: die Kalkulation nimmt beim Zeigen den Preis der Calnovia-Tabelle
+    ''' ins Gestell des Dachs (vorher ging die neue Schiene nur in eine Variable, das Gestell behielt den alten Preis).
+    ''' </summary>
+    <Fact>
+    Public Sub Schiene_des_Gestells_nimmt_den_Preis_der_Tabelle()
+        CalnoviaSchraegdachTest.MitCalnoviaTabellen(
+            Sub()
+                Using l_Start As New Programmstart()
+                    Dim l_Tabelle As Calnovia.Artikel.Schiene = ModDatenbankCalnovia.getDatabaseSchieneCalnovia("41337")
+                    Dim l_Alt As Calnovia.Artikel.Schiene = DirectCast(l_Tabelle.Clone(), Calnovia.Artikel.Schiene)
+                    l_Alt.Preis = l_Tabelle.Preis + 10
+                    Dim l_Basis As New PVscout.BaseGestellsystem.Calnovia With {.Schiene1 = l_Alt}
+                    ModPVscout.g_projekt = New Projekt()
+                    ModPVscout.g_projekt.Daecherliste.Clear()
+                    ModPVscout.g_projekt.Daecherliste.Add(New PVscout.Dachzeichnung.DatenDachzeichnung With {.BaseGestellsystem = l_Basis})
+                    ModPVscout.g_projekt.StueckListe = stueckliste()
+                    Using l_Hauptfenster As New FrmMain()
+                        ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                        Dim l_Seite As New GUI.Warenkorb.UserPreiskalkulation_PVscout
+                        l_Hauptfenster.addHandlers(l_Seite)
+                        l_Seite.setAktiv()
+                        Assert.Equal(l_Tabelle.Preis, l_Basis.Schiene1.Preis)
+                    End Using
+                End Using
+            End Sub)
+    End Sub
+
 End Class
