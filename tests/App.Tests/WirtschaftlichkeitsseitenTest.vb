@@ -90,6 +90,39 @@ Public Class WirtschaftlichkeitsseitenTest
     End Sub
 
     ''' <summary>
+    ''' Die Aufteilung der Abschreibung: 10, 50 und 20 % lassen das fünfte Jahr mit 20 % auffüllen; 90 % im zweiten Jahr
+    ''' setzen die späteren Jahre auf 0 (vorher blieben 20 % im fünften Jahr, 120 % in der Summe).
+    ''' </summary>
+    <Fact>
+    Public Sub AufteilungDerAbschreibungBleibtBei100Prozent()
+        Dim l_AltCfg As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "c4_" & Guid.NewGuid().ToString("N")))
+        Try
+            Using l_Start As New Programmstart()
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.WirtProjekt = zehnKWp()
+                ModPVscout.g_projekt.Anwenderdaten = New Galnelio.Kontakt.Anwenderdaten With {.Land = "DE"}
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.ShowUserCtrl("Wirtschaftlichkeit", False)
+                    Dim l_Seite = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsFinanzierung)
+                    l_Seite.nudAufteilungJahr1.Value = 10
+                    l_Seite.nudAufteilungJahr2.Value = 50
+                    l_Seite.nudAufteilungJahr3.Value = 20
+                    l_Seite.nudAufteilungJahr4.Value = 0
+                    Assert.Equal(20D, l_Seite.nudAufteilungJahr5.Value)
+                    l_Seite.nudAufteilungJahr2.Value = 90
+                    l_Seite.SaveMe()
+                    Assert.Equal({10, 90, 0, 0, 0}, ModPVscout.g_projekt.WirtProjekt.Finanzierung.Steuer.AufteilungJahre)
+                End Using
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", l_AltCfg)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Der Kreditkonditionen-Editor: die Zinsbindung, die der Anwender im Feld unter der Kondition
     ''' eingibt, nimmt OK an (ohne sie lehnt OK die Kondition ab) und speichert sie mit der Kondition.
     ''' </summary>
