@@ -58,6 +58,41 @@ Public Class HauptfensterTest
     End Sub
 
     ''' <summary>
+    ''' Mit Angebotsdaten zeigt die Stückliste Preis und Summe mit Cent: 12 Module M-300 zu 123,45 EUR (vorher gerundet auf 123 und
+    ''' 1.481 EUR statt 1.481,40 EUR).
+    ''' </summary>
+    <Fact>
+    Public Sub StuecklistenseiteZeigtPreiseMitCent()
+        Dim lizenz As Reflection.FieldInfo = GetType(ModMelvaToLizenz).GetField("m_Lizenz", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim lizenzVorher As Object = lizenz.GetValue(Nothing)
+        Using l_Start As New Programmstart()
+            Try
+                lizenz.SetValue(Nothing, New Galnelio.Lizenz.Lizenz() With {.SoftwareLevel = 5})
+                Dim l_Dach As New PVscout.Dachzeichnung.DatenDachzeichnung With {.ID = 1, .PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-300", .Pmpp_W = 300, .Preis = 123.45D},
+                                                                                 .ListeModulfelder = New List(Of Galnelio.Dachzeichnung.Data.Modulfield)}
+                l_Dach.ListePVModule = Enumerable.Range(0, 12).Select(Function(i) New Galnelio.Dachzeichnung.Data.PVModul With {.IstVerschaltet = True}).ToList()
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Daecherliste.Clear()
+                ModPVscout.g_projekt.Daecherliste.Add(l_Dach)
+                Using l_Hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = l_Hauptfenster
+                    ModPVscout.HauptfensterEventsAnbinden(l_Hauptfenster)
+                    Dim l_Seite As New GUI.Warenkorb.UserStueckliste
+                    l_Hauptfenster.addHandlers(l_Seite)
+
+                    l_Seite.setAktiv()
+
+                    Dim l_Zeile As System.Windows.Forms.ListViewItem = Assert.Single(l_Seite.lvListe.Items.Cast(Of System.Windows.Forms.ListViewItem)())
+                    Assert.StartsWith(123.45D.ToString("#,##0.00") & " €", l_Zeile.SubItems(7).Text)
+                    Assert.Equal(1481.4D.ToString("#,##0.00") & " €", l_Zeile.SubItems(8).Text)
+                End Using
+            Finally
+                lizenz.SetValue(Nothing, lizenzVorher)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Der Schritt "Direkteingabe" in der Unternavigation des Warenkorbs, wie der Anwender ihn anklickt:
     ''' der Eintrag zeigt seine Seite im Inhaltsbereich (vorher suchte er den Inhaltsbereich unter dem
     ''' leeren Namen, den die Steuerelementliste nie findet, und nichts geschah) und ist mit seiner
