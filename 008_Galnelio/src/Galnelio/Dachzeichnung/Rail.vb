@@ -46,7 +46,7 @@ Partial Public Class Rail
         Me.Location = New Point(pt.X * factor + parentRoofElemente.RoofpointSize_cm / 2 + parentRoofElemente.OffsetXTemp_cm, pt.Y * factor)
 
         'Save the point in locaton in cm
-        Me.positionInCM = New Point(pt.X, pt.Y)
+        Me.positionInCM = New PointF(pt.X, pt.Y)
         Me.RailSize = s
         Me.modulfeldIDList = New List(Of Integer)
         Me.modulfeldIDList = feldIDList
@@ -67,7 +67,7 @@ Partial Public Class Rail
         'Erzeugung des Punktes anhand unseres Array-Indexes
         Me.Location = New Point(pt.X * factor + parentRoofElemente.RoofpointSize_cm / 2 + parentRoofElemente.OffsetXTemp_cm, pt.Y * factor + parentRoofElemente.RoofpointSize_cm / 2 + parentRoofElemente.OffsetYTemp_cm)
         'Save the point in locaton in cm
-        Me.positionInCM = New Point(pt.X, pt.Y)
+        Me.positionInCM = New PointF(pt.X, pt.Y)
         Me.RailSize = s
         Me.modulfeldIDList = feldIDList
         Me.Size = New Size(s.Width * factor, s.Height * factor)
