@@ -119,4 +119,24 @@ Public Class SerialisationTest
         Assert.Equal(2, l_Gelesen.Count)
     End Sub
 
+    ''' <summary>
+    ''' Die Preisliste, unter deutscher Kultur geschrieben und unter englischer gelesen, behält ihre Preise (vorher las
+    ''' sie "12,5" in der Kultur des Rechners als 125).
+    ''' </summary>
+    <Fact>
+    Public Sub PreiseInAndererKulturGelesen()
+        Dim l_Ordner As String = neuerOrdner()
+        Dim l_Gelesen As List(Of Galnelio.DbPreise) = Nothing
+        Dim vorherKultur As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("de-DE")
+            Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startSerialize(l_Ordner, preisliste(), Galnelio.Helper.XML.enumSerialisationType.XML, False)
+            Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("en-US")
+            Galnelio.Helper.XML.Serialisation(Of List(Of Galnelio.DbPreise)).startDeSerialize(l_Ordner, l_Gelesen, Galnelio.Helper.XML.enumSerialisationType.XML, False)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = vorherKultur
+        End Try
+        Assert.Equal(12.5D, l_Gelesen(0).Preis)
+    End Sub
+
 End Class
