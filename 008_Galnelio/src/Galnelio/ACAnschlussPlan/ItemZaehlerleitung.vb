@@ -69,8 +69,7 @@ Namespace Galnelio.ACAnschlussPlan
 									m_SicherungArt.ReadXml(reader)
 								Case Else
 									' Unknown elements are skipped. They must hold only text,
-									' otherwise ReadElementString throws and reading stops,
-									' keeping the values read so far.
+									' otherwise ReadElementString throws and reading stops.
 									reader.ReadElementString()
 							End Select
 						ElseIf Not reader.Read() Then
@@ -85,8 +84,9 @@ Namespace Galnelio.ACAnschlussPlan
 					reader.ReadElementString()
 				End If
 			Catch ex As Exception
-				' make sure nothing gets thrown from ReadXml
+				' Read errors are logged and passed on to the caller.
 				Console.WriteLine("ItemZaehlerleitung.ReadXml" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace)
+				Throw
 			End Try
 		End Sub
 
