@@ -104,6 +104,9 @@ Module ErtragsberechnungHaufigkeiten
 		If p_Verschaltung Is Nothing Then
 			Return 0
 		End If
+		If p_Verschaltung.getGesamtPVLeistung_W(False) = 0 Then
+			Return 0
+		End If
 		Return getErtrag_Verschaltung_kWh(p_Verschaltung, p_einstrahlungsHäufigkeiten, p_Temperaturen, p_mitDaempfung_Faktor) / (p_Verschaltung.getGesamtPVLeistung_W(False) / 1000)
 	End Function
 	''' <summary>
