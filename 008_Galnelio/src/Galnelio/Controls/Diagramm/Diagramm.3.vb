@@ -75,7 +75,7 @@ Namespace Galnelio.Controls.Diagramm
         End Property
 
 
-        <DefaultValue(GetType(Decimal), "1000D")> _
+        <DefaultValue(GetType(Decimal), "1000")> _
         <Category("Y1-Achse"), Browsable(True)> _
         <Description("Maximum der Y1-Achse. Achtung kann wenn Automatik aktiv ist überschrieben werden!")> _
         Public Property Y1AchseMaximum As Decimal
@@ -211,7 +211,7 @@ Namespace Galnelio.Controls.Diagramm
             End Set
         End Property
 
-        <Browsable(True), DefaultValue(GetType(Decimal), "1000D")> _
+        <Browsable(True), DefaultValue(GetType(Decimal), "1000")> _
         <Category("Y2-Achse"), Description("Maximum der Y2-Achse. Achtung kann wenn Automatik aktiv ist überschrieben werden!")> _
         Public Property Y2AchseMaximum As Decimal
             Get
