@@ -62,7 +62,7 @@ Partial Public Class Diagramm
     End Set
   End Property
 
-  <Description("Lienen des Ursprungskreuzes"), Category("Diagramm Eigenschaften"), Browsable(True), DefaultValue(GetType(DashStyle), "Black")>
+  <Description("Lienen des Ursprungskreuzes"), Category("Diagramm Eigenschaften"), Browsable(True), DefaultValue(GetType(DashStyle), "Solid")>
   Public Property ursprungsKreuzLienenArt() As DashStyle
     Get
       Return m_ursprungsKreuzLienenArt
