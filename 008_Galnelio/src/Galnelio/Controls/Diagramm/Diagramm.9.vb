@@ -101,7 +101,7 @@ Partial Public Class Diagramm
                     Next
                 Next
             Catch ex As Exception
-                MsgBox("")
+                MsgBox(ex.Message)
             End Try
         End If
 
@@ -142,7 +142,7 @@ Partial Public Class Diagramm
                     Next
                 Next
             Catch ex As Exception
-                MsgBox("")
+                MsgBox(ex.Message)
             End Try
         Else
             Try
