@@ -37,4 +37,21 @@ Public Class ControlsTest
         Assert.Equal({"250", "95", "60"}, zeilen.Select(Function(z) z.SubItems(1).Text).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub HilfeknopfMeldetSeinenKlick()
+        ' ButtonHelp verdeckt Click mit einem eigenen Ereignis: wer daran hängt, hört den Klick.
+        Dim vorherFirma = ModPVscout.c_FirmenEinstellungen
+        Try
+            ModPVscout.c_FirmenEinstellungen = New FirmenEinstellungen("", "", False, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, New FirmenEinstellungen.FarbEinstellung())
+            Using knopf As New ButtonHelp()
+                Dim gehoert As Integer = 0
+                AddHandler knopf.Click, Sub(sender, e) gehoert += 1
+                knopf.PerformClick()
+                Assert.Equal(1, gehoert)
+            End Using
+        Finally
+            ModPVscout.c_FirmenEinstellungen = vorherFirma
+        End Try
+    End Sub
+
 End Class
