@@ -231,8 +231,10 @@ Namespace Galnelio.Controls.Diagramm
                     gb.Dispose()
                     ' Centered layout keeps the bitmap unscaled, so the drawn lines stay on the
                     ' mouse position.
+                    Dim altesBild As Image = Me.BackgroundImage
                     Me.BackgroundImageLayout = ImageLayout.Center
                     Me.BackgroundImage = image
+                    altesBild.Dispose()
                 End If
             Catch ex As Exception
                 Console.WriteLine("")
