@@ -311,7 +311,9 @@ Public Class RegisterkartenScrollable
             End If
             grUnten.Dispose()
 
+            Dim imgUntenAlt As Image = ScrollUnten.BackgroundImage
             ScrollUnten.BackgroundImage = imgUnten
+            If imgUntenAlt IsNot Nothing Then imgUntenAlt.Dispose()
         End If
 
         PanScroller.BringToFront()
@@ -348,7 +350,9 @@ Public Class RegisterkartenScrollable
             End If
             grOben.Dispose()
 
+            Dim imgObenAlt As Image = ScrollOben.BackgroundImage
             ScrollOben.BackgroundImage = imgOben
+            If imgObenAlt IsNot Nothing Then imgObenAlt.Dispose()
         End If
 
         ' ScrollUnten
@@ -381,7 +385,9 @@ Public Class RegisterkartenScrollable
             penRand.Dispose()
             grUnten.Dispose()
 
+            Dim imgUntenAlt As Image = ScrollUnten.BackgroundImage
             ScrollUnten.BackgroundImage = imgUnten
+            If imgUntenAlt IsNot Nothing Then imgUntenAlt.Dispose()
         End If
 
         PanScroller.BringToFront()
