@@ -280,7 +280,9 @@ Public Class UserNavWizard
             ' Every repaint raises the control above its siblings.
             Me.BringToFront()
 
+            Dim oldImg As Image = Me.BackgroundImage
             Me.BackgroundImage = img
+            If oldImg IsNot Nothing AndAlso oldImg IsNot img Then oldImg.Dispose()
 
             Me.ResumeLayout(False)
             Me.PerformLayout()
