@@ -244,7 +244,10 @@ Partial Public Class UserSubNavItem
             End If
 
             sf.Dispose()
+            g.Dispose()
+            Dim altesBild As Image = Me.BackgroundImage
             Me.BackgroundImage = img
+            If altesBild IsNot Nothing Then altesBild.Dispose()
             Me.ResumeLayout(False)
             Me.PerformLayout()
         Catch ex As Exception
@@ -319,7 +322,10 @@ Partial Public Class UserSubNavItem
             End If
 
             sf.Dispose()
+            g.Dispose()
+            Dim altesBild As Image = Me.BackgroundImage
             Me.BackgroundImage = img
+            If altesBild IsNot Nothing Then altesBild.Dispose()
             Me.ResumeLayout(False)
             Me.PerformLayout()
         Catch ex As Exception
@@ -500,7 +506,10 @@ Partial Public Class UserSubNavItem
                 End If
             End If
 
+            g.Dispose()
+            Dim altesBild As Image = Me.BackgroundImage
             Me.BackgroundImage = img
+            If altesBild IsNot Nothing Then altesBild.Dispose()
             Me.ResumeLayout(False)
             Me.PerformLayout()
 
@@ -583,7 +592,10 @@ Partial Public Class UserSubNavItem
                 End If
             End If
 
+            g.Dispose()
+            Dim altesBild As Image = Me.BackgroundImage
             Me.BackgroundImage = img
+            If altesBild IsNot Nothing Then altesBild.Dispose()
             Me.ResumeLayout(False)
             Me.PerformLayout()
         Catch ex As Exception
