@@ -185,7 +185,7 @@ Partial Public Class TextboxDescValueUnit
 
 #Region "neue Veschaften Description"
 	<System.ComponentModel.Browsable(True), _
-  System.ComponentModel.DefaultValue(GetType(String), "WR"), _
+  System.ComponentModel.DefaultValue(CType(Nothing, String)), _
   System.ComponentModel.Description("Der TextKey fuer die Description"), System.ComponentModel.Category("Galnelio")> _
   Public Property TextKeyDescription() As String
 		Get
