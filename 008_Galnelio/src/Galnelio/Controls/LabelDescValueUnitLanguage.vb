@@ -143,7 +143,7 @@ Partial Public Class LabelDescValueUnitLanguage
 
     <Browsable(True)> _
        <Editor(GetType(UIEditorAddTextKey), GetType(UITypeEditor))> _
-       <DefaultValue(GetType(String), "WR")> _
+       <DefaultValue(CType(Nothing, String))> _
        <Category("Galnelio")> _
        <Description("Der TextKey fuer die Description")> _
        Public Property TextKeyDescription() As String
