@@ -43,7 +43,7 @@ Namespace Galnelio.Controls.StatusMonitor
                         Case "m_Show"
                            Me.m_Show = reader.ReadElementString()
                         Case Else
-                           reader.ReadElementString()
+                           reader.Skip()
                      End Select
                   Else
                      ' If input ends before that end tag, the method returns without reading the
