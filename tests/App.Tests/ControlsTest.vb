@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports Galnelio.Controls
 Imports Xunit
 
@@ -52,6 +53,51 @@ Public Class ControlsTest
         Finally
             ModPVscout.c_FirmenEinstellungen = vorherFirma
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Ein Schlüssel ohne Bild zeigt im Quicktip seinen Text, auch mit Bild und Text (FrmMain.toogleQuicktip); ein
+    ''' Sprachwechsel zeichnet den gezeigten Text neu und blendet den Quicktip nicht aus.
+    ''' </summary>
+    <Fact>
+    Public Sub QuicktipZeigtTextUndBleibtBeimSprachwechsel()
+        Using l_Start As New Programmstart(), tipp As New Quicktip.UserControl()
+            tipp.toogle(Nothing, EventArgs.Empty, "QTStoerobjektKamin", True, True)
+            Assert.NotNull(tipp.pic.BackgroundImage)
+            tipp.toogle(Nothing, EventArgs.Empty, "QTStoerobjektQuader", False, True)
+            tipp.setLanguage()
+            Assert.True(tipp.Visible)
+            Assert.NotNull(tipp.pic.BackgroundImage)
+        End Using
+    End Sub
+
+    Private Class Bildknopf
+        Inherits Galnelio.Controls.RadioButton.RadioButtonPicture
+        Public Sub Klicken()
+            InvokeOnClick(Me.Controls(0), EventArgs.Empty)
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Ein Klick auf das Bild eines Bildknopfs meldet OnClick einmal; das Bild füllt den Rahmen in seiner Höhe, und
+    ''' Image gibt das Bild selbst, nicht seine graue Kopie.
+    ''' </summary>
+    <Fact>
+    Public Sub BildknopfMeldetEinenKlickEinmal()
+        Using l_Start As New Programmstart(), bild As New Bitmap(40, 30), knopf As New Bildknopf()
+            bild.SetResolution(96.0F, 96.0F)
+            Using grafik As Graphics = Graphics.FromImage(bild)
+                grafik.Clear(Color.Red)
+            End Using
+            knopf.Image = bild
+            Dim klicks As Integer = 0
+            AddHandler knopf.OnClick, Sub(sender, e) klicks += 1
+            knopf.Klicken()
+            Assert.Equal(1, klicks)
+            Assert.True(knopf.Checked)
+            Assert.Equal(New Size(40, 30), knopf.Controls(0).Size)
+            Assert.Equal(Color.Red.ToArgb(), DirectCast(knopf.Image, Bitmap).GetPixel(20, 15).ToArgb())
+        End Using
     End Sub
 
 End Class
