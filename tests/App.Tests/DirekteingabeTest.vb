@@ -128,4 +128,25 @@ Public Class DirekteingabeTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Anzahl ändern mit geleertem Feld der Verpackungseinheit (ohne Einheitenumrechner) und OK gibt die Änderung
+    ''' weiter, statt beim Lesen des leeren Felds (getValueInBaseUnit) zu werfen.
+    ''' </summary>
+    <Fact>
+    Public Sub Anzahl_aendern_mit_leerer_Verpackungseinheit()
+        Using l_Start As New Programmstart(), l_Seite As New GUI.Warenkorb.UserManuelleBearbeitung()
+            ModPVscout.g_projekt = New Projekt()
+            Dim l_Liste As New Galnelio.Stueckliste.BillOfMaterials("Stückliste", -1, -1)
+            l_Liste.addItem(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 4D, 1D, New Galnelio.Artikel.Artikel With {.Artikelnummer = "SP-10", .Hersteller = "Speicher"}, 1))
+            GetType(GUI.Warenkorb.UserStueckliste).GetMethod("schreibeWerteAufGui", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(Galnelio.Stueckliste.BillOfMaterials)}, Nothing).Invoke(l_Seite, {l_Liste})
+            Dim l_Nummer As String = Nothing
+            AddHandler l_Seite.AddArtikelHinzufuegen, Sub(s, n, g, a, f, v) l_Nummer = n
+            l_Seite.CreateControl()
+            l_Seite.lvListe.Items(0).Selected = True
+            bestaetige(Of FrmArtikelAnzahlAendern)(Sub(f) f.tbVerpackungseinheit.txtValue.Text = "",
+                                                   Sub() GetType(GUI.Warenkorb.UserManuelleBearbeitung).GetMethod("cmArtikelAnzahlAendern_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Seite, {l_Seite, EventArgs.Empty}))
+            Assert.Equal("SP-10", l_Nummer)
+        End Using
+    End Sub
+
 End Class
