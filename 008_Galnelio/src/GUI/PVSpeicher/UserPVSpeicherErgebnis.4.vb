@@ -116,10 +116,10 @@ Partial Public Class UserPVSpeicherErgebnis
                 End If
             End If
 
-            ' Like the drawing block above, this check keeps m_index within the list. An exception
-            ' from any call below is traced in the Catch, which resumes the layout, and the
-            ' remaining steps, including the warning labels, are skipped.
-            If Not Me.m_KombinationMitAkkuList Is Nothing AndAlso m_index >= 0 AndAlso m_index < Me.m_KombinationMitAkkuList.Count AndAlso Not Me.m_KombinationMitAkkuList.Item(m_index) Is Nothing Then
+            ' Item gives Nothing for an index outside the list, so this check also covers m_index.
+            ' An exception from any call below is traced in the Catch, which resumes the layout, and
+            ' the remaining steps, including the warning labels, are skipped.
+            If Not Me.m_KombinationMitAkkuList Is Nothing AndAlso Not Me.m_KombinationMitAkkuList.Item(m_index) Is Nothing Then
 
                 Me.pgrAnlageErtrag.Visible = True
                 Me.pgrAnlageErtrag.Text = CStr(Galnelio.Auslegung.ErtragsberechnungHaufigkeiten.getPerfomanceRation_Kombinaion_Prozent(Me.m_KombinationMitAkkuList.Item(m_index), ModPVscout.getEinstrahlungsHaeufigkeitenarray, ModPVscout.getTemperatrurarray(), ModPVscout.getAbriegelungsfaktor()))
