@@ -234,7 +234,7 @@ Namespace Galnelio.Controls.Diagramm
                     Dim altesBild As Image = Me.BackgroundImage
                     Me.BackgroundImageLayout = ImageLayout.Center
                     Me.BackgroundImage = image
-                    altesBild.Dispose()
+                    If altesBild IsNot Nothing Then altesBild.Dispose()
                 End If
             Catch ex As Exception
                 Console.WriteLine("")
