@@ -169,11 +169,11 @@ Namespace GUI.Auslegung
 
             ' Text that is not a number counts as 0, so "abc", "0" or an empty
             ' field fall back to the range limit.
-            If String.IsNullOrEmpty(m_MinDCLeistung.Text) OrElse leseLeistungswert(m_MinDCLeistung.Text) <= 0 Then
+            If String.IsNullOrEmpty(m_MinDCLeistung.Text) OrElse ModPVscout.ToDouble(m_MinDCLeistung.Text, 0) <= 0 Then
                 m_MinDCLeistung.Text = m_minValueDCNennleistung.ToString(cBase.ZV.FORMATPRICE)
             End If
 
-            If String.IsNullOrEmpty(m_MaxDCLeistung.Text) OrElse leseLeistungswert(m_MaxDCLeistung.Text) <= 0 Then
+            If String.IsNullOrEmpty(m_MaxDCLeistung.Text) OrElse ModPVscout.ToDouble(m_MaxDCLeistung.Text, 0) <= 0 Then
                 m_MaxDCLeistung.Text = m_maxValueDCNennleistung.ToString(cBase.ZV.FORMATPRICE)
             End If
 
@@ -188,11 +188,11 @@ Namespace GUI.Auslegung
                 m_MaxACLeistung.Text = String.Empty
             End If
 
-            If String.IsNullOrEmpty(m_MinACLeistung.Text) OrElse leseLeistungswert(m_MinACLeistung.Text) <= 0 Then
+            If String.IsNullOrEmpty(m_MinACLeistung.Text) OrElse ModPVscout.ToDouble(m_MinACLeistung.Text, 0) <= 0 Then
                 m_MinACLeistung.Text = m_minValueACNennleistung.ToString(cBase.ZV.FORMATPRICE)
             End If
 
-            If String.IsNullOrEmpty(m_MaxACLeistung.Text) OrElse leseLeistungswert(m_MaxACLeistung.Text) <= 0 Then
+            If String.IsNullOrEmpty(m_MaxACLeistung.Text) OrElse ModPVscout.ToDouble(m_MaxACLeistung.Text, 0) <= 0 Then
                 m_MaxACLeistung.Text = m_maxValueACNennleistung.ToString(cBase.ZV.FORMATPRICE)
             End If
 
@@ -451,14 +451,6 @@ Namespace GUI.Auslegung
             Next
 
         End Sub
-
-        Private Function leseLeistungswert(p_Text As String) As Double
-            Dim wert As Double
-            If Double.TryParse(p_Text, wert) Then
-                Return wert
-            End If
-            Return 0
-        End Function
 
 #End Region
 
