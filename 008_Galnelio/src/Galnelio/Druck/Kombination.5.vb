@@ -92,7 +92,8 @@ Namespace Galnelio.Druck
                 Next
             Else
                 DrawTextRotated("", m_CursorX - 2, m_CursorY - 5, m_fontSuperKlein)
-                moveCursor(180, abstand)
+                drawLine(180, abstand, True)
+                m_CursorX += abstand
                 m_CursorY += kapionsHoehe
                 DrawTextRotated("", m_CursorX - 2, m_CursorY - 4, m_fontSuperKlein)
                 drawLine(180, abstand, True)
@@ -115,6 +116,7 @@ Namespace Galnelio.Druck
                 p_text = klemme.ToString() & "" & nrMV2proKlemme.ToString()
                 m_g.DrawString(p_text, m_fontSehrKlein, m_blackBrush, New RectangleF(pos.X, pos.Y + kaestchenHoehe - 10, kaestchenBreite, 10), format)
             End If
+            format.Dispose()
 
             pos.X = m_CursorX
             druckeStrings(klemme, nrMV1, nrMV2, nrMV2proKlemme, pos, kaestchenHoehe, kaestchenBreite,
