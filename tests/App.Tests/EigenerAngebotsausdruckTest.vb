@@ -19,8 +19,8 @@ Public Class EigenerAngebotsausdruckTest
             Using l_Start As New Programmstart()
                 ModPVscout.g_projekt = New Projekt()
                 System.IO.File.WriteAllText(l_Datei, "Vorlage")
-                ' getVorlagenpath reads the path setVorlagenpath stores when the culture is English
-                System.Windows.Forms.Application.CurrentCulture = New System.Globalization.CultureInfo("en-US")
+                ' getVorlagenpath reads the path setVorlagenpath stores when the culture is German
+                System.Windows.Forms.Application.CurrentCulture = New System.Globalization.CultureInfo("de-DE")
                 Galnelio.Druck.ModReportPrinting.setVorlagenpath(l_Datei)
 
                 Using l_Frm As New FrmEigenerAngebotsausdruck()

@@ -52,9 +52,9 @@ Module ModReportPrinting
     ''' <returns>Der Pfad, von dem die Vorlagen geladen werden.</returns> 
     Public Function getVorlagenpath() As String
         If System.Windows.Forms.Application.CurrentCulture.TwoLetterISOLanguageName = "en" Then
-            Return getVorlagenpath_de()
-        Else
             Return getVorlagenpath_en()
+        Else
+            Return getVorlagenpath_de()
         End If
     End Function
 
