@@ -142,9 +142,9 @@ Namespace Galnelio.PVscout
 
             If anzahlStraenge <= m_MaxAnzahlStraenge Then
 
-                ' "/" divides as floating point and CInt rounds to the nearest whole number, so 4
-                ' strings give pairs 0 to 1.
-                For strangpaar = 0 To CInt(anzahlStraenge / 2 - 1)
+                ' "\" divides as whole numbers after adding 1, so an odd count gets a pair for its
+                ' last string and 4 strings give pairs 0 to 1.
+                For strangpaar = 0 To (anzahlStraenge + 1) \ 2 - 1
                     If istPlusAufHalbe Then
                         ' Offsets accumulate and alternate in sign, so pairs spread outward around
                         ' the centre. With H = m_HightStraengeMitYSS1 and start Y0, the tops run
@@ -169,8 +169,8 @@ Namespace Galnelio.PVscout
                 Wechedasrechteck.Sort(AddressOf CompareRechteckeNachYPosition)
 
                 ersterEingang = 0
-                ' Stays 0 if no string has an input set; every label in this branch shows this one
-                ' input.
+                ' Stays 0 if no string has an input set; labels without an input of their own show
+                ' this one input.
                 For i = 0 To p_Verschaltung.PowerStrings.Items.GetLength(0) - 1
                     If p_Verschaltung.PowerStrings IsNot Nothing AndAlso _
                        p_Verschaltung.PowerStrings(i) IsNot Nothing AndAlso _
@@ -183,7 +183,7 @@ Namespace Galnelio.PVscout
                 For anschlussIndex = 0 To leereRechtecke.Count - 1
                     ' The numbers are joined as text: index 2 with input 4 gives "31" and "34".
                     ZeicheneStringInRechteck((anschlussIndex + 1) & "" & 1, leereRechtecke(anschlussIndex), 1, 1, Nothing)
-                    ZeicheneStringInRechteck((anschlussIndex + 1) & "" & ersterEingang, Wechedasrechteck(anschlussIndex), 1, 1, Nothing)
+                    ZeicheneStringInRechteck((anschlussIndex + 1) & "" & EingangDesStrangs(p_Verschaltung, anschlussIndex, ersterEingang), Wechedasrechteck(anschlussIndex), 1, 1, Nothing)
                 Next
 
             Else
@@ -201,13 +201,13 @@ Namespace Galnelio.PVscout
                     istPlusAufHalbe = Not istPlusAufHalbe
 
                     ' istPlusAufHalbe is already flipped here, so True means this pair was placed
-                    ' by the plus step. Plus steps count into anzahlOben and minus steps into
-                    ' anzahlUnten.
+                    ' by the plus step. Plus steps count into anzahlUnten and minus steps into
+                    ' anzahlOben.
                     If currentYPositionImZielRechteck > 0 Then
                         If istPlusAufHalbe Then
-                            anzahlOben += 2
-                        Else
                             anzahlUnten += 2
+                        Else
+                            anzahlOben += 2
                         End If
 
                         For Each anschluss As PointF In zeichenZweiStraengmitAnschluss(rechtekStaenge, vollstaendigeAnzeigeDerPotentialmoeglich, rechteckAllerStraenge, leereRechtecke, Wechedasrechteck)
@@ -222,7 +222,7 @@ Namespace Galnelio.PVscout
 
                 liste = New List(Of Integer)
                 ' Example: m_MaxAnzahlStraenge 8 gives slots 0 to 3. Slot 0 is the marker, slots 1
-                ' and 3 add 4 to anzahlOben and slot 2 adds 2 to anzahlUnten, so 6 strings are
+                ' and 3 add 4 to anzahlUnten and slot 2 adds 2 to anzahlOben, so 6 strings are
                 ' drawn and 10 strings leave 4 undrawn.
                 anzahlGezeichnet = anzahlOben + anzahlUnten
                 anzahlNichtGezeichnet = anzahlStraenge - anzahlGezeichnet
@@ -236,15 +236,16 @@ Namespace Galnelio.PVscout
                        p_Verschaltung.PowerStrings(moeglicheleitung) IsNot Nothing AndAlso _
                        p_Verschaltung.PowerStrings(moeglicheleitung).Eingang <> 0 Then
                         belegtesStaenge += 1
-                        ' This test uses the array index, not the count of occupied strings.
-                        If moeglicheleitung + 1 <= anzahlOben Then
+                        ' This test uses the count of occupied strings.
+                        If belegtesStaenge <= anzahlOben Then
                             liste.Add(p_Verschaltung.PowerStrings(moeglicheleitung).Eingang)
                         End If
-                        If belegtesStaenge > anzahlStraenge - anzahlUnten Then
+                        If belegtesStaenge > anzahlOben Then
                             liste.Add(p_Verschaltung.PowerStrings(moeglicheleitung).Eingang)
                         End If
                     End If
                 Next
+                If liste.Count > anzahlGezeichnet Then liste.RemoveRange(anzahlOben, liste.Count - anzahlGezeichnet)
 
                 leereRechtecke.Sort(AddressOf CompareRechteckeNachYPosition)
                 Wechedasrechteck.Sort(AddressOf CompareRechteckeNachYPosition)
@@ -255,9 +256,9 @@ Namespace Galnelio.PVscout
                         ZeicheneStringInRechteck((positionstecker + 1) & "" & liste(positionstecker), Wechedasrechteck(positionstecker), 1, 1, Nothing)
                     Else
                         ' Labels after the first anzahlOben jump past the undrawn strings by
-                        ' anzahlNichtGezeichnet + 1.
-                        ZeicheneStringInRechteck((positionstecker + 1 + anzahlNichtGezeichnet + 1) & "" & 1, leereRechtecke(positionstecker), 1, 1, Nothing)
-                        ZeicheneStringInRechteck((positionstecker + 1 + anzahlNichtGezeichnet + 1) & "" & liste(positionstecker), Wechedasrechteck(positionstecker), 1, 1, Nothing)
+                        ' anzahlNichtGezeichnet.
+                        ZeicheneStringInRechteck((positionstecker + 1 + anzahlNichtGezeichnet) & "" & 1, leereRechtecke(positionstecker), 1, 1, Nothing)
+                        ZeicheneStringInRechteck((positionstecker + 1 + anzahlNichtGezeichnet) & "" & liste(positionstecker), Wechedasrechteck(positionstecker), 1, 1, Nothing)
                     End If
                 Next
 
@@ -276,6 +277,15 @@ Namespace Galnelio.PVscout
                     rechteckWR, p_Verschaltung.Wechselrichter.AnzahlEingaenge * 2, mitAnschlussStecker, False)
             End If
         End Sub
+
+        Private Function EingangDesStrangs(ByVal p_Verschaltung As Verschaltung, ByVal p_Index As Integer, ByVal p_Standard As Integer) As Integer
+            If p_Index < p_Verschaltung.PowerStrings.Items.GetLength(0) AndAlso _
+               p_Verschaltung.PowerStrings(p_Index) IsNot Nothing AndAlso _
+               p_Verschaltung.PowerStrings(p_Index).Eingang <> 0 Then
+                Return p_Verschaltung.PowerStrings(p_Index).Eingang
+            End If
+            Return p_Standard
+        End Function
     End Class
 
 
