@@ -240,10 +240,10 @@ Partial Public Class PrintRangeDachzeichnung
 						sizeBezeichnung = Me.Graphics.MeasureString(dz.Ballastierung.Beschriftung, fontBeschriftung)
 						sizeBezeichnung = New SizeF(sizeBezeichnung.Width / p_faktor, sizeBezeichnung.Height / p_faktor)
 						' For other frame systems, the name is printed even when there is no Mitte
-						' value. Its Y is counted from the maximum Y. With Y from 2 to 3 and a
-						' label height of 0.2, Y = 3 + (1 - 0.2) = 3.8, which is outside the
-						' outline.
-						ptUrsprungBezeichnung = New PointF(CSng(dMinimumModuleMitY_X + (dModulBreite - sizeBezeichnung.Width) * 0.5), dMaximumModuleMitY_Y + (dModulHoehe - sizeBezeichnung.Height))
+						' value. Its Y is counted from the minimum Y. With Y from 2 to 3 and a
+						' label height of 0.2, Y = 2 + (1 - 0.2) = 2.8, which is inside the
+						' outline at its maximum Y edge.
+						ptUrsprungBezeichnung = New PointF(CSng(dMinimumModuleMitY_X + (dModulBreite - sizeBezeichnung.Width) * 0.5), dMinimumModuleMitY_Y + (dModulHoehe - sizeBezeichnung.Height))
 						pathModulBeschriftung_Summe.AddRectangle(New RectangleF(ptUrsprungBezeichnung, sizeBezeichnung))
 						If sizeBezeichnung.Height > 0 AndAlso sizeBezeichnung.Width > 0 Then
 							pathDatenDachzeichnung.Add(pathModulBeschriftung_Summe)
@@ -253,6 +253,8 @@ Partial Public Class PrintRangeDachzeichnung
 					End If
 				End If
 			End If
+			fontBeschriftung.Dispose()
+			pathDach.Dispose()
 		Next
 
 		' The three lists always exist and grow together. The shared print routine is called only
