@@ -77,8 +77,9 @@ Public Class Data
 
             p_reader.ReadEndElement()
         Catch ex As Exception
-            ' Exceptions are only written to the console and are not passed to the caller.
+            ' Exceptions are written to the console and then passed to the caller.
             Console.WriteLine("" & ex.Message & "" & ex.StackTrace)
+            Throw
         End Try
     End Sub
 
@@ -259,10 +260,9 @@ Public Class Data
         tPrefix = ""
         tReturn = CType(ArtikelID, String)
 
-        ' Padding adds two zeros at a time, so the length parity stays: "11" becomes 12
-        ' characters, but "1" becomes 13 (twelve zeros and "1").
+        ' Padding adds one zero at a time, so every value becomes 12 characters.
         While tReturn.Length < 12
-            tReturn = "00" + tReturn
+            tReturn = "0" + tReturn
         End While
 
         Return tPrefix + tReturn
