@@ -230,9 +230,9 @@ Namespace Galnelio.ERP
 
                             Case "additional"
                                 p_reader.ReadStartElement("additional")
-                                p_reader.Read()
+                                p_reader.MoveToContent()
                                 iKey = p_reader.ReadElementString()
-                                p_reader.Read()
+                                p_reader.MoveToContent()
                                 iValue = p_reader.ReadElementString()
 
                                 ' Needs m_Additionals to exist, which the additionals case ensures
@@ -265,10 +265,9 @@ Namespace Galnelio.ERP
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
-                ' Every exception is written to the console and swallowed. The caller gets an
-                ' object filled only up to the failing element, and the reader may be left in the
-                ' middle of the document.
+                ' Every exception is written to the console and passed on to the caller.
                 System.Console.WriteLine("Fehler beim Einlesen/Exportieren der 2CJ-Datei: " & vbCrLf & ex.Message & vbCrLf & ex.StackTrace)
+                Throw
             End Try
 
         End Sub
@@ -545,7 +544,8 @@ Namespace Galnelio.ERP
             ' Weeks start on Monday and week 1 is the first with at least four days in the new
             ' year, as in ISO 8601. For example, 2009-01-01, a Thursday, is week 1. The Integer is
             ' converted to String on return.
-            Return DatePart(DateInterval.WeekOfYear, p_deliveryDate, Microsoft.VisualBasic.FirstDayOfWeek.Monday, FirstWeekOfYear.FirstFourDays)
+            Dim thursday As Date = p_deliveryDate.AddDays(3 - ((CInt(p_deliveryDate.DayOfWeek) + 6) Mod 7))
+            Return CStr((thursday.DayOfYear - 1) \ 7 + 1)
         End Function
 
         Private Function getDateAsExportString(ByVal p_deliveryDate As Date) As String
