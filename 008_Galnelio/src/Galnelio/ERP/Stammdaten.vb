@@ -54,59 +54,59 @@ Module Stammdaten
     Dim lst As New List(Of Galnelio.Artikel.Artikel)
 
     ' Artikel sammeln
-    Dim arWechselrichter As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModPVscout.getWechselrichterDatabase()(0), ModPVscout.getWechselrichterDatabase()(1)}, ModPVscout.getWechselrichterDatabase())
-    Dim arModule As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModPVscout.getPVModulDatabase()(0), ModPVscout.getPVModulDatabase()(1)}, ModPVscout.getPVModulDatabase())
-    Dim arAkkus As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModPVscout.getAkkuDatabase()(0), ModPVscout.getAkkuDatabase()(1)}, ModPVscout.getAkkuDatabase())
+    Dim arWechselrichter As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModPVscout.getWechselrichterDatabase()(0), ModPVscout.getWechselrichterDatabase()(1)}, ModPVscout.getWechselrichterDatabase())
+    Dim arModule As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModPVscout.getPVModulDatabase()(0), ModPVscout.getPVModulDatabase()(1)}, ModPVscout.getPVModulDatabase())
+    Dim arAkkus As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModPVscout.getAkkuDatabase()(0), ModPVscout.getAkkuDatabase()(1)}, ModPVscout.getAkkuDatabase())
 
-    Dim arCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankCalnovia.getDatabaseArtikelCalnovia()(0), ModDatenbankCalnovia.getDatabaseArtikelCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseArtikelCalnovia())
-    Dim arSonstGarleRen As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankGarleRen.getDatabaseSonstigeArtikelWelvotia()(0), ModDatenbankGarleRen.getDatabaseSonstigeArtikelWelvotia()(1)}, ModDatenbankGarleRen.getDatabaseSonstigeArtikelWelvotia())
+    Dim arCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankCalnovia.getDatabaseArtikelCalnovia()(0), ModDatenbankCalnovia.getDatabaseArtikelCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseArtikelCalnovia())
+    Dim arSonstGarleRen As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankGarleRen.getDatabaseSonstigeArtikelWelvotia()(0), ModDatenbankGarleRen.getDatabaseSonstigeArtikelWelvotia()(1)}, ModDatenbankGarleRen.getDatabaseSonstigeArtikelWelvotia())
     ' This source is not cut down for the test excerpt, so the excerpt always contains every DK
     ' Calnovia article.
     Dim arDK_Calnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = ModDatenbankCalnovia.getDatabaseDKArtikelCalnovia()
-    Dim arBlechWelvotia As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankGarleRen.getDatabaseBlecheWelvotia()(0), ModDatenbankGarleRen.getDatabaseBlecheWelvotia()(1)}, ModDatenbankGarleRen.getDatabaseBlecheWelvotia())
-    Dim arBuegelWelvotia As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankGarleRen.getDatabaseBuegelWelvotia()(0), ModDatenbankGarleRen.getDatabaseBuegelWelvotia()(1)}, ModDatenbankGarleRen.getDatabaseBuegelWelvotia())
-    Dim arModuleVelterex As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankVelterex.getDatabaseVelterex(False)(0), ModDatenbankVelterex.getDatabaseVelterex(False)(1)}, ModDatenbankVelterex.getDatabaseVelterex(False))
-    Dim arProfile As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankGarleRen.getDatabaseProfileWelvotia()(0), ModDatenbankGarleRen.getDatabaseProfileWelvotia()(1)}, ModDatenbankGarleRen.getDatabaseProfileWelvotia())
+    Dim arBlechWelvotia As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankGarleRen.getDatabaseBlecheWelvotia()(0), ModDatenbankGarleRen.getDatabaseBlecheWelvotia()(1)}, ModDatenbankGarleRen.getDatabaseBlecheWelvotia())
+    Dim arBuegelWelvotia As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankGarleRen.getDatabaseBuegelWelvotia()(0), ModDatenbankGarleRen.getDatabaseBuegelWelvotia()(1)}, ModDatenbankGarleRen.getDatabaseBuegelWelvotia())
+    Dim arModuleVelterex As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankVelterex.getDatabaseVelterex(False)(0), ModDatenbankVelterex.getDatabaseVelterex(False)(1)}, ModDatenbankVelterex.getDatabaseVelterex(False))
+    Dim arProfile As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankGarleRen.getDatabaseProfileWelvotia()(0), ModDatenbankGarleRen.getDatabaseProfileWelvotia()(1)}, ModDatenbankGarleRen.getDatabaseProfileWelvotia())
 
     ' HakenSysteme
-    Dim arHakenLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLANNELIA.getDatabaseHakenLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseHakenLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseHakenLANNELIA())
-    Dim arHakenMivetro As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankMiveTro.getDatabaseHakenMiveTro()(0), ModDatenbankMiveTro.getDatabaseHakenMiveTro()(1)}, ModDatenbankMiveTro.getDatabaseHakenMiveTro())
-    Dim arHakenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankRALLATIX.getDatabaseHakenRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseHakenRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseHakenRALLATIX())
-    Dim arHakenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankCalnovia.getDatabaseHakenCalnovia()(0), ModDatenbankCalnovia.getDatabaseHakenCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseHakenCalnovia())
-    Dim arHakenLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLanvotra.getDatabaseHakenLanvotra()(0), ModDatenbankLanvotra.getDatabaseHakenLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseHakenLanvotra())
+    Dim arHakenLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLANNELIA.getDatabaseHakenLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseHakenLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseHakenLANNELIA())
+    Dim arHakenMivetro As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankMiveTro.getDatabaseHakenMiveTro()(0), ModDatenbankMiveTro.getDatabaseHakenMiveTro()(1)}, ModDatenbankMiveTro.getDatabaseHakenMiveTro())
+    Dim arHakenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankRALLATIX.getDatabaseHakenRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseHakenRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseHakenRALLATIX())
+    Dim arHakenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankCalnovia.getDatabaseHakenCalnovia()(0), ModDatenbankCalnovia.getDatabaseHakenCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseHakenCalnovia())
+    Dim arHakenLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLanvotra.getDatabaseHakenLanvotra()(0), ModDatenbankLanvotra.getDatabaseHakenLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseHakenLanvotra())
 
     ' Klemmen
-    Dim arKlemmenLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA())
-    Dim arKlemmenMiveTro As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankMiveTro.getDatabaseKlemmenMiveTro()(0), ModDatenbankMiveTro.getDatabaseKlemmenMiveTro()(1)}, ModDatenbankMiveTro.getDatabaseKlemmenMiveTro())
-    Dim arKlemmenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankRALLATIX.getDatabaseKlemmenRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseKlemmenRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseKlemmenRALLATIX())
-    Dim arKlemmenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankCalnovia.getDatabaseKlemmenCalnovia()(0), ModDatenbankCalnovia.getDatabaseKlemmenCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseKlemmenCalnovia())
-    Dim arKlemmenLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLanvotra.getDatabaseKlemmenLanvotra()(0), ModDatenbankLanvotra.getDatabaseKlemmenLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseKlemmenLanvotra())
+    Dim arKlemmenLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseKlemmenLANNELIA())
+    Dim arKlemmenMiveTro As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankMiveTro.getDatabaseKlemmenMiveTro()(0), ModDatenbankMiveTro.getDatabaseKlemmenMiveTro()(1)}, ModDatenbankMiveTro.getDatabaseKlemmenMiveTro())
+    Dim arKlemmenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankRALLATIX.getDatabaseKlemmenRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseKlemmenRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseKlemmenRALLATIX())
+    Dim arKlemmenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankCalnovia.getDatabaseKlemmenCalnovia()(0), ModDatenbankCalnovia.getDatabaseKlemmenCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseKlemmenCalnovia())
+    Dim arKlemmenLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLanvotra.getDatabaseKlemmenLanvotra()(0), ModDatenbankLanvotra.getDatabaseKlemmenLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseKlemmenLanvotra())
 
     ' Schienen
-    Dim arSchienenLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA())
+    Dim arSchienenLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseSchieneLANNELIA())
     ' Only the first MiveTro rail goes into the excerpt, so this source needs at least one entry here.
-    Dim arSchienenMivetro As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankMiveTro.getDatabaseSchieneMiveTro()(0)}, ModDatenbankMiveTro.getDatabaseSchieneMiveTro())
-    Dim arSchienenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankRALLATIX.getDatabaseSchieneRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseSchieneRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseSchieneRALLATIX())
-    Dim arSchienenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankCalnovia.getDatabaseSchieneCalnovia()(0), ModDatenbankCalnovia.getDatabaseSchieneCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseSchieneCalnovia())
-    Dim arSchienenLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLanvotra.getDatabaseSchieneLanvotra()(0), ModDatenbankLanvotra.getDatabaseSchieneLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseSchieneLanvotra())
+    Dim arSchienenMivetro As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankMiveTro.getDatabaseSchieneMiveTro()(0)}, ModDatenbankMiveTro.getDatabaseSchieneMiveTro())
+    Dim arSchienenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankRALLATIX.getDatabaseSchieneRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseSchieneRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseSchieneRALLATIX())
+    Dim arSchienenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankCalnovia.getDatabaseSchieneCalnovia()(0), ModDatenbankCalnovia.getDatabaseSchieneCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseSchieneCalnovia())
+    Dim arSchienenLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLanvotra.getDatabaseSchieneLanvotra()(0), ModDatenbankLanvotra.getDatabaseSchieneLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseSchieneLanvotra())
 
     ' Schrauben
-    Dim arSchraubenLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLANNELIA.getDatabaseSchraubenLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseSchraubenLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseSchraubenLANNELIA())
-    Dim arSchraubenMivetro As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankMiveTro.getDatabaseSchraubenMiveTro()(0), ModDatenbankMiveTro.getDatabaseSchraubenMiveTro()(1)}, ModDatenbankMiveTro.getDatabaseSchraubenMiveTro())
-    Dim arSchraubenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankRALLATIX.getDatabaseSchraubenRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseSchraubenRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseSchraubenRALLATIX())
-    Dim arSchraubenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankCalnovia.getDatabaseSchraubenCalnovia()(0), ModDatenbankCalnovia.getDatabaseSchraubenCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseSchraubenCalnovia())
-    Dim arSchraubenLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLanvotra.getDatabaseSchraubenLanvotra()(0), ModDatenbankLanvotra.getDatabaseSchraubenLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseSchraubenLanvotra())
+    Dim arSchraubenLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLANNELIA.getDatabaseSchraubenLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseSchraubenLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseSchraubenLANNELIA())
+    Dim arSchraubenMivetro As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankMiveTro.getDatabaseSchraubenMiveTro()(0), ModDatenbankMiveTro.getDatabaseSchraubenMiveTro()(1)}, ModDatenbankMiveTro.getDatabaseSchraubenMiveTro())
+    Dim arSchraubenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankRALLATIX.getDatabaseSchraubenRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseSchraubenRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseSchraubenRALLATIX())
+    Dim arSchraubenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankCalnovia.getDatabaseSchraubenCalnovia()(0), ModDatenbankCalnovia.getDatabaseSchraubenCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseSchraubenCalnovia())
+    Dim arSchraubenLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLanvotra.getDatabaseSchraubenLanvotra()(0), ModDatenbankLanvotra.getDatabaseSchraubenLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseSchraubenLanvotra())
 
     ' Stuetzen
-    Dim arStuetzenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankRALLATIX.getDatabaseStuetzenRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseStuetzenRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseStuetzenRALLATIX())
-    Dim arStuetzenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankCalnovia.getDatabaseStuetzenCalnovia()(0), ModDatenbankCalnovia.getDatabaseStuetzenCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseStuetzenCalnovia())
+    Dim arStuetzenRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankRALLATIX.getDatabaseStuetzenRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseStuetzenRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseStuetzenRALLATIX())
+    Dim arStuetzenCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankCalnovia.getDatabaseStuetzenCalnovia()(0), ModDatenbankCalnovia.getDatabaseStuetzenCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseStuetzenCalnovia())
 
     ' Unterkonstruktion
-    Dim arUnterkonstruktionLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLANNELIA.getDatabaseUnterkonstruktionLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseUnterkonstruktionLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseUnterkonstruktionLANNELIA())
-    Dim arUnterkonstruktionMivetro As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro()(0), ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro()(1)}, ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro())
-    Dim arUnterkonstruktionRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX())
-    Dim arUnterkonstruktionCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia()(0), ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia())
-    Dim arUnterkonstruktionLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = IIf(p_Auszug, {ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra()(0), ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra())
+    Dim arUnterkonstruktionLANNELIA As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLANNELIA.getDatabaseUnterkonstruktionLANNELIA()(0), ModDatenbankLANNELIA.getDatabaseUnterkonstruktionLANNELIA()(1)}, ModDatenbankLANNELIA.getDatabaseUnterkonstruktionLANNELIA())
+    Dim arUnterkonstruktionMivetro As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro()(0), ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro()(1)}, ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro())
+    Dim arUnterkonstruktionRALLATIX As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX()(0), ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX()(1)}, ModDatenbankRALLATIX.getDatabaseUnterkonstruktionRALLATIX())
+    Dim arUnterkonstruktionCalnovia As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia()(0), ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia()(1)}, ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia())
+    Dim arUnterkonstruktionLanvotra As IEnumerable(Of Galnelio.Artikel.Artikel) = If(p_Auszug, {ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra()(0), ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra()(1)}, ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra())
 
     ' The order of these AddRange calls fixes the order of the articles in the JSON file. A source
     ' that returned Nothing is skipped instead of raising an error.
