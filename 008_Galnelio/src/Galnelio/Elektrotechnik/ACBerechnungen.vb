@@ -472,13 +472,13 @@ Friend Module ACBerechnungen
 
     Public Function getGesamtVerlusteDrehstromBeiGleichenCosPhi_W(ByVal p_ScheinleistungPhase1_VA As Decimal, ByVal p_ScheinleistungPhase2_VA As Decimal, ByVal p_ScheinleistungPhase3_VA As Decimal, ByVal p_Leiungswiderstand_Ohm As Decimal) As Decimal
 
-        ' The three phase currents and the neutral current are added as plain magnitudes, then
-        ' squared and multiplied by one resistance value. For 2300, 0 and 0 VA with 0.5 Ω the sum
-        ' is 10 + 0 + 0 + 10 = 20 A, giving 400 × 0.5 = 200 W.
-        Dim Strom_Quadrat_A As Decimal = CDec((getStromAufPhase(p_ScheinleistungPhase1_VA) _
-                        + getStromAufPhase(p_ScheinleistungPhase2_VA) _
-                        + getStromAufPhase(p_ScheinleistungPhase3_VA) _
-                        + getNulleiterstromBeiGleichenCosPhi(p_ScheinleistungPhase1_VA, p_ScheinleistungPhase2_VA, p_ScheinleistungPhase3_VA)) ^ 2)
+        ' The three phase currents and the neutral current are each squared, then added and
+        ' multiplied by one resistance value. For 2300, 0 and 0 VA with 0.5 Ω the sum
+        ' is 100 + 0 + 0 + 100 = 200 A², giving 200 × 0.5 = 100 W.
+        Dim Strom_Quadrat_A As Decimal = CDec(getStromAufPhase(p_ScheinleistungPhase1_VA) ^ 2 _
+                        + getStromAufPhase(p_ScheinleistungPhase2_VA) ^ 2 _
+                        + getStromAufPhase(p_ScheinleistungPhase3_VA) ^ 2 _
+                        + getNulleiterstromBeiGleichenCosPhi(p_ScheinleistungPhase1_VA, p_ScheinleistungPhase2_VA, p_ScheinleistungPhase3_VA) ^ 2)
 
         Return Strom_Quadrat_A * p_Leiungswiderstand_Ohm
     End Function
@@ -487,10 +487,10 @@ Friend Module ACBerechnungen
 
         ' Same summing as the equal-cosPhi case, but the neutral current comes from the per-phase
         ' angles. It therefore inherits the rule that angles outside 0 to 2π contribute 0.
-        Dim Strom_Quadrat_A As Decimal = CDec((getStromAufPhase(p_ScheinleistungPhase1_VA) _
-                        + getStromAufPhase(p_ScheinleistungPhase2_VA) _
-                        + getStromAufPhase(p_ScheinleistungPhase3_VA) _
-                        + getNulleiterstromBeiUngleichenPhi_Betrag(p_ScheinleistungPhase1_VA, p_PhiPhase1_Rad, p_ScheinleistungPhase2_VA, p_PhiPhase2_Rad, p_ScheinleistungPhase3_VA, p_PhiPhase3_Rad)) ^ 2)
+        Dim Strom_Quadrat_A As Decimal = CDec(getStromAufPhase(p_ScheinleistungPhase1_VA) ^ 2 _
+                        + getStromAufPhase(p_ScheinleistungPhase2_VA) ^ 2 _
+                        + getStromAufPhase(p_ScheinleistungPhase3_VA) ^ 2 _
+                        + getNulleiterstromBeiUngleichenPhi_Betrag(p_ScheinleistungPhase1_VA, p_PhiPhase1_Rad, p_ScheinleistungPhase2_VA, p_PhiPhase2_Rad, p_ScheinleistungPhase3_VA, p_PhiPhase3_Rad) ^ 2)
 
         Return Strom_Quadrat_A * p_Leiungswiderstand_Ohm
     End Function
