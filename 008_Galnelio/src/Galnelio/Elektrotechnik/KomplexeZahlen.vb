@@ -14,11 +14,11 @@ Namespace Galnelio.Elektrotechnik
 
             Try
 
-                Dim mpcd_Betrag_DC As Decimal
+                Dim mpcd_Betrag_DC As Double
 
-                ' ^ works in Double; 3 and 4 give 25. A sum beyond the Decimal range makes CDec
-                ' throw, and the catch returns 0.
-                mpcd_Betrag_DC = CDec((p_Realteil) ^ 2 + (p_Imaginaerteil) ^ 2)
+                ' ^ works in Double; 3 and 4 give 25. The sum stays a Double, so it may exceed
+                ' the Decimal range here; only a root beyond that range makes CDec throw.
+                mpcd_Betrag_DC = (p_Realteil) ^ 2 + (p_Imaginaerteil) ^ 2
 
                 ' Always True, so the sign check below always runs.
                 Dim mpcbool_DebugMode As Boolean = True
@@ -40,7 +40,7 @@ Rechnung:
             Catch mpc_ex As Exception
                 Console.WriteLine("Fehler in der Funktion (getBetrag): " & mpc_ex.Message & vbCrLf & mpc_ex.StackTrace & vbCrLf & "Gegebene Tranformationswerte: " & vbCrLf & "Realteil: " & p_Realteil & " & Imaginärteil: " & p_Imaginaerteil)
 
-                Return 0
+                Throw
             End Try
 
             Return mpci_Return
