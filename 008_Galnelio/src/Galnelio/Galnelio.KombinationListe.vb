@@ -57,11 +57,11 @@ Public Class KombinationListe
                         anzahlDachflaechen = 0
                         Do While reader.MoveToNextAttribute()
                             k_attributeName = reader.Name
-                            ' The attribute name includes a trailing space and must match WriteXml
+                            ' The attribute name must match WriteXml
                             ' exactly. Only whether the value is positive matters; the number of
                             ' roof lists comes from the KombinationenParDach elements actually
                             ' present.
-                            If k_attributeName = "Anzahl_Dachflaechen " Then
+                            If k_attributeName = "Anzahl_Dachflaechen" Then
                                 anzahlDachflaechen = XmlConvert.ToInt32(reader.Value)
                             End If
                         Loop
@@ -92,6 +92,7 @@ Public Class KombinationListe
                                                         m_IDtoIndex = New List(Of Integer)
                                                     End If
                                                     m_IDtoIndex.Add(Helper.XML.XMLStringToInt32(reader.ReadElementString(), 0))
+                                                    Continue Do
                                                 End If
                                             End If
                                             If Not reader.Read() Then Exit Do
@@ -136,7 +137,7 @@ Public Class KombinationListe
             If m_arrKombinationen.Count > 0 Then
 
                 writer.WriteStartElement("arrKombinationen")
-                writer.WriteAttributeString("Anzahl_Dachflaechen ", CStr(m_arrKombinationen.Count))
+                writer.WriteAttributeString("Anzahl_Dachflaechen", CStr(m_arrKombinationen.Count))
                 Dim dachIndex As Integer
                 dachIndex = 0
 
@@ -175,10 +176,10 @@ Public Class KombinationListe
 
         For iDach As Integer = 0 To m_arrKombinationen.Count - 1
             For iKombination As Integer = 0 To m_arrKombinationen(iDach).Count - 1
-                ' The copy is keyed by position, not by the original roof IDs. Roofs come out as
-                ' IDs 0, 1, 2 and so on, and a roof with no combinations gets no entry. At least
-                ' one roof must exist, since m_arrKombinationen is read here without a check.
-                arr.addKombination(m_arrKombinationen(iDach)(iKombination).Copy, iDach)
+                ' The copy keeps the original roof IDs, and a roof with no combinations gets no
+                ' entry. At least one roof must exist, since m_arrKombinationen is read here
+                ' without a check.
+                arr.addKombination(m_arrKombinationen(iDach)(iKombination).Copy, m_IDtoIndex(iDach))
             Next
         Next
         Return arr
@@ -206,15 +207,15 @@ Public Class KombinationListe
         Dim i As Integer
         Dim j As Integer
 
-        ' The number of roofs must match, and roofs are compared by position. Combinations are
-        ' looked up with the position i as the roof ID, so the comparison fits roofs keyed 0, 1, 2
-        ' and so on, as Copy produces. The inner count is taken from objA.
+        ' The number of roofs must match, and roofs are compared by position. The number of
+        ' combinations per roof must match as well.
         If Not objA.getKombinationsliste Is Nothing And Not objB.getKombinationsliste Is Nothing Then
             If CInt(objA.getKombinationsliste.Count) = CInt(objB.getKombinationsliste.Count) Then
 
                 For i = 0 To objA.getKombinationsliste.Count - 1
-                    For j = 0 To objA.getKombinationen(i).Count - 1
-                        If Not Kombination.Equals(objA.getKombinationen(i)(j), objB.getKombinationen(i)(j)) Then
+                    If objA.getKombinationsliste()(i).Count <> objB.getKombinationsliste()(i).Count Then Return False
+                    For j = 0 To objA.getKombinationsliste()(i).Count - 1
+                        If Not Kombination.Equals(objA.getKombinationsliste()(i)(j), objB.getKombinationsliste()(i)(j)) Then
                             Return False
                         End If
                     Next
@@ -239,11 +240,17 @@ Public Class KombinationListe
             Return False
         End If
 
+        If objA.getKombinationsliste Is Nothing Or objB.getKombinationsliste Is Nothing Then
+            Return objA.getKombinationsliste Is objB.getKombinationsliste
+        End If
+        If objA.getKombinationsliste.Count <> objB.getKombinationsliste.Count Then Return False
+
         ' Walks objA's roofs and combinations by position and compares each with objB's entry at
-        ' the same place, using i as the roof ID.
+        ' the same place.
         For i = 0 To objA.getKombinationsliste.Count - 1
-            For j = 0 To objA.getKombinationen(i).Count - 1
-                If Not Kombination.EqualsOhneVerkabelung(objA.getKombinationen(i)(j), objB.getKombinationen(i)(j)) Then
+            If objA.getKombinationsliste()(i).Count <> objB.getKombinationsliste()(i).Count Then Return False
+            For j = 0 To objA.getKombinationsliste()(i).Count - 1
+                If Not Kombination.EqualsOhneVerkabelung(objA.getKombinationsliste()(i)(j), objB.getKombinationsliste()(i)(j)) Then
                     Return False
                 End If
             Next
@@ -508,8 +515,9 @@ Public Class KombinationListe
     ''' <remarks></remarks>
     Public Sub ClearAll()
 
-        ' Only the lists are dropped; m_IDtoIndex keeps its IDs.
+        ' The lists and their roof IDs are dropped together.
         Me.m_arrKombinationen = Nothing
+        Me.m_IDtoIndex = Nothing
 
     End Sub
 
@@ -966,19 +974,19 @@ Public Class KombinationListe
 
         Try
             If Me.m_arrKombinationen Is Nothing Then Exit Sub
-            ' This sort works on the first roof list, at position 0, whatever p_DachID is. The
-            ' return values of the two calculations below are discarded.
-            If m_arrKombinationen(0) Is Nothing Then Exit Sub
+            ' This sort works on the list of the roof p_DachID. The return values of the two
+            ' calculations below are discarded.
+            If m_arrKombinationen(m_IDtoIndex.IndexOf(p_DachID)) Is Nothing Then Exit Sub
 
             ' für die Anzahl der Kombis
-            For k = 0 To m_arrKombinationen(0).Count - 1
-                m_arrKombinationen(0)(k).calcSpezErtrag_kWh_pro_kW(p_arrEinstrahlung, p_arrMittTemperatur, getAbriegelungsfaktor)
-                m_arrKombinationen(0)(k).calcPerformanceRatio(p_arrEinstrahlung, p_arrMittTemperatur)
+            For k = 0 To m_arrKombinationen(m_IDtoIndex.IndexOf(p_DachID)).Count - 1
+                m_arrKombinationen(m_IDtoIndex.IndexOf(p_DachID))(k).calcSpezErtrag_kWh_pro_kW(p_arrEinstrahlung, p_arrMittTemperatur, getAbriegelungsfaktor)
+                m_arrKombinationen(m_IDtoIndex.IndexOf(p_DachID))(k).calcPerformanceRatio(p_arrEinstrahlung, p_arrMittTemperatur)
             Next k
 
             ' List.Sort is not stable, so combinations with the same inverter count can come out
             ' in any order.
-            Me.m_arrKombinationen(0).Sort(AddressOf CompareKombiNachAnzWRUndLV)
+            Me.m_arrKombinationen(m_IDtoIndex.IndexOf(p_DachID)).Sort(AddressOf CompareKombiNachAnzWRUndLV)
 
         Catch ex As Exception
             Console.WriteLine(ex.Message & " - " & ex.StackTrace)
