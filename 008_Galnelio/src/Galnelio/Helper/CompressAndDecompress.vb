@@ -14,7 +14,7 @@ Module CompressAndDecompress
         Dim zieldatei As FileStream
 
         datei = File.OpenRead(sourceFilename)
-        zieldatei = File.OpenWrite(destinationFileName)
+        zieldatei = File.Create(destinationFileName)
         helpCompress(datei, zieldatei)
         datei.Flush()
         datei.Close()
@@ -114,12 +114,15 @@ Module CompressAndDecompress
         Dim zieldatei As FileStream
 
         datei = File.OpenRead(sourceFilename)
-        zieldatei = File.OpenWrite(destinationFileName)
-        helpDeCompress(datei, zieldatei)
-        datei.Flush()
-        datei.Close()
-        zieldatei.Flush()
-        zieldatei.Close()
+        zieldatei = File.Create(destinationFileName)
+        Try
+            helpDeCompress(datei, zieldatei)
+            datei.Flush()
+            zieldatei.Flush()
+        Finally
+            datei.Close()
+            zieldatei.Close()
+        End Try
 
     End Sub
 
