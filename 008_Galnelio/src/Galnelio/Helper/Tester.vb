@@ -98,8 +98,11 @@ Namespace Galnelio.Helper
                 Case "" 'Leere Eingabe
 
                 Case ".", ","
-
-                Case "(", ")"  'Klammer
+                    If strDeziFromatier Is Nothing Then
+                        r_e.Handled = True
+                        System.Media.SystemSounds.Exclamation.Play()
+                        Return False
+                    End If
 
                 Case "0", "1", "2", "3", "4", "5", "6", "7", "8", "9"
                     'Gültiges Zeichen
@@ -119,6 +122,8 @@ Namespace Galnelio.Helper
                 Case CStr(Convert.ToChar(22))     'String Paste
 
                 Case CStr(Convert.ToChar(3))      'String Copy
+
+                Case CStr(Convert.ToChar(8))      'Backspace
 
                 Case Else
                     ' Handled = True keeps the rejected character out of the text box.
