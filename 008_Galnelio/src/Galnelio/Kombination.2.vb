@@ -53,11 +53,11 @@ Partial Public Class Kombination : Implements IXmlSerializable : Implements [Int
                     For J = 1 To Me.m_arrVerschaltungen.Item(I).Wechselrichter.maxPpub
                         'Die Last kommt auf die am wenigsten belastete Phase
                         If mSumL1 <= mSumL2 AndAlso mSumL1 <= mSumL3 Then
-                            mSumL1 = mSumL1 + Me.m_arrVerschaltungen.Item(I).Wechselrichter.P * Me.m_arrVerschaltungen.Item(I).Wechselrichter.maxPpub
+                            mSumL1 = mSumL1 + Me.m_arrVerschaltungen.Item(I).Wechselrichter.P / Me.m_arrVerschaltungen.Item(I).Wechselrichter.maxPpub
                         ElseIf mSumL2 <= mSumL1 AndAlso mSumL2 <= mSumL3 Then
-                            mSumL2 = mSumL2 + Me.m_arrVerschaltungen.Item(I).Wechselrichter.P * Me.m_arrVerschaltungen.Item(I).Wechselrichter.maxPpub
+                            mSumL2 = mSumL2 + Me.m_arrVerschaltungen.Item(I).Wechselrichter.P / Me.m_arrVerschaltungen.Item(I).Wechselrichter.maxPpub
                         ElseIf mSumL3 <= mSumL1 AndAlso mSumL3 <= mSumL2 Then
-                            mSumL3 = mSumL3 + Me.m_arrVerschaltungen.Item(I).Wechselrichter.P * Me.m_arrVerschaltungen.Item(I).Wechselrichter.maxPpub
+                            mSumL3 = mSumL3 + Me.m_arrVerschaltungen.Item(I).Wechselrichter.P / Me.m_arrVerschaltungen.Item(I).Wechselrichter.maxPpub
                         End If
                     Next
                 End If
