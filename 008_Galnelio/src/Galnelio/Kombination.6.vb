@@ -181,9 +181,9 @@ Partial Public Class Kombination
         Dim result As System.Collections.Hashtable = New System.Collections.Hashtable
         For Each verschaltung As Verschaltung In Me.m_arrVerschaltungen
 
-            If verschaltung IsNot Nothing Then
-                ' Every non-null entry must have an inverter, otherwise reading Typ throws. Each
-                ' entry adds 1, independent of m_arrVerschaltungenWieOft.
+            If verschaltung IsNot Nothing AndAlso verschaltung.getWechselrichter IsNot Nothing Then
+                ' Entries without an inverter are skipped. Each entry adds 1, independent of
+                ' m_arrVerschaltungenWieOft.
                 Dim Typ As String = CType(verschaltung.getWechselrichter, Wechselrichter).Typ
 
                 If result.ContainsKey(Typ) Then
@@ -293,7 +293,7 @@ Partial Public Class Kombination
         Else
             ' Rounds to the nearest integer with ties going to the even value, so 2.5 becomes 2
             ' and 3.5 becomes 4. Zero installed power returns 0 instead of dividing by zero.
-            Return CInt(Math.Round(gesamtErtrag / Me.calcGesamtPVLeistung_W))
+            Return CInt(Math.Round(gesamtErtrag / (Me.calcGesamtPVLeistung_W / 1000D)))
         End If
     End Function
 End Class
