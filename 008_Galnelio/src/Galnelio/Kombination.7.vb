@@ -102,9 +102,11 @@ Namespace Galnelio
                 ' A new list is built on each call, so adding to or removing from it leaves this
                 ' combination's circuits unchanged.
                 Dim liste As List(Of [Interface].Strangverschaltung.IVerschaltung) = New List(Of [Interface].Strangverschaltung.IVerschaltung)
-                For Each ver As Verschaltung In Me.Verschaltungen
-                    liste.Add(ver)
-                Next
+                If Me.Verschaltungen IsNot Nothing Then
+                    For Each ver As Verschaltung In Me.Verschaltungen
+                        liste.Add(ver)
+                    Next
+                End If
 
                 Return liste
             End Get
