@@ -142,13 +142,19 @@ Partial Public Class Kombination
 
         copiedKombination = New Kombination
 
-        For Each copiedVerschaltung In m_arrVerschaltungen
-            copiedKombination.addVerschaltung(copiedVerschaltung.Copy)
-        Next
+        If Not m_arrVerschaltungen Is Nothing Then
+            For Each copiedVerschaltung In m_arrVerschaltungen
+                copiedKombination.addVerschaltung(copiedVerschaltung.Copy)
+            Next
+        End If
 
-        copiedKombination.m_arrVerschaltungenWelcheGruppe = New List(Of Integer)(Me.m_arrVerschaltungenWelcheGruppe)
+        If Not Me.m_arrVerschaltungenWelcheGruppe Is Nothing Then
+            copiedKombination.m_arrVerschaltungenWelcheGruppe = New List(Of Integer)(Me.m_arrVerschaltungenWelcheGruppe)
+        End If
 
-        copiedKombination.m_arrVerschaltungenWieOft = New List(Of Integer)(m_arrVerschaltungenWieOft)
+        If Not m_arrVerschaltungenWieOft Is Nothing Then
+            copiedKombination.m_arrVerschaltungenWieOft = New List(Of Integer)(m_arrVerschaltungenWieOft)
+        End If
 
         copiedKombination.m_ManuellBearbeitet = m_ManuellBearbeitet
 
