@@ -107,7 +107,7 @@ Partial Public Class Anwenderdaten
                             m_LandLaenderfreigabe.ReadXml(reader)
                         ' Unknown elements are read and discarded so that the loop keeps moving.
                         Case Else
-                            reader.ReadElementString()
+                            reader.Skip()
                     End Select
                 Else
                     ' Text, whitespace and comments between elements are stepped over. At the end
