@@ -314,6 +314,7 @@ Partial Public Class Anwenderdaten
         If Not Object.Equals(objA.RabattSonstiges, objB.RabattSonstiges) Then Return False
         If Not Object.Equals(objA.RabattSpeicher, objB.RabattSpeicher) Then Return False
         If Not Object.Equals(objA.RabattWechselrichter, objB.RabattWechselrichter) Then Return False
+        If Not Object.Equals(objA.MWST, objB.MWST) Then Return False
 
         Return True
     End Function
