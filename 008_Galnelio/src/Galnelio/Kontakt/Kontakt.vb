@@ -89,12 +89,14 @@ Public Class Kontakt
                             Me.Mobil = reader.ReadElementString
                         Case "Email"
                             Me.Email = reader.ReadElementString
+                        ' The Kontakt element that WriteXml writes inside the serializer's own
+                        ' element of a plain Kontakt. MyClass keeps a subclass's ReadXml out.
+                        Case "Kontakt"
+                            MyClass.ReadXml(reader)
 
-                        ' Unknown elements are read past and dropped. ReadElementString throws if
-                        ' such an element has child elements, and that error ends up in the catch
-                        ' below.
+                        ' Unknown elements are skipped whole, also those with child elements.
                         Case Else
-                            reader.ReadElementString()
+                            reader.Skip()
 
                     End Select
                 Else
@@ -108,9 +110,10 @@ Public Class Kontakt
             reader.ReadEndElement()
 
         Catch ex As Exception
-            ' Errors are only written to the console. Fields read before the error keep their new
-            ' values, the rest keep their old ones, and the caller gets no exception.
+            ' Errors are written to the console and passed on. Fields read before the error keep their new
+            ' values, the rest keep their old ones, and the caller gets the exception.
             Console.WriteLine(Translate.Str_errorDataCouldNotBeLoaded & ex.Message & Translate.StackTrace & ex.StackTrace)
+            Throw
         End Try
     End Sub
 
