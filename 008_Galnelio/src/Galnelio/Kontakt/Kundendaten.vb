@@ -101,7 +101,7 @@ Namespace Galnelio.Kontakt
                                 ' field, so the result is the same.
                                 m_LandISO = CStr(reader.ReadElementString())
                             Case Else
-                                reader.ReadElementString()
+                                reader.Skip()
                         End Select
 
                     Else
@@ -117,9 +117,9 @@ Namespace Galnelio.Kontakt
                 reader.ReadEndElement()
 
             Catch ex As Exception
-                ' Any read error is only written to the console and not rethrown. The object keeps
-                ' whatever fields were set before the error.
+                ' Any read error is written to the console and then rethrown to the caller.
                 Console.WriteLine(My.Resources.FEHLER & ex.Message & Chr(10) & ex.StackTrace)
+                Throw
             End Try
 
         End Sub
@@ -283,6 +283,19 @@ Namespace Galnelio.Kontakt
             neuesObjekt = TryCast(p_obj, Kundendaten)
             If Not neuesObjekt Is Nothing Then
                 MyBase.CopyTo(CObj(p_obj), onlyBaseClass)
+                If Not onlyBaseClass Then
+                    neuesObjekt.m_Kundennummer = m_Kundennummer
+                    neuesObjekt.m_Internet = m_Internet
+                    neuesObjekt.m_Bankverbindung1 = m_Bankverbindung1
+                    neuesObjekt.m_Bankverbindung2 = m_Bankverbindung2
+                    neuesObjekt.m_Bankverbindung3 = m_Bankverbindung3
+                    neuesObjekt.m_Bankverbindung4 = m_Bankverbindung4
+                    neuesObjekt.m_HRB = m_HRB
+                    neuesObjekt.m_UStID = m_UStID
+                    neuesObjekt.m_Logo = m_Logo
+                    neuesObjekt.m_Beschreibung = m_Beschreibung
+                    neuesObjekt.m_LandISO = m_LandISO
+                End If
             End If
         End Sub
 
@@ -291,6 +304,9 @@ Namespace Galnelio.Kontakt
         ''' Nothing and "" as equal, so an unset field matches one read back from XML.
         ''' </summary>
         Public Overloads Function Equals(ByVal you As Kundendaten) As Boolean
+            If you Is Nothing Then
+                Return False
+            End If
             If (Me.UStID = you.UStID And Me.HRB = you.HRB And Me.Bankverbindung1 = you.Bankverbindung1 And Me.Bankverbindung2 = you.Bankverbindung2 And Me.Bankverbindung3 = you.Bankverbindung3 And Me.Bankverbindung4 = you.Bankverbindung4 And Me.Internet = you.Internet And Me.Kundennummer = you.Kundennummer And Kontakt.Equals(Me, you)) Then
                 Return True
             Else
