@@ -147,9 +147,8 @@ Public Class Projektdaten : Inherits Kontakt
 							' point under any culture.
 							m_Zuschlag = XmlConvert.ToDouble(reader.ReadElementString())
 						Case Else
-							' Unknown elements are skipped, but only if they hold plain text,
-							' since ReadElementString throws on child elements.
-							reader.ReadElementString()
+							' Unknown elements are skipped whole, also those with child elements.
+							reader.Skip()
 					End Select
 
 #End Region
@@ -164,6 +163,7 @@ Public Class Projektdaten : Inherits Kontakt
 			' Consumes the closing tag so the caller's reader is left after this element.
 			reader.ReadEndElement()
 		Catch ex As Exception
+			Throw
 		End Try
 
 	End Sub
@@ -423,6 +423,24 @@ Public Class Projektdaten : Inherits Kontakt
 		Dim p_target As Projektdaten = TryCast(p_obj, Projektdaten)
 		If p_target IsNot Nothing Then
 			MyBase.CopyTo(CObj(p_obj), onlyBaseClass)
+			If Not onlyBaseClass Then
+				p_target.m_Zuschlag = Me.m_Zuschlag
+				p_target.m_Beschreibung = Me.m_Beschreibung
+				p_target.m_Projektname = Me.m_Projektname
+				p_target.m_Projektnummer = Me.m_Projektnummer
+				p_target.m_ProjektID = Me.m_ProjektID
+				p_target.m_Ansprechpartner = Me.m_Ansprechpartner
+				p_target.m_GrundstueckBezeichnung = Me.m_GrundstueckBezeichnung
+				p_target.m_Flurnummer = Me.m_Flurnummer
+				p_target.m_EntfernungZumElekrischenStandort = Me.m_EntfernungZumElekrischenStandort
+				p_target.m_DatumErstellung = Me.m_DatumErstellung
+				p_target.m_DatumDruck = Me.m_DatumDruck
+				p_target.m_DatumAenderung = Me.m_DatumAenderung
+				p_target.m_DatumBenutzerdefiniert = Me.m_DatumBenutzerdefiniert
+				p_target.m_LandISO = Me.m_LandISO
+				p_target.m_BlitzschutzVorhanden = Me.m_BlitzschutzVorhanden
+				p_target.m_UessTyp2 = Me.m_UessTyp2
+			End If
 		End If
 	End Sub
 
