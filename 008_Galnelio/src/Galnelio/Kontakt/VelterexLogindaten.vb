@@ -49,7 +49,7 @@ Public Class VelterexLogindaten
 						Case "Username"
 							m_Username = reader.ReadElementString
 						Case Else
-							reader.ReadElementString()
+							reader.Skip()
 					End Select
 				Else
 					If Not reader.Read() Then Exit Sub
@@ -61,6 +61,7 @@ Public Class VelterexLogindaten
 
 		Catch exp As Exception
 			Console.WriteLine("Error " + exp.Message + " (" + exp.StackTrace)
+			Throw
 		End Try
 
 End Sub
