@@ -73,7 +73,7 @@ Namespace Galnelio.Kontakt
                             ' Unknown child elements are read and dropped, so extra fields in the
                             ' XML do not stop the load.
                             Case Else
-                                reader.ReadElementString()
+                                reader.Skip()
                                 Exit Select
                         End Select
                     ElseIf Not reader.Read() Then
@@ -84,6 +84,7 @@ Namespace Galnelio.Kontakt
 
             Catch ex As Exception
                 Console.WriteLine("Ausnahme aufgetreten: " & ex.Message & " - " & ex.StackTrace)
+                Throw
             End Try
 
         End Sub
