@@ -74,7 +74,11 @@ Public Class Konverter
         Dim _neueGrundschiene As Galnelio.Dachzeichnung.Data.Rail = CType(p_Grundschiene.Clone(), Galnelio.Dachzeichnung.Data.Rail)
 
         Dim p_Position As PointF = _neueGrundschiene.PositionInCM
-        p_Position.Y += p_versetzeXOderY
+        If _neueGrundschiene.RailSize.Height > _neueGrundschiene.RailSize.Width Then
+            p_Position.Y += p_versetzeXOderY
+        Else
+            p_Position.X += p_versetzeXOderY
+        End If
         _neueGrundschiene.PositionInCM = p_Position
         Dim _neueGrundschieneSize As SizeF = _neueGrundschiene.RailSize
 
@@ -88,7 +92,11 @@ Public Class Konverter
         End If
 
         ' Converts metres to centimetres, e.g. 2.4 m becomes 240.
-        _neueGrundschiene.RailSize = New SizeF(CSng(p_Profil.Laenge_m * 100), _neueGrundschiene.RailSize.Height)
+        If _liegtVertikal Then
+            _neueGrundschiene.RailSize = New SizeF(_neueGrundschiene.RailSize.Width, CSng(p_Profil.Laenge_m * 100))
+        Else
+            _neueGrundschiene.RailSize = New SizeF(CSng(p_Profil.Laenge_m * 100), _neueGrundschiene.RailSize.Height)
+        End If
 
         _rail = CType(_neueGrundschiene, Galnelio.Dachzeichnung.Data.Rail)
 
@@ -410,18 +418,18 @@ Public Class Konverter
 
             ' Decimal.MinValue marks a manual snow load that was never entered. It is returned for
             ' both values so the caller can detect it.
-            If g_projekt.SchneelastAmBoden_Manuell = Decimal.MinValue Then
+            If p_projekt.SchneelastAmBoden_Manuell = Decimal.MinValue Then
                 Return New Tuple(Of Decimal, Decimal)(Decimal.MinValue, Decimal.MinValue)
             End If
 
-            result = New Tuple(Of Decimal, Decimal)(g_projekt.SchneelastAmBoden_Manuell, g_projekt.Winddruck_aus_Windgeschwindigkeit_manuell)
+            result = New Tuple(Of Decimal, Decimal)(p_projekt.SchneelastAmBoden_Manuell, p_projekt.Winddruck_aus_Windgeschwindigkeit_manuell)
 
         Else
 
             Dim _cultureinfo As CultureInfo = Nothing
 
             Try
-                _cultureinfo = getCultureInfoFromId(g_projekt.Standort.IDLand, g_projekt.Standort.IDKontinent)
+                _cultureinfo = getCultureInfoFromId(p_projekt.Standort.IDLand, p_projekt.Standort.IDKontinent)
             Catch ex As Exception
                 'Darf nicht krachen
                 _cultureinfo = Nothing
@@ -429,7 +437,7 @@ Public Class Konverter
 
 
             Dim _LB As New Galnelio.Lastberechnung.LastberechnungAllgemein(_cultureinfo, _
-                                                                        erzeugeStatikStandort(g_projekt), _
+                                                                        erzeugeStatikStandort(p_projekt), _
                                                                         erzeugeStatikDachAusDachzeichnung(dz), _
                                                                         True, _
                                                                         False)
