@@ -3,8 +3,8 @@ Namespace Galnelio.Language
         Inherits Exception
 
         Public Sub New(ex As Exception, p_sprache As System.Globalization.CultureInfo)
-            ' Neither argument is stored. Message and InnerException keep their defaults.
-            MyBase.New()
+            ' The culture goes into Message and ex becomes InnerException.
+            MyBase.New(String.Format("Language not found: {0}", p_sprache), ex)
         End Sub
     End Class
 End Namespace
