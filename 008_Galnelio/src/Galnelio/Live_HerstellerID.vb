@@ -163,6 +163,8 @@ Partial Public Class Live_HerstellerID
 
         Serialisation(Of List(Of Live_HerstellerID)).startSerialize(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar(), L, enumSerialisationType.xml, False)
 
+        Return True
+
 
     End Function
 End Class
