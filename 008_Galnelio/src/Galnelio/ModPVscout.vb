@@ -55,6 +55,7 @@ Partial Public Module ModPVscout
 
                 ' A byte order mark, if present, overrides the system ANSI code page.
                 sr = New System.IO.StreamReader(.FileName, System.Text.Encoding.Default, True)
+                Try
 
                 ' The first line is a header and is discarded, so iZaehler counts data rows only.
                 sZeile = sr.ReadLine()
@@ -63,7 +64,11 @@ Partial Public Module ModPVscout
 
                 ' Datei auslesen
                 ' Zeile um Zeile bis zum Dateiende lesen
-                Do While sZeile <> Nothing
+                Do While sZeile IsNot Nothing
+                    If sZeile = "" Then
+                        sZeile = sr.ReadLine()
+                        Continue Do
+                    End If
                     iZaehler += 1
                     ' Columns 9, 11 to 16, 21, 22 and 40 are mandatory, plus one value from each
                     ' of the pairs 17/18 and 19/20. Column 10 is not checked.
@@ -206,10 +211,10 @@ Partial Public Module ModPVscout
                         pvmmod.IkurzNOCT = TextZuDecimal(sCellArray(22), Decimal.Zero)
 
                         ' A row rejected by this check goes to the error log and is not added to
-                        ' the list, but iZaehlerFehler has already been taken, so it is not part
-                        ' of the error total.
+                        ' the list; it is counted in the error total here.
                         If sCellArray(23) = "" OrElse sCellArray(23) = String.Empty Then
                             bSkip = True
+                            iZaehlerFehler += 1
                             sLineDetection &= ""
                         End If
 
@@ -265,8 +270,10 @@ Partial Public Module ModPVscout
                     sZeile = sr.ReadLine()
                 Loop
 
+                Finally
                 ' Datei schließen
                 sr.Close()
+                End Try
 
                 ' Eintragen der Datenbank in Datei
                 XmlSerialize(Of List(Of Galnelio.Artikel.PVModul))(PfadPVModulDatenbank(), lstPVModule, enumSerialisationType.Standard, False)
@@ -276,9 +283,9 @@ Partial Public Module ModPVscout
 
                 ModMsgBox.MsgBox("" & CStr(iZaehler) & "" & CStr(iZaehlerFehler) & "" & CStr(lstPVModule.Count) & "", MsgBoxStyle.Information, "", 0UI, 0US, 0)
 
-                ' This second write to PfadPVModulDatenbank replaces the Standard form written
-                ' before the message box, so that file ends up in Export form.
-                XmlSerialize(Of List(Of Galnelio.Artikel.PVModul))(PfadPVModulDatenbank(), lstPVModule, enumSerialisationType.Export, False)
+                ' This second write to PfadPVModulDatenbank uses the Standard form as well,
+                ' so that file stays in Standard form.
+                XmlSerialize(Of List(Of Galnelio.Artikel.PVModul))(PfadPVModulDatenbank(), lstPVModule, enumSerialisationType.Standard, False)
 
                 fiFile = New FileInfo(.FileName)
                 XmlSerialize(Of List(Of Galnelio.Artikel.PVModul))(fiFile.Directory.FullName & "\Datenbank\Module.xml", lstPVModule, enumSerialisationType.Export, False)
