@@ -130,9 +130,10 @@ Namespace Galnelio.PVGenerator
                     End If
                 Loop
             Catch ex As System.Exception
-                ' Any exception ends reading with only console output. Fields read before the
-                ' error keep their new values, and the rest keep their old ones.
+                ' Any exception ends reading, is written to the console and is passed on to the
+                ' caller. Fields read before the error keep their new values, and the rest keep their old ones.
                 Console.WriteLine("" & ex.Message & "" & ex.StackTrace)
+                Throw
             End Try
         End Sub
 
