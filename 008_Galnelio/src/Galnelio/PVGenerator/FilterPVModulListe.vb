@@ -191,6 +191,7 @@ Public Class FilterPVModulListe
     End Function ' getName
 
     Public Sub loescheFilter(ByVal p_Filtername As String)
+        If m_DicPVModule Is Nothing Then Return
         Me.m_DicPVModule.Remove(p_Filtername)
     End Sub ' loescheFilter
 
