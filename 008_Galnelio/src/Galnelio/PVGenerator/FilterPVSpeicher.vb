@@ -4,6 +4,7 @@ Imports Galnelio.Typ
 Imports Galnelio.Artikel
 Imports System.Xml.Serialization
 Imports System.Xml
+Imports System.Linq
 
 Namespace Galnelio.PVGenerator
 
@@ -201,7 +202,7 @@ Namespace Galnelio.PVGenerator
             m_PVSpeicherHerstellerFilterListe = p_PVSpeicherHerstellerFilterListe
             m_PVSpeicherHerstellerFilter_checked = p_PVSpeicherHerstellerFilter_checked
             m_CheckedArtikelnummerListe = p_CheckedArtikelnummerListe
-            m_PVSpeicherMitWR = False
+            m_PVSpeicherMitWR = p_PVSpeicherMitWR
             m_nurZenlalioArtikelAnzeigen = p_nurZenlalioArtikelAnzeigen
             m_LandLaenderfreigabe = p_Laenderfreigabe
             m_Aktuell = p_Aktuell
@@ -523,10 +524,15 @@ Namespace Galnelio.PVGenerator
             If Not objA.m_AnzahlMaxZyklen_checked = objB.m_AnzahlMaxZyklen_checked Then Return False
             If Not objA.m_PVSpeicherHerstellerFilter_checked = objB.m_PVSpeicherHerstellerFilter_checked Then Return False
             If Not objA.m_PVSpeicherMitWR = objB.m_PVSpeicherMitWR Then Return False
-            If Not objA.m_PVSpeicherHerstellerFilterListe.Equals(objB.m_PVSpeicherHerstellerFilterListe) Then Return False
-            If Not objA.m_CheckedArtikelnummerListe.Equals(objB.m_CheckedArtikelnummerListe) Then Return False
+            If Not ListenGleich(objA.m_PVSpeicherHerstellerFilterListe, objB.m_PVSpeicherHerstellerFilterListe) Then Return False
+            If Not ListenGleich(objA.m_CheckedArtikelnummerListe, objB.m_CheckedArtikelnummerListe) Then Return False
             If Not Laenderfreigabe.Laenderfreigabe.Equals(objA.m_LandLaenderfreigabe, objB.m_LandLaenderfreigabe) Then Return False
             Return True
+        End Function
+
+        Private Shared Function ListenGleich(ByVal a As List(Of String), ByVal b As List(Of String)) As Boolean
+            If a Is Nothing OrElse b Is Nothing Then Return a Is b
+            Return a.SequenceEqual(b)
         End Function
 
         ''' <summary>
@@ -626,7 +632,7 @@ Namespace Galnelio.PVGenerator
                             For Each wrHersteller As String In pvSpeicher.KombinierbareWechselrichterHersteller
                                 For Each verschaltung As Auslegung.Verschaltung In g_projekt.Kombination.getKombination(0).getVerschaltungen(False)
                                     Dim projektWRHersteller = verschaltung.Wechselrichter.HerstellerID
-                                    If wrHersteller = projektWRHersteller Then
+                                    If wrHersteller = projektWRHersteller AndAlso Not l4.Contains(pvSpeicher) Then
                                         l4.Add(pvSpeicher)
                                     End If
                                 Next
@@ -736,8 +742,8 @@ Namespace Galnelio.PVGenerator
                     For Each pvSpeicher As Artikel.PvSpeicher In p_ListPVSpeicher
                         ' Both bounds are inclusive. With Von = 5 and Bis = 10, storages whose
                         ' capacity is exactly 5 or exactly 10 are kept.
-                        If (pvSpeicher.Kapatzitaet_Wh >= Convert.ToDouble(Me.Kapazitaet_Von_kwh) AndAlso _
-                            pvSpeicher.Kapatzitaet_Wh <= Convert.ToDouble(Me.Kapazitaet_Bis_kwh)) Then l10.Add(pvSpeicher)
+                        If (pvSpeicher.Kapatzitaet_Wh >= Convert.ToDouble(Me.Kapazitaet_Von_kwh) * 1000 AndAlso _
+                            pvSpeicher.Kapatzitaet_Wh <= Convert.ToDouble(Me.Kapazitaet_Bis_kwh) * 1000) Then l10.Add(pvSpeicher)
                     Next
                     p_ListPVSpeicher = l10
                 End If
