@@ -276,6 +276,12 @@ Public Class FilterWechselrichter
             Helper.XML.WriteListToXML(Of String)(p_writer, Me.m_CheckedArtikelnummerListe)
             p_writer.WriteEndElement()
         End If
+
+        If Not Me.m_LandLaenderfreigabe Is Nothing Then
+            p_writer.WriteStartElement(Encoding.CodePages.ansi8859_1.getstring(430686))
+            Me.m_LandLaenderfreigabe.WriteXml(p_writer)
+            p_writer.WriteEndElement()
+        End If
     End Sub
 
     ''' <summary>
@@ -823,6 +829,10 @@ Public Class FilterWechselrichter
         DirectCast(p_FilterWechselrichter, FilterWechselrichter).WunschHersteller_Akku_Checked = Me.WunschHersteller_Akku_Checked
 
         DirectCast(p_FilterWechselrichter, FilterWechselrichter).LandLaenderfreigabe = Me.LandLaenderfreigabe
+
+        DirectCast(p_FilterWechselrichter, FilterWechselrichter).WrMitAkku = Me.WrMitAkku
+        DirectCast(p_FilterWechselrichter, FilterWechselrichter).DCOptimizerTyp = Me.DCOptimizerTyp
+        DirectCast(p_FilterWechselrichter, FilterWechselrichter).NurZenlalioArtikelAnzeigen = Me.NurZenlalioArtikelAnzeigen
     End Sub
 
     ''' <summary>
@@ -854,10 +864,7 @@ Public Class FilterWechselrichter
         If p_objA.m_IstAktuell_checked <> p_objB.m_IstAktuell_checked Then Return False
 
         If p_objA.m_WechselrichterHerstellerFilter <> p_objB.m_WechselrichterHerstellerFilter Then Return False
-        If p_objA.m_WechselrichterHerstellerFilter_checked <> p_objB.m_WechselrichterHerstellerFilter_checked Then
-            If p_objA.m_CheckedArtikelnummerListe Is Nothing OrElse p_objB.m_CheckedArtikelnummerListe Is Nothing Then Return False
-            If p_objA.m_CheckedArtikelnummerListe.Count <= 0 OrElse p_objB.m_CheckedArtikelnummerListe.Count <= 0 Then Return False
-        End If
+        If p_objA.m_WechselrichterHerstellerFilter_checked <> p_objB.m_WechselrichterHerstellerFilter_checked Then Return False
         If p_objA.m_NurZenlalioArtikelAnzeigen <> p_objB.m_NurZenlalioArtikelAnzeigen Then Return False
 
         If p_objA.m_NurEigeneWechselrichter <> p_objB.m_NurEigeneWechselrichter Then Return False
@@ -871,15 +878,21 @@ Public Class FilterWechselrichter
         If p_objA.m_Einspeiseregelung_checked <> p_objB.m_Einspeiseregelung_checked Then Return False
         If p_objA.m_Einspeiseregelung <> p_objB.m_Einspeiseregelung Then Return False
         If p_objA.m_WunschHersteller_Akku_Checked <> p_objB.m_WunschHersteller_Akku_Checked Then Return False
+        If p_objA.m_WunschHersteller_Akku <> p_objB.m_WunschHersteller_Akku Then Return False
         If p_objA.m_WrMitAkku <> p_objB.m_WrMitAkku Then Return False
 
         If Not p_objA.m_WechselrichterHerstellerFilterListe Is Nothing AndAlso Not p_objB.m_WechselrichterHerstellerFilterListe Is Nothing Then
             If p_objA.m_WechselrichterHerstellerFilterListe.Count <> p_objB.m_WechselrichterHerstellerFilterListe.Count Then Return False
+            For j As Integer = 0 To p_objA.m_WechselrichterHerstellerFilterListe.Count - 1
+                If p_objA.m_WechselrichterHerstellerFilterListe(j) <> p_objB.m_WechselrichterHerstellerFilterListe(j) Then Return False
+            Next
         End If
 
-        If Not p_objB.m_CheckedArtikelnummerListe Is Nothing AndAlso p_objA.m_CheckedArtikelnummerListe.Count <> p_objB.m_CheckedArtikelnummerListe.Count Then Return False
+        Dim countA As Integer = If(p_objA.m_CheckedArtikelnummerListe Is Nothing, 0, p_objA.m_CheckedArtikelnummerListe.Count)
+        Dim countB As Integer = If(p_objB.m_CheckedArtikelnummerListe Is Nothing, 0, p_objB.m_CheckedArtikelnummerListe.Count)
+        If countA <> countB Then Return False
         Dim i As Integer = 0
-        For i = 0 To p_objA.m_CheckedArtikelnummerListe.Count - 1
+        For i = 0 To countA - 1
             If p_objA.m_CheckedArtikelnummerListe(i) <> p_objB.m_CheckedArtikelnummerListe(i) Then
                 Return False
             End If
@@ -1014,10 +1027,10 @@ Public Class FilterWechselrichter
         End If
 
         ' Because hashTableToListOfWechselrichter leaves the list unchanged for an empty table,
-        ' EIGENE with no matching article number has to clear the list here; otherwise every
-        ' device would stay in it. For the other modes the list is rebuilt from the table when the
-        ' table holds at least one device.
-        If Typ.Datenbank.Equals(Me.m_NurEigeneWechselrichter, Typ.Datenbank.EIGENE) AndAlso WRHash.Count = 0 Then
+        ' EIGENE or NICHTEIGENE with no matching article number has to clear the list here;
+        ' otherwise every device would stay in it. For the other modes the list is rebuilt from the
+        ' table when the table holds at least one device.
+        If (Typ.Datenbank.Equals(Me.m_NurEigeneWechselrichter, Typ.Datenbank.EIGENE) OrElse Typ.Datenbank.Equals(Me.m_NurEigeneWechselrichter, Typ.Datenbank.NICHTEIGENE)) AndAlso WRHash.Count = 0 Then
             lc_reduzierteWR.Clear()
         Else
             hashTableToListOfWechselrichter(WRHash, lc_reduzierteWR)
@@ -1026,7 +1039,8 @@ Public Class FilterWechselrichter
 
         ' Shortcut: with no criterion flag set, no checked article numbers and country approval
         ' inactive, only the database split applies and proofArgumentInFilter is skipped. The
-        ' country approval and the DC optimizer type are not part of this test.
+        ' country approval is not part of this test; a set battery choice or DC optimizer type
+        ' prevents the shortcut.
         If Not Me.PdcNenn_Checked AndAlso _
            Not Me.PacNenn_checked AndAlso _
            Not Me.DCFreischalter_checked AndAlso _
@@ -1038,7 +1052,9 @@ Public Class FilterWechselrichter
            Not Me.Leistungsfaktor_CosPhi_checked AndAlso _
            Not Me.Einspeiseregelung_checked AndAlso _
            Not Me.WunschHersteller_Akku_Checked AndAlso _
-           Not Me.NurZenlalioArtikelAnzeigen Then
+           Not Me.NurZenlalioArtikelAnzeigen AndAlso _
+           Me.m_WrMitAkku Is Nothing AndAlso _
+           Me.m_DCOptimizerTyp Is Nothing Then
             If Me.CheckedArtikelnummerListe Is Nothing OrElse Me.CheckedArtikelnummerListe.Count = 0 Then
                 If Not ModStyleVerwaltung.LaenderfreigabeAktiv() Then
                     Return lc_reduzierteWR
