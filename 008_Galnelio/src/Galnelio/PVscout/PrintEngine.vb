@@ -303,7 +303,9 @@ Namespace Galnelio.PVscout
       m_g.TranslateTransform(0, m_PaperSizeVertical_mm)
       m_g.RotateTransform(-90)
 
-      doPrintText(Information, New Font(Style.Font.Allgemein.getDefaultFontFamily, 8), Brushes.Black, New RectangleF(m_borderBottom_mm, 0, m_PaperSizeVertical_mm - m_borderBottom_mm - m_borderTop_mm, m_borderLeft_mm), Alignment.oben_links)
+      Using statusFont As New Font(Style.Font.Allgemein.getDefaultFontFamily, 8)
+        doPrintText(Information, statusFont, Brushes.Black, New RectangleF(m_borderBottom_mm, 0, m_PaperSizeVertical_mm - m_borderBottom_mm - m_borderTop_mm, m_borderLeft_mm), Alignment.oben_links)
+      End Using
       ' Resets the world transform to identity, so later drawing on m_g is not rotated.
       m_g.ResetTransform()
 
@@ -376,6 +378,8 @@ Namespace Galnelio.PVscout
 
       Me.doPrintRectangle(myPen, rectBox4)
       Me.doPrintText("20004", m_fontTechnischerRahmen, rectBox4, Alignment.links)
+
+      myPen.Dispose()
 
       ' Returns the outer frame, not the space left inside it.
       Return rectRahmen
@@ -547,9 +551,11 @@ Namespace Galnelio.PVscout
         If Not AusdruckSW Then
           ' Key and value backgrounds stop 1 short on the right, while the unit starts 1 further
           ' left. This leaves a gap between key and value, while value and unit join.
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), KeyRect.Left, KeyRect.Y, KeyRect.Right - KeyRect.Left - 1, KeyRect.Height)
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), ValueRect.Left, ValueRect.Y, ValueRect.Right - ValueRect.Left - 1, ValueRect.Height)
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), UnitRect.Left - 1, UnitRect.Y, UnitRect.Right - UnitRect.Left + 1, UnitRect.Height)
+          Using valuePairBrush As New SolidBrush(Style.Color.Druck.getValuePairBackcolor)
+            Me.doPrintRectangle(valuePairBrush, KeyRect.Left, KeyRect.Y, KeyRect.Right - KeyRect.Left - 1, KeyRect.Height)
+            Me.doPrintRectangle(valuePairBrush, ValueRect.Left, ValueRect.Y, ValueRect.Right - ValueRect.Left - 1, ValueRect.Height)
+            Me.doPrintRectangle(valuePairBrush, UnitRect.Left - 1, UnitRect.Y, UnitRect.Right - UnitRect.Left + 1, UnitRect.Height)
+          End Using
         End If
       End If
 
@@ -650,7 +656,7 @@ Namespace Galnelio.PVscout
       '
       '   calculate value width
       '
-      valueTextDIN = MeasureString(p_value, p_fontsKey, p_printingArea.Width)
+      valueTextDIN = MeasureString(p_value, p_fontsValue, p_printingArea.Width)
       ' The value column is the measured width capped at half the area, but never less than
       ' p_widthValue_mm. Example: area 170, minimum 40: measured 60 gives 60, measured 100 gives
       ' 85, measured 20 gives 40.
@@ -917,7 +923,7 @@ Namespace Galnelio.PVscout
       textDIN = MeasureString(p_ErsterText, m_FontInfoblockBeschreibung, r_rect_Beschreibung.Width)
       rectTextHeightSaveTemp = textDIN.Height
 
-      textDIN = MeasureString(p_ZweiterText & p_DritterText, m_FontInfoblockBeschreibung, r_rect_Wert.Width)
+      textDIN = MeasureString(p_ZweiterText & p_DritterText, m_FontInfoblock, r_rect_Wert.Width)
       textHeightTemp = textDIN.Height
 
       Abstand = 0
@@ -1422,7 +1428,7 @@ Namespace Galnelio.PVscout
       textHeight = 0
 
       keyTextDIN = MeasureString(p_key, p_fontsKey, KeyRect.Width)
-      valueTextDIN = MeasureString(p_value, p_fontsKey, KeyRect.Width)
+      valueTextDIN = MeasureString(p_value, p_fontsValue, KeyRect.Width)
       ' The height is the larger of headline and text plus the headline once more, leaving room
       ' for the headline above the text. Example: key 5, value 12 gives 17.
       textHeight = Math.Max(keyTextDIN.Height, valueTextDIN.Height) + MeasureString(p_key, p_fontsKey, KeyRect.Width).Height
@@ -1474,8 +1480,14 @@ Namespace Galnelio.PVscout
       ' 105.
       newRectBild = New RectangleF(CSng(factor * p_Bild.Width + 25), p_printingArea.Y, CSng(factor * p_Bild.Width), CSng(factor * p_Bild.Height))
 
-      ' IIf evaluates both arguments, so the grey copy is created even for colour output.
-      Me.doPrintImage(newRectBild, CType(IIf(AusdruckSW, getSchwarzWeisBild(p_Bild), p_Bild), Bitmap), Alignment.mitte, 0.0F)
+      ' Black and white output prints a grey copy, which is released after drawing.
+      If AusdruckSW Then
+        Using swBild As Bitmap = getSchwarzWeisBild(p_Bild)
+          Me.doPrintImage(newRectBild, swBild, Alignment.mitte, 0.0F)
+        End Using
+      Else
+        Me.doPrintImage(newRectBild, CType(p_Bild, Bitmap), Alignment.mitte, 0.0F)
+      End If
 
       ' Moving down by half the image height plus 3 centres the caption 3 below the image.
       ' Example: height 60 gives a rect from y + 33 to y + 93, centred at y + 63.
@@ -1502,7 +1514,13 @@ Namespace Galnelio.PVscout
 
       newRectBild = New RectangleF(p_printingArea.X, p_printingArea.Y, CSng(factor * p_Bild.Width), CSng(factor * p_Bild.Height))
 
-      Me.doPrintImage(newRectBild, CType(IIf(AusdruckSW, getSchwarzWeisBild(p_Bild), p_Bild), Bitmap), Alignment.mitte, 0.0F)
+      If AusdruckSW Then
+        Using swBild As Bitmap = getSchwarzWeisBild(p_Bild)
+          Me.doPrintImage(newRectBild, swBild, Alignment.mitte, 0.0F)
+        End Using
+      Else
+        Me.doPrintImage(newRectBild, CType(p_Bild, Bitmap), Alignment.mitte, 0.0F)
+      End If
 
       newRectBild.Y = CSng(newRectBild.Y + (factor * p_Bild.Height / 2 + 3))
       doPrintText(p_BildText, Style.Font.Druck.getArial10Regular, newRectBild, Alignment.mitte)
