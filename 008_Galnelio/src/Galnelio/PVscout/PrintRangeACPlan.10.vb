@@ -100,17 +100,12 @@ Partial Public Class PrintRangeACPlan
                 x_anschlussPhasenTyp, m_CursorY, beschriftungsBreite, _
                 MindestHoeheEinerZeile, Alignment.LinksMitte, False)
 
-                ' From 1000 up, the value is printed divided by 1000 with the Number2 format (1500
-                ' becomes 1.50). The unscaled value then follows in the kWp format at the same x
-                ' position.
+                ' From 1000 up, the value is divided by 1000 with the Number2 format (1500 becomes
+                ' 1.50) and printed once in the kWp format.
                 If wr.PDCEingang_KW >= 1000 Then
                     emptyDecimal = wr.PDCEingang_KW / 1000
                     emptyStr = emptyDecimal.ToString(My.Resources.Number2)
-                    druckeEintragInTabelle(emptyStr, m_fontArial8Regular, RGB_SW.Blue, _
-                    x_anschlussPhasenTyp + beschriftungsBreite, m_CursorY, spaltenBreite, _
-                    MindestHoeheEinerZeile, Alignment.RechtsMitte, False)
-
-                    emptyText = String.Format(My.Resources.kWp, CStr(wr.PDCEingang_KW.ToString(My.Resources.Number2)))
+                    emptyText = String.Format(My.Resources.kWp, emptyStr)
 
                     druckeEintragInTabelle(emptyText, m_fontArial8Regular, RGB_SW.Blue, _
                     x_anschlussPhasenTyp + beschriftungsBreite, m_CursorY, spaltenBreite, _
