@@ -45,11 +45,17 @@ Partial Public Class PrintRangeACPlan
 
         If p_PfeilGefuellt Then
             myGraphicPath = New System.Drawing.Drawing2D.GraphicsPath()
+            Try
 
-            myGraphicPath.AddPolygon(New PointF() {pktHC1, pktHC2, pktHC3})
+                myGraphicPath.AddPolygon(New PointF() {pktHC1, pktHC2, pktHC3})
 
-            'fuellung der Pfeilspitze
-            PrintEngine.MyGraphic.FillRegion(p_brushPfeilGefuellt, New Region(myGraphicPath))
+                'fuellung der Pfeilspitze
+                Using myRegion As New Region(myGraphicPath)
+                    PrintEngine.MyGraphic.FillRegion(p_brushPfeilGefuellt, myRegion)
+                End Using
+            Finally
+                myGraphicPath.Dispose()
+            End Try
         Else
             'drucke Pfeilspitzenumriss
             PrintEngine.doPrintLine(p_penPfeilRand, pktHC1, pktHC2)
