@@ -16,6 +16,7 @@ Partial Public Class PrintRangeACPlan
         Dim infoboxzeilen As Integer = 5
 
         Dim fontinfobox As Font = m_Druck_ACAnschlussplan_Pen_schriftartinfoboxbold
+        zeilenabstand = fontinfobox.GetHeight()
 
         Dim pen As Pen
 
@@ -92,8 +93,8 @@ Partial Public Class PrintRangeACPlan
                 Dim unterverteilungsstring As String = akutelleUnterverteilungKlemmenbezeichnung & " " & akutelleUnterverteilungbezeichnung
 
                 ' With offset 50, p_rect.X = 100 gives X = 153 after truncation; width is
-                ' wertofset (130) and height is infoboxzeilen (5).
-                Dim rect As New Rectangle(CType(p_rect.X + offset + 3.5, Integer), CType(p_rect.Y + (zeilenabstand * 2) - (wertofset / 2) - 2, Integer), CInt(wertofset), infoboxzeilen)
+                ' wertofset (130) and height is infoboxzeilen (5) lines of zeilenabstand.
+                Dim rect As New Rectangle(CType(p_rect.X + offset + 3.5, Integer), CType(p_rect.Y + (zeilenabstand * 2) - (wertofset / 2) - 2, Integer), CInt(wertofset), CInt(zeilenabstand * infoboxzeilen))
                 ' Outline mode adds a black border around the text; colour mode prints the text in
                 ' Farbe without a border.
                 If ProjektVariablen.getCurrentProjektvariablen.ACPlan.druckeOutlineText Then
