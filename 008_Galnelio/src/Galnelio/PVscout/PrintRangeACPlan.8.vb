@@ -25,9 +25,9 @@ Partial Public Class PrintRangeACPlan
         ' text line high.
         rektangel = New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - stringhoehe, p_rect.Width, stringhoehe)
         PrintEngine.doPrintText(text, Me.m_fontArial6Regular, rektangel, Galnelio.Druck.PrintEngine.Alignment.Left)
-        ' The returned rectangle starts at the top of the footer text, and its height is the old
+        ' The returned rectangle keeps the old top, and its height is the old
         ' height minus the footer height.
-        Return New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - stringhoehe, p_rect.Width, p_rect.Height - stringhoehe)
+        Return New RectangleF(p_rect.X, p_rect.Y, p_rect.Width, p_rect.Height - stringhoehe)
     End Function
 
     Private Sub zeichneLinien(ByVal p_pen As Pen, ByVal p_rect As RectangleF, ByVal p_beschriftungRect As RectangleF, ByVal p_stringlaenge As Single, ByVal p_randOben As Single, ByVal p_index As Integer, ByVal p_linenabstand As Single, ByVal p_linewidth As Single)
@@ -218,6 +218,11 @@ Partial Public Class PrintRangeACPlan
 
         p_wrNr = p_wrNr + 1
 
+        schwarzerPinsel.Dispose()
+        schwarzerStift.Dispose()
+        gestrichelterStift.Dispose()
+        stringFormat.Dispose()
+
     End Sub
 
     ''' <summary>
@@ -303,6 +308,9 @@ Partial Public Class PrintRangeACPlan
             End If
 
         Next
+
+        schwarzerStift.Dispose()
+        schwarzerPinsel.Dispose()
 
     End Sub
 
