@@ -94,6 +94,9 @@ Partial Public Class PrintRangeACPlan
 
         Next
 
+        lx_pen.Dispose()
+        lx_Brush.Dispose()
+
         Return
     End Sub
 
@@ -297,6 +300,8 @@ Partial Public Class PrintRangeACPlan
 
                 Call Me.PrintEngine.doPrintEllipse(lx_Brush, lx_mittelpunkt_x - p_durchmesserpunkte / 2, _
                         lx_oberer_rand - lx_seitenlaenge_sicherungsfeld / 2 - lx_sicherungsgroesse, p_durchmesserpunkte, p_durchmesserpunkte)
+
+                shr_font.Dispose()
             End If
 
             ' Advances even when nothing is drawn, so numbers stay tied to fuse positions across
@@ -386,6 +391,8 @@ Partial Public Class PrintRangeACPlan
             End If
 
         End If
+
+        lx_Brush.Dispose()
 
         Return
     End Sub
