@@ -68,7 +68,9 @@ Partial Public Class PrintRangeAuslegung
                 xPosFeldRandRechts = xPositionFeldMitte + stringbreiteFeldErgänzung
                 yPositionFeld = m_CursorX
 
-                xPosFeldUmrandungsRect = Me.m_CursorY
+                If anzahlUnterschiedlicherPVModule = 1 Then
+                    xPosFeldUmrandungsRect = Me.m_CursorY
+                End If
 
                 ' Set to the cursor only on the first pass; after that it keeps the largest Top
                 ' returned for a group border.
@@ -78,8 +80,8 @@ Partial Public Class PrintRangeAuslegung
 
                 If anzahlUnterschiedlicherPVModule > 0 Then
 
-                    ' The group border starts at the current cursor, is stringbreite wide and
-                    ' spans the full printing height.
+                    ' The group border starts below the previous one (the first at the cursor), is
+                    ' stringbreite wide and spans the full printing height.
                     modulAuslegungModulGruppeBereichPrintRange = New RectangleF(yPositionFeld, xPosFeldUmrandungsRect, stringbreite, p_printingArea.Height)
 
                     printrectfeldUmrandung = _PrintRangeFeld.zeichneUmrandungsRectangle(modulAuslegungModulGruppeBereichPrintRange, p_verschaltung, True, printIstGerade)
@@ -97,12 +99,9 @@ Partial Public Class PrintRangeAuslegung
         End If
 
 
-        Dim drinstringKrzoderLang As Boolean = False
-        ' Index 0 is skipped, so with N groups only groups 1 to N-1 are printed here; with fewer
-        ' than two, schaltbildBereich stays an empty rectangle at 0,0.
+        ' Every group is printed here; with no groups, schaltbildBereich stays an empty rectangle
+        ' at 0,0.
         For gruppenI As Integer = 0 To Me.m_DictUnterschiedlichePVModule.Keys.Count - 1
-            If gruppenI <= 0 Then Continue For
-
             modulAuslegungModulGruppeBereichPrintRange = New RectangleF(yPositionFeld, xPosFeldUmrandungsRect, stringbreite, p_printingArea.Height)
 
             schaltbildBereich = _PrintRangeFeld.drucktStringInModulGruppe(modulAuslegungModulGruppeBereichPrintRange, p_verschaltung, Me.m_DictUnterschiedlichePVModule.Values(gruppenI), True, printIstGerade)
@@ -113,7 +112,7 @@ Partial Public Class PrintRangeAuslegung
             _PrintRangeFeld = Me
             _PrintRangeFeld.zeichneStringFarbrechtekKombiZuGruppe(schaltbildBereich, p_verkabelungZeichnenDrucken, p_verschaltung)
 
-            drinstringKrzoderLang = Not drinstringKrzoderLang
+            printIstGerade = Not printIstGerade
         Next
 
 
@@ -183,8 +182,9 @@ Partial Public Class PrintRangeAuslegung
                 ' zeichneFeldErgänzung returned.
                 feldYStrangGruppen = m_randLinks + feldBreiteRechtsTypGeneratorWrNachModul
 
-                ' Reset on every pass, so each group's area starts at the current m_CursorY.
-                yPosmaxRand = 0
+                ' Zero only before the first pass, so the first group's area starts at the current
+                ' m_CursorY.
+                If anzahlStrangGruppen = 1 Then yPosmaxRand = 0
 
                 If yPosmaxRand = 0 Then
                     yPosmaxRand = Me.m_CursorY
@@ -198,6 +198,7 @@ Partial Public Class PrintRangeAuslegung
                     modulAuslegungModulGruppenBereich = _PrintRangeFeld.drucktStringInModulGruppe(modulAuslegungFeldBereich, p_verschaltung, Me.m_DictUnterschiedlichePVModule.Item(pvModulFeldGruppe), True, druckeLinksMitte)
 
                     feldUmrandungRectXPos = modulAuslegungModulGruppenBereich.Top
+                    yPosmaxRand = feldUmrandungRectXPos
 
                     druckeLinksMitte = Not druckeLinksMitte
 
@@ -206,17 +207,15 @@ Partial Public Class PrintRangeAuslegung
         End If
 
 
-        ' Index 0 is skipped; pvModulFeldGruppe still holds the last key from the loop above, so
-        ' every pass prints that key's value.
+        ' Every group is printed by its own index, each below the one before.
         For strGruppeDrin As Integer = 0 To Me.m_DictUnterschiedlichePVModule.Keys.Count - 1
-            If strGruppeDrin <= 0 Then Continue For
-
             modulAuslegungFeldBereich = New RectangleF(feldYStrangGruppen, yPosmaxRand, stringBreiteRechtsTypFeldprintFa, p_printingArea.Height)
 
             _PrintRangeFeld = Me
-            strangGruppenBereich = _PrintRangeFeld.drucktStringInModulGruppe(modulAuslegungFeldBereich, p_verschaltung, Me.m_DictUnterschiedlichePVModule.Item(pvModulFeldGruppe), True, druckeLinksMitte)
+            strangGruppenBereich = _PrintRangeFeld.drucktStringInModulGruppe(modulAuslegungFeldBereich, p_verschaltung, Me.m_DictUnterschiedlichePVModule.Values(strGruppeDrin), True, druckeLinksMitte)
 
             feldUmrandungRectXPos = strangGruppenBereich.Top
+            yPosmaxRand = feldUmrandungRectXPos
 
             _PrintRangeFeld = Me
             _PrintRangeFeld.zeichneStringFarbrechtekKombiZuGruppe(strangGruppenBereich, p_verkabelungZeichnenDrucken, p_verschaltung)
@@ -225,7 +224,7 @@ Partial Public Class PrintRangeAuslegung
         Next
 
         _PrintRangeFeld = Me
-        ' With fewer than two groups, strangGruppenBereich is still an empty rectangle here.
+        ' With no groups, strangGruppenBereich is still an empty rectangle here.
         _PrintRangeFeld.zeichneWRDCFanschlüsseUndLabel(strangGruppenBereich, p_verkabelungZeichnenDrucken, p_verschaltung)
 
         _PrintRangeFeld = Me
