@@ -73,10 +73,10 @@ Partial Public Class PrintRangeAuslegung
                 ' group landed in.
                 maxTopStrings = Math.Max(newZeichnungsNachfolger.Top, maxTopStrings)
                 istRechts = Not istRechts
-                ' Top is not moved after the first group, so the second group shares its row in
-                ' the right column. From then on, each group starts no higher than the lowest
+                ' Top only advances once a row is complete, so each right-column group shares
+                ' its row with the group to its left. A new row starts no higher than the lowest
                 ' successor top seen so far.
-                If stringNr > 0 Then
+                If Not istRechts Then
                     top = Math.Max(maxTopStrings, top)
                 End If
                 stringNr += 1
@@ -160,8 +160,8 @@ Partial Public Class PrintRangeAuslegung
                 newZeichnungsNachfolger = zeichneStringsForPVModul(zeichenBereich, p_verschaltung, m_DictUnterschiedlichePVModule.Item(pvModul), True, istRechts)
                 maxTopStrings = Math.Max(newZeichnungsNachfolger.Top, maxTopStrings)
                 istRechts = Not istRechts
-                ' As above, only the first group leaves top unchanged.
-                If stringNr > 0 Then
+                ' As above, top only advances once a row is complete.
+                If Not istRechts Then
                     top = Math.Max(maxTopStrings, top)
                 End If
                 stringNr += 1
