@@ -86,9 +86,9 @@ Partial Public Class PrintRangeAuslegung
                 gezeichneterBereich = EuZ1wvffuyNx7sky63I(schaltbild, printingAreaSchaltbild, p_verschaltung, m_DictUnterschiedlichePVModule(modul), True, rechteSpalte)
                 maxTop = Math.Max(gezeichneterBereich.Top, maxTop)
                 rechteSpalte = Not rechteSpalte
-                ' The first block keeps the start row. After that, every block starts no higher
-                ' than the largest top reported so far, so later blocks never move up.
-                If anzahl > 0 Then
+                ' The first block keeps the start row. A new row begins only when the next block
+                ' falls into the left column, no higher than the largest top reported so far.
+                If anzahl > 0 AndAlso Not rechteSpalte Then
                     zeileOben = Math.Max(maxTop, zeileOben)
                 End If
                 anzahl += 1
@@ -189,7 +189,7 @@ Partial Public Class PrintRangeAuslegung
                 gezeichneterBereich = EuZ1wvffuyNx7sky63I(schaltbild, printingAreaSchaltbild, p_verschaltung, m_DictUnterschiedlichePVModule(modul), True, rechteSpalte)
                 maxTop = Math.Max(gezeichneterBereich.Top, maxTop)
                 rechteSpalte = Not rechteSpalte
-                If anzahl > 0 Then
+                If anzahl > 0 AndAlso Not rechteSpalte Then
                     zeileOben = Math.Max(maxTop, zeileOben)
                 End If
                 anzahl += 1
