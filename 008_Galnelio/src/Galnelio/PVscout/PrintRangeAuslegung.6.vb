@@ -134,7 +134,7 @@ Partial Public Class PrintRangeAuslegung
             End If
 
             rectSpalte = New RectangleF(CSng(m_CursorX + IIf(isNextChartColumn, versatzNaechsteSpalte, 0)), topZeile, breiteSpalte, p_printingArea.Height)
-            rectErgebnis = vausgangspunkt.zeichneYSteckerDaten(p_printingArea, p_verschaltung.YStecker, True, isNextChartColumn)
+            rectErgebnis = vausgangspunkt.zeichneYSteckerDaten(rectSpalte, p_verschaltung.YStecker, True, isNextChartColumn)
             Dim yNachYStecker As Single = rectErgebnis.Top
         End If
 
@@ -237,7 +237,7 @@ Partial Public Class PrintRangeAuslegung
             End If
 
             rectSpalte = New RectangleF(CSng(m_CursorX + IIf(isNextChartColumn, versatzNaechsteSpalte, 0)), topZeile, breiteSpalte, p_printingArea.Height)
-            rectErgebnis = vausgangspunkt.zeichneMVDaten(p_printingArea, p_verschaltung.ErsterMV, True, isNextChartColumn)
+            rectErgebnis = vausgangspunkt.zeichneMVDaten(rectSpalte, p_verschaltung.ErsterMV, True, isNextChartColumn)
             yNachErstemMV = rectErgebnis.Top
             isNextChartColumn = Not isNextChartColumn
             If Not isNextChartColumn Then
@@ -245,7 +245,7 @@ Partial Public Class PrintRangeAuslegung
             End If
 
             rectSpalte = New RectangleF(CSng(m_CursorX + IIf(isNextChartColumn, versatzNaechsteSpalte, 0)), topZeile, breiteSpalte, p_printingArea.Height)
-            rectErgebnis = vausgangspunkt.zeichneZweitenMVDaten(p_printingArea, p_verschaltung.ZweiterMV, True, isNextChartColumn)
+            rectErgebnis = vausgangspunkt.zeichneZweitenMVDaten(rectSpalte, p_verschaltung.ZweiterMV, True, isNextChartColumn)
             Dim yNachZweitemMV As Single = rectErgebnis.Top
         End If
 
