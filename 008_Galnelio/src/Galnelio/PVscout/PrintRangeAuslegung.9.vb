@@ -168,6 +168,7 @@ Namespace Galnelio.PVscout
             End If
 
             ZeichneAnzahlStraengeNachRechtsUntenAmLinierten(-width / 2, anzahlstraengeMV2MV1)
+            ZeichneKabelstrangNachRechtsUntenAmLinierten(-width / 2, p_kabelstreckeStr)
         End Sub
 
         ''' <summary>
