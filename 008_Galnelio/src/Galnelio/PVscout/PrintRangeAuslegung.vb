@@ -36,7 +36,7 @@ Partial Public Class PrintRangeAuslegung
                     End If
                 Next
 
-            Else
+            ElseIf .PvModule(ModPVscout.getDachInfoListe(0).MPP) IsNot Nothing Then
                 m_DictUnterschiedlichePVModule.Add(.PvModule(ModPVscout.getDachInfoListe(0).MPP), ModPVscout.getDachInfoListe(0).MPP)
             End If
 
@@ -99,7 +99,9 @@ Partial Public Class PrintRangeAuslegung
 
     <CodeAnalysis.SuppressMessage("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")>
     Private Sub druckeAuslegungRahmen(ByVal p_printingArea As RectangleF)
-        Druckhelfer.DrawRectangle(g, New Pen(Color.Black, 0.1F), p_printingArea)
+        Using rahmenPen As New Pen(Color.Black, 0.1F)
+            Druckhelfer.DrawRectangle(g, rahmenPen, p_printingArea)
+        End Using
     End Sub
 
     ''' <summary>
