@@ -292,6 +292,7 @@ Namespace Galnelio.PVscout
                 'Zeichne den String
                 PrintEngine.doPrintString(p_String, sizeF, p_ZeichenInDasRechteck, StringFormat)
             End If
+            StringFormat.Dispose()
 
         End Sub
 
