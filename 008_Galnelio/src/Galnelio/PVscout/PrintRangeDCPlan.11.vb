@@ -172,9 +172,9 @@ Namespace Galnelio.PVscout
                         ' pitch. So the fuse box is 0.2 pitch high, centred on the wire, 4/6 of
                         ' the unconnected column wide and inset by a sixth.
                         PrintEngine.doPrintRectangle(m_Druck_DCAnschlussplan_Pen, l_AnfangsPunkteNehmen + l_PosUnBeschalteneKlemmen.Width / 6 * 1, l_AnfangsPunktNehmen_de2 - (l_AnfangsPunktNehmen_de - l_AnfangsPunktNehmen_de2) * 0.3F, l_PosUnBeschalteneKlemmen.Width / 6 * 4, (l_AnfangsPunktNehmen_de - l_AnfangsPunktNehmen_de2) * 0.6F)
-                        Dim l_heightbezeichnung As Single = PrintEngine.MeasureString(m_Sicherungsgroesse_A.ToString & Sprache.Sprache.getText("V"), CType(m_fontArial2Regular, Font)).Height
+                        Dim l_heightbezeichnung As Single = PrintEngine.MeasureString(m_Sicherungsgroesse_A.ToString & Sprache.Sprache.getText("A"), CType(m_fontArial2Regular, Font)).Height
                         ' The rating label sits directly above the fuse box, aligned right.
-                        PrintEngine.doPrintText(m_Sicherungsgroesse_A.ToString & Sprache.Sprache.getText("V"), CType(m_fontArial2Regular, Font), New RectangleF(l_AnfangsPunkteNehmen + l_PosUnBeschalteneKlemmen.Width / 6 * 1, l_AnfangsPunktNehmen_de2 - (l_AnfangsPunktNehmen_de - l_AnfangsPunktNehmen_de2) * 0.3F - l_heightbezeichnung, l_PosUnBeschalteneKlemmen.Width / 6 * 4, l_heightbezeichnung), PrintEngine.Alignment.RightBottom)
+                        PrintEngine.doPrintText(m_Sicherungsgroesse_A.ToString & Sprache.Sprache.getText("A"), CType(m_fontArial2Regular, Font), New RectangleF(l_AnfangsPunkteNehmen + l_PosUnBeschalteneKlemmen.Width / 6 * 1, l_AnfangsPunktNehmen_de2 - (l_AnfangsPunktNehmen_de - l_AnfangsPunktNehmen_de2) * 0.3F - l_heightbezeichnung, l_PosUnBeschalteneKlemmen.Width / 6 * 4, l_heightbezeichnung), PrintEngine.Alignment.RightBottom)
                     End If
 
                     ' Each terminal gets a slanted wire from a third of the pitch below up to its
