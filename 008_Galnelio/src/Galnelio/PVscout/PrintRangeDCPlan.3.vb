@@ -127,7 +127,7 @@ Partial Public Class PrintRangeDCPlan
             If lAnzahlDerMV > 0 Then lVerschaltung = String.Format(PrintEngine.getText("{0} x"), lAnzahlDerMV)
 
             If Not m_Verschaltung.ModulverteilerStufe1 Is Nothing AndAlso Not m_Verschaltung.ModulverteilerStufe1.Modulverteiler Is Nothing Then
-                lUnterBeschriftungen.Add(PrintEngine.getText("Modulverteiler 2"))
+                lUnterBeschriftungen.Add(PrintEngine.getText("Modulverteiler 1"))
                 If InStr(m_Verschaltung.ModulverteilerStufe1.Modulverteiler.Artikelnummer, "NochNichtAusgelegt") > 0 Then
                     lUnterBeschriftungen.Add("Artikel noch nicht ausgelegt")
                     lUnterBeschriftungen.Add("Artikel noch nicht ausgelegt")
