@@ -107,9 +107,9 @@ Partial Public Class PrintRangeDCPlan
         MaxAnzProYST = CInt(AbstandModule / m_HightStraengeMitYSS1) * 2
 
         AnzStraengeProKlemme = New List(Of Integer)
-        ' With more terminals than first-stage slots, only the first and the last terminal that
+        ' When only two distributors are drawn, only the first and the last terminal that
         ' carry strings are kept, which gives at most two entries.
-        If p_Verschaltung.Anschlussklemmen.Count > m_MaxAnzahlModulverteilerErsteStufe Then
+        If m_MaxAnzahlModulverteilerErsteStufe < MaxAnzahlMV Then
             For rp As Integer = 0 To p_Verschaltung.Anschlussklemmen.ToArray.GetLength(0) - 1
                 If p_Verschaltung.Anschlussklemmen(rp) Is Nothing Then Continue For
                 ' A product of zero skips terminals with no units or no strings.
@@ -197,9 +197,9 @@ Partial Public Class PrintRangeDCPlan
         StraengeProSeite = 0
         StraengeProSeiteUnterteSeite = 0
 
-        ' AnzStraengeProKlemme is indexed by distributor, so it needs at least one entry per
-        ' rectangle in RechteckeMVstraenge.
-        For i As Integer = 0 To RechteckeMVstraenge.Count - 1
+        ' AnzStraengeProKlemme is indexed by distributor, so only rectangles in
+        ' RechteckeMVstraenge that have an entry there are drawn.
+        For i As Integer = 0 To Math.Min(RechteckeMVstraenge.Count, AnzStraengeProKlemme.Count) - 1
             RechteckeStraenge.Sort(AddressOf CompareRechteckeNachYPosition)
             RechteckeStraengeUntereSeite.Sort(AddressOf CompareRechteckeNachYPosition)
 
@@ -216,6 +216,10 @@ Partial Public Class PrintRangeDCPlan
             einzelStrangGezeichnet = False
 
             If AnzStraengeProKlemme(i) <= MaxAnzProYST Then
+                StraengeProSeite = 0
+                restStraenge = 0
+                RechteckeStraenge = New List(Of RectangleF)
+                RechteckeStraengeUntereSeite = New List(Of RectangleF)
                 ' There is one pass per row of two strings, e.g. 5 strings give 3 rows. Rows
                 ' alternate above and below with the same accumulating offset as the distributors.
                 For xy As Integer = 0 To CInt(Math.Ceiling(AnzStraengeProKlemme(i) / 2) - 1)
