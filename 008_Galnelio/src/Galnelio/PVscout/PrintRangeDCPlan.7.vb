@@ -255,7 +255,14 @@ Partial Public Class PrintRangeDCPlan
                         ZeicheneStringInRechteck(CStr(j + 1 + anzRestStraenge + stringNummerOffset) & "" & CStr(strangValue), strangComparerRechteckPos(j), 1, 1, Nothing)
                     End If
                 Next
+                If m_MaxAnzahlModulverteilerErsteStufe < anzMV Then
+                    For nummerMV = 1 To p_Verschaltung.ErsteStufe.einModulverteiler.GetUpperBound(0) - 2
+                        stringNummerOffset = stringNummerOffset + p_Verschaltung.ErsteStufe.Modulverteiler(nummerMV).AnzahlStraenge
+                    Next
+                End If
             Else
+                zaehlerOben = 0
+                anzRestStraenge = 0
                 For strangIndex = 0 To anzStringsMV(mvIndex) - 1
                     If upWard Then
                         strangRechteck.Y = CSng(strangRechteck.Y - strangIndex * m_HightStraengeOhneYST)
