@@ -216,6 +216,8 @@ Partial Public Class PrintRangeDCPlan
 					End If
 				Next
 			Else
+				anzahlOben = 0
+				anzahlAusgelassen = 0
 				'Alle Stränge werden abwechselnd oberhalb und unterhalb gezeichnet
 				For strangIndex As Integer = 0 To listeAnzahlStraenge(rechteckIndex) - 1
 					If oben Then
