@@ -45,8 +45,9 @@ Partial Public Class PrintRangeDachzeichnung
         ' Pinsel erzeugen
         hb = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.Vertical, temp, Color.White)
         hbHorizontal = New System.Drawing.Drawing2D.HatchBrush(System.Drawing.Drawing2D.HatchStyle.Horizontal, temp, Color.White)
+        Dim schriftBrush As New SolidBrush(GetSchriftFarbe)
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 35992), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 35992), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         ' The swatch sits 10 units in from the right edge and is 5 wide. Its height covers three
         ' text lines to match the advance below. For example, a text height of 4 gives a swatch
@@ -54,11 +55,15 @@ Partial Public Class PrintRangeDachzeichnung
         PrintHatchRectangle(PrintEngine, hb, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5) * 3)
         p_printingArea.Y += y_offset * 3
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36086), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36086), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         PrintHatchRectangle(PrintEngine, hbHorizontal, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5) * 3)
         ' Advancing by 0.95 of a line packs the rows slightly tighter than the text height.
         p_printingArea.Y += y_offset * 0.95
+
+        schriftBrush.Dispose()
+        hb.Dispose()
+        hbHorizontal.Dispose()
 
         Return p_printingArea
     End Function
@@ -81,65 +86,67 @@ Partial Public Class PrintRangeDachzeichnung
 
         y_offset = 0.0
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36176), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        Dim schriftBrush As New SolidBrush(GetSchriftFarbe)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36176), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36192), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36192), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         ' Each swatch here is one line high, starting half a unit above the row height below the
         ' row top.
         PrintHatchRectangle(PrintEngine, m_brushBuegelObenFarbe, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5))
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36226), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36226), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         PrintHatchRectangle(PrintEngine, m_brushBuegelGlasFarbe, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5))
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36260), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36260), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         PrintHatchRectangle(PrintEngine, m_brushBuegelProfilFarbe, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5))
         p_printingArea.Y += y_offset * 0.95
         ' A second advance leaves one empty row between groups.
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36298), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36298), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36346) & 36360 & TranslateText(PrintEngine, 36366), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36346) & 36360 & TranslateText(PrintEngine, 36366), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         PrintHatchRectangle(PrintEngine, m_brushFirstBlechLiRe, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5))
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36382), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36382), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         PrintHatchRectangle(PrintEngine, m_brushFirstBlechMitte, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5))
         p_printingArea.Y += y_offset * 0.95
         ' A second advance leaves one empty row between groups.
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36396), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36396), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36346) & 36360 & TranslateText(PrintEngine, 36366), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36346) & 36360 & TranslateText(PrintEngine, 36366), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         PrintHatchRectangle(PrintEngine, m_brushSeitenBlechLiRe, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5))
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36446) & 36360 & TranslateText(PrintEngine, 36470), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36446) & 36360 & TranslateText(PrintEngine, 36470), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         PrintHatchRectangle(PrintEngine, m_brushSeitenBlechObenLiRe, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5))
         p_printingArea.Y += y_offset * 0.95
         ' A second advance leaves one empty row between groups.
         p_printingArea.Y += y_offset * 0.95
 
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36496), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36496), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         y_offset = height.Height
         ' The last row does not advance Y, so the returned area starts at this row.
         PrintHatchRectangle(PrintEngine, m_brushTraufschuerze, GetPageColor(), p_printingArea.X + p_printingArea.Width - 10, p_printingArea.Y + (y_offset - 0.5), 5.0, (y_offset - 0.5))
+        schriftBrush.Dispose()
 
         Return p_printingArea
 
@@ -155,6 +162,7 @@ Partial Public Class PrintRangeDachzeichnung
         Dim zeilenhoehe As Single
         Dim Laenge As Single
         Dim Felder As Integer
+        Dim schriftBrush As New SolidBrush(GetSchriftFarbe)
 
         Laenge = 0.0
         ' This line height, measured once from a sample text at width 100, is the unit for every
@@ -166,7 +174,7 @@ Partial Public Class PrintRangeDachzeichnung
             ' The extra note prints only for this system with a system length of at least 2.4.
             ' Every other case skips straight to the blank line and the second note.
             If Utilities.GetSystemLaenge(CType(p_DDZ.GestellSystem, Global.PVscout.Gestellsystem.Welvotia.Garleren).Laenge) >= 2.4 Then
-                height = PrintText(PrintEngine, TranslateText(PrintEngine, 36590), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+                height = PrintText(PrintEngine, TranslateText(PrintEngine, 36590), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
                 Laenge = height.Height
                 ' The note's printed height is rounded up to whole line heights, and one spare
                 ' line is added when it fits in five or fewer. For example, a height of 46 with a
@@ -182,8 +190,9 @@ Partial Public Class PrintRangeDachzeichnung
 
         ' This blank line is always added, even when the first note was skipped.
         p_printingArea.Y += zeilenhoehe
-        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36672), GetDefaultFont, New SolidBrush(GetSchriftFarbe), p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
+        height = PrintText(PrintEngine, TranslateText(PrintEngine, 36672), GetDefaultFont, schriftBrush, p_printingArea, Galnelio.Druck.PrintEngine.Alignment.MiddleLeft)
         Laenge = height.Height
+        schriftBrush.Dispose()
 
         ' Y is not advanced past the second note, so the returned area starts at that note's top.
         Return p_printingArea
