@@ -126,6 +126,9 @@ Partial Public Class PrintRangeDachzeichnung : Inherits Galnelio.Druck.PrintRang
 					 textFont, Brushes.Black, _
 					 New Rectangle(CInt(pUrsprung.X), CInt(pUrsprung.Y), CInt(gp.GetBounds().Width * p_faktor), CInt(p_offsetFuerMasspfeilUntenUndLinks / 2)), _
 					 Galnelio.Druck.PrintEngine.Alignment.Center)
+
+				textFont.Dispose()
+				penMass.Dispose()
 			End If
 		End If
 
@@ -154,6 +157,9 @@ Partial Public Class PrintRangeDachzeichnung : Inherits Galnelio.Druck.PrintRang
 
 			druckeMasspfeile(p_offsetFuerMasspfeilUntenUndLinks, p_zeigeHauptmasse, pMasspfeil, p_faktor, gpMasspfeil, p_DDZ)
 		End If
+
+		gp.Dispose()
+		gpMasspfeil.Dispose()
 
 		' Y is always the value set by the first placement step.
 		drucke_Dachzeichnung_Dachkontur = pUrsprung
