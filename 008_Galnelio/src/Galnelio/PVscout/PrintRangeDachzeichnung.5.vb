@@ -55,7 +55,7 @@ Partial Public Class PrintRangeDachzeichnung
         If (p_arrDachakenPunkte IsNot Nothing) Then
             drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_arrDachakenPunkte)
             For index = 0 To p_arrDachakenPunkte.Length - 1 Step 1
-                Dim rect As New RectangleF(p_arrDachakenPunkte(index).X - p_radius_mm / 2.0F, p_arrDachakenPunkte(index).Y - p_radius_mm / 2.0F, p_radius_mm, 2 * p_radius_mm)
+                Dim rect As New RectangleF(p_arrDachakenPunkte(index).X - p_radius_mm / 2.0F, p_arrDachakenPunkte(index).Y - p_radius_mm / 2.0F, p_radius_mm, p_radius_mm)
                 If p_arrDachakenGesetzt(index) Then
                     Me.PrintEngine.doPrintEllipse(p_SolidBrushFillDachhakenGesetzt, rect)
                 Else
