@@ -580,7 +580,7 @@ Partial Public Class PrintRangeDachzeichnung
             m_brushDachhakenpositionNichtGesetzt = New SolidBrush(m_colDachhakenpositionNichtGesetzt)
 
             m_brushSchiene = New SolidBrush(m_colSchiene)
-            m_brushQuerSchiene = New SolidBrush(m_colSchiene)
+            m_brushQuerSchiene = New SolidBrush(m_colQuerSchiene)
 
             ' Zone F and zone G use fixed RGB values rather than style colours, so they do not
             ' follow changes to Style.Color.
