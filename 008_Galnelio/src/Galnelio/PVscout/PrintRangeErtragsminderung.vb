@@ -273,8 +273,10 @@ Namespace Galnelio.PVscout
                   brushColorBackground = Color.LightGray
                End If
 
-               Me.PrintEngine.doPrintRectangle(New SolidBrush(brushColorBackground), zelle)
-               Me.PrintEngine.doPrintText(text, fontZelle, New SolidBrush(brushColorText), zelle, alignment)
+               Using brushBackground As New SolidBrush(brushColorBackground), brushText As New SolidBrush(brushColorText)
+                  Me.PrintEngine.doPrintRectangle(brushBackground, zelle)
+                  Me.PrintEngine.doPrintText(text, fontZelle, brushText, zelle, alignment)
+               End Using
 
                zelle.X = zelle.X + zelle.Width
             Next
@@ -297,8 +299,8 @@ Namespace Galnelio.PVscout
          Me.PrintEngine.doPrintLine(pen, ecke.Right, ecke.Bottom, ecke.Right, p_printingArea.Bottom)
          Me.PrintEngine.doPrintLine(pen, ecke.Right, ecke.Bottom, p_printingArea.Right, ecke.Bottom)
 
-         Me.PrintEngine.doPrintText(Me.PrintEngine.getText("Neigung"), fontWichtig, ecke, Galnelio.Druck.PrintEngine.Alignment.AlignLeftBottom)
-         Me.PrintEngine.doPrintText(Me.PrintEngine.getText("Ausrichtung"), fontWichtig, ecke, Galnelio.Druck.PrintEngine.Alignment.AlignRight)
+         Me.PrintEngine.doPrintText(Me.PrintEngine.getText("Neigung"), fontWichtig, ecke, Galnelio.Druck.PrintEngine.Alignment.AlignRight)
+         Me.PrintEngine.doPrintText(Me.PrintEngine.getText("Ausrichtung"), fontWichtig, ecke, Galnelio.Druck.PrintEngine.Alignment.AlignLeftBottom)
 
          'Fußzeile
          versatz = 0
@@ -306,7 +308,14 @@ Namespace Galnelio.PVscout
          ' footer keeps its position in design 2.0.
          textAreaFusszeile = New RectangleF(p_printingArea.Left, Me.PrintEngine.PrintingArea.Bottom - 31 + versatz, p_printingArea.Width, 30)
 
-         Me.PrintEngine.doPrintText(Me.PrintEngine.getText("p_PrintRangeErtragsminderung_Standort_text"), New Font(Style.Font.Allgemein.getDefaultFontFamily(), Style.Font.Allgemein.c_smallSize, FontStyle.Regular), textAreaFusszeile, Galnelio.Druck.PrintEngine.Alignment.AlignRight)
+         Using fontFusszeile As New Font(Style.Font.Allgemein.getDefaultFontFamily(), Style.Font.Allgemein.c_smallSize, FontStyle.Regular)
+            Me.PrintEngine.doPrintText(Me.PrintEngine.getText("p_PrintRangeErtragsminderung_Standort_text"), fontFusszeile, textAreaFusszeile, Galnelio.Druck.PrintEngine.Alignment.AlignRight)
+         End Using
+
+         pen.Dispose()
+         fontHeadline.Dispose()
+         fontDefault.Dispose()
+         fontWichtig.Dispose()
 
          Return True
 
