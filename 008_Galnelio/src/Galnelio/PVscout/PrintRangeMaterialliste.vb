@@ -305,7 +305,9 @@ Public Class PrintRangeMaterialliste
                 'Jede zweite Zeile, einfaerben
                 If ((lastIndex - m_Anzahl0MengeArtiel) Mod 2 = 1) Then
                     farbe = Drawing.Color.LightGray
-                    PrintEngine.doPrintRectangle(New Drawing.SolidBrush(farbe), m_Materialliste_SpaltePosition_StartPosition_mm, y, m_Materialliste_SpaltePosition_Breite_mm + m_Materialliste_SpalteArtikelNummer_Breite_mm + m_Materialliste_SpalteArtikelBezeichnung_Breite_mm + m_Materialliste_SpalteAnzahl_Breite_mm + m_Materialliste_SpalteVerpackungseinheit_Breite_mm + m_Materialliste_SpalteEinheit_Breite_mm + m_Materialliste_SpalteKosten_Breite_mm, zeilenHoehe)
+                    Using zeilenBrush As New Drawing.SolidBrush(farbe)
+                        PrintEngine.doPrintRectangle(zeilenBrush, m_Materialliste_SpaltePosition_StartPosition_mm, y, m_Materialliste_SpaltePosition_Breite_mm + m_Materialliste_SpalteArtikelNummer_Breite_mm + m_Materialliste_SpalteArtikelBezeichnung_Breite_mm + m_Materialliste_SpalteAnzahl_Breite_mm + m_Materialliste_SpalteVerpackungseinheit_Breite_mm + m_Materialliste_SpalteEinheit_Breite_mm + m_Materialliste_SpalteKosten_Breite_mm, zeilenHoehe)
+                    End Using
                 End If
 
                 'Texte drucken
