@@ -92,9 +92,8 @@ Partial Public Class PrintRangeZusammenfassung
 
             If m_Projektdaten IsNot Nothing Then
 
-                ' Only the external flag marks project data as printed. Internal protection
-                ' without external protection still leads to the "no lightning protection" line.
-                If m_Projektdaten.AeussererBlitzschutz Then
+                ' Either the external or the internal flag marks project data as printed.
+                If m_Projektdaten.AeussererBlitzschutz OrElse m_Projektdaten.InnererBlitzschutz Then
                     blitzschutzGedruckt = True
                     p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.InternalLightningProtection), CStr(PrintEngine.getText(IIf(m_Projektdaten.InnererBlitzschutz, Language.Required, Language.NotRequired))), breite, "", 0, False)
                     p_printingArea = doPrintKeyValueUnit(p_printingArea, PrintEngine.getText(Language.ExternalLightningProtection), CStr(PrintEngine.getText(IIf(m_Projektdaten.AeussererBlitzschutz, Language.Yes, Language.No))), breite, "", 0, False)
