@@ -54,9 +54,8 @@ Partial Public Class PrintRangeZusammenfassung
             ' from the start on the next page.
             m_lastDachIndex = s
 
-            ' This limit scales with Top. With Top 500 the roof is printed only if Bottom is at
-            ' least 550.
-            If p_printingArea.Bottom < p_printingArea.Top * 1.1 Then Return False
+            ' Each roof needs at least 80 units below Top, as the other blocks do.
+            If p_printingArea.Bottom < p_printingArea.Top + 80 Then Return False
 
             Dim dz = m_DDZ.Item(s)
 
