@@ -100,12 +100,14 @@ Public Class Settings
         Dim p_Sprache As Integer = 1031
         p_key = Registry.LocalMachine.OpenSubKey(m_ProduktRegkey)
         If p_key IsNot Nothing Then
-            p_Sprache = CInt(p_key.GetValue("Sprache"))
-            If CInt(p_key.GetValue("Sprache")) <> 0 Then
-                Return (New CultureInfo(CInt(p_key.GetValue("Sprache")))).Name
-            Else
-                Return "de"
-            End If
+            Using p_key
+                p_Sprache = CInt(p_key.GetValue("Sprache"))
+                If CInt(p_key.GetValue("Sprache")) <> 0 Then
+                    Return (New CultureInfo(CInt(p_key.GetValue("Sprache")))).Name
+                Else
+                    Return "de"
+                End If
+            End Using
         End If
         Return "de-DE"
     End Function
@@ -133,6 +135,7 @@ Public Class Settings
         InitDefaultValue(SettingsParameter.StuecklistenExportTextKeySpalte4, "Surface_PVSC")
         InitDefaultValue(SettingsParameter.StuecklistenExportTextKeySpalte5, "ID_PVSC")
         InitDefaultValue(SettingsParameter.StuecklistenExportTextKeySpalte6, "Bestandteil_PVSC")
+        InitDefaultValue(SettingsParameter.StuecklistenExportTextKeySpalte7, String.Empty)
         InitDefaultValue(SettingsParameter.ZeigeBannerAn, True)
         InitDefaultValue(SettingsParameter.MaximalePhasenSchieflastBeachten, True)
         InitDefaultValue(SettingsParameter.MaximalePhasenSchieflastManuell, True)
@@ -157,6 +160,7 @@ Public Class Settings
         InitDefaultValue(SettingsParameter.PfadProjektdateien, Helper.IO.CombinePath(New String() {Environment.GetFolderPath(Environment.SpecialFolder.Personal), Application.ProductName, "projektdaten"}))
         InitDefaultValue(SettingsParameter.PfadStuecklistenexport, Helper.IO.CombinePath(New String() {Environment.GetFolderPath(Environment.SpecialFolder.Personal), Application.ProductName, "ausgabe"}))
         InitDefaultValue(SettingsParameter.DefaultPVM, Nothing)
+        InitDefaultValue(SettingsParameter.DefaultNachverschaltungsWR, Nothing)
         InitDefaultValue(SettingsParameter.Umsatzsteuer, 0)
         InitDefaultValue(SettingsParameter.PreissteigerungNetzbezugsstrom, 3)
         InitDefaultValue(SettingsParameter.VerschattungSonnenstandsalgorithmus, New DIN5034Teil2)
@@ -226,6 +230,7 @@ Public Class Settings
         InitSaveAlsoInProjectFileValue(SettingsParameter.StuecklistenExportTextKeySpalte4, False)
         InitSaveAlsoInProjectFileValue(SettingsParameter.StuecklistenExportTextKeySpalte5, False)
         InitSaveAlsoInProjectFileValue(SettingsParameter.StuecklistenExportTextKeySpalte6, False)
+        InitSaveAlsoInProjectFileValue(SettingsParameter.StuecklistenExportTextKeySpalte7, False)
         InitSaveAlsoInProjectFileValue(SettingsParameter.ZeigeBannerAn, False)
         InitSaveAlsoInProjectFileValue(SettingsParameter.MaximalePhasenSchieflastBeachten, True)
         InitSaveAlsoInProjectFileValue(SettingsParameter.MaximalePhasenSchieflastManuell, False)
@@ -246,6 +251,7 @@ Public Class Settings
         InitSaveAlsoInProjectFileValue(SettingsParameter.PfadProjektdateien, False)
         InitSaveAlsoInProjectFileValue(SettingsParameter.PfadStuecklistenexport, False)
         InitSaveAlsoInProjectFileValue(SettingsParameter.DefaultPVM, False)
+        InitSaveAlsoInProjectFileValue(SettingsParameter.DefaultNachverschaltungsWR, False)
         InitSaveAlsoInProjectFileValue(SettingsParameter.VerschattungSonnenstandsalgorithmus, False)
         InitSaveAlsoInProjectFileValue(SettingsParameter.VerschattungSchrittweiteInMinuten, False)
         InitSaveAlsoInProjectFileValue(SettingsParameter.VerschattungMinimaleElevationUeberHorizont_grad, False)
