@@ -89,7 +89,7 @@ Module ModDatenbankStatikZonen
                 Dim WS_Z As New StatikZonen
 
                 WS_Z.ID_Unique_Datei = ZeilenTeile(0)
-                WS_Z.ID_Standort = CDbl(ZeilenTeile(1)).ToString("11111")
+                WS_Z.ID_Standort = CDbl(ZeilenTeile(1)).ToString("00000")
                 WS_Z.SZ = ZeilenTeile(2)
                 WS_Z.WZ = ZeilenTeile(3)
                 WS_Z.HNN = ZeilenTeile(4)
