@@ -96,7 +96,7 @@ Module ModStatikZone
         lsaveFileDialog.FileName = "StandorteMitZonen.csv"
         lsaveFileDialog.Filter = "CSV Files (*.csv)|*.csv"
         lsaveFileDialog.OverwritePrompt = True
-        lsaveFileDialog.ShowDialog()
+        If lsaveFileDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         lsaveFileDialog.FilterIndex = 0
 
         ' Encoding.Default writes in the system ANSI code page.
@@ -134,7 +134,7 @@ Module ModStatikZone
         lsaveFileDialog.FileName = "StandorteMitZonen.csv"
         lsaveFileDialog.Filter = "CSV Files (*.csv)|*.csv"
         lsaveFileDialog.OverwritePrompt = True
-        lsaveFileDialog.ShowDialog()
+        If lsaveFileDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         lsaveFileDialog.FilterIndex = 0
 
         DerTextStream = New StreamWriter(lsaveFileDialog.FileName, False, System.Text.Encoding.Default)
@@ -157,7 +157,7 @@ Module ModStatikZone
 
         Dim ldatenbank As Dictionary(Of String, StatikZonen)
 
-        Dim lListeAusCSV As List(Of StatikZonen) = ImportZonenFromCSV()
+        Dim lListeAusCSV As List(Of StatikZonen) = If(ImportZonenFromCSV(), New List(Of StatikZonen))
 
         Dim lListeAusDB As List(Of StatikZonen) = getDatabaseStatikzonen()
 
@@ -219,38 +219,40 @@ Module ModStatikZone
         lopenFile.Title = "Bitte wählen Sie eine CSV Datei mit der Statikzonentabelle aus"
         If lopenFile.ShowDialog = DialogResult.OK Then
             Dim lStreamReader As StreamReader = New StreamReader(lopenFile.FileName, System.Text.Encoding.UTF8, True)
-
-            ' The first line is a header and is not read as data.
-            Dim lZeile As String = lStreamReader.ReadLine
-            lZeile = lStreamReader.ReadLine
-
-
-            Dim lListeAsZonen As New List(Of StatikZonen)
-            ' In VB an empty string compares equal to Nothing, so reading stops at the first blank
-            ' line as well as at the end of the file.
-            While Not lZeile = Nothing
-                ' Each row needs at least four fields, or indexing throws. Field 0 must convert
-                ' with CDbl in the current culture.
-                Dim lArray() As String = Split(lZeile, Helper.VERBINDER)
-
-                Dim lCsvZone As New StatikZonen
-
-                ' The ID goes through the same number format the export writes in its third
-                ' column, so matching compares formatted strings.
-                lCsvZone.ID_Standort = CDbl(lArray(0)).ToString(DEFAULT_NUMBER_FORMAT_3_AS_STRING)
-                lCsvZone.SZ = lArray(1)
-                lCsvZone.WZ = lArray(2)
-                lCsvZone.Meta_CI = lArray(3)
-                ' Every row from the table counts as a station with zones.
-                lCsvZone.hatStatikZonen = True
-
-                lListeAsZonen.Add(lCsvZone)
-
+            Try
+                ' The first line is a header and is not read as data.
+                Dim lZeile As String = lStreamReader.ReadLine
                 lZeile = lStreamReader.ReadLine
-            End While
 
-            lStreamReader.Close()
-            Return lListeAsZonen
+
+                Dim lListeAsZonen As New List(Of StatikZonen)
+                ' In VB an empty string compares equal to Nothing, so reading stops at the first blank
+                ' line as well as at the end of the file.
+                While Not lZeile = Nothing
+                    ' Each row needs at least four fields, or indexing throws. Field 0 must convert
+                    ' with CDbl in the current culture.
+                    Dim lArray() As String = Split(lZeile, Helper.VERBINDER)
+
+                    Dim lCsvZone As New StatikZonen
+
+                    ' The ID goes through the same number format the export writes in its third
+                    ' column, so matching compares formatted strings.
+                    lCsvZone.ID_Standort = CDbl(lArray(0)).ToString(DEFAULT_NUMBER_FORMAT_3_AS_STRING)
+                    lCsvZone.SZ = lArray(1)
+                    lCsvZone.WZ = lArray(2)
+                    lCsvZone.Meta_CI = lArray(3)
+                    ' Every row from the table counts as a station with zones.
+                    lCsvZone.hatStatikZonen = True
+
+                    lListeAsZonen.Add(lCsvZone)
+
+                    lZeile = lStreamReader.ReadLine
+                End While
+
+                Return lListeAsZonen
+            Finally
+                lStreamReader.Close()
+            End Try
         Else
             Return Nothing
         End If
