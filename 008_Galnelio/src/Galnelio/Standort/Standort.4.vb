@@ -363,9 +363,9 @@ Namespace Galnelio.Standort
 
         Public Shared Function leseMittlereEinstrahlungsLeistungInDenOberen10kWhproqm_W_pro_qmTyp0004ein(ByVal p_StreamReader As StreamReader, ByVal p_Neigung As Integer, ByVal p_Azimut As Integer) As Integer
             Dim azimut_AddDown As Integer
-            ' Or works here as a bitwise OR of the two integer quotients, not as a choice between
-            ' them. With azimut 0, this is 18 Or -18 = -2. With azimut 20, it is 20 Or -16 = -12.
-            azimut_AddDown = (p_Azimut + 180) \ 10 Or (p_Azimut - 180) \ 10
+            ' One of the two integer quotients is chosen, depending on the azimut. With azimut 0,
+            ' this is 18. With azimut 20, it is 20. With azimut 200, it is 2.
+            azimut_AddDown = If(p_Azimut < 180, (p_Azimut + 180) \ 10, (p_Azimut - 180) \ 10)
             Dim rtnValue As Integer = 0
             Dim neigung_AddDown As Integer
             neigung_AddDown = p_Neigung
