@@ -48,7 +48,7 @@ Partial Public Class Standort
             ' exactly, or every class is read from the wrong record.
             Dim i_a As Integer
             For i_a = 0 To c_Einstrahlungsklassen 'Alle Zeilen bombadieren
-                Dim s_Satz As String = p_StreamReader.ReadLine().ToString
+                Dim s_Satz As String = p_StreamReader.ReadLine()
                 ' An empty line ends the records early, and all later classes stay 0.
                 If s_Satz Is Nothing OrElse String.IsNullOrEmpty(s_Satz) Then
                     Exit For
@@ -110,7 +110,7 @@ Partial Public Class Standort
             ' Type 0004 has 12 header lines, one fewer than types 0003a and 0004a.
             Dim i_a As Integer
             For i_a = 0 To c_Einstrahlungsklassen 'Alle Zeilen bombadieren
-                Dim s_Satz As String = p_StreamReader.ReadLine().ToString
+                Dim s_Satz As String = p_StreamReader.ReadLine()
                 If s_Satz Is Nothing OrElse String.IsNullOrEmpty(s_Satz) Then
                     Exit For
                 End If
@@ -165,7 +165,7 @@ Partial Public Class Standort
             ' Type 0004a has 13 header lines, the same as type 0003a.
             Dim i_a As Integer
             For i_a = 0 To c_Einstrahlungsklassen 'Alle Zeilen bombadieren
-                Dim s_Satz As String = p_StreamReader.ReadLine().ToString
+                Dim s_Satz As String = p_StreamReader.ReadLine()
                 If s_Satz Is Nothing OrElse String.IsNullOrEmpty(s_Satz) Then
                     Exit For
                 End If
@@ -232,7 +232,7 @@ Partial Public Class Standort
             ' types.
             Dim i_a As Integer
             For i_a = 0 To c_Einstrahlungsklassen 'Alle Zeilen bombadieren
-                Dim s_Satz As String = p_StreamReader.ReadLine().ToString
+                Dim s_Satz As String = p_StreamReader.ReadLine()
                 If s_Satz Is Nothing OrElse String.IsNullOrEmpty(s_Satz) Then
                     Exit For
                 End If
@@ -290,7 +290,7 @@ Partial Public Class Standort
             ' This loop stops at c_Einstrahlungsklassen - 1, so the last slot of the 1231-element
             ' array is never filled and stays 0.
             For i_a = 0 To c_Einstrahlungsklassen - 1 'Alle Zeilen bombadieren
-                Dim s_Satz As String = p_StreamReader.ReadLine().ToString
+                Dim s_Satz As String = p_StreamReader.ReadLine()
                 If s_Satz Is Nothing OrElse String.IsNullOrEmpty(s_Satz) Then
                     Exit For
                 End If
@@ -354,7 +354,7 @@ Partial Public Class Standort
             Dim i_a As Integer
             ' As in type 0004a, the last slot is never filled and stays 0.
             For i_a = 0 To c_Einstrahlungsklassen - 1 'Alle Zeilen bombadieren
-                Dim s_Satz As String = p_StreamReader.ReadLine().ToString
+                Dim s_Satz As String = p_StreamReader.ReadLine()
                 If s_Satz Is Nothing OrElse String.IsNullOrEmpty(s_Satz) Then
                     Exit For
                 End If
