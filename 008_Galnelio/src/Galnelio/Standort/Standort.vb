@@ -262,10 +262,13 @@ Partial Public Class Standort
         writer.WriteAttributeString("GeoBreite_grad", System.Xml.XmlConvert.ToString(Me.m_GeoBreite_grad))
         writer.WriteAttributeString("GeoLaenge_grad", System.Xml.XmlConvert.ToString(Me.m_GeoLaenge_grad))
         writer.WriteAttributeString("ZeitZone", System.Xml.XmlConvert.ToString(Me.m_zeitZone))
-        ' m_lieferant must be set before writing, since the constructor leaves it Nothing.
-        writer.WriteStartElement("Lieferant")
-        m_lieferant.WriteXml(writer)
-        writer.WriteEndElement()
+        ' The supplier element is written only when m_lieferant is set, since the constructor
+        ' leaves it Nothing.
+        If m_lieferant IsNot Nothing Then
+            writer.WriteStartElement("Lieferant")
+            m_lieferant.WriteXml(writer)
+            writer.WriteEndElement()
+        End If
 
     End Sub
 
