@@ -264,9 +264,10 @@ Namespace Galnelio.Standort
             Catch ex As Exception
 
                 ' A bad number or boolean ends the loop early. Attributes read before the failure
-                ' keep their new values, later ones keep their defaults, and the caller is not
-                ' told.
+                ' keep their new values, later ones keep their defaults, and the exception is
+                ' passed on to the caller.
                 Console.WriteLine(ex.Message + ex.StackTrace)
+                Throw
             End Try
 
 
@@ -432,11 +433,10 @@ Namespace Galnelio.Standort
 
         Public Function Copy() As Galnelio.Standort.StatikZonen
 
-            ' Copy sends the already padded ID back through the constructor, so "000042" stays
-            ' "000042". With the default empty ID, CDbl throws and Copy returns Nothing instead of
-            ' an object.
+            ' Copy takes every field as it is, so "000042" stays "000042" and an empty ID stays
+            ' empty.
             Try
-                Dim L_StatikZoneCopy = New Galnelio.Standort.StatikZonen(Me.m_ID_Unique_Datei, Me.m_ID_Standort, Me.m_SZ, Me.m_WZ, Me.m_HNN, Me.m_Laengengrad, Me.m_Breitengrad, Me.m_hatStatikZonen, Me.m_filename, Me.m_Meta_OrtName, Me.m_Meta_CI)
+                Dim L_StatikZoneCopy = DirectCast(Me.MemberwiseClone(), Galnelio.Standort.StatikZonen)
                 Return L_StatikZoneCopy
             Catch ex As Exception
                 Return Nothing
