@@ -453,7 +453,7 @@ Namespace Galnelio.Standort.Typ
             If (Not objA Is Nothing And objB Is Nothing) = True Then Return False
             If (objA Is Nothing And Not objB Is Nothing) = True Then Return False
             If objA.GetType.Equals(objB.GetType) = False Then Return False
-            If TypeOf objA Is Gelaendekategorie = False Then Return True
+            If TypeOf objA Is Gelaendekategorie = False Then Return objA.Equals(objB)
 
 
             Dim _objA As Gelaendekategorie = CType(objA, Gelaendekategorie)
