@@ -139,7 +139,7 @@ Namespace Galnelio.Standort.Typ
 
                             Case Else
                                 ' nicht gefundene Daten überlesen
-                                reader.ReadElementString()
+                                reader.Skip()
                         End Select
                     Else
                         ' Text, whitespace and other non-element nodes are stepped over one by
@@ -151,6 +151,7 @@ Namespace Galnelio.Standort.Typ
 
                 reader.ReadEndElement() ' von rootelement
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
