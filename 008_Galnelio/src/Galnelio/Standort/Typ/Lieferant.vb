@@ -102,8 +102,9 @@ Partial Public Class Lieferant
             reader.ReadEndElement()
 
         Catch ex As Exception
-            ' Errors are only logged, so the provider may be left partly filled.
+            ' Errors are logged and then passed on to the caller.
             System.Console.WriteLine("Exception beim parsen vom Lieferant:" & ex.Message & "" & ex.StackTrace)
+            Throw
         End Try
     End Sub
 
