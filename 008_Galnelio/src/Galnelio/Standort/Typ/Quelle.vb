@@ -88,6 +88,9 @@ Partial Public Class Quelle
 
                             Case "key"
                                 m_Key = reader.ReadElementString
+
+                            Case Else
+                                reader.Skip()
                         End Select
 
                     ElseIf Not reader.Read() Then
