@@ -404,14 +404,17 @@ Partial Public Class Schneelastzone
     ''' <remarks></remarks>
     Public Shared Function getSchneelastZonenFR() As Schneelastzone()
 
-        ' This list holds the Unbekannt zone plus A1, B1, C1 and D. The zones A2, B2, C2 and E are
-        ' defined, but callers cannot get them from this list.
-        Dim ret(4) As Schneelastzone
+        ' This list holds the Unbekannt zone plus A1, A2, B1, B2, C1, C2, D and E.
+        Dim ret(8) As Schneelastzone
         ret(0) = SLZ_FR_UNBEKANNT
         ret(1) = SLZ_FR_A1
-        ret(2) = SLZ_FR_B1
-        ret(3) = SLZ_FR_C1
-        ret(4) = SLZ_FR_D
+        ret(2) = SLZ_FR_A2
+        ret(3) = SLZ_FR_B1
+        ret(4) = SLZ_FR_B2
+        ret(5) = SLZ_FR_C1
+        ret(6) = SLZ_FR_C2
+        ret(7) = SLZ_FR_D
+        ret(8) = SLZ_FR_E
         Return ret
     End Function
 
