@@ -127,7 +127,7 @@ Namespace Galnelio.Standort.Typ
                                 Case Else
                                     ' Unknown child elements are read past, so XML with extra
                                     ' fields still loads.
-                                    reader.ReadElementString()
+                                    reader.Skip()
                             End Select
                         Else
                             ' Stops if the input ends before the closing tag.
@@ -137,6 +137,7 @@ Namespace Galnelio.Standort.Typ
                     reader.ReadEndElement()
                 End If
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
@@ -190,7 +191,7 @@ Namespace Galnelio.Standort.Typ
 
             ' Entries count as equal when TextKey and Value both match, so a copy or a
             ' deserialized entry equals the shared catalogue instance it came from.
-            If Not TypeOf objA Is SchneelastzoneVerfeinerung Then Return True
+            If Not TypeOf objA Is SchneelastzoneVerfeinerung Then Return objA.Equals(objB)
 
 
             Dim sz_verf_a As SchneelastzoneVerfeinerung = CType(objA, SchneelastzoneVerfeinerung)
