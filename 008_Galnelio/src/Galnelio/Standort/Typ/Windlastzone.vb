@@ -358,7 +358,8 @@ Namespace Galnelio.Standort.Typ
                 While Not (reader.LocalName = strName And reader.NodeType = System.Xml.XmlNodeType.EndElement)
 
                     ' Each branch must move the reader forward, or the loop would never end.
-                    ' ReadElementString consumes a whole child and Read skips anything else.
+                    ' ReadElementString and Skip consume a whole child and Read skips anything
+                    ' else.
                     If (reader.NodeType = System.Xml.XmlNodeType.Element) Then
 
                         'Lesen von Daten
@@ -375,9 +376,9 @@ Namespace Galnelio.Standort.Typ
 
                         Else
 
-                            ' Unrecognised child elements are read and discarded, so extra
-                            ' elements in the XML do not stop the load.
-                            reader.ReadElementString()
+                            ' Unrecognised child elements, nested ones included, are skipped,
+                            ' so extra elements in the XML do not stop the load.
+                            reader.Skip()
 
                         End If
 
@@ -394,6 +395,7 @@ Namespace Galnelio.Standort.Typ
 
             Catch exp As Exception
 
+                Throw
 
             End Try
 
