@@ -85,6 +85,10 @@ Partial Public Class BillOfMaterials
                             Case STEM_
                                 Dim ItempName As String
                                 ItempName = reader.LocalName
+                                If reader.IsEmptyElement Then
+                                    reader.Read()
+                                    Exit Select
+                                End If
                                 reader.ReadStartElement(ItempName)
                                 Do Until reader.LocalName = ItempName And reader.NodeType = Xml.XmlNodeType.EndElement
                                     If reader.NodeType = Xml.XmlNodeType.Element Then
