@@ -69,7 +69,7 @@ Public Class BillOfMaterialsListe
             m_Stuecklistenliste = XML.ReadListFromXML(Of BillOfMaterials)(reader)
 
         Catch ex As Exception
-            Exit Sub
+            Throw
         End Try
 
     End Sub
