@@ -58,7 +58,7 @@ Namespace Galnelio.Stufe
                                 Case Else
                                     ' Unknown child elements are read and dropped, so they do not
                                     ' stop loading.
-                                    reader.ReadElementString()
+                                    reader.Skip()
                             End Select
                         ElseIf Not reader.Read() Then
                             Exit While
@@ -68,10 +68,11 @@ Namespace Galnelio.Stufe
 
 
             Catch ex As Exception
-                ' Errors while reading are only written to the console and not rethrown. The
+                ' Errors while reading are written to the console and then rethrown. The
                 ' object keeps whatever was read before the error.
                 Dim errortext As String = "Unexpected Adapter-error." & vbNewLine & ex.Message & vbNewLine & ex.StackTrace
                 Console.WriteLine(errortext)
+                Throw
             End Try
             Return
 
