@@ -53,7 +53,7 @@ Namespace Galnelio.Stufe
                                 m_Freischalter = New Global.PVscout.Artikel.Freischalter
                                 m_Freischalter.ReadXml(reader)
                             Case Else
-                                reader.ReadElementString()
+                                reader.Skip()
                         End Select
                     Else
                         If Not reader.Read Then
@@ -65,6 +65,7 @@ Namespace Galnelio.Stufe
             Catch ex As Exception
                 Dim fehlermeldung As String = "Error: (" & ex.Message & "); exit Read()" & ex.StackTrace
                 System.Console.WriteLine(fehlermeldung)
+                Throw
             End Try
         End Sub
 
