@@ -32,10 +32,13 @@ Partial Public Class Stufe
                     Select Case reader.LocalName
                         Case "Anzahl"
                             m_Anzahl = XML.XMLStringToInt32(reader.ReadElementString, 0)
+                        Case "Stufe"
+                            ' WriteXml nests its content in an inner Stufe element.
+                            MyClass.ReadXml(reader)
                         Case Else
                             ' Unknown child elements are skipped, so files with extra fields still
                             ' load.
-                            reader.ReadElementString()
+                            reader.Skip()
                     End Select
                 Else
                     ' At end of input the end tag is never consumed.
@@ -45,6 +48,7 @@ Partial Public Class Stufe
             reader.ReadEndElement()
         Catch ex As Exception
             Console.WriteLine("Error" & ex.Message & "at" & ex.StackTrace)
+            Throw
         End Try
     End Sub
     Public Overridable Sub WriteXml(writer As XmlWriter) Implements IXmlSerializable.WriteXml
