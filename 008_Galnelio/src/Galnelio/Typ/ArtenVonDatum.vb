@@ -130,7 +130,7 @@ Namespace Galnelio.Typ
                         If (strElementName = "TextKey") Then
                             Me.m_TextKey = reader.ReadElementString()
                         Else
-                            reader.ReadElementString()
+                            reader.Skip()
                         End If
                     ElseIf (Not reader.Read()) Then
                         ' If the input ends before the closing tag, this returns without
@@ -143,9 +143,9 @@ Namespace Galnelio.Typ
                 reader.ReadEndElement()
 
             Catch ex As System.Exception
-                ' Errors are only written to the console. The object stays usable with whatever
-                ' key it had when the error occurred.
+                ' Errors are written to the console and then passed on to the caller.
                 System.Console.WriteLine("Fehler beim Lesen von ArtenVonDatum: " & ex.Message & vbCrLf & ex.StackTrace)
+                Throw
             End Try
 
         End Sub
