@@ -163,7 +163,7 @@ Namespace Galnelio.Typ
                   m_TextKey = reader.ReadElementString()
                 ' Unknown child elements are skipped so that extra entries do not stop reading.
                 Case Else
-                  reader.ReadElementString()
+                  reader.Skip()
               End Select
             Case Else
               ' If the stream ends here, the method returns without reading the end element.
@@ -175,9 +175,9 @@ Namespace Galnelio.Typ
         reader.ReadEndElement()
       Catch exp As Exception
 
-        ' Any failure, such as a non-integer Value, is only logged. Fields read before it keep
-        ' their new values.
+        ' Any failure, such as a non-integer Value, is logged and passed on to the caller.
         Console.WriteLine("INFO: " & exp.Message & " :: " & exp.StackTrace)
+        Throw
 
       End Try
     End Sub
