@@ -132,7 +132,7 @@ Public Class Datenbank
                         If elementName = "typ" Then
                             m_TextKey = reader.ReadElementString()
                         Else
-                            reader.ReadElementString()
+                            reader.Skip()
                         End If ' elementName = "typ"
                     ElseIf Not reader.Read() Then
                         Exit Sub
@@ -141,9 +141,9 @@ Public Class Datenbank
                 reader.ReadEndElement()
             End If ' reader.IsEmptyElement
         Catch ex As Exception
-            ' Read errors are only logged. The object keeps whatever key it had, and the caller is
-            ' not told.
+            ' Read errors are logged and passed on to the caller.
             Console.WriteLine("Datenbank.ReadXml(System.Xml.XmlReader) -- " & ex.Message & " | " & ex.StackTrace)
+            Throw
         End Try ' Try...
 
     End Sub ' ReadXml
