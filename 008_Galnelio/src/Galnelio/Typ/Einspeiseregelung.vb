@@ -80,7 +80,7 @@ Namespace Galnelio.Typ
                         If reader.NodeType = XmlNodeType.Element Then
                             Select Case reader.LocalName
                                 Case "textKey" : m_TextKey = reader.ReadElementString()
-                                Case Else : reader.ReadElementString()
+                                Case Else : reader.Skip()
                             End Select
                         Else
                             ' If the input ends before the end tag, this returns without reading
@@ -92,8 +92,9 @@ Namespace Galnelio.Typ
 
                 End If
             Catch ex As Exception
-                ' Read errors are only logged; the key keeps whatever was read before the failure.
+                ' Read errors are logged and passed on to the caller.
                 System.Console.WriteLine(ex.Message + ex.StackTrace)
+                Throw
             End Try
         End Sub
 
