@@ -113,9 +113,9 @@ Namespace Galnelio.Typ
                         Else
                             ' Unknown child elements are consumed so the loop can reach the
                             ' closing tag.
-                            reader.ReadElementString()
+                            reader.Skip()
                         End If
-                        ' ReadElementString has already moved the reader on, so calling Read here
+                        ' ReadElementString and Skip have already moved the reader on, so calling Read here
                         ' would skip a node.
                         Continue Do
                     End If
@@ -128,6 +128,7 @@ Namespace Galnelio.Typ
                 reader.ReadEndElement()
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
