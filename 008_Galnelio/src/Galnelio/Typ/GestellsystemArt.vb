@@ -147,7 +147,7 @@ Namespace Galnelio.Typ
             If childName = "GESTELLSYSTEMART" Then
               m_TextKey = reader.ReadElementString()
             Else
-              reader.ReadElementString()
+              reader.Skip()
             End If
           Else
             ' If the input ends early, this returns without reading an end element.
@@ -160,9 +160,9 @@ Namespace Galnelio.Typ
         reader.ReadEndElement()
 
       Catch ex As Exception
-        ' Errors are only written to the console, and the key keeps whatever value it held before
-        ' the failure.
+        ' Errors are written to the console and then passed on to the caller.
         Console.WriteLine("Fehler beim Einlesen: " + ex.Message + " " + ex.StackTrace)
+        Throw
       End Try
     End Sub
 
