@@ -67,7 +67,7 @@ Partial Public Class Verpolungsschutz
                         Case "Marke"
                             Me.m_TextKey = CType(reader.ReadElementString, String)
                         Case Else
-                            reader.ReadElementString()
+                            reader.Skip()
                     End Select
                 ElseIf Not reader.Read Then
                     Return
@@ -76,6 +76,7 @@ Partial Public Class Verpolungsschutz
             reader.ReadEndElement()
         Catch ex As Exception
             Console.WriteLine("Fehler in Funktion ReadXml der Klasse Verpolungsschutz: " & ex.Message & vbCrLf & ex.StackTrace)
+            Throw
         End Try
     End Sub
 
