@@ -63,13 +63,14 @@ Namespace Galnelio.Typ
 							Case Else
 								' Unknown child elements are consumed and discarded, so extra data
 								' in the XML does not stop loading.
-								reader.ReadElementString()
+								reader.Skip()
 						End Select
 					End While
 					reader.ReadEndElement()
 				End If
 			Catch ex As Exception
 				Console.WriteLine("Exception:" + ex.Message + "" + ex.StackTrace)
+				Throw
 			End Try
 		End Sub
 
