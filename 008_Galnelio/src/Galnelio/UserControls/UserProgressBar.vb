@@ -21,6 +21,7 @@ Public Class UserProgressBar
     Private m_colBar As System.Drawing.Color = System.Drawing.Color.Blue
     Private m_colBackground As System.Drawing.Color = System.Drawing.Color.White
     Dim m_Borderstyle As System.Windows.Forms.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+    Private m_bmp As Bitmap
 
     <Description("Ausrichtung: horizontal (true), vertikal (false)."), Category("Galnelio"), DefaultValue(GetType(Boolean), "True"), Browsable(True)> _
     Public Property Horizontal() As Boolean
@@ -35,6 +36,7 @@ Public Class UserProgressBar
             Me.Width = Me.Height
             Me.Height = w
             m_isHorz = value
+            Me.DoPaint()
         End Set
     End Property
 
@@ -251,6 +253,14 @@ Public Class UserProgressBar
         End If
     End Sub
 
+    Private Sub UserProgressBar_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Disposed
+        If Not NeverEndingTimer Is Nothing Then
+            NeverEndingTimer.Stop()
+            NeverEndingTimer.Dispose()
+            NeverEndingTimer = Nothing
+        End If
+    End Sub
+
     Public Sub DoPaint()
         Dim bmp As Bitmap
         Dim ThisBrush As SolidBrush
@@ -258,6 +268,7 @@ Public Class UserProgressBar
         Dim g As Graphics
         Dim ThisPercent As Decimal
 
+        If Me.Width <= 0 OrElse Me.Height <= 0 Then Exit Sub
         bmp = New Bitmap(Me.Width, Me.Height)
         Dim rct As New RectangleF(0, 0, Me.Width, Me.Height)
         g = Graphics.FromImage(bmp)
@@ -291,22 +302,32 @@ Public Class UserProgressBar
         If Me.TeilungenAnzeigen Then
             ' Berechnung der Anzahl der Teilungen.
             Dim i As Integer = 0
-            Dim totalSteps As Integer = CInt(rct.Width)
-            ' The line spacing is Width / Teilungen, for example 150 / 10 = 15 px. Lines are drawn
-            ' from x = 0 up to the filled width. Teilungen is never below 1, so the divisor is
-            ' never zero.
-            Dim stepsPt As Integer = CInt(Me.Width / Me.Teilungen)
+            Dim totalSteps As Integer = CInt(If(Me.Horizontal, rct.Width, rct.Height))
+            ' The line spacing is the bar length / Teilungen, for example 150 / 10 = 15 px, and at
+            ' least 1 px. Lines are drawn across the bar up to the filled length. Teilungen is
+            ' never below 1, so the divisor is never zero.
+            Dim stepsPt As Integer = Math.Max(1, CInt(If(Me.Horizontal, Me.Width, Me.Height) / Me.Teilungen))
             ' Schleife über alle vorhandenen Steps.
-            For x As Integer = i To totalSteps Step stepsPt
-                g.DrawLine(New Pen(Color.White), x, rct.Top, x, rct.Bottom)
-            Next
+            Using linePen As New Pen(Color.White)
+                For x As Integer = i To totalSteps Step stepsPt
+                    If Me.Horizontal Then
+                        g.DrawLine(linePen, x, rct.Top, x, rct.Bottom)
+                    Else
+                        Dim y As Single = If(Me.Reverse, rct.Top + x, rct.Bottom - x)
+                        g.DrawLine(linePen, rct.Left, y, rct.Right, y)
+                    End If
+                Next
+            End Using
         End If
         If Me.BorderStyle <> System.Windows.Forms.BorderStyle.None Then
             DrawBorder(g)
         End If
         BackBrush.Dispose()
         ThisBrush.Dispose()
+        g.Dispose()
         Me.BackgroundImage = bmp
+        If m_bmp IsNot Nothing Then m_bmp.Dispose()
+        m_bmp = bmp
     End Sub
 
     Private Sub m_neverendingtimer_tick(ByVal sender As Object, ByVal e As EventArgs) Handles NeverEndingTimer.Tick
@@ -334,6 +355,7 @@ Public Class UserProgressBar
     ''' </summary>
     Protected Overrides Sub OnResize(e As EventArgs)
         Me.DoPaint()
+        MyBase.OnResize(e)
     End Sub
 
     Public Sub PerformStep()
@@ -350,8 +372,8 @@ Public Class UserProgressBar
         ' Fixed3D draws top and left dark and bottom and right light, which gives a sunken edge.
         ' FixedSingle draws all four sides black.
         If Me.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle Then
-            bub = Pens.Black
-            brrb = Pens.Black
+            bub.Color = System.Drawing.Color.Black
+            brrb.Color = System.Drawing.Color.Black
         End If
 
         Dim rct As Rectangle = Me.ClientRectangle
@@ -359,6 +381,8 @@ Public Class UserProgressBar
         g.DrawLine(bub, New Point(rct.Left, rct.Top), New Point(rct.Left, rct.Height - bw))
         g.DrawLine(brrb, New Point(rct.Left, rct.Height - bw), New Point(rct.Width - bw, rct.Height - bw))
         g.DrawLine(brrb, New Point(rct.Width - bw, rct.Top), New Point(rct.Width - bw, rct.Height - bw))
+        bub.Dispose()
+        brrb.Dispose()
     End Sub
 
 End Class
