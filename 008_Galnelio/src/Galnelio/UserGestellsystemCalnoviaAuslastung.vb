@@ -173,7 +173,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                         lvi.SubItems(1) = lvsiKeineSchiene
                     End If
                 Else
-                    Dim maxAbstand As Decimal = getMaxBefestigungsabstand_m(haken.getSchiene(nurStangenware), neigung, modul.Laenge_mm * 1000, windlast, schneelast)
+                    Dim maxAbstand As Decimal = getMaxBefestigungsabstand_m(haken.getSchiene(nurStangenware), neigung, modul.Laenge_mm / 1000, windlast, schneelast)
                     Dim auslastung As Double = getAuslastungModulfeld(maxAbstand, abstandBFM_m, abstandBFM_m, modul.Laenge_mm / 1000, modul.Breite_mm / 1000, 0.02D, anzahl_lagen, mitAufliegen, False, dach.Dachkonstruktion)
                     Dim lvsi As New ListViewItem.ListViewSubItem
 
