@@ -146,7 +146,7 @@ Partial Public Class UserGestellsystemMiveTro
                     Me.FormParent.nudNeigung.Value = CDec(WelroNo.BaseGestellsystem.MiveTro.StandardNeigung())
                 End If
             Catch ex As Exception
-                Me.FormParent.nudNeigung.Value = CDec("")
+                Me.FormParent.nudNeigung.Value = Math.Min(Math.Max(CDec(WelroNo.BaseGestellsystem.MiveTro.StandardNeigung()), Me.FormParent.nudNeigung.Minimum), Me.FormParent.nudNeigung.Maximum)
             End Try
         Else
             ' A valid saved tilt is taken unchanged, so 30 shows as 30.
