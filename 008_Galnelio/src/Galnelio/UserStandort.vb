@@ -54,7 +54,6 @@ Partial Class UserStandort
         RaiseEvent KuestenabstandChanged(CDbl(labKuestenabstand.getValueAsDouble(0)))
     End Sub
     Private Sub cbLasteingabe_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If g_projekt.getWetterdaten_manuell Is Nothing Then Exit Sub
         ' Without manual weather data only the editing mode is switched; otherwise its class and
         ' load IDs are shown first.
         If g_projekt.getWetterdaten_manuell() Is Nothing Then
@@ -100,8 +99,6 @@ Partial Class UserStandort
         ' An empty field gets a default before the event, so listeners always receive a number.
         If lab_windgeschwindigkeit.isEmpty Then
             lab_windgeschwindigkeit.setValue(clsWetterdaten_manuell.DEFAULT_WINDGESCHWINDIGKEIT)
-        Else
-            lab_windgeschwindigkeit.setValue(clsWetterdaten_manuell.DEFAULT_WINDGESCHWINDIGKEIT)
         End If
         ' The event carries the checkbox state and both current values, so leaving either field
         ' reports the full pair.
@@ -112,8 +109,6 @@ Partial Class UserStandort
     Private Sub labSchneelastAmBoden_LostFocus(ByVal p_sender As Object, ByVal e As System.EventArgs)
         If labSchneelastAmBoden.isEmpty = True Then
             labSchneelastAmBoden.setValue(clsWetterdaten_manuell.DEFAULT_SCHNEELAST)
-        Else
-            labSchneelastAmBoden.setValue(clsWetterdaten_manuell.DEFAULT_WINDGESCHWINDIGKEIT)
         End If
         RaiseEvent LasteingabeChanged(p_sender, cbLasteingabe.Checked,
                                       CDbl(lab_windgeschwindigkeit.getValueAsDouble(0)),
