@@ -214,11 +214,11 @@ Namespace Galnelio
 							sum = CDec(sum + p_selLastgang.Daten(i).Wert)
 							count += 1
 							
-							If (i Mod mod500 = 0 AndAlso i <> 0) OrElse i = p_selLastgang.Daten.Length - 1 OrElse i = 90 Then
+							If (i Mod mod500 = 0 AndAlso i <> 0) OrElse i = p_selLastgang.Daten.Length - 1 Then
 								
 								' Blocks shorter than 500 readings are kept only at the last
-								' reading or at index 90; others are dropped.
-								If count >= 500 OrElse mod500 = 1 OrElse i = p_selLastgang.Daten.Length - 1 OrElse i = 90 Then
+								' reading; others are dropped.
+								If count >= 500 OrElse mod500 = 1 OrElse i = p_selLastgang.Daten.Length - 1 Then
 									' Short blocks are scaled to 500 readings, so 200 readings
 									' summing to 100 become 500 * 0.5 = 250. A day-mode point is
 									' 500 times its reading: 0.2 becomes 100.
