@@ -26,7 +26,7 @@ Partial Public Class UserVerbrauch
         If Me.cbo_Lastprofil.SelectedItem Is Nothing Then Return
         If Me.cbo_Datenjahr.SelectedItem Is Nothing Then Return
 
-        strText = ModSprache.getText(ModLastprofil.getLastprofil(CType(Me.cbo_Lastprofil.SelectedItem, Lastprofil.Profil), CStr(Me.cbo_Datenjahr.SelectedItem)).getInfo().Beschreibung.Trim()) & "@4663"
+        strText = ModSprache.getText(ModLastprofil.getLastprofil(CType(Me.cbo_Lastprofil.SelectedItem, Lastprofil.Profil), CStr(Me.cbo_Datenjahr.SelectedItem)).getInfo().Beschreibung.Trim()) & ModSprache.getText("@4663")
 
         If Me.cbo_Lastprofil.SelectedItem = Lastprofil.Profil.Datenmodell_Jahr Then
             strText &= ModSprache.getText("@4428")
@@ -181,8 +181,8 @@ Partial Public Class UserVerbrauch
 
         g_projekt.setDatenjahr(Me.cbo_Datenjahr.Text)
         g_projekt.setLastprofil(Me.cbo_Lastprofil.Text)
-        ' CDbl throws when the text is empty or not a number.
-        g_projekt.setJahresverbrauch(CDbl(Me.tbx_VerbrauchJahr.Text))
+        ' An empty or non-numeric text is stored as zero.
+        g_projekt.setJahresverbrauch(CType(Me.tbx_VerbrauchJahr, TextBoxDescValueUnitLanguage).getValueAsDouble(0))
         g_projekt.setLastgangImport(Me.rb_LastgangImport.Checked)
 
         g_projekt.setVerbrauchHaushalt(Me.ctrl_VerbrauchHaushaltDresden.getVerbrauchDaten())
