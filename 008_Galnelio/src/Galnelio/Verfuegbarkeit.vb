@@ -19,6 +19,7 @@ Namespace Galnelio
         Public Sub ReadXml(reader As XmlReader) Implements IXmlSerializable.ReadXml
             Dim content As String
             Dim root As String
+            Dim depth As Integer = -1
             Try
                 ' An empty element has no children and no end tag, so it is consumed and all
                 ' fields keep their values.
@@ -27,6 +28,7 @@ Namespace Galnelio
                     Exit Sub
                 End If
                 root = reader.LocalName
+                depth = reader.Depth
                 'Wird der anfänglich gefundene Tag übersprungen ?
                 reader.ReadStartElement(root)
                 Do Until (reader.LocalName = root And reader.NodeType = XmlNodeType.EndElement)
@@ -58,6 +60,12 @@ Namespace Galnelio
                 reader.ReadEndElement()
             Catch ex As Exception
                 Console.WriteLine("problems with  module File reading: " & ex.Message & vbCrLf & ex.StackTrace)
+                ' The rest of the element is stepped over so that reading goes on after its end tag.
+                If depth >= 0 AndAlso reader.ReadState = ReadState.Interactive Then
+                    Do While reader.Depth > depth AndAlso reader.Read()
+                    Loop
+                    If reader.Depth = depth AndAlso reader.NodeType = XmlNodeType.EndElement Then reader.ReadEndElement()
+                End If
             End Try
         End Sub
 
