@@ -40,8 +40,8 @@ Public Class Verkabelung
                         ' are skipped on load.
                         Case "Kabelstreckenarr" : m_KabelStreckeListenarr = New KabelStreckeListenArr : m_KabelStreckeListenarr.ReadXml(reader)
                         Case "SteckerBuchseListe" : m_SteckerBuchseListe = New SteckerBuchseListe : m_SteckerBuchseListe.ReadXml(reader)
-                        ' Unknown child elements are read and discarded so the loop keeps moving.
-                        Case Else : reader.ReadElementString()
+                        ' Unknown child elements are skipped whole, also those with child elements.
+                        Case Else : reader.Skip()
                     End Select
                 ElseIf Not reader.Read() Then
                     Return
@@ -49,9 +49,9 @@ Public Class Verkabelung
             Loop
             reader.ReadEndElement()
         Catch ex As Exception
-            ' Errors are only written to the console, so the caller gets an object holding
-            ' whatever was read before the failure.
+            ' Errors are written to the console and then passed on to the caller.
             Console.WriteLine("Die Importierten Datein Haben ein Ungültiges Format: " & ex.Message & ex.StackTrace)
+            Throw
         End Try
     End Sub
     ''' <summary>
