@@ -131,6 +131,8 @@ Partial Public Class Verschaltung
 
             Loop
 
+            If p_ListeVerschaltungA.Count > p_MaxAnzahlTreffer Then Exit Do
+
         Loop
 
         Return bEinzelVerschaltungGefunden
