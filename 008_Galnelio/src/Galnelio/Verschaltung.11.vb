@@ -311,7 +311,7 @@ Partial Public Class Verschaltung
             If CType(Me.Wechselrichter, Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count <= 0 Then
                 Return 0
             End If
-            If p_MPPTrackerIndex > CType(Me.Wechselrichter, Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count Then
+            If p_MPPTrackerIndex >= CType(Me.Wechselrichter, Galnelio.Artikel.Wechselrichter).ListMPPTracker.Count Then
                 Return 0
             End If
 
