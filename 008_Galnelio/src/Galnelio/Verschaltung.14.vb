@@ -109,9 +109,11 @@ Partial Public Class Verschaltung
                     Me.Anschlussklemmen.setzeAnschluss(Me.Wechselrichter.AnzahlEingaenge - 1, p, 0, 0, 0)
                 Next
 
-                ' The first combiner that fits ends the search over input counts, whether the
-                ' wiring is valid or not. Validity is checked after the loop.
-                Exit For
+                ' A combiner that fits ends the search over input counts only if the wiring is
+                ' valid. Otherwise the next input count is tried.
+                If Me.istVerschaltungGueltig() Then
+                    Exit For
+                End If
 
             ElseIf artikelModulverteiler Is Nothing AndAlso artikelFreischalter IsNot Nothing Then
 
