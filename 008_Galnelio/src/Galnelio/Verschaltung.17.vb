@@ -62,10 +62,10 @@ Partial Public Class Verschaltung
             ' An inverter with zero MPP trackers matches neither branch and adds nothing.
             If CType(CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Wechselrichter, Wechselrichter).ListMPPTracker.Count = 1 Then
                 ' Wechselrichter mit einem MPP Tracker: je zwei Stränge über einen Y-Stecker auf einen Eingang
-                intStrangzahlRest = CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.Count
-                ' Throws if Anschlussklemmen is empty, so at least one terminal is required. Each
-                ' terminal entry counts as one string, and all of them are wired under the first
-                ' terminal's Nummer.
+                intStrangzahlRest = CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.getAnzahlStraenge()
+                ' Throws if Anschlussklemmen is empty, so at least one terminal is required. The
+                ' strings of all terminal entries are added up, and all of them are wired under the
+                ' first terminal's Nummer.
                 intKlemmenNummer = CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Anschlussklemmen.ToArray()(0).AnzahlModuleProString
                 intAnzahlStrang = CType(p_TechnischMoeglicheVerschaltung, Verschaltung).Wechselrichter.AnzahlStrang
 
