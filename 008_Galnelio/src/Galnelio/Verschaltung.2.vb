@@ -296,8 +296,12 @@ Partial Public Class Verschaltung
 
             Else
 
-                ' The loop runs over A's count only, so entries that B has beyond A's length are
-                ' never examined.
+                ' Lists of different length are unequal; otherwise the entries are compared one
+                ' by one.
+                If objA.m_arrAnschlussklemmen.ToArray().GetLength(0) <> objB.m_arrAnschlussklemmen.ToArray().GetLength(0) Then
+                    Return False
+                End If
+
                 For Y = 0 To objA.m_arrAnschlussklemmen.ToArray().GetLength(0) - 1
 
                     Try
@@ -410,9 +414,17 @@ Partial Public Class Verschaltung
 
         End If
 
-        ' Terminal lists are compared entry by entry whenever both exist, with no separate path
-        ' for lists lacking Klemmen.
+        ' Terminal lists are compared entry by entry whenever both exist and have Klemmen;
+        ' otherwise they are compared as a whole.
         If Not objA.m_arrAnschlussklemmen Is Nothing And Not objB.m_arrAnschlussklemmen Is Nothing Then
+
+            If objA.m_arrAnschlussklemmen.Klemmen Is Nothing OrElse objB.m_arrAnschlussklemmen.Klemmen Is Nothing Then
+                Return Not (objA.m_arrAnschlussklemmen <> objB.m_arrAnschlussklemmen)
+            End If
+
+            If objA.m_arrAnschlussklemmen.ToArray().GetLength(0) <> objB.m_arrAnschlussklemmen.ToArray().GetLength(0) Then
+                Return False
+            End If
 
             For Y = 0 To objA.m_arrAnschlussklemmen.ToArray().GetLength(0) - 1
 
