@@ -442,8 +442,13 @@ Partial Public Class Verschaltung
             ' distributor stage, optional later stages and the inverter order number all feed into
             ' one final key.
             hashObjekte(0) = hashcode
-            hashObjekte(1) = Me.StufeYStecker.GetHashCode
-            hashObjekte(2) = Me.ModulverteilerStufe1.GetHashCode
+            hashObjekte(1) = Nothing
+            If Not Me.StufeYStecker Is Nothing Then
+                hashObjekte(1) = Me.StufeYStecker.GetHashCode
+            End If
+            If Not Me.ModulverteilerStufe1 Is Nothing Then
+                hashObjekte(2) = Me.ModulverteilerStufe1.GetHashCode
+            End If
             ' Slot 3 stays Nothing when neither the second distributor stage nor the DC isolator
             ' stage is present.
             If Not ModulverteilerStufe2 Is Nothing Then
