@@ -193,10 +193,10 @@ Namespace Galnelio
                             ' Einmpp-Tracker. Dann trifft die alte Rechenmethode zu.
                         ElseIf wr.AnzahlMppTracker = 1 Then
 
-                            ' The single-tracker path takes the DC disconnect flag from the
-                            ' inverter itself, negated.
+                            ' The single-tracker path requires a DC disconnect when the caller
+                            ' asks for one and the inverter has none built in.
                             verschaltungEinzeln.VerschaltungAufEinenMPP(maxAnzStringsAmWR_pro_MPPT, ASKminAnzStrings, minAnzStringsAmWR_pro_MPPT, p_anz,
-                                                              p_minAuslegung_prozent, p_maxAuslegung_prozent, p_SymmetrischeEinspeisungErforderlich, Not wr.DCFreischalter, listVerschaltungen, funktion_name, p_maxTemperatur_grad, p_LeistungsfaktorCosPhi_absolut)
+                                                              p_minAuslegung_prozent, p_maxAuslegung_prozent, p_SymmetrischeEinspeisungErforderlich, p_DCFreischalterErforderlich AndAlso Not wr.DCFreischalter, listVerschaltungen, funktion_name, p_maxTemperatur_grad, p_LeistungsfaktorCosPhi_absolut)
 
                         End If
                     End If
@@ -232,7 +232,7 @@ Namespace Galnelio
                     'ab hier 2 MPP, fester Inselbetrieb
                     Return True
 
-                Case "880 001432-9", "433-001089-1"
+                Case "880-001432-9", "433-001089-1"
                     Return True
 
             End Select
@@ -296,16 +296,16 @@ Namespace Galnelio
 
                             If anzahlStrings > 0 Then
                                 ' Picks the distributor with the smallest StranganzahlMax that
-                                ' still holds the remaining strings. On a tie, the first one in
+                                ' still holds the inputs per terminal. On a tie, the first one in
                                 ' the database list stays.
                                 listAllevorhandenenModulverteiler = ModPVscout.getModulverteilerDatabase
                                 If listAllevorhandenenModulverteiler IsNot Nothing Then
                                     For Each modVert In listAllevorhandenenModulverteiler
                                         If passenderModulverteiler Is Nothing Then
-                                            If modVert.StranganzahlMax >= anzahlStrings Then passenderModulverteiler = modVert
+                                            If modVert.StranganzahlMax >= modulverteilerMaxAnzahlEingaengen Then passenderModulverteiler = modVert
                                         Else
 
-                                            If modVert.StranganzahlMax >= anzahlStrings Then
+                                            If modVert.StranganzahlMax >= modulverteilerMaxAnzahlEingaengen Then
                                                 If passenderModulverteiler.StranganzahlMax > modVert.StranganzahlMax Then
                                                     passenderModulverteiler = modVert
                                                 End If
@@ -447,7 +447,7 @@ Namespace Galnelio
                             anzMod = anzMod + CInt(ModulverteilungsmatrixArr(i)) * maxAnzStringsProMPPTracker(i)
                         Next
 
-                        If (anzMod * p_PVModul.Pmpp_W <= (dblmaxPwr * p_maxLeistungsverhaeltnis_prozent) / 100 OrElse anzMod * p_PVModul.Pmpp_W >= (dblmaxPwr * p_minLeistungsverhaeltnis_prozent) / 100) Then
+                        If (anzMod * p_PVModul.Pmpp_W <= (dblmaxPwr * p_maxLeistungsverhaeltnis_prozent) / 100 AndAlso anzMod * p_PVModul.Pmpp_W >= (dblmaxPwr * p_minLeistungsverhaeltnis_prozent) / 100) Then
                             IstGueltig = True
 
                             For i = 0 To p_Wechselrichter.ListMPPTracker.Count - 1
