@@ -282,7 +282,7 @@ Partial Public Class Verschaltung
                 anschlussTyp = temp_Verschaltung.PVModul.TypDCAnschluss
 
                 If (y > 0) Then
-                    temp_Verschaltung.m_YSteckerStufe = New Stufe.YStecker(ModPVscout.getVerbindungAusDB(Anschluss.MC4, Stecker.ABZWEIGSTECKER), ModPVscout.getVerbindungAusDB(Anschluss.MC4, Stecker.ABZWEIGBUCHSE), y)
+                    temp_Verschaltung.m_YSteckerStufe = New Stufe.YStecker(ModPVscout.getVerbindungAusDB(anschlussTyp, Stecker.ABZWEIGSTECKER), ModPVscout.getVerbindungAusDB(anschlussTyp, Stecker.ABZWEIGBUCHSE), y)
                 Else
                     temp_Verschaltung.m_YSteckerStufe = Nothing
                 End If
@@ -322,9 +322,9 @@ Partial Public Class Verschaltung
         ' Each outer step caps modules per string at AnzahlModule while keeping the global
         ' minimum, so trackers may differ in string length within that range.
         For AnzahlModule = p_maxAnzModuleProString To p_minAnzModuleProString Step -1
-            ' A count of zero strings is also tried. All terminals are then empty, and the layout
-            ' survives only if zero modules and zero power are allowed.
-            For RestStrings = p_maxAnzStrings To 0 Step -1
+            ' A count of zero strings is also tried when p_minAnzStrings is zero. All terminals are
+            ' then empty, and the layout survives only if zero modules and zero power are allowed.
+            For RestStrings = p_maxAnzStrings To p_minAnzStrings Step -1
 
 
                 ' Strings are spread evenly with the first trackers filled first. Five strings on
