@@ -96,10 +96,9 @@ Namespace Galnelio
                                 End If
                             Else
                                 If iRestStrings > 0 Then
-                                    ' With this strict comparison, a reduced count equal to the
-                                    ' minimum connects nothing on the other trackers, and neither
-                                    ' counter advances.
-                                    If iModuleErsterMpp - iAbweichung > p_minAnzModuleProString Then
+                                    ' A reduced count at or above the minimum is connected on the
+                                    ' other trackers.
+                                    If iModuleErsterMpp - iAbweichung >= p_minAnzModuleProString Then
                                         If Me.Wechselrichter.MaxEingangsspannung >= calcVmpp(Me.Modul, p_maxTemperatur_grad, 1000, False) * iStringNr Then
                                             Me.Anschlussklemmen.StringAnschliessen(Me.Wechselrichter.AnzahlStrings - 1, iStrangNr, iModuleErsterMpp - iAbweichung, 1, iMppNr)
                                             iStrangNr = iStrangNr + 1
