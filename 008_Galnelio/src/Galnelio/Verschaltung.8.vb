@@ -33,6 +33,9 @@ Partial Public Class Verschaltung
                     Me.Anschlussklemmenliste.Add(Me.Wechselrichter.Anschlussklemmen - 1, i, 0, 0, 0)
                 Next
             Else
+                If Me.Anschlussklemmenliste Is Nothing Then
+                    Me.Anschlussklemmenliste = New Anschlussklemmenliste
+                End If
                 ' Without an isolator each string gets its own terminal, starting at 0.
                 For j As Integer = 0 To p_anzStrings - 1
                     Me.Anschlussklemmenliste.Add(Me.Wechselrichter.Anschlussklemmen - 1, j, p_anzPVModuleProString, 1, 0)
@@ -197,13 +200,13 @@ Partial Public Class Verschaltung
                 ' Central isolators and filter units are never considered here.
                 If Not (freischalter.IstZentralerFreischalter Or freischalter.IstSR_Filteranlage) Then
                     Dim intHalb As Decimal = Math.Ceiling(CDec(p_anzStraengeAufAlleModulverteiler) / i)
+                    Dim y_stecker As Galnelio.Artikel.Verbindung = Nothing
+                    Dim y_buchse As Galnelio.Artikel.Verbindung = Nothing
+                    Dim yLaengen As Integer = 0
+                    Dim yVerwenden As Boolean = False
                     ' Y-connectors are considered only when the strings per tracker of this
                     ' isolator exceed i.
                     If p_anzStraengeAufAlleModulverteiler / freischalter.AnzMPPTracker > i Then
-                        Dim y_stecker As Galnelio.Artikel.Verbindung
-                        Dim y_buchse As Galnelio.Artikel.Verbindung
-                        Dim yLaengen As Integer
-
                         y_stecker = CType(freischalter.Verbindungen.getVerbindung(Galnelio.Typ.Stecker.ABZWEIGSTECKER), Galnelio.Artikel.Verbindung)
                         y_buchse = CType(freischalter.Verbindungen.getVerbindung(Galnelio.Typ.Stecker.ABZWEIGBUCHSE), Galnelio.Artikel.Verbindung)
                         yLaengen = 0
@@ -218,15 +221,10 @@ Partial Public Class Verschaltung
                                 yLaengen = CInt((p_anzStraengeAufAlleModulverteiler - 1) / 2)
                                 intHalb = yLaengen + 1
                             End If
-                            ' Y-connectors are recorded only if the halved count then fits the
-                            ' isolator's trackers.
+                            ' Y-connectors are kept for this isolator only if the halved count then
+                            ' fits the isolator's trackers.
                             If intHalb / freischalter.AnzMPPTracker <= i Then
-                                If Me.YSteckerliste Is Nothing Then
-                                    Me.YSteckerliste = New Galnelio.Stufe.YStecker
-                                End If
-                                Me.YSteckerliste.addStecker(CType(y_stecker.Clone, Galnelio.Artikel.Verbindung))
-                                Me.YSteckerliste.addBuchse(CType(y_buchse.Clone, Galnelio.Artikel.Verbindung))
-                                Me.YSteckerliste.addAnzahl(yLaengen)
+                                yVerwenden = True
                             End If
                         End If
 
@@ -255,6 +253,14 @@ Partial Public Class Verschaltung
                         For cunt As Integer = i To Me.Wechselrichter.Anschlussklemmen - 1
                             Me.Anschlussklemmenliste.Add(Me.Wechselrichter.Anschlussklemmen - 1, cunt, 0, 0, 0)
                         Next
+                        If yVerwenden Then
+                            If Me.YSteckerliste Is Nothing Then
+                                Me.YSteckerliste = New Galnelio.Stufe.YStecker
+                            End If
+                            Me.YSteckerliste.addStecker(CType(y_stecker.Clone, Galnelio.Artikel.Verbindung))
+                            Me.YSteckerliste.addBuchse(CType(y_buchse.Clone, Galnelio.Artikel.Verbindung))
+                            Me.YSteckerliste.addAnzahl(yLaengen)
+                        End If
                         If Me.Freischalterliste Is Nothing Then
                             Me.Freischalterliste = New Galnelio.Stufe.Freischalter(freischalter, 1)
                         Else
