@@ -242,10 +242,13 @@ Partial Public Class Verschaltung
                         ' CInt rounds half to even, so 5 layouts with factor 2 become 2 per
                         ' inverter, and 7 become 4. The total can therefore differ from the wanted
                         ' count, which is why StartHochskalierenHinzuZuKombinationListe checks the
-                        ' module sum again. Counts below 3 are not divided but repeated for every
-                        ' inverter. p_faktorSymmetrie must be at least 1 here, or CInt throws
-                        ' OverflowException.
+                        ' module sum again. Counts below 3 are divided only where they split
+                        ' evenly over the inverters; otherwise every inverter gets them all and the
+                        ' module sum check drops the combination. p_faktorSymmetrie must be at least
+                        ' 1 here, or CInt throws OverflowException.
                         v_intergerResult = CInt(v_intergerResult / p_faktorSymmetrie)
+                    ElseIf v_intergerResult Mod p_faktorSymmetrie = 0 Then
+                        v_intergerResult = v_intergerResult \ p_faktorSymmetrie
                     End If
 
                     Dim v_kombination_KleinesDach As New Kombination()
@@ -259,7 +262,12 @@ Partial Public Class Verschaltung
                 Else
 
                     ' Den Rest des Dachs mit weiteren Verschaltungen ergänzen
-                    If istModulanzahlVerschaltbar(v_modulRestDachErgänzen, p_htab, p_arrEinstrahlung, v_verschaltung_erweitert, v_gefundeneVerschaltung) = False Then
+                    ' Every inverter gets a filler for its equal share of the remainder, so a
+                    ' remainder that does not split evenly over the inverters gives no combination.
+                    If v_modulRestDachErgänzen Mod p_faktorSymmetrie <> 0 Then
+                        Continue For
+                    End If
+                    If istModulanzahlVerschaltbar(v_modulRestDachErgänzen \ p_faktorSymmetrie, p_htab, p_arrEinstrahlung, v_verschaltung_erweitert, v_gefundeneVerschaltung) = False Then
                         Continue For
                     End If
 
@@ -272,8 +280,8 @@ Partial Public Class Verschaltung
                         For v_anzahl As Integer = 1 To v_intergerResult
                             v_kombination_Ergänzung.setVerschaltung(v_verschaltungstabelle_KleinesDach)
                         Next
-                        ' Filler layouts for the remainder are added once per inverter, alongside
-                        ' that inverter's share of repeated layouts.
+                        ' Filler layouts for the inverter's share of the remainder are added once per
+                        ' inverter, alongside that inverter's share of repeated layouts.
                         If v_verschaltung_erweitert IsNot Nothing Then
                             v_kombination_Ergänzung.setVerschaltung(v_verschaltung_erweitert)
                         End If
