@@ -120,7 +120,7 @@ Partial Public Class Verschaltung
                             Abriegelung_Wechselrichter_Prozent = KonvertiereDouble(reader.ReadElementString(), 0.0)
                         Case Else
                             ' Elements not matched above are read and dropped.
-                            reader.ReadElementString()
+                            reader.Skip()
                     End Select
                 Else
                     ' Read returns False only at the end of the stream, so the method returns
@@ -131,9 +131,10 @@ Partial Public Class Verschaltung
             ' Consumes the wrapper's end tag, leaving the caller's reader just past this element.
             reader.ReadEndElement()
         Catch ex As Exception
-            ' Any failure is shown and swallowed, so values read before it stay set and the rest
-            ' keep their defaults.
+            ' Any failure is shown and then passed on, so the caller does not continue with a
+            ' partly read object.
             MessageBox.Show("" & ex.Message & "" & ex.ToString)
+            Throw
         End Try
 
     End Sub
