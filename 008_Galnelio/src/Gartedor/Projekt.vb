@@ -399,10 +399,12 @@ Partial Public Class Projekt : Implements IXmlSerializable
             If ListeEckpunkteVonLinksUnten_m Is Nothing Then Return True
 
             If ListeEckpunkteVonLinksUnten_m.Count > 0 Then
-                Dim gpath As New Drawing2D.GraphicsPath
-                gpath.AddPolygon(ListeEckpunkteVonLinksUnten_m.ToArray)
+                Dim bound As RectangleF
+                Using gpath As New Drawing2D.GraphicsPath
+                    gpath.AddPolygon(ListeEckpunkteVonLinksUnten_m.ToArray)
 
-                Dim bound As RectangleF = gpath.GetBounds
+                    bound = gpath.GetBounds
+                End Using
 
                 ' Only a bounding box wider than it is high counts as landscape, so a square is
                 ' treated as portrait. A box 1.0 wide and 1.7 high gives True.
