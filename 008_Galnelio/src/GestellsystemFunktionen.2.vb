@@ -139,7 +139,7 @@ Partial Module GestellsystemFunktionen
                     'Linken Modulrand an erste Unterkonstruktion angleichen
                     If Not modul.hatLinkenNachbar Then
                         Dim NächsteDachKonstruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, _
-                                                                                                         ModulListe(0).Left_cm, True, _
+                                                                                                         modul.Left_cm, True, _
                                                                                                          DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
 
                         If NächsteDachKonstruktion IsNot Nothing Then
@@ -176,7 +176,7 @@ Partial Module GestellsystemFunktionen
                         ' The beam is looked up at the row's right edge minus the rail width in
                         ' cm. For example, 0.04 m gives 4 cm.
                         Dim NächsteDachKonstruktion As Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, _
-                                                                                                         ModulListe(0).Right_cm - SchienenbreiteEindimensional_m * 100, False, _
+                                                                                                         modul.Right_cm - SchienenbreiteEindimensional_m * 100, False, _
                                                                                                      DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
 
                         If NächsteDachKonstruktion IsNot Nothing Then
@@ -238,6 +238,7 @@ Partial Module GestellsystemFunktionen
                                         modul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.links
                                     Else
                                         modul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.rechts
+                                        Exit For
                                     End If
                                 End If
                             Next
