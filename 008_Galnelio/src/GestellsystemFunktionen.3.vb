@@ -65,6 +65,7 @@ Partial Module GestellsystemFunktionen
                     ' If no roof structure element is found at that position, the row stays
                     ' unchanged.
                     If DKAufSchienenhoehe Is Nothing = False Then
+                        Dim bereitsVerlaengertLinks As New List(Of Rail)
                         For Each modul As PVModul In ueberpruefeneModulreihe
 
                             ' A rail is lengthened only if its left end lies right of the
@@ -72,7 +73,8 @@ Partial Module GestellsystemFunktionen
                             ' reaching past the element are skipped.
                             For Each tragschiene As Rail In getModultraegerUnterModul(Schienen, modul)
                                 ' Wenn Schiene weiter links als Forderungs-Position oder in der Naehe der Forderungs-Position
-                                If Convert.ToSingle(DKAufSchienenhoehe.left_cm) < tragschiene.Left_cm OrElse Math.Abs(tragschiene.Left_cm - Convert.ToSingle(DKAufSchienenhoehe.left_cm)) < 1 Then
+                                If Not bereitsVerlaengertLinks.Contains(tragschiene) AndAlso (Convert.ToSingle(DKAufSchienenhoehe.left_cm) < tragschiene.Left_cm OrElse Math.Abs(tragschiene.Left_cm - Convert.ToSingle(DKAufSchienenhoehe.left_cm)) < 1) Then
+                                    bereitsVerlaengertLinks.Add(tragschiene)
 
                                     ' Example: module left at 250 cm, structure element left at
                                     ' 210 cm and an end clamp distance of 5 cm give 40 - 5 = 35
@@ -115,13 +117,15 @@ Partial Module GestellsystemFunktionen
                     ' metres, so a width of 0.04 m subtracts 4 cm.
                     Dim DKAufSchienenhoehe As Galnelio.Dachzeichnung.Controls.Dachkonstruktion = getDachkonstruktionLautPos(GesamteDachkonstruktionAufDach, ueberpruefeneModulreihe(0).Right_cm - Convert.ToSingle(SchienenbreiteEindimensional_m * 100), False, DachKonstruktionenAusrichtungVertikal, ArtDerDachkonstruktion)
                     If DKAufSchienenhoehe Is Nothing = False Then
+                        Dim bereitsVerlaengertRechts As New List(Of Rail)
                         For Each modul As PVModul In ueberpruefeneModulreihe
 
                             ' Mirror of the left check: the rail's right end must lie left of the
                             ' element's right edge or within 1 cm of it.
                             For Each tragschiene As Rail In getModultraegerUnterModul(Schienen, modul)
                                 ' Wenn Schiene weiter links als Forderungs-Position oder in der Naehe der Forderungs-Position
-                                If tragschiene.Right_cm < Convert.ToSingle(DKAufSchienenhoehe.right_cm) OrElse Math.Abs(tragschiene.Right_cm - Convert.ToSingle(DKAufSchienenhoehe.right_cm)) < 1 Then
+                                If Not bereitsVerlaengertRechts.Contains(tragschiene) AndAlso (tragschiene.Right_cm < Convert.ToSingle(DKAufSchienenhoehe.right_cm) OrElse Math.Abs(tragschiene.Right_cm - Convert.ToSingle(DKAufSchienenhoehe.right_cm)) < 1) Then
+                                    bereitsVerlaengertRechts.Add(tragschiene)
 
                                     ' Schienen-Verlaengerungen durchfuehren
                                     Dim schienenverlaengerung As Single = Math.Abs(modul.Right_cm - Convert.ToSingle(DKAufSchienenhoehe.right_cm))
