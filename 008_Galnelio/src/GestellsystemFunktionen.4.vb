@@ -221,7 +221,7 @@ Friend Module GestellsystemFunktionen
 
                                     If Not p_betroffenesModulfeld Is Nothing Then
                                         Dim _c_betroffenesModulfeld As Controls.ModulField = p_betroffenesModulfeld
-                                        _c_betroffenesModulfeld.TopNachSchienenVerlaengerung_mm += Ueberstand
+                                        _c_betroffenesModulfeld.TopNachSchienenVerlaengerung_mm -= Ueberstand
                                     End If
 
                                 End If
@@ -251,7 +251,7 @@ Friend Module GestellsystemFunktionen
 
                                     If Not p_betroffenesModulfeld Is Nothing Then
                                         Dim _c_betroffenesModulfeld As Controls.ModulField = p_betroffenesModulfeld
-                                        _c_betroffenesModulfeld.BottomNachSchienenVerlaengerung_mm -= Ueberstand
+                                        _c_betroffenesModulfeld.BottomNachSchienenVerlaengerung_mm += Ueberstand
                                     End If
 
                                 End If
