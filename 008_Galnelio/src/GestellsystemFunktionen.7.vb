@@ -71,6 +71,7 @@ Partial Friend Module GestellsystemFunktionen
                                         bezugsModul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.Nach_Links
                                     Else
                                         bezugsModul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.Nach_Rechts
+                                        Exit For
                                     End If
                                 End If
                             Next
