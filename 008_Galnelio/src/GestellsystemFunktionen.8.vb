@@ -293,23 +293,28 @@ Partial Module GestellsystemFunktionen
         path = New Drawing2D.GraphicsPath(Drawing2D.FillMode.Winding)
         path.AddRectangle(p_rectFObjekt)
         region = New Region(path)
+        path.Dispose()
+        Try
 
-        ' Obstacles are checked before the roof boundary. The first hit returns True without
-        ' checking the rest.
-        For Each StObj As Dachobjekt In CType(p_RoofElemente, RoofElemente).ListeStoerObjekte
-            If LiegtObjektOutOfRoof(p_RoofElemente, region, StObj) Then
-                result = True
-                Return result
+            ' Obstacles are checked before the roof boundary. The first hit returns True without
+            ' checking the rest.
+            For Each StObj As Dachobjekt In CType(p_RoofElemente, RoofElemente).ListeStoerObjekte
+                If LiegtObjektOutOfRoof(p_RoofElemente, region, StObj) Then
+                    result = True
+                    Return result
+                End If
+
+            Next
+
+            If LiegtObjektOutOfRoof(p_RoofElemente, region, p_outofroof) Then
+                Return True
             End If
 
-        Next
 
-        If LiegtObjektOutOfRoof(p_RoofElemente, region, p_outofroof) Then
-            Return True
-        End If
-
-
-        Return result
+            Return result
+        Finally
+            region.Dispose()
+        End Try
     End Function
 
     ''' <summary>
