@@ -71,7 +71,7 @@ Public Class Haken
 
                     If Me.ReadXmlSelect(p_reader) = False Then
 
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
 
                     End If
 
@@ -121,10 +121,10 @@ Public Class Haken
 
                     p_reader.Read()
 
-                    While p_reader.LocalName <> c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN AndAlso p_reader.NodeType <> XmlNodeType.EndElement
+                    While p_reader.LocalName <> c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN AndAlso p_reader.NodeType <> XmlNodeType.EndElement AndAlso Not p_reader.EOF
 
                         ' Text and whitespace nodes have no local name and are stepped over.
-                        While String.IsNullOrEmpty(p_reader.LocalName)
+                        While String.IsNullOrEmpty(p_reader.LocalName) AndAlso Not p_reader.EOF
                             p_reader.Read()
                         End While
 
@@ -137,6 +137,10 @@ Public Class Haken
                             Dacheindeckung.ReadXml(p_reader)
 
                             Me.GeeigneteDacheindeckungstypen.Add(Dacheindeckung)
+
+                        ElseIf p_reader.NodeType <> XmlNodeType.EndElement Then
+
+                            p_reader.Skip()
 
                         End If
 
@@ -311,6 +315,7 @@ Public Class Haken
 
         ' Werte der Klasse HAKEN
         objA.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+        objA.m_GeeigneteDacheindeckungstypen = Me.m_GeeigneteDacheindeckungstypen
 
         Return objA
 
