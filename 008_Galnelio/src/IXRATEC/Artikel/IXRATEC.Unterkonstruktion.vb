@@ -64,6 +64,7 @@ Public Class Unterkonstruktion : Inherits Galnelio.Artikel.Artikel
                 End While
             End If
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
