@@ -26,8 +26,8 @@ Public Class Klemme : Inherits Galnelio.Artikel.Artikel
 	''' <param name="p_reader">Leser-Objekt.</param>
 	''' <remarks></remarks>
 	Public Overrides Sub ReadXml(p_reader As System.Xml.XmlReader)
-		' Any exception ends reading without being passed on; the fields read up to that point
-		' keep their new values.
+		' Any exception ends reading and is passed on to the caller; the fields read up to that
+		' point keep their new values.
 		Try
 			'Ist es ein leeres Element? Wenn ja, dann tue nichts
 			If p_reader.IsEmptyElement Then
@@ -61,6 +61,7 @@ Public Class Klemme : Inherits Galnelio.Artikel.Artikel
 			End If
 			Return
 		Catch ex As Exception
+			Throw
 		End Try
 	End Sub
 
