@@ -73,7 +73,7 @@ Partial Public Class Schiene
             Loop
             p_reader.ReadEndElement()
         Catch ex As System.Exception
-
+            Throw
         End Try
     End Sub
 
