@@ -48,6 +48,7 @@ Namespace IXRATEC.Artikel
                     End If
                 Loop
             Catch exp As Exception
+                Throw
             End Try
         End Sub
 
