@@ -134,10 +134,13 @@ Module CompressAndDecompress
         datei = File.OpenRead(sourceFilename)
 
         Dim zieldatei As MemoryStream = New MemoryStream()
-        helpDeCompress(datei, zieldatei)
+        Try
+            helpDeCompress(datei, zieldatei)
 
-        datei.Flush()
-        datei.Close()
+            datei.Flush()
+        Finally
+            datei.Close()
+        End Try
 
         Return zieldatei
     End Function
