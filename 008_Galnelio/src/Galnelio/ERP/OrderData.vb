@@ -198,7 +198,7 @@ Namespace Galnelio.ERP
                                 Loop
                                 m_DeliveryAddress.Email = p_reader.ReadElementString("email")
 
-                                p_reader.Read()
+                                p_reader.MoveToContent()
                                 p_reader.ReadEndElement()
 
                             Case "deliveryWeek"
