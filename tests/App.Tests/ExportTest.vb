@@ -74,4 +74,37 @@ Public Class ExportTest
         Assert.Equal("Montage", l_Saetze(2).Element("textPosition").Element("name").Value)
     End Sub
 
+    ''' <summary>
+    ''' Die Lieferwoche des ERP-Auftrags zählt nach ISO 8601: Montag, der 30.12.2024, liegt in der
+    ''' Woche 1 des Jahres 2025.
+    ''' </summary>
+    <Fact>
+    Public Sub ErpAuftragNenntDieLieferwocheNachIso()
+        Dim l_Projekt As New Galnelio.Kontakt.Projektdaten With {.Projektnummer = "0042", .Projektname = "Haus Süd"}
+        Dim l_Auftrag As New Galnelio.ERP.OrderData(New Galnelio.Kontakt.Kundendaten, l_Projekt, New Date(2024, 12, 30), Nothing, Nothing, 6D, 950D)
+
+        Assert.Equal("1", l_Auftrag.DeliveryWeek)
+    End Sub
+
+    ''' <summary>
+    ''' Ein Auftrag, ohne Einrückung geschrieben, wird ganz gelesen: Kommission, Lieferadresse und
+    ''' Anmerkungen (Schlüssel und Wert).
+    ''' </summary>
+    <Fact>
+    Public Sub ErpAuftragOhneEinrueckungWirdGanzGelesen()
+        Dim l_Projekt As New Galnelio.Kontakt.Projektdaten With {.Projektnummer = "0042", .Projektname = "Haus Süd"}
+        Dim l_Anmerkungen As New Dictionary(Of String, String) From {{"Dach", "Süd"}}
+        Dim l_Serializer As New System.Xml.Serialization.XmlSerializer(GetType(Galnelio.ERP.OrderData))
+        Dim l_Text As New System.IO.StringWriter()
+        Using l_Writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(l_Text)
+            l_Serializer.Serialize(l_Writer, New Galnelio.ERP.OrderData(New Galnelio.Kontakt.Kundendaten, l_Projekt, Date.Today, Nothing, l_Anmerkungen, 6D, 950D))
+        End Using
+
+        Dim l_Auftrag As Galnelio.ERP.OrderData = CType(l_Serializer.Deserialize(System.Xml.XmlReader.Create(New System.IO.StringReader(l_Text.ToString()))), Galnelio.ERP.OrderData)
+
+        Assert.Equal("Haus Süd", l_Auftrag.Commission)
+        Assert.NotNull(l_Auftrag.DeliveryAddress)
+        Assert.Equal("Süd", l_Auftrag.Additionals("Dach"))
+    End Sub
+
 End Class
