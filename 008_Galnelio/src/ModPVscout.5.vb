@@ -49,7 +49,11 @@ Partial Public Module ModPVscout
             fehlerAnzahl = 0
 
             ' Importschleife - läuft bis Ende der Datei
-            Do While str <> Nothing
+            Do While str IsNot Nothing
+                If str = "" Then
+                    str = sr.ReadLine()
+                    Continue Do
+                End If
 
                 fehlerhaft = False
                 ' Every row must have at least 208 fields, since column 207 is read later. A
