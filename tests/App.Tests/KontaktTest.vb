@@ -64,4 +64,19 @@ Public Class KontaktTest
         Assert.Equal(projekt.DatumErstellung, gelesen.DatumErstellung.ToUniversalTime())
     End Sub
 
+    <Fact>
+    Public Sub Kontakt_GespeichertUndGelesen()
+        Dim kontakt As New Kontakt()
+        kontakt.Name = "Berger"
+        kontakt.Ort = "Freiburg"
+
+        Dim serializer As New XmlSerializer(GetType(Kontakt))
+        Dim text As New StringWriter()
+        serializer.Serialize(text, kontakt)
+        Dim gelesen As Kontakt = DirectCast(serializer.Deserialize(New StringReader(text.ToString())), Kontakt)
+
+        Assert.Equal("Berger", gelesen.Name)
+        Assert.Equal("Freiburg", gelesen.Ort)
+    End Sub
+
 End Class
