@@ -104,4 +104,19 @@ Public Class StandortLastenTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die Lasten eines Projekts, das nicht das offene ist, kommen aus diesem Projekt (vorher las
+    ''' Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2 die Werte des offenen Projekts g_projekt).
+    ''' </summary>
+    <Fact>
+    Public Sub Lasten_kommen_aus_dem_uebergebenen_Projekt()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt() With {.LasteingabeManuell = True, .SchneelastAmBoden_Manuell = 1.5D, .Windgeschwindigkeit_Manuell = 28D}
+            Dim projekt As New Projekt() With {.LasteingabeManuell = True, .SchneelastAmBoden_Manuell = 2.25D, .Windgeschwindigkeit_Manuell = 25D}
+            Dim lasten = Galnelio.Konverter.getSchneeLastAmBodenUndWindlast_kN_pro_m2(projekt, Nothing)
+            Assert.Equal(2.25D, lasten.Item1)
+            Assert.Equal(projekt.Winddruck_aus_Windgeschwindigkeit_manuell, lasten.Item2)
+        End Using
+    End Sub
+
 End Class
