@@ -57,4 +57,15 @@ Public Class SettingsTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Neue Einstellungen geben den Schlüssel der siebten Spalte des Stücklistenexports und den
+    ''' Vorgabe-Wechselrichter der Nachverschaltung (vorher fehlte beiden die Vorgabe).
+    ''' </summary>
+    <Fact>
+    Public Sub Neue_Einstellungen_geben_siebte_Spalte_und_Vorgabe_Wechselrichter()
+        Dim einstellungen As New Galnelio.Settings()
+        Assert.Equal(String.Empty, einstellungen.StuecklistenExportTextKeySpalte7)
+        Assert.Null(einstellungen.DefaultWR)
+    End Sub
+
 End Class
