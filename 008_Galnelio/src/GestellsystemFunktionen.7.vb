@@ -147,6 +147,7 @@ Partial Friend Module GestellsystemFunktionen
                                         bezugsModul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.Nach_Links
                                     Else
                                         bezugsModul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.Nach_Rechts
+                                        Exit For
                                     End If
                                 End If
                             Next
@@ -208,6 +209,7 @@ Partial Friend Module GestellsystemFunktionen
                                         bezugsModul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.Nach_Links
                                     Else
                                         bezugsModul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.Nach_Rechts
+                                        Exit For
                                     End If
                                 End If
                             Next
@@ -264,6 +266,7 @@ Partial Friend Module GestellsystemFunktionen
                                         bezugsModul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.Nach_Links
                                     Else
                                         bezugsModul.VerlaengernMoeglich = VerlaengerungsMoeglichkeiten.Nach_Rechts
+                                        Exit For
                                     End If
                                 End If
                             Next
