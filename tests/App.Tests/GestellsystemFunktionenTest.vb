@@ -84,4 +84,34 @@ Public Class GestellsystemFunktionenTest
         End Using
     End Sub
 
+    ' One row of two modules 170 cm wide (left edges at 200 and 372 cm, top at 100 cm) on one cross
+    ' rail from 195 to 547 cm, rafters at left 150 and 400 cm, end clamps 5 cm from the edge. A left
+    ' extension lengthens the shared rail once, to the rafter left of the row: by 200 - 150 - 5 =
+    ' 45 cm, so it then starts at 150 cm.
+    <Fact>
+    Public Sub Gemeinsame_Querschiene_wird_nach_links_nur_einmal_verlaengert()
+        Using fenster As New Form()
+            Dim dachElemente As RoofElemente = NeuesDach(fenster).RoofElemente
+            Dim reihe As New List(Of Controls.PVModul)
+            For Each links_mm As Integer In {2000, 3720}
+                Dim modul As New Controls.PVModul()
+                modul.sizeInMM = New Size(1700, 1000)
+                modul.PositionInMM = New Point(links_mm, 1000)
+                reihe.Add(modul)
+            Next
+            reihe(0).RechteNachbarn.Add(reihe(1))
+            reihe(1).LinkeNachbarn.Add(reihe(0))
+            Dim schiene As New Controls.Rail(New PointF(195, 150), 1, dachElemente, New SizeF(352, 4), New List(Of Integer), enumArtDerSchiene.Montageschiene)
+            Dim sparren As New List(Of Controls.Dachkonstruktion)
+            For Each links_cm As Integer In {150, 400}
+                sparren.Add(New Controls.Dachkonstruktion(links_cm, New PointF(links_cm, 0), 1, dachElemente, New SizeF(8, 600)))
+            Next
+
+            GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(reihe, Galnelio.Typ.Richtung.LINKS, New List(Of Controls.Rail) From {schiene}, sparren, False, True,
+                                                                   sparren(0).ArtDerDachkonstruktion, 0.04D, True, 5.0, Nothing)
+
+            Assert.Equal(150.0F, schiene.Left_cm)
+        End Using
+    End Sub
+
 End Class
