@@ -255,7 +255,7 @@ Partial Public Class PrintRangeDCPlan
                 End If
             Next
 
-        Else
+        ElseIf m_Verschaltung.getPVModul(ModPVscout.getAktuellesDach().DachNummer) IsNot Nothing Then
             'Neues Konzept für alte Anlagen
             m_DictUnterschiedlichePVModule.Add(m_Verschaltung.getPVModul(ModPVscout.getAktuellesDach().DachNummer), ModPVscout.getAktuellesDach().DachNummer)
         End If
