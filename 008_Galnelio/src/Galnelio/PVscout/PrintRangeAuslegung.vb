@@ -206,10 +206,10 @@ Partial Public Class PrintRangeAuslegung
                     maxOberkante = Math.Max(rectpv.Top, maxOberkante)
 
                     nextX = Not nextX
-                    ' The y position is held for the first module and, from the second on, moves
-                    ' to the largest top edge returned so far; Math.Max keeps it from moving back
-                    ' up.
-                    If anzahl > 0 Then
+                    ' The y position is held for the first module. A new row begins only when the
+                    ' next label falls into the left column, at the largest top edge returned so
+                    ' far; Math.Max keeps it from moving back up.
+                    If anzahl > 0 AndAlso Not nextX Then
                         pvmodulePrintArea = Math.Max(maxOberkante, pvmodulePrintArea)
                     End If
                     anzahl += 1
