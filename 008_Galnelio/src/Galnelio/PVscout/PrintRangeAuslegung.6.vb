@@ -97,9 +97,10 @@ Partial Public Class PrintRangeAuslegung
                 ' the maximum tracks the lowest module block.
                 yNachModulen = Math.Max(rectErgebnis.Top, yNachModulen)
                 isNextChartColumn = Not isNextChartColumn
-                ' The first module leaves topZeile as it is, so the second one sits beside it.
-                ' From then on each block starts no higher than the lowest module block so far.
-                If zaehler > 0 Then
+                ' The first module leaves topZeile as it is, so the second one sits beside it. A
+                ' new row begins only when the next block falls into the left column, no higher
+                ' than the lowest module block so far.
+                If zaehler > 0 AndAlso Not isNextChartColumn Then
                     topZeile = Math.Max(yNachModulen, topZeile)
                 End If
                 zaehler += 1
@@ -212,7 +213,7 @@ Partial Public Class PrintRangeAuslegung
                 rectErgebnis = vausgangspunkt.zeichneModulDaten(rectSpalte, p_verschaltung, m_DictUnterschiedlichePVModule(pvModul), True, isNextChartColumn)
                 yNachModulen = Math.Max(rectErgebnis.Top, yNachModulen)
                 isNextChartColumn = Not isNextChartColumn
-                If zaehler > 0 Then
+                If zaehler > 0 AndAlso Not isNextChartColumn Then
                     topZeile = Math.Max(yNachModulen, topZeile)
                 End If
                 zaehler += 1
