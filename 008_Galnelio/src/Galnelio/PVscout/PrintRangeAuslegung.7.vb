@@ -172,9 +172,10 @@ Partial Public Class PrintRangeAuslegung
                     rechteSpalte = Not rechteSpalte
 
                     ' After the first generator the row stays unchanged, so the second generator
-                    ' shares its row. From then on, each generator raises zeileY to the largest
-                    ' Top returned so far. Because of Math.Max, the row never moves upwards.
-                    If zaehler > 0 Then
+                    ' shares its row. A new row begins only when the next generator falls into the
+                    ' left column, at the largest Top returned so far. Because of Math.Max, the row
+                    ' never moves upwards.
+                    If zaehler > 0 AndAlso Not rechteSpalte Then
                         zeileY = Math.Max(topGenerator, zeileY)
                     End If
 
