@@ -121,14 +121,14 @@ Namespace Galnelio.PVscout
                     Else
                         p_rectangleStrang.Y = CSng(p_rectangleStrang.Y - indexAnzeige * m_HightStraengeOhneYST)
                     End If
-                    ' Strings moved with richtung True count into anzahlOben, the others into
-                    ' anzahlUnten. With m_MaxAnzahlStraenge = 6, slots 2..5 give anzahlOben = 2
-                    ' and anzahlUnten = 2.
+                    ' Strings moved with richtung True land below the centre and count into
+                    ' anzahlUnten, the others into anzahlOben. With m_MaxAnzahlStraenge = 6,
+                    ' slots 2..5 give anzahlOben = 2 and anzahlUnten = 2.
                     If indexAnzeige > 1 Then
                         If richtung Then
-                            anzahlOben += 1
-                        Else
                             anzahlUnten += 1
+                        Else
+                            anzahlOben += 1
                         End If
                         For Each p_punkt As PointF In zeichenEinenStrangmitAnschluss(p_rectangleStrang, zeichenDCF, listStraenge, listTextStr)
                             p_punkteListe.Add(p_punkt)
@@ -170,8 +170,8 @@ Namespace Galnelio.PVscout
                         ZeicheneStringInRechteck(CStr(index + 1) & "" & CStr(1), listStraenge(index), 1, 1, Nothing)
                         ZeicheneStringInRechteck(CStr(index + 1) & "" & CStr(listeIds(index)), listTextStr(index), 1, 1, Nothing)
                     Else
-                        ZeicheneStringInRechteck(CStr(index + 1 + anzahlAusgelassen + 1) & "" & CStr(1), listStraenge(index), 1, 1, Nothing)
-                        ZeicheneStringInRechteck(CStr(index + 1 + anzahlAusgelassen + 1) & "" & CStr(listeIds(index)), listTextStr(index), 1, 1, Nothing)
+                        ZeicheneStringInRechteck(CStr(index + 1 + anzahlAusgelassen) & "" & CStr(1), listStraenge(index), 1, 1, Nothing)
+                        ZeicheneStringInRechteck(CStr(index + 1 + anzahlAusgelassen) & "" & CStr(listeIds(index)), listTextStr(index), 1, 1, Nothing)
                     End If
                 Next
             End If
