@@ -287,6 +287,7 @@ Partial Public Class PrintRangeDCPlan
             Catch ex As Exception
 
             End Try
+            strf.Dispose()
 
         Catch ex As Exception
 
