@@ -49,4 +49,35 @@ Public Class DCPlanDruckTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Ein Wechselrichter, sechs Anschlussklemmen, von denen drei je zwei Stränge zu 12 Modulen tragen,
+    ''' über einen Modulverteiler (ohne DC-Freischalter): druckeStraenge zeichnet durch
+    ''' druckeVerschaltungPVGUndYSTUndMVUndWR je belegter Klemme ein Band mit seinem Modulverteiler
+    ''' (linke Kante bei 6/11 der Breite, 165.6 mm); der dritte steht im unteren Band (122 bis 146 mm hoch).
+    ''' </summary>
+    <Fact>
+    Public Sub DreiBelegteVonSechsKlemmen_DreiModulverteiler()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Start As New Startzustand()
+        Try
+            ModPVscout.g_projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "j1_" & Guid.NewGuid().ToString("N")))
+            ModPVscout.setzeSelektiertesDachID(CType(ModPVscout.g_projekt.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung).ID)
+            Dim l_Verschaltung As New Galnelio.Verschaltung(Nothing,
+                New Galnelio.Artikel.PVModul, New PVscout.Artikel.Wechselrichter(3, False), Nothing, New Galnelio.Stufe.Modulverteiler(New Galnelio.Artikel.Modulverteiler, 1), Nothing, 1D, 0.0,
+                Nothing, Nothing, Nothing, Nothing,
+                New Datentypen.Anschlussklemmenliste({New Datentypen.Anschlussklemme(12, 2, 0), New Datentypen.Anschlussklemme(12, 0, 0), New Datentypen.Anschlussklemme(12, 2, 1),
+                                                      New Datentypen.Anschlussklemme(12, 0, 1), New Datentypen.Anschlussklemme(12, 0, 2), New Datentypen.Anschlussklemme(12, 2, 2)}), 0D, 0D, 0D, False)
+            Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, ModPVscout.g_projekt, Galnelio.PrintEngine.dictAnzahlen)
+            l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeDCPlan(l_Verschaltung.KonvertToVerschaltung(30, 180), True, ModPVscout.g_projekt, 0, 1))
+
+            l_Engine.startPrintingPDF(Nothing, "DC-Plan", False, True, Nothing, False, True)
+
+            Dim l_Seite As Bitmap = DirectCast(Assert.Single(l_Engine.PrintToImage.BilderListe), Bitmap)
+            Assert.True(dunkelImBereich(l_Seite, 165, 135, 166.5, 140))
+        Finally
+            ModPVscout.g_projekt = vorher
+            l_Start.Dispose()
+        End Try
+    End Sub
+
 End Class
