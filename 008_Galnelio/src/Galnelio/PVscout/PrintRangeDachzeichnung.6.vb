@@ -73,9 +73,11 @@ Namespace Galnelio.PVscout
     ''' Farbfeld der Legende: Seitenfarbe, darauf das Muster des Pinsels, schwarz umrandet.
     ''' </summary>
     Private Sub PrintHatchRectangle(ByVal p_PrintEngine As PrintEngine, ByVal p_Brush As Brush, ByVal p_Hintergrund As Color, ByVal p_x As Single, ByVal p_y As Single, ByVal p_Breite As Single, ByVal p_Hoehe As Single)
-      p_PrintEngine.doPrintRectangle(New SolidBrush(p_Hintergrund), p_x, p_y, p_Breite, p_Hoehe)
-      p_PrintEngine.doPrintRectangle(p_Brush, p_x, p_y, p_Breite, p_Hoehe)
-      p_PrintEngine.doPrintRectangle(New Pen(Color.Black, 0.1F), p_x, p_y, p_Breite, p_Hoehe)
+      Using hintergrund As New SolidBrush(p_Hintergrund), rand As New Pen(Color.Black, 0.1F)
+        p_PrintEngine.doPrintRectangle(hintergrund, p_x, p_y, p_Breite, p_Hoehe)
+        p_PrintEngine.doPrintRectangle(p_Brush, p_x, p_y, p_Breite, p_Hoehe)
+        p_PrintEngine.doPrintRectangle(rand, p_x, p_y, p_Breite, p_Hoehe)
+      End Using
     End Sub
 
     Private ReadOnly Property GetDefaultFont() As Font
