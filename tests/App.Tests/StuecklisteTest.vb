@@ -66,6 +66,35 @@ Public Class StuecklisteTest
     End Sub
 
     ''' <summary>
+    ''' Zwei Stücklisten, die erste mit leerer Positionsliste, werden gespeichert und gelesen: beide
+    ''' kommen zurück, die zweite mit ihrer Position.
+    ''' </summary>
+    <Fact>
+    Public Sub LeereStuecklisteVorEinerGefuelltenWirdGelesen()
+        Dim l_Voll As New Galnelio.Stueckliste.BillOfMaterials("Dach 2", 1, 0)
+        l_Voll.addItem(New Galnelio.Stueckliste.BillOfMaterialsItem(1, 2D, 1D, speicher(), 1))
+        Dim l_Liste As New Galnelio.Stueckliste.BillOfMaterialsListe
+        l_Liste.addStueckliste(New Galnelio.Stueckliste.BillOfMaterials("Dach 1", 0, 0) With {.Items = New List(Of Galnelio.Stueckliste.BillOfMaterialsItem)})
+        l_Liste.addStueckliste(l_Voll)
+        Dim l_Text As New System.Text.StringBuilder
+        Using l_Writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(l_Text)
+            l_Writer.WriteStartElement("Stueckliste")
+            l_Liste.WriteXml(l_Writer)
+            l_Writer.WriteEndElement()
+        End Using
+
+        Dim l_Gelesen As New Galnelio.Stueckliste.BillOfMaterialsListe
+        Using l_Reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New System.IO.StringReader(l_Text.ToString()))
+            l_Reader.MoveToContent()
+            l_Gelesen.ReadXml(l_Reader)
+        End Using
+
+        Assert.Equal(2, l_Gelesen.Stucklistenliste.Count)
+        Assert.Equal(0, l_Gelesen.Stucklistenliste(0).Count)
+        Assert.Equal(1, l_Gelesen.Stucklistenliste(1).Count)
+    End Sub
+
+    ''' <summary>
     ''' Die Speicherdatenbank (Form Standard, wie getAkkuDatabase sie liest) gibt die Speicher mit
     ''' ihren Werten wieder.
     ''' </summary>
