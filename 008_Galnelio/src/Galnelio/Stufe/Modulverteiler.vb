@@ -31,7 +31,7 @@ Partial Public Class Modulverteiler
 							m_Modulverteiler.ReadXml(reader)
 						Case Else
 							' Elements with any other name are consumed and ignored.
-							reader.ReadElementString()
+							reader.Skip()
 					End Select
 				Else
 					' Steps over text, whitespace and other non-element nodes; stops if the input
