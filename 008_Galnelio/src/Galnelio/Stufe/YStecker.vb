@@ -53,7 +53,7 @@ Partial Public Class YStecker
               m_YSteckerBuchse.ReadXml(reader)
             Else
               ' Unknown child elements are consumed and discarded.
-              reader.ReadElementString()
+              reader.Skip()
             End If
 
           Else
