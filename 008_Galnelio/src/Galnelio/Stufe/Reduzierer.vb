@@ -51,7 +51,7 @@ Namespace Galnelio.Stufe
                                 m_Reduzierer = New Artikel.Freischalter
                                 m_Reduzierer.ReadXml(reader)
                             Case Else
-                                reader.ReadElementString()
+                                reader.Skip()
                         End Select
                     Else
                         ' Whitespace, text and other non-element nodes are stepped over; if input
