@@ -478,8 +478,8 @@ Partial Public Class Schneelastzone
             attrName = reader.LocalName
             reader.ReadStartElement(attrName)
             ' The loop runs until the closing tag of the wrapper read above. Nested elements with
-            ' the same local name would not end it early, because ReadElementString consumes whole
-            ' elements.
+            ' the same local name would not end it early, because ReadElementString and Skip consume
+            ' whole elements.
             While Not (reader.LocalName = attrName And reader.NodeType = Xml.XmlNodeType.EndElement)
                 If reader.NodeType = Xml.XmlNodeType.Element Then
                     localName = reader.LocalName
@@ -492,10 +492,8 @@ Partial Public Class Schneelastzone
                         ' the -1 wildcard unless the XML itself says -1.
                         m_Value = Galnelio.Helper.XML.XMLStringToInt32(reader.ReadElementString(), 0)
                     Else
-                        ' Unknown child elements are skipped. ReadElementString throws if such an
-                        ' element has child elements, and the catch below ends the read with the
-                        ' fields set so far.
-                        reader.ReadElementString()
+                        ' Unknown child elements are skipped, nested ones included.
+                        reader.Skip()
                     End If
                 ElseIf Not reader.Read() Then
                     Return
