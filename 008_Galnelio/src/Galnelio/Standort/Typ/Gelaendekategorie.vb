@@ -400,7 +400,7 @@ Namespace Galnelio.Standort.Typ
                             ElseIf key = "m_Value" Then
                                 m_Value = Helper.XML.XMLStringToInt32(reader.ReadElementString, 0)
                             Else
-                                reader.ReadElementString()
+                                reader.Skip()
                             End If
                         ElseIf Not reader.Read Then
                             Exit While
