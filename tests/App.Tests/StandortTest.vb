@@ -47,6 +47,47 @@ Public Class StandortTest
     End Sub
 
     ''' <summary>
+    ''' Die Liste der französischen Schneelastzonen, aus der die Standortseite wählen lässt, hat alle Zonen, die die
+    ''' Karte (FrmStandortFR) und der Standort geben (vorher fehlten A2, B2, C2 und E).
+    ''' </summary>
+    <Fact>
+    Public Sub Schneelastzonen_Frankreich()
+        Dim erwartet As Schneelastzone() = {Schneelastzone.SLZ_FR_UNBEKANNT, Schneelastzone.SLZ_FR_A1, Schneelastzone.SLZ_FR_A2,
+                                            Schneelastzone.SLZ_FR_B1, Schneelastzone.SLZ_FR_B2, Schneelastzone.SLZ_FR_C1,
+                                            Schneelastzone.SLZ_FR_C2, Schneelastzone.SLZ_FR_D, Schneelastzone.SLZ_FR_E}
+        Dim fr As Schneelastzone() = Schneelastzone.getSchneelastZonenFR()
+
+        Assert.Equal(erwartet.Length, fr.Length)
+        For i As Integer = 0 To erwartet.Length - 1
+            Assert.Same(erwartet(i), fr(i))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Die mittlere Einstrahlungsleistung aus einer Klartextdatei vom Typ 0004 ("Jahr: ...", elf Kopfzeilen, dann die
+    ''' Mittelwertzeile mit 15 Neigungsspalten je 10°-Azimutklasse): Azimut 0° liest die Klasse 18, 20° die Klasse 20
+    ''' (vorher verknüpfte Or die beiden Quotienten bitweise, der Spaltenindex wurde negativ und das Ergebnis 0).
+    ''' </summary>
+    <Fact>
+    Public Sub Einstrahlungsleistung_Typ0004_nach_Azimut()
+        Dim zeilen As New List(Of String) From {"Jahr: 2006"}
+        For i As Integer = 1 To 11
+            zeilen.Add("Kopfzeile " & i)
+        Next
+        zeilen.Add(String.Join(";", Enumerable.Range(0, 37 * 15)))
+        Dim datei As String = String.Join(vbCrLf, zeilen)
+
+        Assert.Equal(18 * 15 + 5, leseEinstrahlungsleistung(datei, 5, 0))
+        Assert.Equal(20 * 15 + 5, leseEinstrahlungsleistung(datei, 5, 20))
+    End Sub
+
+    Private Shared Function leseEinstrahlungsleistung(ByVal p_Datei As String, ByVal p_Neigung As Integer, ByVal p_Azimut As Integer) As Integer
+        Using reader As New IO.StreamReader(New IO.MemoryStream(System.Text.Encoding.ASCII.GetBytes(p_Datei)))
+            Return Galnelio.Standort.Standort.getMittlereEinstrahlungsLeistungInDenOberen10kWhproqm_W_pro_qm(reader, p_Neigung, p_Azimut)
+        End Using
+    End Function
+
+    ''' <summary>
     ''' Die Suche der Windlastzonenkarten, wenn die Maus in der linken Spalte (0) auf einem Pixel ohne Zonenfarbe
     ''' steht: sie liest keine Spalte -1 und gibt -1 (vorher warf GetPixel, die Maus-Handler fingen es, und es gab
     ''' weder Anzeige noch Zone). Belgien und die Niederlande finden dabei auch die Zone 2 (vorher nur Zone 1).
