@@ -54,7 +54,7 @@ Public Class Haken
                 Select Case p_reader.NodeType
                     Case XmlNodeType.Element
                         If Not ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Case Else
                         If Not p_reader.Read() Then
@@ -92,16 +92,18 @@ Public Class Haken
                     Dim deEintrag As Galnelio.Typ.Dacheindeckung
                     ' Stops at the container's end or at any other end element, including the end
                     ' of the last entry.
-                    Do Until p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN OrElse p_reader.NodeType = XmlNodeType.EndElement
+                    Do Until p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN OrElse p_reader.NodeType = XmlNodeType.EndElement OrElse p_reader.EOF
                         ' Skips nodes without a local name, such as whitespace, so the name check
                         ' below sees the next element or end tag.
-                        Do While String.IsNullOrEmpty(p_reader.LocalName)
+                        Do While String.IsNullOrEmpty(p_reader.LocalName) AndAlso Not p_reader.EOF
                             p_reader.Read()
                         Loop
                         If p_reader.LocalName = c_XML_ELEMENT_DACHEINDECKUNG Then
                             deEintrag = New Galnelio.Typ.Dacheindeckung
                             deEintrag.ReadXml(p_reader)
                             GeeigneteDacheindeckungstypen.Add(deEintrag)
+                        ElseIf p_reader.NodeType <> XmlNodeType.EndElement Then
+                            p_reader.Skip()
                         End If
                     Loop
 
@@ -220,6 +222,7 @@ Public Class Haken
 
         ' The copy shares the same table instance as this hook.
         artikel.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+        artikel.m_GeeigneteDacheindeckungstypen = Me.m_GeeigneteDacheindeckungstypen
 
         Return artikel
 
