@@ -694,9 +694,11 @@ Namespace Galnelio.PVscout
       '
       If PVscout20DruckDesign() Then
         If Not AusdruckSW Then
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), KeyRect.Left, KeyRect.Y, KeyRect.Right - KeyRect.Left - 1, KeyRect.Height - 1)
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), ValueRect.Left, ValueRect.Y, ValueRect.Right - ValueRect.Left - 1, ValueRect.Height - 1)
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), UnitRect.Left - 1, UnitRect.Y, UnitRect.Right - UnitRect.Left + 1, UnitRect.Height - 1)
+          Using valuePairBrush As New SolidBrush(Style.Color.Druck.getValuePairBackcolor)
+            Me.doPrintRectangle(valuePairBrush, KeyRect.Left, KeyRect.Y, KeyRect.Right - KeyRect.Left - 1, KeyRect.Height - 1)
+            Me.doPrintRectangle(valuePairBrush, ValueRect.Left, ValueRect.Y, ValueRect.Right - ValueRect.Left - 1, ValueRect.Height - 1)
+            Me.doPrintRectangle(valuePairBrush, UnitRect.Left - 1, UnitRect.Y, UnitRect.Right - UnitRect.Left + 1, UnitRect.Height - 1)
+          End Using
         End If
       End If
 
@@ -864,8 +866,10 @@ Namespace Galnelio.PVscout
 
       If PVscout20DruckDesign() Then
         If Not AusdruckSW Then
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), r_rect_Beschreibung.Left, r_rect_Beschreibung.Y, r_rect_Beschreibung.Right - r_rect_Beschreibung.Left - 1, r_rect_Beschreibung.Height - 1)
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), r_rect_Wert.Left, r_rect_Wert.Y, r_rect_Wert.Right - r_rect_Wert.Left - 1, r_rect_Wert.Height - 1)
+          Using valuePairBrush As New SolidBrush(Style.Color.Druck.getValuePairBackcolor)
+            Me.doPrintRectangle(valuePairBrush, r_rect_Beschreibung.Left, r_rect_Beschreibung.Y, r_rect_Beschreibung.Right - r_rect_Beschreibung.Left - 1, r_rect_Beschreibung.Height - 1)
+            Me.doPrintRectangle(valuePairBrush, r_rect_Wert.Left, r_rect_Wert.Y, r_rect_Wert.Right - r_rect_Wert.Left - 1, r_rect_Wert.Height - 1)
+          End Using
         End If
         alignList = Alignment.oben_links
       End If
@@ -955,8 +959,10 @@ Namespace Galnelio.PVscout
 
       If PVscout20DruckDesign() Then
         If Not AusdruckSW Then
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), r_rect_Beschreibung.Left, r_rect_Beschreibung.Y, r_rect_Beschreibung.Right - r_rect_Beschreibung.Left - 1, r_rect_Beschreibung.Height - 1)
-          Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), r_rect_Wert.Left, r_rect_Wert.Y, r_rect_Wert.Right - r_rect_Wert.Left - 1, r_rect_Beschreibung.Height - 1)
+          Using valuePairBrush As New SolidBrush(Style.Color.Druck.getValuePairBackcolor)
+            Me.doPrintRectangle(valuePairBrush, r_rect_Beschreibung.Left, r_rect_Beschreibung.Y, r_rect_Beschreibung.Right - r_rect_Beschreibung.Left - 1, r_rect_Beschreibung.Height - 1)
+            Me.doPrintRectangle(valuePairBrush, r_rect_Wert.Left, r_rect_Wert.Y, r_rect_Wert.Right - r_rect_Wert.Left - 1, r_rect_Beschreibung.Height - 1)
+          End Using
         End If
         alignList = Alignment.oben_links
       End If
@@ -1437,7 +1443,9 @@ Namespace Galnelio.PVscout
 
       ' The background depends only on black and white output, not on the design switch.
       If Not AusdruckSW Then
-        Me.doPrintRectangle(New SolidBrush(Style.Color.Druck.getValuePairBackcolor), KeyRect.Left, KeyRect.Y, KeyRect.Right - KeyRect.Left, KeyRect.Height - 1)
+        Using valuePairBrush As New SolidBrush(Style.Color.Druck.getValuePairBackcolor)
+          Me.doPrintRectangle(valuePairBrush, KeyRect.Left, KeyRect.Y, KeyRect.Right - KeyRect.Left, KeyRect.Height - 1)
+        End Using
       End If
 
       ausrichtung = Alignment.links
