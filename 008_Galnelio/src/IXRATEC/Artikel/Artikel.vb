@@ -20,8 +20,8 @@ Namespace IXRATEC.Artikel
         ''' <param name="p_reader">Reader aus den gelesen werden kann</param>
         ''' <remarks></remarks>
         Public Overrides Sub ReadXml(ByVal p_reader As System.Xml.XmlReader)
-            ' Any exception while reading is caught here, so the object keeps whatever was read up
-            ' to that point and the caller gets no error.
+            ' Any exception while reading is passed on to the caller; the object keeps whatever was
+            ' read up to that point.
             Try
                 ' An empty element such as <Artikel/> has no end tag, so it is consumed whole and
                 ' the start/end handling below is skipped.
@@ -62,7 +62,7 @@ Namespace IXRATEC.Artikel
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End Sub
