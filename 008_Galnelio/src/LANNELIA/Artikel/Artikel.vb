@@ -46,7 +46,7 @@ Namespace LANNELIA.Artikel
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
-                Dim e As Exception = ex
+                Throw
             End Try
 
         End Sub
