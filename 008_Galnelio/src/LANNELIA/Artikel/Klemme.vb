@@ -95,7 +95,7 @@ Public Class Klemme
 
     Public Overrides Sub ReadXml(ByVal p_reader As System.Xml.XmlReader)
 
-        ' Any exception while reading is caught here. Fields read before the failure keep their
+        ' Any exception while reading is passed on to the caller. Fields read before the failure keep their
         ' new values, and the rest keep whatever they held before.
         Try
 
@@ -129,7 +129,7 @@ Public Class Klemme
 
             p_reader.ReadEndElement()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
