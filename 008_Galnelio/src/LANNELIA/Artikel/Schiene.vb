@@ -78,7 +78,7 @@ Namespace LANNELIA.Artikel
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
 
