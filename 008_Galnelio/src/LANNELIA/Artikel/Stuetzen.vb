@@ -65,6 +65,7 @@ Namespace LANNELIA.Artikel
         Loop
         p_reader.ReadEndElement()
       Catch ex As Exception
+        Throw
       End Try
     End Sub
     ''' <summary>
@@ -174,6 +175,7 @@ Namespace LANNELIA.Artikel
         Loop
         p_reader.ReadEndElement()
       Catch ex As Exception
+        Throw
       End Try
     End Sub
     Public Overrides Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
