@@ -50,7 +50,7 @@ Namespace LANNELIA.Artikel
             End While
             p_reader.ReadEndElement()
          Catch ex As Exception
-
+            Throw
          End Try
       End Sub
 
