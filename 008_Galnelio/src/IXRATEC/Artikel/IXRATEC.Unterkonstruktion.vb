@@ -52,7 +52,7 @@ Public Class Unterkonstruktion : Inherits Galnelio.Artikel.Artikel
                     ' content is skipped.
                     If (p_reader.NodeType = XmlNodeType.Element) Then
                         If (Not Me.ReadXmlSelect(p_reader)) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Else
                         ' Text, whitespace and other non-element nodes are stepped over; end of
