@@ -49,7 +49,7 @@ Public Class Klemme : Inherits Galnelio.Artikel.Artikel
 						Else
 							' Elements that no level knows are skipped whole, so newer files with
 							' extra fields still load.
-							p_reader.ReadElementString()
+							p_reader.Skip()
 						End If
 					Else
 						' Text, whitespace and comments between elements are stepped over; at the
