@@ -65,7 +65,7 @@ Partial Public Class Schiene
                     ' A False result means no handler consumed the element, so it is skipped here.
                     ' Without this skip the loop would never advance past it.
                     If Not Me.ReadXmlSelect(p_reader) Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 ElseIf Not p_reader.Read() Then
                     Exit Sub
