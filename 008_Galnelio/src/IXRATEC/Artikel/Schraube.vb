@@ -41,7 +41,7 @@ Namespace IXRATEC.Artikel
                         ' einlesen der Node
                         If Not Me.ReadXmlSelect(p_reader) Then
                             ' Unrecognised elements are skipped so the loop always makes progress.
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         Exit Do
