@@ -118,7 +118,7 @@ Public Class Klemme
                     ' ReadXmlSelect returns False for a name neither this class nor the base
                     ' knows. That element is read past so the loop can go on.
                     If ReadXmlSelect(p_reader) = False Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 Else
                     ' If the reader runs out before the closing tag, the method returns without
