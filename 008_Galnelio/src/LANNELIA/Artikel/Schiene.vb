@@ -62,7 +62,7 @@ Namespace LANNELIA.Artikel
 
                         ' Elements that neither this class nor its base recognise are consumed
                         ' whole so the loop keeps moving.
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                         Continue Do
                     End If
 
