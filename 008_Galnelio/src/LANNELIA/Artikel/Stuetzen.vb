@@ -57,7 +57,7 @@ Namespace LANNELIA.Artikel
           If p_reader.NodeType = Xml.XmlNodeType.Element Then
             ' Children not claimed by ReadXmlSelect are skipped whole, so the loop always moves
             ' forward.
-            If Not Me.ReadXmlSelect(p_reader) Then p_reader.ReadElementString()
+            If Not Me.ReadXmlSelect(p_reader) Then p_reader.Skip()
           Else
             ' At the end of the input the method returns without reading an end tag.
             If Not p_reader.Read() Then Return
@@ -168,7 +168,7 @@ Namespace LANNELIA.Artikel
         p_reader.ReadStartElement(Text)
         Do Until (p_reader.LocalName = Text) And (p_reader.NodeType = Xml.XmlNodeType.EndElement)
           If p_reader.NodeType = Xml.XmlNodeType.Element Then
-            If Not Me.ReadXmlSelect(p_reader) Then p_reader.ReadElementString()
+            If Not Me.ReadXmlSelect(p_reader) Then p_reader.Skip()
           Else
             If Not p_reader.Read() Then Return
           End If
