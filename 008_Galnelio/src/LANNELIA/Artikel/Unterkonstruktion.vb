@@ -38,7 +38,7 @@ Namespace LANNELIA.Artikel
                   If Not Me.ReadXmlSelect(p_reader) Then
                      ' Child elements that neither this class nor the base recognises are read and
                      ' discarded.
-                     p_reader.ReadElementString()
+                     p_reader.Skip()
                   End If
                Else
                   ' False means the input ended before the closing tag, so ReadEndElement is
