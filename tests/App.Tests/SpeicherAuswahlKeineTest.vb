@@ -44,4 +44,23 @@ Public Class SpeicherAuswahlKeineTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Der Filter nach Kapazität von 4 bis 6 kWh behält von den Speichern mit 5 und 10 kWh (ihre Kapazität in Wh) den
+    ''' mit 5 kWh (vorher verglich er die Wh mit den Grenzen in kWh und ließ keinen übrig).
+    ''' </summary>
+    <Fact>
+    Public Sub Kapazitaet_in_kWh_filtert_die_Speicher()
+        Dim vorher = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            Dim filter As New Galnelio.PVGenerator.FilterPVSpeicher() With {.Kapazitaet_Von_kwh = 4D, .Kapazitaet_Bis_kwh = 6D, .Kapazitaet_kwh_checked = True}
+            Dim speicher As New List(Of Galnelio.Artikel.PvSpeicher) From {
+                New Galnelio.Artikel.PvSpeicher With {.Artikelnummer = "SP-5", .Kapazitaet = 5000, .ArtikelIstVerfuegbar = True},
+                New Galnelio.Artikel.PvSpeicher With {.Artikelnummer = "SP-10", .Kapazitaet = 10000, .ArtikelIstVerfuegbar = True}}
+            Assert.Equal({"SP-5"}, filter.PVModuleVorsortieren(speicher).Select(Function(s) s.Artikelnummer).ToArray())
+        Finally
+            ModPVscout.g_projekt = vorher
+        End Try
+    End Sub
+
 End Class
