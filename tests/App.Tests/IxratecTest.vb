@@ -85,6 +85,17 @@ Public Class IxratecTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die Kopie eines IXRATEC-Hakens hat seine geeigneten Dacheindeckungen (vorher fehlte der Kopie die Liste).
+    ''' </summary>
+    <Fact>
+    Public Sub IXRATEC_Hakenkopie_hat_die_geeigneten_Dacheindeckungen()
+        Dim haken As New Global.IXRATEC.Artikel.Haken()
+        haken.Artikelnummer = "Relay 19"
+        haken.GeeigneteDacheindeckungstypen = New List(Of Galnelio.Typ.Dacheindeckung) From {Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE}
+        Assert.Equal(haken.GeeigneteDacheindeckungstypen, haken.Copy().GeeigneteDacheindeckungstypen)
+    End Sub
+
     ' Im laufenden Programm: IXRATEC in the mounting step (FrmGestellsystem). The frame lists the maker
     ' by its name (IXRATEC.New hands its maker key to the base class), choosing it builds its screen
     ' with the designer's controls (InitializeComponent through DesignerGenerated, resources from its
