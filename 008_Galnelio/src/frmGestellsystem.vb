@@ -66,7 +66,7 @@ Public Class FrmGestellsystem
         Try
             Me.numSonnenEinfallwinkel_grad.Value = New Decimal(ModPVscout.getSonnenEinfallsWinkel_grad)
         Catch ex As Exception
-            Me.numSonnenEinfallwinkel_grad.Value = CDec("")
+            Me.numSonnenEinfallwinkel_grad.Value = Math.Min(Math.Max(CDec(ModPVscout.getSonnenEinfallsWinkel_grad()), Me.numSonnenEinfallwinkel_grad.Minimum), Me.numSonnenEinfallwinkel_grad.Maximum)
         End Try
     End Sub
 
