@@ -150,7 +150,7 @@ Partial Public Class UserGestellsystem
                     DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(ModPVscout.getSonnenEinfallsWinkel_grad())
                 End If
             Catch ex As Exception
-                DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
+                DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = Math.Min(Math.Max(CDec(ModPVscout.getSonnenEinfallsWinkel_grad()), DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Minimum), DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Maximum)
             End Try
         Else
             DirectCast(ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = New Decimal(gS.SonnenEinfallwinkel_grad)
