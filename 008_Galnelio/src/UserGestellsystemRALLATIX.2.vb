@@ -229,7 +229,7 @@ Partial Public Class UserGestellsystemRALLATIX
 
             Catch ex As Exception
 
-                Parent.numSonnenEinfallwinkel_grad.Value = CDec("")
+                Parent.numSonnenEinfallwinkel_grad.Value = Math.Min(Math.Max(CDec(ModPVscout.getSonnenEinfallsWinkel_grad()), Parent.numSonnenEinfallwinkel_grad.Minimum), Parent.numSonnenEinfallwinkel_grad.Maximum)
 
             End Try
 
