@@ -154,7 +154,7 @@ Partial Public Class UserGestellsystemIXRATEC
                     End If
                     CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = ModPVscout.getSonnenEinfallsWinkel_grad()
                 Catch ex As Exception
-                    CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
+                    CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = Math.Min(Math.Max(CDec(ModPVscout.getSonnenEinfallsWinkel_grad()), CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Minimum), CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Maximum)
                 End Try
             Else
                 CType(.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = gestellsystem.SonnenEinfallwinkel_grad
