@@ -188,7 +188,7 @@ Partial Public Class UserGestellsystemLanvotra
                 DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
 
             Catch ex As Exception
-                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
+                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = Math.Min(Math.Max(CDec(ModPVscout.getSonnenEinfallsWinkel_grad()), DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Minimum), DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Maximum)
             End Try
 
         Else
