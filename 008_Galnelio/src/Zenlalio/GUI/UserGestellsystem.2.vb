@@ -297,7 +297,7 @@ Partial Public Class UserGestellsystem
                 End If
                 CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
             Catch ex As Exception
-                CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("")
+                CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = Math.Min(Math.Max(CDec(ModPVscout.getSonnenEinfallsWinkel_grad()), CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Minimum), CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Maximum)
             End Try
         Else
             CType(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(gestellsystem.SonnenEinfallwinkel_grad)
