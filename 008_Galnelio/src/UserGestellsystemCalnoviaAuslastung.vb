@@ -244,7 +244,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                     DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec(ModPVscout.getSonnenEinfallsWinkel_grad())
                 End If
             Catch exp As Exception
-                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = CDec("Konnte Gestellauslastung nicht berechnen")
+                DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = Math.Min(Math.Max(CDec(ModPVscout.getSonnenEinfallsWinkel_grad()), DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Minimum), DirectCast(Me.ParentForm, FrmGestellsystem).numSonnenEinfallwinkel_grad.Maximum)
             End Try
         Else
             ' NumericUpDown.Value throws ArgumentOutOfRangeException for a value outside its
