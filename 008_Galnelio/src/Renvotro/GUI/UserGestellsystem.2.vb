@@ -161,7 +161,7 @@ Partial Public Class UserGestellsystem
                     CType(ParentForm, FrmGestellsystem).NumericNeigung.Value = CDec(StandardSonnenEinfallswinkel())
                 End If
             Catch ex As Exception
-                CType(ParentForm, FrmGestellsystem).NumericNeigung.Value = CDec("")
+                CType(ParentForm, FrmGestellsystem).NumericNeigung.Value = Math.Min(Math.Max(CDec(StandardSonnenEinfallswinkel()), CType(ParentForm, FrmGestellsystem).NumericNeigung.Minimum), CType(ParentForm, FrmGestellsystem).NumericNeigung.Maximum)
             End Try
         Else
             CType(ParentForm, FrmGestellsystem).NumericNeigung.Value = CDec(currentGestellsystem.getSonnenEinfallswinkel())
