@@ -157,7 +157,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
             ' chooses the variant with or without bearing support.
             If CType(p_item.Tag, Calnovia.Artikel.Haken).getHakenByType(p_mitAufliegen) IsNot Nothing Then
                 'Sparrenanzahl mit einbeziehen + getAuslastungMontagematerial
-                maxWert = CType(p_item.Tag, Calnovia.Artikel.Haken).getHakenByType(p_mitAufliegen).getTabellenwert(p_DachNeigung_grad, p_modul.Laenge_mm * 1000, Schneelast,
+                maxWert = CType(p_item.Tag, Calnovia.Artikel.Haken).getHakenByType(p_mitAufliegen).getTabellenwert(p_DachNeigung_grad, p_modul.Laenge_mm / 1000, Schneelast,
                                                                        Windlast)
                 auslastung = GestellsystemFunktionen.AuslastungBefMittel(maxWert, p_Modulflaeche, AnzahlBefestigungspunkteInSelektion)
             End If
@@ -216,10 +216,10 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 ' With modules placed landscape the table is looked up with the module width,
                 ' otherwise with its length.
                 If g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.RoofElemente1.ModuleQuer Then
-                    tabellenwert = Schienentyp.Schiene.getTabellenWert(DachNeigung_grad, p_modul.Breite_mm * 1000, Schneelast, Windlast)
+                    tabellenwert = Schienentyp.Schiene.getTabellenWert(DachNeigung_grad, p_modul.Breite_mm / 1000, Schneelast, Windlast)
                     auslastung = GestellsystemFunktionen.AuslastungTraegerprofil(abstand_m, CDbl(tabellenwert))
                 Else
-                    tabellenwert = Schienentyp.Schiene.getTabellenWert(DachNeigung_grad, p_modul.Laenge_mm * 1000, Schneelast, Windlast)
+                    tabellenwert = Schienentyp.Schiene.getTabellenWert(DachNeigung_grad, p_modul.Laenge_mm / 1000, Schneelast, Windlast)
                     auslastung = GestellsystemFunktionen.AuslastungTraegerprofil(abstand_m, CDbl(tabellenwert))
                 End If
                 Dim p_lvSubitem As New System.Windows.Forms.ListViewItem.ListViewSubItem
@@ -251,10 +251,10 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 Dim Schienentyp As Calnovia.Typ.Schienentyp = Traegerprofil.getSchienentyp()
                 Dim tabellenwert As Decimal
                 If g_dlgMain.navUserMainFrameUserContainer.userDachZeichnung1.Roof1.RoofElemente1.ModuleQuer Then
-                    tabellenwert = Schienentyp.Schiene.getTabellenWert(DachNeigung_grad, p_modul.Breite_mm * 1000, Schneelast, Windlast)
+                    tabellenwert = Schienentyp.Schiene.getTabellenWert(DachNeigung_grad, p_modul.Breite_mm / 1000, Schneelast, Windlast)
                     auslastung = GestellsystemFunktionen.AuslastungTraegerprofil(abstand_m, CDbl(tabellenwert))
                 Else
-                    tabellenwert = Schienentyp.Schiene.getTabellenWert(DachNeigung_grad, p_modul.Laenge_mm * 1000, Schneelast, Windlast)
+                    tabellenwert = Schienentyp.Schiene.getTabellenWert(DachNeigung_grad, p_modul.Laenge_mm / 1000, Schneelast, Windlast)
                     auslastung = GestellsystemFunktionen.AuslastungTraegerprofil(abstand_m, CDbl(tabellenwert))
                 End If
                 Dim p_lvSubitem As New System.Windows.Forms.ListViewItem.ListViewSubItem
