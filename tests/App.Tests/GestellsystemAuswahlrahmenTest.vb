@@ -52,6 +52,41 @@ Public Class GestellsystemAuswahlrahmenTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Im Norden Norwegens (Breite 70) liegt die Wintermittagssonne unter dem Horizont (-3°, außerhalb 1 bis 90): der
+    ''' Dialog öffnet trotzdem und zeigt den kleinsten Sonnenwinkel, 1°.
+    ''' </summary>
+    <Fact>
+    Public Sub Sonnenwinkel_unter_dem_Horizont_oeffnet_den_Dialog_mit_1_Grad()
+        Dim gewaehltesDach As Reflection.FieldInfo = GetType(ModPVscout).GetField("SelektiertesDachID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim gewaehltesDachVorher As Object = gewaehltesDach.GetValue(Nothing)
+        Using l_Start As New Programmstart()
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+                ModPVscout.g_projekt.Standort.GeoBreite_grad = 70
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    hauptfenster.initialisieren()
+                    hauptfenster.ShowUserCtrl("PVGenerator", False)
+                    Dim seite = DirectCast(hauptfenster.AktivesModul, UserGeneratorDaten)
+                    seite.setAktiv()
+                    seite.rbpFlachdach.Checked = True
+                    seite.setDeaktiv()
+
+                    Dim dialog = CType(Activator.CreateInstance(GetType(FrmGestellsystem), hauptfenster), FrmGestellsystem)
+                    ModPVscout.addHandlerToWindowsForm(dialog)
+                    dialog.setAktiv()
+                    Assert.Equal(1D, dialog.numSonnenEinfallwinkel_grad.Value)
+                    ModPVscout.removeHandlerToWindowsForm(dialog)
+                    dialog.Dispose()
+                End Using
+            Finally
+                gewaehltesDach.SetValue(Nothing, gewaehltesDachVorher)
+            End Try
+        End Using
+    End Sub
+
     ' Der Auswahlrahmen der Gestellsysteme (FrmGestellsystem): die Hersteller, die er für ein Dach
     ' anbietet (GestellsystemManager.getAlleGestellsystemHersteller), und ihre Bildschirme, die er
     ' beim Wählen aus TypeGestellsystemGUI per Reflection erzeugt.
