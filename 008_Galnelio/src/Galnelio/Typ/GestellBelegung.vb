@@ -115,8 +115,8 @@ Namespace Galnelio.Typ
                             ' closing tag.
                             reader.Skip()
                         End If
-                        ' ReadElementString and Skip have already moved the reader on, so calling Read here
-                        ' would skip a node.
+                        ' ReadElementString and Skip have already moved the reader on, so calling Read
+                        ' here would skip a node.
                         Continue Do
                     End If
                     ' If the input ends before the closing tag, the method returns without calling

@@ -95,8 +95,8 @@ Public Class Klemme
 
     Public Overrides Sub ReadXml(ByVal p_reader As System.Xml.XmlReader)
 
-        ' Any exception while reading is passed on to the caller. Fields read before the failure keep their
-        ' new values, and the rest keep whatever they held before.
+        ' Any exception while reading is passed on to the caller. Fields read before the failure
+        ' keep their new values, and the rest keep whatever they held before.
         Try
 
             ' A self-closing element has no children. It is consumed and every field keeps its
