@@ -56,13 +56,13 @@ Public Class ReDuceEinlagigTrapez
         ' or fasteners.
         Schienen.Clear()
         Befestiger.Clear()
-        If Not BerechnungMoeglich(Gestellsystem.Modul) Then
-            Exit Sub
-        End If
         ' The counters must be reset before the rails are built, because building the rails is
         ' what increments them.
         m_AnzahlEndklemmen = 0
         m_AnzahlMittelklemmen = 0
+        If Not BerechnungMoeglich(Gestellsystem.Modul) Then
+            Exit Sub
+        End If
         ' The rail type chooses between short pieces at each module edge and continuous rails per
         ' row. On the piece path, fasteners are placed from the finished pieces, so the rails must
         ' be built first.
@@ -264,7 +264,7 @@ Public Class ReDuceEinlagigTrapez
                 End If
 
                 'Unten
-                If m2O - p_AbstandVertikal_mm <= m1U AndAlso m2O > m1O Then
+                If m2O - p_AbstandVertikal_mm <= m1U AndAlso m2O >= m1U Then
                     If (m2L >= m1L AndAlso m2L <= m1R) OrElse (m2R >= m1L AndAlso m2R <= m1R) Then
                         If Not l_Modul1.UntereNachbarn.Contains(l_Modul2) Then l_Modul1.UntereNachbarn.Add(l_Modul2)
                         If Not l_Modul2.ObereNachbarn.Contains(l_Modul1) Then l_Modul2.ObereNachbarn.Add(l_Modul1)
