@@ -166,7 +166,9 @@ Public Class ReLightOstWestAufstaenderung
         For Each modul As Controls.PVModul In p_ListeModule
             If Not pvGeneratoreinheiten.Contains(modul.PvGeneratorEinheit) Then pvGeneratoreinheiten.Add(modul.PvGeneratorEinheit)
         Next
-        Dim pvGenfelder As New List(Of IModulFeld)(erzeugeZusammenGefassteModulFelder(pvGeneratoreinheiten, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach))
+        Dim felder As ICollection(Of IModulFeld) = erzeugeZusammenGefassteModulFelder(pvGeneratoreinheiten, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach)
+        Dim pvGenfelder As New List(Of IModulFeld)
+        If felder IsNot Nothing Then pvGenfelder.AddRange(felder)
         Return pvGenfelder
     End Function
 
