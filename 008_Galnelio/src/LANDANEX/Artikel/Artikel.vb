@@ -60,7 +60,7 @@ Public Class Artikel
 
             p_Reader.ReadEndElement()
         Catch ex As Exception
-            ex = ex
+            Throw
         End Try
     End Sub
     ''' <summary>
