@@ -40,7 +40,7 @@ Namespace LANDANEX.Artikel
                     If p_reader.NodeType = XmlNodeType.Element Then
                         ' ReadXmlSelect returns False for names neither it nor the base handles,
                         ' so the element is skipped here.
-                        If Not ReadXmlSelect(p_reader) Then p_reader.ReadElementString()
+                        If Not ReadXmlSelect(p_reader) Then p_reader.Skip()
                     Else
                         ' A reader at end of input would loop forever, so stop.
                         If Not p_reader.Read() Then Exit Sub
@@ -81,6 +81,8 @@ Namespace LANDANEX.Artikel
                                 ' this loop does not advance.
                                 dacheindeckung.ReadXml(p_reader)
                                 GeeigneteDacheindeckungstypen.Add(dacheindeckung)
+                            ElseIf p_reader.NodeType = XmlNodeType.Element Then
+                                p_reader.Skip()
                             End If
                         Loop
                         If p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN AndAlso p_reader.NodeType = XmlNodeType.EndElement Then
