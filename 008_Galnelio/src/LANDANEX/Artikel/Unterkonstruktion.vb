@@ -22,6 +22,7 @@ Public Class Unterkonstruktion
             Loop
             p_Reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
