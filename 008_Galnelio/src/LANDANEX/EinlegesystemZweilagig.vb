@@ -207,6 +207,7 @@ Namespace LANDANEX
                     setzeGrundSchienenParalellZurDk(DkUnter)
 
                 Else
+                    setzeGrundSchienenFrei()
                     fehlersucheGrundschienen()
                 End If
             End Sub
