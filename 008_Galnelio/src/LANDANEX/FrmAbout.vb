@@ -19,7 +19,7 @@ Public Class FrmAbout
     End Sub
 
     Private Sub labAdresse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles labAdresse.Click
-        System.Diagnostics.Process.Start("http://" & Application.ProductVersion)
+        System.Diagnostics.Process.Start("http://" & labAdresse.Text)
     End Sub
 
     Private Sub labVersion_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles labVersion.Click
