@@ -78,6 +78,7 @@ Namespace Global.Microsoft.Synchronization.Files
 
     Public Class FileSyncProvider
         Inherits Global.Microsoft.Synchronization.SyncProvider
+        Implements IDisposable
 
         Public ReadOnly Property RootDirectoryPath As String
         Public ReadOnly Property ScopeFilter As FileSyncScopeFilter
@@ -87,6 +88,10 @@ Namespace Global.Microsoft.Synchronization.Files
             Me.RootDirectoryPath = rootDirectoryPath
             Me.ScopeFilter = scopeFilter
             Me.FileSyncOptions = fileSyncOptions
+        End Sub
+
+        ' Holds no metadata files or handles here, so there is nothing to release.
+        Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
 

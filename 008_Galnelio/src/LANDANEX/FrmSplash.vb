@@ -48,6 +48,7 @@ Public Class FrmSplash
             initFilter()
             clearSyncMetafiles()
             SyncFiles(p_Common_path, p_Citrix_path)
+            Return True
         Else
             Return False
         End If
@@ -76,10 +77,11 @@ Public Class FrmSplash
 
     Private Sub SyncFiles(ByVal p_PfadDestination As String, ByVal p_PfadSource As String)
         Dim orch As SyncOrchestrator
-        Dim sourceProvider As FileSyncProvider
+        Dim sourceProvider As FileSyncProvider = Nothing
+        Dim DestinationProvider As FileSyncProvider = Nothing
 
         Try
-            Dim DestinationProvider As New FileSyncProvider(p_PfadDestination, m_Filter, FileSyncOptions.RecycleConflictLoserFiles, getPfadTempInternetUpdate, "Destination", getPfadTempInternetUpdate, Nothing)
+            DestinationProvider = New FileSyncProvider(p_PfadDestination, m_Filter, FileSyncOptions.RecycleConflictLoserFiles, getPfadTempInternetUpdate, "Destination", getPfadTempInternetUpdate, Nothing)
             sourceProvider = New FileSyncProvider(p_PfadSource, m_Filter, FileSyncOptions.RecycleConflictLoserFiles, getPfadTempInternetUpdate, "Source", getPfadTempInternetUpdate, Nothing)
 
             orch = New SyncOrchestrator()
@@ -97,6 +99,13 @@ Public Class FrmSplash
 
         Catch ex As Exception
             ModMsgBox.MsgBox(Me, getText("Synchronization-Fehler"), MsgBoxStyle.Information)
+        Finally
+            If DestinationProvider IsNot Nothing Then
+                DestinationProvider.Dispose()
+            End If
+            If sourceProvider IsNot Nothing Then
+                sourceProvider.Dispose()
+            End If
         End Try
     End Sub
 
@@ -120,15 +129,19 @@ Public Class FrmSplash
                 Continue For
             End If
 
-            If DirInfo.Name.Contains("ISP") Then
+            If Not DirInfo.IsReady Then
+                Continue For
+            End If
+
+            If DirInfo.VolumeLabel.Contains("ISP") Then
                 Isp_Connected = True
             End If
 
-            If DirInfo.Name.Contains("CON4FILES") Then
+            If DirInfo.VolumeLabel.Contains("CON4FILES") Then
                 isCon4FilesConnected = True
             End If
 
-            If DirInfo.Name.Contains("CON4FILES_TEMP") Then
+            If DirInfo.VolumeLabel.Contains("CON4FILES_TEMP") Then
                 isCon4FilesTEMPConnected = True
             End If
         Next
@@ -481,7 +494,6 @@ Public Class FrmSplash
         Dim p_paththe_hype_documents As String
         Dim p_paththe_current_documents As String
         Dim p_paththe_hype_documentsProjekt As String
-        Dim p_CopyValid As Boolean
         Dim p_path_projektdatenverzeichnis As String
         Dim p_file_list() As String
         Dim p_path_directory As String
@@ -557,7 +569,7 @@ Public Class FrmSplash
             End If
         Next
 
-        Return p_CopyValid
+        Return True
     End Function
 
     Public Function ExportDateienVomHSETUPfadVerscheieben() As Boolean
@@ -611,7 +623,7 @@ Public Class FrmSplash
         Next
 
         If p_old_and_new_paththe_projected_stadard_documents.Count > 0 Then
-            ModMsgBox.MsgBox(String.Format(getText("Die Exportdateien ({0}) wurden nach {1} verschoben."), p_old_and_new_paththe_projected_stadard_documents.Count, g_SettingsApplication.PfadProjektdateien), MsgBoxStyle.Information, getText("Stücklistenexport"))
+            ModMsgBox.MsgBox(String.Format(getText("Die Exportdateien ({0}) wurden nach {1} verschoben."), p_old_and_new_paththe_projected_stadard_documents.Count, g_SettingsApplication.PfadStuecklistenexport), MsgBoxStyle.Information, getText("Stücklistenexport"))
 
             For Each p_Eintrag In p_old_and_new_paththe_projected_stadard_documents
                 Galnelio.Helper.IO.moveFile(p_Eintrag.Key, p_Eintrag.Value)
@@ -624,6 +636,7 @@ Public Class FrmSplash
             End If
         Next
 
+        Return True
     End Function
 
     Public Function VerschiebeDateienAusDenAnwenderdaten() As Boolean
