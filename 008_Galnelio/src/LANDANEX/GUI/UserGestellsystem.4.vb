@@ -61,7 +61,7 @@ Partial Public Class UserGestellsystem
             cbHolzschraube.Checked = False
             cbHolzschraube.Visible = False
             comboHolzschraube.Visible = False
-        ElseIf lDacheindeckung = Galnelio.Typ.Dacheindeckung.BLECHFALZ OrElse lDacheindeckung = Galnelio.Typ.Dacheindeckung.KALZIPDACH OrElse lDacheindeckung = Galnelio.Typ.Dacheindeckung.WELLETERNIT OrElse lDacheindeckung = PVscout.Typ.Dacheindeckung.BITUMEN Then
+        ElseIf lDacheindeckung = Galnelio.Typ.Dacheindeckung.BLECHFALZ OrElse lDacheindeckung = Galnelio.Typ.Dacheindeckung.KALZIPDACH OrElse lDacheindeckung = Galnelio.Typ.Dacheindeckung.WELLETERNIT OrElse lDacheindeckung = Galnelio.Typ.Dacheindeckung.BITUMEN Then
             cbHolzschraube.Visible = False
             cbHolzschraube.Checked = False
             comboHolzschraube.Visible = False
