@@ -17,7 +17,7 @@ Partial Public Class UserGestellsystem
         End Sub
 
         Public Overrides Function ToString() As String
-            Return CStr(m_Schiene.SchienenLaenge_mm * 100) & ""
+            Return CStr(m_Schiene.SchienenLaenge_mm) & ""
         End Function
 
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
