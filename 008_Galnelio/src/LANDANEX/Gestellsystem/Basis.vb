@@ -833,6 +833,10 @@ Namespace LANDANEX.Gestellsystem
                 version2 = Me.Klemme.istVersion2
             End If
 
+            If Me.Modul Is Nothing Then
+                Return False
+            End If
+
             If Me.getEndKlemme(Me.Modul) Is Nothing = False AndAlso Me.getMittelKlemme(Me.Modul, version2) Is Nothing = False Then
                 Return True
             Else
@@ -884,6 +888,10 @@ Namespace LANDANEX.Gestellsystem
             ' Matches middle clamps by frame type and, for framed modules, thickness like
             ' getEndKlemme. istVersion2 must also equal _version2.
             For Each k As LANDANEX.Artikel.Klemme In LANDANEX.Datenbank.ModDatenbank.GetDatabaseKlemmen
+                If k.ArtikelIstVerfuegbar = False Then
+                    Continue For
+                End If
+
                 If p_PVModul.ModulRahmen = Galnelio.Typ.PVModulrahmen.RAHMEN Then
                     If Not (k.RahmenArt = Galnelio.Typ.PVModulrahmen.RAHMEN) Then
                         Continue For
