@@ -261,7 +261,7 @@ Namespace LANDANEX.Gestellsystem
 
                 ' Keyed by the exact Y of a hook's first corner, counting selected hooks per row.
                 ' Hooks in one row must share an identical Y to be counted together. The table is
-                ' never cleared between fields, so counts build up across all fields.
+                ' cleared at the start of each field, so counts apply to one field at a time.
                 t1 = New Collections.Hashtable
 
                 If Not t_Dachzeichnung Is Nothing AndAlso Not t_Dachzeichnung.ListeModulfelder Is Nothing Then
@@ -271,6 +271,8 @@ Namespace LANDANEX.Gestellsystem
 
                     Dim l_dict_t As Collections.DictionaryEntry
                     For Each t_feld As Modulfield In t_Dachzeichnung.ListeModulfelder
+
+                        t1.Clear()
 
                         For Each dh As RafterPoint In t_Dachzeichnung.ListeDachhaken
 
@@ -373,9 +375,6 @@ Namespace LANDANEX.Gestellsystem
                     Next
                     t_AnzahlSchrauben = t_BedarfsListe.AnzahlBefestigungsmittel_St * 130 / 1000
                     t_ArtikelUnterkonstruktion = ModDatenbank.GetDatabaseUnterkonstruktion("Modul-Vib 4478")
-                    If Not t_ArtikelUnterkonstruktion Is Nothing Then
-                        t_List.Add(New BillOfMaterialsItem(-1, Math.Ceiling(t_AnzahlSchrauben), 1, t_ArtikelUnterkonstruktion, t_Dachzeichnung.ID))
-                    End If
                 End If
             ElseIf t_Dachzeichnung.Dacheindeckung Is Galnelio.Typ.Dacheindeckung.WELLETERNIT Then
                 ' For corrugated fibre cement, parts are listed only with stock screws, one bolt
