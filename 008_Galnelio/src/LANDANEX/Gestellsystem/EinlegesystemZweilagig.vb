@@ -376,13 +376,14 @@ Partial Public Class EinlegesystemZweilagig
         If l_dach.Dacheindeckung <> Galnelio.Typ.Dacheindeckung.TRAPEZBLECH AndAlso l_dach.Dacheindeckung <> Galnelio.Typ.Dacheindeckung.WELLETERNIT Then
             'Haken und Glasfaserstäbe
             Dim max_haken_in_zeile As Integer = 0
-            ' The table is created once, outside the field loop. Row counts therefore accumulate
-            ' over all fields processed so far.
+            ' The table is created once, outside the field loop, and is cleared at the start of
+            ' each field.
             Dim HakenLookup As New Hashtable
 
             If l_dach IsNot Nothing AndAlso l_dach.ListeModulfelder IsNot Nothing Then
 
                 For Each feld In l_dach.ListeModulfelder
+                    HakenLookup.Clear()
 
                     ' besetzte Haken
                     For Each l_haken As Galnelio.Dachzeichnung.Data.RafterPoint In l_dach.ListeDachhaken
