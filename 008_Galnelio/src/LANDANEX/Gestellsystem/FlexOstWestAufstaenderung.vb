@@ -1114,7 +1114,7 @@ Namespace LANDANEX.Gestellsystem
         End Function
 
         Public Overloads Overrides Function Equals(ByVal obj As Object) As Boolean
-            Return Basis.Equals(Me, obj)
+            Return FlexOstWestAufstaenderung.Equals(Me, obj)
         End Function
 
 #End Region
