@@ -419,10 +419,17 @@ Public Class FlexSuedAufstaenderung
             ' Without a database list the current module stays as it is.
             If res Is Nothing Then Exit Sub
             Dim I As Integer = 0
-            While MyBase.Modul Is Nothing OrElse Not Me.PVModulzugelassen(MyBase.Modul)
+            Dim l_ModulVorher As Galnelio.Artikel.PVModul = MyBase.Modul
+            While (MyBase.Modul Is Nothing OrElse Not Me.PVModulzugelassen(MyBase.Modul)) AndAlso I < res.Count
                 MyBase.Modul = DirectCast(IIf(res(I).ArtikelIstVerfuegbar, res(I), Nothing), Galnelio.Artikel.PVModul)
                 I += 1
             End While
+
+            ' Without an admitted module in the list the current module stays as it is.
+            If Not Me.PVModulzugelassen(MyBase.Modul) Then
+                MyBase.Modul = l_ModulVorher
+                Exit Sub
+            End If
 
             ModPVscout.g_dlgMain_UserAuswahlModultyp_holeWerteVonGui(Nothing, MyBase.Modul)
 
