@@ -243,7 +243,7 @@ Namespace LANDANEX.Gestellsystem
             ' Each matched screen module is pointed at the new control, replacing whatever unit it
             ' referred to before.
             For Each m As Controls.PVModul In mdl
-                m.PvGeneratorEinheit = ctrl
+                If m IsNot Nothing Then m.PvGeneratorEinheit = ctrl
             Next
 
             ctrl.ID_LinkerNachbar = getNachbarID(LinkerNachbar)
