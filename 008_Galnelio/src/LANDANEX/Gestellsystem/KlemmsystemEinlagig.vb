@@ -248,6 +248,7 @@ Namespace LANDANEX.Gestellsystem
                     ' Länge der Unterkonstruktion
                     If Not l_DachzeichnungData Is Nothing AndAlso Not l_DachzeichnungData.ListeModulfelder Is Nothing Then
                         For Each l_Modulfeld As Galnelio.Dachzeichnung.Data.Modulfield In l_DachzeichnungData.ListeModulfelder
+                            l_hashHaek.Clear()
 
                             For Each l_DH As Galnelio.Dachzeichnung.Data.RafterPoint In l_DachzeichnungData.ListeDachhaken
                                 'Prüfen ob modulfeld die ganz breite des modulfeldes verwendet 
