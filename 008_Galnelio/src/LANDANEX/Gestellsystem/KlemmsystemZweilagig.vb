@@ -272,6 +272,7 @@ Namespace LANDANEX.Gestellsystem
                     If _Dachzeichnung.ListeModulfelder IsNot Nothing Then
                         Dim _Modulfeld As Galnelio.Dachzeichnung.Data.Modulfield
                         For Each _Modulfeld In _Dachzeichnung.ListeModulfelder
+                            _AnzahlHaken.Clear()
                             ' Corners run from the bottom left: 0 and 1 form the left edge, 2 and
                             ' 3 the right, 0 and 3 the bottom, 1 and 2 the top. Each bound takes
                             ' the inner value of its pair and the tests are strict, so a hook
@@ -415,7 +416,7 @@ Namespace LANDANEX.Gestellsystem
                     _Type = Type.GetType(_TypeName)
                     ' Types that do not derive from Schienentyp are rejected before any instance
                     ' is created.
-                    If _Type IsNot Nothing AndAlso Not GetType(LANDANEX.Typ.Schienentyp).IsAssignableFrom(_Type) Then
+                    If _Type Is Nothing OrElse Not GetType(LANDANEX.Typ.Schienentyp).IsAssignableFrom(_Type) Then
                         Throw New InvalidCastException(_TypeName)
                     End If
                     Dim _Schiene As LANDANEX.Typ.Schienentyp
@@ -432,7 +433,7 @@ Namespace LANDANEX.Gestellsystem
                     Dim _Type As Type
                     Dim _TypeName As String = p_reader.GetAttribute("Type")
                     _Type = Type.GetType(_TypeName)
-                    If _Type IsNot Nothing AndAlso Not GetType(LANDANEX.Typ.Schienentyp).IsAssignableFrom(_Type) Then
+                    If _Type Is Nothing OrElse Not GetType(LANDANEX.Typ.Schienentyp).IsAssignableFrom(_Type) Then
                         Throw New InvalidCastException(_TypeName)
                     End If
                     Dim _Schiene As LANDANEX.Typ.Schienentyp
