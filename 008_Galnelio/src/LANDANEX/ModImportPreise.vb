@@ -35,13 +35,14 @@ Public Module ModImportPreise
 
         ' The final True lets a byte order mark in the file override UTF-8.
         lo_streamReader = New StreamReader(p_pathWithName, Encoding.UTF8, True)
+        Try
 
         Dim l_directory As Object
         l_directory = New IO.FileInfo(p_pathWithName).Directory.FullName
 
         lineReadIn = lo_streamReader.ReadLine
 
-        While lineReadIn <> Nothing
+        While lineReadIn IsNot Nothing
 
             ls_artNr = String.Empty
             ad_Preis = 0D
@@ -73,7 +74,7 @@ Public Module ModImportPreise
                             ab_verfuegbar = False
                         End If
                     Else
-                        ab_verfuegbar = XMLStringToBoolean(lineSplitted(2), False)
+                        ab_verfuegbar = XMLStringToBoolean(lineSplitted(3), False)
                     End If
 
                     ' Every line with an article number gets an availability entry, even when its
@@ -88,8 +89,10 @@ Public Module ModImportPreise
             End If
 
         End While
+        Finally
         lo_streamReader.Close()
         lo_streamReader.Dispose()
+        End Try
 
         If al_preise IsNot Nothing Then
             ' Both lists are always created above, so both files are written even when no line
