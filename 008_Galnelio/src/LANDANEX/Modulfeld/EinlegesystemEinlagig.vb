@@ -683,7 +683,7 @@ Public Class EinlegesystemEinlagig
                     End If
                 End If
 
-                If (modul2boxTop - p_AbstandVertikal_mm <= boxBottom AndAlso modul2boxTop > boxTop) Then
+                If (modul2boxTop - p_AbstandVertikal_mm <= boxBottom AndAlso modul2boxTop >= boxBottom) Then
                     'Prüfung ob modul2 unterhalb von modul 1 liegt
                     If ((modul2boxLeft >= boxLeft AndAlso modul2boxLeft <= boxRight) OrElse
                         (modul2boxRight >= boxLeft AndAlso modul2boxRight <= boxRight)) Then
