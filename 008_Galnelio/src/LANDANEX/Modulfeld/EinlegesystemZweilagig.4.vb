@@ -59,7 +59,7 @@ Namespace LANDANEX.Modulfeld
                 For Each tfu In trägerschienenUnterkanteVomDach
                     For Each ste In tfu.Value
                         Dim punkt As New PointF(CSng(tfu.Key), CSng(ste.Start))
-                        Dim größe As New SizeF(Me.DatenZeichnung.BreiteDachkonstruktion_cm, ste.Laenge)
+                        Dim größe As New SizeF(Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, ste.Laenge)
                         ' Every base rail is created selected and tagged with the single index -1.
                         Dim schiene As New Controls.Rail(punkt, scale, RoofElemente, größe, New List(Of Integer)(New Integer() {-1}), enumArtDerSchiene.Gestellsystem)
                         schiene.Selected = True
