@@ -145,7 +145,7 @@ Namespace LANDANEX.Modulfeld
                     End If
                     'Unterer Nachbar
                     If obereBegrenzungTestModul - p_AbstandVertikal_mm <= untereBegrenzungModul AndAlso
-                       obereBegrenzungTestModul > obereBegrenzungModul Then
+                       obereBegrenzungTestModul >= untereBegrenzungModul Then
                         If (linkeBegrenzungTestModul >= linkeBegrenzungModul AndAlso linkeBegrenzungTestModul <= rechteBegrenzungModul) OrElse _
                            (rechteBegrenzungTestModul >= linkeBegrenzungModul AndAlso rechteBegrenzungTestModul <= rechteBegrenzungModul) Then
                             If Not CoreModul.UntereNachbarn.Contains(TestModul) Then
