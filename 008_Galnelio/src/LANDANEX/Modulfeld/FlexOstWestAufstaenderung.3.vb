@@ -83,12 +83,12 @@ Namespace LANDANEX.Modulfeld
             kraftbeiwerte_Neu.Fkx_kW = (Math.Pow(kraftbeiwerte_UG.Fkx_kW, 2) + Math.Pow(kraftbeiwerte_OG.Fkx_kW, 2)) / 2 * Me.Eigenlastmassefaktor
             ' The divisor is never zero, because the lower key is always strictly below the
             ' compare value.
-            kraftbeiwerte_Neu.Fky_kW = kraftbeiwerte_UG.Fky_kW + ((kraftbeiwerte_OG.Fky_kW - kraftbeiwerte_UG.Fky_kW) / (kraftbeiwert_OG - kraftbeiwert_UG) * (kraftbeiwert_OG - p_vergleichsWert))
-            kraftbeiwerte_Neu.Fimy_kW = kraftbeiwerte_UG.Fimy_kW + ((kraftbeiwerte_OG.Fimy_kW - kraftbeiwerte_UG.Fimy_kW) / (kraftbeiwert_OG - kraftbeiwert_UG) * (kraftbeiwert_OG - p_vergleichsWert))
+            kraftbeiwerte_Neu.Fky_kW = kraftbeiwerte_UG.Fky_kW + ((kraftbeiwerte_OG.Fky_kW - kraftbeiwerte_UG.Fky_kW) / (kraftbeiwert_OG - kraftbeiwert_UG) * (p_vergleichsWert - kraftbeiwert_UG))
+            kraftbeiwerte_Neu.Fimy_kW = kraftbeiwerte_UG.Fimy_kW + ((kraftbeiwerte_OG.Fimy_kW - kraftbeiwerte_UG.Fimy_kW) / (kraftbeiwert_OG - kraftbeiwert_UG) * (p_vergleichsWert - kraftbeiwert_UG))
             ' Alpha is scaled by Eigenlastmassefaktor, while beta below is scaled by
             ' WindkraftbeiwertSkalierungsFaktor.
-            kraftbeiwerte_Neu.alpha_kW = (kraftbeiwerte_UG.alpha_kW + ((kraftbeiwerte_OG.alpha_kW - kraftbeiwerte_UG.alpha_kW) / (kraftbeiwert_OG - kraftbeiwert_UG) * (kraftbeiwert_OG - p_vergleichsWert))) * Me.Eigenlastmassefaktor
-            kraftbeiwerte_Neu.beta_kW = (kraftbeiwerte_UG.beta_kW + ((kraftbeiwerte_OG.beta_kW - kraftbeiwerte_UG.beta_kW) / (kraftbeiwert_OG - kraftbeiwert_UG) * (kraftbeiwert_OG - p_vergleichsWert))) * Me.WindkraftbeiwertSkalierungsFaktor
+            kraftbeiwerte_Neu.alpha_kW = (kraftbeiwerte_UG.alpha_kW + ((kraftbeiwerte_OG.alpha_kW - kraftbeiwerte_UG.alpha_kW) / (kraftbeiwert_OG - kraftbeiwert_UG) * (p_vergleichsWert - kraftbeiwert_UG))) * Me.Eigenlastmassefaktor
+            kraftbeiwerte_Neu.beta_kW = (kraftbeiwerte_UG.beta_kW + ((kraftbeiwerte_OG.beta_kW - kraftbeiwerte_UG.beta_kW) / (kraftbeiwert_OG - kraftbeiwert_UG) * (p_vergleichsWert - kraftbeiwert_UG))) * Me.WindkraftbeiwertSkalierungsFaktor
             Return kraftbeiwerte_Neu
         End Function
 
@@ -109,7 +109,7 @@ Namespace LANDANEX.Modulfeld
             If (Me.Ballastform Is Nothing) Then
                 Return (((Me.SelectedGestellsystem.Rahmen_m * Me.SelectedGestellsystem.RahmenzonenHoehe * (1000 * Me.Modulmasse_kg) * Me.g * Me.BallastmasseDeltaFactor) / Me.Gravitationskonstante) / Me.g * (((kraftbeiwerte_Neu.alpha_kW * Me.VerschiebewiderstandGestell) / Me.Reibungsbeiwert) + (kraftbeiwerte_Neu.beta_kW * Me.UntergrundHaftreibbeiwert))) - ((Me.PVModuleMasse_kg / Me.PVModulFlaeche_qm) * Me.ZusatzmasseMassenPVModuleAufPVModulflaecheinQm(False) * Me.LadeflaecheSchienenprofil_qm * Me.gBallast_kg_pro_qm(False))
             End If
-            Return (((Me.SelectedGestellsystem.Rahmen_m * Me.SelectedGestellsystem.RahmenzonenHoehe * (1000 * Me.Modulmasse_kg) * Me.g * (((kraftbeiwerte_Neu.alpha_kW) / Me.Reibungsbeiwert) + (kraftbeiwerte_Neu.beta_kW))) - (Me.PVModulFlaeche_qm * Me.ZusatzmasseMassenPVModuleAufPVModulflaecheinQm(False))))
+            Return (((Me.SelectedGestellsystem.Rahmen_m * Me.SelectedGestellsystem.RahmenzonenHoehe * (1000 * Me.Modulmasse_kg) * Me.g * Me.BallastmasseDeltaFactor) / Me.Gravitationskonstante) / Me.g * (((kraftbeiwerte_Neu.alpha_kW) / Me.Reibungsbeiwert) + (kraftbeiwerte_Neu.beta_kW))) - (Me.PVModulFlaeche_qm * Me.ZusatzmasseMassenPVModuleAufPVModulflaecheinQm(False))
         End Function
         ''' <summary>
         ''' The demand is the larger of sliding and uplift, floored at zero. Sliding -3 and uplift
