@@ -69,8 +69,8 @@ Partial Public Class FlexOstWestAufstaenderung
         ecke_rechts_unten = New Point(CInt(Me.Skalierungsfaktor * p_Spannweite_m), CInt(Me.Skalierungsfaktor * p_ModulfeldHoehe))
 
 
-        ' Höhe des Moduls geodätisch in CM
-        geodaetischeHoeheModulOben = CSng(p_RoofElemMod.RoofTop_mm / 10)
+        ' Höhe des Moduls geodätisch in M
+        geodaetischeHoeheModulOben = CSng(p_RoofElemMod.RoofTop_mm / 1000)
 
         ' Höhe der geodätischen Unterkante oberen Bodenschiene relativ zur Modul-Oberkante, zeichnerisch gesehen !!!!!!!!!!!!
         geodaetischeHoeheBodenschieneOben = geodaetischeHoeheModulOben - CSng(p_YPosBodenschieneOben)
@@ -106,7 +106,7 @@ Partial Public Class FlexOstWestAufstaenderung
 
 
         ' Eck-punkte auf das Ausgangs-Grundriss Raster abbilden
-        Rasterlinie_DU = p_RoofElemMod.RoofBottom_mm
+        Rasterlinie_DU = CSng(p_RoofElemMod.RoofBottom_mm / 1000)
 
         Laenge = Me.Skalierungsfaktor * Me.getSpannweite_m
 
