@@ -19,7 +19,7 @@ Namespace LANDANEX.Modulfeld
                 ' A building no deeper than the north edge depth lies wholly in the north corner.
                 If CDbl(Me.Gebaeude.Breite_mm / 1000) <= Me.RandtiefeNord_m Then
                     ergebnis = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
-                ElseIf HelperMathe.liegtZwischen(Me.Dachflaeche.Oben_mm / 1000, Me.Dachflaeche.Oben_mm / 1000 + Me.RandtiefeNord_m, p_Modul.Y / 100) Then
+                ElseIf HelperMathe.liegtZwischen(Me.Dachflaeche.Oben_mm / 1000, Me.Dachflaeche.Oben_mm / 1000 + Me.RandtiefeNord_m, p_Modul.Y / 1000) Then
                     ergebnis = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
                 Else
                     ergebnis = Renvotro.Gestellsystem.Ballastberechnung.Zone.Randzone
@@ -36,7 +36,7 @@ Namespace LANDANEX.Modulfeld
                     End If
                 Else
                     If HelperMathe.liegtZwischen(Me.Dachflaeche.Links_mm / 1000, Me.Dachflaeche.Links_mm / 1000 + Me.Randbreite_m, p_Modul.X / 1000) OrElse HelperMathe.liegtZwischen(Me.Dachflaeche.Rechts_mm / 1000 - Me.Randbreite_m, Me.Dachflaeche.Rechts_mm / 1000, p_Modul.X / 1000) Then
-                        If HelperMathe.liegtZwischen(Me.Dachflaeche.Oben_mm / 1000, Me.Dachflaeche.Oben_mm / 1000 + Me.RandtiefeNord_m, p_Modul.Y / 100) Then
+                        If HelperMathe.liegtZwischen(Me.Dachflaeche.Oben_mm / 1000, Me.Dachflaeche.Oben_mm / 1000 + Me.RandtiefeNord_m, p_Modul.Y / 1000) Then
                             ergebnis = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
                         Else
                             ergebnis = Renvotro.Gestellsystem.Ballastberechnung.Zone.Randzone
@@ -57,7 +57,7 @@ Namespace LANDANEX.Modulfeld
                     End If
                 Else
                     If HelperMathe.liegtZwischen(Me.Dachflaeche.Links_mm / 1000, Me.Dachflaeche.Links_mm / 1000 + Me.Randbreite_m, p_Modul.X / 1000) OrElse HelperMathe.liegtZwischen(Me.Dachflaeche.Rechts_mm / 1000 - Me.Randbreite_m, Me.Dachflaeche.Rechts_mm / 1000, p_Modul.X / 1000) Then
-                        If HelperMathe.liegtZwischen(Me.Dachflaeche.Oben_mm / 1000, Me.Dachflaeche.Oben_mm / 1000 + Me.RandtiefeNord_m, p_Modul.Y / 100) Then
+                        If HelperMathe.liegtZwischen(Me.Dachflaeche.Oben_mm / 1000, Me.Dachflaeche.Oben_mm / 1000 + Me.RandtiefeNord_m, p_Modul.Y / 1000) Then
                             ergebnis = Renvotro.Gestellsystem.Ballastberechnung.Zone.Nordecke
                         Else
                             ergebnis = Renvotro.Gestellsystem.Ballastberechnung.Zone.Randzone
