@@ -432,7 +432,8 @@ Namespace LANDANEX.Modulfeld
                         End If
                     End If
                     ' The vertical tests mirror the horizontal ones, with the overlap checked on
-                    ' the left or right edge inside this module's width.
+                    ' the left or right edge inside this module's width; a lower neighbour may also
+                    ' touch this module's edge.
                     If ObereModul + p_AbstandVertikal_mm >= AktuellesUnteres AndAlso
                        ObereModul < AktuellesUnteres Then
                         If (LinkesModul >= AktuellesLinkes AndAlso LinkesModul <= AktuellesRechtes) OrElse
@@ -446,7 +447,7 @@ Namespace LANDANEX.Modulfeld
                         End If
                     End If
                     If UntereModul - p_AbstandVertikal_mm <= AktuellesOberes AndAlso
-                       UntereModul > AktuellesUnteres Then
+                       UntereModul >= AktuellesOberes Then
                         If (LinkesModul >= AktuellesLinkes AndAlso LinkesModul <= AktuellesRechtes) OrElse
                         (RechtesModul >= AktuellesLinkes AndAlso RechtesModul <= AktuellesRechtes) Then
                             If Not ModulRef.UntereNachbarn.Contains(AktuellesModul) Then
