@@ -438,7 +438,8 @@ Namespace LANDANEX.Modulfeld
                 End Try
             End If
 
-            ' Requires at least one roof element, because DachKonstruktionen(0) is read.
+            ' Without roof elements nothing is extended, because DachKonstruktionen(0) is read.
+            If DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(lModuleZuVerlaengern, p_Richtung, Schienen, DirectCast(Me.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, lVertikal, CDbl(Gestellsystem.EndklemmAbstand_m * 100D), lRoofField)
 
             ' Modules whose rails were extended are no longer flagged as faulty.
