@@ -379,7 +379,12 @@ Namespace LANDANEX.Modulfeld
             ' The rails have changed, so fixing points are rebuilt from scratch. The cantilever
             ' check runs after them because it reads those points.
             BefestigungsPunkte.Clear()
-            setzeBefestigungsmittel()
+            If DatenZeichnung.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
+                GestellsystemFunktionen.setzeBefestigungspunkteDkKreuzungsPunkt(BefestigungsPunkte, GrundSchienen, DachKonstruktionen, RoofElemente, DachKonstruktionenAusrichtungVertikal, CDbl(DatenZeichnung.BreiteDachkonstruktion_cm))
+                DachhakenSelecktieren(DachKonstruktionen)
+            Else
+                setzeBefestigungsmittel()
+            End If
             kragArmPruefen()
         End Sub
 
@@ -802,7 +807,7 @@ Namespace LANDANEX.Modulfeld
                         End If
                     End If
 
-                    If ((currModulTop - vertikalAbstandFuerBerechnung_mm <= moduleBottom) AndAlso (currModulTop > moduleTop)) AndAlso _
+                    If ((currModulTop - vertikalAbstandFuerBerechnung_mm <= moduleBottom) AndAlso (currModulTop >= moduleBottom)) AndAlso _
                        (((currModulLeft >= moduleLeft) AndAlso (currModulLeft <= moduleRight)) OrElse _
                         ((currModulRight >= moduleLeft) AndAlso (currModulRight <= moduleRight))) Then
                         If Not modul.UntereNachbarn.Contains(curModul) Then
