@@ -38,9 +38,9 @@ Public Class Gestellsystem
     ''' </summary>
     ''' <returns>neue Instanz vom Typ Gestellsystem</returns>
     Public Function Copy() As Galnelio.Typ.Gestellsystem
-        ' Only the TextKey is carried over, and the copy is built as the base type.
+        ' Only the TextKey is carried over, and the copy is built as this derived type.
         Dim p_bezeichnung As String = Me.TextKey
-        Return New Galnelio.Typ.Gestellsystem(p_bezeichnung)
+        Return New Gestellsystem(p_bezeichnung)
     End Function
 
     Public Overrides Function Clone() As Object
