@@ -521,7 +521,7 @@ Namespace LANNELIA.Modulfeld
 
                         End If
 
-                        If obenVon - p_AbstandVertikal_mm <= unten AndAlso obenVon > oben Then
+                        If obenVon - p_AbstandVertikal_mm <= unten AndAlso obenVon >= unten Then
 
                             If (linksVon >= links AndAlso linksVon <= rechts) OrElse (rechtsVon >= links AndAlso rechtsVon <= rechts) Then
                                 If Not drueber.UntereNachbarn.Contains(drunter) Then
