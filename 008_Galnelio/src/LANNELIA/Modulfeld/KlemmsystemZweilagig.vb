@@ -536,7 +536,13 @@ Namespace LANNELIA.Modulfeld
                 End If
 
             Catch ex As Exception
-                Console.WriteLine()
+                Console.WriteLine(ex.ToString())
+                Me.GrundSchienen.Clear()
+                Me.ModultraegerSchienen.Clear()
+                Me.BefestigungsPunkte.Clear()
+                For Each pModul As Dachzeichnung.Controls.PVModul In Me.PvModule
+                    pModul.HasError = True
+                Next
             End Try
         End Sub
 
@@ -1007,7 +1013,7 @@ Namespace LANNELIA.Modulfeld
                         End If
 
                     End If
-                    If l_moduleOben - p_AbstandVertikal_mm <= l_modulUnten AndAlso l_moduleOben > l_modulOben Then
+                    If l_moduleOben - p_AbstandVertikal_mm <= l_modulUnten AndAlso l_moduleOben >= l_modulUnten Then
 
                         ' Unten ist oben von Unten
 
