@@ -64,7 +64,7 @@ Partial Public Class Klemmsystem
                             Me.m_RahmenArt.ReadXml(reader)
                         ' Unknown child elements are skipped so that added fields do not stop
                         ' older readers.
-                        Case Else : reader.ReadElementString()
+                        Case Else : reader.Skip()
                     End Select
                 ElseIf Not reader.Read() Then
                     ' End of input ends the read without consuming an end element.
