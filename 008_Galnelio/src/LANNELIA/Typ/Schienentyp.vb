@@ -252,10 +252,10 @@ Namespace LANNELIA.Typ
 
                 Case c_XML_ELEMENT_LISTE_ARTEN
                     m_Arten = New List(Of Galnelio.Typ.Profilart)
-                    ' The two reads move off the Arten start tag towards the first child. The loop
-                    ' then runs until the Arten end tag.
+                    ' The read moves off the Arten start tag, and MoveToContent skips any whitespace
+                    ' before the first child. The loop then runs until the Arten end tag.
                     reader.Read()
-                    reader.Read()
+                    reader.MoveToContent()
                     Do While reader.NodeType <> Xml.XmlNodeType.EndElement
                         If reader.LocalName = c_XML_ELEMENT_ART Then
                             ' WriteXml stores each kind as its integer value, and Enum.Parse
