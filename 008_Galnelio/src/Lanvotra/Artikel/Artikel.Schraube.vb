@@ -28,7 +28,7 @@ Namespace Lanvotra.Artikel
 							If Not Me.ReadXmlSelect(p_reader) Then
 								' A child element that no override claims is consumed so the loop
 								' moves on.
-								p_reader.ReadElementString()
+								p_reader.Skip()
 							End If
 						Case Else
 							' If the reader runs out before the closing tag, this returns without
@@ -40,6 +40,7 @@ Namespace Lanvotra.Artikel
 				Loop
 				p_reader.ReadEndElement()
 			Catch ex As Exception
+				Throw
 			End Try
 		End Sub
 
