@@ -54,6 +54,7 @@ Namespace Lanvotra.Artikel
             ' An empty local name means the reader is not yet on an element, so the whole article
             ' is read from here and the node counts as handled.
             If sElement = "" Then
+                p_reader.MoveToContent()
                 Me.ReadXml(p_reader)
             Else
                 Return MyBase.ReadXmlSelect(p_reader)
