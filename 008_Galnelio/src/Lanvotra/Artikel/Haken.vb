@@ -34,7 +34,7 @@ Public Class Haken
                     ' Child elements that no handler claims are skipped whole, so unknown content
                     ' does not stop the read.
                     If Not ReadXmlSelect(p_reader) Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 Else
                     ' At the end of the input Read returns False, which ends the loop without
@@ -79,6 +79,8 @@ Public Class Haken
                             l_Dacheindeckung = New Galnelio.Typ.Dacheindeckung
                             l_Dacheindeckung.ReadXml(p_reader)
                             GeeigneteDacheindeckungstypen.Add(l_Dacheindeckung)
+                        ElseIf p_reader.NodeType = XmlNodeType.Element Then
+                            p_reader.Skip()
                         End If
                     End While
                     If p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN AndAlso p_reader.NodeType = XmlNodeType.EndElement Then
@@ -169,6 +171,9 @@ Public Class Haken
         Copy.IstEigenerArtikel = Me.IstEigenerArtikel
         ' The copy refers to the same table instance as the original.
         Copy.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+        If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
+            Copy.m_GeeigneteDacheindeckungstypen = New List(Of Galnelio.Typ.Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
+        End If
     End Function
 #End Region
 #Region "Eigenschaften"
