@@ -51,6 +51,7 @@ Public Class Klemme
 
 
         Catch ex As Exception
+            Throw
         End Try
 
   End Sub
