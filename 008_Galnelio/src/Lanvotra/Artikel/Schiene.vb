@@ -57,7 +57,7 @@ Partial Public Class Schiene
             Do Until p_reader.LocalName = elementName And p_reader.NodeType = System.Xml.XmlNodeType.EndElement
                 If p_reader.NodeType = System.Xml.XmlNodeType.Element Then
                     If Me.ReadXmlSelect(p_reader) Then Continue Do
-                    p_reader.ReadElementString()
+                    p_reader.Skip()
                 Else
                     If p_reader.Read = False Then Exit Sub
                 End If
@@ -67,6 +67,7 @@ Partial Public Class Schiene
             p_reader.ReadEndElement()
 
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
