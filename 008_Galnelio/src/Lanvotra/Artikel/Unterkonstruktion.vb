@@ -38,7 +38,7 @@ Public Class Unterkonstruktion
                     ' True means the element was already consumed, so the reader must not advance
                     ' again.
                     If Me.ReadXmlSelect(p_reader) Then Continue While
-                    p_reader.ReadElementString()
+                    p_reader.Skip()
                 Else
                     ' Read returns False at end of input, and there is no end tag left to read.
                     If Not p_reader.Read() Then Return
@@ -51,7 +51,7 @@ Public Class Unterkonstruktion
             p_reader.ReadEndElement()
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
