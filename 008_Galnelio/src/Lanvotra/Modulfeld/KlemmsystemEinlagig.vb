@@ -330,7 +330,7 @@ Public Class KlemmsystemEinlagig
                         If Not modul_p.UntereNachbarn.Contains(modul) Then modul_p.UntereNachbarn.Add(modul)
                     End If
 
-                    If g - p_AbstandVertikal_mm <= d AndAlso g > c AndAlso ((e >= a AndAlso e <= b) OrElse (f >= a AndAlso f <= b)) Then
+                    If g - p_AbstandVertikal_mm <= d AndAlso g >= d AndAlso ((e >= a AndAlso e <= b) OrElse (f >= a AndAlso f <= b)) Then
                         If Not modul.UntereNachbarn.Contains(modul_p) Then modul.UntereNachbarn.Add(modul_p)
                         If Not modul_p.ObereNachbarn.Contains(modul) Then modul_p.ObereNachbarn.Add(modul)
                     End If
