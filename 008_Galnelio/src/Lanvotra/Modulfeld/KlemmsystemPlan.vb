@@ -59,12 +59,12 @@ Namespace Lanvotra.Modulfeld
             Schienen.Clear()
             Befestiger.Clear()
 
-            If Not Me.BerechnungMoeglich(Me.Gestellsystem.Modul) Then Exit Sub
-
             ' The rail planners add to these counters rather than set them, so without this reset
             ' a second run would count the clamps twice.
             m_AnzahlEndklemmen = 0
             m_AnzahlMittelklemmen = 0
+
+            If Not Me.BerechnungMoeglich(Me.Gestellsystem.Modul) Then Exit Sub
 
             Dim typBefestigungsmittel As String = Gestellsystem.Befestigungsmittel.Artikelnummer
             ' The fastener article number selects the layout. VA37 gives two continuous rails per
