@@ -743,7 +743,7 @@ Namespace Lanvotra.Modulfeld
                         End If
                     End If
                     ' 2.5 Unterer Nachbar:
-                    If eTop - p_AbstandVertikal_mm <= mBottom AndAlso eTop > mTop Then
+                    If eTop - p_AbstandVertikal_mm <= mBottom AndAlso eTop >= mBottom Then
                         If (eLeft >= mLeft AndAlso eLeft <= mRight) OrElse (eRight >= mLeft AndAlso eRight <= mRight) Then
                             If Not vergleichsModul.UntereNachbarn.Contains(betrachteteModul) Then
                                 vergleichsModul.UntereNachbarn.Add(betrachteteModul)
