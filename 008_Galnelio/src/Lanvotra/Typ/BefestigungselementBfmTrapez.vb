@@ -66,10 +66,9 @@ Partial Public Class BefestigungselementBfmTrapez
             Dim eigName As String
             Dim name As String
             ' An empty wrapper element carries no children. Both fields keep their current values,
-            ' and the reader moves past the element and one more node.
+            ' and the reader moves past the element.
             If reader.IsEmptyElement Then
                 reader.ReadElementString()
-                reader.Read()
                 Exit Sub
             Else
                 eigName = reader.LocalName()
@@ -77,7 +76,7 @@ Partial Public Class BefestigungselementBfmTrapez
             End If
 
             ' Reading goes through the child elements in any order. A child whose name is not
-            ' recognised is passed over one node at a time.
+            ' recognised is passed over together with its content.
             While reader.NodeType = Xml.XmlNodeType.Element
                 name = reader.LocalName()
                 Select Case name
@@ -86,11 +85,11 @@ Partial Public Class BefestigungselementBfmTrapez
                     Case "Artikelnummer"
                         m_Artikelnummer = reader.ReadElementString()
                     Case Else
-                        reader.Read()
+                        reader.Skip()
                 End Select
             End While
 
-            If name = eigName And reader.NodeType() = Xml.XmlNodeType.EndElement Then
+            If reader.NodeType() = Xml.XmlNodeType.EndElement Then
                 reader.ReadEndElement()
             Else
                 Exit Sub
