@@ -122,7 +122,7 @@ Namespace Lanvotra.Typ
 							Case Else
 								' Unknown elements are skipped, so files carrying extra elements
 								' still load.
-								reader.ReadElementString()
+								reader.Skip()
 						End Select
 					Else
 						' Whitespace, comments and other non-element nodes are stepped over; if
@@ -274,7 +274,7 @@ Namespace Lanvotra.Typ
 				End If
 				' Icon names are trimmed before comparing, so leading and trailing blanks do not
 				' count.
-				If p_objA.m_NameResourceStreamIcon.Trim <> p_objB.m_NameResourceStreamIcon.Trim Then
+				If Trim(p_objA.m_NameResourceStreamIcon) <> Trim(p_objB.m_NameResourceStreamIcon) Then
 					Return False
 				End If
 				' The gap is compared exactly as a Single, with no tolerance.
