@@ -7,7 +7,7 @@ Public Class Artikel
 
     ''' <summary>
     ''' Reads one item element into this instance. An empty element is consumed and changes no
-    ''' field. Any exception ends reading and keeps the fields read so far.
+    ''' field. Any exception ends reading and is passed on to the caller.
     ''' </summary>
     Public Overrides Sub ReadXml(ByVal p_reader As System.Xml.XmlReader)
         Try
@@ -40,6 +40,7 @@ Public Class Artikel
             'End Property
             p_reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     Public Overrides Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
