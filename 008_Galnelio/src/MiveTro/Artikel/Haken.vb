@@ -61,7 +61,7 @@ Namespace MiveTro.Artikel
                                     'Element verarbeiten
                                     If Not ReadXmlSelect(p_reader) Then
                                         'Wenn Element nicht verarbeitet wurde ...
-                                        p_reader.ReadElementString()
+                                        p_reader.Skip()
                                     End If
                                 Case Else
                                     'Zeiger auf das naechste Element
@@ -74,6 +74,7 @@ Namespace MiveTro.Artikel
                 End Select
 
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
@@ -95,19 +96,20 @@ Namespace MiveTro.Artikel
                     If Not p_reader.IsEmptyElement Then
                         GeeigneteDacheindeckungstypen = New List(Of Galnelio.Typ.Dacheindeckung)
                         p_reader.Read()
-                        ' Stops at the collection's own closing tag or at any other end element. A
-                        ' new list replaces the previous coverings, so entries read earlier are
-                        ' discarded.
-                        Do Until p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN OrElse p_reader.NodeType = XmlNodeType.EndElement
+                        ' Stops at the collection's own closing tag, at any other end element or
+                        ' at the end of the stream. A new list replaces the previous coverings, so
+                        ' entries read earlier are discarded.
+                        Do Until p_reader.EOF OrElse p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN OrElse p_reader.NodeType = XmlNodeType.EndElement
                             'leere knoten überspringen
-                            Do While String.IsNullOrEmpty(p_reader.LocalName)
-                                p_reader.Read()
+                            Do While String.IsNullOrEmpty(p_reader.LocalName) AndAlso p_reader.Read()
                             Loop
 
                             If p_reader.LocalName = c_XML_ELEMENT_DACHEINDECKUNG Then
                                 Dim dacheindeckung As New Galnelio.Typ.Dacheindeckung
                                 dacheindeckung.ReadXml(p_reader)
                                 GeeigneteDacheindeckungstypen.Add(dacheindeckung)
+                            ElseIf Not p_reader.EOF AndAlso p_reader.NodeType <> XmlNodeType.EndElement Then
+                                p_reader.Skip()
                             End If
                         Loop
 
@@ -237,9 +239,12 @@ Namespace MiveTro.Artikel
             kopie.IstEigenerArtikel = Me.IstEigenerArtikel
 
 
-            ' The copy refers to the same table instance, so changes to its values show in both
-            ' hooks. The roof coverings are not assigned and stay Nothing in the copy.
+            ' The copy refers to the same table instance, which is only read. It gets its own list
+            ' of roof coverings.
             kopie.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+            If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
+                kopie.m_GeeigneteDacheindeckungstypen = New List(Of Galnelio.Typ.Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
+            End If
             Return kopie
         End Function
 
