@@ -12,12 +12,12 @@ Namespace MiveTro.Artikel
                     Dim strValue As String = p_reader.LocalName
                     p_reader.ReadStartElement(strValue)
                     ' Each child element goes to ReadXmlSelect. Children it does not claim are
-                    ' consumed with ReadElementString, so the reader always moves forward. The
-                    ' loop ends at this element's own end tag or at the end of the input.
+                    ' skipped whole, so the reader always moves forward. The loop ends at this
+                    ' element's own end tag or at the end of the input.
                     While True
                         If p_reader.NodeType = Xml.XmlNodeType.Element Then
                             If Me.ReadXmlSelect(p_reader) = False Then
-                                p_reader.ReadElementString()
+                                p_reader.Skip()
                             End If
                         ElseIf p_reader.LocalName = strValue And p_reader.NodeType = Xml.XmlNodeType.EndElement Then
                             p_reader.ReadEndElement()
@@ -35,6 +35,7 @@ Namespace MiveTro.Artikel
                     p_reader.ReadElementString()
                 End If
             Catch ex As Exception
+                Throw
             End Try
         End Sub
         Public Overrides Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
