@@ -113,7 +113,7 @@ Public Class Unterkonstruktion
                     ' Elements not recognised here or in the base are read over, so the loop still
                     ' advances.
                     If Not Me.ReadXmlSelect(p_reader) Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 Else
                     ' Read returns False at the end of the input; leaving here keeps the loop from
@@ -128,6 +128,7 @@ Public Class Unterkonstruktion
 
         Catch ex As Exception
             Dim l_ex As System.Exception = ex
+            Throw
 
         End Try
     End Sub
