@@ -160,10 +160,19 @@ Public Class Aufstaenderung
     Public ReadOnly Property AnzahlModuleInRandbereich() As Integer
         Get
             Dim anzahl As Integer = 0
+            Dim breite As Double = Me.DatenZeichnung.getAbmessungen.Width
+            Dim hoehe As Double = CDbl(Me.DatenZeichnung.getAbmessungen.Height)
+            Dim randLR As Double = RandbereichLinksRechts
+            Dim randOU As Double = RandbereichObenUnten
             For Each modul As Dachzeichnung.Controls.PVModul In Me.PvModule
-                ' Counts every module whose HasError is set; no edge zone is measured here.
-                If Not modul.HasError Then Continue For
-                anzahl += 1
+                ' Counts every module that lies wholly inside the left, right, upper or lower edge zone.
+                Dim x1 As Double = modul.PositionInMM.X
+                Dim x2 As Double = modul.PositionInMM.X + modul.sizeInMM.Width
+                Dim y1 As Double = modul.PositionInMM.Y
+                Dim y2 As Double = modul.PositionInMM.Y + modul.sizeInMM.Height
+                If x2 <= randLR OrElse x1 >= breite - randLR OrElse y2 <= randOU OrElse y1 >= hoehe - randOU Then
+                    anzahl += 1
+                End If
             Next
             Return anzahl
         End Get
