@@ -321,7 +321,7 @@ Public Class AufstaenderungOstWest
 				End If
 
 				'Prüfen auf unteren Nachbarn
-				If B_Oben_mm - p_AbstandVertikal_mm <= A_Unten_mm AndAlso B_Oben_mm > A_Oben_mm Then
+				If B_Oben_mm - p_AbstandVertikal_mm <= A_Unten_mm AndAlso B_Oben_mm >= A_Unten_mm Then
 					If (B_Links_mm >= A_Links_mm AndAlso B_Links_mm <= A_Rechts_mm) OrElse (B_Rechts_mm >= A_Links_mm AndAlso B_Rechts_mm <= A_Rechts_mm) Then
 						g.UntererNachbar = e
 						e.ObererNachbar = g
@@ -334,8 +334,8 @@ Public Class AufstaenderungOstWest
 		' The copy lets units be removed without changing the caller's collection. Each pass
 		' removes at least controls(0), so the loop always ends.
 		Dim controls As New List(Of IGeneratorEinheit)(pvGeneratorEinheiten)
-		' With no units, the loop never runs and the function returns Nothing, not an empty list.
-		Dim erg As List(Of IModulFeld) = Nothing
+		' With no units, the loop never runs and the function returns an empty list.
+		Dim erg As List(Of IModulFeld) = New List(Of IModulFeld)
 		While controls.Count > 0
 			Dim feld As New List(Of IGeneratorEinheit)
 			' Collects every unit reachable through the four neighbour links from the first
