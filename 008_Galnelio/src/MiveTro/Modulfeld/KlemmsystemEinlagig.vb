@@ -297,7 +297,7 @@ Namespace MiveTro.Modulfeld
                     End If
 
                     '                Untere Nachbarn ..
-                    If l_minYAndereSeite - p_AbstandVertikal_mm <= l_maxY AndAlso l_minYAndereSeite > l_minY Then
+                    If l_minYAndereSeite - p_AbstandVertikal_mm <= l_maxY AndAlso l_minYAndereSeite >= l_maxY Then
                         If ((l_minXAndereSeite >= l_minX) AndAlso (l_minXAndereSeite <= l_maxX)) OrElse ((l_maxXAndereSeite >= l_minX) AndAlso (l_maxXAndereSeite <= l_maxX)) Then
                             If Not l_modul.UntereNachbarn.Contains(l_modul_A) Then l_modul.UntereNachbarn.Add(l_modul_A)
                             If Not l_modul_A.ObereNachbarn.Contains(l_modul) Then l_modul_A.ObereNachbarn.Add(l_modul)
@@ -384,6 +384,8 @@ L03:            Next
 
             Dim l_Modul As Dachzeichnung.Controls.PVModul
             Dim l_newBefestigungspunkte As List(Of Dachzeichnung.Controls.RafterPoint)
+
+            If Me.DachKonstruktionen.Count = 0 Then Exit Sub
 
             l_ModuleMitSpezifischerKanteRechts = New List(Of Dachzeichnung.Controls.PVModul)
             l_ModuleMitSpezifischerKanteLinks = New List(Of Dachzeichnung.Controls.PVModul)
