@@ -783,7 +783,7 @@ Public Class KlemmsystemZweilagig
                 End If
 
                 'untere Nachbarn prüfen
-                If myY1OfN - p_AbstandVertikal_mm <= myY2 AndAlso myY1OfN > myY1 Then
+                If myY1OfN - p_AbstandVertikal_mm <= myY2 AndAlso myY1OfN >= myY2 Then
                     'linke oder rechte Kante des Nachbarn liegt im Bereich des Moduls
                     If (myX1OfN >= myX1 AndAlso myX1OfN <= myX2) OrElse (myX2OfN >= myX1 AndAlso myX2OfN <= myX2) Then
                         'in Liste aufnehmen
