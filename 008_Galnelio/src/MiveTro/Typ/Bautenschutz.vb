@@ -89,7 +89,7 @@ Namespace MiveTro.Typ
 
                             ' Unknown child elements are consumed and ignored.
                             Case Else
-                                reader.ReadElementString()
+                                reader.Skip()
                         End Select
 
                     Else
@@ -106,7 +106,7 @@ Namespace MiveTro.Typ
 
             Catch ex As Exception
                 Console.WriteLine("Error " & ex.Message & " - " & ex.StackTrace)
-
+                Throw
             End Try
         End Sub
 
