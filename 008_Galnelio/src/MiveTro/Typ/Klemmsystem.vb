@@ -85,15 +85,16 @@ Namespace MiveTro.Typ
                             ' stand on that start tag here.
                             m_RahmenArt.ReadXml(reader)
                         Else
-                            reader.ReadElementString()
+                            reader.Skip()
                         End If
                     End If
                 Loop
                 reader.ReadEndElement()
             Catch ex As Exception
-                ' Read errors only reach the console; fields read before the error keep their
-                ' values.
+                ' Read errors are written to the console and passed on to the caller; fields read
+                ' before the error keep their values.
                 System.Console.WriteLine("Fehler beim Lesen in Klemmsystem:ReadXml" & ex.Message & "" & ex.StackTrace)
+                Throw
             End Try
         End Sub
 
@@ -187,7 +188,7 @@ Namespace MiveTro.Typ
             If Not p_objA Is Nothing And p_objB Is Nothing Then Return False
             If p_objA.m_TextKey <> p_objB.m_TextKey Then Return False
             ' The icon name is compared without surrounding spaces, the text key exactly.
-            If p_objA.m_NameResourceStreamIcon.Trim <> p_objB.m_NameResourceStreamIcon.Trim Then Return False
+            If Trim(p_objA.m_NameResourceStreamIcon) <> Trim(p_objB.m_NameResourceStreamIcon) Then Return False
             If p_objA.m_SpaltZwischenDenModulen_mm <> p_objB.m_SpaltZwischenDenModulen_mm Then Return False
             If Not PVModulrahmen.Equals(p_objA.m_RahmenArt, p_objB.m_RahmenArt) Then Return False
 
