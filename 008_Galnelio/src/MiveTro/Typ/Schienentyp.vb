@@ -153,7 +153,7 @@ Namespace MiveTro.Typ
 				Case c_XML_ELEMENT_LISTE_ARTEN
 					m_Arten = New List(Of Galnelio.Typ.Profilart)
 					reader.Read()
-					reader.Read()
+					reader.MoveToContent()
 					' Whitespace nodes have an empty LocalName and are skipped. The first end
 					' element met is the closing Arten tag, which is consumed before leaving.
 					Do
