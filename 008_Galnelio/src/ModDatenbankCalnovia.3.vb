@@ -12,7 +12,7 @@ Partial Module ModDatenbankCalnovia
 
         speicherdia = New SaveFileDialog
         speicherdia.Filter = "CSV-Datei (*.csv)|*.csv"
-        speicherdia.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.StartMenu)
+        speicherdia.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         speicherdia.FilterIndex = 0
         speicherdia.RestoreDirectory = True
         ' If the dialog is cancelled, no file is created or changed.
@@ -21,6 +21,7 @@ Partial Module ModDatenbankCalnovia
         ' Encoding.Unicode writes UTF-16 with a byte-order mark, and False overwrites any existing
         ' file rather than appending to it.
         sr = New StreamWriter(speicherdia.FileName, False, Encoding.Unicode)
+        Try
 
         artikelliste = getDatabaseArtikelCalnovia()
         ' Header lines start with ";" so the group name falls in the description column.
@@ -82,7 +83,9 @@ Partial Module ModDatenbankCalnovia
             sr.WriteLine(kl.Artikelnummer & ";" & kl.Beschreibung & ";")
         Next
 
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
 
     End Sub
 
