@@ -161,7 +161,6 @@ Partial Friend Module ModDatenbankCalnovia
         writer_Datei.WriteLine(My.Resources.Nummer + My.Resources.Formatierungzeichen + _
         My.Resources.Verfuegbar + My.Resources.Formatierungzeichen + _
         My.Resources.Beschreibung + My.Resources.Formatierungzeichen + _
-        My.Resources.Beschreibung + My.Resources.Formatierungzeichen + _
          My.Resources.Beschreibung + My.Resources.Formatierungzeichen + _
         My.Resources.Beschreibung + My.Resources.Formatierungzeichen + _
         My.Resources.Beschreibung + My.Resources.Formatierungzeichen + _
@@ -237,7 +236,6 @@ Partial Friend Module ModDatenbankCalnovia
         ' The header has the same trailing-separator form, with NationeleLOC as the final column.
         writer_Datei.WriteLine(My.Resources.Nummer + My.Resources.Formatierungzeichen + _
         My.Resources.Verfuegbar + My.Resources.Formatierungzeichen + _
-         My.Resources.Beschreibung + My.Resources.Formatierungzeichen + _
         My.Resources.Beschreibung + My.Resources.Formatierungzeichen + _
          My.Resources.Beschreibung + My.Resources.Formatierungzeichen + _
         My.Resources.Beschreibung + My.Resources.Formatierungzeichen + _
