@@ -27,6 +27,7 @@ Partial Module ModDatenbankCalnovia
 
         ' Needed for special characters like umlauts
         Dim outStream As New System.IO.StreamWriter(fd.FileName, False, System.Text.Encoding.UTF8)
+        Try
 
         ' Columnnames
         outStream.WriteLine("Sonderartikel;Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum")
@@ -68,10 +69,12 @@ Partial Module ModDatenbankCalnovia
             outStream.WriteLine(zeile)
         Next
 
-        ' Close flushes the buffered UTF-8 text to the file. Output that is not yet flushed is not
-        ' on disk.
-        outStream.Close()
-        outStream.Dispose()
+        Finally
+            ' Close flushes the buffered UTF-8 text to the file. Output that is not yet flushed is
+            ' not on disk.
+            outStream.Close()
+            outStream.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -91,6 +94,7 @@ Partial Module ModDatenbankCalnovia
         ' Needed for special characters like umlauts
         Dim outStream As New System.IO.StreamWriter(fd.FileName, False, System.Text.Encoding.UTF8)
 
+        Try
         ' Columnnames
         outStream.WriteLine("Sonderartikel;Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum;Schiene_Typ;Schienen_Laenge;Schiene_Ist_Stange;Schiene_Ist_Set")
 
@@ -136,8 +140,10 @@ Partial Module ModDatenbankCalnovia
             outStream.WriteLine(zeile)
         Next
 
-        outStream.Close()
-        outStream.Dispose()
+        Finally
+            outStream.Close()
+            outStream.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -156,6 +162,7 @@ Partial Module ModDatenbankCalnovia
         ' Needed for special characters like umlauts
         Dim outStream As New System.IO.StreamWriter(fd.FileName, False, System.Text.Encoding.UTF8)
 
+        Try
         ' Columnnames
         outStream.WriteLine("Sonderartikel;Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum")
 
@@ -188,8 +195,10 @@ Partial Module ModDatenbankCalnovia
             outStream.WriteLine(zeile)
         Next
 
-        outStream.Close()
-        outStream.Dispose()
+        Finally
+            outStream.Close()
+            outStream.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -209,6 +218,7 @@ Partial Module ModDatenbankCalnovia
         ' Needed for special characters like umlauts
         Dim outStream As New System.IO.StreamWriter(fd.FileName, False, System.Text.Encoding.UTF8)
 
+        Try
         ' Columnnames
         Dim zeile As String
         ' The header is built in several parts. Any change to a part must be matched by the same
@@ -306,8 +316,10 @@ Partial Module ModDatenbankCalnovia
             outStream.WriteLine(zeile)
         Next
 
-        outStream.Close()
-        outStream.Dispose()
+        Finally
+            outStream.Close()
+            outStream.Dispose()
+        End Try
     End Sub
 
 #End Region
