@@ -150,9 +150,6 @@ Partial Friend Module ModDatenbankCalnovia
                 _uka.Verpackungseinheit = CDec(_zeilenSplit(14))
                 _uka.UpdateDatum = CDate(_zeilenSplit(15))
                 _liste.Add(_uka)
-            Else
-                _liste.Add(_uka)
-
             End If
         Next
 
