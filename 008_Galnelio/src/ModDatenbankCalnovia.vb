@@ -210,7 +210,7 @@ Partial Module ModDatenbankCalnovia
       Dim _Artikel As Calnovia.Artikel.Schiene = _a
       ' The type is compared through the shared Equals, with the rail's type as the first
       ' argument.
-      If Not Calnovia.Typ.Schienentyp.Equals(_Artikel.Schienentyp, p_Schienentyp) Then Continue For
+      If p_Schienentyp IsNot Nothing AndAlso Not Calnovia.Typ.Schienentyp.Equals(_Artikel.Schienentyp, p_Schienentyp) Then Continue For
 
       ' The unit and length filter runs only when getNurStangenware() is set and p_Einheit is not
       ' Nothing. Otherwise every rail of the matching type is a candidate, whatever its unit or
