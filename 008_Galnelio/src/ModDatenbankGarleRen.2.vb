@@ -73,7 +73,7 @@ Partial Module ModDatenbankGarleRen
             Return _neu
 
         Catch ex As Exception
-            Helfer.Logging.writeError("No Blech given")
+            Helfer.Logging.writeError("No Blech given: " & ex.ToString())
             Debug.Assert(False)
 
         End Try
