@@ -182,8 +182,8 @@ Partial Module ModDatenbankGarleRen
             mod_Key = Replace(CStr(p_MelvaTo_PV_Modul_Nummer), Sprache.getText(409622), String.Empty)
         End If
         ' Returns Nothing when the number has no entry in the mapping.
-        If GarleRen_PVscout_Zuordnung.ContainsKey(CType(p_MelvaTo_PV_Modul_Nummer, String)) Then
-            garleRen_Modul = GarleRen_PVscout_Zuordnung.Item(CType(p_MelvaTo_PV_Modul_Nummer, String))
+        If GarleRen_PVscout_Zuordnung.ContainsKey(mod_Key) Then
+            garleRen_Modul = GarleRen_PVscout_Zuordnung.Item(mod_Key)
         End If
         Return garleRen_Modul
     End Function
