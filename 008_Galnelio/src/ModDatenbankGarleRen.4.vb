@@ -33,7 +33,12 @@ Partial Module ModDatenbankGarleRen
         For Each fehler As String In g_ErrorLogModuleCsvEinlesen
             zeilen.Add(fehler)
         Next
-        schreibe_Datei_auf_Platte(dateiname, "", zeilen)
+        ' A log that cannot be written must not stop the module import that collected it.
+        Try
+            schreibe_Datei_auf_Platte(dateiname, "", zeilen)
+        Catch ex As Exception
+            Helfer.Logging.writeError(ex.ToString())
+        End Try
     End Sub
 
 #End Region
@@ -50,6 +55,7 @@ Partial Module ModDatenbankGarleRen
                 writer.WriteLine(String.Format(zeilenformat, eintrag.Item1, eintrag.Item2))
             Next
         Catch ex As Exception
+            Throw
         Finally
             If writer IsNot Nothing Then
                 writer.Close()
@@ -143,6 +149,7 @@ Partial Module ModDatenbankGarleRen
                 writer.WriteLine(zeile)
             Next
         Catch ex As Exception
+            Throw
         Finally
             If writer IsNot Nothing Then
                 writer.Close()
