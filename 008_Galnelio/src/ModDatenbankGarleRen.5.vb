@@ -288,15 +288,18 @@ Partial Module ModDatenbankGarleRen
         ' One connection is opened before all four loads and closed after them. Each cache is set
         ' to Nothing just before its getter runs.
         oeffneDatenbankVerbindung()
-        Database_Welvotia_Buegel = Nothing
-        getDatabaseBuegelWelvotia()
-        Database_Welvotia_Profile = Nothing
-        getDatabaseProfileWelvotia()
-        Database_Welvotia_BlecheVerblechung = Nothing
-        getDatabaseBlecheWelvotia()
-        Database_Welvotia_sonstigeArtikel = Nothing
-        getDatabaseSonstigeArtikelWelvotia()
-        schliesseDatenbankVerbindung()
+        Try
+            Database_Welvotia_Buegel = Nothing
+            getDatabaseBuegelWelvotia()
+            Database_Welvotia_Profile = Nothing
+            getDatabaseProfileWelvotia()
+            Database_Welvotia_BlecheVerblechung = Nothing
+            getDatabaseBlecheWelvotia()
+            Database_Welvotia_sonstigeArtikel = Nothing
+            getDatabaseSonstigeArtikelWelvotia()
+        Finally
+            schliesseDatenbankVerbindung()
+        End Try
 
     End Sub
 
