@@ -111,9 +111,9 @@ Partial Friend Module ModDatenbankGarleRen
             End If
             If IsNothing(TextSpalte14.Trim) OrElse TextSpalte14.Trim = "" Then
                 If IsNothing(TextSpalte12.Trim) OrElse TextSpalte12.Trim = "" Then
-                    TextSpalte13 = ArtikelBezeichnung
+                    TextSpalte14 = ArtikelBezeichnung
                 Else
-                    TextSpalte13 = TextSpalte12
+                    TextSpalte14 = TextSpalte12
                 End If
             End If
 
@@ -198,10 +198,10 @@ Partial Friend Module ModDatenbankGarleRen
             ElseIf ArtikelBezeichnung.Contains("[S410302]") Then
                 ' Blech/Verblechung
                 If Not ArtikelBezeichnung.Contains("[S410326]") AndAlso Not ArtikelBezeichnung.Contains("[S410338]") Then
-                    ' The designation is split on single spaces, so it needs at least four tokens
-                    ' or teile(3) throws and ends the whole import. A double space yields an empty
+                    ' The designation is split on single spaces and padded to four tokens, so a
+                    ' missing token reads as empty. A double space yields an empty
                     ' token and shifts the positions.
-                    Dim teile = ArtikelBezeichnung.Split(" "c)
+                    Dim teile = teileAuffuellen(ArtikelBezeichnung, 4)
                     Dim oberflaeche As GarlerenOberflaeche = GarlerenOberflaeche.BLANK
                     If Format.Contains("[S410350]") Then
                         oberflaeche = GarlerenOberflaeche.PULFERBESCHICKTET
@@ -229,7 +229,7 @@ Partial Friend Module ModDatenbankGarleRen
             ElseIf ArtikelBezeichnung.Contains("[S410384]") Then
                 ' Profil
                 If ArtikelBezeichnung.Contains("[S2228]") Then
-                    Dim teile = ArtikelBezeichnung.Split(" "c)
+                    Dim teile = teileAuffuellen(ArtikelBezeichnung, 4)
                     Dim oberflaeche As GarlerenOberflaeche = GarlerenOberflaeche.BLANK
                     If Format.Contains("[S410350]") Then
                         oberflaeche = GarlerenOberflaeche.PULFERBESCHICKTET
@@ -256,10 +256,10 @@ Partial Friend Module ModDatenbankGarleRen
 
             ElseIf ArtikelBezeichnung.Contains("[S410408]") Then
                 If Not ArtikelBezeichnung.Contains("[S410430]") AndAlso Not ArtikelBezeichnung.Contains("[S410448]") Then
-                    Dim teile = ArtikelBezeichnung.Split(" "c)
+                    Dim teile = teileAuffuellen(ArtikelBezeichnung, 4)
                     Dim oberflaeche As GarlerenOberflaeche = GarlerenOberflaeche.BLANK
                     ' Here the surface comes from the fourth designation token rather than the
-                    ' Format column. The designation therefore needs at least four tokens.
+                    ' Format column. The designation is therefore padded to four tokens.
                     If teile(3).Contains("[S410462]") Then
                         oberflaeche = GarlerenOberflaeche.PULFERBESCHICKTET
                     End If
@@ -278,9 +278,9 @@ Partial Friend Module ModDatenbankGarleRen
 
             ElseIf ArtikelBezeichnung.Contains("[S410472]") OrElse ArtikelBezeichnung.Contains("[S410508]") Then
                 If Not ArtikelBezeichnung.Contains("[S410538]") AndAlso Not ArtikelBezeichnung.Contains("[S410430]") AndAlso Not ArtikelBezeichnung.Contains("[S410448]") Then
-                    Dim teile = ArtikelBezeichnung.Split(" "c)
+                    Dim teile = teileAuffuellen(ArtikelBezeichnung, 5)
                     Dim oberflaeche As GarlerenOberflaeche = GarlerenOberflaeche.BLANK
-                    ' This branch reads the fifth token, so it needs at least five tokens.
+                    ' This branch reads the fifth token, so the designation is padded to five tokens.
                     If teile(4).Contains("[S410462]") Then
                         oberflaeche = GarlerenOberflaeche.PULFERBESCHICKTET
                     End If
@@ -298,7 +298,7 @@ Partial Friend Module ModDatenbankGarleRen
 
             ElseIf ArtikelBezeichnung.Contains("[S410562]") Then
                 If Not ArtikelBezeichnung.Contains("[S410588]") AndAlso Not ArtikelBezeichnung.Contains("[S410600]") Then
-                    Dim teile = ArtikelBezeichnung.Split(" "c)
+                    Dim teile = teileAuffuellen(ArtikelBezeichnung, 4)
                     Dim oberflaeche As GarlerenOberflaeche = GarlerenOberflaeche.BLANK
                     If Format.Contains("[S410350]") Then
                         oberflaeche = GarlerenOberflaeche.PULFERBESCHICKTET
@@ -362,12 +362,6 @@ Partial Friend Module ModDatenbankGarleRen
         ' call in the same session remain in it.
         Database_Welvotia_FremdKunden.AddRange(fremdKundenZeilen.Keys)
 
-        For Each blech In Database_Welvotia_BlecheVerblechung
-            If blech.ArtDerVerblechung = ArtDerVerblechung.FirstLinks Then
-                Stop
-            End If
-        Next
-
         ' All tables are saved before the bracket check below. An empty bracket table is still
         ' written, and the message only warns about it.
         Serialisieren(getDatenbankPfad(), Database_Welvotia_sonstigeArtikel, enumSerialisationType.XML, True)
@@ -394,7 +388,16 @@ Partial Friend Module ModDatenbankGarleRen
             p_funcStopp.Invoke()
         End If
 
+        result = True
         Return result
+    End Function
+
+    Private Function teileAuffuellen(ByVal p_text As String, ByVal p_anzahl As Integer) As String()
+        Dim teile As New List(Of String)(p_text.Split(" "c))
+        While teile.Count < p_anzahl
+            teile.Add(String.Empty)
+        End While
+        Return teile.ToArray()
     End Function
 
 End Module
