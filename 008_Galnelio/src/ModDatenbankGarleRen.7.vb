@@ -39,11 +39,10 @@ Partial Friend Module ModDatenbankGarleRen
         'Jetzt schreiben wir eine Liste mit allen betreffenden Herstellern!
         Dim betreffendePVScoutModuleMitSolCal As New List(Of String)(umbenannteNeueModule)
         For Each key As String In dictGarleRenModule.Keys
-            Dim einModul As PVModul = CType(key, PVModul)
-            ' A number is added only if it is not already in the list, so numbers already in the
-            ' fixed entries are not added twice.
-            If (Not betreffendePVScoutModuleMitSolCal.Contains(einModul.getArtikelnummer())) Then
-                betreffendePVScoutModuleMitSolCal.Add(einModul.getArtikelnummer())
+            ' The keys are the article numbers of the PV modules that the table assigns. A number is
+            ' added only if it is not already in the list, so the fixed entries are not added twice.
+            If (Not betreffendePVScoutModuleMitSolCal.Contains(key)) Then
+                betreffendePVScoutModuleMitSolCal.Add(key)
             End If
         Next
 
@@ -60,56 +59,59 @@ Partial Friend Module ModDatenbankGarleRen
         ' backslash is rooted at the current drive.
         Dim stwStreamWriter As New StreamWriter("\Listen\HerstellerListe_Pruefungen.csv",
                                                 False, System.Text.Encoding.UTF8)
+        Try
 
-        Dim kopfzeile As String = ""
-        stwStreamWriter.WriteLine(kopfzeile)
+            Dim kopfzeile As String = ""
+            stwStreamWriter.WriteLine(kopfzeile)
 
-        ' Fields are written unquoted, so a "#" inside a value would split that field into two
-        ' columns.
-        Dim separator As String = "#"
-        For Each einPVModul As PVModul In betreffendeSolcalModule
-            'Jetzt suchen wir uns alle relevanten Daten zusammen und geben sie aus:
-            Dim myTempStringBuilder As New StringBuilder()
+            ' Fields are written unquoted, so a "#" inside a value would split that field into two
+            ' columns.
+            Dim separator As String = "#"
+            For Each einPVModul As PVModul In betreffendeSolcalModule
+                'Jetzt suchen wir uns alle relevanten Daten zusammen und geben sie aus:
+                Dim myTempStringBuilder As New StringBuilder()
 
-            'Artikelnummer
-            myTempStringBuilder.Append(einPVModul.Artikelnummer)
-            myTempStringBuilder.Append(separator)
+                'Artikelnummer
+                myTempStringBuilder.Append(einPVModul.Artikelnummer)
+                myTempStringBuilder.Append(separator)
 
-            'Hersteller
-            myTempStringBuilder.Append(einPVModul.Hersteller.ToString())
-            myTempStringBuilder.Append(separator)
+                'Hersteller
+                myTempStringBuilder.Append(einPVModul.Hersteller.ToString())
+                myTempStringBuilder.Append(separator)
 
-            'Bezeichnung
-            myTempStringBuilder.Append(einPVModul.Bez(1))
-            myTempStringBuilder.Append(separator)
+                'Bezeichnung
+                myTempStringBuilder.Append(einPVModul.Bez(1))
+                myTempStringBuilder.Append(separator)
 
-            'Laenge
-            myTempStringBuilder.Append(einPVModul.Laenge)
-            myTempStringBuilder.Append(separator)
+                'Laenge
+                myTempStringBuilder.Append(einPVModul.Laenge)
+                myTempStringBuilder.Append(separator)
 
-            'Breite
-            myTempStringBuilder.Append(einPVModul.Breite)
-            myTempStringBuilder.Append(separator)
+                'Breite
+                myTempStringBuilder.Append(einPVModul.Breite)
+                myTempStringBuilder.Append(separator)
 
-            'Flaeche
-            myTempStringBuilder.Append(einPVModul.Flaeche)
-            myTempStringBuilder.Append(separator)
+                'Flaeche
+                myTempStringBuilder.Append(einPVModul.Flaeche)
+                myTempStringBuilder.Append(separator)
 
-            'Technologie-Typ
-            myTempStringBuilder.Append(einPVModul.Technologie)
-            ' The weight is the last field and has no separator after it, so each row has eight
-            ' fields and seven separators.
-            myTempStringBuilder.Append(separator)
+                'Technologie-Typ
+                myTempStringBuilder.Append(einPVModul.Technologie)
+                ' The weight is the last field and has no separator after it, so each row has eight
+                ' fields and seven separators.
+                myTempStringBuilder.Append(separator)
 
-            'Gewicht
-            myTempStringBuilder.Append(einPVModul.Gewicht)
+                'Gewicht
+                myTempStringBuilder.Append(einPVModul.Gewicht)
 
-            'Jetzt die Zeile in die Datei schreiben
-            stwStreamWriter.WriteLine(myTempStringBuilder.ToString())
-        Next
+                'Jetzt die Zeile in die Datei schreiben
+                stwStreamWriter.WriteLine(myTempStringBuilder.ToString())
+            Next
 
-        ' Close flushes the buffered rows to the file.
-        stwStreamWriter.Close()
+        Finally
+            ' Close flushes the buffered rows to the file.
+            stwStreamWriter.Close()
+        End Try
 
     End Sub
 
