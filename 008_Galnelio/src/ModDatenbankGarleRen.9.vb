@@ -51,7 +51,7 @@ Partial Module ModDatenbankGarleRen
         ''' compare unequal.
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
-            Return ID.GetHashCode
+            Return If(ID, String.Empty).GetHashCode
         End Function
 #End Region
 
