@@ -178,7 +178,7 @@ Partial Module ModDatenbankGarleRen
         Catch ex As Exception
             ' On failure a message is shown and Nothing is returned, so callers must handle
             ' Nothing.
-            MessageBox.Show("getDatabaseBlecheWelvotia()")
+            MessageBox.Show("getDatabaseBlecheWelvotia()" & vbCrLf & ex.ToString())
             Return Nothing
         End Try
     End Function
