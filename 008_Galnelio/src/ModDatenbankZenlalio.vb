@@ -339,7 +339,7 @@ Friend Module ModDatenbankZenlalio
             For strich As Integer = 0 To listeKleinsteSchieneZuerst.Count - 2
                 For schritt As Integer = strich + 1 To listeKleinsteSchieneZuerst.Count - 1
 
-                    If listeKleinsteSchieneZuerst(strich).SchienenLaenge_mm < listeKleinsteSchieneZuerst(schritt).SchienenLaenge_mm Then
+                    If listeKleinsteSchieneZuerst(strich).SchienenLaenge_mm > listeKleinsteSchieneZuerst(schritt).SchienenLaenge_mm Then
                         swap = listeKleinsteSchieneZuerst(strich)
                         listeKleinsteSchieneZuerst(strich) = listeKleinsteSchieneZuerst(schritt)
                         listeKleinsteSchieneZuerst(schritt) = swap
