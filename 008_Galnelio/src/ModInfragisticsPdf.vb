@@ -59,6 +59,7 @@ Module ModInfragisticsPdf
 
                     If sfDestination.ShowDialog = Windows.Forms.DialogResult.OK Then
                         filename = sfDestination.FileName
+                        sfDestination.Dispose()
                     Else
                         sfDestination.Dispose()
                         Return Nothing
@@ -75,6 +76,7 @@ Module ModInfragisticsPdf
             Catch ex As Exception
                 filename = String.Empty
                 Dim g As Exception = ex
+                MessageBox.Show(ex.Message)
             End Try
         End If
         Return filename
