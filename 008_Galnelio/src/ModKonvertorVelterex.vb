@@ -300,7 +300,7 @@ Module ModKonvertorVelterex
         Return New Gebaeudeparameter(
             dachform,
             Convert.ToInt32(DirectCast(p_dz, Dachzeichnung.Data.Dachzeichnung).dachBreite_mm),
-            0,
+            Convert.ToInt32(projektion_mm),
             Convert.ToInt32(DirectCast(p_dz, Dachzeichnung.Data.Dachzeichnung).dachTiefe_mm),
             DirectCast(p_dz, Dachzeichnung.Data.Dachzeichnung).Hoehe_mm,
             DirectCast(p_dz, Dachzeichnung.Data.Dachzeichnung).DachNeigung_grad,
