@@ -128,14 +128,15 @@ Partial Public Module ModPVscout
         Next
         Try
             ' False overwrites the file, so the string must hold every entry, not just new ones.
-            Dim speicher As New System.IO.StreamWriter(_Pfad, False)
-            speicher.AutoFlush = True
-            speicher.Write(_Stringliste)
-            speicher.Close()
-            speicher.Dispose()
+            Using speicher As New System.IO.StreamWriter(_Pfad, False)
+                speicher.AutoFlush = True
+                speicher.Write(_Stringliste)
+                speicher.Close()
+                speicher.Dispose()
+            End Using
 
         Catch ex As Exception
-
+            showWarningAdvanced(ex)
         End Try
 
     End Sub
