@@ -127,11 +127,13 @@ Partial Public Module ModPVscout
             Return Nothing
         End If
         streamMittlereTemp = getKlartextStream(Galnelio.StandortListe.PfadStandorteInklSlash, g_projekt.Standort.ID, g_projekt.Standort.IDKomplett).Stream
-        mittlereMonatsTemp = Galnelio.Standort.Standort.getMittTemperaturwerte(streamMittlereTemp)
-
-        ' The stream is closed before the null check, so it is also closed when the values cannot
-        ' be read.
-        If Not streamMittlereTemp Is Nothing Then streamMittlereTemp.Close()
+        Try
+            mittlereMonatsTemp = Galnelio.Standort.Standort.getMittTemperaturwerte(streamMittlereTemp)
+        Finally
+            ' The stream is closed before the null check, so it is also closed when the values cannot
+            ' be read.
+            If Not streamMittlereTemp Is Nothing Then streamMittlereTemp.Close()
+        End Try
         If mittlereMonatsTemp Is Nothing Then Return Nothing
 
 
@@ -156,12 +158,12 @@ Partial Public Module ModPVscout
         Dim neueDaten As DatenDachzeichnung = Nothing
         Try
             ' Creates a module first, so the Equals comparison below has an object to call on.
-            If getAktuellesDach.MiniModul Is Nothing Then
+            If Not getAktuellesDach() Is Nothing AndAlso getAktuellesDach.MiniModul Is Nothing Then
                 getAktuellesDach.MiniModul = New PVModul()
             End If
 
             ' Acts only when the chosen module differs from the roof's current one.
-            If Not getAktuellesDach.MiniModul.Equals(p_PVModul) Then
+            If getAktuellesDach() Is Nothing OrElse Not getAktuellesDach.MiniModul.Equals(p_PVModul) Then
                 If getAktuellesDach() Is Nothing AndAlso TypeOf g_dlgMain.UserAuswahlModultyp.SelectedItem Is GUI.PVGenerator.UserDachZeichnung Then
                     If CType(g_dlgMain.UserAuswahlModultyp.SelectedItem, GUI.PVGenerator.UserDachZeichnung).DatenDachZ Is Nothing Then
                         neueDaten = New DatenDachzeichnung()
