@@ -154,12 +154,13 @@ Partial Public Module ModPVscout
         End If
 
         If g_history.Count + 1 = g_historyLength Then
-            g_history.Remove(0)
+            g_history.RemoveAt(0)
+            g_historyCounter = g_historyCounter - 1
         End If
 
         If g_historyCounter <> g_history.Count Then
-            For cnt As Integer = g_historyCounter To g_history.Count - 1
-                g_history.Remove(cnt)
+            For cnt As Integer = g_history.Count - 1 To g_historyCounter + 1 Step -1
+                g_history.RemoveAt(cnt)
             Next
         End If
 
