@@ -74,7 +74,7 @@ Partial Module ModPVscout
         ' an existing file is overwritten.
         x_sw = New StreamWriter(x_sfd.FileName)
 
-        x_sw.WriteLine("ArtikelNummer,Name,Preis")
+        x_sw.WriteLine("ArtikelNummer;Name;Preis")
 
         For Each x_artikel As Artikel In x_listArtikel
             ' In Visual Basic, Nothing equals String.Empty here, so articles with a missing or
@@ -148,7 +148,7 @@ Partial Module ModPVscout
 
         x_sw = New StreamWriter(x_sfd.FileName)
 
-        x_sw.WriteLine("ArtikelNummer,Name,Preis")
+        x_sw.WriteLine("ArtikelNummer;Name;Preis")
 
         For Each x_artikel As Artikel In x_listArtikel
             If x_artikel.ArtNr <> String.Empty Then
@@ -188,65 +188,68 @@ Partial Module ModPVscout
         ' Encoding.UTF8 writes a byte order mark, and False overwrites an existing file.
         sw = New StreamWriter(saveDialog.FileName, False, System.Text.Encoding.UTF8)
 
-        sw.WriteLine("City,StreetName,StreetNumber,PostalCode,Latitude,Longitude")
+        Try
+            sw.WriteLine("City;Lieferant;Micro;Summe")
 
-        'Kartendaten auf *.kar setzen
-        dateinamenKartenDaten = Directory.GetFiles(ModPaths.g_StrImportPathKartenDaten, "*.kar")
+            'Kartendaten auf *.kar setzen
+            dateinamenKartenDaten = Directory.GetFiles(ModPaths.g_StrImportPathKartenDaten, "*.kar")
 
-        'jeden Dateinamen einem Standort zuordnen
-        For Each fiStandort In (From datei In dateinamenKartenDaten
-                                Select fi = New FileInfo(datei)
-                                Where fi.Name.EndsWith(".kar"))
+            'jeden Dateinamen einem Standort zuordnen
+            For Each fiStandort In (From datei In dateinamenKartenDaten
+                                    Select fi = New FileInfo(datei)
+                                    Where fi.Name.EndsWith(".kar"))
 
-            ' GetFiles with "*.kar" can also return files whose extension only starts with "kar";
-            ' the Where clause keeps only names ending in ".kar". Replace removes every ".kar" in
-            ' the name, not only the extension.
-            aktStandort = New Standort(fiStandort.DirectoryName & "\", fiStandort.Name.Replace(".kar", String.Empty))
+                ' GetFiles with "*.kar" can also return files whose extension only starts with "kar";
+                ' the Where clause keeps only names ending in ".kar". Replace removes every ".kar" in
+                ' the name, not only the extension.
+                aktStandort = New Standort(fiStandort.DirectoryName & "\", fiStandort.Name.Replace(".kar", String.Empty))
 
-            ' Only locations with Kennung "15001" get a row; all other files are skipped silently.
-            If aktStandort.Kennung = "15001" Then
-                zeile = String.Empty
-                ganzeMikro = String.Empty
-                mega = 0
-                micro = 0
-                summe = 0
+                ' Only locations with Kennung "15001" get a row; all other files are skipped silently.
+                If aktStandort.Kennung = "15001" Then
+                    zeile = String.Empty
+                    ganzeMikro = String.Empty
+                    mega = 0
+                    micro = 0
+                    summe = 0
 
-                If fiStandort.Name.EndsWith(".kar") Then
-                    ' g_StandortListe must be assigned before this export runs.
-                    zeile = zeile & g_StandortListe.getString(aktStandort.GemeindeSchluessel) & ";"
-                    zeile = zeile & aktStandort.Lieferant.ToString() & ";"
+                    If fiStandort.Name.EndsWith(".kar") Then
+                        ' g_StandortListe must be assigned before this export runs.
+                        zeile = zeile & g_StandortListe.getString(aktStandort.GemeindeSchluessel) & ";"
+                        zeile = zeile & aktStandort.Lieferant.ToString() & ";"
 
-                    ' Takes six characters ending three before ".kar". For "Ort_051995abc.kar"
-                    ' (length 17) this is Substring(4, 6) = "051995", so mega = 5, micro = 1995
-                    ' and summe = 2000. A name shorter than 13 characters or non-digits here make
-                    ' the export throw.
-                    ganzeMikro = fiStandort.Name.Substring(fiStandort.Name.Length - 13, 6)
-                    mega = CDec(ganzeMikro.Substring(0, 2))
-                    micro = CDec(ganzeMikro.Substring(2, 4))
-                    summe = mega + micro
+                        ' Takes six characters ending three before ".kar". For "Ort_051995abc.kar"
+                        ' (length 17) this is Substring(4, 6) = "051995", so mega = 5, micro = 1995
+                        ' and summe = 2000. A name shorter than 13 characters or non-digits here make
+                        ' the export throw.
+                        ganzeMikro = fiStandort.Name.Substring(fiStandort.Name.Length - 13, 6)
+                        mega = CDec(ganzeMikro.Substring(0, 2))
+                        micro = CDec(ganzeMikro.Substring(2, 4))
+                        summe = mega + micro
 
-                    ' The row gets micro and the sum of both parts, not the two parts.
-                    zeile = zeile & micro & ";"
-                    zeile = zeile & summe.ToString()
-                Else
-                    zeile = zeile & g_StandortListe.getString(aktStandort.GemeindeSchluessel) & ";"
-                    zeile = zeile & Galnelio.Standort.Typ.Lieferant.LIEFERANT_DWD.ToString() & ";"
+                        ' The row gets micro and the sum of both parts, not the two parts.
+                        zeile = zeile & micro & ";"
+                        zeile = zeile & summe.ToString()
+                    Else
+                        zeile = zeile & g_StandortListe.getString(aktStandort.GemeindeSchluessel) & ";"
+                        zeile = zeile & Galnelio.Standort.Typ.Lieferant.LIEFERANT_DWD.ToString() & ";"
 
-                    mega = 20
-                    micro = 1981
-                    summe = mega + micro
+                        mega = 20
+                        micro = 1981
+                        summe = mega + micro
 
-                    zeile = zeile & micro & ";"
-                    zeile = zeile & summe.ToString()
+                        zeile = zeile & micro & ";"
+                        zeile = zeile & summe.ToString()
+                    End If
+
+                    sw.WriteLine(zeile)
                 End If
 
-                sw.WriteLine(zeile)
-            End If
+            Next
 
-        Next
-
-        sw.Flush()
-        sw.Close()
+            sw.Flush()
+        Finally
+            sw.Close()
+        End Try
 
     End Sub
 
