@@ -201,7 +201,7 @@ Partial Public Module ModPVscout
 
   Private Sub g_dlgMain_GetAnwenderdaten(p_sender As Object, ByRef r_Anwenderdaten As Anwenderdaten)
     Try
-      If g_projekt.Projektdaten IsNot Nothing Then
+      If g_projekt.Anwenderdaten IsNot Nothing Then
         r_Anwenderdaten = CType(g_projekt.Anwenderdaten, Anwenderdaten)
       End If
     Catch ex As Exception
