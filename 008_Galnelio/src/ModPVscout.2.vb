@@ -184,10 +184,10 @@ Partial Public Module ModPVscout
         Dim m_Args() As String = Environment.GetCommandLineArgs()
 
         For Each tmpItem As String In m_Args
-            ' The argument is matched case-insensitively against the enum member name, but the
-            ' prefixes below are case-sensitive; an argument that matches no prefix is skipped and
-            ' the search goes on.
-            If tmpItem.ToLower.StartsWith(p_Parameter.ToString.ToLower) Then
+            ' The argument is matched case-insensitively against the slash-prefixed enum member
+            ' name, but the prefixes below are case-sensitive; an argument that matches no prefix
+            ' is skipped and the search goes on.
+            If tmpItem.ToLower.StartsWith("/" & p_Parameter.ToString.ToLower) Then
                 Select Case True
                     Case tmpItem.StartsWith("/param1=") : Return tmpItem.Replace("/param1=", "")
                     Case tmpItem.StartsWith("/param2=") : Return tmpItem.Replace("/param2=", "")
