@@ -204,6 +204,7 @@ Partial Module ModPVscout
         RemoveHandler ctlKundendaten.schreibeKundendatenInBenutzerDatenbank, AddressOf schreibeBenutzerKundendatenInDB
         RemoveHandler ctlKundendaten.schreibeKundendatenListeInBenutzerDatenbank, AddressOf schreibeBenutzerKundendatenListeInDB
         RemoveHandler ctlKundendaten.uebernehmeKundendaten, AddressOf uebernehmeBenutzerKundendaten
+        ctlKundendaten.Dispose()
     End Sub
 #End Region
 
@@ -252,6 +253,7 @@ Partial Module ModPVscout
         g_dlgMain.RemoveOwnedForm(ctlAnsprechpartner)
         RemoveHandler ctlAnsprechpartner.SchreibeAnsprechpartnerListeInBenutzerDatenbank, AddressOf schreibeBenutzerAnsprechpartnerListeInDB
         RemoveHandler ctlAnsprechpartner.uebernehmeAnsprechpartner, AddressOf uebernehmeBenutzerAnsprechpartner
+        ctlAnsprechpartner.Dispose()
     End Sub
 
 #End Region
