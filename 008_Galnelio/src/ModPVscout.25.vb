@@ -184,13 +184,13 @@ Partial Public Module ModPVscout
             CopySpezial(p_objSource, p_objDestination, p_onlyBaseClass, p_type.BaseType)
         End If
 
-        If p_onlyBaseClass = True Then
+        If p_onlyBaseClass = True AndAlso p_type.Equals(p_objSource.GetType()) Then
             Exit Sub
         End If
 
         Try
 
-            For Each p_PropertyInfo As System.Reflection.PropertyInfo In p_type.GetProperties(System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public)
+            For Each p_PropertyInfo As System.Reflection.PropertyInfo In p_type.GetProperties(System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.DeclaredOnly Or System.Reflection.BindingFlags.Public)
 
                 If p_PropertyInfo.CanWrite = False Then Continue For
 
