@@ -352,12 +352,13 @@ Partial Module ModPVscout
 		If lstFilterRetListe Is Nothing Then Return lstAnwenderdaten
 		If lstFilterRetListe.getNamen Is Nothing Then Return lstAnwenderdaten
 		If lstFilterRetListe.getNamen.Count <= 0 Then Return lstAnwenderdaten
+		' Without a user list, the database list is returned.
+		If lstAnwenderdaten Is Nothing OrElse lstAnwenderdaten.getNamen Is Nothing Then Return lstFilterRetListe
 
 		For Each itDatabaseWr As String In lstFilterRetListe.getNamen
 			Dim found As Boolean = False
-			' Database names are only merged into a user list that exists and is not empty.
-			' Otherwise the user list comes back unchanged.
-			If Not lstAnwenderdaten Is Nothing AndAlso Not lstAnwenderdaten.getNamen Is Nothing AndAlso lstAnwenderdaten.getNamen.Count > 0 Then
+			' Database names missing from the user list are merged into it, also when it is empty.
+			If Not lstAnwenderdaten Is Nothing AndAlso Not lstAnwenderdaten.getNamen Is Nothing Then
 				For Each itAnwenderWr As String In lstAnwenderdaten.getNamen
 					If itDatabaseWr = itAnwenderWr Then
 						found = True
