@@ -25,13 +25,15 @@ Partial Module ModPVscout
 
         'Anwenderdaten
         Dim p_ListeAnwender As Galnelio.PVGenerator.FilterPVModulListe = Nothing
-        ' The user list is read first. If it stays Nothing, no merge takes place and Nothing is
-        ' returned.
+        ' The user list is read first. If it stays Nothing, the standard list is used in its place.
         Galnelio.Helper.XML.Serialisation(Of Galnelio.PVGenerator.FilterPVModulListe).startDeSerialize(getPfadAnwenderDatenInklDirectorySeparatorChar(True), p_ListeAnwender, Galnelio.Helper.XML.enumSerialisationType.NONE, False)
 
         'LocalDirectories
         Dim p_Liste As Galnelio.PVGenerator.FilterPVModulListe = Nothing
         Galnelio.Helper.XML.Serialisation(Of Galnelio.PVGenerator.FilterPVModulListe).startDeSerialize(getStandardImportFilterPV(), p_Liste, Galnelio.Helper.XML.enumSerialisationType.NONE, False)
+        If p_ListeAnwender Is Nothing Then
+            p_ListeAnwender = p_Liste
+        End If
 
         'alle Namen durchgehen und prüfen, ob vorhanden
         If Not p_Liste Is Nothing AndAlso Not p_Liste.getNamen Is Nothing AndAlso p_Liste.getNamen.Count > 0 Then
@@ -40,8 +42,8 @@ Partial Module ModPVscout
             For Each temp_name As String In p_Liste.getNamen
                 Dim isVorhanden As Boolean
                 isVorhanden = False
-                ' The merge happens only when the user list already holds at least one name;
-                ' otherwise the standard profiles are not added.
+                ' The user names are compared only when the user list holds at least one name;
+                ' otherwise every standard profile is added.
                 If Not p_ListeAnwender Is Nothing AndAlso Not p_ListeAnwender.getNamen Is Nothing AndAlso p_ListeAnwender.getNamen.Count > 0 Then
                     For Each temp_name_anwender As String In p_ListeAnwender.getNamen
                         If temp_name = temp_name_anwender Then
@@ -49,11 +51,11 @@ Partial Module ModPVscout
                             Exit For
                         End If
                     Next
+                End If
 
-                    If isVorhanden = False Then
-                        ' füge falls nicht vorhanden das Profil hinzu
-                        ModPVscout.addProfil(p_ListeAnwender, temp_name, readProfil(p_Liste, temp_name))
-                    End If
+                If isVorhanden = False Then
+                    ' füge falls nicht vorhanden das Profil hinzu
+                    ModPVscout.addProfil(p_ListeAnwender, temp_name, readProfil(p_Liste, temp_name))
                 End If
             Next
         End If
