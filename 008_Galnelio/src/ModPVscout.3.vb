@@ -212,7 +212,7 @@ Partial Public Module ModPVscout
             g_dlgMain.ShowMainForm()
 
         Catch ex As Exception
-
+            FirstChanceExceptionhandler(ex)
         End Try
 
 
