@@ -54,7 +54,7 @@ Partial Public Module ModPVscout
     End Function
 
     Public Function getStandortMaxTemperaturModul_grad() As Decimal
-        If g_projekt.Standort IsNot Nothing Then
+        If g_projekt IsNot Nothing AndAlso g_projekt.Standort IsNot Nothing Then
             ' Equal maximum and minimum are taken to mean the site has no usable temperature
             ' range, so the fixed defaults of 70 and -10 apply.
             If g_projekt.Standort.MaxTemperatur = g_projekt.Standort.MinTemperatur Then
@@ -66,7 +66,7 @@ Partial Public Module ModPVscout
     End Function
 
     Public Function getStandortMinTemperaturModul_grad() As Decimal
-        If g_projekt.Standort IsNot Nothing Then
+        If g_projekt IsNot Nothing AndAlso g_projekt.Standort IsNot Nothing Then
             If g_projekt.Standort.MaxTemperatur = g_projekt.Standort.MinTemperatur Then
                 Return -10
             End If
@@ -136,16 +136,19 @@ Partial Public Module ModPVscout
         Dim reader As System.IO.StreamReader = Nothing
         Dim ergebnis As Decimal
 
-        If g_projekt.Standort Is Nothing Then Return 0
+        If g_projekt Is Nothing OrElse g_projekt.Standort Is Nothing Then Return 0
 
         ' The site's weather record is read as text. If there is no main roof, the result stays 0.
         reader = New System.IO.StreamReader(getKlartextStream(getDatenbankVerzeichnis(), g_projekt.Standort.Datenbank, g_projekt.Standort.Datensatz))
-        If getHauptdach() IsNot Nothing Then
-            ergebnis = CDec(g_projekt.Standort.getMaxAuslegungsverhaeltnis(reader, getHauptdach().getAzimut(False), getHauptdach().Modulneigung))
-        End If
-        If reader IsNot Nothing Then
-            reader.Close()
-        End If
+        Try
+            If getHauptdach() IsNot Nothing Then
+                ergebnis = CDec(g_projekt.Standort.getMaxAuslegungsverhaeltnis(reader, getHauptdach().getAzimut(False), getHauptdach().Modulneigung))
+            End If
+        Finally
+            If reader IsNot Nothing Then
+                reader.Close()
+            End If
+        End Try
 
         Return ergebnis
     End Function
@@ -154,15 +157,18 @@ Partial Public Module ModPVscout
         Dim reader As System.IO.StreamReader = Nothing
         Dim ergebnis As Decimal
 
-        If g_projekt.Standort Is Nothing Then Return 0
+        If g_projekt Is Nothing OrElse g_projekt.Standort Is Nothing Then Return 0
 
         reader = New System.IO.StreamReader(getKlartextStream(getDatenbankVerzeichnis(), g_projekt.Standort.Datenbank, g_projekt.Standort.Datensatz))
-        If getHauptdach() IsNot Nothing Then
-            ergebnis = CDec(g_projekt.Standort.getMinAuslegungsverhaeltnis(reader, getHauptdach().getAzimut(False), getHauptdach().Modulneigung))
-        End If
-        If reader IsNot Nothing Then
-            reader.Close()
-        End If
+        Try
+            If getHauptdach() IsNot Nothing Then
+                ergebnis = CDec(g_projekt.Standort.getMinAuslegungsverhaeltnis(reader, getHauptdach().getAzimut(False), getHauptdach().Modulneigung))
+            End If
+        Finally
+            If reader IsNot Nothing Then
+                reader.Close()
+            End If
+        End Try
 
         Return ergebnis
     End Function
