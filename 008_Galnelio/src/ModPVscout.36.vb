@@ -30,8 +30,10 @@ Partial Public Module ModPVscout
         Dim anzahlModule As Integer
         Dim moduleVorhanden As Boolean
         Dim zeichnungDatenNeu As PVscout.Dachzeichnung.DatenDachzeichnung
-        ' Every exception is swallowed, so a failure partway can leave g_dlgMain.PVModul already
-        ' replaced while the drawing still holds the old module.
+        Dim vorherigesPVModul As Galnelio.Artikel.PVModul = Nothing
+        ' A failure after g_dlgMain.PVModul was replaced restores the previous module and reports
+        ' the error to the user, so the same module can be chosen again. A failure before that
+        ' leaves the module in place and is swallowed.
         Try
             If g_dlgMain.MainFrame.getActiveUserDachZeichnung() Is Nothing Then
                 Exit Sub
@@ -158,6 +160,7 @@ Partial Public Module ModPVscout
             ' When the module equals the current one, the rest is skipped and a forced neuBelegen
             ' has no effect.
             If Not g_dlgMain.PVModul.Equals(p_PVModul) Then
+                vorherigesPVModul = g_dlgMain.PVModul
                 g_dlgMain.PVModul = p_PVModul.Clone()
 
                 If user_DachZeichnung.Zeichnung Is Nothing Then
@@ -201,7 +204,10 @@ Partial Public Module ModPVscout
                 End With
             End If
         Catch ex As Exception
-            ' continue
+            If vorherigesPVModul IsNot Nothing Then
+                g_dlgMain.PVModul = vorherigesPVModul
+                MessageBox.Show(ex.Message, String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
         End Try
     End Sub
 
