@@ -202,6 +202,9 @@ Partial Public Module ModPVscout
         Dim WrArtikelnummer As String
 
         g_dlgMain_eventUserFilterWechselrichterAuslegungMoeglich(Nothing, bauslegungMoeglich)
+        If Not bauslegungMoeglich Then
+            Exit Sub
+        End If
 
         lstWRListe = New List(Of PVscout.Artikel.Wechselrichter)
 
