@@ -626,8 +626,8 @@ Partial Module ModPVscout
         ' function.
         If ArtikelGruppe.Equals(p_ArtikelGruppe, ArtikelGruppe.SCHRAUBE) Then
 
-            If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.welvinex) AndAlso ModDatenbankCalnovia.getDatabaseSchraubenCalnovia IsNot Nothing Then
-                For Each Artikel In ModDatenbankCalnovia.getDatabaseSchraubenCalnovia.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankCalnovia.ConvertCalnoviaSchraubeToMelvaToArtikel)
+            If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.welvinex) AndAlso ModDatenbankWelvinex.getDatabaseSchraubenWelvinex IsNot Nothing Then
+                For Each Artikel In ModDatenbankWelvinex.getDatabaseSchraubenWelvinex.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankWelvinex.ConvertWelvinexSchraubeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
                     Else
@@ -648,7 +648,7 @@ Partial Module ModPVscout
                 Next
             End If
 
-            If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.welvinex) AndAlso ModDatenbankLanvotra.getDatabaseSchraubenLanvotra IsNot Nothing Then
+            If GestellsystemManager.getMoeglicheHersteller.Contains(Hersteller.Lanvotra) AndAlso ModDatenbankLanvotra.getDatabaseSchraubenLanvotra IsNot Nothing Then
                 For Each Artikel In ModDatenbankLanvotra.getDatabaseSchraubenLanvotra.ConvertAll(Of Galnelio.Artikel.Artikel)(AddressOf ModDatenbankLanvotra.ConvertLanvotraSchraubeToMelvaToArtikel)
                     If Not Artikel.ArtikelIstVerfuegbar AndAlso p_beachteVerfuegbarkeit Then
                         'nichts tun
