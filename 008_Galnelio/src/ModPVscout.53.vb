@@ -143,9 +143,14 @@ Public Partial Module ModPVscout
 
 
                         If Typ.Base.Equals(kabelStreckenListe(index).StreckenTyp, Typ.Strecke.ANSCHLUSSLEITUNG) Then
-                            ' The counterpart is the list entry as returned by the search, added
-                            ' right after its run.
-                            VerkabelungsStreckenlist.addStrecke(findeKabelStreckeMitInversenStecker(kabelStreckenListe, kabelStreckenListe(index)))
+                            ' The counterpart is a copy of the entry returned by the search, on the
+                            ' same roof, added right after its run.
+                            Dim gegenstrecke As Strecke = findeKabelStreckeMitInversenStecker(kabelStreckenListe, kabelStreckenListe(index))
+                            If Not gegenstrecke Is Nothing Then
+                                gegenstrecke = CType(gegenstrecke.copy, Strecke)
+                                gegenstrecke.DachID = kabelStreckenListe(index).DachID
+                            End If
+                            VerkabelungsStreckenlist.addStrecke(gegenstrecke)
                         End If
 
                     Catch ex As Exception
@@ -169,10 +174,16 @@ Public Partial Module ModPVscout
 
 
                             If Typ.Base.Equals(kabelStreckenListe(index).StreckenTyp, Typ.Strecke.ANSCHLUSSLEITUNG) Then
-                                VerkabelungsStreckenlist.addStrecke(findeKabelStreckeMitInversenStecker(kabelStreckenListe, kabelStreckenListe(index)))
+                                Dim gegenstrecke As Strecke = findeKabelStreckeMitInversenStecker(kabelStreckenListe, kabelStreckenListe(index))
+                                If Not gegenstrecke Is Nothing Then
+                                    gegenstrecke = CType(gegenstrecke.copy, Strecke)
+                                    gegenstrecke.DachID = kabelStreckenListe(index).DachID
+                                End If
+                                VerkabelungsStreckenlist.addStrecke(gegenstrecke)
                             End If
 
                         Catch ex As Exception
+                            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                         End Try
                     Next
                 End If
@@ -254,9 +265,9 @@ Public Partial Module ModPVscout
         If PerepherieIndex.Equals(CType(p_endId, PerepherieIndex), PerepherieIndex.MV1) Then
             Dim j As Integer = 0
             Dim index As Integer = 0
-            ' Looks at entry j-1, so only entries 0 to Count-2 are tested, and the last match is
-            ' kept. Example: cross-sections {4, 16, 6, 16} give 1.
-            For j = 0 To p_kabelstrecken.Count - 1
+            ' Looks at entry j-1, so entries 0 to Count-1 are tested, and the last match is
+            ' kept. Example: cross-sections {4, 16, 6, 16} give 3.
+            For j = 0 To p_kabelstrecken.Count
                 If j > 0 Then
                     If p_kabelstrecken(j - 1).Kabel.Nennquerschnitt_mm2 = 16.0 Then
                         If (Typ.Base.Equals(p_kabelstrecken(j - 1).StreckenTyp, Typ.Strecke.ANSCHLUSSLEITUNG) AndAlso Typ.Stecker.Equals(p_kabelstrecken(j - 1).Stecker, Typ.Stecker.STECKER)) Then
@@ -273,7 +284,7 @@ Public Partial Module ModPVscout
         If PerepherieIndex.Equals(CType(p_endId, PerepherieIndex), PerepherieIndex.DCF) Then
             Dim j As Integer = 0
             Dim index As Integer = 0
-            For j = 0 To p_kabelstrecken.Count - 1
+            For j = 0 To p_kabelstrecken.Count
                 If j > 0 Then
                     If p_kabelstrecken(j - 1).Kabel.Nennquerschnitt_mm2 = 6.0 Then
                         If (Typ.Base.Equals(p_kabelstrecken(j - 1).StreckenTyp, Typ.Strecke.ANSCHLUSSLEITUNG) AndAlso Typ.Stecker.Equals(p_kabelstrecken(j - 1).Stecker, Typ.Stecker.STECKER)) Then
@@ -291,7 +302,7 @@ Public Partial Module ModPVscout
         If PerepherieIndex.Equals(CType(p_startId, PerepherieIndex), PerepherieIndex.WR) Then
             Dim j As Integer = 0
             Dim index As Integer = 0
-            For j = 0 To p_kabelstrecken.Count - 1
+            For j = 0 To p_kabelstrecken.Count
                 If j > 0 Then
                     If p_kabelstrecken(j - 1).Kabel.Nennquerschnitt_mm2 = 4.0 Then
                         If (Typ.Base.Equals(p_kabelstrecken(j - 1).StreckenTyp, Typ.Strecke.ANSCHLUSSLEITUNG) AndAlso Typ.Stecker.Equals(p_kabelstrecken(j - 1).Stecker, Typ.Stecker.STECKER)) Then
