@@ -182,8 +182,10 @@ Partial Public Module ModPVscout
             Next
             ' Math.Round on a Decimal rounds to a whole number, half to even: 5 / 2 = 2.5 becomes
             ' 2. A Verteiler count of zero throws DivideByZeroException.
-            spannungsabfallSumme = Math.Round(spannungsabfallSumme / CInt(p_Verschaltung.Verteiler.Count))
-            spannungssatz = spannungsabfallSumme * CDec(anzahlVerschaltung(p_Verschaltung, p_DachID))
+            If spannungsabfallSumme <> Decimal.MinValue Then
+                spannungsabfallSumme = Math.Round(spannungsabfallSumme / CInt(p_Verschaltung.Verteiler.Count))
+                spannungssatz = spannungsabfallSumme * CDec(anzahlVerschaltung(p_Verschaltung, p_DachID))
+            End If
         End If
 
         ' von YST bis PV
