@@ -195,7 +195,7 @@ Partial Public Module ModPVscout
             If PerepherieIndex.Equals(PerepherieIndex.YST, lID(iLoop)) Then ' YSTecker
 
                 If Base.Equals(lverschaltung.StufeYStecker1.YSteckerStecker.DCAnschluss, Anschluss.KLEMME) OrElse _
-                   Base.Equals(lverschaltung.StufeYStecker1.YSteckerBuchse.DCAnschluss, Anschluss.UNBEKANNT) Then
+                   Base.Equals(lverschaltung.StufeYStecker1.YSteckerStecker.DCAnschluss, Anschluss.UNBEKANNT) Then
                     If iLoop = 0 Then
                         lmaxQuerschnitt(iLoop) = CDec(999999)
                         lminQuerschnitt(iLoop) = 0.0
