@@ -122,7 +122,7 @@ Partial Module ModPVscout
         If Not istNurStuecklistenVersion() Then
             returnValue.menuePunkte.Add(navigationsItemListe(MenuePunkt.AuslegungAlternativen))
         End If
-        If Not istNurStuecklistenVersion() Then
+        If Not istNurStuecklistenVersion() AndAlso navigationsItemListe(MenuePunkt.UserManuelleNachverschaltung) IsNot Nothing Then
             returnValue.menuePunkte.Add(navigationsItemListe(MenuePunkt.UserManuelleNachverschaltung))
         End If
         If Not istNurStuecklistenVersion() Then
