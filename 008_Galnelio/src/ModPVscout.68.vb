@@ -227,15 +227,17 @@ Partial Public Module ModPVscout
             ' is read there.
             If DirectCast(p_Verschaltung.Wechselrichter, PVscout.Artikel.Wechselrichter).IstSolarEdge Then
                 maxModuleProString = 0
-                If (p_Verschaltung.Wechselrichter.AnzahlPhasen = 3) Then
-                    ' The power cap is floor(MaxStringleistung / Nennleistung), for example 5700 W
-                    ' / 400 W = 14.25, giving 14. The smaller of this and MaxModuleProString wins.
-                    ' Nennleistung must not be zero.
-                    Dim anzahlNachLeistung As Integer = CInt(Math.Floor(CDec(p_Verschaltung.Kombination.Optimierer.MaxStringleistungDreiphasig) / p_Verschaltung.Modul(i).Nennleistung))
-                    maxModuleProString = Math.Min(p_Verschaltung.Kombination.Optimierer.MaxModuleProStringDreiphasig, anzahlNachLeistung)
-                Else
-                    Dim anzahlNachLeistung As Integer = CInt(Math.Floor(CDec(p_Verschaltung.Kombination.Optimierer.MaxStringleistungEinphasig) / p_Verschaltung.Modul(i).Nennleistung))
-                    maxModuleProString = Math.Min(p_Verschaltung.Kombination.Optimierer.MaxModuleProStringEinphasig, anzahlNachLeistung)
+                If (p_Verschaltung.Kombination IsNot Nothing) AndAlso (p_Verschaltung.Kombination.Optimierer IsNot Nothing) Then
+                    If (p_Verschaltung.Wechselrichter.AnzahlPhasen = 3) Then
+                        ' The power cap is floor(MaxStringleistung / Nennleistung), for example 5700 W
+                        ' / 400 W = 14.25, giving 14. The smaller of this and MaxModuleProString wins.
+                        ' Nennleistung must not be zero.
+                        Dim anzahlNachLeistung As Integer = CInt(Math.Floor(CDec(p_Verschaltung.Kombination.Optimierer.MaxStringleistungDreiphasig) / p_Verschaltung.Modul(i).Nennleistung))
+                        maxModuleProString = Math.Min(p_Verschaltung.Kombination.Optimierer.MaxModuleProStringDreiphasig, anzahlNachLeistung)
+                    Else
+                        Dim anzahlNachLeistung As Integer = CInt(Math.Floor(CDec(p_Verschaltung.Kombination.Optimierer.MaxStringleistungEinphasig) / p_Verschaltung.Modul(i).Nennleistung))
+                        maxModuleProString = Math.Min(p_Verschaltung.Kombination.Optimierer.MaxModuleProStringEinphasig, anzahlNachLeistung)
+                    End If
                 End If
 
                 result = True
