@@ -177,6 +177,10 @@ Partial Public Module ModPVscout
                 graph.DrawLine(pinsel, pAktuelleAusrichtung, pRechts)
                 graph.DrawLine(pinsel, pRechts, pMitte)
 
+                graph.Dispose()
+                pinsel.Dispose()
+                fuellung.Dispose()
+
             End If
 
             Return bmp
