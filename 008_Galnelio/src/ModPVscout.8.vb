@@ -61,6 +61,7 @@ Partial Public Module ModPVscout
             ' With detectEncodingFromByteOrderMarks set to True, a byte order mark in the file
             ' overrides XMLEncoding.
             stream = New IO.StreamReader(ogd.FileName, XMLEncoding, True)
+            Try
 
             'Kopfzeile überspringen
             line = stream.ReadLine
@@ -83,7 +84,7 @@ Partial Public Module ModPVscout
 
                 ' Rows failing this test are counted in anzZeilen but are neither imported nor
                 ' written to the console.
-                If lineArray.Length > 50 AndAlso lineArray(59) <> "" AndAlso lineArray(59) <> "" Then
+                If lineArray.Length > 82 AndAlso lineArray(59) <> "" AndAlso lineArray(59) <> "" Then
 
                     WR = New PVscout.Artikel.Wechselrichter()
 
@@ -277,7 +278,7 @@ Partial Public Module ModPVscout
                     If WR.UMppMin = 0 Then
                         fehlerhaft = True
                     End If
-                    If WR.UMppMin = 0 Then
+                    If WR.UMppMax = 0 Then
                         fehlerhaft = True
                     End If
 
@@ -319,7 +320,7 @@ Partial Public Module ModPVscout
                             ' Per-tracker values are used only when column 4 holds more than one
                             ' value and column 11 has an entry for this tracker. Otherwise every
                             ' tracker repeats the first values of both columns.
-                            If lineArrayMPP.GetLength(0) > 1 AndAlso lineArrayInverterOutput.Length > zeileIndex + 1 Then
+                            If lineArrayMPP.GetLength(0) > 1 AndAlso lineArrayMPP.Length > zeileIndex AndAlso lineArrayInverterOutput.Length > zeileIndex + 1 Then
                                 If ToDec(lineArrayInverterOutput(zeileIndex + 1)) = 0 Then
                                     fehlerhaft = True
                                 End If
@@ -340,29 +341,29 @@ Partial Public Module ModPVscout
                                     ' Columns 79 to 81 hold one '#' entry per tracker, and columns
                                     ' 80 and 81 hold "min|max" pairs. -1 marks a value that is
                                     ' absent from the file.
-                                    WR.ListMPPTracker(zeileIndex).MaxKurzschlussstrom = ToDec(lineArray(79).Split("#"c)(zeileIndex), 0)
+                                    WR.ListMPPTracker(zeileIndex).MaxKurzschlussstrom = ToDec(TeilOderLeer(lineArray(79), "#"c, zeileIndex), 0)
                                 End If
 
                                 If lineArray(80) <> "" AndAlso lineArray(80) <> String.Empty Then
-                                    WR.ListMPPTracker(zeileIndex).UMppMinVolllast = ToDec(lineArray(80).Split("#"c)(zeileIndex).Split("|"c)(0), 0)
+                                    WR.ListMPPTracker(zeileIndex).UMppMinVolllast = ToDec(TeilOderLeer(TeilOderLeer(lineArray(80), "#"c, zeileIndex), "|"c, 0), 0)
                                 Else
                                     WR.ListMPPTracker(zeileIndex).UMppMinVolllast = -1
                                 End If
 
                                 If lineArray(80) <> "" AndAlso lineArray(80) <> String.Empty Then
-                                    WR.ListMPPTracker(zeileIndex).UMppMaxVolllast = ToDec(lineArray(80).Split("#"c)(zeileIndex).Split("|"c)(1), 0)
+                                    WR.ListMPPTracker(zeileIndex).UMppMaxVolllast = ToDec(TeilOderLeer(TeilOderLeer(lineArray(80), "#"c, zeileIndex), "|"c, 1), 0)
                                 Else
                                     WR.ListMPPTracker(zeileIndex).UMppMaxVolllast = -1
                                 End If
 
                                 If lineArray(81) <> "" AndAlso lineArray(81) <> String.Empty Then
-                                    WR.ListMPPTracker(zeileIndex).UMppMinTeillast = ToDec(lineArray(81).Split("#"c)(zeileIndex).Split("|"c)(0), 0)
+                                    WR.ListMPPTracker(zeileIndex).UMppMinTeillast = ToDec(TeilOderLeer(TeilOderLeer(lineArray(81), "#"c, zeileIndex), "|"c, 0), 0)
                                 Else
                                     WR.ListMPPTracker(zeileIndex).UMppMinTeillast = -1
                                 End If
 
                                 If lineArray(81) <> "" AndAlso lineArray(81) <> String.Empty Then
-                                    WR.ListMPPTracker(zeileIndex).UMppMaxTeillast = ToDec(lineArray(81).Split("#"c)(zeileIndex).Split("|"c)(1), 0)
+                                    WR.ListMPPTracker(zeileIndex).UMppMaxTeillast = ToDec(TeilOderLeer(TeilOderLeer(lineArray(81), "#"c, zeileIndex), "|"c, 1), 0)
                                 Else
                                     WR.ListMPPTracker(zeileIndex).UMppMaxTeillast = -1
                                 End If
@@ -491,7 +492,9 @@ Partial Public Module ModPVscout
 
                 line = stream.ReadLine
             Loop
-            stream.Close()
+            Finally
+                stream.Close()
+            End Try
 
             ' The message compares the imported rows with all data rows read, including short rows
             ' that were skipped silently.
@@ -509,6 +512,14 @@ Partial Public Module ModPVscout
         End If
 
     End Sub
+
+    Private Function TeilOderLeer(text As String, trenner As Char, index As Integer) As String
+        Dim teile() As String = text.Split(trenner)
+        If index < teile.Length Then
+            Return teile(index)
+        End If
+        Return String.Empty
+    End Function
 
 #End Region
 
