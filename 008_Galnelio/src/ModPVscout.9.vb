@@ -237,14 +237,14 @@ Partial Public Module ModPVscout
 
             ' Uses the system ANSI code page unless the file starts with a byte order mark.
             m_stream = New StreamReader(l_Dialog.FileName, System.Text.Encoding.Default, True)
+            Try
             ' The lists are saved again in this folder next to the source file.
             l_Verzeichnis = New FileInfo(l_Dialog.FileName).Directory.FullName
 
             i_Artikelnummer = m_stream.ReadLine
 
-            ' VB compares Nothing as an empty string here, so an empty line also ends the import,
-            ' not just the end of the file.
-            Do While i_Artikelnummer <> Nothing
+            ' Only the end of the file ends the import; empty lines are skipped below.
+            Do While i_Artikelnummer IsNot Nothing
 
                 fArtikelnummer = String.Empty
                 fPreis = 0D
@@ -290,9 +290,13 @@ Partial Public Module ModPVscout
                     End If
 
                     If i_Spalten.Length > 3 AndAlso LCase(i_Spalten(3)).Contains(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(298818)) Then
-                        ' Once the marker text is removed, the rest of the column must convert
-                        ' with CInt.
-                        fLagerartikleliferzeit = CInt(LCase(i_Spalten(3)).Replace(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(298840), String.Empty))
+                        ' Once the marker text is removed, the rest of the column is converted
+                        ' with CInt. Text that does not convert leaves 0.
+                        Try
+                            fLagerartikleliferzeit = CInt(LCase(i_Spalten(3)).Replace(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(298840), String.Empty))
+                        Catch ex As InvalidCastException
+                            fLagerartikleliferzeit = 0
+                        End Try
                     End If
 
                     ' When both texts appear, the article counts as not in stock, whatever column
@@ -313,8 +317,10 @@ Partial Public Module ModPVscout
 
             Loop
 
+            Finally
             m_stream.Close()
             m_stream.Dispose()
+            End Try
 
         End If
 
