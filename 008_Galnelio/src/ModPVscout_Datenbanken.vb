@@ -137,6 +137,8 @@ Partial Public Module ModPVscout
             ladeDatenbanken()
         End If
 
+        If Database_StandorteProjekt Is Nothing Then Return Nothing
+
         liste = Database_StandorteProjekt.RohdatenListe
 
         ' darauf achten, ob die richtige ident verwendet wird 
