@@ -45,7 +45,7 @@ Namespace Obrotor.Artikel
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
 
