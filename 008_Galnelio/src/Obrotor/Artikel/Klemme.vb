@@ -50,7 +50,7 @@ Namespace Obrotor.Artikel
                         ' nor the base class knows are read and thrown away, so the reader always
                         ' moves forward.
                         If ReadXmlSelect(p_reader) = False Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
 
                     Else
@@ -64,6 +64,7 @@ Namespace Obrotor.Artikel
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
@@ -167,6 +168,7 @@ Namespace Obrotor.Artikel
         Public Shared Shadows Function Equals(ByVal objA As Klemme, ByVal objB As Klemme) As Boolean
 
             If Not Galnelio.Artikel.Artikel.Equals(objA, objB) Then Return False
+            If objA Is Nothing OrElse objB Is Nothing Then Return objA Is objB
 
             If objA.m_MinModulDicke_mm <> objB.m_MinModulDicke_mm Then Return False
             If objA.m_MaxModulDicke_mm <> objB.m_MaxModulDicke_mm Then Return False
