@@ -79,6 +79,7 @@ Partial Public Class Schiene
             p_reader.ReadEndElement()
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
