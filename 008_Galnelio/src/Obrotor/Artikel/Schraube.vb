@@ -54,7 +54,7 @@ Public Class Schraube
             p_reader.ReadEndElement()
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
