@@ -33,7 +33,7 @@ Namespace Obrotor.Artikel
                         If ReadXmlSelect(p_reader) = False Then                                                                        'Aufzurufen, um ausspezifizierte Werte aus dem Reader zu lesen
                             ' Child elements that no ReadXmlSelect level recognises are skipped,
                             ' so unknown data does not stop the read.
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf p_reader.Read() = False Then
                         ' End of stream before the closing tag; ReadEndElement is not reached.
@@ -42,6 +42,7 @@ Namespace Obrotor.Artikel
                 End While
                 p_reader.ReadEndElement()
             Catch ex As Exception
+                Throw
 
             End Try
         End Sub
