@@ -70,12 +70,13 @@ Public Class CalvetraBerechnung
         ''Eigengewicht Modul
         Dim m_Eigengewicht_Modul As Double = getEigenGewichtModul(p_PVModul)
 
-        ' The result is dead load times 0.9, minus 1.5 times the suction force on the module area.
-        ' It falls below zero once the suction term is larger. Example: 0.5 kN/m² wind in a
+        ' The result is 0.9 times the dead load on the module area, minus 1.5 times the suction
+        ' force on the module area. It falls below zero once the suction term is larger, as the
+        ' anchor load from Blech does. Example: 0.5 kN/m² wind in a
         ' flat-roof Rand zone gives a suction value of 2.0, so 1.0 kN/m². A 20 kg module of 1.6 m²
-        ' gives a dead load of 0.1226 kN/m². At 0° the cosine is 1, so the result is 0.9 × 0.1226
-        ' − 1.5 × 1.0 × 1.6 = 0.110 − 2.4 ≈ −2.29.
-        Return (0.9 * m_Eigengewicht_Modul * Math.Cos(p_Dachneigung / 180 * 3.14159) - 1.5 * mSogwind * CDbl(p_PVModul.Flaeche_qm))
+        ' gives a dead load of 0.1226 kN/m². At 0° the cosine is 1, so the result is 0.9 × 0.1226 × 1.6
+        ' − 1.5 × 1.0 × 1.6 = 0.177 − 2.4 ≈ −2.22.
+        Return (0.9 * m_Eigengewicht_Modul * CDbl(p_PVModul.Flaeche_qm) * Math.Cos(p_Dachneigung / 180 * 3.14159) - 1.5 * mSogwind * CDbl(p_PVModul.Flaeche_qm))
     End Function
     ''' <summary>
     ''' Load combination with snow leading (factor 1.5) and wind accompanying (0.6 × 1.5 = 0.9);
@@ -501,9 +502,9 @@ Public Class CalvetraBerechnung
             Case 43
                 Return 0.29
             Case 44
-                Return 1.19
+                Return 0.19
             Case Else
-                Return 1.1
+                Return 0.1
         End Select
     End Function
     ''' <summary>
