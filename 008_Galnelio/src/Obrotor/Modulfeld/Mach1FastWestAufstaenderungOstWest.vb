@@ -1124,10 +1124,13 @@ Namespace Obrotor.Modulfeld
 
             Dim listeFelder As List(Of IModulFeld) = Nothing
             While PVGeneratorEinheitenMitSchienen.Count > 0
+                If PVGeneratorEinheitenMitSchienen(0) Is Nothing Then
+                    PVGeneratorEinheitenMitSchienen.RemoveAt(0)
+                    Continue While
+                End If
                 Dim zusammenhaengendeEinheiten As New List(Of IGeneratorEinheit)
                 zusammenhaengendeEinheiten = erzeugeZusammenhaengendesFeld(CType(PVGeneratorEinheitenMitSchienen(0), GeneratorEinheitControl), zusammenhaengendeEinheiten)
-                ' A Nothing unit at the head of the pool ends the loop and returns the fields
-                ' built so far.
+                ' An empty group ends the loop and returns the fields built so far.
                 If zusammenhaengendeEinheiten Is Nothing OrElse zusammenhaengendeEinheiten.Count = 0 Then Return listeFelder
 
                 ' Wenn Modulfeld nicht leer ist.
