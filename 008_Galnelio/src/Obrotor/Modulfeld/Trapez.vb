@@ -108,13 +108,12 @@ Public Class Trapez
         ' The lists are cleared first, so repeated calls do not duplicate rails.
         Me.Schienen.Clear()
         Me.Befestiger.Clear()
+        m_AnzahlEndklemmen = 0
+        m_AnzahlMittelklemmen = 0
 
         If Not Me.BerechnungMoeglich(Me.Gestellsystem.Modul) Then
             Exit Sub
         End If
-
-        m_AnzahlEndklemmen = 0
-        m_AnzahlMittelklemmen = 0
 
         ' Rails are created only when both the fastener proof and the rail proof pass; otherwise
         ' the field stays without rails.
@@ -316,7 +315,7 @@ Public Class Trapez
                 End If
 
                 'untere Nachbarn, obere Nachbarn ------------------------------------------------------------------
-                If yOben_pvmNachbar - p_AbstandVertikal_mm <= yUnten AndAlso yOben_pvmNachbar > yOben Then
+                If yOben_pvmNachbar - p_AbstandVertikal_mm <= yUnten AndAlso yOben_pvmNachbar >= yUnten Then
 
                     'Prüfen, ob es eine horizontale Nachbarschaft gibt
                     If (xLinks_pvmNachbar >= xLinks AndAlso xLinks_pvmNachbar <= xRechts) OrElse
