@@ -158,7 +158,7 @@ Partial Public Class BefestigungselementBfmTrapez
 
 #Region "ToString"
     Public Overrides Function ToString() As String
-        Return Galnelio.Sprache.Sprache.getText(Me.TextKey)
+        Return funcGetText(Me.TextKey)
     End Function
 #End Region
 
