@@ -182,9 +182,9 @@ Partial Public Class Schienentyp
         ElseIf strElement = c_XML_ELEMENT_LISTE_ARTEN Then
             'Arten
             Me.m_Arten = New System.Collections.Generic.List(Of Galnelio.Typ.Profilart)
-            ' These two reads move past the Arten start tag so the loop starts at the first child.
+            ' These calls move past the Arten start tag and any whitespace so the loop starts at the first child.
             reader.Read()
-            reader.Read()
+            reader.MoveToContent()
             'alle Kinder durchlaufen
             While reader.NodeType <> Xml.XmlNodeType.EndElement
                 If reader.LocalName = c_XML_ELEMENT_ART Then
