@@ -28,7 +28,7 @@ Public Class Freischalter
                     ' Child elements not handled by ReadXmlSelect are skipped whole, so the reader
                     ' never stops inside one.
                     If Me.ReadXmlSelect(p_reader) = False Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 Else
                     ' Text, whitespace and comments are stepped over. If the input ends here, the
@@ -38,9 +38,10 @@ Public Class Freischalter
             End While
             p_reader.ReadEndElement()
         Catch ex As Exception
-            ' Errors are only printed. The object keeps whatever fields were read before the
-            ' failure.
+            ' Errors are printed and passed on to the caller. The object keeps whatever fields
+            ' were read before the failure.
             Console.WriteLine(ex.Message & ex.StackTrace)
+            Throw
         End Try
     End Sub
     Public Overrides Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
@@ -110,7 +111,7 @@ Public Class Freischalter
         If Object.ReferenceEquals(p_objA, p_objB) = True Then Return True
         If p_objA Is Nothing = True OrElse p_objB Is Nothing = True Then Return False
         If othA Is Nothing = False AndAlso othB Is Nothing = False Then
-            Return True
+            Return Object.Equals(othA.Artikelnummer, othB.Artikelnummer)
         End If
         Return False
     End Function
