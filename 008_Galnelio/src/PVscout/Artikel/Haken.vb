@@ -36,14 +36,14 @@ Public Class Haken
                 Dim xmlName As String = p_reader.LocalName
                 p_reader.ReadStartElement(xmlName)
 
-                ' Runs until this element's own end tag. Unknown child elements are consumed with
-                ' ReadElementString so the reader always advances; if Read hits end of input, the
+                ' Runs until this element's own end tag. Unknown child elements are skipped whole
+                ' with Skip so the reader always advances; if Read hits end of input, the
                 ' sub returns without reading the end tag.
                 Do Until p_reader.LocalName = xmlName And p_reader.NodeType = XmlNodeType.EndElement
 
                     If p_reader.NodeType = XmlNodeType.Element Then
                         If Not Me.ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         Exit Sub
@@ -56,7 +56,7 @@ Public Class Haken
                 p_reader.ReadElementString()
             End If
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -125,6 +125,10 @@ Public Class Haken
     Public Shared Shadows Function Equals(ByVal objA As Haken, ByVal objB As Haken) As Boolean
 
         If Not Galnelio.Artikel.Artikel.Equals(objA, objB) Then
+            Return False
+        End If
+
+        If objA IsNot Nothing AndAlso objB IsNot Nothing AndAlso objA.istEinSet <> objB.istEinSet Then
             Return False
         End If
 
