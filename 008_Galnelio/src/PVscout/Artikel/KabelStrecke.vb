@@ -35,7 +35,7 @@ Namespace PVscout.Artikel
 
                             ' Unknown elements are skipped so that extra data does not stop the
                             ' read.
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Else
                         ' Whitespace and other non-element nodes are stepped over; the end of the
@@ -45,8 +45,7 @@ Namespace PVscout.Artikel
                 End While
                 p_reader.ReadEndElement()
             Catch ex As Exception
-
-
+                Throw
             End Try
         End Sub
 
