@@ -29,7 +29,7 @@ Public Class Modulverteiler
                     ' Unknown child elements are skipped whole, so the reader always moves
                     ' forward.
                     If ReadXmlSelect(p_reader) = False Then
-                        Call p_reader.ReadElementString()
+                        Call p_reader.Skip()
                     End If
                 ElseIf p_reader.Read() = False Then
                     Exit Sub
@@ -39,6 +39,7 @@ Public Class Modulverteiler
 
         Catch ex As Exception
             Console.WriteLine("Problem in ReadXml: " & ex.Message & " (StackTrace: '" & ex.StackTrace)
+            Throw
         End Try
 
     End Sub
@@ -128,7 +129,9 @@ Public Class Modulverteiler
         If (a_Modulverteiler Is Nothing) Then Return False
         If (b_Modulverteiler Is Nothing) Then Return False
 
-        Return True
+        Return Object.Equals(a_Modulverteiler.Artikelnummer, b_Modulverteiler.Artikelnummer) _
+            AndAlso a_Modulverteiler.StranganzahlMax = b_Modulverteiler.StranganzahlMax _
+            AndAlso a_Modulverteiler.StrangSicherung = b_Modulverteiler.StrangSicherung
     End Function
 
     ''' <summary>
