@@ -63,7 +63,7 @@ Public Class Monitoring : Inherits Galnelio.Artikel.Artikel
             ' skipped.
             Do Until p_reader.LocalName = sLocalName And p_reader.NodeType = System.Xml.XmlNodeType.EndElement
                 If p_reader.NodeType = System.Xml.XmlNodeType.Element Then
-                    If Me.ReadXmlSelect(p_reader) = False Then p_reader.ReadElementString()
+                    If Me.ReadXmlSelect(p_reader) = False Then p_reader.Skip()
                 ElseIf p_reader.Read() = False Then
                     Exit Sub
                 End If
@@ -71,9 +71,9 @@ Public Class Monitoring : Inherits Galnelio.Artikel.Artikel
             p_reader.ReadEndElement()
 
         Catch ex As Exception
-            ' Any failure is only logged, so the object keeps whatever fields were read before the
-            ' error.
+            ' Any failure is logged and then passed on to the caller.
             Console.WriteLine(ex.Message & "Error: " & ex.StackTrace)
+            Throw
         End Try
     End Sub
 
