@@ -50,7 +50,7 @@ Namespace PVscout.Artikel
                 Do While Not (p_reader.LocalName = tempstring And p_reader.NodeType = XmlNodeType.EndElement)
                     If p_reader.NodeType = XmlNodeType.Element Then
                         If Not Me.ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         Return
@@ -59,6 +59,7 @@ Namespace PVscout.Artikel
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
@@ -242,8 +243,9 @@ Namespace PVscout.Artikel
         End Function
 
         Public Overloads Shared Function Equals(ByVal p_objA As Schiene, ByVal p_objB As Schiene) As Boolean
-            ' Base article fields are compared first through the Artikel inequality operator. No
-            ' argument is checked for Nothing, and the property reads below need both to be set.
+            ' Base article fields are compared first through the Artikel inequality operator. Two
+            ' Nothing arguments are equal, and one Nothing argument is unequal to any rail.
+            If p_objA Is Nothing OrElse p_objB Is Nothing Then Return p_objA Is p_objB
             If (CType(p_objA, Galnelio.Artikel.Artikel) <> CType(p_objB, Galnelio.Artikel.Artikel)) Then Return False
             If (p_objA.istEinSet <> p_objB.istEinSet) Then Return False
             ' The rack type uses its inequality operator, while the rail type uses its shared
