@@ -192,13 +192,16 @@ Public Class SpeicherWechselrichterZuordnung
                 m_WrMitPvSpeicher = CBool(p_reader.ReadElementString)
 
             Case "Key"
-                m_Key = CStr(Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString, 0))
+                m_Key = p_reader.ReadElementString
 
             Case "KombinierbarePvSpeicher"
                 ' Steps past the wrapper start tag onto its first child before the list is read.
                 p_reader.ReadStartElement()
                 p_reader.Read()
                 m_KombinierbarePvSpeicher = Galnelio.Helper.XML.ReadListFromXML(Of String)(p_reader)
+
+            Case Else
+                Return False
 
         End Select
 
