@@ -444,9 +444,9 @@ Namespace PVscout.Artikel
         ''' </summary>
         Public Overrides Sub ReadXml(ByVal p_reader As XmlReader)
             Dim l_Name As String
-            ' Any exception thrown while reading is swallowed. Fields read before the failure keep
-            ' their new values, the rest keep their old ones, and the reader is left wherever the
-            ' failure happened.
+            ' Any exception thrown while reading is passed on to the caller. Fields read before the
+            ' failure keep their new values, the rest keep their old ones, and the reader is left
+            ' wherever the failure happened.
             Try
                 ' An empty wrapper such as <x /> has no children and no separate end tag. It is
                 ' consumed as a whole and leaves every field unchanged.
@@ -464,11 +464,10 @@ Namespace PVscout.Artikel
                         Return
                     End If
                     ' Child elements not recognised here or by the base class are skipped whole
-                    ' with ReadElementString, so unknown tags from other writers do not stop the
-                    ' read.
+                    ' with Skip, so unknown tags from other writers do not stop the read.
                     If p_reader.NodeType = XmlNodeType.Element Then
                         If Not Me.ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Else
                         ' Whitespace, comments and other non-element nodes are stepped over. If
@@ -480,6 +479,7 @@ Namespace PVscout.Artikel
                     End If
                 Loop
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
@@ -609,7 +609,13 @@ Namespace PVscout.Artikel
         End Function
 
         Public Overloads Shared Function Equals(ByVal p_objA As Stuetzen, ByVal p_objB As Stuetzen) As Boolean
-            If (p_objA IsNot p_objB) Then
+            If (p_objA Is p_objB) Then
+                Return True
+            End If
+            If (p_objA Is Nothing OrElse p_objB Is Nothing) Then
+                Return False
+            End If
+            If (CType(p_objA, Galnelio.Artikel.Artikel) <> CType(p_objB, Galnelio.Artikel.Artikel)) Then
                 Return False
             End If
             ' With Visual Basic string comparison, Nothing and an empty string count as equal. A
