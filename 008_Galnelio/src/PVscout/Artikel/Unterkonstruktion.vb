@@ -54,12 +54,12 @@ Namespace PVscout.Artikel
                         ' At the end of the stream it returns without reading an end tag.
                         If Not p_reader.Read() Then Return
                     ElseIf Not ReadXmlSelect(p_reader) Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 End While
                 p_reader.ReadEndElement()
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
         ''' <summary>
