@@ -85,7 +85,7 @@ Namespace PVscout.Artikel
 						If Not ReadXmlSelect(p_reader, tmpAnzahlMppTracker, tmpAnzahlAnschlussklemmen, tmpIdcMaxGesamtWR_A, tmpPdcMaxGesamtWR_W) Then
 							'Eigenschaft nicht in Subklasse gefunden, Eintrag wird übersprungen
 							Try
-								p_reader.ReadElementString()
+								p_reader.Skip()
 							Catch ex As Exception
 							End Try
 
@@ -117,10 +117,10 @@ Namespace PVscout.Artikel
 					Next
 				End If
 			Catch ex As Exception
-				' Errors are only logged and then swallowed. The object keeps whatever was read
+				' Errors are logged and then passed on to the caller. The object keeps whatever was read
 				' before the failure.
 				Console.WriteLine([GetType].FullName & "ReadXml Exception: " & ex.Message & vbNewLine & ex.StackTrace)
-				Exit Sub
+				Throw
 			End Try
 		End Sub
 
