@@ -180,7 +180,7 @@ Public Class Wechselrichterpaket
 
 
     Public Overrides Function GetHashCode() As Integer
-        Return Me.Artikelnummer.GetHashCode()
+        Return Me.m_AnzahlAkkuWechselrichter Xor (Me.m_AnzahlPhasenFuerEinspeisung << 16)
     End Function
 
     ''' <summary>
@@ -230,6 +230,11 @@ Public Class Wechselrichterpaket
             If b.PassendeSpeicher.Count <> c.PassendeSpeicher.Count Then
                 Return False
             End If
+            For i As Integer = 0 To b.PassendeSpeicher.Count - 1
+                If b.PassendeSpeicher(i) <> c.PassendeSpeicher(i) Then
+                    Return False
+                End If
+            Next
         End If
 
         Return True
