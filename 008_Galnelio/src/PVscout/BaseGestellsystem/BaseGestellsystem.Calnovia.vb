@@ -191,10 +191,11 @@ Partial Public Class Calnovia
                     End If
                 Next
 
-                ' A cut piece belongs to this rail only if it shares the rail's bottom or top
-                ' edge. Both edges are compared after rounding to four places, so float noise in
-                ' the path points does not hide a match.
-                If yminSchieneZugesägt = yminSchiene OrElse ymaxSchieneZugesaegt = ymaxSchiene Then
+                ' A cut piece belongs to this rail if it shares the rail's bottom or top edge, or
+                ' lies strictly inside the rail's y-range. Both edges are compared after rounding
+                ' to four places, so float noise in the path points does not hide a match.
+                If yminSchieneZugesägt = yminSchiene OrElse ymaxSchieneZugesaegt = ymaxSchiene OrElse
+                        (yminSchieneZugesägt > yminSchiene AndAlso ymaxSchieneZugesaegt < ymaxSchiene) Then
 
                     ' The piece must also lie inside the rail's x-range. This keeps pieces of a
                     ' neighbouring parallel rail that happen to share the same y-edge from
@@ -267,6 +268,8 @@ Partial Public Class Calnovia
                             'oder obigen Gegenstand eintragen?
                             If Not obigerGegenstandVorhanden Then
                                 listeRueckgabe.Add(polygonSchienenverbinder)
+                            Else
+                                polygonSchienenverbinder.Dispose()
                             End If
 
                         End If
@@ -319,6 +322,8 @@ Partial Public Class Calnovia
                             'oder obigen Gegenstand eintragen?
                             If Not obigerGegenstandVorhanden Then
                                 listeRueckgabe.Add(polygonSchienenverbinder)
+                            Else
+                                polygonSchienenverbinder.Dispose()
                             End If
                         End If
 
@@ -502,6 +507,8 @@ Partial Public Class Calnovia
                         'oder obigen Gegenstand eintragen?
                         If Not obigerGegenstandVorhanden Then
                             listeRueckgabe.Add(polygonSchienenverbinder)
+                        Else
+                            polygonSchienenverbinder.Dispose()
                         End If
 
                     End If
@@ -554,6 +561,8 @@ Partial Public Class Calnovia
                         'oder obigen Gegenstand eintragen?
                         If Not obigerGegenstandVorhanden Then
                             listeRueckgabe.Add(polygonSchienenverbinder)
+                        Else
+                            polygonSchienenverbinder.Dispose()
                         End If
                     End If
                 End If
