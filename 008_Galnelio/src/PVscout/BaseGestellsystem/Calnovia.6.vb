@@ -361,12 +361,14 @@ Partial Public Class Calnovia
             For Each pint In schienenPath.PathPoints
                 If pint.X > xMin Then
                     xMin = pint.X
-                ElseIf pint.X < xMax Then
+                End If
+                If pint.X < xMax Then
                     xMax = pint.X
                 End If
                 If pint.Y > yMin Then
                     yMin = pint.Y
-                ElseIf pint.Y < yMax Then
+                End If
+                If pint.Y < yMax Then
                     yMax = pint.Y
                 End If
             Next
