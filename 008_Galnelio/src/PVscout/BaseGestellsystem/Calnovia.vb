@@ -310,6 +310,7 @@ Namespace PVscout.BaseGestellsystem
                 reader.ReadEndElement()
 
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
