@@ -112,12 +112,12 @@ Public Class IXRATEC
 
         If TypeOf objA Is IXRATEC Then
             Dim modA As IXRATEC = CType(objA, IXRATEC)
-            ' Requires modA to have a variant set; the comparison delegates to that variant's
+            ' Two missing variants are equal; otherwise the comparison delegates to the variant's
             ' Equals.
             Dim modB As IXRATEC = CType(objB, IXRATEC)
 
             ' Prüfen ob das Gestellsystem abweicht
-            Return modA.IGestellsystem.Equals(modB.IGestellsystem)
+            Return System.Object.Equals(modA.IGestellsystem, modB.IGestellsystem)
 
         End If
         Return True
