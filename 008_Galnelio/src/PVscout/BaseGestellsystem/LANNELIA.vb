@@ -88,7 +88,7 @@ Namespace PVscout.BaseGestellsystem
                 Dim A As LANNELIA = DirectCast(objA, LANNELIA)
                 Dim B As LANNELIA = DirectCast(objB, LANNELIA)
 
-                Return A.IGestellsystem.Equals(B.IGestellsystem)
+                Return System.Object.Equals(A.IGestellsystem, B.IGestellsystem)
             End If
 
             Return True
