@@ -83,9 +83,9 @@ Namespace PVscout.BaseGestellsystem
                     Dim lanvotraA, lanvotraB As Lanvotra
                     lanvotraA = CType(objA, Lanvotra)
                     lanvotraB = CType(objB, Lanvotra)
-                    ' Two instances are equal when their rack variants are equal; lanvotraA's
-                    ' variant must be set, or calling Equals on Nothing throws.
-                    Return lanvotraA.IGestellsystem.Equals(lanvotraB.IGestellsystem)
+                    ' Two instances are equal when their rack variants are equal; two unset
+                    ' variants count as equal.
+                    Return Object.Equals(lanvotraA.IGestellsystem, lanvotraB.IGestellsystem)
                 End If
             End If
             Return False
