@@ -423,7 +423,7 @@ Public Class MelvaTo_OneFitsAll
 
     Public Overrides Function getAbstandPVModuleHorizontal_mm(ByVal p_istHochkant As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul) As Single
         If Me.IGestellsystem IsNot Nothing Then
-            Return CSng(Me.IGestellsystem.VertikalAbstand_m(p_istHochkant) * 1000)
+            Return CSng(Me.IGestellsystem.HorizontalAbstand_m(p_istHochkant) * 1000)
         End If
         Return m_AbstandPVModuleHorizontal_mm
     End Function
