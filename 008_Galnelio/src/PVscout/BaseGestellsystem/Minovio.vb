@@ -27,11 +27,7 @@ Namespace PVscout.BaseGestellsystem
                     If reader.NodeType = XmlNodeType.Element Then
                         Select Case reader.LocalName
                             Case Else
-                                If reader.IsEmptyElement Then
-                                    reader.Read()
-                                Else
-                                    reader.ReadElementString()
-                                End If
+                                reader.Skip()
                         End Select
                     ElseIf Not reader.Read() Then
                         Return
@@ -40,6 +36,7 @@ Namespace PVscout.BaseGestellsystem
                 ' Consumes the closing tag so the caller's reader sits just after this element.
                 reader.ReadEndElement()
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
@@ -68,7 +65,7 @@ Namespace PVscout.BaseGestellsystem
 
         Public Overloads Shared Function Equals(objA As Object, objB As Object) As Boolean
             If objA Is objB Then Return True
-            If objA IsNot Nothing Then Return False
+            If objA Is Nothing Then Return False
             If objB Is Nothing Then Return False
             ' Objects of different runtime types are never equal, so a subclass never equals a
             ' Minovio.
@@ -77,7 +74,7 @@ Namespace PVscout.BaseGestellsystem
             If TypeOf objA Is Minovio Then
                 Dim minovioA As Minovio = DirectCast(objA, Minovio)
                 Dim minovioB As Minovio = DirectCast(objB, Minovio)
-                Return minovioA.IGestellsystem.Equals(minovioB.IGestellsystem)
+                Return Object.Equals(minovioA.IGestellsystem, minovioB.IGestellsystem)
             End If
 
             Return True
