@@ -59,14 +59,16 @@ Partial Public Class Obrotor
                         Case "Bautenschutz"
                             'Check Elementtype
                             Me.OptionBSMA = New obrotortyp.Bautenschutz
-                            ' Keeps "Bautenschutz" so that its end tag stops the outer loop.
+                            ' An empty block has no children and no end tag.
+                            If p_reader.IsEmptyElement Then Exit Select
+                            ' Keeps "Bautenschutz" so that its end tag closes the block below.
                             ele = p_reader.Name
                             p_reader.Read()
-                            eleEnd = p_reader.Value
+                            eleEnd = ele
 
                             ' And evaluates both conditions on every pass. The block is walked
                             ' node by node.
-                            While p_reader.NodeType <> XmlNodeType.EndElement And p_reader.Value = eleEnd
+                            While Not (p_reader.NodeType = XmlNodeType.EndElement And p_reader.Name = eleEnd) And Not p_reader.EOF
                                 Select Case p_reader.Name
                                     Case "Element"
 
@@ -78,7 +80,6 @@ Partial Public Class Obrotor
                                     p_reader.ReadString()
                                 End Select
                                 p_reader.Read()
-                                eleEnd = p_reader.Name
                             End While
 
                         Case "FelderbelegungX"
