@@ -267,12 +267,13 @@ Partial Public Class Obrotor
         Set(value As Double)
             If value = 0 Then
                 If GsysArt = Global.Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1 Then
-                    m_ReihenTeilung = 2.31
-                Else
                     m_ReihenTeilung = CDbl(Math.Round(mt_ReihenTeilungGrob(False), 3))
+                Else
+                    m_ReihenTeilung = 2.31
                 End If
+            Else
+                m_ReihenTeilung = value
             End If
-            m_ReihenTeilung = value
         End Set
     End Property
 
