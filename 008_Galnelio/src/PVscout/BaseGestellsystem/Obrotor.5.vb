@@ -165,7 +165,7 @@ Namespace PVscout.BaseGestellsystem
             Lastberechnung = Nothing
             ' Wall-hook projects derive loads from the snow and wind zones only; others use the
             ' site and the roof.
-            If ModPVscout.g_projekt.IsWandhaken Then
+            If p_Projekt.IsWandhaken Then
                 Lastberechnung = New Galnelio.Lastberechnung.LastberechnungAllgemein(cic, holeWinddruckManuell(p_Projekt), holeSchneelastAmBodenManuell(p_Projekt)) ' the zones hold no kN value: the project's wind and snow values, as Mach1 reads them
             Else
                 Lastberechnung = New Galnelio.Lastberechnung.LastberechnungAllgemein(cic, s, d, True, False)
