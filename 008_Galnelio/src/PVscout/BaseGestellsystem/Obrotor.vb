@@ -100,9 +100,10 @@ Partial Public Class Obrotor
             reader.ReadEndElement()
 
         Catch ex As Exception
-            ' Any error is shown to the user and not rethrown, and the reader stays where it
-            ' failed.
+            ' Any error is shown to the user and then rethrown, so the caller does not continue
+            ' with a half-loaded object.
             MsgBox(ex.Message & vbCrLf & ex.StackTrace)
+            Throw
         End Try
 
     End Sub
