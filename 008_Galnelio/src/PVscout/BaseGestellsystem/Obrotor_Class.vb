@@ -62,7 +62,7 @@ Namespace PVscout.BaseGestellsystem
 
             ' Equality rests only on the built frame calculations. The settings stored on this
             ' object are not compared.
-            Return thisGS.IGestellsystem.Equals(thatGS.IGestellsystem)
+            Return Global.System.Object.Equals(thisGS.IGestellsystem, thatGS.IGestellsystem)
 
         End Function
 
