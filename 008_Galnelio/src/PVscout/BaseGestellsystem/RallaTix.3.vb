@@ -29,6 +29,8 @@ Partial Public Class RallaTix
 
         If TypeOf (getGrundProfil()) Is Global.RALLATIX.Artikel.Haken Then
             klemme = getGrundProfil()
+        Else
+            Return Global.Calnovia.Typ.Befestigungsmittel.NICHTBERUECKSICHTIGT
         End If
 
         ' All six listed hook keys map to the same fastening type. Any other key falls through to
