@@ -212,13 +212,15 @@ Partial Public Class RallaTix
             For Each p As PointF In gpath.PathPoints
                 If p.X > maxX Then
                     maxX = p.X
-                ElseIf p.X < minX Then
+                End If
+                If p.X < minX Then
                     minX = p.X
                 End If
 
                 If p.Y > maxY Then
                     maxY = p.Y
-                ElseIf p.Y < minY Then
+                End If
+                If p.Y < minY Then
                     minY = p.Y
                 End If
 
@@ -316,12 +318,14 @@ Partial Public Class RallaTix
             For Each p As PointF In gpath.PathPoints
                 If p.X > maxX Then
                     maxX = p.X
-                ElseIf p.X < minX Then
+                End If
+                If p.X < minX Then
                     minX = p.X
                 End If
                 If p.Y > maxY Then
                     maxY = p.Y
-                ElseIf p.Y < minY Then
+                End If
+                If p.Y < minY Then
                     minY = p.Y
                 End If
             Next
