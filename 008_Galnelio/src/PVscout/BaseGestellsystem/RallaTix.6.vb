@@ -118,6 +118,8 @@ Namespace PVscout.BaseGestellsystem
                                 Next
                                 If berechtigt = False Then
                                     listeReturn.Add(gewindestange)
+                                Else
+                                    gewindestange.Dispose()
                                 End If
                             End If
                             ' Same as above for the piece's upper end.
@@ -152,6 +154,8 @@ Namespace PVscout.BaseGestellsystem
                                 Next
                                 If berechtigt = False Then
                                     listeReturn.Add(gewindestange)
+                                Else
+                                    gewindestange.Dispose()
                                 End If
                             End If
                         End If
@@ -254,6 +258,8 @@ Namespace PVscout.BaseGestellsystem
                                 Next
                                 If berechtigt = False Then
                                     listeReturn.Add(gewindestange)
+                                Else
+                                    gewindestange.Dispose()
                                 End If
                             End If
                             If xMaxz <> xMax Then
@@ -287,6 +293,8 @@ Namespace PVscout.BaseGestellsystem
                                 Next
                                 If berechtigt = False Then
                                     listeReturn.Add(gewindestange)
+                                Else
+                                    gewindestange.Dispose()
                                 End If
                             End If
                         End If
