@@ -67,8 +67,8 @@ Namespace PVscout.BaseGestellsystem
                   Dim moduletyp As System.Type
                   Dim typName As String
 
-                  ' Any failed conversion or parse ends the read at that point. Values read so far
-                  ' stay set, and the reader is left inside the element.
+                  ' Any failed conversion or parse ends the read at that point and goes on to the
+                  ' caller. Values read so far stay set.
                   Try
                         ' An empty element has no children. Reading its content only moves the
                         ' reader past it.
@@ -160,11 +160,7 @@ Namespace PVscout.BaseGestellsystem
 
                                                 Case Else
                                                       ' go on to the next Element
-                                                      If reader.IsEmptyElement Then
-                                                            reader.Read()
-                                                      Else
-                                                            reader.ReadElementContentAsString()
-                                                      End If
+                                                      reader.Skip()
                                           End Select
                                     ElseIf Not reader.Read() Then
                                           Exit Sub
@@ -178,6 +174,7 @@ Namespace PVscout.BaseGestellsystem
                         End If
 
                   Catch ex As Exception
+                        Throw
                   End Try
             End Sub
 
