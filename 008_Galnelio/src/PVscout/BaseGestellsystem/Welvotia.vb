@@ -105,7 +105,7 @@ Public Class Welvotia
 
         ' Equality depends only on the wrapped systems, not on the maker name given to the
         ' constructor.
-        Return gsysA.IGestellsystem.Equals(gsysB.IGestellsystem)
+        Return System.Object.Equals(gsysA.IGestellsystem, gsysB.IGestellsystem)
     End Function
     ''' <summary>
     ''' A constant value keeps hash codes equal whenever Equals returns True, whatever the wrapped
