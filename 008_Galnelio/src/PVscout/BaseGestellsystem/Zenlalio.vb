@@ -115,8 +115,8 @@ Namespace PVscout.BaseGestellsystem
             Dim zenlalioA As Zenlalio = CType(objA, Zenlalio)
             Dim zenlalioB As Zenlalio = CType(objB, Zenlalio)
             ' This reads IGestellsystem rather than IGestellSys, so the comparison never creates a
-            ' default variant. zenlalioA's variant must therefore already be set.
-            Return zenlalioA.IGestellsystem.Equals(zenlalioB.IGestellsystem)
+            ' default variant. Two unset variants count as equal.
+            Return Object.Equals(zenlalioA.IGestellsystem, zenlalioB.IGestellsystem)
         End Function
 
         Public Overrides Function GetHashCode() As Integer
@@ -663,7 +663,7 @@ Namespace PVscout.BaseGestellsystem
         End Function
 
         Public Overrides Function istEinlege() As Boolean
-            Stop
+            Return False
         End Function
 
         Public Overrides Function istHochkantMontageZulaessig() As Boolean
@@ -674,7 +674,6 @@ Namespace PVscout.BaseGestellsystem
         End Function
 
         Public Overrides Function istIndach() As Boolean
-            Stop
             Return False
         End Function
 
