@@ -103,9 +103,8 @@ Public Class elmenia
         If TypeOf objA Is elmenia Then
             Dim a As elmenia = DirectCast(objA, elmenia)
             Dim b As elmenia = DirectCast(objB, elmenia)
-            ' a.IGestellsystem is dereferenced directly, so both sides are expected to have a
-            ' variant set.
-            Return a.IGestellsystem.Equals(b.IGestellsystem)
+            ' Two unset variants count as equal; an unset variant never equals a set one.
+            Return Object.Equals(a.IGestellsystem, b.IGestellsystem)
         Else
             Return True
         End If
