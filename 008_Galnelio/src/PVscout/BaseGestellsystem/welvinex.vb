@@ -106,6 +106,8 @@ Public Class welvinex
 #End Region
 
 #Region "Property"
+    Private m_ModultraegerSchiene As Global.welvinex.Typ.Schienentyp
+    Private m_ModultraegerGesetzt As Boolean = False
     ''' <summary>
     ''' ist als Standarprofil SewafixEinlegeSystemHorizontal eingestellt.
     ''' </summary>
@@ -129,8 +131,8 @@ Public Class welvinex
 
     Public ReadOnly Property Modultraeger As Global.welvinex.Typ.Schienentyp
         Get
-            ' Always looks up the same rail key, whatever variant or rail was passed to
-            ' erzeugeIGestellsystem.
+            ' Returns the rail passed to erzeugeIGestellsystem, otherwise the standard rail key.
+            If m_ModultraegerGesetzt Then Return m_ModultraegerSchiene
             Dim modtraeger As Global.welvinex.Typ.Schienentyp = CType(ModDatenbankWelvinex.getDatabase_WelvinexSchienentyp("Sewafix_Standardschiene"), Global.welvinex.Typ.Schienentyp)
             Return modtraeger
         End Get
@@ -164,6 +166,8 @@ Public Class welvinex
             iGestellsystem = New PVscout.Gestellsystem.welvinex.SewafixEinlegeSystemHorizontal(p_Befestigungsmittel, p_modul, p_Winddruck_kN_m2, p_SchneelastAmBoden_kN_m2, p_Neigung_Grad, p_Befestigungsart, p_ModultraegerSchiene, p_TrapezAktiv)
         End If
 
+        Me.m_ModultraegerSchiene = p_ModultraegerSchiene
+        Me.m_ModultraegerGesetzt = True
         Me.m_IGestellsystem = iGestellsystem
     End Sub
     Public Overloads Sub erzeugeIGestellsystem(ByVal p_iGSys As Galnelio.Interface.Gestellsystem.IGestellsystem)
@@ -171,6 +175,7 @@ Public Class welvinex
 
         iGestellsystem = p_iGSys
 
+        Me.m_ModultraegerGesetzt = False
         Me.m_IGestellsystem = iGestellsystem
     End Sub
     Public Overloads Function Clone() As Object Implements ICloneable.Clone
