@@ -82,7 +82,7 @@ Namespace PVscout.Dachzeichnung
                 ' A Nothing target copies nothing and returns Nothing.
                 If p_obj Is Nothing Then GoTo LBL_EXIT
                 ' Only the fields listed here are copied; the target keeps its own
-                ' Endklemmabstand, LaengsZuQuer gap, MaximalProfillaengeLaengs, Anstellwinkel,
+                ' Endklemmabstand, LaengsZuQuer gap, Anstellwinkel,
                 ' SonnenEinfallwinkel, IstSparrenDach, Dachart, manufacturer key and
                 ' IGestellsystem.
                 p_obj.m_StuetzenAbstand_m = Me.m_StuetzenAbstand_m
@@ -95,6 +95,7 @@ Namespace PVscout.Dachzeichnung
                 p_obj.m_AbstandPVModuleHorizontalImQuerFormat_mm = Me.m_AbstandPVModuleHorizontalImQuerFormat_mm
                 p_obj.m_AnzahlSchienenLagen = Me.m_AnzahlSchienenLagen
                 p_obj.m_MaximalProfillaengeQuer_cm = Me.m_MaximalProfillaengeQuer_cm
+                p_obj.m_MaximalProfillaengeLaengs_cm = Me.m_MaximalProfillaengeLaengs_cm
                 p_obj.StaenderungLaenge_mm = Me.StaenderungLaenge_mm
                 p_obj.GrundSchieneMindestAbstand_cm = Me.GrundSchieneMindestAbstand_cm
                 p_obj.m_StaenderungOffsetOben_mm = Me.m_StaenderungOffsetOben_mm
