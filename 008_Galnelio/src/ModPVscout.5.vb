@@ -28,6 +28,7 @@ Partial Public Module ModPVscout
         Dim tkSpannung As Decimal
         Dim sw As IO.StreamWriter
         Dim currentLine As String
+        Dim meldungenVorher As Integer
 
         ofd = New OpenFileDialog
         ofd.Filter = "<289880>"
@@ -36,6 +37,7 @@ Partial Public Module ModPVscout
             ' The True argument detects the encoding from a byte order mark. Without a mark,
             ' Encoding.Default (the system ANSI code page) is used.
             sr = New IO.StreamReader(ofd.FileName, System.Text.Encoding.Default, True)
+            Try
             pvmoduleImport = New List(Of Galnelio.Artikel.PVModul)
 
             ' Kopfzeile überspringen
@@ -56,6 +58,7 @@ Partial Public Module ModPVscout
                 End If
 
                 fehlerhaft = False
+                meldungenVorher = meldungen.Count
                 ' Every row must have at least 208 fields, since column 207 is read later. A
                 ' shorter row throws and ends the whole import.
                 words = Split(str, "<2480>")
@@ -117,7 +120,7 @@ Partial Public Module ModPVscout
                 End If
 
                 ' Pflichtfelder prüfen
-                If words(6) = String.Empty OrElse words(6) = "" Then
+                If words(6) = String.Empty OrElse words(6) = "" OrElse TextZuDecimal(words(6), Decimal.Zero) <= 0 Then
                     fehlerhaft = True
                     meldungen.Add(pvmodule.Herstellername & "<4296>" & pvmodule.ArtikelText.ToString() & "<4296>" & pvmodule.Typ & "<292066>")
                 End If
@@ -205,7 +208,8 @@ Partial Public Module ModPVscout
                        pvmodule.Herstellername.ToUpper().IndexOf("<293328>") = -1 AndAlso
                        Not benutzerArtikelnummerGefunden Then
                         ' The next line must be read before Continue Do, or the loop would process
-                        ' the same row forever.
+                        ' the same row forever. Messages of the skipped row are removed again.
+                        meldungen.RemoveRange(meldungenVorher, meldungen.Count - meldungenVorher)
                         str = sr.ReadLine()
                         Continue Do
                     End If
@@ -494,7 +498,9 @@ Partial Public Module ModPVscout
                 str = sr.ReadLine()   ' zeile einlesen
             Loop
 
+            Finally
             sr.Close()
+            End Try
 
             ' --------------- Import fertig ------------------
 
