@@ -165,7 +165,7 @@ Partial Public Module ModPVscout
         If Not istEingeschraenkteVersion() Then
             FirmenEinstellungenDefault.menuePunkte.Add(navigationsItemListe.Item(MenuePunkt.AuslegungAlternativen))
         End If
-        If Not istEingeschraenkteVersion() Then
+        If Not istEingeschraenkteVersion() AndAlso navigationsItemListe.Item(MenuePunkt.UserManuelleNachverschaltung) IsNot Nothing Then
             FirmenEinstellungenDefault.menuePunkte.Add(navigationsItemListe.Item(MenuePunkt.UserManuelleNachverschaltung))
         End If
         If Not istEingeschraenkteVersion() Then
