@@ -69,9 +69,12 @@ Partial Public Module ModPVscout
             line = stream.ReadLine
             anzZeilen = 0
 
-            ' An empty line also ends the loop, because Visual Basic treats Nothing as an empty
-            ' string when comparing strings, so rows after a blank line are not read.
-            Do While line <> Nothing
+            ' Only the end of the file ends the loop; empty lines are skipped.
+            Do While line IsNot Nothing
+                If line = "" Then
+                    line = stream.ReadLine
+                    Continue Do
+                End If
                 ' These variables are declared outside the loop and must be reset for every row,
                 ' or values from the previous row would carry over.
                 anzEingänge = 1
