@@ -60,15 +60,19 @@ Partial Public Module ModPVscout
             Exit Sub
         End If
 
+        Try
         ' The first line is read and discarded as a header row; the second read gives the first
         ' data line.
         SplitLine = oStream.ReadLine()
         SplitLine = oStream.ReadLine()
         msg = [String].Empty
 
-        ' In VB a string equal to Nothing also matches an empty string, so the loop stops at end
-        ' of file and also at the first blank line.
-        While SplitLine <> Nothing
+        ' Only the end of the file ends the loop; blank lines are skipped.
+        While SplitLine IsNot Nothing
+            If SplitLine = "" Then
+                SplitLine = oStream.ReadLine()
+                Continue While
+            End If
             ' Counts every data line read, including lines skipped later, so it can exceed the
             ' number of saved entries.
             iData += 1
@@ -219,7 +223,9 @@ Partial Public Module ModPVscout
             SplitLine = oStream.ReadLine()
         End While
 
+        Finally
         oStream.Close()
+        End Try
         Galnelio.Helper.XML.Serialize(AkkuDatenbankPfad(), lSpeicher, enumSerialisationType.xml, False)
         Galnelio.Helper.XML.Serialize(AkkuDatenbankPfadLokal(), lSpeicher, enumSerialisationType.binary, False)
 
