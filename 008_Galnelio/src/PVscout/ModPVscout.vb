@@ -244,14 +244,18 @@ Partial Public Module ModPVscout
         End If
 
         Leser = New System.IO.StreamReader(FileDlg.FileName, System.Text.Encoding.Default, True)
+        Try
         ' The first line is read and thrown away as the header row.
         lsEingeleseneZeile = Leser.ReadLine()
         lsEingeleseneZeile = Leser.ReadLine()
         lsFehlerMeldungen = String.Empty
 
-        ' VB treats Nothing as an empty string here, so the first blank line ends the import just
-        ' like the end of the file.
-        Do While lsEingeleseneZeile <> Nothing
+        ' Only the end of the file ends the import; blank lines are skipped.
+        Do While lsEingeleseneZeile IsNot Nothing
+            If lsEingeleseneZeile = "" Then
+                lsEingeleseneZeile = Leser.ReadLine()
+                Continue Do
+            End If
             liZ += 1
 
             ' Each line needs at least 16 fields, because columns 0 to 15 are indexed without a
@@ -293,7 +297,9 @@ Partial Public Module ModPVscout
             lsEingeleseneZeile = Leser.ReadLine()
         Loop
 
+        Finally
         Leser.Close()
+        End Try
 
         'Liste serialisieren und ablegen
         Galnelio.Helper.XML.Serialize(getWechselrichterpaketDatenbankPfad(), WechselrichterA, Galnelio.Helper.XML.enumSerialisationType.Xml, False)
