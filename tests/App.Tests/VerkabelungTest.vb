@@ -273,4 +273,21 @@ Public Class VerkabelungTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die Standardstrecke zum Modulverteiler (ModPVscout.53, FindeKabelIndex) ist die letzte Strecke mit 16 mm², auch
+    ''' wenn sie am Ende der Liste steht: bei 4, 6 und 16 mm² die dritte (vorher blieb der letzte Eintrag ungeprüft, und
+    ''' die erste Strecke mit 4 mm² wurde zur Vorgabe).
+    ''' </summary>
+    <Fact>
+    Public Sub Standardstrecke_zum_Modulverteiler_am_Ende_der_Liste()
+        Dim strecken As New List(Of Verkabelung.Strecke)
+        For Each querschnitt As Decimal In {4D, 6D, 16D}
+            Dim kabel As New PVscout.Artikel.KabelStrecke()
+            kabel.Nennquerschnitt_mm2 = querschnitt
+            strecken.Add(New Verkabelung.Strecke(kabel, 10D, Galnelio.Typ.Stecker.STECKER, Galnelio.Typ.Strecke.METERWARE, Nothing, 1))
+        Next
+        Dim suche As MethodInfo = GetType(ModPVscout).GetMethod("FindeKabelIndex", BindingFlags.NonPublic Or BindingFlags.Static)
+        Assert.Equal(2, CInt(suche.Invoke(Nothing, New Object() {strecken, Galnelio.Typ.PerepherieIndex.DCF, Galnelio.Typ.PerepherieIndex.MV1})))
+    End Sub
+
 End Class
