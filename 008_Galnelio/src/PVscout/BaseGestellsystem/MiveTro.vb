@@ -102,7 +102,7 @@ Namespace PVscout.BaseGestellsystem
 
             Dim oSys1 As MiveTro = CType(objA, MiveTro)
             Dim oSys2 As MiveTro = CType(objB, MiveTro)
-            Return oSys1.IGestellsystem.Equals(oSys2.IGestellsystem)
+            Return Object.Equals(oSys1.IGestellsystem, oSys2.IGestellsystem)
 
         End Function
 
