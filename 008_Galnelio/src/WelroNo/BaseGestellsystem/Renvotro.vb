@@ -110,7 +110,7 @@ Public Class Renvotro
         If objA Is objB Then
             Return True
         End If
-        If (objA IsNot Nothing) Then
+        If (objA Is Nothing) Then
             Return False
         End If
         If (objB Is Nothing) Then
@@ -123,7 +123,7 @@ Public Class Renvotro
         Else
             Dim xRefTmp As Renvotro = DirectCast(objA, Renvotro)
             Dim r_gSys As Renvotro = DirectCast(objB, Renvotro)
-            Return (xRefTmp.IGestellsystem.Equals(r_gSys.IGestellsystem))
+            Return Object.Equals(xRefTmp.IGestellsystem, r_gSys.IGestellsystem)
         End If
     End Function
 
