@@ -91,7 +91,7 @@ Public Class LANDANEX
     End Function
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
-        Return Renvotro.Equals(Me, obj)
+        Return LANDANEX.Equals(Me, obj)
     End Function
 
     Public Overloads Shared Function Equals(ByVal objA As Object, ByVal objB As Object) As Boolean
@@ -108,13 +108,14 @@ Public Class LANDANEX
             Return False
         End If
 
-        ' Two objects of the same type that are not Renvotro always compare equal.
-        If TypeOf objA Is Renvotro Then
-            Dim bA = CType(objA, Renvotro)
-            Dim bB = CType(objB, Renvotro)
+        ' Two objects of the same type that are not LANDANEX always compare equal.
+        If TypeOf objA Is LANDANEX Then
+            Dim bA = CType(objA, LANDANEX)
+            Dim bB = CType(objB, LANDANEX)
 
-            ' For Renvotro, equality depends only on the wrapped IGestellsystem.
-            Return bA.IGestellsystem.Equals(bB.IGestellsystem)
+            ' For LANDANEX, equality depends only on the wrapped IGestellsystem; two unset
+            ' systems count as equal.
+            Return Object.Equals(bA.IGestellsystem, bB.IGestellsystem)
         End If
         Return True
     End Function
