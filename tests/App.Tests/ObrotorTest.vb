@@ -234,4 +234,32 @@ Public Class ObrotorTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Dasselbe Trapez-System mit einem Modul von 2 m² bei 40 m/s Wind (manuelle Lasten) auf 0,63 mm Stahl: je Niet hebt
+    ''' das Modul rund 1,72 kN ab, die Niete hält 1,45 kN, der Nachweis der Befestiger ist nicht erfüllt (Abhebung und
+    ''' Ankerlast sind beide negativ, die Niete hält weniger als die Abhebung).
+    ''' </summary>
+    <Fact>
+    Public Sub Obrotor_Trapez_Befestiger_halten_die_Abhebung_nicht()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.LasteingabeManuell = True
+            ModPVscout.g_projekt.Windgeschwindigkeit_Manuell = 40D
+            ModPVscout.g_projekt.SchneelastAmBoden_Manuell = 0.85D
+            Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            dach.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            dach.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH
+            dach.DachNeigung_grad = 30
+            dach.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 2000D, .Breite_mm = 1000D, .Dicke_mm = 35D, .Gewicht_Kg = 20D}
+            Dim args As Object() = {New PVscout.BaseGestellsystem.Obrotor(), dach}
+            dach.Gestellsystem = GetType(PVscout.Gestellsystem.GestellsystemManager).GetMethod("erzeugeGestellsystem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, args)
+            dach.BaseGestellsystem = CType(args(0), PVscout.Dachzeichnung.BaseGestellsystem)
+            dach.Blechdicke_mm = 0.63D
+            Assert.False(PVscout.BaseGestellsystem.Obrotor.Trapez_NachweisBefestigerErfuellt(dach))
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+        End Try
+    End Sub
+
 End Class
