@@ -121,6 +121,20 @@ Public Class GestellsystemHerstellerTest
     End Sub
 
     ''' <summary>
+    ''' MelvaTo_OneFitsAll mit den Abständen seines Bildschirms (UserGestellsystemDummy: waagrecht 30 mm, senkrecht 22 mm):
+    ''' der waagrechte Modulabstand, mit dem die Dachzeichnung Module legt, ist der waagrechte des Systems (es gab den
+    ''' senkrechten).
+    ''' </summary>
+    <Fact>
+    Public Sub MelvaTo_gibt_den_waagrechten_Modulabstand()
+        Dim modul As New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+        Dim gs As New PVscout.BaseGestellsystem.MelvaTo_OneFitsAll()
+        gs.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, modul, 0, 0, 30, 30, 22, 22)
+        Assert.Equal(30.0F, gs.getAbstandPVModuleHorizontal_mm(True, modul))
+        Assert.Equal(22.0F, gs.getAbstandPVModuleVertikal_mm(True, modul))
+    End Sub
+
+    ''' <summary>
     ''' Der Auswahlrahmen (FrmGestellsystem.comboGestellsystemHersteller_SelectedIndexChanged)
     ''' erzeugt den Bildschirm des gewählten Herstellers aus TypeGestellsystemGUI mit
     ''' Activator.CreateInstance: jeder der vier nennt einen Typ mit öffentlichem Konstruktor ohne
