@@ -43,7 +43,8 @@ Partial Public Class Calnovia
                 If Path.X > xmaxAmBauteil Then
                     'größter x-Wert
                     xmaxAmBauteil = Path.X
-                ElseIf Path.X < xminAmBauteil Then
+                End If
+                If Path.X < xminAmBauteil Then
                     'kleinster x-Wert
                     xminAmBauteil = Path.X
                 End If
@@ -52,7 +53,8 @@ Partial Public Class Calnovia
                 If Path.Y > ymaxAmBauteil Then
                     'größter y-Wert
                     ymaxAmBauteil = Path.Y
-                ElseIf Path.Y < yminAmBauteil Then
+                End If
+                If Path.Y < yminAmBauteil Then
                     'kleinster y-Wert
                     yminAmBauteil = Path.Y
                 End If
