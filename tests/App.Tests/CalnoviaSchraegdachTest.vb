@@ -399,4 +399,21 @@ Public Class CalnoviaSchraegdachTest
         Assert.Equal(-2.12, Calnovia.[Const].WindDruck.GetDruckAusPultdach2(29, 0))
     End Sub
 
+    ''' <summary>
+    ''' Eine Längsschiene von 4 m, in vier Stücke zu 1 m gesägt, hat drei Stöße und so drei Schienenverbinder (vorher
+    ''' zählten nur die Stücke an den Schienenenden, und der Stoß zwischen den beiden inneren Stücken fehlte).
+    ''' </summary>
+    <Fact>
+    Public Sub Laengsschiene_in_vier_Stuecken_hat_drei_Verbinder()
+        Dim schiene As New Drawing.Drawing2D.GraphicsPath()
+        schiene.AddRectangle(New Drawing.RectangleF(0, 0, 0.04F, 4))
+        Dim stuecke As New List(Of Drawing.Drawing2D.GraphicsPath)
+        For i As Integer = 0 To 3
+            Dim stueck As New Drawing.Drawing2D.GraphicsPath()
+            stueck.AddRectangle(New Drawing.RectangleF(0, i, 0.04F, 1))
+            stuecke.Add(stueck)
+        Next
+        Assert.Equal(3, New PVscout.BaseGestellsystem.Calnovia().getListeProfilverbindeLaengsGraphicsPath({schiene}, stuecke.ToArray(), Nothing, Nothing).Count)
+    End Sub
+
 End Class
