@@ -77,15 +77,15 @@ Public Class StatischesModulfeldSingleFix
         Schienen.Clear()
         Befestiger.Clear()
 
-        If Not BerechnungMoeglich(Gestellsystem.Modul) Then
-            Return
-        End If
-
         'Endklemmen löschen
         m_AnzahlEndklemmen = 0
 
         ' Zeroed before the variant functions run because they only add to these counters.
         m_AnzahlMittelklemmen = 0
+
+        If Not BerechnungMoeglich(Gestellsystem.Modul) Then
+            Return
+        End If
 
         Select Case Gestellsystem.SingleFixArt
             Case SingleFix.Art.SingleFixMontageKit
