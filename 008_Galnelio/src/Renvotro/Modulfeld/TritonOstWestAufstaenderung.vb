@@ -282,7 +282,7 @@ Namespace Renvotro.Modulfeld
             Next
             ' The fields are built from the generator units using the landscape (Quer) horizontal
             ' and vertical spacings.
-            Dim ListeModulfelder As New List(Of IModulFeld)(erzeugeZusammenGefassteModulFelder(ListeGeneratorEinheiten, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach))
+            Dim ListeModulfelder As New List(Of IModulFeld)(If(erzeugeZusammenGefassteModulFelder(ListeGeneratorEinheiten, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach), New List(Of IModulFeld)))
             Return ListeModulfelder
         End Function
 #End Region
