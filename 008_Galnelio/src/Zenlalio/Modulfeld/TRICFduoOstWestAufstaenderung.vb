@@ -209,7 +209,7 @@ Namespace Zenlalio.Modulfeld
             Dim grenzeVertikal_mm As Double = 5000
             ' The cast to ICollection always succeeds because List implements it. The result is
             ' copied into a new list.
-            Dim modulFelder As New List(Of IModulFeld)(erzeugeZusammenGefassteModulFelder(DirectCast(generatorEinheiten, ICollection(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)), p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach, grenzeHorizontal_mm, grenzeVertikal_mm))
+            Dim modulFelder As New List(Of IModulFeld)(If(erzeugeZusammenGefassteModulFelder(DirectCast(generatorEinheiten, ICollection(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)), p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach, grenzeHorizontal_mm, grenzeVertikal_mm), New List(Of IModulFeld)))
             Return modulFelder
         End Function
 
