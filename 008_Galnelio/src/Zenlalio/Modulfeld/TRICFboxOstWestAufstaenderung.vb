@@ -328,7 +328,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         Dim l_GE_Most_left As Double = 5000
         Dim l_GE_most_up As Double = 5000
 
-        Dim l_ret As New List(Of IModulFeld)(erzeugeZusammenGefassteModulFelder(l_GE_s, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach, l_GE_Most_left, l_GE_most_up))
+        Dim l_ret As New List(Of IModulFeld)(If(erzeugeZusammenGefassteModulFelder(l_GE_s, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach, l_GE_Most_left, l_GE_most_up), New List(Of IModulFeld)))
         Return l_ret
     End Function
 #End Region
