@@ -278,7 +278,7 @@ Namespace PVscout.Gestellsystem.Calnovia
             Next
 
             'jetzt das erzeugen nach PvGeneratorEiheiten sortieren.
-            erg = New List(Of IModulFeld)(erzeugeZusammenGefassteModulFelder(liste_fe, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach))
+            erg = New List(Of IModulFeld)(If(erzeugeZusammenGefassteModulFelder(liste_fe, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach), New List(Of IModulFeld)))
             Return erg
         End Function
         ''' <summary>
