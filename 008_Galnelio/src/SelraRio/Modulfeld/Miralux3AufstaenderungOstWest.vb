@@ -304,7 +304,7 @@ Namespace SelraRio.Modulfeld
                 End If
             Next
 
-            tListeModulFelder = New List(Of IModulFeld)(Me.erzeugeZusammenGefassteModulFelder(tPvGeneratorEinheiten, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach))
+            tListeModulFelder = New List(Of IModulFeld)(If(Me.erzeugeZusammenGefassteModulFelder(tPvGeneratorEinheiten, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach), New List(Of IModulFeld)))
 
             Return tListeModulFelder
         End Function
