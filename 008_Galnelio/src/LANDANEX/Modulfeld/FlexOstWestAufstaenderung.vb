@@ -231,7 +231,7 @@ Namespace LANDANEX.Modulfeld
                     newListeGea.Add(m.PvGeneratorEinheit)
                 End If
             Next
-            Dim newRet As New List(Of IModulFeld)(Me.erzeugeZusammenGefassteModulFelder(newListeGea, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach))
+            Dim newRet As New List(Of IModulFeld)(If(Me.erzeugeZusammenGefassteModulFelder(newListeGea, p_QuerAbstandHorizontal_mm, p_QuerAbstandVertikal_mm, r_Dach), New List(Of IModulFeld)))
             Return newRet
 
         End Function
