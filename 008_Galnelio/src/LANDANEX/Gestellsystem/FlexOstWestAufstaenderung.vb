@@ -546,16 +546,20 @@ Namespace LANDANEX.Gestellsystem
                 ' nächsten Eintrag auswählen, bis ein zugelassenes Modul gesetzt ist
                 ' ========================================================================
                 ModulIndex = 0
+                Dim l_ModulVorher As Galnelio.Artikel.PVModul = MyBase.Modul
                 ' Walks the module database from index 0 and stops at the first entry that is
                 ' available and passes PVModulzugelassen. Unavailable entries are assigned as
                 ' Nothing, which keeps the loop going. If the current Modul already qualifies, the
-                ' loop does not run. If no entry qualifies, or the list is empty, the index runs
-                ' past the end. The resulting exception lands in the Catch below, and Modul keeps
-                ' the last value assigned, which may be Nothing.
-                Do While MyBase.Modul Is Nothing OrElse Not Me.PVModulzugelassen(MyBase.Modul)
+                ' loop does not run. If no entry qualifies, or the list is empty, the module set
+                ' before stays.
+                Do While (MyBase.Modul Is Nothing OrElse Not Me.PVModulzugelassen(MyBase.Modul)) AndAlso ModulIndex < listeModule.Count
                     MyBase.Modul = CType(IIf(listeModule(ModulIndex).ArtikelIstVerfuegbar, listeModule(ModulIndex), Nothing), Galnelio.Artikel.PVModul)
                     ModulIndex += 1
                 Loop
+                If Not Me.PVModulzugelassen(MyBase.Modul) Then
+                    MyBase.Modul = l_ModulVorher
+                    Exit Sub
+                End If
 
                 ' Auswahl an die Oberfläche übergeben
                 ModPVscout.g_dlgMain_UserAuswahlModultyp_holeWerteVonGui(Nothing, MyBase.Modul)
