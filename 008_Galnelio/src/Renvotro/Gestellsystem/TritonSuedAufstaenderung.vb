@@ -465,15 +465,19 @@ Partial Public Class TritonSuedAufstaenderung
                 Dim Liste = ModPVscout.getPVModulDatabase()
                 If Liste Is Nothing Then Exit Sub
                 Dim i = 0
+                Dim l_ModulVorher As Galnelio.Artikel.PVModul = MyBase.Modul
                 ' Searches from index 0 until the current module exists and passes
                 ' PVModulzugelassen. An unavailable entry sets the module to Nothing, which keeps
                 ' the loop going. If the current module already passes, nothing is replaced. If no
-                ' entry qualifies, i grows past the last entry, and any exception from that lands
-                ' in the catch below with the module left as last assigned.
-                While MyBase.Modul Is Nothing OrElse Me.PVModulzugelassen(MyBase.Modul) = False
+                ' entry qualifies, the module set before stays.
+                While (MyBase.Modul Is Nothing OrElse Me.PVModulzugelassen(MyBase.Modul) = False) AndAlso i < Liste.Count
                     MyBase.Modul = CType(IIf(Liste(i).ArtikelIstVerfuegbar, Liste(i), Nothing), Galnelio.Artikel.PVModul)
                     i += 1
                 End While
+                If MyBase.Modul Is Nothing OrElse Me.PVModulzugelassen(MyBase.Modul) = False Then
+                    MyBase.Modul = l_ModulVorher
+                    Exit Sub
+                End If
                 ModPVscout.g_dlgMain_UserAuswahlModultyp_holeWerteVonGui(Nothing, MyBase.Modul)
             End If
         Catch ex As Exception
