@@ -561,16 +561,20 @@ Partial Public Class TritonOstWestAufstaenderung
                 If l_Module IsNot Nothing Then
 
                     Dim i As Integer = 0
+                    Dim l_ModulVorher As Galnelio.Artikel.PVModul = MyBase.Modul
 
                     ' Walks the database list from index 0 until an available, allowed module is
                     ' set. Unavailable entries assign Nothing, which keeps the loop going. If no
-                    ' entry qualifies, the index runs past the end and throws, and Modul keeps the
-                    ' last assigned value, which may be Nothing. MyBase.Modul is used so that the
+                    ' entry qualifies, the module set before stays. MyBase.Modul is used so that the
                     ' overriding setter, and with it this dialog, is not entered again.
-                    Do While MyBase.Modul Is Nothing OrElse Not PVModulzugelassen(MyBase.Modul)
+                    Do While (MyBase.Modul Is Nothing OrElse Not PVModulzugelassen(MyBase.Modul)) AndAlso i < l_Module.Count
                         MyBase.Modul = IIf(l_Module(i).ArtikelIstVerfuegbar, l_Module(i), Nothing)
                         i = i + 1
                     Loop
+                    If MyBase.Modul Is Nothing OrElse Not PVModulzugelassen(MyBase.Modul) Then
+                        MyBase.Modul = l_ModulVorher
+                        Exit Sub
+                    End If
 
                     ' Passes the chosen module back to the main dialog.
                     ModPVscout.g_dlgMain_UserAuswahlModultyp_holeWerteVonGui(Nothing, MyBase.Modul)
