@@ -234,7 +234,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
             'PVModule- controls in generatoreinheit einhaengen
             For Each pvm_control In pvm_control_liste
                 ' Each module control is pointed back at the new unit.
-                pvm_control.PvGeneratorEinheit = generatorEinheit
+                If pvm_control IsNot Nothing Then pvm_control.PvGeneratorEinheit = generatorEinheit
             Next
             'nachbar Orientierung erhalten
             generatorEinheit.ID_LinkerNachbar = getNachbarID(LinkerNachbar)
