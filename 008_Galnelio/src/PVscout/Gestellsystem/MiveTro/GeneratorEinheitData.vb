@@ -256,7 +256,7 @@ Namespace PVscout.Gestellsystem.MiveTro
             ' any earlier unit reference on those modules.
             Dim einheit As New GeneratorEinheitControl(Me.ID, p_pvmodule, p_zusammengehoerigeElemente)
             For Each item As PVModul In p_pvmodule
-                item.PvGeneratorEinheit = einheit
+                If item IsNot Nothing Then item.PvGeneratorEinheit = einheit
             Next
 
             ' Zuweisung der ID der Nachbarelement muss am Ende stehen.
