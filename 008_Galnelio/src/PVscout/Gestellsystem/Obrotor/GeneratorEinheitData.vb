@@ -223,7 +223,7 @@ Namespace PVscout.Gestellsystem.Obrotor
 
             Dim ctrl As New GeneratorEinheitControl(Me.ID, m, zeh)
             For Each modul In m
-                modul.PvGeneratorEinheit = ctrl
+                If modul IsNot Nothing Then modul.PvGeneratorEinheit = ctrl
             Next
             ctrl.ID_LinkerNachbar = getNachbarID(LinkerNachbar)
             ctrl.ID_RechterNachbar = getNachbarID(RechterNachbar)
