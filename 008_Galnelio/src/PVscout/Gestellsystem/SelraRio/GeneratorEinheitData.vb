@@ -243,7 +243,7 @@ Public Class GeneratorEinheitData
 		' Each module control is pointed at the new control. Any unit it had before is
 		' overwritten.
 		For Each pvmodulCtrl As Controls.PVModul In pvmoduleCtrls
-			pvmodulCtrl.PvGeneratorEinheit = generatorEinheitControl
+			If pvmodulCtrl IsNot Nothing Then pvmodulCtrl.PvGeneratorEinheit = generatorEinheitControl
 		Next
 
 		' The control gets only the neighbour IDs, with -1 for none, not the neighbour objects.
