@@ -257,7 +257,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
 
             '   Zuweisen
             For Each pv As Controls.PVModul In module_flachdach
-                pv.PvGeneratorEinheit = generator
+                If pv IsNot Nothing Then pv.PvGeneratorEinheit = generator
             Next
 
             '   Nachbarn zuweisen
