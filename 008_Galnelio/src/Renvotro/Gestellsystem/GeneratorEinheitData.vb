@@ -257,7 +257,7 @@ Public Class GeneratorEinheitData
 
         ' The matched controls are reassigned to the new control unit.
         For Each m As Galnelio.Dachzeichnung.Controls.PVModul In regionControl
-            m.PvGeneratorEinheit = ae
+            If m IsNot Nothing Then m.PvGeneratorEinheit = ae
         Next
 
         ' Neighbours are passed as IDs, with -1 for none, because the neighbouring control units
