@@ -220,7 +220,7 @@ Namespace PVscout.Gestellsystem.Calnovia
       Dim einheit As New GeneratorEinheitAluGrid100Control(ID, list, lists)
       ' Gives each control module a back-reference to the new unit.
       For Each mod1 As Controls.PVModul In list
-        mod1.PvGeneratorEinheit = einheit
+        If mod1 IsNot Nothing Then mod1.PvGeneratorEinheit = einheit
       Next
 
       'Nachbarn übergeben
