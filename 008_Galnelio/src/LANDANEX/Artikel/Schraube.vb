@@ -41,6 +41,7 @@ Public Class Schraube
             Loop
             p_Reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
