@@ -34,7 +34,7 @@ Public Class Schraube
             ' over with Read, and reading stops if the stream ends first.
             Do While Not (p_Reader.LocalName = strName And p_Reader.NodeType = Xml.XmlNodeType.EndElement)
                 If p_Reader.NodeType = Xml.XmlNodeType.Element Then
-                    If Not (ReadXmlSelect(p_Reader)) Then p_Reader.ReadElementString()
+                    If Not (ReadXmlSelect(p_Reader)) Then p_Reader.Skip()
                 Else
                     If Not p_Reader.Read() Then Exit Sub
                 End If
