@@ -15,7 +15,7 @@ Public Class Unterkonstruktion
             p_Reader.ReadStartElement(strName)
             Do While Not (p_Reader.LocalName = strName And p_Reader.NodeType = Xml.XmlNodeType.EndElement)
                 If p_Reader.NodeType = Xml.XmlNodeType.Element Then
-                    If Not (ReadXmlSelect(p_Reader)) Then p_Reader.ReadElementString()
+                    If Not (ReadXmlSelect(p_Reader)) Then p_Reader.Skip()
                 Else
                     If Not p_Reader.Read() Then Exit Sub
                 End If
