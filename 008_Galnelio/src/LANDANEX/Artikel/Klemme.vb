@@ -59,7 +59,7 @@ Namespace LANDANEX.Artikel
                     End If
 
                     If Not ReadXmlSelect(p_Reader) Then
-                        p_Reader.ReadElementString()
+                        p_Reader.Skip()
                     End If
                 End While
 
