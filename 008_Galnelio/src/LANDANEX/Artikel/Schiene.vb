@@ -57,10 +57,10 @@ Namespace LANDANEX.Artikel
                         End If
                         Continue While
                     End If
-                    ' Elements that no level recognises are read and discarded so the loop always
+                    ' Elements that no level recognises are skipped whole so the loop always
                     ' advances.
                     If Not Me.ReadXmlSelect(p_Reader) Then
-                        p_Reader.ReadElementString()
+                        p_Reader.Skip()
                     End If
                 End While
             Catch ex As Exception
