@@ -37,7 +37,7 @@ Namespace SelraRio.Artikel
 
                     If p_reader.NodeType = Xml.XmlNodeType.Element Then
                         If Not ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Else
                         ' Read returns False at the end of the input. Returning then stops the
