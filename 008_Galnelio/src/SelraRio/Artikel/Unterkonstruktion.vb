@@ -26,7 +26,7 @@ Namespace SelraRio.Artikel
 
                     If p_reader.NodeType = Xml.XmlNodeType.Element Then
                         If Not ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Else
                         If Not p_reader.Read() Then
