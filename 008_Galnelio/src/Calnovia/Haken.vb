@@ -59,10 +59,10 @@ Namespace Calnovia
                     p_reader.ReadStartElement(tag)
                     Do Until (p_reader.Name = tag And p_reader.NodeType = XmlNodeType.EndElement)
                         If p_reader.NodeType = XmlNodeType.Element Then
-                            ' An element that no Case handles is read as text and dropped, so an
+                            ' An element that no Case handles is skipped whole, so an
                             ' unknown tag does not stop the loop.
                             If Not ReadXmlSelect(p_reader) Then
-                                p_reader.ReadElementString()
+                                p_reader.Skip()
                             End If
                         Else
                             ' Read returns False at the end of input, so a truncated document
