@@ -54,7 +54,7 @@ Namespace Calnovia.Artikel
                         ' Children that neither this class nor the base handles are consumed here,
                         ' so the loop always moves on.
                         If Not ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         Exit Sub
