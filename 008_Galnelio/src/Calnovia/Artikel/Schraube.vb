@@ -41,7 +41,7 @@ Namespace Calnovia.Artikel
                     ElseIf (p_reader.NodeType = Xml.XmlNodeType.Element) Then
                         ' Elements that ReadXmlSelect does not handle are skipped, so unknown
                         ' content does not stop the read.
-                        If Not ReadXmlSelect(p_reader) Then p_reader.ReadElementString()
+                        If Not ReadXmlSelect(p_reader) Then p_reader.Skip()
                     Else
                         ' At the end of the stream the method returns without reading an end tag.
                         If Not p_reader.Read() Then Exit Sub
