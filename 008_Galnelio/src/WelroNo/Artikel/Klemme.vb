@@ -145,7 +145,7 @@ Namespace PVscout.Artikel
                             ' Elements that ReadXmlSelect does not claim are consumed here so that
                             ' the loop always moves forward.
                             If Not ReadXmlSelect(p_reader) Then
-                                p_reader.ReadElementString()
+                                p_reader.Skip()
                             End If
                         ElseIf Not p_reader.Read() Then
                             Exit Sub
