@@ -53,7 +53,7 @@ Partial Public Class Schiene
                 Do Until p_reader.LocalName = begin And p_reader.NodeType = XmlNodeType.EndElement
                     If p_reader.NodeType = XmlNodeType.Element Then
                         If Not ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         ' At the end of the stream, reading stops without expecting the closing
