@@ -55,12 +55,12 @@ Namespace RALLATIX.Artikel
 
                 p_reader.ReadStartElement(l_ElementName)
 
-                ' Child elements go to ReadXmlSelect. Elements it does not handle are skipped with
-                ' ReadElementString.
+                ' Child elements go to ReadXmlSelect. Elements it does not handle are skipped
+                ' whole.
                 While Not (p_reader.LocalName = l_ElementName And (p_reader.NodeType = Xml.XmlNodeType.EndElement)) ' Solange noch nicht das Ende-Tag unseres eigenen Knotens erreicht ist...
                     If p_reader.NodeType = Xml.XmlNodeType.Element Then
                         If Not ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         Exit Sub
