@@ -47,7 +47,7 @@ Namespace Zenlalio.Artikel
                 Do While Not (p_reader.LocalName = sLocalName And p_reader.NodeType = XmlNodeType.EndElement)
                     If p_reader.NodeType = XmlNodeType.Element Then
                         If Not ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         ' At the end of the stream this returns without reading the end tag.
