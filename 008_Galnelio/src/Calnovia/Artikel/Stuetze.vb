@@ -30,7 +30,7 @@ Namespace Calnovia.Artikel
 
                     Select Case p_reader.NodeType
                         Case Xml.XmlNodeType.Element
-                            If Not Me.ReadXmlSelect(p_reader) Then p_reader.ReadElementString()
+                            If Not Me.ReadXmlSelect(p_reader) Then p_reader.Skip()
 
                         Case Else
                             ' At the end of the stream the method returns without reading an end
