@@ -54,7 +54,7 @@ Partial Public Class Unterkonstruktion
                 ElseIf p_reader.NodeType = System.Xml.XmlNodeType.Element Then
                     ' Child elements that neither this class nor the base class recognise are
                     ' consumed here, so every pass moves the reader forward.
-                    If Not Me.ReadXmlSelect(p_reader) Then p_reader.ReadElementString()
+                    If Not Me.ReadXmlSelect(p_reader) Then p_reader.Skip()
                 ElseIf p_reader.Read Then
                 Else
                     ' Read returned False, meaning the input ended before the matching end tag.
