@@ -367,4 +367,35 @@ Public Class LandanexTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Klemmen einlagig, Stückliste eines Dachpfannendachs mit zwei Modulfeldern nebeneinander und je zwei gesetzten
+    ''' Haken in derselben Reihe: die Adapterschrauben zählen zwei je Haken der vollsten Reihe eines Felds, also 4 (die Reihen
+    ''' zählten über die Felder weiter, das zweite Feld hatte 4 Haken in der Reihe und die Liste 8 Schrauben).
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Klemmen_einlagig_zaehlt_die_Hakenreihe_je_Feld()
+        RenvotroTest.MitTabellen("LANDANEX", Sub() LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchrauben().Clear(), Sub()
+            Dim l_Schrauben = LANDANEX.Datenbank.ModDatenbank.GetDatabaseSchrauben()
+            Try
+                l_Schrauben.Add(New LANDANEX.Artikel.Schraube With {.Artikelnummer = Global.My.Resources.Resources.Artikel_UK40AdapterSchraube})
+                Dim dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+                dach.Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE
+                dach.BedarfsListe = New Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe()
+                dach.ListeModulfelder = New List(Of Galnelio.Dachzeichnung.Data.Modulfield)
+                dach.ListeDachhaken = New List(Of Galnelio.Dachzeichnung.Data.RafterPoint)
+                For Each l_Links As Single In {0, 3}
+                    dach.ListeModulfelder.Add(New Galnelio.Dachzeichnung.Data.Modulfield With {.Tiefe_m = 2, .ListeEckpunkteVonLinksUnten_m = New List(Of PointF) From {
+                        New PointF(l_Links, 0), New PointF(l_Links, 2), New PointF(l_Links + 2, 2), New PointF(l_Links + 2, 0)}})
+                    For Each l_X As Single In {0.5F, 1.5F}
+                        dach.ListeDachhaken.Add(New Galnelio.Dachzeichnung.Data.RafterPoint With {.Selected = True, .ListeEckpunkteVonLinksUnten_m = New List(Of PointF) From {New PointF(l_Links + l_X, 1)}})
+                    Next
+                Next
+                Dim l_Liste = New LANDANEX.Gestellsystem.KlemmsystemEinlagig().getStueckliste(dach)
+                Assert.Equal(4D, l_Liste.Single(Function(i) i.Artikel.Artikelnummer = Global.My.Resources.Resources.Artikel_UK40AdapterSchraube).Anzahl)
+            Finally
+                l_Schrauben.Clear()
+            End Try
+        End Sub)
+    End Sub
+
 End Class
