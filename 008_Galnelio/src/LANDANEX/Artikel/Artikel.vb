@@ -40,13 +40,13 @@ Public Class Artikel
             Dim endElementName As String = p_Reader.LocalName
             p_Reader.ReadStartElement(endElementName)
 
-            ' Elements go to ReadXmlSelect, which must consume them. Text and whitespace are
-            ' skipped with Read. Running out of input ends the loop.
+            ' Elements go to ReadXmlSelect, and one that it does not handle is skipped whole.
+            ' Text and whitespace are skipped with Read. Running out of input ends the loop.
             Do
                 If p_Reader.NodeType = Global.System.Xml.XmlNodeType.Element Then
                     If Me.ReadXmlSelect(p_Reader) Then
                     Else
-
+                        p_Reader.Skip()
                     End If
                 Else
                     If p_Reader.Read Then
