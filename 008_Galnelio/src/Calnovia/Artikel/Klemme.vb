@@ -101,7 +101,7 @@ Namespace Calnovia.Artikel
                         If Me.ReadXmlSelect(p_reader) Then
                             'wsh bleiben wir hier!
                         Else
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
 
                     Else
