@@ -59,7 +59,7 @@ Namespace MiveTro.Artikel
                         ' Elements that neither this class nor the base class knows are skipped,
                         ' so an unknown element does not stop the load.
                         If Not Me.ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         Return
