@@ -173,7 +173,7 @@ Namespace MiveTro.Artikel
                             ' consumed here, so the loop still moves past them.
                             If (ReadXmlSelect(p_reader) = False) Then
                                 'Unbekanntes Element überspringen
-                                p_reader.ReadElementString()
+                                p_reader.Skip()
                             End If
 
                         ElseIf p_reader.Read() = False Then
