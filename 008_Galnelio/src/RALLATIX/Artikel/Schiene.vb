@@ -55,7 +55,7 @@ Partial Public Class Schiene
                     If Me.ReadXmlSelect(p_reader) Then
                         Continue Do
                     End If
-                    p_reader.ReadElementString()
+                    p_reader.Skip()
                 Else
                     ' If the stream ends before the closing root tag, the method returns early and
                     ' leaves the end element unread.
