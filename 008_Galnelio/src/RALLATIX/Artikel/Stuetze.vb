@@ -39,11 +39,10 @@ Public Class Stuetze
                             Exit Sub
                         End If
                     Else
-                        ' Children the select method does not claim are consumed whole by
-                        ' ReadElementString, so unknown elements are skipped instead of stalling
-                        ' the loop.
+                        ' Children the select method does not claim are skipped whole, so unknown
+                        ' elements do not stall the loop.
                         If Not Me.ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     End If
                 End While
