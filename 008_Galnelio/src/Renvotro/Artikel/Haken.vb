@@ -38,7 +38,7 @@ Namespace Renvotro.Artikel
                 Do While Not (p_reader.LocalName = name And p_reader.NodeType = XmlNodeType.EndElement)
                     If p_reader.NodeType = XmlNodeType.Element Then
                         If Not Me.ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         Exit Sub
@@ -90,8 +90,7 @@ Namespace Renvotro.Artikel
                     m_StatikWerteTabelle = New Galnelio.Statik.StatikWerteTabelle
                     m_StatikWerteTabelle.ReadXml(p_reader)
                 Case Else
-                    ' If the base returns False, the caller skips the element with
-                    ' ReadElementString.
+                    ' If the base returns False, the caller skips the element whole.
                     Return MyBase.ReadXmlSelect(p_reader)
             End Select
             Return True
