@@ -138,7 +138,7 @@ Namespace Renvotro.Artikel
                         If (Not ReadXmlSelect(p_Reader)) Then
                             ' Elements that no case knows are read and discarded, so the loop
                             ' moves past them instead of stalling.
-                            p_Reader.ReadElementString()
+                            p_Reader.Skip()
                         End If
                     Else
                         ' At the end of the input the method returns without reading an end
