@@ -51,7 +51,7 @@ Namespace Renvotro.Artikel
                         If Not Me.ReadXmlSelect(p_Reader) Then
                             ' Unknown elements are consumed and skipped, so files with extra
                             ' elements still load.
-                            p_Reader.ReadElementString()
+                            p_Reader.Skip()
                         End If
                     ElseIf Not p_Reader.Read() Then
                         Exit Do
