@@ -38,13 +38,13 @@ Public Class Schraube
             p_Reader.ReadStartElement(Name)
 
             ' Children are handled one at a time. Elements that ReadXmlSelect does not accept are
-            ' skipped with ReadElementString, so the reader always moves forward.
+            ' skipped whole, so the reader always moves forward.
             Do Until (p_Reader.LocalName = Name) And (p_Reader.NodeType = Xml.XmlNodeType.EndElement)
 
                 If (p_Reader.NodeType = Xml.XmlNodeType.Element) Then
                     If (ReadXmlSelect(p_Reader)) Then
                     Else
-                        p_Reader.ReadElementString()
+                        p_Reader.Skip()
                     End If
                 Else
                     ' Text, whitespace and other non-element nodes are stepped over. If the input
