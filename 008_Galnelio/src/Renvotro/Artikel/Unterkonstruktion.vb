@@ -31,7 +31,7 @@ Public Class Unterkonstruktion
                 If (p_Reader.NodeType = Global.System.Xml.XmlNodeType.Element) Then
                     If (ReadXmlSelect(p_Reader)) Then
                     Else
-                        p_Reader.ReadElementString()
+                        p_Reader.Skip()
                     End If
                 Else
                     If (p_Reader.Read() = False) Then
