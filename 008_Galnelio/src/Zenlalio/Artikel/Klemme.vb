@@ -35,7 +35,7 @@ Public Class Klemme
                     If ReadXmlSelect(p_reader) = False Then
                         ' Unknown elements are consumed whole so that stored data with extra
                         ' fields still loads.
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 Else
                     ' At the end of the input this returns without reading the end tag.
