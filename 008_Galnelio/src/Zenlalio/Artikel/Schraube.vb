@@ -48,7 +48,7 @@ Public Class Schraube
                     ' True means the element was consumed, so the loop re-checks without
                     ' advancing. Elements no handler knows are skipped by the next line.
                     If Me.ReadXmlSelect(p_reader) Then Continue Do
-                    p_reader.ReadElementString()
+                    p_reader.Skip()
                 Else
                     ' If the stream ends early, the method leaves without reading a closing tag.
                     If p_reader.Read() = False Then Exit Sub
