@@ -50,7 +50,7 @@ Namespace Zenlalio.Artikel
               Else
                 ' Unrecognised elements are skipped so that unknown content does not stop the rest
                 ' of the article from loading.
-                p_reader.ReadElementString()
+                p_reader.Skip()
               End If
             Else
               'wenn kein Knoten, gehen zum nächsten
