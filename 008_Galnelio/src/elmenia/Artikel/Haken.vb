@@ -61,7 +61,7 @@ Public Class Haken
                             'Nächstes Element bzw. Endblock kann bearbeitet werden
                         Else
                             'Feature wird nicht unterstützt, entsprechendes Element überlesen
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Else
                         'Nächstes Element oder Endblock kann gelesen werden
