@@ -39,7 +39,7 @@ Public Class Klemme
                     ' A False result means no case consumed the element, so it is skipped here to
                     ' keep the reader moving.
                     If Not Me.ReadXmlSelect(p_reader) Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 Else
                     ' Get next
