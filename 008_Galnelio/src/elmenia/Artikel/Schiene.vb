@@ -56,7 +56,7 @@ Namespace elmenia.Artikel
                 Do While Not (p_reader.LocalName = name And p_reader.NodeType = XmlNodeType.EndElement)
                     If p_reader.NodeType = XmlNodeType.Element Then
                         If Not Me.ReadXmlSelect(p_reader) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf Not p_reader.Read() Then
                         Exit Sub
