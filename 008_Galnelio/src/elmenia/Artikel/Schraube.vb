@@ -56,7 +56,7 @@ Public Class Schraube
                         If Not Me.ReadXmlSelect(p_reader) Then
                             ' wenn readXmlSelect() false zurückgibt, hat es den aktuellen
                             ' Knoten nicht gelesen, um die Ursache zu beseitigen, müssen wir selbst weiterlesen
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Else
                         ' At the end of the input this returns without reading the end tag.
