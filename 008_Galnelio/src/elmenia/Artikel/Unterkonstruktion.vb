@@ -64,7 +64,7 @@ Namespace elmenia.Artikel
                         ' Elements that neither this class nor the base recognises are skipped
                         ' whole, so the reader still moves forward.
                         If Me.ReadXmlSelect(p_reader) = False Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     End If
                 End While
