@@ -135,7 +135,7 @@ Namespace welvinex.Artikel
                         ' Elements that neither this class nor its base recognise are skipped
                         ' whole.
                         If (Not Me.ReadXmlSelect(p_reader)) Then
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     ElseIf (Not p_reader.Read()) Then
                         Exit Sub
