@@ -51,11 +51,10 @@ Namespace welvinex.Artikel
                         End If
                         Continue Do
                     End If
-                    ' Elements that no handler knows are consumed here so the loop always moves
-                    ' on. ReadElementString throws if such an element has child elements. The
-                    ' Catch below then ends loading, and fields read so far are kept.
+                    ' Elements that no handler knows are skipped whole here so the loop always
+                    ' moves on.
                     If Not Me.ReadXmlSelect(p_reader) Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 Loop
                 p_reader.ReadEndElement()
