@@ -43,7 +43,7 @@ Public Class Schraube
                     ' Child elements that no level recognises are read and thrown away so the loop
                     ' still moves forward.
                     If Not Me.ReadXmlSelect(p_reader) Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 Else
                     ' If the input ends before the closing tag, the method leaves without reading
