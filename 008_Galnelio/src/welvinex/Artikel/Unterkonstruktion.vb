@@ -68,7 +68,7 @@ Namespace welvinex.Artikel
                         If Not ReadXmlSelect(p_reader) Then
                             ' The element is read in full so that unknown content is skipped and
                             ' the loop moves on.
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Else
                         ' Elementweiterlesen, wenn das Dokument gelesen wurde beenden
