@@ -313,7 +313,7 @@ Namespace PVscout.Gestellsystem
                 Do Until reader.LocalName = nullName And reader.NodeType = XmlNodeType.EndElement
                     If reader.NodeType = XmlNodeType.Element Then
                         If Not ReadXmlSelect(reader) Then
-                            reader.ReadElementString()
+                            reader.Skip()
                         End If
                     Else
                         ' At the end of the stream the loop stops without reading an end tag.
