@@ -164,7 +164,7 @@ Public Class Ballastierung : Implements Galnelio.Interface.Statik.IBallastierung
                     If ReadXmlSelect(reader) Then
                         Continue While
                     Else
-                        reader.ReadElementString()
+                        reader.Skip()
                     End If
                 Else
                     ' A reader that reaches the end of input stops the read without consuming an
