@@ -40,7 +40,7 @@ Public Class Unterkonstruktion
                     ' Child elements that neither this class nor its base recognises are skipped
                     ' so the loop does not stall on them.
                     If Not Me.ReadXmlSelect(p_reader) Then
-                        Call p_reader.ReadElementString()
+                        Call p_reader.Skip()
                     End If
                 ElseIf Not p_reader.Read() Then
                     Exit Sub
