@@ -223,7 +223,7 @@ Namespace PVscout.Gestellsystem.Renvotro
                 ' Solange die Enddefinition (also Ende der eigenen Klasse) nicht erreicht ist
                 While Not (reader.LocalName = elementname And reader.NodeType = System.Xml.XmlNodeType.EndElement)
                     If reader.NodeType = System.Xml.XmlNodeType.Element Then
-                        If Not Me.ReadXmlSelect(reader) Then reader.ReadElementString()
+                        If Not Me.ReadXmlSelect(reader) Then reader.Skip()
                     ElseIf Not reader.Read() Then
                         Return
                     End If
