@@ -232,7 +232,7 @@ Public Class Ballastierung
                         End If
                     ElseIf Me.ReadXmlSelect(reader) = False Then
                         ' Unknown elements are read past here so the loop keeps moving.
-                        reader.ReadElementString()
+                        reader.Skip()
                     End If
                 Loop
                 reader.ReadEndElement()
