@@ -156,6 +156,7 @@ Partial Friend Module ModDatenbankCalnovia
         writer_Datei = New System.IO.StreamWriter(dialog_Export.FileName, _
         False, _
         System.Text.Encoding.UTF8)
+        Try
         ' Every header field, the last one included, is followed by the separator, so the line
         ' ends with a trailing separator. Data lines do the same.
         writer_Datei.WriteLine(My.Resources.Nummer + My.Resources.Formatierungzeichen + _
@@ -204,8 +205,10 @@ Partial Friend Module ModDatenbankCalnovia
             writer_Datei.WriteLine(zeile_Export)
         Next
 
-        writer_Datei.Close()
-        writer_Datei.Dispose()
+        Finally
+            writer_Datei.Close()
+            writer_Datei.Dispose()
+        End Try
 
     End Sub
 
@@ -233,6 +236,7 @@ Partial Friend Module ModDatenbankCalnovia
         writer_Datei = New System.IO.StreamWriter(dialog_Export.FileName, _
         False, _
         System.Text.Encoding.UTF8)
+        Try
         ' The header has the same trailing-separator form, with NationeleLOC as the final column.
         writer_Datei.WriteLine(My.Resources.Nummer + My.Resources.Formatierungzeichen + _
         My.Resources.Verfuegbar + My.Resources.Formatierungzeichen + _
@@ -278,8 +282,10 @@ Partial Friend Module ModDatenbankCalnovia
             writer_Datei.WriteLine(zeile_Export)
         Next
 
-        writer_Datei.Close()
-        writer_Datei.Dispose()
+        Finally
+            writer_Datei.Close()
+            writer_Datei.Dispose()
+        End Try
 
     End Sub
 
