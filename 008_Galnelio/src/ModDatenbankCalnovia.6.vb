@@ -72,6 +72,7 @@ Partial Module ModDatenbankCalnovia
         ' False means the file is overwritten, not appended to; the dialog has already asked
         ' before overwriting. Encoding.UTF8 also writes a byte order mark.
         Dim writer As New StreamWriter(Datei.FileName, False, System.Text.Encoding.UTF8)
+        Try
 
         zeile = SOLSTR_09 'Header  
         zeile = zeile & SOLSTR_10 'Header 
@@ -104,9 +105,11 @@ Partial Module ModDatenbankCalnovia
             writer.WriteLine(zeile)
         Next
 
-        ' Close flushes the buffered lines; without it the file can end up empty or cut short.
-        writer.Close()
-        writer.Dispose()
+        Finally
+            ' Close flushes the buffered lines; without it the file can end up empty or cut short.
+            writer.Close()
+            writer.Dispose()
+        End Try
 
     End Sub
 
@@ -129,6 +132,7 @@ Partial Module ModDatenbankCalnovia
 
         Dim zeile As String
         Dim writer As New StreamWriter(Datei.FileName, False, System.Text.Encoding.UTF8)
+        Try
 
         ' The header is built from three parts and has to stay in step with the column order
         ' below.
@@ -172,8 +176,10 @@ Partial Module ModDatenbankCalnovia
             writer.WriteLine(zeile)
         Next
 
-        writer.Close()
-        writer.Dispose()
+        Finally
+            writer.Close()
+            writer.Dispose()
+        End Try
 
     End Sub
 
