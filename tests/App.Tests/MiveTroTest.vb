@@ -312,4 +312,28 @@ Public Class MiveTroTest
         Assert.Equal(16, bedarf.AnzahlEndklemmen_St)
     End Sub
 
+    ''' <summary>
+    ''' Ein Schienentyp mit zwei Arten, ohne Einrückung geschrieben (wie XmlWriter es ohne Einstellungen tut) und
+    ''' wieder gelesen, behält beide Arten (vorher sprang das Lesen in den Text der ersten Art, und die Liste blieb leer).
+    ''' </summary>
+    <Fact>
+    Public Sub MiveTro_Schienentyp_ohne_Einrueckung_behaelt_seine_Arten()
+        Dim l_Arten As New List(Of Galnelio.Typ.Profilart) From {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Modultraegerprofil}
+        Dim l_Typ As New MiveTro.Typ.Schienentyp(Nothing, l_Arten, Nothing, False, "Schiene", "Icon")
+        Dim l_Text As New System.Text.StringBuilder()
+        Using l_Writer = System.Xml.XmlWriter.Create(l_Text)
+            l_Writer.WriteStartElement(MiveTro.Typ.Schienentyp.Gruppe)
+            l_Typ.WriteXml(l_Writer)
+            l_Writer.WriteEndElement()
+        End Using
+
+        Dim l_Gelesen As New MiveTro.Typ.Schienentyp()
+        Using l_Reader = System.Xml.XmlReader.Create(New System.IO.StringReader(l_Text.ToString()))
+            l_Reader.MoveToContent()
+            l_Gelesen.ReadXml(l_Reader)
+        End Using
+        Assert.Equal(l_Arten, l_Gelesen.Arten)
+        Assert.Equal("Schiene", l_Gelesen.Bezeichnung)
+    End Sub
+
 End Class
