@@ -30,8 +30,8 @@ Namespace MiveTro.Artikel
 #Region "Serialisierung"
 
         ''' <summary>
-        ''' Any exception ends reading silently, and the fields read before it keep their new
-        ''' values.
+        ''' Any exception ends reading and is passed on to the caller; the fields read before it
+        ''' keep their new values.
         ''' </summary>
         Public Overrides Sub ReadXml(p_reader As System.Xml.XmlReader)
 
@@ -68,7 +68,7 @@ Namespace MiveTro.Artikel
 
                 p_reader.ReadEndElement()
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
 
