@@ -196,6 +196,7 @@ Namespace MiveTro.Artikel
 
                 End If
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
