@@ -494,7 +494,7 @@ Partial Public Class Schienentyp
 			Case c_XML_ELEMENT_LISTE_ARTEN
 				m_Arten = New List(Of Profilart)()
 				reader.Read()
-				reader.Read()
+				reader.MoveToContent()
 				While (reader.NodeType <> XmlNodeType.EndElement)
 					If (reader.LocalName = c_XML_ELEMENT_ART) Then
 						Dim art As Profilart
