@@ -195,10 +195,11 @@ Namespace Renvotro.Typ
 
                     Case c_XML_ELEMENT_LISTE_ARTEN
                         m_Arten = New List(Of Galnelio.Typ.Profilart)()
-                        ' The two Reads step off the Arten start element before the loop. The Read
-                        ' after the loop moves past the closing element.
+                        ' The Read steps off the Arten start element and MoveToContent skips any
+                        ' whitespace before the loop. The Read after the loop moves past the closing
+                        ' element.
                         .Read()
-                        .Read()
+                        .MoveToContent()
                         Do While .NodeType <> XmlNodeType.EndElement
                             ' Art elements are consumed by ReadElementString. Nodes without a
                             ' local name, such as whitespace, are skipped one Read at a time.
