@@ -137,10 +137,10 @@ Partial Public Class Schienentyp
                 m_StatikWerteTabelle.ReadXml(reader)
             Case c_XML_ELEMENT_LISTE_ARTEN
                 m_Arten = New List(Of Galnelio.Typ.Profilart)
-                ' The first Read moves from the Arten start tag into its content and the second
-                ' steps past the node found there. The loop then stops at the Arten end tag.
+                ' The Read moves from the Arten start tag into its content and MoveToContent skips
+                ' any whitespace there. The loop then stops at the Arten end tag.
                 reader.Read()
-                reader.Read()
+                reader.MoveToContent()
                 While reader.NodeType <> System.Xml.XmlNodeType.EndElement
                     If reader.LocalName = c_XML_ELEMENT_ART Then
                         Dim Type As Galnelio.Typ.Profilart
