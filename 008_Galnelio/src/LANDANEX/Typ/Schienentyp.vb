@@ -179,10 +179,10 @@ Partial Public Class Schienentyp
 
             Case c_XML_ELEMENT_LISTE_ARTEN
                 m_Arten = New List(Of Galnelio.Typ.Profilart)
-                ' Steps past the Arten start element and the node after it before looking for Art
-                ' children.
+                ' Steps past the Arten start element and any whitespace after it before looking for
+                ' Art children.
                 p_Reader.Read()
-                p_Reader.Read()
+                p_Reader.MoveToContent()
                 While p_Reader.NodeType <> System.Xml.XmlNodeType.EndElement
                     If p_Reader.LocalName = c_XML_ELEMENT_ART Then
                         ' Kinds are written as integers, and Enum.Parse accepts numeric strings.
