@@ -148,7 +148,7 @@ Partial Public Class Schienentyp
             Case c_XML_ELEMENT_LISTE_ARTEN
                 m_Arten = New List(Of Galnelio.Typ.Profilart)
                 reader.Read() '<Arten>
-                reader.Read()
+                reader.MoveToContent()
                 ' ReadElementString moves past each closing </Art> tag. Whitespace nodes have an
                 ' empty LocalName and are stepped over. The loop stops at </Arten>, and the Read
                 ' after it moves past that tag.
