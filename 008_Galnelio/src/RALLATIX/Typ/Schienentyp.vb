@@ -395,10 +395,10 @@ Partial Public Class Schienentyp
 
                 ' ### Liste
                 m_Arten = New List(Of Galnelio.Typ.Profilart)
-                ' The two reads step off the Arten start tag onto its first child. The loop then
-                ' skips nameless nodes such as whitespace until the closing Arten tag.
+                ' The read and MoveToContent step off the Arten start tag onto its first child. The
+                ' loop then skips nameless nodes such as whitespace until the closing Arten tag.
                 reader.Read()
-                reader.Read()
+                reader.MoveToContent()
 
                 While reader.NodeType <> XmlNodeType.EndElement
                     If reader.LocalName = c_XML_ELEMENT_ART Then
