@@ -190,7 +190,7 @@ Namespace Lanvotra.Typ
           ' These calls move past the Arten start tag; the loop then runs until the closing Arten
           ' end tag.
           reader.Read()
-          reader.Read()
+          reader.MoveToContent()
           Do While reader.NodeType <> XmlNodeType.EndElement
             If reader.LocalName = c_XML_ELEMENT_ART Then
               ' WriteXml stores each kind as its integer value, and Enum.Parse accepts that
