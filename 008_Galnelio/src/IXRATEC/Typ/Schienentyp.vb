@@ -183,10 +183,10 @@ Partial Public Class Schienentyp
                 m_NameResourceStreamIcon = CType(reader.ReadElementString(), String)
             Case c_XML_ELEMENT_LISTE_ARTEN
                 m_Arten = New List(Of Galnelio.Typ.Profilart)
-                ' These step past the opening Arten tag and the node after it. The loop then
+                ' These step past the opening Arten tag and any whitespace after it. The loop then
                 ' collects Art elements up to the closing tag.
                 reader.Read()
-                reader.Read()
+                reader.MoveToContent()
                 While reader.NodeType <> XmlNodeType.EndElement
                     If reader.LocalName = c_XML_ELEMENT_ART Then
                         ' Enum.Parse accepts the numeric text that WriteXml writes for each entry,
