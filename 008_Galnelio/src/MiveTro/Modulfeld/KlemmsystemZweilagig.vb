@@ -71,6 +71,8 @@ Public Class KlemmsystemZweilagig
             Return
         End If
 
+        If Me.DachKonstruktionen.Count = 0 Then Return
+
         'Ermittlung der Listen für die Verlängerung
         Dim listeGegenueberliegendeModule As New List(Of PVModul)
         Dim listeModuleGleicherKante As New List(Of PVModul)
