@@ -64,6 +64,7 @@ Public Class Haken
             Loop
             p_reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
