@@ -15,7 +15,7 @@ Namespace LANNELIA.Artikel
       SpezialSchraube = 5
       SenkKopf = 6
       Zylinderkopfschraube = 7
-      Hammerkopf = 0
+      Hammerkopf = 8
     End Enum
 #End Region
 
@@ -114,6 +114,7 @@ Namespace LANNELIA.Artikel
       ' Targets that are not a Schraube are left untouched.
       If Not m_Schraube Is Nothing Then
         MyBase.CopyTo(p_obj, onlyBaseClass)
+        If Not onlyBaseClass Then m_Schraube.m_Schraubentyp = Me.m_Schraubentyp
       End If
     End Sub
     Public Overloads Shared Function Equals(ByVal p_objA As Schraube, ByVal p_objB As Schraube) As Boolean
