@@ -258,9 +258,9 @@ Namespace welvinex.Modulfeld
                     For Each _strecke In _kvp.Value
 
                         ' The rail stands at p_pos_cm on the X axis, starts at the segment start,
-                        ' is as wide as one roof structure and is as long as the segment.
+                        ' is as wide as the rail and is as long as the segment.
                         Dim _pt1 As PointF = New PointF(_kvp.Key, _strecke.Start)
-                        Dim _sz As SizeF = New SizeF(DatenZeichnung.BreiteDachkonstruktion_cm, _strecke.Laenge)
+                        Dim _sz As SizeF = New SizeF(Me.Gestellsystem.SchienenbreiteZweindimensional_m * 100, _strecke.Laenge)
                         Dim _rail As New Rail(_pt1, _scale, Me.RoofElemente, _sz, New List(Of Integer)(New Integer() {-1}), enumArtDerSchiene.modultraeger)
                         _rail.Selected = True
                         Me.GrundSchienen.Add(_rail)
