@@ -369,9 +369,9 @@ Partial Public Class KlemmenZweilagig
 
                 For Each val As Strecke In keyValuePair.Value
                     Dim point = New PointF(keyValuePair.Key, val.Start)
-                    ' Upright case: the rail width is the full structure width, and its length is
-                    ' the span found.
-                    Dim size = New SizeF(DatenZeichnung.BreiteDachkonstruktion_cm, val.Laenge)
+                    ' Upright case: the width is the two-dimensional rail width converted from m to
+                    ' cm, and the length is the span found.
+                    Dim size = New SizeF(Gestellsystem.SchienenbreiteZweindimensional_m * 100, val.Laenge)
                     Dim traeger = New Rail(point, faktor, RoofElemente, size, New List(Of Integer)({-1}), enumArtDerSchiene.GrundSchiene)
                     ' New rails start out selected.
                     DirectCast(traeger, Item).Selected = True
