@@ -105,6 +105,7 @@ Namespace LANNELIA.Modulfeld
                 End Try
             End If
 
+            If Me.DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(PvModuleAufFeldVerlaengern, p_Richtung, _
                                                             Me.Schienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, _
                                                             Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion, _
