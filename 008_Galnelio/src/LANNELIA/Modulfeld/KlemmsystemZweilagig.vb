@@ -457,6 +457,7 @@ Namespace LANNELIA.Modulfeld
                 End Try
             End If
 
+            If Me.DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(plistUeberstandende_bgr, _
                                                                         p_Richtung, _
                                                                         Me.GrundSchienen, _
