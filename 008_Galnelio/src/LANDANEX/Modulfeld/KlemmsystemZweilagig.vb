@@ -370,6 +370,7 @@ Namespace LANDANEX.Modulfeld
                 End Try
             End If
 
+            If DachKonstruktionen.Count = 0 Then Return
             GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(relevanteModule, p_Richtung, GrundSchienen, m_ModultraegerSchienen, RoofElemente.GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, BreiteDK_cm, Skalierungsfaktor, RoofElemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, modulFeld)
 
             For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In relevanteModule
