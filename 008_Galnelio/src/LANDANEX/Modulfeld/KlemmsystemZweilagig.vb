@@ -436,7 +436,13 @@ Namespace LANDANEX.Modulfeld
                     modul.HasError = True
                 Next
             Catch ex As Exception
-                Console.WriteLine()
+                Console.WriteLine(ex.ToString())
+                GrundSchienen.Clear()
+                ModultraegerSchienen.Clear()
+                BefestigungsPunkte.Clear()
+                For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
+                    modul.HasError = True
+                Next
             End Try
         End Sub
 
