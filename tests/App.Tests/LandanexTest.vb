@@ -398,4 +398,43 @@ Public Class LandanexTest
         End Sub)
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Klemmen einlagig auf einem Dach ohne Sparren (Abstand 0: das Dach legt keine): das Feld kennzeichnet seine
+    ''' Module als fehlerhaft, und "Schienen verlängern" an einem davon läuft ohne Ausnahme durch (vorher las es das erste
+    ''' Element der leeren Liste seiner Dachkonstruktionen: "Index was out of range").
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Klemmen_einlagig_ohne_Sparren_verlaengert_ohne_Ausnahme()
+        Using fenster As New Form()
+            Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+            daten.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+            daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE
+            daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+            daten.AbstandDachkonstruktion_cm = 0
+            daten.DachNeigung_grad = 30
+            daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 1700D, .Breite_mm = 1000D, .Dicke_mm = 35D}
+            Dim basis As New PVscout.BaseGestellsystem.LANDANEX()
+            basis.erzeugeIGestellsystem(Galnelio.Typ.Gestellsystem.EinlagigesKlemmsystem, daten.PVModul, 0.5D, 0.85D, 30D, daten.DachKonstruktion, New LANDANEX.Artikel.Haken(), Nothing, False, Nothing, Nothing, 0, 0, Nothing, False, False, daten.Dacheindeckung)
+            daten.BaseGestellsystem = basis
+            daten.Gestellsystem = basis.IGestellsystem
+            daten.ListeDachEckpunkte = New List(Of RoofPoint) From {
+                New RoofPoint(0, "", New PointF(0, 0)), New RoofPoint(1, "", New PointF(2400, 0)),
+                New RoofPoint(2, "", New PointF(2400, 2000)), New RoofPoint(3, "", New PointF(0, 2000))}
+            Dim dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            dach.setDaten(daten)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            dach.SizeInCM = New Size(240, 200)
+            dach.UpdateFactor(New Size(250, 210), 10)
+            dach.UpdateModul(daten.PVModul, False)
+            Assert.Equal(2, CInt(dach.RoofElemente.AddModulAb(0, 200, 2, 1, True, -1, True)))
+            Dim vorlage = CType(basis.IGestellsystem.IModulfeld, Galnelio.Interface.Berechnung.IModulFeld)
+            Dim feld = vorlage.erzeugeZusammenGefassteModulFelder(dach.RoofElemente.ListePVModule, 0, 0, 0, 0, dach, 0)(0)
+            feld.setzeGestellsystem()
+            Dim modul = feld.PvModule.First()
+            Assert.True(modul.HasError)
+            Assert.Null(Record.Exception(Sub() feld.schienenVerlaengern(modul, Galnelio.Typ.Richtung.LINKS)))
+        End Using
+    End Sub
+
 End Class

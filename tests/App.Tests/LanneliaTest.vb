@@ -197,4 +197,26 @@ Public Class LanneliaTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Ein LANNELIA-Schienentyp mit zwei Profilarten, ohne Einrückung geschrieben und wieder gelesen, hat beide Arten
+    ''' (vorher landete das zweite Read im Text der ersten Art, und die Liste blieb leer).
+    ''' </summary>
+    <Fact>
+    Public Sub LANNELIA_Schienentyp_liest_Arten_ohne_Einrueckung()
+        Dim l_Typ As New Global.LANNELIA.Typ.Schienentyp()
+        l_Typ.Arten = New List(Of Galnelio.Typ.Profilart) From {Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Einlegeprofil}
+        Dim l_Text As New IO.StringWriter()
+        Using l_Writer = Xml.XmlWriter.Create(l_Text, New Xml.XmlWriterSettings With {.Indent = False})
+            l_Writer.WriteStartElement("Schienentyp")
+            l_Typ.WriteXml(l_Writer)
+            l_Writer.WriteEndElement()
+        End Using
+        Dim l_Gelesen As New Global.LANNELIA.Typ.Schienentyp()
+        Using l_Reader = Xml.XmlReader.Create(New IO.StringReader(l_Text.ToString()))
+            l_Reader.MoveToContent()
+            l_Gelesen.ReadXml(l_Reader)
+        End Using
+        Assert.Equal(l_Typ.Arten, l_Gelesen.Arten)
+    End Sub
+
 End Class
