@@ -393,6 +393,7 @@ Namespace IXRATEC.Modulfeld
             End If
 
             ' EndklemmAbstand_m is converted to centimetres here, e.g. 0.05 m gives 5.
+            If Me.DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(listRelevanteModule, p_Richtung, Schienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion, Me.Gestellsystem.SchienenbreiteEindimensional_m, autoverbessern, CDbl(Me.Gestellsystem.EndklemmAbstand_m * 100), modulFeld)
 
             'Alle verlängerten Module sind wieder gültig
