@@ -129,6 +129,7 @@ Namespace PVscout.Gestellsystem.Calnovia
         End Try
       End If
 
+      If Me.DachKonstruktionen.Count = 0 Then Exit Sub
       GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(ModuleZumVerlaengern, p_Richtung, Me.Schienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion, Me.Gestellsystem.SchienenbreiteEindimensional_m, outofroof, CDbl(Me.Gestellsystem.EndklemmAbstand_m * 100), refModulfeld)
 
       ' Extended modules start error-free before fastening points and overhang are recomputed
