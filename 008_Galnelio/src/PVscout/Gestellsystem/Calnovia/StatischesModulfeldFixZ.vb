@@ -440,8 +440,9 @@ naechsteSeite3:
             End Try
         End If
 
-        ' DachKonstruktionen(0) needs at least one roof structure. The end clamp distance is
-        ' passed in cm: metres times 100.
+        ' Without roof structures nothing is extended, because DachKonstruktionen(0) is read.
+        If DachKonstruktionen.Count = 0 Then Exit Sub
+        ' The end clamp distance is passed in cm: metres times 100.
         GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(listeModuleZumVerlaengern, p_Richtung, Schienen, RoofElemente.GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, vertikal, CDbl(Gestellsystem.EndklemmAbstand_m * 100), modulFeld)
 
         ' Error flags are cleared only for the modules that took part in the extension.
