@@ -388,6 +388,7 @@ Namespace PVscout.Gestellsystem.Calnovia
                 End Try
             End If
 
+            If Me.DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(relevanteModule,
                                                                         p_Richtung,
                                                                         Me.GrundSchienen,
