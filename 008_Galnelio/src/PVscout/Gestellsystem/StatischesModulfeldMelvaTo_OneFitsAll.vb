@@ -64,6 +64,7 @@ Public Class StatischesModulfeldMelvaTo_OneFitsAll
         End If
 
         vert = DachKonstruktionenAusrichtungVertikal
+        If DachKonstruktionen.Count = 0 Then Exit Sub
         GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(neueModule, p_Richtung, Schienen, RoofElemente.GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, vert, Gestellsystem.EndklemmAbstand_m * 100, modulfeld)
 
         ' The corrected modules are cleared of their error flag before the fastening points are
