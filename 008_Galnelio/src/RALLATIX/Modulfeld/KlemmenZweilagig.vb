@@ -143,7 +143,8 @@ Namespace RALLATIX.Modulfeld
                 End Try
             End If
 
-            ' This uses the first roof construction, so DachKonstruktionen must not be empty here.
+            ' This uses the first roof construction, so without one nothing is extended.
+            If DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(listeVerlaengern, p_Richtung, GrundSchienen, m_ModultraegerSchienen, DirectCast(RoofElemente, RoofElemente).GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, BreiteDK_cm, Skalierungsfaktor, RoofElemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, _ModulFeld)
 
             'verlängerte Module sind nicht mehr fehlerhaft
