@@ -417,6 +417,7 @@ Namespace Renvotro.Modulfeld
                 End Try
             End If
 
+            If Me.DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(ModuleVerlaengern, p_Richtung, Me.Schienen,
                                                                    Me.RoofElemente.GesamteDachkonstruktionAufDach,
                                                                    Me.ModulausrichtungHochkant,
