@@ -56,8 +56,9 @@ Partial Class KlemmsystemEinlagigChronos
             End Try
         End If
 
-        ' DachKonstruktionen(0) requires at least one roof element. The end clamp distance is
-        ' passed in cm (m * 100).
+        ' Without roof elements nothing is extended, because DachKonstruktionen(0) is read.
+        If DachKonstruktionen.Count = 0 Then Exit Sub
+        ' The end clamp distance is passed in cm (m * 100).
         GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(relevanteModule2, p_Richtung, Schienen, RoofElemente.GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, vert, Gestellsystem.EndklemmAbstand_m * 100, zugehoerigesModulFeld)
 
         ' The relevant modules count as valid again once their overhang has been corrected.
