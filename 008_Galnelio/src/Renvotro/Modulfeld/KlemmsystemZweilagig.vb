@@ -185,7 +185,9 @@ Namespace Renvotro.Modulfeld
 
             End If
 
-            ' DachKonstruktionen(0) requires at least one roof construction for this field.
+            ' Without roof constructions for this field nothing is extended, because
+            ' DachKonstruktionen(0) is read.
+            If Me.DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(ListeModulBaseGestellsystem, p_Richtung, Me.GrundSchienen, m_ModultraegerSchienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, Me.BreiteDK_cm, Me.Skalierungsfaktor, Me.RoofElemente, Me.nachLinksVerlaengertePvms, Me.nachRechtsVerlaengertePvms, Me.nachUntenVerlaengertePvms, Me.nachObenVerlaengertePvms, modulFeld)
 
             ' Errors are reset after the correction. The fixing points are then rebuilt for the
