@@ -229,7 +229,8 @@ Namespace Renvotro.Modulfeld
                 End Try
             End If
 
-            ' DachKonstruktionen(0) requires at least one roof construction.
+            ' Without roof constructions nothing is extended, because DachKonstruktionen(0) is read.
+            If DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(zuVerlaengerndeModule, p_Richtung, GrundSchienen, m_ModultraegerSchienen, RoofElemente.GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, New Decimal(BreiteDK_cm), Skalierungsfaktor, RoofElemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, dasModulField)
 
             For Each modul As PVModul In zuVerlaengerndeModule
