@@ -50,6 +50,7 @@ Partial Public Class Einlagig
             End Try
         End If
 
+        If Me.DachKonstruktionen.Count = 0 Then Exit Sub
         GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(h, p_Richtung, Me.Schienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion, Me.Gestellsystem.SchienenbreiteEindimensional_m, KoriegierenMoeglich, Me.Gestellsystem.EndklemmAbstand_m * 100, ueberstand)
 
         ' Errors are reset here so that the checks that follow decide anew.
