@@ -221,6 +221,7 @@ Partial Public Class Zweilagig
             End If
         End If
 
+        If DachKonstruktionen.Count = 0 Then Exit Sub
         GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(listVorhandeneKonsolenJaa, p_Richtung, GrundSchienen, Me.m_ModultraegerSchienen, DirectCast(Me.RoofElemente, Galnelio.Dachzeichnung.RoofElemente).GesamteDachkonstruktionAufDach, Me.IstAufständerung, Me.IstDreilagigeModulausrichtung, DachKonstruktionen(0), Me.Gestellsystem.IstAufständerung, New Decimal(RandAbstand), Me.RandAbschließenObenUntenRechtsLinks, Me.RoofElemente, Me.nachLinksVerlaengertePvms, Me.nachRechtsVerlaengertePvms, Me.nachUntenVerlaengertePvms, Me.nachObenVerlaengertePvms, mf)
 
         ' The modules just extended count as correct again, even if an earlier check had flagged
