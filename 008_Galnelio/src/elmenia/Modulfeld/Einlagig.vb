@@ -641,6 +641,7 @@ Namespace elmenia.Modulfeld
                 End Try
             End If
 
+            If DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenEinlagig(listeAuszurichtendeModule, p_Richtung, Me.Schienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, DachKonstruktionen(0).ArtDerDachkonstruktion, Gestellsystem.SchienenbreiteEindimensional_m, schienenAusrichtungQuer, CDbl(Gestellsystem.EndklemmAbstand_m * 100), aktuellesModulfeld)
 
             ' The modules just aligned lose their error flag. kragArmPruefen below may set it
