@@ -232,6 +232,7 @@ Partial Public Class Zweilagig
 
         ' The rails are corrected before the fixing points are rebuilt, so the points follow the
         ' extended rails.
+        If DachKonstruktionen.Count = 0 Then Exit Sub
         GestellsystemFunktionen.UeberkragungKoriegierenKreuzverbund(neueModule, p_Richtung, GrundSchienen, m_ModultraegerSchienen, Roofelemente.GesamteDachkonstruktionAufDach, ModulausrichtungHochkant, AnzahlKonsoleProSpalte, DachKonstruktionen(0).Dehnungsfuge, Einstellungen.Aufstemmwinkel, CDec(AbstandModulReihen), VorhandeneModuleTxt, Roofelemente, nachLinksVerlaengertePvms, nachRechtsVerlaengertePvms, nachUntenVerlaengertePvms, nachObenVerlaengertePvms, modulFeld)
 
         For Each pv As Galnelio.Dachzeichnung.Controls.PVModul In neueModule
