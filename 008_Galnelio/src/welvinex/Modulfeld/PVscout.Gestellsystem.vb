@@ -126,8 +126,9 @@ Namespace welvinex.Modulfeld
 				End If
 			Next
 
-			' Dachkonstruktionen(0) requires at least one roof construction. Unlike
-			' setzeGestellsystem, this method does not check the count.
+			' Without roof constructions nothing is extended, because Dachkonstruktionen(0) is
+			' read.
+			If Me.DachKonstruktionen.Count = 0 Then Exit Sub
 			GestellsystemFunktionen.UeberkragungKoriegierenEinlegesystem(verlaengertePvms, _
 																														p_Richtung, GrundSchienen, EinlegeSchienen, _
 																														Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, _
