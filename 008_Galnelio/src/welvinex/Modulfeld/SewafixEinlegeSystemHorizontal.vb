@@ -106,8 +106,9 @@ Namespace welvinex.Modulfeld
                 End If
             Next
 
-            ' First throws if DachKonstruktionen is empty, so this needs at least one roof
-            ' construction.
+            ' Without roof constructions nothing is extended, because the call below reads the first
+            ' one.
+            If Me.DachKonstruktionen.Count = 0 Then Exit Sub
             GestellsystemFunktionen.UeberkragungKoriegierenEinlegesystem(verlaengerbareModule, p_Richtung, Me.GrundSchienen, Me.EinlegeSchienen, Me.RoofElemente.GesamteDachkonstruktionAufDach, Me.ModulausrichtungHochkant, Me.DachKonstruktionenAusrichtungVertikal, Me.DachKonstruktionen(0).ArtDerDachkonstruktion, Me.Gestellsystem.SchienenbreiteEindimensional_m, Me.BreiteDK_cm, Me.Skalierungsfaktor, Me.RoofElemente, Me.nachLinksVerlaengertePvms, Me.nachRechtsVerlaengertePvms, Me.nachUntenVerlaengertePvms, Me.nachObenVerlaengertePvms)
 
             ' Modules handled by the extension are no longer flagged as faulty.
