@@ -107,6 +107,7 @@ Public Class Schraube
         ' Only a Schraube target is filled. Any other object is left unchanged.
         If Not [cobj] Is Nothing Then
             MyBase.CopyTo(CType(p_obj, Object), onlyBaseClass)
+            [cobj].m_Schraubentyp = Me.m_Schraubentyp
         End If
 
     End Sub
