@@ -102,6 +102,7 @@ Public Class Schraube
         Dim klass = TryCast(p_obj, Schraube)
         If klass Is Nothing Then Exit Sub
         MyBase.CopyTo(p_obj, onlyBaseClass)
+        klass.m_Schraubentyp = Me.m_Schraubentyp
     End Sub
 #End Region
 
