@@ -103,6 +103,7 @@ Namespace IXRATEC.Artikel
 
             ' Basisklasse kopieren
             MyBase.CopyTo(CType(p_obj, Object), onlyBaseClass)
+            objDest.m_Schraubentyp = Me.m_Schraubentyp
 
         End Sub
 #End Region
