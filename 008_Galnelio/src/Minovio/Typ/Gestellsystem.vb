@@ -49,9 +49,8 @@ Namespace Minovio.Typ
         ''' runs the base Copy; only Clone is dispatched here.
         ''' </summary>
         Public Shadows Function Copy() As Galnelio.Typ.Gestellsystem
-            ' Only TextKey is passed on, and the result is a base-class instance, not a
-            ' Minovio.Typ.Gestellsystem.
-            Return New Galnelio.Typ.Gestellsystem(Me.TextKey)
+            ' Only TextKey is passed on, and the result is a Minovio.Typ.Gestellsystem.
+            Return New Gestellsystem(Me.TextKey)
         End Function
 
         Public Overrides Function Clone() As Object
