@@ -30,14 +30,14 @@ Namespace MiveTro.Typ
         End Sub
 
         ''' <summary>
-        ''' Returns a base-class instance built only from TextKey.
+        ''' Returns an instance of this type built only from TextKey.
         ''' </summary>
         Public Overloads Function Copy() As Galnelio.Typ.Gestellsystem
-            Return New Galnelio.Typ.Gestellsystem(Me.TextKey)
+            Return New Gestellsystem(Me.TextKey)
         End Function
 
         ''' <summary>
-        ''' Clone gives the same base-class result as Copy.
+        ''' Clone gives the same result as Copy.
         ''' </summary>
         Public Overrides Function Clone() As Object
             Return Me.Copy
