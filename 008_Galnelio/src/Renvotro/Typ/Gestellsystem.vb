@@ -27,17 +27,17 @@ Public Class Gestellsystem
   End Sub
 
   ''' <summary>
-  ''' Shadows, so only calls typed as Renvotro.Typ.Gestellsystem reach this; the copy is a base-class
-  ''' instance carrying only TextKey.
+  ''' Shadows, so only calls typed as Renvotro.Typ.Gestellsystem reach this; the copy is an instance
+  ''' of this type carrying only TextKey.
   ''' </summary>
   Shadows Function Copy() As Galnelio.Typ.Gestellsystem
 
-    Return New Galnelio.Typ.Gestellsystem(Me.TextKey)
+    Return New Gestellsystem(Me.TextKey)
 
   End Function
 
   ''' <summary>
-  ''' The clone is not a Renvotro.Typ.Gestellsystem, so casting it back to this type fails.
+  ''' The clone is a Renvotro.Typ.Gestellsystem, as Copy returns it.
   ''' </summary>
   Public Overrides Function Clone() As Object
     Return Me.Copy
