@@ -17,10 +17,10 @@ Public Class Gestellsystem
     End Sub
 
     ''' <summary>
-    ''' The copy is a base-class Gestellsystem built from TextKey alone, and Clone returns the same.
+    ''' The copy is a Gestellsystem of this type built from TextKey alone, and Clone returns the same.
     ''' </summary>
     Public Shadows Function Copy() As Galnelio.Typ.Gestellsystem
-        Return New Galnelio.Typ.Gestellsystem(TextKey)
+        Return New Gestellsystem(TextKey)
     End Function
 
     Public Overrides Function Clone() As Object
