@@ -22,12 +22,12 @@ Namespace Zenlalio.Typ
         ''' Galnelio.Typ.Gestellsystem reference do not reach this method.
         ''' </summary>
         Public Overloads Function Copy() As Galnelio.Typ.Gestellsystem
-            ' Only TextKey carries over, and the result is the base type rather than this class.
-            Return New Galnelio.Typ.Gestellsystem(Me.TextKey)
+            ' Only TextKey carries over, and the result is of this class.
+            Return New Gestellsystem(Me.TextKey)
         End Function
 
         Public Overrides Function Clone() As Object
-            ' Clone therefore also yields a base-type instance.
+            ' Clone therefore also yields an instance of this class.
             Return Me.Copy()
         End Function
 
