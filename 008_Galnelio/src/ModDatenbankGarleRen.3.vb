@@ -100,7 +100,7 @@ Partial Module ModDatenbankGarleRen
                                                            DirectCast(p_Oberflache, Welvotia.Typ.GarlerenOberflaeche), p_Variante)
             Return standard_Buegel
         Catch ex As Exception
-            addFehlerLog(Sprache.getText(409350))
+            addFehlerLog(Sprache.getText(409350) & ": " & ex.ToString())
         End Try
         Return Nothing
     End Function
