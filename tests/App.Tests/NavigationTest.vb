@@ -118,4 +118,35 @@ Public Class NavigationTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Der Verlauf der Schritte (addToHistory): wer zurückgeht (getPreHistory) und dann einen anderen
+    ''' Schritt öffnet, verwirft die Schritte, die nach dem gezeigten lagen; der neue folgt ihm.
+    ''' </summary>
+    <Fact>
+    Public Sub Verlauf_verwirft_nach_dem_Zurueckgehen_die_spaeteren_Schritte()
+        Dim privat As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Static
+        Dim verlauf As FieldInfo = GetType(ModPVscout).GetField("g_history", privat)
+        Dim zaehler As FieldInfo = GetType(ModPVscout).GetField("g_historyCounter", privat)
+        Dim vorherVerlauf As Object = verlauf.GetValue(Nothing)
+        Dim vorherZaehler As Object = zaehler.GetValue(Nothing)
+        Using l_Start As New Programmstart()
+            Try
+                verlauf.SetValue(Nothing, Nothing)
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    ModPVscout.addToHistory("Standort")
+                    ModPVscout.addToHistory("Kundendaten")
+                    ModPVscout.addToHistory("Dach")
+                    Assert.Equal("Kundendaten", ModPVscout.getPreHistory())
+                    ModPVscout.addToHistory("Verbrauch")
+                    Assert.Equal({"Standort", "Kundendaten", "Verbrauch"}, DirectCast(verlauf.GetValue(Nothing), ArrayList).ToArray())
+                    Assert.Equal("Kundendaten", ModPVscout.getPreHistory())
+                End Using
+            Finally
+                verlauf.SetValue(Nothing, vorherVerlauf)
+                zaehler.SetValue(Nothing, vorherZaehler)
+            End Try
+        End Using
+    End Sub
+
 End Class
