@@ -389,7 +389,7 @@ Partial Public Class ReJectBaSuedAufstaenderung
                     End If
                 End If
 
-                If m2Top - p_AbstandVertikal_mm <= m1Bottom AndAlso m2Top > m1Top Then
+                If m2Top - p_AbstandVertikal_mm <= m1Bottom AndAlso m2Top >= m1Bottom Then
                     If (m2left >= m1left AndAlso m2left <= m1right) OrElse (m2right >= m1left AndAlso m2right <= m1right) Then
                         If Not m1.UntereNachbarn.Contains(m2) Then
                             m1.UntereNachbarn.Add(m2)
