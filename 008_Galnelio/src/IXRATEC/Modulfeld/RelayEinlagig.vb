@@ -621,7 +621,7 @@ Namespace IXRATEC.Modulfeld
                         End If
                     End If
 
-                    If m2Oben - p_AbstandVertikal_mm <= m1UntenZwEntf AndAlso m2Oben > m1Oben Then
+                    If m2Oben - p_AbstandVertikal_mm <= m1UntenZwEntf AndAlso m2Oben >= m1UntenZwEntf Then
                         If m2links >= m1links AndAlso m2links <= m1RechtsZwEntf OrElse
                          m2rechts >= m1links AndAlso m2rechts <= m1RechtsZwEntf Then
                             If Not modul.UntereNachbarn.Contains(m2) Then
