@@ -290,7 +290,7 @@ Namespace LANDANEX.Modulfeld
                     ' Below neighbour: its top lies below refmodul's top and within the gap of
                     ' refmodul's bottom. It must also overlap horizontally by its left or right
                     ' edge.
-                    If vglmdlOben - p_AbstandVertikal_mm <= mdlUnten AndAlso vglmdlOben > mdlOben Then
+                    If vglmdlOben - p_AbstandVertikal_mm <= mdlUnten AndAlso vglmdlOben >= mdlUnten Then
                         If (vglmdlLinks >= mdlLinks AndAlso vglmdlLinks <= mdlRechts) _
                             OrElse (vglmdlRechts >= mdlLinks AndAlso vglmdlRechts <= mdlRechts) Then
                             If Not refmodul.UntereNachbarn.Contains(vglmodul) Then refmodul.UntereNachbarn.Add(vglmodul)
