@@ -201,7 +201,7 @@ Namespace Lanvotra.Modulfeld
                         End If
 
                         ' unterer Nachbar
-                        If oben_Anrainer - p_AbstandVertikal_mm <= unten AndAlso oben_Anrainer > oben Then
+                        If oben_Anrainer - p_AbstandVertikal_mm <= unten AndAlso oben_Anrainer >= unten Then
                             If links_Anrainer >= links AndAlso links_Anrainer <= rechts OrElse
                                 rechts_Anrainer >= links AndAlso rechts_Anrainer <= rechts Then
 
