@@ -370,10 +370,10 @@ Public Class Aufstaenderung
                 End If
                 ' Lower neighbour: its top lies below this module's top and at most the spacing
                 ' past its bottom, with its left or right edge within this module's width.
-                If y3 - p_AbstandVertikal_mm <= y2 AndAlso y3 > y1 AndAlso x3 >= x1 AndAlso x3 <= x2 Then
+                If y3 - p_AbstandVertikal_mm <= y2 AndAlso y3 >= y2 AndAlso x3 >= x1 AndAlso x3 <= x2 Then
                     If Not modul.UntereNachbarn.Contains(nachbar) Then modul.UntereNachbarn.Add(nachbar)
                     If Not nachbar.ObereNachbarn.Contains(modul) Then nachbar.ObereNachbarn.Add(modul)
-                ElseIf y3 - p_AbstandVertikal_mm <= y2 AndAlso y3 > y1 AndAlso x4 >= x1 AndAlso x4 <= x2 Then
+                ElseIf y3 - p_AbstandVertikal_mm <= y2 AndAlso y3 >= y2 AndAlso x4 >= x1 AndAlso x4 <= x2 Then
                     If Not modul.UntereNachbarn.Contains(nachbar) Then modul.UntereNachbarn.Add(nachbar)
                     If Not nachbar.ObereNachbarn.Contains(modul) Then nachbar.ObereNachbarn.Add(modul)
                 End If
