@@ -1106,7 +1106,7 @@ Namespace Obrotor.Modulfeld
                         modulEinheit2.UntererNachbar = modulEinheit
                     End If
 
-                    If oben_ - p_AbstandVertikal_mm <= unten AndAlso oben_ > oben AndAlso Math.Abs(links_ - links) <= 1 AndAlso Math.Abs(rechts_ - rechts) <= 1 Then
+                    If oben_ - p_AbstandVertikal_mm <= unten AndAlso oben_ >= unten AndAlso Math.Abs(links_ - links) <= 1 AndAlso Math.Abs(rechts_ - rechts) <= 1 Then
                         modulEinheit.UntererNachbar = modulEinheit2
                         modulEinheit2.ObererNachbar = modulEinheit
                     End If
