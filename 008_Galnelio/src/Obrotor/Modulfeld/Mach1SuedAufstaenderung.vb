@@ -1096,7 +1096,7 @@ Public Class Mach1SuedAufstaenderung
                     If Not mA.UntereNachbarn.Contains(m) Then mA.UntereNachbarn.Add(m)
                 End If
                 'search bottom
-                If mA_Top - p_AbstandVertikal_mm <= m_Bottom AndAlso mA_Top > m_Top AndAlso
+                If mA_Top - p_AbstandVertikal_mm <= m_Bottom AndAlso mA_Top >= m_Bottom AndAlso
                                                                      Math.Abs(mA_Left - m_Left) <= 1 AndAlso
                                                                      Math.Abs(mA_Right - m_Right) <= 1 Then
                     If Not m.UntereNachbarn.Contains(mA) Then m.UntereNachbarn.Add(mA)
