@@ -251,7 +251,7 @@ nextmodul:
                         End If
                     End If
                 End If
-                If obereKanteMod2 - p_AbstandVertikal_mm <= untereKanteMod1 AndAlso obereKanteMod2 > obereKanteMod1 Then
+                If obereKanteMod2 - p_AbstandVertikal_mm <= untereKanteMod1 AndAlso obereKanteMod2 >= untereKanteMod1 Then
                     If (linkeKanteMod2 >= linkeKanteMod1 AndAlso linkeKanteMod2 <= rechteKanteMod1) OrElse (rechteKanteMod2 >= linkeKanteMod1 AndAlso rechteKanteMod2 <= rechteKanteMod1) Then
                         If Not mod1.UntereNachbarn.Contains(mod2) Then
                             mod1.UntereNachbarn.Add(mod2)
