@@ -275,7 +275,7 @@ Public Class StatischesModulfeldAluGrid100Plus
                 End If
 
                 'Unterer NAchbar ?
-                If kandidatOben - p_AbstandVertikal_mm <= genUnten AndAlso kandidatOben > genOben Then
+                If kandidatOben - p_AbstandVertikal_mm <= genUnten AndAlso kandidatOben >= genUnten Then
                     If kandidatLinks >= genLinks AndAlso kandidatLinks <= genRechts OrElse
                        kandidatRechts >= genLinks AndAlso kandidatRechts <= genRechts Then
                         GenEinheit.UntererNachbar = einheitkandidat
