@@ -542,7 +542,7 @@ Namespace PVscout.Gestellsystem.Calnovia
               End If
             End If
 
-            If vertikalImBereichDesFelds21 - p_AbstandVertikal_mm <= vertikalImBereichDesFelds2 AndAlso vertikalImBereichDesFelds21 > vertikalImBereichDesFelds1 Then
+            If vertikalImBereichDesFelds21 - p_AbstandVertikal_mm <= vertikalImBereichDesFelds2 AndAlso vertikalImBereichDesFelds21 >= vertikalImBereichDesFelds2 Then
               'Unten
               If (horizontalImBereichDesFelds21 >= horizontalImBereichDesFelds1 AndAlso horizontalImBereichDesFelds21 <= horizontalImBereichDesFelds2) OrElse _
                  (horizontalImBereichDesFelds22 >= horizontalImBereichDesFelds1 AndAlso horizontalImBereichDesFelds22 <= horizontalImBereichDesFelds2) Then
