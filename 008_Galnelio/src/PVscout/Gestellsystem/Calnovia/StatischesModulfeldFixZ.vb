@@ -168,7 +168,7 @@ naechsteSeite2:
                 End If
 naechsteSeite3:
                 'Überprüfung, ob 2tes Modul im unteren Bereich des 1ten Moduls liegt
-                If obereKante2 - p_AbstandVertikal_mm <= untereKante AndAlso obereKante2 > obereKante Then
+                If obereKante2 - p_AbstandVertikal_mm <= untereKante AndAlso obereKante2 >= untereKante Then
                     If (linkeKante2 >= linkeKante AndAlso linkeKante2 <= rechteKante) OrElse (rechteKante2 >= linkeKante AndAlso rechteKante2 <= rechteKante) Then
                     Else
                         ' This is the last side test, so leaving the pair here skips nothing.
