@@ -237,7 +237,7 @@ Public Class StatischesModulfeldSingleFix
                         If Not mod2.UntereNachbarn.Contains(mod1) Then mod2.UntereNachbarn.Add(mod1)
                     End If
                 End If
-                If top_mod2 - p_AbstandVertikal_mm <= bottom_mod1 AndAlso top_mod2 > top_mod1 Then
+                If top_mod2 - p_AbstandVertikal_mm <= bottom_mod1 AndAlso top_mod2 >= bottom_mod1 Then
                     If (left_mod2 >= left_mod1 AndAlso left_mod2 <= right_mod1) OrElse (right_mod2 >= left_mod1 AndAlso right_mod2 <= right_mod1) Then
                         'Ist unterer Nachbar von Modul oben
                         If Not mod1.UntereNachbarn.Contains(mod2) Then mod1.UntereNachbarn.Add(mod2)
