@@ -886,7 +886,7 @@ Namespace PVscout.Gestellsystem.Calnovia
                             If Not pv2.UntereNachbarn.Contains(pv) Then pv2.UntereNachbarn.Add(pv)
                         End If
                     End If
-                    If oben2 - p_AbstandVertikal_mm <= unten1 AndAlso oben2 > oben1 Then
+                    If oben2 - p_AbstandVertikal_mm <= unten1 AndAlso oben2 >= unten1 Then
                         If (links2 >= links1 AndAlso links2 <= rechts1) OrElse (rechts2 >= links1 AndAlso rechts2 <= rechts1) Then
                             If Not pv.UntereNachbarn.Contains(pv2) Then pv.UntereNachbarn.Add(pv2)
                             If Not pv2.ObereNachbarn.Contains(pv) Then pv2.ObereNachbarn.Add(pv)
