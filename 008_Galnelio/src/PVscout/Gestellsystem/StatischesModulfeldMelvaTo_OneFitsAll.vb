@@ -429,7 +429,7 @@ n2:
                 End If
 n3:
                 'prüfe, ob im2 unterer Nachbar von im1 ist
-                If im2oben - p_AbstandVertikal_mm <= im1unten AndAlso im2oben > im1oben Then
+                If im2oben - p_AbstandVertikal_mm <= im1unten AndAlso im2oben >= im1unten Then
                     'Nachbarn überprüfen
                     If im2links >= im1links AndAlso im2links <= im1rechts Then
                     ElseIf im2rechts >= im1links AndAlso im2rechts <= im1rechts Then
