@@ -798,7 +798,7 @@ enX:
                     If Not pvm_neu.UntereNachbarn.Contains(pvm) Then pvm_neu.UntereNachbarn.Add(pvm)
                 End If
 endY:
-                If oben_neu - p_AbstandVertikal_mm <= unten AndAlso oben_neu > oben Then
+                If oben_neu - p_AbstandVertikal_mm <= unten AndAlso oben_neu >= unten Then
                     If links_neu >= links AndAlso links_neu <= rechts Then
                     ElseIf rechts_neu >= links AndAlso rechts_neu <= rechts Then
                     Else
