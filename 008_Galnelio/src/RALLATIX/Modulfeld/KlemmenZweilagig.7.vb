@@ -91,7 +91,7 @@ Namespace RALLATIX.Modulfeld
                         End If
 
                         'Verschiebung nach unten
-                        If y1 - p_AbstandVertikal_mm <= y2Quelle AndAlso y1 > y1Quelle Then   'Ist das zu vergleichende Modul ein unterer Nachbar zum aktuellen Modul.
+                        If y1 - p_AbstandVertikal_mm <= y2Quelle AndAlso y1 >= y2Quelle Then   'Ist das zu vergleichende Modul ein unterer Nachbar zum aktuellen Modul.
                             If (x1 >= x1Quelle AndAlso x1 <= x2Quelle) OrElse
                                (x2 >= x1Quelle AndAlso x2 <= x2Quelle) Then
                                 'Liegt in x-Richtung oder der linken oder der rechten Seite des aktuellen Moduls.
