@@ -275,7 +275,7 @@ abbruchRechterNachbar:
 abbruchOberen:
 
                     'unterer Nachbar erzeugen
-                    If (x_top - p_AbstandVertikal_mm <= aktBottom_mm) AndAlso (x_top > aktTop_mm) Then
+                    If (x_top - p_AbstandVertikal_mm <= aktBottom_mm) AndAlso (x_top >= aktBottom_mm) Then
                         If (x_left >= aktLeft_mm) AndAlso (x_left <= aktRight_mm) Then
                         ElseIf (x_right >= aktLeft_mm) AndAlso (x_right <= aktRight_mm) Then
                         Else
