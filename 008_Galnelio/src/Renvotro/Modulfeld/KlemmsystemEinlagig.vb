@@ -684,7 +684,7 @@ Namespace Renvotro.Modulfeld
                         End If
                     End If
                     'untere nachbarn
-                    If y1_oben - p_AbstandVertikal_mm <= y_unten AndAlso y1_oben > y_oben Then
+                    If y1_oben - p_AbstandVertikal_mm <= y_unten AndAlso y1_oben >= y_unten Then
                         If (x1_links >= x_links AndAlso x1_links <= x_rechts) OrElse (x1_rechts >= x_links AndAlso x1_rechts <= x_rechts) Then
                             If Not modul.UntereNachbarn.Contains(ModulZwei) Then
                                 modul.UntereNachbarn.Add(ModulZwei)
