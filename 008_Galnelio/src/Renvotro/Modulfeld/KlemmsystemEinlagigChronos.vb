@@ -334,7 +334,7 @@ kl2:
                     End If
                 End If
 kl3:
-                If abstandOben - p_AbstandVertikal_mm <= modulUnten AndAlso abstandOben > modulOben Then
+                If abstandOben - p_AbstandVertikal_mm <= modulUnten AndAlso abstandOben >= modulUnten Then
                     'Gehen sie sich irgendwie horizontal überlappen
                     If abstandLinks >= modulLinks AndAlso abstandLinks <= modulRechts Then
                     ElseIf abstandRechts >= modulLinks AndAlso abstandRechts <= modulRechts Then
