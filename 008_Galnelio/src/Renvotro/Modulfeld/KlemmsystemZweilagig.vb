@@ -702,7 +702,7 @@ Namespace Renvotro.Modulfeld
                     End If
 
                     'obere 
-                    If (topnachbar_cm - p_AbstandVertikal_mm <= Tmpbottom_cm AndAlso topnachbar_cm > Tmptop_cm) Then
+                    If (topnachbar_cm - p_AbstandVertikal_mm <= Tmpbottom_cm AndAlso topnachbar_cm >= Tmpbottom_cm) Then
                         'Abstand zwischen oberer und unterer Kante im Abstand
                         If leftnachbar_cm >= Tmpleft_cm AndAlso leftnachbar_cm <= Tmpright_cm OrElse rightnachbar_cm >= Tmpleft_cm AndAlso rightnachbar_cm <= Tmpright_cm Then
 
