@@ -799,7 +799,7 @@ Namespace Renvotro.Modulfeld
                         End If
 
                         'Unterer Nachbar
-                        If nachbarOben - p_AbstandVertikal_mm <= unten AndAlso nachbarOben > oben Then
+                        If nachbarOben - p_AbstandVertikal_mm <= unten AndAlso nachbarOben >= unten Then
                             If (nachbarLinks >= links AndAlso nachbarLinks <= rechts) OrElse (nachbarRechts >= links AndAlso nachbarRechts <= rechts) Then
                                 If Not modul.UntereNachbarn.Contains(nachbar) Then
                                     modul.UntereNachbarn.Add(nachbar)
