@@ -87,7 +87,7 @@ Partial Public Class TritonSuedAufstaenderung
                     End If
                 End If
 
-                If oben_nachbar - p_AbstandVertikal_mm <= unten AndAlso oben_nachbar > oben Then
+                If oben_nachbar - p_AbstandVertikal_mm <= unten AndAlso oben_nachbar >= unten Then
                     If ((links_nachbar >= links AndAlso links_nachbar <= rechts) OrElse (rechts_nachbar >= links AndAlso rechts_nachbar <= rechts)) Then
                         If Not modul1.UntereNachbarn.Contains(modul2) Then
                             modul1.UntereNachbarn.Add(modul2)
