@@ -402,7 +402,7 @@ Namespace SelraRio.Modulfeld
                     End If
 
 
-                    If tGrenzeObenNachbar - p_AbstandVertikal_mm <= tGrenzeUnten AndAlso tGrenzeObenNachbar > tGrenzeOben Then
+                    If tGrenzeObenNachbar - p_AbstandVertikal_mm <= tGrenzeUnten AndAlso tGrenzeObenNachbar >= tGrenzeUnten Then
                         If (tGrenzeLinksNachbar >= tGrenzeLinks AndAlso tGrenzeLinksNachbar <= tGrenzeRechts) OrElse
                            (tGrenzeRechtsNachbar >= tGrenzeLinks AndAlso tGrenzeRechtsNachbar <= tGrenzeRechts) Then
                             tPVGeneratorEinheitControl1.UntererNachbar = tPVGeneratorEinheitControl2
