@@ -311,7 +311,7 @@ Namespace Welvotia.Modulfeld
                     End If
 
                     'Unten - Oben
-                    If l_OAbst_tmp - p_AbstandVertikal_mm <= l_UAbst AndAlso l_OAbst_tmp > l_OAbst Then
+                    If l_OAbst_tmp - p_AbstandVertikal_mm <= l_UAbst AndAlso l_OAbst_tmp >= l_UAbst Then
                         'Die Reihenfelder müssen sich decken. (zahlenmäßig 10 von 20 bis 30 würd ausreichen - aber Optik)
 
                         If (l_LAbst_tmp >= l_LAbst AndAlso l_LAbst_tmp <= l_RAbst) OrElse (l_RAbst_tmp >= l_LAbst AndAlso l_RAbst_tmp <= l_RAbst) Then
