@@ -604,7 +604,7 @@ Public Class Einlagig
                 End If
 
                 'Nachbarn unten
-                If oben2 - p_AbstandVertikal_mm <= unten1 AndAlso oben2 > oben1 Then
+                If oben2 - p_AbstandVertikal_mm <= unten1 AndAlso oben2 >= unten1 Then
                     If (Links2 >= Links1 AndAlso Links2 <= rechts1) OrElse (rechts2 >= Links1 AndAlso rechts2 <= rechts1) Then
 
                         If Mod1.UntereNachbarn.Contains(Mod2) = False Then
