@@ -191,7 +191,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                     End If
                 End If
 
-                If x_oben_mm - p_AbstandVertikal_mm <= p_unten_mm AndAlso x_oben_mm > p_oben_mm Then
+                If x_oben_mm - p_AbstandVertikal_mm <= p_unten_mm AndAlso x_oben_mm >= p_unten_mm Then
                     If (x_links_mm >= p_links_mm AndAlso x_links_mm <= p_rechts_mm) OrElse (x_rechts_mm >= p_links_mm AndAlso x_rechts_mm <= p_rechts_mm) Then
                         If pvm.UntereNachbarn.Contains(pvm2) = False Then
                             pvm.UntereNachbarn.Add(pvm2)
