@@ -262,7 +262,7 @@ Partial Public Class TRICFduoSuedAufstaenderung
                     End If
                 End If
                 ' Check if andereModule directly below unserem Module, and within the AbstandVertikal distance'
-                If (andereOben - p_AbstandVertikal_mm <= modulDown AndAlso andereOben > modulOben) Then
+                If (andereOben - p_AbstandVertikal_mm <= modulDown AndAlso andereOben >= modulDown) Then
                     ' Prüfe, ob die linken oder rechten Punkte von anderesModule  sich mit denen von Modul überlappen'
                     If (((andereLinks >= modulLinks) AndAlso (andereLinks <= modulRechts)) OrElse ((andereRechts >= modulLinks) AndAlso (andereRechts <= modulRechts))) Then
                         If Not Modul.UntereNachbarn.Contains(anderesModul) Then
