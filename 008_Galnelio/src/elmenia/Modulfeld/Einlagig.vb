@@ -540,7 +540,7 @@ Namespace elmenia.Modulfeld
                     End If
 
                     'unterer Nachbar
-                    If y_Oben1 - p_AbstandVertikal_mm <= y_Unten AndAlso y_Oben1 > y_Oben Then
+                    If y_Oben1 - p_AbstandVertikal_mm <= y_Unten AndAlso y_Oben1 >= y_Unten Then
                         If (x_Links1 >= x_Links AndAlso x_Links1 <= x_Rechts) OrElse (x_Rechts1 >= x_Links AndAlso x_Rechts1 <= x_Rechts) Then
                             If Not Modul.UntereNachbarn.Contains(_modul) Then
                                 Modul.UntereNachbarn.Add(_modul)
