@@ -133,7 +133,7 @@ KeinRechterNachbar:
                 End If
 KeinObererNachbar:
 
-                If var_Y_oben - p_AbstandVertikal_mm <= Y_unten AndAlso var_Y_oben > Y_oben Then
+                If var_Y_oben - p_AbstandVertikal_mm <= Y_unten AndAlso var_Y_oben >= Y_unten Then
                     ' das variable modul liegt vertikal direkt auf der Unterseite des akt. Moduls
                     If (var_X_links < X_links OrElse var_X_links > X_rechts) Then
                         If (var_X_rechts < X_links OrElse var_X_rechts > X_rechts) Then
