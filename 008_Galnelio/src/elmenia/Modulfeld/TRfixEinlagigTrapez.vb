@@ -232,7 +232,7 @@ NACHSTES_LINKES_MODUL:
                     End If
 NACHSTES_OBERES_MODUL:
                     ' Ist Modul J ein Unteres Nachbarmodul von I
-                    If Top_J - p_AbstandVertikal_mm <= Bottom AndAlso Top_J > Top Then
+                    If Top_J - p_AbstandVertikal_mm <= Bottom AndAlso Top_J >= Bottom Then
                         If Not ((Left_J >= Left) AndAlso (Left_J <= Right)) AndAlso _
                            Not ((Right_J >= Left) AndAlso (Right_J <= Right)) Then
                             GoTo NACHSTES_UNTERES_MODUL
