@@ -92,7 +92,7 @@ Partial Public Class Zweilagig
                     End If
 
                     'unterer Nachbar
-                    If NachbarOben - p_AbstandVertikal_mm <= Unten AndAlso NachbarOben > Oben Then
+                    If NachbarOben - p_AbstandVertikal_mm <= Unten AndAlso NachbarOben >= Unten Then
                         If (NachbarLinks >= Links AndAlso NachbarLinks <= Rechts) OrElse (NachbarRechts >= Links AndAlso NachbarRechts <= Rechts) Then
                             If Not Modul.UntereNachbarn.Contains(Nachbar) Then
                                 Modul.UntereNachbarn.Add(Nachbar)
