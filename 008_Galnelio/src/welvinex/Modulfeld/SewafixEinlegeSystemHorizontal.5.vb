@@ -292,7 +292,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                     End If
                 End If
                 'Untere Kante
-                If l_topInnerloop - p_AbstandVertikal_mm <= l_bottom AndAlso l_topInnerloop > l_top Then
+                If l_topInnerloop - p_AbstandVertikal_mm <= l_bottom AndAlso l_topInnerloop >= l_bottom Then
                     If (l_leftInnerloop >= l_left AndAlso l_leftInnerloop <= l_right) OrElse _
                         (l_rightInnerloop >= l_left AndAlso l_rightInnerloop <= l_right) Then
                         If Not p_PvModule.UntereNachbarn.Contains(p_PvModuleInnerloop) Then p_PvModule.UntereNachbarn.Add(p_PvModuleInnerloop)
