@@ -311,7 +311,7 @@ Partial Public Class WasefixEinlegeSystemVertikal
 
                 'unterer nachbar
                 ' der Untere muss in der breite überlappen
-                If topLeftYN - p_AbstandVertikal_mm <= bottomRightY AndAlso topLeftYN > topLeftY Then
+                If topLeftYN - p_AbstandVertikal_mm <= bottomRightY AndAlso topLeftYN >= bottomRightY Then
                     If ((topLeftXN >= topLeftX) AndAlso (topLeftXN <= bottomRightX)) OrElse ((bottomRightXN >= topLeftX) AndAlso (bottomRightXN <= bottomRightX)) Then
                         'es ist ein unterer nachbar
                         If Not pvm.UntereNachbarn.Contains(pvmN) Then pvm.UntereNachbarn.Add(pvmN)
