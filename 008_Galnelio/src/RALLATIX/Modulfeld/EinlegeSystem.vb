@@ -1569,7 +1569,7 @@ Namespace RALLATIX.Modulfeld
 
                     'unterer nachbar?
                     If obere2Y - p_AbstandVertikal_mm <= unteresY _
-                            AndAlso obere2Y > obererY Then
+                            AndAlso obere2Y >= unteresY Then
 
                         'liegt links2X ODER rechtes2X auf Strecke der anderen Kante? 
                         If (links2X >= linksX AndAlso links2X <= rechtesX) OrElse _
