@@ -38,9 +38,9 @@ Public Class Klemme
                     Return
                 ElseIf p_reader.NodeType = XmlNodeType.Element Then
                     ' Child elements that neither this class nor the base class recognises are
-                    ' read and discarded.
+                    ' skipped with their content.
                     If Not Me.ReadXmlSelect(p_reader) Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 Else
                     ' Whitespace, comments and other non-element nodes are skipped one node at a
