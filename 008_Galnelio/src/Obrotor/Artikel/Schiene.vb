@@ -66,7 +66,7 @@ Partial Public Class Schiene
                     Case XmlNodeType.Element
                         If Not Me.ReadXmlSelect(p_reader) Then
                             ' An element no reader claimed is consumed here so the loop advances.
-                            p_reader.ReadElementString()
+                            p_reader.Skip()
                         End If
                     Case Else
                         ' Read returns False at end of input; returning here keeps the loop from
