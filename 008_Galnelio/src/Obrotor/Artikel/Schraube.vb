@@ -44,7 +44,7 @@ Public Class Schraube
             While Not (p_reader.LocalName = name And p_reader.NodeType = System.Xml.XmlNodeType.EndElement)
                 If p_reader.NodeType = System.Xml.XmlNodeType.Element Then
                     If Not ReadXmlSelect(p_reader) Then
-                        p_reader.ReadElementString()
+                        p_reader.Skip()
                     End If
                 ElseIf Not p_reader.Read() Then
                     Return
