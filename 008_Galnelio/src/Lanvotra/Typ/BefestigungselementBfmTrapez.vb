@@ -76,8 +76,8 @@ Partial Public Class BefestigungselementBfmTrapez
             End If
 
             ' Reading goes through the child elements in any order. A child whose name is not
-            ' recognised is passed over together with its content.
-            While reader.NodeType = Xml.XmlNodeType.Element
+            ' recognised is passed over together with its content, whitespace between them too.
+            While reader.MoveToContent() = Xml.XmlNodeType.Element
                 name = reader.LocalName()
                 Select Case name
                     Case "TextKey"
