@@ -98,4 +98,23 @@ Public Class LanvotraTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Das Befestigungselement fürs Trapezblech aus eingerücktem XML, wie XmlSerializer das Projekt schreibt: beide Kinder
+    ''' gelesen, der Leser danach hinter dem Element (vorher lief die Schleife am Leerraum nicht an und blieb im Element).
+    ''' </summary>
+    <Fact>
+    Public Sub Lanvotra_Befestigungselement_Trapez_liest_sich_aus_eingeruecktem_XML()
+        Dim l_Reader = System.Xml.XmlReader.Create(New IO.StringReader("<Gestell>" & vbLf & "  <BefestigungselementBfmTrapez>" & vbLf &
+            "    <TextKey>TEXT_NIETE_2</TextKey>" & vbLf & "    <Artikelnummer>A-1</Artikelnummer>" & vbLf & "  </BefestigungselementBfmTrapez>" & vbLf &
+            "  <Danach />" & vbLf & "</Gestell>"))
+        l_Reader.ReadStartElement("Gestell")
+        l_Reader.MoveToContent()
+        Dim l_Bfm As New Lanvotra.Typ.BefestigungselementBfmTrapez()
+        l_Bfm.ReadXml(l_Reader)
+        Assert.Equal("TEXT_NIETE_2", l_Bfm.TextKey)
+        Assert.Equal("A-1", l_Bfm.Artikelnummer)
+        l_Reader.MoveToContent()
+        Assert.Equal("Danach", l_Reader.LocalName)
+    End Sub
+
 End Class

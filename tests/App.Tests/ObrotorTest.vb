@@ -262,4 +262,17 @@ Public Class ObrotorTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Die Profilarten eines Schienentyps aus XML ohne Leerraum zwischen den Tags (wie die binäre Form ihn nicht hat):
+    ''' beide Arten (vorher übersprang das zweite Read das erste Art-Element, die Liste blieb leer).
+    ''' </summary>
+    <Fact>
+    Public Sub Obrotor_Schienentyp_liest_die_Arten_ohne_Leerraum()
+        Dim l_Typ As New Obrotor.Typ.Schienentyp()
+        Dim l_Reader = System.Xml.XmlReader.Create(New IO.StringReader("<Schienentyp><Arten><Art>Basisprofil</Art><Art>Einlegeprofil</Art></Arten></Schienentyp>"))
+        l_Reader.MoveToContent()
+        l_Typ.ReadXml(l_Reader)
+        Assert.Equal({Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Einlegeprofil}, l_Typ.Arten.ToArray())
+    End Sub
+
 End Class
