@@ -54,8 +54,6 @@ Partial Module ModDatenbankGarleRen
             For Each eintrag As Tuple(Of String, String) In value
                 writer.WriteLine(String.Format(zeilenformat, eintrag.Item1, eintrag.Item2))
             Next
-        Catch ex As Exception
-            Throw
         Finally
             If writer IsNot Nothing Then
                 writer.Close()
@@ -148,8 +146,6 @@ Partial Module ModDatenbankGarleRen
             For Each zeile As String In neueInhalte
                 writer.WriteLine(zeile)
             Next
-        Catch ex As Exception
-            Throw
         Finally
             If writer IsNot Nothing Then
                 writer.Close()

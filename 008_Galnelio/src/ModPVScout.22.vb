@@ -131,8 +131,6 @@ Partial Public Module ModPVscout
             Using speicher As New System.IO.StreamWriter(_Pfad, False)
                 speicher.AutoFlush = True
                 speicher.Write(_Stringliste)
-                speicher.Close()
-                speicher.Dispose()
             End Using
 
         Catch ex As Exception

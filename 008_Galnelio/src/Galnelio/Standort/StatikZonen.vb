@@ -435,12 +435,7 @@ Namespace Galnelio.Standort
 
             ' Copy takes every field as it is, so "000042" stays "000042" and an empty ID stays
             ' empty.
-            Try
-                Dim L_StatikZoneCopy = DirectCast(Me.MemberwiseClone(), Galnelio.Standort.StatikZonen)
-                Return L_StatikZoneCopy
-            Catch ex As Exception
-                Return Nothing
-            End Try
+            Return DirectCast(Me.MemberwiseClone(), Galnelio.Standort.StatikZonen)
 
         End Function
 

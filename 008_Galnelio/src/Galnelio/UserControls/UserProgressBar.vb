@@ -247,10 +247,6 @@ Public Class UserProgressBar
 
     Public Overloads Sub Dispose()
         MyBase.Dispose()
-        If Not NeverEndingTimer Is Nothing Then
-            NeverEndingTimer.Stop()
-            NeverEndingTimer = Nothing
-        End If
     End Sub
 
     Private Sub UserProgressBar_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Disposed

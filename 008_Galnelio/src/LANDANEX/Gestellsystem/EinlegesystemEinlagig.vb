@@ -365,17 +365,6 @@ Namespace LANDANEX.Gestellsystem
                     End If
                 End If
 
-            ElseIf t_Dachzeichnung.Dacheindeckung Is Galnelio.Typ.Dacheindeckung.TRAPEZBLECH Then
-                'Trapezblech
-                If Not t_BedarfsListe.ListeQuerMontageSchienen Is Nothing Then
-
-                    t_Schienenbedarf_m = 0
-                    For Each item In t_BedarfsListe.ListeQuerMontageSchienen
-                        t_Schienenbedarf_m += item.Verpackungseinheit / 1000 * item.Anzahl
-                    Next
-                    t_AnzahlSchrauben = t_BedarfsListe.AnzahlBefestigungsmittel_St * 130 / 1000
-                    t_ArtikelUnterkonstruktion = ModDatenbank.GetDatabaseUnterkonstruktion("Modul-Vib 4478")
-                End If
             ElseIf t_Dachzeichnung.Dacheindeckung Is Galnelio.Typ.Dacheindeckung.WELLETERNIT Then
                 ' For corrugated fibre cement, parts are listed only with stock screws, one bolt
                 ' and one bracket per fastener; otherwise nothing is added here.

@@ -341,7 +341,6 @@ Public Class AufstaenderungOstWest
 			' Collects every unit reachable through the four neighbour links from the first
 			' remaining unit.
 			feld = erzeugeZusammenhaengendesFeld(controls(0), feld)
-			If erg Is Nothing Then erg = New List(Of IModulFeld)
 			erg.Add(New MiveTro.Modulfeld.AufstaenderungOstWest(getModuleAusGeneratorEinheiten(feld), r_dach.RoofElemente1, r_dach.DatenZeichnung))
 			'Elemente von der Liste entfernen
 			For Each e In feld
