@@ -109,12 +109,6 @@ Partial Public Class Verschaltung
                     Me.Anschlussklemmen.setzeAnschluss(Me.Wechselrichter.AnzahlEingaenge - 1, p, 0, 0, 0)
                 Next
 
-                ' A combiner that fits ends the search over input counts only if the wiring is
-                ' valid. Otherwise the next input count is tried.
-                If Me.istVerschaltungGueltig() Then
-                    Exit For
-                End If
-
             ElseIf artikelModulverteiler Is Nothing AndAlso artikelFreischalter IsNot Nothing Then
 
                 'Freischalter anschliessen

@@ -21,11 +21,10 @@ Partial Public Class Verschaltung
     Private Sub setzeanschlussklemmenHerstellerUnabhängigwennkeineMVbenoetigt(ByVal p_anzPVModuleProString As Integer, ByVal p_anzStrings As Integer, ByVal p_DCFreischalterErforderlich As Boolean)
         ' Any exception ends the method silently and keeps the entries added so far.
         Try
+            If Me.Anschlussklemmenliste Is Nothing Then
+                Me.Anschlussklemmenliste = New Anschlussklemmenliste
+            End If
             If p_DCFreischalterErforderlich Then
-                If Me.Anschlussklemmenliste Is Nothing Then
-                    Me.Anschlussklemmenliste = New Anschlussklemmenliste
-                End If
-
                 ' With an isolator all strings sit on terminal 0 and the other terminals stay
                 ' empty.
                 Me.Anschlussklemmenliste.Add(Me.Wechselrichter.Anschlussklemmen - 1, 0, p_anzPVModuleProString, p_anzStrings, 0)
@@ -33,9 +32,6 @@ Partial Public Class Verschaltung
                     Me.Anschlussklemmenliste.Add(Me.Wechselrichter.Anschlussklemmen - 1, i, 0, 0, 0)
                 Next
             Else
-                If Me.Anschlussklemmenliste Is Nothing Then
-                    Me.Anschlussklemmenliste = New Anschlussklemmenliste
-                End If
                 ' Without an isolator each string gets its own terminal, starting at 0.
                 For j As Integer = 0 To p_anzStrings - 1
                     Me.Anschlussklemmenliste.Add(Me.Wechselrichter.Anschlussklemmen - 1, j, p_anzPVModuleProString, 1, 0)
