@@ -104,7 +104,7 @@ Namespace PVscout.Dachzeichnung.Data
             ' An empty list gives a size of (0,0). The list itself must be set, because Count is
             ' read without a check.
             If ListeEckpunkteVonLinksUnten_m.Count > 0 Then
-                Dim dachAssGrP As New Drawing2D.GraphicsPath
+                Using dachAssGrP As New Drawing2D.GraphicsPath
                 dachAssGrP.AddPolygon(ListeEckpunkteVonLinksUnten_m.ToArray)
                 'die Koordinaten sind in Meter erfasst worden, in der DarstellungsKlasse wird aber in 
                 'mm umgerechnet
@@ -115,6 +115,7 @@ Namespace PVscout.Dachzeichnung.Data
                 Dim BreiteMaxDesDachteiles_mm As Single = GrenzenDesDachteiles_m.Width * 1000
                 Dim HoeheMaxDesDachteiles_mm As Single = GrenzenDesDachteiles_m.Height * 1000
                 abmessungen_mm = New SizeF(BreiteMaxDesDachteiles_mm, HoeheMaxDesDachteiles_mm)
+                End Using
 
             End If
             Return abmessungen_mm
