@@ -79,9 +79,9 @@ Public Class RoofPoint
                     If Eckpunkt.Y = 0 Then iAnzahlNull += 1
                 End If
             Next
-            ' Two or more origins reduce the list to one origin and drop every other point. For
-            ' example, [(0,0),(0,0),(4,2)] becomes [(0,0)].
-            If iAnzahlNull >= 2 Then
+            ' A list made only of origins is reduced to one origin. For example,
+            ' [(0,0),(0,0)] becomes [(0,0)].
+            If iAnzahlNull >= 2 AndAlso iAnzahlNull = Dachstruktur.ListeEckpunkteVonLinksUnten_m.Count Then
                 Dachstruktur.ListeEckpunkteVonLinksUnten_m.Clear()
                 Dachstruktur.ListeEckpunkteVonLinksUnten_m.Add(New PointF(0, 0))
             ElseIf iAnzahlNull = 1 Then
