@@ -28,7 +28,7 @@ Namespace PVscout.Dachzeichnung
                 Me.Generator = Nothing
                 ' The unit list is kept aside before 67 sets ListePvGeneratorEinheiten to Nothing;
                 ' without this copy the units would be gone after saving.
-                ListeMitPvEinheiten.AddRange(Me.ListePvGeneratorEinheiten)
+                If Not Me.ListePvGeneratorEinheiten Is Nothing Then ListeMitPvEinheiten.AddRange(Me.ListePvGeneratorEinheiten)
             End If
 
             writeXMLvalue(p_writer, "DachAbmessung_a_mm", m_DachAbmessung_a_mm)
