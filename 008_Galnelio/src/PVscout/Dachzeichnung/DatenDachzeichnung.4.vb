@@ -104,6 +104,10 @@ Namespace PVscout.Dachzeichnung
         Public Function getBallastGewichtEckpunkteVonLinksUnten_m() As Dictionary(Of String, List(Of GraphicsPath))
             Dim gewichtBallastzuordnung As New Dictionary(Of String, List(Of PVModul))
             For Each p In Me.ListePVModule
+                If p.Ballastierung Is Nothing Then
+                    Return Nothing
+                End If
+
                 Dim key As String = p.Ballastierung.Ballast_kg
 
                 ' The trailing space keeps modules with an extra ballast note in their own group,
