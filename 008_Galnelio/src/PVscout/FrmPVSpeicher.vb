@@ -67,9 +67,9 @@ Partial Public Class FrmPVSpeicher
             Wechselrichter.KombinierbarePvSpeicher.Add(m_aktuelzuEditierendesPVSpeicher.Artikelnummer)
         Else
             Wechselrichter.Kompatibel = False
-            ' Unchecking drops every combinable storage entry, not only the current article
-            ' number.
-            Wechselrichter.KombinierbarePvSpeicher = Nothing
+            ' Unchecking drops only the current article number from the combinable storage
+            ' entries.
+            Wechselrichter.KombinierbarePvSpeicher.RemoveAll(Function(s) s = m_aktuelzuEditierendesPVSpeicher.Artikelnummer)
         End If
 
         If currentItetmchange Then
