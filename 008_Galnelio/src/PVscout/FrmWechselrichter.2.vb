@@ -11,7 +11,7 @@ Partial Public Class FrmWechselrichter
         Dim suffix As Object = " - " & My.Resources.Copy & " - "
 
         Dim istKopie As Boolean = False
-        istKopie = p_newWR.bez.de.IndexOf(suffix) <> -1 OrElse p_newWR.bez.en.IndexOf(suffix) <> -1 OrElse p_newWR.modell.IndexOf(suffix) <> -1
+        istKopie = (Not IsNothing(p_newWR.bez.de) AndAlso p_newWR.bez.de.IndexOf(suffix) <> -1) OrElse (Not IsNothing(p_newWR.bez.en) AndAlso p_newWR.bez.en.IndexOf(suffix) <> -1) OrElse (Not IsNothing(p_newWR.modell) AndAlso p_newWR.modell.IndexOf(suffix) <> -1)
 
         If p_i <> -1 AndAlso istKopie Then
             If Not IsNothing(p_newWR.bez.de) Then
