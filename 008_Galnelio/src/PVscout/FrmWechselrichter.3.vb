@@ -24,11 +24,12 @@ Partial Public Class FrmWechselrichter
         Dim anzahlMPPTracker As Integer = 0
         Dim MPPiPacNennMax As Decimal = 0.0
 
-        ' txtAnzahlMPPI is already non-empty here. The tracker count and the maximum MPP power are
-        ' read only when txtPdcMaximalMPP is also filled; otherwise both stay 0.
-        If Not [String].IsNullOrEmpty(txtAnzahlMPPI.Text) AndAlso Not [String].IsNullOrEmpty(txtPdcMaximalMPP.Text) Then
+        ' txtAnzahlMPPI is already non-empty here. The maximum MPP power is read only when
+        ' txtPdcMaximalMPP is filled; otherwise it stays 0.
+        If Not [String].IsNullOrEmpty(txtAnzahlMPPI.Text) Then
             anzahlMPPTracker = txtAnzahlMPPI.getValueAsInteger()
-
+        End If
+        If Not [String].IsNullOrEmpty(txtPdcMaximalMPP.Text) Then
             MPPiPacNennMax = txtPdcMaximalMPP.getValueAsDecimal()
         End If
 
@@ -171,8 +172,7 @@ Partial Public Class FrmWechselrichter
         ' Typed in percent, kept as a fraction (96.5 gives 0.965), as the import sets it and the yield reads it.
         WR.WirkungsgradEuro = txtEuroWirkungsgrad.getValueAsDecimal() / 100
         WR.ML = txtML.getValueAsDecimal()
-        ' Names in VB are case-insensitive, so this is the local anzahlMPPTracker. It is 0 when
-        ' txtPdcMaximalMPP was empty.
+        ' Names in VB are case-insensitive, so this is the local anzahlMPPTracker.
         WR.MPPTrackerMPPI = AnzahlMPPTracker
         WR.MPPTrackerMaxMPP = MPPiPacNennMax
         ' nothing fills the technology choice: without a chosen entry UNBEKANNT, as for the phase count below (schreibeWerte shows it)
