@@ -51,6 +51,12 @@ Namespace PVscout.Gestellsystem.Calnovia
     Private m_isAluGridPlus As Boolean
 
     ''' <summary>
+    ''' Aufständerungswinkel, mit dem m_Berechnungen erzeugt wurde
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private m_BerechnungenWinkel As Global.Calnovia.Montagesysteme.AluGrid100.Berechnungen.Aufstaenderungswinkel
+
+    ''' <summary>
     ''' Benötigte Rest-Stangenlänge für Meldung
     ''' </summary>
     ''' <remarks></remarks>
@@ -239,10 +245,10 @@ Namespace PVscout.Gestellsystem.Calnovia
 
     Public Overridable ReadOnly Property Berechnungen As Global.Calnovia.Montagesysteme.AluGrid100.Berechnungen
       Get
-        ' The calculations are rebuilt only when the module changes. Changing
-        ' Aufstaenderungswinkel alone keeps the old object.
-        If m_Berechnungen Is Nothing OrElse Not Modul.Equals(m_Berechnungen.PvModul) Then
+        ' The calculations are rebuilt when the module or Aufstaenderungswinkel changes.
+        If m_Berechnungen Is Nothing OrElse Not Modul.Equals(m_Berechnungen.PvModul) OrElse m_BerechnungenWinkel <> Aufstaenderungswinkel Then
           m_Berechnungen = New Global.Calnovia.Montagesysteme.AluGrid100.Berechnungen(CType(Modul, Galnelio.Artikel.PVModul), Aufstaenderungswinkel)
+          m_BerechnungenWinkel = Aufstaenderungswinkel
         End If
         Return m_Berechnungen
       End Get
@@ -356,6 +362,10 @@ Namespace PVscout.Gestellsystem.Calnovia
           End If
         End If
       Next
+      If l_Restlaenge > 0 Then
+        Dim artikel As Galnelio.Artikel.Artikel = getDatabaseCalnoviaAlugridSchienen()(0)
+        liste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 1, artikel.Verpackungseinheit, artikel, dz.ID))
+      End If
       Me.m_BerechnenGrundtraegerVerbinder = False
 
       'Ausgabe der Menge nicht über Durchlaufträger, sondern über Verbinder
@@ -396,6 +406,9 @@ Namespace PVscout.Gestellsystem.Calnovia
       For Each grundSchiene As Global.Calnovia.Artikel.Schiene In verfuegbareSchienen
         ' An article whose rod length is 0 is the cut-to-size article. Every longer rod is offered
         ' to the cutter, and the longest one is passed as the preferred rod.
+        If grundSchiene Is Nothing Then
+          Continue For
+        End If
         If grundSchiene.SchienenLaenge_mm > 0 Then
           listeSchienen.Add(grundSchiene)
           If groesteSchiene Is Nothing OrElse groesteSchiene.SchienenLaenge_mm < grundSchiene.SchienenLaenge_mm Then
@@ -819,6 +832,11 @@ Namespace PVscout.Gestellsystem.Calnovia
         End If
         Return True
       Catch ex As Exception
+        ' The units placed so far stay. True keeps the roof from laying its own grid of
+        ' single modules beside them, so only the scale is reset here.
+        If TypeOf (p_roofelemente) Is Galnelio.Dachzeichnung.RoofElemente Then
+          CType(p_roofelemente, Galnelio.Dachzeichnung.RoofElemente).RoofScale(1.0F)
+        End If
         Return True
       End Try
     End Function
