@@ -563,8 +563,8 @@ Namespace PVscout.Gestellsystem.Calnovia
         Dim l_AnzahlModuleQuer As Integer = l_MaxAnzahlModule
         Dim l_AnzahlModuleHoch As Integer = 1
 
-        ' da aktuell nur hochkant montiert bzw konfiguriert werden kann.
-        Dim l_Hochkant As Boolean = True
+        ' da aktuell nur quer montiert bzw konfiguriert werden kann.
+        Dim l_Hochkant As Boolean = False
 
         Dim l_ModullaengeM As Double = l_AnzahlModuleHoch * Modul.Laenge_mm / 1000 + (l_AnzahlModuleHoch - 1) * VertikalAbstand_m(l_Hochkant)
         Dim l_ModulbreiteM As Double = l_AnzahlModuleQuer * Modul.Breite_mm / 1000 + (l_AnzahlModuleQuer - 1) * HorizontalAbstand_m(l_Hochkant)
