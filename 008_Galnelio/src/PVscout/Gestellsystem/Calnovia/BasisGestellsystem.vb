@@ -346,15 +346,15 @@ Public MustInherit Class BasisGestellsystem
     End Function
 
     ''' <summary>
-    ''' Both branches give the same product: two middle clamps per gap between neighbours, per row.
-    ''' Example: 4 side by side and 3 high gives 3 * 2 * 3 = 18.
+    ''' Two middle clamps per gap between neighbours, per row, with rows taken as in errechneEndklemmen.
+    ''' Example: a portrait field 4 side by side and 3 high gives 3 * 2 * 3 = 18.
     ''' </summary>
     Protected Shared Function errechneMittelklemmen(ByVal p_DZ As Galnelio.Dachzeichnung.Data.Dachzeichnung) As Integer
         For Each l_Modulfeld As Modulfield In p_DZ.ListeModulfelder
             If l_Modulfeld.IstHochformat Then
                 errechneMittelklemmen += (l_Modulfeld.PVModuleNebeneinander - 1) * 2 * l_Modulfeld.PVModuleUebereinander
             Else
-                errechneMittelklemmen += l_Modulfeld.PVModuleUebereinander * 2 * (l_Modulfeld.PVModuleNebeneinander - 1)
+                errechneMittelklemmen += (l_Modulfeld.PVModuleUebereinander - 1) * 2 * l_Modulfeld.PVModuleNebeneinander
             End If
         Next
     End Function
