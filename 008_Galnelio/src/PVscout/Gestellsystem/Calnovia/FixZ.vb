@@ -323,16 +323,16 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
             Dim gFaktorLaenge As Integer = 100
             Dim gHochkant As Boolean = True
             Dim gFaktorHaken As Double = gFaktorLaenge * 2
-            Dim gModulfeldBreite As Double = CDbl(Me.Modul.Breite_mm / 1000 * gFaktorBreite + (Me.HorizontalAbstand_m(gHochkant) * gFaktorBreite - 1))
+            Dim gModulfeldBreite As Double = CDbl(Me.Modul.Breite_mm / 1000 * gFaktorBreite + (Me.HorizontalAbstand_m(gHochkant) * (gFaktorBreite - 1)))
             Dim gAuflageBreite As Double = gModulfeldBreite - CDbl(2 * Me.KragarmEindimensional_m)
-            ' CInt rounds to the nearest integer (banker's rounding on .5); it does not round up.
-            Dim gAnzahlHakenModulkante As Integer = CInt(gAuflageBreite / CDbl(Me.MaximalerBefestigungsMittelabstandErsteDimension_m(gHochkant)) + 1)
+            ' Math.Ceiling rounds the number of spans up, so the spacing never exceeds the maximum.
+            Dim gAnzahlHakenModulkante As Integer = CInt(Math.Ceiling(gAuflageBreite / CDbl(Me.MaximalerBefestigungsMittelabstandErsteDimension_m(gHochkant))) + 1)
 
             ' Models a field of 100 × 100 modules in portrait. Each row edge is held by two rails,
             ' so there are 200 rail runs. Field length is 100 rows plus 99 row gaps. Example: a 1
             ' m wide module with a 0.012 m gap, 0.48 m overhang and 1.2 m spacing gives a width of
-            ' 100.2 m and CInt(99.24 / 1.2 + 1) = 84 fixings per run. A 1.7 m module with a 0.02 m
-            ' gap gives a length of 171.98 m, so 84 · 200 / (100.2 · 171.98) ≈ 0.975 fixings per
+            ' 101.188 m and Ceiling(100.228 / 1.2) + 1 = 85 fixings per run. A 1.7 m module with a 0.02 m
+            ' gap gives a length of 171.98 m, so 85 · 200 / (101.188 · 171.98) ≈ 0.977 fixings per
             ' m².
             Return CDec(gAnzahlHakenModulkante * gFaktorHaken / (gModulfeldBreite * CDbl((Me.Modul.Laenge_mm / 1000 + Me.VertikalAbstand_m(gHochkant)) * gFaktorLaenge - Me.VertikalAbstand_m(gHochkant))))
         End Get
@@ -574,16 +574,17 @@ Partial Public Class FixZ : Inherits BasisGestellCalnovia : Implements Galnelio.
                 Dim gType As System.Type = System.Type.GetType(gName)
                 If gType Is Nothing Then
                     Trace.TraceError("Schienentyp nicht gefunden: " & gName & ".")
+                    Throw New System.TypeLoadException("Schienentyp nicht gefunden: " & gName & ".")
                 ElseIf Not GetType(Global.Calnovia.Typ.Schienentyp).IsAssignableFrom(gType) Then
                     Trace.TraceError("Kein Schienentyp: " & gName & ".")
                     Throw New System.InvalidCastException("Kein Schienentyp: " & gName & ".")
                 End If
-                ' The instance is created with its parameterless constructor and assigned before
-                ' ReadXml fills it. The setter's designation mapping therefore sees the empty
-                ' instance, not the designation that is read.
+                ' The instance is created with its parameterless constructor and filled by ReadXml
+                ' before it is assigned. The setter's designation mapping therefore sees the
+                ' designation that is read.
                 Dim gInstance As Global.Calnovia.Typ.Schienentyp = CType(gType.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Global.Calnovia.Typ.Schienentyp)
+                gInstance.ReadXml(p_reader)
                 Me.Schienentyp = gInstance
-                Me.Schienentyp.ReadXml(p_reader)
             Case "Holzschraube"
                 Me.Holzschraube = New Global.Calnovia.Artikel.Schraube
                 Me.Holzschraube.ReadXml(p_reader)
