@@ -264,22 +264,22 @@ Public Class FixZParameter
         ' Attributes must be read before ReadElementString moves past the element; Enum.Parse
         ' throws on a missing or unknown name.
         m_GewaehltesSystem = CType([Enum].Parse(Me.m_GewaehltesSystem.GetType(), reader.GetAttribute("p_GewaehltesSystem")), System)
-        m_Modulhoehe = Global.System.Xml.XmlConvert.ToDouble(reader.GetAttribute("p_Modulhoehe").Replace(".", ","))
-        m_Dachneigung = Global.System.Xml.XmlConvert.ToDouble(reader.GetAttribute("p_Dachneigung").Replace(".", ","))
-        m_Einrueckabstand = Global.System.Xml.XmlConvert.ToDouble(reader.GetAttribute("p_Einrueckabstand").Replace(".", ","))
-        m_Sonneneinfallswinkel = Global.System.Xml.XmlConvert.ToDouble(reader.GetAttribute("p_Sonneneinfallswinkel").Replace(".", ","))
+        m_Modulhoehe = Global.System.Xml.XmlConvert.ToDouble(reader.GetAttribute("p_Modulhoehe").Replace(",", "."))
+        m_Dachneigung = Global.System.Xml.XmlConvert.ToDouble(reader.GetAttribute("p_Dachneigung").Replace(",", "."))
+        m_Einrueckabstand = Global.System.Xml.XmlConvert.ToDouble(reader.GetAttribute("p_Einrueckabstand").Replace(",", "."))
+        m_Sonneneinfallswinkel = Global.System.Xml.XmlConvert.ToDouble(reader.GetAttribute("p_Sonneneinfallswinkel").Replace(",", "."))
         reader.ReadElementString()
     End Sub
 
     Public Sub WriteXml(ByVal writer As Global.System.Xml.XmlWriter) Implements Global.System.Xml.Serialization.IXmlSerializable.WriteXml
         ' The enum is stored by name, so renaming a member breaks older files.
         writer.WriteAttributeString("p_GewaehltesSystem", Me.m_GewaehltesSystem.ToString())
-        ' ToString() follows the current culture, so the decimal separator written depends on the
+        ' XmlConvert writes the invariant format, so the decimal separator does not depend on the
         ' machine.
-        writer.WriteAttributeString("p_Modulhoehe", m_Modulhoehe.ToString())
-        writer.WriteAttributeString("p_Dachneigung", m_Dachneigung.ToString())
-        writer.WriteAttributeString("p_Einrueckabstand", m_Einrueckabstand.ToString())
-        writer.WriteAttributeString("p_Sonneneinfallswinkel", m_Sonneneinfallswinkel.ToString())
+        writer.WriteAttributeString("p_Modulhoehe", Global.System.Xml.XmlConvert.ToString(m_Modulhoehe))
+        writer.WriteAttributeString("p_Dachneigung", Global.System.Xml.XmlConvert.ToString(m_Dachneigung))
+        writer.WriteAttributeString("p_Einrueckabstand", Global.System.Xml.XmlConvert.ToString(m_Einrueckabstand))
+        writer.WriteAttributeString("p_Sonneneinfallswinkel", Global.System.Xml.XmlConvert.ToString(m_Sonneneinfallswinkel))
     End Sub
 
 #End Region
