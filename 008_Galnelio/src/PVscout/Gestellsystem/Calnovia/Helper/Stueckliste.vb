@@ -65,12 +65,12 @@ Public Class Stueckliste
                 ' found, the piece is not listed at all.
                 If getDatabaseSchieneCalnovia(CType(schienenProfil, Global.Calnovia.Artikel.Schiene).Schienentyp, Galnelio.Typ.Unit.STANGE, Not p_Schiene6MeterVerwenden, CType(dz.PVModul, Galnelio.Artikel.PVModul), p_gestell).Count > 0 Then
                     Dim stangenArtikel As Galnelio.Artikel.Artikel = getDatabaseSchieneCalnovia(CType(schienenProfil, Global.Calnovia.Artikel.Schiene).Schienentyp, Galnelio.Typ.Unit.STANGE, Not p_Schiene6MeterVerwenden, CType(dz.PVModul, Galnelio.Artikel.PVModul), p_gestell)(0)
-                    ' The last piece adds its closing bar here (2 if it overflows the current
-                    ' one), before the general check below also runs for it.
+                    ' The last piece adds its closing bar here; if it overflows the current
+                    ' one, the general check below also runs for it and counts the full bar.
                     If Zaehler = querFuehrungsSchienenListe.Count - 1 Then
                         If RestMeterAufgebraucht + (schienenProfil.Laenge_m * 1000) >= 4000 Then
 
-                            stuecklistenEintraege.Add(New BillOfMaterialsItem(-1, 2, stangenArtikel.Verpackungseinheit, stangenArtikel, dz.ID))
+                            stuecklistenEintraege.Add(New BillOfMaterialsItem(-1, 1, stangenArtikel.Verpackungseinheit, stangenArtikel, dz.ID))
                         Else
                             stuecklistenEintraege.Add(New BillOfMaterialsItem(-1, 1, stangenArtikel.Verpackungseinheit, stangenArtikel, dz.ID))
 
