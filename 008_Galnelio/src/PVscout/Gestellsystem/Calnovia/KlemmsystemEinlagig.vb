@@ -201,20 +201,20 @@ Namespace PVscout.Gestellsystem.Calnovia
                 Dim anzHakenProReihe As Double = Faktor * 2
 
                 'rechnerisch bestimmen
-                Dim Auflagelast_N_pro_m As Double = CDbl(Modul.Breite_mm / 1000 * Faktor_cm + (Me.HorizontalAbstand_m(schieneHochkant) * Faktor_cm - 1))
+                Dim Auflagelast_N_pro_m As Double = CDbl(Modul.Breite_mm / 1000 * Faktor_cm + (Me.HorizontalAbstand_m(schieneHochkant) * (Faktor_cm - 1)))
                 ' The overhang is taken off at both rail ends, so only the span between the outer
                 ' hooks is split into hook spacings.
                 Dim AuflagelastMinuskg As Double = Auflagelast_N_pro_m - CDbl(2 * KragarmEindimensional_m)
 
                 'Wie viele horizontale Hakenabstände gibt es?
-                Dim anzHaken As Integer = CInt(AuflagelastMinuskg / CDbl(Me.MaximalerBefestigungsMittelabstandErsteDimension_m(schieneHochkant)) + 1)
+                Dim anzHaken As Integer = CInt(Math.Ceiling(AuflagelastMinuskg / CDbl(Me.MaximalerBefestigungsMittelabstandErsteDimension_m(schieneHochkant)))) + 1
 
-                ' anzHaken is the number of spacings plus one; CInt rounds to the nearest integer,
-                ' with halves going to even. The result is hooks per row times 2 * 100 rows,
+                ' anzHaken is the number of spacings, rounded up, plus one. The result is hooks
+                ' per row times 2 * 100 rows,
                 ' divided by the field area. The height is 100 rows of module length plus gap,
                 ' minus one trailing gap. Example: width 100 m, Kragarm 0.3 m and spacing 0.8 m
-                ' give CInt(99.4 / 0.8 + 1) = 125. Module length 1.7 m and gap 0.01 m give a
-                ' height of 170.99 m, so 125 * 200 / (100 * 170.99) ≈ 1.46.
+                ' give Ceiling(99.4 / 0.8) + 1 = 126. Module length 1.7 m and gap 0.01 m give a
+                ' height of 170.99 m, so 126 * 200 / (100 * 170.99) ≈ 1.47.
                 Dim hakenProQuadratmeter As Decimal = CDec(anzHaken * anzHakenProReihe / _
                                                            (Auflagelast_N_pro_m * CDbl((Modul.Laenge_mm / 1000 + Me.VertikalAbstand_m(schieneHochkant)) * Faktor - Me.VertikalAbstand_m(schieneHochkant))))
                 Return hakenProQuadratmeter
@@ -331,6 +331,8 @@ Namespace PVscout.Gestellsystem.Calnovia
                     Dim klasse As Type = Type.GetType(typName)
                     If klasse Is Nothing Then
                         Trace.TraceError("Typ '" & typName & "' wurde nicht gefunden.")
+                        p_reader.Skip()
+                        Return True
                     End If
                     Dim schiene As Global.Calnovia.Typ.Schienentyp = CType(klasse.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Global.Calnovia.Typ.Schienentyp)
                     Me.Schienentyp = schiene
@@ -343,6 +345,8 @@ Namespace PVscout.Gestellsystem.Calnovia
                 Case "Dachkonstruktion"
                     Me.Dachkonstruktion = New Galnelio.Typ.Dachkonstruktion
                     Me.Dachkonstruktion.ReadXml(p_reader)
+                    If Galnelio.Typ.Base.Equals(Me.Dachkonstruktion, Galnelio.Typ.Dachkonstruktion.SPARRENDACH) Then Me.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+                    If Galnelio.Typ.Base.Equals(Me.Dachkonstruktion, Galnelio.Typ.Dachkonstruktion.PFETTENDACH) Then Me.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.PFETTENDACH
 
                 Case "TrapezAktiv"
                     ' ReadElementString consumes the element, so the reader is already past it
@@ -500,8 +504,8 @@ Namespace PVscout.Gestellsystem.Calnovia
             Dim maxDKAbstand As Double = CDbl(p_PVModul.Dicke_mm)
 
             ' Framed or unknown modules choose RAPID or ALUMINIUM clamps by RapidKlemmeVerwenden.
-            ' Frameless modules choose by the rail's Bezeichnung, which requires Schienentyp to be
-            ' set. The first matching database clamp wins, so database order decides between equal
+            ' Frameless modules choose by the rail's Bezeichnung; without a Schienentyp no clamp
+            ' is found. The first matching database clamp wins, so database order decides between equal
             ' candidates.
             If Galnelio.Typ.PVModulrahmen.Equals(p_PVModul.ModulRahmen, Galnelio.Typ.PVModulrahmen.RAHMEN) OrElse _
                 Galnelio.Typ.PVModulrahmen.Equals(p_PVModul.ModulRahmen, Galnelio.Typ.PVModulrahmen.UNBEKANNT) Then
@@ -525,6 +529,9 @@ Namespace PVscout.Gestellsystem.Calnovia
                         End If
                     End If
                 Next
+
+            ElseIf Me.Schienentyp Is Nothing Then
+                Return Nothing
 
             ElseIf String.Equals(Me.Schienentyp.Bezeichnung, "378532 SL-PlusS SL1 L+=") Then
 
@@ -595,6 +602,9 @@ Namespace PVscout.Gestellsystem.Calnovia
                         End If
                     End If
                 Next
+
+            ElseIf Me.Schienentyp Is Nothing Then
+                Return Nothing
 
             ElseIf String.Equals(Me.Schienentyp.Bezeichnung, "378532 SL-PlusS SL1 L+=") Then
 
