@@ -204,7 +204,7 @@ Namespace PVscout.Gestellsystem.Calnovia
                     Return False
                 End If
 
-                If (Not (A.Schienentyp.Equals(B.Schienentyp))) Then
+                If (Not Object.Equals(A.Schienentyp, B.Schienentyp)) Then
                     Return False
                 End If
 
@@ -561,7 +561,7 @@ Namespace PVscout.Gestellsystem.Calnovia
 
                 Dim LAuskragung As Decimal
 
-                getAuskragung_m(True)
+                LAuskragung = CDec(getAuskragung_m(True))
 
                 Return LAuskragung
 
@@ -766,6 +766,7 @@ Namespace PVscout.Gestellsystem.Calnovia
 
                     If (schienenTypType Is Nothing) Then
                         System.Diagnostics.Trace.TraceError(SprachLibrary.GetSprache().Fehler_TypeNichtGefunden(schienenTypStr))
+                        Throw New TypeLoadException(SprachLibrary.GetSprache().Fehler_TypeNichtGefunden(schienenTypStr))
                     ElseIf (Not GetType(Global.Calnovia.Typ.Schienentyp).IsAssignableFrom(schienenTypType)) Then
                         System.Diagnostics.Trace.TraceError(SprachLibrary.GetSprache().Fehler_TypeNichtGefunden(schienenTypStr))
                         Throw New InvalidCastException(SprachLibrary.GetSprache().Fehler_TypeNichtGefunden(schienenTypStr))
