@@ -376,7 +376,7 @@ Namespace PVscout.Gestellsystem.Calnovia
                         End If
                     End If
                     'unten liegende einheit: die obere kante von b liegt unter a, höchstens um den abstand entfernt
-                    If Anfangybe - p_AbstandVertikal_mm <= Endy And Anfangybe > Anfangy Then
+                    If Anfangybe - p_AbstandVertikal_mm <= Endy And Anfangybe >= Endy Then
                         If Anfangxbe >= Anfangx And Anfangxbe <= Endx Then 'b's linke seite liegt im x-bereich von a
                             an.UntererNachbar = be
                             be.ObererNachbar = an
@@ -390,10 +390,10 @@ Namespace PVscout.Gestellsystem.Calnovia
             'feldeinordnung nach zusammenhang.
             Dim l_eafl = New List(Of Controls.IGeneratorEinheit)(pvGeneratorEinheiten)
             Dim ZusammenhaengendesModulFeld As List(Of Controls.IGeneratorEinheit)
-            Dim liste_mofe As List(Of IModulFeld) = Nothing
+            Dim liste_mofe As List(Of IModulFeld) = New List(Of IModulFeld)()
             ' Each pass takes the first remaining unit, collects everything reachable through
             ' neighbour links, and removes that whole group. Each connected group therefore
-            ' becomes exactly one module field. With an empty input the result is Nothing.
+            ' becomes exactly one module field. With an empty input the result is an empty list.
             While l_eafl.Count > 0
                 'den ersten relevanten ermitteln, und dessen zusammenhangende FEs
                 ZusammenhaengendesModulFeld = New List(Of Controls.IGeneratorEinheit)
