@@ -31,8 +31,8 @@ Public Class StatischesModulfeldAluGridPlus
 
     Public Overrides Sub setzeGestellsystem()
         ' Clearing first stops a rerun from doubling the rails. Gaps and edge-zone marking come
-        ' after the rails are placed. An exception skips the remaining steps and leaves the rails
-        ' placed so far.
+        ' after the rails are placed. An exception skips the remaining steps, is written to the
+        ' console and removes the rails placed so far.
         Try
             Schienen.Clear()
 
@@ -42,6 +42,8 @@ Public Class StatischesModulfeldAluGridPlus
             makiereModuleImRandBereich()
 
         Catch ex As Exception
+            Console.WriteLine(ex.ToString())
+            Schienen.Clear()
         End Try
 
 
@@ -123,10 +125,12 @@ Public Class StatischesModulfeldAluGridPlus
                 For Each modul In mr.ModuleDerReihe
 
                     ' A module within 1 cm of the row's left edge starts a piece at its own left
-                    ' edge. Because of the GoTo, a row of one module gets only this piece and no
-                    ' right-edge piece.
+                    ' edge. A row of one module also gets a piece ending flush with its right edge.
                     If Math.Abs(modul.Left_cm - (mr.X_Links_mm / 10)) <= 1 Then
                         vorhandeneSchienen_parallel(reihenposition).Add(New Galnelio.Dachzeichnung.Strecke(modul.Left_cm, modul.Left_cm + schwellenAbstand))
+                        If Math.Abs((modul.Right_cm) - (mr.X_Rechts_mm / 10)) <= 1 Then
+                            vorhandeneSchienen_parallel(reihenposition).Add(New Galnelio.Dachzeichnung.Strecke((modul.Right_cm) - schwellenAbstand, (modul.Right_cm)))
+                        End If
                         GoTo nextmodul
                     End If
 
