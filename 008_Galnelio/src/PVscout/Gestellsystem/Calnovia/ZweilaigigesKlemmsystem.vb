@@ -488,6 +488,7 @@ Namespace PVscout.Gestellsystem.Calnovia
 
             Dim SummeMetervongesamtenSchienen As Decimal = 0
             Dim AnzahlStangen6m As Integer = 0
+            Dim LetzteSchiene6m As Global.Calnovia.Artikel.Schiene = Nothing
 
             Stueckliste.AddRange(PVscout.Gestellsystem.Calnovia.Helper.Stueckliste.GetSchienenUndVerbinderModultraeger(DatenDachzeichnung.getModulTraegerSchienen(), DatenDachzeichnung, ModPVscout.getNurStangenware(), Schiene6MeterVerwenden, ModulTraegerschienentyp, GewuenschteStangenLaengeFuerStuecklistenBerechnung_m, Me))
 
@@ -507,6 +508,7 @@ Namespace PVscout.Gestellsystem.Calnovia
                     Stueckliste.Add(New BillOfMaterialsItem(-1, 1, Schiene.Laenge_m, Schiene, DatenDachzeichnung.ID))
                 Else
                     Dim Schiene6m As Global.Calnovia.Artikel.Schiene = ModDatenbankCalnovia.getDatabaseSchieneCalnovia(DirectCast(Schiene, Global.Calnovia.Artikel.Schiene).Schienentyp, Galnelio.Typ.Unit.STANGE, Not Schiene6MeterVerwenden, DatenDachzeichnung.PVModul, Me)(0)
+                    LetzteSchiene6m = Schiene6m
                     ' The running total is in millimetres. When the total plus the next piece
                     ' reaches 4000 mm, one stock package is listed and the total restarts at that
                     ' piece. For example, 1.5 m, 2.0 m and then 1.0 m give 1500, 3500 and then
@@ -519,6 +521,9 @@ Namespace PVscout.Gestellsystem.Calnovia
                     End If
                 End If
             Next
+            If SummeMetervongesamtenSchienen > 0 AndAlso LetzteSchiene6m IsNot Nothing Then
+                Stueckliste.Add(New BillOfMaterialsItem(-1, 1, LetzteSchiene6m.Verpackungseinheit, LetzteSchiene6m, DatenDachzeichnung.ID))
+            End If
 
             ' The flag is cleared so later cuts outside this list no longer change the base
             ' connector count.
@@ -871,6 +876,7 @@ Namespace PVscout.Gestellsystem.Calnovia
 
                     If Typ Is Nothing Then
                         Trace.TraceError("" & c_XML_ELEMENT_MODULTRAEGERSCHIENENTYP & "" & TypName & "")
+                        Throw New TypeLoadException(TypName)
                     ElseIf Not GetType(Schienentyp).IsAssignableFrom(Typ) Then
                         Throw New InvalidCastException(TypName)
                     End If
@@ -890,6 +896,7 @@ Namespace PVscout.Gestellsystem.Calnovia
 
                     If Typ Is Nothing Then
                         Trace.TraceError("" & c_XML_ELEMENT_GRUNDTRAEGERSCHIENENTYP & "" & TypName & "")
+                        Throw New TypeLoadException(TypName)
                     ElseIf Not GetType(Schienentyp).IsAssignableFrom(Typ) Then
                         Throw New InvalidCastException(TypName)
                     End If
