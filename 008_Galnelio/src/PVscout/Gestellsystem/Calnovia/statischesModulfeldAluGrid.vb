@@ -306,7 +306,7 @@ Namespace PVscout.Gestellsystem.Calnovia
                     End If
 
                     If l_currentTopModul - p_AbstandVertikal_mm <= heightModule Then
-                        If l_currentTopModul > topModule Then
+                        If l_currentTopModul >= heightModule Then
 
                             l_currentNachbar = p_m
 
