@@ -94,7 +94,7 @@ Public Class Gestellsystemtyp
             Return True
         End If
 
-        Return True
+        Return p1.Equals(p2)
     End Function
 
     Public Overrides Function GetHashCode() As Integer
