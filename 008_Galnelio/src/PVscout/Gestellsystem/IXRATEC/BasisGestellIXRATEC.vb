@@ -718,6 +718,8 @@ Namespace PVscout.Gestellsystem.IXRATEC
 					Typ = Type.GetType(assemblyQualifiedName)
 					If Typ Is Nothing Then
 						System.Diagnostics.Trace.TraceError(Gestellsystem.IXRATEC.BasisGestellIXRATEC.c_XML_ATTRIBUT_TYP & " = " & assemblyQualifiedName)
+						p_reader.Skip()
+						Return True
 					ElseIf Not GetType(Global.IXRATEC.Artikel.Haken).IsAssignableFrom(Typ) Then
 						System.Diagnostics.Trace.TraceError(Gestellsystem.IXRATEC.BasisGestellIXRATEC.c_XML_ATTRIBUT_TYP & " = " & assemblyQualifiedName)
 						Throw New InvalidCastException(Gestellsystem.IXRATEC.BasisGestellIXRATEC.c_XML_ATTRIBUT_TYP & " = " & assemblyQualifiedName)
