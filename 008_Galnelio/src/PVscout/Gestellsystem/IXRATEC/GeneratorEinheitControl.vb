@@ -141,6 +141,12 @@ Namespace PVscout.Gestellsystem.IXRATEC
             m_RechterNachbar = findeEinheit(m_ID_RechterNachbar, einheiten)
             m_ObererNachbar = findeEinheit(m_ID_ObererNachbar, einheiten)
             m_UntererNachbar = findeEinheit(m_ID_UntererNachbar, einheiten)
+            If (m_ID_LinkerNachbar > 0 AndAlso m_LinkerNachbar Is Nothing) OrElse _
+               (m_ID_RechterNachbar > 0 AndAlso m_RechterNachbar Is Nothing) OrElse _
+               (m_ID_ObererNachbar > 0 AndAlso m_ObererNachbar Is Nothing) OrElse _
+               (m_ID_UntererNachbar > 0 AndAlso m_UntererNachbar Is Nothing) Then
+                m_ObjekteInitialisiert = False
+            End If
         End Sub
 
         ''' <summary>
