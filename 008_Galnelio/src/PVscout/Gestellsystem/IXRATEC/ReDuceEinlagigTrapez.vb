@@ -309,10 +309,10 @@ Partial Public Class ReDuceEinlagigTrapez
 
         Dim aArtikel As Galnelio.Artikel.Artikel = Nothing
 
-        ' Is compares object identity, so this branch is taken only when Schienentyp is the very
-        ' instance the database returns for that key. Any other rail type, including one with
-        ' equal values, goes to the trapezoidal branch.
-        If Schienentyp Is ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("«U+38004»") Then
+        ' Equals compares the values, so this branch is taken when Schienentyp equals the rail
+        ' type the database returns for that key. Any other rail type goes to the trapezoidal
+        ' branch.
+        If Global.IXRATEC.Typ.Schienentyp.Equals(Schienentyp, ModDatenbankIXRATEC.getDatabase_IXRATECSchienentyp("«U+38004»")) Then
             'keine Trapez Montage
             aArtikel = ModDatenbankIXRATEC.getDatabaseArtikelIXRATEC("«U+3837C»")
             If aArtikel IsNot Nothing Then
@@ -398,6 +398,8 @@ Partial Public Class ReDuceEinlagigTrapez
                 Dim personType As Type = Type.GetType(typeName)
                 If personType Is Nothing Then
                     Trace.TraceError("" & typeName & "")
+                    p_reader.Skip()
+                    Return True
                 ElseIf Not GetType(Global.IXRATEC.Typ.Schienentyp).IsAssignableFrom(personType) Then
                     Throw New InvalidCastException(typeName)
                 End If
