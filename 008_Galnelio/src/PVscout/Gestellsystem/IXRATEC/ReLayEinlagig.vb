@@ -321,9 +321,9 @@ Namespace PVscout.Gestellsystem.IXRATEC
 
 
                 ' This extra article is added only for this exact fastener number with rail type
-                ' 10317. "Is" compares references, so it matches only when the lookup returns the
-                ' same instance that Schienentyp holds.
-                If Me.Befestigungsmittel.Artikelnummer = "0050-0019" AndAlso Me.Schienentyp Is getDatabase_IXRATECSchienentyp("10317") Then
+                ' 10317. The rail type is compared with Schienentyp.Equals, so a rail type read
+                ' from a file also matches the database entry.
+                If Me.Befestigungsmittel IsNot Nothing AndAlso Me.Befestigungsmittel.Artikelnummer = "0050-0019" AndAlso Global.IXRATEC.Typ.Schienentyp.Equals(Me.Schienentyp, getDatabase_IXRATECSchienentyp("10317")) Then
                     artikel = getDatabaseArtikelIXRATEC("10119")
 
                     If Not artikel Is Nothing Then
@@ -360,7 +360,7 @@ Namespace PVscout.Gestellsystem.IXRATEC
 
                 ' The first two numbers must match exactly. Any article number that merely
                 ' contains "0050-0013" also matches, because IndexOf looks for a substring.
-                If Me.Befestigungsmittel.Artikelnummer = "0050-0015" OrElse Me.Befestigungsmittel.Artikelnummer = "0050-0017" OrElse Me.Befestigungsmittel.Artikelnummer.IndexOf("0050-0013") <> -1 Then
+                If Me.Befestigungsmittel IsNot Nothing AndAlso (Me.Befestigungsmittel.Artikelnummer = "0050-0015" OrElse Me.Befestigungsmittel.Artikelnummer = "0050-0017" OrElse Me.Befestigungsmittel.Artikelnummer.IndexOf("0050-0013") <> -1) Then
                     artikel = getDatabaseArtikelIXRATEC("10501")
 
                     If Not artikel Is Nothing Then
@@ -418,6 +418,8 @@ Namespace PVscout.Gestellsystem.IXRATEC
                         End If
                         If schienentypKlasse Is Nothing Then
                             Trace.TraceError("Der Schienentyp " & typName & " konnte nicht geladen werden.")
+                            .Skip()
+                            Exit Select
                         End If
                         Dim neuerSchienentyp As Global.IXRATEC.Typ.Schienentyp = DirectCast(schienentypKlasse.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Global.IXRATEC.Typ.Schienentyp)
                         Me.Schienentyp = neuerSchienentyp
