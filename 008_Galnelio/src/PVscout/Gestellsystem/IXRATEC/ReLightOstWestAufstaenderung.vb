@@ -76,8 +76,8 @@ Partial Public Class ReLightOstWestAufstaenderung
 
     Public Overrides ReadOnly Property AbstandModulspitzeZuModulspitze(ByVal p_Hochkant As Boolean) As Decimal
         Get
-            ' Row pitch is the fixed 20 mm row gap plus the projected module height: 1.674 + 0.02
-            ' gives about 1.694 m.
+            ' Row pitch is the fixed 20 mm row gap plus the effective module height: 1.7 + 0.02
+            ' gives 1.72 m.
             Return CSng(Me.VertikalAbstand_m(p_Hochkant)) + Me.ModulAbmessungEffektiv_m(p_Hochkant).Height
         End Get
     End Property
@@ -317,10 +317,10 @@ Partial Public Class ReLightOstWestAufstaenderung
 
     Public Overrides ReadOnly Property ModulAbmessungEffektiv_m(ByVal p_Hochkant As Boolean) As System.Drawing.SizeF
         Get
-            ' In landscape both sides are projected: getModulBreite_m already applies cos to the
-            ' width, and this line applies it to the length. A 1000 x 1700 mm module at 10 degrees
-            ' gives about 0.985 x 1.674 m.
-            Dim CurrentSizeF As New SizeF(Me.getModulBreite_m(p_Hochkant), CType(Me.getModulHoehe_m(p_Hochkant) * Math.Cos(CDbl(Me.Aufstaenderungswinkel_Grad) * Math.PI / 180), Single))
+            ' In landscape only the width is projected: getModulBreite_m already applies cos to the
+            ' width, and the length is used as is. A 1000 x 1700 mm module at 10 degrees
+            ' gives about 0.985 x 1.7 m.
+            Dim CurrentSizeF As New SizeF(Me.getModulBreite_m(p_Hochkant), Me.getModulHoehe_m(p_Hochkant))
             Return CurrentSizeF
         End Get
     End Property
@@ -350,8 +350,8 @@ Partial Public Class ReLightOstWestAufstaenderung
     Function getLaengeRueckblech_m(p_hochkant As Boolean) As Double
         Dim alpha As Double = Math.PI / 180
 
-        ' The height is Laenge * cos(angle), so times tan(angle) this equals Laenge * sin(angle),
-        ' the rise of the tilted module edge: 1.7 m at 10 degrees gives about 0.2952 m.
+        ' The height is Laenge, so this equals Laenge * tan(angle):
+        ' 1.7 m at 10 degrees gives about 0.2998 m.
         getLaengeRueckblech_m = Math.Round(Me.ModulAbmessungEffektiv_m(p_hochkant).Height * Math.Tan(CDbl(Me.Aufstaenderungswinkel_Grad) * alpha), 5)
 
     End Function
@@ -396,6 +396,7 @@ Partial Public Class ReLightOstWestAufstaenderung
                 Dim endeX_mm As Integer = 0
                 Dim endeY_mm As Integer = 0
                 Dim einheit As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit
+                Dim anzahlModuleVorher As Integer = currentrechteck.ListePVModule.Count
 
                 ' This branch needs both corner coordinates strictly above zero and positive
                 ' counts; a corner at 0 falls through to the area-based placement below.
@@ -541,21 +542,22 @@ Partial Public Class ReLightOstWestAufstaenderung
                         ' bottom line at 5000 and a step of 1020 put the first unit top at 3980.
                         einheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(einheit, spalte_mm, zeile_mm - versatzY_mm, faktor, currentrechteck.OffsetXTemp_cm, currentrechteck.OffsetYTemp_cm, currentrechteck, currentrechteck.RoofpointSize_cm)
                         fuege_Einheit_und_Module_hinzu(einheit, currentrechteck)
-                        ' The AndAlso order matters: Integer.MaxValue means no limit, and testing
-                        ' it first keeps AnzModul * 2 from being evaluated and overflowing in that
-                        ' case. The count covers every module in the roof list, not only those
-                        ' placed in this call, and is doubled because each unit holds two modules.
-                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso currentrechteck.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then Exit For
+                        ' Integer.MaxValue means no limit. The count covers only the modules
+                        ' placed in this call, not those already in the roof list.
+                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso currentrechteck.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.AnzModul Then Exit For
                     Next
                     ' Exit For above only leaves the row loop; the same test here ends the column
                     ' loop too.
-                    If addModulparameter.AnzModul < Integer.MaxValue AndAlso currentrechteck.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then Exit For
+                    If addModulparameter.AnzModul < Integer.MaxValue AndAlso currentrechteck.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.AnzModul Then Exit For
                 Next
 
                 currentrechteck.RoofScale(1)
             End If
 
         Catch ex As Exception
+            ' The units placed so far stay. True keeps the roof from laying its own grid of
+            ' single modules beside them, so only the scale is reset here.
+            If TypeOf (p_roofelemente) Is Galnelio.Dachzeichnung.RoofElemente Then CType(p_roofelemente, Galnelio.Dachzeichnung.RoofElemente).RoofScale(1)
             Return True
         End Try
         Return True
