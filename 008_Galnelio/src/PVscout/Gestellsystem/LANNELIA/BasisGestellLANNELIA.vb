@@ -411,6 +411,8 @@ Namespace PVscout.Gestellsystem.LANNELIA
                     Dim v_Typ As Type = Type.GetType(v_Typname)
                     If v_Typ Is Nothing Then
                         Trace.TraceError("The type '" + v_Typname + "' was not found.") ' Do not localize
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Global.LANNELIA.Artikel.Haken).IsAssignableFrom(v_Typ) Then
                         Dim v_Meldung As String = "The type '" + v_Typname + "' is not a " + GetType(Global.LANNELIA.Artikel.Haken).FullName + "." ' Do not localize
                         Trace.TraceError(v_Meldung)
