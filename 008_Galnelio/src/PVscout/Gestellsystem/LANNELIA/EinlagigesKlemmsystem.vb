@@ -417,6 +417,9 @@ Namespace PVscout.Gestellsystem.LANNELIA
 
             If AnzahlMittelklemmen > 0 Then
                 Klemme = Me.getMittelKlemme(Me.Modul)
+                ' The middle clamp fits every module thickness, so its screw is sized from the end
+                ' clamp for the module, also when no end clamps are listed.
+                If ErsteKlemmeMaxModulhoeheMM = 0 AndAlso Not Me.getEndKlemme(Me.Modul) Is Nothing Then ErsteKlemmeMaxModulhoeheMM = Me.getEndKlemme(Me.Modul).MaxModulDicke_mm
 
                 If Not Klemme Is Nothing Then
                     Stueckliste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, AnzahlMittelklemmen, 1, Klemme, Dachzeichnung.ID))
@@ -504,6 +507,8 @@ Namespace PVscout.Gestellsystem.LANNELIA
                     SchienentypType = Type.GetType(SchienentypTypName)
                     If SchienentypType Is Nothing Then
                         Trace.TraceError("Schienentyp " & SchienentypTypName & " konnte nicht geladen werden.")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Schienentyp).IsAssignableFrom(SchienentypType) Then
                         Throw New InvalidCastException("Ungültiger Schienentyp " & SchienentypTypName)
                     End If
