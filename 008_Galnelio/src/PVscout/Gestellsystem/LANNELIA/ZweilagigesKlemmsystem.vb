@@ -494,9 +494,9 @@ Namespace PVscout.Gestellsystem.LANNELIA
 			' Klemmen
 			Dim anzEndKlemmen_St As Integer = bedarf.AnzahlEndklemmen_St
 			Dim anzMittelKlemmen_St As Integer = bedarf.AnzahlMittelklemmen_St
-			' maxModulhoehe_mm is set only when an end clamp is found, and the middle-clamp block
+			' maxModulhoehe_mm is set when an end clamp is found, and the middle-clamp block
 			' below reuses it. The end-clamp block must therefore run first. With no end clamps or
-			' no matching end clamp it stays 0, and both screw lookups fall to the 30-35mm screw.
+			' no matching end clamp, the middle-clamp block takes it from the end clamp for the module.
 			Dim maxModulhoehe_mm As Integer = 0
 
 			If anzEndKlemmen_St > 0 Then
@@ -525,6 +525,8 @@ Namespace PVscout.Gestellsystem.LANNELIA
 
 				Dim mittelKlemme As Global.LANNELIA.Artikel.Klemme = Me.getMittelKlemme(Me.Modul)
 
+				If maxModulhoehe_mm = 0 AndAlso Me.getEndKlemme(Me.Modul) IsNot Nothing Then maxModulhoehe_mm = CInt(Me.getEndKlemme(Me.Modul).MaxModulDicke_mm)
+
 				If mittelKlemme IsNot Nothing Then
 
 					r_stueLi.Add(New BillOfMaterialsItem(-1, anzMittelKlemmen_St, 1, mittelKlemme, zeichnung.ID))
@@ -532,7 +534,7 @@ Namespace PVscout.Gestellsystem.LANNELIA
 				End If
 
 				' The middle-clamp screw is sized from the end clamp's MaxModulDicke_mm, not from
-				' the middle clamp's own dimensions.
+				' the middle clamp's own dimensions, which fit every thickness.
 				Dim passendeSchraube As Global.LANNELIA.Artikel.Schraube = Me.getSchraubeFuerMittelklemme(maxModulhoehe_mm)
 
 				If passendeSchraube IsNot Nothing Then
@@ -864,15 +866,19 @@ Namespace PVscout.Gestellsystem.LANNELIA
 
 					Dim modulTraegerschienenType As Type = Type.GetType(modulTraegerschienenTypName)
 
-					If modulTraegerschienenType Is Nothing Then
+					If modulTraegerschienenType Is Nothing OrElse Not GetType(Global.LANNELIA.Typ.Schienentyp).IsAssignableFrom(modulTraegerschienenType) Then
 
 						Trace.TraceError("Unbekannter Modulträgerschienentyp '" & modulTraegerschienenTypName & "'.")
+
+						p_reader.Skip()
+
+						Exit Select
 
 					End If
 
 					' CreateInstance calls the public parameterless constructor of the concrete
-					' rail type named in the file. After the trace, an unresolved type is still
-					' Nothing here and the call throws.
+					' rail type named in the file. An unresolved or unsuitable type is skipped
+					' above after the trace.
 					Dim tempModulTraegerschienenTyp As Global.LANNELIA.Typ.Schienentyp = CType(modulTraegerschienenType.InvokeMember(Nothing, Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Global.LANNELIA.Typ.Schienentyp)
 
 					ModulTraegerschienentyp = tempModulTraegerschienenTyp
@@ -885,9 +891,13 @@ Namespace PVscout.Gestellsystem.LANNELIA
 
 					Dim grundTraegerschienenType As Type = Type.GetType(grundTraegerschienenTypName)
 
-					If grundTraegerschienenType Is Nothing Then
+					If grundTraegerschienenType Is Nothing OrElse Not GetType(Global.LANNELIA.Typ.Schienentyp).IsAssignableFrom(grundTraegerschienenType) Then
 
 						Trace.TraceError("Unbekannter Grundträgerschienentyp '" & grundTraegerschienenTypName & "'.")
+
+						p_reader.Skip()
+
+						Exit Select
 
 					End If
 
