@@ -256,15 +256,14 @@ Partial Public Class EinlagigesKlemmsystem
         Dim BedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Dachzeichnung.BedarfsListe
         If BedarfsListe Is Nothing Then Return StkList
         MyBase.getSchienen(StkList, BedarfsListe.ListeQuerMontageSchienen, Me.Schienentyp, Dachzeichnung.ID)
-        ' Is compares references, so this branch matches only the very rail-type object the
-        ' database lookup returns, not an equal copy of it.
-        If Schienentyp Is getDatabase_LanvotraSchienentyp(Database_LanvotraSchienentypArtNrMini) Then
+        ' The rail type is compared by value, so an equal copy of the database rail type matches.
+        If Global.Lanvotra.Typ.Schienentyp.Equals(Schienentyp, getDatabase_LanvotraSchienentyp(Database_LanvotraSchienentypArtNrMini)) Then
             Dim UnterkonstruktionMini = getDatabaseUnterkonstruktionLanvotra(Database_LanvotraUnterkonstruktionMiniArtNr)
             If Not UnterkonstruktionMini Is Nothing Then
                 ' Two substructure units per module, e.g. 12 modules give 24 units.
                 StkList.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, Dachzeichnung.ListePVModule.Count * 2, 1, UnterkonstruktionMini, Dachzeichnung.ID))
             End If
-        ElseIf Schienentyp Is getDatabase_LanvotraSchienentyp(Database_LanvotraSchienentypArtNrIndachBauweise) Then
+        ElseIf Global.Lanvotra.Typ.Schienentyp.Equals(Schienentyp, getDatabase_LanvotraSchienentyp(Database_LanvotraSchienentypArtNrIndachBauweise)) Then
             Dim UnterkonstruktionIndach = getDatabaseUnterkonstruktionLanvotra(Database_LanvotraUnterkonstruktionIndachArtNr)
             If Not UnterkonstruktionIndach Is Nothing Then
                 StkList.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, Dachzeichnung.ListePVModule.Count * 2, 1, UnterkonstruktionIndach, Dachzeichnung.ID))
@@ -341,6 +340,8 @@ Partial Public Class EinlagigesKlemmsystem
                 End If
                 If (SchienentypType Is Nothing) Then
                     Trace.TraceError(ModDatenbankLanvotra.Message_Lanvotra_Fehler_KlemmenTyp & vbLf + TypeString & vbLf + ModDatenbankLanvotra.Message_Lanvotra_Fehler_Updatedrunterladen)
+                    p_reader.Skip()
+                    Return True
                 End If
                 ' The rail type is built through its parameterless constructor, so the saved
                 ' subclass is restored rather than the base type.
