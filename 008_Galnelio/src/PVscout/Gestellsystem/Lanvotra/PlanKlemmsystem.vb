@@ -383,6 +383,8 @@ Partial Public Class PlanKlemmsystem
                 Dim t As System.Type = Type.GetType(myClassname)
                 If t Is Nothing Then
                     System.Diagnostics.Trace.TraceError("Basis.Schienen: Der Typ für die Montageschiene wurde nicht im XML definiert. " & myClassname & "(id=<Schienentyp type=..>)")
+                    p_reader.Skip()
+                    Return True
                 ElseIf Not GetType(Global.Lanvotra.Typ.Schienentyp).IsAssignableFrom(t) Then
                     System.Diagnostics.Trace.TraceError("Basis.Schienen: Der Typ ist keine Montageschiene. " & myClassname & "(id=<Schienentyp type=..>)")
                     Throw New InvalidCastException("Basis.Schienen: Der Typ ist keine Montageschiene. " & myClassname)
