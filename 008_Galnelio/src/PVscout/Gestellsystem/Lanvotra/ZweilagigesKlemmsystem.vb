@@ -331,7 +331,7 @@ Partial Public Class ZweilagigesKlemmsystem
         getSchienen(listeBfmItems, bedarfListe.ListeGrundMontageSchienen, Me.GrundTraegerschienentyp, zeichnung.ID)
 
         'Schienenverbinder
-        If Me.ModulTraegerschienentyp Is ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp(My.Resources.Schienentyp_UNP_40x40_Z4) Then
+        If Schienentyp.Equals(Me.ModulTraegerschienentyp, ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp(My.Resources.Schienentyp_UNP_40x40_Z4)) Then
 
             Dim verbinder As Galnelio.Artikel.Artikel = ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra(My.Resources.PVscout_ArtikelListe_Haltewinkel2_40x40_Ge)
 
@@ -339,7 +339,7 @@ Partial Public Class ZweilagigesKlemmsystem
                 ' Two connectors per module for this rail profile.
                 listeBfmItems.Add(New BillOfMaterialsItem(-1, zeichnung.ListePVModule.Count * 2, 1, verbinder, zeichnung.ID))
             End If
-        ElseIf Me.ModulTraegerschienentyp Is ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp(My.Resources.Schienentyp_UNP_40_Trapez) Then
+        ElseIf Schienentyp.Equals(Me.ModulTraegerschienentyp, ModDatenbankLanvotra.getDatabase_LanvotraSchienentyp(My.Resources.Schienentyp_UNP_40_Trapez)) Then
 
             Dim verbinder As Galnelio.Artikel.Artikel = ModDatenbankLanvotra.getDatabaseUnterkonstruktionLanvotra(My.Resources.PVscout_ArtikelListe_Laenge_40_Trapez_Ge)
 
@@ -485,6 +485,8 @@ Partial Public Class ZweilagigesKlemmsystem
                 Dim gefundenerTyp As Type = Type.GetType(typName)
                 If gefundenerTyp Is Nothing Then
                     Trace.TraceError("ModulTraegerschienentyp: Typ nicht gefunden '" & typName & "'")
+                    p_reader.Skip()
+                    Return True
                 ElseIf Not GetType(Schienentyp).IsAssignableFrom(gefundenerTyp) Then
                     Throw New InvalidCastException("ModulTraegerschienentyp: Typ '" & typName & "' ist kein Schienentyp")
                 End If
@@ -500,6 +502,8 @@ Partial Public Class ZweilagigesKlemmsystem
                 Dim gefundenerTyp As Type = Type.GetType(typName)
                 If gefundenerTyp Is Nothing Then
                     Trace.TraceError("GrundTraegerschienentyp: Typ nicht gefunden '" & typName & "'")
+                    p_reader.Skip()
+                    Return True
                 ElseIf Not GetType(Schienentyp).IsAssignableFrom(gefundenerTyp) Then
                     Throw New InvalidCastException("GrundTraegerschienentyp: Typ '" & typName & "' ist kein Schienentyp")
                 End If
