@@ -120,8 +120,8 @@ Partial Public Class AufstaenderungOstWest
 
         'T-Schraube M10x90
         l_artikel = ModDatenbankMiveTro.getDatabaseSchraubenMiveTro(Resources.TSchraube10X90)
-        ' One fewer than the module count.
-        If (Not l_artikel Is Nothing) Then l_listeStueckliste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CDec(l_Dachzeichnung.ListePVModule.Count - 1), Decimal.One, l_artikel, l_Dachzeichnung.ID))
+        ' One fewer than the module count, never below zero.
+        If (Not l_artikel Is Nothing) Then l_listeStueckliste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CDec(Math.Max(0, l_Dachzeichnung.ListePVModule.Count - 1)), Decimal.One, l_artikel, l_Dachzeichnung.ID))
 
         Return l_listeStueckliste
 
@@ -475,11 +475,11 @@ Partial Public Class AufstaenderungOstWest
                             l_rasterHoehe_mm = l_rasterHoehe_mm * -1
 
                         Case Galnelio.Dachzeichnung.Typ.StartPosition.ZENTRIERT
-                            ' No aisle is added here. Example: width 4300 mm and grid 1100 mm give
-                            ' 3 units, occupying 3200 mm with 1100 mm left over, so each side gets
-                            ' 550 mm.
-                            Dim l_anzahlSpalten As Integer = CInt(Math.Floor(l_bereichBreite_mm / l_rasterBreite_mm))
-                            Dim l_anzahlReihen As Integer = CInt(Math.Floor(l_bereichHoehe_mm / l_rasterHoehe_mm))
+                            ' The aisle is added once because the last unit has no aisle after it.
+                            ' Example: width 4300 mm and grid 1100 mm give 4 units, occupying
+                            ' 4300 mm with nothing left over.
+                            Dim l_anzahlSpalten As Integer = CInt(Math.Floor((l_bereichBreite_mm + l_horizontalAbstand_mm) / l_rasterBreite_mm))
+                            Dim l_anzahlReihen As Integer = CInt(Math.Floor((l_bereichHoehe_mm + l_vertikalAbstand_mm) / l_rasterHoehe_mm))
                             Dim l_belegteBreite_mm As Integer = l_anzahlSpalten * l_rasterBreite_mm - l_horizontalAbstand_mm
                             Dim l_belegteHoehe_mm As Integer = l_anzahlReihen * l_rasterHoehe_mm - l_vertikalAbstand_mm
                             Dim l_restBreite_mm As Integer = l_bereichBreite_mm - l_belegteBreite_mm
@@ -502,10 +502,11 @@ Partial Public Class AufstaenderungOstWest
                 End If
 
                 'Einheiten im Raster erzeugen und hinzufügen
+                Dim l_anzahlModuleVorher As Integer = l_re.ListePVModule.Count
                 For l_x_mm As Integer = l_startX_mm To l_endeX_mm Step l_rasterBreite_mm
 
-                    ' Each unit holds two modules, so the requested module count is compared
-                    ' against twice AnzModul. The same test runs again after the inner loop so
+                    ' The requested module count is compared with the modules placed in this
+                    ' call. The same test runs again after the inner loop so
                     ' that the outer loop stops as well. A negative step makes VB's For count
                     ' downward until it passes the end value.
                     For l_y_mm As Integer = l_startY_mm To l_endeY_mm Step l_rasterHoehe_mm
@@ -522,13 +523,13 @@ Partial Public Class AufstaenderungOstWest
                         If addModulparameter.AnzModul < Integer.MaxValue Then
                             ' AnzModul equal to Integer.MaxValue means no limit, and the check is
                             ' skipped.
-                            If l_re.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then Exit For
+                            If l_re.ListePVModule.Count - l_anzahlModuleVorher >= addModulparameter.AnzModul Then Exit For
                         End If
 
                     Next
 
                     If addModulparameter.AnzModul < Integer.MaxValue Then
-                        If l_re.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then Exit For
+                        If l_re.ListePVModule.Count - l_anzahlModuleVorher >= addModulparameter.AnzModul Then Exit For
                     End If
 
                 Next
