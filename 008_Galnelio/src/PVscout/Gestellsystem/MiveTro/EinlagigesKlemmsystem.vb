@@ -344,6 +344,8 @@ Namespace PVscout.Gestellsystem.MiveTro
                     schienenTypTyp = System.Type.GetType(tmpWert)
                     If schienenTypTyp Is Nothing Then
                         System.Diagnostics.Trace.TraceError("<" & tmpWert & "> Schlüsselwort in Datei nicht gefunden")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Global.MiveTro.Typ.Schienentyp).IsAssignableFrom(schienenTypTyp) Then
                         ' A type that is not a Schienentyp is rejected before any instance is
                         ' created.
