@@ -470,6 +470,8 @@ Namespace PVscout.Gestellsystem.MiveTro
                     l_type_schiene = Type.GetType(l_name_schiene)
                     If l_type_schiene Is Nothing Then
                         Trace.TraceError(Messages.BASIS_LOAD_WARNING_XML & l_name_schiene & " - ")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Schienentyp).IsAssignableFrom(l_type_schiene) Then
                         Throw New InvalidCastException(Messages.BASIS_LOAD_WARNING_XML & l_name_schiene)
                     End If
@@ -486,6 +488,8 @@ Namespace PVscout.Gestellsystem.MiveTro
                     l_type_grundschiene = Type.GetType(l_name_grundschiene)
                     If l_type_grundschiene Is Nothing Then
                         Trace.TraceError(Messages.BASIS_LOAD_WARNING_XML & l_name_grundschiene & " - ")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Schienentyp).IsAssignableFrom(l_type_grundschiene) Then
                         Throw New InvalidCastException(Messages.BASIS_LOAD_WARNING_XML & l_name_grundschiene)
                     End If
