@@ -821,7 +821,7 @@ Namespace PVscout.Gestellsystem.Obrotor
                     For Each item As KeyValuePair(Of String, Double) In TempStueckliste
                         writer.WriteStartElement("item")
                         writer.WriteAttributeString("key", item.Key)
-                        writer.WriteAttributeString("Wert", CStr(item.Value))
+                        writer.WriteAttributeString("Wert", XmlConvert.ToString(item.Value))
                         writer.WriteEndElement()
                     Next
 
@@ -837,7 +837,7 @@ Namespace PVscout.Gestellsystem.Obrotor
                     For Each item As KeyValuePair(Of String, Double) In TempStuecklisteKostenpflichtig
                         writer.WriteStartElement("item")
                         writer.WriteAttributeString("key", item.Key)
-                        writer.WriteAttributeString("Wert", CStr(item.Value))
+                        writer.WriteAttributeString("Wert", XmlConvert.ToString(item.Value))
                         writer.WriteEndElement()
                     Next
                     writer.WriteEndElement()
@@ -881,7 +881,7 @@ Namespace PVscout.Gestellsystem.Obrotor
             If Not p1.GetType.Equals(p2.GetType) Then Return False
 
             ' Typumwandlung.
-            If Not TypeOf (p1) Is BasisGestellObrotor Then Return True
+            If Not TypeOf (p1) Is BasisGestellObrotor Then Return p1.Equals(p2)
             ' Both casts succeed because both objects have the same type at this point.
             Dim mgp1 As BasisGestellObrotor = CType(p1, BasisGestellObrotor)
             Dim mgp2 As BasisGestellObrotor = CType(p2, BasisGestellObrotor)
