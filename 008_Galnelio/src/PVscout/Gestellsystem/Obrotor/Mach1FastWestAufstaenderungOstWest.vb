@@ -359,8 +359,8 @@ Partial Public Class Mach1FastWestAufstaenderungOstWest
                         Case Galnelio.Dachzeichnung.Typ.StartPosition.LINKSOBEN
                             startX = CInt(re.RandLinks_cm * 10 + re.RoofpointSize_cm * 10)
                             startY = CInt(re.RandOben_cm * 10 + re.RoofpointSize_cm * 10)
-                            endeX = CInt(startX + addModulparameter.Spalten * (einheitVorlage.Width_cm * 10 + horizontalAbstand_mm))
-                            endeY = CInt(startY + addModulparameter.Reihen * (einheitVorlage.Height_cm * 10 + vertikalAbstand_mm))
+                            endeX = CInt(startX + (addModulparameter.Spalten - 1) * (einheitVorlage.Width_cm * 10 + horizontalAbstand_mm))
+                            endeY = CInt(startY + (addModulparameter.Reihen - 1) * (einheitVorlage.Height_cm * 10 + vertikalAbstand_mm))
                             If endeX > CInt(re.Roofright_mm - re.RandRechts_cm * 10) Then
                                 endeX = CInt(re.Roofright_mm - re.RandRechts_cm * 10 - einheitVorlage.Width_cm * 10)
                             End If
@@ -371,8 +371,8 @@ Partial Public Class Mach1FastWestAufstaenderungOstWest
                         Case Galnelio.Dachzeichnung.Typ.StartPosition.LINKSUNTEN
                             startX = CInt(re.RandLinks_cm * 10 + re.RoofpointSize_cm * 10)
                             startY = CInt(re.RoofBottom_mm - re.RandUnten_cm * 10 + re.RoofpointSize_cm * 10)
-                            endeX = CInt(startX + addModulparameter.Spalten * (einheitVorlage.Width_cm * 10 + horizontalAbstand_mm))
-                            endeY = CInt(startY - addModulparameter.Reihen * (einheitVorlage.Height_cm * 10 + vertikalAbstand_mm))
+                            endeX = CInt(startX + (addModulparameter.Spalten - 1) * (einheitVorlage.Width_cm * 10 + horizontalAbstand_mm))
+                            endeY = CInt(startY - (addModulparameter.Reihen - 1) * (einheitVorlage.Height_cm * 10 + vertikalAbstand_mm))
                             If endeX > CInt(re.Roofright_mm - re.RandRechts_cm * 10) Then
                                 endeX = CInt(re.Roofright_mm - re.RandRechts_cm * 10 - einheitVorlage.Width_cm * 10)
                             End If
@@ -388,8 +388,8 @@ Partial Public Class Mach1FastWestAufstaenderungOstWest
                         Case Galnelio.Dachzeichnung.Typ.StartPosition.RECHTSOBEN
                             startX = CInt(re.Roofright_mm - re.RandRechts_cm * 10 + re.RoofpointSize_cm * 10) - CInt(einheitVorlage.Width_cm * 10)
                             startY = CInt(re.RandOben_cm * 10 + re.RoofpointSize_cm * 10)
-                            endeX = CInt(startX - addModulparameter.Spalten * (einheitVorlage.Width_cm * 10 + horizontalAbstand_mm))
-                            endeY = CInt(startY + addModulparameter.Reihen * (einheitVorlage.Height_cm * 10 + vertikalAbstand_mm))
+                            endeX = CInt(startX - (addModulparameter.Spalten - 1) * (einheitVorlage.Width_cm * 10 + horizontalAbstand_mm))
+                            endeY = CInt(startY + (addModulparameter.Reihen - 1) * (einheitVorlage.Height_cm * 10 + vertikalAbstand_mm))
                             If endeX < CInt(re.RandLinks_cm * 10) Then
                                 endeX = CInt(re.RandLinks_cm * 10)
                             End If
@@ -403,8 +403,8 @@ Partial Public Class Mach1FastWestAufstaenderungOstWest
                         Case Galnelio.Dachzeichnung.Typ.StartPosition.RECHTSUNTEN
                             startX = CInt(re.Roofright_mm - re.RandRechts_cm * 10 + re.RoofpointSize_cm * 10) - CInt(einheitVorlage.Width_cm * 10)
                             startY = CInt(re.RoofBottom_mm - re.RandUnten_cm * 10 + re.RoofpointSize_cm * 10)
-                            endeX = CInt(startX - addModulparameter.Spalten * (einheitVorlage.Width_cm * 10 + horizontalAbstand_mm))
-                            endeY = CInt(startY - addModulparameter.Reihen * (einheitVorlage.Height_cm * 10 + vertikalAbstand_mm))
+                            endeX = CInt(startX - (addModulparameter.Spalten - 1) * (einheitVorlage.Width_cm * 10 + horizontalAbstand_mm))
+                            endeY = CInt(startY - (addModulparameter.Reihen - 1) * (einheitVorlage.Height_cm * 10 + vertikalAbstand_mm))
                             If endeX < CInt(re.RandLinks_cm * 10) Then
                                 endeX = CInt(re.RandLinks_cm * 10)
                             End If
@@ -463,11 +463,11 @@ Partial Public Class Mach1FastWestAufstaenderungOstWest
                             schrittY = schrittY * -1
 
                         Case Galnelio.Dachzeichnung.Typ.StartPosition.ZENTRIERT
-                            ' Counts whole steps and subtracts the one trailing gap, then splits
-                            ' the remainder evenly on both sides. For example, width 10000 and
-                            ' step 2310 give 4 columns, 9000 occupied, and 500 on each side.
-                            Dim anzahlSpalten As Integer = CInt(Math.Floor(bereichBreite / schrittX))
-                            Dim anzahlReihen As Integer = CInt(Math.Floor(bereichHoehe / schrittY))
+                            ' Counts whole steps, the last one without its trailing gap, then
+                            ' splits the remainder evenly on both sides. For example, width 10000
+                            ' and step 2310 give 4 columns, 9000 occupied, and 500 on each side.
+                            Dim anzahlSpalten As Integer = CInt(Math.Floor((bereichBreite + horizontalAbstand_mm) / schrittX))
+                            Dim anzahlReihen As Integer = CInt(Math.Floor((bereichHoehe + vertikalAbstand_mm) / schrittY))
                             Dim belegteBreite As Integer = anzahlSpalten * schrittX - horizontalAbstand_mm
                             Dim belegteHoehe As Integer = anzahlReihen * schrittY - vertikalAbstand_mm
                             Dim restBreite As Integer = bereichBreite - belegteBreite
@@ -496,6 +496,7 @@ Partial Public Class Mach1FastWestAufstaenderungOstWest
                 End If
 
                 Dim einheit As IGeneratorEinheit
+                Dim anzahlModuleVorher As Integer = If(re.ListePVModule Is Nothing, 0, re.ListePVModule.Count)
                 For posX As Integer = startX To endeX Step schrittX
                     For posY As Integer = startY To endeY Step schrittY
                         ' A fresh unit per position, since the template above only supplies its
@@ -503,12 +504,12 @@ Partial Public Class Mach1FastWestAufstaenderungOstWest
                         einheit = getEinheit(re, False)
                         einheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(einheit, posX, posY - versatzY, faktor, re.OffsetXTemp_cm, re.OffsetYTemp_cm, re, re.RoofpointSize_cm)
                         fuege_Einheit_und_Module_hinzu(einheit, re, keineModuleVorhanden)
-                        ' Each unit holds two modules, hence AnzModul × 2. The count includes
-                        ' modules already on the roof. The two branches that set AnzModul to
-                        ' Integer.MaxValue never stop here.
-                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso re.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then Exit For
+                        ' Only the modules placed in this call count, not those already on the
+                        ' roof. The two branches that set AnzModul to Integer.MaxValue never stop
+                        ' here.
+                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso re.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.AnzModul Then Exit For
                     Next
-                    If addModulparameter.AnzModul < Integer.MaxValue AndAlso re.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then Exit For
+                    If addModulparameter.AnzModul < Integer.MaxValue AndAlso re.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.AnzModul Then Exit For
                 Next
 
                 re.RoofScale(1)
