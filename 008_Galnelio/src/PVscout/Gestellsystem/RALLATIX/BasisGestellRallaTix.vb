@@ -712,11 +712,14 @@ Public MustInherit Class BasisGestellRallaTix
                 Dim l_TypString As String = p_reader.GetAttribute(BasisGestellRallaTix.c_XML_ATTRIBUT_TYP)
 
                 ' The Typ attribute holds the assembly-qualified name written by WriteXml.
-                ' Renaming or moving the fastener class therefore stops older files from loading.
+                ' Renaming or moving the fastener class therefore leaves the fastener of older
+                ' files unread; the element is skipped.
                 l_Type = Type.GetType(l_TypString)
 
                 If l_Type Is Nothing Then
                     Trace.TraceError("Der Befestigungsmitteltype konnte nicht ermittelt werden: " & l_TypString & " (Typ unbekannt)")
+                    p_reader.Skip()
+                    Return True
                 ElseIf Not GetType(Global.RALLATIX.Artikel.Haken).IsAssignableFrom(l_Type) Then
                     Trace.TraceError("Der Befestigungsmitteltype konnte nicht ermittelt werden: " & l_TypString & " (kein Befestigungsmittel)")
                     ' A type that is not a Haken throws here, and ReadXml catches the exception.
