@@ -524,6 +524,8 @@ Namespace PVscout.Gestellsystem.RALLATIX
 
 					If BFMType Is Nothing Then
 						Trace.TraceError(gk_XmlElement & ": " & BFM & " - ")
+						p_reader.Skip()
+						Return True
 					ElseIf Not GetType(Global.RALLATIX.Typ.Schienentyp).IsAssignableFrom(BFMType) Then
 						Trace.TraceError(gk_XmlElement & ": " & BFM & " - ")
 						Throw New InvalidCastException(BFM)
