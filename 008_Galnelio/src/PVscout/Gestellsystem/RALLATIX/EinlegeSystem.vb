@@ -705,11 +705,15 @@ Public Class EinlegeSystem
                 err(4) = " nicht verarbeiten, da kein entsprechendes Schienen-Objekt gefunden wurde."
                 Trace.TraceError(String.Concat(err))
             End If
-            ' The rail type needs a public parameterless constructor for CreateInstance.
-            st = CType(t.InvokeMember(vbNullString, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Schienentyp)
-            Me.EinlegeSchienenTyp = st
-            ' The rail type reads its own content from the current reader position.
-            Me.EinlegeSchienenTyp.ReadXml(p_reader)
+            If Not t Is Nothing Then
+                ' The rail type needs a public parameterless constructor for CreateInstance.
+                st = CType(t.InvokeMember(vbNullString, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Schienentyp)
+                Me.EinlegeSchienenTyp = st
+                ' The rail type reads its own content from the current reader position.
+                Me.EinlegeSchienenTyp.ReadXml(p_reader)
+            Else
+                p_reader.Skip()
+            End If
 
             Return True
 
@@ -732,9 +736,13 @@ Public Class EinlegeSystem
                 err(4) = " nicht verarbeiten, da kein entsprechendes Schienen-Objekt gefunden wurde."
                 Trace.TraceError(String.Concat(err))
             End If
-            st = CType(t.InvokeMember(vbNullString, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Schienentyp)
-            Me.GrundTraegerschienentyp = st
-            Me.GrundTraegerschienentyp.ReadXml(p_reader)
+            If Not t Is Nothing Then
+                st = CType(t.InvokeMember(vbNullString, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Schienentyp)
+                Me.GrundTraegerschienentyp = st
+                Me.GrundTraegerschienentyp.ReadXml(p_reader)
+            Else
+                p_reader.Skip()
+            End If
 
             Return True
         End If
@@ -753,11 +761,13 @@ Public Class EinlegeSystem
 
 
     ''' <summary>
-    ''' The insertion rail type is shared by reference with the source, not cloned.
+    ''' The insertion and ground carrier rail types are shared by reference with the source, not
+    ''' cloned.
     ''' </summary>
     Public Sub New(ByVal p_EinlegeSystem As EinlegeSystem)
         MyBase.New(CType(p_EinlegeSystem.Befestigungsmittel, Global.RALLATIX.Artikel.Haken), p_EinlegeSystem.Modul, p_EinlegeSystem.Winddruck_kN_pro_m2, p_EinlegeSystem.SchneelastAmBoden_kN_pro_m2, p_EinlegeSystem.Dachneigung_Grad, p_EinlegeSystem.EloxierteKlemmenVerwenden, p_EinlegeSystem.HammerkopfSchraubeZwischenBFMundSchiene)
         Me.EinlegeSchienenTyp = p_EinlegeSystem.EinlegeSchienenTyp
+        Me.GrundTraegerschienentyp = p_EinlegeSystem.GrundTraegerschienentyp
     End Sub
 
 #End Region
