@@ -649,6 +649,8 @@ Partial Public Class ZweilagigesKlemmsystem
             typ = Type.GetType(typename1)
             If typ Is Nothing Then
                 Trace.TraceError("Fehler: " & "Typname" & typename1 + "nicht gefunden")
+                p_reader.Skip()
+                Return True
             ElseIf Not GetType(Schienentyp).IsAssignableFrom(typ) Then
                 Throw New InvalidCastException("Typ " & typename1 & " ist kein Schienentyp")
             End If
@@ -666,6 +668,8 @@ Partial Public Class ZweilagigesKlemmsystem
             typ2 = Type.GetType(typename2)
             If typ2 Is Nothing Then
                 Trace.TraceError("Fehler: " & "Typname" & typename2 + "nicht gefunden")
+                p_reader.Skip()
+                Return True
             ElseIf Not GetType(Schienentyp).IsAssignableFrom(typ2) Then
                 Throw New InvalidCastException("Typ " & typename2 & " ist kein Schienentyp")
             End If
