@@ -434,8 +434,8 @@ Partial Public Class Miralux3AufstaenderungOstWest
 
                         Case Galnelio.Dachzeichnung.Typ.StartPosition.ZENTRIERT
                             ' Die Einheiten werden im markierten Bereich zentriert.
-                            Dim anzahl_x As Integer = CInt(Math.Floor(bereich_breite_mm / schritt_x_mm))
-                            Dim anzahl_y As Integer = CInt(Math.Floor(bereich_hoehe_mm / schritt_y_mm))
+                            Dim anzahl_x As Integer = CInt(Math.Floor((bereich_breite_mm + abstand_x_mm) / schritt_x_mm))
+                            Dim anzahl_y As Integer = CInt(Math.Floor((bereich_hoehe_mm + abstand_y_mm) / schritt_y_mm))
                             Dim belegt_x_mm As Integer = anzahl_x * schritt_x_mm - abstand_x_mm
                             Dim belegt_y_mm As Integer = anzahl_y * schritt_y_mm - abstand_y_mm
                             Dim rest_x_mm As Integer = bereich_breite_mm - belegt_x_mm
@@ -458,6 +458,7 @@ Partial Public Class Miralux3AufstaenderungOstWest
                 End If
 
                 Dim modulliste As New List(Of Controls.PVModul)
+                Dim anzahlModuleVorher As Integer = roofelemente.ListePVModule.Count
 
                 ' VB evaluates start, end and step once when the loop begins, so the step signs
                 ' set in the branches above fix the direction. Columns are filled one at a time,
@@ -470,14 +471,13 @@ Partial Public Class Miralux3AufstaenderungOstWest
                         Dim factor_aktuell As Single = roofelemente.GetFactor
 
                         Dim neue_einheit As Controls.IGeneratorEinheit = Me.getEinheit(roofelemente, False)
-                        neue_einheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(neue_einheit, pos_x_mm, pos_y_mm - versatz_y_mm, factor, roofelemente.OffsetXTemp_cm, roofelemente.OffsetYTemp_cm, roofelemente, roofelemente.RoofpointSize_cm)
+                        neue_einheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(neue_einheit, pos_x_mm - schritt_x_vorher_mm, pos_y_mm - versatz_y_mm, factor, roofelemente.OffsetXTemp_cm, roofelemente.OffsetYTemp_cm, roofelemente, roofelemente.RoofpointSize_cm)
                         fuege_Einheit_und_Module_hinzu(neue_einheit, roofelemente)
 
-                        ' AnzModul below Integer.MaxValue limits the count. ListePVModule holds
-                        ' every module on the roof, including ones there before this call. If
-                        ' Reihen or Spalten is 0, the product is 0, and placement stops only once
-                        ' AnzModul <= Count.
-                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso roofelemente.ListePVModule.Count >= addModulparameter.Reihen * addModulparameter.Spalten * 2 Then
+                        ' AnzModul below Integer.MaxValue limits the count. Only modules this
+                        ' call added count against Reihen * Spalten * 2. If Reihen or Spalten is
+                        ' 0, the product is 0, and placement stops only once AnzModul <= Count.
+                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso roofelemente.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.Reihen * addModulparameter.Spalten * 2 Then
                             If (addModulparameter.Reihen <> 0 AndAlso addModulparameter.Spalten <> 0) OrElse addModulparameter.AnzModul <= roofelemente.ListePVModule.Count Then
                                 Exit For
                             End If
@@ -488,7 +488,7 @@ Partial Public Class Miralux3AufstaenderungOstWest
                     ' The same test is repeated because Exit For in the inner loop leaves only the
                     ' row loop. This ends the column loop too, so the last column may be partly
                     ' filled.
-                    If addModulparameter.AnzModul < Integer.MaxValue AndAlso roofelemente.ListePVModule.Count >= addModulparameter.Reihen * addModulparameter.Spalten * 2 Then
+                    If addModulparameter.AnzModul < Integer.MaxValue AndAlso roofelemente.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.Reihen * addModulparameter.Spalten * 2 Then
                         If (addModulparameter.Reihen <> 0 AndAlso addModulparameter.Spalten <> 0) OrElse addModulparameter.AnzModul <= roofelemente.ListePVModule.Count Then
                             Exit For
                         End If
@@ -503,6 +503,9 @@ Partial Public Class Miralux3AufstaenderungOstWest
 
             Return True
         Catch ex As Exception
+            Trace.TraceError("SelraRio.Miralux3AufstaenderungOstWest: platziereModule: " & ex.ToString())
+            ' The units placed so far stay; True keeps the roof from laying its own grid beside them.
+            If TypeOf p_roofelemente Is RoofElemente Then CType(p_roofelemente, RoofElemente).RoofScale(1)
             Return True
         End Try
     End Function
@@ -765,6 +768,8 @@ Partial Public Class Miralux3AufstaenderungOstWest
                 t = Type.GetType(s2)
                 If t Is Nothing Then
                     Trace.TraceError("SelraRio.Miralux3AufstaenderungOstWest: konnte folgenden Typ nicht erzeugen: " & s2)
+                    p_reader.Skip()
+                    Return True
                 ElseIf Not GetType(Global.SelraRio.Artikel.Stuetze).IsAssignableFrom(t) Then
                     Trace.TraceError("SelraRio.Miralux3AufstaenderungOstWest: folgender Typ ist keine Stuetze: " & s2)
                     Throw New InvalidCastException("SelraRio.Miralux3AufstaenderungOstWest: folgender Typ ist keine Stuetze: " & s2)
