@@ -531,10 +531,12 @@ Namespace PVscout.Gestellsystem
         ''' region by RoofElemente.
         ''' </summary>
         Protected Function liegtSchieneOutOfRoof(ByVal p_rectFSchiene As RectangleF, ByVal p_outofroof As Region) As Boolean
-            Dim gpRect As New GraphicsPath(FillMode.Winding)
-            gpRect.AddRectangle(p_rectFSchiene)
-            Dim regionSchiene As New Region(gpRect)
-            If Me.RoofElemente.IsRegionOnRegion(regionSchiene, p_outofroof) Then Return True
+            Using gpRect As New GraphicsPath(FillMode.Winding)
+                gpRect.AddRectangle(p_rectFSchiene)
+                Using regionSchiene As New Region(gpRect)
+                    If Me.RoofElemente.IsRegionOnRegion(regionSchiene, p_outofroof) Then Return True
+                End Using
+            End Using
             Return False
         End Function
 
