@@ -555,6 +555,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
         ''' system. Unframed modules never get a clamp from the loop.
         ''' </summary>
         Public Function getEndKlemme(p_PVModul As Galnelio.Artikel.PVModul) As Global.Zenlalio.Artikel.Klemme
+            If Me.Klemmsystem Is Nothing Then Me.Klemmsystem = Global.Zenlalio.Typ.Klemmsystem.ALUMINIUM
             If Me.Klemmsystem = Global.Zenlalio.Typ.Klemmsystem.TELESKOPKLEMME Then Return ModDatenbankZenlalio.getDatabaseKlemmenZenlalio("Teleskopklemme")
             If Me.Klemmsystem = Global.Zenlalio.Typ.Klemmsystem.TELESKOPKLEMME_ELOXIERT Then Return ModDatenbankZenlalio.getDatabaseKlemmenZenlalio("Teleskopklemme-eloxiert")
 
@@ -684,13 +685,12 @@ Namespace PVscout.Gestellsystem.Zenlalio
                     p_Beiwert_c = Me.getGelaendekategorieValue(p_Gelaendekategorie, p_VerfeinerungGk)
 
                     ' The first matching case wins, and each category value has its own height
-                    ' threshold. A category value whose height fits none of its cases, for example
-                    ' value 1 with a height below 2 m, matches nothing, and the result stays 0.
+                    ' threshold. Category value 1 below 2 m takes the value at 2 m.
                     ' Example: category value 2, height 10 m and zone value 2 give 2.1 × 0.39 ×
                     ' (10/10)^0.24 = 0.819 kN/m².
                     Select Case True
-                        Case p_Beiwert_c = 1 AndAlso p_GebaeudeHoehe >= 2
-                            p_q_pe = 2.6 * Me.getQrefWertNachWLZ(p_Windlastzone.getValue) * (p_GebaeudeHoehe / 10) ^ 0.19
+                        Case p_Beiwert_c = 1
+                            p_q_pe = 2.6 * Me.getQrefWertNachWLZ(p_Windlastzone.getValue) * (Math.Max(p_GebaeudeHoehe, 2) / 10) ^ 0.19
                         Case p_Beiwert_c = 2 AndAlso p_GebaeudeHoehe < 4
                             p_q_pe = 1.7 * Me.getQrefWertNachWLZ(p_Windlastzone.getValue)
                         Case p_Beiwert_c = 2 AndAlso p_GebaeudeHoehe >= 4
