@@ -358,6 +358,8 @@ Namespace PVscout.Gestellsystem.Zenlalio
                     t = Type.GetType(schienentypname)
                     If t Is Nothing Then
                         Diagnostics.Trace.TraceError("Den Schienentyp " & schienentypname & " gibt es in dieser Version leider nicht.")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Global.Zenlalio.Typ.Schienentyp).IsAssignableFrom(t) Then
                         Throw New InvalidCastException("Der Typ " & schienentypname & " ist kein Schienentyp.")
                     End If
