@@ -179,6 +179,9 @@ Public Class GeneratorEinheitControl
             End If
         Next
 
+        If m_ID_LinkerNachbar > 0 OrElse m_ID_RechterNachbar > 0 OrElse m_ID_ObererNachbar > 0 OrElse m_ID_UntererNachbar > 0 Then
+            m_ObjekteInitialisiert = True
+        End If
         m_LinkerNachbar = findeEinheit(m_ID_LinkerNachbar, generatoreinheiten)
         m_RechterNachbar = findeEinheit(m_ID_RechterNachbar, generatoreinheiten)
         m_ObererNachbar = findeEinheit(m_ID_ObererNachbar, generatoreinheiten)
@@ -253,20 +256,19 @@ Public Class GeneratorEinheitControl
     End Function
     ''' <summary>
     ''' An ID of 0 or below means "no neighbour" and leaves m_ObjekteInitialisiert untouched. A
-    ''' positive ID sets the flag to whether it was found. Each call overwrites the flag, so after
-    ''' the four calls it reflects only the last neighbour with a positive ID.
+    ''' positive ID that is not found clears the flag. The caller sets the flag beforehand, so after
+    ''' the four calls it is true only if every neighbour with a positive ID was found.
     ''' </summary>
     Private Function findeEinheit(ByVal p_ID_Nachbar As Integer, ByVal einheiten As List(Of GeneratorEinheitControl)) As GeneratorEinheitControl
         Dim nachbar As GeneratorEinheitControl = Nothing
         If Not p_ID_Nachbar <= 0 Then
-            m_ObjekteInitialisiert = False
             For Each einheit In einheiten
                 If einheit.ID = p_ID_Nachbar Then
                     nachbar = einheit
-                    m_ObjekteInitialisiert = True
                     Exit For
                 End If
             Next
+            If nachbar Is Nothing Then m_ObjekteInitialisiert = False
         End If
         Return nachbar
     End Function
