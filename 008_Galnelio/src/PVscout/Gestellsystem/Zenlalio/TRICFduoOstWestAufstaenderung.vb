@@ -165,7 +165,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                                                                              artikel, dachzeichnung.ID))
 
          ' 016.00126
-         artikel = ModDatenbankZenlalio.getDatabaseArtikelZenlalio("16.00126")
+         artikel = ModDatenbankZenlalio.getDatabaseArtikelZenlalio("016.00126")
          If artikel IsNot Nothing Then _
             stueckliste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, bedarfsListe.AnzahlDialogVertrebungAufstaenderung_St,
                                                                              1, artikel, dachzeichnung.ID))
@@ -896,6 +896,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                End If
 
                Dim moduleRefereced_To_Layout As New List(Of PVModul)
+               Dim anzahlModuleVorher As Integer = re.ListePVModule.Count
 
                ' AnzModul = Integer.MaxValue means no target count: the other branch fills every
                ' grid point with no stop test.
@@ -918,18 +919,18 @@ Namespace PVscout.Gestellsystem.Zenlalio
                         Dim neueEinheit As IGeneratorEinheit = getEinheit(re, False)
 
                         neueEinheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(
-                           neueEinheit, posX_mm, posY_mm - versatzY_mm, faktor, re.OffsetXTemp_cm,
+                           neueEinheit, posX_mm - schrittXUrsprung_mm, posY_mm - versatzY_mm, faktor, re.OffsetXTemp_cm,
                            re.OffsetYTemp_cm, re, re.RoofpointSize_cm)
 
                         fuege_Einheit_und_Module_hinzu(neueEinheit, re)
 
-                        ' Ends the inner row loop once the roof's whole module list holds Reihen *
-                        ' Spalten * 2 modules, and that list includes modules placed before this
-                        ' call. AndAlso binds tighter than OrElse, so the last part reads (Reihen
+                        ' Ends the inner row loop once this call has added Reihen * Spalten * 2
+                        ' modules to the roof's module list; modules placed earlier do not count.
+                        ' AndAlso binds tighter than OrElse, so the last part reads (Reihen
                         ' <> 0 AndAlso Spalten <> 0) OrElse AnzModul <= Count. With Reihen or
                         ' Spalten at 0 the threshold is 0, and only AnzModul decides.
                         If addModulparameter.AnzModul < Integer.MaxValue AndAlso
-                           re.ListePVModule.Count >= addModulparameter.Reihen * addModulparameter.Spalten * 2 AndAlso
+                           re.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.Reihen * addModulparameter.Spalten * 2 AndAlso
                            (addModulparameter.Reihen <> 0 AndAlso addModulparameter.Spalten <> 0 OrElse
                             addModulparameter.AnzModul <= re.ListePVModule.Count) Then
                            Exit For
@@ -940,7 +941,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                      ' Exit For leaves only the innermost loop, so the same test is repeated here
                      ' to leave the column loop as well. Both copies must stay identical.
                      If addModulparameter.AnzModul < Integer.MaxValue AndAlso
-                        re.ListePVModule.Count >= addModulparameter.Reihen * addModulparameter.Spalten * 2 AndAlso
+                        re.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.Reihen * addModulparameter.Spalten * 2 AndAlso
                         (addModulparameter.Reihen <> 0 AndAlso addModulparameter.Spalten <> 0 OrElse
                          addModulparameter.AnzModul <= re.ListePVModule.Count) Then
                         Exit For
@@ -962,7 +963,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                         Dim neueEinheit As IGeneratorEinheit = getEinheit(re, False)
 
                         neueEinheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(
-                           neueEinheit, posX_mm, posY_mm - versatzY_mm, faktor, re.OffsetXTemp_cm,
+                           neueEinheit, posX_mm - schrittXUrsprung_mm, posY_mm - versatzY_mm, faktor, re.OffsetXTemp_cm,
                            re.OffsetYTemp_cm, re, re.RoofpointSize_cm)
 
                         fuege_Einheit_und_Module_hinzu(neueEinheit, re)
@@ -980,6 +981,8 @@ Namespace PVscout.Gestellsystem.Zenlalio
 
          Catch exception As Exception
 
+            ' The units placed so far stay; True keeps the roof from laying its own grid beside them.
+            If TypeOf p_roofelemente Is RoofElemente Then CType(p_roofelemente, RoofElemente).RoofScale(1)
             Return True
 
          End Try
