@@ -321,6 +321,8 @@ Namespace PVscout.Gestellsystem.Zenlalio
                     Dim l_type As Type = Type.GetType(l_name)
                     If l_type Is Nothing Then
                         Trace.TraceError("Klasse " & l_name & " wurde nicht gefunden")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Global.Zenlalio.Typ.Schienentyp).IsAssignableFrom(l_type) Then
                         Trace.TraceError("Klasse " & l_name & " ist kein Schienentyp")
                         Throw New InvalidCastException("Klasse " & l_name & " ist kein Schienentyp")
