@@ -432,6 +432,8 @@ Namespace PVscout.Gestellsystem.Zenlalio
                     Dim t As Type = Type.GetType(typname)
                     If t Is Nothing Then
                         System.Diagnostics.Trace.TraceError("Type " & typname & " could not be converted.")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Global.Zenlalio.Typ.Schienentyp).IsAssignableFrom(t) Then
                         System.Diagnostics.Trace.TraceError("Type " & typname & " could not be converted.")
                         Throw New InvalidCastException("Type " & typname & " could not be converted.")
@@ -446,6 +448,8 @@ Namespace PVscout.Gestellsystem.Zenlalio
                     Dim tGrund As Type = Type.GetType(shindeltyp)
                     If tGrund Is Nothing Then
                         System.Diagnostics.Trace.TraceError("Type " & shindeltyp & " could not be converted.")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Global.Zenlalio.Typ.Schienentyp).IsAssignableFrom(tGrund) Then
                         System.Diagnostics.Trace.TraceError("Type " & shindeltyp & " could not be converted.")
                         Throw New InvalidCastException("Type " & shindeltyp & " could not be converted.")
