@@ -467,7 +467,7 @@ Namespace PVscout.Gestellsystem.elmenia
                     Where ArtSchiene.ArtikelIstVerfuegbar AndAlso
                         ArtSchiene.Schienentyp = p_aktuellerSchienentyp AndAlso
                         Math.Abs(ArtSchiene.SchienenLaenge_mm - p_SchienenLaenge_mm) <= 100
-                    Select ArtSchiene).First()
+                    Select ArtSchiene).FirstOrDefault()
 
                 If l_Eingesetzteschiene Is Nothing Then Return
 
@@ -733,6 +733,8 @@ Namespace PVscout.Gestellsystem.elmenia
                     If Typ IsNot Nothing AndAlso Not GetType(Haken).IsAssignableFrom(Typ) Then Typ = Nothing
                     If Typ Is Nothing Then
                         Trace.TraceError("Der DatenTyp konnte nicht gefunden werden.")
+                        p_reader.Skip()
+                        Return True
                     End If
                     ' Creates the hook through its public parameterless constructor and then lets
                     ' it read its own content.
@@ -1023,10 +1025,11 @@ Namespace PVscout.Gestellsystem.elmenia
                 l_Gelaendekategorie = getGelaendekategorieValue(p_Gelaendekategorie, p_VerfeinerungGk)
 
                 ' Above the height limit the pressure is factor × qref × (h/10)^exponent; below
-                ' it, factor × qref. Example for category 2 in zone 2 without manual input: at h =
-                ' 10 m, 2.1 × 0.39 × 1^0.24 = 0.819 kN/m²; at h = 3 m, 1.7 × 0.39 = 0.663 kN/m².
-                If l_Gelaendekategorie = 1 AndAlso p_GebaeudeHoehe >= 2 Then
-                    l_Qp_Z = 2.6 * getQrefWertNachWLZ(p_Windlastzone.getValue()) * (p_GebaeudeHoehe / 10) ^ 0.19
+                ' it, factor × qref (for category 1, the value at the 2 m limit). Example for
+                ' category 2 in zone 2 without manual input: at h = 10 m, 2.1 × 0.39 × 1^0.24 =
+                ' 0.819 kN/m²; at h = 3 m, 1.7 × 0.39 = 0.663 kN/m².
+                If l_Gelaendekategorie = 1 Then
+                    l_Qp_Z = 2.6 * getQrefWertNachWLZ(p_Windlastzone.getValue()) * (Math.Max(p_GebaeudeHoehe, 2) / 10) ^ 0.19
                 ElseIf l_Gelaendekategorie = 2 AndAlso p_GebaeudeHoehe < 4 Then
                     l_Qp_Z = 1.7 * getQrefWertNachWLZ(p_Windlastzone.getValue())
                 ElseIf l_Gelaendekategorie = 2 AndAlso p_GebaeudeHoehe >= 4 Then
@@ -1091,7 +1094,7 @@ Namespace PVscout.Gestellsystem.elmenia
                 Else
                     l_Value = p_Gelaendekategorie.getValue()
                 End If
-            ElseIf p_Gelaendekategorie.getTextKey().Contains("") Then
+            ElseIf istDeutschlandAusgewaehlt() Then
                 l_Value = p_Gelaendekategorie.getValue()
             Else
                 Select Case p_Gelaendekategorie.getValue()
