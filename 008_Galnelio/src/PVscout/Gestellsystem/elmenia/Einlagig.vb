@@ -389,6 +389,8 @@ SIMPLE_CONTINUE:
             Dim localtype As Type = Type.GetType(typName)
             If localtype Is Nothing Then
                 Trace.TraceError("Der Typ '" & typName & "' wurde nicht gefunden.")
+                p_reader.Skip()
+                Return True
             ElseIf Not GetType(Global.elmenia.Typ.Schienentyp).IsAssignableFrom(localtype) Then
                 Trace.TraceError("Der Typ '" & typName & "' ist kein Schienentyp.")
                 Throw New InvalidCastException("Der Typ '" & typName & "' ist kein Schienentyp.")
