@@ -333,6 +333,8 @@ Partial Public Class EinlagigTrapez
                 Dim classtype As Type = Type.GetType(classname)
                 If classtype Is Nothing Then
                     Trace.TraceError("Klasse " & classname & " wurde nicht gefunden.")
+                    p_reader.Skip()
+                    Return True
                 ElseIf Not GetType(Global.elmenia.Typ.Schienentyp).IsAssignableFrom(classtype) Then
                     ' A resolved type that is not a Schienentyp is rejected before any instance is
                     ' created.
