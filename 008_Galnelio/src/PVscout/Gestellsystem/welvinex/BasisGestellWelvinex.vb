@@ -618,9 +618,11 @@ Namespace PVscout.Gestellsystem.welvinex
                     ' The concrete rail type is recreated from the assembly-qualified name that
                     ' WriteXml stores as an attribute.
                     Dim typName As String = p_reader.GetAttribute(BasisKlasse.c_XML_ATTRIBUT_ASSEMBLYQUALIFIEDNAME)
-                    Dim objectType As Type = Type.GetType(typName)
+                    Dim objectType As Type = If(typName Is Nothing, Nothing, Type.GetType(typName))
                     If objectType Is Nothing Then
                         Trace.TraceError("Ungültiger Typname für den Schienentyp im GestellsystemWelvinex: " & typName & ".")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Global.welvinex.Typ.Schienentyp).IsAssignableFrom(objectType) Then
                         Trace.TraceError("Ungültiger Typname für den Schienentyp im GestellsystemWelvinex: " & typName & ".")
                         ' A type that exists but is not a Schienentyp is rejected before any
@@ -640,9 +642,11 @@ Namespace PVscout.Gestellsystem.welvinex
                 Case BasisGestellWelvinex.c_XML_ELEMENT_BEFESTIGUNGSMITTEL
 
                     Dim typName As String = p_reader.GetAttribute(BasisKlasse.c_XML_ATTRIBUT_ASSEMBLYQUALIFIEDNAME)
-                    Dim objectType As Type = Type.GetType(typName)
+                    Dim objectType As Type = If(typName Is Nothing, Nothing, Type.GetType(typName))
                     If objectType Is Nothing Then
                         Trace.TraceError("Ungültiger Typname für die Typerzeugung im GestellsystemWelvinex in: " & typName & ".")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Global.welvinex.Artikel.Haken).IsAssignableFrom(objectType) Then
                         Trace.TraceError("Ungültiger Typname für die Typerzeugung im GestellsystemWelvinex in: " & typName & ".")
                         Throw New InvalidCastException("Der Typ " & typName & " ist kein Haken.")
