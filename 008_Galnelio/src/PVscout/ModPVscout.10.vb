@@ -57,7 +57,7 @@ Partial Public Module ModPVscout
                             ' An odd AnschlussklemmeDCF.Anzahl passes one more Y-connector than
                             ' YST.Nummer. For example, with 5 terminals and YST.Nummer 2, three
                             ' runs are requested. The same parity rule appears in every branch
-                            ' that has both a DCF or only MV1 and a YST.
+                            ' that has a YST.
                             sucheUndSetzeDefaultKabelStrecke(p_VerschaltungsIndex, PerepherieIndex.MV2, PerepherieIndex.YST, defaultStringLength, verschaltung.YST.Nummer + 1, verschaltung.YST.AnzahlList)
                         Else
                             sucheUndSetzeDefaultKabelStrecke(p_VerschaltungsIndex, PerepherieIndex.MV2, PerepherieIndex.YST, defaultStringLength, verschaltung.YST.Nummer, verschaltung.YST.AnzahlList)
@@ -81,7 +81,11 @@ Partial Public Module ModPVscout
                         'MV zu MV
                         sucheUndSetzeDefaultKabelStrecke(p_VerschaltungsIndex, PerepherieIndex.MV1, PerepherieIndex.MV2, defaultStringLength, verschaltung.MV2.Nummer, verschaltung.MV2.AnzahlList)
                         'MV zu YST
-                        sucheUndSetzeDefaultKabelStrecke(p_VerschaltungsIndex, PerepherieIndex.MV2, PerepherieIndex.YST, defaultStringLength, verschaltung.YST.Nummer, verschaltung.YST.AnzahlList)
+                        If verschaltung.AnschlussklemmeDCF.Anzahl Mod 2 <> 0 Then
+                            sucheUndSetzeDefaultKabelStrecke(p_VerschaltungsIndex, PerepherieIndex.MV2, PerepherieIndex.YST, defaultStringLength, verschaltung.YST.Nummer + 1, verschaltung.YST.AnzahlList)
+                        Else
+                            sucheUndSetzeDefaultKabelStrecke(p_VerschaltungsIndex, PerepherieIndex.MV2, PerepherieIndex.YST, defaultStringLength, verschaltung.YST.Nummer, verschaltung.YST.AnzahlList)
+                        End If
                         'YST zu Modul
                         sucheUndSetzeDefaultKabelStrecke(p_VerschaltungsIndex, PerepherieIndex.YST, PerepherieIndex.PV, defaultStringLength, verschaltung.AnschlussklemmeDCF.Anzahl, verschaltung.AnschlussklemmeDCF.getListStrangVerteilung())
                     Else
