@@ -56,7 +56,7 @@ Partial Public Module ModPVscout
 
         Next
 
-        If p_comboModulTypen.SelectedIndex = -1 Then
+        If p_comboModulTypen.SelectedIndex = -1 And p_comboModulTypen.Items.Count > 0 Then
           p_comboModulTypen.SelectedIndex = 0
         End If
 
