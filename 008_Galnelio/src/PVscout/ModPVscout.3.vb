@@ -74,7 +74,7 @@ Partial Public Module ModPVscout
 
                 ' The project is reset only when at least one combination exists and the first one
                 ' is set.
-                If (DirectCast(g_projekt.Kombinationen, Galnelio.Auslegung.Kombination.DataList).getKombinationen().Count > 0) Then
+                If (DirectCast(g_projekt.Kombinationen, Galnelio.Auslegung.Kombination.DataList).getKombinationen() IsNot Nothing AndAlso DirectCast(g_projekt.Kombinationen, Galnelio.Auslegung.Kombination.DataList).getKombinationen().Count > 0) Then
 
                     If (g_projekt.Kombinationen.getKombination(0) IsNot Nothing) Then
 
