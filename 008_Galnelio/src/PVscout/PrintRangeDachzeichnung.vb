@@ -201,9 +201,9 @@ Partial Public Class PrintRangeDachzeichnung
                     my_anzahlLinksGross = 0
                     my_anzahlLinksKlein = 0
                     If loopModul.Schienen IsNot Nothing Then
-                        ' Each module's cross rail length is rounded to whole metres before
-                        ' adding, with halves to even. For example, 2.4 gives 2 and 2.5 gives 2.
-                        my_summeQuer += Math.Round(loopModul.Schienen.Laenge_Quer_m)
+                        ' Each module's cross rail length is added unrounded. The total is
+                        ' rounded to whole metres after the loop.
+                        my_summeQuer += loopModul.Schienen.Laenge_Quer_m
 
                         'vorne
                         my_laengeVorne = 0
@@ -218,7 +218,8 @@ Partial Public Class PrintRangeDachzeichnung
                                 my_durchlauf = 0
                                 ' Each pass drops one long piece and fills the whole-metre
                                 ' remainder with short pieces. It stops when the remainder is 0,
-                                ' or after 1001 passes if no mix of pieces gives a zero remainder.
+                                ' or after 1001 passes if no mix of pieces gives a zero remainder;
+                                ' the side then takes long pieces only, rounded up.
                                 ' Example: 7 m with 3 m and 1 m pieces. The count starts at 1 +
                                 ' CInt(2.33) = 3. The first pass gives 2 long pieces, a remainder
                                 ' of 7 - 6 = 1, and 1 short piece, so the remainder is 0.
@@ -242,6 +243,10 @@ Partial Public Class PrintRangeDachzeichnung
                                     End If
                                     my_durchlauf += 1
                                 Loop
+                                If my_restVorne <> 0 Then
+                                    my_anzahlVorneGross = CInt(Math.Ceiling(my_laengeVorne / my_laengeGross))
+                                    my_anzahlVorneKlein = 0
+                                End If
                                 my_summeVorneGross += my_anzahlVorneGross
                                 my_summeVorneKlein += my_anzahlVorneKlein
                             End If
@@ -266,6 +271,10 @@ Partial Public Class PrintRangeDachzeichnung
                                     End If
                                     my_durchlauf += 1
                                 Loop
+                                If my_restHinten <> 0 Then
+                                    my_anzahlHintenGross = CInt(Math.Ceiling(my_laengeHinten / my_laengeGross))
+                                    my_anzahlHintenKlein = 0
+                                End If
                                 my_summeHintenGross += my_anzahlHintenGross
                                 my_summeHintenKlein += my_anzahlHintenKlein
                             End If
@@ -290,6 +299,10 @@ Partial Public Class PrintRangeDachzeichnung
                                     End If
                                     my_durchlauf += 1
                                 Loop
+                                If my_restLinks <> 0 Then
+                                    my_anzahlLinksGross = CInt(Math.Ceiling(my_laengeLinks / my_laengeGross))
+                                    my_anzahlLinksKlein = 0
+                                End If
                                 my_summeLinksGross += my_anzahlLinksGross
                                 my_summeLinksKlein += my_anzahlLinksKlein
                             End If
@@ -314,6 +327,10 @@ Partial Public Class PrintRangeDachzeichnung
                                     End If
                                     my_durchlauf += 1
                                 Loop
+                                If my_restRechts <> 0 Then
+                                    my_anzahlRechtsGross = CInt(Math.Ceiling(my_laengeRechts / my_laengeGross))
+                                    my_anzahlRechtsKlein = 0
+                                End If
                                 my_summeRechtsGross += my_anzahlRechtsGross
                                 my_summeRechtsKlein += my_anzahlRechtsKlein
                             End If
