@@ -325,7 +325,9 @@ Public Class PrintRangeAkkuDiagramme
 
         PrintEngine.doPrintText(p_BildText, Style.Font.Druck.getArial10Regular, rect, Galnelio.Druck.PrintEngine.Alignment.TopHorizontalCenter)
 
-        Return CSng(dif * bmp.Height)
+        Dim hoehe As Single = CSng(dif * bmp.Height)
+        bmp.Dispose()
+        Return hoehe
     End Function
 
     Private Function ResizeBildundDruckenRechtesBild(ByVal p_maxWidth As Decimal, ByVal p_printingArea As RectangleF, ByVal p_Bild As Image, ByVal p_BildText As String) As Single
@@ -360,7 +362,9 @@ Public Class PrintRangeAkkuDiagramme
 
         PrintEngine.doPrintText(p_BildText, Style.Font.Druck.getArial10Regular, rect, Galnelio.Druck.PrintEngine.Alignment.TopHorizontalCenter)
 
-        Return CSng(dif * bmp.Height)
+        Dim hoehe As Single = CSng(dif * bmp.Height)
+        bmp.Dispose()
+        Return hoehe
     End Function
 
 
