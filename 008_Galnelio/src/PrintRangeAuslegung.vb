@@ -212,14 +212,16 @@ Partial Public Class PrintRangeAuslegung
 
             ' There is one entry per cable page, holding the layout index for that page. A layout
             ' spread over several pages appears in consecutive entries.
-            m_wieVieleSeiteWegenDenKabelStrecken = m_verkabelungVerschaltungIDAufSeiteIndex.GetLength(0)
+            If m_verkabelungVerschaltungIDAufSeiteIndex IsNot Nothing Then
+                m_wieVieleSeiteWegenDenKabelStrecken = m_verkabelungVerschaltungIDAufSeiteIndex.GetLength(0)
+            End If
         End If
 
         ' The scratch list only serves the duplicate check while counting, so it is emptied before
         ' returning.
         m_verkabelungKabelstreckenListePrinting.Clear()
 
-        Return m_verkabelungVerschaltungIDAufSeiteIndex.GetLength(0)
+        Return m_wieVieleSeiteWegenDenKabelStrecken
 
     End Function '=========================================================================================
     ' private function init_Verkabelung()
@@ -305,7 +307,7 @@ Partial Public Class PrintRangeAuslegung
             PrintEngine.doPrintText(hinweistext, m_FontFusszeileDachhaken, Brushes.Red, New RectangleF(CSng(p_rect.X + 0.5), p_rect.Y + p_rect.Height - fusszeilenTextHeight - hinweisTextHeight * 2 + versatzWegenRahmen, p_rect.Width, hinweisTextHeight), Galnelio.Druck.PrintEngine.Alignment.Left)
         End If
 
-        Return New RectangleF(p_rect.X, p_rect.Y + p_rect.Height - fusszeilenTextHeight, p_rect.Width, p_rect.Height - fusszeilenTextHeight - hinweisTextHeight)
+        Return New RectangleF(p_rect.X, p_rect.Y, p_rect.Width, p_rect.Height - fusszeilenTextHeight - hinweisTextHeight)
     End Function
 
     Private Function druckeAuslegung(ByVal p_printingArea As System.Drawing.RectangleF) As Boolean
@@ -337,16 +339,21 @@ Partial Public Class PrintRangeAuslegung
 
     Private Function druckeKabelStrecken(ByVal p_printingArea As System.Drawing.RectangleF) As Boolean
 
-        ' Here the page counter is also the layout index, so each call prints the layout at that
-        ' position. A layout with count 0 is skipped but still uses up one counter step.
-        If Me.m_arrVerschaltungenWieOft(m_aktuelleSeiteWegenDenKabelStrecken) = 0 Then
+        ' The page counter selects the page entry, which holds the layout index for that page.
+        ' A layout with count 0 is skipped but still uses up one counter step. Without any cable
+        ' page (no layout has cable data) there is nothing to print.
+        If m_aktuelleSeiteWegenDenKabelStrecken >= m_wieVieleSeiteWegenDenKabelStrecken Then Return True
+        Dim verschaltungsIndex As Integer = m_verkabelungVerschaltungIDAufSeiteIndex(m_aktuelleSeiteWegenDenKabelStrecken)
+        If Me.m_arrVerschaltungenWieOft(verschaltungsIndex) = 0 Then
             m_aktuelleSeiteWegenDenKabelStrecken += 1
-            druckeKabelStrecken(p_printingArea)
+            If m_aktuelleSeiteWegenDenKabelStrecken < m_wieVieleSeiteWegenDenKabelStrecken Then
+                druckeKabelStrecken(p_printingArea)
+            End If
         Else
             '-----
             ' aktuelle anhand Seite der Verschaltung ermitteln
             '-----
-            p_printingArea = druckeAuslegungsBlock(p_printingArea, True, Me.m_arrVerschaltungen(m_aktuelleSeiteWegenDenKabelStrecken), m_aktuelleSeiteWegenDenKabelStrecken, Me.m_arrVerschaltungenWieOft(m_aktuelleSeiteWegenDenKabelStrecken))
+            p_printingArea = druckeAuslegungsBlock(p_printingArea, True, Me.m_arrVerschaltungen(verschaltungsIndex), verschaltungsIndex, Me.m_arrVerschaltungenWieOft(verschaltungsIndex))
             p_printingArea = transformRectangleF(p_printingArea, 0, 10)
 
             m_aktuelleSeiteWegenDenKabelStrecken += 1
