@@ -69,6 +69,9 @@ Partial Public Class PrintRangeDachzeichnung
             grf.DrawLine(stift, xLinks, 0, xLinks, GemoddeltesModulbild.Height)
         End If
 
+        stift.Dispose()
+        grf.Dispose()
+
         ' This runs after drawing so the edge line is converted to grayscale too.
         If istGraustufendruck() Then
             Return CType(PrintEngine.getSchwarzWeisBild(GemoddeltesModulbild), Bitmap)
