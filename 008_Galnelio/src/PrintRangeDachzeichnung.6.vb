@@ -135,7 +135,7 @@ Partial Public Class PrintRangeDachzeichnung
                 brushFeld = m_brushDachFlachdach
             End If
 
-            If m_DDZ.Dachform.IstFlachdach Or m_DDZ.Dachform.IstFlachdachMitNeigung Then
+            If p_DDZ.Dachform.IstFlachdach Or p_DDZ.Dachform.IstFlachdachMitNeigung Then
                 penFeldRand = m_penFlachdachRand
             End If
 
