@@ -56,7 +56,7 @@ Partial Public Class PrintRangeDachzeichnung
         PrintEngine.doPrintText(f_ueberschrift_text, f_fontUeberschrift, Brushes.Black, f_rechteck, Galnelio.Druck.PrintEngine.Alignment.LEFT)
         f_hoeheBisher += f_rechteck.Height
 
-        f_rechteck = New RectangleF(p_printingArea.Left, p_printingArea.Top, p_printingArea.Width, 5.0F)
+        f_rechteck = New RectangleF(p_printingArea.Left, p_printingArea.Top + f_hoeheBisher, p_printingArea.Width, 5.0F)
         PrintEngine.doPrintLine(f_pen, f_rechteck.X, f_rechteck.Top, f_rechteck.Right, f_rechteck.Top)
 
         x_matrix = p_DDZ.getStrangverschaltungMatrix()
@@ -72,18 +72,18 @@ Partial Public Class PrintRangeDachzeichnung
         f_strangNummer = 0
 
         'Kopfzeile der Tabelle
-        f_rechteck = New RectangleF(p_printingArea.Left, p_printingArea.Top, f_breiteSpalteWRnummer_px + f_breiteSpalteWRname_px, f_hoeheZeileInTabelle_px)
+        f_rechteck = New RectangleF(p_printingArea.Left, p_printingArea.Top + f_hoeheBisher, f_breiteSpalteWRnummer_px + f_breiteSpalteWRname_px, f_hoeheZeileInTabelle_px)
         PrintEngine.doPrintRectangle(f_pen, f_rechteck)
         PrintEngine.doPrintText(PrintEngine.getText(1916), f_font, Brushes.Black, f_rechteck, Galnelio.Druck.PrintEngine.Alignment.CENTER)
 
-        f_rechteck = New RectangleF(p_printingArea.Left + (f_breiteSpalteWRnummer_px + f_breiteSpalteWRname_px), p_printingArea.Top, _
+        f_rechteck = New RectangleF(p_printingArea.Left + (f_breiteSpalteWRnummer_px + f_breiteSpalteWRname_px), p_printingArea.Top + f_hoeheBisher, _
                                     p_printingArea.Width - (f_breiteSpalteWRnummer_px + f_breiteSpalteWRname_px), f_hoeheZeileInTabelle_px)
         PrintEngine.doPrintRectangle(f_pen, f_rechteck)
         PrintEngine.doPrintText(PrintEngine.getText(2010), f_font, Brushes.Black, f_rechteck, Galnelio.Druck.PrintEngine.Alignment.CENTER)
 
         ' Rows start below the header. Later row positions are derived from this shrinking area,
         ' not from a running height.
-        p_printingArea = PrintEngine.verkleinereBereich(p_printingArea, 0.0F, f_rechteck.Height)
+        p_printingArea = PrintEngine.verkleinereBereich(p_printingArea, 0.0F, f_hoeheBisher + f_rechteck.Height)
 
         f_zeilenNummer = 0
         ' The loop starts at the resume row, so row positions use the offset from that row, not
@@ -140,9 +140,13 @@ Partial Public Class PrintRangeDachzeichnung
                                                      f_breiteSpalteInTabelle_px, f_hoeheZeileInTabelle_px)
 
                     If m_schwarzweiss Then
-                        PrintEngine.doPrintRectangle(New SolidBrush(Color.White), f_pen, f_rechteckZelle)
+                        Using f_brush As New SolidBrush(Color.White)
+                            PrintEngine.doPrintRectangle(f_brush, f_pen, f_rechteckZelle)
+                        End Using
                     Else
-                        PrintEngine.doPrintRectangle(New SolidBrush(x_matrix.getStrangFarbe(f_zeilenNummer, x_matrix.getZeile(f_zeilenNummer).Wechselrichter, f_strangNummer)), f_pen, f_rechteckZelle)
+                        Using f_brush As New SolidBrush(x_matrix.getStrangFarbe(f_zeilenNummer, x_matrix.getZeile(f_zeilenNummer).Wechselrichter, f_strangNummer))
+                            PrintEngine.doPrintRectangle(f_brush, f_pen, f_rechteckZelle)
+                        End Using
                     End If
 
                     PrintEngine.doPrintText((f_strangNummer + 1).ToString(), f_font, Brushes.Black, f_rechteckZelle, Galnelio.Druck.PrintEngine.Alignment.CENTER)
@@ -152,6 +156,10 @@ Partial Public Class PrintRangeDachzeichnung
                 Next
             End If
         Next
+
+        f_pen.Dispose()
+        f_font.Dispose()
+        f_fontUeberschrift.Dispose()
 
         If f_seiteVoll Then
             m_aktuelleZeilenNummer = f_zeilenNummer
@@ -196,6 +204,7 @@ Partial Public Class PrintRangeDachzeichnung
         ' Every string cell gets the width of ten characters, rounded up.
         r_breiteSpalteInTabelle_mm = CSng(Math.Ceiling(PrintEngine.measureString("XXXXXXXXXX", p_Font).Width))   'anfangsbreite einer Spalte
 
+        ' The highest inverter number counts from 0, so there is one row more than that number.
         r_anzahlZeilenInTabelle = p_matrix.getAnzahlZeilen() + 1
 
         ' The number column fits the largest row number with its period, for example "12." for 12
@@ -271,7 +280,9 @@ Partial Public Class PrintRangeDachzeichnung
             ' Every path is converted to print units before it becomes a region, because regions
             ' are combined only in the same coordinates.
             drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p)
+            p_er.Dispose()
             p_er = New Region(p)
+            p.Dispose()
             last = pS.ShadyObjectPoints3DAnticlockwise_m.Count - 1
             For i = 1 To last
                 p_tmp = New GraphicsPath()
@@ -280,10 +291,13 @@ Partial Public Class PrintRangeDachzeichnung
                                                pS.ShadowPoints_m.Item(i * 4 + 2),
                                                pS.ShadowPoints_m.Item(i * 4 + 3)})
                 drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_tmp)
+                re.Dispose()
                 re = New Region(p_tmp)
+                p_tmp.Dispose()
                 ' The union of all quads forms the whole shadow cast by this object.
                 p_er.Union(re)
             Next
+            re.Dispose()
             re = New Region
 
             'noch die begrenzungslinien hinzufügen, da PrintRegion ansonsten über das Dachpolygon hinausschatten kann
@@ -291,19 +305,27 @@ Partial Public Class PrintRangeDachzeichnung
             p_tmp.AddPolygon(Galnelio.Verschattung.Point3D.Point3DtoPointFxy(pS.ShadyObjectPoints3DAnticlockwise_m).ToArray)
             drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p_tmp)
             ' The object's own footprint is cut out, leaving only the area it shades.
-            p_er.Exclude(New Region(p_tmp))
+            Using f_ausschnitt As New Region(p_tmp)
+                p_er.Exclude(f_ausschnitt)
+            End Using
+            p_tmp.Dispose()
 
             p = New GraphicsPath()
             p.AddPolygon(p_arrDachpunkte)
             drucke_Dachzeichnung_convertPts(p_startPT, p_faktor, p)
             ' Shadow outside the roof polygon is dropped.
             p_er.Intersect(p)
+            p.Dispose()
 
             ' The colour depends on this shadow's solar height within the min to max range of the
             ' whole list.
-            PrintEngine.doPrintRegion(New SolidBrush(Galnelio.Verschattung.Farbskala.getColor(pS.SolarHeight, _
-                                                                                                   min, max)),
+            Using f_brush As New SolidBrush(Galnelio.Verschattung.Farbskala.getColor(pS.SolarHeight, _
+                                                                                                   min, max))
+                PrintEngine.doPrintRegion(f_brush,
                                       p_er)
+            End Using
+            p_er.Dispose()
+            re.Dispose()
         Next
     End Sub
 #End Region
