@@ -270,6 +270,8 @@ Partial Public Class PrintRangeDachzeichnung
                 position = position - 1
             Next
 
+            stift.Dispose()
+            schrift.Dispose()
         End If
 
     End Sub
