@@ -79,12 +79,16 @@ Partial Public Class PrintRangeDachzeichnung
             p_hashArrYMaxWerteDerItemRange = New Hashtable
 
 
-            ' Only the Y side is collected here: the top edge of each item's bounds, with the
-            ' largest right edge per top edge kept in the hashtable.
+            ' Both sides are collected here: the left and top edges of each item's bounds, with the
+            ' largest bottom edge per left edge and right edge per top edge kept in the hashtables.
             For Each p_pathItem As GraphicsPath In p_arrItempunkte
                 If p_pathItem Is Nothing Then Continue For
 
                 Dim rec As RectangleF = p_pathItem.GetBounds
+                Dim p_x As Single = rec.X
+                p_arrXWerte.Add(p_x)
+                If Not Compare.Contains(p_arrXWertJederWertNurEinmal, p_x, 0.001F) Then p_arrXWertJederWertNurEinmal.Add(p_x)
+                addMaxValueToReferenzCoordinate(p_hashArrXMaxWerteDerItemRange, p_x, rec.Bottom)
                 Dim p_y As Single = rec.Y
                 p_arrYWerte.Add(p_y)
                 ' Duplicates are checked with a tolerance of 0.001F rather than exact equality, so
@@ -193,6 +197,9 @@ Partial Public Class PrintRangeDachzeichnung
             Me.printBeschriftungSenkrecht(x - textHoehe, unten, (y - von).ToString("0.00"), schrift, CInt(Math.Max(unten - oben, 1)), CInt(textHoehe))
             If relativ Then von = y
         Next
+
+        stift.Dispose()
+        schrift.Dispose()
     End Sub
 
     Private Sub drucke_Dachzeichnung_Objekt_Spezial(ByVal p_startPT As PointF _
@@ -224,15 +231,23 @@ Partial Public Class PrintRangeDachzeichnung
             Call mechaniken.clipPathOnRect(p_region, p_pathSchnitt)
             '#End Region'holl die Punkte, die in einem vorgegebenen Rechteck liegen
             '
-            If Not p_fillColor.IsEmpty Then Call drucke_RegionFill(PrintEngine, New SolidBrush(p_fillColor), p_region)
+            If Not p_fillColor.IsEmpty Then
+                Using p_brushFill As New SolidBrush(p_fillColor)
+                    Call drucke_RegionFill(PrintEngine, p_brushFill, p_region)
+                End Using
+            End If
+            p_region.Dispose()
+            p_pathSchnitt.Dispose()
 
             ' When clipping, only the clipped region is filled and no border is drawn.
             Exit Sub
         End If
 
         ' Outside clipping the fill comes first, so the border is drawn on top of it.
-        Call drucke_PathFill(PrintEngine, New SolidBrush(p_fillColor), p_pathObjekt)
-        Call drucke_PathBorder(PrintEngine, New Pen(p_borderColor), p_pathObjekt)
+        Using p_brushFill As New SolidBrush(p_fillColor), p_penRand As New Pen(p_borderColor)
+            Call drucke_PathFill(PrintEngine, p_brushFill, p_pathObjekt)
+            Call drucke_PathBorder(PrintEngine, p_penRand, p_pathObjekt)
+        End Using
 
 
     End Sub
@@ -274,6 +289,8 @@ Partial Public Class PrintRangeDachzeichnung
             ' Unlike the other overloads, clipping does not return here, because the label still
             ' has to be printed.
             If p_brushFillRegion IsNot Nothing Then Call drucke_RegionFill(PrintEngine, p_brushFillRegion, p_region)
+            p_region.Dispose()
+            p_pathSchnitt.Dispose()
         Else
             If p_brushFillRegion IsNot Nothing Then Call drucke_PathFill(PrintEngine, p_brushFillRegion, p_pathObjekt)
             Call drucke_PathBorder(PrintEngine, p_penBorder, p_pathObjekt)
@@ -326,6 +343,7 @@ Partial Public Class PrintRangeDachzeichnung
                 Exit While
             End If
 
+            p_FontStringVerkleinert.Dispose()
             p_schriftfaktor -= 0.5F
         End While
 
@@ -333,7 +351,9 @@ Partial Public Class PrintRangeDachzeichnung
         If boolGenehm Then
             ' The text is always black and centred in the path bounds, whatever the fill colour.
             Call drucke_TextOnPath(PrintEngine, p_nameObject, p_FontStringVerkleinert, Color.Black, p_recPfad, Galnelio.Druck.PrintEngine.Alignment.Center)
+            p_FontStringVerkleinert.Dispose()
         End If
+        p_fontString.Dispose()
         '#End Region 'schaue nach Größe des Pfades
 
     End Sub
@@ -367,6 +387,8 @@ Partial Public Class PrintRangeDachzeichnung
             '#End Region'holl die Punkte, die in einem vorgegebenen Rechteck liegen
             '
             If p_brushFillRegion IsNot Nothing Then Call drucke_RegionFill(PrintEngine, p_brushFillRegion, p_region)
+            p_region.Dispose()
+            p_pathSchnitt.Dispose()
 
             Exit Sub
         End If
