@@ -85,6 +85,7 @@ Partial Public Class PrintRangeEEGundNSRueberpruefung
             neueSeite = False
             '2.1 Abstand zur naechsten Tabelle
             Layoutrect.Y += 10.0F
+            Layoutrect.Height -= 10.0F
         End If
 
         '3. Tabelle 2 drucken
