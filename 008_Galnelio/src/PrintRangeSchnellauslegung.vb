@@ -72,6 +72,7 @@ Public Class PrintRangeSchnellauslegung
         ' Both indexes go back to zero so a new print run starts again with the project data and
         ' the first wiring position.
         Me.m_SeiteSchnellauslegung1 = Me.m_SeiteSchnellauslegung1Vorgabe AndAlso allow_Schnellauslegung1()
+        Me.m_seitenFertig = False
 
         Me.m_AktuellerPVMIndex = 0
         Me.m_AktuellerVerschaltungIndex = 0
@@ -159,6 +160,7 @@ Public Class PrintRangeSchnellauslegung
             ' Counts every position walked on this page, both skipped and drawn, so it can be
             ' compared with m_AktuellerVerschaltungIndex.
             spalten_anzahl = 0
+            Dim seiteVoll As Boolean = False
             For Each keyvalue As KeyValuePair(Of String, List(Of List(Of String))) In g_projekt.Schnellauslegungsdruckdaten
                 ' Stops at a module whose first position block, plus a 5 mm margin, would run past
                 ' the bottom of the page.
@@ -167,7 +169,10 @@ Public Class PrintRangeSchnellauslegung
                 For Each positionen As List(Of String) In keyvalue.Value
                     ' Needs room for the position's rows plus two more, which covers the module
                     ' name line and the gap.
-                    If 5 + p_printingArea.Y + (positionen.Count + 2) * zeilenHoehe_mm > p_printingArea.Bottom Then Exit For
+                    If 5 + p_printingArea.Y + (positionen.Count + 2) * zeilenHoehe_mm > p_printingArea.Bottom Then
+                        seiteVoll = True
+                        Exit For
+                    End If
                     ' Positions already printed on earlier pages are counted here but not drawn
                     ' again.
                     If Me.m_AktuellerVerschaltungIndex > spalten_anzahl Then
@@ -198,11 +203,14 @@ Public Class PrintRangeSchnellauslegung
                 If first_line_of_pvmodule = False Then
                     p_printingArea = transformRectangleF(p_printingArea, 0, 5)
                 End If
+                If seiteVoll Then Exit For
             Next
             m_seitenFertig = True
             If m_AktuellerVerschaltungIndex < maxVerschaltungsIndex Then
                 m_seitenFertig = False
             End If
+        Else
+            m_seitenFertig = True
         End If
         Return p_printingArea
     End Function
