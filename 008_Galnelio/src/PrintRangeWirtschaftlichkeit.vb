@@ -313,6 +313,7 @@ Partial Public Class PrintRangeWirtschaftlichkeit
             Return True
 
         Else
+            m_DiagramCashFlowDetail = False
             Return False
         End If
 
@@ -371,7 +372,7 @@ Partial Public Class PrintRangeWirtschaftlichkeit
     ''' <summary>
     ''' Der Bereich mit dem Wirtschaftlichkeitsprojekt und den gewählten Teilen: Eingabeprotokoll
     ''' (Übersicht), Finanz-, Liquiditäts- und Erfolgsplan und die Diagramme, für die print() eine Seite
-    ''' hat (das Cashflow-Detail hat keine: gewählt, bliebe es ohne Ende offen). Die Seiten stehen
+    ''' hat (das Cashflow-Detail hat keine: gewählt, endet es ohne Seite). Die Seiten stehen
     ''' erst nach reset() fest.
     ''' </summary>
     Public Sub New(ByVal p_schwarzWeiss As Boolean, ByVal p_WirtProjekt As Galnelio.Wirtschaftlichkeit.Konverter.Projekt, ByVal p_Eingabeprotokoll As Boolean, ByVal p_Finanzplan As Boolean, ByVal p_Liquiditaetsplan As Boolean, ByVal p_Erfolgsplan As Boolean, ByVal p_Diagramme As Boolean)
@@ -399,6 +400,7 @@ Partial Public Class PrintRangeWirtschaftlichkeit
         m_PageCountOverwiewLong = 0
 
         m_CreditCounter = 0
+        m_year = 0
 
         If m_WirtProjekt IsNot Nothing Then
             ModWirtschaftlichkeit.PanelTabelleFuellen(m_WirtProjekt, g_projekt.MarktintegrationsmodellBeruecksichtigen)
@@ -619,6 +621,9 @@ Partial Public Class PrintRangeWirtschaftlichkeit
 
         ' print footer
         PrintEngine.doPrintFooter(True)
+
+        fnt.Dispose()
+        formater.Dispose()
 
         Return True
     End Function
@@ -962,7 +967,7 @@ Partial Public Class PrintRangeWirtschaftlichkeit
             Else
                 ' The next page starts 14 years on; m_year keeps this position between calls, so
                 ' each call prints only the next slice of years.
-                plan.YearEnd = CInt(IIf(m_year + schritt - 1 < CInt(ModWirtschaftlichkeit.Tabelle.Project.LastYear / m_PrintStep), m_year + schritt - 1 * m_PrintStep, ModWirtschaftlichkeit.Tabelle.Project.LastYear))
+                plan.YearEnd = CInt(IIf(m_year + (schritt - 1) * m_PrintStep < ModWirtschaftlichkeit.Tabelle.Project.LastYear, m_year + (schritt - 1) * m_PrintStep, ModWirtschaftlichkeit.Tabelle.Project.LastYear))
                 m_year = m_year + schritt * ModWirtschaftlichkeit.Tabelle.Financeplan.YearStep
             End If
 
@@ -980,10 +985,10 @@ Partial Public Class PrintRangeWirtschaftlichkeit
         ' painting throws. The other PrintEngine output on the page is laid out in millimetres.
         PrintEngine.Graphics.PageUnit = GraphicsUnit.Millimeter
 
-        ' Once the start year reaches LastYear, the table is finished. m_year goes back to 0 so
+        ' Once the start year passes LastYear, the table is finished. m_year goes back to 0 so
         ' the next table starts at year 0, and True tells print() to clear that section's flag.
         ' While False is returned, the same section is printed again on the next page.
-        If m_year >= ModWirtschaftlichkeit.Tabelle.Project.LastYear Then
+        If m_year > ModWirtschaftlichkeit.Tabelle.Project.LastYear Then
             ' all years printed
             ersteSeite = True
             m_year = 0
