@@ -38,6 +38,9 @@ Partial Public Class Projekt
         If p_mArrVerschaltungen Is Nothing Then
             Return l_KabelLaenge
         End If
+        If p_mArrVerschaltungen.Verkabelung Is Nothing OrElse p_mArrVerschaltungen.Verkabelung.getStreckenlisten Is Nothing Then
+            Return l_KabelLaenge
+        End If
         For Each l_Streckenliste As Auslegung.Verkabelung.StreckeList In p_mArrVerschaltungen.Verkabelung.getStreckenlisten.ToArray()
             For Each l_Strecke As Auslegung.Verkabelung.Strecke In l_Streckenliste.ToArray()
                 ' Runs that are not bulk cable are never counted.
