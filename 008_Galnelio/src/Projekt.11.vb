@@ -236,7 +236,7 @@ Partial Public Class Projekt
                                         ' Modulverbinder1.Anzahl.
                                         DCFAnzahl = tmpVerschaltung.Modulverbinder1.Anzahl
                                         DCFGegenStecker = getVerbindung(tmpVerschaltung.Modulverbinder1.Artikel.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                        DCFGegenBuchse = getVerbindung(tmpVerschaltung.Modulverbinder1.Artikel.Anschluss, Galnelio.Typ.Stecker.STECKER)
+                                        DCFGegenBuchse = getVerbindung(tmpVerschaltung.Modulverbinder1.Artikel.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
                                         DCFGegenAnzahl = tmpVerschaltung.Modulverbinder1.Anzahl
                                     End If
 
@@ -258,7 +258,7 @@ Partial Public Class Projekt
                                     If Strecke.Von Is getPerepherie(Galnelio.Typ.PerepherieIndex.PV) Then
                                         DCFAnzahl = tmpVerschaltung.getPVGenerator.getStringanzahl
                                         DCFGegenStecker = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                        DCFGegenBuchse = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.STECKER)
+                                        DCFGegenBuchse = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
                                         DCFGegenAnzahl = tmpVerschaltung.getPVGenerator.getStringanzahl
                                     End If
 
@@ -311,7 +311,7 @@ Partial Public Class Projekt
                                         ' from Modulverbinder2, not Modulverbinder1.
                                         MV1Anzahl = tmpVerschaltung.Modulverbinder2.Anzahl
                                         MV1GegenStecker = getVerbindung(tmpVerschaltung.Modulverbinder2.Artikel.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                        MV1GegenBuchse = getVerbindung(tmpVerschaltung.Modulverbinder2.Artikel.Anschluss, Galnelio.Typ.Stecker.STECKER)
+                                        MV1GegenBuchse = getVerbindung(tmpVerschaltung.Modulverbinder2.Artikel.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
                                         MV1GegenAnzahl = tmpVerschaltung.Modulverbinder2.Anzahl
                                     End If
 
@@ -327,7 +327,7 @@ Partial Public Class Projekt
                                     If Strecke.Von Is getPerepherie(Galnelio.Typ.PerepherieIndex.PV) Then
                                         MV1Anzahl = tmpVerschaltung.getPVGenerator.getStringanzahl
                                         MV1GegenStecker = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                        MV1GegenBuchse = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.STECKER)
+                                        MV1GegenBuchse = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
                                         MV1GegenAnzahl = tmpVerschaltung.getPVGenerator.getStringanzahl
                                     End If
 
@@ -379,7 +379,7 @@ Partial Public Class Projekt
                                     If Strecke.Von Is getPerepherie(Galnelio.Typ.PerepherieIndex.PV) Then
                                         MV2Anzahl = tmpVerschaltung.getPVGenerator.getStringanzahl
                                         MV2GegenStecker = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                        MV2GegenBuchse = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.STECKER)
+                                        MV2GegenBuchse = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
                                         MV2GegenAnzahl = tmpVerschaltung.getPVGenerator.getStringanzahl
                                     End If
 
@@ -429,7 +429,7 @@ Partial Public Class Projekt
                                     If Strecke.Von Is getPerepherie(Galnelio.Typ.PerepherieIndex.PV) Then
                                         YSTAnzahl = tmpVerschaltung.getPVGenerator.getStringanzahl
                                         YSTGegenStecker = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.STECKER)
-                                        YSTGegenBuchse = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.STECKER)
+                                        YSTGegenBuchse = getVerbindung(tmpVerschaltung.PVModul.Anschluss, Galnelio.Typ.Stecker.BUCHSE)
                                         YSTGegenAnzahl = tmpVerschaltung.getPVGenerator.getStringanzahl
                                     End If
 
