@@ -77,8 +77,6 @@ Partial Public Class Projekt
             Next
 
 
-            ' The plug and socket list is emptied after each cabling is processed.
-            verkabelung.SteckerBuchseListe.Clear()
             Anzeige += 1
 
 
