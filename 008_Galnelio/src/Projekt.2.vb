@@ -759,12 +759,13 @@ Partial Public Class Projekt
 
                     'no PVModul
                     If GestellM.Modul Is Nothing Then
-                        ' Without a module, stored values below 2.31 become AUFSTAENDERUNG_MACH1,
-                        ' and values from 2.31 up become AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST.
-                        If GestellM.Gestellsystem < 2.31 Then
-                            GestellM.Gestellsystem = Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1
-                        ElseIf GestellM.Gestellsystem = 0 Then
+                        ' Without a module, a stored 0 becomes GESTELLSYSTEMART_TRAPEZ, other values
+                        ' below 2.31 become AUFSTAENDERUNG_MACH1, and values from 2.31 up become
+                        ' AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST.
+                        If GestellM.Gestellsystem = 0 Then
                             GestellM.Gestellsystem = Obrotor.Typ.Gestellsystem.GESTELLSYSTEMART_TRAPEZ
+                        ElseIf GestellM.Gestellsystem < 2.31 Then
+                            GestellM.Gestellsystem = Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_MACH1
                         Else
                             GestellM.Gestellsystem = Obrotor.Typ.Gestellsystem.AUFSTAENDERUNG_OST_WEST_MACH1_FASTWEST
                         End If
