@@ -147,10 +147,10 @@ Partial Public Class Projekt
         erg += p_date.Second * 1000
 
         erg += p_date.Millisecond
-        ' DayOfWeek runs from 0 (Sunday) to 6, so on a Sunday the result is always 0. The largest
-        ' value is 86,399,999 ms × 6 = 518,399,994, which fits in an Integer. Example: Wednesday
-        ' 12:00:00.000 gives 43,200,000 × 3 = 129,600,000.
-        erg *= p_date.DayOfWeek
+        ' DayOfWeek runs from 0 (Sunday) to 6 and adds whole days of 86,400,000 ms. The largest
+        ' value is 6 × 86,400,000 + 86,399,999 = 604,799,999, which fits in an Integer. Example:
+        ' Wednesday 12:00:00.000 gives 3 × 86,400,000 + 43,200,000 = 302,400,000.
+        erg += CInt(p_date.DayOfWeek) * 24 * 60 * 60 * 1000
         getMilliseconds = erg
     End Function
 
