@@ -33,8 +33,8 @@ Partial Public Class Projekt
 #Region "Public Methods"
 
     Public Sub recalcStuecklisten(p_DachID As Integer, p_FeldID As Integer)
-        ' Any failure is only logged. The list created below stays in place and keeps whatever was
-        ' added before the exception.
+        ' Any failure is only logged. The list is then Nothing, so no partly built list is kept and
+        ' callers see that there is no valid parts list.
         Try
 
             'Neue Stückliste erzeugen und von den "einfachen Monatges" und/oder Obrotor Sachen erzeugen
@@ -110,6 +110,7 @@ Partial Public Class Projekt
 
         Catch ex As Exception
 
+            m_stueckListenListe = Nothing
             logger.Error("Stückliste berechnen nicht möglich. " & ex.Message & vbCrLf & ex.StackTrace)
         End Try
     End Sub
@@ -183,7 +184,7 @@ Partial Public Class Projekt
     ''' <param name="p_recalc">Boolean. default = false. Wenn true wird die Stückliste neu berechnet.</param>
     Public Function getStuecklisteByID(p_DachID As Integer, p_FeldID As Integer, Optional p_recalc As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
         ' The recalculation replaces the whole list before the lookup. Its errors are only logged,
-        ' so the caller just gets Nothing or whatever was built.
+        ' so the caller then gets Nothing.
         If p_recalc = True Then recalcStuecklisten(p_DachID, p_FeldID)
 
         If m_stueckListenListe Is Nothing Then Return Nothing
