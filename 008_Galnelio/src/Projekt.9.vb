@@ -115,7 +115,7 @@ Partial Public Class Projekt
 
             ' Sicherung und Überspannungsschutz ggf. durch einen passenden Freischalter ersetzen
             lFreischalterErsetzt = False
-            If Not p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).DCSicherung Is Nothing And Not p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).Ueberspannungsschutz Is Nothing Then
+            If Not p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).DCSicherung Is Nothing And Not p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).Ueberspannungsschutz Is Nothing AndAlso p_Kombination.getVerschaltungen(False)(lVerschaltungsIndex).DCFreischalter IsNot Nothing Then
                 ' Sizes a switch that could replace the fuse and surge protection. The voltage is
                 ' the module voltage at the minimum temperature times the number of modules in the
                 ' first string, for example 40 V × 20 = 800 V. The current is the module current
