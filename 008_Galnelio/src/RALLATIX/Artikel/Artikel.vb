@@ -40,7 +40,7 @@ Public Class Artikel
 
             p_reader.ReadEndElement()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
