@@ -66,9 +66,9 @@ Namespace RALLATIX.Artikel
 
             Else
 
-              ' Elements that neither this class nor the base class knows are consumed so reading
-              ' can go on.
-              p_reader.ReadElementString()
+              ' Elements that neither this class nor the base class knows are skipped whole, with
+              ' any nested content, so reading can go on.
+              p_reader.Skip()
 
             End If
 
@@ -89,6 +89,8 @@ Namespace RALLATIX.Artikel
         p_reader.ReadEndElement()
 
       Catch ex As Exception
+
+        Throw
 
       End Try
 
@@ -175,6 +177,10 @@ Namespace RALLATIX.Artikel
 
       If (Not Galnelio.Artikel.Artikel.Equals(CObj(objA), CObj(objB))) Then
         Return (False)
+      End If
+
+      If (objA Is Nothing OrElse objB Is Nothing) Then
+        Return (objA Is objB)
       End If
 
       If (objA.m_MinModulDicke_mm <> objB.m_MinModulDicke_mm) Then
