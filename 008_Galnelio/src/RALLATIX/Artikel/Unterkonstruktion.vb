@@ -19,7 +19,7 @@ Public Class Unterkonstruktion
 
     Public Overrides Sub ReadXml(p_reader As System.Xml.XmlReader)
         Dim p_strElement As String
-        ' Any read error ends reading without raising; values already read stay on the object.
+        ' Any read error is passed on to the caller; values already read stay on the object.
         Try
             ' A self-closing element has no end tag for the loop below to find, so it is consumed
             ' here and reading stops.
@@ -48,6 +48,7 @@ Public Class Unterkonstruktion
             Loop
         Catch ex As Exception
             ' nicht einlesbar
+            Throw
         End Try
     End Sub
 
