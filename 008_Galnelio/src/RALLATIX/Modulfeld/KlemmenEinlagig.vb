@@ -616,7 +616,7 @@ Partial Public Class KlemmenEinlagig
 
             ergebnis = 0
 
-            If Me.ModulausrichtungHochkant Then
+            If Me.DachKonstruktionenAusrichtungVertikal Then
                 For Each listeReihen As List(Of ModulReihe) In Me.ModulReihenVonOben.Values
                     For Each reihe As ModulReihe In listeReihen
                         ergebnis += (reihe.ModuleDerReihe.Count - 1) * 2
