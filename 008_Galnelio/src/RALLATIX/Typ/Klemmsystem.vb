@@ -63,10 +63,11 @@ Namespace RALLATIX.Typ
                             Case "Icon"
                                 m_NameResourceStreamIcon = reader.ReadElementString
 
-                            ' Unmapped elements are read past so that the loop keeps moving.
+                            ' Unmapped elements are skipped whole, with any nested content, so
+                            ' that the loop keeps moving.
                             Case Else
                                 'Temporär bis alles gemappt
-                                reader.ReadElementString()
+                                reader.Skip()
 
                         End Select
 
@@ -81,9 +82,9 @@ Namespace RALLATIX.Typ
                 reader.ReadEndElement()
 
             Catch ex As Exception
-                ' Errors are only logged to the console. The instance keeps whatever fields were
-                ' read before the failure.
+                ' Errors are logged to the console and then passed on to the caller.
                 Console.WriteLine("Fehler:" & ex.Message & " / " & ex.StackTrace)
+                Throw
             End Try
         End Sub
 
@@ -230,7 +231,7 @@ Namespace RALLATIX.Typ
                 End If
 
                 ' Trim makes "Icon " and "Icon" match.
-                If p_objA.m_NameResourceStreamIcon.Trim <> p_objB.m_NameResourceStreamIcon.Trim Then
+                If Trim(p_objA.m_NameResourceStreamIcon) <> Trim(p_objB.m_NameResourceStreamIcon) Then
                     Return False
                 End If
 
