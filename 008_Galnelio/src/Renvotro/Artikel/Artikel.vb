@@ -116,6 +116,7 @@ Public Class Artikel
 				End If
 			Loop
 		Catch p_Except As Exception
+			Throw
 		End Try
 	End Sub
 	Public Overrides Function ReadXmlSelect(ByVal p_Reader As System.Xml.XmlReader) As Boolean
