@@ -23,8 +23,7 @@ Namespace Renvotro.Artikel
 
 #Region "ReadXML"
         Public Overrides Sub ReadXml(ByVal p_reader As System.Xml.XmlReader)
-            ' Any exception is swallowed, so a malformed document leaves the fields read so far in
-            ' place and the caller is not told.
+            ' Any exception is passed on to the caller, with the fields read so far left in place.
             Try
                 Dim name As String
                 ' An empty element has no children and no end tag. It is consumed and the current
@@ -46,6 +45,7 @@ Namespace Renvotro.Artikel
                 Loop
                 p_reader.ReadEndElement()
             Catch exp As Exception
+                Throw
             End Try
         End Sub
         Public Overrides Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
@@ -187,8 +187,11 @@ Namespace Renvotro.Artikel
             objNeu.Verpackungseinheit = (Me.Verpackungseinheit)
             objNeu.IstEigenerArtikel = (Me.IstEigenerArtikel)
             ' This assigns a reference, so the copy and the original share one table and editing
-            ' its values affects both. Roof coverings are not set on the copy and stay Nothing.
+            ' its values affects both. Roof coverings are copied into a new list.
             objNeu.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+            If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
+                objNeu.m_GeeigneteDacheindeckungstypen = New List(Of Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
+            End If
             Return objNeu
         End Function
 #End Region
