@@ -120,8 +120,8 @@ Namespace Renvotro.Artikel
         ''' element. An empty element is consumed and leaves every field unchanged.
         ''' </summary>
         Public Overrides Sub ReadXml(ByVal p_Reader As System.Xml.XmlReader)
-            ' Any exception ends reading without being passed on. Fields read before it keep their
-            ' new values.
+            ' Any exception ends reading and is passed on to the caller. Fields read before it keep
+            ' their new values.
             Try
                 If (p_Reader.IsEmptyElement) Then ' Element ist leer also lesen und raus!!!!
                     p_Reader.ReadElementString()
@@ -149,6 +149,7 @@ Namespace Renvotro.Artikel
                 p_Reader.ReadEndElement()
 
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
