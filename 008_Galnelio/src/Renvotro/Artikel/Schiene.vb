@@ -58,6 +58,7 @@ Namespace Renvotro.Artikel
                     End If
                 Loop
             Catch ex As Exception
+                Throw
 
             End Try
         End Sub
