@@ -59,6 +59,7 @@ Public Class Schraube
             p_Reader.ReadEndElement()
 
         Catch ex As Exception
+            Throw
         End Try
 
 
