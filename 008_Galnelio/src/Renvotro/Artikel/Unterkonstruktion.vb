@@ -44,6 +44,7 @@ Public Class Unterkonstruktion
             p_Reader.ReadEndElement()
 
         Catch ex As Exception
+            Throw
         End Try
 
 
