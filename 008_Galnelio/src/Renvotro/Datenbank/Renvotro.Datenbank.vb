@@ -65,7 +65,7 @@ Module ModDatenbank
                     s.Schraubentyp = Renvotro.Artikel.Schraube.EnumSchraubenTyp.Unbekannt
             End Select
 
-            Select Case st(17)
+            Select Case If(st.GetLength(0) > 17, st(17), "")
                 Case "Triton"
                     s.System = Artikel.Artikel.EnumSystem.Triton
                 Case "Chronos"
@@ -157,7 +157,7 @@ Module ModDatenbank
                 ' The rail type is looked up by its name; an unknown name gives Nothing.
                 s.Schienentyp = GetDatabase_Schienentyp(st(16))
                 s.SchienenLaenge_mm = CDbl(st(17))
-                If st(18) = "A" Then
+                If st.GetLength(0) > 18 AndAlso st(18) = "A" Then
                     s.IstStange = True
                 Else
                     s.IstStange = False
@@ -227,7 +227,7 @@ Module ModDatenbank
         If _Schienentyp Is Nothing OrElse _Schienentyp.Count = 0 Then
             _Schienentyp = New List(Of Renvotro.Typ.Schienentyp)()
             Galnelio.Helper.XML.Serialisation(Of List(Of Renvotro.Typ.Schienentyp)).startDeSerialize(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar(), _Schienentyp, Galnelio.Helper.XML.enumSerialisationType.exml, True)
-            _Schienentyp = ErzeugeSchienenTypen()
+            If _Schienentyp Is Nothing OrElse _Schienentyp.Count = 0 Then _Schienentyp = ErzeugeSchienenTypen()
         End If
         Return _Schienentyp
 
@@ -355,7 +355,7 @@ Module ModDatenbank
 
                 ' This field only tells Chronos apart from the rest; every other hook gets
                 ' Unbekannt.
-                If st(18) = "A" Then
+                If st.GetLength(0) > 18 AndAlso st(18) = "A" Then
                     s.System = Artikel.Artikel.EnumSystem.Chronos
                 Else
                     s.System = Artikel.Artikel.EnumSystem.Unbekannt
@@ -426,7 +426,7 @@ Module ModDatenbank
             s.IstEigenerArtikel = False
             s.Verpackungseinheit = CDec(st(14))
             s.UpdateDatum = CDate(st(15))
-            Select Case st(16)
+            Select Case If(st.GetLength(0) > 16, st(16), "")
                 Case "Triton"
                     s.System = Artikel.Artikel.EnumSystem.Triton
                 Case "Chronos"
@@ -590,7 +590,7 @@ Module ModDatenbank
 
                 ' Only this system field is trimmed before matching; the system fields of the
                 ' other resources must have no surrounding spaces.
-                Select Case st(24).Trim
+                Select Case If(st.GetLength(0) > 24, st(24).Trim, "")
                     Case "Triton"
                         s.System = Artikel.Artikel.EnumSystem.Triton
                     Case "Chronos"
