@@ -114,6 +114,8 @@ Partial Class UserGestellsystem
 
         ElseIf CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.RENVOTRO_EINLAGIG_TRAPEZ_CHRONOS Then
 
+            Me.comboBreite.Visible = False
+
             'Grundprofil, Holzschraube, Trägerprofil
             Me.comboGrundProfilArt.Visible = False
             Me.labelGrundProfilArt.Visible = False
