@@ -269,7 +269,7 @@ Namespace Renvotro.Gestellsystem
                     liste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, _Bedarf.AnzahlDerSchnittpunkteMittelschieneGrundschiene, 1, _uk, tmpDachzeichnung.ID))
 
                     'Aufständerungbefestigung GrundSchiene
-                    Dim _eckverbinder As Galnelio.Artikel.Artikel = ModDatenbank.GetDatabaseSchiene(Datenbank.SchienenArt.Mittelschiene)
+                    Dim _eckverbinder As Galnelio.Artikel.Artikel = ModDatenbank.GetDatabaseSchiene(Datenbank.SchienenArt.ChronosGrundschiene)
                     liste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, _Bedarf.AnzahlAufstaenderungsStuetzen_St, 1, _eckverbinder, tmpDachzeichnung.ID))
 
                 End If
