@@ -300,9 +300,9 @@ Namespace Renvotro.Gestellsystem
                 Case r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(1000)
                     Dim typeName As String = p_reader.GetAttribute(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(2228))
                     Dim typ As Type = Type.GetType(typeName)
-                    ' A resolved type that does not derive from Schienentyp is rejected here,
+                    ' A type that is not resolved or does not derive from Schienentyp is rejected here,
                     ' before any instance of it is created.
-                    If typ IsNot Nothing AndAlso Not GetType(Renvotro.Typ.Schienentyp).IsAssignableFrom(typ) Then
+                    If typ Is Nothing OrElse Not GetType(Renvotro.Typ.Schienentyp).IsAssignableFrom(typ) Then
                         Throw New InvalidCastException()
                     End If
                     ' CreateInstance with no arguments runs the type's public parameterless
