@@ -102,12 +102,12 @@ Namespace Renvotro.Gestellsystem.WindlastBerechnungen
 #Region " Private Berechnungen "
 
 	Private Function getHoehenfaktor() As Double
-		If Me.DachhoeheInclAttikahoehe_m <= 30 Then
-			' Example: at 100 m altitude and a roof up to 30 m, the factor is 1 + 0.001 × 100 =
+		If Me.DachhoeheInclAttikahoehe_m <= 10 Then
+			' Example: at 100 m altitude and a roof up to 10 m, the factor is 1 + 0.001 × 100 =
 			' 1.1.
 			Return 1 + 0.001 * Me.StandorthoeheNHN_m
 		Else
-			' Above 30 m the altitude term shrinks by (10/z)^0.2. At 100 m altitude and z = 80 m:
+			' Above 10 m the altitude term shrinks by (10/z)^0.2. At 100 m altitude and z = 80 m:
 			' 1 + 0.1 × 0.66 ≈ 1.066.
 			Return 1 + 0.001 * Me.StandorthoeheNHN_m * (10 / Me.DachhoeheInclAttikahoehe_m) ^ 0.2
 		End If
