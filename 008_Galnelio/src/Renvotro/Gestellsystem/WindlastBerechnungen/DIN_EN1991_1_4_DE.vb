@@ -117,9 +117,14 @@ Namespace Renvotro.Gestellsystem.WindlastBerechnungen
             ' factor, so Wiederkehrintervall has no effect then. Zero or a negative value falls
             ' back to the table.
             If Me.Basiswindgeschwindigkeit > 0.0 Then
-                Return Me.Basiswindgeschwindigkeit
+                Return Me.Basiswindgeschwindigkeit * Me.getHoehenfaktor()
             End If
-            Return Me.vb0_ms(p_KennzahlWindzone) * Me.getWahrscheinlichkeitsfaktor()
+            Return Me.vb0_ms(p_KennzahlWindzone) * Me.getWahrscheinlichkeitsfaktor() * Me.getHoehenfaktor()
+        End Function
+
+        Private Function getHoehenfaktor() As Double
+            ' Above 800 m altitude the velocity is scaled by the square root of 0.2 + H/1000.
+            Return Math.Sqrt(If(Me.StandorthoeheNHN_m > 800, 0.2 + Me.StandorthoeheNHN_m / 1000, 1))
         End Function
 
         Private Function getBasiswindgeschwindigkeitsdruck_kNqm(p_KennzahlWindzone As Integer) As Double
@@ -415,9 +420,9 @@ Namespace Renvotro.Gestellsystem.WindlastBerechnungen
                         End If
                     Case Else
                         If Me.getAnzusetzendeHoehe(p_KennzahlGelaendekategorie) < Me.getMindestHoehe_m(p_KennzahlGelaendekategorie) Then
-                            Return 0.97 * Me.getBasiswindgeschwindigkeitsdruck_kNqm(p_KennzahlWindzone)
+                            Return 1.9 * Me.getBasiswindgeschwindigkeitsdruck_kNqm(p_KennzahlWindzone)
                         Else
-                            Return 1.18 * Me.getBasiswindgeschwindigkeitsdruck_kNqm(p_KennzahlWindzone) * (Me.getAnzusetzendeHoehe(p_KennzahlGelaendekategorie) / 10.0) ^ 0.12
+                            Return 2.6 * Me.getBasiswindgeschwindigkeitsdruck_kNqm(p_KennzahlWindzone) * (Me.getAnzusetzendeHoehe(p_KennzahlGelaendekategorie) / 10.0) ^ 0.19
                         End If
                 End Select
             End Get
