@@ -278,7 +278,7 @@ Class PN_EN_1991_1_4_PL
                 Case 2
                     Return 0.01
                 Case 3
-                    Return 0.5
+                    Return 0.05
                 Case 4
                     Return 0.3
                 Case 5
