@@ -144,7 +144,7 @@ Friend Class SIA_261_CH
         ' Intervals below 2 years, including zero and negatives, are caught here, since 1 - 1 /
         ' Wiederkehrintervall reaches 0 at 1 and makes the nested Log diverge.
         If Me.Wiederkehrintervall < 2 Then
-            Return (1 - 0.25 * Log(-Log(0.5))) / (1 - 0.25 * Log(-Log(0.98)))
+            Return (1 - 0.2 * Log(-Log(0.5))) / (1 - 0.2 * Log(-Log(0.98)))
         End If
         ' Above 50 years the factor is held at 1. At exactly 50, 1 - 1/50 = 0.98, so the general
         ' formula also gives 1.
