@@ -423,9 +423,10 @@ Namespace Renvotro.Gestellsystem
         End Function
 
         Private Shared Sub pruefeSchienentypTyp(ByVal p_Typ As Type)
-            ' Throws for a resolved type that does not derive from Schienentyp, before any
-            ' instance of it is created.
-            If p_Typ IsNot Nothing AndAlso Not GetType(Renvotro.Typ.Schienentyp).IsAssignableFrom(p_Typ) Then
+            ' Throws for an unresolved type and for a type that does not derive from Schienentyp,
+            ' before any instance of it is created.
+            If p_Typ Is Nothing Then Throw New TypeLoadException()
+            If Not GetType(Renvotro.Typ.Schienentyp).IsAssignableFrom(p_Typ) Then
                 Throw New InvalidCastException(p_Typ.AssemblyQualifiedName)
             End If
         End Sub
