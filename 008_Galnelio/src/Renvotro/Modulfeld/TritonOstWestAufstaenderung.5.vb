@@ -104,10 +104,10 @@ Namespace Renvotro.Modulfeld
         End Property
         Private ReadOnly Property RandabstandModulFeldKleinerAlsXMeter As Boolean
             Get
-                Return (Math.Abs(Me.PVModulObererRand_mm * 1000 - Me.Dachflaeche.ObererRand_mm) < Me.VorgebenerAbstandVomRand_m) _
-                    OrElse (Math.Abs(Me.PVModulUntererRand_mm * 1000 - Me.Dachflaeche.UntererRand_mm) < Me.VorgebenerAbstandVomRand_m) _
-                    OrElse (Math.Abs(Me.getPVModulRechterRand_mm * 1000 - Me.Dachflaeche.RechterRand_mm) < Me.VorgebenerAbstandVomRand_m) _
-                    OrElse (Math.Abs(Me.getPVModulLinkerRand_mm * 1000 - Me.Dachflaeche.LinkerRand_mm) < Me.VorgebenerAbstandVomRand_m)
+                Return (Math.Abs(Me.PVModulObererRand_mm * 1000 - Me.Dachflaeche.ObererRand_mm) / 1000 < Me.VorgebenerAbstandVomRand_m) _
+                    OrElse (Math.Abs(Me.PVModulUntererRand_mm * 1000 - Me.Dachflaeche.UntererRand_mm) / 1000 < Me.VorgebenerAbstandVomRand_m) _
+                    OrElse (Math.Abs(Me.getPVModulRechterRand_mm * 1000 - Me.Dachflaeche.RechterRand_mm) / 1000 < Me.VorgebenerAbstandVomRand_m) _
+                    OrElse (Math.Abs(Me.getPVModulLinkerRand_mm * 1000 - Me.Dachflaeche.LinkerRand_mm) / 1000 < Me.VorgebenerAbstandVomRand_m)
             End Get
         End Property
 
