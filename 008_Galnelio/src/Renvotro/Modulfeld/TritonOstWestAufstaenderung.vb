@@ -74,15 +74,15 @@ Namespace Renvotro.Modulfeld
             Get
                 Dim AnzahlStuetzenPrSchiene As Integer
                 AnzahlStuetzen = 0
-                Dim AbstandMitte As Single = CSng(Gestellsystem.StockbreiteF_mm(False) / 100)
+                Dim AbstandMitte As Single = CSng(Gestellsystem.StockbreiteF_mm(False))
                 For Each schiene As Rail In GrundSchienen
                     ' A rail of length L holds n supports of width b with gap a between them when
                     ' n*b + (n-1)*a <= L, so n = Floor((L + a) / (b + a)). The rail length is
-                    ' scaled by 100, the gap comes from StockbreiteF_mm(False) / 100 and the width
+                    ' converted to millimetres, the gap comes from StockbreiteF_mm(False) and the width
                     ' from the orientation overload. Example: L = 500, a = 10, b = 90 gives
                     ' Floor(510 / 100) = 5, and 5*90 + 4*10 = 490 fits. A rail shorter than one
                     ' width adds 0.
-                    AnzahlStuetzenPrSchiene = CInt(Math.Floor((schiene.Laenge_m * 100 + AbstandMitte) / (Gestellsystem.StockbreiteF_mm(Generatoreinheit.Ausrichtung, False) + AbstandMitte)))
+                    AnzahlStuetzenPrSchiene = CInt(Math.Floor((schiene.Laenge_m * 1000 + AbstandMitte) / (Gestellsystem.StockbreiteF_mm(Generatoreinheit.Ausrichtung, False) + AbstandMitte)))
                     AnzahlStuetzen += AnzahlStuetzenPrSchiene
                 Next
                 Return AnzahlStuetzen
@@ -184,7 +184,7 @@ Namespace Renvotro.Modulfeld
         Private ReadOnly Property PN_EN_1991_1_4_PL() As Gestellsystem.WindlastBerechnungen.PN_EN_1991_1_4_PL
             Get
                 If m_PN_EN_1991_1_4_PL Is Nothing Then
-                    m_PN_EN_1991_1_4_PL = New Gestellsystem.WindlastBerechnungen.PN_EN_1991_1_4_PL(Gestellsystem.GestellProjekt, Nothing, 1, Gestellsystem.Gebäudehöhe, CDbl(Gestellsystem.ModulFlaecheL / 1000) + Gestellsystem.VorderkanteL, Gestellsystem.Windgebiet, Gestellsystem.WindlastFaktor, Gestellsystem.StaendigeLast)
+                    m_PN_EN_1991_1_4_PL = New Gestellsystem.WindlastBerechnungen.PN_EN_1991_1_4_PL(Gestellsystem.GestellProjekt, Nothing, CType(Gestellsystem.Windzone, Integer), Gestellsystem.Gebäudehöhe, CDbl(Gestellsystem.ModulFlaecheL / 1000) + Gestellsystem.VorderkanteL, Gestellsystem.Windgebiet, Gestellsystem.WindlastFaktor, Gestellsystem.StaendigeLast)
                 End If
                 Return m_PN_EN_1991_1_4_PL
             End Get
