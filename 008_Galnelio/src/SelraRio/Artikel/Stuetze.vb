@@ -71,12 +71,12 @@ Namespace SelraRio.Artikel
             If l_name = "Rastermass_mm" Then
                 ' These element names must match the ones WriteXml writes. Otherwise saved spacing
                 ' values come back as 0 on load.
-                m_RastermasseInnerhalbEinerModulreihe_mm = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                m_RastermasseInnerhalbEinerModulreihe_mm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
                 Return True
             End If
 
             If l_name = "RastermassVonReiheZuReihe_mm" Then
-                m_RastermassVonReiheZuReihe_mm = Galnelio.Helper.XML.XMLStringToInt32(p_reader.ReadElementString(), 0)
+                m_RastermassVonReiheZuReihe_mm = Galnelio.Helper.XML.XMLStringToDouble(p_reader.ReadElementString(), 0)
                 Return True
             End If
 
@@ -103,6 +103,8 @@ Namespace SelraRio.Artikel
         End Sub
         Public Sub New(ByVal p_Stuetze As Stuetze)
             MyBase.New(p_Stuetze)
+            m_RastermasseInnerhalbEinerModulreihe_mm = p_Stuetze.m_RastermasseInnerhalbEinerModulreihe_mm
+            m_RastermassVonReiheZuReihe_mm = p_Stuetze.m_RastermassVonReiheZuReihe_mm
 
         End Sub
         ''' <summary>
@@ -153,6 +155,15 @@ Namespace SelraRio.Artikel
             ' Comparing them as Stuetze would call this operator again and recurse without end.
             If CType(p_objA, PVscout.Artikel.Stuetzen) <> CType(p_objB, PVscout.Artikel.Stuetzen) Then
                 Return False
+            End If
+
+            If p_objA IsNot Nothing AndAlso p_objB IsNot Nothing Then
+                If p_objA.m_RastermasseInnerhalbEinerModulreihe_mm <> p_objB.m_RastermasseInnerhalbEinerModulreihe_mm Then
+                    Return False
+                End If
+                If p_objA.m_RastermassVonReiheZuReihe_mm <> p_objB.m_RastermassVonReiheZuReihe_mm Then
+                    Return False
+                End If
             End If
 
             Return True
