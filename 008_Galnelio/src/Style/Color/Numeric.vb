@@ -18,6 +18,8 @@ Public Class Numeric
             Return c_FirmenEinstellungen.farbeinstellungen.regKartenTopBackColor
         End If
 
+        Return System.Drawing.SystemColors.Control
+
     End Function
 
     ''' <summary>
