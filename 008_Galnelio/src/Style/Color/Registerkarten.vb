@@ -22,7 +22,7 @@ Public Class Registerkarten
         Return System.Drawing.Color.FromArgb(51, 67, 126)
     End Function
     Public Shared Function getRegisterkartenBottomBackcolor() As System.Drawing.Color
-        Dim c_Registerkartenhintergrund As System.Drawing.Color
+        Dim c_Registerkartenhintergrund As System.Drawing.Color = getRegisterkartenTopBackcolor()
         Return c_Registerkartenhintergrund
     End Function
     ''' <summary>
