@@ -26,6 +26,7 @@ Partial Public Class UserStandort
             comboGelaendekategorie.SelectedIndex = 0
         End If
         pic_GK_0.Text = ""
+        pic_GK_I.Text = ""
         pic_GK_II.Text = ""
         pic_GK_III.Text = ""
         pic_GK_IV.Text = ""
