@@ -71,7 +71,10 @@ Partial Public Class UserAuswahlModul
             ' from x 10 to x 390.
             bild = New Bitmap(Width, Height)
             grafik = Graphics.FromImage(bild)
-            grafik.DrawLine(New Pen(Farbschema.Linie), m_offset, 0, Width - m_offset, 0)
+            Using linie As New Pen(Farbschema.Linie)
+                grafik.DrawLine(linie, m_offset, 0, Width - m_offset, 0)
+            End Using
+            grafik.Dispose()
             Me.BackgroundImage = bild
             Me.Refresh()
 
@@ -144,6 +147,8 @@ Partial Public Class UserAuswahlModul
             AddHandler comboModulhersteller.SelectedIndexChanged, AddressOf comboModulhersteller_SelectedIndexChanged
             AddHandler comboModultyp.SelectedIndexChanged, AddressOf comboModultyp_SelectedIndexChanged
         Catch ex As Exception
+            AddHandler comboModulhersteller.SelectedIndexChanged, AddressOf comboModulhersteller_SelectedIndexChanged
+            AddHandler comboModultyp.SelectedIndexChanged, AddressOf comboModultyp_SelectedIndexChanged
             ZeigeStatusFehler("")
         End Try
 
