@@ -31,7 +31,7 @@ Partial Class UserAuswahlModul
 				Me.comboModulTyp.SelectedIndex = 0
 			End If
 		Catch ex As Exception
-			CH.F("UserAuswahlModul.comboModulhersteller_SelectedIndexChanged: ")
+			CH.F("UserAuswahlModul.comboModulhersteller_SelectedIndexChanged: " & ex.ToString())
 		End Try
 	End Sub
 
