@@ -17,10 +17,14 @@ Partial Public Class UserDachAuswahl
         Me.Visible = False
         ' Clearing removes every roof element, separator and the create panel, so the next
         ' setAktiv can rebuild the list without duplicates.
+        For i As Integer = Me.flpDachauswahl.Controls.Count - 1 To 0 Step -1
+            Dim ctl As System.Windows.Forms.Control = Me.flpDachauswahl.Controls(i)
+            If ctl IsNot Me.panDachAnlegen Then ctl.Dispose()
+        Next
         Me.flpDachauswahl.Controls.Clear()
     End Sub
     Public Function allowToNavigate() As Boolean Implements Galnelio.Navigation.IControlUserMainFrame.allowToNavigate
-        If Me.flpDachauswahl.Controls.Count > 0 Then
+        If ModPVscout.g_projekt.Daecherliste.Count > 0 Then
             Return True
         End If
         ModMsgBox.MsgBox(CStr(Galnelio.Sprache.Sprache.getText("muessen_daecher_auswaehlen")), MsgBoxStyle.Information, "", 0UI, 0US, 0)
@@ -127,8 +131,11 @@ Partial Public Class UserDachAuswahl
         ' Each roof element is directly followed by its separator label. The separator at index +
         ' 1 is removed before the element itself, because removing the element first would shift
         ' the separator down to the element's old index.
+        Dim separator As System.Windows.Forms.Control = Me.flpDachauswahl.Controls(indexNeu + 1)
         Me.flpDachauswahl.Controls.RemoveAt(indexNeu + 1)
         Me.flpDachauswahl.Controls.Remove(sender)
+        separator.Dispose()
+        sender.Dispose()
         ModPVscout.resetLeistungsfaktorCosPhi()
         CType(ModPVscout.g_dlgMain, FrmMain).setzeStatusLeiste_PVGeneratorinfos(-1, -1, False)
     End Sub
