@@ -73,7 +73,7 @@ Partial Class UserDachAuswahlelement
         '
         Me.pbRoof.Anchor = System.Windows.Forms.AnchorStyles.Bottom
         Me.pbRoof.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.pbRoof.Dock = System.Windows.Forms.DockStyle.None
+        Me.pbRoof.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pbRoof.Location = New System.Drawing.Point(0, 0)
         Me.pbRoof.Name = "pbRoof"
         Me.pbRoof.Size = New System.Drawing.Size(181, 150)
