@@ -13,6 +13,7 @@ Partial Public Class UserGeneratorDaten
     For Each _StartPos As Galnelio.Dachzeichnung.Typ.StartPosition In CType(System.Enum.GetValues(GetType(Galnelio.Dachzeichnung.Typ.StartPosition)), Galnelio.Dachzeichnung.Typ.StartPosition())
       cbo_startposziegelraster.Items.Add(_StartPos)
     Next
+    cbo_startposziegelraster.EndUpdate()
 
     If cbo_startposziegelraster.Items.Count > 0 Then
       cbo_startposziegelraster.SelectedIndex = 0
