@@ -111,6 +111,8 @@ Partial Public Class UserGestellsystemCalnovia : Inherits Galnelio.UserControl :
     ''' </summary>
     Private Sub setBildVonArtikel(ByVal p_Pfad As String, ByVal p_artNr As String, ByRef r_pb As Galnelio.Controls.PictureBox)
 
+        Dim altesBild As System.Drawing.Image = r_pb.Image
+
         ' A 1x1 blank bitmap replaces the old image, so no stale picture remains in the hidden
         ' box.
         If IsNothing(p_artNr) OrElse p_artNr = "" Then
@@ -130,6 +132,10 @@ Partial Public Class UserGestellsystemCalnovia : Inherits Galnelio.UserControl :
                 r_pb.Image = New System.Drawing.Bitmap(1, 1)
                 r_pb.Visible = False
             End If
+        End If
+
+        If altesBild IsNot Nothing AndAlso altesBild IsNot r_pb.Image Then
+            altesBild.Dispose()
         End If
     End Sub
 #End Region
