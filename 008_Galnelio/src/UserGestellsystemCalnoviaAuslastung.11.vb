@@ -47,7 +47,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                         If Schiene.istHorizontal Then
                             listeAbstaendeOben.Add(Schiene.Left_cm + Schiene.RailSize.Height * 0.5)
                         Else
-                            listeAbstaendeOben.Add(Schiene.Top_cm + Schiene.RailSize.Width * 0.5)
+                            listeAbstaendeOben.Add(Schiene.Left_cm + Schiene.RailSize.Width * 0.5)
                         End If
                     Next
                     ' findeGroesstenArrayAbstand receives the positions in ascending order.
@@ -97,7 +97,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                     amGroesstenArrayAbstandHorizontal_cm = Math.Max(GestellsystemFunktionen.findeGroesstenArrayAbstand(listeAbstaende.ToArray), amGroesstenArrayAbstandHorizontal_cm)
                 Else
                     Dim listeSparrenUnten As List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
-                    listeSparrenUnten = p_Gestellsystem.RafterPoints.FindAll(Function(w) w.Top_cm >= vertikaleSchiene.Top_cm AndAlso w.Bottom_cm <= vertikaleSchiene.Bottom_cm)
+                    listeSparrenUnten = p_Gestellsystem.RafterPoints.FindAll(Function(w) w.Top_cm >= vertikaleSchiene.Top_cm AndAlso w.Bottom_cm <= vertikaleSchiene.Bottom_cm AndAlso w.Right_cm > vertikaleSchiene.Left_cm AndAlso w.Left_cm < vertikaleSchiene.Right_cm)
                     Dim listeAbstaende As New List(Of Double)
                     listeAbstaende.Add(CDbl(vertikaleSchiene.Top_cm))
                     listeAbstaende.Add(CDbl(vertikaleSchiene.Bottom_cm))
@@ -224,8 +224,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 End If
                 Dim p_lvSubitem As New System.Windows.Forms.ListViewItem.ListViewSubItem
 
-                ' A result of 0 or less writes nothing, so the row keeps whatever text it had
-                ' before.
+                ' A result of 0 or less clears the row's earlier text.
                 If auslastung > 0 Then
                     If auslastung > 100 Then
                         p_lvSubitem.Text = PVscout.Sprache.Sprache.getText(282494)
@@ -237,6 +236,8 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                     Else
                         p_item.SubItems(1) = p_lvSubitem
                     End If
+                ElseIf p_item.SubItems.Count > 1 Then
+                    p_item.SubItems(1) = p_lvSubitem
                 End If
             End If
         Next
@@ -259,8 +260,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                 End If
                 Dim p_lvSubitem As New System.Windows.Forms.ListViewItem.ListViewSubItem
 
-                ' As for the base rails, a result of 0 or less leaves the row's earlier text in
-                ' place.
+                ' As for the base rails, a result of 0 or less clears the row's earlier text.
                 If auslastung > 0 Then
                     If auslastung > 100 Then
                         p_lvSubitem.Text = PVscout.Sprache.Sprache.getText(282494)
@@ -272,6 +272,8 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                     Else
                         p_item.SubItems(1) = p_lvSubitem
                     End If
+                ElseIf p_item.SubItems.Count > 1 Then
+                    p_item.SubItems(1) = p_lvSubitem
                 End If
             End If
         Next
