@@ -29,7 +29,6 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                                     ByVal Dachhaken As Calnovia.Artikel.Haken, _
                                     ByVal TraegerProfilArt As Calnovia.Typ.TraegerProfilArt, _
                                     ByVal TraegerProfilArtGt As Calnovia.Typ.TraegerProfilArt)
-        Me.listViewHaken.Items.Clear()
         Me.listViewProfil.Items.Clear()
         ' hacken
         Me.schreibeWerteSchienenBFM(Dachhaken)
@@ -64,7 +63,7 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
 
 
                 If Me.CBVollschutzhacken.Checked Then
-                    If Not CType(Me.listViewHaken.Items(0).Tag, [Interface].IEinzel).Querschnitt Is Nothing Then
+                    If Not CType(CType(Me.listViewHaken.Items(0).Tag, Collection(Of Block))(0), [Interface].IEinzel).Querschnitt Is Nothing Then
                         Me.listViewHaken.Items(0).Selected = True
                         ' Resetting to False before True makes each selection a False-to-True
                         ' change, even when the flag was already True.
