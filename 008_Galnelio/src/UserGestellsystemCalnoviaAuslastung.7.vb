@@ -102,10 +102,16 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
     Try
       If TypeOf Me.comboAuslastungSchienenMt.SelectedItem Is Calnovia.Typ.TraegerProfilArt Then
         If CStr((CType(Me.comboAuslastungSchienenMt.SelectedItem, Calnovia.Typ.TraegerProfilArt).ToString)) <> String.Empty Then
+          Dim altesBild As System.Drawing.Image = Me.picAuslastungSchieneMt.Image
           Me.picAuslastungSchieneMt.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream(DirectCast(Me.comboAuslastungSchienenMt.SelectedItem, Calnovia.Typ.TraegerProfilArt).ToString))
+          If altesBild IsNot Nothing Then altesBild.Dispose()
           ' The combo choice also sets the Gt picture, but leaves its visibility unchanged.
+          altesBild = Me.picAuslastungSchieneGt.Image
           Me.picAuslastungSchieneGt.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream(DirectCast(Me.comboAuslastungSchienenMt.SelectedItem, Calnovia.Typ.TraegerProfilArt).ToString))
+          If altesBild IsNot Nothing Then altesBild.Dispose()
+          altesBild = Me.picAuslastungSchieneMt2.Image
           Me.picAuslastungSchieneMt2.Image = New Bitmap(Me.GetType.Assembly.GetManifestResourceStream(DirectCast(Me.comboAuslastungSchienenMt.SelectedItem, Calnovia.Typ.TraegerProfilArt).ToString))
+          If altesBild IsNot Nothing Then altesBild.Dispose()
           Me.picAuslastungSchieneMt.Visible = True
         Else
           Me.picAuslastungSchieneMt.Visible = False
