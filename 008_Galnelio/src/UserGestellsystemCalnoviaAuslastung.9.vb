@@ -198,23 +198,27 @@ ProfilAuswahlZuruecksetzen:
     ''' <param name="r_pb">ByRef Picturebox </param>
     Private Sub setBildVonArtikel(ByVal p_Pfad As String, ByVal p_artNr As String, ByRef r_pb As Galnelio.Controls.PictureBox)
         Dim startUpPath As String
+        ' The previous image is disposed once the new one is set.
+        Dim altesBild As System.Drawing.Image = r_pb.Image
         ' An empty article number, or a missing file, leaves a hidden 1x1 placeholder image.
         If String.IsNullOrEmpty(p_artNr) Then 'Für die Initialisierungspictures
             r_pb.Image = New System.Drawing.Bitmap(1, 1)
             r_pb.Visible = False
-
-            Exit Sub
+        Else
+            ' The path is a plain concatenation, so p_Pfad must already end with a path separator.
+            startUpPath = p_Pfad & p_artNr & ""
+            If Not (IO.File.Exists(startUpPath)) Then
+                r_pb.Image = New System.Drawing.Bitmap(1, 1)
+                r_pb.Visible = False
+            Else
+                r_pb.Image = New System.Drawing.Bitmap(startUpPath)
+                r_pb.Visible = True
+            End If
         End If
 
-        ' The path is a plain concatenation, so p_Pfad must already end with a path separator.
-        startUpPath = p_Pfad & p_artNr & ""
-        If Not (IO.File.Exists(startUpPath)) Then
-            r_pb.Image = New System.Drawing.Bitmap(1, 1)
-            r_pb.Visible = False
-            Exit Sub
+        If altesBild IsNot Nothing AndAlso altesBild IsNot r_pb.Image Then
+            altesBild.Dispose()
         End If
-        r_pb.Image = New System.Drawing.Bitmap(startUpPath)
-        r_pb.Visible = True
 
     End Sub
 
@@ -227,6 +231,7 @@ ProfilAuswahlZuruecksetzen:
         If UCase(p_selectedIndex) = UCase(Me.RegisterkartenSteuerungBefestigungsmittel.Name) Then
             Me.RegisterkartenSteuerungBefestigungsmittel.Select()
             Me.setTraegerprofilAnsichtAktiv(False)
+            Me.setBefestigungsmittelAnsichtAktiv(True)
 
         ElseIf UCase(p_selectedIndex) = UCase(Me.RegisterkartenSteuerungTraegerProfil.Name) Then
             Me.RegisterkartenSteuerungTraegerProfil.Select()
@@ -236,6 +241,7 @@ ProfilAuswahlZuruecksetzen:
         Else
             Me.RegisterkartenSteuerungBefestigungsmittel.Select()
             Me.setTraegerprofilAnsichtAktiv(False)
+            Me.setBefestigungsmittelAnsichtAktiv(True)
         End If
 
         Me.defaultDiaAllesDurchgehen()
