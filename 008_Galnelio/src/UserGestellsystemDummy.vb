@@ -26,10 +26,6 @@ Public Class UserGestellsystemDummy
             ' same.
             Me.numAnstellwinkel_grad.Value = p_Gestellsystem.Anstellwinkel_grad
 
-            If Me.Parent IsNot Nothing AndAlso CType(Me.Parent, FrmGestellsystem).PVModul IsNot Nothing Then
-                AnstellwinkelSchreiben(CInt(Me.numAnstellwinkel_grad.Value), CInt(CType(Me.Parent, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value))
-            End If
-
             ' A sun angle of 0 means none was given. The global default is then written to both
             ' the form and the mounting system.
             If p_SonnenEinfallwinkelGrad = 0 Then
@@ -38,6 +34,10 @@ Public Class UserGestellsystemDummy
             Else
                 CType(Me.Parent, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value = p_SonnenEinfallwinkelGrad
             End If
+
+            If Me.Parent IsNot Nothing AndAlso CType(Me.Parent, FrmGestellsystem).PVModul IsNot Nothing Then
+                AnstellwinkelSchreiben(CInt(Me.numAnstellwinkel_grad.Value), CInt(CType(Me.Parent, FrmGestellsystem).numSonnenEinfallwinkel_grad.Value))
+            End If
         Else
             Me.labHinweisZurArtDesGestellsystem.Text = PVscout.Sprache.Sprache.getText("HinweisFlaecheGewaehlteDacheindeckung")
             Me.labAnstellwinkel_grad.Visible = False
@@ -45,6 +45,7 @@ Public Class UserGestellsystemDummy
             Me.labAnstellwinkel_gradEinheit.Visible = False
             Me.labAngabeDesModulabstand_Wert.Visible = False
             Me.labAngabeDesModulabstand.Visible = False
+            Me.labAngabeDesModulabstand_Unit.Visible = False
             Me.labAngabeDesModulabstandQuer.Visible = False
             Me.labAngabeDesModulabstandQuer_Wert.Visible = False
             Me.labAngabeDesModulabstandQuer_Unit.Visible = False
