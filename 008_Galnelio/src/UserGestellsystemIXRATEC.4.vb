@@ -133,6 +133,7 @@ Partial Public Class UserGestellsystemIXRATEC
             Label_Ballast.Visible = False
             TextBox_Ballast.Visible = False
             CheckBox_Flachdachmontage.Checked = False
+            Label_Hakenbild.Visible = True
 
         End If
 
@@ -260,7 +261,9 @@ Partial Public Class UserGestellsystemIXRATEC
             If (System.IO.File.Exists(dateiname) = True) Then
                 ' A Bitmap loaded from a file keeps that file locked for as long as the image is
                 ' alive.
+                Dim altesBild As System.Drawing.Image = r_pb.Image
                 r_pb.Image = New System.Drawing.Bitmap(dateiname)
+                If (altesBild IsNot Nothing) Then altesBild.Dispose()
                 r_pb.Visible = True
             Else
                 r_pb.Image = New System.Drawing.Bitmap(1, 1)
