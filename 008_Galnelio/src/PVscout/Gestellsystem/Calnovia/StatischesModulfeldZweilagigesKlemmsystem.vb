@@ -463,7 +463,13 @@ Namespace PVscout.Gestellsystem.Calnovia
                 Next
 
             Catch ex As Exception
-                Console.WriteLine()
+                Console.WriteLine(ex.ToString())
+                Me.GrundSchienen.Clear()
+                Me.ModultraegerSchienen.Clear()
+                Me.BefestigungsPunkte.Clear()
+                For Each Modul As PVModul In Me.PvModule
+                    Modul.HasError = True
+                Next
             End Try
 
         End Sub
