@@ -206,7 +206,7 @@ Public Class StatischesModulfeldAluGrid100Plus
     End Function
 
     Private Overloads Shared Function erzeugeZusammenGefassteModulFelder(ByVal pvGeneratorEinheiten As ICollection(Of GeneratorEinheitAluGrid100Control), ByVal p_AbstandHorizontal_mm As Double, ByVal p_AbstandVertikal_mm As Double, ByRef r_dach As Galnelio.Dachzeichnung.UserRoofComplete) As ICollection(Of IModulFeld)
-        Dim statischeModulFelder As ICollection(Of IModulFeld)
+        Dim statischeModulFelder As ICollection(Of IModulFeld) = New List(Of IModulFeld)
         Dim GeneratorEinheitenOriginal As List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
         Dim toleranzFaktor As Double = 0.01
         ' Widen both spacings by 1 % so units that sit exactly one gap apart still count as
@@ -308,8 +308,7 @@ Public Class StatischesModulfeldAluGrid100Plus
             Next
         End While
 
-        ' This is Nothing when no unit was passed in, because the list is only created inside the
-        ' loop.
+        ' This is an empty list when no unit was passed in.
         Return statischeModulFelder
     End Function
 
