@@ -775,10 +775,11 @@ Namespace LANDANEX.Gestellsystem
                 End If
 
                 ' Returns True even when p_roofelemente is not a RoofElemente and nothing was
-                ' placed. The Catch below also returns True, so a caller cannot tell a failure
-                ' from success.
+                ' placed. After a failure the Catch below resets the scale; the units placed so far
+                ' stay, and True keeps the roof from laying its own grid beside them.
                 Return True
             Catch ex As Exception
+                If TypeOf p_roofelemente Is Galnelio.Dachzeichnung.RoofElemente Then CType(p_roofelemente, Galnelio.Dachzeichnung.RoofElemente).RoofScale(1)
                 Return True
             End Try
         End Function
