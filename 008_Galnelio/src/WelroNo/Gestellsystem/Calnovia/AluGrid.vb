@@ -430,6 +430,7 @@ Partial Public Class AluGrid
                 gesamtlaenge_m = gesamtlaenge_m + profil.Laenge_m
             End If
         Next
+        If laengeAktuelleStange_mm > 0 Then ret.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, 1, stange.Verpackungseinheit, stange, dz.ID))
 
         m_BerechnenGrundtraegerVerbinder = False
 
