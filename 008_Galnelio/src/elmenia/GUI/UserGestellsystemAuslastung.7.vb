@@ -151,6 +151,7 @@ Namespace elmenia.GUI
         ''' </summary>
         Private Sub setBildVonArtikel(p_Pfad As String, p_artNr As String, ByRef r_pb As Galnelio.Controls.PictureBox)
             Dim _modulpfad As String
+            Dim altesBild As System.Drawing.Image = r_pb.Image
             If Not IsNothing(p_artNr) AndAlso p_artNr <> "" Then
                 _modulpfad = p_Pfad & p_artNr & ""
 
@@ -168,6 +169,7 @@ Namespace elmenia.GUI
                 r_pb.Image = New Bitmap(1, 1)
                 r_pb.Visible = False
             End If
+            If altesBild IsNot Nothing AndAlso altesBild IsNot r_pb.Image Then altesBild.Dispose()
 
         End Sub
 
