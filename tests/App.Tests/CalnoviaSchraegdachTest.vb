@@ -416,4 +416,23 @@ Public Class CalnoviaSchraegdachTest
         Assert.Equal(3, New PVscout.BaseGestellsystem.Calnovia().getListeProfilverbindeLaengsGraphicsPath({schiene}, stuecke.ToArray(), Nothing, Nothing).Count)
     End Sub
 
+    ''' <summary>
+    ''' Calnovia einlagig auf dem Sparrendach gelegt, gerechnet, gespeichert und geöffnet: das geöffnete System gibt den
+    ''' Reihenabstand des Sparrendachs wie vorher (die gelesene Dachkonstruktion war ein eigenes Objekt, das der Vergleich
+    ''' mit SPARRENDACH nicht erkannte, und gab den Abstand der Mittelklemme).
+    ''' </summary>
+    <Fact>
+    Public Sub Einlagig_geoeffnet_gibt_den_Reihenabstand_des_Sparrendachs()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "CalnoviaSparren_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Dim gestellDes = Function(d As PVscout.Dachzeichnung.DatenDachzeichnung) DirectCast(d.BaseGestellsystem, PVscout.BaseGestellsystem.Calnovia).IGestellsystem
+        StuecklisteAufDemPultdach(PVscout.Gestellsystem.GestellsystemManager.CALNOVIA_EINLAGIG,
+            Sub(dach, zeilen)
+                Assert.Equal(0.01D, gestellDes(dach).VertikalAbstand_m(True))
+                SpeichernUndOeffnen(l_Datei)
+                Dim geoeffnet = Assert.IsType(Of PVscout.Gestellsystem.Calnovia.KlemmsystemEinlagig)(gestellDes(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)))
+                Assert.Equal(0.01D, geoeffnet.VertikalAbstand_m(True))
+            End Sub)
+        IO.File.Delete(l_Datei)
+    End Sub
+
 End Class
