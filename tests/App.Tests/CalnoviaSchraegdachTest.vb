@@ -435,4 +435,25 @@ Public Class CalnoviaSchraegdachTest
         IO.File.Delete(l_Datei)
     End Sub
 
+    ''' <summary>
+    ''' Die FixZ-Parameter mit Nachkommastellen geschrieben und wieder gelesen: Modulhöhe, Dachneigung, Einrückabstand und
+    ''' Sonneneinfallswinkel kommen zurück (vorher machte das Lesen aus dem Punkt ein Komma, das XmlConvert ablehnt).
+    ''' </summary>
+    <Fact>
+    Public Sub FixZ_Parameter_lesen_ihre_Nachkommastellen_wieder()
+        Dim vorher As New PVscout.Gestellsystem.Calnovia.FixZParameter(PVscout.Gestellsystem.Calnovia.FixZParameter.System.FixZ15, 1.65, 12.5, 0.25, 61.5)
+        Dim text As New IO.StringWriter()
+        Using schreiber = Xml.XmlWriter.Create(text)
+            schreiber.WriteStartElement("Parameter")
+            vorher.WriteXml(schreiber)
+            schreiber.WriteEndElement()
+        End Using
+        Dim gelesen As New PVscout.Gestellsystem.Calnovia.FixZParameter()
+        Using leser = Xml.XmlReader.Create(New IO.StringReader(text.ToString()))
+            leser.MoveToContent()
+            gelesen.ReadXml(leser)
+        End Using
+        Assert.Equal("FixZ15|1.65|12.5|0.25|61.5", String.Join("|", gelesen.GewaehltesSystem, Xml.XmlConvert.ToString(gelesen.Modulhoehe), Xml.XmlConvert.ToString(gelesen.Dachneigung), Xml.XmlConvert.ToString(gelesen.Einrueckabstand), Xml.XmlConvert.ToString(gelesen.Sonneneinfallswinkel)))
+    End Sub
+
 End Class
