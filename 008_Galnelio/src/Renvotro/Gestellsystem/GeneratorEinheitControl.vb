@@ -143,6 +143,9 @@ Public Class GeneratorEinheitControl
         Next
 
         'Benachbarte Einheiten ermitteln
+        If Me.m_ID_LinkerNachbar > 0 OrElse Me.m_ID_RechterNachbar > 0 OrElse Me.m_ID_ObererNachbar > 0 OrElse Me.m_ID_UntererNachbar > 0 Then
+            m_ObjekteInitialisiert = True
+        End If
         m_LinkerNachbar = findeEinheit(Me.m_ID_LinkerNachbar, einheiten)
         m_RechterNachbar = findeEinheit(Me.m_ID_RechterNachbar, einheiten)
         m_ObererNachbar = findeEinheit(Me.m_ID_ObererNachbar, einheiten)
@@ -230,18 +233,13 @@ Public Class GeneratorEinheitControl
         findeEinheit = Nothing
 
         If p_ID_Nachbar > 0 Then
-            ' The flag is cleared before each lookup with a positive ID and set again only when
-            ' that ID is found. After the four calls in NachEinlesenAufrufen, it reflects the last
-            ' such lookup.
-            m_ObjekteInitialisiert = False
-
             For Each einheitControl As GeneratorEinheitControl In einheiten
                 If einheitControl.ID = p_ID_Nachbar Then
                     findeEinheit = einheitControl
-                    m_ObjekteInitialisiert = True
                     Exit For
                 End If
             Next
+            If findeEinheit Is Nothing Then m_ObjekteInitialisiert = False
         End If
     End Function
 
