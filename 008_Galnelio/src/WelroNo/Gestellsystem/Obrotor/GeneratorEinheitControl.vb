@@ -140,6 +140,9 @@ Namespace PVscout.Gestellsystem.Obrotor
                     End If
                 End If
             Next
+            If m_ID_LinkerNachbar > 0 OrElse m_ID_RechterNachbar > 0 OrElse m_ID_ObererNachbar > 0 OrElse m_ID_UntererNachbar > 0 Then
+                m_ObjekteInitialisiert = True
+            End If
             m_LinkerNachbar = findeEinheit(m_ID_LinkerNachbar, einheiten)
             m_RechterNachbar = findeEinheit(m_ID_RechterNachbar, einheiten)
             m_ObererNachbar = findeEinheit(m_ID_ObererNachbar, einheiten)
@@ -229,16 +232,13 @@ Namespace PVscout.Gestellsystem.Obrotor
                                       ByVal einheiten As List(Of GeneratorEinheitControl)) As GeneratorEinheitControl
             Dim einheit As GeneratorEinheitControl = Nothing
             If p_ID_Nachbar > 0 Then
-                ' The flag ends True only when the ID is found. Calls with an ID of zero or below
-                ' leave it unchanged.
-                m_ObjekteInitialisiert = False
                 For Each einheit_kand As GeneratorEinheitControl In einheiten
                     If einheit_kand.ID = p_ID_Nachbar Then
                         einheit = einheit_kand
-                        m_ObjekteInitialisiert = True
                         Exit For
                     End If
                 Next
+                If einheit Is Nothing Then m_ObjekteInitialisiert = False
             End If
             Return einheit
         End Function
