@@ -137,6 +137,9 @@ Public Class GeneratorEinheitControl
         Next
         ' Neighbours can only be resolved if at least one module passed in here belongs to them.
         ' Otherwise the neighbour stays Nothing.
+        If m_ID_LinkerNachbar > 0 OrElse m_ID_RechterNachbar > 0 OrElse m_ID_ObererNachbar > 0 OrElse m_ID_UntererNachbar > 0 Then
+            m_ObjekteInitialisiert = True
+        End If
         m_LinkerNachbar = findeEinheit(m_ID_LinkerNachbar, einheiten)
         m_RechterNachbar = findeEinheit(m_ID_RechterNachbar, einheiten)
         m_ObererNachbar = findeEinheit(m_ID_ObererNachbar, einheiten)
@@ -205,16 +208,15 @@ Public Class GeneratorEinheitControl
         Dim ret As GeneratorEinheitControl = Nothing
         If p_ID_Nachbar > 0 Then
             ' Only IDs above zero are looked up, so the -1 written by getNachbarID resolves to
-            ' Nothing. Each lookup resets the flag and sets it again only when an ID is found, so
-            ' the flag reflects the last such lookup.
-            m_ObjekteInitialisiert = False
+            ' Nothing. An ID that is not found clears the flag, which NachEinlesenAufrufen sets
+            ' beforehand.
             For Each einheit As GeneratorEinheitControl In einheiten
                 If einheit.ID = p_ID_Nachbar Then
                     ret = einheit
-                    m_ObjekteInitialisiert = True
                     Exit For
                 End If
             Next
+            If ret Is Nothing Then m_ObjekteInitialisiert = False
         End If
         Return ret
     End Function
