@@ -167,6 +167,9 @@ Public Class GeneratorEinheitControl
         Next
 
         ' Setzen der Nachbarn nach Einlesung
+        If m_ID_LinkerNachbar > 0 OrElse m_ID_RechterNachbar > 0 OrElse m_ID_ObererNachbar > 0 OrElse m_ID_UntererNachbar > 0 Then
+            m_ObjekteInitialisiert = True
+        End If
         m_LinkerNachbar = findeEinheit(m_ID_LinkerNachbar, einlesungselemente)
         m_RechterNachbar = findeEinheit(m_ID_RechterNachbar, einlesungselemente)
         m_ObererNachbar = findeEinheit(m_ID_ObererNachbar, einlesungselemente)
@@ -252,8 +255,8 @@ Public Class GeneratorEinheitControl
     End Function
     ''' <summary>
     ''' IDs of 0 or below, including the -1 written by getNachbarID, skip the search and return
-    ''' Nothing without touching m_ObjekteInitialisiert. A positive ID clears the flag and sets it
-    ''' again only if a unit with that ID is found, so an unresolved neighbour leaves it False.
+    ''' Nothing without touching m_ObjekteInitialisiert. A positive ID that is not found clears the
+    ''' flag, which NachEinlesenAufrufen sets beforehand, so an unresolved neighbour leaves it False.
     ''' </summary>
     Private Function findeEinheit(ByVal p_ID_Nachbar As Integer, ByVal einheiten As List(Of GeneratorEinheitControl)) As GeneratorEinheitControl
         ' finde Nachbar Element aus id
@@ -261,19 +264,14 @@ Public Class GeneratorEinheitControl
 
         ' Suche Standartnummer auslassen
         If p_ID_Nachbar > 0 Then
-            ' Berechnung zurücksetzen
-            m_ObjekteInitialisiert = False
-
             For Each item In einheiten
                 If item.ID = p_ID_Nachbar Then
                     nachbar = item
 
-                    ' Berechnung auf initialisierten Zustand wiederherstellen
-                    m_ObjekteInitialisiert = True
-
                     Exit For
                 End If
             Next
+            If nachbar Is Nothing Then m_ObjekteInitialisiert = False
         End If
 
         ' Rückgabe
