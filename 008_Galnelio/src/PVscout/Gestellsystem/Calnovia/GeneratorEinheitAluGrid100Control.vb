@@ -156,6 +156,9 @@ Public Class GeneratorEinheitAluGrid100Control
 
         ' Neighbours can only be resolved once all units exist, which is why this runs after
         ' reading rather than in the constructor.
+        If m_ID_LinkerNachbar > 0 OrElse m_ID_RechterNachbar > 0 OrElse m_ID_ObererNachbar > 0 OrElse m_ID_UntererNachbar > 0 Then
+            m_ObjekteInitialisiert = True
+        End If
         m_LinkerNachbar = findeEinheit(m_ID_LinkerNachbar, einheiten)
         m_RechterNachbar = findeEinheit(m_ID_RechterNachbar, einheiten)
         m_ObererNachbar = findeEinheit(m_ID_ObererNachbar, einheiten)
@@ -229,16 +232,13 @@ Public Class GeneratorEinheitAluGrid100Control
         ' IDs of zero or below mean no neighbour, so the -1 written by getNachbarID reads back as
         ' Nothing.
         If p_ID_Nachbar > 0 Then
-            ' The flag is cleared before the search and set again only when a unit with this ID is
-            ' found. Calls with an ID of zero or below leave it unchanged.
-            m_ObjekteInitialisiert = False
             For Each tmp_einheit As GeneratorEinheitAluGrid100Control In einheiten
                 If tmp_einheit.ID = p_ID_Nachbar Then
                     einheit = tmp_einheit
-                    m_ObjekteInitialisiert = True
                     Exit For
                 End If
             Next
+            If einheit Is Nothing Then m_ObjekteInitialisiert = False
         End If
 
         Return einheit
