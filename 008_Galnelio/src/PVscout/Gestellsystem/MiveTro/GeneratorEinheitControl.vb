@@ -160,6 +160,9 @@ Namespace PVscout.Gestellsystem.MiveTro
 
             ' ------------------------------------------------------------------------------------------
             ' Nachbarn identifizieren
+            If Me.m_ID_LinkerNachbar > 0 OrElse Me.m_ID_RechterNachbar > 0 OrElse Me.m_ID_ObererNachbar > 0 OrElse Me.m_ID_UntererNachbar > 0 Then
+                m_ObjekteInitialisiert = True
+            End If
             m_LinkerNachbar = findeEinheit(Me.m_ID_LinkerNachbar, nachbarn)
             m_RechterNachbar = findeEinheit(Me.m_ID_RechterNachbar, nachbarn)
 
@@ -244,16 +247,13 @@ Namespace PVscout.Gestellsystem.MiveTro
             ' IDs of zero or less mean "no neighbour". getNachbarID writes -1 for a missing
             ' neighbour, so a save and load round trip keeps that side empty.
             If p_ID_Nachbar > 0 Then
-                ' Each call with a positive ID overwrites the flag. After the four lookups it
-                ' reflects only the last side that had a positive ID.
-                m_ObjekteInitialisiert = False
                 For Each einh1 As GeneratorEinheitControl In einheiten
                     If einh1.ID = p_ID_Nachbar Then
                         objekt = einh1
-                        m_ObjekteInitialisiert = True
                         Exit For
                     End If
                 Next
+                If objekt Is Nothing Then m_ObjekteInitialisiert = False
             End If
 
 
