@@ -807,6 +807,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                     Dim schrittX_mm As Integer = CInt(einheit.Width_cm * 10 + horizontalAbstand_mm)
                     Dim schrittY_mm As Integer = CInt(einheit.Height_cm * 10 + vertikalAbstand_mm)
 
+                    Dim versatzX_mm As Integer = 0
                     Dim versatzY_mm As Integer = 0
                     Dim startX_mm As Integer = 0
                     Dim startY_mm As Integer = 0
@@ -864,6 +865,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                                 ' step is negated below.
                                 endeX_mm = CInt(re.Roofright_mm - re.RandRechts_cm * 10 - Math.Ceiling(addModulparameter.Spalten / 2) * (einheit.Width_cm * 10 + horizontalAbstand_mm))
                                 endeY_mm = CInt(startY_mm + (addModulparameter.Reihen - 1) * (einheit.Height_cm * 10 + vertikalAbstand_mm))
+                                versatzX_mm = schrittX_mm
                                 schrittX_mm = schrittX_mm * -1
 
                             Case Galnelio.Dachzeichnung.Typ.StartPosition.RECHTSUNTEN
@@ -871,6 +873,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                                 startY_mm = CInt(re.RoofBottom_mm - re.RandUnten_cm * 10)
                                 endeX_mm = CInt(re.Roofright_mm - re.RandRechts_cm * 10 - Math.Ceiling(addModulparameter.Spalten / 2) * (einheit.Width_cm * 10 + horizontalAbstand_mm))
                                 endeY_mm = CInt(startY_mm - (addModulparameter.Reihen - 1) * (einheit.Height_cm * 10 + vertikalAbstand_mm)) - vertikalAbstand_mm
+                                versatzX_mm = schrittX_mm
                                 schrittX_mm = schrittX_mm * -1
                                 versatzY_mm = schrittY_mm
                                 schrittY_mm = schrittY_mm * -1
@@ -928,6 +931,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                                 startY_mm = bereichOben_mm
                                 endeX_mm = bereichLinks_mm
                                 endeY_mm = bereichUnten_mm
+                                versatzX_mm = schrittX_mm
                                 schrittX_mm = schrittX_mm * -1
 
                             Case Galnelio.Dachzeichnung.Typ.StartPosition.RECHTSUNTEN
@@ -935,6 +939,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
                                 startY_mm = bereichUnten_mm
                                 endeX_mm = bereichLinks_mm
                                 endeY_mm = bereichOben_mm
+                                versatzX_mm = schrittX_mm
                                 schrittX_mm = schrittX_mm * -1
                                 versatzY_mm = schrittY_mm
                                 schrittY_mm = schrittY_mm * -1
@@ -963,6 +968,8 @@ Namespace PVscout.Gestellsystem.Zenlalio
 
                     End If
 
+                    Dim anzahlModuleVorher As Integer = re.ListePVModule.Count
+
                     ' The For bounds and steps are fixed on entry. With a negative step, the loop
                     ' runs while the position is ≥ the end value.
                     For posX_mm As Integer = startX_mm To endeX_mm Step schrittX_mm
@@ -973,21 +980,21 @@ Namespace PVscout.Gestellsystem.Zenlalio
                             ' module objects.
                             Dim neueEinheit As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit = getEinheit(re, False)
 
-                            neueEinheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(neueEinheit, posX_mm, posY_mm - versatzY_mm, factor, re.OffsetXTemp_cm, re.OffsetYTemp_cm, re, re.RoofpointSize_cm)
+                            neueEinheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(neueEinheit, posX_mm - versatzX_mm, posY_mm - versatzY_mm, factor, re.OffsetXTemp_cm, re.OffsetYTemp_cm, re, re.RoofpointSize_cm)
 
                             fuege_Einheit_und_Module_hinzu(neueEinheit, re)
 
-                            ' Two modules per unit, so the limit is rows × columns × 2. The count
-                            ' is taken over all modules in ListePVModule, including any already on
-                            ' the roof. Exit For here leaves only the row loop.
-                            If addModulparameter.AnzModul < Integer.MaxValue AndAlso re.ListePVModule.Count >= addModulparameter.Reihen * addModulparameter.Spalten * 2 Then
+                            ' Two modules per unit, so the limit is rows × columns × 2. Only the
+                            ' modules this call added count, not those already on the roof. Exit
+                            ' For here leaves only the row loop.
+                            If addModulparameter.AnzModul < Integer.MaxValue AndAlso re.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.Reihen * addModulparameter.Spalten * 2 Then
                                 If (addModulparameter.Reihen <> 0 AndAlso addModulparameter.Spalten <> 0) OrElse addModulparameter.AnzModul <= re.ListePVModule.Count Then Exit For
                             End If
 
                         Next
 
                         ' The same test is repeated so that the column loop also stops.
-                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso re.ListePVModule.Count >= addModulparameter.Reihen * addModulparameter.Spalten * 2 Then
+                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso re.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.Reihen * addModulparameter.Spalten * 2 Then
                             If (addModulparameter.Reihen <> 0 AndAlso addModulparameter.Spalten <> 0) OrElse addModulparameter.AnzModul <= re.ListePVModule.Count Then Exit For
                         End If
 
@@ -1000,7 +1007,8 @@ Namespace PVscout.Gestellsystem.Zenlalio
                 Return True
 
             Catch ex As Exception
-                ' The function returns True whether or not placement completed.
+                ' The units placed so far stay; True keeps the roof from laying its own grid beside them.
+                If TypeOf p_roofelemente Is Galnelio.Dachzeichnung.RoofElemente Then CType(p_roofelemente, Galnelio.Dachzeichnung.RoofElemente).RoofScale(1)
                 Return True
             End Try
 
