@@ -248,4 +248,18 @@ Public Class RallatixTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Die Kopie des Einlegesystems (Copy, etwa für den Rückgängig-Schritt) behält den Grundträgerschienentyp und
+    ''' gleicht dem Original (die Kopie hatte keinen, verglich ungleich und rechnete Grundschienen ohne Typ).
+    ''' </summary>
+    <Fact>
+    Public Sub RALLATIX_Einlegesystem_Kopie_behaelt_den_Grundtraegerschienentyp()
+        Dim l_grund As New Global.RALLATIX.Typ.Schienentyp()
+        Dim l_system As New PVscout.Gestellsystem.RALLATIX.EinlegeSystem(Nothing, Nothing, 0.5D, 0.85D, 30D, False,
+                                                                         New Global.RALLATIX.Typ.Schienentyp(), l_grund, False)
+        Dim l_kopie = CType(l_system.Copy(), PVscout.Gestellsystem.RALLATIX.EinlegeSystem)
+        Assert.Same(l_grund, l_kopie.GrundTraegerschienentyp)
+        Assert.True(l_system.Equals(l_kopie))
+    End Sub
+
 End Class
