@@ -262,4 +262,21 @@ Public Class RallatixTest
         Assert.True(l_system.Equals(l_kopie))
     End Sub
 
+    ''' <summary>
+    ''' Ein gespeichertes einlagiges RALLATIX-System, dessen Schienentyp es in dieser Version nicht mehr gibt: der Rest
+    ''' des Systems wird gelesen (der fehlende Typ warf eine NullReferenceException, und alles danach blieb ungelesen).
+    ''' </summary>
+    <Fact>
+    Public Sub RALLATIX_Einlagig_liest_nach_einem_unbekannten_Schienentyp_weiter()
+        Dim l_xml As String = "<Gestellsystem><Befestigungsmittel Type=""RALLATIX.Typ.Umbenannt, App""><Name>S</Name></Befestigungsmittel>" &
+                              "<Neigung_Grad>35</Neigung_Grad><HammerkopfSchraubeZwischenBFMundSchiene>true</HammerkopfSchraubeZwischenBFMundSchiene></Gestellsystem>"
+        Dim l_system As New PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem()
+        Using l_reader As System.Xml.XmlReader = System.Xml.XmlReader.Create(New System.IO.StringReader(l_xml))
+            l_reader.MoveToContent()
+            l_system.ReadXml(l_reader)
+        End Using
+        Assert.Equal(35D, l_system.Dachneigung_Grad)
+        Assert.True(l_system.HammerkopfSchraubeZwischenBFMundSchiene)
+    End Sub
+
 End Class
