@@ -136,4 +136,27 @@ Public Class ElmeniaTest
         Assert.Equal(8, GestellsystemHerstellerTest.Lege(Waehle(Of PVscout.BaseGestellsystem.elmenia)(), bedarf).Count)
     End Sub
 
+    ''' <summary>
+    ''' Böengeschwindigkeitsdruck in Deutschland, Geländekategorie I, Gebäude unter 2 m: der Wert an der Grenze 2 m
+    ''' (kein Zweig passte, der Druck war 0 und mit ihm die Horizontallast).
+    ''' </summary>
+    <Fact>
+    Public Sub elmenia_Boeendruck_Kategorie_I_unter_2_m_ist_der_Wert_bei_2_m()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_projekt.Standort.IDKontinent = "EU"
+            ModPVscout.g_projekt.Standort.IDLand = "DE"
+            Dim l_system As New PVscout.Gestellsystem.elmenia.Einlagig()
+            Dim l_zone As New Galnelio.Standort.Typ.Windlastzone("WLZ_2", 2)
+            Dim l_kategorie = Galnelio.Standort.Typ.Gelaendekategorie.GELAENDEKATEGORIE_DE_0
+            Dim l_bei2m As Double = l_system.getBoeengeschwindigkeitsdruck(2, l_zone, l_kategorie, Nothing)
+            Assert.Equal(0.747, l_bei2m, 3)
+            Assert.Equal(l_bei2m, l_system.getBoeengeschwindigkeitsdruck(1.5, l_zone, l_kategorie, Nothing))
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+        End Try
+    End Sub
+
 End Class
