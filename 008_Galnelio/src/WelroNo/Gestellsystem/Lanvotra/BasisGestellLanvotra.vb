@@ -941,6 +941,8 @@ Namespace PVscout.Gestellsystem.Lanvotra
 
                     If (partType Is Nothing) Then
                         Trace.TraceError("Der Typ """ & partString & """ wurde nicht gefunden.")
+                        p_reader.Skip()
+                        Return True
                     ElseIf Not GetType(Global.Lanvotra.Artikel.Haken).IsAssignableFrom(partType) Then
                         Trace.TraceError("Der Typ """ & partString & """ ist kein Befestigungsmittel.")
                         Throw New InvalidCastException("Der Typ """ & partString & """ ist kein Befestigungsmittel.")
