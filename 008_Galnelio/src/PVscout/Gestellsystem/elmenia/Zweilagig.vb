@@ -456,8 +456,8 @@ Partial Public Class Zweilagig
                 ' Otherwise an error is traced and the property keeps its previous value.
                 If modulTraegerschienentyptype Is Nothing OrElse Not GetType(Global.elmenia.Typ.Schienentyp).IsAssignableFrom(modulTraegerschienentyptype) Then
                     Trace.TraceError(Galnelio.Lizenz.Lizenz.getLokalisierteText(278604) & TypName & Galnelio.Lizenz.Lizenz.getLokalisierteText(2374))
-                    ' Exit Select still reaches Return True, so the element counts as handled even
-                    ' though nothing was read from it.
+                    ' The element is skipped whole; Exit Select then reaches Return True.
+                    p_reader.Skip()
                     Exit Select
                 End If
 
@@ -474,6 +474,7 @@ Partial Public Class Zweilagig
                 ' Schienentyp, or it is skipped with a trace.
                 If grundTraegerschienentyptype Is Nothing OrElse Not GetType(Global.elmenia.Typ.Schienentyp).IsAssignableFrom(grundTraegerschienentyptype) Then
                     Trace.TraceError(Galnelio.Lizenz.Lizenz.getLokalisierteText(278802) & GrundTraegerschienentypName & Galnelio.Lizenz.Lizenz.getLokalisierteText(2374))
+                    p_reader.Skip()
                     Exit Select
                 End If
 
