@@ -282,9 +282,18 @@ Partial Public Class UserGestellsystem
                 ListeMittelklemme.Visible = False
                 LabelMittelklemme.Visible = False
             Else
-                ' This branch only refreshes the rail, hook and clamp controls and never sets them
-                ' visible. Controls hidden by an earlier flat-roof or EinlagigTrapez call stay
-                ' hidden.
+                ' This branch shows and refreshes the rail, hook and clamp controls, so controls
+                ' hidden by an earlier flat-roof or EinlagigTrapez call appear again.
+                ListeSchienen.Visible = True
+                LabelSchienen.Visible = True
+                ListeBefestigung.Visible = True
+                CheckBoxKreuzverbund.Visible = True
+                LabelBefestigung.Visible = True
+                ListeQuerschienen.Visible = True
+                LabelQuerschienen.Visible = True
+                ListeHaken.Visible = True
+                ListeMittelklemme.Visible = True
+                LabelMittelklemme.Visible = True
                 ListeSchienen.Refresh()
                 LabelSchienen.Refresh()
                 ListeBefestigung.Refresh()
@@ -299,7 +308,7 @@ Partial Public Class UserGestellsystem
         End If
 
         ' ### Schienenbilder ###
-        If ListeSchienen.Visible Then
+        If ListeSchienen.Visible AndAlso ListeSchienen.SelectedItem IsNot Nothing Then
             BildSchienen.Visible = True
             BildSchienen.BackgroundImageLayout = ImageLayout.None
             BildSchienen.BackgroundImage = CType(My.Resources.ResourceManager.GetObject(CType(ListeSchienen.SelectedItem, Renvotro.Typ.Schienentyp).Bildname), Image)
