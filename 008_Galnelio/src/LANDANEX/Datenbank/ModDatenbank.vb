@@ -258,7 +258,7 @@ Module ModDatenbank
         If (_Schienentyp Is Nothing OrElse _Schienentyp.Count = 0) Then
             _Schienentyp = New List(Of Typ.Schienentyp)
             Galnelio.Helper.XML.Serialisation(Of List(Of Typ.Schienentyp)).startDeSerialize(getPfadDatabaseInklDirectorySeparatorChar(), _Schienentyp, , True)
-            _Schienentyp = ErzeugeSchienenTypen()
+            If (_Schienentyp Is Nothing OrElse _Schienentyp.Count = 0) Then _Schienentyp = ErzeugeSchienenTypen()
         End If
 
         Return _Schienentyp
