@@ -48,6 +48,7 @@ Namespace LANDANEX.Artikel
                 Loop
                 p_reader.ReadEndElement()
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
