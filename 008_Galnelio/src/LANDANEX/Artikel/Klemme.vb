@@ -33,8 +33,8 @@ Namespace LANDANEX.Artikel
 #End Region
 
         Public Overrides Sub ReadXml(ByVal p_Reader As System.Xml.XmlReader)
-            ' Any exception while reading ends reading silently. Fields read before the error keep
-            ' their new values.
+            ' Any exception while reading ends reading and is passed on to the caller. Fields read
+            ' before the error keep their new values.
             Try
                 ' An empty element such as <Klemme/> has no end tag, so it is consumed in one step
                 ' and all fields keep their defaults.
@@ -65,6 +65,7 @@ Namespace LANDANEX.Artikel
 
                 p_Reader.ReadEndElement()
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
