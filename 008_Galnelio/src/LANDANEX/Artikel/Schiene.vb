@@ -64,6 +64,7 @@ Namespace LANDANEX.Artikel
                     End If
                 End While
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
