@@ -46,6 +46,7 @@ Public Class Haken
             End While
             p_reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     ''' <summary>
