@@ -47,6 +47,7 @@ Namespace MiveTro.Artikel
                     p_reader.ReadElementString()
                 End If
             Catch ex As Exception
+                Throw
             End Try
         End Sub
         Public Overrides Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
