@@ -128,8 +128,8 @@ Namespace PVscout.Artikel
 
         Public Overrides Sub ReadXml(p_reader As XmlReader)
             Dim str As String
-            ' Any exception ends reading silently. Fields that were read before it keep their new
-            ' values.
+            ' Any exception ends reading and is passed on to the caller. Fields that were read before
+            ' it keep their new values.
             Try
                 ' A self-closing element carries no fields, so it is only consumed and every value
                 ' stays as it was.
@@ -154,6 +154,7 @@ Namespace PVscout.Artikel
                     p_reader.ReadEndElement()
                 End If
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
