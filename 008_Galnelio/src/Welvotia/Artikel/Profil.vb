@@ -45,6 +45,7 @@ Partial Public Class Profil
             p_reader.ReadEndElement()
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
