@@ -32,6 +32,7 @@ Public Class Artikel
 
             p_reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
