@@ -30,7 +30,7 @@ Namespace Zenlalio.Artikel
 #Region " Serialisation"
 
         ''' <summary>
-        ''' Any exception while reading is discarded, so a failed read leaves the object partly
+        ''' Any exception while reading is passed on to the caller; a failed read leaves the object partly
         ''' filled.
         ''' </summary>
         Public Overrides Sub ReadXml(ByVal p_reader As System.Xml.XmlReader)
@@ -57,6 +57,7 @@ Namespace Zenlalio.Artikel
                 p_reader.ReadEndElement() 'Das ist die EndElement "sLocalName" welche vom letzten Lesezugriff übrig geblieben ist.
 
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
