@@ -44,6 +44,7 @@ Public Class Klemme
             Loop
             p_reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     Overrides Function ReadXmlSelect(ByVal p_reader As System.Xml.XmlReader) As Boolean
