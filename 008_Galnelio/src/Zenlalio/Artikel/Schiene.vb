@@ -82,7 +82,7 @@ Namespace Zenlalio.Artikel
         End Function
 
         Public Overrides Sub ReadXml(ByVal p_reader As XmlReader)
-            ' Any exception ends reading without notice; values read before it stay set, the
+            ' Any exception ends reading and is passed on to the caller; values read before it stay set, the
             ' others keep what they held before.
             Try
                 ' An empty element carries no data; it is consumed and all fields keep their
@@ -118,6 +118,7 @@ Namespace Zenlalio.Artikel
 
                 p_reader.ReadEndElement()
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
