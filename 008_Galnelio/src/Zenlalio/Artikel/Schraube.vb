@@ -56,6 +56,7 @@ Public Class Schraube
             Loop
             p_reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
