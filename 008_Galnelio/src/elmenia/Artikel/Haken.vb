@@ -71,6 +71,7 @@ Public Class Haken
                 p_reader.ReadEndElement()
             End If
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
