@@ -48,6 +48,7 @@ Public Class Klemme
             Loop
             p_reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
