@@ -69,6 +69,7 @@ Public Class Schraube
                 p_reader.ReadEndElement()
             End If
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
