@@ -9,7 +9,7 @@ Inherits Galnelio.Artikel.Artikel
     ''' <param name="p_reader">Datenquelle im Xml-Format</param>
     ''' <remarks>Xml-Format</remarks>
     Public Overrides Sub ReadXml(ByVal p_reader As XmlReader)
-        ' Any exception ends reading silently, and fields read up to that point keep their values.
+        ' Any exception ends reading and is passed on to the caller; fields read up to that point keep their values.
         Try
             Dim sTagFinal As String
             ' An empty element has no end tag, so the loop below would never see one. It is
@@ -36,6 +36,7 @@ Weiter:
             p_reader.ReadEndElement()
             Exit Sub
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
