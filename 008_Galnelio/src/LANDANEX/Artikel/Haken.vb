@@ -159,7 +159,7 @@ Namespace LANDANEX.Artikel
         End Operator
 
         ''' <summary>
-        ''' Roof covering types are not carried over; the copy starts with Nothing there.
+        ''' Roof covering types are copied into a new list.
         ''' </summary>
         Public Function Copy() As Haken
             Dim objB As Haken = New Haken()
@@ -179,6 +179,9 @@ Namespace LANDANEX.Artikel
             objB.Verpackungseinheit = Me.Verpackungseinheit
             objB.IstEigenerArtikel = Me.IstEigenerArtikel
             objB.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+            If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
+                objB.m_GeeigneteDacheindeckungstypen = New List(Of Galnelio.Typ.Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
+            End If
             Return objB
         End Function
 
