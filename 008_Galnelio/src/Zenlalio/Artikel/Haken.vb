@@ -199,8 +199,8 @@ Namespace Zenlalio.Artikel
 
         ''' <summary>
         ''' Copies the base article fields and the load table. The table is shared by reference, so
-        ''' changes made through one instance show in the other. The suitable roof coverings are not
-        ''' carried over.
+        ''' changes made through one instance show in the other. The suitable roof coverings are
+        ''' copied into a new list.
         ''' </summary>
         Public Overloads Function Copy() As Haken
             Dim newHaken As New Haken
@@ -225,6 +225,9 @@ Namespace Zenlalio.Artikel
             End With
 
             newHaken.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+            If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
+                newHaken.m_GeeigneteDacheindeckungstypen = New List(Of Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
+            End If
             Return newHaken
         End Function
 
