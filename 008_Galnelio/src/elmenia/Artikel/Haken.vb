@@ -214,6 +214,9 @@ Public Class Haken
 
         'Dies sind Member für Haken / Profile
         objClone.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+        If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
+            objClone.m_GeeigneteDacheindeckungstypen = New List(Of Galnelio.Typ.Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
+        End If
 
         Return objClone
     End Function
