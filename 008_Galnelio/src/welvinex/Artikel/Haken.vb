@@ -275,6 +275,9 @@ Namespace welvinex.Artikel
             ' The statics table is copied from the field, so copying does not load it from
             ' resources.
             nkopie.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+            If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
+                nkopie.m_GeeigneteDacheindeckungstypen = New List(Of Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
+            End If
 
             Return nkopie
 
