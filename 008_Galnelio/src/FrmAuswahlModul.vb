@@ -39,7 +39,8 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
     Public Sub selektiereWerteHerstellerAufGui(ByVal p_PVModul As PVModul)
         Try
             ' The change handlers are detached while the combos are cleared and refilled, so the
-            ' intermediate selections do not trigger them; they are reattached at the end.
+            ' intermediate selections do not trigger them; they are reattached at the end, and
+            ' after a failure.
             RemoveHandler Me.comboModultyp.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModultyp_SelectedIndexChanged)
             RemoveHandler Me.comboModulhersteller.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModulhersteller_SelectedIndexChanged)
             Me.comboModultyp.Items.Clear()
@@ -77,6 +78,8 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             AddHandler Me.comboModultyp.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModultyp_SelectedIndexChanged)
 
         Catch ex As Exception
+            AddHandler Me.comboModulhersteller.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModulhersteller_SelectedIndexChanged)
+            AddHandler Me.comboModultyp.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModultyp_SelectedIndexChanged)
             ' Any failure while filling the combos shows this one warning.
             ModMsgBox.MsgBox(My.Resources.SharedString.fehlerVersionsArt.lokalisierterText, MsgBoxStyle.Exclamation)
         End Try
