@@ -314,4 +314,21 @@ Public Class RenvotroTest
                 End Sub))
     End Sub
 
+    ''' <summary>
+    ''' Renvotro mit einer eigenen Datenbankdatei der Schienentypen (Datenbank_Renvotro_Schienentyp.dat): das erste Laden gibt
+    ''' deren Typen (vorher ersetzte die feste Liste im Code sie sofort, und der gespeicherte Typ fehlte).
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Schienentypen_aus_der_Datenbankdatei_bleiben()
+        RenvotroTest.MitTabellen("Renvotro", Sub() Renvotro.Datenbank.ModDatenbank.GetDatabase_Schienentyp().Clear(),
+            Sub()
+                Dim l_Typ As New Renvotro.Typ.Schienentyp(Nothing, New List(Of Galnelio.Typ.Profilart)({Galnelio.Typ.Profilart.Modultraegerprofil}),
+                                                         New Galnelio.Datentypen.ArtikelText("Gespeichert", "Gespeichert", "Gespeichert", "Gespeichert", "Gespeichert"),
+                                                         False, "Gespeichert", "Gespeichert")
+                Galnelio.Helper.XML.Serialisation(Of List(Of Renvotro.Typ.Schienentyp)).startSerialize(ModPfadangaben.getPfadDatabaseInklDirectorySeparatorChar(), New List(Of Renvotro.Typ.Schienentyp) From {l_Typ}, Galnelio.Helper.XML.enumSerialisationType.exml, True)
+                Renvotro.Datenbank.ModDatenbank.GetDatabase_Schienentyp().Clear()
+                Assert.NotNull(Renvotro.Datenbank.ModDatenbank.GetDatabase_Schienentyp("Gespeichert"))
+            End Sub)
+    End Sub
+
 End Class
