@@ -63,6 +63,55 @@ Public Class ProjektSchritteTest
     End Sub
 
     ''' <summary>
+    ''' In der Dachauswahl das einzige Dach gelöscht (sein Knopf Löschen): die Auswahl lässt sich nicht verlassen, ihre
+    ''' Meldung kommt (vorher zählte das immer vorhandene Feld "Dach anlegen" als Dach, und der Schritt ließ ohne Dach weiter).
+    ''' </summary>
+    <Fact>
+    Public Sub Dachauswahl_ohne_Dach_laesst_nicht_weiter()
+        Dim vorherFarben = Style.Color.Allgemein.farbeinstellung
+        Using l_Start As New Programmstart()
+            Style.Color.Allgemein.farbeinstellung = Nothing
+            Try
+                ModPVscout.g_projekt = New Projekt()
+                Using hauptfenster As New FrmMain()
+                    ModPVscout.g_dlgMain = hauptfenster
+                    ModPVscout.HauptfensterEventsAnbinden(hauptfenster)
+                    hauptfenster.initialisieren()
+                    hauptfenster.Show()
+                    hauptfenster.Size = New System.Drawing.Size(1270, 1000)
+
+                    klickeSchritt(hauptfenster, "PVGenerator", "DachAuswahl")
+                    Dim dachauswahl = Assert.IsType(Of UserDachAuswahl)(hauptfenster.m_userFrame.SelectedElement)
+                    Dim element = Assert.Single(dachauswahl.flpDachauswahl.Controls.OfType(Of UserDachAuswahlelement)())
+                    ' die Nachfrage beim Löschen: Ja; jede andere Meldung wird gezählt und geschlossen
+                    Dim meldungen As Integer = 0
+                    Using antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+                        AddHandler antwort.Tick, Sub()
+                                                     For Each form As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(f) f.Modal).ToList()
+                                                         Dim ja = form.Controls.OfType(Of System.Windows.Forms.Button)().FirstOrDefault(Function(b) b.Text = "Yes")
+                                                         If ja IsNot Nothing Then
+                                                             ja.PerformClick()
+                                                         Else
+                                                             meldungen += 1
+                                                             form.Close()
+                                                         End If
+                                                     Next
+                                                 End Sub
+                        antwort.Start()
+                        GetType(UserDachAuswahlelement).GetMethod("btnDelete_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(element, New Object() {Nothing, EventArgs.Empty})
+                        Assert.Equal(0, ModPVscout.g_projekt.Daecherliste.Count)
+                        Assert.Empty(dachauswahl.flpDachauswahl.Controls.OfType(Of UserDachAuswahlelement)())
+                        Assert.False(dachauswahl.allowToNavigate())
+                    End Using
+                    Assert.Equal(1, meldungen)
+                End Using
+            Finally
+                Style.Color.Allgemein.farbeinstellung = vorherFarben
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Der Schritt "Strombedarf" zeigt den Lastgang des Projekts im Verbrauchsdiagramm (vorher wurde
     ''' das Diagramm nie angelegt und nie gefüllt): das Haushaltsprofil aus der mitgelieferten Vorlage
     ''' 2010, auf 3000 kWh skaliert (wie VerbrauchTest), gibt 12 Monatszeilen, die erste mit 416,37 W.
