@@ -583,8 +583,7 @@ Partial Public Class TritonOstWestAufstaenderung
 
             End If
         Catch exc As Exception
-            ' Errors, including running past the end of the module list, are only written to the
-            ' console and never reach the caller.
+            ' Errors are only written to the console and never reach the caller.
             System.Console.WriteLine("Error in TritaliOstWestAufstaenderung@setPVModule")
             System.Console.WriteLine(exc.StackTrace)
             System.Console.WriteLine(exc.Message)
@@ -807,11 +806,12 @@ Partial Public Class TritonOstWestAufstaenderung
 
             End If
 
-            ' Returns True on every path, including the Catch below, so the result never reports a
-            ' failed placement.
+            ' Returns True on every path: after a failure the units placed so far stay, and True
+            ' keeps the roof from laying its own grid beside them; the Catch resets the scale.
             Return True
 
         Catch exc As Exception
+            If TypeOf p_roofelemente Is Galnelio.Dachzeichnung.RoofElemente Then CType(p_roofelemente, Galnelio.Dachzeichnung.RoofElemente).RoofScale(1)
             Return True
         End Try
 
@@ -1146,7 +1146,7 @@ Partial Public Class TritonOstWestAufstaenderung
     End Function
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
-        Return Basis.Equals(Me, obj)
+        Return Equals(Me, obj)
     End Function
 
 
