@@ -106,13 +106,13 @@ Public Class KlemmsystemEinlagigChronos
     End Property
 
     ''' <summary>
-    ''' The seam spacing is used only for vertical elements with seams shown. In every other case
-    ''' the structure spacing is used.
+    ''' The seam spacing is used only for vertical elements with seams shown and fixing on the roof
+    ''' covering. In every other case the structure spacing is used.
     ''' </summary>
     Private ReadOnly Property AbstandDK_cm() As Double
         Get
             If DachKonstruktionenAusrichtungVertikal Then
-                If DatenZeichnung.HochsickenAnzeigen Then
+                If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                     Return DatenZeichnung.AbstandHochSicken_cm
                 Else
                     Return DatenZeichnung.AbstandDachkonstruktion_cm
@@ -130,7 +130,7 @@ Public Class KlemmsystemEinlagigChronos
     Private ReadOnly Property BreiteDK_cm() As Double
         Get
             If DachKonstruktionenAusrichtungVertikal Then
-                If DatenZeichnung.HochsickenAnzeigen Then
+                If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                     Return DatenZeichnung.BreiteHochSicke_cm
                 Else
                     Return DatenZeichnung.BreiteDachkonstruktion_cm
