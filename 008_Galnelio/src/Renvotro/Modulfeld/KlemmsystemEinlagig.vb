@@ -151,11 +151,11 @@ Namespace Renvotro.Modulfeld
         ''' </summary>
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
-                ' The corrugation spacing is used only when the structures are vertical and
-                ' corrugations are shown. In every other case the spacing of the roof structure
-                ' applies.
+                ' The corrugation spacing is used only when the structures are vertical,
+                ' corrugations are shown and the system fastens on the roof covering. In every
+                ' other case the spacing of the roof structure applies.
                 If (Me.DachKonstruktionenAusrichtungVertikal) Then
-                    If (Me.DatenZeichnung.HochsickenAnzeigen) Then
+                    If (Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung) Then
                         Return CDbl(Me.DatenZeichnung.AbstandHochSicken_cm)
                     Else
                         Return CDbl(Me.DatenZeichnung.AbstandDachkonstruktion_cm)
@@ -172,7 +172,7 @@ Namespace Renvotro.Modulfeld
         Private ReadOnly Property BreiteDK_cm() As Double
             Get
                 If (Me.DachKonstruktionenAusrichtungVertikal) Then
-                    If (Me.DatenZeichnung.HochsickenAnzeigen) Then
+                    If (Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung) Then
                         Return CDbl(Me.DatenZeichnung.BreiteHochSicke_cm)
                     Else
                         Return CDbl(Me.DatenZeichnung.BreiteDachkonstruktion_cm)
