@@ -480,14 +480,14 @@ Namespace Renvotro.Modulfeld
 
 #Region "Dachkonstruktionen"
         ''' <summary>
-        ''' Der Abstand der Dachkonstruktionen. Bei vertikalen Dachkonstruktionen und angezeigten Hochsicken der Abstand der Hochsicken.
+        ''' Der Abstand der Dachkonstruktionen. Bei vertikalen Dachkonstruktionen, angezeigten Hochsicken und Befestigung auf der Dacheindeckung der Abstand der Hochsicken.
         ''' </summary>
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
                 ' Both branches give the construction spacing, except for vertical constructions
-                ' with high ribs shown, where the rib spacing is used.
+                ' with high ribs shown and fixing on the roof covering, where the rib spacing is used.
                 If DachKonstruktionenAusrichtungVertikal Then
-                    If DatenZeichnung.HochsickenAnzeigen Then
+                    If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung() Then
                         Return DatenZeichnung.AbstandHochSicken_cm
                     End If
                     Return DatenZeichnung.AbstandDachkonstruktion_cm
@@ -498,12 +498,12 @@ Namespace Renvotro.Modulfeld
 
 
         ''' <summary>
-        ''' Die Breite der Dachkonstruktionen. Bei vertikalen Dachkonstruktionen und angezeigten Hochsicken die Breite der Hochsicke.
+        ''' Die Breite der Dachkonstruktionen. Bei vertikalen Dachkonstruktionen, angezeigten Hochsicken und Befestigung auf der Dacheindeckung die Breite der Hochsicke.
         ''' </summary>
         Private ReadOnly Property BreiteDK_cm() As Double
             Get
                 If DachKonstruktionenAusrichtungVertikal Then
-                    If DatenZeichnung.HochsickenAnzeigen Then
+                    If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung() Then
                         Return DatenZeichnung.BreiteHochSicke_cm
                     End If
                     Return DatenZeichnung.BreiteDachkonstruktion_cm
