@@ -397,13 +397,14 @@ Namespace Renvotro.Modulfeld
 
 
         ''' <summary>
-        ''' The Hochsicken spacing applies only when constructions run vertically and Hochsicken are
-        ''' shown. Otherwise the roof construction spacing is used.
+        ''' The Hochsicken spacing applies only when constructions run vertically, Hochsicken are
+        ''' shown and the system fastens on the roof covering. Otherwise the roof construction
+        ''' spacing is used.
         ''' </summary>
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
                 If Me.DachKonstruktionenAusrichtungVertikal() Then
-                    If (Me.DatenZeichnung.HochsickenAnzeigen) Then
+                    If (Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung()) Then
                         Return Me.DatenZeichnung.AbstandHochSicken_cm
                     Else
                         Return Me.DatenZeichnung.AbstandDachkonstruktion_cm
@@ -424,7 +425,7 @@ Namespace Renvotro.Modulfeld
         Private ReadOnly Property BreiteDK_cm() As Double
             Get
                 If Me.DachKonstruktionenAusrichtungVertikal() Then
-                    If (Me.DatenZeichnung.HochsickenAnzeigen) Then
+                    If (Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung()) Then
                         Return Me.DatenZeichnung.BreiteHochSicke_cm
                     Else
                         Return Me.DatenZeichnung.BreiteDachkonstruktion_cm
