@@ -283,7 +283,15 @@ Namespace Renvotro.Modulfeld
                 End If
 
             Catch ex As Exception
-                Console.WriteLine()
+                ' A failed layout leaves no partial rails or points, and every module of the field
+                ' is flagged as faulty.
+                Console.WriteLine(ex.ToString())
+                GrundSchienen.Clear()
+                ModultraegerSchienen.Clear()
+                BefestigungsPunkte.Clear()
+                For Each modul As PVModul In Me.PvModule
+                    modul.HasError = True
+                Next
             End Try
 #End Region
 
