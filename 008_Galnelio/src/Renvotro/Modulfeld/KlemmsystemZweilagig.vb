@@ -243,8 +243,15 @@ Namespace Renvotro.Modulfeld
                 End If
 
             Catch ex As Exception
-                ' Any exception ends the layout with whatever was built up to that point.
-                Console.WriteLine()
+                ' A failed layout leaves no partial rails or points, and every module of the field
+                ' is flagged as faulty.
+                Console.WriteLine(ex.ToString())
+                Me.GrundSchienen.Clear()
+                Me.ModultraegerSchienen.Clear()
+                Me.BefestigungsPunkte.Clear()
+                For Each tmpModul As Galnelio.Dachzeichnung.Controls.PVModul In Me.PvModule
+                    tmpModul.HasError = True
+                Next
             End Try
 
         End Sub
