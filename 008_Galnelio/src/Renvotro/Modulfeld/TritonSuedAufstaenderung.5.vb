@@ -128,10 +128,10 @@ Partial Public Class TritonSuedAufstaenderung
     Private ReadOnly Property RandabstandModulFeldKleinerAlsXMeter As Boolean
         Get
             ' Any one edge within the distance is enough; the checks return on the first hit.
-            If Math.Abs(Me.Links_m * 1000 - Me.Grundriss.Links_mm) < Me.VorgebenerAbstandVomRand_m Then Return True
-            If Math.Abs(Me.Rechts_m * 1000 - Me.Grundriss.Rechts_mm) < Me.VorgebenerAbstandVomRand_m Then Return True
-            If Math.Abs(Me.Oben_m * 1000 - Me.Grundriss.Oben_mm) < Me.VorgebenerAbstandVomRand_m Then Return True
-            If Math.Abs(Me.Unten_m * 1000 - Me.Grundriss.Unten_mm) < Me.VorgebenerAbstandVomRand_m Then Return True
+            If Math.Abs(Me.Links_m * 1000 - Me.Grundriss.Links_mm) / 1000 < Me.VorgebenerAbstandVomRand_m Then Return True
+            If Math.Abs(Me.Rechts_m * 1000 - Me.Grundriss.Rechts_mm) / 1000 < Me.VorgebenerAbstandVomRand_m Then Return True
+            If Math.Abs(Me.Oben_m * 1000 - Me.Grundriss.Oben_mm) / 1000 < Me.VorgebenerAbstandVomRand_m Then Return True
+            If Math.Abs(Me.Unten_m * 1000 - Me.Grundriss.Unten_mm) / 1000 < Me.VorgebenerAbstandVomRand_m Then Return True
             Return False
         End Get
     End Property
