@@ -94,9 +94,7 @@ Partial Public Class FlexOstWestAufstaenderung
     Private ReadOnly Property PN_EN_1991_1_4_PL() As PN_EN_1991_1_4_PL
         Get
             If Not m_PN_EN_1991_1_4_PL Is Nothing Then Return m_PN_EN_1991_1_4_PL
-            ' Poland passes a fixed category of 1 instead of the ModulHelper lookup used by the
-            ' other standards.
-            m_PN_EN_1991_1_4_PL = New PN_EN_1991_1_4_PL(ModulHelper.Bodenrauigkeitsklasse_PL(g_projekt.Gelaende, Nothing), 1, g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, CDbl(g_projekt.DachausDIN1055Import))
+            m_PN_EN_1991_1_4_PL = New PN_EN_1991_1_4_PL(ModulHelper.Bodenrauigkeitsklasse_PL(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, CDbl(g_projekt.DachausDIN1055Import))
             Return m_PN_EN_1991_1_4_PL
         End Get
     End Property
