@@ -168,7 +168,15 @@ Public Class KlemmsystemZweilagig
             Next
 
         Catch ex As Exception
-            Console.WriteLine()
+            ' A failed layout leaves no partial rails or points, and every module of the field is
+            ' flagged as faulty.
+            Console.WriteLine(ex.ToString())
+            Me.GrundSchienen.Clear()
+            Me.ModultraegerSchienen.Clear()
+            Me.BefestigungsPunkte.Clear()
+            For Each myPVModul As PVModul In Me.PvModule
+                myPVModul.HasError = True
+            Next
         End Try
 
     End Sub
