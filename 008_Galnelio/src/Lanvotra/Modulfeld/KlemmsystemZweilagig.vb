@@ -394,8 +394,8 @@ Namespace Lanvotra.Modulfeld
         ''' <summary>
         ''' All three lists are cleared first so repeated calls do not pile up rails and points. The
         ''' order matters: fastening points need the base rails, the overhang check needs rails and
-        ''' points, and the error check comes last. Exceptions are swallowed, so the lists may stay
-        ''' partly filled.
+        ''' points, and the error check comes last. After an exception the lists are emptied and
+        ''' every module of the field is marked as faulty.
         ''' </summary>
         Public Overrides Sub setzeGestellsystem()
             Try
@@ -418,7 +418,13 @@ Namespace Lanvotra.Modulfeld
                     Next
                 End If
             Catch ex As Exception
-                Console.WriteLine()
+                Console.WriteLine(ex.ToString())
+                GrundSchienen.Clear()
+                ModultraegerSchienen.Clear()
+                BefestigungsPunkte.Clear()
+                For Each modul As PVModul In PvModule
+                    modul.HasError = True
+                Next
             End Try
         End Sub
 
