@@ -331,4 +331,15 @@ Public Class RenvotroTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Renvotro-Windlast nach DIN EN 1991-1-4 (NA): über 800 m NHN steigt der Böenstaudruck um den Faktor 0,2 + H/1000,
+    ''' bei 1000 m also um 1,2 (die Höhenlage ging in keine gerufene Rechnung ein, der Druck blieb der des Flachlands).
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Windlast_DE_ueber_800_m_hoeher()
+        Dim flachland As New Renvotro.Gestellsystem.WindlastBerechnungen.DIN_EN1991_1_4_DE(2, 2, 0, 10, 50, 1, 0)
+        Dim gebirge As New Renvotro.Gestellsystem.WindlastBerechnungen.DIN_EN1991_1_4_DE(2, 2, 1000, 10, 50, 1, 0)
+        Assert.Equal(1.2, gebirge.Boenstaudruck_kNproqm / flachland.Boenstaudruck_kNproqm, 9)
+    End Sub
+
 End Class
