@@ -342,4 +342,18 @@ Public Class RenvotroTest
         Assert.Equal(1.2, gebirge.Boenstaudruck_kNproqm / flachland.Boenstaudruck_kNproqm, 9)
     End Sub
 
+    ''' <summary>
+    ''' Renvotro-Windlast nach BS EN 1991-1-4 (UK NA): der Höhenfaktor ist 1 + 0,001 A nur bis 10 m Dachhöhe, darüber
+    ''' 1 + 0,001 A (10/z)^0,2; bei 100 m über NN und 20 m Dachhöhe steigt der Böenstaudruck um (1 + 0,1 · 0,5^0,2)²
+    ''' (vorher galt der erste Zweig bis 30 m: 1,1²).
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Windlast_GB_Hoehenfaktor_ueber_10_m_Dachhoehe()
+        Dim windlast As New Renvotro.Gestellsystem.WindlastBerechnungen.BS_EN_1991_1_4_GB()
+        windlast.DachhoeheInclAttikahoehe_m = 20
+        Dim aufMeereshoehe As Double = windlast.Boenstaudruck_kNproqm
+        windlast.StandorthoeheNHN_m = 100
+        Assert.Equal((1 + 0.1 * 0.5 ^ 0.2) ^ 2, windlast.Boenstaudruck_kNproqm / aufMeereshoehe, 9)
+    End Sub
+
 End Class
