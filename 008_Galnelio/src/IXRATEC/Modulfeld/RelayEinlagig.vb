@@ -114,7 +114,7 @@ Namespace IXRATEC.Modulfeld
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
                 If DachKonstruktionenAusrichtungVertikal Then
-                    If DatenZeichnung.HochsickenAnzeigen Then
+                    If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                         Return DatenZeichnung.AbstandHochSicken_cm
                     Else
                         Return DatenZeichnung.AbstandDachkonstruktion_cm
@@ -128,7 +128,7 @@ Namespace IXRATEC.Modulfeld
         Private ReadOnly Property BreiteDK_cm() As Double
             Get
                 If DachKonstruktionenAusrichtungVertikal Then
-                    If DatenZeichnung.HochsickenAnzeigen Then
+                    If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                         Return DatenZeichnung.BreiteHochSicke_cm
                     Else
                         Return DatenZeichnung.BreiteDachkonstruktion_cm
