@@ -86,8 +86,8 @@ Public Class EinlegesystemEinlagig
     End Property
 
     ''' <summary>
-    ''' Only vertical alignment with ribs shown uses the rib spacing. Every other case uses the roof
-    ''' construction spacing.
+    ''' Only vertical alignment with ribs shown and fastening on the roof covering uses the rib
+    ''' spacing. Every other case uses the roof construction spacing.
     ''' </summary>
     Private ReadOnly Property AbstandDK_cm As Double
         Get
@@ -95,7 +95,7 @@ Public Class EinlegesystemEinlagig
             ' Schienen ab.
             If (Me.DachKonstruktionenAusrichtungVertikal) Then
                 'Die Horizontalen DKs liegen auf der Schiene, der Abstand der DKs wird durch den Sparrenabstand bestimmt.
-                If (Me.DatenZeichnung.HochsickenAnzeigen) Then
+                If (Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung) Then
                     Return Me.DatenZeichnung.AbstandHochSicken_cm
                 Else
                     Return Me.DatenZeichnung.AbstandDachkonstruktion_cm
@@ -112,7 +112,7 @@ Public Class EinlegesystemEinlagig
         Get
             If (Me.DachKonstruktionenAusrichtungVertikal) Then
                 'Die Horizontalen DKs liegen auf der Schiene, der Abstand der DKs wird durch den Sparrenabstand bestimmt.
-                If (Me.DatenZeichnung.HochsickenAnzeigen) Then
+                If (Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung) Then
                     Return Me.DatenZeichnung.BreiteHochSicke_cm
                 Else
                     Return Me.DatenZeichnung.BreiteDachkonstruktion_cm
