@@ -83,9 +83,10 @@ Namespace LANDANEX.Modulfeld
 
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
-                ' The standing seam spacing only applies when the elements run vertically and
-                ' seams are shown. Otherwise the roof element spacing is used.
-                If Me.DachKonstruktionenAusrichtungVertikal AndAlso DatenZeichnung.HochsickenAnzeigen Then
+                ' The standing seam spacing only applies when the elements run vertically, seams
+                ' are shown and the system fastens on the roof covering. Otherwise the roof element
+                ' spacing is used.
+                If Me.DachKonstruktionenAusrichtungVertikal AndAlso DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                     Return CDbl(DatenZeichnung.AbstandHochSicken_cm)
                 End If
 
@@ -95,7 +96,7 @@ Namespace LANDANEX.Modulfeld
 
         Private ReadOnly Property BreiteDK_cm() As Double
             Get
-                If Me.DachKonstruktionenAusrichtungVertikal AndAlso DatenZeichnung.HochsickenAnzeigen Then
+                If Me.DachKonstruktionenAusrichtungVertikal AndAlso DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                     Return CDbl(DatenZeichnung.BreiteHochSicke_cm)
                 End If
 
