@@ -496,9 +496,9 @@ Namespace LANDANEX.Modulfeld
 #Region "Berechnung"
 
         ''' <summary>
-        ''' Standing-seam spacing applies only when the constructions run vertically and seams are
-        ''' shown. Otherwise the roof construction spacing is used. BreiteDK_cm follows the same
-        ''' rule.
+        ''' Standing-seam spacing applies only when the constructions run vertically, seams are
+        ''' shown and the system fastens on the roof covering. Otherwise the roof construction
+        ''' spacing is used. BreiteDK_cm follows the same rule.
         ''' </summary>
         Private ReadOnly Property AbstandDK_cm As Double
             Get
@@ -508,7 +508,7 @@ Namespace LANDANEX.Modulfeld
                 istHochsicke = DachKonstruktionenAusrichtungVertikal
 
                 If istHochsicke Then
-                    abstand_cm = If(DatenZeichnung.HochsickenAnzeigen, DatenZeichnung.AbstandHochSicken_cm, DatenZeichnung.AbstandDachkonstruktion_cm)
+                    abstand_cm = If(DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung, DatenZeichnung.AbstandHochSicken_cm, DatenZeichnung.AbstandDachkonstruktion_cm)
                 Else
                     abstand_cm = DatenZeichnung.AbstandDachkonstruktion_cm
                 End If
@@ -524,7 +524,7 @@ Namespace LANDANEX.Modulfeld
                 istHochsicke = DachKonstruktionenAusrichtungVertikal
 
                 If istHochsicke Then
-                    breite_cm = If(DatenZeichnung.HochsickenAnzeigen, DatenZeichnung.BreiteHochSicke_cm, DatenZeichnung.BreiteDachkonstruktion_cm)
+                    breite_cm = If(DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung, DatenZeichnung.BreiteHochSicke_cm, DatenZeichnung.BreiteDachkonstruktion_cm)
                 Else
                     breite_cm = DatenZeichnung.BreiteDachkonstruktion_cm
                 End If
