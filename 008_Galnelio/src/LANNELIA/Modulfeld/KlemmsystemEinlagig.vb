@@ -266,10 +266,11 @@ Namespace LANNELIA.Modulfeld
 
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
-                ' In vertical mode with HochsickenAnzeigen set, the seam spacing is used even when
-                ' the vertical orientation comes from a SPARRENDACH roof.
+                ' In vertical mode with HochsickenAnzeigen set and fastening on the roof covering,
+                ' the seam spacing is used; a SPARRENDACH roof fastened on its rafters uses the
+                ' rafter spacing.
                 If Me.DachKonstruktionenAusrichtungVertikal Then
-                    If Me.DatenZeichnung.HochsickenAnzeigen Then Return CDbl(Me.DatenZeichnung.AbstandHochSicken_cm)
+                    If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then Return CDbl(Me.DatenZeichnung.AbstandHochSicken_cm)
                     Return CDbl(Me.DatenZeichnung.AbstandDachkonstruktion_cm)
                 End If
                 Return CDbl(Me.DatenZeichnung.AbstandDachkonstruktion_cm)
@@ -279,7 +280,7 @@ Namespace LANNELIA.Modulfeld
         Private ReadOnly Property BreiteDK_cm() As Double
             Get
                 If Me.DachKonstruktionenAusrichtungVertikal Then
-                    If Me.DatenZeichnung.HochsickenAnzeigen Then Return CDbl(Me.DatenZeichnung.BreiteHochSicke_cm)
+                    If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then Return CDbl(Me.DatenZeichnung.BreiteHochSicke_cm)
                     Return CDbl(Me.DatenZeichnung.BreiteDachkonstruktion_cm)
                 End If
                 Return CDbl(Me.DatenZeichnung.BreiteDachkonstruktion_cm)
