@@ -238,10 +238,11 @@ Namespace LANNELIA.Modulfeld
         ''' </summary>
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
-                ' When members are vertical and seams are shown, the seam spacing is used. This
-                ' also applies when the vertical alignment comes from a rafter roof.
+                ' When members are vertical, seams are shown and the system fastens on the roof
+                ' covering, the seam spacing is used. A rafter roof fastened on its rafters uses
+                ' the rafter spacing.
                 If Me.DachKonstruktionenAusrichtungVertikal = True Then
-                    If Me.DatenZeichnung.HochsickenAnzeigen = True Then
+                    If Me.DatenZeichnung.HochsickenAnzeigen = True AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung = True Then
                         Return Me.DatenZeichnung.AbstandHochSicken_cm
 
                     Else
@@ -266,7 +267,7 @@ Namespace LANNELIA.Modulfeld
                 ' the member width.
                 If Me.DachKonstruktionenAusrichtungVertikal = True Then
 
-                    If Me.DatenZeichnung.HochsickenAnzeigen = True Then
+                    If Me.DatenZeichnung.HochsickenAnzeigen = True AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung = True Then
                         Return Me.DatenZeichnung.BreiteHochSicke_cm
 
                     Else
