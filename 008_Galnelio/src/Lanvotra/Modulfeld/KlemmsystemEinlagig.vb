@@ -72,13 +72,13 @@ Public Class KlemmsystemEinlagig
     End Property
 
     ''' <summary>
-    ''' Standing-seam spacing applies only to vertical members with seams shown. Otherwise the
-    ''' general member spacing is used.
+    ''' Standing-seam spacing applies only to vertical members with seams shown and fastening on
+    ''' the roof covering. Otherwise the general member spacing is used.
     ''' </summary>
     Private ReadOnly Property AbstandDK_cm() As Double
         Get
             If DachKonstruktionenAusrichtungVertikal Then
-                If MyBase.DatenZeichnung.HochsickenAnzeigen Then Return CDbl(MyBase.DatenZeichnung.AbstandHochSicken_cm) Else Return CDbl(MyBase.DatenZeichnung.AbstandDachkonstruktion_cm)
+                If MyBase.DatenZeichnung.HochsickenAnzeigen AndAlso MyBase.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then Return CDbl(MyBase.DatenZeichnung.AbstandHochSicken_cm) Else Return CDbl(MyBase.DatenZeichnung.AbstandDachkonstruktion_cm)
             Else
                 Return CDbl(MyBase.DatenZeichnung.AbstandDachkonstruktion_cm)
             End If
@@ -88,7 +88,7 @@ Public Class KlemmsystemEinlagig
     Private ReadOnly Property BreiteDK_cm() As Double
         Get
             If DachKonstruktionenAusrichtungVertikal Then
-                If MyBase.DatenZeichnung.HochsickenAnzeigen Then Return CDbl(MyBase.DatenZeichnung.BreiteHochSicke_cm) Else Return CDbl(MyBase.DatenZeichnung.BreiteDachkonstruktion_cm)
+                If MyBase.DatenZeichnung.HochsickenAnzeigen AndAlso MyBase.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then Return CDbl(MyBase.DatenZeichnung.BreiteHochSicke_cm) Else Return CDbl(MyBase.DatenZeichnung.BreiteDachkonstruktion_cm)
             Else
                 Return CDbl(MyBase.DatenZeichnung.BreiteDachkonstruktion_cm)
             End If
