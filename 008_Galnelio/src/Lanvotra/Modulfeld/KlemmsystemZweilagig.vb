@@ -244,10 +244,10 @@ Namespace Lanvotra.Modulfeld
 
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
-                ' Seam spacing applies only to vertical structures with seams shown; every other
-                ' case uses the roof-structure spacing.
+                ' Seam spacing applies only to vertical structures with seams shown and fastening
+                ' on the roof covering; every other case uses the roof-structure spacing.
                 If DachKonstruktionenAusrichtungVertikal Then
-                    If DatenZeichnung.HochsickenAnzeigen Then
+                    If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                         Return DatenZeichnung.AbstandHochSicken_cm
                     Else
                         Return DatenZeichnung.AbstandDachkonstruktion_cm
@@ -268,7 +268,7 @@ Namespace Lanvotra.Modulfeld
         Private ReadOnly Property BreiteDK_cm() As Double
             Get
                 If DachKonstruktionenAusrichtungVertikal Then
-                    If DatenZeichnung.HochsickenAnzeigen Then
+                    If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                         Return DatenZeichnung.BreiteHochSicke_cm
                     Else
                         Return DatenZeichnung.BreiteDachkonstruktion_cm
