@@ -77,10 +77,10 @@ Namespace MiveTro.Modulfeld
 
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
-                ' With shown seams, seam spacing replaces the structure spacing only for vertical
-                ' structures.
+                ' With shown seams and fastening on the roof covering, seam spacing replaces the
+                ' structure spacing only for vertical structures.
                 If Me.DachKonstruktionenAusrichtungVertikal Then
-                    If Me.DatenZeichnung.HochsickenAnzeigen Then '14.08.10 :PV-Lizenz nach Dachhaken unterstützen:
+                    If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then '14.08.10 :PV-Lizenz nach Dachhaken unterstützen:
                         Return Me.DatenZeichnung.AbstandHochSicken_cm
                     Else
                         Return Me.DatenZeichnung.AbstandDachkonstruktion_cm
@@ -93,10 +93,10 @@ Namespace MiveTro.Modulfeld
 
         Private ReadOnly Property BreiteDK_cm() As Double
             Get
-                ' With shown seams, seam width replaces the structure width only for vertical
-                ' structures.
+                ' With shown seams and fastening on the roof covering, seam width replaces the
+                ' structure width only for vertical structures.
                 If Me.DachKonstruktionenAusrichtungVertikal Then
-                    If Me.DatenZeichnung.HochsickenAnzeigen Then '14.08.10 :PV-Lizenz nach Dachhaken unterstützen:
+                    If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then '14.08.10 :PV-Lizenz nach Dachhaken unterstützen:
                         Return Me.DatenZeichnung.BreiteHochSicke_cm
                     Else
                         Return Me.DatenZeichnung.BreiteDachkonstruktion_cm
