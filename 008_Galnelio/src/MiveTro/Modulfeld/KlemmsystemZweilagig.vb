@@ -466,15 +466,15 @@ Public Class KlemmsystemZweilagig
     End Property
 
     ''' <summary>
-    ''' Seam spacing applies only to vertical constructions with standing seams shown; every other
-    ''' case uses the roof construction spacing.
+    ''' Seam spacing applies only to vertical constructions with standing seams shown and fastening
+    ''' on the roof covering; every other case uses the roof construction spacing.
     ''' </summary>
     Private ReadOnly Property AbstandDK_cm() As Double
         Get
             'Je nach Ausrichtung und Klemmsystem wird der Abstand der Dachkonstruktionen definiert
             If Me.DachKonstruktionenAusrichtungVertikal Then
 
-                If Me.DatenZeichnung.HochsickenAnzeigen Then
+                If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
 
                     Return Me.DatenZeichnung.AbstandHochSicken_cm
                 Else
@@ -497,7 +497,7 @@ Public Class KlemmsystemZweilagig
             'Je nach Ausrichtung und Klemmsystem wird die Breite der Dachkonstruktionen definiert
             If Me.DachKonstruktionenAusrichtungVertikal Then
 
-                If Me.DatenZeichnung.HochsickenAnzeigen Then
+                If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
 
                     Return Me.DatenZeichnung.BreiteHochSicke_cm
                 Else
