@@ -97,13 +97,13 @@ Public Class Einlagig
         End Get
     End Property
     ''' <summary>
-    ''' Seam spacing is used only for vertical members with seams shown. In every other case the
-    ''' member spacing is used.
+    ''' Seam spacing is used only for vertical members with seams shown and fastening on the roof
+    ''' covering. In every other case the member spacing is used.
     ''' </summary>
     Private ReadOnly Property AbstandDK_cm As Double
         Get
             If Me.DachKonstruktionenAusrichtungVertikal Then
-                If Me.DatenZeichnung.HochsickenAnzeigen Then
+                If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                     Return Me.DatenZeichnung.AbstandHochSicken_cm
                 Else
                     Return Me.DatenZeichnung.AbstandDachkonstruktion_cm
@@ -117,7 +117,7 @@ Public Class Einlagig
     Private ReadOnly Property BreiteDK_cm As Double
         Get
             If Me.DachKonstruktionenAusrichtungVertikal Then
-                If Me.DatenZeichnung.HochsickenAnzeigen Then
+                If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                     Return Me.DatenZeichnung.BreiteHochSicke_cm
                 Else
                     Return Me.DatenZeichnung.BreiteDachkonstruktion_cm
