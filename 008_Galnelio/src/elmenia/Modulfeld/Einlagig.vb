@@ -124,14 +124,14 @@ Namespace elmenia.Modulfeld
             End Get
         End Property
         ''' <summary>
-        ''' The seam spacing applies only to vertical constructions with seams shown. Otherwise the
-        ''' construction spacing is used.
+        ''' The seam spacing applies only to vertical constructions with seams shown and fastening on
+        ''' the roof covering. Otherwise the construction spacing is used.
         ''' </summary>
         Private ReadOnly Property AbstandDK_cm As Double
             Get
                 If DachKonstruktionenAusrichtungVertikal = True Then
                     'Hochsicken
-                    If DatenZeichnung.HochsickenAnzeigen Then
+                    If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                         Return CDbl(DatenZeichnung.AbstandHochSicken_cm)
                     Else
                         Return CDbl(DatenZeichnung.AbstandDachkonstruktion_cm)
@@ -146,7 +146,7 @@ Namespace elmenia.Modulfeld
             Get
                 If DachKonstruktionenAusrichtungVertikal = True Then
                     'Hochsicken
-                    If DatenZeichnung.HochsickenAnzeigen Then
+                    If DatenZeichnung.HochsickenAnzeigen AndAlso DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                         Return CDbl(DatenZeichnung.BreiteHochSicke_cm)
                     Else
                         Return CDbl(DatenZeichnung.BreiteDachkonstruktion_cm)
