@@ -356,4 +356,17 @@ Public Class RenvotroTest
         Assert.Equal((1 + 0.1 * 0.5 ^ 0.2) ^ 2, windlast.Boenstaudruck_kNproqm / aufMeereshoehe, 9)
     End Sub
 
+    ''' <summary>
+    ''' Renvotro Triton Ost-West: ein Gestell mit anderer Breite des Revisionsgangs ist ein anderes Gestell (Equals verglich
+    ''' nur die Werte der Basis, das geänderte Gestell galt als gleich, und die Statik wurde nicht als neu zu berechnen markiert).
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Triton_OstWest_Revisionsgang_aendert_das_Gestell()
+        Dim vorher As New Renvotro.Gestellsystem.TritonOstWestAufstaenderung() With {.BreiteRevisionsgang_mm = 600}
+        Dim gleich As New Renvotro.Gestellsystem.TritonOstWestAufstaenderung() With {.BreiteRevisionsgang_mm = 600}
+        Dim breiter As New Renvotro.Gestellsystem.TritonOstWestAufstaenderung() With {.BreiteRevisionsgang_mm = 800}
+        Assert.True(vorher.Equals(gleich))
+        Assert.False(vorher.Equals(breiter))
+    End Sub
+
 End Class
