@@ -129,12 +129,12 @@ Namespace PVscout.Dachzeichnung
                         Me.Gestellsystem = New PVscout.Gestellsystem.Calnovia.Aufstaenderung(New Calnovia.Artikel.Haken(), dummyModul, 0, 0, CType(Me.GestellsystemAbstand, Decimal), False, False, False, False, False, False, False, False, False, New Calnovia.Artikel.Schraube(), New Calnovia.Artikel.Stuetze(), Nothing, Nothing, Me.VersatzbrettProzent, 0, 6, 0)
 
 
-                    Else
+                    ElseIf TypeOf m_BaseGestellsystem Is PVscout.BaseGestellsystem.Calnovia Then
 
                         Dim GestelltypCalnovia As Galnelio.Typ.Gestellsystem
 
-                        ' m_BaseGestellsystem must already be of this type here. Otherwise an
-                        ' exception skips every later step, including the module links.
+                        ' Without a base of this type the pitched roof gets no new system here,
+                        ' and the later steps, including the module links, still run.
                         If CType(m_BaseGestellsystem, PVscout.BaseGestellsystem.Calnovia).Gestelltyp = Rh3Atikg8ghadGatgkjjz.VNgQ3d_agGVU7XSw9ls.PE8c8_RAMO_BAM(10478) Then
 
                             GestelltypCalnovia = Galnelio.Typ.Gestellsystem.ZweilagigesKlemmsystem
