@@ -73,6 +73,30 @@ Public Class ProjektausdruckTest
     End Sub
 
     ''' <summary>
+    ''' Eine Nutzungsdauer von 28 Jahren (ein Vielfaches der 14 Jahre je Seite): der Finanzplan hat drei Seiten,
+    ''' die dritte mit dem Jahr 28. Vorher endete die Tabelle, sobald das nächste Startjahr das letzte Jahr
+    ''' erreichte, und das Jahr 28 fehlte (zwei Seiten).
+    ''' </summary>
+    <Fact>
+    Public Sub Finanzplan_LetztesJahrBeiVielfachemVon14()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Start As New Startzustand()
+        Try
+            ModPVscout.g_projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "bf1_wirt28_" & Guid.NewGuid().ToString("N")))
+            ModPVscout.g_projekt.WirtProjekt.WirtProjektdaten.Nutzungsdauer = 28
+            Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, ModPVscout.g_projekt, Galnelio.PrintEngine.dictAnzahlen)
+            l_Engine.addPrintRage(New PrintRangeWirtschaftlichkeit(False, ModPVscout.g_projekt.WirtProjekt, False, True, False, False, False))
+
+            l_Engine.startPrintingPDF(Nothing, "Finanzplan", False, True, Nothing, False, True)
+
+            Assert.Equal(3, l_Engine.PrintToImage.BilderListe.Count)
+        Finally
+            ModPVscout.g_projekt = vorher
+            l_Start.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Ein Artikel von Hand (Direkteingabe: SP-10 x 3 von Speicher) steht in beiden Materiallisten (ohne und mit Preisen),
     ''' wie die Bildschirme ihn zeigen: die Zeilen der Auslegung haben keine Bezeichnung, seine steht unter dem Kopf in der
     ''' Spalte Bezeichnung. Vorher druckten die Listen nur die berechneten Zeilen (getStuecklisteAngebot).
