@@ -55,4 +55,27 @@ Public Class AuslegungsseiteNachOeffnenTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die Seite Kabelstrecken gewählt, aber keine Verschaltung hat Verkabelungsdaten (die Auslegung des vollen
+    ''' Projekts, ProjektausdruckTest): der Bereich lässt sich anlegen und drucken. Vorher blieb die Liste der
+    ''' Kabelseiten ungesetzt, und schon das Anlegen brach mit einer NullReferenceException ab.
+    ''' </summary>
+    <Fact>
+    Public Sub Kabelstrecken_OhneVerkabelungsdaten_Druckbar()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Start As New Startzustand()
+        Try
+            Dim l_Projekt As Projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "kabelseite_" & Guid.NewGuid().ToString("N")))
+            ModPVscout.g_projekt = l_Projekt
+            Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, l_Projekt, Galnelio.PrintEngine.dictAnzahlen)
+            Assert.Null(Record.Exception(Sub()
+                                             l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeAuslegung(l_Projekt.Kombination.getKombination(0).getVerschaltungen(False), New List(Of Integer) From {1}, False, True))
+                                             l_Engine.startPrintingPDF(Nothing, "Kabelstrecken", False, True, Nothing, False, True)
+                                         End Sub))
+        Finally
+            ModPVscout.g_projekt = vorher
+            l_Start.Dispose()
+        End Try
+    End Sub
+
 End Class
