@@ -38,4 +38,20 @@ Public Class NeuesProjektTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Die Projektnummer eines neuen Projekts kommt aus Wochentag und Uhrzeit seiner Erstellung: zwei Projekte, am
+    ''' selben Sonntag eine Stunde auseinander angelegt, bekommen verschiedene Nummern, und keine ist 0.
+    ''' </summary>
+    <Fact>
+    Public Sub Projektnummern_eines_Sonntags_sind_verschieden()
+        Using l_Start As New Programmstart()
+            Dim nummer As Reflection.MethodInfo = GetType(Projekt).GetMethod("getMilliseconds", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim projekt As New Projekt()
+            Dim mittags As Integer = CInt(nummer.Invoke(projekt, New Object() {New Date(2026, 12, 20, 12, 0, 0)}))
+            Dim spaeter As Integer = CInt(nummer.Invoke(projekt, New Object() {New Date(2026, 12, 20, 13, 0, 0)}))
+            Assert.NotEqual(0, mittags)
+            Assert.NotEqual(mittags, spaeter)
+        End Using
+    End Sub
+
 End Class
