@@ -54,9 +54,10 @@ Public Class DatenbankEditorTest
                 anmelden(l_Frm, "schreibeWRInBenutzerDatenbank", "schreibeBenutzerWRInDB")
                 l_Frm.txtBezeichnung.Text = l_Name
                 l_Frm.txtHersteller.Text = "Hersteller W21"
-                For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {l_Frm.txtPacNenn, l_Frm.txtEingangsspannungMin, l_Frm.txtEingangsspannungMax, l_Frm.txtEingangsspannungMPPmin, l_Frm.txtAusgangsspannung, l_Frm.txtNennspannungMax, l_Frm.txtFrequenz, l_Frm.txtMaxWirkungsgrad, l_Frm.txtAnzahlMPPI}
+                For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {l_Frm.txtPacNenn, l_Frm.txtEingangsspannungMin, l_Frm.txtEingangsspannungMax, l_Frm.txtEingangsspannungMPPmin, l_Frm.txtAusgangsspannung, l_Frm.txtNennspannungMax, l_Frm.txtFrequenz, l_Frm.txtMaxWirkungsgrad}
                     l_Feld.Text = "50"
                 Next
+                l_Frm.txtAnzahlMPPI.Text = "2"
 
                 l_Frm.buSave.PerformClick()
 
