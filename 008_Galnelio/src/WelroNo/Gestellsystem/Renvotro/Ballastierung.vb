@@ -185,11 +185,15 @@ Namespace PVscout.Gestellsystem.Renvotro
 
 
         ''' <summary>
-        ''' The copy takes only category, colour, weight and note; the constructor sets its four
-        ''' spread values to Double.MinValue, so spreads on this instance are not carried over.
+        ''' The copy takes category, colour, weight and note, and the four spread values.
         ''' </summary>
         Public Function Clone() As Object Implements Galnelio.Interface.Statik.IBallastierung.Clone
-            Return New Ballastierung(Me.m_Kategorie, Me.m_Kennzeichnungsfarbe, Me.m_Ballast_kg, Me.m_Zusatz)
+            Dim c As New Ballastierung(Me.m_Kategorie, Me.m_Kennzeichnungsfarbe, Me.m_Ballast_kg, Me.m_Zusatz)
+            c.m_Ballast_Verteilt_Links_kg = m_Ballast_Verteilt_Links_kg
+            c.m_Ballast_Verteilt_Oben_kg = m_Ballast_Verteilt_Oben_kg
+            c.m_Ballast_Verteilt_Rechts_kg = m_Ballast_Verteilt_Rechts_kg
+            c.m_Ballast_Verteilt_Unten_kg = m_Ballast_Verteilt_Unten_kg
+            Return c
         End Function
         Public Overloads Function Equals(ByVal other As Galnelio.Interface.Statik.IBallastierung) As Boolean Implements Statik.IBallastierung.Equals
 
