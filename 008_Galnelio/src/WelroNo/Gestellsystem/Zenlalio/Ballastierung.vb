@@ -198,7 +198,12 @@ Public Class Ballastierung
 
 #Region "Handle Clone"
     Public Function Clone() As Object Implements System.ICloneable.Clone
-        Return New Ballastierung(m_Kategorie, m_Kennzeichnungsfarbe, m_Ballast_kg, m_Zusatz)
+        Dim c As New Ballastierung(m_Kategorie, m_Kennzeichnungsfarbe, m_Ballast_kg, m_Zusatz)
+        c.m_Ballast_Verteilt_Links_kg = m_Ballast_Verteilt_Links_kg
+        c.m_Ballast_Verteilt_Oben_kg = m_Ballast_Verteilt_Oben_kg
+        c.m_Ballast_Verteilt_Rechts_kg = m_Ballast_Verteilt_Rechts_kg
+        c.m_Ballast_Verteilt_Unten_kg = m_Ballast_Verteilt_Unten_kg
+        Return c
     End Function
 
 #End Region
