@@ -753,22 +753,21 @@ Namespace LANDANEX.Gestellsystem
                     End If
 
                     'Einheiten spaltenweise anlegen, bis die gewünschte Anzahl Module erreicht ist
+                    Dim anzahlModuleVorher As Integer = aktuelles_Roofelement.ListePVModule.Count
                     For new_x_pos_mm As Integer = startX_mm To endeX_mm Step schrittweiteX_mm
                         For new_y_pos_mm As Integer = startY_mm To endeY_mm Step schrittweiteY_mm
                             Dim new_Einheit As Galnelio.Dachzeichnung.Controls.IGeneratorEinheit = Me.getEinheit(aktuelles_Roofelement, False)
                             new_Einheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(new_Einheit, new_x_pos_mm, new_y_pos_mm - versatzY_mm, factor, aktuelles_Roofelement.OffsetXTemp_cm, aktuelles_Roofelement.OffsetYTemp_cm, aktuelles_Roofelement, aktuelles_Roofelement.RoofpointSize_cm)
                             fuege_Einheit_und_Module_hinzu(new_Einheit, aktuelles_Roofelement)
 
-                            ' Integer.MaxValue means no limit, and AndAlso skips the doubling for
-                            ' it, since Integer.MaxValue * 2 would overflow. The limit is compared
-                            ' against all modules on the roof element, two per unit, so modules
-                            ' that were already there reduce how many units get added.
-                            If addModulparameter.AnzModul < Integer.MaxValue AndAlso aktuelles_Roofelement.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then Exit For
+                            ' Integer.MaxValue means no limit. The limit is compared against the
+                            ' modules placed in this call, not those already on the roof element.
+                            If addModulparameter.AnzModul < Integer.MaxValue AndAlso aktuelles_Roofelement.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.AnzModul Then Exit For
                         Next
 
                         ' Exit For above only leaves the inner Y loop, so the same test is
                         ' repeated here to stop the X loop too.
-                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso aktuelles_Roofelement.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then Exit For
+                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso aktuelles_Roofelement.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.AnzModul Then Exit For
                     Next
 
                     aktuelles_Roofelement.RoofScale(1)
