@@ -275,4 +275,22 @@ Public Class ObrotorTest
         Assert.Equal({Galnelio.Typ.Profilart.Basisprofil, Galnelio.Typ.Profilart.Einlegeprofil}, l_Typ.Arten.ToArray())
     End Sub
 
+    ''' <summary>
+    ''' Obrotor Mach 1 Fast West auf dem Flachdach 12 m x 8 m, ein Feld von 2 Spalten und 2 Reihen ab links oben: die Aufständerung
+    ''' legt 4 Module in 2 Spalten und 2 Reihen (vorher lief die Schleife bis einschließlich Spalten und Reihen und legte 12).
+    ''' </summary>
+    <Fact>
+    Public Sub Obrotor_Mach1FastWest_Feld_hat_die_gewaehlten_Spalten_und_Reihen()
+        AufDemDach(Of PVscout.BaseGestellsystem.Obrotor)(True,
+            Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemObrotor)().Single().comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.OBROTOR_MACH1FASTWEST_AUFSTAENDERUNG_OSTWEST,
+            Sub(hauptfenster, seite, daten)
+                Assert.IsType(Of PVscout.Gestellsystem.Obrotor.Mach1FastWestAufstaenderungOstWest)(daten.Gestellsystem)
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                elemente.AddModulNachDimension(False, 2, 2, Galnelio.Dachzeichnung.Typ.StartPosition.LINKSOBEN, -1, True)
+                Assert.Equal(4, elemente.ListePVModule.Count)
+                Assert.Equal(2, elemente.ListePVModule.Select(Function(m) m.Left_cm).Distinct().Count())
+                Assert.Equal(2, elemente.ListePVModule.Select(Function(m) m.Top_cm).Distinct().Count())
+            End Sub)
+    End Sub
+
 End Class
