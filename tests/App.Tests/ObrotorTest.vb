@@ -293,4 +293,18 @@ Public Class ObrotorTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die Kopie einer Obrotor-Ballastierung hat die vier verteilten Ballastwerte (vorher fielen sie in der Kopie auf Double.MinValue zurück).
+    ''' </summary>
+    <Fact>
+    Public Sub Obrotor_Ballastierungskopie_hat_die_verteilten_Ballastwerte()
+        Dim l_Ballast As New PVscout.Gestellsystem.Obrotor.Ballastierung(1, System.Drawing.Color.Red, 40.0, "")
+        l_Ballast.Ballast_Verteilt_Links_kg = 5.0
+        l_Ballast.Ballast_Verteilt_Oben_kg = 6.0
+        l_Ballast.Ballast_Verteilt_Rechts_kg = 7.0
+        l_Ballast.Ballast_Verteilt_Unten_kg = 8.0
+        Dim l_Kopie = DirectCast(l_Ballast.Clone(), PVscout.Gestellsystem.Obrotor.Ballastierung)
+        Assert.Equal({5.0, 6.0, 7.0, 8.0}, {l_Kopie.Ballast_Verteilt_Links_kg, l_Kopie.Ballast_Verteilt_Oben_kg, l_Kopie.Ballast_Verteilt_Rechts_kg, l_Kopie.Ballast_Verteilt_Unten_kg})
+    End Sub
+
 End Class
