@@ -169,4 +169,22 @@ Public Class IxratecTest
         Next
     End Sub
 
+    ''' <summary>
+    ''' IXRATEC ReLight auf dem Flachdach 12 m x 8 m, 4 Module nach Anzahl ab links oben: die Ost-West-Aufständerung legt 4 Module
+    ''' (vorher verglich sie mit der doppelten Anzahl und legte 8).
+    ''' </summary>
+    <Fact>
+    Public Sub IXRATEC_ReLight_legt_die_gewaehlte_Anzahl_Module()
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.IXRATEC)(True,
+            Sub(dialog) dialog.Controls.OfType(Of UserGestellsystemIXRATEC)().Single().ComboBoxSystem.SelectedIndex = 1,
+            Sub(hauptfenster, seite, dach)
+                Assert.IsType(Of PVscout.Gestellsystem.IXRATEC.ReLightOstWestAufstaenderung)(dach.Gestellsystem)
+                Dim elemente As Galnelio.Dachzeichnung.RoofElemente = seite.Roof1.RoofElemente1
+                ' Der gewählte Bereich: 10 m x 6 m ab der linken oberen Dachecke (in Zeichnungseinheiten: mm x Faktor / 10).
+                elemente.Bereich = New System.Drawing.RectangleF(elemente.OffsetXTemp_cm, elemente.OffsetYTemp_cm, 1000 * elemente.GetFactor(), 600 * elemente.GetFactor())
+                elemente.AddModulNachAnzahl(False, 4, Galnelio.Dachzeichnung.Typ.StartPosition.LINKSOBEN, -1)
+                Assert.Equal(4, elemente.ListePVModule.Count)
+            End Sub)
+    End Sub
+
 End Class
