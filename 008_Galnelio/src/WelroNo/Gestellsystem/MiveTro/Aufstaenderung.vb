@@ -172,8 +172,8 @@ Partial Public Class Aufstaenderung
         ' Distanzstück Sechskant 8,0x22 blank
         Artikel_ = ModDatenbankMiveTro.getDatabaseSchraubenMiveTro("4100576")
         If Not Artikel_ Is Nothing Then
-            ' One spacer fewer than there are modules.
-            Liste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CInt(DachZeichung.ListePVModule.Count - 1), 1, Artikel_, DachZeichung.ID))
+            ' One spacer fewer than there are modules, never below zero.
+            Liste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CInt(Math.Max(0, DachZeichung.ListePVModule.Count - 1)), 1, Artikel_, DachZeichung.ID))
         End If
 
 
