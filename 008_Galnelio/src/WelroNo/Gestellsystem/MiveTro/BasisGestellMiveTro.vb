@@ -340,10 +340,10 @@ Namespace PVscout.Gestellsystem.MiveTro
 			End If
 
 			' This screw does not depend on hooks; its count is the module count minus one, e.g. 6
-			' modules give 5.
+			' modules give 5, and never below zero.
 			zusatzSchraube = ModDatenbankMiveTro.getDatabaseSchraubenMiveTro("CRP/A4/A4 6.3/19 (20mm)")
 			If zusatzSchraube IsNot Nothing Then
-				stueckliste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CDec(dzDachzeichnung.ListePVModule.Count - 1), 1D, zusatzSchraube, dzDachzeichnung.ID))
+				stueckliste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, CDec(Math.Max(0, dzDachzeichnung.ListePVModule.Count - 1)), 1D, zusatzSchraube, dzDachzeichnung.ID))
 			End If
 
 			Return stueckliste
