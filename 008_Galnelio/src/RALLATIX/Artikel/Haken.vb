@@ -109,6 +109,8 @@ Namespace RALLATIX.Artikel
                             l_Dacheindeckung.ReadXml(p_reader)
 
                             GeeigneteDacheindeckungstypen.Add(l_Dacheindeckung)
+                        ElseIf p_reader.NodeType = Xml.XmlNodeType.Element Then
+                            p_reader.Skip()
                         End If
                     Loop
 
@@ -217,9 +219,13 @@ Namespace RALLATIX.Artikel
             l_Haken.Beschreibung2 = Me.Beschreibung2
             l_Haken.Verpackungseinheit = Me.Verpackungseinheit
             l_Haken.IstEigenerArtikel = Me.IstEigenerArtikel
+            l_Haken.istEinSet = Me.istEinSet
             ' The copy shares this StatikWerteTabelle instance, so changing the table through one
-            ' hook changes it for the other as well.
+            ' hook changes it for the other as well. It gets its own list of roof coverings.
             l_Haken.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+            If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
+                l_Haken.m_GeeigneteDacheindeckungstypen = New List(Of Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
+            End If
 
             Return l_Haken
         End Function
