@@ -42,17 +42,22 @@ Public Class Schraube
     Public Overrides Sub ReadXml(ByVal p_reader As XmlReader)
         Try
             ' An empty element carries no child values, so the fields keep their defaults
-            ' (Schraubentyp stays Unbekannt) and the reader is not moved past the element.
-            If p_reader.IsEmptyElement Then Return
+            ' (Schraubentyp stays Unbekannt) and the reader is moved past the element.
+            If p_reader.IsEmptyElement Then
+                p_reader.Read()
+                Return
+            End If
             Dim ElementName As String = p_reader.LocalName
             p_reader.ReadStartElement(ElementName)
 
-            ' ReadXmlSelect must move the reader past the element it handles, or this loop sees
-            ' the same node again and never ends.
+            ' ReadXmlSelect must move the reader past the element it handles; an element it does
+            ' not handle is skipped whole, so the loop never sees the same node again.
             Do
                 ' Kind-Klasse lesen  
                 If p_reader.NodeType = XmlNodeType.Element Then
-                    Me.ReadXmlSelect(p_reader)
+                    If Not Me.ReadXmlSelect(p_reader) Then
+                        p_reader.Skip()
+                    End If
 
                     ' select...ansonsten base klasse lesen 
                 Else
