@@ -989,7 +989,7 @@ Namespace RALLATIX.Modulfeld
                             Next
                         End If
                     End If
-                ElseIf ModulausrichtungHochkant AndAlso DachKonstruktionenAusrichtungVertikal Then
+                ElseIf Not ModulausrichtungHochkant AndAlso DachKonstruktionenAusrichtungVertikal Then
                     If Not [module](0).hatOberenNachbar Then
                         setzeGrundTraegerSchienenFrei([module](0).Top_cm, [module])
                     End If
