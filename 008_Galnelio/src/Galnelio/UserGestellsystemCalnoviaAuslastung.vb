@@ -79,6 +79,8 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                     Else
                         lvi.SubItems(1) = lvsi
                     End If
+                ElseIf lvi.SubItems.Count > 1 Then
+                    lvi.SubItems(1) = lvsi
                 End If
             End If
         Next
@@ -114,6 +116,8 @@ Partial Public Class UserGestellsystemCalnoviaAuslastung
                     Else
                         lvi.SubItems(1) = lvsi
                     End If
+                ElseIf lvi.SubItems.Count > 1 Then
+                    lvi.SubItems(1) = lvsi
                 End If
             End If
         Next
