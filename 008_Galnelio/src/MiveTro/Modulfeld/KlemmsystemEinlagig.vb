@@ -117,12 +117,13 @@ Namespace MiveTro.Modulfeld
         Public ReadOnly Property anzahlMittelklemmen() As Integer
             Get
                 Dim l_AnzahlMittelklemmen As Integer = 0
-                If Me.ModulausrichtungHochkant Then
+                If Me.DachKonstruktionenAusrichtungVertikal Then
                     For Each l_reihen As List(Of Dachzeichnung.Controls.ModulReihe) In Me.ModulReihenVonOben.Values
                         For Each l_modulreihe As Dachzeichnung.Controls.ModulReihe In l_reihen
                             ' Each joint between two adjacent modules takes two middle clamps, one
                             ' per rail. A row of 5 modules gives 4 joints, which is 8 clamps.
-                            ' Portrait fields count along rows, landscape fields along columns.
+                            ' Counted along the rails: along rows when they run horizontally (on
+                            ' vertical roof members), else along columns.
                             l_AnzahlMittelklemmen += (l_modulreihe.ModuleDerReihe.Count - 1) * 2
                         Next
                     Next
