@@ -298,12 +298,13 @@ Namespace LANNELIA.Modulfeld
                 Dim anzahl As Integer
 
                 anzahl = 0
-                If Me.ModulausrichtungHochkant Then
+                If Me.DachKonstruktionenAusrichtungVertikal Then
                     For Each ModulSpalte2 In Me.ModulReihenVonOben.Values
                         For Each Modulspalte In ModulSpalte2
                             ' A row or column of n modules has n - 1 joints with two mid clamps
-                            ' each, e.g. 4 modules need 6. Portrait counts along
-                            ' ModulReihenVonOben, landscape along ModulSpaltenVonLinks.
+                            ' each, e.g. 4 modules need 6. Counted along the rails: along
+                            ' ModulReihenVonOben when they run horizontally (on vertical roof
+                            ' members), else along ModulSpaltenVonLinks.
                             anzahl += (Modulspalte.ModuleDerReihe.Count - 1) * 2
                         Next
                     Next
