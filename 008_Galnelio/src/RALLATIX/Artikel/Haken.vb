@@ -41,7 +41,7 @@ Namespace RALLATIX.Artikel
         End Function
 
         ''' <summary>
-        ''' Any exception ends reading silently. Fields read up to that point keep their new values.
+        ''' Any exception is passed on to the caller. Fields read up to that point keep their new values.
         ''' </summary>
         Public Overrides Sub ReadXml(ByVal p_reader As System.Xml.XmlReader)
             Try
@@ -68,6 +68,7 @@ Namespace RALLATIX.Artikel
                 End While
                 p_reader.ReadEndElement()
             Catch ex As Exception
+                Throw
             End Try
         End Sub
 
