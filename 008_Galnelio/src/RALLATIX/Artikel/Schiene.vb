@@ -71,6 +71,7 @@ Partial Public Class Schiene
         Catch ex As Exception
             ' Etwas Schlimmes ist passiert.
             Debug.Print(ex.Message)
+            Throw
         End Try
     End Sub
 
