@@ -62,7 +62,7 @@ Public Class Schraube
                     ' select...ansonsten base klasse lesen 
                 Else
                     ' At end of input the loop stops, and ReadEndElement then throws. The Catch
-                    ' ends reading quietly and keeps whatever was read so far.
+                    ' passes the error on and keeps whatever was read so far.
                     If Not p_reader.Read() Then
                         Exit Do
                     End If
@@ -73,6 +73,7 @@ Public Class Schraube
 
             p_reader.ReadEndElement()
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
