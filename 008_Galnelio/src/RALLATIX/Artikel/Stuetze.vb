@@ -52,10 +52,8 @@ Public Class Stuetze
                 p_reader.ReadElementString()
             End If
         Catch ex As Exception
-            ' Errors end reading silently, and fields already read stay set.
-            Dim l_Ex As Exception
-            l_Ex = ex
-            Exit Sub
+            ' Errors are passed on to the caller, and fields already read stay set.
+            Throw
 		End Try
 	End Sub
 
