@@ -78,7 +78,7 @@ Partial Public Class UserGestellsystemAuslastung
 
                 Dim subItem As New ListViewItem.ListViewSubItem
 
-                ' A utilisation of zero or less leaves the item unchanged. Values up to and
+                ' A utilisation of zero or less clears the item's earlier result. Values up to and
                 ' including 100 are shown as a number, for example 85 gives "85" followed by the
                 ' Language.Value(62) text. Anything above 100 shows the Language.Value(282494)
                 ' text instead.
@@ -106,6 +106,10 @@ Partial Public Class UserGestellsystemAuslastung
                         listViewItemSchiene.SubItems(1) = subItem
 
                     End If
+
+                ElseIf listViewItemSchiene.SubItems.Count > 1 Then
+
+                    listViewItemSchiene.SubItems(1) = subItem
 
                 End If
 
@@ -149,6 +153,10 @@ Partial Public Class UserGestellsystemAuslastung
                         listviewitemGrundtraeger.SubItems(1) = subItem
 
                     End If
+
+                ElseIf listviewitemGrundtraeger.SubItems.Count > 1 Then
+
+                    listviewitemGrundtraeger.SubItems(1) = subItem
 
                 End If
 
@@ -236,6 +244,10 @@ Partial Public Class UserGestellsystemAuslastung
 
                     End If
 
+                ElseIf listviewItemSchiene.SubItems.Count > 1 Then
+
+                    listviewItemSchiene.SubItems(1) = subItem
+
                 End If
 
             End If
@@ -277,6 +289,10 @@ Partial Public Class UserGestellsystemAuslastung
                         listviewItemGrundtraeger.SubItems(1) = subItem
 
                     End If
+
+                ElseIf listviewItemGrundtraeger.SubItems.Count > 1 Then
+
+                    listviewItemGrundtraeger.SubItems(1) = subItem
 
                 End If
 
