@@ -101,6 +101,28 @@ Public Class RallatixTest
         Assert.Equal("16", l_Zeilen("8000946"))
     End Sub
 
+    ''' <summary>
+    ''' RALLATIX einlagig, zwei Module quer nebeneinander auf Sparren: die Schienen laufen waagrecht unter der Reihe, an
+    ''' der Fuge zwischen den Modulen sitzt je Schiene eine Mittelklemme, zusammen 2 (gezählt wurde je Modulspalte: 0).
+    ''' </summary>
+    <Fact>
+    Public Sub RALLATIX_Einlagig_zaehlt_die_Mittelklemmen_quer_liegender_Module_entlang_der_Schienen()
+        Dim l_modul As Galnelio.Artikel.PVModul = GestellsystemModulfeldTest.Modul()
+        Dim l_haken As New Global.RALLATIX.Artikel.Haken()
+        l_haken.StatikWerteTabelle = Tabelle()
+        Dim l_schiene As New Global.RALLATIX.Typ.Schienentyp(Tabelle(), New List(Of Galnelio.Typ.Profilart), Nothing, False, "Standard", "Icon")
+        Dim l_basis As New PVscout.BaseGestellsystem.RallaTix()
+        l_basis.erzeugeIGestellsystem(New PVscout.Gestellsystem.RALLATIX.EinlagigesKlemmsystem(l_haken, l_modul, 0.5D, 0.85D, 30D, l_schiene, Galnelio.Typ.Dachkonstruktion.SPARRENDACH, False,
+                                      Global.RALLATIX.Typ.Klemmsystem.ALUMINIUM, False, False))
+        Using l_fenster As New Form()
+            Dim l_felder As New List(Of IModulFeld)
+            Dim l_roof As RoofElemente = LegeQuer(l_fenster, l_basis, l_modul, l_felder)
+            Assert.NotEmpty(l_roof.ListeSchienen)
+            Assert.All(l_roof.ListeSchienen, Sub(s) Assert.True(s.istHorizontal))
+            Assert.Equal(2, l_felder.Sum(Function(f) CType(f, Global.RALLATIX.Modulfeld.KlemmenEinlagig).anzahlMittelklemmen))
+        End Using
+    End Sub
+
     ' The RALLATIX two-layer clamp field lays its carrier rails with the routine of
     ' KlemmenZweilagig.3.vb.
 
