@@ -52,7 +52,7 @@ Namespace SelraRio.Artikel
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End Sub
