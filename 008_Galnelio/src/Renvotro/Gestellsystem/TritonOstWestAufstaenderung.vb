@@ -774,6 +774,7 @@ Partial Public Class TritonOstWestAufstaenderung
                 End If
 
                 ' Moduleinheiten anordnen
+                Dim anzahlModuleVorher As Integer = roofElement.ListePVModule.Count
                 For x_mm As Integer = x_start_mm To x_ende_mm Step x_schritt_mm
 
                     ' Fills column by column, placing all rows of one x position before the next.
@@ -787,8 +788,8 @@ Partial Public Class TritonOstWestAufstaenderung
                         moduleinheit = korrigiere_Positionen_und_Ausrichtung_der_PV_Module(moduleinheit, x_mm, y_mm - y_schritt_vorher_mm, factor, roofElement.OffsetXTemp_cm, roofElement.OffsetYTemp_cm, roofElement, roofElement.RoofpointSize_cm)
                         fuege_Einheit_und_Module_hinzu(moduleinheit, roofElement)
 
-                        ' Maximale Anzahl an Modulen erreicht?
-                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso roofElement.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then
+                        ' Maximale Anzahl an Modulen erreicht? Gezählt werden die Module dieses Aufrufs.
+                        If addModulparameter.AnzModul < Integer.MaxValue AndAlso roofElement.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.AnzModul Then
                             Exit For
                         End If
 
@@ -796,7 +797,7 @@ Partial Public Class TritonOstWestAufstaenderung
 
                     ' The Exit For above only leaves the y loop, so the limit is checked again to
                     ' end the x loop.
-                    If addModulparameter.AnzModul < Integer.MaxValue AndAlso roofElement.ListePVModule.Count >= addModulparameter.AnzModul * 2 Then
+                    If addModulparameter.AnzModul < Integer.MaxValue AndAlso roofElement.ListePVModule.Count - anzahlModuleVorher >= addModulparameter.AnzModul Then
                         Exit For
                     End If
 
