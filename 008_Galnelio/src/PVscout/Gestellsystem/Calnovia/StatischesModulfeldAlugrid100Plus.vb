@@ -289,17 +289,12 @@ Public Class StatischesModulfeldAluGrid100Plus
         ''# #############################################
         ''# zusammenhängende Generatoreinheiten finden
         GeneratorEinheitenOriginal = New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)(pvGeneratorEinheiten)
-        statischeModulFelder = Nothing
         ' Each pass takes the first remaining unit, collects everything connected to it into one
         ' field, and removes those units. The loop ends when every unit belongs to exactly one
         ' field.
         While GeneratorEinheitenOriginal.Count > 0
             Dim felderMitZusammengehörigerEinheit As New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
             felderMitZusammengehörigerEinheit = erzeugeZusammenhaengendesFeld(DirectCast(GeneratorEinheitenOriginal(0), GeneratorEinheitAluGrid100Control), felderMitZusammengehörigerEinheit)
-
-            If statischeModulFelder Is Nothing Then
-                statischeModulFelder = New List(Of IModulFeld)
-            End If
 
             statischeModulFelder.Add(New StatischesModulfeldAluGrid100Plus(getModuleAusGeneratorEinheiten(felderMitZusammengehörigerEinheit), r_dach.RoofElemente1, CType(r_dach.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)))
 
