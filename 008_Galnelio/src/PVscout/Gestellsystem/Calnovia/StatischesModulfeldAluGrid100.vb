@@ -399,7 +399,6 @@ Namespace PVscout.Gestellsystem.Calnovia
                 ZusammenhaengendesModulFeld = New List(Of Controls.IGeneratorEinheit)
                 ZusammenhaengendesModulFeld = erzeugeZusammenhaengendesFeld(l_eafl(0), ZusammenhaengendesModulFeld)
                 'dessen zugehörige module als liste sammeln und ein statisches modulfeld dafür bilden.
-                If liste_mofe Is Nothing Then liste_mofe = New List(Of IModulFeld)()
 
                 ' The constructor is protected, so module fields of this type are built here from
                 ' the module lists of each group.
