@@ -68,13 +68,7 @@ Public Class Stueckliste
                     ' The last piece adds its closing bar here; if it overflows the current
                     ' one, the general check below also runs for it and counts the full bar.
                     If Zaehler = querFuehrungsSchienenListe.Count - 1 Then
-                        If RestMeterAufgebraucht + (schienenProfil.Laenge_m * 1000) >= 4000 Then
-
-                            stuecklistenEintraege.Add(New BillOfMaterialsItem(-1, 1, stangenArtikel.Verpackungseinheit, stangenArtikel, dz.ID))
-                        Else
-                            stuecklistenEintraege.Add(New BillOfMaterialsItem(-1, 1, stangenArtikel.Verpackungseinheit, stangenArtikel, dz.ID))
-
-                        End If
+                        stuecklistenEintraege.Add(New BillOfMaterialsItem(-1, 1, stangenArtikel.Verpackungseinheit, stangenArtikel, dz.ID))
                     End If
                     ' A piece that would reach 4000 mm counts one bar and starts the next bar with
                     ' its own length. Example: pieces 2.5, 2.0 and 1.0 m give 2500, then 4500 ≥
