@@ -26,9 +26,7 @@ Partial Public Class FrmWechselrichter
 
         ' txtAnzahlMPPI is already non-empty here. The maximum MPP power is read only when
         ' txtPdcMaximalMPP is filled; otherwise it stays 0.
-        If Not [String].IsNullOrEmpty(txtAnzahlMPPI.Text) Then
-            anzahlMPPTracker = txtAnzahlMPPI.getValueAsInteger()
-        End If
+        anzahlMPPTracker = txtAnzahlMPPI.getValueAsInteger()
         If Not [String].IsNullOrEmpty(txtPdcMaximalMPP.Text) Then
             MPPiPacNennMax = txtPdcMaximalMPP.getValueAsDecimal()
         End If
