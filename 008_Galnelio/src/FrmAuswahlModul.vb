@@ -74,14 +74,12 @@ Partial Public Class FrmAuswahlModul : Inherits FrmBase
             ' A missing list fails here and ends up in the warning below.
             Me.UserFilterPVModule1.lblAnzahlModule.Text = CStr(PVModulList.Count)
 
-            AddHandler Me.comboModulhersteller.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModulhersteller_SelectedIndexChanged)
-            AddHandler Me.comboModultyp.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModultyp_SelectedIndexChanged)
-
         Catch ex As Exception
-            AddHandler Me.comboModulhersteller.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModulhersteller_SelectedIndexChanged)
-            AddHandler Me.comboModultyp.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModultyp_SelectedIndexChanged)
             ' Any failure while filling the combos shows this one warning.
             ModMsgBox.MsgBox(My.Resources.SharedString.fehlerVersionsArt.lokalisierterText, MsgBoxStyle.Exclamation)
+        Finally
+            AddHandler Me.comboModulhersteller.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModulhersteller_SelectedIndexChanged)
+            AddHandler Me.comboModultyp.SelectedIndexChanged, New System.EventHandler(AddressOf Me.comboModultyp_SelectedIndexChanged)
         End Try
 
     End Sub

@@ -143,13 +143,12 @@ Partial Public Class UserAuswahlModul
                 schreibeModuldetails()
             End If
 
+        Catch ex As Exception
+            ZeigeStatusFehler("")
+        Finally
             ' Both handlers are attached again only once the new selection is in place.
             AddHandler comboModulhersteller.SelectedIndexChanged, AddressOf comboModulhersteller_SelectedIndexChanged
             AddHandler comboModultyp.SelectedIndexChanged, AddressOf comboModultyp_SelectedIndexChanged
-        Catch ex As Exception
-            AddHandler comboModulhersteller.SelectedIndexChanged, AddressOf comboModulhersteller_SelectedIndexChanged
-            AddHandler comboModultyp.SelectedIndexChanged, AddressOf comboModultyp_SelectedIndexChanged
-            ZeigeStatusFehler("")
         End Try
 
     End Sub
