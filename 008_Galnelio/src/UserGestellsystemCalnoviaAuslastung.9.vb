@@ -231,7 +231,6 @@ ProfilAuswahlZuruecksetzen:
         If UCase(p_selectedIndex) = UCase(Me.RegisterkartenSteuerungBefestigungsmittel.Name) Then
             Me.RegisterkartenSteuerungBefestigungsmittel.Select()
             Me.setTraegerprofilAnsichtAktiv(False)
-            Me.setBefestigungsmittelAnsichtAktiv(True)
 
         ElseIf UCase(p_selectedIndex) = UCase(Me.RegisterkartenSteuerungTraegerProfil.Name) Then
             Me.RegisterkartenSteuerungTraegerProfil.Select()
@@ -241,7 +240,6 @@ ProfilAuswahlZuruecksetzen:
         Else
             Me.RegisterkartenSteuerungBefestigungsmittel.Select()
             Me.setTraegerprofilAnsichtAktiv(False)
-            Me.setBefestigungsmittelAnsichtAktiv(True)
         End If
 
         Me.defaultDiaAllesDurchgehen()
