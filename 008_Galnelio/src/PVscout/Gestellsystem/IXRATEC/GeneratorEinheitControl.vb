@@ -137,16 +137,13 @@ Namespace PVscout.Gestellsystem.IXRATEC
 
             ' A neighbour is resolved only if it owns at least one of the passed modules.
             ' Otherwise the link becomes Nothing even when its ID is set.
+            If m_ID_LinkerNachbar > 0 OrElse m_ID_RechterNachbar > 0 OrElse m_ID_ObererNachbar > 0 OrElse m_ID_UntererNachbar > 0 Then
+                m_ObjekteInitialisiert = True
+            End If
             m_LinkerNachbar = findeEinheit(m_ID_LinkerNachbar, einheiten)
             m_RechterNachbar = findeEinheit(m_ID_RechterNachbar, einheiten)
             m_ObererNachbar = findeEinheit(m_ID_ObererNachbar, einheiten)
             m_UntererNachbar = findeEinheit(m_ID_UntererNachbar, einheiten)
-            If (m_ID_LinkerNachbar > 0 AndAlso m_LinkerNachbar Is Nothing) OrElse _
-               (m_ID_RechterNachbar > 0 AndAlso m_RechterNachbar Is Nothing) OrElse _
-               (m_ID_ObererNachbar > 0 AndAlso m_ObererNachbar Is Nothing) OrElse _
-               (m_ID_UntererNachbar > 0 AndAlso m_UntererNachbar Is Nothing) Then
-                m_ObjekteInitialisiert = False
-            End If
         End Sub
 
         ''' <summary>
@@ -234,17 +231,15 @@ Namespace PVscout.Gestellsystem.IXRATEC
         Private Function findeEinheit(ByVal p_ID_Nachbar As Integer, ByVal einheiten As List(Of GeneratorEinheitControl)) As GeneratorEinheitControl
             Dim target_einh As GeneratorEinheitControl = Nothing
             ' Only positive IDs are looked up, so -1 from getNachbarID and an unset 0 both yield
-            ' Nothing. The flag changes only for a positive ID. It ends True if the unit was found
-            ' and False if not.
+            ' Nothing. A positive ID that is not found sets the flag to False.
             If p_ID_Nachbar > 0 Then
-                m_ObjekteInitialisiert = False
                 For Each einh As GeneratorEinheitControl In einheiten
                     If einh.ID = p_ID_Nachbar Then
                         target_einh = einh
-                        m_ObjekteInitialisiert = True
                         Exit For
                     End If
                 Next
+                If target_einh Is Nothing Then m_ObjekteInitialisiert = False
             End If
             Return target_einh
         End Function
