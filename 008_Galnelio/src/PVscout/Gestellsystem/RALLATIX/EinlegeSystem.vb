@@ -704,16 +704,14 @@ Public Class EinlegeSystem
                 err(3) = typestring
                 err(4) = " nicht verarbeiten, da kein entsprechendes Schienen-Objekt gefunden wurde."
                 Trace.TraceError(String.Concat(err))
-            End If
-            If Not t Is Nothing Then
-                ' The rail type needs a public parameterless constructor for CreateInstance.
-                st = CType(t.InvokeMember(vbNullString, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Schienentyp)
-                Me.EinlegeSchienenTyp = st
-                ' The rail type reads its own content from the current reader position.
-                Me.EinlegeSchienenTyp.ReadXml(p_reader)
-            Else
                 p_reader.Skip()
+                Return True
             End If
+            ' The rail type needs a public parameterless constructor for CreateInstance.
+            st = CType(t.InvokeMember(vbNullString, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Schienentyp)
+            Me.EinlegeSchienenTyp = st
+            ' The rail type reads its own content from the current reader position.
+            Me.EinlegeSchienenTyp.ReadXml(p_reader)
 
             Return True
 
@@ -735,14 +733,12 @@ Public Class EinlegeSystem
                 err(3) = typestring
                 err(4) = " nicht verarbeiten, da kein entsprechendes Schienen-Objekt gefunden wurde."
                 Trace.TraceError(String.Concat(err))
-            End If
-            If Not t Is Nothing Then
-                st = CType(t.InvokeMember(vbNullString, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Schienentyp)
-                Me.GrundTraegerschienentyp = st
-                Me.GrundTraegerschienentyp.ReadXml(p_reader)
-            Else
                 p_reader.Skip()
+                Return True
             End If
+            st = CType(t.InvokeMember(vbNullString, BindingFlags.CreateInstance, Nothing, Nothing, Nothing), Schienentyp)
+            Me.GrundTraegerschienentyp = st
+            Me.GrundTraegerschienentyp.ReadXml(p_reader)
 
             Return True
         End If
