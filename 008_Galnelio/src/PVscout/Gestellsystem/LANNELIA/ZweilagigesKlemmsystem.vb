@@ -495,8 +495,8 @@ Namespace PVscout.Gestellsystem.LANNELIA
 			Dim anzEndKlemmen_St As Integer = bedarf.AnzahlEndklemmen_St
 			Dim anzMittelKlemmen_St As Integer = bedarf.AnzahlMittelklemmen_St
 			' maxModulhoehe_mm is set when an end clamp is found, and the middle-clamp block
-			' below reuses it. The end-clamp block must therefore run first. With no end clamps or
-			' no matching end clamp, the middle-clamp block takes it from the end clamp for the module.
+			' below reuses it. With no end clamps or no matching end clamp, the middle-clamp
+			' block takes it from the end clamp for the module.
 			Dim maxModulhoehe_mm As Integer = 0
 
 			If anzEndKlemmen_St > 0 Then
