@@ -346,9 +346,7 @@ Partial Public Class PrintRangeAuslegung
         Dim verschaltungsIndex As Integer = m_verkabelungVerschaltungIDAufSeiteIndex(m_aktuelleSeiteWegenDenKabelStrecken)
         If Me.m_arrVerschaltungenWieOft(verschaltungsIndex) = 0 Then
             m_aktuelleSeiteWegenDenKabelStrecken += 1
-            If m_aktuelleSeiteWegenDenKabelStrecken < m_wieVieleSeiteWegenDenKabelStrecken Then
-                druckeKabelStrecken(p_printingArea)
-            End If
+            druckeKabelStrecken(p_printingArea)
         Else
             '-----
             ' aktuelle anhand Seite der Verschaltung ermitteln
