@@ -501,7 +501,7 @@ Namespace Renvotro.Gestellsystem.WindlastBerechnungen
                     ' H/1000. At 800 m this equals 1.0, so there is no jump, and at 1000 m it is
                     ' about 1.095. This uses vb0_ms directly, without the probability factor or an
                     ' explicit base velocity.
-                    Return Me.vb0_ms(p_KennzahlWindzone) * Math.Sqrt(If(Me.StandorthoeheNHN_m > 800, 0.2 + Me.StandorthoeheNHN_m / 1000, 1))
+                    Return Me.vb0_ms(p_KennzahlWindzone) * Me.getHoehenfaktor()
                 End If
             End Get
         End Property
