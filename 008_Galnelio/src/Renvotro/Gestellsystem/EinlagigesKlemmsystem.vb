@@ -302,7 +302,7 @@ Namespace Renvotro.Gestellsystem
                     Dim typ As Type = Type.GetType(typeName)
                     ' A type that is not resolved or does not derive from Schienentyp is rejected here,
                     ' before any instance of it is created.
-                    If typ Is Nothing OrElse Not GetType(Renvotro.Typ.Schienentyp).IsAssignableFrom(typ) Then
+                    If Not GetType(Renvotro.Typ.Schienentyp).IsAssignableFrom(typ) Then
                         Throw New InvalidCastException()
                     End If
                     ' CreateInstance with no arguments runs the type's public parameterless
