@@ -80,6 +80,8 @@ Namespace Renvotro.Artikel
                                 Dim objDacheindeckung As New Galnelio.Typ.Dacheindeckung()
                                 objDacheindeckung.ReadXml(p_reader)
                                 Me.GeeigneteDacheindeckungstypen.Add(objDacheindeckung)
+                            ElseIf p_reader.NodeType = XmlNodeType.Element Then
+                                p_reader.Skip()
                             End If
                         Loop
                         If p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN AndAlso p_reader.NodeType = XmlNodeType.EndElement Then
@@ -186,6 +188,7 @@ Namespace Renvotro.Artikel
             objNeu.Beschreibung2 = (Me.Beschreibung2)
             objNeu.Verpackungseinheit = (Me.Verpackungseinheit)
             objNeu.IstEigenerArtikel = (Me.IstEigenerArtikel)
+            objNeu.istEinSet = Me.istEinSet
             ' This assigns a reference, so the copy and the original share one table and editing
             ' its values affects both. Roof coverings are copied into a new list.
             objNeu.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
