@@ -314,7 +314,7 @@ Partial Public Class UserGestellsystem
             BildSchienen.BackgroundImage = CType(My.Resources.ResourceManager.GetObject(CType(ListeSchienen.SelectedItem, Renvotro.Typ.Schienentyp).Bildname), Image)
         End If
 
-        If ListeQuerschienen.Visible Then
+        If ListeQuerschienen.Visible AndAlso ListeQuerschienen.SelectedItem IsNot Nothing Then
             BildQuerschienen.Visible = True
             BildQuerschienen.BackgroundImageLayout = ImageLayout.None
             BildQuerschienen.BackgroundImage = CType(My.Resources.ResourceManager.GetObject(CType(ListeQuerschienen.SelectedItem, Renvotro.Typ.Schienentyp).Bildname), Image)
