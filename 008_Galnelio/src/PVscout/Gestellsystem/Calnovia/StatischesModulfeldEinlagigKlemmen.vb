@@ -315,13 +315,13 @@ Namespace PVscout.Gestellsystem.Calnovia
     End Property
 
     ''' <summary>
-    ''' Spacing comes from the seams only for vertical structures with seams shown; every other case
-    ''' uses the structure spacing.
+    ''' Spacing comes from the seams only for vertical structures with seams shown and fastening on
+    ''' the roof covering; every other case uses the structure spacing.
     ''' </summary>
     Private ReadOnly Property AbstandDK_cm() As Double
       Get
         If Me.DachKonstruktionenAusrichtungVertikal Then
-          If Me.DatenZeichnung.HochsickenAnzeigen Then
+          If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
             Return CDbl(Me.DatenZeichnung.AbstandHochSicken_cm)
           Else
             Return CDbl(Me.DatenZeichnung.AbstandDachkonstruktion_cm)
@@ -335,7 +335,7 @@ Namespace PVscout.Gestellsystem.Calnovia
     Private ReadOnly Property BreiteDK_cm() As Double
       Get
         If Me.DachKonstruktionenAusrichtungVertikal Then
-          If Me.DatenZeichnung.HochsickenAnzeigen Then
+          If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
             Return CDbl(Me.DatenZeichnung.BreiteHochSicke_cm)
           Else
             Return CDbl(Me.DatenZeichnung.BreiteDachkonstruktion_cm)

@@ -219,15 +219,15 @@ Namespace PVscout.Gestellsystem.Calnovia
         End Property
 
         ''' <summary>
-        ''' With vertical structures and standing seams shown, the seam spacing is used. Otherwise
-        ''' the structure spacing is used.
+        ''' With vertical structures, standing seams shown and fastening on the roof covering, the
+        ''' seam spacing is used. Otherwise the structure spacing is used.
         ''' </summary>
         Private ReadOnly Property AbstandDK_cm() As Double
             Get
                 If Me.DachKonstruktionenAusrichtungVertikal Then
                     'bei vertikal ausgerichteten DK
 
-                    If Me.DatenZeichnung.HochsickenAnzeigen Then
+                    If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                         Return Me.DatenZeichnung.AbstandHochSicken_cm
 
                     Else
@@ -249,7 +249,7 @@ Namespace PVscout.Gestellsystem.Calnovia
                 If Me.DachKonstruktionenAusrichtungVertikal Then
                     'bei vertikal ausgerichteten DK
 
-                    If Me.DatenZeichnung.HochsickenAnzeigen Then
+                    If Me.DatenZeichnung.HochsickenAnzeigen AndAlso Me.DatenZeichnung.BaseGestellsystem.istBefestiungAufDachEindeckung Then
                         Return Me.DatenZeichnung.BreiteHochSicke_cm
 
                     Else
