@@ -543,7 +543,9 @@ Partial Public Class AufstaenderungOstWest
             Return True
 
         Catch ex As Exception
-            ' Per the summary, an error during placement still counts as a completed placement.
+            ' Per the summary, an error during placement still counts as a completed placement;
+            ' only the roof scale is reset.
+            If TypeOf p_roofelemente Is Galnelio.Dachzeichnung.RoofElemente Then CType(p_roofelemente, Galnelio.Dachzeichnung.RoofElemente).RoofScale(1)
             Return True
         End Try
     End Function

@@ -515,9 +515,10 @@ Partial Public Class Mach1FastWestAufstaenderungOstWest
                 re.RoofScale(1)
             End If
             ' Returns True on every path, including when p_roofelemente is not a RoofElemente and
-            ' when an exception is caught.
+            ' when an exception is caught; then the Catch resets the scale.
             Return True
         Catch ex As Exception
+            If TypeOf p_roofelemente Is RoofElemente Then CType(p_roofelemente, RoofElemente).RoofScale(1)
             Return True
         End Try
     End Function
