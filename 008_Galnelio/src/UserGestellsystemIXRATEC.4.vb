@@ -245,6 +245,8 @@ Partial Public Class UserGestellsystemIXRATEC
     Private Sub setBildVonArtikel(ByVal p_Pfad As String, ByVal p_artNr As String, ByRef r_pb As Galnelio.Controls.PictureBox)
 
         Dim dateiname As String
+        ' The previous image is disposed once the new one is set.
+        Dim altesBild As System.Drawing.Image = r_pb.Image
 
         ' With no article number, or with no file at that path, the box gets an empty 1x1 bitmap
         ' and is hidden.
@@ -261,9 +263,7 @@ Partial Public Class UserGestellsystemIXRATEC
             If (System.IO.File.Exists(dateiname) = True) Then
                 ' A Bitmap loaded from a file keeps that file locked for as long as the image is
                 ' alive.
-                Dim altesBild As System.Drawing.Image = r_pb.Image
                 r_pb.Image = New System.Drawing.Bitmap(dateiname)
-                If (altesBild IsNot Nothing) Then altesBild.Dispose()
                 r_pb.Visible = True
             Else
                 r_pb.Image = New System.Drawing.Bitmap(1, 1)
@@ -271,6 +271,7 @@ Partial Public Class UserGestellsystemIXRATEC
             End If
 
         End If
+        If altesBild IsNot Nothing AndAlso altesBild IsNot r_pb.Image Then altesBild.Dispose()
 
     End Sub
 
