@@ -62,6 +62,8 @@ Public Class DatenbankEditorTest
                 l_Frm.buSave.PerformClick()
 
                 Assert.Contains(l_Name, ModPVscout.getBenuterWRDatabase().Select(Function(p_WR) p_WR.ArtikelText.Bezeichnung))
+                ' ohne größte MPP-Leistung bleiben die Tracker erhalten
+                Assert.Equal(2, ModPVscout.getBenuterWRDatabase().First(Function(p_WR) p_WR.ArtikelText.Bezeichnung = l_Name).MPPTrackerMPPI)
             End Sub)
     End Sub
 

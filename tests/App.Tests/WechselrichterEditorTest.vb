@@ -48,42 +48,4 @@ Public Class WechselrichterEditorTest
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Ein eigener Wechselrichter mit MPP-Trackern, aber ohne größte MPP-Leistung, wird mit seinen Trackern gespeichert.
-    ''' </summary>
-    <Fact>
-    Public Sub EigenerWechselrichter_OhneMaxMPPLeistung_BehaeltTracker()
-        Dim l_Datei As String = Galnelio.Helper.XML.Serialisation(Of List(Of PVscout.Artikel.Wechselrichter)).getDateinameMitPfad(ModPfadangaben.getPfadAnwenderDatenInklDirectorySeparatorChar(False), GetType(List(Of PVscout.Artikel.Wechselrichter)))
-        Dim l_Vorher As Byte() = If(File.Exists(l_Datei), File.ReadAllBytes(l_Datei), Nothing)
-        Dim l_Tip As System.Windows.Forms.ToolTip = ModPVscout.g_infoTip
-        Dim l_Start As New Startzustand()
-        Try
-            ModPVscout.g_infoTip = New System.Windows.Forms.ToolTip()
-            Dim l_Name As String = "WR " & Guid.NewGuid().ToString("N")
-            Dim l_Frm As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
-            Dim l_Ereignis As EventInfo = l_Frm.GetType().GetEvent("schreibeWRInBenutzerDatenbank")
-            l_Ereignis.AddEventHandler(l_Frm, [Delegate].CreateDelegate(l_Ereignis.EventHandlerType, GetType(ModPVscout).GetMethod("schreibeBenutzerWRInDB", BindingFlags.NonPublic Or BindingFlags.Static)))
-            l_Frm.txtBezeichnung.Text = l_Name
-            l_Frm.txtHersteller.Text = "Hersteller Y2"
-            For Each l_Feld As Galnelio.Controls.TextBoxDescValueUnitLanguage In {l_Frm.txtPacNenn, l_Frm.txtEingangsspannungMin, l_Frm.txtEingangsspannungMax, l_Frm.txtEingangsspannungMPPmin, l_Frm.txtAusgangsspannung, l_Frm.txtNennspannungMax, l_Frm.txtFrequenz, l_Frm.txtMaxWirkungsgrad}
-                l_Feld.Text = "50"
-            Next
-            ' die größte MPP-Leistung bleibt leer
-            l_Frm.txtAnzahlMPPI.Text = "2"
-            l_Frm.buSave.PerformClick()
-            l_Frm.Dispose()
-
-            Dim l_Gespeichert As PVscout.Artikel.Wechselrichter = ModPVscout.getBenuterWRDatabase().First(Function(p_WR) p_WR.Bezeichnung = l_Name)
-            Assert.Equal(2, l_Gespeichert.MPPTrackerMPPI)
-        Finally
-            l_Start.Dispose()
-            ModPVscout.g_infoTip = l_Tip
-            If l_Vorher Is Nothing Then
-                File.Delete(l_Datei)
-            Else
-                File.WriteAllBytes(l_Datei, l_Vorher)
-            End If
-        End Try
-    End Sub
-
 End Class
