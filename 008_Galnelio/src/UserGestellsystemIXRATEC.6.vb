@@ -138,7 +138,7 @@ Partial Public Class UserGestellsystemIXRATEC
 
             ' The handler is attached before the preselection below, so setting SelectedIndex
             ' there runs cbDachhaken_SelectedIndexChanged.
-            AddHandler cbDachhaken.SelectedValueChanged, AddressOf cbDachhaken_SelectedIndexChanged
+            AddHandler cbDachhaken.SelectedIndexChanged, AddressOf cbDachhaken_SelectedIndexChanged
 
             '--------------------------------------------------------------------------------------------------------------
             If ((p_Eindeckung = Typ.Dacheindeckung.Stehfalzdach Or p_Eindeckung = Typ.Dacheindeckung.Trapezdach) And idxFalz >= 0) Then
@@ -203,7 +203,7 @@ Partial Public Class UserGestellsystemIXRATEC
             ' The reload test above compares the model's rail type with this selection.
             cbSchienentyp.SelectedItem = m_IXRATEC_Kommunikation.Modultraeger.getSchienentyp()
 
-            AddHandler cbSchienentyp.SelectedValueChanged, AddressOf cbSchienentyp_SelectedIndexChanged
+            AddHandler cbSchienentyp.SelectedIndexChanged, AddressOf cbSchienentyp_SelectedIndexChanged
 
 
         End If
