@@ -23,7 +23,7 @@ Partial Public Class UserGestellsystemLANNELIA
         End Sub
 
         Public Overrides Function ToString() As String
-            Return DirectCast(Me.m_Schiene, LANNELIA.Artikel.Schiene).SchienenLaenge_mm * 100 & " cm"
+            Return DirectCast(Me.m_Schiene, LANNELIA.Artikel.Schiene).SchienenLaenge_mm / 10 & " cm"
         End Function
 
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
