@@ -36,7 +36,7 @@ Partial Public Class UserGestellsystemObrotor
         ''' This text is what the ComboBox shows for each rail entry.
         ''' </summary>
         Public Overrides Function ToString() As String
-            Return m_Schiene.SchienenLaenge_mm * 100 & " cm"
+            Return m_Schiene.SchienenLaenge_mm / 10 & " cm"
         End Function
 
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
