@@ -43,7 +43,7 @@ Public Class UserGestellsystemSelraRio
 
                 If (ModPVscout.getAktuellesDach() IsNot Nothing) Then
                     If ModPVscout.getAktuellesDach.BaseGestellsystem IsNot Nothing Then
-                        If ModPVscout.getAktuellesDach.BaseGestellsystem.SonnenEinfallwinkel_grad() > 1 Then
+                        If ModPVscout.getAktuellesDach.BaseGestellsystem.SonnenEinfallwinkel_grad() >= 1 AndAlso ModPVscout.getAktuellesDach.BaseGestellsystem.SonnenEinfallwinkel_grad() <= 90 Then
                             Parent.numSonnenEinfallwinkel_grad.Value = ModPVscout.getAktuellesDach.BaseGestellsystem.SonnenEinfallwinkel_grad()
                             Return
                         End If
