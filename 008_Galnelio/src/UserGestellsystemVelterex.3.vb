@@ -205,9 +205,9 @@ Partial Public Class UserGestellsystemVelterex
 
         ' Flat roofs hide ground fixing and tilt angle. Module fixing is always shown and snow
         ' guards never are.
-        Me.BodenbefestigungSichtbar = Not Me.Gestell.istFlachdach
+        Me.BodenbefestigungSichtbar = IsNothing(Me.Gestell) OrElse Not Me.Gestell.istFlachdach
         Me.ModulbefestigungSichtbar = True
-        Me.NeigungswinkelSichtbar = Not Me.Gestell.istFlachdach
+        Me.NeigungswinkelSichtbar = IsNothing(Me.Gestell) OrElse Not Me.Gestell.istFlachdach
         Me.SchneefaengerSichtbar = False
 
         ' Topologies read the site's country, so they are filled after the site.
