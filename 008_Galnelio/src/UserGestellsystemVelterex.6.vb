@@ -17,6 +17,7 @@ Partial Public Class UserGestellsystemVelterex
         Else
             ' A 3200 rail offers silver only, unless the clamp type is VS_PLUS, which always
             ' offers black and silver.
+            Dim vorherigeFarbe As Object = Me.comboGestellfarbe.SelectedItem
             If Me.comboSchienenlaenge.SelectedItem = getText(c_KEY_SCHIENENLAENGE_3200) Then
                 Me.comboGestellfarbe.Items.Clear()
                 Me.comboGestellfarbe.Items.Add(Galnelio.Typ.Farbe.SILBER)
@@ -28,7 +29,7 @@ Partial Public Class UserGestellsystemVelterex
                 Me.comboGestellfarbe.SelectedItem = Galnelio.Typ.Farbe.SILBER
             End If
 
-            If Me.comboSchienenlaenge.SelectedItem = getText(c_KEY_SCHIENENLAENGE_3200) AndAlso CType(Me.comboGestellfarbe.SelectedItem, Galnelio.Typ.Base) = Galnelio.Typ.Farbe.SCHWARZ Then
+            If Me.comboSchienenlaenge.SelectedItem = getText(c_KEY_SCHIENENLAENGE_3200) AndAlso CType(vorherigeFarbe, Galnelio.Typ.Base) = Galnelio.Typ.Farbe.SCHWARZ Then
                 Me.labInfoGestellfarbe.Visible = True
             Else
                 Me.labInfoGestellfarbe.Visible = False
