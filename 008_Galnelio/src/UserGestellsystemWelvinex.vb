@@ -27,7 +27,9 @@ Partial Public Class UserGestellsystemWelvinex
         ' The hook list must be rebuilt for the current roof covering before the stored hook is
         ' looked up, because the lookup only searches the entries that are in the combo.
         Dim dachzeichnung As DatenDachzeichnung = CType(getAktuellesDach(), DatenDachzeichnung)
-        Me.initDachhaken(dachzeichnung.Dacheindeckung)
+        If dachzeichnung IsNot Nothing Then
+            Me.initDachhaken(dachzeichnung.Dacheindeckung)
+        End If
         ' die Befestigungsarten, deren Liste unten gewählt wird (initSchrauben rief nichts)
         Me.initSchrauben()
 
@@ -264,7 +266,7 @@ Partial Public Class UserGestellsystemWelvinex
         End Sub
 
         Public Overrides Function ToString() As String
-            Return CType((CType(m_Schiene, welvinex.Artikel.Schiene).SchienenLaenge_mm * 100), String) & "cm"
+            Return CType((CType(m_Schiene, welvinex.Artikel.Schiene).SchienenLaenge_mm / 10), String) & "cm"
         End Function
 
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
