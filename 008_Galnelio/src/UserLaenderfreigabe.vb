@@ -45,6 +45,8 @@ Partial Public Class UserLaenderfreigabe
 
         If freigabe IsNot Nothing Then
             setze_Freigabe(freigabe)
+        ElseIf verfuegbare_laender IsNot Nothing Then
+            fuelle_Laender()
         End If
 
     End Sub
@@ -70,6 +72,8 @@ Partial Public Class UserLaenderfreigabe
         ' This refills the available list so that each country in the setting can be taken out of
         ' it. A country not found there is still added to the target list.
         fuelle_Laender()
+        Me.lb_gesperrte_laender.Items.Clear()
+        Me.lb_Freigegebene_Laender.Items.Clear()
         For Each _land In freigabe.getGesperrteLaender()
             fuege_land_zur_liste_hinzu(_land, Me.lb_gesperrte_laender)
         Next
