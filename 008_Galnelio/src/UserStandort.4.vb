@@ -33,10 +33,9 @@ Partial Public Class UserStandort
     End Sub
 
     Private Sub setLocKuestenabstand(ByVal p_Unten As Boolean, ByVal p_kontinentID As String, ByVal p_landID As String)
-        ' The label shows only for "Amerika", "de" and an unchecked coast box. Any other case
+        ' The label shows only for "Amerika" or "de", with an unchecked coast box. Any other case
         ' hides it.
-        If p_kontinentID <> "Amerika" Then GoTo Ausblenden
-        If p_landID <> "de" Then GoTo Ausblenden
+        If p_kontinentID <> "Amerika" AndAlso p_landID <> "de" Then GoTo Ausblenden
         If chkUZKueste.Checked Then GoTo Ausblenden
 
         LBL_KM_Kueste.Visible = True
