@@ -17,7 +17,7 @@ Partial Public Class UserStoerobjekt
         If Me.picStoerobjekt4.Checked Then
             Me.numMassA.Value = 1
             Me.numMassB.Value = 1
-            Me.lblStoerobjekt.ForeColor = Color.FromName("")
+            Me.lblStoerobjekt.ForeColor = Color.Empty
             Me.StoerobjektZeichnen()
             Galnelio.Controls.Quicktip.EventHandling.toogleSub(Me, New System.EventArgs(), "", True, True)
         End If
@@ -31,7 +31,7 @@ Partial Public Class UserStoerobjekt
         If Me.picStoerobjekt5.Checked Then
             Me.numMassA.Value = 1
             Me.numMassB.Value = 1
-            Me.lblStoerobjekt.ForeColor = Color.FromName("")
+            Me.lblStoerobjekt.ForeColor = Color.Empty
             Me.StoerobjektZeichnen()
         End If
 
@@ -52,7 +52,7 @@ Partial Public Class UserStoerobjekt
             Me.numMassB.Text = ""
             Me.numMassA.Value = 1
             Me.numMassB.Value = 1
-            Me.lblStoerobjekt.ForeColor = Color.FromName("")
+            Me.lblStoerobjekt.ForeColor = Color.Empty
             Me.StoerobjektZeichnen()
             Galnelio.Controls.Quicktip.EventHandling.toogleSub(Me, New System.EventArgs(), "", True, True)
         Else
