@@ -45,9 +45,9 @@ Partial Public Class UserVerbrauch
             If ModMsgBox.MsgBox(Galnelio.Sprache.Sprache.getText(209558), MsgBoxStyle.YesNo, "", 0UI, 0US, 0) = MsgBoxResult.Yes Then
                 ModPVscout.resetAktuelleKombination()
             Else
-                RemoveHandler comboLastprofile.SelectedIndexChanged, AddressOf comboLastgangJahr_SelectedIndexChanged
+                RemoveHandler comboLastprofile.SelectedIndexChanged, AddressOf comboLastprofile_SelectedIndexChanged
                 comboLastprofile.selectItem(_lastSelectedLastgangProfil)
-                AddHandler comboLastprofile.SelectedIndexChanged, AddressOf comboLastgangJahr_SelectedIndexChanged
+                AddHandler comboLastprofile.SelectedIndexChanged, AddressOf comboLastprofile_SelectedIndexChanged
             End If
         End If
         Me.SaveMe()
