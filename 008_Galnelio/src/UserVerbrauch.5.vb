@@ -223,11 +223,10 @@ Partial Public Class UserVerbrauch
             Try
                 ' Encoding.Default writes in the system ANSI code page. Write errors are ignored,
                 ' and the chosen path is still returned.
-                Dim l_Writer As New StreamWriter(l_SaveFileDialog.FileName, False, System.Text.Encoding.Default)
-                l_Writer.AutoFlush = True
-                l_Writer.Write(l_CSVvorlage)
-                l_Writer.Flush()
-                l_Writer.Close()
+                Using l_Writer As New StreamWriter(l_SaveFileDialog.FileName, False, System.Text.Encoding.Default)
+                    l_Writer.AutoFlush = True
+                    l_Writer.Write(l_CSVvorlage)
+                End Using
             Catch ex As Exception
             End Try
 
