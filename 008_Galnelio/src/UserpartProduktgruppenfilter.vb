@@ -175,9 +175,11 @@ Partial Public Class UserpartProduktgruppenfilter
             End If
         Next
         ' Items is sorted by display text, so index 0 is the alphabetically first group, not the
-        ' first from getArtikelGruppe. If no group has available articles and initAlle has not
-        ' been called yet, the list is empty and this line throws.
-        cbArtikelgruppenfilter.SelectedIndex = 0
+        ' first from getArtikelGruppe. If no group has available articles, the list is empty and
+        ' nothing is selected.
+        If cbArtikelgruppenfilter.Items.Count > 0 Then
+            cbArtikelgruppenfilter.SelectedIndex = 0
+        End If
 
     End Sub
     Public Sub selectAll()
