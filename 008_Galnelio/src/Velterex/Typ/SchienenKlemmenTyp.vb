@@ -130,6 +130,7 @@ Namespace Velterex.Typ
             Try
                 Dim rv As New SchienenKlemmenTyp
                 rv.m_TextKey = Me.m_TextKey
+                rv.m_ValueVelterexDll = Me.m_ValueVelterexDll
 
                 Return rv
             Catch ex As Exception
