@@ -107,6 +107,7 @@ Namespace Velterex.Typ
             Try
                 Dim angle As New WinkelTyp
                 angle.m_TextKey = Me.m_TextKey
+                angle.m_ValueVelterexDll = Me.m_ValueVelterexDll
 
                 Return angle
             Catch ex As Exception
