@@ -216,14 +216,20 @@ Public Class ImportExport
                 str = "Projekt"
             End If
 
-            ' DateTime.Now.ToString() follows the current culture's format. Only colons and spaces
-            ' are replaced below.
+            ' DateTime.Now.ToString() follows the current culture's format. Colons, slashes and
+            ' spaces are replaced below.
             str = str & "_" & DateTime.Now.ToString()
 
             str = str.Replace(":", "_")
+            str = str.Replace("/", "_")
             str = str.Replace(" ", "_")
 
             Dim pfad As String = getPfadAnwenderDatenInklDirectorySeparatorChar(False) & str & ".xml"
+            Dim nr As Integer = 1
+            While IO.File.Exists(pfad)
+                pfad = getPfadAnwenderDatenInklDirectorySeparatorChar(False) & str & "_" & nr.ToString() & ".xml"
+                nr += 1
+            End While
             sw = Nothing
             Try
                 sw = New IO.StreamWriter(pfad)
