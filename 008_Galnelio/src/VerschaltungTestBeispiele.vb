@@ -214,7 +214,7 @@ Public Class VerschaltungTestBeispiele
         New Galnelio.Stufe.YStecker(New Galnelio.Artikel.Verbindung, New Galnelio.Artikel.Verbindung, 7), _
         New Galnelio.Artikel.PVModul, New PVscout.Artikel.Wechselrichter(8, False), Nothing, _
         Nothing, Nothing, 1D, 0.0, Nothing, Nothing, Nothing, Nothing, _
-        New Datentypen.Anschlussklemmenliste(SiebenAnschlussklemmeGesetztMit1Strang), 0D, 0D, 0D, False)
+        New Datentypen.Anschlussklemmenliste(SiebenAnschlussklemmeGesetztMit2Straenge), 0D, 0D, 0D, False)
 
     ''' <summary>
     ''' For odd strand counts every terminal carries 2 strands except the last one, which carries 1.
@@ -282,7 +282,7 @@ Public Class VerschaltungTestBeispiele
      New Datentypen.Anschlussklemme(12, 2, 0), _
      New Datentypen.Anschlussklemme(12, 2, 0), _
      New Datentypen.Anschlussklemme(12, 2, 0), _
-     New Datentypen.Anschlussklemme(12, 2, 0)}
+     New Datentypen.Anschlussklemme(12, 1, 0)}
 
     Public Shared Verschaltung11StraengeMitYst As Galnelio.Verschaltung = New Galnelio.Verschaltung( _
         New Galnelio.Stufe.YStecker(New Galnelio.Artikel.Verbindung, New Galnelio.Artikel.Verbindung, 5), _
@@ -303,7 +303,7 @@ Public Class VerschaltungTestBeispiele
         New Galnelio.Stufe.YStecker(New Galnelio.Artikel.Verbindung, New Galnelio.Artikel.Verbindung, 6), _
         New Galnelio.Artikel.PVModul, New PVscout.Artikel.Wechselrichter(8, False), Nothing, _
         Nothing, Nothing, 1D, 0.0, Nothing, Nothing, Nothing, Nothing, _
-        New Datentypen.Anschlussklemmenliste(SiebenAnschlussklemmeGesetztMit1Strang), 0D, 0D, 0D, False)
+        New Datentypen.Anschlussklemmenliste(SiebenAnschlussklemmeGesetztMit2StraengeUndLetzeMit1), 0D, 0D, 0D, False)
 
 #End Region
 
