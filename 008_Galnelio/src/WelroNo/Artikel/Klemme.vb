@@ -19,6 +19,7 @@ Namespace PVscout.Artikel
 
         Sub New(ByVal p_Klemme As Klemme)
             MyBase.New(p_Klemme)
+            Me.istEinSet = p_Klemme.istEinSet
             Me.GestellsystemArt = p_Klemme.GestellsystemArt
             Me.PassendeModulrahmenDicke_mm = p_Klemme.PassendeModulrahmenDicke_mm
             Me.KlemmenArt = p_Klemme.KlemmenArt
