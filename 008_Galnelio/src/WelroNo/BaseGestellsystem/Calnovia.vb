@@ -254,9 +254,9 @@ Namespace PVscout.BaseGestellsystem
         ''' </summary>
         Public ReadOnly Property SchienenTypGt() As OL.Schienentyp
             Get
-                ' Same selection as SchienenTyp with two differences: FIXZ7_OBEN and FIXZ15_OBEN
-                ' are not in the list, and a special-case rail whose Schienentyp is Nothing gets
-                ' no fallback to the standard rail. This getter also writes TraegerProfilArt.
+                ' Same selection as SchienenTyp with one difference: a special-case rail whose
+                ' Schienentyp is Nothing gets no fallback to the standard rail. This getter also
+                ' writes TraegerProfilArt.
                 Dim schiene As OL.Schienentyp = Nothing
 
                 If Me.TraegerProfilArt IsNot Nothing AndAlso Me.TraegerProfilArt.Sonderfall.Schiene IsNot Nothing Then
@@ -276,9 +276,13 @@ Namespace PVscout.BaseGestellsystem
                         Me.TraegerProfilArt = OL.TraegerProfilArt.SOLO_LIGHT
                     ElseIf Me.TraegerProfilArt.ToString() = OL.TraegerProfilArt.SOLO_PLUS.ToString() Then
                         Me.TraegerProfilArt = OL.TraegerProfilArt.SOLO_PLUS
+                    ElseIf Me.TraegerProfilArt.ToString() = OL.TraegerProfilArt.FIXZ7_OBEN.ToString() Then
+                        Me.TraegerProfilArt = OL.TraegerProfilArt.FIXZ7_OBEN
+                    ElseIf Me.TraegerProfilArt.ToString() = OL.TraegerProfilArt.FIXZ15_OBEN.ToString() Then
+                        Me.TraegerProfilArt = OL.TraegerProfilArt.FIXZ15_OBEN
                     Else
-                        ' FIXZ7_OBEN and FIXZ15_OBEN also end up here, so after one read of this
-                        ' property SchienenTyp also sees PROFI_05 and returns its rail.
+                        ' Any profile not named above is replaced by PROFI_05, and its standard
+                        ' rail is used from then on.
                         Me.TraegerProfilArt = OL.TraegerProfilArt.PROFI_05
                     End If
 
