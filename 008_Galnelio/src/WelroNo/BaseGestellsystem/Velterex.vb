@@ -665,7 +665,7 @@ Partial Public Class Velterex
         Then Return False
 
         If Not TypeOf objA Is Velterex Then
-            Return True
+            Return Object.Equals(objA, objB)
         End If
 
         A = DirectCast(objA, Velterex)
@@ -1097,10 +1097,9 @@ Partial Public Class Velterex
                         typAttribut = reader.GetAttribute("Type")
                         ' The attribute holds the assembly-qualified name written by WriteXml. An
                         ' unresolvable name, or a type that does not implement IDachbefestigung,
-                        ' is skipped together with its content and keeps the current hook. A
-                        ' missing attribute makes Type.GetType throw, which ends the whole read
-                        ' through the Catch.
-                        dach = Type.GetType(typAttribut)
+                        ' is skipped together with its content and keeps the current hook, as
+                        ' is an element without the attribute.
+                        dach = If(String.IsNullOrEmpty(typAttribut), Nothing, Type.GetType(typAttribut))
                         If dach Is Nothing OrElse _
                            Not GetType(Galnelio.Interface.Statik.IDachbefestigung).IsAssignableFrom(dach) Then
                             reader.ReadInnerXml()
@@ -1237,15 +1236,10 @@ Partial Public Class Velterex
                         Me.m_StahlqualitaetInt = XmlConvert.ToInt32(reader.ReadElementString())
                         Exit Select
 
-                    ' Unknown elements are skipped so that files with extra fields still load. An
-                    ' unknown element with child elements makes ReadElementString throw, which
-                    ' ends the read through the Catch.
+                    ' Unknown elements are skipped whole, with any child elements, so that files
+                    ' with extra fields still load.
                     Case Else
-                        If reader.IsEmptyElement Then
-                            reader.Read()
-                        Else
-                            reader.ReadElementString()
-                        End If
+                        reader.Skip()
                         Exit Select
                 End Select
 
