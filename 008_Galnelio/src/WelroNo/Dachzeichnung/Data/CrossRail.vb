@@ -50,7 +50,7 @@ Public Class CrossRail
                     If value2 = "" Then
                         MyBase.ReadXml(reader)
                     Else
-                        reader.ReadElementString()
+                        reader.Skip()
                     End If
 
                 Else
