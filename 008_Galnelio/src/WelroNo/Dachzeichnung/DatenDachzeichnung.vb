@@ -171,7 +171,7 @@ Namespace PVscout.Dachzeichnung
                         ListePvGeneratorEinheiten = New List(Of Galnelio.Dachzeichnung.Data.IGeneratoreinheit)
 
                         ' The loop ends only at the end tag with this list's own name. Child
-                        ' elements are consumed by their own ReadXml or by Skip/ReadString, and
+                        ' elements are consumed by their own ReadXml or by Skip, and
                         ' Read() advances over text, whitespace and other non-element nodes.
                         Do Until (p_reader.LocalName = nodePvGeneratorEinheiten) And (p_reader.NodeType = XmlNodeType.EndElement)
                             If (p_reader.NodeType = XmlNodeType.Element) Then
@@ -277,9 +277,9 @@ Namespace PVscout.Dachzeichnung
                                             End If
                                         End If
                                     Case Else
-                                        ' Unknown child elements are passed over with ReadString
+                                        ' Unknown child elements are passed over with Skip
                                         ' instead of raising.
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 Exit Do
@@ -310,7 +310,7 @@ Namespace PVscout.Dachzeichnung
                                             End If
                                         End If
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 Exit Do
@@ -341,7 +341,7 @@ Namespace PVscout.Dachzeichnung
                                             End If
                                         End If
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 Exit Do
@@ -377,7 +377,7 @@ Namespace PVscout.Dachzeichnung
                                             End If
                                         End If
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 Exit Do
@@ -412,7 +412,7 @@ Namespace PVscout.Dachzeichnung
                                             End If
                                         End If
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 Exit Do
@@ -449,7 +449,7 @@ Namespace PVscout.Dachzeichnung
                                             End If
                                         End If
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 Exit Do
@@ -485,7 +485,7 @@ Namespace PVscout.Dachzeichnung
                                             End If
                                         End If
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 Exit Do
@@ -520,7 +520,7 @@ Namespace PVscout.Dachzeichnung
                                             End If
                                         End If
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 Exit Do
@@ -552,7 +552,7 @@ Namespace PVscout.Dachzeichnung
                                             End If
                                         End If
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 Exit Do
@@ -648,7 +648,7 @@ Namespace PVscout.Dachzeichnung
                                         modulfeldAluGrid.ReadXml(p_reader)
                                         m_ModulfeldInfoAluGrid.Add(modulfeldAluGrid)
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 ' End of input inside this list returns False without reading the
@@ -679,7 +679,7 @@ Namespace PVscout.Dachzeichnung
                                         horizontalerPfeil.ReadXml(p_reader)
                                         m_PosHorizontalePfeile.Add(horizontalerPfeil)
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 ' End of input inside the arrow list returns False, and the arrows
@@ -707,7 +707,7 @@ Namespace PVscout.Dachzeichnung
                                         vertikalerPfeil.ReadXml(p_reader)
                                         m_PosVertikalePfeile.Add(vertikalerPfeil)
                                     Case Else
-                                        p_reader.ReadString()
+                                        p_reader.Skip()
                                 End Select
                             ElseIf Not p_reader.Read() Then
                                 ' End of input inside the arrow list returns False, and the arrows
