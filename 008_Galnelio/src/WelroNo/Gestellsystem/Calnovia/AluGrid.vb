@@ -101,10 +101,15 @@ Partial Public Class AluGrid
             ' The search starts from the application default and walks the database list in order
             ' until a module passes the check. Entries that are not available are set to Nothing,
             ' which keeps the loop going. The first approved entry ends the search.
-            While Berechnungen.PvModul Is Nothing OrElse ModulFuerAluGridZugelassen(Me.Berechnungen) = False
+            While j < liste.Count AndAlso (Berechnungen.PvModul Is Nothing OrElse ModulFuerAluGridZugelassen(Me.Berechnungen) = False)
                 Berechnungen.PvModul = DirectCast(IIf(liste(j).ArtikelIstVerfuegbar, liste(j), Nothing), Galnelio.Artikel.PVModul)
                 j = j + 1
             End While
+
+            If Berechnungen.PvModul Is Nothing OrElse ModulFuerAluGridZugelassen(Me.Berechnungen) = False Then
+                Berechnungen.PvModul = MyBase.Modul
+                Return
+            End If
 
             Modul = Berechnungen.PvModul
             ModWelroNo.g_dlgMain_UserAuswahlModultyp_holeWerteVonGui(Nothing, Berechnungen.PvModul)
@@ -112,6 +117,9 @@ Partial Public Class AluGrid
             Console.WriteLine("")
             Console.WriteLine(ex.StackTrace)
             Console.WriteLine(ex.Message)
+            If Not Berechnungen Is Nothing Then
+                Berechnungen.PvModul = MyBase.Modul
+            End If
         End Try
     End Sub
 
@@ -161,7 +169,7 @@ Partial Public Class AluGrid
             End If
             Return p_Berechnungen.PvModul.Laenderfreigabe.Equals(ModWelroNo.g_projekt.Anwenderdaten.LandLaenderfreigabe)
         Else
-            Return False
+            Return ret
         End If
 
     End Function
@@ -437,8 +445,10 @@ Partial Public Class AluGrid
         ' One connector per joint, counted during the cut above as pieces per rail minus one. A
         ' rail cut into 3 pieces needs 2.
         ret.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, New Decimal(m_AnzahlGrundtraegerVerbinder), 1, getVerbinder(), dz.ID))
-        ' One Windsafe sheet per module.
-        ret.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, New Decimal(dz.ListePVModule.Count), 1, Me.Berechnungen.WindsafeBlech.Artikel, dz.ID))
+        ' One Windsafe sheet per module, when a sheet is set.
+        If Not Me.Berechnungen.WindsafeBlech Is Nothing Then
+            ret.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, New Decimal(dz.ListePVModule.Count), 1, Me.Berechnungen.WindsafeBlech.Artikel, dz.ID))
+        End If
 
         ' AluGrid Plus takes 6 module clamps per module; the standard system takes 4.
         If m_isAluGridPlus = True Then
