@@ -49,7 +49,7 @@ Namespace Welvotia.Artikel
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
-
+                Throw
             End Try
         End Sub
 
