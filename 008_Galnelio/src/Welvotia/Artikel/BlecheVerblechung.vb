@@ -53,7 +53,7 @@ Namespace Welvotia.Artikel
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End Sub
@@ -76,8 +76,8 @@ Namespace Welvotia.Artikel
                     CType(Me.m_Oberflaeche, Base).ReadXml(p_reader)
 
                 Case "ArtDerVerblechung"
-                    ' An unknown kind name throws here; ReadXml catches it and the remaining
-                    ' elements are not read.
+                    ' An unknown kind name throws here; ReadXml passes it on to the caller and the
+                    ' remaining elements are not read.
                     Me.m_ArtDerVerblechung = System.Enum.Parse(GetType(ArtDerVerblechung), p_reader.ReadElementString())
 
                 Case "Blechtyp"
