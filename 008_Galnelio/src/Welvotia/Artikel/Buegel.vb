@@ -42,7 +42,7 @@ Partial Public Class Buegel
             End While
             p_reader.ReadEndElement()
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
