@@ -59,7 +59,7 @@ Namespace Welvotia.Typ
             If p_objA Is Nothing Or p_objB Is Nothing Then
                 Return False
             End If
-            If Not TypeOf p_objA Is FremdKunde AndAlso Not TypeOf p_objB Is FremdKunde Then Return p_objA.GetType Is p_objB.GetType
+            If Not TypeOf p_objA Is FremdKunde OrElse Not TypeOf p_objB Is FremdKunde Then Return p_objA.GetType Is p_objB.GetType
 
             Dim refA As FremdKunde = CType(p_objA, FremdKunde)
             Dim refB As FremdKunde = CType(p_objB, FremdKunde)
