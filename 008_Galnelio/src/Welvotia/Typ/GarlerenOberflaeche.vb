@@ -74,7 +74,7 @@ Public Class GarlerenOberflaeche
         'Falls einer der beiden Nothing ist
         If p_objA Is Nothing OrElse p_objB Is Nothing Then Return False
 
-        If TypeOf p_objA Is GarlerenOberflaeche OrElse TypeOf p_objB Is GarlerenOberflaeche Then
+        If TypeOf p_objA Is GarlerenOberflaeche AndAlso TypeOf p_objB Is GarlerenOberflaeche Then
 
             'Casten als der normalen Datentyp
             Dim ItemA As GarlerenOberflaeche = p_objA
@@ -85,7 +85,7 @@ Public Class GarlerenOberflaeche
 
         End If
 
-        ' When neither argument is a GarlerenOberflaeche, they count as equal only if their runtime
+        ' When not both arguments are a GarlerenOberflaeche, they count as equal only if their runtime
         ' types match.
         Return p_objA.GetType() Is p_objB.GetType()
 
