@@ -62,7 +62,7 @@ Namespace Welvotia.Typ
 
             If p_objA Is Nothing OrElse p_objB Is Nothing Then Return False
 
-            If Not TypeOf p_objA Is Glasdicke AndAlso Not TypeOf p_objB Is Glasdicke Then Return p_objA.GetType Is p_objB.GetType
+            If Not TypeOf p_objA Is Glasdicke OrElse Not TypeOf p_objB Is Glasdicke Then Return p_objA.GetType Is p_objB.GetType
 
             Dim refA As Glasdicke = CType(p_objA, Glasdicke)
             Dim refB As Glasdicke = CType(p_objB, Glasdicke)
