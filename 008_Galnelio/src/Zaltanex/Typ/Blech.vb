@@ -206,7 +206,6 @@ Partial Public Class Blech
                             Case 1.5 To 9
                                 _zul_F_N = 1950
                         End Select
-                        _zul_F_N *= 1000
                     Case Blechart.Aluminium215
                         Select Case m_Blechdicke_mm
                             Case 0.5 To 0.59
