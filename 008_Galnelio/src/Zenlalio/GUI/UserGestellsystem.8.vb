@@ -33,9 +33,9 @@ Partial Public Class UserGestellsystem
         ' value leaves bmp unset.
         Select Case selectedSystem
             Case Klemmsystem.ALUMINIUM
-                bmp = Global.My.Resources.Zenlalio.modulklemme_velterex_schwarz
-            Case Klemmsystem.ALUMINIUM_ELOXIERT
                 bmp = Global.My.Resources.Zenlalio.modulklemme_velterex_alu
+            Case Klemmsystem.ALUMINIUM_ELOXIERT
+                bmp = Global.My.Resources.Zenlalio.modulklemme_velterex_schwarz
             Case Klemmsystem.TELESKOPKLEMME
                 bmp = Global.My.Resources.Zenlalio.modulklemme_velterex_alu_teleskopklemme
             Case Klemmsystem.TELESKOPKLEMME_ELOXIERT
@@ -46,6 +46,7 @@ Partial Public Class UserGestellsystem
         ' pbModulklemme, so the box is hidden to keep a picture of a different clamp out of sight.
         If Not bmp Is Nothing Then
             pbModulklemme.Image = bmp
+            pbModulklemme.Visible = True
         Else
             pbModulklemme.Visible = False
         End If
