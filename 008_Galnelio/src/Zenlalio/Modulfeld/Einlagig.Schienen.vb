@@ -145,7 +145,7 @@ Partial Public Class Einlagig
                         Dim SizeSchieneErste As New SizeF(stre.Laenge / 10, Schienenbreite_m * 100)
 
                         ' wieviele Zwischenschienen benötige ich.
-                        Dim bel_lk As Integer = CInt(System.Math.Floor(stre.Laenge / System.Convert.ToDouble(Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm)))
+                        Dim bel_lk As Integer = CInt(System.Math.Ceiling(stre.Laenge / System.Convert.ToDouble(Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm + Me.Gestellsystem.Dehnungsfuge.xBreite_mm))) - 1
 
                         Dim loopStream As Double = stre.Laenge
 
@@ -234,7 +234,7 @@ Partial Public Class Einlagig
 
 
                         ' wieviele Zwischenschienen benötige ich.
-                        Dim bel_lk As Integer = CInt(System.Math.Floor(stre.Laenge / System.Convert.ToDouble(Me.Gestellsystem.Dehnungsfuge.YAbstandBeginnNach_mm)))
+                        Dim bel_lk As Integer = CInt(System.Math.Ceiling(stre.Laenge / System.Convert.ToDouble(Me.Gestellsystem.Dehnungsfuge.YAbstandBeginnNach_mm + Me.Gestellsystem.Dehnungsfuge.yBreite_mm))) - 1
 
 
                         Dim loopStream As Double = stre.Laenge
