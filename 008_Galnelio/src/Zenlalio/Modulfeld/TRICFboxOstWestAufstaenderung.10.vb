@@ -101,8 +101,8 @@ Namespace Zenlalio.Modulfeld
                     If TypeOf spalte(indexReihe) Is PVModulTRICF Then
                         Dim modul As PVModulTRICF = CType(spalte(indexReihe), PVModulTRICF)
                         Dim daten As New BasisGestellZenlalio.Modulfelddaten()
-                        daten.AnzahlModuleSenkrecht = moduleNachSpalten.Count
-                        daten.AnzahlModuleWaagrecht = spalte.Count
+                        daten.AnzahlModuleSenkrecht = spalte.Count
+                        daten.AnzahlModuleWaagrecht = moduleNachSpalten.Count
                         daten.IndexReihe = indexReihe + 1
                         daten.IndexSpalte = indexSpalte + 1
                         setzeBereichDesModuls(modul, daten)
