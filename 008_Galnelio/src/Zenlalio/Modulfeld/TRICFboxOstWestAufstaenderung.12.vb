@@ -240,7 +240,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
             For x As Integer = 3 To p_AnzahlModuleWaagrecht - 2
                 list1.Add(x)
             Next
-        Else
+        ElseIf (p_AnzahlModuleWaagrecht > 8) Then
             ' Example: 10 modules gives 3, 4, 7, 8. 9 modules gives 3, 4, 6, 7.
             For x As Integer = 3 To 4
                 list1.Add(x)
