@@ -148,6 +148,12 @@ Namespace Zenlalio.Modulfeld
             While pvEinheitenOhneFeldZuweisung.Count > 0
                 Dim zusammenhaengendeEinheiten As New List(Of IGeneratorEinheit)()
                 zusammenhaengendeEinheiten = erzeugeZusammenhaengendesFeld(pvEinheitenOhneFeldZuweisung(0), zusammenhaengendeEinheiten)
+                ' A back-link may have been replaced, so units that link into the field are added too.
+                Dim verbundeneEinheit = findeVerbundeneEinheit(pvEinheitenOhneFeldZuweisung, zusammenhaengendeEinheiten)
+                While verbundeneEinheit IsNot Nothing
+                    zusammenhaengendeEinheiten = erzeugeZusammenhaengendesFeld(verbundeneEinheit, zusammenhaengendeEinheiten)
+                    verbundeneEinheit = findeVerbundeneEinheit(pvEinheitenOhneFeldZuweisung, zusammenhaengendeEinheiten)
+                End While
                 If listeModulFelder Is Nothing Then
                     listeModulFelder = New List(Of IModulFeld)()
                 End If
@@ -208,6 +214,10 @@ Namespace Zenlalio.Modulfeld
             Return p_ZusamemnHaengendeeinheiten
         End Function
 
+
+        Private Shared Function findeVerbundeneEinheit(ByVal p_einheiten As List(Of IGeneratorEinheit), ByVal p_feld As List(Of IGeneratorEinheit)) As GeneratorEinheitControl
+            Return p_einheiten.OfType(Of GeneratorEinheitControl)().FirstOrDefault(Function(e) Not p_feld.Contains(e) AndAlso (p_feld.Contains(e.LinkerNachbar) OrElse p_feld.Contains(e.RechterNachbar) OrElse p_feld.Contains(e.ObererNachbar) OrElse p_feld.Contains(e.UntererNachbar)))
+        End Function
 
         Private Shared Function convert(ByVal pvmodule As List(Of Galnelio.Dachzeichnung.Controls.PVModul)) As List(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)
             Dim modul As New List(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)()
