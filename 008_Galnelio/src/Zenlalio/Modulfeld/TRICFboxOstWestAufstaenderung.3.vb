@@ -40,7 +40,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
                     ' Laenge 25000 mm, XAbstandBeginnNach_mm 10000 and xBreite_mm 20 give pieces
                     ' starting at 0 and 10020 mm, then a rest rail at 20040 mm that is 4960 mm
                     ' long.
-                    Dim anzahlSchienen As Integer = Math.Floor(teilstrecke.Laenge / p_Dehnungsfuge.XAbstandBeginnNach_mm)
+                    Dim anzahlSchienen As Integer = Math.Ceiling(teilstrecke.Laenge / CDbl(p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm)) - 1
                     Dim restlaenge As Double = teilstrecke.Laenge
 
                     For i = 0 To anzahlSchienen - 1
@@ -81,7 +81,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
 
                     ' This is the same split as the crosswise branch, but along Y with the Y joint
                     ' values.
-                    Dim anzahlSchienen As Integer = Math.Floor(teilstrecke.Laenge / p_Dehnungsfuge.YAbstandBeginnNach_mm)
+                    Dim anzahlSchienen As Integer = Math.Ceiling(teilstrecke.Laenge / CDbl(p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm)) - 1
                     Dim restlaenge As Double = teilstrecke.Laenge
 
                     For i = 0 To anzahlSchienen - 1
