@@ -327,12 +327,12 @@ Namespace Zenlalio.Modulfeld
             Dim mtxRoterBereich As New Dictionary(Of Integer, List(Of Integer))
 
             ' Für Senkrecht
-            For ReihenIndex As Integer = 2 To md.AnzahlModuleSenkrecht
+            For ReihenIndex As Integer = 1 To md.AnzahlModuleSenkrecht
                 If ReihenIndex > md.AnzahlModuleSenkrecht Then Exit For
 
                 ' Einstellungen (senkrecht)
                 Dim SenkrechteRandbreite As Integer = 0
-                ' The loop starts at row 2, so row 1 is never red. With all four flags set, rows
+                ' Row 1, like row N, gets red edge columns only when its side flag is off. With all four flags set, rows
                 ' 1, 2, N-1 and N are already fully yellow or blue. Rows 3, 4, N-3 and N-2 get the
                 ' rest of their row, and the other rows get columns 3 to 4 from each side. With 20
                 ' columns that is 3, 4, 17 and 18.
