@@ -275,7 +275,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
         r_bedarfsListe.AnzahlTRICF = PvModule.Where(Function(pvm) TypeOf pvm Is Zenlalio.Dachzeichnung.Controls.PVModulTRICF).Count + r_bedarfsListe.AnzahlTRICF
 
         'PVModulTRICF 
-        For Each l_ModulTRICF As Zenlalio.Dachzeichnung.Controls.PVModulTRICF In PvModule
+        For Each l_ModulTRICF As Zenlalio.Dachzeichnung.Controls.PVModulTRICF In PvModule.OfType(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)()
             'für jedes gültige PVModul eine TRICFKlemme
             For Each z_modul As Galnelio.Dachzeichnung.Controls.PVModul In r_roofElemente.ListePVModule
                 ' Only the first module in the roof list with the same generator unit id gets the
