@@ -69,15 +69,17 @@ Partial Public Class TRICFboxSuedAufstaenderung
                         t_rail.Add(t_Schiene)
                         t_restlaenge -= (p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm)
                     Next
-                    t_pt = New PointF(p_Referenzkante / 10, (t_strecke.Start + (p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm) * t_anztl) / 10)
-                    t_laenge = New SizeF(p_Schienenbreite_m * 100, t_restlaenge / 10)
-                    Dim t_Schienef As New Controls.Rail(t_pt, p_Skalierungsfaktor, p_RoofElemente, t_laenge, New List(Of Integer), p_ArtDerSchiene)
-                    t_Schienef.Selected = True
-                    t_rail.Add(t_Schienef)
+                    If t_restlaenge > 0 Then
+                        t_pt = New PointF(p_Referenzkante / 10, (t_strecke.Start + (p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm) * t_anztl) / 10)
+                        t_laenge = New SizeF(p_Schienenbreite_m * 100, t_restlaenge / 10)
+                        Dim t_Schienef As New Controls.Rail(t_pt, p_Skalierungsfaktor, p_RoofElemente, t_laenge, New List(Of Integer), p_ArtDerSchiene)
+                        t_Schienef.Selected = True
+                        t_rail.Add(t_Schienef)
+                    End If
                 Else
                     Dim t_pt As New PointF(p_Referenzkante / 10, t_strecke.Start / 10)
                     Dim t_laenge As New SizeF(p_Schienenbreite_m * 100, t_strecke.Laenge / 10)
-                    Dim t_Schiene As New Controls.Rail(t_pt, p_Skalierungsfaktor, p_RoofElemente, t_laenge, New List(Of Integer), enumArtDerSchiene.Standard)
+                    Dim t_Schiene As New Controls.Rail(t_pt, p_Skalierungsfaktor, p_RoofElemente, t_laenge, New List(Of Integer), p_ArtDerSchiene)
                     t_Schiene.Selected = True
                     t_rail.Add(t_Schiene)
                 End If
@@ -101,7 +103,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
             t_kritische_x_abstaende.Add(Links_m * 1000 + Me.Gestellsystem.getBoxenabstandGemittelt(Modulfeldbreite_m) * 1000 * i)
         Next
         '############################# neue Punktelogik
-        For Each spaltenliste In ModulReihenVonOben.Values
+        For Each spaltenliste In ModulSpaltenVonLinks.Values
             For Each modulspalte In spaltenliste
                 Dim t_xp_links As Double = 0
                 Dim t_xp_rechts As Double = 0
