@@ -189,10 +189,10 @@ Namespace Zenlalio.Modulfeld
 
 				End If
 
-				' Every neighbour must be a PVModulTRICF or the loop cast fails. Only Normal
+				' Only neighbours that are a PVModulTRICF are marked. Only Normal
 				' modules become Stoer, so Rand and Eck marks are kept, and duplicates in Nachbarn
 				' do no harm.
-				For Each pvm As PVModulTRICF In Nachbarn
+				For Each pvm As PVModulTRICF In Nachbarn.OfType(Of PVModulTRICF)()
 					If pvm.ID <> p_AusgangsPvModul.ID Then
 						If pvm.Bereich = BasisGestellZenlalio.Bereich.Normal Then
 							pvm.Bereich = BasisGestellZenlalio.Bereich.Stoer
