@@ -114,10 +114,10 @@ Namespace Zenlalio.Modulfeld
                       Dim BereichStart As Double = Modul.SpaltenPosition
                       Dim BereichEnde As Double = Modul.PositionX
                       Dim ReiheRechts As List(Of PVModul) = ModulReihen.Values.ElementAtOrDefault(AufReihe)
-                      ' The scan starts at the row's second module and ends at the first TRICF
+                      ' The scan starts right of the current module and ends at the first TRICF
                       ' module whose top gap is not over 5 m. Non-TRICF modules are passed over
                       ' without ending the zone.
-                      For IndexRechts As Integer = 1 To ReiheRechts.Count - 1
+                      For IndexRechts As Integer = AufSpalte + 1 To ReiheRechts.Count - 1
                         Dim ModulRechts As PVModulTRICF = TryCast(ReiheRechts(IndexRechts), PVModulTRICF)
                         If ModulRechts IsNot Nothing Then
                           If ModulRechts.StatusAbstandOben <> EnumStatusAbstaende.Groesser5Meter Then
@@ -137,9 +137,9 @@ Namespace Zenlalio.Modulfeld
                       Dim BereichLinksStart As Double = Modul.SpaltenPosition
                       Dim BereichLinksEnde As Double = Modul.PositionX
                       Dim ReiheLinks As List(Of PVModul) = ModulReihen.Values.ElementAtOrDefault(AufReihe)
-                      ' The scan runs from the second-to-last module towards the start of the row,
+                      ' The scan runs from the module left of the current one towards the start of the row,
                       ' with the same stop rule as the rightward scan.
-                      For IndexLinks As Integer = ReiheLinks.Count - 2 To 0 Step -1
+                      For IndexLinks As Integer = AufSpalte - 1 To 0 Step -1
                         Dim ModulLinks As PVModulTRICF = TryCast(ReiheLinks(IndexLinks), PVModulTRICF)
                         If ModulLinks IsNot Nothing Then
                           If ModulLinks.StatusAbstandOben <> EnumStatusAbstaende.Groesser5Meter Then
