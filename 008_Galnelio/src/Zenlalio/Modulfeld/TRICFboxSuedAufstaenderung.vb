@@ -261,9 +261,11 @@ Namespace Zenlalio.Modulfeld
             ' Only modules outside the edge zones count toward this total.
             r_bedarfsListe.AnzahlModuleOhneRandbereich = Me.PvModule.Where(Function(modul) Not modul.IstInRandbereich).Count + r_bedarfsListe.AnzahlModuleOhneRandbereich
 
-            ' The loop variable is typed PVModulTRICF, so any other module type in PvModule throws
-            ' InvalidCastException here.
-            For Each modul As PVModulTRICF In Me.PvModule
+            ' Only modules of type PVModulTRICF are transferred; any other module type in PvModule
+            ' is skipped here.
+            For Each pvModul In Me.PvModule
+                Dim modul = TryCast(pvModul, PVModulTRICF)
+                If modul Is Nothing Then Continue For
                 For Each roofModul In r_roofElemente.ListePVModule
                     ' Modules are matched by ID, and only the first matching roof module gets the
                     ' substructure.
