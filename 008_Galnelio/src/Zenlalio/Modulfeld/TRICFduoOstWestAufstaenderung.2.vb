@@ -34,7 +34,7 @@ Namespace Zenlalio.Modulfeld
                         p_sizeOfPvReihe = New SizeF(CType(phStrecke.Laenge / 10, Single), CType((p_Schienenbreite_m * 100), Single))
                         ' Die Schiene ist nicht zusammenhängend.  
 
-                        Dim anzahlFelderLinkeDuoReihe As Integer = Math.Floor(phStrecke.Laenge / CDbl(p_Dehnungsfuge.XAbstandBeginnNach_mm))
+                        Dim anzahlFelderLinkeDuoReihe As Integer = Math.Ceiling(phStrecke.Laenge / CDbl(p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm)) - 1
                         Dim AbstandLaengsuebrig As Double = phStrecke.Laenge
                         ' With length 10000, a joint spacing of 4000 and a joint width of 50, this
                         ' makes two 4000 pieces at Start and Start + 4050. The right-hand piece
