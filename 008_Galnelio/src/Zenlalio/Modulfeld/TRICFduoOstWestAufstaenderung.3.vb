@@ -29,7 +29,7 @@ Namespace Zenlalio.Modulfeld
                 For Each pvModuleMitGleichemRand As List(Of S.Controls.IGeneratorEinheit) In moduleNachRandabstand.Values
                     ' einen Rand mitzählen, da durch Mittelklemmen verdeckt
                     ' dann pro Rand pro Modul 2 Klemmen und auf einer Seite nochmals 2 verdeckt, also 4 Klemmen pro Rand
-                    anzahlRandmodule = (From pv In pvModuleMitGleichemRand Where pv.MountingRail_DistanceStart = pv.MountingRail_DistanceStart).Count
+                    anzahlRandmodule = (From pv In pvModuleMitGleichemRand Where pv Is pvModuleMitGleichemRand.First()).Count
 
                     anzahlModule += (pvModuleMitGleichemRand.Count - anzahlRandmodule) * 4
                 Next
