@@ -194,7 +194,7 @@ Namespace Zenlalio.Modulfeld
             Dim generatorEinheiten As New List(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)
             ' Each generator unit is collected once, in order of its first module. The cast throws
             ' if a unit is not a GeneratorEinheitControl.
-            For Each modul In p_ListeModule
+            For Each modul In querModule
                 If Not generatorEinheiten.Contains(DirectCast(modul.PvGeneratorEinheit, PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)) Then
                     generatorEinheiten.Add(DirectCast(modul.PvGeneratorEinheit, PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl))
                     If ersteGeneratorEinheit Is Nothing Then
