@@ -154,9 +154,9 @@ Namespace Zenlalio.Modulfeld
                         Dim szp As New System.Drawing.SizeF(CSng(strecke.Laenge / 10.0), CSng(p_Schienenbreite_m * 100))
                         ' For a 5000 mm span, 2000 mm spacing and a 20 mm joint, anz = 2. That
                         ' gives rails of 2000 at offsets 0 and 2020, then the end rail at 4040
-                        ' with 5000 - 2 * 2020 = 960. anz is at least 1 because the span is longer
-                        ' than the spacing.
-                        Dim anz As Integer = Math.Floor(strecke.Laenge / Convert.ToDouble(p_Dehnungsfuge.XAbstandBeginnNach_mm))
+                        ' with 5000 - 2 * 2020 = 960. anz is 0 when the span is not longer than the
+                        ' spacing plus the joint width.
+                        Dim anz As Integer = Math.Ceiling(strecke.Laenge / Convert.ToDouble(p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm)) - 1
                         Dim reststrecke As Double = strecke.Laenge
                         For i As Integer = 0 To CInt(anz) - 1
                             refp = New System.Drawing.PointF(CSng((strecke.Start + Convert.ToDouble((p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm) * i)) / 10.0), CSng(p_Referenzkante / 10.0))
@@ -193,7 +193,7 @@ Namespace Zenlalio.Modulfeld
                         Dim szp As New System.Drawing.SizeF(CSng(p_Schienenbreite_m * 100), CSng(strecke.Laenge / 10.0))
                         ' This uses the same arithmetic as the horizontal case, with the Y spacing
                         ' and Y joint width.
-                        Dim anz As Integer = Math.Floor(strecke.Laenge / Convert.ToDouble(p_Dehnungsfuge.YAbstandBeginnNach_mm))
+                        Dim anz As Integer = Math.Ceiling(strecke.Laenge / Convert.ToDouble(p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm)) - 1
                         Dim reststrecke As Double = strecke.Laenge
                         For i As Integer = 0 To CInt(anz) - 1
                             refp = New System.Drawing.PointF(CSng(p_Referenzkante / 10.0), CSng((strecke.Start + Convert.ToDouble((p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm) * i)) / 10.0))
@@ -213,7 +213,7 @@ Namespace Zenlalio.Modulfeld
 
                         Dim refp As New System.Drawing.PointF(CSng(p_Referenzkante / 10.0), CSng(strecke.Start / 10.0))
                         Dim szp As New System.Drawing.SizeF(CSng(p_Schienenbreite_m * 100), CSng(strecke.Laenge / 10.0))
-                        unterrail = New Rail(refp, p_Skalierungsfaktor, p_RoofElemente, szp, New System.Collections.Generic.List(Of Integer), enumArtDerSchiene.Montageschiene)
+                        unterrail = New Rail(refp, p_Skalierungsfaktor, p_RoofElemente, szp, New System.Collections.Generic.List(Of Integer), p_ArtDerSchiene)
                         unterrail.Selected = True
                         result.Add(unterrail)
                     End If
