@@ -131,12 +131,12 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                         oben = pvmTRICF.Top_cm * 10
                                         links = pvmTRICF.Left_cm * 10
                                         rechts = pvmTRICF.Right_cm * 10
-                                        ' Walks the row from its second module, not from this one.
+                                        ' Walks the row from the module after this one.
                                         ' It widens rechts over each PVModulTRICF whose bottom gap
                                         ' is also over 5 m and stops at the first one that isn't.
                                         ' Other module types are passed over without stopping.
                                         reihenlisteRechts = reihe.Values.ElementAtOrDefault(i)
-                                        For indexRechts = 1 To reihenlisteRechts.Count - 1
+                                        For indexRechts = j + 1 To reihenlisteRechts.Count - 1
                                             pvmNachRechts = TryCast(reihenlisteRechts(indexRechts), PVModulTRICF)
                                             If pvmNachRechts IsNot Nothing Then
                                                 If pvmNachRechts.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter Then
@@ -158,8 +158,8 @@ Partial Public Class TRICFduoSuedAufstaenderung
                                         rechts2 = pvmTRICF.Right_cm * 10
                                         reihenlisteLinks = reihe.Values.ElementAtOrDefault(i)
                                         ' Same walk towards the left, starting at the
-                                        ' second-to-last module.
-                                        For indexLinks = reihenlisteLinks.Count - 2 To 0 Step -1
+                                        ' module before this one.
+                                        For indexLinks = j - 1 To 0 Step -1
                                             pvmNachLinks = TryCast(reihenlisteLinks(indexLinks), PVModulTRICF)
                                             If pvmNachLinks IsNot Nothing Then
                                                 If pvmNachLinks.StatusAbstandUnten = EnumStatusAbstaende.Groesser5Meter Then
