@@ -31,12 +31,12 @@ Namespace Zenlalio.Modulfeld
             Get
                 If DachKonstruktionenAusrichtungVertikal Then
                     If Gestellsystem.Querrichtung Then
-                        Return CDbl(Gestellsystem.Abstand_Dachhaken_mm)
+                        Return CDbl(Gestellsystem.Abstand_Dachhaken_mm) / 10
                     Else
-                        Return CDbl(Gestellsystem.Abstand_Dachhaken_mm)
+                        Return CDbl(Gestellsystem.Abstand_Dachhaken_mm) / 10
                     End If
                 Else
-                    Return CDbl(Gestellsystem.Abstand_Dachhaken_mm)
+                    Return CDbl(Gestellsystem.Abstand_Dachhaken_mm) / 10
                 End If
             End Get
         End Property
