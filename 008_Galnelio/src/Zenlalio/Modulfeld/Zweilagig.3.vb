@@ -39,7 +39,7 @@ Namespace Zenlalio.Modulfeld
                         Dim tmpSchieneBottomRight As New SizeF(CSng(streckenSegment.Laenge / 10), CSng(p_Schienenbreite_m * 100))
 
                         ' Teile die größere Schiene in x Teile und füge kleinere Schiene dazwischen ein
-                        Dim anzahlTeileSumme_Guts As Integer = Math.Floor(streckenSegment.Laenge / p_Dehnungsfuge.XAbstandBeginnNach_mm)
+                        Dim anzahlTeileSumme_Guts As Integer = Math.Ceiling(streckenSegment.Laenge / (p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm)) - 1
                         Dim tmpGroesseVerbleibendeSchieneGuts_mm As Double = streckenSegment.Laenge
                         ' Each full piece is XAbstandBeginnNach_mm long, and piece k starts k
                         ' times (piece length + joint width) after the segment start. For example,
@@ -89,7 +89,7 @@ Namespace Zenlalio.Modulfeld
                         Dim tmpSchieneBottomRight As New SizeF(CSng(p_Schienenbreite_m * 100), CSng(streckenSegment.Laenge / 10))
 
                         ' Teile die größere Schiene in x Teile und füge kleinere Schiene dazwischen ein
-                        Dim anzahlTeileSumme_Guts As Integer = Math.Floor(streckenSegment.Laenge / p_Dehnungsfuge.YAbstandBeginnNach_mm)
+                        Dim anzahlTeileSumme_Guts As Integer = Math.Ceiling(streckenSegment.Laenge / (p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm)) - 1
                         Dim tmpGroesseVerbleibendeSchieneGuts_mm As Double = streckenSegment.Laenge
                         For k = 0 To anzahlTeileSumme_Guts - 1
                             tmpSchieneTopLeft = New PointF(CSng(p_Referenzkante / 10), CSng((streckenSegment.Start + (p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm) * k) / 10))
