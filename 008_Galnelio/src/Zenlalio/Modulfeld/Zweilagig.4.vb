@@ -257,7 +257,7 @@ Partial Public Class Zweilagig
             ' 60. Rails are added until rails × columns reach that, so with 5 columns this takes
             ' 12 rails.
             Dim anzahlNichtWendigeModulen As Integer = Math.Ceiling(GeneratorFlaeche_m2 * getHakenProQmTheoretisch)
-            While anzahlNichtWendigeUEisen < anzahlNichtWendigeModulen
+            While spalten > 0 AndAlso anzahlNichtWendigeUEisen < anzahlNichtWendigeModulen
 
                 anzahlUEisen += 1
                 anzahlNichtWendigeUEisen = anzahlUEisen * spalten
@@ -318,7 +318,7 @@ Partial Public Class Zweilagig
             Dim vsatz As Single = Oben_m * 100 + vsatzTemp
             Dim anzahlNichtWendigeUEisen As Integer = spalten 'muss ja nur 1 pro Reihe liegen
             Dim anzahlNichtWendigeModulen As Integer = Math.Ceiling(GeneratorFlaeche_m2 * getHakenProQmTheoretisch)
-            While anzahlNichtWendigeUEisen < anzahlNichtWendigeModulen
+            While spalten > 0 AndAlso anzahlNichtWendigeUEisen < anzahlNichtWendigeModulen
                 anzahlUEisen += 1
                 anzahlNichtWendigeUEisen = anzahlUEisen * spalten
             End While
