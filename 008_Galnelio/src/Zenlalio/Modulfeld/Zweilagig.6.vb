@@ -176,7 +176,7 @@ Namespace Zenlalio.Modulfeld
                     'Prüfen ob Module einen untere Nachbar hat
                     '-> Prüfen ob das Modul einen unteren Nachbarn hat ?
                     If (l_NachbarOben - p_AbstandVertikal_mm) <= l_ModulUnten _
-                    AndAlso l_NachbarOben > l_ModulOben Then
+                    AndAlso l_NachbarOben >= l_ModulUnten Then
                         Dim l_FuerNachbarLinks_unterRechts As Boolean = l_NachbarLinks >= l_ModulLinks _
                                                                         AndAlso l_NachbarLinks <= l_ModulRechts
                         Dim l_FuerNachbarRechts_unterRechts As Boolean = l_NachbarRechts >= l_ModulLinks _
