@@ -122,7 +122,7 @@ Partial Public Class Klemmsystem
         Then
             Return True
 
-        ElseIf ((((p_objA IsNot Nothing) And (p_objB Is Nothing)) OrElse ((p_objA Is Nothing) And (p_objB IsNot Nothing))) OrElse (p_objA.m_TextKey <> p_objB.m_TextKey)) OrElse (p_objA.m_NameResourceStreamIcon.Trim <> p_objB.m_NameResourceStreamIcon.Trim) OrElse (p_objA.m_SpaltZwischenDenModulen_mm <> p_objB.m_SpaltZwischenDenModulen_mm) OrElse Not PVModulrahmen.Equals(p_objA.m_RahmenArt, p_objB.m_RahmenArt) _
+        ElseIf ((((p_objA IsNot Nothing) And (p_objB Is Nothing)) OrElse ((p_objA Is Nothing) And (p_objB IsNot Nothing))) OrElse (p_objA.m_TextKey <> p_objB.m_TextKey)) OrElse (If(p_objA.m_NameResourceStreamIcon, String.Empty).Trim <> If(p_objB.m_NameResourceStreamIcon, String.Empty).Trim) OrElse (p_objA.m_SpaltZwischenDenModulen_mm <> p_objB.m_SpaltZwischenDenModulen_mm) OrElse Not PVModulrahmen.Equals(p_objA.m_RahmenArt, p_objB.m_RahmenArt) _
         Then
             Return False
         Else
@@ -194,7 +194,7 @@ Partial Public Class Klemmsystem
                             m_TextKey = CStr(reader.ReadElementString())
 
                         Else
-                            reader.ReadElementString()
+                            reader.Skip()
 
                         End If
 
