@@ -40,7 +40,7 @@ Namespace elmenia.Artikel
                 'jetzt müßte der Element "selectstring" zuende sein
                 p_reader.ReadEndElement()
             Catch ex As Exception
-
+                Throw
             End Try
 
         End Sub
