@@ -65,7 +65,7 @@ Namespace elmenia.Artikel
 
                 p_reader.ReadEndElement()
             Catch ex As Exception
-                ' dummy
+                Throw
             End Try
         End Sub
 
