@@ -52,16 +52,16 @@ Partial Class UserGestellsystemAuslastung
         If Me.comboTraegerProfilArt.Enabled = True Then
             Dim schienentyp As elmenia.Typ.Schienentyp = DirectCast(Me.comboTraegerProfilArt.SelectedItem, elmenia.Typ.Schienentyp)
 
-            ' Auflistung der Schienen alle wählen
+            ' Auflistung der Schienen: gewählte Schiene wählen
             For Each elem As System.Windows.Forms.ListViewItem In Me.lvAuslastungSchiene.Items
-                If elem IsNot Nothing Then
+                If elem IsNot Nothing AndAlso Object.Equals(elem.Tag, schienentyp) Then
                     elem.Selected = True
                     elem.Checked = True
                 End If
             Next
-            ' Auflistung der Schienen der Großgestelle alle wählen
+            ' Auflistung der Schienen der Großgestelle: gewählte Schiene wählen
             For Each elem As System.Windows.Forms.ListViewItem In Me.lvAuslastungSchienenGt.Items
-                If elem IsNot Nothing Then
+                If elem IsNot Nothing AndAlso Object.Equals(elem.Tag, schienentyp) Then
                     elem.Selected = True
                     elem.Checked = True
                 End If
@@ -80,7 +80,7 @@ Partial Class UserGestellsystemAuslastung
         If e.Item.Checked = False Then Exit Sub
 
         e.Item.Selected = True
-        Me.comboGestellsystemtyp.SelectedItem = e.Item.Tag
+        Me.comboTraegerProfilArt.SelectedItem = e.Item.Tag
         Me.auslegungAktualisierenMt()
 
         ' This keeps a single rail checked and selected in this list. The large-frame list is left
@@ -119,7 +119,7 @@ Partial Class UserGestellsystemAuslastung
         If e.Item.Checked = False Then Return
 
         e.Item.Selected = True
-        Me.comboGestellsystemtyp.SelectedItem = e.Item.Tag
+        Me.comboTraegerProfilArt.SelectedItem = e.Item.Tag
         Me.auslegungAktualisierenGt()
 
         For Each selItem As System.Windows.Forms.ListViewItem In Me.lvAuslastungSchienenGt.Items
