@@ -169,8 +169,10 @@ Partial Public Class UserGestellsystemAuslastung
 
         If CType(Me.comboGestellsystemTyp.SelectedItem, Gestellsystemtyp) = GestellsystemManager.ELMENIA_ZWEILAGIG Then
             Me.pbGestellsystem.Image = New Bitmap(Me.GetType().Assembly.GetManifestResourceStream("Bilder.GestellsystemZweilagig.png"))
-            Me.SchieneHakenSetzen(Me.lvAuslastungSchieneMt, CType(Me.lvHakenGt.Rows(0).ListObject, Haken))
-            Me.SchieneHakenSetzen(Me.lvAuslastungSchieneGt, CType(Me.lvHakenGt.Rows(0).ListObject, Haken))
+            If Me.lvHakenGt.Rows.Count > 0 Then
+                Me.SchieneHakenSetzen(Me.lvAuslastungSchieneMt, CType(Me.lvHakenGt.Rows(0).ListObject, Haken))
+                Me.SchieneHakenSetzen(Me.lvAuslastungSchieneGt, CType(Me.lvHakenGt.Rows(0).ListObject, Haken))
+            End If
         End If
 
         ' Only when a hook row is both visible and selected. Otherwise the wood-screw checkbox
