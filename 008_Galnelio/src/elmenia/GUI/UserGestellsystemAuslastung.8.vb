@@ -120,7 +120,7 @@ Partial Public Class UserGestellsystemAuslastung
             Me.Parent.IsLoading = False
         Else
             BerechneAuslastungSchienen(CDec(abstandBFMAktuell_m))
-            Me.Parent.IsLoading = True
+            Me.Parent.IsLoading = False
         End If
 
     End Sub
@@ -286,7 +286,6 @@ Partial Public Class UserGestellsystemAuslastung
                 End If
             Next
 
-            Stop
             Dim statAuslastung As Decimal = -1
 
             Dim subItem As New ListViewItem.ListViewSubItem
