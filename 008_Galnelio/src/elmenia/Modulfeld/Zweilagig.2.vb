@@ -37,7 +37,7 @@ Namespace elmenia.Modulfeld
 
 							' Example: stretch 5000 mm, spacing 2000 mm, joint 20 mm gives 2 full
 							' rails at 0 and 2020 mm, and a last rail of 960 mm at 4040 mm.
-							Dim AnzahlSchienenAnDerWesteite As Integer = Math.Floor(l_strecke.Laenge / p_Dehnungsfuge.XAbstandBeginnNach_mm)
+							Dim AnzahlSchienenAnDerWesteite As Integer = Math.Ceiling(l_strecke.Laenge / (p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm)) - 1
 
 							Dim Restlänge As Double = l_strecke.Laenge
 
@@ -102,7 +102,7 @@ Namespace elmenia.Modulfeld
 							l_groeße = New Drawing.SizeF(p_Schienenbreite_m * 100, l_strecke.Laenge / 10)
 
 
-							Dim AnzahlSchienen As Integer = Math.Floor(l_strecke.Laenge / p_Dehnungsfuge.YAbstandBeginnNach_mm)
+							Dim AnzahlSchienen As Integer = Math.Ceiling(l_strecke.Laenge / (p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm)) - 1
 
 							Dim Restlänge As Double = l_strecke.Laenge
 
