@@ -278,9 +278,9 @@ Namespace elmenia.Modulfeld
 						' Unlike the horizontal case, no tolerance is added here.
 						Dim modullaenge As Double = modulSpalte.Laenge_mm + Convert.ToDouble((EndklemmAbstand_m * 2) * 1000D)
 						'links
-						Dim links As Double = seitlicherModulAbstandX(i) + modulSpalte.ElementBreite_mm * 0.2
+						Dim links As Double = seitlicherModulAbstandX(i) + modulSpalte.ElementBreite_mm * p_SchienenEinrueckungProzent / 100
 						'rechts
-						Dim rechts As Double = seitlicherModulAbstandX(i) + modulSpalte.ElementBreite_mm - modulSpalte.ElementBreite_mm * 0.2
+						Dim rechts As Double = seitlicherModulAbstandX(i) + modulSpalte.ElementBreite_mm - modulSpalte.ElementBreite_mm * p_SchienenEinrueckungProzent / 100
 						' Here linkerPunkt and rechterPunkt are positions along Y, centred on the
 						' column.
 						Dim modulmitte As Double = (modulSpalte.Y_Oben_mm + modulSpalte.Y_Unten_mm) / 2
