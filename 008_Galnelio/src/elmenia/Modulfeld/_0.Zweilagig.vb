@@ -298,9 +298,15 @@ Partial Public Class Zweilagig
             Next
 
         Catch ex As Exception
-            ' Any exception ends the rebuild here, so the rail and point lists may be only partly
-            ' filled.
+            ' A failed rebuild leaves no partial rails or points, and every module of the field
+            ' is flagged as faulty.
             DebugX()
+            GrundSchienen.Clear()
+            ModultraegerSchienen.Clear()
+            BefestigungsPunkte.Clear()
+            For Each pvModul As Galnelio.Dachzeichnung.Controls.PVModul In PvModule
+                pvModul.HasError = True
+            Next
         End Try
 
     End Sub
