@@ -114,7 +114,7 @@ Namespace elmenia.Typ
         If p_objA.m_TextKey <> p_objB.m_TextKey Then Return False
         ' Icon names are compared trimmed, so " a.png" and "a.png" count as equal, while TextKey
         ' must match exactly.
-        If p_objA.m_NameResourceStreamIcon.Trim <> p_objB.m_NameResourceStreamIcon.Trim Then Return False
+        If (p_objA.m_NameResourceStreamIcon & String.Empty).Trim <> (p_objB.m_NameResourceStreamIcon & String.Empty).Trim Then Return False
         If p_objA.m_SpaltZwischenDenModulen_mm <> p_objB.m_SpaltZwischenDenModulen_mm Then Return False
         ' The frame type takes part in equality, so two systems with the same key but different
         ' frames differ.
@@ -298,7 +298,7 @@ Namespace elmenia.Typ
                         ' Unknown elements are skipped, so files with extra fields still load.
                         Case Else
                             ' skip
-                            reader.ReadElementString()
+                            reader.Skip()
                     End Select
                 Else
                     ' At end of input the method returns without reading the end element.
