@@ -3,10 +3,10 @@ Partial Public Class FrmDatabase
     ''' These flags are read only while initRegisterkarte runs, so changing one later adds or
     ''' removes no tab.
     ''' </summary>
-    Private m_ShowOverview As Boolean
-    Private m_ShowEdit As Boolean
-    Private m_ShowImportExport As Boolean
-    Private m_ShowCopy As Boolean
+    Private m_ShowOverview As Boolean = True
+    Private m_ShowEdit As Boolean = True
+    Private m_ShowImportExport As Boolean = True
+    Private m_ShowCopy As Boolean = True
 
     Sub New()
 
