@@ -102,7 +102,6 @@ Public Class FrmGestellsystem
             If Not checkForVelterex() Then
                 Return
             End If
-            Me.Close()
         End If
 
         If Me.Gestellsystem.Hersteller = PVscout.Gestellsystem.Hersteller.Welvotia Then
@@ -133,6 +132,8 @@ Public Class FrmGestellsystem
                     modDatenbankObrotor.setDatabaseKabelzubehoerObrotor(kabelzubehoer.Copy)
                 Catch ex As Exception
                     Console.WriteLine(ex.Message & "" & ex.StackTrace)
+                    MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return
                 End Try
             End If
         End If
