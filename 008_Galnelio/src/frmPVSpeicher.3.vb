@@ -67,6 +67,7 @@ Partial Public Class FrmPVSpeicher
                 Serialisation(Of List(Of PvSpeicher)).startSerialize(saveFile.FileName, pvListe, enumSerialisationType.xmlAttributes, False)
             Catch ex As Exception
                 getFrmMain().stopWartecursor()
+                MessageBox.Show(ex.Message, saveFile.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 getFrmMain().stopWartecursor()
                 If Not file Is Nothing Then
@@ -106,6 +107,8 @@ Partial Public Class FrmPVSpeicher
                 Serialisation(Of List(Of PvSpeicher)).startDeSerialize(openFile.FileName, pvSpeicherList, enumSerialisationType.xmlAttributes, False)
             Catch ex As Exception
                 getFrmMain().stopWartecursor()
+                MessageBox.Show(ex.Message, openFile.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
             Finally
                 getFrmMain().stopWartecursor()
                 If Not file Is Nothing Then
