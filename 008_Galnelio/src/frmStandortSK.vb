@@ -329,7 +329,7 @@ Partial Public Class FrmStandortSK
         Dim curColor As Color
         Dim lastColor As Color
         Dim nextColor As Color
-        Dim i As Integer = x
+        Dim i As Integer = Math.Max(x, 1)
         Dim treshold As Integer = 30
 
         ' Scans at most 30 pixels to the right, x through x+29, stopping at the image edge. A
@@ -337,8 +337,8 @@ Partial Public Class FrmStandortSK
         ' are skipped and two matching adjacent pixels are needed.
         Do While i < bmp.Width AndAlso i < x + treshold
             curColor = bmp.GetPixel(i, y)
-            ' At x = 0 this reads column -1 and GetPixel throws. There is no handler here, so the
-            ' exception reaches the calling mouse handler's Catch.
+            ' The right scan starts at column 1 at the least, so column -1 is never read. There is
+            ' no handler here, so any exception reaches the calling mouse handler's Catch.
             lastColor = bmp.GetPixel(i - 1, y)
 
             If curColor <> lastColor Then
