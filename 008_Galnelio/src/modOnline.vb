@@ -107,6 +107,7 @@ Friend Module ModOnline
 
                 'auf die Datei lesend zugreifen
                 updateDateiReader = New StreamReader(downloadPfadCheckdatei)
+                Try
 
                 Do While updateDateiReader.Peek() <> -1
 
@@ -157,7 +158,9 @@ Friend Module ModOnline
 
                 Loop
 
-                updateDateiReader.Close()
+                Finally
+                    updateDateiReader.Close()
+                End Try
 
                 'die Versionsinfo der Datenbanken vom Netz auslesen
                 onlineUriDBs = ModWeb.getHTTPResponse(r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(128724), ModPVscout.getWebProxy(), Nothing, Nothing, False, "", "", 0, False)
