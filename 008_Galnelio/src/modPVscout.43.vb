@@ -65,6 +65,9 @@ Partial Module ModPVscout
         Dim l_pvSpeicherOhne As Galnelio.Interface.Elektrik.IPvSpeicher
 
         l_listsysVirt = getElektrikIPvSpeicher()
+        If l_listsysVirt Is Nothing Then
+            l_listsysVirt = New List(Of Galnelio.Interface.Elektrik.IPvSpeicher)
+        End If
         l_simulationssystemListe = New List(Of Galnelio.Interface.Elektrik.IPvSpeicher)
         l_listeLeistungen_kW = New List(Of Integer)
         l_pvSpeicherMax = Nothing
@@ -80,13 +83,14 @@ Partial Module ModPVscout
         'PV-Speicher mit der höchsten und der niedrigsten Nennleistung suchen
         For Each l_iteratorPVSpeicher In l_listsysVirt
 
-            ' The strongest system is chosen from all systems, deactivated ones included. A weaker
-            ' system replaces the current weakest only when it is not deactivated.
+            ' The strongest system is chosen from all systems, deactivated ones included. A system
+            ' that is not deactivated replaces the current weakest when it is weaker or when the
+            ' current weakest is deactivated.
             If l_iteratorPVSpeicher.getNennleistung_w > l_pvSpeicherMax.getNennleistung_w Then
                 l_pvSpeicherMax = l_iteratorPVSpeicher
             End If
 
-            If l_iteratorPVSpeicher.getNennleistung_w < l_pvSpeicherMin.getNennleistung_w AndAlso Not l_iteratorPVSpeicher.getIstDeaktiviert Then
+            If Not l_iteratorPVSpeicher.getIstDeaktiviert AndAlso (l_pvSpeicherMin.getIstDeaktiviert OrElse l_iteratorPVSpeicher.getNennleistung_w < l_pvSpeicherMin.getNennleistung_w) Then
                 l_pvSpeicherMin = l_iteratorPVSpeicher
             End If
 
