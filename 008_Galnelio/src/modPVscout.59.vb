@@ -22,6 +22,7 @@ Partial Module ModPVscout
         Dim j As Integer
         Dim xmlWriter As System.Xml.XmlTextWriter
         Dim AS_encoding As System.Text.Encoding
+        Dim zufall As New Random()
 
         liste = getPVModulDatabase()
 
@@ -49,7 +50,7 @@ Partial Module ModPVscout
             xmlWriter.WriteStartElement(dictSprache(320808))
             xmlWriter.WriteAttributeString(dictSprache(111300), CStr(i + 1))
             xmlWriter.WriteAttributeString(dictSprache(320836), CStr(False))
-            xmlWriter.WriteElementString(dictSprache(320858), CStr(New Random().Next()))
+            xmlWriter.WriteElementString(dictSprache(320858), CStr(zufall.Next()))
             xmlWriter.WriteElementString(dictSprache(175978), Trim(liste(i).Name.ToString))
             xmlWriter.WriteStartElement(dictSprache(320872))
             ' Dimensions are divided by 1000, e.g. 1650 is written as 1.65. CStr uses the current
@@ -154,7 +155,7 @@ Partial Module ModPVscout
     ''' list. Other combinations are not checked.
     ''' </summary>
     Private Function testeVerkabelung() As Boolean
-        If g_projekt.Kombinationen Is Nothing Then Return False
+        If g_projekt.Kombinationen Is Nothing OrElse g_projekt.Kombinationen.Count = 0 Then Return False
         If g_projekt.Kombinationen(0) Is Nothing Then Return False
         If CType(g_projekt.Kombinationen(0), Galnelio.Auslegung.Kombination.Data).getVerschaltungen(False) Is Nothing Then
             Return False
