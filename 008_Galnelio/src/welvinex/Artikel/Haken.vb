@@ -146,7 +146,7 @@ Namespace welvinex.Artikel
                 p_reader.ReadEndElement()
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End Sub
@@ -178,18 +178,19 @@ Namespace welvinex.Artikel
                     GeeigneteDacheindeckungstypen = New List(Of Dacheindeckung)
                     p_reader.Read()
 
-                    Do Until (p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN OrElse p_reader.NodeType = XmlNodeType.EndElement)
+                    Do Until (p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN OrElse p_reader.NodeType = XmlNodeType.EndElement OrElse p_reader.EOF)
 
                         ' Nodes without a local name, such as whitespace, are stepped over until
                         ' the next element or end tag.
-                        Do While String.IsNullOrEmpty(p_reader.LocalName)
-                            p_reader.Read()
+                        Do While String.IsNullOrEmpty(p_reader.LocalName) AndAlso p_reader.Read()
                         Loop
 
                         If (p_reader.LocalName = c_XML_ELEMENT_DACHEINDECKUNG) Then
                             objDacheindeckung = New Dacheindeckung()
                             objDacheindeckung.ReadXml(p_reader)
                             GeeigneteDacheindeckungstypen.Add(objDacheindeckung)
+                        ElseIf (p_reader.NodeType <> XmlNodeType.EndElement) Then
+                            p_reader.Skip()
                         End If
 
                     Loop
