@@ -176,7 +176,9 @@ Namespace welvinex.Artikel
                                 If Galnelio.Typ.PVModulrahmen.Equals(objA.m_RahmenArt, objB.m_RahmenArt) Then
                                     If Galnelio.Typ.KlemmenArt.Equals(objA.m_KlemmenArt, objB.m_KlemmenArt) Then
                                         If (objA.m_Eloxiert = objB.m_Eloxiert) Then
-                                            Return True
+                                            If welvinex.Typ.Befestigungsart.Equals(objA.m_Befestigungsart, objB.m_Befestigungsart) Then
+                                                Return True
+                                            End If
                                         End If
                                     End If
                                 End If
@@ -218,6 +220,7 @@ Namespace welvinex.Artikel
             c.RahmenArt = Me.RahmenArt
             c.KlemmenArt = Me.KlemmenArt
             c.Eloxiert = Me.Eloxiert
+            c.Befestigungsart = Me.Befestigungsart
             Return c
         End Function
 
