@@ -120,7 +120,7 @@ Partial Public Class SewafixEinlegeSystemHorizontal
                         Next
                     End If
                 End If
-            ElseIf Me.ModulausrichtungHochkant AndAlso Me.ModulPositionAbZaehlungVonLinks_BisberigeVorgehensweise Then
+            ElseIf Not Me.ModulausrichtungHochkant AndAlso Me.ModulPositionAbZaehlungVonLinks_BisberigeVorgehensweise Then
                 If Not CBool(teilFeld(0).Oben_VertikalerAbstand_m) Then
                     setzeGrundTraegerSchienenFrei(teilFeld(0).Top_cm, teilFeld)
                 End If
