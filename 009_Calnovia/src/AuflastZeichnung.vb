@@ -17,7 +17,7 @@ Public Class AuflastZeichnung
             Case enumColorsBelegung.Grau
                 Return New SolidBrush(Color.FromArgb(128, 128, 128))
             Case enumColorsBelegung.Schwarz
-                Return Brushes.Transparent
+                Return Brushes.Black
             Case Else
                 Return Brushes.HotPink
         End Select
