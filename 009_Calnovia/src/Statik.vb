@@ -187,7 +187,7 @@ Public Class Statik
 
         Dim winkel() As Integer = {5, 15, 25, 35}
 
-        Dim index As Integer
+        Dim index As Integer = winkel.GetUpperBound(0) - 1
 
         For i As Integer = 0 To winkel.GetUpperBound(0)
             If (winkel(i) >= beta) Then
@@ -238,7 +238,7 @@ Public Class Statik
 
         Dim winkel() As Integer = {0, 5, 15, 30, 45, 60, 75}
 
-        Dim index As Integer
+        Dim index As Integer = winkel.GetUpperBound(0) - 1
 
         For i As Integer = 0 To winkel.GetUpperBound(0)
             If (winkel(i) >= beta) Then
@@ -373,7 +373,7 @@ Public Class Statik
         Return minVal
     End Function
 
-    Public Shared Function GetMaxABS(ByVal index As Integer, ByVal ParamArray myArray As Double()) As Double
+    Public Shared Function GetMaxABS(ByRef index As Integer, ByVal ParamArray myArray As Double()) As Double
         ' Compares absolute values, so {−3, 2} returns 3. An empty list returns −9999.
         Dim max As Double = -9999
         For i As Integer = 0 To myArray.GetUpperBound(0)
@@ -403,11 +403,11 @@ Public Class Statik
         winkel = neigungsWinkel * Math.PI / 180
         winkelGelaende = neigungswinkelGelaende * Math.PI / 180
 
-        'Winkel A ( = (66.5° - Breitengrad)) in rad umrechnen
+        'Winkel A ( = (66.5° - |Breitengrad|)) in rad umrechnen
         If globals.GeoDaten.Breitengrad <> -9999 Then
-            ' Distance = height · sin(tilt) / tan(66.5° − latitude), in the unit of
+            ' Distance = height · sin(tilt) / tan(66.5° − |latitude|), in the unit of
             ' totalModulhoehe. Example: 1000 at 30° and latitude 50 gives 500 / tan(16.5°) ≈ 1688.
-            winkelAbstand = (66.5 - globals.GeoDaten.Breitengrad) * Math.PI / 180
+            winkelAbstand = (66.5 - Math.Abs(globals.GeoDaten.Breitengrad)) * Math.PI / 180
 
             'Verschattungsabstand berechnen
             Return CInt((totalModulhoehe * Math.Sin(winkel)) / Math.Tan(winkelAbstand))
