@@ -275,7 +275,7 @@ Public Class WindLoads
     ''' </summary>
     Private Function GetInterpolationsWert(ByVal values() As Double) As Double
         Dim winkel() As Double = {0, 7.5, 15, 22.5, 30, 37.5, 45}
-        Dim GrenzWinkel As Integer
+        Dim GrenzWinkel As Integer = winkel.GetUpperBound(0) - 1
 
         ' The first grid angle at or above the tilt closes the interval. For tilt 10 that is
         ' 15, so the 7.5 to 15 segment is used.
@@ -290,7 +290,8 @@ Public Class WindLoads
         Next
 
         ' Tilt 10 on CNW0AClear gives -0.6 + (-0.3 / 7.5) * 2.5 = -0.7. For tilt 0 or less,
-        ' and for tilt above 45, GrenzWinkel stays 0 and the 0 to 7.5 segment is extended.
+        ' GrenzWinkel stays 0 and the 0 to 7.5 segment is extended. Above 45 the 37.5 to 45
+        ' segment is extended.
         Return values(GrenzWinkel) + (values(GrenzWinkel + 1) - values(GrenzWinkel)) / (winkel(GrenzWinkel + 1) - winkel(GrenzWinkel)) * (mNeigungswinkel - winkel(GrenzWinkel))
 
     End Function
@@ -301,7 +302,7 @@ Public Class WindLoads
     ''' </summary>
     Private Function GetInterpolationsWert(ByVal winkel() As Double, ByVal values() As Double) As Double
 
-        Dim GrenzWinkel As Integer
+        Dim GrenzWinkel As Integer = winkel.GetUpperBound(0) - 1
 
         For cnttemp As Integer = 0 To winkel.GetUpperBound(0)
             If winkel(cnttemp) >= mNeigungswinkel Then
