@@ -4,14 +4,13 @@ Imports Calnovia.Montagesysteme.Ausgangswerte
 Public Class classAusgangsewerte
     Implements IErgebnisAluGrid
 
-    Private _Ersatzlast As New List(Of classErsatzlast)
+    Private _Ersatzlast As IEnumerable(Of IErsatzlast) = New List(Of classErsatzlast)
     Private _Farbnummern(,) As Integer
-    Private _Zonen As New List(Of classZonen)
+    Private _Zonen As IEnumerable(Of IZone) = New List(Of classZonen)
 
     ''' <summary>
-    ''' The getter hands out the live list. The setter converts to List(Of classErsatzlast) at run
-    ''' time, so any other sequence type throws InvalidCastException. Zonen behaves the same with
-    ''' List(Of classZonen).
+    ''' The getter hands out the live sequence. The setter stores the given sequence as it is.
+    ''' Zonen behaves the same.
     ''' </summary>
     Public Property Ersatzlasten() As IEnumerable(Of IErsatzlast) Implements IErgebnisAluGrid.Ersatzlasten
         Get
