@@ -5,11 +5,10 @@ Public Class classZonen
 
     ''' <summary>
     ''' Both load objects exist from construction, so readers get zeroed values rather than Nothing.
-    ''' The setters accept only classLasten at run time; any other ILasten throws
-    ''' InvalidCastException.
+    ''' The setters accept any implementation of ILasten.
     ''' </summary>
-    Private _Lasten As New classLasten
-    Private _HorizontalSchub As New classLasten
+    Private _Lasten As ILasten = New classLasten
+    Private _HorizontalSchub As ILasten = New classLasten
     Private _Zonenname As String
 
     Public Property AbhebendeLasten() As ILasten Implements IZone.AbhebendeLasten
