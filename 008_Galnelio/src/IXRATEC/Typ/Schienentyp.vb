@@ -270,6 +270,9 @@ Partial Public Class Schienentyp
         If Not Galnelio.BasisKlasse.Equals(p1, p2) Then
             Return False
         End If
+        If p1 Is Nothing AndAlso p2 Is Nothing Then
+            Return True
+        End If
 
         If Not TypeOf p1 Is Schienentyp Then
             Return False

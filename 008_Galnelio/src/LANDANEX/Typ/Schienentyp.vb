@@ -263,6 +263,7 @@ Partial Public Class Schienentyp
     Public Overloads Shared Function Equals(ByVal p_ObjA As Object, ByVal p_ObjB As Object) As Boolean
         ' The base comparison runs first. Only then are the fields of this class compared.
         If Not Galnelio.BasisKlasse.Equals(p_ObjA, p_ObjB) Then Return False
+        If p_ObjA Is Nothing AndAlso p_ObjB Is Nothing Then Return True
         If Not TypeOf p_ObjA Is Schienentyp Then Return False
 
         Dim Left As Schienentyp = CType(p_ObjA, Schienentyp)

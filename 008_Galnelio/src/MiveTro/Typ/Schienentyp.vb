@@ -230,6 +230,7 @@ Namespace MiveTro.Typ
 			' The base comparison runs first, and the fields below are checked only if it passes.
 			' The static load table is not compared.
 			If Not Galnelio.BasisKlasse.Equals(p1, p2) Then Return False
+			If p1 Is Nothing AndAlso p2 Is Nothing Then Return True
 			If (TypeOf (p1) IsNot Schienentyp) Then Return False
 			SchieneTyp1 = CType(p1, Schienentyp)
 			SchieneTyp2 = CType(p2, Schienentyp)

@@ -278,6 +278,9 @@ Partial Public Class Schienentyp
         If Not Galnelio.BasisKlasse.Equals(p1, p2) Then
             Return False
         End If
+        If p1 Is Nothing AndAlso p2 Is Nothing Then
+            Return True
+        End If
 
         ' Only p1 is type-checked here; p2 is cast afterwards.
         If Not TypeOf p1 Is Obrotor.Typ.Schienentyp Then

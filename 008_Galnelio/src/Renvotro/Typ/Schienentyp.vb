@@ -298,6 +298,9 @@ Namespace Renvotro.Typ
             If Not Galnelio.BasisKlasse.Equals(p_ObjA, p_ObjB) Then
                 Return False
             End If
+            If p_ObjA Is Nothing AndAlso p_ObjB Is Nothing Then
+                Return True
+            End If
             ' Only p_ObjA is type-checked here. p_ObjB is cast directly below.
             If Not TypeOf p_ObjA Is Schienentyp Then
                 Return False

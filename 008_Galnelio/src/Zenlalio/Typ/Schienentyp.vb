@@ -274,6 +274,7 @@ Partial Public Class Schienentyp
         ByVal p1 As Object, _
         ByVal p2 As Object) As Boolean
 
+        If p1 Is Nothing AndAlso p2 Is Nothing Then Return True
         ' StatikWerteTabelle is not part of equality. Rails with different load tables can compare
         ' equal.
         If Galnelio.BasisKlasse.Equals(p1, p2) AndAlso TypeOf p1 Is Schienentyp Then

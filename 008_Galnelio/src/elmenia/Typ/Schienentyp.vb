@@ -221,6 +221,7 @@ Partial Public Class Schienentyp
     ''' </summary>
     Public Overloads Shared Function Equals(ByVal p1 As Object, ByVal p2 As Object) As Boolean
         If Not Galnelio.BasisKlasse.Equals(p1, p2) Then Return False
+        If p1 Is Nothing AndAlso p2 Is Nothing Then Return True
         If Not TypeOf (p1) Is Schienentyp Then Return False
         Dim p_left As Schienentyp = CType(p1, Schienentyp)
         Dim p_right As Schienentyp = CType(p2, Schienentyp)
