@@ -180,9 +180,9 @@ Namespace IXRATEC.Typ
                                 m_RahmenArt.ReadXml(reader)
 
                             Case Else
-                                'Unbekanntes Element, einfach lesen
+                                'Unbekanntes Element, ganz überspringen
                                 '-> Fehler beim Lesen tolerieren, damit bei Erweiterungen abwärtskompatibel bleibt
-                                reader.ReadElementString()
+                                reader.Skip()
 
                         End Select
                     Else
@@ -259,7 +259,7 @@ Namespace IXRATEC.Typ
             If p_objA.m_TextKey <> p_objB.m_TextKey Then Return False
 
             ' Icon names are compared after trimming, so "a " equals "a".
-            If p_objA.m_NameResourceStreamIcon.Trim() <> p_objB.m_NameResourceStreamIcon.Trim() Then Return False
+            If If(p_objA.m_NameResourceStreamIcon, String.Empty).Trim() <> If(p_objB.m_NameResourceStreamIcon, String.Empty).Trim() Then Return False
 
             ' The gap is compared exactly, with no tolerance.
             If p_objA.m_SpaltZwischenDenModulen_mm <> p_objB.m_SpaltZwischenDenModulen_mm Then Return False
