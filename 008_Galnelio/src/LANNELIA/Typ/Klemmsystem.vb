@@ -209,7 +209,7 @@ Partial Public Class Klemmsystem
                 Return False
             ' Icon names are compared ignoring surrounding whitespace. TextKey and the gap must
             ' match exactly.
-            ElseIf .m_NameResourceStreamIcon.Trim <> p_objB.m_NameResourceStreamIcon.Trim Then
+            ElseIf If(.m_NameResourceStreamIcon, String.Empty).Trim <> If(p_objB.m_NameResourceStreamIcon, String.Empty).Trim Then
                 Return False
             ElseIf .m_SpaltZwischenDenModulen_mm <> p_objB.m_SpaltZwischenDenModulen_mm Then
                 Return False
