@@ -41,8 +41,8 @@ Partial Public Class UserGestellsystemLanvotra
 
 
         Public Overrides Function ToString() As String
-            ' A stored length of 12 shows as 1200 followed by language text 3878.
-            Return CType(Me.m_Schiene, Lanvotra.Artikel.Schiene).SchienenLaenge_mm * 100 & PVscout.Sprache.Sprache.getText(3878)
+            ' A stored length of 2400 shows as 240 followed by language text 3878.
+            Return CType(Me.m_Schiene, Lanvotra.Artikel.Schiene).SchienenLaenge_mm / 10 & PVscout.Sprache.Sprache.getText(3878)
         End Function
 
 

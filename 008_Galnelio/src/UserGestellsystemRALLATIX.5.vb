@@ -20,8 +20,8 @@ Partial Public Class UserGestellsystemRALLATIX
         End Sub
 
         Public Overrides Function ToString() As String
-            ' A SchienenLaenge_mm of 24 shows as "2400" followed by the resource text.
-            Return CStr(DirectCast(Me.m_Schiene, RALLATIX.Artikel.Schiene).SchienenLaenge_mm * 100) & My.Resources.uFlsterungChr3878
+            ' A SchienenLaenge_mm of 2400 shows as "240" followed by the resource text.
+            Return CStr(DirectCast(Me.m_Schiene, RALLATIX.Artikel.Schiene).SchienenLaenge_mm / 10) & My.Resources.uFlsterungChr3878
         End Function
 
         Public Overrides Function Equals(ByVal obj As Object) As Boolean

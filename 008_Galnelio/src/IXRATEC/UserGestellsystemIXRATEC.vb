@@ -43,7 +43,7 @@ Partial Public Class UserGestellsystemIXRATEC
 #Region "Methoden , die in der ComboBox angezeigt werden sollen"
 
     Public Overrides Function ToString() As String
-      Return (Schiene.SchienenLaenge_mm * 100.0) & getPlanbuildString(TextKey.Einheit_cm)
+      Return (Schiene.SchienenLaenge_mm / 10.0) & getPlanbuildString(TextKey.Einheit_cm)
     End Function
 
 #End Region

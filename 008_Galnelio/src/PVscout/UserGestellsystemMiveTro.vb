@@ -19,8 +19,8 @@ Partial Public Class UserGestellsystemMiveTro
         End Sub
 
         Public Overrides Function ToString() As String
-            ' A length of 12 displays as "1200" followed by the translated unit text.
-            Return CStr(CType(m_Schiene, Schiene).SchienenLaenge_mm * 100) & PVscout.Sprache.Sprache.getText(3878)
+            ' A length of 5000 displays as "500" followed by the translated unit text.
+            Return CStr(CType(m_Schiene, Schiene).SchienenLaenge_mm / 10) & PVscout.Sprache.Sprache.getText(3878)
         End Function
 
         Public ReadOnly Property Schiene As Schiene

@@ -38,9 +38,9 @@ Partial Public Class UserGestellsystem
       Me.m_Schiene = p_Schiene
     End Sub
     Public Overrides Function ToString() As String
-      ' Example: SchienenLaenge_mm of 2.4 shows "240" followed by the resource text. An entry
+      ' Example: SchienenLaenge_mm of 2400 shows "240" followed by the resource text. An entry
       ' built with Nothing throws here.
-      Return CType(Me.m_Schiene, Renvotro.Artikel.Schiene).SchienenLaenge_mm * 100.0 & Global.My.Resources.GUI_Language.wuerdeZunaechstUndeutlich
+      Return CType(Me.m_Schiene, Renvotro.Artikel.Schiene).SchienenLaenge_mm / 10.0 & Global.My.Resources.GUI_Language.wuerdeZunaechstUndeutlich
     End Function
 
     Overrides Function Equals(ByVal obj As Object) As Boolean
