@@ -51,9 +51,9 @@ Public Class UserGestellsystemFenrimex
             Try
 
                 If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().BaseGestellsystem IsNot Nothing Then
-                    ' A stored angle of exactly 1 fails this test, so the computed default is used
+                    ' A stored angle outside 1 to 90 fails this test, so the computed default is used
                     ' instead.
-                    If getAktuellesDach().BaseGestellsystem.SonnenEinfallwinkel_grad > 1 Then
+                    If getAktuellesDach().BaseGestellsystem.SonnenEinfallwinkel_grad >= 1 AndAlso getAktuellesDach().BaseGestellsystem.SonnenEinfallwinkel_grad <= 90 Then
                         Parent.numSonnenEinfallwinkel_grad.Value = getAktuellesDach().BaseGestellsystem.SonnenEinfallwinkel_grad
                     Else
                         Parent.numSonnenEinfallwinkel_grad.Value = getSonnenEinfallsWinkel_grad()

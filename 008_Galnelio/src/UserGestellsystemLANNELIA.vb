@@ -134,10 +134,10 @@ Partial Public Class UserGestellsystemLANNELIA
         'Der Sonneneinfallwinkel muss zwischen 1 und 90 liegen
         If l_LANNELIAGestellsystem.SonnenEinfallwinkel_grad < 1 Or l_LANNELIAGestellsystem.SonnenEinfallwinkel_grad > 90 Then
             Try
-                ' A stored angle of exactly 1 is not taken here and falls through to the global
+                ' A stored angle outside 1 to 90 is not taken here and falls through to the global
                 ' default. If the value is outside the range of numSonnenEinfallwinkel_grad, the
                 ' NumericUpDown throws and the catch sets 30 degrees.
-                If ModPVscout.getAktuellesDach IsNot Nothing AndAlso DirectCast(ModPVscout.getAktuellesDach, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem IsNot Nothing AndAlso DirectCast(ModPVscout.getAktuellesDach, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem.SonnenEinfallwinkel_grad > 1 Then
+                If ModPVscout.getAktuellesDach IsNot Nothing AndAlso DirectCast(ModPVscout.getAktuellesDach, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem IsNot Nothing AndAlso DirectCast(ModPVscout.getAktuellesDach, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem.SonnenEinfallwinkel_grad >= 1 AndAlso DirectCast(ModPVscout.getAktuellesDach, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem.SonnenEinfallwinkel_grad <= 90 Then
                     Me.Parent.numSonnenEinfallwinkel_grad.Value = DirectCast(ModPVscout.getAktuellesDach, PVscout.Dachzeichnung.DatenDachzeichnung).BaseGestellsystem.SonnenEinfallwinkel_grad
                 Else
                     Me.Parent.numSonnenEinfallwinkel_grad.Value = ModPVscout.getSonnenEinfallsWinkel_grad

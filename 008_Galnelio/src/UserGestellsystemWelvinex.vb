@@ -97,7 +97,7 @@ Partial Public Class UserGestellsystemWelvinex
         If gs_welvinex.SonnenEinfallwinkel_grad < 1 Or gs_welvinex.SonnenEinfallwinkel_grad > 90 Then
             Try
                 If getAktuellesDach() IsNot Nothing AndAlso getAktuellesDach().BaseGestellsystem IsNot Nothing Then
-                    If getAktuellesDach().BaseGestellsystem.SonnenEinfallwinkel_grad > 1 Then
+                    If getAktuellesDach().BaseGestellsystem.SonnenEinfallwinkel_grad >= 1 AndAlso getAktuellesDach().BaseGestellsystem.SonnenEinfallwinkel_grad <= 90 Then
                         Parent.numSonnenEinfallwinkel_grad.Value = getAktuellesDach().BaseGestellsystem.SonnenEinfallwinkel_grad
                         ' This ends the method, which is fine only while the angle stays the last
                         ' step.
