@@ -76,9 +76,9 @@ Namespace PVscout.BaseGestellsystem
                     Return False
                 End If
                 ' Reached only when both objects share one type that is not Lanvotra; such a pair
-                ' counts as equal.
+                ' is compared by that type's own Equals.
                 If Not TypeOf (objA) Is Lanvotra Then
-                    Return True
+                    Return Object.Equals(objA, objB)
                 Else
                     Dim lanvotraA, lanvotraB As Lanvotra
                     lanvotraA = CType(objA, Lanvotra)

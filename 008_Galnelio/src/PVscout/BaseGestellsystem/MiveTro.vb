@@ -97,7 +97,7 @@ Namespace PVscout.BaseGestellsystem
             End If
 
             If Not TypeOf objA Is MiveTro Then
-                Return True
+                Return Object.Equals(objA, objB)
             End If
 
             Dim oSys1 As MiveTro = CType(objA, MiveTro)

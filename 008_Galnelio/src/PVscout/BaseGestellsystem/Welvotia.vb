@@ -97,7 +97,7 @@ Public Class Welvotia
             Return False
         End If
         If Not TypeOf objA Is Welvotia Then
-            Return True
+            Return Object.Equals(objA, objB)
         End If
 
         Dim gsysA As Welvotia = DirectCast(objA, Welvotia)

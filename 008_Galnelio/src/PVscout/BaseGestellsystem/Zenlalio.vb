@@ -109,7 +109,7 @@ Namespace PVscout.BaseGestellsystem
                 Return False
             End If
             If Not TypeOf objA Is Zenlalio Then
-                Return True
+                Return Object.Equals(objA, objB)
             End If
 
             Dim zenlalioA As Zenlalio = CType(objA, Zenlalio)
