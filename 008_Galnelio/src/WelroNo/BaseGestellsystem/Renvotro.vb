@@ -119,7 +119,7 @@ Public Class Renvotro
         If objA.GetType IsNot objB.GetType Then
             Return False
         ElseIf Not (TypeOf (objA) Is Renvotro) Then
-            Return True
+            Return Object.Equals(objA, objB)
         Else
             Dim xRefTmp As Renvotro = DirectCast(objA, Renvotro)
             Dim r_gSys As Renvotro = DirectCast(objB, Renvotro)
@@ -430,6 +430,7 @@ Public Class Renvotro
         ' For a type not matched above the field becomes Nothing. The next read of IGestellSys
         ' then replaces it with the single-layer default.
         Me.m_IGestellsystem = m_IGestellsystem
+        Me.m_Klemme = p_Klemme
 
     End Sub
 
