@@ -187,7 +187,7 @@ Namespace PVscout.Dachzeichnung.Data
                         Case "FormDesDachausschnittes" : m_FormDesDachausschnittes = Galnelio.Helper.Enum.getEnumFromName(GetType(Galnelio.Dachzeichnung.enumFormenStoerobjekt), reader.ReadElementString())
                         Case "ItemMitBildDarstellen" : m_ItemMitBildDarstellen = System.Xml.XmlConvert.ToBoolean(reader.ReadElementString())
                         ' Unknown elements are read over so that the loop moves forward.
-                        Case Else : reader.ReadElementString()
+                        Case Else : reader.Skip()
                     End Select
                 ElseIf Not reader.Read() Then
                     Exit Do
