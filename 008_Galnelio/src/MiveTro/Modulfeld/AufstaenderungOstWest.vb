@@ -341,6 +341,11 @@ Public Class AufstaenderungOstWest
 			' Collects every unit reachable through the four neighbour links from the first
 			' remaining unit.
 			feld = erzeugeZusammenhaengendesFeld(controls(0), feld)
+			Dim verbundeneEinheit = findeVerbundeneEinheit(controls, feld)
+			While verbundeneEinheit IsNot Nothing
+				feld = erzeugeZusammenhaengendesFeld(verbundeneEinheit, feld)
+				verbundeneEinheit = findeVerbundeneEinheit(controls, feld)
+			End While
 			erg.Add(New MiveTro.Modulfeld.AufstaenderungOstWest(getModuleAusGeneratorEinheiten(feld), r_dach.RoofElemente1, r_dach.DatenZeichnung))
 			'Elemente von der Liste entfernen
 			For Each e In feld
@@ -348,6 +353,10 @@ Public Class AufstaenderungOstWest
 			Next
 		End While
 		Return erg
+	End Function
+
+	Private Shared Function findeVerbundeneEinheit(ByVal p_einheiten As List(Of IGeneratorEinheit), ByVal p_feld As List(Of IGeneratorEinheit)) As GeneratorEinheitControl
+		Return p_einheiten.OfType(Of GeneratorEinheitControl)().FirstOrDefault(Function(e) Not p_feld.Contains(e) AndAlso (p_feld.Contains(e.LinkerNachbar) OrElse p_feld.Contains(e.RechterNachbar) OrElse p_feld.Contains(e.ObererNachbar) OrElse p_feld.Contains(e.UntererNachbar)))
 	End Function
 
 

@@ -424,6 +424,11 @@ Namespace SelraRio.Modulfeld
 
                 Dim tZsmHngdeFeld As New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
                 tZsmHngdeFeld = Miralux3AufstaenderungOstWest.erzeugeZusammenhaengendesFeld(CType(tGEFuerFelder.Item(0), PVscout.Gestellsystem.SelraRio.GeneratorEinheitControl), tZsmHngdeFeld)
+                Dim verbundeneEinheit = findeVerbundeneEinheit(tGEFuerFelder, tZsmHngdeFeld)
+                While verbundeneEinheit IsNot Nothing
+                    tZsmHngdeFeld = Miralux3AufstaenderungOstWest.erzeugeZusammenhaengendesFeld(verbundeneEinheit, tZsmHngdeFeld)
+                    verbundeneEinheit = findeVerbundeneEinheit(tGEFuerFelder, tZsmHngdeFeld)
+                End While
                 If tModulFeld Is Nothing Then
                     tModulFeld = New List(Of IModulFeld)
                 End If
@@ -439,6 +444,10 @@ Namespace SelraRio.Modulfeld
             End While
             Return tModulFeld
 
+        End Function
+
+        Private Shared Function findeVerbundeneEinheit(ByVal p_einheiten As List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit), ByVal p_feld As List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)) As PVscout.Gestellsystem.SelraRio.GeneratorEinheitControl
+            Return p_einheiten.OfType(Of PVscout.Gestellsystem.SelraRio.GeneratorEinheitControl)().FirstOrDefault(Function(e) Not p_feld.Contains(e) AndAlso (p_feld.Contains(e.LinkerNachbar) OrElse p_feld.Contains(e.RechterNachbar) OrElse p_feld.Contains(e.ObererNachbar) OrElse p_feld.Contains(e.UntererNachbar)))
         End Function
 
         ''' <summary>

@@ -335,6 +335,11 @@ Namespace Zenlalio.Modulfeld
             While (listeEinheiten.Count > 0)
                 feld = New List(Of IGeneratorEinheit)
                 feld = erzeugeZusammenhaengendesFeld(listeEinheiten(0), feld)
+                Dim verbundeneEinheit = findeVerbundeneEinheit(listeEinheiten, feld)
+                While verbundeneEinheit IsNot Nothing
+                    feld = erzeugeZusammenhaengendesFeld(verbundeneEinheit, feld)
+                    verbundeneEinheit = findeVerbundeneEinheit(listeEinheiten, feld)
+                End While
                 If modulFelder Is Nothing Then modulFelder = New List(Of IModulFeld)
                 ' Modules shared by several units of one field are added only once.
                 modulFelder.Add(New TRICFduoOstWestAufstaenderung(getModuleAusGeneratorEinheiten(feld), r_dach.RoofElemente1, r_dach.DatenZeichnung))
@@ -345,6 +350,10 @@ Namespace Zenlalio.Modulfeld
 
             ' Returns Nothing, not an empty collection, when no generator units are passed in.
             Return modulFelder
+        End Function
+
+        Private Shared Function findeVerbundeneEinheit(ByVal p_einheiten As List(Of IGeneratorEinheit), ByVal p_feld As List(Of IGeneratorEinheit)) As PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl
+            Return p_einheiten.OfType(Of PVscout.Gestellsystem.Zenlalio.GeneratorEinheitControl)().FirstOrDefault(Function(e) Not p_feld.Contains(e) AndAlso (p_feld.Contains(e.LinkerNachbar) OrElse p_feld.Contains(e.RechterNachbar) OrElse p_feld.Contains(e.ObererNachbar) OrElse p_feld.Contains(e.UntererNachbar)))
         End Function
 		#End Region
 

@@ -346,8 +346,8 @@ Namespace PVscout.Gestellsystem.Calnovia
                         ' span. A b that reaches beyond a at both ends is not linked. Each side
                         ' holds one neighbour, so a later match overwrites an earlier one.
                         If Anfangybe >= Anfangy And Anfangybe <= Endy Then 'b's startypunkt liegt innerhalb der vertikalen ausdehung von a
-                            ' Links are always set on both units. This keeps the neighbour graph
-                            ' symmetric, which the field search below relies on.
+                            ' Links are set on both units. A later match can replace a back-link, so
+                            ' the field search below also takes in units that link into a field.
                             an.LinkerNachbar = be
                             be.RechterNachbar = an
                         ElseIf Endybe >= Anfangy And Endybe <= Endy Then 'b's endy punkt liegt innerhalb der vertikalen ausdehung von a
@@ -398,6 +398,11 @@ Namespace PVscout.Gestellsystem.Calnovia
                 'den ersten relevanten ermitteln, und dessen zusammenhangende FEs
                 ZusammenhaengendesModulFeld = New List(Of Controls.IGeneratorEinheit)
                 ZusammenhaengendesModulFeld = erzeugeZusammenhaengendesFeld(l_eafl(0), ZusammenhaengendesModulFeld)
+                Dim verbundeneEinheit = findeVerbundeneEinheit(l_eafl, ZusammenhaengendesModulFeld)
+                While verbundeneEinheit IsNot Nothing
+                    ZusammenhaengendesModulFeld = erzeugeZusammenhaengendesFeld(verbundeneEinheit, ZusammenhaengendesModulFeld)
+                    verbundeneEinheit = findeVerbundeneEinheit(l_eafl, ZusammenhaengendesModulFeld)
+                End While
                 'dessen zugehörige module als liste sammeln und ein statisches modulfeld dafür bilden.
 
                 ' The constructor is protected, so module fields of this type are built here from
@@ -409,6 +414,10 @@ Namespace PVscout.Gestellsystem.Calnovia
                 Next
             End While
             Return liste_mofe
+        End Function
+
+        Protected Shared Function findeVerbundeneEinheit(ByVal p_einheiten As List(Of Controls.IGeneratorEinheit), ByVal p_feld As List(Of Controls.IGeneratorEinheit)) As GeneratorEinheitAluGrid100Control
+            Return p_einheiten.OfType(Of GeneratorEinheitAluGrid100Control)().FirstOrDefault(Function(e) Not p_feld.Contains(e) AndAlso (p_feld.Contains(e.LinkerNachbar) OrElse p_feld.Contains(e.RechterNachbar) OrElse p_feld.Contains(e.ObererNachbar) OrElse p_feld.Contains(e.UntererNachbar)))
         End Function
 
         ''' <summary>

@@ -295,6 +295,11 @@ Public Class StatischesModulfeldAluGrid100Plus
         While GeneratorEinheitenOriginal.Count > 0
             Dim felderMitZusammengehörigerEinheit As New List(Of Galnelio.Dachzeichnung.Controls.IGeneratorEinheit)
             felderMitZusammengehörigerEinheit = erzeugeZusammenhaengendesFeld(DirectCast(GeneratorEinheitenOriginal(0), GeneratorEinheitAluGrid100Control), felderMitZusammengehörigerEinheit)
+            Dim verbundeneEinheit = findeVerbundeneEinheit(GeneratorEinheitenOriginal, felderMitZusammengehörigerEinheit)
+            While verbundeneEinheit IsNot Nothing
+                felderMitZusammengehörigerEinheit = erzeugeZusammenhaengendesFeld(verbundeneEinheit, felderMitZusammengehörigerEinheit)
+                verbundeneEinheit = findeVerbundeneEinheit(GeneratorEinheitenOriginal, felderMitZusammengehörigerEinheit)
+            End While
 
             statischeModulFelder.Add(New StatischesModulfeldAluGrid100Plus(getModuleAusGeneratorEinheiten(felderMitZusammengehörigerEinheit), r_dach.RoofElemente1, CType(r_dach.DatenZeichnung, PVscout.Dachzeichnung.DatenDachzeichnung)))
 
