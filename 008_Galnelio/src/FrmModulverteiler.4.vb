@@ -99,6 +99,7 @@ Partial Public Class FrmModulverteiler
                 Serialisation(Of List(Of Galnelio.Artikel.Modulverteiler)).startSerialize(d.FileName, exportList, enumSerialisationType.Binary, False)
             Catch ex As Exception
                 FrmMain.Instance.hideWaitCursor()
+                MessageBox.Show(ex.Message, d.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 FrmMain.Instance.hideWaitCursor()
                 If Not FS Is Nothing Then
@@ -137,6 +138,8 @@ Partial Public Class FrmModulverteiler
                 Serialisation(Of List(Of Galnelio.Artikel.Modulverteiler)).startDeSerialize(d.FileName, importList, enumSerialisationType.Binary, False)
             Catch ex As Exception
                 FrmMain.Instance.hideWaitCursor()
+                MessageBox.Show(ex.Message, d.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
             Finally
                 FrmMain.Instance.hideWaitCursor()
                 If Not FS Is Nothing Then

@@ -143,6 +143,7 @@ Partial Public Class FrmPVModule
                 Serialisation(Of List(Of PVModul)).startSerialize(dialog.FileName, export, enumSerialisationType.XML, False)
             Catch ex As Exception
                 FrmMain.Instance.hideWaitCursor()
+                MessageBox.Show(ex.Message, dialog.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 ' Runs on both success and failure, so the progress bar is always hidden after a
                 ' save attempt.
@@ -181,6 +182,8 @@ Partial Public Class FrmPVModule
                 Serialisation(Of List(Of PVModul)).startDeSerialize(dialog.FileName, import, enumSerialisationType.XML, False)
             Catch ex As Exception
                 FrmMain.Instance.hideWaitCursor()
+                MessageBox.Show(ex.Message, dialog.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
             Finally
                 FrmMain.Instance.hideWaitCursor()
                 If fstr IsNot Nothing Then
