@@ -321,10 +321,10 @@ Partial Public Class FrmStandortFR
         Dim i As Integer
 
         'SucheZumFarbToleranzRand
-        i = x
+        i = Math.Max(x, 1)
         pixelWidth = 30
-        ' GetPixel(i - 1, y) is read on every step, so with x=0 the first read is at column -1 and
-        ' throws. That exception is not caught here; the calling handler's Catch receives it.
+        ' GetPixel(i - 1, y) is read on every step; i starts at column 1 or more, so column i - 1
+        ' always exists.
         Do While i < bmp.Width AndAlso i < x + pixelWidth
             col = bmp.GetPixel(i, y)
             l = bmp.GetPixel(i - 1, y)
