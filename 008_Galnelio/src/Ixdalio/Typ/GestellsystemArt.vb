@@ -98,14 +98,11 @@ Partial Public Class GestellsystemArt
 
 #Region "Methods"
 
-    ''' <summary>
-    ''' The copy carries only the text key, so its ProjektTyp stays empty; it still equals the
-    ''' original because equality looks at the key alone.
-    ''' </summary>
     Public Function Copy() As GestellsystemArt
         Try
             Dim newArtikelGroup As New GestellsystemArt()
             newArtikelGroup.m_TextKey = Me.m_TextKey
+            newArtikelGroup.m_ProjektTyp = Me.m_ProjektTyp
             Copy = newArtikelGroup
         Catch ex As Exception
             System.Console.WriteLine(My.Resources.AUSNAHMEAUFGETREFFEN & ex.Message & My.Resources.Resources.STACKTRACE & ex.StackTrace)
