@@ -211,7 +211,7 @@ Public Class Statik
 
         Dim winkel() As Integer = {5, 15, 25, 35}
 
-        Dim index As Integer
+        Dim index As Integer = winkel.GetUpperBound(0) - 1
 
         For i As Integer = 0 To winkel.GetUpperBound(0)
             If (winkel(i) >= beta) Then
