@@ -144,11 +144,6 @@ Partial Public Class Aufstaenderung
             Liste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, DachZeichung.ListePVModule.Count * 4, 1, Artikel_, DachZeichung.ID))
         End If
 
-        Artikel_ = ModDatenbankMiveTro.getDatabaseUnterkonstruktionMiveTro("4100690")
-        If Not Artikel_ Is Nothing Then
-            Liste.Add(New Galnelio.Stueckliste.BillOfMaterialsItem(-1, Bedarf.AnzahlMittelklemmen_St, 1, Artikel_, DachZeichung.ID))
-        End If
-
         If SeitenblechVerwenden = True Then
 
             ' The tilt decides the side plate type: 20° or less takes one article, anything
