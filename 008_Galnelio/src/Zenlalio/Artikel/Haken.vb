@@ -21,6 +21,7 @@ Namespace Zenlalio.Artikel
         Protected Const c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN = "GeeigneteDacheindeckungstypen"
         Protected Const c_XML_ELEMENT_DACHEINDECKUNG = "Dacheindeckung"
         Private m_StatikWerteTabelle As StatikWerteTabelle
+        Private m_StatikWerteMaterialart As Materialart
         Private m_GeeigneteDacheindeckungstypen As ICollection(Of Dacheindeckung)
 
         Public Function getBefestigungsmittelName() As String
@@ -93,6 +94,8 @@ Namespace Zenlalio.Artikel
                                 Dim di As New Dacheindeckung
                                 di.ReadXml(p_reader)
                                 GeeigneteDacheindeckungstypen.Add(di)
+                            ElseIf p_reader.NodeType = XmlNodeType.Element Then
+                                p_reader.Skip()
                             End If
                         Loop
                         If p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN AndAlso p_reader.NodeType = XmlNodeType.EndElement Then
@@ -225,6 +228,7 @@ Namespace Zenlalio.Artikel
             End With
 
             newHaken.m_StatikWerteTabelle = Me.m_StatikWerteTabelle
+            newHaken.m_StatikWerteMaterialart = Me.m_StatikWerteMaterialart
             If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
                 newHaken.m_GeeigneteDacheindeckungstypen = New List(Of Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
             End If
@@ -234,12 +238,14 @@ Namespace Zenlalio.Artikel
 #Region "Properties"
 
         ''' <summary>
-        ''' The material only matters while no table is cached. Once a table is loaded, every later
-        ''' call returns it whatever material is passed.
+        ''' The material only matters while no table is cached. Once a table is loaded, later calls
+        ''' return it, except that a TR-Fix table with sheet-metal screw loaded from the resources is
+        ''' loaded again when another material is passed.
         ''' </summary>
         Default Public Overloads Property StatikWerteTabelle(ByVal p_MaterialArt As Materialart) As StatikWerteTabelle
             Get
-                If m_StatikWerteTabelle Is Nothing OrElse m_StatikWerteTabelle.Werte Is Nothing OrElse m_StatikWerteTabelle.Werte.Count = 0 Then
+                If m_StatikWerteTabelle Is Nothing OrElse m_StatikWerteTabelle.Werte Is Nothing OrElse m_StatikWerteTabelle.Werte.Count = 0 _
+                    OrElse (m_StatikWerteMaterialart IsNot Nothing AndAlso istTRFixMitBlechSchraube() AndAlso m_StatikWerteMaterialart <> p_MaterialArt) Then
                     Dim rm As Resources.ResourceManager = My.Resources.Resources.ResourceManager
                     Dim resKey As String = "" & Me.Artikelnummer
 
@@ -257,11 +263,13 @@ Namespace Zenlalio.Artikel
                     ' may be Nothing or an empty table.
                     If String.IsNullOrEmpty(temp) Then Return (m_StatikWerteTabelle)
                     m_StatikWerteTabelle = New StatikWerteTabelle(New System.IO.StringReader(temp))
+                    m_StatikWerteMaterialart = p_MaterialArt
                 End If
                 Return (m_StatikWerteTabelle)
             End Get
             Set(ByVal value As StatikWerteTabelle)
                 m_StatikWerteTabelle = value
+                m_StatikWerteMaterialart = Nothing
             End Set
         End Property
 
