@@ -326,9 +326,9 @@ Public Class Einlagig
 
                     While counter < maxBefestigungsPunkte
 
-                        ' With 3 or fewer groups, anfang starts at or past ende, so nothing is
+                        ' With 2 or fewer groups, anfang starts past ende, so nothing is
                         ' added.
-                        If anfang >= ende Then Exit While
+                        If anfang > ende Then Exit While
 
                         For Each punkt In dictGroupsBfm.Values.ElementAtOrDefault(anfang)
                             punkt.Selected = True
@@ -338,9 +338,9 @@ Public Class Einlagig
 
                         anfang += 1
 
-                        ' The back group is skipped once the limit is passed or the indices meet.
-                        ' With 6 groups, the order is 1, 4, 2, and then the loop stops.
-                        If counter > maxBefestigungsPunkte OrElse anfang >= ende Then Exit While
+                        ' The back group is skipped once the limit is passed or the indices cross.
+                        ' With 6 groups, the order is 1, 4, 2, 3, and then the loop stops.
+                        If counter > maxBefestigungsPunkte OrElse anfang > ende Then Exit While
 
                         For Each punkt In dictGroupsBfm.Values.ElementAtOrDefault(ende)
                             punkt.Selected = True
@@ -364,7 +364,7 @@ Public Class Einlagig
 
                     While counter < maxBefestigungsPunkte
 
-                        If anfang >= ende Then Exit While
+                        If anfang > ende Then Exit While
 
                         For Each punkt In dictGroupsBfm.Values.ElementAtOrDefault(anfang)
                             punkt.Selected = True
@@ -374,7 +374,7 @@ Public Class Einlagig
 
                         anfang += 1
 
-                        If counter > maxBefestigungsPunkte OrElse anfang >= ende Then Exit While
+                        If counter > maxBefestigungsPunkte OrElse anfang > ende Then Exit While
 
                         For Each punkt In dictGroupsBfm.Values.ElementAtOrDefault(ende)
                             punkt.Selected = True
