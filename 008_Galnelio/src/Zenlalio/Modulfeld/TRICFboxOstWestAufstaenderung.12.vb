@@ -152,9 +152,7 @@ Partial Public Class TRICFboxOstWestAufstaenderung
             Next
         End If
 
-        ' The loop variable is typed PVModulTRICF, so every collected module must be of that type,
-        ' or the loop throws InvalidCastException.
-        For Each stoerModul As PVModulTRICF In listeStoerModule
+        For Each stoerModul As PVModulTRICF In listeStoerModule.OfType(Of PVModulTRICF)()
             If stoerModul.ModulID <> p_AusgangsPvModul.ModulID Then
                 ' Only Normal modules are promoted. Eck, Rand and existing Stoer assignments stay
                 ' unchanged.

@@ -48,7 +48,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
 
         Dim stuetzeDict = (From stuetze In Stuetzen Order By stuetze.Strecke.Dimension1_Lage Ascending Group By stuetze.Strecke.Dimension1_Lage Into group = Group Select Dimension1_Lage, group).OrderBy(Function(q) q.Dimension1_Lage).ToDictionary(Function(q) q.Dimension1_Lage, Function(q) q.group.ToList)
 
-        For Each PV As Zenlalio.Dachzeichnung.Controls.PVModulTRICF In PvModule
+        For Each PV As Zenlalio.Dachzeichnung.Controls.PVModulTRICF In PvModule.OfType(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)()
             Dim powerzehrBallast As New Ballastierung()
             Dim farbe As Color = Color.Green
 

@@ -120,9 +120,7 @@ Namespace Zenlalio.Modulfeld
 
             Dim weight = Gestellsystem.Ballast_maxWeightPerM2(True) / 100 * 0.5
 
-            ' Every element of PvModule must be a PVModulTRICF, or the loop stops with an
-            ' InvalidCastException.
-            For Each modulgruppe As Zenlalio.Dachzeichnung.Controls.PVModulTRICF In PvModule
+            For Each modulgruppe As Zenlalio.Dachzeichnung.Controls.PVModulTRICF In PvModule.OfType(Of Zenlalio.Dachzeichnung.Controls.PVModulTRICF)()
                 Dim bla = New PVscout.Gestellsystem.Zenlalio.Ballastierung
                 ' Green is the default, so Normal modules and any unlisted zone keep it.
                 Dim category As Drawing.Color = Drawing.Color.Green

@@ -14,9 +14,7 @@ Namespace Zenlalio.Modulfeld
 
 			Dim _modulBallast As Double = CDbl(Gestellsystem.GelaendeRauigkeit(True) * 100D) * 0.5
 
-			' Each module is cast to PVModulTRICF, so any other module type throws
-			' InvalidCastException.
-			For Each _m As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF In PvModule
+			For Each _m As Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF In PvModule.OfType(Of Global.Zenlalio.Dachzeichnung.Controls.PVModulTRICF)()
 				Dim _b As New PVscout.Gestellsystem.Zenlalio.Ballastierung
 				' Normal zone and any zone not listed below keep this default colour; the empty
 				' Normal case leaves it unchanged.
