@@ -25,7 +25,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                     ' Example: a 25000 mm stretch with Abstand 10000 and Breite 20 gives two full
                     ' pieces at +0 and +10020 mm, then a rest piece at +20040 mm that is 4960 mm
                     ' long.
-                    Dim t_anztl As Integer = Math.Floor(t_strecke.Laenge / p_Dehnungsfuge.XAbstandBeginnNach_mm)
+                    Dim t_anztl As Integer = Math.Ceiling(t_strecke.Laenge / CDbl(p_Dehnungsfuge.XAbstandBeginnNach_mm + p_Dehnungsfuge.xBreite_mm)) - 1
                     Dim t_restlaenge As Double = t_strecke.Laenge
                     For i As Integer = 0 To t_anztl - 1
                         ' Each piece starts (Abstand + Breite) after the previous one, so the
@@ -59,7 +59,7 @@ Partial Public Class TRICFboxSuedAufstaenderung
                 If (p_Dehnungsfuge.istYAktiv) AndAlso (t_strecke.Laenge > p_Dehnungsfuge.YAbstandBeginnNach_mm) Then
                     Dim t_pt As New PointF(p_Referenzkante / 10, t_strecke.Start / 10)
                     Dim t_laenge As New SizeF(p_Schienenbreite_m * 100, t_strecke.Laenge / 10)
-                    Dim t_anztl As Integer = Math.Floor(t_strecke.Laenge / p_Dehnungsfuge.YAbstandBeginnNach_mm)
+                    Dim t_anztl As Integer = Math.Ceiling(t_strecke.Laenge / CDbl(p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm)) - 1
                     Dim t_restlaenge As Double = t_strecke.Laenge
                     For i As Integer = 0 To t_anztl - 1
                         t_pt = New PointF(p_Referenzkante / 10, (t_strecke.Start + (p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm) * i) / 10)

@@ -93,7 +93,7 @@ Namespace Zenlalio.Modulfeld
 
 
                         ' Linke Seite
-                        Dim anzahlFelderLinkeDuoReihe As Integer = Math.Floor(phStrecke.Laenge / CDbl(p_Dehnungsfuge.YAbstandBeginnNach_mm))
+                        Dim anzahlFelderLinkeDuoReihe As Integer = Math.Ceiling(phStrecke.Laenge / CDbl(p_Dehnungsfuge.YAbstandBeginnNach_mm + p_Dehnungsfuge.yBreite_mm)) - 1
                         Dim AbstandLaengsuebrig As Double = phStrecke.Laenge
 
                         For i As Integer = 0 To anzahlFelderLinkeDuoReihe - 1
