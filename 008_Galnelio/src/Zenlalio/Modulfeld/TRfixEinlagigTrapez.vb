@@ -85,7 +85,7 @@ Public Class TRfixEinlagigTrapez
         r_bedarfsListe.AnzahlEndklemmen_St += Me.m_AnzahlEndklemmen
         r_bedarfsListe.AnzahlMittelklemmen_St += Me.m_AnzahlMittelklemmen
         ' Only selected rafter points are counted as fasteners.
-        r_bedarfsListe.AnzahlBefestigungsmittel_St = Befestiger.FindAll(Function(bfp As Galnelio.Dachzeichnung.Controls.RafterPoint) bfp.Selected).Count
+        r_bedarfsListe.AnzahlBefestigungsmittel_St += Befestiger.FindAll(Function(bfp As Galnelio.Dachzeichnung.Controls.RafterPoint) bfp.Selected).Count
 
     End Sub
 
@@ -395,7 +395,7 @@ Public Class TRfixEinlagigTrapez
                     ' Only full joint-spacing pieces are counted here; the remainder becomes one
                     ' shorter piece below. For example, a 1400 cm rail with 650 cm spacing and a 5
                     ' cm joint gives 2 pieces and a 90 cm remainder.
-                    Dim anzahlDehnungsfugen As Integer = CInt(Math.Floor(laenge_Schiene_cm / CSng(Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10)))
+                    Dim anzahlDehnungsfugen As Integer = CInt(Math.Ceiling(laenge_Schiene_cm / CSng(Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10 + Me.Gestellsystem.Dehnungsfuge.xBreite_mm / 10))) - 1
                     'schienenteile verlegen 
                     For i As Integer = 0 To anzahlDehnungsfugen - 1
                         size = New SizeF(CSng(Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10), 10F)
@@ -458,10 +458,10 @@ Public Class TRfixEinlagigTrapez
         Dim returnBfp As New List(Of Galnelio.Dachzeichnung.Controls.RafterPoint)
         ' The count is the generator area times fasteners per m², rounded up.
         anzahl_clips = CInt(Math.Ceiling(Me.GeneratorFlaeche_m2 * Me.Gestellsystem.HakenProQm))
-        ' When four fasteners per piece would exceed the required count, each piece gets exactly
-        ' two, one at each end, at the centre of the piece's 10 cm height. Otherwise, the
-        ' rib-based placement is used with all candidates selected.
-        If Schienen.Count * 4 > anzahl_clips Then
+        ' When two fasteners per piece cover the required count, each piece gets exactly two,
+        ' one at each end, at the centre of the piece's 10 cm height. Otherwise, the rib-based
+        ' placement is used with all candidates selected.
+        If Schienen.Count * 2 >= anzahl_clips Then
             For Each pSchiene As Galnelio.Dachzeichnung.Controls.Rail In schienenstuecke
                 Dim pLoc As New PointF(pSchiene.Left_cm, pSchiene.Top_cm + 5F)
                 Dim NewFoundRafterpoint As Galnelio.Dachzeichnung.Controls.RafterPoint = New Galnelio.Dachzeichnung.Controls.RafterPoint(pLoc, RoofElemente.GetFactor, RoofElemente)
