@@ -82,11 +82,10 @@ Namespace elmenia.Modulfeld
                                                               ByRef r_bedarfsListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
             r_roofElemente.ListeSchienen.AddRange(Schienen)
             r_roofElemente.RafterPoints.AddRange(Befestiger)
-            ' Clamp counts are added to the bill, while the fastener count is set to this field's
-            ' selected fasteners.
+            ' Clamp counts and this field's selected fasteners are added to the bill.
             r_bedarfsListe.AnzahlEndklemmen_St += m_AnzahlEndklemmen
             r_bedarfsListe.AnzahlMittelklemmen_St += m_AnzahlMittelklemmen
-            r_bedarfsListe.AnzahlBefestigungsmittel_St = Me.Befestiger.FindAll(Function(bfp) _
+            r_bedarfsListe.AnzahlBefestigungsmittel_St += Me.Befestiger.FindAll(Function(bfp) _
                                                 bfp.Selected = True).Count
         End Sub
 
@@ -461,7 +460,7 @@ NACHSTES_UNTERES_MODUL:
 
                     ' Dehnungsfuge berücksichtigen
                     If _length_cm > Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10 AndAlso Me.Gestellsystem.Dehnungsfuge.istXAktiv Then
-                        Dim anzDehnungsfuge As Integer = CInt(Math.Floor(_length_cm / (Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10)))
+                        Dim anzDehnungsfuge As Integer = CInt(Math.Ceiling(_length_cm / (Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10 + Me.Gestellsystem.Dehnungsfuge.xBreite_mm / 10))) - 1
                         For di = 0 To anzDehnungsfuge - 1
                             _sizeItem = New System.Drawing.SizeF(CSng(Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10), 10)
                             left_cm = CSng(ModReihe.X_Links_mm / 10 - schienenUeberhang_cm + (Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm / 10 + Me.Gestellsystem.Dehnungsfuge.xBreite_mm / 10) * di)
@@ -531,7 +530,7 @@ NACHSTES_UNTERES_MODUL:
             ' each end, 5 cm below its top, which is the centre line of the 10 cm profile.
             ' Otherwise the candidate layout of the long rails is used with every candidate
             ' selected.
-            If (Schienen.Count * 4 > AnzahlAbstandhalter) Then
+            If (Schienen.Count * 2 >= AnzahlAbstandhalter) Then
                 For Each schiene In schienenstuecke
                     Dim bfp1 As New RafterPoint(New System.Drawing.PointF(schiene.Left_cm, schiene.Top_cm + 5),
                                                 RoofElemente.GetFactor, _
