@@ -737,7 +737,7 @@ Namespace elmenia.Modulfeld
                             Dim point = New PointF(CSng(abschnitt.Start / 10), CSng(abst.Key / 10))
 
                             Dim schienenGroesse As New SizeF(CSng(abschnitt.Laenge / 10), Convert.ToSingle(Schienenbreite_m * 100))
-                            Dim AnzahlRail As Integer = CInt(System.Math.Floor(abschnitt.Laenge / Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm))
+                            Dim AnzahlRail As Integer = CInt(System.Math.Ceiling(abschnitt.Laenge / (Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm + Me.Gestellsystem.Dehnungsfuge.xBreite_mm))) - 1
                             Dim GesamtSchienenlaenge As Double = abschnitt.Laenge
                             For z = 0 To AnzahlRail - 1
                                 point = New PointF(CSng((abschnitt.Start + CDbl((Me.Gestellsystem.Dehnungsfuge.XAbstandBeginnNach_mm + Me.Gestellsystem.Dehnungsfuge.xBreite_mm) * z)) / 10), CSng(abst.Key / 10))
@@ -772,12 +772,11 @@ Namespace elmenia.Modulfeld
                 Dim abstandLeftRight As New Dictionary(Of Double, List(Of Strecke))
                 For x As Integer = 0 To SpaltenKeys.Count - 1
                     For Each Spalte In ModulSpaltenVonLinks(SpaltenKeys.Item(x))
-                        ' Unlike the horizontal branch, no tolerance is added here, and the inset
-                        ' is fixed at 20 % of the element width. A 1000 mm column gets rails at
-                        ' key+200 and key+800.
+                        ' Unlike the horizontal branch, no tolerance is added here. At an inset
+                        ' of 20 % a 1000 mm column gets rails at key+200 and key+800.
                         Dim Modullaenge As Double = Spalte.Laenge_mm + Convert.ToDouble(2 * EndklemmAbstand_m * 1000)
-                        Dim Left As Double = SpaltenKeys.Item(x) + Spalte.ElementBreite_mm * 0.2
-                        Dim Right As Double = SpaltenKeys.Item(x) + Spalte.ElementBreite_mm - (Spalte.ElementBreite_mm * 0.2)
+                        Dim Left As Double = SpaltenKeys.Item(x) + Spalte.ElementBreite_mm * p_SchienenEinrueckungProzent / 100
+                        Dim Right As Double = SpaltenKeys.Item(x) + Spalte.ElementBreite_mm - (Spalte.ElementBreite_mm * p_SchienenEinrueckungProzent / 100)
                         Dim Top As Double = (Spalte.Y_Oben_mm + Spalte.Y_Unten_mm) / 2 - Modullaenge / 2
                         Dim Bottom As Double = Top + Modullaenge
 
@@ -804,7 +803,7 @@ Namespace elmenia.Modulfeld
                             Dim point = New PointF(CSng(abst.Key / 10), CSng(abschnitt.Start / 10))
 
                             Dim schienenGroesse As New SizeF(Convert.ToSingle(Schienenbreite_m * 100), CSng(abschnitt.Laenge / 10))
-                            Dim AnzahlRail As Integer = CInt(System.Math.Floor(abschnitt.Laenge / Me.Gestellsystem.Dehnungsfuge.YAbstandBeginnNach_mm))
+                            Dim AnzahlRail As Integer = CInt(System.Math.Ceiling(abschnitt.Laenge / (Me.Gestellsystem.Dehnungsfuge.YAbstandBeginnNach_mm + Me.Gestellsystem.Dehnungsfuge.yBreite_mm))) - 1
                             Dim GesamtSchienenlaenge As Double = abschnitt.Laenge
                             For z = 0 To AnzahlRail - 1
                                 point = New PointF(CSng(abst.Key / 10), CSng((abschnitt.Start + CDbl((Me.Gestellsystem.Dehnungsfuge.YAbstandBeginnNach_mm + Me.Gestellsystem.Dehnungsfuge.yBreite_mm) * z)) / 10))
