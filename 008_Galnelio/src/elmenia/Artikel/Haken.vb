@@ -109,6 +109,8 @@ Public Class Haken
                             ' cannot advance.
                             aDacheindeckung.ReadXml(p_reader)
                             GeeigneteDacheindeckungstypen.Add(aDacheindeckung)
+                        ElseIf p_reader.NodeType = XmlNodeType.Element Then
+                            p_reader.Skip()
                         End If
                     Loop
                     If p_reader.LocalName = c_XML_ELEMENT_GEEIGNETE_DACHEINDECKUNGSTYPEN AndAlso p_reader.NodeType = XmlNodeType.EndElement Then
@@ -217,6 +219,7 @@ Public Class Haken
         If Me.m_GeeigneteDacheindeckungstypen IsNot Nothing Then
             objClone.m_GeeigneteDacheindeckungstypen = New List(Of Galnelio.Typ.Dacheindeckung)(Me.m_GeeigneteDacheindeckungstypen)
         End If
+        objClone.istBefestigungDirektAufDacheindeckung = Me.istBefestigungDirektAufDacheindeckung
 
         Return objClone
     End Function
