@@ -36,6 +36,25 @@ Public Class SelraRioTest
                      End Sub)
     End Sub
 
+    ''' <summary>
+    ''' SelraRio im Rahmen, sein System ohne Sonnenwinkel (0), das Dach trägt einen Winkel über 90° (95): der Rahmen zeigt
+    ''' den allgemeinen Winkel (getSonnenEinfallsWinkel_grad). Vorher nahm er die 95, das Feld (1 bis 90) warf, und der
+    ''' Ersatzwert 0 warf erneut aus GestellsystemAufGUISchreiben.
+    ''' </summary>
+    <Fact>
+    Public Sub SelraRio_Dachwinkel_ueber_90_gibt_den_allgemeinen_Winkel()
+        LanneliaTest.ImRahmen(Of PVscout.BaseGestellsystem.SelraRio)("SelraRio", True, "210 Si-15/Q",
+            Sub(dialog)
+                Dim gui = dialog.Controls.OfType(Of UserGestellsystemSelraRio)().Single()
+                ModPVscout.getAktuellesDach().BaseGestellsystem = New PVscout.BaseGestellsystem.SelraRio With {.SonnenEinfallwinkel_grad = 95}
+                CType(gui, Galnelio.IUserGestellsystemTyp).GestellsystemAufGUISchreiben(New PVscout.BaseGestellsystem.SelraRio(), 0, Galnelio.Typ.Dacheindeckung.KIESSCHUETTUNG)
+                Assert.Equal(CDec(ModPVscout.getSonnenEinfallsWinkel_grad()), dialog.numSonnenEinfallwinkel_grad.Value)
+            End Sub, Sub()
+                         ModDatenbankSelraRio.getDatabaseStuetzenSelraRio().Clear()
+                         ModPVscout.reloadPVModulDatenbank()
+                     End Sub)
+    End Sub
+
     ' Hersteller, die der Auswahlrahmen (FrmGestellsystem) anbietet, gewählt wie der Handler
     ' comboGestellsystemHersteller_SelectedIndexChanged es tut: ihr Bildschirm entsteht, baut ihr
     ' System (dialog.Gestellsystem), und dessen Modulfelder legen es in die Dachzeichnung
