@@ -100,4 +100,22 @@ Public Class ControlsTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Die Länderfreigabe, ein zweites Mal gesetzt: jedes Land
+    ''' steht einmal in seiner Liste. Vorher blieben die Listen stehen, und die gebaute Freigabe nannte jedes Land doppelt.
+    ''' </summary>
+    <Fact>
+    Public Sub LaenderfreigabeZweimalGesetztNenntJedesLandEinmal()
+        Dim de As New Galnelio.Artikel.Laenderfreigabe.Land("1_1", "Deutschland")
+        Dim fr As New Galnelio.Artikel.Laenderfreigabe.Land("1_2", "Frankreich")
+        Dim freigabe As New Galnelio.Artikel.Laenderfreigabe.Laenderfreigabe(New List(Of Galnelio.Artikel.Laenderfreigabe.Land) From {de}, New List(Of Galnelio.Artikel.Laenderfreigabe.Land) From {fr})
+        Using l_Start As New Programmstart()
+            Using panel As New UserLaenderfreigabe(New List(Of Galnelio.Artikel.Laenderfreigabe.Land) From {de, fr}, freigabe)
+                panel.setze_Freigabe(freigabe)
+                Assert.Equal({de}, panel.Freigabe.getFreigegebeneLaender())
+                Assert.Equal({fr}, panel.Freigabe.getGesperrteLaender())
+            End Using
+        End Using
+    End Sub
+
 End Class
