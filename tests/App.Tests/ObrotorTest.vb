@@ -263,6 +263,16 @@ Public Class ObrotorTest
     End Sub
 
     ''' <summary>
+    ''' Die zulässige Ankerlast eines 0,5 mm Aluminium165-Trapezblechs mit selbstschneidender Schraube ist die der
+    ''' Tabelle, -510 N (vorher -510000 N: nur diese Zeile nahm den Tabellenwert mal 1000).
+    ''' </summary>
+    <Fact>
+    Public Sub Obrotor_Aluminiumblech_mit_Schraube_hat_die_Ankerlast_der_Tabelle()
+        Dim l_Blech As New Zaltanex.Typ.Blech(0.5, Zaltanex.Typ.Blechart.Aluminium165)
+        Assert.Equal(-510.0, l_Blech.getZulaessigeAnkerbelastung_N(Obrotor.Typ.BefestigungselementBfmTrapez.SELBSTSCHNEIDENDESCHRAUBE))
+    End Sub
+
+    ''' <summary>
     ''' Die Profilarten eines Schienentyps aus XML ohne Leerraum zwischen den Tags (wie die binäre Form ihn nicht hat):
     ''' beide Arten (vorher übersprang das zweite Read das erste Art-Element, die Liste blieb leer).
     ''' </summary>
