@@ -182,6 +182,17 @@ Public Class VelterexTest
     End Sub
 
     ''' <summary>
+    ''' Die Kopien der Plus-Schienenklemme, des versetzten Winkels und der Gestellart Metasole tragen die Werte, die
+    ''' ModKonvertorVelterex an die Velterex-Bibliothek gibt: 1, 1 und "MetasoleGroup" (vorher 0, 0 und leer).
+    ''' </summary>
+    <Fact>
+    Public Sub Velterex_Typkopien_behalten_ihre_Werte_fuer_die_Bibliothek()
+        Assert.Equal(1, Velterex.Typ.SchienenKlemmenTyp.VS_PLUS.Copy().ValueVelterexDll)
+        Assert.Equal(1, Velterex.Typ.WinkelTyp.VERSETZT.Copy().ValueVelterexDll)
+        Assert.Equal("MetasoleGroup", Ixdalio.Typ.GestellsystemArt.METASOLE.Copy().ProjektTyp)
+    End Sub
+
+    ''' <summary>
     ''' Legt das System p_Basis wie die Dachzeichnung auf das aktuelle Dach, 1800 x 1100 mm, mit einer Reihe
     ''' aus 4 Modulen (400 x 600 mm, Kante an Kante: 4 Felder); gibt die Schienen zurück.
     ''' </summary>
@@ -215,5 +226,23 @@ Public Class VelterexTest
             Return New List(Of Controls.Rail)(dach.RoofElemente.ListeSchienen)
         End Using
     End Function
+
+    ''' <summary>
+    ''' Velterex aus einer Datei mit einem unbekannten Element mit verschachtelten Kindern (etwa aus einer neueren Version): das
+    ''' Element wird ganz übergangen, die Werte danach gelesen, der Leser steht hinter dem System (vorher warf
+    ''' ReadElementString am unbekannten Element, das Lesen brach still ab und a_m blieb 0).
+    ''' </summary>
+    <Fact>
+    Public Sub Velterex_liest_nach_einem_unbekannten_Element_mit_Kindern_weiter()
+        Dim l_Reader = System.Xml.XmlReader.Create(New IO.StringReader("<Gestell><Velterex><Neu><Kind><Wert>1</Wert></Kind></Neu>" &
+            "<a_m>1.5</a_m><Kantenclip>true</Kantenclip></Velterex><Danach /></Gestell>"))
+        l_Reader.ReadStartElement("Gestell")
+        Dim l_System As New PVscout.BaseGestellsystem.Velterex()
+        l_System.ReadXml(l_Reader)
+        Assert.Equal(1.5, l_System.a_m)
+        Assert.True(l_System.Kantenclip)
+        l_Reader.MoveToContent()
+        Assert.Equal("Danach", l_Reader.LocalName)
+    End Sub
 
 End Class
