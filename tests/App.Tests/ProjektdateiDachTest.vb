@@ -61,4 +61,21 @@ Public Class ProjektdateiDachTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Der Leser der Dachdaten (DatenDachzeichnung.ReadXmlSelect) an einer Modulliste mit einem unbekannten leeren Kind,
+    ''' etwa aus einer neueren Version: das Kind wird übergangen, der Leser steht hinter der Liste (vorher blieb ReadString
+    ''' am leeren Element stehen, die Schleife sah es immer wieder, und das Öffnen hing).
+    ''' </summary>
+    <Fact>
+    Public Sub Modulliste_mit_unbekanntem_leeren_Kind_wird_gelesen()
+        Dim l_Reader = System.Xml.XmlReader.Create(New IO.StringReader("<Dach><Module><Neu /></Module><Danach /></Dach>"))
+        l_Reader.ReadStartElement("Dach")
+        Dim l_Dach As New PVscout.Dachzeichnung.DatenDachzeichnung()
+        Dim l_Lesen = Threading.Tasks.Task.Run(Sub() l_Dach.ReadXmlSelect(l_Reader))
+        Assert.True(l_Lesen.Wait(TimeSpan.FromSeconds(10)))
+        Assert.Empty(l_Dach.ListePVModule)
+        l_Reader.MoveToContent()
+        Assert.Equal("Danach", l_Reader.LocalName)
+    End Sub
+
 End Class
