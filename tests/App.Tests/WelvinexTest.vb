@@ -98,4 +98,47 @@ Public Class WelvinexTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' welvinex-Haken, dessen Liste der geeigneten Dacheindeckungen vor der Dacheindeckung ein fremdes Element hat: das
+    ''' Lesen endet und hat die Dacheindeckung (vorher blieb die Schleife auf dem fremden Element stehen, das Lesen endete nie).
+    ''' </summary>
+    <Fact>
+    Public Sub Welvinex_Haken_liest_Dacheindeckungen_nach_fremdem_Element()
+        Dim l_Haken As New Global.welvinex.Artikel.Haken()
+        Dim l_Lesen = System.Threading.Tasks.Task.Run(
+            Sub()
+                Using l_Reader = System.Xml.XmlReader.Create(New IO.StringReader("<Haken><GeeigneteDacheindeckungstypen><Hinweis>neu</Hinweis><Dacheindeckung><TextKey>ZIEGEL</TextKey></Dacheindeckung></GeeigneteDacheindeckungstypen></Haken>"))
+                    l_Reader.MoveToContent()
+                    l_Haken.ReadXml(l_Reader)
+                End Using
+            End Sub)
+        Assert.True(l_Lesen.Wait(TimeSpan.FromSeconds(30)))
+        Assert.Equal({"ZIEGEL"}, l_Haken.GeeigneteDacheindeckungstypen.Select(Function(d) d.TextKey).ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' Die Kopie einer welvinex-Klemme (so gibt die Datenbank eine Klemme nach Artikelnummer heraus) hat ihre
+    ''' Befestigungsart (vorher fehlte sie der Kopie).
+    ''' </summary>
+    <Fact>
+    Public Sub Welvinex_Klemmenkopie_hat_die_Befestigungsart()
+        Dim l_Klemme As New Global.welvinex.Artikel.Klemme()
+        l_Klemme.Artikelnummer = "K1"
+        l_Klemme.Befestigungsart = Global.welvinex.Typ.Befestigungsart.FLACHKLEMMSTUECK
+        Assert.Equal("K1", l_Klemme.Copy().Artikelnummer)
+        Assert.Same(Global.welvinex.Typ.Befestigungsart.FLACHKLEMMSTUECK, l_Klemme.Copy().Befestigungsart)
+    End Sub
+
+    ''' <summary>
+    ''' Eine welvinex-Schiene ohne Schienentyp gleicht ihrer Kopie (vorher galten zwei fehlende Schienentypen als
+    ''' verschieden, und die Schiene war keiner Schiene gleich).
+    ''' </summary>
+    <Fact>
+    Public Sub Welvinex_Schiene_ohne_Schienentyp_gleicht_ihrer_Kopie()
+        Dim l_Schiene As New Global.welvinex.Artikel.Schiene()
+        l_Schiene.Artikelnummer = "S1"
+        l_Schiene.SchienenLaenge_mm = 6000
+        Assert.True(Global.welvinex.Artikel.Schiene.Equals(l_Schiene, New Global.welvinex.Artikel.Schiene(l_Schiene)))
+    End Sub
+
 End Class
