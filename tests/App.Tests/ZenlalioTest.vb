@@ -194,6 +194,45 @@ Public Class ZenlalioTest
     End Sub
 
     ''' <summary>
+    ''' TRICF duo Süd, 4 Module in einer Reihe, mit einer Dehnungsfuge in Y nach 550 mm und 100 mm breit: jede Bodenschiene
+    ''' (setzeBodenschienen, .2) der 600 mm langen Spalten ist länger als 0 (vorher lag ein Stück von 550 mm und ein Reststück
+    ''' von -50 mm).
+    ''' </summary>
+    <Fact>
+    Public Sub TRICFduoSued_Bodenschienen_mit_Dehnungsfuge()
+        Dim vorherProjekt = ModPVscout.g_projekt
+        Try
+            ModPVscout.g_projekt = New Projekt()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            Dim feld = Assert.IsType(Of Zenlalio.Modulfeld.TRICFduoSuedAufstaenderung)(LegeFlachdach(New PVscout.BaseGestellsystem.Zenlalio(), 4, 1).Single())
+            feld.Gestellsystem.Dehnungsfuge = New Dehnungsfuge(False, True, 0D, 100D, 0D, 550D)
+            Dim schienen As New List(Of Galnelio.Dachzeichnung.Controls.Rail)
+            feld.setzeBodenschienen(schienen, feld.ModulSpaltenVonLinks, feld.Gestellsystem.SchienenbreiteEindimensional_m, feld.Gestellsystem.HorizontalAbstand_m(feld.ModulausrichtungHochkant), feld.RoofElemente, 1)
+            Assert.NotEmpty(schienen)
+            Assert.All(schienen, Sub(s) Assert.True(s.RailSize.Height > 0, "Schiene mit Höhe " & s.RailSize.Height))
+        Finally
+            ModPVscout.g_projekt = vorherProjekt
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Ein Klemmsystem aus einer Datei ohne Symbolnamen, mit einem fremden Element (mit Kindelement) vor dem Textschlüssel:
+    ''' der Leser liest den Schlüssel und den Spalt, und die Kopie ist ihm gleich (vorher warf der Vergleich auf dem fehlenden
+    ''' Symbolnamen eine NullReferenceException).
+    ''' </summary>
+    <Fact>
+    Public Sub Zenlalio_Klemmsystem_aus_Datei_ohne_Symbol()
+        Dim klemmsystem As New Zenlalio.Typ.Klemmsystem()
+        Using leser = Xml.XmlReader.Create(New IO.StringReader("<Klemmsystem><Neu><Wert>1</Wert></Neu><TextKey>98128</TextKey><mm>18</mm></Klemmsystem>"))
+            leser.MoveToContent()
+            klemmsystem.ReadXml(leser)
+        End Using
+        Assert.Equal("98128", klemmsystem.TextKey)
+        Assert.Equal(18.0F, klemmsystem.SpaltZwischenDenModulen_mm)
+        Assert.True(klemmsystem = klemmsystem.Copy())
+    End Sub
+
+    ''' <summary>
     ''' Das System TRICF box Süd, wie der Zenlalio-Bildschirm es für das Flachdach baut: sein Modulfeld prüft die Abstände
     ''' (.7) und teilt die Module in Bereiche (.6/.8), bevor es sie nach dem Bereich ballastiert.
     ''' </summary>
@@ -210,6 +249,29 @@ Public Class ZenlalioTest
         Finally
             ModPVscout.g_projekt = vorherProjekt
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' TRICF box Süd und Ost-West teilen eine Strecke von 20 m an Dehnungsfugen von 20 mm je 10 m (SchieneNachDehungsfugeBauen),
+    ''' quer wie längs: ein Stück von 10 m, die Fuge, der Rest von 9980 mm bis ans Ende der Strecke (vorher zwei Stücke von
+    ''' 10 m, das zweite bis 20020 mm, und ein Rest von -40 mm).
+    ''' </summary>
+    <Theory>
+    <InlineData(GetType(Zenlalio.Modulfeld.TRICFboxSuedAufstaenderung))>
+    <InlineData(GetType(Zenlalio.Modulfeld.TRICFboxOstWestAufstaenderung))>
+    Public Sub TRICFbox_teilt_die_Schienen_an_den_Dehnungsfugen(ByVal p_Feld As Type)
+        Using fenster As New Form()
+            Dim dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim feld = Runtime.Serialization.FormatterServices.GetUninitializedObject(p_Feld)
+            Dim bauen = p_Feld.GetMethod("SchieneNachDehungsfugeBauen", BindingFlags.NonPublic Or BindingFlags.Instance)
+            For Each quer As Boolean In {True, False}
+                Dim schienen = CType(bauen.Invoke(feld, New Object() {0.0, New List(Of Strecke) From {New Strecke(0, 20000)}, New Dehnungsfuge(True, True, 20D, 20D, 10000D, 10000D),
+                                                                     0.04D, 1.0F, dach.RoofElemente, quer, enumArtDerSchiene.Klickbox}), List(Of Controls.Rail))
+                Assert.Equal({0.0F, 1002.0F}, schienen.Select(Function(s) If(quer, s.Left_cm, s.Top_cm)).ToArray())
+                Assert.Equal({1000.0F, 2000.0F}, schienen.Select(Function(s) If(quer, s.Right_cm, s.Bottom_cm)).ToArray())
+            Next
+        End Using
     End Sub
 
     ' Hersteller, die der Auswahlrahmen (FrmGestellsystem) anbietet, im Rahmen gewählt wie sein
