@@ -121,6 +121,50 @@ Public Class GestellsystemHerstellerTest
     End Sub
 
     ''' <summary>
+    ''' elmenia einlagig auf Trapezblech (TRfix, Haken "U 50/20/2", kurze Profile): jedes der vier Modulfelder legt 4
+    ''' Profile mit je zwei Befestigern; die Bedarfsliste zählt die Befestiger aller Felder, 4 x 8 = 32 (jedes Feld
+    ''' setzte die Zahl neu, es blieben die 8 des letzten).
+    ''' </summary>
+    <Fact>
+    Public Sub elmenia_Trapez_zaehlt_die_Befestiger_aller_Modulfelder()
+        Dim basis As New PVscout.BaseGestellsystem.elmenia()
+        Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+        daten.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+        daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH
+        daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+        daten.DachNeigung_grad = 30
+        daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+        GetType(GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {basis, daten})
+        CType(basis.IGestellsystem, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).Befestigungsmittel = New elmenia.Artikel.Haken() With {.Artikelnummer = "U 50/20/2"}
+        Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+        Dim schienen = Lege(basis, bedarf, False, True)
+        Assert.Equal(16, schienen.Count)
+        Assert.Equal(32, bedarf.AnzahlBefestigungsmittel_St)
+    End Sub
+
+    ''' <summary>
+    ''' elmenia einlagig mit einer Dehnungsfuge alle 230 mm, 50 mm breit: jede Schiene von 460 mm wird ein Stück
+    ''' von 230 mm und nach der Fuge ein Rest von 460 - 280 = 180 mm (die Zahl der vollen Stücke rechnete ohne
+    ''' die Fuge: zwei, und der Rest hatte -100 mm).
+    ''' </summary>
+    <Fact>
+    Public Sub elmenia_Einlagig_Dehnungsfuge_laesst_dem_letzten_Stueck_seine_Laenge()
+        Dim basis As New PVscout.BaseGestellsystem.elmenia()
+        Dim daten As New PVscout.Dachzeichnung.DatenDachzeichnung()
+        daten.Dachart = Galnelio.Typ.Dachart.SATTELDACH
+        daten.Dacheindeckung = Galnelio.Typ.Dacheindeckung.ZIEGEL_DACHPFANNE
+        daten.DachKonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
+        daten.DachNeigung_grad = 30
+        daten.PVModul = New Galnelio.Artikel.PVModul With {.Artikelnummer = "M-1", .Laenge_mm = 600D, .Breite_mm = 400D, .Dicke_mm = 35D}
+        GetType(GestellsystemManager).GetMethod("erzeugeGestellsystem", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {basis, daten})
+        CType(basis.IGestellsystem, PVscout.Gestellsystem.elmenia.BasisGestellelmenia).Dehnungsfuge = New Dehnungsfuge(True, False, 50, 50, 230, 230)
+        Dim bedarf As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe = Nothing
+        Dim schienen = Lege(basis, bedarf, False, True)
+        Assert.Equal(16, schienen.Count)
+        Assert.Equal({18.0F, 23.0F}, schienen.Select(Function(s) s.RailSize.Width).Distinct().OrderBy(Function(w) w).ToArray())
+    End Sub
+
+    ''' <summary>
     ''' MelvaTo_OneFitsAll mit den Abständen seines Bildschirms (UserGestellsystemDummy: waagrecht 30 mm, senkrecht 22 mm):
     ''' der waagrechte Modulabstand, mit dem die Dachzeichnung Module legt, ist der waagrechte des Systems (es gab den
     ''' senkrechten).
