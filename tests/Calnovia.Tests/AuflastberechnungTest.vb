@@ -87,4 +87,14 @@ Public Class AuflastberechnungTest
         Assert.Equal("ModuleProReihe", ex.ParamName)
     End Sub
 
+    ' US wind loads without Windsafe at a tilt of 60°, above the last grid angle 45°: the 30 to
+    ' 45 segment is carried on. cf1 {..., 2.6, 2.6} stays 2.6; cf2 takes the lower of suction
+    ' -2.5 + (0.2 / 15) * 30 = -2.1 and pressure -2.3 + (0.4 / 15) * 30 = -1.5, so -2.1.
+    <Fact>
+    Public Sub WindLoads_Neigung_ueber_45Grad()
+        Dim windLoads As New WindLoads(60)
+        Assert.Equal(2.6, windLoads.cf1(False, 10.0), 5)
+        Assert.Equal(-2.1, windLoads.cf2(False, 10.0), 5)
+    End Sub
+
 End Class
