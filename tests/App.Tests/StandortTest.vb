@@ -102,7 +102,7 @@ Public Class StandortTest
             Next
             For Each karte As Type In {GetType(FrmStandort), GetType(FrmStandortAT), GetType(FrmStandortBE), GetType(FrmStandortCH), GetType(FrmStandortES),
                                        GetType(FrmStandortGR), GetType(FrmStandortIT), GetType(FrmStandortLI), GetType(FrmStandortNL), GetType(FrmStandortPL),
-                                       GetType(FrmStandortTR), GetType(FrmStandortUK)}
+                                       GetType(FrmStandortTR), GetType(FrmStandortUK), GetType(FrmStandortSK), GetType(Galnelio.FrmStandortFR)}
                 Assert.Equal(-1, sucheWindlastzone(karte, bild, Color.Empty))
             Next
 
