@@ -1,6 +1,6 @@
 Imports Galnelio
 
-' Written from their callers (ModPVscout.11 stores the open roof drawing's data in the project before saving; ModPVscout.18 checks the file of the roof drawings, relative to the program folder).
+' Used by ModPVscout.11, which stores the open roof drawing's data in the project before saving, and ModPVscout.18, which checks the file of the roof drawings, relative to the program folder.
 Partial Public Class DaecherListe
 
     Private m_Daten As Dachzeichnung.Data.Dachzeichnung

@@ -1,6 +1,6 @@
 Partial Public Class DaecherListe
 
-    ' Written from its callers (ModPVscout.47): the key under which the modules of a roof stand in the sorted
+    ' Used by ModPVscout.47: the key under which the modules of a roof stand in the sorted
     ' string wiring of the combination (Dachzeichnung.erzeugeStrangVerschaltungKombinationsDetails keys it by
     ' the terminals' InterneVerschaltungsIndex, one internal wiring per roof: 0 for the first roof). The caller
     ' has just reset the roof's strings (its modules' string number is -1), so the key is the roof's place in

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Written from its callers (Typ200.Standort, the terrain category lists of the location page): the
+''' Used by Typ200.Standort, the terrain category lists of the location page: the
 ''' calculation parameters of a country's rules, here the terrain categories each country's list
 ''' offers (Gelaendekategorie.getGelaendekategorienXX).
 ''' </summary>

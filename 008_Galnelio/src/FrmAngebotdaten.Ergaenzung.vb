@@ -1,6 +1,6 @@
 Partial Public Class FrmAngebotdaten
 
-    ' Written from its callers (btnSave_Click): the record being edited in the mask is taken into
+    ' Used by btnSave_Click: the record being edited in the mask is taken into
     ' the list before the offer data are written.
     Private Sub saveDataOut()
         If m_EditingArtikel IsNot Nothing Then speicherDatensatz(m_lastSelectedIndex)
@@ -8,7 +8,7 @@ Partial Public Class FrmAngebotdaten
 
 End Class
 
-' Written from its caller (FrmAngebotdaten.designer.vb): the designer switches the automatic help
+' Used by FrmAngebotdaten.designer.vb: the designer switches the automatic help
 ' of the two search parts on, as it does for the language controls; held.
 Partial Public Class UserpartProduktgruppenfilter
     Public Property ActivateAutomaticHelp As Boolean

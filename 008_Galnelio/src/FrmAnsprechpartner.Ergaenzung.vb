@@ -3,7 +3,7 @@ Imports Galnelio.Kontakt
 
 Partial Public Class FrmAnsprechpartner
 
-    ' Written from their callers (FrmAnsprechpartner.2/.3): the names under which getBenutzerAnsprechpartnerVonGUI
+    ' Used by FrmAnsprechpartner.2/.3: the names under which getBenutzerAnsprechpartnerVonGUI
     ' reads phone, mobile and e-mail (set to those fields in initSteuerelemente), the designation
     ' schreibeWerte writes and nothing reads, and the search box.
     Friend WithEvents tbFirma As Galnelio.Controls.TextBoxDescValueUnitLanguage
@@ -12,23 +12,23 @@ Partial Public Class FrmAnsprechpartner
     Friend WithEvents tbBezeichnung As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
     Friend WithEvents tbSuche As New Galnelio.Controls.TextBoxDescValueUnitLanguage()
 
-    ' Written from its callers (checkValues): the back colour of an empty required field, the
+    ' Used by checkValues: the back colour of an empty required field, the
     ' error colour of the program's text boxes (as the customer page marks its name fields).
     Private color_pflichtfeld As Color = Style.Color.Textbox.getTextBoxErrorBackColor()
 
-    ' Written from its callers: the planning mode the buttons switch off.
+    ' The planning mode the buttons switch off.
     Private m_Vorausplanung As Boolean
 
     Private Sub setVorausplanung(ByVal p_Vorausplanung As Boolean)
         m_Vorausplanung = p_Vorausplanung
     End Sub
 
-    ' Written from its callers (schreibeWerte): a contact in the mask can be saved.
+    ' Used by schreibeWerte: a contact in the mask can be saved.
     Private Sub setDaten()
         buSave.Enabled = True
     End Sub
 
-    ' Written from its callers (buExport/buImport): the default exchange file of the contacts in
+    ' Used by buExport/buImport: the default exchange file of the contacts in
     ' the user's data folder ...
     Private Function GetXMLFile() As String
         Return IO.Path.Combine(ModPfadangaben.getPfadAnwenderDaten(), "Ansprechpartner.xml")
@@ -39,7 +39,7 @@ Partial Public Class FrmAnsprechpartner
         Serialisation(Of List(Of Ansprechpartner)).startSerialize(p_Datei, New List(Of Ansprechpartner), enumSerialisationType.XML, False)
     End Sub
 
-    ' Written from its callers (buNew2Close): the dialog closes without saving.
+    ' Used by buNew2Close: the dialog closes without saving.
     Private Sub closeWithoutSaving()
         Me.DialogResult = DialogResult.Cancel
         Me.Close()

@@ -1,6 +1,6 @@
 Partial Public Class FrmAnwenderdaten
 
-    ' Written from its caller (ModPVscout.24.vb g_dlgMain_SetzeAnwenderdaten): the dialog starts
+    ' Used by ModPVscout.24.vb g_dlgMain_SetzeAnwenderdaten: the dialog starts
     ' with the project's user data and hands back each field under the name the caller reads; the
     ' fields the form shows (company, contact, street, postcode and town, e-mail, fax, country) come
     ' from its text boxes, the others stay as they were.

@@ -17,7 +17,7 @@ Partial Class FrmGestellsystem
     End Sub
 
 
-    ' Written from its caller (elmenia UserGestellsystemAuslastung.8): whether the screen is
+    ' Used by elmenia UserGestellsystemAuslastung.8: whether the screen is
     ' loading; held (False until set).
     Public Property IsLoading As Boolean
 

@@ -1,6 +1,6 @@
 Partial Public Class FrmKreditkonditionen
 
-    ' Written from its callers: the texts the credit-conditions editor shows, given as their German text,
+    ' The texts the credit-conditions editor shows, given as their German text,
     ' in the set language (the text is its own key).
     Private Class Languages
         Public Shared Function Txt(ByVal p_Text As String) As String
@@ -8,7 +8,7 @@ Partial Public Class FrmKreditkonditionen
         End Function
     End Class
 
-    ' Written from its callers: a variant row's control that a delete had hidden is taken out of the
+    ' A variant row's control that a delete had hidden is taken out of the
     ' dialog for good (removed from its container and disposed).
     Private Class Info
         Public Shared Sub removeInfo(ByVal p_Control As System.Windows.Forms.Control)

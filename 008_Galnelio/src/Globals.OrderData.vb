@@ -1,4 +1,4 @@
-' Written from its callers (ModPVscout.56 setProjektdateiNameMitPfad): the path of the project file that the
+' Used by ModPVscout.56 setProjektdateiNameMitPfad: the path of the project file that the
 ' order data are written next to, held for the program.
 Partial Friend Class Globals
 

@@ -1,6 +1,6 @@
 Partial Module ModDatenbankCalnovia
 
-    ' Written from its callers (PVscout/Gestellsystem/Calnovia/AluGrid100: getArtikelNummer(189, 3)): the
+    ' Used by PVscout/Gestellsystem/Calnovia/AluGrid100 (getArtikelNummer(189, 3)): the
     ' catalogue number of an article from its group and its number in the group, in the catalogue's
     ' "NNN.NNN" form (Calnovia.Artikel.Artikelnummern), e.g. 618 and 40 give "618.040".
     Public Function getArtikelNummer(ByVal p_Gruppe As Integer, ByVal p_Index As Integer) As String

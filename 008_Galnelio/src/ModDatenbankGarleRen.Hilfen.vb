@@ -45,7 +45,7 @@ Partial Module ModDatenbankGarleRen
         Public Property Modulbild As System.Drawing.Image
     End Class
 
-    ' Written from its callers (the database paths of ModDatenbankGarleRen.5): the program runs as the
+    ' Used by the database paths of ModDatenbankGarleRen.5: the program runs as the
     ' planning program itself (PVscout mode), not in a test workspace nor as the Garleren edition.
     Private ReadOnly Property IsTestModus As Boolean
         Get
@@ -65,7 +65,7 @@ Partial Module ModDatenbankGarleRen
         End Get
     End Property
 
-    ' Written from its callers: the base folders the database files lie under, each ending with the
+    ' The base folders the database files lie under, each ending with the
     ' directory separator: the program's install folder, and the user's local folder as workspace.
     Private Function getPfadGalnelio() As String
         Return ModPfadangaben.getPfadInstallDir() & IO.Path.DirectorySeparatorChar
@@ -79,7 +79,7 @@ Partial Module ModDatenbankGarleRen
         Return ModPfadangaben.getPfadLokalerBenutzerordner() & IO.Path.DirectorySeparatorChar
     End Function
 
-    ' Written from its callers (reloadDatenbanken): the lists are read between opening and closing the
+    ' Used by reloadDatenbanken: the lists are read between opening and closing the
     ' database; the lists are read from their files, so this only marks the connection as open.
     Private m_DatenbankVerbindungOffen As Boolean
 
@@ -91,12 +91,12 @@ Partial Module ModDatenbankGarleRen
         m_DatenbankVerbindungOffen = False
     End Sub
 
-    ' Written from its callers (getDatabaseSeitenBlecheObenWelvotia, FrmWechselrichter.4): the text of a text number in the set
+    ' Used by getDatabaseSeitenBlecheObenWelvotia, FrmWechselrichter.4: the text of a text number in the set
     ' language, as the program's language module gives it.
     Public Class localisation
         Public Shared ReadOnly lokalisierer As New TextQuelle
 
-        ' Written from its callers (FrmWechselrichter.4): the text of a text number, as lokalisierer.Text.
+        ' Used by FrmWechselrichter.4: the text of a text number, as lokalisierer.Text.
         Public Shared Function get_I18NString(ByVal p_TextNr As Integer) As String
             Return lokalisierer.Text(p_TextNr)
         End Function
@@ -108,7 +108,7 @@ Partial Module ModDatenbankGarleRen
         End Class
     End Class
 
-    ' Written from its callers: an error of the database lookup goes to the trace log (as addFehlerLog).
+    ' An error of the database lookup goes to the trace log (as addFehlerLog).
     Private Class Helfer
         Public Class Logging
             Public Shared Sub writeError(ByVal p_Text As String)
@@ -117,14 +117,14 @@ Partial Module ModDatenbankGarleRen
         End Class
     End Class
 
-    ' Written from its callers: the Garleren name a built flashing is named with, as text without
+    ' The Garleren name a built flashing is named with, as text without
     ' surrounding blanks.
     Private Function getGarleRenNameNormiert(ByVal p_Garleren As Object) As String
         If p_Garleren Is Nothing Then Return String.Empty
         Return p_Garleren.ToString().Trim()
     End Function
 
-    ' Written from its callers (getDatabaseProfileWelvotia, whose profile type is an Integer): the profile
+    ' Used by getDatabaseProfileWelvotia, whose profile type is an Integer: the profile
     ' types by name; no number is given anywhere, so the purlin holds the enum's first value.
     Private Enum Profiltyp
         Pfette

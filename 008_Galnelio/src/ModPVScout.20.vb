@@ -241,23 +241,23 @@ Partial Public Module ModPVscout
 
 	End Sub
 
-	' Written from its callers: the screen is drawn again with the project's new values.
+	' The screen is drawn again with the project's new values.
 	Private Sub makeGUI()
 		If g_dlgMain IsNot Nothing Then g_dlgMain.Refresh()
 	End Sub
 
-	' Written from its callers: after new loads the main window shows them (no separate load
+	' After new loads the main window shows them (no separate load
 	' computation is named in the code).
 	Private Sub aktualisiereLastberechnung()
 		makeGUI()
 	End Sub
 
-	' Written from its callers: the design is run again for the new location.
+	' The design is run again for the new location.
 	Private Sub aktualisiereAuslegung()
 		StarteAuslegungExtern()
 	End Sub
 
-	' Written from its callers: the project gets the settings' default location, from its first supplier's file; without
+	' The project gets the settings' default location, from its first supplier's file; without
 	' one (no location file found), with the supplier the location choice prefers, as getDefaultStandort gives it (saving writes the supplier).
 	Private Sub setzeStandardStandort()
 		Dim l_ID As String = g_SettingsApplication.DefaultStandortID
@@ -267,7 +267,7 @@ Partial Public Module ModPVscout
 		setzeStandort(l_ID, Nothing, Nothing, ermittleDateiNamenAnhandKomplettenStandortIDUndLeiferanten(l_ID, l_Lieferant), l_Lieferant, True)
 	End Sub
 
-	' Written from its callers: the location screen's callback writes the project's values back onto it.
+	' The location screen's callback writes the project's values back onto it.
 	Private Sub HinweisStandortBerechnung(ByVal p_func As Object, ByVal p_Projekt As Projekt, ByVal p_refreshComboBox As Boolean)
 		If p_func IsNot Nothing Then DirectCast(p_func, UserStandort.delegateSchreibeWerte).Invoke(p_Projekt, p_refreshComboBox)
 	End Sub

@@ -323,7 +323,7 @@ Partial Public Module ModPVscout
 
 #Region "Modulauswahl (aus den Aufrufern geschrieben)"
 
-  ' Written from its callers: the module values the module choice works on (the module chosen
+  ' The module values the module choice works on (the module chosen
   ' last); the module choice starts with none.
   Public Class Modulwahl
     Public Property Modulwerte As Galnelio.Artikel.PVModul
@@ -333,11 +333,11 @@ Partial Public Module ModPVscout
   End Class
   Private g_MW As New Modulwahl
 
-  ' Written from its callers: the module overview of an older main window; this program has none,
+  ' The module overview of an older main window; this program has none,
   ' so it is only read while no module choice exists (never).
   Private g_frmSolarmoduleUebersicht As Object
 
-  ' Written from its callers: the standard module is the settings' default module ...
+  ' The standard module is the settings' default module ...
   Private Function getStandardPVModul() As Galnelio.Artikel.PVModul
     Return g_SettingsApplication.getDefaultModul()
   End Function

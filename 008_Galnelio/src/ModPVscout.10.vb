@@ -255,7 +255,7 @@ Partial Public Module ModPVscout
         Return g_projekt.getName
     End Function
 
-    ' Written from its callers: the main window reports a screen it has just shown (SelectedIDChanged);
+    ' The main window reports a screen it has just shown (SelectedIDChanged);
     ' the step enters the history (DoHistoryNextFrmMain suppresses this while it steps through it), and the
     ' roof menu lists the project's roofs, enabled where the screen shows one roof at a time. Its last step,
     ' the status bar's module line, reads a module value by a hidden name and fails on a roof with modules;
@@ -269,10 +269,10 @@ Partial Public Module ModPVscout
         End Try
     End Sub
 
-    ' Written from its callers (SaveProjektAktuelitaet): the last call named in the save question.
+    ' Used by SaveProjektAktuelitaet: the last call named in the save question.
     Dim qstrLetzterAufruf As String = String.Empty
 
-    ' Written from its callers (neuesProjektAnlegen): the main window is drawn again for the new project.
+    ' Used by neuesProjektAnlegen: the main window is drawn again for the new project.
     Private Sub g_neuesProjektNeuLaden()
         ' The new project starts without the last project's module.
         If g_dlgMain IsNot Nothing Then g_dlgMain.PVModul = Nothing

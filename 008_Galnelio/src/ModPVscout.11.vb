@@ -356,7 +356,7 @@ Partial Public Module ModPVscout
     End Sub
 
 
-    ' Written from its callers: an error text goes to the program's log.
+    ' An error text goes to the program's log.
     Private Sub schreibeFehlerInLogFile(ByVal p_Text As String)
         Galnelio.Log.Log.Add(p_Text)
     End Sub

@@ -288,7 +288,7 @@ Partial Public Module ModPVscout
 
 #Region "ERP (aus den Aufrufern geschrieben)"
 
-    ' Written from its callers (starteERPExport): the ERP system the program was started with ...
+    ' Used by starteERPExport: the ERP system the program was started with ...
     Private Function getERPSystem() As Galnelio.ERP.Partner
         Return Galnelio.ERP.ERPConnetion.Partner
     End Function
@@ -298,7 +298,7 @@ Partial Public Module ModPVscout
         Return p_ERPSystem IsNot Nothing AndAlso p_ERPSystem.isQuavitecSharp()
     End Function
 
-    ' Written from its callers: the nominal power of a combination in kWp ...
+    ' The nominal power of a combination in kWp ...
     Private Function getNennleistungKWp(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data, ByVal p_gruppiert As Boolean) As Double
         Return p_Kombination.Leistung_W(p_gruppiert) / 1000
     End Function
@@ -310,7 +310,7 @@ Partial Public Module ModPVscout
         Return p_Kombination.getGesamtErtrag_kWh(p_gruppiert) / l_Leistung_kWp
     End Function
 
-    ' Written from its callers: the two other ERP systems, told apart by what their export modules
+    ' The two other ERP systems, told apart by what their export modules
     ' hold: StepAhead writes the roofs' measured data (Aufmass), Vellemex the articles (product data).
     Private Function hasERPAufmass(ByVal p_ERPSystem As Galnelio.ERP.Partner) As Boolean
         Return p_ERPSystem IsNot Nothing AndAlso p_ERPSystem.isStepAhead()
@@ -333,12 +333,12 @@ Partial Public Module ModPVscout
 
 #Region "Fehler und Hauptdialog (aus den Aufrufern geschrieben)"
 
-    ' Written from its callers: an error of the program is written to the program's log.
+    ' An error of the program is written to the program's log.
     Private Sub handleException(ByVal p_Fehler As PVError)
         Galnelio.Log.Log.Add(p_Fehler.Code & ": " & If(p_Fehler.Ausnahme Is Nothing, String.Empty, p_Fehler.Ausnahme.Message))
     End Sub
 
-    ' Written from its callers (starteERPExport): the main dialog the export talks to is the main
+    ' Used by starteERPExport: the main dialog the export talks to is the main
     ' window; it has no online-export button, so that switch is off.
     Public Class Hauptdialog
         Public Class Hauptfenster
@@ -362,7 +362,7 @@ Partial Public Module ModPVscout
 
 End Module
 
-' Written from its callers (ModPVscout.12.vb): an error of the program with its code (a key
+' Used by ModPVscout.12.vb: an error of the program with its code (a key
 ' holding its own name) and the exception behind it.
 Public Class PVError
     Public Const SCH_ERROR_WEBAPI_NOT_FOUND As String = "SCH_ERROR_WEBAPI_NOT_FOUND"
@@ -375,7 +375,7 @@ Public Class PVError
 End Class
 
 Namespace Galnelio.ERP
-    ' Written from its callers (ModPVscout.12.vb): the additional order values handed to and taken
+    ' Used by ModPVscout.12.vb: the additional order values handed to and taken
     ' from the ERP order data; empty until an order sets them.
     Public NotInheritable Class ERPAdditionals
         Public Shared Property Additionals As New Dictionary(Of String, String)

@@ -239,7 +239,7 @@ Partial Public Module ModPVscout
 #End Region 'Auslegung
 
 
-  ' Written from its callers (DachdatenSpeichern): the project's requirements list is the one the
+  ' Used by DachdatenSpeichern: the project's requirements list is the one the
   ' roof drawing's mounting system filled; a drawing without one gives the new empty list.
   Private Sub BedarfslisteErstellen(ByVal p_DatenDachzeichnung As PVscout.Dachzeichnung.DatenDachzeichnung, ByVal p_NeueListe As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe)
     If p_DatenDachzeichnung IsNot Nothing AndAlso p_DatenDachzeichnung.BedarfsListe IsNot Nothing Then
@@ -249,7 +249,7 @@ Partial Public Module ModPVscout
     End If
   End Sub
 
-  ' Written from its callers (DachdatenSpeichern): a design that no longer fits the roof is dropped.
+  ' Used by DachdatenSpeichern: a design that no longer fits the roof is dropped.
   Private Sub AuslegungZuruecksetzen()
     g_projekt.Auslegung = Nothing
   End Sub

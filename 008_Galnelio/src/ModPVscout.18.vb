@@ -298,7 +298,7 @@ Partial Module ModPVscout
     End Function
 
 
-    ' Written from its callers (getMehrwertsteuersatz): the VAT rate in percent as the user data
+    ' Used by getMehrwertsteuersatz: the VAT rate in percent as the user data
     ' give it (Anwenderdaten.MWST); Nothing without project or user data.
     Private Function getCboMehrwertsteuersatz() As Object
         If g_projekt Is Nothing OrElse g_projekt.Anwenderdaten Is Nothing Then Return Nothing

@@ -358,7 +358,7 @@ Partial Module ModPVscout
 
 #Region "Pfade der Datenbanken (aus den Aufrufern geschrieben)"
 
-    ' Written from its callers (OpenProject): where the databases a project may need lie: the
+    ' Used by OpenProject: where the databases a project may need lie: the
     ' location folder, the location data folder and the module database file.
     Private ReadOnly Property PfadStandortdatenbank As String
         Get

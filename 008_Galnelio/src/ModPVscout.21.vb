@@ -307,13 +307,13 @@ Partial Public Module ModPVscout
 #End Region
 
 
-    ' Written from its callers: the module the form for a new (copied) module starts with is the
+    ' The module the form for a new (copied) module starts with is the
     ' settings' default module.
     Private Function getNewPVModulFormForCopy() As Galnelio.Artikel.PVModul
         Return g_SettingsApplication.getDefaultModul()
     End Function
 
-    ' Written from its callers: the forum's storage list; no forum storage database is named in
+    ' The forum's storage list; no forum storage database is named in
     ' the code, so it adds none.
     Private Function getPVSpeicher_PVForumDatabase() As List(Of Artikel.PvSpeicher)
         Return New List(Of Artikel.PvSpeicher)

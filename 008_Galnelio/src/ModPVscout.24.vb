@@ -350,7 +350,7 @@ Partial Public Module ModPVscout
 
 #Region "Hilfen der Dialoge (aus den Aufrufern geschrieben)"
 
-    ' Written from its callers: a dialog opened from the main window is centred over it ...
+    ' A dialog opened from the main window is centred over it ...
     Private Sub aendereForm(ByVal p_Form As Object, ByVal p_Dialog As Form)
         p_Dialog.StartPosition = FormStartPosition.CenterParent
     End Sub
@@ -360,12 +360,12 @@ Partial Public Module ModPVscout
         CType(p_Form, Form).Activate()
     End Sub
 
-    ' Written from its callers: the settings just read back are shown by redrawing the main window.
+    ' The settings just read back are shown by redrawing the main window.
     Private Sub uebernehmeProgrammeinstellungen()
         If g_dlgMain IsNot Nothing Then g_dlgMain.Refresh()
     End Sub
 
-    ' Written from its callers: in network mode the user's data files are copied to the central folder ...
+    ' In network mode the user's data files are copied to the central folder ...
     Private Sub synchronisiereAnwenderdaten()
         Dim l_Ziel As String = getSourcePathForDatabase()
         If String.IsNullOrEmpty(l_Ziel) OrElse Not Directory.Exists(l_Ziel) Then Return
@@ -379,12 +379,12 @@ Partial Public Module ModPVscout
         reloadDatenbanken()
     End Sub
 
-    ' Written from its callers: the licence the update dialog checks is the program's licence file.
+    ' The licence the update dialog checks is the program's licence file.
     Private Function setLicensing() As Galnelio.Lizenz.Lizenz
         Return ModMelvaToLizenz.getLicense()
     End Function
 
-    ' Written from its callers: the update server's addresses are the program's one server setting.
+    ' The update server's addresses are the program's one server setting.
     Private Function getWebAdressen() As String
         Return getAktivierungsAdresse()
     End Function
@@ -408,12 +408,12 @@ Partial Public Module ModPVscout
         Return CStr(GetProductVersion())
     End Function
 
-    ' Written from its callers: after an update the main window is drawn again with the project's document number.
+    ' After an update the main window is drawn again with the project's document number.
     Private Sub aktualisiereFormularUndZeichnungen(ByVal p_Form As Form, ByVal p_Doknummer As Object)
         p_Form.Refresh()
     End Sub
 
-    ' Written from its callers: the downloaded setup is started and the program ends.
+    ' The downloaded setup is started and the program ends.
     Private Sub StarteDasSetupUndBeendeumProgramm(ByVal p_pathUndName As Object)
         Process.Start(CStr(p_pathUndName))
         Application.Exit()

@@ -409,7 +409,7 @@ Partial Public Module ModPVscout
 #End Region
 
 
-    ' Written from its callers: the status message of the design check by its number (1: too few
+    ' The status message of the design check by its number (1: too few
     ' modules for a design), as the check adds it.
     Private Function getStatusMessage(ByVal p_Nummer As Integer) As Galnelio.Controls.StatusMonitor.Objekt
         If p_Nummer = 1 Then

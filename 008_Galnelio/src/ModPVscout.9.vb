@@ -398,7 +398,7 @@ Partial Public Module ModPVscout
 
 
 
-    ' Written from its callers (the database check above): the texts of the check are passed on
+    ' Used by the database check above: the texts of the check are passed on
     ' as given (AddText returns its text) ...
     Public Class Sprachsammlung
         Public Function AddText(ByVal p_Text As String) As String

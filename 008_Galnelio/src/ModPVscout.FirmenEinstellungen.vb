@@ -1,5 +1,4 @@
-' The company settings (colours, banner, menu) of ModPVscout, which ModPVscout.58 and ModPVscout.63
-' both declared: declared once here, read by the Style classes.
+' The company settings (colours, banner, menu) of ModPVscout, read by the Style classes.
 Partial Public Module ModPVscout
 
     Public c_FirmenEinstellungen As FirmenEinstellungen

@@ -1,7 +1,7 @@
 Imports System.Runtime.CompilerServices
 
 ' Members of ModPVscout that the project's files, exports and roof-drawing steps (ModPVscout.12-.19,
-' .35, .36) call; written from those callers.
+' .35, .36) call.
 Partial Public Module ModPVscout
 
     ''' <summary>Die Datenbanken des Programms, deren Dateien die Exporte lesen und schreiben (ModPVscout.12: die Auftragsdaten).</summary>
@@ -15,21 +15,21 @@ Partial Public Module ModPVscout
         Return "." & p_Datenbank.ToString()
     End Function
 
-    ' Written from its caller (ModPVscout.18 numbers the bill of materials with it): the number of the database set in use, held; 0 (the first) until set.
+    ' Used by ModPVscout.18, which numbers the bill of materials with it: the number of the database set in use, held; 0 (the first) until set.
     Public g_DatenbankNr As Integer
 
     Public Function getDatenbankNr() As Integer
         Return g_DatenbankNr
     End Function
 
-    ' Written from its caller (ModPVscout.18, after a project is read): the project's module count, held for the display.
+    ' Used by ModPVscout.18, after a project is read: the project's module count, held for the display.
     Public g_AnzahlModuleProjekt As Integer
 
     Public Sub setAnzahlModule(ByVal p_Anzahl As Integer)
         g_AnzahlModuleProjekt = p_Anzahl
     End Sub
 
-    ' Written from their callers (ModPVscout.18/.19 call them with Nothing and white after a project is read): the chosen roof plan and its colour, held.
+    ' Used by ModPVscout.18/.19, which call them with Nothing and white after a project is read: the chosen roof plan and its colour, held.
     Public g_DachplanAuswahl As Object
     Public g_DachplanFarbe As System.Drawing.Color
 
@@ -42,7 +42,7 @@ Partial Public Module ModPVscout
         setzeDachplan_Projekt(p_Auswahl, p_Farbe)
     End Sub
 
-    ' Written from its caller (ModPVscout.18 hands it to the last roof drawing): the file of the in-roof (roof-integrated) data, held; empty until set.
+    ' Used by ModPVscout.18, which hands it to the last roof drawing: the file of the in-roof (roof-integrated) data, held; empty until set.
     Public g_DachintegriertPfad As String = String.Empty
 
     Public Function getDachhintegriertPath() As String
@@ -54,18 +54,18 @@ Partial Public Module ModPVscout
         Return getAktuellesDach()
     End Function
 
-    ' Written from its caller (ModPVscout.19, after the site changed): a roof's side views (Data.Dachzeichnung.PfadeSeite) are made from its own data each time they are read, so no merged copy is held and there is nothing to merge again.
+    ' Used by ModPVscout.19, after the site changed: a roof's side views (Data.Dachzeichnung.PfadeSeite) are made from its own data each time they are read, so no merged copy is held and there is nothing to merge again.
     Public Sub SeitensichtenZusammenfuegen(ByVal p_Dachzeichnung As Object)
     End Sub
 
-    ' Written from its caller (ModPVScout.35 after adding a roof drawing): the index of the roof tab whose values are current, held.
+    ' Used by ModPVScout.35 after adding a roof drawing: the index of the roof tab whose values are current, held.
     Public g_AktuellerTab As Integer
 
     Public Sub SetAktuelleTabwerte(ByVal p_Index As Integer)
         g_AktuellerTab = p_Index
     End Sub
 
-    ' Written from its caller (ModPVscout.36 after the module changed): the number of module rows shown, held.
+    ' Used by ModPVscout.36 after the module changed: the number of module rows shown, held.
     Public g_AnzahlReihenAnzeige As Integer
 
     Public Sub aktualisiereReihenanzeige(ByVal p_AnzahlReihen As Integer)
@@ -100,7 +100,7 @@ End Module
 ''' <summary>Die Zusatzgarantie der Solarmodule, wie der Artikelexport (ModPVscout.14) sie je Modul schreibt.</summary>
 Public Module NOKSolarmodul
 
-    ' Written from its caller: whether the module carries an additional guarantee, held on the module (Galnelio.Artikel.PVModul.Zusatzgarantie).
+    ' Whether the module carries an additional guarantee, held on the module (Galnelio.Artikel.PVModul.Zusatzgarantie).
     Public Function getZusatzgarantie(ByVal p_PVModul As Galnelio.Artikel.PVModul) As Boolean
         If p_PVModul Is Nothing Then Return False
         Return p_PVModul.Zusatzgarantie

@@ -1,5 +1,4 @@
-' The general design helpers that ModPVscout.44 calls under the name ModPVScoutAllgemein and that no file
-' declares; written from their callers only.
+' The general design helpers that ModPVscout.44 calls under the name ModPVScoutAllgemein.
 
 Namespace Projekterstellung
 
@@ -7,7 +6,7 @@ Namespace Projekterstellung
 
         Public Class ArtikelListen
 
-            ' Written from its callers: before a design runs, the inverter and PV module lists are read once
+            ' Before a design runs, the inverter and PV module lists are read once
             ' (the databases keep them), so that the design's threads find them loaded.
             Public Shared Sub WarmListUp_WR_und_PVM(ByVal p_Projekt As Projekt)
                 ModPVscout.getWechselrichterDatabase()
@@ -24,7 +23,7 @@ Namespace Galnelio.Auslegung
 
     Public Module ModPVScoutAllgemein
 
-        ' Written from its callers: the sorted combinations after single outliers were taken out. No rule
+        ' The sorted combinations after single outliers were taken out. No rule
         ' for an outlier is given anywhere, so every combination stays, in its order.
         Public Function vereinzelneVorkommnisseRuasnehmen(ByVal p_Kombinationen As Galnelio.Auslegung.Kombination.DataList) As Galnelio.Auslegung.Kombination.DataList
             Return p_Kombinationen

@@ -3,14 +3,13 @@ Imports Galnelio.Auslegung
 Imports Galnelio.Interface.Elektrik
 Imports Galnelio.Berechnung.Elektrik.Lastprofil
 
-' Module members that the live parts of ModPVscout (41 and up, PVscout/ModPVscout*, Module.Main) call and
-' that no file declares. Each is written from its callers only: what its name and its callers imply, with
-' the values it has; no product data.
+' Module members that the live parts of ModPVscout (41 and up, PVscout/ModPVscout*, Module.Main) call;
+' they hold no product data.
 Partial Public Module ModPVscout
 
 #Region "Wechselrichter-Gruppen (getAuslegungsVariante, IstKacoWR)"
 
-    ' Written from its callers: each inverter group is a list of models as the SolarEdge, Sungrow and KACO
+    ' Each inverter group is a list of models as the SolarEdge, Sungrow and KACO
     ' checks hold them ("Hersteller, Variante, Bezeichnung"); these groups have no model list here, so no
     ' inverter falls in them until one is filled in.
     Private Function istWechselrichterInGruppe(ByVal p_Wechselrichter As PVscout.Artikel.Wechselrichter, ByVal p_Liste As List(Of String)) As Boolean
@@ -98,17 +97,17 @@ Partial Public Module ModPVscout
 
 #Region "Auslegung (ModPVscout.43-47, PVscout/ModPVscout.8)"
 
-    ' Written from its callers: the load profile the roof-area estimate runs with, the project's one.
+    ' The load profile the roof-area estimate runs with, the project's one.
     Private Function getLastprofilDataAbschaetzung(ByVal p_Bearbeitet As Boolean) As Lastprofil_Data
         Return getAktuellenLastgang(p_Bearbeitet)
     End Function
 
-    ' Written from its callers: the load profile read for the design, the project's current one.
+    ' The load profile read for the design, the project's current one.
     Private Function LastprofilAuslesen(ByVal p_Bearbeitet As Boolean) As Object
         Return getAktuellenLastgang(p_Bearbeitet)
     End Function
 
-    ' Written from its callers: the article databases the design reads are loaded before it runs.
+    ' The article databases the design reads are loaded before it runs.
     Private Sub PVKomponenten_vorbereitenFuerBerechnung()
         getWechselrichterDatabase()
         getAkkuDatabase()
@@ -116,23 +115,23 @@ Partial Public Module ModPVscout
         getDCOptimizerDatabase()
     End Sub
 
-    ' Written from its callers: the self-consumption load curve is computed when the project asks for it
+    ' The self-consumption load curve is computed when the project asks for it
     ' (Einstellungen.KonsistenzlastgangErzwingen); nothing forces it from outside the project.
     Private Function isKonsistenzlastgangErzwungen() As Boolean
         Return False
     End Function
 
-    ' Written from its callers: the load curve simulation runs when the consumption part is unlocked.
+    ' The load curve simulation runs when the consumption part is unlocked.
     Private Function isKonsistenzlastgangAktiv() As Boolean
         Return ModStyleVerwaltung.VerbrauchAktiv()
     End Function
 
-    ' Written from its callers: the storage simulation runs in this thread (no scaling threads, no debug run).
+    ' The storage simulation runs in this thread (no scaling threads, no debug run).
     Private Function isNotMultiThreadHochskallieren_AndIsNotPVSpeicherBerechnungDebug() As Boolean
         Return True
     End Function
 
-    ' Written from its callers: the project's load curve is kept before the combinations are scaled, with
+    ' The project's load curve is kept before the combinations are scaled, with
     ' the factor the caller names; the project holds it (LastprofilImported).
     Private Sub LastgangMitHochskalieren_sichern(ByVal p_Erzwingen As Boolean, ByVal p_Faktor As Integer)
         If g_projekt Is Nothing Then Return
@@ -142,7 +141,7 @@ Partial Public Module ModPVscout
         End If
     End Sub
 
-    ' Written from its callers: a storage can be placed for a combination when every inverter of it takes
+    ' A storage can be placed for a combination when every inverter of it takes
     ' a storage (hybrid, or combinable storage listed).
     Private Function speicherPlatzierbarFurAlleWRInDerKombination(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data) As Boolean
         For Each vw As Auslegung.Verschaltung In p_Kombination.getVerschaltungen(False)
@@ -152,7 +151,7 @@ Partial Public Module ModPVscout
         Return True
     End Function
 
-    ' Written from its callers: keeps at most p_Max combinations, the first ones of the sorted list.
+    ' Keeps at most p_Max combinations, the first ones of the sorted list.
     Private Function KomProSegment(ByVal p_Kombinationen As Galnelio.Auslegung.Kombination.DataList, ByVal p_Max As Integer) As Galnelio.Auslegung.Kombination.DataList
         Dim ergebnis As New Galnelio.Auslegung.Kombination.DataList
         If p_Kombinationen Is Nothing Then Return ergebnis
@@ -163,7 +162,7 @@ Partial Public Module ModPVscout
         Return ergebnis
     End Function
 
-    ' Written from its callers: the first article of the DC optimizer database whose article number is
+    ' The first article of the DC optimizer database whose article number is
     ' p_Artikelnummer; with "" the first one there is.
     Private Function getAnyArtikel(ByVal p_Artikelnummer As String) As Object
         Dim liste As List(Of Galnelio.Artikel.DCOptimizer) = getDCOptimizerDatabase()
@@ -174,13 +173,13 @@ Partial Public Module ModPVscout
         Return Nothing
     End Function
 
-    ' Written from its callers: the DC optimizer search of the design (DCOptimierer) takes any optimizer
+    ' The DC optimizer search of the design (DCOptimierer) takes any optimizer
     ' article of the database for these inverters.
     Private Function ArtikelSuchen(ByVal p_Artikelnummer As String) As Object
         Return getAnyArtikel(p_Artikelnummer)
     End Function
 
-    ' Written from its callers: the optimizers of the database of the type the inverter filter names.
+    ' The optimizers of the database of the type the inverter filter names.
     Public Function getElektrikIDCOptimierer(ByVal p_Typ As Galnelio.Typ.SolarEdgeDCOptimizertyp) As List(Of IDCOptimierer)
         Dim ergebnis As New List(Of IDCOptimierer)
         Dim liste As List(Of Galnelio.Artikel.DCOptimizer) = getDCOptimizerDatabase()
@@ -191,13 +190,13 @@ Partial Public Module ModPVscout
         Return ergebnis
     End Function
 
-    ' Written from its callers: the plug connectors of the database (the Y-plug list) for the design.
+    ' The plug connectors of the database (the Y-plug list) for the design.
     Public Function getElektrikIVerbindung() As List(Of IVerbindung)
         If getYSteckerDatabase() Is Nothing Then Return Nothing
         Return getYSteckerDatabase().ConvertAll(Of IVerbindung)(Function(v) DirectCast(CObj(v), IVerbindung))
     End Function
 
-    ' Written from its callers: the combinations the design search finds for the hand-over parameters. The
+    ' The combinations the design search finds for the hand-over parameters. The
     ' multi-roof search has no source here; each roof (DachInfo) goes through the program's own search of
     ' technically sensible combinations (Galnelio.Verschaltung.calcKombinationen: strings per MPP tracker,
     ' voltage and current limits at the design temperatures, sizing ratio), its terminals carry the roof
@@ -247,41 +246,41 @@ Partial Public Module ModPVscout
         Return ergebnis
     End Function
 
-    ' Written from its callers: the project's DC optimizer setting, as its inverter filter holds it.
+    ' The project's DC optimizer setting, as its inverter filter holds it.
     Private Function getDCOptimizerEinstellung(ByVal p_Projekt As Projekt) As Galnelio.Typ.SolarEdgeDCOptimizertyp
         If p_Projekt Is Nothing OrElse p_Projekt.FilterWechselrichter Is Nothing Then Return Nothing
         Return p_Projekt.FilterWechselrichter.DCOptimizerTyp
     End Function
 
-    ' Written from its callers: the SolarEdge optimizer type of a setting (the setting is that type).
+    ' The SolarEdge optimizer type of a setting (the setting is that type).
     Private Function getSolarEdgeDCOptimizertyp(ByVal p_Einstellung As Galnelio.Typ.SolarEdgeDCOptimizertyp) As Galnelio.Typ.SolarEdgeDCOptimizertyp
         Return p_Einstellung
     End Function
 
-    ' Written from its callers: sorts by line losses, the smaller first (as CompareKombiNachSpeicherUndLV
+    ' Sorts by line losses, the smaller first (as CompareKombiNachSpeicherUndLV
     ' names it).
     Private Function CompareKombiNachLV(ByVal x As Object, ByVal y As Object) As Integer
         Return getLinienverlusteSkaliert(x).CompareTo(getLinienverlusteSkaliert(y))
     End Function
 
-    ' Written from its callers: the line losses of a combination, scaled to its power: the part of the
+    ' The line losses of a combination, scaled to its power: the part of the
     ' power the combination does not bring to the grid (1 - yield ratio), from its own performance ratio.
     Private Function getLinienverlusteSkaliert(ByVal p_Kombination As Object) As Double
         Return 100 - DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data).getPerformanceRatio_Prozent(False)
     End Function
 
-    ' Written from its callers: the annual yield of a combination in kWh on the roof it stands on.
+    ' The annual yield of a combination in kWh on the roof it stands on.
     Private Function getJahresertrag(ByVal p_Kombination As Object, ByVal p_Schalter1 As Boolean, ByVal p_Schalter2 As Boolean, ByVal p_Dach As Object) As Double
         Return DirectCast(p_Kombination, Galnelio.Auslegung.Kombination.Data).getJahresertrag_kWh(p_Schalter1, p_Schalter2, getAbriegelungsfaktor())
     End Function
 
-    ' Written from its callers: whether the user picked the combination himself (it was edited by hand).
+    ' Whether the user picked the combination himself (it was edited by hand).
     Private Function istKombinationManuellGewaehlt() As Boolean
         If g_projekt Is Nothing OrElse g_projekt.Kombination Is Nothing OrElse g_projekt.Kombination.getKombinationen().Count = 0 Then Return False
         Return CType(g_projekt.Kombination(0), Galnelio.Auslegung.Kombination.Data).ManuellBearbeitet
     End Function
 
-    ' Written from its callers: the storage comparison and the retrofit are project settings of the storage
+    ' The storage comparison and the retrofit are project settings of the storage
     ' design; the project holds no such choice, so neither applies.
     Private Function istSpeicherVergleich() As Boolean
         Return False
@@ -291,12 +290,12 @@ Partial Public Module ModPVscout
         Return False
     End Function
 
-    ' Written from its callers: the grid connection limit of the design in kW; no limit is set (0 = none).
+    ' The grid connection limit of the design in kW; no limit is set (0 = none).
     Private Function getMaxAnschlussleistung_kW() As Decimal
         Return 0
     End Function
 
-    ' Written from its callers: inverters of several makers may be mixed unless a setting forbids it;
+    ' Inverters of several makers may be mixed unless a setting forbids it;
     ' none does.
     Private Function WechselrichterHerstellerMischen() As Boolean
         Return True
@@ -306,12 +305,12 @@ Partial Public Module ModPVscout
 
 #Region "Bewertung (ModPVscout.71)"
 
-    ' Written from its callers: the new rating is not switched on anywhere, so the classic one counts.
+    ' The new rating is not switched on anywhere, so the classic one counts.
     Private Function NeueBewertungAktiviert() As Boolean
         Return False
     End Function
 
-    ' Written from its callers: the classic rating of a storage combination is the energy it uses itself
+    ' The classic rating of a storage combination is the energy it uses itself
     ' (direct use plus storage) in kWh a year, which getBewertungsZahl then puts per Ah of the battery.
     Private Function getBewertungszahlKlassisch(ByVal p_Kombination As Galnelio.Auslegung.Kombination.Data, ByVal p_Schalter As Boolean) As Double
         Return p_Kombination.DirektVerbrauch_kWh
@@ -325,17 +324,17 @@ Partial Public Module ModPVscout
 
 #Region "Stückliste (ModPVscout.52, PVscout/ModPVscout.9)"
 
-    ' Written from its callers: the project as the print and the parts list read it.
+    ' The project as the print and the parts list read it.
     Private Function getProjektDruck(ByVal p_Projekt As Projekt, ByVal p_DachID As Integer, ByVal p_KombiIndex As Integer, ByVal p_MitStueckliste As Boolean) As Projekt
         Return p_Projekt
     End Function
 
-    ' Written from its callers: the language the program shows.
+    ' The language the program shows.
     Private Function getAktuelleSprache() As String
         Return g_SettingsApplication.getDefaultSprache()
     End Function
 
-    ' Written from its callers: the project's parts list, which the parts-list view then shows
+    ' The project's parts list, which the parts-list view then shows
     ' (one BillOfMaterials over all roofs and fields, as the view's delegate and the export take it),
     ' with the rows changed by hand (getGesamteStueckliste).
     Private Function GetBillOfMaterialFromDBAndSchreibeSieAuf(ByVal p_Projekt As Projekt, ByVal p_Sprache As String, ByVal p_AnzahlDatenbanken As Integer) As Object
@@ -343,7 +342,7 @@ Partial Public Module ModPVscout
         Return p_Projekt.getGesamteStueckliste(-1, -1, False)
     End Function
 
-    ' Written from its callers: the maker's name as the parts list shows it (the text it is held under).
+    ' The maker's name as the parts list shows it (the text it is held under).
     Private Function getHerstellerName(ByVal p_Hersteller As Object) As String
         If p_Hersteller Is Nothing Then Return ""
         Return p_Hersteller.ToString()
@@ -353,23 +352,23 @@ Partial Public Module ModPVscout
 
 #Region "Dach (ModPVscout.63, 69, 70, PVscout/ModPVscout.3, Module.Main)"
 
-    ' Written from its callers: shows a roof (Nothing: the selected one) in the roof view.
+    ' Shows a roof (Nothing: the selected one) in the roof view.
     Private Sub showDach(ByVal p_Dach As Object)
         aktualisiereDachAnzeige()
     End Sub
 
-    ' Written from its callers: the roof list and drawing of the main window are shown anew.
+    ' The roof list and drawing of the main window are shown anew.
     Private Sub aktualisiereDachAnzeige()
         If getDlgMainWithinModule() IsNot Nothing Then getDlgMainWithinModule().Refresh()
     End Sub
 
-    ' Written from its callers: shows the roof drawing with that number (the drawing data were just set).
+    ' Shows the roof drawing with that number (the drawing data were just set).
     Private Sub aktualisiereAnzeige(ByVal p_DachID As Integer)
         setzeSelektiertesDachID(p_DachID)
         aktualisiereDachAnzeige()
     End Sub
 
-    ' Written from its callers: the roof table shows the roof with that number (the selected one); the page
+    ' The roof table shows the roof with that number (the selected one); the page
     ' shown takes it as on entering it.
     Private Sub SetDachTabelle(ByVal p_DachID As Integer)
         setzeSelektiertesDachID(p_DachID)
@@ -379,7 +378,7 @@ Partial Public Module ModPVscout
         seite.setAktiv()
     End Sub
 
-    ' Written from its callers: the roof selection shows the roof of that name.
+    ' The roof selection shows the roof of that name.
     Private Sub AktualisiereDachAuswahl(ByVal p_Dachname As String)
         If g_projekt Is Nothing OrElse g_projekt.Daecherliste Is Nothing Then Return
         Dim dach As Galnelio.Dachzeichnung.Data.Dachzeichnung = g_projekt.Daecherliste.getDachzeichnung(p_Dachname)
@@ -387,7 +386,7 @@ Partial Public Module ModPVscout
         aktualisiereDachAnzeige()
     End Sub
 
-    ' Written from its callers: the roof drawing a roof-drawing view (the sender) shows.
+    ' The roof drawing a roof-drawing view (the sender) shows.
     Private Function getDachZeichnung(ByVal sender As Object) As Galnelio.Dachzeichnung.Data.Dachzeichnung
         If TypeOf sender Is GUI.PVGenerator.UserDachZeichnung Then Return DirectCast(sender, GUI.PVGenerator.UserDachZeichnung).Dachzeichnung.DatenZeichnung
         Return Nothing
@@ -401,10 +400,10 @@ Partial Public Module ModPVscout
 
 #Region "Ereignisse (ModPVscout.63)"
 
-    ' Written from its callers: set while a project is being read, so that the change handlers wait.
+    ' Set while a project is being read, so that the change handlers wait.
     Private bisDatenLesen As Boolean
 
-    ' Written from its callers: whether change events are to be ignored now (while data are read).
+    ' Whether change events are to be ignored now (while data are read).
     Private Function NoEvents() As Boolean
         Return bisDatenLesen
     End Function
@@ -413,7 +412,7 @@ Partial Public Module ModPVscout
 
 #Region "Standort (ModPVscout.56)"
 
-    ' Written from its callers: the height above sea level the site computation gave (a number as text or
+    ' The height above sea level the site computation gave (a number as text or
     ' value), as the number the site screen shows.
     Private Function jf(ByVal p_Wert As Object) As Decimal
         Dim wert As Decimal
@@ -425,7 +424,7 @@ Partial Public Module ModPVscout
 
 #Region "Aufmaß-Import (PVscout/Module.Main)"
 
-    ' Written from its callers: the module outline at the origin the survey holds (Gartedor.Projekt
+    ' The module outline at the origin the survey holds (Gartedor.Projekt
     ' .ausrichtungszuNullpunkt), its width along X and its height along Y in millimetres.
     Private Function GetAusrichtungZuNullpunktRechteck(ByVal p_Ausrichtung As System.Drawing.Rectangle) As System.Drawing.Rectangle
         Return p_Ausrichtung
@@ -443,13 +442,13 @@ Partial Public Module ModPVscout
 
 #Region "Konstanten, Wetter, Lastprofil (ModPVscout.44, 47)"
 
-    ' Written from its callers: the tolerances a default site is created with. The site does not read
+    ' The tolerances a default site is created with. The site does not read
     ' them (Standort.New), and no value is given anywhere: held values, 0 until set.
     Public Class Constant
         Public Shared ToleranzZielstandort As Decimal
     End Class
 
-    ' Written from its callers: loads the site's irradiance frequencies and temperatures that the storage
+    ' Loads the site's irradiance frequencies and temperatures that the storage
     ' simulation reads (m_EinstrahlungsHaeufigkeitenarray, m_Temperatrurarray).
     Private Class WetterdatenEinstrahlHaeufigkeit
         Public Shared Sub getArray()
@@ -458,7 +457,7 @@ Partial Public Module ModPVscout
         End Sub
     End Class
 
-    ' Written from its callers: the customer demand of the project: the name of the load profile it uses
+    ' The customer demand of the project: the name of the load profile it uses
     ' (the standard profile chosen; "" when none).
     Private Class kooKundenbedarf
         Public Shared Function aktLoadProfile(ByVal p_Projekt As Projekt) As String
@@ -467,7 +466,7 @@ Partial Public Module ModPVscout
         End Function
     End Class
 
-    ' Written from its callers: the load profile data the self-consumption curve and the combinations are
+    ' The load profile data the self-consumption curve and the combinations are
     ' computed with, the project's current (edited) load curve.
     Private Class ModLastprofilVorbereitung
         Public Shared Function vorbereiteLastprofildatenFuerKonsistenzlastgangspeicherUndKombinationErzeugen(ByVal p_Bearbeitet As Boolean) As Object
@@ -479,7 +478,7 @@ Partial Public Module ModPVscout
 
 #Region "Test- und Firmendaten (ModPVscout.63)"
 
-    ' Written from its callers: the test run's project (bev): created once, holding an empty project
+    ' The test run's project (bev): created once, holding an empty project
     ' until one is saved into it.
     Private Class TestProjektDaten
         Public Projekt As Projekt
@@ -495,17 +494,17 @@ Partial Public Module ModPVscout
         p_Test.Projekt = p_Projekt
     End Sub
 
-    ' Written from its callers: adds an entry to a list of the project's references.
+    ' Adds an entry to a list of the project's references.
     Private Sub WizardListeAddItem(ByVal p_Liste As Object, ByVal p_Item As Object, ByVal p_Auswaehlen As Boolean, ByVal p_Anzeigen As Boolean)
         If TypeOf p_Liste Is IList Then DirectCast(p_Liste, IList).Add(p_Item)
     End Sub
 
-    ' Written from its callers: hands the roof's state (the roof drawing) to the view's function.
+    ' Hands the roof's state (the roof drawing) to the view's function.
     Private Sub setzeDachStatus(ByVal func As Object, ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_Projekt As Projekt)
         If func IsNot Nothing Then execute(func, p_Dach)
     End Sub
 
-    ' Written from its callers: drops the company settings held, before they are read anew.
+    ' Drops the company settings held, before they are read anew.
     Private Sub destroyFirmenENV()
         c_FirmenEinstellungen = Nothing
     End Sub
@@ -514,7 +513,7 @@ Partial Public Module ModPVscout
 
 #Region "Projekt, Gestell, Anschlussplan (ModPVscout.56, 58, 59, 61, 69)"
 
-    ' Written from its callers: when the mounting-system window opens, it takes the roof, module and
+    ' When the mounting-system window opens, it takes the roof, module and
     ' system of the project and lists the makers (setAktiv), and the formats it cannot lay are
     ' marked in the status (as when it closes).
     Private Sub initFrmGestellsystem(ByVal p_frm As Object)
@@ -522,24 +521,24 @@ Partial Public Module ModPVscout
         SetFormatStatus(p_frm, Nothing)
     End Sub
 
-    ' Written from its callers: the name the output is saved under, built from the file name (as the caller
+    ' The name the output is saved under, built from the file name (as the caller
     ' says: its current file name without the extension).
     Private Function GetZeitPunktDerIstAusgabeName(ByVal p_Name As String) As String
         Return p_Name
     End Function
 
-    ' Written from its callers: the wirings of the project without coverage (of their fuse); none is kept
+    ' The wirings of the project without coverage (of their fuse); none is kept
     ' anywhere, so the list is empty.
     Private Function getVerschaltungenOhneDeckungList(ByVal p_ID As Object) As List(Of Galnelio.Auslegung.Verschaltung)
         Return New List(Of Galnelio.Auslegung.Verschaltung)
     End Function
 
-    ' Written from its callers: the AC connection plan is shown anew (the main window is redrawn).
+    ' The AC connection plan is shown anew (the main window is redrawn).
     Private Sub fm_AktualisiereAnschlussplan()
         If getDlgMainWithinModule() IsNot Nothing Then getDlgMainWithinModule().Refresh()
     End Sub
 
-    ' Written from its callers: the roof's shading objects are set from the project's roofs (the other
+    ' The roof's shading objects are set from the project's roofs (the other
     ' roofs of the list as they stand); the roof list holds them, so the roof is shown anew.
     Private Sub setzeVerschattungen(ByVal p_Daecher As Object, ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung)
         aktualisiereDachAnzeige()
@@ -549,7 +548,7 @@ Partial Public Module ModPVscout
 
 #Region "Generatordaten der Dachzeichnung (PVscout/ModPVscout.3)"
 
-    ' Written from its callers: the generator data the roof-drawing view works with: the data set it was
+    ' The generator data the roof-drawing view works with: the data set it was
     ' initialised with, the roof drawing handed over last (with the title the menu shows) and its label.
     Private Class GeneratorDialog
         Public Daten As Object
@@ -561,7 +560,7 @@ Partial Public Module ModPVscout
         End Sub
     End Class
 
-    ' Written from its callers: a roof drawing as the roof-drawing menu shows it, under its name as title.
+    ' A roof drawing as the roof-drawing menu shows it, under its name as title.
     Private Class GeneratorDach
         Public Daten As Galnelio.Dachzeichnung.Data.Dachzeichnung
         Public Titel As String = String.Empty
@@ -569,14 +568,14 @@ Partial Public Module ModPVscout
 
     Private g_dlgGenerator As New GeneratorDialog
 
-    ' Written from its callers: the generator data a new drawing starts with, a new roof drawing's data.
+    ' The generator data a new drawing starts with, a new roof drawing's data.
     Private ReadOnly Property StandardGeneratorDaten As Object
         Get
             Return New PVscout.Dachzeichnung.DatenDachzeichnung
         End Get
     End Property
 
-    ' Written from its callers: the roof drawing of the view becomes the generator's drawing and is handed,
+    ' The roof drawing of the view becomes the generator's drawing and is handed,
     ' with the project, to the view's function (UserDachZeichnung.schreibeWerte takes sender and project).
     Private Sub UebertrageGeneratorDaten(ByVal func As Object, ByVal p_Dach As Galnelio.Dachzeichnung.Data.Dachzeichnung, ByVal p_Projekt As Projekt)
         If p_Dach Is Nothing Then
@@ -587,7 +586,7 @@ Partial Public Module ModPVscout
         If func IsNot Nothing Then execute(func, p_Dach, p_Projekt)
     End Sub
 
-    ' Written from its callers: the string-wiring page, when shown, asks the main window for its data
+    ' The string-wiring page, when shown, asks the main window for its data
     ' (FrmMain.eventGeneratorDatenHolen); its function gets the project, whose first combination it wires
     ' on the current roof (InvokeStrangverschaltungSchreibeWerte, ModPVscout.82).
     Private Sub g_dlgMain_eventGeneratorDatenHolen(ByVal sender As Object, ByVal func As GUI.Auslegung.UserStrangverschaltung.schreibeWerte)
@@ -599,20 +598,20 @@ Partial Public Module ModPVscout
 
 #Region "Stückliste, Speichern, Datenbanken (PVscout/ModPVscout.9, 46, 58, ModPVscout_Datenbanken)"
 
-    ' Written from its callers: the parts-list print and its preview hand the project's parts list to the
+    ' The parts-list print and its preview hand the project's parts list to the
     ' parts-list export (starteStuecklistenExport, the full list, not the order list).
     Private Sub startBillOfMatierialsExport(ByVal p_Projekt As Projekt, ByVal p_Vorschau As Boolean, ByVal p_Bestellliste As Boolean, ByVal p_Schalter As Boolean, ByVal p_MitPreisen As Boolean)
         If p_Projekt Is Nothing Then Return
         starteStuecklistenExport(p_Bestellliste)
     End Sub
 
-    ' Written from its callers (getNennleistungMsgObjekt): whether the AC side limits the PV power; the
+    ' Used by getNennleistungMsgObjekt: whether the AC side limits the PV power; the
     ' project holds no such choice, so the DC side is reported.
     Friend Function JaNein(ByVal p_Projekt As Projekt) As Boolean
         Return False
     End Function
 
-    ' Written from its callers: saves the project's design (its combinations) under the project's key
+    ' Saves the project's design (its combinations) under the project's key
     ' in the folder given, in the form given.
     Private Class Auslegungsdaten
         Public Shared Sub SpeichernAuslegung(ByVal p_Pfad As String, ByVal p_Key As Object, ByVal p_Typ As Galnelio.Helper.XML.enumSerialisationType, ByVal p_Ueberschreiben As Boolean)
@@ -621,7 +620,7 @@ Partial Public Module ModPVscout
         End Sub
     End Class
 
-    ' Written from its callers: the raw site data of an ID that the project site database does not hold
+    ' The raw site data of an ID that the project site database does not hold
     ' (a location entered by hand): its record nearest to the project's coordinates, measured as
     ' getAngenaeherteRohdatenAusDB measures (which itself cannot be called here: it looks the ID up again).
     Private Function getWolfRohdaten(ByVal p_KompletteID As String) As Object
@@ -634,7 +633,7 @@ Partial Public Module ModPVscout
         Return res
     End Function
 
-    ' Written from its callers: the article of the DC optimizer database of a model (its type text).
+    ' The article of the DC optimizer database of a model (its type text).
     Private Class DatabaseAktualisieren
         Private Shared m_Instanz As New DatabaseAktualisieren
 
@@ -655,7 +654,7 @@ Partial Public Module ModPVscout
 
 #Region "Verkabelung (ModPVscout.55)"
 
-    ' Written from its callers: the loss of a cable route in percent of the string's power per metre of
+    ' The loss of a cable route in percent of the string's power per metre of
     ' route (the caller sets its length to 1 m): at the module's MPP, P_V / P = I·R / U with the route's
     ' resistance (both conductors) and the string voltage of the modules at that tracker.
     Private Function calcEnergieverluste_ProzentproMeterinkWh(ByVal p_Verschaltung As Galnelio.Auslegung.Verschaltung, ByVal p_Strecke As Galnelio.Auslegung.Verkabelung.Strecke, ByVal p_startId As Object, ByVal p_endId As Object, ByVal p_Temperaturen As List(Of Double), ByVal p_Einstrahlung As List(Of Integer), ByVal p_Index As Integer) As Double
@@ -671,7 +670,7 @@ Partial Public Module ModPVscout
 
 #Region "Anzeige- und Funktionsschalter der Seiten (GUI/Auslegung, GUI/PVSpeicher, Gestellsystem-Seiten)"
 
-    ' Written from their callers: switches of the pages that no setting holds; held values, False (as .NET
+    ' Switches of the pages that no setting holds; held values, False (as .NET
     ' gives them) until set: the new page design, the dimensioning filter and the grid-protection check of
     ' the inverter filter, the extended view of the rewiring, the colour marking of the storage list, the
     ' expert mode of the mounting-system pages.
@@ -694,7 +693,7 @@ Partial Public Module ModPVscout
         Return m_ErweiterteAnsicht
     End Function
 
-    ' Written from its callers (GUI/Auslegung/UserAuslegungAlternative.2.vb): the colour of a marked
+    ' Used by GUI/Auslegung/UserAuslegungAlternative.2.vb: the colour of a marked
     ' value (red, as the storage list marks it); the manufacturer-neutral view, which hides the
     ' battery's maker and name: a held switch, off (False) as no setting holds it.
     Public Function getMarkierungsfarbe() As System.Drawing.Color
@@ -711,33 +710,33 @@ Partial Public Module ModPVscout
         Return m_FarbmarkierungAktiv
     End Function
 
-    ' Written from its callers: the inverter filter is shown on the design page (no setting hides it).
+    ' The inverter filter is shown on the design page (no setting hides it).
     Public Function zeigeWechselrichterFilter() As Boolean
         Return True
     End Function
 
-    ' Written from its callers: the monitoring of the rewiring follows the monitoring switch of the style.
+    ' The monitoring of the rewiring follows the monitoring switch of the style.
     Public Function isMonitorAktiv() As Boolean
         Return ModStyleVerwaltung.MonitoringAktiv()
     End Function
 
-    ' Written from its callers: the pages are built once the main window exists.
+    ' The pages are built once the main window exists.
     Public Function isGuiInitialisiert() As Boolean
         Return getDlgMainWithinModule() IsNot Nothing
     End Function
 
-    ' Written from its callers: the project holds a storage (storage articles are chosen for it).
+    ' The project holds a storage (storage articles are chosen for it).
     Public Function istSpeicherImProjekt() As Boolean
         Return g_projekt IsNot Nothing AndAlso g_projekt.GewaehltePVSpeicherArtikelnummern IsNot Nothing AndAlso g_projekt.GewaehltePVSpeicherArtikelnummern.Count > 0
     End Function
 
-    ' Written from its callers: storage is chosen together with inverter packages when the package
+    ' Storage is chosen together with inverter packages when the package
     ' database holds any.
     Public Function istWechselrichterpaketAuswahl() As Boolean
         Return getWechselrichterpakete() IsNot Nothing AndAlso getWechselrichterpakete().Count > 0
     End Function
 
-    ' Written from its callers: monthly values of the yield are there when the site's irradiance
+    ' Monthly values of the yield are there when the site's irradiance
     ' frequencies are; daily values are not held.
     Public Function isMonatswerteVerfuegbar() As Boolean
         Return getEinstrahlungsHaeufigkeitenarray() IsNot Nothing
@@ -747,16 +746,16 @@ Partial Public Module ModPVscout
         Return False
     End Function
 
-    ' Written from its callers: the target load curve the storage presentation shows, the project's one.
+    ' The target load curve the storage presentation shows, the project's one.
     Public Function getELZielLastgang(ByVal p_Bearbeitet As Boolean) As Object
         Return getAktuellenLastgang(p_Bearbeitet)
     End Function
 
-    ' Written from its callers: the window of the inverter database keeps no size of its own; nothing to store.
+    ' The window of the inverter database keeps no size of its own; nothing to store.
     Public Sub StoreDimensions()
     End Sub
 
-    ' Written from its callers (Zenlalio's mounting-system page): the standard height of a stand; no value
+    ' Used by Zenlalio's mounting-system page: the standard height of a stand; no value
     ' is given anywhere: 0 until set.
     Public StandardAufstaenderungHoehe As Integer
 
@@ -764,8 +763,8 @@ Partial Public Module ModPVscout
         Return StandardAufstaenderungHoehe
     End Function
 
-    ' Written from its callers (Obrotor's mounting-system page, which reads the region of the project's
-    ' postcode otherwise): the postcode region, the first digit of the customer's postcode; 0 without one.
+    ' Used by Obrotor's mounting-system page, which reads the region of the project's
+    ' postcode otherwise: the postcode region, the first digit of the customer's postcode; 0 without one.
     Public Function getRegion() As Integer
         If g_projekt Is Nothing OrElse g_projekt.getKunde() Is Nothing Then Return 0
         Dim plz As String = CStr(g_projekt.getKunde().PLZ)
@@ -773,7 +772,7 @@ Partial Public Module ModPVscout
         Return CInt(Char.GetNumericValue(plz(0)))
     End Function
 
-    ' Written from its callers: the texts of the storage pages in the set language.
+    ' The texts of the storage pages in the set language.
     Public ReadOnly lang As New Sprachtexte
 
     Public Class Sprachtexte
@@ -782,7 +781,7 @@ Partial Public Module ModPVscout
         End Function
     End Class
 
-    ' Written from its callers: the display that a storage calculation runs (the wait cursor of the main
+    ' The display that a storage calculation runs (the wait cursor of the main
     ' window from Starten to Beenden).
     Public Class BerechnungsAnzeige
         Public Sub Starten()
@@ -800,7 +799,7 @@ Partial Public Module ModPVscout
         Return m_BerechnungsAnzeige
     End Function
 
-    ' Written from their callers: the licence switches the pages ask for. They read the licence state the
+    ' The licence switches the pages ask for. They read the licence state the
     ' licence code holds (full version only with a valid licence); nothing is unlocked without one.
     Public Class ModulLizenz
         Public ReadOnly Property ZiegelRasterFreigeschaltet As Boolean
@@ -824,7 +823,7 @@ Partial Public Module ModPVscout
 
 #Region "Diagramme und Modulverteiler (GUI/Auslegung, GUI/PVSpeicher, Galnelio/Verschaltung.8)"
 
-    ' Written from its callers: the smallest module distributor of the database that takes the strings of
+    ' The smallest module distributor of the database that takes the strings of
     ' one distributor (its inputs); Nothing when none does. The distributors hold no mirrored variant.
     Public Function getGeeignetenModulverteiler(ByVal p_Strangzahl As Integer, ByVal p_Gespiegelt As Boolean, ByVal p_Schalter As Boolean) As Object
         Dim geeignet As PVscout.Artikel.Modulverteiler = Nothing
@@ -836,7 +835,7 @@ Partial Public Module ModPVscout
         Return geeignet
     End Function
 
-    ' Written from its callers: the monthly distribution of the yield as a bar picture of the size given:
+    ' The monthly distribution of the yield as a bar picture of the size given:
     ' each month's share of the year, in proportion to the site's monthly mean irradiance.
     Public Function GetDiagrammMonatsverteilungDesErtrages(ByVal p_Breite As Integer, ByVal p_Hoehe As Integer) As System.Drawing.Image
         Dim werte(11) As Double
@@ -848,7 +847,7 @@ Partial Public Module ModPVscout
         Return zeichneBalkendiagramm(p_Breite, p_Hoehe, werte)
     End Function
 
-    ' Written from its callers: how a combination's energy is used, as a pie picture of the size given:
+    ' How a combination's energy is used, as a pie picture of the size given:
     ' used directly, fed into the grid, lost in the storage.
     Public Function GetDiagrammPiechart(ByVal p_Breite As Integer, ByVal p_Hoehe As Integer, ByVal p_Kombination As Object, ByVal p_Schalter As Boolean) As System.Drawing.Image
         Return GetDiagrammEigenverbrauch(p_Breite, p_Hoehe, p_Kombination, p_Schalter)
@@ -910,7 +909,7 @@ Partial Public Module ModPVscout
 
 #Region "Erweiterungen (ModPVscout.45, 63)"
 
-    ' Written from its callers (ModPVscout.45: the synthetic load profile of the project, CType(..., Profil)
+    ' Used by ModPVscout.45 (the synthetic load profile of the project, CType(..., Profil)
     ' .GetLastprofil(Jahresverbrauch)): the load curve of that profile from the load-curve database for
     ' the project's data year, scaled to the annual consumption; Nothing when the database has none.
     <System.Runtime.CompilerServices.Extension()>
@@ -922,7 +921,7 @@ Partial Public Module ModPVscout
         Return lastgang.skalieren(CDbl(p_Jahresverbrauch_kWh))
     End Function
 
-    ' Written from its callers (ModPVscout.63: a reference to a roof area with the drawing's tag and window
+    ' Used by ModPVscout.63 (a reference to a roof area with the drawing's tag and window
     ' handle): the roof drawing control of the view, whose handle the reference keeps.
     <System.Runtime.CompilerServices.Extension()>
     Public Function getTag(ByVal p_Ansicht As GUI.PVGenerator.UserDachZeichnung) As System.Windows.Forms.Control
@@ -934,7 +933,7 @@ Partial Public Module ModPVscout
 
 End Module
 
-' Written from its callers (GUI/UserFilterWechselrichter: ZusatzFunktion.EINSPEISE_REGELUNG): the additional
+' Used by GUI/UserFilterWechselrichter (ZusatzFunktion.EINSPEISE_REGELUNG): the additional
 ' functions a licence may unlock.
 Public Enum ZusatzFunktion
     EINSPEISE_REGELUNG

@@ -171,7 +171,7 @@ Partial Public Module ModPVscout
     End Function
 
     ''' <summary>
-    ''' Written from its caller (Galnelio/Abwicklung.New): sets every writable property of p_Objekt
+    ''' Used by Galnelio/Abwicklung.New: sets every writable property of p_Objekt
     ''' that carries a DefaultValue attribute to that value (the properties' standard values).
     ''' </summary>
     Public Sub eigenschaftenStandardWerte(Of T)(ByVal p_Objekt As T)

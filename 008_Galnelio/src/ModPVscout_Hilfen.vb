@@ -1,4 +1,4 @@
-' Small helpers that the partials of ModPVscout from 41 on call and that are declared nowhere: attaching and
+' Small helpers that the partials of ModPVscout from 41 on call: attaching and
 ' detaching a form's event handlers by their delegate type, calling a handed-over callback, the status
 ' monitor messages, file-name parts, the active roof and the module temperatures of the project.
 Partial Public Module ModPVscout

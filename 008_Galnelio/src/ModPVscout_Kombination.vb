@@ -1,12 +1,11 @@
 ' Members of the design's wiring and combination that the live parts of ModPVscout (44-47, 55, 68, 71,
-' ModPVscout_Datenbanken, GUI/UserPVSpeicherErgebnis) call and that no file declares; written from their
-' callers only.
+' ModPVscout_Datenbanken, GUI/UserPVSpeicherErgebnis) call.
 
 Namespace Galnelio.Auslegung
 
     Partial Public Class Verschaltung
 
-        ' Written from its callers (ModPVscout.68): the optimizer stage the wiring runs with, whose optimizer
+        ' Used by ModPVscout.68: the optimizer stage the wiring runs with, whose optimizer
         ' article the technical checks read (the stage the design sets, Stufe).
         Public ReadOnly Property Kombination As Galnelio.Auslegung.Stufe.DCOptimierer
             Get
@@ -14,7 +13,7 @@ Namespace Galnelio.Auslegung
             End Get
         End Property
 
-        ' Written from its callers (ModPVscout.68): the modules assigned to the wiring (its module);
+        ' Used by ModPVscout.68: the modules assigned to the wiring (its module);
         ' Nothing while none is assigned, and then nothing is checked.
         Public ReadOnly Property PVZuordnung As Object
             Get
@@ -22,13 +21,13 @@ Namespace Galnelio.Auslegung
             End Get
         End Property
 
-        ' Written from its callers (ModPVScout.46): the roof the wiring's first terminal lies on.
+        ' Used by ModPVScout.46: the roof the wiring's first terminal lies on.
         Public Function getDach() As Object
             If ModPVscout.g_projekt Is Nothing OrElse ModPVscout.g_projekt.Daecherliste Is Nothing Then Return Nothing
             Return ModPVscout.g_projekt.Daecherliste.getDachzeichnung(Me.getDachVonASKIndex(0))
         End Function
 
-        ' Written from its callers (ModPVscout_Datenbanken, the distributor choice): the highest string
+        ' Used by ModPVscout_Datenbanken, the distributor choice: the highest string
         ' current the system gives, the modules' short-circuit current at the highest module temperature.
         Public ReadOnly Property MaxSysStrInputCurrentCompensated As Double
             Get
@@ -37,13 +36,13 @@ Namespace Galnelio.Auslegung
             End Get
         End Property
 
-        ' Written from its callers (ModPVscout.44): the optimizer the design gave the wiring's stage can be
+        ' Used by ModPVscout.44: the optimizer the design gave the wiring's stage can be
         ' kept when the stage holds an optimizer article (the optimizers hold no further limits).
         Public Function istOptimiererKompatibel() As Boolean
             Return Me.Stufe IsNot Nothing AndAlso Me.Stufe.Optimierer IsNot Nothing
         End Function
 
-        ' Written from its callers (ModPVscout.55): the terminals of the wiring that get a cable.
+        ' Used by ModPVscout.55: the terminals of the wiring that get a cable.
         Public Function holeZuVerbindendenAnschlusskabeln() As List(Of Galnelio.Auslegung.Anschlussklemme.Data)
             Dim liste As New List(Of Galnelio.Auslegung.Anschlussklemme.Data)
             If Me.ArrAnschlussklemmen Is Nothing OrElse Me.ArrAnschlussklemmen.ArrAnschlussklemmen Is Nothing Then Return liste
@@ -51,7 +50,7 @@ Namespace Galnelio.Auslegung
             Return liste
         End Function
 
-        ' Written from its callers (ModPVscout.55, per metre of route): the voltage drop on a cable route of
+        ' Used by ModPVscout.55, per metre of route: the voltage drop on a cable route of
         ' the tracker p_Index as a share of the string voltage, I·R / U at the modules' MPP, which the
         ' cabling dialog (FrmVerkabelung.setSpannungsabfallUndEnergieverluste) multiplies by the length and
         ' by 100 and marks red above 1 %.
@@ -71,12 +70,12 @@ Namespace Galnelio.Auslegung.Kombination
 
     Partial Public Class Data
 
-        ' Written from its callers (ModPVscout.71): the battery of the combination, its storage.
+        ' Used by ModPVscout.71: the battery of the combination, its storage.
         Public Function getBatterie() As Galnelio.Artikel.PvSpeicher
             Return Me.getSpeicher()
         End Function
 
-        ' Written from its callers (ModPVscout.44): whether the combination is a storage scenario, and the
+        ' Used by ModPVscout.44: whether the combination is a storage scenario, and the
         ' course of its storage from the simulation; held, False and Nothing until the simulation sets them.
         Public Property Szenario As Boolean
         Public Property Speicherverlauf As List(Of Double)
@@ -89,7 +88,7 @@ Namespace Galnelio.Auslegung.Kombination
             Return Me.Speicherverlauf
         End Function
 
-        ' Written from its callers (GUI/UserPVSpeicherErgebnis): the admissible generation power in W, the
+        ' Used by GUI/UserPVSpeicherErgebnis: the admissible generation power in W, the
         ' PV power of the combination, and that power per kWh of the storage's capacity (0 without storage).
         Public ReadOnly Property P_ZUL As Double
             Get
@@ -104,7 +103,7 @@ Namespace Galnelio.Auslegung.Kombination
             End Get
         End Property
 
-        ' Written from its callers (GUI/UserPVSpeicherErgebnis): the storage energy available on the winter
+        ' Used by GUI/UserPVSpeicherErgebnis: the storage energy available on the winter
         ' solstice day (Wh), the most work a year and its utilisation; held, 0 until a simulation sets them.
         Public Property E_verfuegbar As Double
         Public Property A_max_Jahr As Double
@@ -266,7 +265,7 @@ Namespace Galnelio.Auslegung.Kombination
             Return getErgebnis(p_Verbraucher)
         End Function
 
-        ' Written from its callers (GUI/PVSpeicher: the storage filter and presentation): the result for a
+        ' Used by GUI/PVSpeicher (the storage filter and presentation): the result for a
         ' kind of consumer (that of the first storage), the best one (the highest self-consumption), the list of
         ' results (one per storage), and the course of each simulation step by step (W per step).
         Public Function getErgebnis(ByVal p_Verbraucher As Galnelio.Berechnung.Elektrik.VerbraucherArt) As Data
@@ -383,7 +382,7 @@ Namespace Galnelio.Auslegung.Kombination
 
     Partial Public Class DataList
 
-        ' Written from its callers (the survey import, PVscout/Module.Main: g_projekt.Auslegung.DatenDachzeichnung
+        ' Used by the survey import, PVscout/Module.Main (g_projekt.Auslegung.DatenDachzeichnung
         ' = ..., then the roof view is shown and the drawing edited): the roof drawing of the design is the
         ' active roof drawing of the project; set, the drawing becomes (or replaces) a roof of the project.
         Public Property DatenDachzeichnung As Global.PVscout.Dachzeichnung.DatenDachzeichnung

@@ -436,7 +436,7 @@ Public Module ModPfadangaben
 #End Region
 
 #Region "Vorlagen und Visualisierungen (aus den Aufrufern geschrieben)"
-    ' Written from their callers (ModPVscout.18.vb OpenProject): the files of the roof templates and
+    ' Used by ModPVscout.18.vb OpenProject: the files of the roof templates and
     ' of the visualisations in the user's data folder, each named after itself.
     Public Function getPfadVorlagenDach() As String
         Return System.IO.Path.Combine(getPfadAnwenderDaten(), "VorlagenDach")

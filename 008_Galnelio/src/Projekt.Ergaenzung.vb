@@ -80,14 +80,14 @@ Partial Public Class Projekt
     Public Property VerschattungBerechnet As Boolean
     Public Property g_gk As Boolean
 
-    ' Written from its caller (Renvotro TritonSuedAufstaenderung.5.vb EigengewichtProModulflaeche): the
+    ' Used by Renvotro TritonSuedAufstaenderung.5.vb EigengewichtProModulflaeche: the
     ' project's roof covering with its area weight, held (0 until set).
     Public Class Eindeckungsdaten
         Public Property Flaechengewicht As Decimal
     End Class
     Public Property Dacheindeckung As New Eindeckungsdaten
 
-    ' Written from its callers (UserStandort.2.vb saveGK): whether the site lies on an island or on the coast.
+    ' Used by UserStandort.2.vb saveGK: whether the site lies on an island or on the coast.
     Public Class Standortlage
         Public Property istAktiv As Boolean
     End Class
@@ -136,7 +136,7 @@ Partial Public Class Projekt
         End Sub
 
         Public Property KonsistenzlastgangErzwingen As Boolean
-        ' Written from its callers (GUI/Auslegung/UserAuslegung.3.vb, ausl13): whether the yield is computed EEG-conform; off until set.
+        ' Used by GUI/Auslegung/UserAuslegung.3.vb: whether the yield is computed EEG-conform; off until set.
         Public Property isEEGKonform As Boolean
         Public Property SpeicherKapazitaetenErweitert As Galnelio.Typ.EntscheidungErweitert
 
@@ -308,7 +308,7 @@ Partial Public Class Projekt
     End Property
 
 
-    ' ---- Written from their callers (kern13) ----
+    ' ---- Members used by the callers named at each ----
 
     ' ModPVscout.19.vb OpenProject: whether the project needs the location, weather or module
     ' database to open; set by nothing yet, so an opened project needs none of them.
@@ -378,7 +378,7 @@ Partial Public Class Projekt
     ' article numbers; a key, so it holds its own name.
     Public Const ArtNr_MPT_Endstueck As String = "ArtNr_MPT_Endstueck"
 
-    ' Galnelio/Verschaltung.11.vb (ausl13): the project's roof variant, counted in systems (one per
+    ' Galnelio/Verschaltung.11.vb: the project's roof variant, counted in systems (one per
     ' roof drawing) ...
     Public Class Dachvariantendaten
         Public Property AnzahlSysteme As Integer
@@ -394,7 +394,7 @@ Partial Public Class Projekt
         Return Dachvariante.AnzahlSysteme
     End Function
 
-    ' ModPVscout.55.vb (modrest13): the configuration the yield files are read from: the database
+    ' ModPVscout.55.vb: the configuration the yield files are read from: the database
     ' folder and the registry sub key (none named in the code).
     Public Class Konfiguration
         Public ReadOnly Property DatenbankOrdner As String
@@ -413,21 +413,21 @@ Partial Public Class Projekt
     End Class
     Public ReadOnly Property MyConfig As New Konfiguration
 
-    ' PVscout/ModPVscout.11.vb (modrest13): the module type chosen for the project; Nothing until chosen.
+    ' PVscout/ModPVscout.11.vb: the module type chosen for the project; Nothing until chosen.
     Public Class Modulauswahl
         Public Property ModulTyp As String
     End Class
     Public Property PVModulAuswahl As Modulauswahl
 
-    ' ModPVScout.46.vb (modrest13): no design was found; the project keeps no warning list of its
+    ' ModPVScout.46.vb: no design was found; the project keeps no warning list of its
     ' own, the caller shows the status message.
     Public Shared Sub addWarnings()
     End Sub
 
-    ' ModPVscout.45.vb (modrest13): the chosen load profile as its XML text; empty until set.
+    ' ModPVscout.45.vb: the chosen load profile as its XML text; empty until set.
     Public Property LastprofilDaten As String
 
-    ' ModPVscout.58.vb (modrest13): the key the design data are saved under (the project's ID, empty while
+    ' ModPVscout.58.vb: the key the design data are saved under (the project's ID, empty while
     ' the project data hold none, as ProjektID without project data) and the result of a complete
     ' calculation (Nothing until one was made).
     Public ReadOnly Property Key As String
@@ -437,20 +437,20 @@ Partial Public Class Projekt
     End Property
     Public Property BerechnungKomplett As Object
 
-    ' PVscout/ModPVscout.9.vb (modrest13): the bill of materials of direct entry for a roof and
+    ' PVscout/ModPVscout.9.vb: the bill of materials of direct entry for a roof and
     ' field is the project's bill of materials of that roof and field with the rows changed by hand.
     Public Function getDirektEingabeStuecklisteByID(ByVal p_DachID As Integer, ByVal p_FeldID As Integer, Optional ByVal p_recalc As Boolean = False) As Galnelio.Stueckliste.BillOfMaterials
         Return getGesamteStueckliste(p_DachID, p_FeldID, p_recalc)
     End Function
 
-    ' GUI/Auslegung/UserAuslegungAlternative.4.vb (ausl13): the design alternatives the project
+    ' GUI/Auslegung/UserAuslegungAlternative.4.vb: the design alternatives the project
     ' holds; set to Nothing once one is adopted.
     Private m_AuslegungsAlternativen As Object
     Public Sub setAuslegungsAlternativen(ByVal p_Alternativen As Object)
         m_AuslegungsAlternativen = p_Alternativen
     End Sub
 
-    ' GUI/ACAnschlussplan/UserACAnschlussplan.2.vb (ausl13): the planning variant, its name and the
+    ' GUI/ACAnschlussplan/UserACAnschlussplan.2.vb: the planning variant, its name and the
     ' AC plan it plans; Nothing until a variant is made.
     Public Class Planungsvariantendaten
         Public Property Name As String = String.Empty
@@ -458,7 +458,7 @@ Partial Public Class Projekt
     End Class
     Public Property Planungsvariante As Planungsvariantendaten
 
-    ' ModPVscout.63.vb (modrest13): the references of the roof areas handed to the wizard list,
+    ' ModPVscout.63.vb: the references of the roof areas handed to the wizard list,
     ' each with the roof drawing's tag and window handle.
     Public Class DachFlächenReferenceItem
         Public Property Tag As Object
@@ -470,14 +470,14 @@ Partial Public Class Projekt
     End Class
     Public ReadOnly Property Bazreferences As New List(Of DachFlächenReferenceItem)
 
-    ' UserGestellsystemObrotor.2.vb (herst13): the project's postcode with its load region; the
+    ' UserGestellsystemObrotor.2.vb: the project's postcode with its load region; the
     ' project holds no postcode data, so the region is 0 until set.
     Public Class Postleitzahldaten
         Public Property Region As Integer
     End Class
     Public Property Postleitzahl As New Postleitzahldaten
 
-    ' PVscout/BaseGestellsystem/Obrotor.5.vb (herst13): the project's country as culture names, its
+    ' PVscout/BaseGestellsystem/Obrotor.5.vb: the project's country as culture names, its
     ' language and region: those of the program's language.
     Public Class Landdaten
         Public Property Sprache As String
@@ -490,7 +490,7 @@ Partial Public Class Projekt
         End Get
     End Property
 
-    ' GUI/PVSpeicher/UserPVSpeicherAlternativen.3.vb (pvgen13): the project's storage data, whose
+    ' GUI/PVSpeicher/UserPVSpeicherAlternativen.3.vb: the project's storage data, whose
     ' list of storage combinations is a copy of the project's (kombinationListeMitAkku).
     Public Class Kombinationsliste
         Public Property DataList As List(Of Galnelio.Auslegung.Kombination.Data)
@@ -505,17 +505,17 @@ Partial Public Class Projekt
         Return l_Daten
     End Function
 
-    ' GUI/PVSpeicher/UserPVSpeicherErgebnis.4.vb (pvgen13): the currency factor of the prices;
+    ' GUI/PVSpeicher/UserPVSpeicherErgebnis.4.vb: the currency factor of the prices;
     ' 1 (the prices' own currency) until set.
     Public Property waehrung As Decimal = 1D
 
-    ' GUI/PVGenerator/UserDachZeichnung.13.vb (pvgen13): whether the rail of a roof's Obrotor system
+    ' GUI/PVGenerator/UserDachZeichnung.13.vb: whether the rail of a roof's Obrotor system
     ' has its proof; the project records no such proof, so the screen keeps its note.
     Public Function SchieneNachgewiesen(ByVal p_Dachzeichnung As Object) As Boolean
         Return False
     End Function
 
-    ' GUI/PVSpeicher/UserPVSpeicherErgebnis.3.vb (pvgen13): the project's shading with its mode (the
+    ' GUI/PVSpeicher/UserPVSpeicherErgebnis.3.vb: the project's shading with its mode (the
     ' shading type read from the project file).
     Public Class Verschattungsdaten
         Public Property Modus As String = String.Empty
@@ -526,7 +526,7 @@ Partial Public Class Projekt
         End Get
     End Property
 
-    ' GUI/PVSpeicher (pvgen13): the storage chosen for the project (Nothing until chosen) and the
+    ' GUI/PVSpeicher: the storage chosen for the project (Nothing until chosen) and the
     ' storage list the filter compares with: one entry, that storage.
     Public Property PVSpeicher As Galnelio.Artikel.PvSpeicher
     Public Class Speicherauswahl

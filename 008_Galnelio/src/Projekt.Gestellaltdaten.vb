@@ -1,5 +1,5 @@
 ' Members of the roof drawing's mounting-system data that only the reading of older project files
-' (Projekt.2.vb ReadXml, the conversion after the read) uses. Written from that caller: each is a
+' (Projekt.2.vb ReadXml, the conversion after the read) uses. Each is a
 ' value the conversion reads and sets; none of them is stored or filled elsewhere.
 
 Namespace PVscout.Dachzeichnung

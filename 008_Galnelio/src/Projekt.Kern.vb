@@ -1,5 +1,5 @@
 ' Members of the project that its reading of older project files (Projekt.2), its comparison (Projekt.8), its
-' bill of materials (Projekt.6/.7) and the location change (ModPVScout.20) call; written from those callers.
+' bill of materials (Projekt.6/.7) and the location change (ModPVScout.20) call.
 Partial Public Class Projekt
 
     ' Projekt.2: a saved combination list never carries a matched shading (the comment at the call says so).

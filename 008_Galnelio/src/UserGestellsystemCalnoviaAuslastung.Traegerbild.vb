@@ -2,7 +2,7 @@ Imports System.Drawing
 
 Partial Public Class UserGestellsystemCalnoviaAuslastung
 
-    ' Written from its caller comboTraegerProfilArt_SelectedIndexChanged (.6.vb(146)): draws the chosen carrier profile
+    ' Used by comboTraegerProfilArt_SelectedIndexChanged (.6.vb(146)): draws the chosen carrier profile
     ' into the label as a plain picture: the module as a line at its tilt over the carrier, the carrier's name below.
     Private Sub InsertTraegerartImage(ByVal p_Label As Label, ByVal p_Neigung_Grad As Double, ByVal p_ModulTrapez As Boolean, ByVal p_GestellLage As Double, ByVal p_Traegerart As Calnovia.Typ.TraegerProfilArt)
         If p_Label Is Nothing OrElse p_Label.Width <= 0 OrElse p_Label.Height <= 0 Then Return
@@ -27,7 +27,7 @@ End Class
 
 Namespace My
     Partial Friend NotInheritable Class MySettings
-        ' Written from its caller UserGestellsystemCalnoviaAuslastung.6.vb(148): whether the module is drawn as a
+        ' Used by UserGestellsystemCalnoviaAuslastung.6.vb(148): whether the module is drawn as a
         ' trapezoid in the carrier picture; held (False until set).
         Public Property ModulTrapez As Boolean
     End Class

@@ -1,6 +1,6 @@
 Partial Public Class UserGestellsystemObrotor
 
-    ' Written from its caller initRegisterkarte (.3.vb(132/140)): the licence switches of the extra tabs. They read
+    ' Used by initRegisterkarte (.3.vb(132/140)): the licence switches of the extra tabs. They read
     ' the licence state the licence code holds (full version only with a valid licence); nothing unlocks without one.
     Private NotInheritable Class LizenzManager
         Public Shared Function AufstaenderungFreigeschaltet() As Boolean
@@ -12,7 +12,7 @@ Partial Public Class UserGestellsystemObrotor
         End Function
     End Class
 
-    ' Written from its caller initRegisterkarte (.3.vb(133)): the heading made of the numbered texts, each through the
+    ' Used by initRegisterkarte (.3.vb(133)): the heading made of the numbered texts, each through the
     ' project's text lookup by number, joined by a blank.
     Private NotInheritable Class Uebersetzung
         Public Shared Function getText(ByVal ParamArray p_TextNr() As Integer) As String

@@ -1,4 +1,4 @@
-' Written from its callers (ModPVscout.11.vb speicherKundendatenInBenutzerDatenbank): whether a
+' Used by ModPVscout.11.vb speicherKundendatenInBenutzerDatenbank: whether a
 ' customer being saved is new to the user database or already in it.
 Public Enum KundendatenStatus
     Neu
@@ -7,7 +7,7 @@ End Enum
 
 Partial Public Class UserKundendaten
 
-    ' Written from its callers: the callback that reports the status of the customer being saved.
+    ' The callback that reports the status of the customer being saved.
     Public Delegate Sub meldeKundendatenStatus(ByVal p_Status As KundendatenStatus)
 
 End Class

@@ -1,6 +1,6 @@
 Partial Class UserProjektdaten
 
-    ' Written from its callers (UserProjektdaten.vb): the program settings that give the default
+    ' Used by UserProjektdaten.vb: the program settings that give the default
     ' lightning protection of new project data.
     Private ReadOnly Property Einstellungen As Galnelio.Settings
         Get
@@ -8,7 +8,7 @@ Partial Class UserProjektdaten
         End Get
     End Property
 
-    ' Written from its callers (getProjektdaten): the project number and name the screen shows.
+    ' Used by getProjektdaten: the project number and name the screen shows.
     Private ReadOnly Property Projektnummer As String
         Get
             Return Me.txtProjektnummer.Text

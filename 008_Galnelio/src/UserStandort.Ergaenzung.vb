@@ -2,7 +2,7 @@ Imports Galnelio.Controls
 
 Partial Public Class UserStandort
 
-    ' Written from its callers (UserStandort.2/.6/.7, Galnelio/UserStandort.2): the location values
+    ' Used by UserStandort.2/.6/.7, Galnelio/UserStandort.2: the location values
     ' the screen shows, taken from the project whenever its values are written onto the screen: the
     ' manual load entry, the terrain category and the category list of its country.
     Public Class Landangaben
@@ -24,13 +24,13 @@ Partial Public Class UserStandort
     End Class
     Public Property Standort As New Standortangaben
 
-    ' Written from its callers (SaveMe): True while raiseBenutzerHNN runs.
+    ' Used by SaveMe: True while raiseBenutzerHNN runs.
     Private suppressRaiseNextChanged As Boolean
 
-    ' Written from its callers (setOrtstyp in userStandort1_OrtChanged): the full ID of the chosen place.
+    ' Used by setOrtstyp in userStandort1_OrtChanged: the full ID of the chosen place.
     Private m_Ortstyp As String
 
-    ' Written from its callers: the project's location values written onto the screen (the
+    ' The project's location values written onto the screen (the
     ' callback handed out with StandortdatenHolen, LieferantChanged and OrtChanged).
     Public Sub schreibeWerteAufGUI(ByVal p_Projekt As Projekt, ByVal p_refreshComboBox As Boolean)
         If p_Projekt Is Nothing Then Return
@@ -48,14 +48,14 @@ Partial Public Class UserStandort
         End If
     End Sub
 
-    ' Written from the page's manual load rows (grpSWManuell) and allowToNavigate, which checks them
-    ' only while manual load entry is ticked: ticking shows them, as the page's other version does
+    ' The page's manual load rows (grpSWManuell), which allowToNavigate checks only while manual load
+    ' entry is ticked: ticking shows them, as the page's other version does
     ' (setVisibleManuelleLasteingabe).
     Private Sub cbx_manuelleLasteingabe_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cbx_manuelleLasteingabe.CheckedChanged
         grpSWManuell.Visible = cbx_manuelleLasteingabe.Checked
     End Sub
 
-    ' Written from its callers: the height entered in the page's height field (keyinBenutzerHNN) is
+    ' The height entered in the page's height field (keyinBenutzerHNN) is
     ' reported as the user's height, on each change as its neighbours report theirs.
     Private Sub raiseBenutzerHNN()
         RaiseEvent StandortSchreibeBenutzerHNN(Me, keyinBenutzerHNN.Value)
@@ -69,7 +69,7 @@ Partial Public Class UserStandort
         m_Ortstyp = p_kompletteStandortID
     End Sub
 
-    ' Written from its callers (setDeaktiv, SaveMe): the screen's values are stored in the project, the
+    ' Used by setDeaktiv, SaveMe: the screen's values are stored in the project, the
     ' manual load entry and both loads with LasteingabeChanged.
     Private Sub speichern()
         saveGK()
@@ -81,7 +81,7 @@ Partial Public Class UserStandort
         RaiseEvent LasteingabeChanged(Me, cbx_manuelleLasteingabe.Checked, txtWindlastzone.getValueAsDouble(0.0), txtSchneelastzone.getValueAsDouble(0.0))
     End Sub
 
-    ' Written from its callers: status entries go to the main window's status monitor.
+    ' Status entries go to the main window's status monitor.
     Private Sub addStatusObjekt(ByVal p_obj As Galnelio.Controls.StatusMonitor.Objekt)
         If ModPVscout.g_dlgMain IsNot Nothing Then ModPVscout.g_dlgMain.addMessage(p_obj)
     End Sub
@@ -90,7 +90,7 @@ Partial Public Class UserStandort
         If ModPVscout.g_dlgMain IsNot Nothing Then ModPVscout.g_dlgMain.removeMessage(p_obj)
     End Sub
 
-    ' Written from its callers (ResetMe): the screen's sub pages.
+    ' Used by ResetMe: the screen's sub pages.
     Private ReadOnly Property XtraTabControlMain As Control.ControlCollection
         Get
             Return Me.Controls
@@ -101,7 +101,7 @@ Partial Public Class UserStandort
         DirectCast(p_Ctrl, IReloadable).ResetMe()
     End Sub
 
-    ' Written from their callers (ModPVscout.47.vb): the weather data of a place are the place's own
+    ' Used by ModPVscout.47.vb: the weather data of a place are the place's own
     ' data (radiation and temperatures read from its file), and its label for the user is its place name.
     Public Shared Function getWetterdaten(ByVal p_Standort As Galnelio.Standort.Standort) As System.Xml.Serialization.IXmlSerializable
         Return p_Standort
@@ -111,7 +111,7 @@ Partial Public Class UserStandort
         Return p_Standort.Ort
     End Function
 
-    ' Written from its caller (UserStandort.10, the Swiss zone map): the first control up the parent
+    ' Used by UserStandort.10, the Swiss zone map: the first control up the parent
     ' chain that is of the given type (the form the page lies on), Nothing if there is none.
     Private Function GetParent(ByVal p_Typ As Type) As Control
         Dim l_Control As Control = Me.Parent
@@ -121,7 +121,7 @@ Partial Public Class UserStandort
         Return l_Control
     End Function
 
-    ' Written from its caller (UserStandort.10): the text numbers the page's titles are given by.
+    ' Used by UserStandort.10: the text numbers the page's titles are given by.
     Private NotInheritable Class ID
         ''' <summary>Der Titel der Schweizer Zonenkarte (Text 6242).</summary>
         Public Shared ReadOnly Property W6242 As String
@@ -131,7 +131,7 @@ Partial Public Class UserStandort
         End Property
     End Class
 
-    ' Written from its caller (init_SZ_WZ_ES, UserStandort.15): once both zone lists of Spain are
+    ' Used by init_SZ_WZ_ES, UserStandort.15: once both zone lists of Spain are
     ' filled, the first zone of each is chosen, as the other countries do (select_First_Item_Combo_SZ_WZ).
     Private Sub init_ES()
         select_First_Item_Combo_SZ_WZ()

@@ -182,7 +182,7 @@ Partial Class UserStandort
         Me.add_Zone_ComboHandler()
     End Sub
 
-    ' Written from their callers (Typ200.Standort: init_GK_xx, activateGKPics, deselectGK): the five
+    ' Used by Typ200.Standort (init_GK_xx, activateGKPics, deselectGK): the five
     ' terrain category pictures 0, I, II, III, IV are the page's pictures pGelaendeKategorie1 to 5.
     Private ReadOnly Property pic_GK_0 As Galnelio.Controls.RadioButton.RadioButtonPicture
         Get
@@ -210,10 +210,10 @@ Partial Class UserStandort
         End Get
     End Property
 
-    ''' <summary>Written from its caller (Typ200.Standort.get_Position_y_for_parameter): the option whose state moves the parameter group up or down.</summary>
+    ''' <summary>Used by Typ200.Standort.get_Position_y_for_parameter: the option whose state moves the parameter group up or down.</summary>
     Friend WithEvents chk_Multi_POD As New Galnelio.Controls.CheckBoxLanguage()
 
-    ' Written from their caller (Userstandort.12.setGK): the five terrain classes 0 to 4 are, as the
+    ' Used by Userstandort.12.setGK: the five terrain classes 0 to 4 are, as the
     ' pic_GK_ names above, the page's terrain category pictures pGelaendeKategorie1 to 5.
     Private ReadOnly Property RadioGK0 As Galnelio.Controls.RadioButton.RadioButtonPicture
         Get

@@ -2,7 +2,7 @@ Imports System.Data
 
 Partial Public Class UserVerbrauch
 
-    ' Written from its callers (setAktiv): the project's consumption values are written onto the screen ...
+    ' Used by setAktiv: the project's consumption values are written onto the screen ...
     Private Sub ladeVerbrauch()
         If ModPVscout.g_projekt Is Nothing Then Return
         Me.tbGesamtverbauchJahr.setValue(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh)
@@ -49,7 +49,7 @@ Partial Public Class UserVerbrauch
         uebernehmeLastgang()
     End Sub
 
-    ' Written from its callers (refreshLastgang, after a choice on the page): the kind of load curve
+    ' Used by refreshLastgang, after a choice on the page: the kind of load curve
     ' chosen becomes the project's; a typical one is the synthetic profile chosen in the list, kept as
     ' its XML text, which getAktuellenLastgang scales to the yearly consumption; another kind uses
     ' the project's own curve (the imported one).
@@ -68,24 +68,24 @@ Partial Public Class UserVerbrauch
         ModPVscout.g_projekt.Lastgangtyp = l_Typ
     End Sub
 
-    ' Written from its callers (SaveMe): the yearly consumption entered becomes the project's.
+    ' Used by SaveMe: the yearly consumption entered becomes the project's.
     Private Sub pv_setVerbrauchGesamtJahresVerbrauch(ByVal p_UserVerbrauch As UserVerbrauch)
         ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh = CDec(p_UserVerbrauch.tbGesamtverbauchJahr.getValueAsDouble(0))
     End Sub
 
-    ' Written from its callers: whether the screen is the active one of the navigation.
+    ' Whether the screen is the active one of the navigation.
     Private m_UserControlAktiv As Boolean
 
     Private Sub setFlagToSetUserControlAktiv(ByVal p_Ctrl As Object, ByVal p_Aktiv As Boolean)
         m_UserControlAktiv = p_Aktiv
     End Sub
 
-    ' Written from its callers (init): the storage option is open only with a storage licence.
+    ' Used by init: the storage option is open only with a storage licence.
     Private Sub setLicense()
         Me.cbAkkuBeachten.Enabled = ModPVscout.istSpeicherLizenziert()
     End Sub
 
-    ' Written from its callers (fillchartLastgang): the chart's data for the year as the line chart
+    ' Used by fillchartLastgang: the chart's data for the year as the line chart
     ' reads a table (a row is a line, a column a point): one row, a column per point in the order of
     ' the curve (the axis shows no labels) ...
     Private Function getDataSourceJahr(ByVal p_DateList() As DateTime, ByVal p_TimeList() As DateTime, ByVal p_ValueList() As Double) As DataTable
@@ -110,7 +110,7 @@ Partial Public Class UserVerbrauch
         Return l_Tabelle.DefaultView.ToTable()
     End Function
 
-    ' Written from its callers (initalizeUltraChart, UserVerbrauch.vb): the consumption chart is the
+    ' Used by initalizeUltraChart, UserVerbrauch.vb: the consumption chart is the
     ' page's load-profile chart (chartLastgang, which fillchartLastgang fills) ...
     Private Property UltraChartVerbrauch As Infragistics.Win.UltraWinChart.UltraChart
         Get
@@ -128,7 +128,7 @@ Partial Public Class UserVerbrauch
         End Get
     End Property
 
-    ' Written from its callers (ladeVerbrauch): the chart shows the project's current load profile
+    ' Used by ladeVerbrauch: the chart shows the project's current load profile
     ' over the year (getAktuellenLastgang); without one it stays as it is.
     Private Sub zeigeLastgang()
         zeigeLastgang(ModPVscout.getAktuellenLastgang(False))
@@ -140,7 +140,7 @@ Partial Public Class UserVerbrauch
         fillchartLastgang(l_Zeitpunkte, l_Zeitpunkte, l_Lastgang.Werte.Select(Function(w) w.Value_Watt_Strom).ToArray(), CDbl(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh), True)
     End Sub
 
-    ' Written from its callers (UserVerbrauch.3, initLastgangTypen: "Look items up by name, not by
+    ' Used by UserVerbrauch.3, initLastgangTypen ("Look items up by name, not by
     ' position"): the place of the load-curve type p_Name (its text key) in comboLastgangTyp, -1
     ' when the list does not offer it.
     Private Function getLastgangTypIndex(ByVal p_Name As String) As Integer
@@ -151,12 +151,12 @@ Partial Public Class UserVerbrauch
         Return -1
     End Function
 
-    ' Written from its callers (UserVerbrauch.3, initFarben): the controls lying directly on p_Ctrl.
+    ' Used by UserVerbrauch.3, initFarben: the controls lying directly on p_Ctrl.
     Private Function SubControls(ByVal p_Ctrl As System.Windows.Forms.Control) As System.Windows.Forms.Control.ControlCollection
         Return p_Ctrl.Controls
     End Function
 
-    ' Written from its callers (UserVerbrauch.4/.5: after the consumption, the profile, the year of the
+    ' Used by UserVerbrauch.4/.5 (after the consumption, the profile, the year of the
     ' standard profile or the kind of load curve changed): the consumption and load curve now chosen become the project's
     ' (not while the page loads the project's own) and the chart shows it.
     Private Sub refreshLastgang(ByVal p_sender As Object, ByVal p_e As System.EventArgs)
@@ -167,7 +167,7 @@ Partial Public Class UserVerbrauch
         zeigeLastgang()
     End Sub
 
-    ' Written from its caller (buDurchsuchenImport_Click, after a load curve was imported): the
+    ' Used by buDurchsuchenImport_Click, after a load curve was imported: the
     ' imported curve becomes the project's imported load profile (Projekt.LastprofilImported, which
     ' getAktuellenLastgang reads); without one the project keeps its own.
     Private Sub LoadProjektHardwareVerbraucher(ByVal p_Lastgang As Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Data)
@@ -181,20 +181,20 @@ Partial Public Class UserVerbrauch
         refreshLastgang(Me, EventArgs.Empty)
     End Sub
 
-    ' Written from its caller (setVisibilityLastgangUndAkku, which nothing calls): the storage
+    ' Used by setVisibilityLastgangUndAkku, which nothing calls: the storage
     ' option is shown unless hidden; no style or setting of this version hides it (the licence is
     ' asked there separately, istSpeicherLizenziert).
     Private Function isAkkuAusgeblendet() As Boolean
         Return False
     End Function
 
-    ' Written from its caller (setVisibilityLastgangUndAkku): the program runs in German, asked as
+    ' Used by setVisibilityLastgangUndAkku: the program runs in German, asked as
     ' getHandbuchPfadMitDateiNameSprachabhaengig asks it.
     Private Function isGermanLanguage() As Boolean
         Return System.Windows.Forms.Application.CurrentCulture.TwoLetterISOLanguageName = "de"
     End Function
 
-    ' Written from its callers (UserVerbrauch.5: the year-view button, the day picker and its day
+    ' Used by UserVerbrauch.5 (the year-view button, the day picker and its day
     ' buttons, a change of the curve type): the load curve chosen (getSelectedLastgang) in the
     ' chart, over the year (p_Jahr) or only on the day of dtpLastgangTag; without one the chart
     ' stays as it is.
@@ -211,7 +211,7 @@ Partial Public Class UserVerbrauch
         fillchartLastgang(l_Zeitpunkte, l_Zeitpunkte, l_Werte.Select(Function(w) w.Value_Watt_Strom).ToArray(), CDbl(ModPVscout.g_projekt.Lastprofil_Gesamtleistung_kWh), False)
     End Sub
 
-    ' Written from its caller (UserVerbrauch.5, after the curve of a new type is shown): the options
+    ' Used by UserVerbrauch.5, after the curve of a new type is shown: the options
     ' of the page (panQuoten) follow the choice between the self-consumption ratio and its value,
     ' as rdbEigenverbrauchsquote_CheckedChanged sets them; the page here has no such options (nothing
     ' creates panQuoten and its quotas), so there is nothing to adjust.
@@ -220,7 +220,7 @@ Partial Public Class UserVerbrauch
         rdbEigenverbrauchsquote_CheckedChanged(Me.rdbEigenverbrauchsquote, EventArgs.Empty)
     End Sub
 
-    ' Written from its caller (UserVerbrauch.5: off while the curve type changes, on once the panel
+    ' Used by UserVerbrauch.5 (off while the curve type changes, on once the panel
     ' of the new type is in front): the value columns of the load-curve grid (tlpLP_GridProfile)
     ' follow their changes at once, or wait until switched on again.
     Private Sub SpaltenLastgangsWerte_LiveUpdate(ByVal p_An As Boolean)
@@ -231,14 +231,14 @@ Partial Public Class UserVerbrauch
         End If
     End Sub
 
-    ' Written from its caller (btnHelp_Lastprofil_Click, UserVerbrauch.5): the help on the page's
+    ' Used by btnHelp_Lastprofil_Click, UserVerbrauch.5: the help on the page's
     ' content is its quicktip, toggled under the page's name as the other help buttons toggle theirs
     ' (btnHelp_AkkuBeachten_Click).
     Private Sub ShowContentHilfe(ByVal p_Seite As System.Windows.Forms.Control, ByVal sender As Object, ByVal e As EventArgs)
         Galnelio.Controls.Quicktip.EventHandling.toogleSub(sender, e, p_Seite.Name, False, True)
     End Sub
 
-    ' Written from its callers (UserVerbrauch.5): the page's language object; the text of a list
+    ' Used by UserVerbrauch.5: the page's language object; the text of a list
     ' item or a message is the text of its key in the language set, as a ComboBoxItemLanguage shows
     ' its key, so that the chosen curve type is found by its text.
     Private ReadOnly _language As New SeitenSprache()
