@@ -23,7 +23,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<Galnelio.DbPreise>>.startSerialize(z, preise, XT.XML, false);
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Verfuegbarkeit>>.startSerialize(z, verfuegbar, XT.XML, false);
 
-        // x12: drei allgemeine PV-Module (kein Herstellerkatalog) für Modulauswahl und Dachzeichnung, Datenbank_PVModul.dat (getPVModul_PVscoutDatabase)
+        // Drei allgemeine PV-Module (kein Herstellerkatalog) für Modulauswahl und Dachzeichnung, Datenbank_PVModul.dat (getPVModul_PVscoutDatabase)
         var module = new List<Galnelio.Artikel.PVModul> {
             Modul("GM-400M", "Monomodul 400 W", Galnelio.Typ.Zellen.MONOKRISTALLIEN, 400m, 37.0m, 13.70m, 31.0m, 12.90m, 1722m, 1134m, 30m, 21.5m, 54),
             Modul("GM-370M", "Monomodul 370 W", Galnelio.Typ.Zellen.MONOKRISTALLIEN, 370m, 41.0m, 11.40m, 34.2m, 10.82m, 1755m, 1038m, 35m, 20.0m, 66),
@@ -62,7 +62,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Artikel.Verbindung>>.startSerialize(z, new List<Galnelio.Artikel.Verbindung>(), XT.XML, false);
     }
 
-    // af1 (issues 14/15): die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
+    // Die Haken der Hersteller (Datenbank_<Hersteller>_Haken.dat), gelesen von
     // getDatabaseHaken<Hersteller> (der Leser liest die Form, in der die Datei vorliegt). RALLATIX baut seine 14 Haken
     // und 20 Schienentypen selbst (erzeugeBefestigungsmittel, erzeugeSchienenTypen; Friend-Modul, daher über
     // Reflection gerufen);
@@ -72,7 +72,7 @@ class Erzeuge
         var rallatix = typeof(global::RALLATIX.Artikel.Haken).Assembly.GetType("ModDatenbankRALLATIX");
         Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Artikel.Haken>>.startSerialize(z,
             ((List<global::RALLATIX.Artikel.Haken>)rallatix.GetMethod("erzeugeBefestigungsmittel").Invoke(null, null)).ConvertAll(h => MitTabelle(h, HakenProQm())), XT.ORGINAL, false);
-        // bc1: ohne den Typ, den der Erbauer ohne Profilart anlegt (CALLENEX_21_35): er steht in keiner Schienenliste, und
+        // Ohne den Typ, den der Erbauer ohne Profilart anlegt (CALLENEX_21_35): er steht in keiner Schienenliste, und
         // gelesen ist seine leere Artenliste Nothing (WriteXml schreibt sie nicht), an der initSchienen des Bildschirms scheitert.
         Galnelio.Helper.XML.Serialisation<List<global::RALLATIX.Typ.Schienentyp>>.startSerialize(z,
             ((List<global::RALLATIX.Typ.Schienentyp>)rallatix.GetMethod("erzeugeSchienenTypen").Invoke(null, null)).FindAll(t => t.Arten.Count > 0).ConvertAll(t => MitTabelle(t, Stuetzweite())), XT.ORGINAL, false);
@@ -86,7 +86,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Haken>>.startSerialize(z, new List<global::LANDANEX.Artikel.Haken> {
             Haken(new global::LANDANEX.Artikel.Haken(), "SM Klemmen", "LANDANEX", ziegel),
             Haken(new global::LANDANEX.Artikel.Haken(), "TR-461018", "LANDANEX", ziegel) }, XT.XML, false);
-        // cb1: die zwei Klemmen und die Klemmenschraube, die die Stückliste des einlagigen Einlegesystems (des Systems, das
+        // Die zwei Klemmen und die Klemmenschraube, die die Stückliste des einlagigen Einlegesystems (des Systems, das
         // sein Bildschirm auf Dachpfannen vorwählt) unter ihren Artikelnummern sucht (EinlegesystemEinlagig.getStueckliste).
         Galnelio.Helper.XML.Serialisation<List<global::LANDANEX.Artikel.Klemme>>.startSerialize(z, new List<global::LANDANEX.Artikel.Klemme> {
             LANDANEXKlemme("CLICKFIX Mittelklemme mit Normalprofil", Galnelio.Typ.KlemmenArt.MITTELKLEMME),
@@ -185,7 +185,7 @@ class Erzeuge
         return a;
     }
 
-    // ac1 (issue 14): die Artikeltabellen der Gestellsystem-Hersteller, die ihre Bildschirme lesen
+    // Die Artikeltabellen der Gestellsystem-Hersteller, die ihre Bildschirme lesen
     // (Datenbank_<Hersteller>_<Klasse>.dat).
     static T Artikel<T>(T a, string nr, string text) where T : Galnelio.Artikel.Artikel
     {
@@ -302,7 +302,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<global::elmenia.Artikel.Schraube>>.startSerialize(z, uk, XT.XML, false);
     }
 
-    // ah1 (issue 16): LANNELIA (ModDatenbankLANNELIA, Friend-Modul: über Reflection gerufen) baut seine Tabellen
+    // LANNELIA (ModDatenbankLANNELIA, Friend-Modul: über Reflection gerufen) baut seine Tabellen
     // selbst: Schrauben, Schienen, Schienentypen, Haken, Unterkonstruktion und Klemmen aus den erzeuge-Funktionen.
     // Dazu die zwei Schienentypen, die der Bildschirm unter ihrer Bezeichnung sucht und deren Namen er zeigt
     // (UserGestellsystemLANNELIA: Trägerschiene "AluTraegerschiene", Grundprofil "KassetteAluMittelEinlagig").
@@ -327,7 +327,7 @@ class Erzeuge
             new Galnelio.Datentypen.ArtikelText("Alu-Trägerschiene", "", "", "", "", ""), false, "AluTraegerschiene", "AluTraegerschiene"));
         typen.Add(new global::LANNELIA.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Basisprofil },
             new Galnelio.Datentypen.ArtikelText("Kassette Alu Mittel einlagig", "", "", "", "", ""), false, "KassetteAluMittelEinlagig", "KassetteAluMittelEinlagig"));
-        // cd1: die zwei Modulträgerschienen, die das System unter ihrer Bezeichnung sucht (BaseGestellsystem.LANNELIA.erzeugeIGestellsystem);
+        // Die zwei Modulträgerschienen, die das System unter ihrer Bezeichnung sucht (BaseGestellsystem.LANNELIA.erzeugeIGestellsystem);
         // ohne sie ist sein Schienentyp Nothing, und seine Stückliste bricht ab (ModDatenbankLANNELIA.ber).
         foreach (var b in new[] { "LANNELIA_Microrailsystem_M_Kurzx", "LANNELIA_Microrailsystem_M_Lang" })
             typen.Add(new global::LANNELIA.Typ.Schienentyp(null, new List<Galnelio.Typ.Profilart> { Galnelio.Typ.Profilart.Modultraegerprofil },
@@ -340,7 +340,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<global::LANNELIA.Artikel.Klemme>>.startSerialize(z, klemmen, XT.XML, false);
     }
 
-    // ah1 (issue 16): SelraRio (ModDatenbankSelraRio) baut seine Stützen und seine Unterkonstruktion selbst
+    // SelraRio (ModDatenbankSelraRio) baut seine Stützen und seine Unterkonstruktion selbst
     // (erzeugestuetze, erzeugeUnterkunstruktion); die Modulprüfung sucht die Stütze des Moduls darin
     // (getStuetzeZuPvModul über getZuordnungStuetze).
     static void erzeugeSelraRio(string z)
@@ -355,7 +355,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<global::SelraRio.Artikel.Unterkonstruktion>>.startSerialize(z, uk, XT.XML, false);
     }
 
-    // l1 (issue 18): zwei allgemeine AC-Speicher (5 und 10 kWh) für die Speicherwahl, wie getAkkuDatabase sie liest.
+    // Zwei allgemeine AC-Speicher (5 und 10 kWh) für die Speicherwahl, wie getAkkuDatabase sie liest.
     static void erzeugeSpeicher(string z)
     {
         var l = new List<Galnelio.Artikel.PvSpeicher> {
@@ -373,7 +373,7 @@ class Erzeuge
         return s;
     }
 
-    // c12 (issue 19): die Kreditkonditionen, aus denen die Finanzierungsseite ihre Kredite wählt
+    // Die Kreditkonditionen, aus denen die Finanzierungsseite ihre Kredite wählt
     // (LeseKreditkonditionen: XML-serialisierte List(Of Kreditkondition)), als Kreditkonditionen-Datei
     // "Finanzierung" der Installationskopie, die der Start (KreditKonditionenKopieren) kopiert.
     // Zwei Programme: das KfW-Programm 270 (Annuität, vierteljährlich, tilgungsfreie Anlaufjahre)
@@ -396,10 +396,10 @@ class Erzeuge
             z + "../Finanzierung", new List<Galnelio.Wirtschaftlichkeit.Konverter.Kreditkondition> { kfw, raten }, XT.XML, false);
     }
 
-    // x13 (issue 13): die zwei Windbleche der AluGrid-Aufständerung (10° und 15°), die die Tabelle
+    // Die zwei Windbleche der AluGrid-Aufständerung (10° und 15°), die die Tabelle
     // AluGrid_WindsafeBleche (Resources.resx) nennt, als Calnovia-Unterkonstruktion, wie
     // ModDatenbankCalnovia.getDatabaseUnterkonstruktionCalnovia sie liest.
-    // z4 (issue 13): dazu die zwei Modulauflager (Tabelle AluGrid_Modulauflage), die die Stückliste
+    // Dazu die zwei Modulauflager (Tabelle AluGrid_Modulauflage), die die Stückliste
     // des AluGrid je Mittelklemme nennt; die Befestigungsklammer des Modultragprofils
     // (AluGridPlus.c_ArtNrBefestigungsklammerModultragprofil), die die Stückliste des AluGrid Plus je Mittelklemme nennt.
     static void erzeugeCalnoviaUnterkonstruktion(string z)
@@ -522,7 +522,7 @@ class Erzeuge
         return m;
     }
 
-    // x17 (Issue 17): drei allgemeine Wechselrichter für die Auslegung, wie getWechselrichterDatabase (ModPVscout.28) sie liest.
+    // Drei allgemeine Wechselrichter für die Auslegung, wie getWechselrichterDatabase (ModPVscout.28) sie liest.
     static void ErzeugeWechselrichter(string z)
     {
         var wr = new List<PVscout.Artikel.Wechselrichter>
@@ -540,7 +540,7 @@ class Erzeuge
         var w = new PVscout.Artikel.Wechselrichter();
         w.Artikelnummer = nummer;
         w.Bezeichnung = bezeichnung;
-        // ch1 (issue 18): die Beschreibung, unter der die Seiten ihn zeigen und wählen (getBeschreibung1), wie bei den Modulen
+        // Die Beschreibung, unter der die Seiten ihn zeigen und wählen (getBeschreibung1), wie bei den Modulen
         w.Beschreibung1 = new Galnelio.Datentypen.ArtikelText(bezeichnung, bezeichnung);
         w.Hersteller = "Allgemein";
         w.HerstellerID = "ALG";
@@ -557,7 +557,7 @@ class Erzeuge
         w.EtaMax_Absolute = 0.975m;
         w.EtaEuro_Absolute = 0.965m;
         w.EtaEuro_pro = 96.5m;
-        // y17: DC-Klemmen für Leiter von 2,5 bis 6 mm² (die Kabelwahl der Verkabelung, ModPVscout.55, liest sie)
+        // DC-Klemmen für Leiter von 2,5 bis 6 mm² (die Kabelwahl der Verkabelung, ModPVscout.55, liest sie)
         w.minEingangsquerschnitt_qmm = 2.5m;
         w.maxEingangsquerschnitt_qmm = 6m;
         for (int i = 0; i < tracker; i++)
@@ -565,7 +565,7 @@ class Erzeuge
         return w;
     }
 
-    // x11 (issue 11): die Lastgangvorlage, wie getLastgaengeDatabase sie liest: ein Datenjahr mit
+    // Die Lastgangvorlage, wie getLastgaengeDatabase sie liest: ein Datenjahr mit
     // einem Haushaltsprofil, die mittlere Leistung (W) je Monat (im Jahr 4035 kWh), das GetLastprofil
     // auf den Jahresverbrauch des Projekts skaliert.
     static void erzeugeLastgaenge(string z)
@@ -587,7 +587,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<Galnelio.Berechnung.Elektrik.Lastprofil.Lastprofil_Datasets>>.startSerialize(z, liste, XT.Binaer, false);
     }
 
-    // y17 (issue 17): Solarkabel als Meterware (4, 6, 10, 16 mm², ohne Stecker), wie getKabelStreckenDatabase
+    // Solarkabel als Meterware (4, 6, 10, 16 mm², ohne Stecker), wie getKabelStreckenDatabase
     // (ModPVscout.29) sie liest; Standardverkabelung und Kabelwahl (ModPVscout.53/.55) suchen Meterware ohne Stecker.
     static void erzeugeKabelStrecken(string z)
     {
@@ -623,7 +623,7 @@ class Erzeuge
                 new Galnelio.Datentypen.ArtikelText(b, b, b, b, b, string.Empty), false, b, b));
         Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Typ.Schienentyp>>.startSerialize(z, typen, XT.XML, false);
 
-        // cd1 (issue 16): Haken und Schrauben baut erzeugeBefestigungsmittel/erzeugeSchraube aus Ressourcen, die nur ihren
+        // Haken und Schrauben baut erzeugeBefestigungsmittel/erzeugeSchraube aus Ressourcen, die nur ihren
         // Namen halten: der Haken "Standard" und die Holzschraube "Standard", die der GestellsystemManager jedem Schrägdach
         // gibt, und die Schrauben, die die Stückliste nennt (BasisGestellLanvotra: 73000808 und 73000971 je Haken,
         // getSchraubeRahmenKlemmen: RT009351-1, 73001655, SCHRAUBE_45_50 je Klemme nach Modulhöhe).
@@ -640,7 +640,7 @@ class Erzeuge
         }
         Galnelio.Helper.XML.Serialisation<List<global::Lanvotra.Artikel.Schraube>>.startSerialize(z, schrauben, XT.XML, false);
     }
-    // be1 (issue 18): die Artikel des herstellerneutralen Gestellsystems (MelvaTo_OneFitsAll.berechneStueckliste), die es
+    // Die Artikel des herstellerneutralen Gestellsystems (MelvaTo_OneFitsAll.berechneStueckliste), die es
     // unter ihren Artikelnummern (Galnelio.Typ.Artikeltyp) in den allgemeinen Tabellen sucht: die Schiene als Meterware
     // (getSchieneDatabase, Datenbank_Schiene.dat), Mittelklemme und Montageplatte (getKlemmenAusDB, Datenbank_Klemme.dat),
     // der Dachhaken (getHakenAusDB, Datenbank_Haken.dat).
@@ -660,7 +660,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<PVscout.Artikel.Stuetzen>>.startSerialize(z, stuetzen, XT.XML, false);
     }
 
-    // cc1 (issue 15): MiveTro (ModDatenbankMiveTro). Sein Schienentyp aus dem eigenen Erbauer (erzeugeSchienenTypen:
+    // MiveTro (ModDatenbankMiveTro). Sein Schienentyp aus dem eigenen Erbauer (erzeugeSchienenTypen:
     // "Typ 1"; die Aufständerung nimmt den ersten der Tabelle); die Schrauben und die Unterkonstruktion, die seine
     // Stücklisten unter ihrer Nummer suchen (Aufstaenderung.getStueckliste: Klemmen, Schrauben, Seitenbleche,
     // Distanzstück, die Schutzmatten der Bautenschutz-Typen; BasisGestellMiveTro.getStueckliste: die Schrauben zu
@@ -697,7 +697,7 @@ class Erzeuge
         Galnelio.Helper.XML.Serialisation<List<global::MiveTro.Artikel.Schiene>>.startSerialize(z, new List<global::MiveTro.Artikel.Schiene> { schiene }, XT.XML, false);
     }
 
-    // cc1 (issue 15): RALLATIX (ModDatenbankRALLATIX, Tabellen ORGINAL): die Schrauben und der Nutenstein, die die
+    // RALLATIX (ModDatenbankRALLATIX, Tabellen ORGINAL): die Schrauben und der Nutenstein, die die
     // Stückliste seines einlagigen Systems unter ihrer Nummer sucht (EinlagigesKlemmsystem.getStueckliste: die Schraube
     // der Endklemmen, Schraube.getArtNrSchraubeFuerEndklemme M8x25, bei Laminatklemmen 334206/338694; je Klemme der
     // Nutenstein 1007503 oder die Schraube 8000946). Sein Modul baut keine Artikeltabelle selbst.
@@ -718,7 +718,7 @@ class Erzeuge
             new List<global::RALLATIX.Artikel.Unterkonstruktion> { nutenstein }, XT.ORGINAL, false);
     }
 
-    // cd1 (issue 16): IXRATEC (ModDatenbankIXRATEC) baut Haken und Klemmen aus Tabellen in den Ressourcen, die hier nur
+    // IXRATEC (ModDatenbankIXRATEC) baut Haken und Klemmen aus Tabellen in den Ressourcen, die hier nur
     // ihren Namen halten: die Haken, die der GestellsystemManager für Relay nennt ("Relay 19" für die übrigen
     // Schrägdach-Eindeckungen, "Blechfalz", "Kalzip"), und die Klemmen, die getEndKlemme/getMittelKlemme für gerahmte
     // Module nennen (THEndklemme: ETX_25_mm, ETX_35_mm End-, ETZ_25_mm, ETZ_35_mm Mittelklemmen), wie erzeugeKlemmen sie baut.
