@@ -263,7 +263,7 @@ Partial Public Module ModPVscout
             ' If copying into the existing object fails, the main customer is replaced by a fresh
             ' copy. Errors are only logged.
             If Not g_projekt.HauptKunde.copyFrom(kundeDaten) Then
-                g_projekt.HauptKunde = CType(kundeDaten.Copy(), Galnelio.Kontakt.Kundendaten)
+                g_projekt.HauptKunde = kundeDaten.Copy()
             End If
 
         Catch ex As Exception

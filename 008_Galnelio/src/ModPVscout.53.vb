@@ -147,7 +147,7 @@ Public Partial Module ModPVscout
                             ' same roof, added right after its run.
                             Dim gegenstrecke As Strecke = findeKabelStreckeMitInversenStecker(kabelStreckenListe, kabelStreckenListe(index))
                             If Not gegenstrecke Is Nothing Then
-                                gegenstrecke = CType(gegenstrecke.copy, Strecke)
+                                gegenstrecke = gegenstrecke.copy
                                 gegenstrecke.DachID = kabelStreckenListe(index).DachID
                             End If
                             VerkabelungsStreckenlist.addStrecke(gegenstrecke)
@@ -176,7 +176,7 @@ Public Partial Module ModPVscout
                             If Typ.Base.Equals(kabelStreckenListe(index).StreckenTyp, Typ.Strecke.ANSCHLUSSLEITUNG) Then
                                 Dim gegenstrecke As Strecke = findeKabelStreckeMitInversenStecker(kabelStreckenListe, kabelStreckenListe(index))
                                 If Not gegenstrecke Is Nothing Then
-                                    gegenstrecke = CType(gegenstrecke.copy, Strecke)
+                                    gegenstrecke = gegenstrecke.copy
                                     gegenstrecke.DachID = kabelStreckenListe(index).DachID
                                 End If
                                 VerkabelungsStreckenlist.addStrecke(gegenstrecke)

@@ -6,7 +6,7 @@ Partial Public Module ModPVscout
     ''' </summary>
     Public Function CStrNull(ByVal p_Artikelnummer As String, ByVal p_Typ As Galnelio.ERP.OrderData.enumArtNrTypen) As String
         If p_Artikelnummer Is Nothing Then Return String.Empty
-        Return CStr(Galnelio.ERP.OrderData.convertArtikelNr(p_Artikelnummer, p_Typ))
+        Return Galnelio.ERP.OrderData.convertArtikelNr(p_Artikelnummer, p_Typ)
     End Function
 
 End Module

@@ -168,7 +168,7 @@ Partial Public Module ModPVscout
         Dim liste As List(Of Galnelio.Artikel.DCOptimizer) = getDCOptimizerDatabase()
         If liste Is Nothing Then Return Nothing
         For Each optimierer As Galnelio.Artikel.DCOptimizer In liste
-            If String.IsNullOrEmpty(p_Artikelnummer) OrElse CStr(optimierer.ArtNr) = p_Artikelnummer Then Return optimierer
+            If String.IsNullOrEmpty(p_Artikelnummer) OrElse optimierer.ArtNr = p_Artikelnummer Then Return optimierer
         Next
         Return Nothing
     End Function
@@ -277,7 +277,7 @@ Partial Public Module ModPVscout
     ' Whether the user picked the combination himself (it was edited by hand).
     Private Function istKombinationManuellGewaehlt() As Boolean
         If g_projekt Is Nothing OrElse g_projekt.Kombination Is Nothing OrElse g_projekt.Kombination.getKombinationen().Count = 0 Then Return False
-        Return CType(g_projekt.Kombination(0), Galnelio.Auslegung.Kombination.Data).ManuellBearbeitet
+        Return g_projekt.Kombination(0).ManuellBearbeitet
     End Function
 
     ' The storage comparison and the retrofit are project settings of the storage
@@ -767,7 +767,7 @@ Partial Public Module ModPVscout
     ' postcode otherwise: the postcode region, the first digit of the customer's postcode; 0 without one.
     Public Function getRegion() As Integer
         If g_projekt Is Nothing OrElse g_projekt.getKunde() Is Nothing Then Return 0
-        Dim plz As String = CStr(g_projekt.getKunde().PLZ)
+        Dim plz As String = g_projekt.getKunde().PLZ
         If String.IsNullOrEmpty(plz) OrElse Not Char.IsDigit(plz(0)) Then Return 0
         Return CInt(Char.GetNumericValue(plz(0)))
     End Function

@@ -30,7 +30,7 @@ Partial Public Class UserGeneratorDaten
     ''' <summary>Die Zahl der Module, wenn die Daten keine nennen: die der Dachdaten, die die Seite zeigt.</summary>
     Private Function ermittleAnzahlModule() As Integer
         If Me.dach Is Nothing Then Return 0
-        Return CInt(Me.dach.AnzahlModule)
+        Return Me.dach.AnzahlModule
     End Function
 
     ''' <summary>Die Dachart, deren Flächeneingaben die Seite zeigt (gehaltener Wert).</summary>

@@ -297,11 +297,11 @@ Partial Public Class UserGestellsystemMiveTro
     ''' aktuelle Dach mit den vorhandenen init-Routinen und wählt den Typ des übergebenen Systems.
     ''' </summary>
     Public Sub GestellsystemAufGUISchreiben(ByVal p_Gestellsystem As PVscout.Dachzeichnung.BaseGestellsystem, ByVal p_SonnenEinfallwinkelGrad As Integer, ByVal p_VorGewaehlteDacheineckung As Galnelio.Typ.Dacheindeckung) Implements Galnelio.IUserGestellsystemTyp.GestellsystemAufGUISchreiben
-        Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = TryCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim daten As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
         Dim dachkonstruktion As Galnelio.Typ.Dachkonstruktion = Galnelio.Typ.Dachkonstruktion.SPARRENDACH
-        If daten IsNot Nothing AndAlso daten.Dachkonstruktion IsNot Nothing Then dachkonstruktion = CType(daten.Dachkonstruktion, Galnelio.Typ.Dachkonstruktion)
+        If daten IsNot Nothing AndAlso daten.Dachkonstruktion IsNot Nothing Then dachkonstruktion = daten.Dachkonstruktion
         ' Der Rahmen übergibt die Eindeckung nur dem Welvotia-Bildschirm: sonst die des aktuellen Dachs.
-        If p_VorGewaehlteDacheineckung Is Nothing AndAlso daten IsNot Nothing Then p_VorGewaehlteDacheineckung = CType(daten.Dacheindeckung, Galnelio.Typ.Dacheindeckung)
+        If p_VorGewaehlteDacheineckung Is Nothing AndAlso daten IsNot Nothing Then p_VorGewaehlteDacheineckung = daten.Dacheindeckung
 
         ' Die Aufständerungstafel liegt über den Listen des Schrägdachs: nur auf dem Flachdach, dessen Typen die
         ' Aufständerungen sind (der Typ-Handler zeigt sie für diese; ohne Typ in der Liste läuft er nicht).

@@ -233,7 +233,7 @@ Partial Public Class UserGestellsystemObrotor
     ' Füllt die Listen mit ihren init-Routinen (die Obrotor-Systeme für Art und Eindeckung des Dachs, falls leer;
     ' Bautenschutz auf dem Flachdach, sonst die Trapez-Befestiger) und setzt die höchste Reihenanzahl.
     Private Sub ListenBefuellen(ByVal p_MaxReihen As Integer)
-        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = TryCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
         If Me.comboGestellsystemTyp.Items.Count = 0 AndAlso dach IsNot Nothing Then Me.initGestellsystemAnzahlSchienenLagen(Me.Elternform.Dachart, dach.Dacheindeckung, dach.DachKonstruktion)
         Me.initBautenschutz()
         ' die Aufstellwinkel des Mach1 (10° und 15°, wie Mach1SuedAufstaenderung sie unterscheidet)
@@ -252,7 +252,7 @@ Partial Public Class UserGestellsystemObrotor
 
     ' Das Trapezprofil wird nur auf Trapezblech gewählt.
     Private Sub EindeckungAktualisieren()
-        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = TryCast(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung)
+        Dim dach As PVscout.Dachzeichnung.DatenDachzeichnung = ModPVscout.getAktuellesDach()
         Me.cbxTrapezprofil.Enabled = dach IsNot Nothing AndAlso dach.Dacheindeckung = Galnelio.Typ.Dacheindeckung.TRAPEZBLECH
     End Sub
 
