@@ -8,7 +8,7 @@ Namespace Galnelio
             End Get
         End Property
 
-        ' Written from its caller (FrmKundendaten.3 calls datenAnlegen before writing the customer export and datenLoeschen after it): the plainest form, a held mark that export data stands.
+        ' Used by FrmKundendaten.3, which calls datenAnlegen before writing the customer export and datenLoeschen after it: a held mark that export data stands.
         Private m_DatenAngelegt As Boolean
 
         Public Sub datenAnlegen()

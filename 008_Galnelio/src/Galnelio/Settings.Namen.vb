@@ -272,7 +272,7 @@ Namespace Galnelio
             End Get
         End Property
 
-            ' Written from its callers (UserProjektdaten.vb): the default lightning protection of new
+        ' Used by UserProjektdaten.vb: the default lightning protection of new
         ' project data (Nothing: none given) and whether the project's own values are shown over it
         ' (on, since no setting screen switches it).
         Public Class Blitzschutzeinstellung
@@ -282,7 +282,7 @@ Namespace Galnelio
         Public Property Blitzschutzvorgabe As Blitzschutzeinstellung
         Public Property BlitzschutzAusProjekt As Boolean = True
 
-        ' Written from their callers (ModPVscout.44/.52/.57, modrest13): the expert design switches
+        ' Used by ModPVscout.44/.52/.57: the expert design switches
         ' (off until set), the default file name of the exported bill of materials (its own name) and
         ' the default credit interest rate in percent (no value in the code: 0 until set).
         Public Property isExperteAuslegung As Boolean
@@ -297,11 +297,11 @@ Namespace Galnelio
             Return KreditZinssatz
         End Function
 
-        ' Written from its callers (GUI/Auslegung/UserAuslegungAlternative.vb, ausl13): whether the
+        ' Used by GUI/Auslegung/UserAuslegungAlternative.vb: whether the
         ' certificate column is shown; off until set.
         Public Property CertificatePO As Boolean
 
-        ' Written from its callers (GUI/Auslegung/UserFilterWechselrichter.10.vb, ausl13): the general
+        ' Used by GUI/Auslegung/UserFilterWechselrichter.10.vb: the general
         ' settings; the program runs as the full version only as the licence says.
         Public Class Allgemein
             Public ReadOnly Property RunningOnFullVersion As Boolean
@@ -312,7 +312,7 @@ Namespace Galnelio
         End Class
         Public ReadOnly Property EinstellungenAllgemein As New Allgemein
 
-        ' Written from its callers (GUI/PVGenerator/UserFilterPVModule.5.vb, pvgen13): whether a chosen
+        ' Used by GUI/PVGenerator/UserFilterPVModule.5.vb: whether a chosen
         ' module filter is applied at once; off until set.
         Public Property FilterAutomatischAnwenden As Boolean
 

@@ -2,7 +2,7 @@ Namespace Galnelio
 
     Partial Public Class StandortListe
 
-        ' Written from its callers (ModPVscout.13.vb, the location export): the name of the place
+        ' Used by ModPVscout.13.vb, the location export: the name of the place
         ' whose place number (the municipality key, Standort.GemeindeSchluessel = IDOrt) the key
         ' gives, in the column of the current language; the first row with that number counts,
         ' Nothing when there is none.

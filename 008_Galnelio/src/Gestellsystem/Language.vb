@@ -1,7 +1,7 @@
 Namespace Gestellsystem
 
     ''' <summary>
-    ''' Written from its caller Abstand.vb (ReadXml/WriteXml): the XML attribute names of the clamp
+    ''' Used by Abstand.vb (ReadXml/WriteXml): the XML attribute names of the clamp
     ''' and module distances, each the name of its enum value (Tag.X.ToString).
     ''' </summary>
     Friend NotInheritable Class Language

@@ -2,7 +2,7 @@ Namespace Galnelio.ACAnschlussPlan
 
     Partial Public Class ItemUnterverteilung
 
-        ' Written from its callers (ModPVscout.62 setSpannungsabfallUV): the voltage drop of the line to the
+        ' Used by ModPVscout.62 setSpannungsabfallUV: the voltage drop of the line to the
         ' sub-distribution in percent of the reference voltage, at the rated current of its overcurrent
         ' protection: ΔU = k·I·R·cosφ with R the resistance of one conductor, k = 2 for one phase (out and
         ' back), 1 per phase for three phases. No rated current set (-1): 0.

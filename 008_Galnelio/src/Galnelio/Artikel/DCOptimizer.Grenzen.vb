@@ -1,6 +1,6 @@
 Namespace Galnelio.Artikel
 
-    ' Written from its callers (the technical checks of ModPVscout.68 with an optimizer): the limits of a
+    ' Used by the technical checks of ModPVscout.68 with an optimizer: the limits of a
     ' DC optimizer, the highest over-dimensioning and per phase count the highest string power (W) and
     ' modules per string. Product values with no source here: held, 0 until the database sets them.
     Partial Public Class DCOptimizer

@@ -123,7 +123,7 @@ Namespace Galnelio.Artikel
         End Sub
 
 
-        ' Written from its callers (ModPVscout.29/.31, Projekt.9): the switch's article subcategory, the article number of the article it belongs to and whether it is the reduced inverter variant, held as the data sets them.
+        ' Used by ModPVscout.29/.31 and Projekt.9: the switch's article subcategory, the article number of the article it belongs to and whether it is the reduced inverter variant, held as the data sets them.
         Public Property Artikelunterkategorie As Galnelio.Typ.Artikelunterkategorieart = Galnelio.Typ.Artikelunterkategorieart.DC_FREISCHALTER
         Public Property ArtikelnummerUebergeordnet As String = String.Empty
         Public Property WR_Reduziert As Boolean

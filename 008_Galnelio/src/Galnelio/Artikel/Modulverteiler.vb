@@ -179,7 +179,7 @@ Namespace Galnelio.Artikel
         End Sub
 
 
-        ' Written from its caller (ModPVscout.31 picks boxes with string fusing by it being above 0): the box's standard module value, held; 0 until the data sets it.
+        ' Used by ModPVscout.31, which picks boxes with string fusing by it being above 0: the box's standard module value, held; 0 until the data sets it.
         Public Property ma_Standardmodul As Decimal
     End Class
 

@@ -1,6 +1,6 @@
 Namespace Galnelio.Artikel
     Partial Public Class PVModul
-        ' Written from its caller UserGestellsystemWelvotiaGarleren.vb(114): the module's entry of a maker database with
+        ' Used by UserGestellsystemWelvotiaGarleren.vb: the module's entry of a maker database with
         ' the maker's extra data (a GarleRen module for GarleRen-framed modules); held, Nothing until a database sets it.
         Public Class DatenbankeintragModul
             Public Property Zusatzdaten As Object
@@ -12,7 +12,7 @@ End Namespace
 
 Namespace Galnelio.Artikel
     Partial Public Class PVModul
-        ' Written from its caller UserGestellsystemCalnoviaAuslastung.6.vb(147): the module's slant tilt in degrees for the
+        ' Used by UserGestellsystemCalnoviaAuslastung.6.vb: the module's slant tilt in degrees for the
         ' carrier picture; a product value with no source here, held (0 until set).
         Public Property Schraeneigung As Decimal
     End Class

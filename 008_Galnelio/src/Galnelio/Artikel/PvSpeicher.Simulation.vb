@@ -1,6 +1,6 @@
 Namespace Galnelio.Artikel
 
-    ' Written from the callers of IPvSpeicher's setters (modPVscout.43): a storage set up for a simulation
+    ' Used by the callers of IPvSpeicher's setters (modPVscout.43): a storage set up for a simulation
     ' holds its state of charge and its maximum power; the efficiencies and the label are its own.
     Partial Public Class PvSpeicher
 
@@ -30,7 +30,7 @@ Namespace Galnelio.Artikel
             Bezeichnung = p_Bezeichnung
         End Sub
 
-        ' Written from its callers (ModPVscout.71, the battery of a combination): how many storage units
+        ' Used by ModPVscout.71, the battery of a combination: how many storage units
         ' stand in parallel and in series (held, 0 until set), and the capacity in Ah (the capacity in Wh
         ' over the nominal voltage; 0 without a nominal voltage).
         Public Property AnzahlParallel As Integer

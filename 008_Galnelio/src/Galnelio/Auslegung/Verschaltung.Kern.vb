@@ -1,6 +1,6 @@
 Namespace Galnelio.Auslegung
 
-    ' Written from its caller (Projekt.9 sizes a DC switch from the wiring's generator and strings).
+    ' Used by Projekt.9, which sizes a DC switch from the wiring's generator and strings.
     Partial Public Class Verschaltung
 
         ''' <summary>Der PV-Generator der Verschaltung: ihr Modul, dessen Kennwerte je Temperatur und Einstrahlung er gibt.</summary>

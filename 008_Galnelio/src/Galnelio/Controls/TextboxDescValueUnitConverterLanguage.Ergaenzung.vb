@@ -1,4 +1,4 @@
-' Written from its caller (FrmFotoaufmassCheck.Designer): the two designer settings of the field.
+' Used by FrmFotoaufmassCheck.Designer: the two designer settings of the field.
 
 Namespace Galnelio.Controls
 

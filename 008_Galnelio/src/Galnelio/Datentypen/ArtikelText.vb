@@ -141,7 +141,7 @@ Namespace Galnelio.Datentypen
                    p_objA.Beschreibung_pl_PL = p_objB.Beschreibung_pl_PL
         End Function
 
-        ' Written from its callers (ModPVscout.36 compares module designations with =): equal texts as Equals says.
+        ' Used by ModPVscout.36, which compares module designations with =: equal texts as Equals says.
         Public Shared Operator =(ByVal p_objA As ArtikelText, ByVal p_objB As ArtikelText) As Boolean
             Return ArtikelText.Equals(p_objA, p_objB)
         End Operator

@@ -4,7 +4,7 @@ Namespace Galnelio.ERP
 
         ''' <summary>
         ''' Der Auftrag mit den Artikeln des Projekts (ModPVscout.12 reicht sie an der Stelle des
-        ''' Liefertermins): written from its caller; the articles are held, the delivery date is the
+        ''' Liefertermins): the articles are held, the delivery date is the
         ''' day of the export.
         ''' </summary>
         Public Sub New(ByVal p_Customer As Kontakt.Kundendaten, ByVal p_DeliveryAddress As Kontakt.Projektdaten, ByVal p_ArtikelPrototypen As List(Of Galnelio.Artikel.Artikel), ByVal p_Positions As Stueckliste.BillOfMaterials, ByVal p_Additionals As Dictionary(Of String, String), ByVal p_NominalPower As Decimal, ByVal p_AnnualYield As Decimal)

@@ -33,7 +33,7 @@ Partial Public Class Anwenderdaten
     Private m_RabattSpeicher As Double
     Private m_RabattSonstiges As Double
 
-    ' Written from its callers (Projekt.4.vb): the user's customer group; empty until set.
+    ' Used by Projekt.4.vb: the user's customer group; empty until set.
     Public Property Kundengruppe As String = String.Empty
 
     Public Property LandLaenderfreigabe() As Galnelio.Artikel.Laenderfreigabe.Land

@@ -23,13 +23,13 @@ Namespace Galnelio.Kontakt
         Private m_Beschreibung As String
         Private m_LandISO As String
 
-        ' Written from its callers (GUI/Auslegung/UserAuslegung.2.vb, ausl13): the customer's type; empty until set.
+        ' Used by GUI/Auslegung/UserAuslegung.2.vb: the customer's type; empty until set.
         Public Property Typ As String = String.Empty
         Public Function getTyp() As String
             Return Typ
         End Function
 
-        ' Written from its callers (Projekt.3.vb WriteXml): the customer's address block as the
+        ' Used by Projekt.3.vb WriteXml: the customer's address block as the
         ' project file stores it: name line, street, postcode and place, one per line.
         Public ReadOnly Property ProjektkundeAdressBlock_Format_Serialize As String
             Get

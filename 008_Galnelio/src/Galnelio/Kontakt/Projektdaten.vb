@@ -34,7 +34,7 @@ Public Class Projektdaten : Inherits Kontakt
 	Public Sub New()
 	End Sub
 
-	' Written from its caller (UserProjektdaten.2.vb getProjektdaten): the project data from the
+	' Used by UserProjektdaten.2.vb getProjektdaten: the project data from the
 	' screen's fields, in the caller's order. Values Projektdaten has no field for (fire office,
 	' project type, title, project date, risk) are not held; the print date is taken only where
 	' the caller marks it valid.

@@ -1,6 +1,6 @@
 Namespace Galnelio.PVGenerator
 
-    ' Written from its caller (ModPVscout.28 moves filters still held in the settings into the filter list when one is set): which parts of the filter are set, read from its own switches.
+    ' Used by ModPVscout.28, which moves filters still held in the settings into the filter list when one is set: which parts of the filter are set, read from its own switches.
     Partial Public Class FilterPVModule
 
         Public ReadOnly Property HatHerstellerFilter As Boolean

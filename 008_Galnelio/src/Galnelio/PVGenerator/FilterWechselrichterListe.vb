@@ -227,7 +227,7 @@ Namespace Galnelio.PVGenerator
 
         End Function
 
-        ' Written from its caller (ModPVscout.28 merges the database's inverter filters into the user's list): each name's order number, held.
+        ' Used by ModPVscout.28, which merges the database's inverter filters into the user's list: each name's order number, held.
         Private m_Reihenfolge As New Dictionary(Of String, Integer)
 
         ''' <summary>Die Ordnungsnummer des Filters p_Name: die gehaltene, sonst seine Stelle in getNamen (ab 1).</summary>

@@ -11,13 +11,13 @@ Namespace Galnelio.Standort
         ''' <summary>Die Entfernung zur Meeresküste in km, wie das Projekt sie hält (Projekt.Kuestenabstand).</summary>
         Public Property Kuestenentfernung_km As Decimal
 
-        ' Written from its callers (UserStandort.2.vb saveGK): whether the terrain category was set by hand.
+        ' Used by UserStandort.2.vb saveGK: whether the terrain category was set by hand.
         Public Property GK_manuell As Boolean
 
-        ' Written from its callers (PVscout/modPVscout.4.vb): the terrain form of the place; Nothing until set.
+        ' Used by PVscout/modPVscout.4.vb: the terrain form of the place; Nothing until set.
         Public Property Topologie As Galnelio.Standort.Typ.Topologie
 
-        ' Written from its callers (UserGeneratorDaten.5.vb): the postcode of the place; the location
+        ' Used by UserGeneratorDaten.5.vb: the postcode of the place; the location
         ' files give none, so it is empty until set.
         Public Property Postleitzahl As String = String.Empty
 
@@ -52,7 +52,7 @@ Namespace Galnelio.Standort
             End Get
         End Property
 
-        ' Written from its callers (ModPVscout.19.vb): the country prefix of the place, the first two
+        ' Used by ModPVscout.19.vb: the country prefix of the place, the first two
         ' letters of its country ID (IDLand "DE000" gives "DE").
         Public ReadOnly Property LandPrefix() As Galnelio.Typ.Laenderprefix
             Get

@@ -1,6 +1,6 @@
 Namespace Galnelio.Stueckliste
 
-    ' Written from their callers (ModPVscout.14 before exporting the list, ModPVscout.18 after ordering its items): the date of the list's calculation and the database set it was made from (number and count of databases), held.
+    ' Used by ModPVscout.14 before exporting the list and ModPVscout.18 after ordering its items: the date of the list's calculation and the database set it was made from (number and count of databases), held.
     Partial Public Class BillOfMaterials
 
         Public Property Berechnungsdatum As Date

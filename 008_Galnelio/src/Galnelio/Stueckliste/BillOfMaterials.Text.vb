@@ -2,7 +2,7 @@ Namespace Galnelio.Stueckliste
 
     Partial Public Class BillOfMaterials
 
-        ' Written from its callers (the parts-list views of PVscout/ModPVscout.9): the list as text, one line
+        ' Used by the parts-list views of PVscout/ModPVscout.9: the list as text, one line
         ' a position: article number, quantity (in the culture given), unit and designation, tab separated.
         Public Function toTextString(ByVal p_Kultur As System.Globalization.CultureInfo, ByVal p_AnzahlDatenbanken As Integer) As String
             Dim text As New System.Text.StringBuilder

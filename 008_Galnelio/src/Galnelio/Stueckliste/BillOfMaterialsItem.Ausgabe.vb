@@ -1,6 +1,6 @@
 Namespace Galnelio.Stueckliste
 
-    ' Written from its callers (the parts-list columns of ModPVscout.52): the values a position shows.
+    ' Used by the parts-list columns of ModPVscout.52: the values a position shows.
     Partial Public Class BillOfMaterialsItem
 
         ''' <summary>Die Reihenfolge der Position in der Liste, ihre Positionsnummer.</summary>

@@ -22,7 +22,7 @@ Namespace Galnelio.Typ
 
     Partial Public Class Materialart
 
-        ' Written from its callers (UserGeneratorDaten.3.vb): the materials of this kind; the code
+        ' Used by UserGeneratorDaten.3.vb: the materials of this kind; the code
         ' names only the steel S350GD, so steel has that one and aluminium none.
         Public Function getMaterialien() As Material()
             If Me = STAHL Then Return New Material() {Material.Velterex_Stahl_S350GD}

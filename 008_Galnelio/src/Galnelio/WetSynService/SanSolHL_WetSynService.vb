@@ -13,7 +13,7 @@ Namespace Galnelio.WetSynService
     Public Class Rohdaten
         Implements WetterdatenSynthese.Interface.IRohdaten
 
-        ' Written from its caller (ModPVscout.34): the cloud distribution, held; the coordinates are Breitengrad and Laengengrad.
+        ' Used by ModPVscout.34: the cloud distribution, held; the coordinates are Breitengrad and Laengengrad.
         Public Property Wolkenverteilung As Double() Implements WetterdatenSynthese.Interface.IRohdaten.Wolkenverteilung
 
         Public Property Standortkoordinaten As Double() Implements WetterdatenSynthese.Interface.IRohdaten.Standortkoordinaten
@@ -105,7 +105,7 @@ Namespace Galnelio.WetSynService
     Public Class ZeitschritteParameter
         Implements WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter
 
-        ' Written from its caller (ModPVscout.34): density of the support points, first year and number of years of the synthesis, held.
+        ' Used by ModPVscout.34: density of the support points, first year and number of years of the synthesis, held.
         Public Property Stuetzstellendichte As Integer Implements WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter.Stuetzstellendichte
         Public Property Startjahr As String Implements WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter.Startjahr
         Public Property AnzahlJahre As Integer Implements WetterdatenSynthese.Interface.Zeitschritte.IZeitschritteParameter.AnzahlJahre

@@ -27,7 +27,7 @@ Namespace Galnelio.Controls.RadioButton
         End Sub
 
         ''' <summary>
-        ''' Written from its callers (Typ200.Standort.deselectGK, the terrain category pictures):
+        ''' Used by Typ200.Standort.deselectGK, the terrain category pictures:
         ''' whether the picture is chosen; the picture's Checked under the name its callers use.
         ''' </summary>
         Public Property IsSelected As Boolean

@@ -16,14 +16,14 @@ Namespace Galnelio.Interface.Elektrik
         Property StundenZyklusSOC As Double
         Function getNennleistung_w() As Double
         Function getIstDeaktiviert() As Boolean
-        ' Written from their callers (the roof-area estimate, modPVscout.43): the values a simulated storage
+        ' Used by the roof-area estimate, modPVscout.43: the values a simulated storage
         ' is set up with.
         Sub setLadezustand_Prozent(ByVal p_Ladezustand_Prozent As Double)
         Sub setMaxLeistung_w(ByVal p_MaxLeistung_w As Double)
         Sub setLadewirkungsgrad(ByVal p_Ladewirkungsgrad As Double)
         Sub setEntladewirkungsgrad(ByVal p_Entladewirkungsgrad As Double)
         Sub setBezeichnung(ByVal p_Bezeichnung As String)
-        ' Written from their caller (the manual re-wiring, GUI/Auslegung/UserManuelleNachverschaltung.5): the
+        ' Used by the manual re-wiring, GUI/Auslegung/UserManuelleNachverschaltung.5: the
         ' values an empty storage is set up with (capacity and usable capacity in Wh, shares, name).
         Property Size As Double
         Property SizeNutzbar As Double

@@ -28,7 +28,7 @@ Namespace Galnelio.Standort.Typ
             End Get
         End Property
 
-        ' Written from its callers (the location screen): the country list that holds the
+        ' Used by the location screen: the country list that holds the
         ' category (index 0 is the country's unknown entry); the German list for a category of none.
         Public Shared Function getGelaendekategorienVon(ByVal p_gk As Gelaendekategorie) As Gelaendekategorie()
             For Each l_Liste As Gelaendekategorie() In {getGelaendekategorienDE(), getGelaendekategorienIT(), getGelaendekategorienFR(), getGelaendekategorienES(), _
@@ -40,13 +40,13 @@ Namespace Galnelio.Standort.Typ
             Return getGelaendekategorien()
         End Function
 
-        ' Written from its callers (Galnelio/UserStandort.2.vb): the entry p_Index of that list.
+        ' Used by Galnelio/UserStandort.2.vb: the entry p_Index of that list.
         Public Shared Function Unbekannt(ByVal p_gk As Gelaendekategorie, ByVal p_Index As Integer) As Gelaendekategorie
             Return getGelaendekategorienVon(p_gk)(p_Index)
         End Function
 
         ''' <summary>
-        ''' Written from its caller (Userstandort.12.setGK): a category that names none, as the
+        ''' Used by Userstandort.12.setGK: a category that names none, as the
         ''' parameterless constructor makes it (no text key).
         ''' </summary>
         Public ReadOnly Property IsEmpty As Boolean

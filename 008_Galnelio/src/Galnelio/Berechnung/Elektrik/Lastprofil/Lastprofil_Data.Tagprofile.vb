@@ -1,7 +1,7 @@
 Namespace Galnelio.Berechnung.Elektrik.Lastprofil
     Partial Public Class Lastprofil_Data
 
-        ' Written from its callers (the storage simulation of ModPVscout.44, which needs day profiles): the
+        ' Used by the storage simulation of ModPVscout.44, which needs day profiles: the
         ' values of the load curve grouped by day, in the order of the curve; Nothing without values.
         Public Function getTagProfilKombinationen() As Dictionary(Of Date, List(Of Wert))
             If Werte Is Nothing OrElse Werte.Length = 0 Then Return Nothing
