@@ -22,7 +22,7 @@ Public Enum ArtDerVerblechung
     AblaufanschlageckeLinks
     AblaufanschlageckeRechts
     AblaufblechUntendrunter
-    ' Written from their callers (the flashing lookup of ModDatenbankGarleRen): the flashing kinds of the
+    ' Used by the flashing lookup of ModDatenbankGarleRen: the flashing kinds of the
     ' Garleren roof systems, by name.
     OBERE
     SEITEN

@@ -8,7 +8,7 @@ Public Enum enumDachModus
     Strangverschaltung
     StrangverschaltungVekabelungsEbene
     GRUNDFLAECHE
-    ' Written from its callers (ModPVscout.58 g_dlgMain_RoofSelectedChanged): the roof is being edited.
+    ' Used by ModPVscout.58 g_dlgMain_RoofSelectedChanged: the roof is being edited.
     Bearbeiten
     none
     ''' <summary>Jede andere Ebene (die Prüfungen der Dachzeichnung in 008 fragen nach ihr).</summary>

@@ -1,7 +1,7 @@
 Namespace Gartedor
     Partial Public Class Projekt
 
-        ' Written from its callers (the survey import, PVscout/Module.Main): the outline of one module at the
+        ' Used by the survey import, PVscout/Module.Main: the outline of one module at the
         ' origin in millimetres, its width along X and its height along Y, as the survey's module lies
         ' (portrait: the module's length along Y).
         Public ReadOnly Property ausrichtungszuNullpunkt As System.Drawing.Rectangle
@@ -14,7 +14,7 @@ Namespace Gartedor
             End Get
         End Property
 
-        ' Written from its callers: the size of the surveyed hall in millimetres; 0 until the survey sets it.
+        ' The size of the surveyed hall in millimetres; 0 until the survey sets it.
         Public Property HallenBreite_mm As Decimal
         Public Property HallenLaenge_mm As Decimal
 

@@ -1,6 +1,6 @@
 Namespace PVscout.Dachzeichnung
 
-    ' Written from its callers (the survey import, PVscout/Module.Main): what a surveyed roof drawing holds
+    ' Used by the survey import, PVscout/Module.Main: what a surveyed roof drawing holds
     ' besides its corners and modules: the shift of the survey against the origin (in mm), the reference
     ' it is aligned to (Nothing: none), and the surveyed hall, its size in mm and whether it is shown.
     Partial Public Class DatenDachzeichnung

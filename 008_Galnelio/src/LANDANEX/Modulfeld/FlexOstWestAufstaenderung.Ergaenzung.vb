@@ -23,7 +23,7 @@ End Namespace
 
 Namespace LANDANEX.Modulfeld
 
-    ' Members the east-west Flex field calls and that no file declares; written from its callers.
+    ' Members the east-west Flex field calls.
     Partial Public Class FlexOstWestAufstaenderung
 
         ' The roof the field lies on: its height and width in mm; the module holes per module in

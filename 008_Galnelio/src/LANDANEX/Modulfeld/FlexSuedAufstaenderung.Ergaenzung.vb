@@ -1,5 +1,5 @@
 Namespace LANDANEX.Modulfeld
-    ' Members the south Flex field calls and that no file declares; written from its callers.
+    ' Members the south Flex field calls.
     ' Inputs without a source in the drawing or the project are held (0/False until set).
     Partial Public Class FlexSuedAufstaenderung
 

@@ -1,6 +1,6 @@
 Namespace PVscout.Artikel
 
-    ' Written from its callers (Projekt.9.vb calcBillOfMaterials_Kombination): the storage the
+    ' Used by Projekt.9.vb calcBillOfMaterials_Kombination: the storage the
     ' package brings into the bill of materials.
     Partial Public Class Wechselrichterpaket
 

@@ -1,6 +1,6 @@
 Namespace PVscout.Dachzeichnung
 
-    ' Written from their callers (ModPVScout.35 copies the chosen roof drawing into the project; ModPVscout.36 sets up the façade rack again).
+    ' Used by ModPVScout.35, which copies the chosen roof drawing into the project, and ModPVscout.36, which sets up the façade rack again.
     Partial Public Class DatenDachzeichnung
 
         ''' <summary>

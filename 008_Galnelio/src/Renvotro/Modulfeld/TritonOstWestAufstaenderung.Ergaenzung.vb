@@ -4,7 +4,7 @@ Imports Galnelio.Dachzeichnung.Controls
 Namespace Renvotro.Modulfeld
     Partial Public Class TritonOstWestAufstaenderung
 
-        ' Written from its callers (.5.vb): the module field's edges, which the callers multiply by
+        ' Used by .5.vb: the module field's edges, which the callers multiply by
         ' 1000 and compare with the roof's edges in mm, so they hold metres like Oben_m/Unten_m.
         Private ReadOnly Property PVModulObererRand_mm As Double
             Get
@@ -23,7 +23,7 @@ Namespace Renvotro.Modulfeld
             Return Me.Links_m
         End Function
 
-        ' Written from its callers (.5.vb): the roof area's four edges in mm, as the roof elements
+        ' Used by .5.vb: the roof area's four edges in mm, as the roof elements
         ' give them.
         Private ReadOnly Property Dachflaeche As DachflaechenRaender
             Get
@@ -39,12 +39,12 @@ Namespace Renvotro.Modulfeld
             Public LinkerRand_mm As Double
         End Class
 
-        ' Written from its callers (.5.vb): the parapet correction and its standard value before
+        ' Used by .5.vb: the parapet correction and its standard value before
         ' the Triton rule; held values, 0 until the statics set them.
         Public Property Attikakorrektur As Double
         Public Property AttikakorrekturStandard As Double
 
-        ' Written from its callers: the generator unit whose orientation decides the support width
+        ' The generator unit whose orientation decides the support width
         ' (the field's first unit).
         Private ReadOnly Property Generatoreinheit As Global.Renvotro.Gestellsystem.GeneratorEinheitControl
             Get
@@ -69,7 +69,7 @@ Namespace Renvotro.Modulfeld
         Private Sub windFaktorBestimmen()
         End Sub
 
-        ' Written from its callers (.2.vb), as the east-west Flex field has them: the field's height
+        ' Used by .2.vb, as the east-west Flex field has them: the field's height
         ' is its greatest height; the roof's height, depth and width without overhang in mm come
         ' from the roof elements.
         Private ReadOnly Property ModulfeldHoehe As Double
@@ -149,7 +149,7 @@ Namespace Renvotro.Gestellsystem
         Public Property TrauflageF As Double
         Public Property LastrichtungP As Double
 
-        ' Written from its callers: the support (Stock) width in mm, for the module orientation
+        ' The support (Stock) width in mm, for the module orientation
         ' given; held value, 0 until the article data sets it.
         Public Property StockbreiteF_mm_Wert As Double
         Public ReadOnly Property StockbreiteF_mm(ByVal p_mitToleranz As Boolean) As Double

@@ -1,5 +1,5 @@
 Namespace Renvotro.Modulfeld
-    ' Members the south Triton field calls and that no file declares; written from its callers.
+    ' Members the south Triton field calls.
     Partial Public Class TritonSuedAufstaenderung
 
         ' Display setting: strong colours for the ballast areas; held.
@@ -78,7 +78,7 @@ Namespace Renvotro.Modulfeld
             Return Me.Randbereiche.IstInRandbereich(Me.RoofElemente.RoofLeft_mm, Me.RoofElemente.Roofright_mm, Me.RoofElemente.RoofTop_mm, Me.RoofElemente.RoofBottom_mm, mitte)
         End Function
 
-        ' Written from its callers (.5.vb): the roof object is the field's drawing with its pitch;
+        ' Used by .5.vb: the roof object is the field's drawing with its pitch;
         ' its mean thickness and specific weight are held (0 until set).
         Private Class Dachobjektdaten
             Public Dachneigung As Double

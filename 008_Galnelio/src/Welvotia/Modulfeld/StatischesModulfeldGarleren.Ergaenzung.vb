@@ -38,7 +38,7 @@ End Namespace
 
 Namespace Welvotia.Modulfeld
 
-    ' Members the Garleren field calls and that no file declares; written from its callers.
+    ' Members the Garleren field calls.
     ' Sheet sizes, extra clips and distances are article values with no source here: held
     ' (0 / SizeF.Empty until the data set them).
     Partial Public Class StatischesModulfeldGarleren
@@ -175,7 +175,7 @@ Namespace Welvotia.Modulfeld
         Public Property Seitenverhaeltnis As Double
     End Class
     Friend Module ModulAbmessungErweiterung
-        ' Written from its callers (StatischesModulfeldGarleren.4.vb): length over width.
+        ' Used by StatischesModulfeldGarleren.4.vb: length over width.
         <System.Runtime.CompilerServices.Extension()>
         Public Function Abmessung(ByVal p_Modul As Galnelio.Interface.Zeichnung.IPVModul) As ModulAbmessung
             If p_Modul Is Nothing OrElse p_Modul.Breite_mm = 0 Then Return New ModulAbmessung

@@ -10,7 +10,7 @@ Namespace Zenlalio.Modulfeld
         End Sub
     End Structure
 
-    ' Members the TRICF duo south field calls and that no file declares; written from its callers.
+    ' Members the TRICF duo south field calls.
     ' Part counts and inputs with no source in the drawing are held (0/False until set).
     Partial Public Class TRICFduoSuedAufstaenderung
 

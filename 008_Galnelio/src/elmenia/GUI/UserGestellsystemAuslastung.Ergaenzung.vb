@@ -24,7 +24,7 @@ Namespace elmenia.GUI
         End Function
 
 
-        ' Written from its callers (.8.vb, .9.vb): empties the result column of a utilisation
+        ' Used by .8.vb, .9.vb: empties the result column of a utilisation
         ' list, so that a new calculation starts from the bare rows.
         Private Sub AuslastungListeLeeren(ByVal p_lv As ListView)
             For Each item As ListViewItem In p_lv.Items

@@ -1,6 +1,6 @@
 Namespace welvinex.Modulfeld
 
-	' Members the vertical Wasefix field calls and that no file declares; written from its callers.
+	' Members the vertical Wasefix field calls.
 	' Limits and counts with no source in the drawing are held (0/False until set).
 	Partial Public Class WasefixEinlegeSystemVertikal
 

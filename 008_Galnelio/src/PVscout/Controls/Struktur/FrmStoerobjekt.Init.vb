@@ -2,7 +2,7 @@ Namespace Global
 
 Partial Public Class FrmStoerobjekt
 
-    ' Written from its callers (setAktiv): the obstruction the dialog edits is put into the editor again;
+    ' Used by setAktiv: the obstruction the dialog edits is put into the editor again;
     ' the editor shows it anew.
     Private Sub init(ByVal p_Dachobjekt As Galnelio.Dachzeichnung.Controls.Dachobjekt)
         m_DisturbObj = p_Dachobjekt
