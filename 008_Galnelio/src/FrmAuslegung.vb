@@ -15,6 +15,6 @@ Partial Public Class FrmAuslegung
     labLeistungsverhaeltnis.TextValue = kombination.getLeistungsverhaeltnis_prozent(False, True, -1)
     labPR.TextValue = kombination.getLeistungsverhaeltnis_prozent(False, True, -1)
     labGesamtLeistung.TextValue = kombination.getGesamtPVLeistung_W(False) / 1000
-    labSpezErtrag.TextValue = kombination.getAnzahlWechselrichter
+    labSpezErtrag.TextValue = kombination.getGesamtErtrag_kWh(False) / (kombination.getGesamtPVLeistung_W(False) / 1000)
   End Sub
 End Class

@@ -149,7 +149,7 @@ Partial Public Class FrmInternetUpdate
             ElseIf s.Contains("pvscout_wrdatabase") Then
                 lst.AddRange(Galnelio.ERP.Export.exportWRInQuavitecDatenbankformat(False))
             ElseIf s.Contains("pvscout_akkudatabase") Then
-                lst.AddRange(Galnelio.ERP.Export.exportWRInQuavitecDatenbankformat(False))
+                lst.AddRange(Galnelio.ERP.Export.exportPVSpeicherInQuavitecDatenbankformat(False))
 
             End If
         Next

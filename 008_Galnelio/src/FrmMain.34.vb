@@ -238,7 +238,7 @@ Partial Class FrmMain
         ' The item Tag holds the index into GeoeffneteDachzeichnung. A missing Tag converts to 0.
         Dim index As Integer = CInt(e.ClickedItem.Tag)
         ' Picking the roof that is already shown does nothing.
-        If CInt(UserPropertiesGlobal.GlobusMainFrameMitEditor.tacMonteurHintergrund.Tag) = index Then Return
+        If UserPropertiesGlobal.GlobusMainFrameMitEditor IsNot Nothing AndAlso CInt(UserPropertiesGlobal.GlobusMainFrameMitEditor.tacMonteurHintergrund.Tag) = index Then Return
 
         Dim zeichnung As Galnelio.Dachzeichnung.Data.Dachzeichnung
         zeichnung = CType(UserPropertiesGlobal.GeoeffneteDachzeichnung(index), Galnelio.Dachzeichnung.Data.Dachzeichnung)

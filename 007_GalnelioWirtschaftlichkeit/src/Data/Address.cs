@@ -526,9 +526,8 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                     person[4] = "";
                     retval = string.Concat(person);
                 } // if
-                // Street and phone number are dereferenced with ToString, so either being null
-                // throws here.
-                retval = (retval + AddString(street.ToString()));
+                // A street or phone number that is not set is written as empty text.
+                retval = (retval + AddString(street + ""));
                 // Zip and city are joined with nothing in between; for example zip 12345 and city
                 // Berlin give 12345Berlin.
                 retval = (retval + AddString(this.zip + "" + this.city));
@@ -537,7 +536,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                 telefon[0] = retvalNummer;
                 telefon[1] = StringTable.GetString("address.address.phone.es");
                 telefon[2] = "";
-                telefon[3] = phoneNumber.ToString();
+                telefon[3] = phoneNumber + "";
                 telefon[4] = "";
                 retval = string.Concat(telefon);
                 retval = (retval + AddString(StringTable.GetString("address.address.fax.es") + "" + fax));
@@ -549,7 +548,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
             if (type == AddressType.Company)
             {
                 retval = AddString(firmenname);
-                retval = (retval + AddString(street.ToString()));
+                retval = (retval + AddString(street + ""));
                 retval = (retval + AddString(this.zip + "" + this.city));
                 if (((firstName != null) && !firstName.Equals("")) ||
                     ((name != null) && !name.Equals("")))
@@ -575,7 +574,7 @@ namespace Galnelio.Wirtschaftlichkeit.Data
                 telefon[0] = retvalNummer;
                 telefon[1] = StringTable.GetString("address.address.phone.es");
                 telefon[2] = "";
-                telefon[3] = phoneNumber.ToString();
+                telefon[3] = phoneNumber + "";
                 telefon[4] = "";
                 retval = string.Concat(telefon);
                 // The demo version shows mail and internet address instead of fax and mail.
