@@ -41,6 +41,18 @@ Public Class DatenXmlTest
         Assert.Equal(New PointF(10.5F, 80), gelesen.listeVerlaufKabel_mm(1))
     End Sub
 
+    ' A rail at (120.5, 40) cm, saved and read back, keeps its position and equals the original.
+    <Fact>
+    Public Sub Schiene_SpeichernUndLesen_BehaeltPosition()
+        Dim schiene As New Rail(New Item(), New PointF(120.5F, 40), 2, -1, New SizeF(300, 4), New List(Of Integer) From {1}, enumArtDerSchiene.Standard)
+
+        Dim gelesen As New Rail()
+        Lesen(Speichern("Rail", schiene), gelesen)
+
+        Assert.Equal(New PointF(120.5F, 40), gelesen.PositionInCM)
+        Assert.True(Rail.Equals(schiene, gelesen))
+    End Sub
+
     ' An element of another version that holds elements itself is skipped whole, and the cable's
     ' fields after it are still read.
     <Fact>

@@ -77,6 +77,12 @@ Namespace Data
       Dim LocalName As String = p_reader.LocalName
 
       Select Case LocalName
+        Case NameOf(PositionInCM) & "_X"
+          m_positionInCM.X = XmlConvert.ToSingle(p_reader.ReadElementString())
+
+        Case NameOf(PositionInCM) & "_Y"
+          m_positionInCM.Y = XmlConvert.ToSingle(p_reader.ReadElementString())
+
         Case RailXMLCodes.RafterID
           m_RafterID = XmlConvert.ToInt32(p_reader.ReadElementString())
 
@@ -152,6 +158,8 @@ Namespace Data
       MyBase.WriteXml(p_writer)
 
       ' Angabe der Daten in der Zeichnung
+      p_writer.WriteElementString(NameOf(PositionInCM) & "_X", XmlConvert.ToString(m_positionInCM.X))
+      p_writer.WriteElementString(NameOf(PositionInCM) & "_Y", XmlConvert.ToString(m_positionInCM.Y))
       p_writer.WriteElementString(RailXMLCodes.RafterID, XmlConvert.ToString(m_RafterID))
       p_writer.WriteElementString(RailXMLCodes.RoofbeamID, XmlConvert.ToString(m_RoofbeamID))
       p_writer.WriteElementString(RailXMLCodes.Select, XmlConvert.ToString(Me.Selected))
