@@ -159,7 +159,7 @@ Partial Public Class RoofElemente
             updateDatagrid()
             Me.m_Points = newPoints
             UpdateDachAnzeige(True)
-            SetRoofpointLocation(newLocation)
+            SetRoofpointLocation(m_SelectedRoofpointPosition)
             Try
                 SetDachkonstruktion(True)
             Catch ex As Exception
