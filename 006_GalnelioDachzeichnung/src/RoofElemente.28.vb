@@ -40,12 +40,11 @@ Partial Public Class RoofElemente
         End If
 
         'Minimale und maximale Koordinaten aller Dachpunkte ermitteln
-        Dim i_MinX As Integer = Integer.MaxValue
-        Dim i_MaxX As Integer = Integer.MinValue
-        Dim i_MinY As Integer = Integer.MaxValue
-        Dim i_MaxY As Integer = Integer.MinValue
+        Dim i_MinX As Single = Single.MaxValue
+        Dim i_MaxX As Single = Single.MinValue
+        Dim i_MinY As Single = Single.MaxValue
+        Dim i_MaxY As Single = Single.MinValue
 
-        ' The bounds are held as Integer, so each coordinate is rounded when it is stored.
         For i As Integer = 0 To Me.RoofpointsControls.Count - 1
             If Me.RoofpointsControls(i).positionInMM.X < i_MinX Then
                 i_MinX = Me.RoofpointsControls(i).positionInMM.X
