@@ -107,12 +107,14 @@ End Sub
 			'j is the index of my roofpoint after deletion
 			'j + 1 is the index of my roofpoint before deletion
 			PointsToConnect(j) = DirectCast(Me.m_Points, PointF())(j + 1)
-			' Each following control moves down one index, so its id becomes j. This runs before
-			' RemoveAt, so index j + 1 still points at the control as it was before deletion.
-			Me.m_RoofpointsControls(j + 1).RoofPointId = j
 		Next
 
 		If Me.isNotConnectedToPoint(PointsToConnect) Then
+			' Each following control moves down one index, so its id becomes j. This runs before
+			' RemoveAt, so index j + 1 still points at the control as it was before deletion.
+			For j = roofpointDeleted To Me.m_Points.Length - 2
+				Me.m_RoofpointsControls(j + 1).RoofPointId = j
+			Next
 			Me.m_RoofpointsControls.RemoveAt(roofpointDeleted)
 			Me.m_Points = PointsToConnect
 
