@@ -91,7 +91,7 @@ Partial Public Class RoofElemente
                     With modul
                         ' Texts appear only in the rack-system view. Frames are also drawn in
                         ' every other mode that was not excluded above.
-                        If Me.DachModus = enumDachModus.GestellsystemEbene Then
+                        If Me.DachModus = enumDachModus.GestellsystemEbene AndAlso .Ballastierung IsNot Nothing Then
                             stringSize = New SizeF
 
                             ' Double.MinValue marks a side without a value. If none of the
