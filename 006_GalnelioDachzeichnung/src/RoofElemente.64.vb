@@ -64,10 +64,10 @@ Partial Public Class RoofElemente
 				' Values from berechneAbstandFuerDieVerschiebung are in tenths of a cm, so
 				' dividing by 10 gives cm. Example: module width 100 at scale ratio 1 gives X = 20
 				' + 1000 = 1020, which becomes a 102 cm move.
-				verschiebeSelectionNachLinksOderRechts(p_wieWeitSollVerschobenWerden_PointF.X / 10, True, bisWohinR)
+				verschiebeSelectionNachLinksOderRechts(p_wieWeitSollVerschobenWerden_PointF.X / 10, False, bisWohinR)
 
 			Case String.Format("Sch{0}", "ift+l")
-				verschiebeSelectionNachLinksOderRechts(p_wieWeitSollVerschobenWerden_PointF.X / 10, False, bisWohinR)
+				verschiebeSelectionNachLinksOderRechts(p_wieWeitSollVerschobenWerden_PointF.X / 10, True, bisWohinR)
 
 			Case String.Format("Sch{0}", "ift+up")
 				verschiebeSelectionNachUntenOderUnten(p_wieWeitSollVerschobenWerden_PointF.Y / 10, True, bisWohinR)
