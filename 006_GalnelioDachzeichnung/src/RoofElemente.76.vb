@@ -33,6 +33,10 @@ Partial Public Class RoofElemente
             End If
         Next
 
+        If gesuchtesModul Is Nothing Then
+            Exit Sub
+        End If
+
         'Suche das Modul, mit dem getauscht werden soll
         For Each modul As Controls.PVModul In Me.ListePVModule
             If modul.ID = p_ModulID Then
@@ -58,10 +62,6 @@ Partial Public Class RoofElemente
 
         ' Without a partner or a matching ID, nothing changes and no event is raised.
         If TauschModul Is Nothing Then
-            Exit Sub
-        End If
-
-        If gesuchtesModul Is Nothing Then
             Exit Sub
         End If
 
