@@ -147,7 +147,7 @@ Partial Public Class RoofElemente
                 ' contiguous. A module without a control is still removed below.
                 If hModulControl IsNot Nothing Then
                     hModulControl.setStrangPosition(hNummer)
-                    hModulControl.StrangVerschaltungAuslegungsRichtung = Richtung.LINKS
+                    hModulControl.StrangVerschaltungAuslegungsRichtung = hRichtung
                     hNummer += 1
                 End If
 
