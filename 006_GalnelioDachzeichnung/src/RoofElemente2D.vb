@@ -124,7 +124,7 @@ Partial Public Class RoofElemente
         p_Graphic.FillRegion(parentRoof.getBrushRandbereich, reg1)
 
         ' Eckbereich links unten
-        locZone = New Point(CInt(m_RoofLeft_mm * Me.ScaleFactor / 10 + Me.p_OS / 2), CInt(m_RoofBottom_mm * Me.ScaleFactor / 10 + Me.p_OS / 2 - Zonen.OrtgangEckLaenge * Me.ScaleFactor / 10 + Me.m_OffsetYTemp_cm))
+        locZone = New Point(CInt(m_RoofLeft_mm * Me.ScaleFactor / 10 + Me.p_OS / 2 + Me.m_OffsetXTemp_cm), CInt(m_RoofBottom_mm * Me.ScaleFactor / 10 + Me.p_OS / 2 - Zonen.OrtgangEckLaenge * Me.ScaleFactor / 10 + Me.m_OffsetYTemp_cm))
         sizeZone = New Size(CInt(Zonen.OrtgangBreite * Me.ScaleFactor / 10), CInt(Zonen.OrtgangEckLaenge * Me.ScaleFactor / 10))
         rectZone = New Rectangle(locZone, sizeZone)
         reg = New Region(rectZone)
