@@ -50,4 +50,20 @@ Public Class AnschlussklemmenlisteTest
         Assert.Equal(1, daten.ArrAnschlussklemmen(1).MPPT)
     End Sub
 
+    ''' <summary>
+    ''' Add(1, 0, …) legt zwei Plätze an, der zweite bleibt leer; gespeichert und gelesen bleiben 2 Stränge zu 10 Modulen.
+    ''' </summary>
+    <Fact>
+    Public Sub Liste_mit_leerem_Platz_speichern_und_lesen()
+        Dim liste As New Datentypen.Anschlussklemmenliste()
+        liste.Add(1, 0, 10, 2, 0)
+        Dim serializer As New Xml.Serialization.XmlSerializer(GetType(Datentypen.Anschlussklemmenliste))
+        Dim text As New IO.StringWriter()
+        serializer.Serialize(text, liste)
+
+        Dim gelesen = CType(serializer.Deserialize(New IO.StringReader(text.ToString())), Datentypen.Anschlussklemmenliste)
+        Assert.Equal(2, gelesen.getAnschlussklemmen.Length)
+        Assert.Equal(20, gelesen.getAnzahlModule())
+    End Sub
+
 End Class

@@ -111,14 +111,12 @@ Namespace Datentypen
                 p_writer.WriteAttributeString(Datentypen_CXml_AnschlussklemmenListe.Count, (UBound(m_arrAnschlussklemmen) + 1).ToString)
 
                 ' One element is written for every slot, including Nothing slots, so the element
-                ' count matches the Count attribute and entries keep their positions.
+                ' count matches the Count attribute and entries keep their positions. A Nothing slot
+                ' is an element without attributes and reads back as an entry with zero values.
                 For Each av As Anschlussklemme In m_arrAnschlussklemmen
                     p_writer.WriteStartElement(Datentypen_CXml_Anschlussklemme.Anschlussklemme)
                     If av IsNot Nothing Then
                         av.WriteXml(p_writer)
-                    Else
-                        p_writer.WriteAttributeString("", "")
-                        p_writer.WriteAttributeString("", "")
                     End If
                     p_writer.WriteEndElement()
                 Next
