@@ -166,11 +166,11 @@ Partial Public Class Schienentyp
 
 	''' <summary>
 	''' Sorts the stored list in place, so later reads of PassendeModultraegerSchienenTypen return
-	''' the sorted order. The TypeOf test is also False when the field is Nothing.
+	''' the sorted order. The list is loaded through PassendeModultraegerSchienenTypen first.
 	''' </summary>
 	Public ReadOnly Property GetPassendeModultraegerSchienenTypenSorted() As List(Of Schienentyp)
 		Get
-			If TypeOf (m_PassendeModultraegerSchienenTypen) Is List(Of Schienentyp) Then
+			If TypeOf (PassendeModultraegerSchienenTypen) Is List(Of Schienentyp) Then
 				m_PassendeModultraegerSchienenTypen.Sort(AddressOf Sort)
 			End If
 			Return m_PassendeModultraegerSchienenTypen
