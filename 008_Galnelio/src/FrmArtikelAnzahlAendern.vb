@@ -42,8 +42,8 @@ Partial Public Class FrmArtikelAnzahlAendern
 
         Else
 
-            ' The difference is taken against the packaging unit, not the start count: entering 12
-            ' with a unit of 10 stores 2.
+            ' m_verpakungseinheit holds the start count (see the constructor): entering 12 where
+            ' the count was 10 stores 2.
             tbArtikelanzahl.setBackColorTextbox(Style.Color.Textbox.getTextBoxDefaultBackColor)
 
             ' Verpackungseinheit anpassen und Ist-Wert speichern
