@@ -30,9 +30,11 @@ Partial Public Class UserRoofComplete
 		' form even when no image is rendered.
 		If Me.ParentForm IsNot Nothing Then
 			Me.BackColor = Me.ParentForm.BackColor
-			RoofElemente1.ModulsPicture.BackColor = Me.BackColor
-			RoofElemente1.HooksPicture.BackColor = Me.BackColor
-			RoofElemente1.BackgroundPicture.BackColor = Me.BackColor
+			If RoofElemente1 IsNot Nothing Then
+				RoofElemente1.ModulsPicture.BackColor = Me.BackColor
+				RoofElemente1.HooksPicture.BackColor = Me.BackColor
+				RoofElemente1.BackgroundPicture.BackColor = Me.BackColor
+			End If
 		Else
 			Me.BackColor = SystemColors.Control
 		End If
