@@ -125,7 +125,7 @@ Public Class UserRoofCompleteTest
     End Sub
 
     ' A rail of a drawing without a mounting system is selected and deselected again: it ends
-    ' unselected.
+    ' unselected. Its context menu's delete entry then removes it from the drawing.
     <Fact>
     Public Sub Schiene_OhneGestellsystem_Abwaehlen()
         Using fenster As New Form(), dach As New UserRoofComplete()
@@ -140,6 +140,10 @@ Public Class UserRoofCompleteTest
             schiene.Selected = True
             schiene.Selected = False
             Assert.False(schiene.Selected)
+            For Each eintrag As MenuItem In schiene.ContextMenu.MenuItems
+                If eintrag.Name = "Cont_DeleteRail" Then eintrag.PerformClick()
+            Next
+            Assert.DoesNotContain(schiene, re.ListeSchienen)
         End Using
     End Sub
 

@@ -48,7 +48,7 @@ Namespace Controls
             ' The initial visibility matches the unselected state set in
             ' setContextMenuBySelctionChanged.
             settingRailSize.Visible = False
-            ' Both entries toggle selection through Rail_DoubleClick.
+            ' The size entry toggles selection through Rail_DoubleClick.
             AddHandler settingRailSize.Click, AddressOf Rail_DoubleClick
 
             'Menu Command for adding a command for having edit
@@ -60,7 +60,7 @@ Namespace Controls
 
             RailMenu.MenuItems.Add(deleteItem)
             deleteItem.Visible = True
-            AddHandler deleteItem.Click, AddressOf Rail_DoubleClick
+            AddHandler deleteItem.Click, AddressOf DeleteItem_Click
 
             Me.ContextMenu = RailMenu
 
@@ -627,6 +627,11 @@ Namespace Controls
         End Sub
 
         Private Sub DeleteItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+            parentRoofElemente.ListeSchienen.Remove(Me)
+            Try
+                parentRoofElemente.UpdateRoof()
+            Catch ex As Exception
+            End Try
         End Sub
 #End Region
 
