@@ -57,7 +57,7 @@ Partial Public Class RoofElemente
     Public Sub MoveCoordinateTo(pt As Point)
         'Berechnung der oberen linken Ecke
         Dim punkt As New Point(CInt((pt.X - Me.Width / 2.0F - parentRoof.Origin_X) / Me.ScaleFactor),
-                               CInt((pt.Y - Me.Width / 2.0F - Me.Origin_Y) / Me.ScaleFactor))
+                               CInt((pt.Y - Me.Height / 2.0F - Me.Origin_Y) / Me.ScaleFactor))
 
 
         ' Origin_cm is set before Invalidate and DrawCoordinate so that both redraws show the new

@@ -147,6 +147,23 @@ Public Class UserRoofCompleteTest
         End Using
     End Sub
 
+    ' The coordinate origin is moved to a point of a panel wider than high: its vertical part is
+    ' taken from the panel's half height.
+    <Fact>
+    Public Sub Koordinatenursprung_Verschieben()
+        Using fenster As New Form(), dach As New UserRoofComplete()
+            fenster.Controls.Add(dach)
+            Dim daten As Dachzeichnung = RechteckDach()
+            dach.DatenZeichnung = daten
+            dach.SizeInCM = New Size(1000, 600)
+            dach.importDatenAusDatenDachzeichnung(daten)
+            Dim re As RoofElemente = dach.RoofElemente1
+            re.Size = New Size(800, 400)
+            re.MoveCoordinateTo(New Point(600, 300))
+            Assert.Equal(CSng(CInt((300 - 200) / re.ScaleFactor)), re.Origin_cm.Y)
+        End Using
+    End Sub
+
     ' The drawing switches its views: module view, string wiring and the cabling layer. The
     ' cabling layer of a roof without cables starts in cable drawing mode.
     <Fact>
