@@ -41,12 +41,6 @@ Partial Public Class RoofElemente
 		Dim maxY_mm As Single
 		Dim e As Data.IGeneratoreinheit
 
-		' For undo a new empty record is returned at once, and the passed record is left
-		' untouched.
-		If p_DatenDZfuerUndoSpeichern Then
-			Return New Galnelio.Dachzeichnung.Data.Dachzeichnung
-		End If
-
 		If p_datenAusUserroofCompleteUebernehmen Then
 			If Not p_DatenDZfuerUndoSpeichern Then
 				datenDachzeichnung.DachkoordinatensystemMassstab = parentRoof.getFactorRoofcoordinateSystemMasstabForkeepingNotWholeContentInMinZoom
@@ -147,7 +141,7 @@ Partial Public Class RoofElemente
 			End If
 		End If
 
-		' Raised on every call that gets past the undo return, even when no roof points exist.
+		' Raised on every call, even when no roof points exist.
 		RaiseEvent MakeScreenshot(Me, EventArgs.Empty)
 
 		Return datenDachzeichnung

@@ -39,6 +39,8 @@ Public Class UserRoofCompleteTest
             Assert.Equal(6, dach.RoofElemente1.ListePVModule.Count)
 
             Dim gespeichert As Dachzeichnung = dach.RoofElemente1.toDatenDachzeichnung(New Dachzeichnung(), False, True)
+            ' The record kept as an undo step holds the same 6 modules.
+            Assert.Equal(6, dach.RoofElemente1.toDatenDachzeichnung(New Dachzeichnung(), True, False).ListePVModule.Count)
 
             ' The drawing writes its corners back where the data model put them: the lowest
             ' corner at Y 0, X from the leftmost corner.
