@@ -86,5 +86,19 @@ namespace GalnelioWirtschaftlichkeit.Tests
             Assert.Equal(600M, credit.GetTilgung(6, 1));
             Assert.Equal(600M, credit.GetTilgung(15, 1));
         }
+
+        [Fact]
+        public void AdresseOhneStrasseUndTelefonAlsText()
+        {
+            // A person and a company whose street and phone number are not set are written
+            // with the city they have.
+            var adresse = new Address(null, false);
+            adresse.City = "Berlin";
+            adresse.Street = null;
+            adresse.PhoneNumber = null;
+            Assert.Contains("Berlin", adresse.ToString());
+            adresse.Type = AddressType.Company;
+            Assert.Contains("Berlin", adresse.ToString());
+        }
     }
 }
