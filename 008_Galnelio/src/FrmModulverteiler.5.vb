@@ -154,7 +154,7 @@ Partial Public Class FrmModulverteiler
 
         If Me.m_ModulverteilerListBenutzer Is Nothing Then Exit Sub
 
-        If Me.lvModulverteiler.SelectedItems(0) IsNot Nothing Then
+        If Me.lvModulverteiler.SelectedItems.Count > 0 Then
 
             Dim i As Integer
 
@@ -223,7 +223,7 @@ Partial Public Class FrmModulverteiler
 
         If Me.m_ModulverteilerListBenutzer Is Nothing Then Exit Sub
 
-        If Me.lvModulverteiler.SelectedItems(0) IsNot Nothing Then
+        If Me.lvModulverteiler.SelectedItems.Count > 0 Then
 
             For Each mW As Artikel.Modulverteiler In Me.m_ModulverteilerListBenutzer
 

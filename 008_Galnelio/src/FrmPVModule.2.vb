@@ -200,7 +200,7 @@ Partial Public Class FrmPVModule
             ' If the open dialog is cancelled, import is still the empty list, and nothing is
             ' added or written.
             For Each pvModul As PVModul In import
-                If pvModul.Name.CompareTo("") = -1 Then
+                If pvModul.Name.CompareTo("") <> 0 Then
                     If objectExists(Me, pvModul) Then
                         renamePVModuleWegenKopieren(pvModul, -1)
                         counter = 1

@@ -101,7 +101,7 @@ Partial Public Class FrmProgrammSetting
                 Me.picTexturBenutzerFlachdach.Visible = False
                 Me.picTexturBenutzerFlachdach.Image = Nothing
             Else
-                Me.picFlachdach.Image = My.Resources.TexturSchraegdach
+                Me.picFlachdach.Image = My.Resources.TexturFlachdach
                 Me.picTexturBenutzerFlachdach.Image = p_TexturFlachdach
                 Me.picTexturBenutzerFlachdach.Visible = True
                 Me.picTexturBenutzerFlachdach.Refresh()

@@ -80,7 +80,7 @@ Partial Public Class FrmWechselrichter
         txtEnergiemanagement.Text = IIf(p_wr.Energiemanagement, JA, NEIN)
         txtBindenMitDC_Seitigen_Eingriffen.Text = IIf(p_wr.Bindend_mit_DC_seitigen_Eingriff, JA, NEIN)
         txtBetriebsfuehrungZaehlung.Text = IIf(p_wr.Betriebsmittelzaehlung, JA, NEIN)
-        txtBetriebsfuehrungZaehlung.Text = IIf(p_wr.Internetservice_Internetportal, JA, NEIN)
+        txtInternetserviceInternetportal.Text = IIf(p_wr.Internetservice_Internetportal, JA, NEIN)
         txtZusammenschaltbar.Text = IIf(p_wr.Zusammenschaltbar, JA, NEIN)
         txtKickstart_Modus.Text = IIf(p_wr.Kickstart, JA, NEIN)
         txtFirewireInterne.Text = IIf(p_wr.Firewire, JA, NEIN)

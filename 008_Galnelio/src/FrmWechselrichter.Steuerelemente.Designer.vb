@@ -143,6 +143,7 @@ Partial Public Class FrmWechselrichter
     Friend WithEvents txtHersteller As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtIMaximalAusgangsstrom As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtIMaximalAusgangsstrom_3_Wert As Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents txtInternetserviceInternetportal As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtIPSchutzart As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtKickstart_Modus As Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents txtLeistungsfaktor As Galnelio.Controls.TextBoxDescValueUnitLanguage
@@ -695,6 +696,8 @@ Partial Public Class FrmWechselrichter
         Me.txtIMaximalAusgangsstrom.Name = "txtIMaximalAusgangsstrom"
         Me.txtIMaximalAusgangsstrom_3_Wert = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.txtIMaximalAusgangsstrom_3_Wert.Name = "txtIMaximalAusgangsstrom_3_Wert"
+        Me.txtInternetserviceInternetportal = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
+        Me.txtInternetserviceInternetportal.Name = "txtInternetserviceInternetportal"
         Me.txtIPSchutzart = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
         Me.txtIPSchutzart.Name = "txtIPSchutzart"
         Me.txtKickstart_Modus = New Galnelio.Controls.TextBoxDescValueUnitLanguage()
@@ -869,7 +872,7 @@ Partial Public Class FrmWechselrichter
             Me.txtFeld31, Me.txtFeld32, Me.txtFeld33, Me.txtFeld34, Me.txtFeld35, Me.txtFeld36, _
             Me.txtFeld37, Me.txtFeld38, Me.txtFeld39, Me.txtFirewireInterne, Me.txtFrequenz, Me.txtFrequenzbereichMax, _
             Me.txtFrequenzbereichMin, Me.txtGewicht, Me.txtGuarantyPeriod, Me.txtHersteller, Me.txtIMaximalAusgangsstrom, Me.txtIMaximalAusgangsstrom_3_Wert, _
-            Me.txtIPSchutzart, Me.txtKickstart_Modus, Me.txtLeistungsfaktor, Me.txtML, Me.txtMaxDCSpannung, Me.txtMaxWirkungsgrad, _
+            Me.txtInternetserviceInternetportal, Me.txtIPSchutzart, Me.txtKickstart_Modus, Me.txtLeistungsfaktor, Me.txtML, Me.txtMaxDCSpannung, Me.txtMaxWirkungsgrad, _
             Me.txtMaximaleEingangsspannung, Me.txtMinimaleEingangsspannung, Me.txtNennausgangsspannung, Me.txtNennausgangsspannung_3_Wert, Me.txtNennspannung, Me.txtNennspannungMax, _
             Me.txtNetzfreischaltung, Me.txtNetzueberwachung_nach_VDE0126_1_1, Me.txtNetzueberwachung_nach_VDE_AR_N_4105, Me.txtPACLimit, Me.txtPCMCIA, Me.txtPacNenn, _
             Me.txtPdcMax, Me.txtPdcMaximalMPP, Me.txtPdcStart, Me.txtPnAcnachdc, Me.txtPnNennleistung, Me.txtPnNennleistung3phasig, _

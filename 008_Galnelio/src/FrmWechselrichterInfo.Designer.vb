@@ -37,7 +37,7 @@ Partial Class FrmWechselrichterInfo
         '
         'buFrmBaseClose
         '
-        Me.buFrmBaseClose.BackgroundImage = CType(resources.GetObject("picFrmBaseHeader.BackgroundImage"), System.Drawing.Image)
+        Me.buFrmBaseClose.BackgroundImage = CType(resources.GetObject("buFrmBaseClose.BackgroundImage"), System.Drawing.Image)
         Me.buFrmBaseClose.Location = New System.Drawing.Point(232, 253)
         '
         'buFrmBaseApply

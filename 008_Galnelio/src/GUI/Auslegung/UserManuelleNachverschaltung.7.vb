@@ -61,7 +61,7 @@ Partial Public Class UserManuelleNachverschaltung
         lo_LVSpannung = Nothing
 
         'prüfen ob Verschaltung existiert 
-        If p_Verschaltung IsNot Nothing AndAlso p_Verschaltung.Strings.AnzahlMPPStrings.Length > p_Index AndAlso p_Verschaltung.Wechselrichter IsNot Nothing OrElse CType(p_Verschaltung.Wechselrichter, siElektrik.IWechselrichter).ListMPPTracker IsNot Nothing Then
+        If p_Verschaltung IsNot Nothing AndAlso p_Verschaltung.Strings.AnzahlMPPStrings.Length > p_Index AndAlso p_Verschaltung.Wechselrichter IsNot Nothing AndAlso CType(p_Verschaltung.Wechselrichter, siElektrik.IWechselrichter).ListMPPTracker IsNot Nothing Then
             ' One pass per MPP tracker of the inverter. The loop index is also the row in
             ' ListViewErgebnis and the suffix of the label names.
             For Spalte = 0 To CType(p_Verschaltung.Wechselrichter, siElektrik.IWechselrichter).ListMPPTracker.Count - 1

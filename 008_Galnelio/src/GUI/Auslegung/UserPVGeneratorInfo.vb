@@ -47,8 +47,8 @@ Public Class UserPVGeneratorInfo
 
             Me.labModultypWert.Text = Modul.Typ
             Me.labAnzahlModule.TextKeyValue = dach.verschaltungsInfo.ArrAnschlussklemmen.getMaxAnzahlModuleProString
-            Me.labMaxStrangSpannung.TextKeyValue = Modul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad, ModPVscout.getMinBestrahlungsstaerke.Value, False) * dach.verschaltungsInfo.Wechselrichter.UdcMax_V
-            Me.labMinStrangspannung.TextKeyValue = Modul.getUoc_V(ModPVscout.getMaxTemperaturModul_grad, ModPVscout.getMinBestrahlungsstaerke.Value, False) * dach.verschaltungsInfo.Wechselrichter.UmppMin_V
+            Me.labMaxStrangSpannung.TextKeyValue = Modul.getUoc_V(ModPVscout.getMinTemperaturModulUoc_grad, ModPVscout.getMinBestrahlungsstaerke.Value, False) * dach.verschaltungsInfo.ArrAnschlussklemmen.getMaxAnzahlModuleProString
+            Me.labMinStrangspannung.TextKeyValue = Modul.getUoc_V(ModPVscout.getMaxTemperaturModul_grad, ModPVscout.getMinBestrahlungsstaerke.Value, False) * dach.verschaltungsInfo.ArrAnschlussklemmen.getMaxAnzahlModuleProString
             Me.labMaxStrangStrom.TextKeyValue = Modul.getIsc_A(ModPVscout.getMinTemperaturModulUoc_grad, ModPVscout.getMinBestrahlungsstaerke.Value, False)
 
             Me.labSpannungMPP.TextKeyValue = Modul.getUmpp_V(ModPVscout.getMinTemperaturModuluMpp_grad, ModPVscout.getMaxBestrahlungsstaerke.Value, False)

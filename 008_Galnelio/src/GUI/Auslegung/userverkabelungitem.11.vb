@@ -42,6 +42,10 @@ Partial Public Class UserVerkabelungitem
 
             Try
 
+                If m_reset IsNot Nothing Then
+                    m_reset.now()
+                End If
+
                 zeichneKabel45(m_ColorHighlighting)
 
                 drawBorder(picKabel45.Name, "")
@@ -52,11 +56,7 @@ Partial Public Class UserVerkabelungitem
                     m_backgroundWorker.RunWorkerAsync()
                 End If
 
-                If m_reset IsNot Nothing Then
-                    m_reset.now()
-                End If
-
-                ' Resetting the previous region first means only one section stays highlighted.
+                ' The previous region was reset before drawing, so only one section stays highlighted.
                 ' The new region keeps this section's MouseLeave handler so it can redraw it in
                 ' normal colours later.
                 m_reset = New resetRegion(sender, e, New zeichneNormalFuerResetRegion(AddressOf openVerkabelungYSteckerbisPV_MouseLeave))
@@ -148,6 +148,10 @@ Partial Public Class UserVerkabelungitem
 
             Try
 
+                If m_reset IsNot Nothing Then
+                    m_reset.now()
+                End If
+
                 zeichneKabel01(m_ColorHighlighting)
                 zeichneKomponente1(m_ColorHighlighting)
                 zeichneKabel12(m_ColorHighlighting)
@@ -156,10 +160,6 @@ Partial Public Class UserVerkabelungitem
 
                 If Not m_backgroundWorker.IsBusy Then
                     m_backgroundWorker.RunWorkerAsync()
-                End If
-
-                If m_reset IsNot Nothing Then
-                    m_reset.now()
                 End If
 
                 m_reset = New resetRegion(sender, e, New zeichneNormalFuerResetRegion(AddressOf openVerkabelungWRbisMV1_MouseLeave))
@@ -256,6 +256,10 @@ Partial Public Class UserVerkabelungitem
 
             Try
 
+                If m_reset IsNot Nothing Then
+                    m_reset.now()
+                End If
+
                 zeichneKabel12(m_ColorHighlighting)
                 zeichneKomponente2(False, m_ColorHighlighting)
                 zeichneKabel23(m_ColorHighlighting)
@@ -266,10 +270,6 @@ Partial Public Class UserVerkabelungitem
 
                 If Not m_backgroundWorker.IsBusy Then
                     m_backgroundWorker.RunWorkerAsync()
-                End If
-
-                If m_reset IsNot Nothing Then
-                    m_reset.now()
                 End If
 
                 m_reset = New resetRegion(sender, e, New zeichneNormalFuerResetRegion(AddressOf openVerkabelungDCTrennschalterbisYStecker_MouseLeave))

@@ -19,8 +19,7 @@ Partial Public Class UserDachZeichnung
     Public Sub GestellsystemeMitIModulfeldBerechnen()
         Dim listeElemente As Galnelio.Dachzeichnung.BedarfsListe.BedarfsListe
 
-        ' Runs before the clearing below. With no modules it returns without assigning
-        ' StatikModulfelder, so the loop further down iterates whatever it already held.
+        ' Runs before the clearing below. With no modules it leaves StatikModulfelder empty.
         Me.erstelleStatischeModulfelder()
 
         CType(RoofComplete.Data, PVscout.Dachzeichnung.DatenDachzeichnung).AbmessungenStatikModulfelder_m = New List(Of PointF)
@@ -79,6 +78,7 @@ Partial Public Class UserDachZeichnung
     Private Sub erstelleStatischeModulfelder()
         Dim daten = CType(RoofComplete.Data, PVscout.Dachzeichnung.DatenDachzeichnung)
 
+        StatikModulfelder = New List(Of IModulFeld)
         If Me.RoofComplete.RoofElements.ListePVModule Is Nothing Then Return
         If Me.RoofComplete.RoofElements.ListePVModule.Count = 0 Then Return
 

@@ -39,7 +39,7 @@ Partial Public Class UserDachZeichnung
 
         ' Each branch makes two passes per row: the front end (left or top), then the back end
         ' (right or bottom). The back pass reads what the front pass wrote, so BEIDE can only come
-        ' from a front pass that ran first and left VORNE.
+        ' from a front pass that ran first and left VORNE; a second rail of the module keeps it.
         For Each values In reihen.Values
             ' Upright modules with vertical construction: left and right ends, tested on the
             ' Modultraeger.
@@ -105,7 +105,7 @@ Partial Public Class UserDachZeichnung
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.KEINE
                                 ElseIf m1.Verlaengerung = VerlaengerungsMoeglichkeiten.KEINE Then
                                     Exit For
-                                ElseIf m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.VORNE Then
+                                ElseIf m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.VORNE AndAlso m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.BEIDE Then
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.HINTEN
                                 Else
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.BEIDE
@@ -163,7 +163,7 @@ Partial Public Class UserDachZeichnung
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.KEINE
                                 ElseIf m1.Verlaengerung = VerlaengerungsMoeglichkeiten.KEINE Then
                                     Exit For
-                                ElseIf m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.VORNE Then
+                                ElseIf m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.VORNE AndAlso m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.BEIDE Then
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.HINTEN
                                 Else
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.BEIDE
@@ -216,7 +216,7 @@ Partial Public Class UserDachZeichnung
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.KEINE
                                 ElseIf m1.Verlaengerung = VerlaengerungsMoeglichkeiten.KEINE Then
                                     Exit For
-                                ElseIf m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.VORNE Then
+                                ElseIf m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.VORNE AndAlso m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.BEIDE Then
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.HINTEN
                                 Else
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.BEIDE
@@ -269,7 +269,7 @@ Partial Public Class UserDachZeichnung
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.KEINE
                                 ElseIf m1.Verlaengerung = VerlaengerungsMoeglichkeiten.KEINE Then
                                     Exit For
-                                ElseIf m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.VORNE Then
+                                ElseIf m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.VORNE AndAlso m1.Verlaengerung <> VerlaengerungsMoeglichkeiten.BEIDE Then
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.HINTEN
                                 Else
                                     m1.Verlaengerung = VerlaengerungsMoeglichkeiten.BEIDE

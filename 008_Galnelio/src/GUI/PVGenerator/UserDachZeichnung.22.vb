@@ -137,6 +137,8 @@ Namespace GUI.PVGenerator
                 End If
 
                 Dim zweiDimensionalesGestellsystem As IZweidimensionalesGestell = CType(p_re.parentRoof.DatenZeichnung.Gestellsystem, IZweidimensionalesGestell)
+                ' Without a mounting system there is no limit to compare with, so no message is added.
+                If zweiDimensionalesGestellsystem Is Nothing Then Return
                 ' The system's limits are divided by 100 before comparison with the measured
                 ' spans, e.g. 180 becomes 1.8.
                 Dim grenzeAufschienen As Double = CDbl(zweiDimensionalesGestellsystem.MaxSpannweite(ausrichtungHorizontal) / 100D)
@@ -208,6 +210,7 @@ Namespace GUI.PVGenerator
                 Next
 
                 Dim eindimensionalesGestellsystem As IEindimensionalesGestellsystem = CType(p_re.parentRoof.DatenZeichnung.Gestellsystem, IEindimensionalesGestellsystem)
+                If eindimensionalesGestellsystem Is Nothing Then Return
 
                 Dim ausrichtungHorizontal As Boolean = True
                 ' The first rail in the list, of any kind, decides the orientation for the limit.

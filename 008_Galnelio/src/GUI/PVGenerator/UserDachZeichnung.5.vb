@@ -26,12 +26,14 @@ Partial Public Class UserDachZeichnung
                 ' If IsKragarmOK fails but no module is flagged, objStatus stays Nothing and
                 ' Nothing is what gets passed on.
                 fehlerKragarm = False
-                For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In Me.intelliDachEinheit.RoofElements.ListePVModule
-                    If modul.HasError Then
-                        fehlerKragarm = True
-                        Exit For
-                    End If
-                Next
+                If Me.intelliDachEinheit.RoofElements.ListePVModule IsNot Nothing Then
+                    For Each modul As Galnelio.Dachzeichnung.Controls.PVModul In Me.intelliDachEinheit.RoofElements.ListePVModule
+                        If modul IsNot Nothing AndAlso modul.HasError Then
+                            fehlerKragarm = True
+                            Exit For
+                        End If
+                    Next
+                End If
                 If fehlerKragarm Then
                     objStatus = New Galnelio.Controls.StatusMonitor.Objekt(Galnelio.Controls.StatusMonitor.Message.KRAGARM_ZU_GROSS, Galnelio.Controls.StatusMonitor.Farbe.NOTOK, Galnelio.Controls.StatusMonitor.Show.NOTALWAYS)
                 End If

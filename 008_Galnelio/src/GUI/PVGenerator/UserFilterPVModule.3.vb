@@ -136,14 +136,14 @@ Namespace GUI.PVGenerator
                 Me.numStromBis.Text = CStr(m_maxStrom)
             End If
             ' CStr of a decimal Value is never empty, so only the <= 0 test decides here.
-            If String.IsNullOrEmpty(CStr(Me.nUDLängeBis.Value)) OrElse Me.nUDLängeBis.Value <= 0 Then
-                Me.nUDLängeBis.Value = m_minAbmessung / 1000
+            If String.IsNullOrEmpty(CStr(Me.nUDLängeVon.Value)) OrElse Me.nUDLängeVon.Value <= 0 Then
+                Me.nUDLängeVon.Value = m_minAbmessung / 1000
             End If
             If String.IsNullOrEmpty(CStr(Me.nUDLängeBis.Value)) OrElse Me.nUDLängeBis.Value <= 0 Then
                 Me.nUDLängeBis.Value = m_maxAbmessung / 1000
             End If
-            If String.IsNullOrEmpty(CStr(Me.nUDBreiteBis.Value)) OrElse Me.nUDBreiteBis.Value <= 0 Then
-                Me.nUDBreiteBis.Value = m_minAbmessung / 1000
+            If String.IsNullOrEmpty(CStr(Me.nUDBreiteVon.Value)) OrElse Me.nUDBreiteVon.Value <= 0 Then
+                Me.nUDBreiteVon.Value = m_minAbmessung / 1000
             End If
             If String.IsNullOrEmpty(CStr(Me.nUDBreiteBis.Value)) OrElse Me.nUDBreiteBis.Value <= 0 Then
                 Me.nUDBreiteBis.Value = m_maxAbmessung / 1000

@@ -84,21 +84,18 @@ Partial Public Class UserPVSpeicherAlternativen
                 ' Ist ein GUI-spezifischer Index.
                 Dim i As Int32 = 0
 
-                ' Walks the list up to the current combination. Each earlier, different entry sets
-                ' m_index to its position plus one and m_indexStart to its position. Example:
-                ' current at position 2 gives m_index = 2, m_indexStart = 1. Current first leaves
-                ' m_index at 0 and m_indexStart unchanged; current not found ends with m_index equal to the count.
+                ' Walks the list up to the current combination and sets m_index and m_indexStart to its
+                ' position. Example: current at position 2 gives 2; current not found leaves m_index at 0.
                 For Each kombi As Galnelio.Auslegung.Kombination.Data In p_kombinationListe.getKombinationen
 
                     ' Compared by value, as the result page does: an opened project's selection is
                     ' read back apart from the list that holds its equal.
                     If Not kombi.Equals(p_aktuelleKombination) Then
 
-                        Me.m_index = i + 1
-                        Me.m_indexStart = i
-
                         i += 1
                     Else
+                        Me.m_index = i
+                        Me.m_indexStart = i
                         Exit For
                     End If
 

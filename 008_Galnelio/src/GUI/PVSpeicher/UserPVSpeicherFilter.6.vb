@@ -90,7 +90,7 @@ Partial Public Class UserPVSpeicherFilter
         End If
 
         ' sicherheitshalber nach Änderungen evtl. abbrechen
-        If CType(sender, BackgroundWorker).CancellationPending = True Then Exit Sub
+        If CType(sender, BackgroundWorker).CancellationPending = True Then m_ErfolgreicheAuslegung = False : Exit Sub
 
         ' The old list is replaced before filling. If no result list comes back, it stays empty.
         g_projekt.AkkuKombinationen = New Galnelio.Auslegung.Kombination.DataList

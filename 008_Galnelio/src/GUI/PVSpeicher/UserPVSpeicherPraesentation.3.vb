@@ -15,7 +15,7 @@ Partial Public Class UserPVSpeicherPraesentation
         Dim erg As New Dictionary(Of String, Bitmap)
 
         For Each container As System.Windows.Forms.Control In tlpPictureSave.Controls
-            Dim i As String = "15554"
+            Dim i As String = "0"
             Dim key As String = DirectCast(container, UserpartSavePictureMitVorschau).getBeschreibung()
             ' A description that is already taken gets the counter raised until the combined key
             ' is free, so equal descriptions do not collide.

@@ -38,7 +38,7 @@ Namespace GUI.Report
             Me.setzeAuswahl(Me.m_grObrotorAbheben, p_DruckAuswahl.getAuswahl(DruckAuswahl.enumWasIstZuDrucken.DruckeObrotorAbheben), DruckAuswahl.enumWasIstZuDrucken.DruckeObrotorAbheben)
             Me.setzeAuswahl(Me.m_grAbheben, p_DruckAuswahl.getAuswahl(DruckAuswahl.enumWasIstZuDrucken.DruckeAbheben), DruckAuswahl.enumWasIstZuDrucken.DruckeAbheben)
             Me.setzeAuswahl(Me.m_grDruckeIPadDatenUebersicht, p_DruckAuswahl.getAuswahl(DruckAuswahl.enumWasIstZuDrucken.DruckeIPadDatenUebersicht), DruckAuswahl.enumWasIstZuDrucken.DruckeIPadDatenUebersicht)
-            Me.setzeAuswahl(Me.m_grAuslegungsdatenuebersicht, p_DruckAuswahl.getAuswahl(DruckAuswahl.enumWasIstZuDrucken.DruckeAuslegungInfo), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungStrangverschaltung)
+            Me.setzeAuswahl(Me.m_grAuslegungsdatenuebersicht, p_DruckAuswahl.getAuswahl(DruckAuswahl.enumWasIstZuDrucken.DruckeAuslegungInfo), DruckAuswahl.enumWasIstZuDrucken.DruckeAuslegungInfo)
             Me.setzeAuswahl(Me.m_GrDachzeichnungStrngvrschltg, p_DruckAuswahl.getAuswahl(DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungStrangverschaltung), DruckAuswahl.enumWasIstZuDrucken.DruckeDachzeichnungStrangverschaltung)
             Me.setzeAuswahl(Me.m_grSchaltPlan, p_DruckAuswahl.getAuswahl(DruckAuswahl.enumWasIstZuDrucken.DruckeDCSchaltPlan), DruckAuswahl.enumWasIstZuDrucken.DruckeDCSchaltPlan)
             Me.setzeAuswahl(Me.m_grACAnschlussplan, p_DruckAuswahl.getAuswahl(DruckAuswahl.enumWasIstZuDrucken.DruckeACAnschlussplan), DruckAuswahl.enumWasIstZuDrucken.DruckeACAnschlussplan)
