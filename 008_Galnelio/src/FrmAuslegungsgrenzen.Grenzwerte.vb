@@ -15,6 +15,7 @@ Partial Public Class FrmAuslegungsgrenzen
     Friend WithEvents chkNSR_Beachten As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents chkBevorzugeWCneuerWR As New Galnelio.Controls.CheckBoxLanguage
     Friend WithEvents tbFaktorWR_Bevorzugen As New Galnelio.Controls.TextBoxDescValueUnitLanguage
+    Friend WithEvents tbFaktorAusnutzungWR_Bevorzugen As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents tbSchrittweiteWR_Bevorzugen As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents auslegungsdiff As New Galnelio.Controls.TextBoxDescValueUnitLanguage
     Friend WithEvents aufrunden As New Galnelio.Controls.TextBoxDescValueUnitLanguage
@@ -42,8 +43,8 @@ Partial Public Class FrmAuslegungsgrenzen
         chkNSR_UeberlastBetrieb.Checked = CBool(p_NSRUeberlastBetrieb)
         tbNSR_Max_Begrenzungszeit.Value = CStr(p_NSRMaxBegrenzungszeit)
         chkNSR_Beachten.Checked = p_NSRBeachten
-        ' Ein Faktor für beide Trafo-Werte: der Filter schreibt dieses Feld nach OK in beide zurück.
-        tbFaktorWR_Bevorzugen.Value = CStr(p_FaktorAusnutzungTrafoleistung)
+        tbFaktorWR_Bevorzugen.Value = CStr(p_FaktorUeberschreitungTrafoZuPV)
+        tbFaktorAusnutzungWR_Bevorzugen.Value = CStr(p_FaktorAusnutzungTrafoleistung)
         tbSchrittweiteWR_Bevorzugen.Value = CStr(p_Schrittweite)
         auslegungsdiff.Value = CStr(p_Auslegungsdiff)
         aufrunden.Value = CStr(p_Aufrunden)
@@ -58,7 +59,7 @@ Partial Public Class FrmAuslegungsgrenzen
         panGrenzwerte.Dock = System.Windows.Forms.DockStyle.Bottom
         panGrenzwerte.Controls.AddRange(New System.Windows.Forms.Control() {chkUeberschreitung, tbAuslegungsfaktor_NennLeistungWr_pro_kWp, tbAuslegungsfaktor_kVA_pro_kWp,
             chkMaxWR_nicht_kleiner_als_Pv_Anlage, tbUeberlastfaktor_kurzzeitig_WR_Nennleistung_zu_Erreichung_PV_Anl_Nennleist, tbFaktor_Zusammenfasssung_AC_Kabel,
-            chkNSR_Beachten, chkNSR_UeberlastBetrieb, tbNSR_Max_Begrenzungszeit, chkBevorzugeWCneuerWR, tbFaktorWR_Bevorzugen, tbSchrittweiteWR_Bevorzugen,
+            chkNSR_Beachten, chkNSR_UeberlastBetrieb, tbNSR_Max_Begrenzungszeit, chkBevorzugeWCneuerWR, tbFaktorWR_Bevorzugen, tbFaktorAusnutzungWR_Bevorzugen, tbSchrittweiteWR_Bevorzugen,
             auslegungsdiff, aufrunden})
         Me.Controls.Add(panGrenzwerte)
     End Sub

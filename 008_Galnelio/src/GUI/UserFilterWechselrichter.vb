@@ -73,7 +73,7 @@ Namespace GUI
                     If frmAG.chkBevorzugeWCneuerWR.Checked Then
                         ModPVscout.g_projekt.WR_Bevorzugen_Faktor_Ueberschreitung_Trafoa_zu_PV = frmAG.tbFaktorWR_Bevorzugen.getValueAsDecimal
                         ModPVscout.g_projekt.WR_Bevorzugen_SuchFaktorSchrittweite_Einstellbedarf_WR_fuer_Trafoausnutzung = frmAG.tbSchrittweiteWR_Bevorzugen.getValueAsDecimal
-                        ModPVscout.g_projekt.WR_Bevorzugen_Faktor_Ausnutzung_Trafoleistung = frmAG.tbFaktorWR_Bevorzugen.getValueAsDecimal
+                        ModPVscout.g_projekt.WR_Bevorzugen_Faktor_Ausnutzung_Trafoleistung = frmAG.tbFaktorAusnutzungWR_Bevorzugen.getValueAsDecimal
                     End If
                     'WR_Bevorzugen End
                     ModPVscout.g_projekt.Auslegungsokorrigierer2_auslegungsdiff_faktor = frmAG.auslegungsdiff.getValueAsDecimal

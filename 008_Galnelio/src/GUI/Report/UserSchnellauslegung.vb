@@ -460,9 +460,9 @@ Public Class UserSchnellauslegung
                     End If
                 Next
 
-                Dim l_liste3_verschaltungen As New Dictionary(Of String, Dictionary(Of Integer, Dictionary(Of String, List(Of Verschaltung))))
                 Dim l_liste2_verschaltungen As New Dictionary(Of Integer, Dictionary(Of String, Dictionary(Of Integer, Dictionary(Of String, List(Of Verschaltung)))))
                 For Each l_liste As KeyValuePair(Of Integer, List(Of Verschaltung)) In l_liste1_verschaltungen
+                    Dim l_liste3_verschaltungen As New Dictionary(Of String, Dictionary(Of Integer, Dictionary(Of String, List(Of Verschaltung))))
 
                     For Each verschaltung As Verschaltung In l_liste.Value
 

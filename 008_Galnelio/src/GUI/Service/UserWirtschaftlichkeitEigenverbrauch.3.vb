@@ -12,6 +12,8 @@ Namespace GUI.Service
             ' Fills the start year choices from the commissioning year and runtime before the
             ' other fields are set.
             SetzeComboStartJahr(p_Projekt.WirtProjektdaten.InbetriebnahmeJahr, p_Projekt.WirtProjektdaten.Nutzungsdauer)
+            ' The stored start year is selected when it lies in that range.
+            If comboDirektverbrauchStartJahr.Items.Contains(p_Projekt.WirtEigenstromnutzung.DirektverbrauchJahr) Then comboDirektverbrauchStartJahr.SelectedItem = p_Projekt.WirtEigenstromnutzung.DirektverbrauchJahr
             If p_Projekt.WirtEigenstromnutzung.Personenidentitaet = Galnelio.Wirtschaftlichkeit.Konverter.Typ.JaNeinTyp.Ja Then
                 SetzeComboPersonenidentitaet(True)
             Else

@@ -51,8 +51,8 @@ Partial Public Class UserWirtschaftlichkeitsFinanzierung
             ' 50000 gives 20000.0.
             m_Credits(i).VoraussichtlicheKreditsumme = CDec((DirectCast(m_KreditControls(i)(4), NumericUpDown).Value / 100 * InvestitionsKosten_aus_Liste).ToString(".0"))
 
-            ' Control 3 of each row shows the credit's side costs.
-            DirectCast(m_KreditControls(i)(3), TextBoxDescValueUnitLanguage).Value = CStr(m_Credits(i).KreditnebenKosten)
+            ' Control 3 of each row shows the credit's payout amount.
+            DirectCast(m_KreditControls(i)(3), TextBoxDescValueUnitLanguage).Value = CStr(m_Credits(i).Auszahlungsbetrag)
 
         Next
 
