@@ -121,6 +121,9 @@ Public Class KreditkonditionenTest
                     Dim l_Variante = DirectCast(l_Seite.PanelKredite.Controls("ComboVarianteFinanzierung1"), Galnelio.Controls.ComboBox)
                     Assert.Equal({"10 Jahre", "15 Jahre"}, l_Variante.Items.Cast(Of String)())
                     l_Variante.SelectedIndex = 0
+                    ' neu gezeigte Kreditzeilen (z. B. nach der Einkommensteuer): das Feld der Auszahlung zeigt den Auszahlungsbetrag, nicht die Nebenkosten (0)
+                    GetType(GUI.Service.UserWirtschaftlichkeitsFinanzierung).GetMethod("RefreshControls", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(l_Seite, Nothing)
+                    Assert.NotEqual(0D, CDec(DirectCast(l_Seite.PanelKredite.Controls("labVMAuszahlungsbetrag1"), Galnelio.Controls.TextBoxDescValueUnitLanguage).Value))
                     l_Seite.SaveMe()
                     hauptfenster.ShowUserCtrl("WirtschaftlichkeitUebersicht", False)
                     Dim l_Analyse = DirectCast(hauptfenster.m_userFrame.SelectedElement, GUI.Service.UserWirtschaftlichkeitsAnalyse)

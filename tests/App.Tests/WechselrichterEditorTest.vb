@@ -37,6 +37,12 @@ Public Class WechselrichterEditorTest
                 Assert.Equal(l_Name, l_Editor.txtBezeichnung.Text)
                 l_Editor.Dispose()
             Next
+            ' ein Wechselrichter mit Betriebsmittelzählung, ohne Internetportal: das Feld der Zählung zeigt Ja wie ein anderes gesetztes Merkmal
+            Using l_Editor As New FrmWechselrichter(Nothing, "", ModPVscout.getBenuterWRDatabase(), New List(Of PVscout.Artikel.Wechselrichter), New PVscout.Artikel.Wechselrichter, Function(p_Text) p_Text)
+                l_Editor.GetType().GetMethod("setzeWechselrichter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Editor, {New PVscout.Artikel.Wechselrichter With {.Betriebsmittelzaehlung = True, .Bluetooth = True}})
+                Assert.Equal(l_Editor.txtBluetooth.Text, l_Editor.txtBetriebsfuehrungZaehlung.Text)
+                Assert.NotEqual(l_Editor.txtBluetooth.Text, l_Editor.txtInternetserviceInternetportal.Text)
+            End Using
         Finally
             l_Start.Dispose()
             ModPVscout.g_infoTip = l_Tip

@@ -38,6 +38,9 @@ Public Class WirtschaftlichkeitEigenverbrauchTest
                     ' die andere Hälfte eingespeist zu 0,08 EUR/kWh = 320 EUR
                     Assert.Equal(1200D, Decimal.Round(l_Daten.VermiedeneStrombezugskosten(1), 2))
                     Assert.Equal(320D, Decimal.Round(l_Daten.IncomeFuerEinspeisungBeiEigennutzung(1), 2))
+                    ' ein gespeichertes Projekt: sein Startjahr des Direktverbrauchs wird gewählt und beim Lesen wieder geliefert
+                    l_Eigenverbrauch.SchreibeWerte(New Galnelio.Wirtschaftlichkeit.Konverter.Projekt With {.WirtProjektdaten = New Galnelio.Wirtschaftlichkeit.Konverter.Projektdaten With {.InbetriebnahmeJahr = 2020, .Nutzungsdauer = 20}, .WirtEigenstromnutzung = New Galnelio.Wirtschaftlichkeit.Konverter.Eigenstromnutzung With {.DirektverbrauchJahr = 2023}})
+                    Assert.Equal(2023, l_Eigenverbrauch.LeseWerte().DirektverbrauchJahr)
                 End Using
             End Using
         Finally
