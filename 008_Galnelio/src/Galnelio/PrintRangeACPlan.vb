@@ -105,7 +105,7 @@ Namespace Galnelio.PVscout
                 'Linke Spalte Beschriftung
                 Write(My.Resources.ACAnschlussPlan.Spannungsfall, m_fontArial10Regular, Color.Black, ersteSpaltenX, m_CursorY, beschriftungsBreite, tableRowHeight, Alignment.LinksMitte, False)
                 'mittlere Spalte Wert
-                Write(m_Projekt.ACAnschlussplan.Hauptleitung.Spannungsfall_Prozent.ToString("###,###,##0"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX), tableRowHeight, Alignment.RechtsMitte, False)
+                Write(m_Projekt.ACAnschlussplan.Hauptleitung.Spannungsfall_Prozent.ToString("###,###,##0.00"), m_fontArial10Regular, Color.Black, ersteSpaltenX + beschriftungsBreite, m_CursorY, CSng(tableColumnRX), tableRowHeight, Alignment.RechtsMitte, False)
                 'rechte Spalte Einheit
                 Write(My.Resources.Allgemein.ProzentInklEinheit, m_fontArial10Regular, Color.Black, CSng(ersteSpaltenX + beschriftungsBreite + tableColumnRX), m_CursorY, colWidth, tableRowHeight, Alignment.LinksMitte, True)
 

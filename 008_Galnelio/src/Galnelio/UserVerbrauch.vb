@@ -144,9 +144,9 @@ Partial Public Class UserVerbrauch
                     Case "2"
                         Return 1
                     Case "3"
-                        Return 0
+                        Return 2
                     Case "4"
-                        Return 1
+                        Return 3
                     Case Else
                         Return 0
                 End Select

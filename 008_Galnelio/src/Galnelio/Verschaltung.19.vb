@@ -211,13 +211,11 @@ Partial Public Class Verschaltung
                             l_StraengeProEingangMppt = CInt(Math.Ceiling(l_StraengeMppt / (l_AnzahlBelegteEingaenge + 1)))
                             l_ModulverteilerEingaengeMppt = CInt(Math.Ceiling(l_StraengeProEingangMppt / 2))
 
-                            ' The maxima cover every pass tried, including passes whose
-                            ' distributor search failed.
+                            ' The string maximum covers every pass tried, including passes
+                            ' whose distributor search failed; the distributor maximum only
+                            ' passes that found one.
                             If l_MaxStraengeProEingang < l_StraengeProEingangMppt Then
                                 l_MaxStraengeProEingang = l_StraengeProEingangMppt
-                            End If
-                            If l_MaxModulverteilerEingaenge < l_ModulverteilerEingaengeMppt Then
-                                l_MaxModulverteilerEingaenge = l_ModulverteilerEingaengeMppt
                             End If
 
                             If l_StraengeMppt > 0 Then
@@ -227,6 +225,9 @@ Partial Public Class Verschaltung
                             End If
 
                             If l_ModulverteilerMppt IsNot Nothing Then
+                                If l_MaxModulverteilerEingaenge < l_ModulverteilerEingaengeMppt Then
+                                    l_MaxModulverteilerEingaenge = l_ModulverteilerEingaengeMppt
+                                End If
                                 If l_StraengeMppt > 0 Then
 
                                     'Iteration: Strings an Modulverteiler anschliessen

@@ -139,9 +139,6 @@ Partial Public Class Verschaltung
             p_ver.InitialStrings = p_ver.InitialStrings * getAuslastungsfaktor() / p_ver.PVModul.Leistung_Wp * 100
         End If
         If Not p_htab.ContainsKey(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString) Then
-            If p_ver.PVModul.Leistung_Wp > 0 AndAlso getAuslastungsfaktor() < 1 Then
-                p_ver.InitialStrings = p_ver.InitialStrings * getAuslastungsfaktor() / p_ver.PVModul.Leistung_Wp * 100
-            End If
             p_htab.Add(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString, p_ver.Copy)
         Else
             ' On a key clash the wiring with the higher PpvStc/PdcMax ratio keeps the slot, and
@@ -149,9 +146,6 @@ Partial Public Class Verschaltung
             If CType(p_htab(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString), Verschaltung).calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent(1) < p_ver.calcLeistungsverhaeltnis_PpvStc_durch_PdcMax_prozent(1) Then
                 If p_position < p_MaxPosition Then
                     fillHashtable(p_SymmetrischeEinspeisungErforderlich, p_position + 1, p_MaxPosition, p_htab, CType(p_htab(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString), Verschaltung))
-                End If
-                If p_ver.PVModul.Leistung_Wp > 0 AndAlso getAuslastungsfaktor() < 1 Then
-                    p_ver.InitialStrings = p_ver.InitialStrings * getAuslastungsfaktor() / p_ver.PVModul.Leistung_Wp * 100
                 End If
                 p_htab(p_position.ToString() & "-" & (p_ver.InitialStrings * faktor).ToString) = p_ver.Copy
             Else

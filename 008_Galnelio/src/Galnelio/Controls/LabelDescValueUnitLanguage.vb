@@ -87,9 +87,9 @@ Partial Public Class LabelDescValueUnitLanguage
          Return Me.labUnit.Font
       End Get
       Set(ByVal Value As System.Drawing.Font)
-         Me.labUnit.Font = Value
-         Me.labDesc.Font = Value
-         Me.labValue.Font = Value
+         Me.labUnit.setMyBaseFont(Value)
+         Me.labDesc.setMyBaseFont(Value)
+         Me.labValue.setMyBaseFont(Value)
 
       End Set
    End Property

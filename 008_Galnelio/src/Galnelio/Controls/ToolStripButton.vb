@@ -14,7 +14,7 @@ Namespace Galnelio.Controls
 #Region "handle language changes"
 		Sub setLanguage() Implements Galnelio.Language.IControlMultiLanguage.setLanguage, Galnelio.Sprache.IControlMultiLanguage.setLanguage
 			' Writes through MyBase because assignments to this class's Text property are ignored.
-			MyBase.Text = MyBase.ToString()
+			MyBase.Text = Global.PVscout.Sprache.Sprache.getText(m_TextKey)
 		End Sub
 
 		Property TextKey() As String Implements Galnelio.Language.IControlMultiLanguage.TextKey, Galnelio.Sprache.IControlMultiLanguage.TextKey

@@ -250,6 +250,7 @@ Partial Public Class Kombination
             bewegeCursor(270, 2)
             DrawLine(m_CursorX - 15, m_CursorY, 0, 8, True)
             bewegeCursor(30, 7)
+            DrawLine(180, 8, True)
         ElseIf p_AnzahlModulverteiler1Stufe = 0 Or p_AnzahlModulverteiler2Stufe = 0 Then
             x_mv2 = m_CursorX - 3
             y_mv2 = m_CursorY - 3

@@ -35,7 +35,7 @@ Module NormVorgaben
             ElseIf p_Kabelmaterial = Typ.Kabelmaterial.KUPFER And p_Kabelverlegeart = Typ.KabelVerlegeart.ERDVERLEGUNG Then
 
                 Dim arr(17) As Decimal
-                arr(0) = 37
+                arr(0) = 27
                 arr(1) = 36
                 arr(2) = 47
                 arr(3) = 59

@@ -300,7 +300,7 @@ Partial Public Class PrintRangeACPlan
                 Else
                     ' 90 Grad
                     Me.Graphics.DrawLine(Pens.White, p_Y, P_Xsicherung, p_Y, P_Xsicherung + p_Breite)
-                    Me.Graphics.DrawLine(p_Pen, p_Y, P_Xsicherung - (p_Xstart - P_Xsicherung), p_Y, P_Xsicherung)
+                    Me.Graphics.DrawLine(p_Pen, p_Y, p_Xstart, p_Y, P_Xsicherung)
                     Me.Graphics.DrawLine(p_Pen, p_Y - p_Breite / 4, P_Xsicherung, p_Y, P_Xsicherung + p_Breite)
                     Me.Graphics.DrawLine(p_Pen, p_Y, P_Xsicherung + p_Breite, p_Y, p_Xende)
 

@@ -66,6 +66,7 @@ Partial Public Class PrintRangeACPlan
         ' 10. For example, 210 - 15 - 20 - 10 = 165, so the text ends 10 units inside the margin.
         ' CInt rounds x to whole units.
         Me.PrintEngine.doPrintText(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(m_PaperSize_mm.Width - m_randRechts - w_Wert - x_AbstandRechts), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
+        m_CursorY += h_Klein
 
         Me.PrintEngine.doPrintText(Me.PrintEngine.GetText("DruckLK"), m_Druck_ACAnschlussplan_Beschriftung_Klein, New RectangleF(p_x_pos_IB + x_AbstandLinks, m_CursorY, 50.0F, 10.0F), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
 
@@ -78,6 +79,7 @@ Partial Public Class PrintRangeACPlan
         w_Wert = vSizeF.Width
 
         Me.PrintEngine.doPrintText(vString, m_Druck_ACAnschlussplan_Beschriftung_Klein, New Rectangle(CInt(m_PaperSize_mm.Width - m_randRechts - w_Wert - x_AbstandRechts), CInt(m_CursorY), 50, 10), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
+        m_CursorY += h_Klein
 
         Me.PrintEngine.doPrintText(Me.PrintEngine.GetText("DruckACPlanSumme"), m_Druck_ACAnschlussplan_Beschriftung_Klein, New RectangleF(p_x_pos_IB + x_AbstandLinks, m_CursorY, 50.0F, 10.0F), Global.Galnelio.Druck.PrintEngine.Alignment.LeftMiddle)
 

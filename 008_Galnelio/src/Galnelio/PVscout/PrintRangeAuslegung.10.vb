@@ -120,7 +120,7 @@ Partial Public Class PrintRangeAuslegung
         Dim breiteModulverteiler_mm As Single = Me.m_AuslegungProcentModulverteiler1DCTrennschalterWidth * Me.m_AuslegungSchaltbildWidth
         Dim anzahlStraenge As Integer = 0
 
-        If Not p_verschaltung Is Nothing Then
+        If Not p_verschaltung.Modulverteiler1 Is Nothing Then
             anzahlStraenge = p_verschaltung.Modulverteiler1.Anzahl
         End If
 

@@ -118,6 +118,7 @@ Namespace Galnelio.PVscout
                                                 m_verkabelungKabelstreckenListePrinting.Clear()
                                                 listeNochLeeren = False
                                             End If
+                                            Dim strangZahlerVorher As Integer = m_verkabelungStrangZahler
 
                                             ' A repeated run adds to the count of the entry
                                             ' already listed, not to the page string counter. This
@@ -157,13 +158,15 @@ Namespace Galnelio.PVscout
                                                 m_verkabelungKabelstreckenListePrinting.Add(strecke)
                                             End If
 
-                                            ' A page is full only when the string counter is an
-                                            ' exact multiple of the page capacity. For example,
-                                            ' with capacity 10 the break comes at 10, 20 and so
-                                            ' on. A capacity of 0 makes Mod throw
-                                            ' DivideByZeroException.
+                                            ' A page is full when the string counter reaches a
+                                            ' multiple of the page capacity, or when a doubled run
+                                            ' steps over it. For example, with capacity 10 the
+                                            ' break comes at 10, or at 11 after 9 + 2. A capacity
+                                            ' of 0 makes Mod throw DivideByZeroException.
                                             If m_verkabelungStrangZahler Mod _
-                                                m_verkabelungAnzahlVonKabelstreckenAufEinerSeite <> 0 Then
+                                                m_verkabelungAnzahlVonKabelstreckenAufEinerSeite <> 0 AndAlso _
+                                                (m_verkabelungStrangZahler - strangZahlerVorher < 2 OrElse m_verkabelungStrangZahler Mod _
+                                                m_verkabelungAnzahlVonKabelstreckenAufEinerSeite <> 1) Then
 
                                                 m_verkabelungUebertrag = False
                                             Else

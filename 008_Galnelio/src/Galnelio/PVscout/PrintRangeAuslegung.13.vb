@@ -81,7 +81,7 @@ Partial Public Class PrintRangeAuslegung
 
         p_printingArea = TrennLinieBuilder(p_printingArea, 0, lHeight)
 
-        druckeVerschaltungModulverteilerInformation(p_printingArea, p_modulverteiler)
+        p_printingArea = druckeVerschaltungModulverteilerInformation(p_printingArea, p_modulverteiler)
 
         Return p_printingArea
     End Function
@@ -95,7 +95,7 @@ Partial Public Class PrintRangeAuslegung
 
         p_printingArea = TrennLinieBuilder(p_printingArea, 0, lHeight)
 
-        druckeVerschaltungModulverteilerInformation(p_printingArea, p_modulverteiler)
+        p_printingArea = druckeVerschaltungModulverteilerInformation(p_printingArea, p_modulverteiler)
 
         Return p_printingArea
     End Function

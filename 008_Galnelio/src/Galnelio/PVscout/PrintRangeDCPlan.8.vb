@@ -151,13 +151,15 @@ Namespace Galnelio.PVscout
                 Dim zaehlerStraenge As Integer = 0
                 For indexGruppe As Integer = 0 To p_Verschaltung.Anschlussklemmen.ToArray().GetLength(0) - 1
                     If p_Verschaltung.Anschlussklemmen IsNot Nothing AndAlso p_Verschaltung.Anschlussklemmen(indexGruppe) IsNot Nothing AndAlso p_Verschaltung.Anschlussklemmen(indexGruppe).ID <> 0 Then
-                        zaehlerStraenge += 1
-                        If indexGruppe + 1 <= anzahlOben Then
-                            listeIds.Add(p_Verschaltung.Anschlussklemmen(indexGruppe).ID)
-                        End If
-                        If zaehlerStraenge > anzahlStraenge - anzahlUnten Then
-                            listeIds.Add(p_Verschaltung.Anschlussklemmen(indexGruppe).ID)
-                        End If
+                        For indexStrang As Integer = 0 To p_Verschaltung.Anschlussklemmen(indexGruppe).AnzahlStraenge - 1
+                            zaehlerStraenge += 1
+                            If zaehlerStraenge <= anzahlOben Then
+                                listeIds.Add(p_Verschaltung.Anschlussklemmen(indexGruppe).ID)
+                            End If
+                            If zaehlerStraenge > anzahlStraenge - anzahlUnten Then
+                                listeIds.Add(p_Verschaltung.Anschlussklemmen(indexGruppe).ID)
+                            End If
+                        Next
                     End If
                 Next
 

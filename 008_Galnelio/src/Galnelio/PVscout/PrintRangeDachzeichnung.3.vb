@@ -147,12 +147,12 @@ Namespace Galnelio.PVscout
         PrintEngine.doPrintText(headerText, m_FontFusszeileDachhaken, dummyRectF, Galnelio.Druck.PrintEngine.Alignment.Zentriert)
       End If
 
-      ' The returned area starts dummyY above the bottom of p_rect, using the height from
-      ' whichever branch ran.
+      ' The returned area is the last dummyY of p_rect, using the height from whichever
+      ' branch ran.
       dummyRectF = New RectangleF(p_rect.X,
         p_rect.Y + p_rect.Height - dummyY,
         p_rect.Width,
-        p_rect.Height - dummyY)
+        dummyY)
 
       Return dummyRectF
     End Function

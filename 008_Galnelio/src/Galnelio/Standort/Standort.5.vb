@@ -246,7 +246,7 @@ Partial Public Class Standort
                     StandortReader = New StreamReader(strPfad, Encoding.Default, True)
                     Dim strVersion As String = KlartextReadLine(StandortReader)
 
-                    ' Only versions 0002 and 0006 give temperatures here; 0003, 0004 and all other
+                    ' Versions 0002, 0004 and 0006 give temperatures here; 0003 and all other
                     ' versions return Nothing.
                     Select Case strVersion
                         Case "0003"
@@ -254,6 +254,8 @@ Partial Public Class Standort
                             x = LeseTemperaturTyp0002Ein(StandortReader)
                         Case "0006"
                             x = leseMittlereModulTemperaturTyp0006ein(StandortReader)
+                        Case "0004"
+                            x = leseMittlereModulTemperaturTyp0004aein(StandortReader)
                     End Select
 
                     If StandortReader IsNot Nothing Then

@@ -1013,13 +1013,17 @@ Namespace LANDANEX.Gestellsystem
                     m_SonnenEinfallswinkel_Grad = XmlConvert.ToInt32(p_reader.ReadElementString())
                 Case "Element_1000"
                     ' The rail type is created from the assembly-qualified name written by
-                    ' WriteXml, using its parameterless constructor. An unknown name or a type
-                    ' that is not a Schienentyp leaves the current rail type unchanged.
+                    ' WriteXml, using its parameterless constructor, and then reads its own settings
+                    ' from the element. An unknown name or a type that is not a Schienentyp leaves
+                    ' the current rail type unchanged, and the element is skipped.
                     Dim typName As String = p_reader.GetAttribute("Attribut_2228")
                     Dim typ As System.Type = System.Type.GetType(typName)
                     If typ IsNot Nothing AndAlso GetType(LANDANEX.Typ.Schienentyp).IsAssignableFrom(typ) Then
                         Dim schiene As LANDANEX.Typ.Schienentyp = CType(typ.InvokeMember(Nothing, System.Reflection.BindingFlags.CreateInstance, Nothing, Nothing, Nothing), LANDANEX.Typ.Schienentyp)
                         Me.Schienentyp = schiene
+                        schiene.ReadXml(p_reader)
+                    Else
+                        p_reader.Skip()
                     End If
                 Case "Element_274400"
                     m_BreiteRevisionsgang_mm = XmlConvert.ToDouble(p_reader.ReadElementString())

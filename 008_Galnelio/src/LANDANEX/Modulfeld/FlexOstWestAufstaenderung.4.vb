@@ -69,7 +69,7 @@ Partial Public Class FlexOstWestAufstaenderung
         Get
             If Not m_DIN_EN1991_1_4_DE Is Nothing Then Return m_DIN_EN1991_1_4_DE
             ' The national category is derived from the project country, not from Standort.Land.
-            m_DIN_EN1991_1_4_DE = New DIN_EN1991_1_4_DE(ModulHelper.Bodenrauigkeitsklasse(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, CDbl(g_projekt.DachausDIN1055Import))
+            m_DIN_EN1991_1_4_DE = New DIN_EN1991_1_4_DE(ModulHelper.Bodenrauigkeitsklasse(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm / 1000, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, CDbl(g_projekt.DachausDIN1055Import))
             Return m_DIN_EN1991_1_4_DE
         End Get
     End Property
@@ -77,7 +77,7 @@ Partial Public Class FlexOstWestAufstaenderung
     Private ReadOnly Property OENORM_EN_1991_1_4_A() As OENORM_EN_1991_1_4_A
         Get
             If Not m_OENORM_EN_1991_1_4_A Is Nothing Then Return m_OENORM_EN_1991_1_4_A
-            m_OENORM_EN_1991_1_4_A = New OENORM_EN_1991_1_4_A(ModulHelper.Bodenrauigkeitsklasse_A(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, g_projekt.Standort.ZoneWindlast, CDbl(g_projekt.DachausDIN1055Import))
+            m_OENORM_EN_1991_1_4_A = New OENORM_EN_1991_1_4_A(ModulHelper.Bodenrauigkeitsklasse_A(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm / 1000, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, g_projekt.Standort.ZoneWindlast, CDbl(g_projekt.DachausDIN1055Import))
             Return m_OENORM_EN_1991_1_4_A
         End Get
     End Property
@@ -86,7 +86,7 @@ Partial Public Class FlexOstWestAufstaenderung
         Get
             If Not m_SIA_261_CH Is Nothing Then Return m_SIA_261_CH
             ' The Swiss class takes its own unit area and no DIN 1055 import value.
-            m_SIA_261_CH = New SIA_261_CH(ModulHelper.Exposition_SIA_261_CH(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit_CH)
+            m_SIA_261_CH = New SIA_261_CH(ModulHelper.Exposition_SIA_261_CH(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm / 1000, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit_CH)
             Return m_SIA_261_CH
         End Get
     End Property
@@ -94,7 +94,7 @@ Partial Public Class FlexOstWestAufstaenderung
     Private ReadOnly Property PN_EN_1991_1_4_PL() As PN_EN_1991_1_4_PL
         Get
             If Not m_PN_EN_1991_1_4_PL Is Nothing Then Return m_PN_EN_1991_1_4_PL
-            m_PN_EN_1991_1_4_PL = New PN_EN_1991_1_4_PL(ModulHelper.Bodenrauigkeitsklasse_PL(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, CDbl(g_projekt.DachausDIN1055Import))
+            m_PN_EN_1991_1_4_PL = New PN_EN_1991_1_4_PL(ModulHelper.Bodenrauigkeitsklasse_PL(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm / 1000, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, CDbl(g_projekt.DachausDIN1055Import))
             Return m_PN_EN_1991_1_4_PL
         End Get
     End Property
@@ -102,7 +102,7 @@ Partial Public Class FlexOstWestAufstaenderung
     Private ReadOnly Property DS_EN_1991_1_4_DK() As DS_EN_1991_1_4_DK
         Get
             If Not m_DS_EN_1991_1_4_DK Is Nothing Then Return m_DS_EN_1991_1_4_DK
-            m_DS_EN_1991_1_4_DK = New DS_EN_1991_1_4_DK(ModulHelper.Bodenrauigkeitsklasse_DK(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, Me.EinzelmodulInDerAufstaenderung.ZoneWindlast_DK, CDbl(g_projekt.DachausDIN1055Import))
+            m_DS_EN_1991_1_4_DK = New DS_EN_1991_1_4_DK(ModulHelper.Bodenrauigkeitsklasse_DK(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm / 1000, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, Me.EinzelmodulInDerAufstaenderung.ZoneWindlast_DK, CDbl(g_projekt.DachausDIN1055Import))
             Return m_DS_EN_1991_1_4_DK
         End Get
     End Property
@@ -112,7 +112,7 @@ Partial Public Class FlexOstWestAufstaenderung
             If Not m_BS_EN_1991_1_4_GB Is Nothing Then Return m_BS_EN_1991_1_4_GB
             ' The British standard additionally needs the module's wind zone, site geometry, wind
             ' speed, direction, coast distance and orography inputs.
-            m_BS_EN_1991_1_4_GB = New BS_EN_1991_1_4_GB(ModulHelper.Bodenrauigkeitsklasse_GB(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, Me.EinzelmodulInDerAufstaenderung.Windzone_GB, Me.EinzelmodulInDerAufstaenderung.Mittellinie_GB, Me.EinzelmodulInDerAufstaenderung.Haupthoehenanteil_GB, Me.EinzelmodulInDerAufstaenderung.Dachschraege_GB, Me.EinzelmodulInDerAufstaenderung.Windgeschwindigkeit_GB, Me.EinzelmodulInDerAufstaenderung.Windrichtungsfaktor_GB, Me.EinzelmodulInDerAufstaenderung.Kuestenentfernung_GB, Me.EinzelmodulInDerAufstaenderung.Orographiefaktor_GB, CDbl(g_projekt.DachausDIN1055Import))
+            m_BS_EN_1991_1_4_GB = New BS_EN_1991_1_4_GB(ModulHelper.Bodenrauigkeitsklasse_GB(g_projekt.Gelaende, Nothing), ModulHelper.Kategorie(g_projekt.Land), g_projekt.Standort.Hoehe_m, Me.Gestellsystem.Hoehe_mm / 1000 + Me.Gestellsystem.Aufbauhoehe_mm / 1000, Me.EinzelmodulInDerAufstaenderung.ModulneigungInGrad, Me.EinzelmodulInDerAufstaenderung.ModulflaecheEinerEinheit, Me.EinzelmodulInDerAufstaenderung.Windzone_GB, Me.EinzelmodulInDerAufstaenderung.Mittellinie_GB, Me.EinzelmodulInDerAufstaenderung.Haupthoehenanteil_GB, Me.EinzelmodulInDerAufstaenderung.Dachschraege_GB, Me.EinzelmodulInDerAufstaenderung.Windgeschwindigkeit_GB, Me.EinzelmodulInDerAufstaenderung.Windrichtungsfaktor_GB, Me.EinzelmodulInDerAufstaenderung.Kuestenentfernung_GB, Me.EinzelmodulInDerAufstaenderung.Orographiefaktor_GB, CDbl(g_projekt.DachausDIN1055Import))
             Return m_BS_EN_1991_1_4_GB
         End Get
     End Property

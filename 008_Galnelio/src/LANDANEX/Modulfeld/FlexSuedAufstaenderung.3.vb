@@ -55,9 +55,9 @@ Partial Public Class FlexSuedAufstaenderung
         If Me.istSuedAufstaenderung Then
             ' The resultant Fatv is shared across KonsoleAnzahl, which must not be zero. In the
             ' south variant it is weighted by i_aKonsole and Cath by i_aZugstab.
-            Return (Me.SteghoeheGestell * Me.anzahlModReihe * 1000 * Me.Steghohe * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81 * (b.Verschieben_cFxy * Me.i_aKonsole / Me.Gestellsystem.KonsoleAnzahl + (b.Verschieben_cFz * Me.i_aZugstab))) - (Me.Gestellgewicht * Me.Steghohe)
+            Return (Me.Staudruck_kp * Me.anzahlModReihe * 1000 * Me.Steghohe * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81 * (b.Verschieben_cFxy * Me.i_aKonsole / Me.Gestellsystem.KonsoleAnzahl + (b.Verschieben_cFz * Me.i_aZugstab))) - (Me.Gestellgewicht * Me.Steghohe)
         Else
-            Return (Me.SteghoeheGestell * Me.anzahlModReihe * 1000 * Me.Steghohe * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81 * ((b.Verschieben_cFxy / Me.Gestellsystem.KonsoleAnzahl) + (b.Verschieben_cFz))) - (Me.Gestellgewicht * Me.Steghohe)
+            Return (Me.Staudruck_kp * Me.anzahlModReihe * 1000 * Me.Steghohe * Me.ModulfaecheEinerEinheit / Me.spannweite / 9.81 * ((b.Verschieben_cFxy / Me.Gestellsystem.KonsoleAnzahl) + (b.Verschieben_cFz))) - (Me.Gestellgewicht * Me.Steghohe)
         End If
     End Function
 

@@ -26,8 +26,8 @@ Namespace Galnelio.Controls.Diagramm
             Dim redusedcount As Integer = 0
             For Each de As DictionaryEntry In m_DatenpunktenreihenZuWelcherYAchse
                 ' Hashtable keys are zero-based curve numbers, while the properties are named from
-                ' 1, so key 0 reads "Kennlinie1Punkte".
-                Dim point As PointF() = TryCast(Me.GetType().GetProperty("Kennlinie" & (de.Key + 1).ToString() & "Punkte").GetValue(Me, Nothing), PointF())
+                ' 1, so key 0 reads "Datenreihe1Punkte".
+                Dim point As PointF() = TryCast(Me.GetType().GetProperty("Datenreihe" & (de.Key + 1).ToString() & "Punkte").GetValue(Me, Nothing), PointF())
 
                 ' VB "And" does not short-circuit, so the Length check is kept in a nested If to
                 ' run only after the null check.

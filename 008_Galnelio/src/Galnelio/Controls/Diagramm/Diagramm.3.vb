@@ -38,10 +38,10 @@ Namespace Galnelio.Controls.Diagramm
                     Dim r_PropertyInfo As System.Reflection.PropertyInfo
                     For Each r_PropertyInfo In Me.GetType.GetProperties
                         For y_IndexAchse As Integer = 0 To 4
-                            ' Only public properties named exactly ".1.Points" to ".5.Points" are
+                            ' Only the public series properties "Datenreihe1Punkte" to "Datenreihe5Punkte" are
                             ' read. Series N is looked up in the axis table under the integer key
                             ' N - 1.
-                            If r_PropertyInfo.Name <> "." & (y_IndexAchse + 1).ToString & ".Points" Then Continue For
+                            If r_PropertyInfo.Name <> "Datenreihe" & (y_IndexAchse + 1).ToString & "Punkte" Then Continue For
                             Dim r_Points As PointF() = TryCast(r_PropertyInfo.GetValue(Me, Nothing), PointF())
                             If r_Points Is Nothing Then Continue For
                             For Each r_PointF As PointF In r_Points
@@ -85,7 +85,7 @@ Namespace Galnelio.Controls.Diagramm
                     Dim r_PropertyInfo As System.Reflection.PropertyInfo
                     For Each r_PropertyInfo In Me.GetType.GetProperties
                         For y_IndexAchse As Integer = 0 To 4 Step 1
-                            If r_PropertyInfo.Name <> "." & (y_IndexAchse + 1).ToString & ".Points" Then Continue For
+                            If r_PropertyInfo.Name <> "Datenreihe" & (y_IndexAchse + 1).ToString & "Punkte" Then Continue For
                             Dim r_Points As PointF() = TryCast(r_PropertyInfo.GetValue(Me, Nothing), PointF())
                             If r_Points Is Nothing Then Continue For
                             For Each r_PointF As PointF In r_Points
@@ -184,7 +184,7 @@ Namespace Galnelio.Controls.Diagramm
                     Dim r_PropertyInfo As System.Reflection.PropertyInfo
                     For Each r_PropertyInfo In Me.GetType.GetProperties
                         For y_IndexAchse As Integer = 0 To 4 Step 1
-                            If r_PropertyInfo.Name <> "." & (y_IndexAchse + 1).ToString & ".Points" Then Continue For
+                            If r_PropertyInfo.Name <> "Datenreihe" & (y_IndexAchse + 1).ToString & "Punkte" Then Continue For
                             Dim r_Points As PointF() = TryCast(r_PropertyInfo.GetValue(Me, Nothing), PointF())
                             If r_Points Is Nothing Then Continue For
                             For Each r_PointF As PointF In r_Points
@@ -220,7 +220,7 @@ Namespace Galnelio.Controls.Diagramm
                     Dim r_PropertyInfo As System.Reflection.PropertyInfo
                     For Each r_PropertyInfo In Me.GetType.GetProperties
                         For y_IndexAchse As Integer = 0 To 4 Step 1
-                            If r_PropertyInfo.Name <> "." & (y_IndexAchse + 1).ToString & ".Points" Then Continue For
+                            If r_PropertyInfo.Name <> "Datenreihe" & (y_IndexAchse + 1).ToString & "Punkte" Then Continue For
                             Dim r_Points As PointF() = TryCast(r_PropertyInfo.GetValue(Me, Nothing), PointF())
                             If r_Points Is Nothing Then Continue For
                             For Each r_PointF As PointF In r_Points

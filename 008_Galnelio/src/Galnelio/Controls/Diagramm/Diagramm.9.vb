@@ -45,7 +45,7 @@ Partial Public Class Diagramm
     ''' ermittelt die Höhe der Legende
     ''' </summary>
     Public Function getHeightLegende(ByVal index() As Integer) As Decimal
-        Dim zweck As String = ""
+        Dim zweck As String = "LegendTitle"
 
         getHeightLegende = 0
 
@@ -56,17 +56,17 @@ Partial Public Class Diagramm
         If LegendeHorizontal Then
             Try
                 ' Exactly five entries are read, so index must hold at least five elements;
-                ' index(i) + 1 gives the suffix of the "Daten" property.
+                ' index(i) + 1 gives the number of the "Datenreihe" property.
                 For indexLegendenEntry As Integer = 0 To 4
                     For Each eigenschaft As Reflection.PropertyInfo In Me.GetType().GetProperties()
-                        If eigenschaft.Name = "Daten" & (index(indexLegendenEntry) + 1).ToString() Then
+                        If eigenschaft.Name = "Datenreihe" & (index(indexLegendenEntry) + 1).ToString() & "Punkte" Then
                             Dim daten() As PointF = TryCast(eigenschaft.GetValue(Me, Nothing), PointF())
                             ' Series that are Nothing or have no points add nothing to the legend.
                             If Not daten Is Nothing Then
                                 If daten.Length > 0 Then
                                     'An den entsprachenden stellen/Inhalte ausgeben
-                                    If getHeightLegende < CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Daten" & (index(indexLegendenEntry) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Height) Then
-                                        getHeightLegende = CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Daten" & (index(indexLegendenEntry) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Height)
+                                    If getHeightLegende < CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Datenreihe" & (index(indexLegendenEntry) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Height) Then
+                                        getHeightLegende = CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Datenreihe" & (index(indexLegendenEntry) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Height)
                                     End If
                                 End If
                             End If
@@ -89,11 +89,11 @@ Partial Public Class Diagramm
 
                 For indexLegendenEntry As Integer = 0 To 4
                     For Each eigenschaft As Reflection.PropertyInfo In Me.GetType().GetProperties()
-                        If eigenschaft.Name = "Daten" & (index(indexLegendenEntry) + 1).ToString() Then
+                        If eigenschaft.Name = "Datenreihe" & (index(indexLegendenEntry) + 1).ToString() & "Punkte" Then
                             Dim daten() As PointF = TryCast(eigenschaft.GetValue(Me, Nothing), PointF())
                             If Not daten Is Nothing Then
                                 If daten.Length > 0 Then
-                                    getHeightLegende += CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Daten" & (index(indexLegendenEntry) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Height)
+                                    getHeightLegende += CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Datenreihe" & (index(indexLegendenEntry) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Height)
                                     getHeightLegende += getObererRandLegende
                                 End If
                             End If
@@ -113,7 +113,7 @@ Partial Public Class Diagramm
     ''' ermittelt die Breite der Legende
     ''' </summary>
     Public Function getWidthLegende(ByVal index() As Integer) As Decimal
-        Dim zweck As String = ""
+        Dim zweck As String = "LegendTitle"
 
         getWidthLegende = 0
 
@@ -129,11 +129,11 @@ Partial Public Class Diagramm
 
                 For i As Integer = 0 To 4
                     For Each eigenschaft As Reflection.PropertyInfo In Me.GetType().GetProperties()
-                        If eigenschaft.Name = "Daten" & (index(i) + 1).ToString() Then
+                        If eigenschaft.Name = "Datenreihe" & (index(i) + 1).ToString() & "Punkte" Then
                             Dim daten() As PointF = TryCast(eigenschaft.GetValue(Me, Nothing), PointF())
                             If Not daten Is Nothing Then
                                 If daten.Length > 0 Then
-                                    getWidthLegende += CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Daten" & (index(i) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Width)
+                                    getWidthLegende += CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Datenreihe" & (index(i) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Width)
                                     getWidthLegende += getBreiteLegendenrahmen()
                                     getWidthLegende += getLinkerRandLegende
                                 End If
@@ -148,12 +148,12 @@ Partial Public Class Diagramm
             Try
                 For i As Integer = 0 To 4
                     For Each eigenschaft As Reflection.PropertyInfo In Me.GetType().GetProperties()
-                        If eigenschaft.Name = "Daten" & (index(i) + 1).ToString() Then
+                        If eigenschaft.Name = "Datenreihe" & (index(i) + 1).ToString() & "Punkte" Then
                         Dim daten() As PointF = TryCast(eigenschaft.GetValue(Me, Nothing), PointF())
                         If Not daten Is Nothing Then
                             If daten.Length > 0 Then
-                                If getWidthLegende < CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Daten" & (index(i) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Width) Then
-                                    getWidthLegende = CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Daten" & (index(i) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Width)
+                                If getWidthLegende < CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Datenreihe" & (index(i) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Width) Then
+                                    getWidthLegende = CDec(grafik.MeasureString(CStr(Me.GetType.GetProperty("Datenreihe" & (index(i) + 1).ToString() & zweck).GetValue(Me, Nothing)), SchriftartGlobal).Width)
                                 End If
                             End If
                         End If
@@ -212,7 +212,7 @@ Partial Public Class Diagramm
             While eintraege.MoveNext()
                 ' The key is the zero-based series index, so 1 is added to build the property
                 ' name.
-                Dim Daten() As PointF = TryCast(Me.GetType.GetProperty("Daten" & (CType(eintraege.Current, DictionaryEntry).Key + 1).ToString()).GetValue(Me, Nothing), PointF())
+                Dim Daten() As PointF = TryCast(Me.GetType.GetProperty("Datenreihe" & (CType(eintraege.Current, DictionaryEntry).Key + 1).ToString() & "Punkte").GetValue(Me, Nothing), PointF())
                 Dim v As DictionaryEntry = CType(eintraege.Current, DictionaryEntry)
                 ' "And" evaluates both sides, so the Nothing check does not prevent the inner
                 ' Length check from being reached only through this If.

@@ -101,7 +101,7 @@ Partial Public Class UserSubNavItem
     ''' Keys must be unique among the children: a duplicate key returns False and adds nothing. New
     ''' children are placed in the parent group's Controls, not inside this item.
     ''' </summary>
-    Public Function AddUserSubNavItem(ByVal itemKey As String, ByVal usercontrolName As String) As Boolean
+    Public Function AddUserSubNavItem(ByVal itemKey As String, ByVal usercontrolName As String, Optional ByVal p_isDialog As Boolean = False) As Boolean
 
         Dim addItem As UserSubNavItem
         For i As Integer = 0 To (UserSubNavItems.Count() - 1)
@@ -109,7 +109,7 @@ Partial Public Class UserSubNavItem
                 Return False
             End If
         Next
-        addItem = New UserSubNavItem(itemKey, usercontrolName, Me)
+        addItem = New UserSubNavItem(itemKey, usercontrolName, Me, p_isDialog)
         UserSubNavItems.Add(addItem)
         Me.m_ParentGroup.Controls.Add(addItem)
         Return True
@@ -675,7 +675,7 @@ Partial Public Class UserSubNavItem
         If Not String.IsNullOrEmpty(Me.userControlName) Then
 
             'removes all usercontrols
-            For Each subCon In TryCast(Me.ParentForm, FrmMain).navUserHelpFrameUserContainer.Controls
+            For Each subCon In New System.Collections.ArrayList(TryCast(Me.ParentForm, FrmMain).navUserHelpFrameUserContainer.Controls)
                 If TypeOf subCon Is UserControl Then
                     If TypeOf subCon Is UserSubNavHistory Then
                     ElseIf TypeOf subCon Is Galnelio.Controls.StatusMonitor.UserControl Then

@@ -313,7 +313,7 @@ Public Class UserSubNavItemGroup
 
                 c = New UserSubNavItem(itemKey, usercontrolName, m_UserSubNavItems(i), p_isDialog)
 
-                m_UserSubNavItems(i).AddUserSubNavItem(itemKey, usercontrolName)
+                m_UserSubNavItems(i).AddUserSubNavItem(itemKey, usercontrolName, p_isDialog)
 
                 Return True
 

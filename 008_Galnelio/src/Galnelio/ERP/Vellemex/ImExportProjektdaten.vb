@@ -264,10 +264,11 @@ Namespace Galnelio.ERP.Vellemex
 
         ''' <summary>
         ''' Overwrites every customer field, including with Nothing where the file has no value.
-        ''' Both KundenAdresse and its inner Adresse must be present.
+        ''' A file without KundenAdresse (a project with no customer data) leaves them unchanged.
         ''' </summary>
         Private Sub setKundenAdresse(p_KundenAdresse As Object)
             Dim kundenAdr As KundenAdresse = DirectCast(p_KundenAdresse, KundenAdresse)
+            If kundenAdr Is Nothing Then Return
             g_projekt.Kundendaten.Anrede = kundenAdr.KundenAdresseData.Anrede
             g_projekt.Kundendaten.Titel = kundenAdr.KundenAdresseData.Titel
             g_projekt.Kundendaten.VorName = kundenAdr.KundenAdresseData.Vorname
@@ -284,8 +285,8 @@ Namespace Galnelio.ERP.Vellemex
         End Sub
 
         ''' <summary>
-        ''' Overwrites the project fields in the same way. ProjektAdresse and its inner Adresse must
-        ''' be present.
+        ''' Overwrites the project fields in the same way. Without ProjektAdresse only ID and name
+        ''' are set.
         ''' </summary>
         Private Sub setProjektAdresse(p_ProjektID As Object, p_Projektname As Object, p_ProjektAdresse As Object)
 
@@ -293,6 +294,7 @@ Namespace Galnelio.ERP.Vellemex
             g_projekt.Projektdaten.Projektname = p_Projektname
 
             Dim projektAdr As ProjektAdresse = DirectCast(p_ProjektAdresse, ProjektAdresse)
+            If projektAdr Is Nothing Then Return
             g_projekt.Projektdaten.Anrede = projektAdr.ProjektAdresseData.Anrede
             g_projekt.Projektdaten.Titel = projektAdr.ProjektAdresseData.Titel
             g_projekt.Projektdaten.Vorname = projektAdr.ProjektAdresseData.Vorname
