@@ -21,8 +21,9 @@ Public Class DCPlanDruckTest
     ''' <summary>
     ''' Ein Wechselrichter, zwei Stränge zu 12 Modulen an einer Klemme, über Y-Stecker und einen
     ''' DC-Freischalter (ohne Modulverteiler): druckeEinzelverteiler zeichnet durch
-    ''' druckeVerschaltungPVGundYSundDCFundWR. Die Stränge stehen links oben (erstes Modul ab 53 mm),
-    ''' der Freischalter bei 8/11 der Breite (linke Kante 214 mm, 81 bis 106 mm hoch).
+    ''' druckeVerschaltungPVGundYSundDCFundWR. Die Stränge stehen links oben (rechte Kante des ersten
+    ''' Moduls bei 42 mm, 57 bis 60 mm hoch bei jeder Schrift, die für Arial steht), der Freischalter
+    ''' bei 8/11 der Breite (linke Kante 214 mm, von 84 bis 106 mm hoch bei jeder dieser Schriften).
     ''' </summary>
     <Fact>
     Public Sub YSteckerUndFreischalter_ZeichnungDesPlans()
@@ -41,7 +42,7 @@ Public Class DCPlanDruckTest
             l_Engine.startPrintingPDF(Nothing, "DC-Plan", False, True, Nothing, False, True)
 
             Dim l_Seite As Bitmap = DirectCast(Assert.Single(l_Engine.PrintToImage.BilderListe), Bitmap)
-            Assert.True(dunkelImBereich(l_Seite, 34, 52.5, 36, 54))
+            Assert.True(dunkelImBereich(l_Seite, 41.5, 57, 42.2, 60))
             Assert.True(dunkelImBereich(l_Seite, 213.5, 100, 215, 105))
         Finally
             ModPVscout.g_projekt = vorher
