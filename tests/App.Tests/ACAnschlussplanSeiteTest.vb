@@ -86,6 +86,20 @@ Public Class ACAnschlussplanSeiteTest
         Assert.Equal(10D, item.getMinimalerQueschnittAC_AbWR_qmm())
     End Sub
 
+    ''' <summary>
+    ''' Der kleinste Querschnitt ab Wechselrichter für ein Kupferkabel in Erde: 6900 VA einphasig geben 30 A; bei 1 m hält
+    ''' schon 1,5 mm² den Spannungsfall ein, trägt in Erde aber nur 27 A, also 2,5 mm² (36 A).
+    ''' </summary>
+    <Fact>
+    Public Sub Mindestquerschnitt_ab_Wechselrichter_in_Erde()
+        Dim item As New Galnelio.ACAnschlussPlan.ItemWechselrichter()
+        item.Wechselrichter = New PVscout.Artikel.Wechselrichter() With {.PacMax_VA = 6900D, .AnzahlEinspeisephasen = 1}
+        item.KabelMaterial = Galnelio.Typ.Kabelmaterial.KUPFER
+        item.KabelVerlegeart = Galnelio.Typ.KabelVerlegeart.ERDVERLEGUNG
+        item.KabelLaenge_m = 1D
+        Assert.Equal(2.5D, item.getMinimalerQueschnittAC_AbWR_qmm())
+    End Sub
+
     ' Planen nach BG1: die Seite WR Anpassung, wie das Hauptfenster sie anlegt (UserMainFrame) und zeigt.
 
     ''' <summary>

@@ -141,4 +141,46 @@ Public Class ACPlanDruckTest
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Die erste Planseite eines Plans mit einem Wechselrichter, dessen Hauptleitung den Spannungsfall p_Abfall (%) hat, als Bild.
+    ''' </summary>
+    Private Shared Function planseite(ByVal p_Abfall As Decimal) As Bitmap
+        Dim l_Projekt As Projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "sf_ac_" & Guid.NewGuid().ToString("N")))
+        ModPVscout.g_projekt = l_Projekt
+        l_Projekt.ACAnschlussplan = New Galnelio.ACAnschlussPlan.ACAnschlussPlan()
+        l_Projekt.ACAnschlussplan.HauptleitungAbHV = New Galnelio.ACAnschlussPlan.ItemHauptleitung() With {.Spannungsabfall = p_Abfall}
+        l_Projekt.ACAnschlussplan.addWechselrichter(New Galnelio.ACAnschlussPlan.ItemWechselrichter With {
+            .Wechselrichter = CType(l_Projekt.Kombination.getKombinationen()(0).getVerschaltungen(False)(0).Wechselrichter, Global.PVscout.Artikel.Wechselrichter)})
+        l_Projekt.ACAnschlussplan.aktualisiereWechselrichterListe()
+        l_Projekt.addUnterverteilung(New Galnelio.ACAnschlussPlan.ItemUnterverteilung())
+        Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, l_Projekt, Galnelio.PrintEngine.dictAnzahlen)
+        l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeACPlan(True, l_Projekt))
+        l_Engine.startPrintingPDF(Nothing, "AC-Plan", False, True, Nothing, False, True)
+        Return DirectCast(l_Engine.PrintToImage.BilderListe(1), Bitmap)
+    End Function
+
+    ''' <summary>
+    ''' Die Tabelle Hauptleitung der Planseite nennt den Spannungsfall mit zwei Nachkommastellen: eine Leitung
+    ''' mit 0,2 % und eine mit 0,4 % ergeben verschiedene Seiten.
+    ''' </summary>
+    <Fact>
+    Public Sub Spannungsfall_unter_einem_Prozent_mit_Nachkommastellen()
+        Dim vorher As Projekt = ModPVscout.g_projekt
+        Dim l_Start As New Startzustand()
+        Try
+            Dim l_Klein As Bitmap = planseite(0.2D), l_Gross As Bitmap = planseite(0.4D)
+            Dim l_Verschieden As Boolean = False
+            For x As Integer = 0 To l_Klein.Width - 1
+                For y As Integer = 0 To l_Klein.Height - 1
+                    If l_Klein.GetPixel(x, y) <> l_Gross.GetPixel(x, y) Then l_Verschieden = True : Exit For
+                Next
+                If l_Verschieden Then Exit For
+            Next
+            Assert.True(l_Verschieden)
+        Finally
+            ModPVscout.g_projekt = vorher
+            l_Start.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -39,4 +39,38 @@ Public Class ErpExportTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Hinter dem ERP-Schalter mit dem Partner Vellemex: der Export eines Projekts ohne Kundendaten (starteERPExport) schreibt
+    ''' die Projektdatei ohne Kundenadresse; der ERP-Start liest sie wieder ein (Vellemex_Projekt.Laden,
+    ''' uebernehmeVellemexProjekt): das Projekt behält seinen Namen, die Kundendaten bleiben leer.
+    ''' </summary>
+    <Fact>
+    Public Sub ErpExportVellemex_OhneKundendaten_WirdWiederEingelesen()
+        Dim l_Ordner As String = Path.Combine(Path.GetTempPath(), "erp_vellemex_" & Guid.NewGuid().ToString("N"))
+        Dim l_Datei As String = Path.Combine(l_Ordner, "projekt.solfx")
+        Dim l_PartnerVorher As Galnelio.ERP.Partner = Galnelio.ERP.ERPConnetion.Partner
+        Dim l_StandorteVorher As Galnelio.StandortListe = ModPVscout.g_StandortListe
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = ProjektausdruckTest.vollesProjekt(l_Datei)
+            ModPVscout.g_projekt.Kundendaten = Nothing
+            ' ohne Dach: sein Modul steht in keiner Moduldatenbank, aus der der Export die Nennleistung liest
+            ModPVscout.g_projekt.Daecherliste.Clear()
+            ModPVscout.g_projekt.Standort = New Galnelio.Standort.Standort("")
+            ModPVscout.g_StandortListe = New Galnelio.StandortListe(l_Ordner, Nothing)
+            Galnelio.ERP.ERPConnetion.Partner = New Galnelio.ERP.Partner(Galnelio.ERP.Partner.ERPPartner.Vellemex)
+            Try
+                GetType(ModPVscout).GetMethods(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Single(
+                    Function(p_M) p_M.Name = "starteERPExport" AndAlso p_M.GetParameters().Length = 3 AndAlso p_M.GetParameters()(2).ParameterType Is GetType(Boolean)).Invoke(Nothing, {l_Datei, False, True})
+
+                Galnelio.ERP.ERPConnetion.uebernehmeVellemexProjekt(Galnelio.ERP.Vellemex.Vellemex_Projekt.Laden(l_Datei))
+                Assert.Equal("Haus Süd", ModPVscout.g_projekt.Projektdaten.Projektname)
+                Assert.Null(ModPVscout.g_projekt.Kundendaten.Name)
+            Finally
+                Galnelio.ERP.ERPConnetion.Partner = l_PartnerVorher
+                ModPVscout.g_StandortListe = l_StandorteVorher
+                If Directory.Exists(l_Ordner) Then Directory.Delete(l_Ordner, True)
+            End Try
+        End Using
+    End Sub
+
 End Class

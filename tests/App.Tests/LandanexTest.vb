@@ -437,4 +437,26 @@ Public Class LandanexTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' LANDANEX Flex Ost-West mit seiner Modulträgerschiene auf dem Dach eines Projekts, gespeichert und wieder gelesen (wie
+    ''' SaveProject und OpenProject): das Lesen endet, und das gelesene Gestell hat die Schiene mit ihren Angaben.
+    ''' </summary>
+    <Fact>
+    Public Sub LANDANEX_Flex_OstWest_gespeichert_behaelt_die_Schiene()
+        Dim l_Datei As String = IO.Path.Combine(IO.Path.GetTempPath(), "FlexOstWest_" & Guid.NewGuid().ToString("N") & ".pvs")
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt() With {.Standort = Nothing}
+            CType(ModPVscout.g_projekt.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem = New LANDANEX.Gestellsystem.FlexOstWestAufstaenderung() With {
+                .Schienentyp = New LANDANEX.Typ.Schienentyp(Nothing, Nothing, Nothing, True, "Universal", "Universal")}
+            Assert.True(Galnelio.Helper.XML.Serialisierer.Speichere(l_Datei, ModPVscout.g_projekt, Galnelio.Helper.XML.enumSerialisationType.XML_SERIALISATION_KOMPRIMIERT, False))
+            Dim l_Gelesen As New Projekt()
+            Dim l_Lesen = Threading.Tasks.Task.Run(Sub() Galnelio.Helper.XML.Serialisation(Of Projekt).startDeSerialize(l_Datei, l_Gelesen, Galnelio.Helper.XML.enumSerialisationType.verschluesselt, False))
+            Assert.True(l_Lesen.Wait(TimeSpan.FromSeconds(30)))
+            IO.File.Delete(l_Datei)
+            Dim l_Schiene = CType(CType(l_Gelesen.Daecherliste(0), PVscout.Dachzeichnung.DatenDachzeichnung).Gestellsystem, LANDANEX.Gestellsystem.FlexOstWestAufstaenderung).Schienentyp
+            Assert.Equal("Universal", l_Schiene.Bezeichnung)
+            Assert.True(l_Schiene.Kabelkanal)
+        End Using
+    End Sub
+
 End Class

@@ -489,4 +489,24 @@ Public Class WarenkorbTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Warenkorb > Monitoring eines neuen Projekts: die Gesamtnennleistung zeigt Beschreibung, Wert und Einheit in der
+    ''' Schrift, die die Seite ihr gibt (Arial 9), nicht in der Schrift der Umgebung.
+    ''' </summary>
+    <Fact>
+    Public Sub MonitoringZeigtDieNennleistungInDerSchriftDerSeite()
+        Using l_Start As New Programmstart()
+            ModPVscout.g_projekt = New Projekt()
+            Using l_Hauptfenster As New FrmMain()
+                ModPVscout.g_dlgMain = l_Hauptfenster
+                l_Hauptfenster.initialisieren()
+                l_Hauptfenster.ShowUserCtrl("Monitoring", False)
+                Dim l_Nennleistung As Galnelio.Controls.LabelDescValueUnitLanguage = CType(l_Hauptfenster.AktivesModul, GUI.Warenkorb.UserMonitoring).labNennleistung_kWp
+                For Each l_Teil As Control In New Control() {l_Nennleistung.labDesc, l_Nennleistung.labValue, l_Nennleistung.labUnit}
+                    Assert.Equal(9.0F, l_Teil.Font.Size)
+                Next
+            End Using
+        End Using
+    End Sub
+
 End Class
