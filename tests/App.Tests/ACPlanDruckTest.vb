@@ -47,13 +47,14 @@ Public Class ACPlanDruckTest
     End Sub
 
     ''' <summary>
-    ''' Das Deckblatt eines Plans mit den Wechselrichtern mit p_DC (DC-Nennleistung in W) als Bild.
+    ''' Die Seiten eines Plans mit den Wechselrichtern mit p_DC (DC-Nennleistung in W), dessen Hauptleitung den
+    ''' Spannungsfall p_Spannungsfall (%) hat, als Bilder: das Deckblatt, dann die Planseiten.
     ''' </summary>
-    Private Shared Function deckblatt(ByVal p_DC As Decimal()) As Bitmap
+    Private Shared Function planBilder(ByVal p_DC As Decimal(), ByVal p_Spannungsfall As Decimal) As List(Of Bitmap)
         Dim l_Projekt As Projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "kwp_ac_" & Guid.NewGuid().ToString("N")))
         ModPVscout.g_projekt = l_Projekt
         l_Projekt.ACAnschlussplan = New Galnelio.ACAnschlussPlan.ACAnschlussPlan()
-        l_Projekt.ACAnschlussplan.HauptleitungAbHV = New Galnelio.ACAnschlussPlan.ItemHauptleitung()
+        l_Projekt.ACAnschlussplan.HauptleitungAbHV = New Galnelio.ACAnschlussPlan.ItemHauptleitung() With {.Spannungsabfall = p_Spannungsfall}
         For Each l_DC In p_DC
             l_Projekt.ACAnschlussplan.addWechselrichter(New Galnelio.ACAnschlussPlan.ItemWechselrichter With {
                 .Wechselrichter = New Global.PVscout.Artikel.Wechselrichter() With {.Artikelnummer = "WR-" & l_DC, .NennleistungDC = l_DC, .PacNenn_VA = l_DC, .AnzahlEinspeisephasen = 3}})
@@ -63,7 +64,7 @@ Public Class ACPlanDruckTest
         Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, l_Projekt, Galnelio.PrintEngine.dictAnzahlen)
         l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeACPlan(True, l_Projekt))
         l_Engine.startPrintingPDF(Nothing, "AC-Plan", False, True, Nothing, False, True)
-        Return DirectCast(l_Engine.PrintToImage.BilderListe(0), Bitmap)
+        Return l_Engine.PrintToImage.BilderListe.Cast(Of Bitmap)().ToList()
     End Function
 
     ''' <summary>
@@ -76,7 +77,7 @@ Public Class ACPlanDruckTest
         Dim vorher As Projekt = ModPVscout.g_projekt
         Dim l_Start As New Startzustand()
         Try
-            Dim l_Zwei As Bitmap = deckblatt({8800D, 3300D}), l_Eins As Bitmap = deckblatt({4800D})
+            Dim l_Zwei As Bitmap = planBilder({8800D, 3300D}, 0D)(0), l_Eins As Bitmap = planBilder({4800D}, 0D)(0)
             Assert.True(dunkel(l_Eins, 21, 84, 99, 90))
             For x As Integer = CInt(21 * 150 / 25.4) To CInt(99 * 150 / 25.4)
                 For y As Integer = CInt(84 * 150 / 25.4) To CInt(90 * 150 / 25.4)
@@ -142,24 +143,6 @@ Public Class ACPlanDruckTest
     End Sub
 
     ''' <summary>
-    ''' Die erste Planseite eines Plans mit einem Wechselrichter, dessen Hauptleitung den Spannungsfall p_Abfall (%) hat, als Bild.
-    ''' </summary>
-    Private Shared Function planseite(ByVal p_Abfall As Decimal) As Bitmap
-        Dim l_Projekt As Projekt = ProjektausdruckTest.vollesProjekt(Path.Combine(Path.GetTempPath(), "sf_ac_" & Guid.NewGuid().ToString("N")))
-        ModPVscout.g_projekt = l_Projekt
-        l_Projekt.ACAnschlussplan = New Galnelio.ACAnschlussPlan.ACAnschlussPlan()
-        l_Projekt.ACAnschlussplan.HauptleitungAbHV = New Galnelio.ACAnschlussPlan.ItemHauptleitung() With {.Spannungsabfall = p_Abfall}
-        l_Projekt.ACAnschlussplan.addWechselrichter(New Galnelio.ACAnschlussPlan.ItemWechselrichter With {
-            .Wechselrichter = CType(l_Projekt.Kombination.getKombinationen()(0).getVerschaltungen(False)(0).Wechselrichter, Global.PVscout.Artikel.Wechselrichter)})
-        l_Projekt.ACAnschlussplan.aktualisiereWechselrichterListe()
-        l_Projekt.addUnterverteilung(New Galnelio.ACAnschlussPlan.ItemUnterverteilung())
-        Dim l_Engine As New Galnelio.PrintEngine(True, AddressOf PVscout.Sprache.Sprache.getText, AddressOf PVscout.Sprache.Sprache.getText, l_Projekt, Galnelio.PrintEngine.dictAnzahlen)
-        l_Engine.addPrintRage(New Galnelio.PVscout.PrintRangeACPlan(True, l_Projekt))
-        l_Engine.startPrintingPDF(Nothing, "AC-Plan", False, True, Nothing, False, True)
-        Return DirectCast(l_Engine.PrintToImage.BilderListe(1), Bitmap)
-    End Function
-
-    ''' <summary>
     ''' Die Tabelle Hauptleitung der Planseite nennt den Spannungsfall mit zwei Nachkommastellen: eine Leitung
     ''' mit 0,2 % und eine mit 0,4 % ergeben verschiedene Seiten.
     ''' </summary>
@@ -168,7 +151,7 @@ Public Class ACPlanDruckTest
         Dim vorher As Projekt = ModPVscout.g_projekt
         Dim l_Start As New Startzustand()
         Try
-            Dim l_Klein As Bitmap = planseite(0.2D), l_Gross As Bitmap = planseite(0.4D)
+            Dim l_Klein As Bitmap = planBilder({4800D}, 0.2D)(1), l_Gross As Bitmap = planBilder({4800D}, 0.4D)(1)
             Dim l_Verschieden As Boolean = False
             For x As Integer = 0 To l_Klein.Width - 1
                 For y As Integer = 0 To l_Klein.Height - 1

@@ -6,6 +6,14 @@ Imports Xunit
 ''' Der ERP-Export (Quavitec) hinter der Lizenzprüfung: der Auftrag im Pfad des Projekts.
 ''' </summary>
 Public Class ErpExportTest
+    ''' <summary>
+    ''' Der Export in die Datei p_Pfad, wie ERP-Bestellung abschließen ihn startet (starteERPExport(Pfad, False, True)).
+    ''' </summary>
+    Private Shared Sub starteERPExport(ByVal p_Pfad As String)
+        GetType(ModPVscout).GetMethods(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Single(
+            Function(p_M) p_M.Name = "starteERPExport" AndAlso p_M.GetParameters().Length = 3 AndAlso p_M.GetParameters()(2).ParameterType Is GetType(Boolean)).Invoke(Nothing, {p_Pfad, False, True})
+    End Sub
+
     ' Der Projektausdruck mit zwei gewählten Teilen und die Lage der
     ' Wirtschaftlichkeitstabellen auf ihrer Seite.
     ''' <summary>
@@ -24,9 +32,7 @@ Public Class ErpExportTest
             ModPVscout.g_projekt.getStuecklisteByID(-1, -1, True)
             Galnelio.ERP.ERPConnetion.Partner = New Galnelio.ERP.Partner(Galnelio.ERP.Partner.ERPPartner.QuavitecSharp)
             Try
-                Dim l_Export As Reflection.MethodInfo = GetType(ModPVscout).GetMethods(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Single(
-                    Function(p_M) p_M.Name = "starteERPExport" AndAlso p_M.GetParameters().Length = 3 AndAlso p_M.GetParameters()(2).ParameterType Is GetType(Boolean))
-                l_Export.Invoke(Nothing, {ModPVscout.g_projekt.getPath, False, True})
+                starteERPExport(ModPVscout.g_projekt.getPath)
 
                 Dim l_Order As System.Xml.Linq.XElement = System.Xml.Linq.XDocument.Load(Path.Combine(l_Ordner, "auftrag")).Root.Element("order")
                 Assert.Equal("Haus Süd", l_Order.Element("commission").Value)
@@ -59,8 +65,7 @@ Public Class ErpExportTest
             ModPVscout.g_StandortListe = New Galnelio.StandortListe(l_Ordner, Nothing)
             Galnelio.ERP.ERPConnetion.Partner = New Galnelio.ERP.Partner(Galnelio.ERP.Partner.ERPPartner.Vellemex)
             Try
-                GetType(ModPVscout).GetMethods(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Single(
-                    Function(p_M) p_M.Name = "starteERPExport" AndAlso p_M.GetParameters().Length = 3 AndAlso p_M.GetParameters()(2).ParameterType Is GetType(Boolean)).Invoke(Nothing, {l_Datei, False, True})
+                starteERPExport(l_Datei)
 
                 Galnelio.ERP.ERPConnetion.uebernehmeVellemexProjekt(Galnelio.ERP.Vellemex.Vellemex_Projekt.Laden(l_Datei))
                 Assert.Equal("Haus Süd", ModPVscout.g_projekt.Projektdaten.Projektname)
