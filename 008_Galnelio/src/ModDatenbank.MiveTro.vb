@@ -492,11 +492,7 @@ Module ModDatenbankMiveTro
     Public Function getDatabaseKlemmenMiveTro(ByVal p_ArtikelNummer) As MiveTro.Artikel.Klemme
 
         Dim database As List(Of MiveTro.Artikel.Klemme)
-        If Database_MiveTroKlemmen Is Nothing Then
-            database = New List(Of MiveTro.Artikel.Klemme)
-        Else
-            database = getDatabaseKlemmenMiveTro()
-        End If
+        database = getDatabaseKlemmenMiveTro()
         If database Is Nothing Then Return Nothing
 
         For Each klemme As MiveTro.Artikel.Klemme In database
@@ -509,11 +505,7 @@ Module ModDatenbankMiveTro
 
     Public Function getDatabaseKlemmeMiveTro(ByVal p_PVModulrahmen As Object, ByVal p_PVModulDicke_mm As Decimal, ByVal p_KlemmenArt As Object) As MiveTro.Artikel.Klemme
         Dim database As List(Of MiveTro.Artikel.Klemme)
-        If Database_MiveTroKlemmen Is Nothing Then
-            database = New List(Of MiveTro.Artikel.Klemme)
-        Else
-            database = getDatabaseKlemmenMiveTro()
-        End If
+        database = getDatabaseKlemmenMiveTro()
         If database Is Nothing Then Return Nothing
         Dim klemme As MiveTro.Artikel.Klemme
         ' Returns the first clamp in list order that fits. Both thickness bounds are inclusive:

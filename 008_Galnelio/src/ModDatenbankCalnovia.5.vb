@@ -30,7 +30,7 @@ Partial Module ModDatenbankCalnovia
         Try
 
         ' Columnnames
-        outStream.WriteLine("Sonderartikel;Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum")
+        outStream.WriteLine("Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum;Schrauben_Typ")
 
         Dim zeile As String
 
@@ -96,7 +96,7 @@ Partial Module ModDatenbankCalnovia
 
         Try
         ' Columnnames
-        outStream.WriteLine("Sonderartikel;Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum;Schiene_Typ;Schienen_Laenge;Schiene_Ist_Stange;Schiene_Ist_Set")
+        outStream.WriteLine("Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum;Schiene_Typ;Schienen_Laenge;Schiene_Ist_Stange;Schiene_Ist_Set")
 
         Dim zeile As String
 
@@ -164,7 +164,7 @@ Partial Module ModDatenbankCalnovia
 
         Try
         ' Columnnames
-        outStream.WriteLine("Sonderartikel;Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum")
+        outStream.WriteLine("Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum")
 
         Dim zeile As String
 
@@ -223,12 +223,12 @@ Partial Module ModDatenbankCalnovia
         Dim zeile As String
         ' The header is built in several parts. Any change to a part must be matched by the same
         ' change in the order of values appended to the row below.
-        zeile = "Sonderartikel;Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum"
+        zeile = "Artikelnummer;Verfügbar;Beschreibung1(de);Beschreibung1(en);Beschreibung1(es);Beschreibung1(fr);Beschreibung1(it);Beschreibung2(de);Beschreibung2(en);Beschreibung2(es);Beschreibung2(fr);Beschreibung2(it);Einheit;Hersteller;Verpackungseinheit;UpdateDatum"
         zeile &= ";is_EinSet;Tragfaehigkeit_kg;Neigung_Grad"
         zeile &= ";Typ;Hakenbreite_mm;Dicke_t_mm;Schenkel1_mm;Schenkel2Min_mm;Schenkel2Max_mm;Schenkel3_mm;Schenkel4Min_mm;Schenkel4Max_mm"
         zeile &= ";Fussplatte_mm;E1_mm;E2_mm;Schraubenanzahl_stueck;Neigung_grad;Fussplatte_geschw"
         zeile &= ";L_Loch_mm;E_LL_mm;Schnitt1_e_innen_mm;Schnitt1_e_aussen_mm;KlickTopVariante;KlickTop_Artikelnummer"
-        zeile &= ";Trapzeblechhalter_a_mm;Trapzeblechhalter_b_mm;Trapzeblechhalter_c_mm;Trapzeblechhalter_d_mm;Wellenraster_cm;Schrauben_Typ;Schrauben_Durchmesser_mm;Schrauben_Laenge_mm"
+        zeile &= ";Trapzeblechhalter_a_mm;Trapzeblechhalter_b_mm;Trapzeblechhalter_c_mm;Trapzeblechhalter_d_mm;Wellenraster_cm;Schrauben_Durchmesser_mm;Schrauben_Laenge_mm"
 
         outStream.WriteLine(zeile)
 

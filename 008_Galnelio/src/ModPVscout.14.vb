@@ -107,7 +107,7 @@ Partial Public Module ModPVscout
         'Datei für Schreibvorgänge öffnen und Kopfzeile Schreiben.
         sw = New StreamWriter(saveFileDialog.FileName)
         sw.WriteLine(p_Artikelgruppe)
-        sw.WriteLine("Inverterleistung in kW;Zusatzgarantie in Jahren;AC-Schutzeinrichtung;Generatoranschlusskasten;DC-Hauptschalter;Überspannungsschutz;Vergütung des Verkehrswertes;Preis Installation (Cent);Vergüütung Eigenverbrauch (Cent); Preis Installation (netto)(Cent); Preis Betrieb(netto); Preis Wartung und Instandhaltung(netto); Preis Kapitalkosten (netto); Preis sonstige Kosten (netto); Sonstige Kosten; Artikelnummer; Beschreibung; Anzahl; Artikelgruppe")
+        sw.WriteLine("Artikelnummer;Beschreibung;Preis;Verfügbar")
 
         'Alle verfügbaren Artikel aus Übergabeliste in Datei schreiben.
         Dim article As Artikel

@@ -254,6 +254,8 @@ Partial Public Module ModPVscout
                 ' Limit -1 keeps empty fields, so column positions stay fixed even when a value is
                 ' missing.
                 i_Spalten = Split(i_Artikelnummer, r3a7Jn5eyWbdTV7cy4.EF1Gv3qoSdtl92ZOCB.U8IPZoo1I(4296), -1, CompareMethod.Binary)
+                ' Missing columns 1 and 2 are read as empty.
+                If i_Spalten.Length < 3 Then ReDim Preserve i_Spalten(2)
 
                 fArtikelnummer = Trim(i_Spalten(0))
 
@@ -265,8 +267,8 @@ Partial Public Module ModPVscout
 
                 Else
 
-                    ' Rows with an article number are read as having at least three columns. The
-                    ' fourth is optional.
+                    ' Rows with an article number are read as having three columns, missing ones
+                    ' empty. The fourth is optional.
                     If Not String.IsNullOrEmpty(i_Spalten(1)) Then
                         ' A price that cannot be converted is still stored, as 0.
                         fPreis = ToDec(i_Spalten(1), 0D)

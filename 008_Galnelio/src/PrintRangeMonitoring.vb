@@ -122,15 +122,21 @@ Public Class PrintRangeMonitoring
 				End If
 
 				fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45558)), CStr(cVerschaltung.getAnzahlModuleProStrangAnMPPT(iStrang) * cVerschaltung.getAnzahlStraengeAnMPPT(iStrang)), fPrintingArea1.Width / 2)
-				' Total power is modules per string times strings times module Pmpp. For example,
-				' 20 × 2 × 300 W gives 12000.
-				fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45626)), cVerschaltung.getAnzahlModuleProStrangAnMPPT(iStrang) * cVerschaltung.getAnzahlStraengeAnMPPT(iStrang) * cVerschaltung.getPVModulAnMPPT(iStrang).Pmpp_W & Style.Translation.Adjustments.getIDText(1120) & PrintEngine.getText(Style.Translation.Adjustments.getIDText(45686)), fPrintingArea1.Width / 2)
-				' Modules in a string are in series, so their open-circuit voltages add. For
-				' example, 20 modules at 40 V give 800 V.
-				fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45762)), cVerschaltung.getAnzahlModuleProStrangAnMPPT(iStrang) * cVerschaltung.getPVModulAnMPPT(iStrang).Uoc_V & Style.Translation.Adjustments.getIDText(1120) & PrintEngine.getText(Style.Translation.Adjustments.getIDText(45838)), fPrintingArea1.Width / 2)
-				' Strings are in parallel, so their short-circuit currents add. For example, 2
-				' strings at 9 A give 18 A.
-				fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45930)), cVerschaltung.getAnzahlStraengeAnMPPT(iStrang) * cVerschaltung.getPVModulAnMPPT(iStrang).Isc_A & Style.Translation.Adjustments.getIDText(1120) & PrintEngine.getText(Style.Translation.Adjustments.getIDText(46006)), fPrintingArea1.Width / 2)
+				If cVerschaltung.getPVModulAnMPPT(iStrang) IsNot Nothing Then
+					' Total power is modules per string times strings times module Pmpp. For example,
+					' 20 × 2 × 300 W gives 12000.
+					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45626)), cVerschaltung.getAnzahlModuleProStrangAnMPPT(iStrang) * cVerschaltung.getAnzahlStraengeAnMPPT(iStrang) * cVerschaltung.getPVModulAnMPPT(iStrang).Pmpp_W & Style.Translation.Adjustments.getIDText(1120) & PrintEngine.getText(Style.Translation.Adjustments.getIDText(45686)), fPrintingArea1.Width / 2)
+					' Modules in a string are in series, so their open-circuit voltages add. For
+					' example, 20 modules at 40 V give 800 V.
+					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45762)), cVerschaltung.getAnzahlModuleProStrangAnMPPT(iStrang) * cVerschaltung.getPVModulAnMPPT(iStrang).Uoc_V & Style.Translation.Adjustments.getIDText(1120) & PrintEngine.getText(Style.Translation.Adjustments.getIDText(45838)), fPrintingArea1.Width / 2)
+					' Strings are in parallel, so their short-circuit currents add. For example, 2
+					' strings at 9 A give 18 A.
+					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45930)), cVerschaltung.getAnzahlStraengeAnMPPT(iStrang) * cVerschaltung.getPVModulAnMPPT(iStrang).Isc_A & Style.Translation.Adjustments.getIDText(1120) & PrintEngine.getText(Style.Translation.Adjustments.getIDText(46006)), fPrintingArea1.Width / 2)
+				Else
+					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45626)), "", fPrintingArea1.Width / 2)
+					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45762)), "", fPrintingArea1.Width / 2)
+					fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(45930)), "", fPrintingArea1.Width / 2)
+				End If
 				fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(46098)), PrintEngine.getText(Style.Translation.Adjustments.getIDText(46166)), fPrintingArea1.Width / 2)
 				fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(46244)), cVerschaltung.getAusrichtungAnMPPT(iStrang) & Style.Translation.Adjustments.getIDText(1120) & PrintEngine.getText(Style.Translation.Adjustments.getIDText(46310)), fPrintingArea1.Width / 2)
 				fPrintingArea1 = doPrintKeyValueUnit(fPrintingArea1, PrintEngine.getText(Style.Translation.Adjustments.getIDText(46392)), cVerschaltung.getNeigungAnMPPT(iStrang) & Style.Translation.Adjustments.getIDText(1120) & PrintEngine.getText(Style.Translation.Adjustments.getIDText(46450)), fPrintingArea1.Width / 2)

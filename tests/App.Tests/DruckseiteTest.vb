@@ -146,6 +146,21 @@ Public Class DruckseiteTest
         Assert.Equal(1, druckeVonDerSeite(l_Projekt, {}))
     End Sub
 
+    ''' <summary>
+    ''' Monitoring gewählt, der Eingang trägt 1 Strang zu 12 Modulen, aber kein Modul (weder an der Klemme noch an der
+    ''' Verschaltung): die erste Seite mit dem Block, Leistung, Spannung und Strom leer, 1 Seite. Vorher las der Block
+    ''' Pmpp, Uoc und Isc am fehlenden Modul, und der Ausdruck brach ab.
+    ''' </summary>
+    <Fact>
+    Public Sub Monitoring_EingangOhneModul_EineSeite()
+        Dim l_Projekt As Projekt = projekt("mm")
+        l_Projekt.setAuswahlAusdruck(DruckAuswahl.enumWasIstZuDrucken.DruckeMonitoring, True)
+        Dim l_Verschaltung As Galnelio.Auslegung.Verschaltung = l_Projekt.Kombination(0).getVerschaltungen(False)(0)
+        l_Verschaltung.Wechselrichter.ListMPPTracker = New List(Of Galnelio.Interface.Elektrik.IMPPTracker) From {New Galnelio.Datentypen.MPPTracker(2, 12D, 6000D, 15D, 200D, 500D, 0D, 0D, Nothing)}
+        l_Verschaltung.ArrAnschlussklemmen.ArrAnschlussklemmen(0).PVModul = Nothing
+        Assert.Equal(1, druckeVonDerSeite(l_Projekt, {}))
+    End Sub
+
     ' Die Dateitypen der Speichern-Dialoge kommen aus der Sprachdatei des Programms.
 
     ''' <summary>

@@ -80,4 +80,28 @@ Public Class KabelstreckenProjektdateiTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Eine Kabelstrecke mit der Anzahl 3 wird geschrieben und gelesen: sie kommt mit der Anzahl 3 zurück und gleicht dem
+    ''' Original (vorher schrieb und las die Strecke ihre Anzahl nicht, sie kam mit 0 zurück).
+    ''' </summary>
+    <Fact>
+    Public Sub Kabelstrecke_behaelt_ihre_Anzahl()
+        Dim strecke As New Global.PVscout.Artikel.KabelStrecke() With {.Artikelnummer = "K1", .Typ = "H1Z2Z2-K", .Nennquerschnitt_mm2 = 4D, .EinfacheLaenge_m = 25, .Anzahl = 3}
+        Dim text As New IO.StringWriter()
+        Using schreiber As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(text)
+            schreiber.WriteStartElement("KabelStrecke")
+            strecke.WriteXml(schreiber)
+            schreiber.WriteEndElement()
+        End Using
+
+        Using leser As System.Xml.XmlReader = System.Xml.XmlReader.Create(New IO.StringReader(text.ToString()))
+            leser.MoveToContent()
+            Dim gelesen As New Global.PVscout.Artikel.KabelStrecke()
+            gelesen.ReadXml(leser)
+            Assert.Equal(3, gelesen.Anzahl)
+            Assert.Equal(25.0, gelesen.EinfacheLaenge_m)
+            Assert.True(Global.PVscout.Artikel.KabelStrecke.Equals(strecke, gelesen))
+        End Using
+    End Sub
+
 End Class

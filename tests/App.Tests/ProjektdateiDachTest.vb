@@ -78,4 +78,20 @@ Public Class ProjektdateiDachTest
         Assert.Equal("Danach", l_Reader.LocalName)
     End Sub
 
+    ''' <summary>
+    ''' Ein Sparren des älteren Formats (Element "Sparre", wie DatenDachzeichnung.ReadXmlSelect ihn liest) kommt mit der ID
+    ''' und dem Namen seines Elements "Item" zurück und wird so zur Dachkonstruktion (vorher las der Sparren sein "Item"
+    ''' nie, ID und Name blieben -1 und leer).
+    ''' </summary>
+    <Fact>
+    Public Sub Sparren_des_aelteren_Formats_behalten_ID_und_Namen()
+        Dim l_Reader = System.Xml.XmlReader.Create(New IO.StringReader("<Sparre><Item><ID>3</ID><Name>S1</Name></Item></Sparre>"))
+        l_Reader.MoveToContent()
+        Dim l_Sparre As New PVscout.Dachzeichnung.Data.Rafter()
+        l_Sparre.ReadXml(l_Reader)
+        Dim l_Sparren As Galnelio.Dachzeichnung.Data.Dachkonstruktion = l_Sparre.wandleAlteSparrenInDZDLLDachkonstruktion()
+        Assert.Equal(3, l_Sparren.ID)
+        Assert.Equal("S1", l_Sparren.Name)
+    End Sub
+
 End Class

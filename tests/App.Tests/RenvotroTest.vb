@@ -289,6 +289,32 @@ Public Class RenvotroTest
     End Sub
 
     ''' <summary>
+    ''' Renvotro Triton Ost-West auf dem Flachdach 12 m x 8 m, gefüllt und berechnet: am linken Rand des Feldes (dort liegt
+    ''' der Riegel) legt es keine Schiene der Spalte, die Bodenschienen liegen auf den Reihen ab der Oberkante des Feldes
+    ''' (vorher verglich es den linken Rand der Spalte mit der Unterkante des Feldes und legte sie 10 cm über dem Feld).
+    ''' </summary>
+    <Fact>
+    Public Sub Renvotro_Triton_OstWest_keine_Bodenschiene_am_linken_Feldrand()
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(True, Sub(dialog)
+                                                                          CType(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).PVModul, Galnelio.Artikel.PVModul).Breite_mm = 990D
+                                                                          Dim offen As New Queue(Of Control)({dialog})
+                                                                          Do While offen.Count > 0
+                                                                              Dim c = offen.Dequeue()
+                                                                              If TypeOf c Is Renvotro.GUI.UserGestellsystem Then CType(c, Renvotro.GUI.UserGestellsystem).comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_OSTWEST
+                                                                              For Each k As Control In c.Controls : offen.Enqueue(k) : Next
+                                                                          Loop
+                                                                      End Sub,
+            Sub(hauptfenster, seite, dach)
+                GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
+                StatikBerechnenTest.StatikBerechnen(hauptfenster)
+                Dim oben = seite.Roof1.RoofElemente1.ListePVModule.Min(Function(m) m.Top_cm)
+                Dim schienen = seite.Roof1.RoofElemente1.ListeSchienen.Where(Function(r) r.ArtDerSchiene = Galnelio.Dachzeichnung.enumArtDerSchiene.Bodenschiene).ToList()
+                Assert.NotEmpty(schienen)
+                Assert.All(schienen, Sub(r) Assert.True(r.Top_cm >= oben, "Bodenschiene bei " & r.Top_cm & " cm"))
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Renvotro Triton Süd auf dem Flachdach 12 m x 8 m, mit den mitgelieferten Renvotro-Tabellen: die Seite Stückliste führt
     ''' je Modul eine Laufschiene (17390-1, Datenbank_Renvotro_Unterkonstruktion.dat; vorher hatte sie keine Zeile des Gestells).
     ''' </summary>

@@ -274,6 +274,19 @@ Public Class ZenlalioTest
         End Using
     End Sub
 
+    ''' <summary>
+    ''' TRICF box Ost-West, 10° aufgeständert, Modul 1700 x 1000 mm hochkant: die wirksame Höhe ist die um den Winkel
+    ''' geneigte Modulbreite, 1000 mm * cos 10° (getModulHoehe_m neigt sie schon), das Rückblech 1000 mm * sin 10° = 173,65 mm
+    ''' (vorher neigte ModulAbmessungEffektiv_m die Höhe ein zweites Mal: 969,8 mm und 171,01 mm).
+    ''' </summary>
+    <Fact>
+    Public Sub TRICFboxOstWest_neigt_die_Modulhoehe_einmal()
+        Dim gestell As New PVscout.Gestellsystem.Zenlalio.TRICFboxOstWestAufstaenderung(Nothing, New Galnelio.Artikel.PVModul With {.Laenge_mm = 1700D, .Breite_mm = 1000D},
+            0.5D, 0.85D, Nothing, Nothing, Nothing, Nothing, 0D, Nothing, 10, 90, 0, 2.4, False, 6000, Nothing)
+        Assert.Equal(Math.Cos(10 * Math.PI / 180), gestell.ModulAbmessungEffektiv_m(True).Height, 5)
+        Assert.Equal(0.17365, gestell.getLaengeRueckblech_m(True), 5)
+    End Sub
+
     ' Hersteller, die der Auswahlrahmen (FrmGestellsystem) anbietet, im Rahmen gewählt wie sein
     ' Auswahl-Handler es tut (comboGestellsystemHersteller_SelectedIndexChanged): ihr Bildschirm baut
     ' ihr System, und dessen Modulfelder legen die Schienen (GestellsystemHerstellerTest.Lege).

@@ -31,8 +31,8 @@ Partial Public Module ModPVscout
                 r_sender.Projekt = g_projekt
             End If
         End If
-        r_sender.Standort = g_projekt.Standort
-        r_sender.Gestellsystem = g_Generator.BaseGestellsystem
+        r_sender.Standort = g_projekt?.Standort
+        r_sender.Gestellsystem = g_Generator?.BaseGestellsystem
     End Sub
 
     ''' <summary>

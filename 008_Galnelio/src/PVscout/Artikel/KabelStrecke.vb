@@ -66,6 +66,8 @@ Namespace PVscout.Artikel
                     CType(m_StreckenTyp, Galnelio.Typ.Base).ReadXml(reader)
                 Case "EinfacheLänge"
                     m_EinfacheLaenge_m = Galnelio.Helper.XML.XMLStringToDouble(reader.ReadElementString, 0.0)
+                Case "Anzahl"
+                    m_Anzahl = Galnelio.Helper.XML.XMLStringToInt32(reader.ReadElementString, 0)
                 Case "Preis"
                     Me.Preis = Galnelio.Helper.XML.XMLStringToDecimal(reader.ReadElementString, 0D)
                 Case Else
@@ -84,6 +86,7 @@ Namespace PVscout.Artikel
             If Not Me.m_StreckenTyp Is Nothing Then writer.WriteStartElement("StreckenTyp") : CType(m_StreckenTyp, Galnelio.Typ.Base).WriteXml(writer) : writer.WriteEndElement()
             ' XmlConvert writes the length culture-invariantly, matching the XML parsing on read.
             writer.WriteElementString("EinfacheLänge", Xml.XmlConvert.ToString(m_EinfacheLaenge_m))
+            writer.WriteElementString("Anzahl", Xml.XmlConvert.ToString(m_Anzahl))
         End Sub
 #End Region
 

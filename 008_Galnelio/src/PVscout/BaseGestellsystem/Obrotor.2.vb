@@ -99,11 +99,15 @@ Partial Public Class Obrotor
                         Case "StuecklisteArtikel"
                             ' Dictionary.Add throws on a repeated key, so a second article with
                             ' the same name ends the read with False.
+                            artikelname = p_reader.GetAttribute("Name")
+                            i = Sonne.ConvertDoubleFromXML(p_reader.GetAttribute("Value"))
                             Me.TempStueckliste.Add(artikelname, i)
                         Case "StuecklisteKostenpflichtig"
 
                             Me.TempStuecklisteKostenpflichtig = New Dictionary(Of String, Double)
                         Case "ArtikelKostenpflichtig"
+                            artikelnameKostenpflichtig = p_reader.GetAttribute("Name")
+                            cost = Sonne.ConvertDoubleFromXML(p_reader.GetAttribute("Value"))
                             Me.TempStuecklisteKostenpflichtig.Add(artikelnameKostenpflichtig, cost)
                         Case Else
 

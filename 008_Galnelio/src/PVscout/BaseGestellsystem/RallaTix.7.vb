@@ -44,7 +44,8 @@ Namespace PVscout.BaseGestellsystem
                     AndAlso p_objA.AnzahlSchienenLagen = p_objB.AnzahlSchienenLagen _
                     AndAlso p_objA.m_AbstandPVModuleHorizontal_mm = p_objB.m_AbstandPVModuleHorizontal_mm _
                     AndAlso p_objA.Anstellwinkel_grad = p_objB.Anstellwinkel_grad _
-                    AndAlso p_objA.AnzahlSchienenLagen = p_objB.AnzahlSchienenLagen _
+                    AndAlso p_objA.GrundProfilArt = p_objB.GrundProfilArt _
+                    AndAlso p_objA.Klemmsystem = p_objB.Klemmsystem _
                     AndAlso CType(p_objA.Dachhaken, Global.RALLATIX.Artikel.Haken) = CType(p_objB.Dachhaken, Global.RALLATIX.Artikel.Haken) _
                     AndAlso p_objA.ProduktDatenblattURL = p_objB.ProduktDatenblattURL _
                     AndAlso p_objA.GestellsystemName = p_objB.GestellsystemName _

@@ -76,7 +76,7 @@ Partial Public Class TritonOstWestAufstaenderung
     For Each GenGruppeLinks As List(Of Gestellsystem.GeneratorEinheitSpalte) In ZusammenhaengendePvGeneratorEinheitenVonLinks.Values
       For Each Spalte As Gestellsystem.GeneratorEinheitSpalte In GenGruppeLinks
 
-        If Math.Abs(Spalte.X_Rechts_mm - Oben_m * 1000) > 5 Then
+        If Math.Abs(Spalte.X_Rechts_mm - Rechts_m * 1000) > 5 Then
           ' The column's right edge is used as the key unchanged, while the left-edge key at the
           ' check further down is shifted 100 mm to the left. These keys go into the same
           ' dictionary as the row grid, so they also become Bodenschienen in step 2.
@@ -89,7 +89,7 @@ Partial Public Class TritonOstWestAufstaenderung
         End If
 
         'die linke Schiene erfassen
-        If Math.Abs(Spalte.X_Links_mm - Unten_m * 1000) > 5 Then
+        If Math.Abs(Spalte.X_Links_mm - Links_m * 1000) > 5 Then
           If Not StreckenVonOben.ContainsKey(Spalte.X_Links_mm - 100) Then
             StreckenVonOben.Add(Spalte.X_Links_mm - 100, New List(Of Galnelio.Dachzeichnung.Strecke))
             StreckenVonOben(Spalte.X_Links_mm - 100).Add(New Galnelio.Dachzeichnung.Strecke(Spalte.Y_Oben_mm - 100, Spalte.Y_Unten_mm + 100))

@@ -32,7 +32,7 @@ Namespace PVscout.Dachzeichnung.Data
                     If reader.NodeType = XmlNodeType.Element Then
                         aktuellerElementBezeichnung = reader.LocalName
 
-                        If aktuellerElementBezeichnung = "" Then
+                        If aktuellerElementBezeichnung = "Item" Then
                             MyBase.ReadXml(reader)
                         Else
                             reader.ReadElementString()

@@ -431,10 +431,11 @@ Namespace PVscout.Gestellsystem.Zenlalio
 
         Public Overrides ReadOnly Property ModulAbmessungEffektiv_m(ByVal p_Hochkant As Boolean) As System.Drawing.SizeF
             Get
-                ' The width is taken unchanged. The height is multiplied by the cosine of the
-                ' tilt; at 10° the factor is about 0.9848.
+                ' Width and height are taken unchanged: getModulHoehe_m (upright) and
+                ' getModulBreite_m (otherwise) already project the tilted module width by the
+                ' cosine of the tilt; at 10° the factor is about 0.9848.
                 Dim ModulEffektDimen As New System.Drawing.SizeF(CSng(getModulBreite_m(p_Hochkant)), _
-                                                          CSng(CDbl(getModulHoehe_m(p_Hochkant)) * Math.Cos(CDbl(Aufstaenderungswinkel_Grad) * Math.PI / 180)))
+                                                          CSng(getModulHoehe_m(p_Hochkant)))
                 Return ModulEffektDimen
             End Get
         End Property

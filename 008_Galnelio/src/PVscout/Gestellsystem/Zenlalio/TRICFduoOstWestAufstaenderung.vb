@@ -340,12 +340,11 @@ Namespace PVscout.Gestellsystem.Zenlalio
 
       Public Overrides ReadOnly Property ModulAbmessungEffektiv_m(ByVal p_Hochkant As Boolean) As SizeF
          Get
-            ' Height is projected by the cosine of the tilt here. In the non-upright case
-            ' getModulBreite_m already projects the width. Example: a 1700 x 1000 mm module at 10°
-            ' gives 0.985 x 1.674 m.
+            ' Width and height are taken unchanged: getModulHoehe_m (upright) and
+            ' getModulBreite_m (otherwise) already project the tilted module width. Example: a
+            ' 1700 x 1000 mm module at 10° gives 0.985 x 1.7 m.
             Dim sFLaenge As New SizeF(CSng(getModulBreite_m(p_Hochkant)),
-                                      CSng(getModulHoehe_m(p_Hochkant) *
-                                           Math.Cos(Aufstaenderungswinkel_Grad * Math.PI / 180)))
+                                      CSng(getModulHoehe_m(p_Hochkant)))
 
             Return sFLaenge
          End Get
@@ -388,7 +387,7 @@ Namespace PVscout.Gestellsystem.Zenlalio
          Dim piDivide180 As Double = Math.PI / 180
 
          ' Back panel length is the projected height times the tangent of the tilt, rounded to 5
-         ' places. Example: 1.674 m at 10° gives 1.674 * 0.17633 = 0.29518.
+         ' places. Example: 1.7 m at 10° gives 1.7 * 0.17633 = 0.29976.
          Return Math.Round(ModulAbmessungEffektiv_m(p_hochkant).Height * Math.Tan(Aufstaenderungswinkel_Grad * piDivide180), 5)
       End Function
 
