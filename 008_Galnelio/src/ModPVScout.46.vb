@@ -158,7 +158,7 @@ Partial Public Module ModPVscout
 
         If hatPvSpeicher(x) AndAlso hatPvSpeicher(y) Then
             If getPvSpeicher(x).getName() <> getPvSpeicher(y).getName() Then
-                Return -1
+                Return CompareKombiNachPR(x, y)
             End If
         End If
 
@@ -194,7 +194,7 @@ Partial Public Module ModPVscout
 
         If hatPvSpeicher(x) AndAlso hatPvSpeicher(y) Then
             If getPvSpeicher(x).getName() <> getPvSpeicher(y).getName() Then
-                Return -1
+                Return CompareKombiNachLV(x, y)
             End If
         End If
 

@@ -123,7 +123,7 @@ Partial Public Module ModPVscout
     ''' <summary>
     ''' Picks the distributor with the fewest inputs that still covers the requested inputs and has
     ''' the requested monitoring flag. Returns Nothing when no list is available, the list is empty,
-    ''' or the pick is too small or inactive.
+    ''' or the pick is too small, inactive or without the requested monitoring flag.
     ''' </summary>
     Public Function getModulverteilerAusDB(ByVal p_AnzBenutzerEingaenge As Integer, ByVal p_Strangueberwachung As Boolean, ByVal p_PVModul As Galnelio.Artikel.PVModul, ByVal p_AnZStraengeProEingang As Integer) As Artikel.Modulverteiler
 
@@ -141,7 +141,7 @@ Partial Public Module ModPVscout
         For Each item In database
             ' With <=, a later entry with the same input count replaces an earlier one. Aktiv is
             ' not checked here, so an inactive pick is rejected at the end rather than skipped.
-            If item.Stringueberwachung = p_Strangueberwachung AndAlso item.AnzahlEingaenge >= p_AnzBenutzerEingaenge AndAlso item.AnzahlEingaenge <= ArtikeltoReturn.AnzahlEingaenge Then 'finde kleinsten Verteiler
+            If item.Stringueberwachung = p_Strangueberwachung AndAlso item.AnzahlEingaenge >= p_AnzBenutzerEingaenge AndAlso (item.AnzahlEingaenge <= ArtikeltoReturn.AnzahlEingaenge OrElse ArtikeltoReturn.Stringueberwachung <> p_Strangueberwachung) Then 'finde kleinsten Verteiler
                 ArtikeltoReturn = DirectCast(item.Clone(), Galnelio.Artikel.Modulverteiler)
             ElseIf p_AnzBenutzerEingaenge > ArtikeltoReturn.AnzahlEingaenge AndAlso item.Aktiv Then
                 ArtikeltoReturn = DirectCast(item.Clone(), Galnelio.Artikel.Modulverteiler)
@@ -156,7 +156,7 @@ Partial Public Module ModPVscout
             Return Nothing
         End If
 
-        If Not ArtikeltoReturn.Aktiv Then
+        If Not ArtikeltoReturn.Aktiv OrElse ArtikeltoReturn.Stringueberwachung <> p_Strangueberwachung Then
             Return Nothing
         End If
 

@@ -179,9 +179,9 @@ Partial Public Module ModPVscout
         ' A first element of zero or below yields 0, the same as a missing array.
         If arrHäufigkeit(0) > 0 Then
             Leistung_Wmin = 0
-            ' Element 0 is both the number of classes summed and the first class, weighted by its
-            ' index plus one; e.g. {3, 5, 2} gives 1*3 + 2*5 + 3*2 = 19.
-            HäufMax = arrHäufigkeit(0) - 1
+            ' Every class is weighted by its index plus one; e.g. {3, 5, 2} gives
+            ' 1*3 + 2*5 + 3*2 = 19.
+            HäufMax = arrHäufigkeit.Length - 1
             For Faktor = 0 To HäufMax
                 Leistung_Wmin += (Faktor + 1) * arrHäufigkeit(Faktor)
             Next

@@ -86,6 +86,7 @@ Partial Public Module ModPVscout
 
                 For Each tmp As Object In GetModulVariationsPVGeneratoren(uebergabeParameterKombinationen.m_ListeDachInfo)
                     listeDaecherModulVar = CType(tmp, List(Of MehrereDaecher.UebergabeParameter.DachInfo))
+                    uebergabeParameterKombinationen.m_ListeDachInfo = listeDaecherModulVar
 
                     calcKombination(uebergabeParameterKombinationen, listeWR)
                     If Not m_neueKombis Is Nothing AndAlso m_neueKombis.getKombinationen.Count <> 0 Then
@@ -97,7 +98,6 @@ Partial Public Module ModPVscout
                         m_ModulvarianzGeaendertesDach = uebergabeParameterKombinationen.m_ListeDachInfo
                         Exit For
                     End If
-                    uebergabeParameterKombinationen.m_ListeDachInfo = listeDaecherModulVar
                     bBegrenzungVerwenden = False
                 Next
             End If

@@ -244,8 +244,8 @@ Partial Public Module ModPVscout
 #Region "Encryption"
     Public Sub VerschluessleUndComprimmierEineProjektDatei(ByVal p_filename As String)
         Dim lz_projekt As New Projekt
-        Serialisation(Of Projekt).startSerialize(p_filename, lz_projekt, enumSerialisationType.XmlFormatter, False)
-        Serialisation(Of Projekt).startDeSerialize(p_filename, lz_projekt, enumSerialisationType.BinaryFormatter, False)
+        Serialisation(Of Projekt).startDeSerialize(p_filename, lz_projekt, enumSerialisationType.XmlFormatter, False)
+        Serialisation(Of Projekt).startSerialize(p_filename, lz_projekt, enumSerialisationType.BinaryFormatter, False)
     End Sub
 
     ''' <summary>

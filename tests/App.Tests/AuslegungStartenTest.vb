@@ -176,4 +176,39 @@ Public Class AuslegungStartenTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Expertenauslegung für 6 der Module (erst 7 ergeben eine Kombination): keine Kombination, daher
+    ''' rechnet die Auslegung die Modulvarianten 0 bis 7 des Dachs (Gestellsystem Calnovia, Platz für 20) und meldet
+    ''' die Variante mit 7 Modulen. Vorher rechnete jeder Schritt die vorige Variante, die letzte (7) nie.
+    ''' </summary>
+    <Fact>
+    Public Sub Expertenauslegung_rechnet_die_letzte_Modulvariante()
+        plane(False,
+            Sub(hauptfenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
+                Dim geaendert As FieldInfo = GetType(ModPVscout).GetField("m_ModulvarianzGeaendertesDach", c_Flags)
+                Dim experteVorher As Boolean = ModPVscout.g_SettingsApplication.isExperteAuslegung
+                Try
+                    dach.BaseGestellsystem = New PVscout.BaseGestellsystem.Calnovia()
+                    dach.ListePVModule.RemoveRange(6, dach.ListePVModule.Count - 6)
+                    ModPVscout.g_SettingsApplication.isExperteAuslegung = True
+                    Dim seite As GUI.Auslegung.UserFilterWechselrichter = finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
+                    seite.buAuslegungStarten_Click(seite.buAuslegungStarten, EventArgs.Empty)
+                    Dim worker As System.ComponentModel.BackgroundWorker = CType(GetType(ModPVscout).GetProperty("m_auslegungsBackgroundWorker", c_Flags).GetValue(Nothing), System.ComponentModel.BackgroundWorker)
+                    Dim ende As Date = Date.Now.AddSeconds(60)
+                    Do While worker.IsBusy AndAlso Date.Now < ende
+                        System.Windows.Forms.Application.DoEvents()
+                        System.Threading.Thread.Sleep(50)
+                    Loop
+                    System.Windows.Forms.Application.DoEvents()
+                    Dim variante As List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo) = CType(geaendert.GetValue(Nothing), List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo))
+                    Assert.NotNull(variante)
+                    Assert.Equal(7, Assert.Single(variante).AnzahlModule)
+                Finally
+                    ModPVscout.g_SettingsApplication.isExperteAuslegung = experteVorher
+                    geaendert.SetValue(Nothing, Nothing)
+                    GetType(ModPVscout).GetField("m_ModulvarianzInitDach", c_Flags).SetValue(Nothing, Nothing)
+                End Try
+            End Sub)
+    End Sub
+
 End Class

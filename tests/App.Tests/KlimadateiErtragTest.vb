@@ -33,4 +33,31 @@ Public Class KlimadateiErtragTest
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die Leistung für die Ertragsminderung (getLeistung_Wmin) aus der mitgelieferten Klimadatei, deren erste Klasse
+    ''' 263025 Minuten zählt: über alle 1231 Klassen, Süd mehr als Nord. Vorher lief die Summe bis zur Häufigkeit der
+    ''' ersten Klasse und brach hinter dem Ende der Klassen ab.
+    ''' </summary>
+    <Fact>
+    Public Sub Leistung_der_Ertragsminderung_aus_der_Klimadatei()
+        Dim feld As FieldInfo = GetType(Galnelio.StandortListe).GetField("s_PfadStandorteInklSlash", BindingFlags.NonPublic Or BindingFlags.Static)
+        Dim vorher As Object = feld.GetValue(Nothing)
+        Dim ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "Em" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        Dim quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until IO.Directory.Exists(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte"))
+            quelle = quelle.Parent
+        Loop
+        Try
+            IO.Directory.CreateDirectory(ordner)
+            IO.File.Copy(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte/EUDE0000000000.mdb1"), ordner & "EUDE0000000000.mdb1")
+            feld.SetValue(Nothing, ordner)
+            Dim sued As Integer = ModPVscout.getLeistung_Wmin("EUDE0000000000", "EUDE0000000000", 30, 180)
+            Dim nord As Integer = ModPVscout.getLeistung_Wmin("EUDE0000000000", "EUDE0000000000", 30, 0)
+            Assert.True(nord > 263025 AndAlso sued > nord, sued & " / " & nord)
+        Finally
+            feld.SetValue(Nothing, vorher)
+            IO.Directory.Delete(ordner, True)
+        End Try
+    End Sub
+
 End Class
