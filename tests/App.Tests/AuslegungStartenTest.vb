@@ -42,6 +42,18 @@ Public Class AuslegungStartenTest
     End Function
 
     ''' <summary>
+    ''' Wartet, bis der Hintergrundprozess der gestarteten Auslegung fertig ist, höchstens 60 s.
+    ''' </summary>
+    Friend Shared Sub warteAufAuslegung()
+        Dim worker As System.ComponentModel.BackgroundWorker = CType(GetType(ModPVscout).GetProperty("m_auslegungsBackgroundWorker", c_Flags).GetValue(Nothing), System.ComponentModel.BackgroundWorker)
+        Dim ende As Date = Date.Now.AddSeconds(60)
+        Do While worker.IsBusy AndAlso Date.Now < ende
+            System.Windows.Forms.Application.DoEvents()
+            System.Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>
     ''' Plant wie der Anwender bis zum Ende der Auslegung: ein Projekt mit einem Dach (Umriss 12 m x 4 m), auf dem 20 Module
     ''' zu 400 W in zwei Reihen zu zehn hochkant liegen (1,134 m breit, 1,722 m hoch, von links unten), mit p_Standort an
     ''' einem Standort, dessen Klimadatei im Standortordner liegt; Planen > WR Anpassung mit den mitgelieferten
@@ -133,12 +145,7 @@ Public Class AuslegungStartenTest
                     GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("setWechselrichterListe", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(seite, New Object() {ModPVscout.getWechselrichterDatabase().ToArray()})
                     Dim knopf As Object = GetType(GUI.Auslegung.UserFilterWechselrichter).GetProperty("buAuslegungStarten", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(seite)
                     GetType(GUI.Auslegung.UserFilterWechselrichter).GetMethod("buAuslegungStarten_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite, New Object() {knopf, EventArgs.Empty})
-                    Dim worker As System.ComponentModel.BackgroundWorker = CType(arbeiter.GetValue(Nothing), System.ComponentModel.BackgroundWorker)
-                    Dim ende As Date = Date.Now.AddSeconds(60)
-                    Do While worker.IsBusy AndAlso Date.Now < ende
-                        System.Windows.Forms.Application.DoEvents()
-                        System.Threading.Thread.Sleep(50)
-                    Loop
+                    warteAufAuslegung()
                     For i As Integer = 1 To 20
                         System.Windows.Forms.Application.DoEvents()
                         System.Threading.Thread.Sleep(20)
@@ -193,12 +200,7 @@ Public Class AuslegungStartenTest
                     ModPVscout.g_SettingsApplication.isExperteAuslegung = True
                     Dim seite As GUI.Auslegung.UserFilterWechselrichter = finde(Of GUI.Auslegung.UserFilterWechselrichter)(hauptfenster)
                     seite.buAuslegungStarten_Click(seite.buAuslegungStarten, EventArgs.Empty)
-                    Dim worker As System.ComponentModel.BackgroundWorker = CType(GetType(ModPVscout).GetProperty("m_auslegungsBackgroundWorker", c_Flags).GetValue(Nothing), System.ComponentModel.BackgroundWorker)
-                    Dim ende As Date = Date.Now.AddSeconds(60)
-                    Do While worker.IsBusy AndAlso Date.Now < ende
-                        System.Windows.Forms.Application.DoEvents()
-                        System.Threading.Thread.Sleep(50)
-                    Loop
+                    warteAufAuslegung()
                     System.Windows.Forms.Application.DoEvents()
                     Dim variante As List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo) = CType(geaendert.GetValue(Nothing), List(Of Galnelio.Auslegung.MehrereDaecher.UebergabeParameter.DachInfo))
                     Assert.NotNull(variante)

@@ -9,6 +9,17 @@ Imports Xunit
 Public Class KlimadateiErtragTest
 
     ''' <summary>
+    ''' Die mitgelieferte Klimadatei EUDE0000000000.mdb1 im Ordner 008_Galnelio/data/Default Standorte des Projekts.
+    ''' </summary>
+    Private Shared Function mitgelieferteKlimadatei() As String
+        Dim quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until IO.Directory.Exists(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte"))
+            quelle = quelle.Parent
+        Loop
+        Return IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte/EUDE0000000000.mdb1")
+    End Function
+
+    ''' <summary>
     ''' Der geplante Entwurf (20 Module zu 400 W, Süd, 30°) an einem von Hand eingegebenen Standort (51° N, 7° O): die
     ''' Standortdateien liegen, wie der Start sie kopiert, im Standortordner; die Häufigkeiten und Modultemperaturen der
     ''' Datei geben einen spezifischen Ertrag und eine Performance Ratio (vorher 0 für jedes Projekt).
@@ -18,11 +29,7 @@ Public Class KlimadateiErtragTest
         AuslegungStartenTest.plane(False,
             Sub(hauptfenster As FrmMain, dach As PVscout.Dachzeichnung.DatenDachzeichnung)
                 ErzeugungslastgangTest.setzeStandort(51.0F, 7.0F)
-                Dim quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-                Do Until IO.Directory.Exists(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte"))
-                    quelle = quelle.Parent
-                Loop
-                IO.File.Copy(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte/EUDE0000000000.mdb1"), IO.Path.Combine(ModPfadangaben.getPfadStandorte(), "EUDE0000000000.mdb1"), True)
+                IO.File.Copy(mitgelieferteKlimadatei(), IO.Path.Combine(ModPfadangaben.getPfadStandorte(), "EUDE0000000000.mdb1"), True)
                 GetType(Galnelio.StandortListe).GetField("s_PfadStandorteInklSlash", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
 
                 Dim kombi As Kombination.Data = ModPVscout.g_projekt.KombinationListe.getKombinationen()(0)
@@ -43,13 +50,9 @@ Public Class KlimadateiErtragTest
         Dim feld As FieldInfo = GetType(Galnelio.StandortListe).GetField("s_PfadStandorteInklSlash", BindingFlags.NonPublic Or BindingFlags.Static)
         Dim vorher As Object = feld.GetValue(Nothing)
         Dim ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "Em" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
-        Dim quelle As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until IO.Directory.Exists(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte"))
-            quelle = quelle.Parent
-        Loop
         Try
             IO.Directory.CreateDirectory(ordner)
-            IO.File.Copy(IO.Path.Combine(quelle.FullName, "008_Galnelio/data/Default Standorte/EUDE0000000000.mdb1"), ordner & "EUDE0000000000.mdb1")
+            IO.File.Copy(mitgelieferteKlimadatei(), ordner & "EUDE0000000000.mdb1")
             feld.SetValue(Nothing, ordner)
             Dim sued As Integer = ModPVscout.getLeistung_Wmin("EUDE0000000000", "EUDE0000000000", 30, 180)
             Dim nord As Integer = ModPVscout.getLeistung_Wmin("EUDE0000000000", "EUDE0000000000", 30, 0)

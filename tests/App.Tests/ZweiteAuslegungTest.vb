@@ -21,12 +21,7 @@ Public Class ZweiteAuslegungTest
 
                 seite.buAuslegungStarten_Click(seite.buAuslegungStarten, EventArgs.Empty)
                 Assert.True(seite.m_auslegungsberechnung_wurde_gestartet)
-                Dim worker As System.ComponentModel.BackgroundWorker = CType(GetType(ModPVscout).GetProperty("m_auslegungsBackgroundWorker", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).GetValue(Nothing), System.ComponentModel.BackgroundWorker)
-                Dim ende As Date = Date.Now.AddSeconds(60)
-                Do While worker.IsBusy AndAlso Date.Now < ende
-                    System.Windows.Forms.Application.DoEvents()
-                    System.Threading.Thread.Sleep(50)
-                Loop
+                AuslegungStartenTest.warteAufAuslegung()
                 System.Windows.Forms.Application.DoEvents()
                 Assert.Equal("<Start>", seite.buAuslegungStarten.Text)
             End Sub)
