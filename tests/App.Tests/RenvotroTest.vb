@@ -262,21 +262,26 @@ Public Class RenvotroTest
     End Sub
 
     ''' <summary>
+    ''' Im Auswahlrahmen Renvotro, Typ Ost-West (Triton) gewählt, mit einem Modul von 990 mm Breite: Triton nimmt Module
+    ''' von 950 bis 1000 mm Breite ohne Rückfrage.
+    ''' </summary>
+    Private Shared Sub waehleTritonOstWest(ByVal dialog As FrmGestellsystem)
+        CType(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).PVModul, Galnelio.Artikel.PVModul).Breite_mm = 990D
+        Dim offen As New Queue(Of Control)({dialog})
+        Do While offen.Count > 0
+            Dim c = offen.Dequeue()
+            If TypeOf c Is Renvotro.GUI.UserGestellsystem Then CType(c, Renvotro.GUI.UserGestellsystem).comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_OSTWEST
+            For Each k As Control In c.Controls : offen.Enqueue(k) : Next
+        Loop
+    End Sub
+
+    ''' <summary>
     ''' Renvotro auf dem Flachdach 12 m x 8 m, Typ Ost-West gewählt: OK baut das Triton Ost-West, das Füllen legt die
     ''' Module, "Statik berechnen" die Bodenschienen und Klemmleisten des Feldes (sein setzeGestellsystem legte keine).
     ''' </summary>
     <Fact>
     Public Sub Renvotro_Triton_OstWest_legt_Schienen_auf_dem_Flachdach()
-        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(True, Sub(dialog)
-                                                                          ' Triton nimmt Module von 950 bis 1000 mm Breite ohne Rückfrage.
-                                                                          CType(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).PVModul, Galnelio.Artikel.PVModul).Breite_mm = 990D
-                                                                          Dim offen As New Queue(Of Control)({dialog})
-                                                                          Do While offen.Count > 0
-                                                                              Dim c = offen.Dequeue()
-                                                                              If TypeOf c Is Renvotro.GUI.UserGestellsystem Then CType(c, Renvotro.GUI.UserGestellsystem).comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_OSTWEST
-                                                                              For Each k As Control In c.Controls : offen.Enqueue(k) : Next
-                                                                          Loop
-                                                                      End Sub,
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(True, AddressOf waehleTritonOstWest,
             Sub(hauptfenster, seite, dach)
                 Assert.IsType(Of Renvotro.Gestellsystem.TritonOstWestAufstaenderung)(dach.Gestellsystem)
                 GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
@@ -295,15 +300,7 @@ Public Class RenvotroTest
     ''' </summary>
     <Fact>
     Public Sub Renvotro_Triton_OstWest_keine_Bodenschiene_am_linken_Feldrand()
-        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(True, Sub(dialog)
-                                                                          CType(CType(ModPVscout.getAktuellesDach(), PVscout.Dachzeichnung.DatenDachzeichnung).PVModul, Galnelio.Artikel.PVModul).Breite_mm = 990D
-                                                                          Dim offen As New Queue(Of Control)({dialog})
-                                                                          Do While offen.Count > 0
-                                                                              Dim c = offen.Dequeue()
-                                                                              If TypeOf c Is Renvotro.GUI.UserGestellsystem Then CType(c, Renvotro.GUI.UserGestellsystem).comboGestellsystemTyp.SelectedItem = PVscout.Gestellsystem.GestellsystemManager.RENVOTRO_OSTWEST
-                                                                              For Each k As Control In c.Controls : offen.Enqueue(k) : Next
-                                                                          Loop
-                                                                      End Sub,
+        ObrotorTest.AufDemDach(Of PVscout.BaseGestellsystem.Renvotro)(True, AddressOf waehleTritonOstWest,
             Sub(hauptfenster, seite, dach)
                 GetType(Galnelio.Dachzeichnung.RoofElemente).GetMethod("AddModulVollItem_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(seite.Roof1.RoofElemente1, New Object() {Nothing, EventArgs.Empty})
                 StatikBerechnenTest.StatikBerechnen(hauptfenster)
